@@ -1,0 +1,57 @@
+Partial Class FRMQQMAPT
+    Inherits SytaVan.FRM__CHIL
+
+    Public WithEvents grvTipDoc As SytaVan.SOLNONEXGridView
+    Public WithEvents hh_tipork As SytaVan.SOLNONEXGridColumn
+    Public WithEvents tbpCaratteriSpec As SytaVan.SOLNONEXTabPage
+    Public WithEvents grdCarSpec As SytaVan.SOLNONEXGrid
+    Public WithEvents grvCarSpec As SytaVan.SOLNONEXGridView
+    Public WithEvents GridColumn1_941_0 As SytaVan.SOLNONEXGridColumn
+    Public WithEvents GridColumn1_529_1 As SytaVan.SOLNONEXGridColumn
+    Public WithEvents GridColumn1_197_2 As SytaVan.SOLNONEXGridColumn
+    Public WithEvents id_char As SytaVan.SOLNONEXGridColumn
+    Public WithEvents carattere As SytaVan.SOLNONEXGridColumn
+    Public WithEvents sostituzione As SytaVan.SOLNONEXGridColumn
+    Public WithEvents tbpModalitaPagamentoFP As SytaVan.SOLNONEXTabPage
+    Public WithEvents grModPag As SytaVan.SOLNONEXGrid
+    Public WithEvents grvModPag As SytaVan.SOLNONEXGridView
+    Public WithEvents modalitapagamentofp As SytaVan.SOLNONEXGridColumn
+    Public WithEvents id_tipopagamentofp As SytaVan.SOLNONEXGridColumn
+    Public WithEvents id_sottotipopagamentofp As SytaVan.SOLNONEXGridColumn
+    Public WithEvents SolnonexPanel9 As SytaVan.SOLNONEXPanel
+    Public WithEvents hh_tipobf As SytaVan.SOLNONEXGridColumn
+    Public WithEvents hh_tipo_doc_fe As SytaVan.SOLNONEXGridColumn
+    Public WithEvents xx_destpbf As SytaVan.SOLNONEXGridColumn
+    Public WithEvents hh_dt_ini_val As SytaVan.SOLNONEXGridColumn
+    Public WithEvents hh_dt_fine_val As SytaVan.SOLNONEXGridColumn
+    Public WithEvents hh_note As SytaVan.SOLNONEXGridColumn
+    Public WithEvents tlbStrumenti As SytaVan.SOLNONEXBarSubItem
+    Public WithEvents tlbImportTipiDocDaDocMag As SytaVan.SOLNONEXBarMenuItem
+    Public WithEvents GridColumn13 As SytaVan.SOLNONEXGridColumn
+    Public WithEvents GridColumn14 As SytaVan.SOLNONEXGridColumn
+    Public WithEvents TipoDato As SytaVan.SOLNONEXGridColumn
+    Public WithEvents RifNormativo As SytaVan.SOLNONEXGridColumn
+    Public WithEvents dt_ini_val As SytaVan.SOLNONEXGridColumn
+    Public WithEvents dt_fine_val As SytaVan.SOLNONEXGridColumn
+    Public WithEvents OpenFileDialog1 As System.Windows.Forms.OpenFileDialog
+    Public WithEvents tbpTipiDocPrimaNota As SytaVan.SOLNONEXTabPage
+    Public WithEvents SolnonexPanel10 As SytaVan.SOLNONEXPanel
+    Public WithEvents grGtdfe As SytaVan.SOLNONEXGrid
+    Public WithEvents grvGtdfe As SytaVan.SOLNONEXGridView
+    Public WithEvents Causale As SytaVan.SOLNONEXGridColumn
+    Public WithEvents xx_DescrCauc As SytaVan.SOLNONEXGridColumn
+    Public WithEvents TipoDocumento As SytaVan.SOLNONEXGridColumn
+    Public WithEvents xx_descrtipodoc As SytaVan.SOLNONEXGridColumn
+    Public WithEvents Fatt_NC As SytaVan.SOLNONEXGridColumn
+    Public WithEvents tbpContatoriPrimaNota As SytaVan.SOLNONEXTabPage
+    Public WithEvents SolnonexPanel11 As SytaVan.SOLNONEXPanel
+    Public WithEvents grdNumeratorePN As SytaVan.SOLNONEXGrid
+    Public WithEvents grvNumeratorePN As SytaVan.SOLNONEXGridView
+    Public WithEvents codditt As SytaVan.SOLNONEXGridColumn
+    Public WithEvents anno As SytaVan.SOLNONEXGridColumn
+    Public WithEvents serie As SytaVan.SOLNONEXGridColumn
+    Public WithEvents numeratore As SytaVan.SOLNONEXGridColumn
+    Public WithEvents TipoDocumento2 As SytaVan.SOLNONEXGridColumn
+    Public WithEvents xx_descrtipodoc2 As SytaVan.SOLNONEXGridColumn
+    Public WithEvents tlbCreaMapTipDocPrimaNota As SytaVan.SOLNONEXBarMenuItem
+End Class

@@ -1,0 +1,56 @@
+Partial Class FRMQQFEIM
+    Inherits SytaVan.FRM__CHIL
+
+    Public WithEvents XmlFattScadModPag As SytaVan.NTSGridColumn
+    Public WithEvents XmlFattScadCodPag As SytaVan.NTSGridColumn
+    Public WithEvents XmlFattScadDataScad As SytaVan.NTSGridColumn
+    Public WithEvents XmlFattScadImporto As SytaVan.NTSGridColumn
+    Public WithEvents XmlFattScadBeneficiario As SytaVan.NTSGridColumn
+    Public WithEvents XmlFattScadIstFin As SytaVan.NTSGridColumn
+    Public WithEvents XmlFattScadIBAN As SytaVan.NTSGridColumn
+    Public WithEvents gbXmlRiepFatt As SytaVan.NTSGroupBox
+    Public WithEvents tpXmlAnteprima As SytaVan.NTSTabPage
+    Public WithEvents pnXmlAnteShow As SytaVan.NTSPanel
+    Public WithEvents wbXmlAnte As SytaVan.NTSWebBrowser
+    Public WithEvents pnXmlAnteSelect As SytaVan.NTSPanel
+    Public WithEvents chkXmlAnteAutoSize As SytaVan.NTSCheckBox
+    Public WithEvents lbXmlAnteSel As SytaVan.NTSLabel
+    Public WithEvents cmbXmlAnteSel As SytaVan.NTSComboBox
+    Public WithEvents gbXmlBottom As SytaVan.NTSGroupBox
+    Public WithEvents edXmlBottom_TotDoc As SytaVan.NTSTextBoxNum
+    Public WithEvents lbXmlBottom_TotDoc As SytaVan.NTSLabel
+    Public WithEvents edXmlBottom_TotIva As SytaVan.NTSTextBoxNum
+    Public WithEvents lbXmlBottom_TotIva As SytaVan.NTSLabel
+    Public WithEvents edXmlBottom_TotImpo As SytaVan.NTSTextBoxNum
+    Public WithEvents lbXmlBottom_TotImpo As SytaVan.NTSLabel
+    Public WithEvents gbXmlDocRic As SytaVan.NTSGroupBox
+    Public WithEvents lbXmlDocRic As SytaVan.NTSLabel
+    Public WithEvents edXmlDocRic_NomeXml As SytaVan.NTSTextBoxStr
+    Public WithEvents lbXmlDocRic_TipoDoc As SytaVan.NTSLabel
+    Public WithEvents edXmlDocRic_TipoDoc As SytaVan.NTSTextBoxStr
+    Public WithEvents lbXmlDocRic_DesForn As SytaVan.NTSLabel
+    Public WithEvents edXmlDocRic_DesForn As SytaVan.NTSTextBoxStr
+    Public WithEvents gbBusTop As SytaVan.NTSGroupBox
+    Public WithEvents lbBusTop_Title As SytaVan.NTSLabel
+    Public WithEvents pnBusCenter As SytaVan.NTSPanel
+    Public WithEvents gbBusBottom As SytaVan.NTSGroupBox
+    Public WithEvents edBusBottom_TotDoc As SytaVan.NTSTextBoxNum
+    Public WithEvents lbBusBottom_TotDoc As SytaVan.NTSLabel
+    Public WithEvents edBusBottom_TotIva As SytaVan.NTSTextBoxNum
+    Public WithEvents lbBusBottom_TotIva As SytaVan.NTSLabel
+    Public WithEvents edBusBottom_TotImpo As SytaVan.NTSTextBoxNum
+    Public WithEvents lbBusBottom_TotImpo As SytaVan.NTSLabel
+    Public WithEvents gbBusDocRic As SytaVan.NTSGroupBox
+    Public WithEvents lbDocRic_NumPar As SytaVan.NTSLabel
+    Public WithEvents lbBusDocRic As SytaVan.NTSLabel
+    Public WithEvents lbDocRic_NumDocExt As SytaVan.NTSLabel
+    Public WithEvents lbDocRic_SeriePar As SytaVan.NTSLabel
+    Public WithEvents edTm_numdocex As SytaVan.NTSTextBoxStr
+    Public WithEvents lbDocRic_DataPar As SytaVan.NTSLabel
+    Public WithEvents edTm_alfpar As SytaVan.NTSTextBoxStr
+    Public WithEvents edTm_numpar As SytaVan.NTSTextBoxNum
+    Public WithEvents edTm_datpar As SytaVan.NTSTextBoxData
+    Public WithEvents edBusBottom_TotDoc_DeltaXml As SytaVan.NTSTextBoxNum
+    Public WithEvents lbBusBottom_TotDoc_DeltaXml As SytaVan.NTSLabel
+    Friend WithEvents xx_xml_joinlivel_bf As SytaVan.NTSGridColumn
+End Class

@@ -1,0 +1,524 @@
+Partial Class FRMQQFEIM
+  Inherits SytaVan.FRM__CHIL
+
+  'NOTA: la procedura che segue è richiesta da Progettazione Windows Form
+  'Può essere modificata in Progettazione Windows Form.
+  'Non modificarla mediante l'editor del codice.
+  Private Sub InitializeComponentPart2()
+    Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(FRMQQFEIM))
+    Me.edDatDoc.Properties.Buttons.AddRange(New DevExpress.XtraEditors.Controls.EditorButton() {New DevExpress.XtraEditors.Controls.EditorButton()})
+    CType(Me.edDatDoc.Properties, DevExpress.XtraEditors.Repository.RepositoryItemTextEdit).MaxLength = 65536
+    Me.edDatDoc.RightToLeft = System.Windows.Forms.RightToLeft.No
+    Me.edDatDoc.Size = New System.Drawing.Size(88, 20)
+    Me.ckContabilizza.Location = New System.Drawing.Point(444, 76)
+    Me.ckContabilizza.Name = "ckContabilizza"
+    Me.ckContabilizza.NTSBordeStyle = NTSCheckBox.NTSBorderStyle.Incasso
+    CType(Me.ckContabilizza.Properties, DevExpress.XtraEditors.Repository.RepositoryItem).Appearance.BackColor = System.Drawing.Color.Transparent
+    CType(Me.ckContabilizza.Properties, DevExpress.XtraEditors.Repository.RepositoryItem).Appearance.Options.UseBackColor = True
+    CType(Me.ckContabilizza.Properties, DevExpress.XtraEditors.Repository.RepositoryItem).Appearance.Options.UseTextOptions = True
+    CType(Me.ckContabilizza.Properties, DevExpress.XtraEditors.Repository.RepositoryItem).Appearance.TextOptions.HAlignment = DevExpress.Utils.HorzAlignment.Near
+    CType(Me.ckContabilizza.Properties, DevExpress.XtraEditors.Repository.RepositoryItem).Appearance.TextOptions.VAlignment = DevExpress.Utils.VertAlignment.Center
+    CType(Me.ckContabilizza.Properties, DevExpress.XtraEditors.Repository.RepositoryItem).AutoHeight = False
+    Me.ckContabilizza.Properties.Caption = "Contabilizza al salvataggio"
+    Me.ckContabilizza.Properties.CheckStyle = DevExpress.XtraEditors.Controls.CheckStyles.Style14
+    Me.ckContabilizza.Properties.PictureChecked = CType(resources.GetObject("ckContabilizza.Properties.PictureChecked"), System.Drawing.Image)
+    Me.ckContabilizza.Properties.PictureUnchecked = CType(resources.GetObject("ckContabilizza.Properties.PictureUnchecked"), System.Drawing.Image)
+    Me.ckContabilizza.Size = New System.Drawing.Size(188, 20)
+    Me.ckContabilizza.TabStop = False
+    Me.edEscomp.EditValue = "0"
+    Me.edEscomp.Enabled = False
+    Me.edEscomp.Location = New System.Drawing.Point(940, 28)
+    Me.edEscomp.Name = "edEscomp"
+    CType(Me.edEscomp.Properties, DevExpress.XtraEditors.Repository.RepositoryItem).Appearance.BackColor = System.Drawing.Color.White
+    CType(Me.edEscomp.Properties, DevExpress.XtraEditors.Repository.RepositoryItem).Appearance.Options.UseBackColor = True
+    CType(Me.edEscomp.Properties, DevExpress.XtraEditors.Repository.RepositoryItem).Appearance.Options.UseTextOptions = True
+    CType(Me.edEscomp.Properties, DevExpress.XtraEditors.Repository.RepositoryItem).Appearance.TextOptions.HAlignment = DevExpress.Utils.HorzAlignment.Far
+    CType(Me.edEscomp.Properties, DevExpress.XtraEditors.Repository.RepositoryItem).AppearanceDisabled.ForeColor = System.Drawing.Color.Black
+    CType(Me.edEscomp.Properties, DevExpress.XtraEditors.Repository.RepositoryItem).AppearanceDisabled.Options.UseForeColor = True
+    CType(Me.edEscomp.Properties, DevExpress.XtraEditors.Repository.RepositoryItem).AutoHeight = False
+    Me.edEscomp.Properties.Buttons.AddRange(New DevExpress.XtraEditors.Controls.EditorButton() {New DevExpress.XtraEditors.Controls.EditorButton()})
+    CType(Me.edEscomp.Properties, DevExpress.XtraEditors.Repository.RepositoryItemTextEdit).MaxLength = 65536
+    Me.edEscomp.RightToLeft = System.Windows.Forms.RightToLeft.No
+    Me.edEscomp.Size = New System.Drawing.Size(52, 20)
+    Me.edEscomp.Visible = False
+    Me.lbEscomp.BackColor = System.Drawing.Color.Transparent
+    Me.lbEscomp.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+    Me.lbEscomp.Location = New System.Drawing.Point(864, 28)
+    Me.lbEscomp.Name = "lbEscomp"
+    Me.lbEscomp.NTSBordeStyle = NTSLabel.NTSBorderStyle.Incasso
+    Me.lbEscomp.Size = New System.Drawing.Size(56, 20)
+    Me.lbEscomp.Text = "Esercizio"
+    Me.lbEscomp.UseMnemonic = False
+    Me.lbEscomp.Visible = False
+    Me.lbDatReg.BackColor = System.Drawing.Color.Transparent
+    Me.lbDatReg.Location = New System.Drawing.Point(660, 28)
+    Me.lbDatReg.Name = "lbDatReg"
+    Me.lbDatReg.NTSBordeStyle = NTSLabel.NTSBorderStyle.Incasso
+    Me.lbDatReg.Size = New System.Drawing.Size(108, 20)
+    Me.lbDatReg.Text = "Data registrazione"
+    Me.lbDatReg.UseMnemonic = False
+    Me.edForn.EditValue = "0"
+    Me.edForn.Location = New System.Drawing.Point(92, 28)
+    Me.edForn.Name = "edForn"
+    CType(Me.edForn.Properties, DevExpress.XtraEditors.Repository.RepositoryItem).Appearance.BackColor = System.Drawing.Color.White
+    CType(Me.edForn.Properties, DevExpress.XtraEditors.Repository.RepositoryItem).Appearance.Options.UseBackColor = True
+    CType(Me.edForn.Properties, DevExpress.XtraEditors.Repository.RepositoryItem).Appearance.Options.UseTextOptions = True
+    CType(Me.edForn.Properties, DevExpress.XtraEditors.Repository.RepositoryItem).Appearance.TextOptions.HAlignment = DevExpress.Utils.HorzAlignment.Far
+    CType(Me.edForn.Properties, DevExpress.XtraEditors.Repository.RepositoryItem).AppearanceDisabled.ForeColor = System.Drawing.Color.Black
+    CType(Me.edForn.Properties, DevExpress.XtraEditors.Repository.RepositoryItem).AppearanceDisabled.Options.UseForeColor = True
+    CType(Me.edForn.Properties, DevExpress.XtraEditors.Repository.RepositoryItem).AutoHeight = False
+    Me.edForn.Properties.Buttons.AddRange(New DevExpress.XtraEditors.Controls.EditorButton() {New DevExpress.XtraEditors.Controls.EditorButton()})
+    CType(Me.edForn.Properties, DevExpress.XtraEditors.Repository.RepositoryItemTextEdit).MaxLength = 65536
+    Me.edForn.RightToLeft = System.Windows.Forms.RightToLeft.No
+    Me.edForn.Size = New System.Drawing.Size(88, 20)
+    Me.edDatreg.Enabled = False
+    Me.edDatreg.Location = New System.Drawing.Point(772, 28)
+    Me.edDatreg.Name = "edDatreg"
+    CType(Me.edDatreg.Properties, DevExpress.XtraEditors.Repository.RepositoryItem).Appearance.BackColor = System.Drawing.Color.White
+    CType(Me.edDatreg.Properties, DevExpress.XtraEditors.Repository.RepositoryItem).Appearance.Options.UseBackColor = True
+    CType(Me.edDatreg.Properties, DevExpress.XtraEditors.Repository.RepositoryItem).AppearanceDisabled.ForeColor = System.Drawing.Color.Black
+    CType(Me.edDatreg.Properties, DevExpress.XtraEditors.Repository.RepositoryItem).AppearanceDisabled.Options.UseForeColor = True
+    CType(Me.edDatreg.Properties, DevExpress.XtraEditors.Repository.RepositoryItem).AutoHeight = False
+    Me.edDatreg.Properties.Buttons.AddRange(New DevExpress.XtraEditors.Controls.EditorButton() {New DevExpress.XtraEditors.Controls.EditorButton()})
+    CType(Me.edDatreg.Properties, DevExpress.XtraEditors.Repository.RepositoryItemTextEdit).MaxLength = 65536
+    Me.edDatreg.RightToLeft = System.Windows.Forms.RightToLeft.No
+    Me.edDatreg.Size = New System.Drawing.Size(88, 20)
+    Me.lbDesForn.BackColor = System.Drawing.Color.Transparent
+    Me.lbDesForn.Location = New System.Drawing.Point(220, 28)
+    Me.lbDesForn.Name = "lbDesForn"
+    Me.lbDesForn.NTSBordeStyle = NTSLabel.NTSBorderStyle.Bugna
+    Me.lbDesForn.Size = New System.Drawing.Size(436, 20)
+    Me.lbDesForn.UseMnemonic = False
+    Me.lbForn.BackColor = System.Drawing.Color.Transparent
+    Me.lbForn.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+    Me.lbForn.Location = New System.Drawing.Point(4, 28)
+    Me.lbForn.Name = "lbForn"
+    Me.lbForn.NTSBordeStyle = NTSLabel.NTSBorderStyle.Incasso
+    Me.lbForn.Size = New System.Drawing.Size(80, 20)
+    Me.lbForn.Text = "Fornitore"
+    Me.lbForn.UseMnemonic = False
+    Me.edXmlDocRic_DesForn.EditValue = " "
+    Me.edXmlDocRic_DesForn.Location = New System.Drawing.Point(608, 4)
+    Me.edXmlDocRic_DesForn.Name = "edXmlDocRic_DesForn"
+    CType(Me.edXmlDocRic_DesForn.Properties, DevExpress.XtraEditors.Repository.RepositoryItem).Appearance.BackColor = System.Drawing.Color.White
+    CType(Me.edXmlDocRic_DesForn.Properties, DevExpress.XtraEditors.Repository.RepositoryItem).Appearance.Options.UseBackColor = True
+    CType(Me.edXmlDocRic_DesForn.Properties, DevExpress.XtraEditors.Repository.RepositoryItem).AppearanceDisabled.ForeColor = System.Drawing.Color.Black
+    CType(Me.edXmlDocRic_DesForn.Properties, DevExpress.XtraEditors.Repository.RepositoryItem).AppearanceDisabled.Options.UseForeColor = True
+    CType(Me.edXmlDocRic_DesForn.Properties, DevExpress.XtraEditors.Repository.RepositoryItem).AutoHeight = False
+    Me.edXmlDocRic_DesForn.Properties.Buttons.AddRange(New DevExpress.XtraEditors.Controls.EditorButton() {New DevExpress.XtraEditors.Controls.EditorButton()})
+    CType(Me.edXmlDocRic_DesForn.Properties, DevExpress.XtraEditors.Repository.RepositoryItemTextEdit).MaxLength = 65536
+    Me.edXmlDocRic_DesForn.RightToLeft = System.Windows.Forms.RightToLeft.No
+    Me.edXmlDocRic_DesForn.Size = New System.Drawing.Size(384, 20)
+    Me.edXmlDocRic_TipoDoc.EditValue = " "
+    Me.edXmlDocRic_TipoDoc.Location = New System.Drawing.Point(384, 4)
+    Me.edXmlDocRic_TipoDoc.Name = "edXmlDocRic_TipoDoc"
+    CType(Me.edXmlDocRic_TipoDoc.Properties, DevExpress.XtraEditors.Repository.RepositoryItem).Appearance.BackColor = System.Drawing.Color.White
+    CType(Me.edXmlDocRic_TipoDoc.Properties, DevExpress.XtraEditors.Repository.RepositoryItem).Appearance.Options.UseBackColor = True
+    CType(Me.edXmlDocRic_TipoDoc.Properties, DevExpress.XtraEditors.Repository.RepositoryItem).AppearanceDisabled.ForeColor = System.Drawing.Color.Black
+    CType(Me.edXmlDocRic_TipoDoc.Properties, DevExpress.XtraEditors.Repository.RepositoryItem).AppearanceDisabled.Options.UseForeColor = True
+    CType(Me.edXmlDocRic_TipoDoc.Properties, DevExpress.XtraEditors.Repository.RepositoryItem).AutoHeight = False
+    Me.edXmlDocRic_TipoDoc.Properties.Buttons.AddRange(New DevExpress.XtraEditors.Controls.EditorButton() {New DevExpress.XtraEditors.Controls.EditorButton()})
+    CType(Me.edXmlDocRic_TipoDoc.Properties, DevExpress.XtraEditors.Repository.RepositoryItemTextEdit).MaxLength = 65536
+    Me.edXmlDocRic_TipoDoc.RightToLeft = System.Windows.Forms.RightToLeft.No
+    Me.edXmlDocRic_TipoDoc.Size = New System.Drawing.Size(140, 20)
+    Me.edXmlDocRic_NomeXml.EditValue = " "
+    Me.edXmlDocRic_NomeXml.Location = New System.Drawing.Point(156, 4)
+    Me.edXmlDocRic_NomeXml.Name = "edXmlDocRic_NomeXml"
+    CType(Me.edXmlDocRic_NomeXml.Properties, DevExpress.XtraEditors.Repository.RepositoryItem).Appearance.BackColor = System.Drawing.Color.White
+    CType(Me.edXmlDocRic_NomeXml.Properties, DevExpress.XtraEditors.Repository.RepositoryItem).Appearance.Options.UseBackColor = True
+    CType(Me.edXmlDocRic_NomeXml.Properties, DevExpress.XtraEditors.Repository.RepositoryItem).AppearanceDisabled.ForeColor = System.Drawing.Color.Black
+    CType(Me.edXmlDocRic_NomeXml.Properties, DevExpress.XtraEditors.Repository.RepositoryItem).AppearanceDisabled.Options.UseForeColor = True
+    CType(Me.edXmlDocRic_NomeXml.Properties, DevExpress.XtraEditors.Repository.RepositoryItem).AutoHeight = False
+    Me.edXmlDocRic_NomeXml.Properties.Buttons.AddRange(New DevExpress.XtraEditors.Controls.EditorButton() {New DevExpress.XtraEditors.Controls.EditorButton()})
+    CType(Me.edXmlDocRic_NomeXml.Properties, DevExpress.XtraEditors.Repository.RepositoryItemTextEdit).MaxLength = 65536
+    Me.edXmlDocRic_NomeXml.RightToLeft = System.Windows.Forms.RightToLeft.No
+    Me.edXmlDocRic_NomeXml.Size = New System.Drawing.Size(168, 20)
+    Me.lbXmlDocRic_TipoDoc.BackColor = System.Drawing.Color.Transparent
+    Me.lbXmlDocRic_TipoDoc.Font = New System.Drawing.Font("Tahoma", 8.25!)
+    Me.lbXmlDocRic_TipoDoc.Location = New System.Drawing.Point(340, 4)
+    Me.lbXmlDocRic_TipoDoc.Name = "lbXmlDocRic_TipoDoc"
+    Me.lbXmlDocRic_TipoDoc.NTSBordeStyle = NTSLabel.NTSBorderStyle.Incasso
+    Me.lbXmlDocRic_TipoDoc.Size = New System.Drawing.Size(36, 20)
+    Me.lbXmlDocRic_TipoDoc.Text = "Tipo"
+    Me.lbXmlDocRic_TipoDoc.UseMnemonic = False
+    Me.lbXmlDocRic.BackColor = System.Drawing.Color.Transparent
+    Me.lbXmlDocRic.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+    Me.lbXmlDocRic.ForeColor = System.Drawing.Color.FromArgb(CType(CType(32, Byte), Integer), CType(CType(31, Byte), Integer), CType(CType(53, Byte), Integer))
+    Me.lbXmlDocRic.Location = New System.Drawing.Point(4, 4)
+    Me.lbXmlDocRic.Name = "lbXmlDocRic"
+    Me.lbXmlDocRic.NTSBordeStyle = NTSLabel.NTSBorderStyle.Incasso
+    Me.lbXmlDocRic.Size = New System.Drawing.Size(144, 20)
+    Me.lbXmlDocRic.Text = "Dati documento XML :"
+    Me.lbXmlDocRic.UseMnemonic = False
+    Me.lbXmlDocRic_DesForn.BackColor = System.Drawing.Color.Transparent
+    Me.lbXmlDocRic_DesForn.Font = New System.Drawing.Font("Tahoma", 8.25!)
+    Me.lbXmlDocRic_DesForn.Location = New System.Drawing.Point(536, 4)
+    Me.lbXmlDocRic_DesForn.Name = "lbXmlDocRic_DesForn"
+    Me.lbXmlDocRic_DesForn.NTSBordeStyle = NTSLabel.NTSBorderStyle.Incasso
+    Me.lbXmlDocRic_DesForn.Size = New System.Drawing.Size(68, 20)
+    Me.lbXmlDocRic_DesForn.Text = "Fornitore"
+    Me.lbXmlDocRic_DesForn.UseMnemonic = False
+    Me.NtsBarManager1.AllowCustomization = False
+    Me.NtsBarManager1.Bars.AddRange(New DevExpress.XtraBars.Bar() {Me.tlbMain})
+    Me.NtsBarManager1.DockControls.Add(Me.barDockControlTop)
+    Me.NtsBarManager1.DockControls.Add(Me.barDockControlBottom)
+    Me.NtsBarManager1.DockControls.Add(Me.barDockControlLeft)
+    Me.NtsBarManager1.DockControls.Add(Me.barDockControlRight)
+    Me.NtsBarManager1.Form = Me
+    Me.NtsBarManager1.Items.AddRange(New DevExpress.XtraBars.BarItem() {Me.tlbNuovo, Me.tlbSalva, Me.tlbRipristina, Me.tlbZoom, Me.tlbGuida, Me.tlbEsci, Me.tlbOggettiAssociati, Me.tlbBottom, Me.tlbInfo, Me.tlbStrumenti, Me.tlbCentraPannelli, Me.tlbRileggiChiaviRegistro, Me.tlbXmlZoomFattElettrPass, Me.tlbXmlDelFattElettrPass, Me.tlbXmlViewFattElettrPass, Me.tlbXmlExecJoin, Me.tlbMenuDDTBus, Me.tlbMenuDDTBus_Apri, Me.tlbApriVisBF})
+    Me.NtsBarManager1.MaxItemId = 101
+    CType(Me.tlbMain, DevExpress.XtraBars.Bar).BarName = "tlbMain"
+    CType(Me.tlbMain, DevExpress.XtraBars.Bar).DockCol = 0
+    CType(Me.tlbMain, DevExpress.XtraBars.Bar).DockRow = 0
+    CType(Me.tlbMain, DevExpress.XtraBars.Bar).DockStyle = DevExpress.XtraBars.BarDockStyle.Top
+    CType(Me.tlbMain, DevExpress.XtraBars.Bar).LinksPersistInfo.AddRange(New DevExpress.XtraBars.LinkPersistInfo() {New DevExpress.XtraBars.LinkPersistInfo(Me.tlbNuovo), New DevExpress.XtraBars.LinkPersistInfo(Me.tlbSalva), New DevExpress.XtraBars.LinkPersistInfo(Me.tlbRipristina), New DevExpress.XtraBars.LinkPersistInfo(Me.tlbZoom), New DevExpress.XtraBars.LinkPersistInfo(Me.tlbBottom, True), New DevExpress.XtraBars.LinkPersistInfo(Me.tlbOggettiAssociati, True), New DevExpress.XtraBars.LinkPersistInfo(Me.tlbInfo, True), New DevExpress.XtraBars.LinkPersistInfo(Me.tlbGuida), New DevExpress.XtraBars.LinkPersistInfo(Me.tlbStrumenti, True), New DevExpress.XtraBars.LinkPersistInfo(Me.tlbXmlZoomFattElettrPass, True), New DevExpress.XtraBars.LinkPersistInfo(Me.tlbXmlDelFattElettrPass), New DevExpress.XtraBars.LinkPersistInfo(Me.tlbXmlViewFattElettrPass), New DevExpress.XtraBars.LinkPersistInfo(Me.tlbXmlExecJoin), New DevExpress.XtraBars.LinkPersistInfo(Me.tlbApriVisBF), New DevExpress.XtraBars.LinkPersistInfo(Me.tlbEsci, True)})
+    CType(Me.tlbMain, DevExpress.XtraBars.Bar).OptionsBar.AllowQuickCustomization = False
+    CType(Me.tlbMain, DevExpress.XtraBars.Bar).OptionsBar.DisableClose = True
+    CType(Me.tlbMain, DevExpress.XtraBars.Bar).OptionsBar.DrawDragBorder = False
+    CType(Me.tlbMain, DevExpress.XtraBars.Bar).OptionsBar.UseWholeRow = True
+    CType(Me.tlbMain, DevExpress.XtraBars.Bar).Text = "tlbMain"
+    Me.tlbNuovo.Caption = "Nuovo"
+    Me.tlbNuovo.Glyph = CType(resources.GetObject("tlbNuovo.Glyph"), System.Drawing.Image)
+    Me.tlbNuovo.Id = 0
+    Me.tlbNuovo.ItemShortcut = New DevExpress.XtraBars.BarShortcut(System.Windows.Forms.Keys.F2)
+    Me.tlbNuovo.Name = "tlbNuovo"
+    Me.tlbNuovo.Visible = True
+    Me.tlbSalva.Caption = "Salva"
+    Me.tlbSalva.Glyph = CType(resources.GetObject("tlbSalva.Glyph"), System.Drawing.Image)
+    Me.tlbSalva.Id = 2
+    Me.tlbSalva.ItemShortcut = New DevExpress.XtraBars.BarShortcut(System.Windows.Forms.Keys.F9)
+    Me.tlbSalva.Name = "tlbSalva"
+    Me.tlbSalva.Visible = True
+    Me.tlbRipristina.Caption = "Ripristina"
+    Me.tlbRipristina.Glyph = CType(resources.GetObject("tlbRipristina.Glyph"), System.Drawing.Image)
+    Me.tlbRipristina.Id = 4
+    Me.tlbRipristina.ItemShortcut = New DevExpress.XtraBars.BarShortcut(System.Windows.Forms.Keys.F8)
+    Me.tlbRipristina.Name = "tlbRipristina"
+    Me.tlbRipristina.Visible = True
+    Me.tlbZoom.Caption = "Zoom"
+    Me.tlbZoom.Glyph = CType(resources.GetObject("tlbZoom.Glyph"), System.Drawing.Image)
+    Me.tlbZoom.Id = 5
+    Me.tlbZoom.ItemShortcut = New DevExpress.XtraBars.BarShortcut(System.Windows.Forms.Keys.F5)
+    Me.tlbZoom.Name = "tlbZoom"
+    Me.tlbZoom.Visible = True
+    Me.tlbBottom.ButtonStyle = DevExpress.XtraBars.BarButtonStyle.Check
+    Me.tlbBottom.Caption = "Mostra\Nascondi dettagli documento"
+    Me.tlbBottom.Glyph = CType(resources.GetObject("tlbBottom.Glyph"), System.Drawing.Image)
+    Me.tlbBottom.Id = 93
+    Me.tlbBottom.Name = "tlbBottom"
+    Me.tlbBottom.Visible = True
+    Me.tlbOggettiAssociati.Caption = "Oggetti associati"
+    Me.tlbOggettiAssociati.Glyph = CType(resources.GetObject("tlbOggettiAssociati.Glyph"), System.Drawing.Image)
+    Me.tlbOggettiAssociati.Id = 86
+    Me.tlbOggettiAssociati.Name = "tlbOggettiAssociati"
+    Me.tlbOggettiAssociati.Visible = True
+    Me.tlbInfo.Caption = "Info"
+    Me.tlbInfo.Glyph = CType(resources.GetObject("tlbInfo.Glyph"), System.Drawing.Image)
+    Me.tlbInfo.Hint = "Info"
+    Me.tlbInfo.Id = 98
+    Me.tlbInfo.Name = "tlbInfo"
+    Me.tlbInfo.Visible = True
+    Me.tlbGuida.Caption = "Guida"
+    Me.tlbGuida.Glyph = CType(resources.GetObject("tlbGuida.Glyph"), System.Drawing.Image)
+    Me.tlbGuida.Id = 13
+    Me.tlbGuida.Name = "tlbGuida"
+    Me.tlbGuida.Visible = True
+    Me.tlbStrumenti.Caption = "Strumenti"
+    Me.tlbStrumenti.Glyph = CType(resources.GetObject("tlbStrumenti.Glyph"), System.Drawing.Image)
+    Me.tlbStrumenti.Id = 96
+    CType(Me.tlbStrumenti, DevExpress.XtraBars.BarLinkContainerItem).LinksPersistInfo.AddRange(New DevExpress.XtraBars.LinkPersistInfo() {New DevExpress.XtraBars.LinkPersistInfo(Me.tlbCentraPannelli), New DevExpress.XtraBars.LinkPersistInfo(Me.tlbRileggiChiaviRegistro)})
+    Me.tlbStrumenti.Name = "tlbStrumenti"
+    Me.tlbStrumenti.PaintStyle = DevExpress.XtraBars.BarItemPaintStyle.CaptionInMenu
+    Me.tlbStrumenti.Visible = True
+    Me.tlbCentraPannelli.Caption = "Centra pannelli"
+    Me.tlbCentraPannelli.Id = 97
+    Me.tlbCentraPannelli.Name = "tlbCentraPannelli"
+    Me.tlbCentraPannelli.NTSIsCheckBox = False
+    Me.tlbCentraPannelli.Visible = True
+    Me.tlbRileggiChiaviRegistro.Caption = "Rileggi chiavi registro"
+    Me.tlbRileggiChiaviRegistro.Id = 99
+    Me.tlbRileggiChiaviRegistro.Name = "tlbRileggiChiaviRegistro"
+    Me.tlbRileggiChiaviRegistro.NTSIsCheckBox = False
+    Me.tlbRileggiChiaviRegistro.Visible = True
+    Me.tlbXmlZoomFattElettrPass.Caption = "Zoom Fatture Elettroniche Passive Da Associare"
+    Me.tlbXmlZoomFattElettrPass.Glyph = CType(resources.GetObject("tlbXmlZoomFattElettrPass.Glyph"), System.Drawing.Image)
+    Me.tlbXmlZoomFattElettrPass.Id = 94
+    Me.tlbXmlZoomFattElettrPass.Name = "tlbXmlZoomFattElettrPass"
+    Me.tlbXmlZoomFattElettrPass.Visible = True
+    Me.tlbXmlDelFattElettrPass.Caption = "Elimina riferimento a Fattura Elettroniche Passiva associata"
+    Me.tlbXmlDelFattElettrPass.Glyph = CType(resources.GetObject("tlbXmlDelFattElettrPass.Glyph"), System.Drawing.Image)
+    Me.tlbXmlDelFattElettrPass.Id = 94
+    Me.tlbXmlDelFattElettrPass.Name = "tlbXmlDelFattElettrPass"
+    Me.tlbXmlDelFattElettrPass.Visible = True
+    Me.tlbXmlViewFattElettrPass.Caption = "Visualizz. veloce fatt. pass. elettr. associata"
+    Me.tlbXmlViewFattElettrPass.Glyph = CType(resources.GetObject("tlbXmlViewFattElettrPass.Glyph"), System.Drawing.Image)
+    Me.tlbXmlViewFattElettrPass.Id = 95
+    Me.tlbXmlViewFattElettrPass.Name = "tlbXmlViewFattElettrPass"
+    Me.tlbXmlViewFattElettrPass.Visible = True
+    Me.tlbXmlExecJoin.Caption = "Associa Xml con Ordine Business"
+    Me.tlbXmlExecJoin.Glyph = CType(resources.GetObject("tlbXmlExecJoin.Glyph"), System.Drawing.Image)
+    Me.tlbXmlExecJoin.Id = 95
+    Me.tlbXmlExecJoin.Name = "tlbXmlExecJoin"
+    Me.tlbXmlExecJoin.Visible = True
+    Me.tlbApriVisBF.Caption = "Visualizza BusinessFile"
+    Me.tlbApriVisBF.Glyph = CType(resources.GetObject("tlbApriVisBF.Glyph"), System.Drawing.Image)
+    Me.tlbApriVisBF.Id = 66
+    Me.tlbApriVisBF.Name = "tlbApriVisBF"
+    Me.tlbApriVisBF.NTSIsCheckBox = False
+    Me.tlbApriVisBF.Visible = True
+    Me.tlbEsci.Caption = "Esci"
+    Me.tlbEsci.Glyph = CType(resources.GetObject("tlbEsci.Glyph"), System.Drawing.Image)
+    Me.tlbEsci.Id = 14
+    Me.tlbEsci.Name = "tlbEsci"
+    Me.tlbEsci.Visible = True
+    Me.barDockControlTop.CausesValidation = False
+    Me.barDockControlTop.Dock = System.Windows.Forms.DockStyle.Top
+    Me.barDockControlTop.Location = New System.Drawing.Point(0, 0)
+    Me.barDockControlTop.Size = New System.Drawing.Size(1105, 43)
+    Me.barDockControlBottom.CausesValidation = False
+    Me.barDockControlBottom.Dock = System.Windows.Forms.DockStyle.Bottom
+    Me.barDockControlBottom.Location = New System.Drawing.Point(0, 511)
+    Me.barDockControlBottom.Size = New System.Drawing.Size(1105, 0)
+    Me.barDockControlLeft.CausesValidation = False
+    Me.barDockControlLeft.Dock = System.Windows.Forms.DockStyle.Left
+    Me.barDockControlLeft.Location = New System.Drawing.Point(0, 43)
+    Me.barDockControlLeft.Size = New System.Drawing.Size(0, 468)
+    Me.barDockControlRight.CausesValidation = False
+    Me.barDockControlRight.Dock = System.Windows.Forms.DockStyle.Right
+    Me.barDockControlRight.Location = New System.Drawing.Point(1105, 43)
+    Me.barDockControlRight.Size = New System.Drawing.Size(0, 468)
+    Me.tlbMenuDDTBus.Caption = "Ordini"
+    Me.tlbMenuDDTBus.Description = "Ordini"
+    Me.tlbMenuDDTBus.Id = 63
+    CType(Me.tlbMenuDDTBus, DevExpress.XtraBars.BarLinkContainerItem).LinksPersistInfo.AddRange(New DevExpress.XtraBars.LinkPersistInfo() {New DevExpress.XtraBars.LinkPersistInfo(Me.tlbMenuDDTBus_Apri)})
+    Me.tlbMenuDDTBus.Name = "tlbMenuDDTBus"
+    Me.tlbMenuDDTBus.PaintStyle = DevExpress.XtraBars.BarItemPaintStyle.CaptionInMenu
+    Me.tlbMenuDDTBus.Visible = True
+    Me.tlbMenuDDTBus_Apri.Caption = "Apri documento"
+    Me.tlbMenuDDTBus_Apri.Id = 100
+    Me.tlbMenuDDTBus_Apri.ItemShortcut = New DevExpress.XtraBars.BarShortcut(CType(((System.Windows.Forms.Keys.Control Or System.Windows.Forms.Keys.Shift) _
+                Or System.Windows.Forms.Keys.G), System.Windows.Forms.Keys))
+    Me.tlbMenuDDTBus_Apri.Name = "tlbMenuDDTBus_Apri"
+    Me.tlbMenuDDTBus_Apri.NTSIsCheckBox = False
+    Me.tlbMenuDDTBus_Apri.Visible = True
+    Me.pnMain.BorderStyle = DevExpress.XtraEditors.Controls.BorderStyles.NoBorder
+    Me.pnMain.Controls.Add(Me.spSplitterV)
+    Me.pnMain.Controls.Add(Me.pnXML)
+    Me.pnMain.Controls.Add(Me.pnBUS)
+    Me.pnMain.Dock = System.Windows.Forms.DockStyle.Fill
+    Me.pnMain.Location = New System.Drawing.Point(0, 239)
+    Me.pnMain.Name = "pnMain"
+    Me.pnMain.Size = New System.Drawing.Size(1105, 272)
+    Me.spSplitterV.Dock = System.Windows.Forms.DockStyle.Right
+    Me.spSplitterV.Location = New System.Drawing.Point(540, 0)
+    Me.spSplitterV.Name = "spSplitterV"
+    Me.spSplitterV.Size = New System.Drawing.Size(5, 272)
+    Me.spSplitterV.TabIndex = 0
+    Me.spSplitterV.TabStop = False
+    Me.pnXML.Appearance.BackColor = System.Drawing.Color.Transparent
+    Me.pnXML.Appearance.Options.UseBackColor = True
+    Me.pnXML.BorderStyle = DevExpress.XtraEditors.Controls.BorderStyles.NoBorder
+    Me.pnXML.Controls.Add(Me.pnXmlCenter)
+    Me.pnXML.Controls.Add(Me.gbXmlBottom)
+    Me.pnXML.Controls.Add(Me.gbXmlTop)
+    Me.pnXML.Dock = System.Windows.Forms.DockStyle.Fill
+    Me.pnXML.Location = New System.Drawing.Point(0, 0)
+    Me.pnXML.Name = "pnXML"
+    Me.pnXML.Size = New System.Drawing.Size(545, 272)
+    Me.pnXmlCenter.Appearance.BackColor = System.Drawing.Color.Transparent
+    Me.pnXmlCenter.Appearance.Options.UseBackColor = True
+    Me.pnXmlCenter.BorderStyle = DevExpress.XtraEditors.Controls.BorderStyles.NoBorder
+    Me.pnXmlCenter.Controls.Add(Me.tsXml)
+    Me.pnXmlCenter.Dock = System.Windows.Forms.DockStyle.Fill
+    Me.pnXmlCenter.Location = New System.Drawing.Point(0, 32)
+    Me.pnXmlCenter.Name = "pnXmlCenter"
+    Me.pnXmlCenter.Size = New System.Drawing.Size(545, 208)
+    Me.tsXml.Dock = System.Windows.Forms.DockStyle.Fill
+    Me.tsXml.Location = New System.Drawing.Point(0, 0)
+    Me.tsXml.Name = "tsXml"
+    Me.tsXml.SelectedTabPage = Me.tpXmlTabelle
+    Me.tsXml.Size = New System.Drawing.Size(545, 208)
+    Me.tsXml.TabIndex = 80
+    Me.tsXml.TabPages.AddRange(New DevExpress.XtraTab.XtraTabPage() {Me.tpXmlTabelle, Me.tpXmlAnteprima})
+    Me.tpXmlTabelle.AllowDrop = True
+    Me.tpXmlTabelle.Appearance.Header.Font = New System.Drawing.Font("Tahoma", 10.0!)
+    Me.tpXmlTabelle.Appearance.Header.Options.UseFont = True
+    Me.tpXmlTabelle.Controls.Add(Me.pnXmlTabelle)
+    Me.tpXmlTabelle.Enable = True
+    Me.tpXmlTabelle.Name = "tpXmlTabelle"
+    Me.tpXmlTabelle.Size = New System.Drawing.Size(539, 177)
+    Me.tpXmlTabelle.Text = "Dati"
+    Me.pnXmlTabelle.BorderStyle = DevExpress.XtraEditors.Controls.BorderStyles.NoBorder
+    Me.pnXmlTabelle.Controls.Add(Me.tsXmlTabelle)
+    Me.pnXmlTabelle.Dock = System.Windows.Forms.DockStyle.Fill
+    Me.pnXmlTabelle.Location = New System.Drawing.Point(0, 0)
+    Me.pnXmlTabelle.Name = "pnXmlTabelle"
+    Me.pnXmlTabelle.Size = New System.Drawing.Size(539, 177)
+    Me.tsXmlTabelle.Dock = System.Windows.Forms.DockStyle.Fill
+    Me.tsXmlTabelle.Location = New System.Drawing.Point(0, 0)
+    Me.tsXmlTabelle.Name = "tsXmlTabelle"
+    Me.tsXmlTabelle.SelectedTabPage = Me.tpXmlOrdini
+    Me.tsXmlTabelle.Size = New System.Drawing.Size(539, 177)
+    Me.tsXmlTabelle.TabIndex = 79
+    Me.tsXmlTabelle.TabPages.AddRange(New DevExpress.XtraTab.XtraTabPage() {Me.tpXmlOrdini, Me.tpXmlRiepFatt})
+    Me.tpXmlOrdini.AllowDrop = True
+    Me.tpXmlOrdini.Appearance.Header.Font = New System.Drawing.Font("Tahoma", 10.0!)
+    Me.tpXmlOrdini.Appearance.Header.Options.UseFont = True
+    Me.tpXmlOrdini.Controls.Add(Me.pnXmlDDT)
+    Me.tpXmlOrdini.Enable = True
+    Me.tpXmlOrdini.Name = "tpXmlOrdini"
+    Me.tpXmlOrdini.Size = New System.Drawing.Size(533, 146)
+    Me.tpXmlOrdini.Text = "&1 - Ordini Collegati"
+    Me.pnXmlDDT.Appearance.BackColor = System.Drawing.Color.Transparent
+    Me.pnXmlDDT.Appearance.Options.UseBackColor = True
+    Me.pnXmlDDT.BorderStyle = DevExpress.XtraEditors.Controls.BorderStyles.NoBorder
+    Me.pnXmlDDT.Controls.Add(Me.pnXmlDDT_Elenco)
+    Me.pnXmlDDT.Controls.Add(Me.spXmlDDT_Splitter)
+    Me.pnXmlDDT.Controls.Add(Me.pnXmlDDT_Singolo)
+    Me.pnXmlDDT.Dock = System.Windows.Forms.DockStyle.Fill
+    Me.pnXmlDDT.Location = New System.Drawing.Point(0, 0)
+    Me.pnXmlDDT.Name = "pnXmlDDT"
+    Me.pnXmlDDT.Size = New System.Drawing.Size(533, 146)
+    Me.pnXmlDDT_Elenco.BorderStyle = DevExpress.XtraEditors.Controls.BorderStyles.NoBorder
+    Me.pnXmlDDT_Elenco.Controls.Add(Me.grXmlOrdini_Elenco)
+    Me.pnXmlDDT_Elenco.Dock = System.Windows.Forms.DockStyle.Fill
+    Me.pnXmlDDT_Elenco.Location = New System.Drawing.Point(0, 0)
+    Me.pnXmlDDT_Elenco.MinimumSize = New System.Drawing.Size(0, 100)
+    Me.pnXmlDDT_Elenco.Name = "pnXmlDDT_Elenco"
+    Me.pnXmlDDT_Elenco.Size = New System.Drawing.Size(533, 100)
+    Me.grXmlOrdini_Elenco.Dock = System.Windows.Forms.DockStyle.Fill
+    Me.grXmlOrdini_Elenco.Location = New System.Drawing.Point(0, 0)
+    Me.grXmlOrdini_Elenco.MainView = Me.grvXmlOrdini_Elenco
+    Me.grXmlOrdini_Elenco.MenuManager = Me.NtsBarManager1
+    Me.grXmlOrdini_Elenco.Name = "grXmlOrdini_Elenco"
+    Me.grXmlOrdini_Elenco.Size = New System.Drawing.Size(533, 100)
+    Me.grXmlOrdini_Elenco.ViewCollection.AddRange(New DevExpress.XtraGrid.Views.Base.BaseView() {Me.grvXmlOrdini_Elenco})
+    Me.grvXmlOrdini_Elenco.Columns.AddRange(New DevExpress.XtraGrid.Columns.GridColumn() {Me.XmlOrdineId, Me.XmlOrdine_NumDoc, Me.XmlOrdine_DatDoc, Me.XmlOrdine_TotDoc, Me.xx_xml_joinlivel_bf})
+    Me.grvXmlOrdini_Elenco.Enabled = True
+    Me.grvXmlOrdini_Elenco.GridControl = Me.grXmlOrdini_Elenco
+    Me.grvXmlOrdini_Elenco.HorzScrollVisibility = DevExpress.XtraGrid.Views.Base.ScrollVisibility.Always
+    Me.grvXmlOrdini_Elenco.Name = "grvXmlOrdini_Elenco"
+    Me.grvXmlOrdini_Elenco.OptionsCustomization.AllowRowSizing = True
+    Me.grvXmlOrdini_Elenco.OptionsFilter.AllowFilterEditor = False
+    Me.grvXmlOrdini_Elenco.OptionsNavigation.EnterMoveNextColumn = True
+    Me.grvXmlOrdini_Elenco.OptionsNavigation.UseTabKey = False
+    Me.grvXmlOrdini_Elenco.OptionsSelection.EnableAppearanceFocusedRow = False
+    Me.grvXmlOrdini_Elenco.OptionsView.ColumnAutoWidth = False
+    Me.grvXmlOrdini_Elenco.OptionsView.NewItemRowPosition = DevExpress.XtraGrid.Views.Grid.NewItemRowPosition.Bottom
+    Me.grvXmlOrdini_Elenco.OptionsView.ShowGroupPanel = False
+    CType(Me.XmlOrdineId.AppearanceCell.Options, DevExpress.Utils.AppearanceOptions).UseBackColor = True
+    CType(Me.XmlOrdineId.AppearanceCell.Options, DevExpress.Utils.AppearanceOptions).UseTextOptions = True
+    CType(Me.XmlOrdineId.AppearanceCell, DevExpress.Utils.AppearanceObject).TextOptions.WordWrap = DevExpress.Utils.WordWrap.NoWrap
+    Me.XmlOrdineId.Caption = "ID"
+    Me.XmlOrdineId.Enabled = True
+    Me.XmlOrdineId.FieldName = "XmlOrdineId"
+    Me.XmlOrdineId.FilterMode = DevExpress.XtraGrid.ColumnFilterMode.DisplayText
+    Me.XmlOrdineId.Name = "XmlOrdineId"
+    CType(Me.XmlOrdine_NumDoc.AppearanceCell.Options, DevExpress.Utils.AppearanceOptions).UseBackColor = True
+    CType(Me.XmlOrdine_NumDoc.AppearanceCell.Options, DevExpress.Utils.AppearanceOptions).UseTextOptions = True
+    CType(Me.XmlOrdine_NumDoc.AppearanceCell, DevExpress.Utils.AppearanceObject).TextOptions.WordWrap = DevExpress.Utils.WordWrap.NoWrap
+    Me.XmlOrdine_NumDoc.Caption = "Numero Ordine"
+    Me.XmlOrdine_NumDoc.Enabled = False
+    Me.XmlOrdine_NumDoc.FieldName = "XmlOrdine_NumDoc"
+    Me.XmlOrdine_NumDoc.FilterMode = DevExpress.XtraGrid.ColumnFilterMode.DisplayText
+    Me.XmlOrdine_NumDoc.Name = "XmlOrdine_NumDoc"
+    Me.XmlOrdine_NumDoc.OptionsColumn.AllowEdit = False
+    Me.XmlOrdine_NumDoc.OptionsColumn.ReadOnly = True
+    Me.XmlOrdine_NumDoc.Visible = True
+    Me.XmlOrdine_NumDoc.VisibleIndex = 0
+    CType(Me.XmlOrdine_DatDoc.AppearanceCell.Options, DevExpress.Utils.AppearanceOptions).UseBackColor = True
+    CType(Me.XmlOrdine_DatDoc.AppearanceCell.Options, DevExpress.Utils.AppearanceOptions).UseTextOptions = True
+    CType(Me.XmlOrdine_DatDoc.AppearanceCell, DevExpress.Utils.AppearanceObject).TextOptions.WordWrap = DevExpress.Utils.WordWrap.NoWrap
+    Me.XmlOrdine_DatDoc.Caption = "Data Ordine"
+    Me.XmlOrdine_DatDoc.Enabled = False
+    Me.XmlOrdine_DatDoc.FieldName = "XmlOrdine_DatDoc"
+    Me.XmlOrdine_DatDoc.FilterMode = DevExpress.XtraGrid.ColumnFilterMode.DisplayText
+    Me.XmlOrdine_DatDoc.Name = "XmlOrdine_DatDoc"
+    Me.XmlOrdine_DatDoc.OptionsColumn.AllowEdit = False
+    Me.XmlOrdine_DatDoc.OptionsColumn.ReadOnly = True
+    Me.XmlOrdine_DatDoc.Visible = True
+    Me.XmlOrdine_DatDoc.VisibleIndex = 1
+    CType(Me.XmlOrdine_TotDoc.AppearanceCell.Options, DevExpress.Utils.AppearanceOptions).UseBackColor = True
+    CType(Me.XmlOrdine_TotDoc.AppearanceCell.Options, DevExpress.Utils.AppearanceOptions).UseTextOptions = True
+    CType(Me.XmlOrdine_TotDoc.AppearanceCell, DevExpress.Utils.AppearanceObject).TextOptions.WordWrap = DevExpress.Utils.WordWrap.NoWrap
+    Me.XmlOrdine_TotDoc.Caption = "Totale Ordine"
+    Me.XmlOrdine_TotDoc.Enabled = False
+    Me.XmlOrdine_TotDoc.FieldName = "XmlOrdine_TotDoc"
+    Me.XmlOrdine_TotDoc.FilterMode = DevExpress.XtraGrid.ColumnFilterMode.DisplayText
+    Me.XmlOrdine_TotDoc.Name = "XmlOrdine_TotDoc"
+    Me.XmlOrdine_TotDoc.OptionsColumn.AllowEdit = False
+    Me.XmlOrdine_TotDoc.OptionsColumn.ReadOnly = True
+    CType(Me.xx_xml_joinlivel_bf.AppearanceCell.Options, DevExpress.Utils.AppearanceOptions).UseBackColor = True
+    CType(Me.xx_xml_joinlivel_bf.AppearanceCell.Options, DevExpress.Utils.AppearanceOptions).UseTextOptions = True
+    CType(Me.xx_xml_joinlivel_bf.AppearanceCell, DevExpress.Utils.AppearanceObject).TextOptions.WordWrap = DevExpress.Utils.WordWrap.NoWrap
+    Me.xx_xml_joinlivel_bf.Caption = "xx_xml_joinlivel_bf"
+    Me.xx_xml_joinlivel_bf.Enabled = True
+    Me.xx_xml_joinlivel_bf.FieldName = "xx_xml_joinlivel_bf"
+    Me.xx_xml_joinlivel_bf.FilterMode = DevExpress.XtraGrid.ColumnFilterMode.DisplayText
+    Me.xx_xml_joinlivel_bf.Name = "xx_xml_joinlivel_bf"
+    Me.spXmlDDT_Splitter.BackColor = System.Drawing.SystemColors.ControlDark
+    Me.spXmlDDT_Splitter.Dock = System.Windows.Forms.DockStyle.Bottom
+    Me.spXmlDDT_Splitter.Location = New System.Drawing.Point(0, 56)
+    Me.spXmlDDT_Splitter.Name = "spXmlDDT_Splitter"
+    Me.spXmlDDT_Splitter.Size = New System.Drawing.Size(533, 10)
+    Me.spXmlDDT_Splitter.TabIndex = 619
+    Me.spXmlDDT_Splitter.TabStop = False
+    Me.pnXmlDDT_Singolo.Appearance.BackColor = System.Drawing.Color.Transparent
+    Me.pnXmlDDT_Singolo.Appearance.Options.UseBackColor = True
+    Me.pnXmlDDT_Singolo.BorderStyle = DevExpress.XtraEditors.Controls.BorderStyles.NoBorder
+    Me.pnXmlDDT_Singolo.Controls.Add(Me.tsXmlDDT_Singolo)
+    Me.pnXmlDDT_Singolo.Dock = System.Windows.Forms.DockStyle.Bottom
+    Me.pnXmlDDT_Singolo.Location = New System.Drawing.Point(0, 66)
+    Me.pnXmlDDT_Singolo.Name = "pnXmlDDT_Singolo"
+    Me.pnXmlDDT_Singolo.Size = New System.Drawing.Size(533, 80)
+    Me.tsXmlDDT_Singolo.Dock = System.Windows.Forms.DockStyle.Fill
+    Me.tsXmlDDT_Singolo.Location = New System.Drawing.Point(0, 0)
+    Me.tsXmlDDT_Singolo.Name = "tsXmlDDT_Singolo"
+    Me.tsXmlDDT_Singolo.SelectedTabPage = Me.tpXmlOrdini_Righe
+    Me.tsXmlDDT_Singolo.Size = New System.Drawing.Size(533, 80)
+    Me.tsXmlDDT_Singolo.TabIndex = 0
+    Me.tsXmlDDT_Singolo.TabPages.AddRange(New DevExpress.XtraTab.XtraTabPage() {Me.tpXmlOrdini_Righe})
+    Me.tpXmlOrdini_Righe.AllowDrop = True
+    Me.tpXmlOrdini_Righe.Appearance.Header.Font = New System.Drawing.Font("Tahoma", 10.0!)
+    Me.tpXmlOrdini_Righe.Appearance.Header.Options.UseFont = True
+    Me.tpXmlOrdini_Righe.Controls.Add(Me.pnXmlDDT_Righe)
+    Me.tpXmlOrdini_Righe.Enable = True
+    Me.tpXmlOrdini_Righe.Name = "tpXmlOrdini_Righe"
+    Me.tpXmlOrdini_Righe.Size = New System.Drawing.Size(527, 49)
+    Me.tpXmlOrdini_Righe.Text = "Corpo Fattura"
+    Me.pnXmlDDT_Righe.Appearance.BackColor = System.Drawing.Color.Transparent
+    Me.pnXmlDDT_Righe.Appearance.Options.UseBackColor = True
+    Me.pnXmlDDT_Righe.BorderStyle = DevExpress.XtraEditors.Controls.BorderStyles.NoBorder
+    Me.pnXmlDDT_Righe.Controls.Add(Me.grXmlOrdini_Righe)
+    Me.pnXmlDDT_Righe.Dock = System.Windows.Forms.DockStyle.Fill
+    Me.pnXmlDDT_Righe.Location = New System.Drawing.Point(0, 0)
+    Me.pnXmlDDT_Righe.Name = "pnXmlDDT_Righe"
+    Me.pnXmlDDT_Righe.Size = New System.Drawing.Size(527, 49)
+    Me.grXmlOrdini_Righe.Dock = System.Windows.Forms.DockStyle.Fill
+    Me.grXmlOrdini_Righe.Location = New System.Drawing.Point(0, 0)
+    Me.grXmlOrdini_Righe.MainView = Me.grvXmlDDT_Righe
+    Me.grXmlOrdini_Righe.MenuManager = Me.NtsBarManager1
+    Me.grXmlOrdini_Righe.Name = "grXmlOrdini_Righe"
+    Me.grXmlOrdini_Righe.Size = New System.Drawing.Size(527, 49)
+    Me.grXmlOrdini_Righe.ViewCollection.AddRange(New DevExpress.XtraGrid.Views.Base.BaseView() {Me.grvXmlDDT_Righe})
+    Me.grvXmlDDT_Righe.Columns.AddRange(New DevExpress.XtraGrid.Columns.GridColumn() {Me.XmlOrdineRNumLinea, Me.XmlOrdineRArtCod, Me.XmlOrdineRArtDes, Me.XmlOrdineRUnMis, Me.XmlOrdineRQta, Me.XmlOrdineRPrezzo, Me.XmlOrdineRValRiga, Me.XmlOrdineRAliqIva, Me.XmlOrdineRNaturaEse, Me.xml_sconto})
+    Me.grvXmlDDT_Righe.Enabled = True
+    Me.grvXmlDDT_Righe.GridControl = Me.grXmlOrdini_Righe
+    Me.grvXmlDDT_Righe.Name = "grvXmlDDT_Righe"
+    Me.grvXmlDDT_Righe.OptionsCustomization.AllowRowSizing = True
+    Me.grvXmlDDT_Righe.OptionsFilter.AllowFilterEditor = False
+    Me.grvXmlDDT_Righe.OptionsNavigation.EnterMoveNextColumn = True
+    Me.grvXmlDDT_Righe.OptionsNavigation.UseTabKey = False
+    Me.grvXmlDDT_Righe.OptionsSelection.EnableAppearanceFocusedRow = False
+    Me.grvXmlDDT_Righe.OptionsView.ColumnAutoWidth = False
+    Me.grvXmlDDT_Righe.OptionsView.NewItemRowPosition = DevExpress.XtraGrid.Views.Grid.NewItemRowPosition.Bottom
+    Me.grvXmlDDT_Righe.OptionsView.ShowGroupPanel = False
+    CType(Me.XmlOrdineRNumLinea.AppearanceCell.Options, DevExpress.Utils.AppearanceOptions).UseBackColor = True
+    CType(Me.XmlOrdineRNumLinea.AppearanceCell.Options, DevExpress.Utils.AppearanceOptions).UseTextOptions = True
+    CType(Me.XmlOrdineRNumLinea.AppearanceCell, DevExpress.Utils.AppearanceObject).TextOptions.WordWrap = DevExpress.Utils.WordWrap.NoWrap
+    Me.XmlOrdineRNumLinea.Caption = "N.Linea"
+    Me.XmlOrdineRNumLinea.Enabled = False
+    Me.XmlOrdineRNumLinea.FieldName = "XmlDdtRNumLinea"
+  End Sub
+
+End Class

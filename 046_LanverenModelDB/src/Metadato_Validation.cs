@@ -1,0 +1,12 @@
+namespace Lanveren.Model.DB
+{
+	/// <summary>
+	/// No validation rules are defined yet.
+	/// </summary>
+	public class Metadato_Validation
+	{
+		#region Metodi
+
+		#endregion
+	}
+}

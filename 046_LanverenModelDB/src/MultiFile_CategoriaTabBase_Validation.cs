@@ -1,0 +1,13 @@
+using System.Data.SqlClient;
+using System.Data.OleDb;
+using Lanveren.Model.UTILITY;
+
+namespace Lanveren.Model.DB
+{
+	/// <summary>
+	/// Has no members.
+	/// </summary>
+	public class MultiFile_CategoriaTabBase_Validation
+	{
+	}
+}

@@ -1,0 +1,16 @@
+using System.Data.SqlClient;
+using BNHHNTSP;
+using BusinessFile.Utility;
+
+namespace Lanveren.Model.DB
+{
+    /// <summary>
+    /// Has no members beyond an empty constructor.
+    /// </summary>
+    public class NSO_Mail_Validation
+    { 
+        public NSO_Mail_Validation()
+        { 
+        } 
+    }
+}

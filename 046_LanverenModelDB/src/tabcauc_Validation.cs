@@ -1,0 +1,11 @@
+using Lanveren.BusinessFile.Tool;
+
+namespace Lanveren.Model.DB
+{
+    /// <summary>
+    /// Holds no rules, so a tabcauc record passes through it unchecked.
+    /// </summary>
+    public class tabcauc_Validation
+    {
+    }
+}

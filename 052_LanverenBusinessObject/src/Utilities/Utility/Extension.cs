@@ -1,0 +1,31 @@
+using System.Collections.Generic;
+using System.Runtime.CompilerServices;
+
+namespace Lanveren.BusinessObject.Utilities.Utility
+{
+    public static class Extension
+    {
+
+        /// <summary>
+        /// Restituisce l'eventuale descrizione di errore, se presente, con CrLF
+        /// </summary>
+        /// <param name="errore"></param>
+        /// <returns></returns>
+        public static string GetDescrizioneErrore(this List<ClsErrore> errore)
+        {
+            // A null or empty list gives an empty string. Each description ends with a newline, so
+            // two errors "A" and "B" give "A\r\nB\r\n" on Windows.
+            string sDescrizione = "";
+            if (errore != null)
+            {
+                foreach (ClsErrore err in errore)
+                {
+                    sDescrizione = sDescrizione + err.Descrizione + System.Environment.NewLine;
+                }
+            }
+
+            return sDescrizione;
+        }
+
+    }
+}

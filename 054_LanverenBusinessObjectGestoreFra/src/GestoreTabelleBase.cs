@@ -1,0 +1,15 @@
+using System.Data.SqlClient;
+using BusinessObject.Utilities;
+using Lanveren.Model.DB.DAO;
+using BNHHNTSP.Behh;
+using Lanveren.Model.DB;
+using Lanveren.BusinessObject.Utilities.Utility;
+using Lanveren;
+
+namespace Lanveren.BusinessObject.GestoreFramework
+{
+    public class GestoreTabelleBase
+    {
+        public GestoreTabelleBase() { }
+    }
+}

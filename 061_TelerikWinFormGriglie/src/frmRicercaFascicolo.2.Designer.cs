@@ -1,0 +1,7 @@
+using Lanveren.BusinessObject.Utilities;
+namespace TelerikWinFormGriglie
+{
+    partial class frmRicercaFascicolo : VELTADEX_RadForm
+    {
+    }
+}
