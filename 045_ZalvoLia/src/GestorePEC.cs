@@ -212,7 +212,7 @@ namespace ZalvoLia
                                 TipoNotifica tipoNotifica = TipoNotifica.NESSUNO;
                                 object datiMail;
                                 string erroriDaMailNonCorrettamenteTrattata = "";
-                                fileXmlCertificazione = Path.Combine(cartellaLavoro, nomeXMLAllegatoCertificazione);
+                                fileXmlCertificazione = Path.Combine(cartellaLavoro, em.GetAttachmentFilename(j));
 
                                 if (!AnalizzaMail(bAttive, fileXmlCertificazione, dominioMittenteNotificheSdi, filtroRicercaNotificheSdi_AttachmentName, ownCodDestinatario,
                                                   em, objZip, cartellaLavoro, cartellaCopiaFileNotifiche, testoPreavvisoIsNonConsegna, bLoggaNotificaSdiNonCorretta,
@@ -1116,7 +1116,7 @@ namespace ZalvoLia
                                    (Path.GetExtension(nomeAllegato) == ".zip" && nomeAllegato.ToUpper().Contains("_AT_")))
                                 {
                                     emAllegata.SaveAttachedFile(j, cartellaLavoro);
-                                    fileXmlNotifica = Path.Combine(cartellaLavoro, nomeAllegato);
+                                    fileXmlNotifica = Path.Combine(cartellaLavoro, nomeAllegatoPerUSo);
                                     nomeFileAllegatoAttive = nomeAllegatoPerUSo;
 
                                     return true;
@@ -1131,12 +1131,12 @@ namespace ZalvoLia
                             if (nomeAllegato.ToUpper().Contains("_MT_") || nomeAllegato.ToUpper().Contains("_DT_") || nomeAllegato.ToUpper().Contains("_SE_"))
                             {
                                 if (Path.GetExtension(nomeAllegato) == ".xml")
-                                    fileXmlNotifica = Path.Combine(cartellaLavoro, nomeAllegato);
+                                    fileXmlNotifica = Path.Combine(cartellaLavoro, nomeAllegatoPerUSo);
                             }
                             if (nomeAllegato.ToUpper().Contains("_OT_"))
                             {
                                 if (Path.GetExtension(nomeAllegato) == ".xml")
-                                    fileXmlNotifica = Path.Combine(cartellaLavoro, nomeAllegato);
+                                    fileXmlNotifica = Path.Combine(cartellaLavoro, nomeAllegatoPerUSo);
                             }
                             #endregion
                         }
@@ -1374,7 +1374,7 @@ namespace ZalvoLia
                             TipoNotifica tipoNotifica = TipoNotifica.NESSUNO;
                             object datiMail;
                             string erroriDaMailNonCorrettamenteTrattata = "";
-                            fileXmlCertificazione = Path.Combine(cartellaLavoro, nomeDaConfront);
+                            fileXmlCertificazione = Path.Combine(cartellaLavoro, emSingola.GetAttachmentFilename(j));
 
                             if (!AnalizzaMail(true, fileXmlCertificazione, "", "", "",
                                               emSingola, objZip, cartellaLavoro, cartellaCopiaFileNotifiche, "", true,
@@ -1419,7 +1419,8 @@ namespace ZalvoLia
         public enum enumProtServerSmtp
         {
             SSL,
-            START_TLS
+            START_TLS,
+            NESSUNO
         }
 
         public enum TipoEsitoFatturaPassiva
