@@ -1,0 +1,182 @@
+// Stand-in for Telerik UI for WinForms: menus (RadMenu over MenuStrip, RadDropDownMenu / RadContextMenu over
+// ContextMenuStrip), their items (native ToolStripMenuItem underneath) and RadStatusStrip over StatusStrip.
+using System;
+using System.ComponentModel;
+using System.Drawing;
+using System.Windows.Forms;
+using Telerik.WinControls.Enumerations;
+
+namespace Telerik.WinControls.UI
+{
+  public class RadButtonItem : RadItem
+  {
+    Image image; DisplayStyle displayStyle = DisplayStyle.ImageAndText;
+    public Image Image { get { return image; } set { image = value; UpdateNative(); } }
+    public DisplayStyle DisplayStyle { get { return displayStyle; } set { displayStyle = value; UpdateNative(); } }
+    public TextImageRelation TextImageRelation { get; set; }
+    public ContentAlignment ImageAlignment { get; set; }
+    public ContentAlignment TextAlignment { get; set; }
+    public Color BorderHighlightColor { get; set; }
+    public int ImageIndex { get; set; } = -1;
+    public string ImageKey { get; set; }
+    public bool IsPressed { get; protected set; }
+    protected override void SyncNative(ToolStripItem item)
+    {
+      base.SyncNative(item);
+      item.Image = image;
+      item.DisplayStyle = displayStyle == DisplayStyle.Image ? ToolStripItemDisplayStyle.Image : displayStyle == DisplayStyle.Text ? ToolStripItemDisplayStyle.Text : displayStyle == DisplayStyle.None ? ToolStripItemDisplayStyle.None : ToolStripItemDisplayStyle.ImageAndText;
+    }
+  }
+
+  public interface IHierarchicalItem { IHierarchicalItem HierarchyParent { get; } }
+
+  public class RadMenuItemBase : RadButtonItem, IHierarchicalItem
+  {
+    readonly RadItemOwnerCollection items = new RadItemOwnerCollection();
+    public event CancelEventHandler DropDownOpening;
+    public event EventHandler DropDownOpened;
+    public event EventHandler DropDownClosed;
+    public RadMenuItemBase()
+    {
+      items.Inserted = (i, item) => { if (item is RadMenuItemBase m) { m.HierarchyParent = this; m.OwnerItems = items; } if (HasNative) ((ToolStripMenuItem)Native).DropDownItems.Insert(Math.Min(i, ((ToolStripMenuItem)Native).DropDownItems.Count), item.Native); };
+      items.Removed = item => { if (item is RadMenuItemBase m) m.HierarchyParent = null; if (HasNative) ((ToolStripMenuItem)Native).DropDownItems.Remove(item.Native); };
+    }
+    public RadItemOwnerCollection Items { get { return items; } }
+    public IHierarchicalItem HierarchyParent { get; internal set; }
+    internal RadItemOwnerCollection OwnerItems;
+    public bool IsRootItem { get { return !(HierarchyParent is RadMenuItemBase); } }
+    public bool HasChildren { get { return items.Count > 0; } }
+    public RadItem Next { get { int i = OwnerItems == null ? -1 : OwnerItems.IndexOf(this); return i >= 0 && i + 1 < OwnerItems.Count ? OwnerItems[i + 1] : null; } }
+    public RadItem Previous { get { int i = OwnerItems == null ? -1 : OwnerItems.IndexOf(this); return i > 0 ? OwnerItems[i - 1] : null; } }
+    public bool IsPopupShown { get { return HasNative && Native is ToolStripMenuItem t && t.DropDown.Visible; } }
+    public void ShowChildItems() { if (Native is ToolStripMenuItem t) t.ShowDropDown(); }
+    public void HideChildItems() { if (Native is ToolStripMenuItem t) t.HideDropDown(); }
+    protected override ToolStripItem CreateNative()
+    {
+      ToolStripMenuItem t = new ToolStripMenuItem();
+      foreach (RadItem i in items) t.DropDownItems.Add(i.Native);
+      t.DropDownOpening += (s, e) => { CancelEventArgs a = new CancelEventArgs(); DropDownOpening?.Invoke(this, a); };
+      t.DropDownOpened += (s, e) => DropDownOpened?.Invoke(this, e);
+      t.DropDownClosed += (s, e) => DropDownClosed?.Invoke(this, e);
+      return t;
+    }
+    IHierarchicalItem IHierarchicalItem.HierarchyParent { get { return HierarchyParent; } }
+  }
+
+  public class RadMenuItem : RadMenuItemBase
+  {
+    bool isChecked;
+    public RadMenuItem() { }
+    public RadMenuItem(string text) { Text = text; }
+    public RadMenuItem(string text, object tag) { Text = text; Tag = tag; }
+    public event StateChangedEventHandler ToggleStateChanged;
+    public bool IsChecked { get { return isChecked; } set { if (isChecked == value) return; isChecked = value; UpdateNative(); ToggleStateChanged?.Invoke(this, new StateChangedEventArgs(ToggleState)); } }
+    public ToggleState ToggleState { get { return isChecked ? ToggleState.On : ToggleState.Off; } set { IsChecked = value == ToggleState.On; } }
+    public bool CheckOnClick { get; set; }
+    public string DescriptionText { get; set; }
+    public string HintText { get; set; }
+    public bool ShowArrow { get; set; }
+    protected override void OnClick(EventArgs e) { if (CheckOnClick) IsChecked = !IsChecked; base.OnClick(e); }
+    protected override void SyncNative(ToolStripItem item) { base.SyncNative(item); ((ToolStripMenuItem)item).Checked = isChecked; }
+  }
+
+  public class RadMenuSeparatorItem : RadMenuItemBase
+  {
+    protected override ToolStripItem CreateNative() { return new ToolStripSeparator(); }
+    protected override void SyncNative(ToolStripItem item) { item.Visible = Visibility == ElementVisibility.Visible; }
+  }
+
+  public class RadMenuButtonItem : RadMenuItemBase
+  {
+    public RadMenuButtonItem() { }
+    public RadMenuButtonItem(string text) { Text = text; }
+    public RadButtonElement ButtonElement { get; } = new RadButtonElement();
+  }
+
+  internal static class MenuItems
+  {
+    /// <summary>Ties a Telerik item collection to a WinForms one and records the siblings of each menu item.</summary>
+    internal static void Bind(RadItemOwnerCollection items, ToolStripItemCollection target, IHierarchicalItem parent)
+    {
+      items.Inserted = (i, item) =>
+      {
+        if (item is RadMenuItemBase m) { m.HierarchyParent = parent; m.OwnerItems = items; }
+        target.Insert(Math.Min(i, target.Count), item.Native);
+      };
+      items.Removed = item => { if (item is RadMenuItemBase m) { m.HierarchyParent = null; m.OwnerItems = null; } target.Remove(item.Native); };
+    }
+  }
+
+  public class RadMenuElement : LightVisualElement { public bool AllItemsEqualHeight { get; set; } }
+
+  /// <summary>Main menu over MenuStrip.</summary>
+  public class RadMenu : MenuStrip, ISupportInitialize, IHierarchicalItem
+  {
+    readonly RadItemOwnerCollection items = new RadItemOwnerCollection();
+    readonly RadMenuElement element = new RadMenuElement();
+    public RadMenu() { MenuItems.Bind(items, base.Items, this); host = new RadHost(() => element); }
+    public new RadItemOwnerCollection Items { get { return items; } }
+    public RadMenuElement MenuElement { get { return element; } }
+    public bool AllItemsEqualHeight { get; set; }
+    public bool IsMainMenu { get; set; }
+    public new Orientation Orientation { get; set; }
+    IHierarchicalItem IHierarchicalItem.HierarchyParent { get { return null; } }
+    // common
+    readonly RadHost host; public RootRadElement RootElement { get { return host.Root; } } public RadElement GetChildAt(int i) { return host.Root.GetChildAt(i); }
+    public virtual string ThemeClassName { get { return GetType().FullName; } set { } } public string ThemeName { get; set; }
+    public void BeginInit() { } public void EndInit() { }
+  }
+
+  /// <summary>Pop-up menu over ContextMenuStrip.</summary>
+  public class RadDropDownMenu : ContextMenuStrip, IHierarchicalItem
+  {
+    readonly RadItemOwnerCollection items = new RadItemOwnerCollection();
+    public RadDropDownMenu() { MenuItems.Bind(items, base.Items, this); }
+    public RadDropDownMenu(RadElement owner) : this() { }
+    public new RadItemOwnerCollection Items { get { return items; } }
+    public string ThemeName { get; set; }
+    public new void Show(Control control, Point location) { base.Show(control, location); }
+    public void Show(Control control, int x, int y) { base.Show(control, new Point(x, y)); }
+    public new void Show(Point screenLocation) { base.Show(screenLocation); }
+    public void Show(RadItem item, int x, int y) { if (item.Native.Owner != null) base.Show(item.Native.Owner, new Point(item.Native.Bounds.X + x, item.Native.Bounds.Y + y)); }
+    public void ClosePopup(RadPopupCloseReason reason) { Close(); }
+    IHierarchicalItem IHierarchicalItem.HierarchyParent { get { return null; } }
+  }
+  public enum RadPopupCloseReason { Mouse, Keyboard, CloseCalled, AppFocusChange }
+
+  public class RadContextMenu : Component
+  {
+    readonly RadDropDownMenu menu = new RadDropDownMenu();
+    public RadContextMenu() { }
+    public RadContextMenu(IContainer container) { container?.Add(this); }
+    public RadDropDownMenu DropDown { get { return menu; } }
+    public RadItemOwnerCollection Items { get { return menu.Items; } }
+    public string ThemeName { get; set; }
+    public event CancelEventHandler DropDownOpening { add { menu.Opening += value; } remove { menu.Opening -= value; } }
+    public event EventHandler DropDownClosed { add { menu.Closed += (s, e) => value(s, e); } remove { } }
+    public void Show(Point screenLocation) { menu.Show(screenLocation); }
+    public void Show(Control control, int x, int y) { menu.Show(control, new Point(x, y)); }
+    public void Show(Control control, Point location) { menu.Show(control, location); }
+    public void Show(RadItem item, int x, int y) { menu.Show(item, x, y); }
+  }
+
+  public class RadContextMenuManager : Component
+  {
+    public RadContextMenuManager() { }
+    public RadContextMenuManager(IContainer container) { container?.Add(this); }
+  }
+
+  /// <summary>Status bar over StatusStrip.</summary>
+  public class RadStatusStrip : StatusStrip, ISupportInitialize
+  {
+    readonly RadItemOwnerCollection items = new RadItemOwnerCollection();
+    public RadStatusStrip() { items.BindTo(base.Items); host = new RadHost(() => new LightVisualElement()); }
+    public new RadItemOwnerCollection Items { get { return items; } }
+    public bool SizingGrip2 { get; set; }
+    public void SetSpring(RadItem item, bool spring) { if (item.Native is ToolStripStatusLabel l) l.Spring = spring; }
+    // common
+    readonly RadHost host; public RootRadElement RootElement { get { return host.Root; } } public RadElement GetChildAt(int i) { return host.Root.GetChildAt(i); }
+    public virtual string ThemeClassName { get { return GetType().FullName; } set { } } public string ThemeName { get; set; }
+    public void BeginInit() { } public void EndInit() { }
+  }
+}
