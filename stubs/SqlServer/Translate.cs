@@ -1,0 +1,320 @@
+// Stands in for SQL Server's T-SQL dialect: turns parsed T-SQL (ScriptDom) into SQLite SQL text.
+using System;
+using System.Collections.Generic;
+using System.Linq;
+using System.Text;
+using Microsoft.SqlServer.TransactSql.ScriptDom;
+
+namespace SqlServerStandIn
+{
+    public class Translator
+    {
+        readonly Engine eng;
+        IList<TSqlParserToken> toks;
+        readonly Dictionary<int, List<TSqlFragment>> starts = new Dictionary<int, List<TSqlFragment>>();
+        readonly HashSet<TSqlFragment> active = new HashSet<TSqlFragment>();
+        public readonly HashSet<string> Vars = new HashSet<string>();
+        public Translator(Engine e, TSqlFragment root)
+        {
+            eng = e; toks = root.ScriptTokenStream;
+            root.Accept(new Collector(this));
+        }
+        class Collector : TSqlFragmentVisitor
+        {
+            readonly Translator t; public Collector(Translator t) { this.t = t; }
+            public override void Visit(TSqlFragment n)
+            {
+                if (n.FirstTokenIndex < 0 || !Handled(n)) return;
+                if (!t.starts.TryGetValue(n.FirstTokenIndex, out var l)) t.starts[n.FirstTokenIndex] = l = new List<TSqlFragment>();
+                l.Add(n);
+            }
+        }
+        static bool Handled(TSqlFragment n) => n is FunctionCall || n is CastCall || n is ConvertCall || n is TryCastCall || n is TryConvertCall
+            || n is BinaryExpression b && b.BinaryExpressionType == BinaryExpressionType.Add || n is GlobalVariableExpression || n is NamedTableReference
+            || n is QuerySpecification || n is SelectScalarExpression || n is InsertSpecification || n is DeleteSpecification || n is AssignmentSetClause
+            || n is ColumnReferenceExpression c && c.MultiPartIdentifier != null && c.MultiPartIdentifier.Count > 2 || n is ParameterlessCall
+            || n is IIfCall || n is SelectSetVariable || n is LeftFunctionCall || n is RightFunctionCall || n is TopRowFilter || n is TableHint || n is UpdateSpecification;
+
+        public string Emit(TSqlFragment f)
+        {
+            if (f == null) return "";
+            if (!active.Contains(f) && Handled(f))
+            {
+                active.Add(f);
+                try { var s = Handle(f); if (s != null) return s; } finally { active.Remove(f); }
+            }
+            active.Add(f);
+            try { return Range(f.FirstTokenIndex, f.LastTokenIndex, null); } finally { active.Remove(f); }
+        }
+
+        public string Range(int a, int b, Dictionary<TSqlFragment, string> repl)
+        {
+            var sb = new StringBuilder();
+            for (int i = a; i <= b; i++)
+            {
+                TSqlFragment hit = null;
+                if (repl != null) hit = repl.Keys.FirstOrDefault(k => k != null && k.FirstTokenIndex == i && k.LastTokenIndex <= b);
+                if (hit != null) { sb.Append(' ').Append(repl[hit]).Append(' '); i = hit.LastTokenIndex; continue; }
+                if (starts.TryGetValue(i, out var l))
+                {
+                    hit = l.Where(n => !active.Contains(n) && n.LastTokenIndex <= b).OrderByDescending(n => n.LastTokenIndex).FirstOrDefault();
+                    if (hit != null) { sb.Append(' ').Append(Emit(hit)).Append(' '); i = hit.LastTokenIndex; continue; }
+                }
+                sb.Append(Token(i));
+            }
+            return sb.ToString();
+        }
+
+        string Token(int i)
+        {
+            var t = toks[i];
+            switch (t.TokenType)
+            {
+                case TSqlTokenType.SingleLineComment: case TSqlTokenType.MultilineComment: return " ";
+                case TSqlTokenType.QuotedIdentifier: return Q(t.Text.StartsWith("[") ? t.Text.Substring(1, t.Text.Length - 2).Replace("]]", "]") : t.Text.Substring(1, t.Text.Length - 2).Replace("\"\"", "\""));
+                case TSqlTokenType.UnicodeStringLiteral: return t.Text.Substring(1);
+                case TSqlTokenType.Variable: { var n = t.Text.ToLowerInvariant(); Vars.Add(n); return n; }
+                case TSqlTokenType.Identifier:
+                    if (t.Text.StartsWith("#")) return Q(t.Text);
+                    if (PrevIs(i, TSqlTokenType.Collate)) return t.Text.IndexOf("_CS", StringComparison.OrdinalIgnoreCase) >= 0 ? "BINARY" : "NOCASE";
+                    return t.Text;
+                default: return t.Text;
+            }
+        }
+        bool PrevIs(int i, TSqlTokenType tt) { for (int j = i - 1; j >= 0; j--) { if (toks[j].TokenType == TSqlTokenType.WhiteSpace) continue; return toks[j].TokenType == tt; } return false; }
+        public static string Q(string name) => "\"" + name.Replace("\"", "\"\"") + "\"";
+        public string Text(TSqlFragment f) { var sb = new StringBuilder(); for (int i = f.FirstTokenIndex; i <= f.LastTokenIndex; i++) sb.Append(toks[i].Text); return sb.ToString(); }
+
+        /// <summary>The SQLite name of a table, view or catalog view.</summary>
+        public static string TableName(SchemaObjectName so)
+        {
+            string b = so.BaseIdentifier.Value, s = so.SchemaIdentifier?.Value;
+            if (s != null && (s.Equals("sys", StringComparison.OrdinalIgnoreCase) || s.Equals("INFORMATION_SCHEMA", StringComparison.OrdinalIgnoreCase)))
+                return Q((s.Equals("sys", StringComparison.OrdinalIgnoreCase) ? "sys." : "INFORMATION_SCHEMA.") + b.ToLowerInvariant());
+            if (b.StartsWith("#")) return Q(b);
+            return Q(b);
+        }
+
+        string Args(IList<ScalarExpression> ps, int from = 0) => string.Join(", ", ps.Skip(from).Select(Emit));
+        static string Lit(string s) => "'" + (s ?? "").Replace("'", "''") + "'";
+        string Part(ScalarExpression e) => Lit(e is ColumnReferenceExpression c ? c.MultiPartIdentifier.Identifiers.Last().Value : Text(e).Trim('\''));
+
+        string Handle(TSqlFragment f)
+        {
+            switch (f)
+            {
+                case FunctionCall fc: return Function(fc);
+                case CastCall cc: return "tsql_cast(" + Lit(Text(cc.DataType)) + ", " + Emit(cc.Parameter) + ", NULL)";
+                case TryCastCall cc: return "tsql_trycast(" + Lit(Text(cc.DataType)) + ", " + Emit(cc.Parameter) + ", NULL)";
+                case ConvertCall cv: return "tsql_cast(" + Lit(Text(cv.DataType)) + ", " + Emit(cv.Parameter) + ", " + (cv.Style == null ? "NULL" : Emit(cv.Style)) + ")";
+                case TryConvertCall cv: return "tsql_trycast(" + Lit(Text(cv.DataType)) + ", " + Emit(cv.Parameter) + ", " + (cv.Style == null ? "NULL" : Emit(cv.Style)) + ")";
+                case BinaryExpression be:
+                    {
+                        string a = Emit(be.FirstExpression), b = Emit(be.SecondExpression);
+                        if (IsStringy(be.FirstExpression) || IsStringy(be.SecondExpression)) return "(" + a + " || " + b + ")";
+                        return "tsql_add(" + a + ", " + b + ")";
+                    }
+                case GlobalVariableExpression g:
+                    switch (g.Name.ToUpperInvariant())
+                    {
+                        case "@@IDENTITY": Vars.Add("@__ident"); return "@__ident";
+                        case "@@ROWCOUNT": Vars.Add("@__rowcount"); return "@__rowcount";
+                        case "@@TRANCOUNT": Vars.Add("@__trancount"); return "@__trancount";
+                        case "@@ERROR": Vars.Add("@__error"); return "@__error";
+                        case "@@FETCH_STATUS": return "-1";
+                        case "@@SPID": return "51";
+                        case "@@VERSION": return "'Microsoft SQL Server 2016 (SQLite stand-in)'";
+                        case "@@SERVERNAME": case "@@SERVICENAME": return "'STANDIN'";
+                        case "@@LANGID": return "0";
+                        case "@@LANGUAGE": return "'us_english'";
+                        case "@@DATEFIRST": return "7";
+                        default: return "NULL";
+                    }
+                case ParameterlessCall pc:
+                    return pc.ParameterlessCallType == ParameterlessCallType.CurrentTimestamp ? "tsql_getdate()" : "'dbo'";
+                case IIfCall ii: return "(CASE WHEN " + Emit(ii.Predicate) + " THEN " + Emit(ii.ThenExpression) + " ELSE " + Emit(ii.ElseExpression) + " END)";
+                case LeftFunctionCall lf: return "tsql_left(" + Args(lf.Parameters) + ")";
+                case RightFunctionCall rf: return "tsql_right(" + Args(rf.Parameters) + ")";
+                case ColumnReferenceExpression cr:
+                    return string.Join(".", cr.MultiPartIdentifier.Identifiers.Skip(cr.MultiPartIdentifier.Count - 2).Select(i => Q(i.Value)));
+                case NamedTableReference nt:
+                    {
+                        var so = nt.SchemaObject; string s = TableName(so);
+                        return s + (nt.Alias != null ? " AS " + Q(nt.Alias.Value) : "");
+                    }
+                case TopRowFilter _: return "";
+                case SelectSetVariable sv: return Emit(sv.Expression);
+                case TableHint _: return "";
+                case SelectScalarExpression se:
+                    return Emit(se.Expression) + (se.ColumnName != null ? " AS " + Q(se.ColumnName.Value ?? Text(se.ColumnName).Trim('\'', '[', ']')) : "");
+                case QuerySpecification qs: return Query(qs);
+                case InsertSpecification ins:
+                    if (ins.OutputClause != null || ins.OutputIntoClause != null) throw new SqlError(40000, "OUTPUT clause is not supported by the stand-in.");
+                    return "INSERT INTO " + Emit(ins.Target) + (ins.Columns.Count > 0 ? " (" + string.Join(", ", ins.Columns.Select(c => Q(c.MultiPartIdentifier.Identifiers.Last().Value))) + ") " : " ") + Emit(ins.InsertSource);
+                case DeleteSpecification del:
+                    if (del.FromClause != null) return "DELETE FROM " + Emit(del.Target) + " WHERE rowid IN (SELECT " + TargetAlias(del.Target, del.FromClause) + ".rowid " + Emit(del.FromClause) + " " + Emit(del.WhereClause) + ")";
+                    return "DELETE FROM " + Emit(del.Target) + " " + Emit(del.WhereClause);
+                case UpdateSpecification up:
+                    if (up.FromClause != null)
+                    {
+                        // UPDATE x SET ... FROM t x JOIN ...: rewritten with correlated subqueries on the target's rowid
+                        string alias = TargetAlias(up.Target, up.FromClause), real = RealTable(up.Target, up.FromClause);
+                        string from = Emit(up.FromClause) + " " + Emit(up.WhereClause);
+                        var sets = up.SetClauses.OfType<AssignmentSetClause>().Select(sc => Q(sc.Column.MultiPartIdentifier.Identifiers.Last().Value) + " = (SELECT " + Emit(sc.NewValue) + " " + from + " AND " + alias + ".rowid = " + real + ".rowid)");
+                        return "UPDATE " + real + " SET " + string.Join(", ", sets) + " WHERE rowid IN (SELECT " + alias + ".rowid " + from + ")";
+                    }
+                    return null;
+                case AssignmentSetClause sc:
+                    if (sc.Variable != null) throw new SqlError(40000, "SET @variable = column in UPDATE is not supported by the stand-in.");
+                    return Q(sc.Column.MultiPartIdentifier.Identifiers.Last().Value) + " = " + Emit(sc.NewValue);
+            }
+            return null;
+        }
+        static string TargetAlias(TableReference target, FromClause from) => target is NamedTableReference nt ? Q(nt.SchemaObject.BaseIdentifier.Value) : "x";
+        static string RealTable(TableReference target, FromClause from)
+        {
+            string n = ((NamedTableReference)target).SchemaObject.BaseIdentifier.Value;
+            foreach (var t in Tables(from)) if (t.Alias != null && t.Alias.Value.Equals(n, StringComparison.OrdinalIgnoreCase)) return TableName(t.SchemaObject);
+            return Q(n);
+        }
+        public static IEnumerable<NamedTableReference> Tables(TSqlFragment f)
+        {
+            var l = new List<NamedTableReference>(); if (f != null) f.Accept(new TableVisitor(l)); return l;
+        }
+        class TableVisitor : TSqlFragmentVisitor { readonly List<NamedTableReference> l; public TableVisitor(List<NamedTableReference> l) { this.l = l; } public override void Visit(NamedTableReference n) => l.Add(n); }
+
+        bool IsStringy(ScalarExpression e)
+        {
+            switch (e)
+            {
+                case StringLiteral _: return true;
+                case ParenthesisExpression p: return IsStringy(p.Expression);
+                case BinaryExpression b when b.BinaryExpressionType == BinaryExpressionType.Add: return IsStringy(b.FirstExpression) || IsStringy(b.SecondExpression);
+                case CastCall c: return SqlType.IsText(SqlType.Parse(Text(c.DataType)).Name);
+                case ConvertCall c: return SqlType.IsText(SqlType.Parse(Text(c.DataType)).Name);
+                case LeftFunctionCall _: case RightFunctionCall _: return true;
+                case FunctionCall f:
+                    var n = f.FunctionName.Value.ToUpperInvariant();
+                    return n == "SUBSTRING" || n == "UPPER" || n == "LOWER" || n == "LTRIM" || n == "RTRIM" || n == "REPLACE" || n == "STR" || n == "REPLICATE" || n == "TRIM" || n == "CONCAT";
+                case VariableReference v: { var t = eng.VarType(v.Name); return t != null && SqlType.IsText(t.Name); }
+            }
+            return false;
+        }
+
+        string Function(FunctionCall fc)
+        {
+            string n = fc.FunctionName.Value.ToUpperInvariant(); var p = fc.Parameters;
+            string over = fc.OverClause != null ? " " + Emit(fc.OverClause) : "";
+            if (fc.CallTarget != null && eng.IsUserFunction(fc.FunctionName.Value))
+                return "tsql_udf(" + Lit(fc.FunctionName.Value) + (p.Count > 0 ? ", " + Args(p) : "") + ")";
+            switch (n)
+            {
+                case "ISNULL": return "ifnull(" + Args(p) + ")";
+                case "GETDATE": case "SYSDATETIME": case "CURRENT_TIMESTAMP": return "tsql_getdate()";
+                case "GETUTCDATE": case "SYSUTCDATETIME": return "tsql_getutcdate()";
+                case "LEN": return "tsql_len(" + Args(p) + ")";
+                case "DATALENGTH": return "tsql_datalength(" + Args(p) + ")";
+                case "SUBSTRING": return "substr(" + Args(p) + ")";
+                case "CHARINDEX": return "tsql_charindex(" + Args(p) + ")";
+                case "PATINDEX": return "tsql_patindex(" + Args(p) + ")";
+                case "REPLACE": return "tsql_replace(" + Args(p) + ")";
+                case "ISNUMERIC": return "tsql_isnumeric(" + Args(p) + ")";
+                case "YEAR": case "MONTH": case "DAY": return "tsql_datepart('" + n + "', " + Args(p) + ")";
+                case "DATEPART": return "tsql_datepart(" + Part(p[0]) + ", " + Args(p, 1) + ")";
+                case "DATENAME": return "tsql_datename(" + Part(p[0]) + ", " + Args(p, 1) + ")";
+                case "DATEADD": return "tsql_dateadd(" + Part(p[0]) + ", " + Args(p, 1) + ")";
+                case "DATEDIFF": return "tsql_datediff(" + Part(p[0]) + ", " + Args(p, 1) + ")";
+                case "EOMONTH": return "tsql_eomonth(" + Args(p) + ")";
+                case "DATEFROMPARTS": return "tsql_datefromparts(" + Args(p) + ")";
+                case "NEWID": return "tsql_newid()";
+                case "SCOPE_IDENTITY": Vars.Add("@__ident"); return "@__ident";
+                case "IDENT_CURRENT": return "(SELECT seq FROM sqlite_sequence WHERE name = tsql_objname(" + Args(p) + ") COLLATE NOCASE)";
+                case "OBJECT_ID": return "(SELECT id FROM sysobjects WHERE name = tsql_objname(" + Emit(p[0]) + ") COLLATE NOCASE" + (p.Count > 1 ? " AND rtrim(xtype) = " + Emit(p[1]) + " COLLATE NOCASE" : "") + ")";
+                case "OBJECT_NAME": return "(SELECT name FROM sysobjects WHERE id = " + Emit(p[0]) + ")";
+                case "DB_NAME": return p.Count == 0 ? Lit(eng.Database) : "(SELECT name FROM \"sys.databases\" WHERE database_id = " + Emit(p[0]) + ")";
+                case "DB_ID": return p.Count == 0 ? "(SELECT database_id FROM \"sys.databases\" WHERE name = " + Lit(eng.Database) + " COLLATE NOCASE)" : "(SELECT database_id FROM \"sys.databases\" WHERE name = " + Emit(p[0]) + " COLLATE NOCASE)";
+                case "COL_LENGTH": return "tsql_collength(" + Args(p) + ")";
+                case "COLUMNPROPERTY": return "tsql_columnproperty(" + Args(p) + ")";
+                case "OBJECTPROPERTY": return "NULL";
+                case "SUSER_SNAME": case "SUSER_NAME": case "USER_NAME": case "CURRENT_USER": case "SYSTEM_USER": case "ORIGINAL_LOGIN": return Lit(eng.User);
+                case "HOST_NAME": return "'localhost'";
+                case "APP_NAME": return "''";
+                case "SERVERPROPERTY": return "tsql_serverproperty(" + Args(p) + ")";
+                case "ERROR_MESSAGE": Vars.Add("@__errmsg"); return "@__errmsg";
+                case "ERROR_NUMBER": Vars.Add("@__error"); return "@__error";
+                case "ERROR_SEVERITY": return "16";
+                case "ERROR_STATE": return "1";
+                case "ERROR_LINE": return "1";
+                case "ERROR_PROCEDURE": return "NULL";
+                case "STR": return "tsql_str(" + Args(p) + ")";
+                case "SPACE": return "tsql_replicate(' ', " + Args(p) + ")";
+                case "REPLICATE": return "tsql_replicate(" + Args(p) + ")";
+                case "CEILING": return "tsql_ceiling(" + Args(p) + ")";
+                case "FLOOR": return "tsql_floor(" + Args(p) + ")";
+                case "POWER": return "tsql_power(" + Args(p) + ")";
+                case "SQRT": return "tsql_power(" + Args(p) + ", 0.5)";
+                case "ROUND": return "tsql_round(" + Args(p) + ")";
+                case "CONCAT": return "(" + string.Join(" || ", p.Select(x => "ifnull(" + Emit(x) + ", '')")) + ")";
+                case "FORMAT": return "tsql_format(" + Args(p) + ")";
+                case "ASCII": return "unicode(" + Args(p) + ")";
+                case "CHAR": case "NCHAR": return "char(" + Args(p) + ")";
+                case "REVERSE": return "tsql_reverse(" + Args(p) + ")";
+                case "STUFF": return "tsql_stuff(" + Args(p) + ")";
+                case "QUOTENAME": return "('[' || " + Emit(p[0]) + " || ']')";
+                case "RAND": return "(abs(random()) / 9223372036854775807.0)";
+                case "COUNT_BIG": return "count(" + (p.Count == 0 ? "*" : Args(p)) + ")" + over;
+                case "SIGN": case "ABS": case "UPPER": case "LOWER": case "LTRIM": case "RTRIM": case "COALESCE": case "NULLIF":
+                    return n.ToLowerInvariant() + "(" + Args(p) + ")";
+                case "TRIM": return "trim(" + Args(p) + ")";
+            }
+            return null;
+        }
+
+        /// <summary>A query specification: TOP becomes LIMIT, FOR XML builds the XML text.</summary>
+        string Query(QuerySpecification qs)
+        {
+            var repl = new Dictionary<TSqlFragment, string>();
+            if (qs.TopRowFilter != null) repl[qs.TopRowFilter] = "";
+            if (qs.OffsetClause != null) repl[qs.OffsetClause] = "";
+            // the FOR clause's own tokens ("FOR XML ...") are within the spec; drop the FOR keyword too
+            int end = qs.LastTokenIndex;
+            if (qs.ForClause != null)
+            {
+                end = qs.ForClause.FirstTokenIndex - 1;
+                while (end > qs.FirstTokenIndex && (toks[end].TokenType == TSqlTokenType.WhiteSpace || toks[end].TokenType == TSqlTokenType.For)) end--;
+            }
+            string body = Range(qs.FirstTokenIndex, end, repl);
+            if (qs.TopRowFilter != null) body += " LIMIT " + Emit(qs.TopRowFilter.Expression);
+            if (qs.OffsetClause != null) body += (qs.TopRowFilter == null ? " LIMIT " + (qs.OffsetClause.FetchExpression != null ? Emit(qs.OffsetClause.FetchExpression) : "-1") : "") + " OFFSET " + Emit(qs.OffsetClause.OffsetExpression);
+            if (qs.ForClause is XmlForClause xml) return ForXml(qs, xml, body);
+            if (qs.ForClause != null && !(qs.ForClause is BrowseForClause) && !(qs.ForClause is ReadOnlyForClause)) throw new SqlError(40000, "This FOR clause is not supported by the stand-in.");
+            return body;
+        }
+
+        string ForXml(QuerySpecification qs, XmlForClause xml, string inner)
+        {
+            var kind = xml.Options.First(); bool elements = xml.Options.Any(o => o.OptionKind == XmlForClauseOptions.Elements || o.OptionKind == XmlForClauseOptions.ElementsXsiNil || o.OptionKind == XmlForClauseOptions.ElementsAbsent);
+            string tag = kind.Value?.Value ?? "row";
+            var cols = eng.Describe(inner, Vars);
+            var parts = new List<string>();
+            if (kind.OptionKind == XmlForClauseOptions.Path)
+            {
+                elements = true;
+                var names = qs.SelectElements.Select(se => se is SelectScalarExpression s ? (s.ColumnName != null ? s.ColumnName.Value : s.Expression is ColumnReferenceExpression c ? c.MultiPartIdentifier.Identifiers.Last().Value : null) : "*").ToList();
+                if (names.Count == cols.Count) for (int i = 0; i < cols.Count; i++) cols[i] = (names[i], cols[i].Item2);
+            }
+            for (int i = 0; i < cols.Count; i++)
+            {
+                string name = cols[i].Item1;
+                if (kind.OptionKind == XmlForClauseOptions.Path && (name == null || name.StartsWith("(") || name.Contains(" ") || name.Contains("'") || name.Contains("+")))
+                    parts.Add("ifnull(tsql_xmltext(" + Q("c" + i) + ", " + Lit(cols[i].Item2) + "), '')");
+                else if (elements) parts.Add("ifnull('<" + name + ">' || tsql_xmltext(" + Q("c" + i) + ", " + Lit(cols[i].Item2) + ") || '</" + name + ">', '')");
+                else parts.Add("ifnull(' " + name + "=\"' || tsql_xmltext(" + Q("c" + i) + ", " + Lit(cols[i].Item2) + ") || '\"', '')");
+            }
+            string cells = parts.Count == 0 ? "''" : string.Join(" || ", parts);
+            string row = tag == "" ? cells : elements ? "'<" + tag + ">' || " + cells + " || '</" + tag + ">'" : "'<" + tag + "' || " + cells + " || '/>'";
+            string colList = string.Join(", ", cols.Select((c, i) => Q("c" + i)));
+            return "WITH __x(" + colList + ") AS (" + inner + ") SELECT group_concat(" + row + ", '') FROM __x";
+        }
+    }
+}
