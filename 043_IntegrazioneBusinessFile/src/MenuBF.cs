@@ -318,7 +318,7 @@ namespace IntegrazioneBusinessFile
                 // Richiama la Gestione (Fullclient ....)
                 Process proc = new Process();
                 ProcessStartInfo procInfo = new ProcessStartInfo();
-                procInfo.FileName = System.IO.Path.GetFileName(pathExeGestione);
+                procInfo.FileName = pathExeGestione;
                 procInfo.WorkingDirectory = System.IO.Path.GetDirectoryName(pathExeGestione);
                 procInfo.Arguments = String.Format("\"{0}\"", xmlMsg);
                 proc.StartInfo = procInfo;
