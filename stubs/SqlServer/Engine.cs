@@ -31,8 +31,13 @@ namespace SqlServerStandIn
         int errNum; string errMsg;
         static readonly Dictionary<string, TSqlFragment> parsed = new Dictionary<string, TSqlFragment>();
 
+        public static bool Log;
         public Engine(string dataDir, string user) { DataDir = dataDir; User = user; }
-        public static string DbPath(string dir, string db) => Path.Combine(dir, db.ToLowerInvariant() + ".db");
+        public static string DbPath(string dir, string db)
+        {
+            foreach (var f in Directory.GetFiles(dir, "*.db")) if (Path.GetFileNameWithoutExtension(f).Equals(db, StringComparison.OrdinalIgnoreCase)) return f;
+            return Path.Combine(dir, db + ".db");
+        }
         public static bool DbExists(string dir, string db) => File.Exists(DbPath(dir, db));
 
         public void Use(string db)
@@ -43,7 +48,7 @@ namespace SqlServerStandIn
             Conn?.Dispose();
             Conn = new SqliteConnection("Data Source=" + DbPath(DataDir, db) + ";Pooling=False");
             Conn.Open();
-            Database = Path.GetFileNameWithoutExtension(DbPath(DataDir, db)) == db.ToLowerInvariant() ? db : db;
+            Database = Path.GetFileNameWithoutExtension(DbPath(DataDir, db));
             Exec("PRAGMA busy_timeout=15000; PRAGMA journal_mode=WAL; PRAGMA case_sensitive_like=OFF");
             Functions.Register(this);
             Catalog.Create(this);
@@ -96,7 +101,7 @@ namespace SqlServerStandIn
             if (m.Contains("locked") || m.Contains("busy")) return new SqlError(1205, "Transaction was deadlocked on lock resources (" + Tail(m) + ").", 13);
             return new SqlError(50000, "SQLite: " + Tail(m));
         }
-        static string Tail(string m) { int i = m.IndexOf(": ", m.IndexOf("Error") + 1); return (i >= 0 ? m.Substring(i + 2) : m).Trim().TrimEnd('.').Trim('\''); }
+        static string Tail(string m) { m = m.Trim().TrimEnd('.').Trim('\''); int i = m.LastIndexOf(": "); return (i >= 0 ? m.Substring(i + 2) : m).Trim('\''); }
 
         void RunCore(TSqlStatement st)
         {
@@ -245,7 +250,8 @@ namespace SqlServerStandIn
         public static string TypeText(DataTypeReference d)
         {
             var sb = new StringBuilder(); for (int i = d.FirstTokenIndex; i <= d.LastTokenIndex; i++) sb.Append(d.ScriptTokenStream[i].Text);
-            return sb.ToString().Replace("[", "").Replace("]", "").Replace("dbo.", "");
+            // (max) becomes (-1): SQLite type names take numbers only
+            return System.Text.RegularExpressions.Regex.Replace(sb.ToString().Replace("[", "").Replace("]", "").Replace("dbo.", ""), @"\(\s*max\s*\)", "(-1)", System.Text.RegularExpressions.RegexOptions.IgnoreCase);
         }
 
         public string CreateTableSql(string name, TableDefinition def, bool temp, Translator tr)
@@ -301,6 +307,7 @@ namespace SqlServerStandIn
         public SqliteCommand Command(string sql, IEnumerable<string> vars)
         {
             var c = Conn.CreateCommand(); c.CommandText = sql;
+            if (Log) Console.WriteLine("  sqlite: " + sql);
             foreach (var n in vars.Distinct())
             {
                 object v;
@@ -330,7 +337,9 @@ namespace SqlServerStandIn
         bool EvalBool(BooleanExpression b)
         {
             var tr = new Translator(this, b);
-            using (var c = Command("SELECT CASE WHEN " + tr.Emit(b) + " THEN 1 ELSE 0 END", tr.Vars)) return Convert.ToInt64(c.ExecuteScalar()) == 1;
+            string cond = tr.Emit(b);
+            if (b is ExistsPredicate) cond = "EXISTS " + cond; // the predicate's tokens leave out the EXISTS keyword
+            using (var c = Command("SELECT CASE WHEN " + cond + " THEN 1 ELSE 0 END", tr.Vars)) return Convert.ToInt64(c.ExecuteScalar()) == 1;
         }
 
         /// <summary>Column names and declared types of a query (for FOR XML).</summary>
@@ -379,7 +388,7 @@ namespace SqlServerStandIn
                     var h = hints != null && hints.Count == r.FieldCount ? hints[i] : (null, null);
                     string name = h.Item1 ?? r.GetName(i);
                     SqlType t = h.Item2;
-                    if (t == null) { var decl = DeclType(r, i); if (decl != null && decl != "INTEGER" && decl != "TEXT" && decl != "REAL" && decl != "BLOB" && decl != "NUMERIC" && !(rows.Count > 0 && decl == "INTEGER")) t = SqlType.Parse(decl); }
+                    if (t == null) t = Decl(DeclType(r, i), false);
                     if (t == null) t = FromValues(rows, i);
                     cols.Add(new Column(name, t));
                 }
@@ -387,6 +396,14 @@ namespace SqlServerStandIn
                 RowCount = rows.Count;
                 Out.Rows(cols, rows);
             } while (r.NextResult());
+        }
+
+        /// <summary>A declared column type; SQLite's own type names say nothing (but INTEGER of an identity column).</summary>
+        static SqlType Decl(string decl, bool integerIsInt)
+        {
+            if (string.IsNullOrWhiteSpace(decl)) return null;
+            switch (decl.ToUpperInvariant()) { case "INTEGER": return integerIsInt ? new SqlType("int") : null; case "TEXT": case "REAL": case "BLOB": case "NUMERIC": case "ANY": return null; }
+            return SqlType.Parse(decl);
         }
 
         static SqlType FromValues(List<object[]> rows, int i)
@@ -470,7 +487,7 @@ namespace SqlServerStandIn
                 try
                 {
                     var decl = Scalar("SELECT type FROM pragma_table_info(@t) WHERE name = @c COLLATE NOCASE", P("@t", Translator.TableName(t.SchemaObject).Trim('"'), "@c", col)) as string;
-                    if (decl != null) return decl == "INTEGER" ? new SqlType("int") : SqlType.Parse(decl);
+                    if (decl != null) return Decl(decl, true);
                 }
                 catch (SqliteException) { }
             }

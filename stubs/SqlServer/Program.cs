@@ -21,6 +21,15 @@ namespace SqlServerStandIn
         public bool Log;
     }
 
+    class Dump : Microsoft.SqlServer.TransactSql.ScriptDom.TSqlFragmentVisitor
+    {
+        public override void Visit(Microsoft.SqlServer.TransactSql.ScriptDom.TSqlFragment n)
+        {
+            var sb = new System.Text.StringBuilder(); for (int i = n.FirstTokenIndex; i <= n.LastTokenIndex && i >= 0; i++) sb.Append(n.ScriptTokenStream[i].Text);
+            Console.WriteLine(n.GetType().Name + " [" + n.FirstTokenIndex + ".." + n.LastTokenIndex + "] " + sb);
+        }
+    }
+
     public static class Program
     {
         public static int Main(string[] args)
@@ -33,7 +42,12 @@ namespace SqlServerStandIn
                     case "--data": opt.Data = args[++i]; break;
                     case "--user": opt.User = args[++i]; break;
                     case "--password": opt.Password = args[++i]; break;
-                    case "--log": opt.Log = true; break;
+                    case "--explain":
+                        {
+                            var f = Engine.Parse(args[++i]);
+                            f.Accept(new Dump()); return 0;
+                        }
+                    case "--log": opt.Log = Engine.Log = true; break;
                     default: Console.Error.WriteLine("unknown option " + args[i]); return 2;
                 }
             Directory.CreateDirectory(opt.Data);

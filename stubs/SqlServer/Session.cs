@@ -208,7 +208,7 @@ namespace SqlServerStandIn
             foreach (var row in rows) { o.U8(0xD1); for (int i = 0; i < cols.Count; i++) o.Value(cols[i].Type, max[i], row[i]); }
             o.Done(inProc ? 0xFF : 0xFD, 0x01 | 0x10, rows.Count);
         }
-        public void Done(long? count) => o.Done(inProc ? 0xFF : 0xFD, 0x01 | (count.HasValue ? 0x10 : 0), count ?? 0);
+        public void Done(long? count) => o.Done(inProc ? 0xFF : 0xFD, 0x01 | (count.HasValue ? 0x10 : 0), count ?? 0, 0xC3); // not SELECT: the client counts the rows
         public void Info(string msg)
         {
             if (msg.StartsWith("\u0001db:")) { o.EnvChange(1, msg.Substring(4), ""); msg = "Changed database context to '" + msg.Substring(4) + "'."; }

@@ -267,7 +267,7 @@ namespace SqlServerStandIn
             s.Flush(); M.SetLength(0);
         }
 
-        public void Done(int token, int status, long rows) { U8(token); U16(status); U16(0xC1); I64(rows); }
+        public void Done(int token, int status, long rows, int curCmd = 0xC1) { U8(token); U16(status); U16(curCmd); I64(rows); }
         public void Error(SqlError e, bool info = false)
         {
             var t = new TdsOut(); t.I32(e.Number); t.U8(1); t.U8(info ? 0 : e.Class); t.USVar(e.Message); t.BVar("STANDIN"); t.BVar(""); t.I32(1);

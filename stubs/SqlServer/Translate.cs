@@ -33,7 +33,7 @@ namespace SqlServerStandIn
             || n is BinaryExpression b && b.BinaryExpressionType == BinaryExpressionType.Add || n is GlobalVariableExpression || n is NamedTableReference
             || n is QuerySpecification || n is SelectScalarExpression || n is InsertSpecification || n is DeleteSpecification || n is AssignmentSetClause
             || n is ColumnReferenceExpression c && c.MultiPartIdentifier != null && c.MultiPartIdentifier.Count > 2 || n is ParameterlessCall
-            || n is IIfCall || n is SelectSetVariable || n is LeftFunctionCall || n is RightFunctionCall || n is TopRowFilter || n is TableHint || n is UpdateSpecification;
+            || n is IIfCall || n is BooleanComparisonExpression || n is SelectSetVariable || n is LeftFunctionCall || n is RightFunctionCall || n is TopRowFilter || n is TableHint || n is UpdateSpecification;
 
         public string Emit(TSqlFragment f)
         {
@@ -143,6 +143,13 @@ namespace SqlServerStandIn
                         return s + (nt.Alias != null ? " AS " + Q(nt.Alias.Value) : "");
                     }
                 case TopRowFilter _: return "";
+                case BooleanComparisonExpression bc:
+                    {
+                        // text compares ignore case, as with SQL Server's default collation
+                        bool num(ScalarExpression x) => x is IntegerLiteral || x is NumericLiteral || x is NullLiteral;
+                        if (num(bc.FirstExpression) || num(bc.SecondExpression) || bc.FirstExpression is ColumnReferenceExpression && bc.SecondExpression is ColumnReferenceExpression) return null;
+                        return Range(bc.FirstTokenIndex, bc.LastTokenIndex, new Dictionary<TSqlFragment, string> { [bc.SecondExpression] = "(" + Emit(bc.SecondExpression) + ") COLLATE NOCASE" });
+                    }
                 case SelectSetVariable sv: return Emit(sv.Expression);
                 case TableHint _: return "";
                 case SelectScalarExpression se:
@@ -281,7 +288,7 @@ namespace SqlServerStandIn
             if (qs.ForClause != null)
             {
                 end = qs.ForClause.FirstTokenIndex - 1;
-                while (end > qs.FirstTokenIndex && (toks[end].TokenType == TSqlTokenType.WhiteSpace || toks[end].TokenType == TSqlTokenType.For)) end--;
+                while (end > qs.FirstTokenIndex && (toks[end].TokenType == TSqlTokenType.WhiteSpace || toks[end].TokenType == TSqlTokenType.For || toks[end].Text.Equals("XML", StringComparison.OrdinalIgnoreCase))) end--;
             }
             string body = Range(qs.FirstTokenIndex, end, repl);
             if (qs.TopRowFilter != null) body += " LIMIT " + Emit(qs.TopRowFilter.Expression);
