@@ -106,8 +106,6 @@ CREATE TABLE [dbo].[AS_IndiciConser] (
 GO
 CREATE TABLE [dbo].[AS_IndiciPacchetti] (
   [Id_Indice] INT NOT NULL PRIMARY KEY,
-  [CodiceCategoria] INT NULL,
-  [IdCampo] INT NULL,
   [Tipo] NVARCHAR(255) NULL,
   [Codicelotto] INT NULL,
   [CodiceDitta] NVARCHAR(15) NULL,
@@ -116,7 +114,9 @@ CREATE TABLE [dbo].[AS_IndiciPacchetti] (
   [Esito] NVARCHAR(255) NULL,
   [DataCreazione] DATETIME NULL,
   [CodiceAnagraficaDittaZalveNix] NVARCHAR(255) NULL,
+  [CodiceCategoria] INT NULL,
   [FileXml] NVARCHAR(MAX) NULL,
+  [IdCampo] INT NULL,
   [Motivazione] NVARCHAR(255) NULL
 )
 GO
@@ -376,16 +376,18 @@ CREATE TABLE [dbo].[AS_ZalveNix_Delegati] (
 )
 GO
 CREATE TABLE [dbo].[AS_ZalveNix_DitteBFDitteImpronta] (
-  [CodiceDittaBF] NVARCHAR(15) NOT NULL PRIMARY KEY,
-  [CodiceAnagrafeDittaImprInf] NVARCHAR(20) NULL,
-  [Predefinito] NVARCHAR(1) NULL
+  [CodiceDittaBF] NVARCHAR(15) NOT NULL,
+  [CodiceAnagrafeDittaImprInf] NVARCHAR(20) NOT NULL,
+  [Predefinito] NVARCHAR(1) NULL,
+  PRIMARY KEY ([CodiceDittaBF], [CodiceAnagrafeDittaImprInf])
 )
 GO
 CREATE TABLE [dbo].[AS_ZalveNix_DitteDelegati] (
-  [CodiceAnagrafeDittaImprInf] NVARCHAR(20) NULL,
-  [IdDelegato] INT NULL,
+  [CodiceAnagrafeDittaImprInf] NVARCHAR(20) NOT NULL,
+  [IdDelegato] INT NOT NULL,
   [DtInizioValDelegato] DATETIME NULL,
-  [DtFineValDelegato] DATETIME NULL
+  [DtFineValDelegato] DATETIME NULL,
+  PRIMARY KEY ([CodiceAnagrafeDittaImprInf], [IdDelegato])
 )
 GO
 CREATE TABLE [dbo].[AS_ZalveNix_TipiDocumento] (
@@ -579,10 +581,7 @@ CREATE TABLE [dbo].[BUS_LinkOggettiCategorie] (
   [Serie] NVARCHAR(255) NULL,
   [TipologiaOggetto] NVARCHAR(255) NULL,
   [Registro] NVARCHAR(255) NULL,
-  [ArchiviazioneAutomaticaMassiva] NVARCHAR(1) NULL,
-  [UpdateSerie] NVARCHAR(255) NULL,
-  [UpdateRegistro] NVARCHAR(255) NULL,
-  [UpdateCategoria] NVARCHAR(255) NULL
+  [ArchiviazioneAutomaticaMassiva] NVARCHAR(1) NULL
 )
 GO
 CREATE TABLE [dbo].[BUS_LinkTabBaseTabGestionale] (
@@ -597,13 +596,21 @@ CREATE TABLE [dbo].[BUS_LinkTabBaseTabGestionale] (
 )
 GO
 CREATE TABLE [dbo].[BUS_Oggetti] (
-  [CampiSalvataggioDoc] NVARCHAR(255) NULL,
+  [CampoRegistro] NVARCHAR(255) NULL,
+  [DescNomeCampoTabPrincipale] NVARCHAR(255) NULL,
+  [DescTabDecodifica] NVARCHAR(255) NULL,
+  [DescKeyTabDecodifica] NVARCHAR(255) NULL,
+  [DescNomeCampoTabDecodifica] NVARCHAR(255) NULL,
+  [DescNomeCampoRestituito] NVARCHAR(255) NULL,
+  [SelectCampiAggiuntivi] NVARCHAR(255) NULL,
+  [WhereFiltro] NVARCHAR(255) NULL,
   [AmmetteArchAuto] NVARCHAR(1) NULL,
   [AmmetteArchConBarcode] NVARCHAR(1) NULL,
   [AmmetteFascAuto] NVARCHAR(1) NULL,
   [AmmetteSerie] NVARCHAR(1) NULL,
   [AmmetteTipoDoc] NVARCHAR(1) NULL,
   [AmmetteRegistro] NVARCHAR(1) NULL,
+  [CampiSalvataggioDoc] NVARCHAR(255) NULL,
   [Codice] NVARCHAR(16) NOT NULL PRIMARY KEY,
   [Descrizione] NVARCHAR(255) NULL,
   [Fl_Diff] NVARCHAR(1) NULL,
@@ -613,15 +620,7 @@ CREATE TABLE [dbo].[BUS_Oggetti] (
   [CampoTipoDoc] NVARCHAR(255) NULL,
   [CampoSerie] NVARCHAR(255) NULL,
   [AmmetteWhere] NVARCHAR(1) NULL,
-  [FunzioneNomeFascicolo] NVARCHAR(255) NULL,
-  [CampoRegistro] NVARCHAR(255) NULL,
-  [DescNomeCampoTabPrincipale] NVARCHAR(255) NULL,
-  [DescTabDecodifica] NVARCHAR(255) NULL,
-  [DescKeyTabDecodifica] NVARCHAR(255) NULL,
-  [DescNomeCampoTabDecodifica] NVARCHAR(255) NULL,
-  [DescNomeCampoRestituito] NVARCHAR(255) NULL,
-  [SelectCampiAggiuntivi] NVARCHAR(255) NULL,
-  [WhereFiltro] NVARCHAR(255) NULL
+  [FunzioneNomeFascicolo] NVARCHAR(255) NULL
 )
 GO
 CREATE TABLE [dbo].[BUS_SalvataggioDoc] (
@@ -662,20 +661,20 @@ CREATE TABLE [dbo].[CampiNotifiche] (
 )
 GO
 CREATE TABLE [dbo].[CampiTabella] (
-  [CodTabella] INT NOT NULL,
-  [CodCampo] INT NOT NULL,
-  [Posizione] INT NULL,
-  [Nome] NVARCHAR(255) NULL,
-  [Tipo] NVARCHAR(1) NULL,
-  [Lunghezza] SMALLINT NULL,
-  [ChiavePrimaria] NVARCHAR(1) NULL,
-  [CampoOggettoBus] NVARCHAR(255) NULL,
-  [ValDefault] NVARCHAR(255) NULL,
-  [Univoco] NVARCHAR(1) NULL,
-  [Obbligatorio] NVARCHAR(1) NULL,
-  [Visibile] NVARCHAR(1) NULL,
   [Autoincrementante] NVARCHAR(1) NULL,
+  [ChiavePrimaria] NVARCHAR(1) NULL,
+  [CodCampo] INT NOT NULL,
+  [CodTabella] INT NOT NULL,
+  [Lunghezza] SMALLINT NULL,
   [Metadato] NVARCHAR(255) NULL,
+  [Nome] NVARCHAR(255) NULL,
+  [Obbligatorio] NVARCHAR(1) NULL,
+  [Posizione] INT NULL,
+  [Tipo] NVARCHAR(1) NULL,
+  [Univoco] NVARCHAR(1) NULL,
+  [ValDefault] NVARCHAR(255) NULL,
+  [Visibile] NVARCHAR(1) NULL,
+  [CampoOggettoBus] NVARCHAR(255) NULL,
   [CodScheda] INT NULL,
   [NumCampo] INT NULL,
   PRIMARY KEY ([CodTabella], [CodCampo])
@@ -693,7 +692,7 @@ CREATE TABLE [dbo].[ConnessioniAttive] (
 )
 GO
 CREATE TABLE [dbo].[DecodificaMagicNumber] (
-  [Id] INT NULL,
+  [Id] INT NOT NULL PRIMARY KEY,
   [Tipo] NVARCHAR(50) NULL,
   [MagicNumberHex] NVARCHAR(50) NULL,
   [MagicNumberIso] NVARCHAR(50) NULL,
@@ -721,7 +720,6 @@ CREATE TABLE [dbo].[DIFF_LinkOggettiCategorie] (
   [TipologiaOggetto] NVARCHAR(255) NULL,
   [Registro] NVARCHAR(255) NULL,
   [TabellaGestionale] NVARCHAR(255) NULL,
-  [DeletePers] NVARCHAR(255) NULL,
   [ProgressivoTipo] NVARCHAR(255) NULL,
   [ArchiviazioneAutomatica] NVARCHAR(255) NULL,
   [FascicoloAutomatico] NVARCHAR(255) NULL,
@@ -967,14 +965,16 @@ CREATE TABLE [dbo].[FE_Consolle_Notifiche_Passive] (
 )
 GO
 CREATE TABLE [dbo].[FE_FEPA_Fatture] (
+  [ie_id_sdi] NVARCHAR(255) NULL,
+  [ie_piva] NVARCHAR(255) NULL,
+  [ID_Record] INT NULL,
+  [NomeFileOriginale] NVARCHAR(255) NULL,
   [ie_nome_fattura] NVARCHAR(255) NULL,
   [ie_lotto_numFatt] NVARCHAR(255) NULL,
   [ie_lotto_annoFatt] SMALLINT NULL,
   [ie_lotto_posizFatt] SMALLINT NULL,
   [dittabf] NVARCHAR(15) NULL,
-  [ie_id_sdi] NVARCHAR(255) NULL,
   [ie_codfisc] NVARCHAR(255) NULL,
-  [ie_piva] NVARCHAR(255) NULL,
   [ie_ragSoc] NVARCHAR(255) NULL,
   [ie_nome] NVARCHAR(255) NULL,
   [ie_cognome] NVARCHAR(255) NULL,
@@ -1000,9 +1000,7 @@ CREATE TABLE [dbo].[FE_FEPA_Fatture] (
   [ie_id_doc_provider] NVARCHAR(255) NULL,
   [ie_anno_protocollo] INT NULL,
   [ie_progr_protocollo] INT NULL,
-  [ie_nome_lotto_rif] NVARCHAR(255) NULL,
-  [ID_Record] INT NULL,
-  [NomeFileOriginale] NVARCHAR(255) NULL
+  [ie_nome_lotto_rif] NVARCHAR(255) NULL
 )
 GO
 CREATE TABLE [dbo].[FE_FEPA_Lotti] (
@@ -1024,8 +1022,15 @@ CREATE TABLE [dbo].[FE_Mappature_Dettaglio] (
 )
 GO
 CREATE TABLE [dbo].[FE_Parametri] (
+  [DittaZalveNix] NVARCHAR(20) NOT NULL PRIMARY KEY,
+  [Tramisttente_IdPaese] NVARCHAR(255) NULL,
+  [Tramisttente_IdCodice] NVARCHAR(255) NULL,
+  [ProgressivoInvio] NVARCHAR(255) NULL,
+  [FormatoTrasmissione] NVARCHAR(255) NULL,
   [Trasmittente_Telefono] NVARCHAR(255) NULL,
   [Trasmittente_Email] NVARCHAR(255) NULL,
+  [Cedente_IdPaese] NVARCHAR(255) NULL,
+  [Cedente_IdCodice] NVARCHAR(255) NULL,
   [Cedente_CodiceFiscale] NVARCHAR(255) NULL,
   [Cedente_Denominazione] NVARCHAR(255) NULL,
   [Cedente_Nome] NVARCHAR(255) NULL,
@@ -1035,29 +1040,42 @@ CREATE TABLE [dbo].[FE_Parametri] (
   [Cedente_AlboProfessionale] NVARCHAR(255) NULL,
   [Cedente_ProvinciaAlbo] NVARCHAR(255) NULL,
   [Cedente_NumeroIscrizioneAlbo] NVARCHAR(255) NULL,
+  [Cedente_DataIscrizioneAlbo] INT NULL,
+  [Cedente_RegimeFiscale] NVARCHAR(255) NULL,
+  [Cedente_Indirizzo] NVARCHAR(255) NULL,
   [Cedente_NumeroCivico] NVARCHAR(255) NULL,
+  [Cedente_Cap] NVARCHAR(255) NULL,
+  [Cedente_Comune] NVARCHAR(255) NULL,
   [Cedente_Provincia] NVARCHAR(255) NULL,
+  [Cedente_Nazione] NVARCHAR(255) NULL,
+  [Cedente_Organiz_Presente] NVARCHAR(255) NULL,
   [Cedente_Organiz_Indirizzo] NVARCHAR(255) NULL,
   [Cedente_Organiz_NumeroCivico] NVARCHAR(255) NULL,
   [Cedente_Organiz_Cap] NVARCHAR(255) NULL,
   [Cedente_Organiz_Comune] NVARCHAR(255) NULL,
   [Cedente_Organiz_Provincia] NVARCHAR(255) NULL,
   [Cedente_Organiz_Nazione] NVARCHAR(255) NULL,
+  [Cedente_Rea_Presente] NVARCHAR(255) NULL,
   [Cedente_Rea_Ufficio] NVARCHAR(255) NULL,
   [Cedente_Rea_Numero] NVARCHAR(255) NULL,
   [Cedente_Rea_Capitale] INT NULL,
   [Cedente_Rea_SocioUnico] NVARCHAR(255) NULL,
   [Cedente_Rea_StatoLiquidazione] NVARCHAR(255) NULL,
+  [Cedente_Contatti_Presente] NVARCHAR(255) NULL,
   [Cedente_Contatti_Telefono] NVARCHAR(255) NULL,
   [Cedente_Contatti_Fax] NVARCHAR(255) NULL,
   [Cedente_Contatti_Email] NVARCHAR(255) NULL,
   [Cedente_RifAmministrazione] NVARCHAR(255) NULL,
+  [Rappresent_Presente] NVARCHAR(255) NULL,
+  [Rappresent_IdPaese] NVARCHAR(255) NULL,
+  [Rappresent_IdCodice] NVARCHAR(255) NULL,
   [Rappresent_CodiceFiscale] NVARCHAR(255) NULL,
   [Rappresent_Denominazione] NVARCHAR(255) NULL,
   [Rappresent_Nome] NVARCHAR(255) NULL,
   [Rappresent_Cognome] NVARCHAR(255) NULL,
   [Rappresent_Titolo] NVARCHAR(255) NULL,
   [Rappresent_CodEori] NVARCHAR(255) NULL,
+  [Terzo_Presente] NVARCHAR(255) NULL,
   [Terzo_IdPaese] NVARCHAR(255) NULL,
   [Terzo_IdCodice] NVARCHAR(255) NULL,
   [Terzo_CodiceFiscale] NVARCHAR(255) NULL,
@@ -1072,18 +1090,21 @@ CREATE TABLE [dbo].[FE_Parametri] (
   [portaPec] NVARCHAR(255) NULL,
   [smtpServer] NVARCHAR(255) NULL,
   [indirizzoMittente] NVARCHAR(255) NULL,
+  [maxDimInBytes] NVARCHAR(255) NULL,
   [imapAddress] NVARCHAR(255) NULL,
   [imapPort] NVARCHAR(255) NULL,
   [mailbox] NVARCHAR(255) NULL,
   [nomeXMLAllegatoCertificazione] NVARCHAR(255) NULL,
-  [userDocEasy] NVARCHAR(255) NULL,
-  [dominioDocEasy] NVARCHAR(255) NULL,
   [passwordDocEasy] NVARCHAR(255) NULL,
+  [dominioDocEasy] NVARCHAR(255) NULL,
+  [userDocEasy] NVARCHAR(255) NULL,
   [UtenteDocEasyApi] NVARCHAR(50) NULL,
   [PasswordDocEasyApi] NVARCHAR(255) NULL,
+  [ProtSMTP] NVARCHAR(255) NULL,
   [CartellaPadre] NVARCHAR(255) NULL,
   [IdTipoCartella] INT NULL,
   [testoPreavvisoIsNonConsegna] NVARCHAR(255) NULL,
+  [Passive_MaxDimFattInBytes] NVARCHAR(255) NULL,
   [Passive_CodDest] NVARCHAR(255) NULL,
   [Passive_IndirizzoPecSdi] NVARCHAR(255) NULL,
   [Passive_IndirizzoPec] NVARCHAR(255) NULL,
@@ -1092,44 +1113,21 @@ CREATE TABLE [dbo].[FE_Parametri] (
   [Passive_Mailbox] NVARCHAR(255) NULL,
   [Passive_SmtpPec] NVARCHAR(255) NULL,
   [Passive_PortaPec] NVARCHAR(255) NULL,
+  [Passive_ProtocolloSmtp] NVARCHAR(255) NULL,
   [Passive_ImapAddress] NVARCHAR(255) NULL,
   [Passive_ImapPort] NVARCHAR(255) NULL,
   [Passive_NomeAllegatoCert] NVARCHAR(255) NULL,
   [Passive_PreavvisoIsNonConsegna] NVARCHAR(255) NULL,
-  [Passive_MailboxArchivio] NVARCHAR(255) NULL,
-  [mailboxArchivio] NVARCHAR(255) NULL,
-  [DocEasyApiKey] NVARCHAR(255) NULL,
-  [DocEasyApiSecret] NVARCHAR(255) NULL,
-  [DocEasyUrlApi] NVARCHAR(255) NULL,
-  [DittaZalveNix] NVARCHAR(20) NOT NULL PRIMARY KEY,
-  [Tramisttente_IdPaese] NVARCHAR(255) NULL,
-  [Tramisttente_IdCodice] NVARCHAR(255) NULL,
-  [ProgressivoInvio] NVARCHAR(255) NULL,
-  [FormatoTrasmissione] NVARCHAR(255) NULL,
-  [Cedente_IdPaese] NVARCHAR(255) NULL,
-  [Cedente_IdCodice] NVARCHAR(255) NULL,
-  [Cedente_DataIscrizioneAlbo] INT NULL,
-  [Cedente_RegimeFiscale] NVARCHAR(255) NULL,
-  [Cedente_Indirizzo] NVARCHAR(255) NULL,
-  [Cedente_Cap] NVARCHAR(255) NULL,
-  [Cedente_Comune] NVARCHAR(255) NULL,
-  [Cedente_Nazione] NVARCHAR(255) NULL,
-  [Cedente_Organiz_Presente] NVARCHAR(255) NULL,
-  [Cedente_Rea_Presente] NVARCHAR(255) NULL,
-  [Cedente_Contatti_Presente] NVARCHAR(255) NULL,
-  [Rappresent_Presente] NVARCHAR(255) NULL,
-  [Rappresent_IdPaese] NVARCHAR(255) NULL,
-  [Rappresent_IdCodice] NVARCHAR(255) NULL,
-  [Terzo_Presente] NVARCHAR(255) NULL,
-  [maxDimInBytes] NVARCHAR(255) NULL,
-  [ProtSMTP] NVARCHAR(255) NULL,
-  [Passive_MaxDimFattInBytes] NVARCHAR(255) NULL,
-  [Passive_ProtocolloSmtp] NVARCHAR(255) NULL,
   [ConveritaDocEasy] INT NULL,
   [ConveritaPec] INT NULL,
   [ConveritaPecPassive] INT NULL,
   [IdProviderInvio] INT NULL,
   [IdProviderRicezione] INT NULL,
+  [Passive_MailboxArchivio] NVARCHAR(255) NULL,
+  [mailboxArchivio] NVARCHAR(255) NULL,
+  [DocEasyApiKey] NVARCHAR(255) NULL,
+  [DocEasyApiSecret] NVARCHAR(255) NULL,
+  [DocEasyUrlApi] NVARCHAR(255) NULL,
   [IdentificativoCnpClientArancia] NVARCHAR(255) NULL,
   [DescrizioneCnpClientArancia] NVARCHAR(255) NULL
 )
@@ -1169,8 +1167,8 @@ GO
 CREATE TABLE [dbo].[FE_ProviderParametri] (
   [INVIO] NVARCHAR(255) NULL,
   [RICEZIONE] NVARCHAR(255) NULL,
-  [CodiceProvider] INT NULL,
-  [Parametro] NVARCHAR(50) NULL,
+  [CodiceProvider] INT NOT NULL,
+  [Parametro] NVARCHAR(50) NOT NULL,
   [DescrizioneParametro] NVARCHAR(50) NULL,
   [Tipo] NVARCHAR(50) NULL,
   [flCriptato] NVARCHAR(1) NULL,
@@ -1178,7 +1176,8 @@ CREATE TABLE [dbo].[FE_ProviderParametri] (
   [ordine] INT NULL,
   [flObbligatorio] NVARCHAR(1) NULL,
   [ValoreIniziale] NVARCHAR(255) NULL,
-  [ListaValoriAmmessi] NVARCHAR(1000) NULL
+  [ListaValoriAmmessi] NVARCHAR(1000) NULL,
+  PRIMARY KEY ([CodiceProvider], [Parametro])
 )
 GO
 CREATE TABLE [dbo].[FE_ProviderParametriValori] (
@@ -1307,9 +1306,9 @@ GO
 CREATE TABLE [dbo].[FW_UtenteFunzioneAccessoRapido] (
   [CodiceDitta] NVARCHAR(15) NOT NULL,
   [Login] NVARCHAR(50) NOT NULL,
-  [ID_FunzioneAccessoRapido] INT NULL,
+  [ID_FunzioneAccessoRapido] INT NOT NULL,
   [Ordine] INT NULL,
-  PRIMARY KEY ([CodiceDitta], [Login])
+  PRIMARY KEY ([CodiceDitta], [Login], [ID_FunzioneAccessoRapido])
 )
 GO
 CREATE TABLE [dbo].[GDPR_ElencoPassword] (
@@ -1475,7 +1474,7 @@ CREATE TABLE [dbo].[Metadato] (
 )
 GO
 CREATE TABLE [dbo].[MultiFile_Associazione] (
-  [IdAssociazione] INT NULL,
+  [IdAssociazione] INT NOT NULL PRIMARY KEY,
   [CodiceCategoria] INT NULL,
   [CodCampoCategoria] INT NULL,
   [CodiceDittaCategoria] NVARCHAR(15) NULL,
@@ -1548,7 +1547,6 @@ GO
 CREATE TABLE [dbo].[Outlook_Mappatura_Testata] (
   [Codicecategoria] INT NOT NULL,
   [TipoEmail] NVARCHAR(255) NOT NULL,
-  [DeleteAll] NVARCHAR(255) NULL,
   [DefaultArchiviazioneManuale] NVARCHAR(255) NULL,
   PRIMARY KEY ([Codicecategoria], [TipoEmail])
 )
@@ -1647,9 +1645,9 @@ CREATE TABLE [dbo].[Progressivi] (
 GO
 CREATE TABLE [dbo].[Protocollo] (
   [NumeroProtocollo] BIGINT NULL,
-  [ProtocoloID] INT NOT NULL PRIMARY KEY,
   [DisbilitaUnivocitaUpdate] NVARCHAR(1) NULL,
   [DisabilitaUnivocitaInsert] NVARCHAR(1) NULL,
+  [ProtocoloID] INT NOT NULL PRIMARY KEY,
   [Tipo] NVARCHAR(255) NULL,
   [Serie] NVARCHAR(255) NULL,
   [CodiceDitta] NVARCHAR(15) NULL,
@@ -1717,26 +1715,26 @@ CREATE TABLE [dbo].[RicercaTestata] (
 )
 GO
 CREATE TABLE [dbo].[StrutturaProspettive] (
+  [Posizione] INT NULL,
+  [CodTabella] INT NULL,
+  [CodCampo] INT NULL,
+  [CodGruppo] INT NULL,
+  [Tipo] NVARCHAR(1) NULL,
+  [Lunghezza] SMALLINT NULL,
+  [TabellaBaseProvenienza] NVARCHAR(255) NULL,
+  [ChiavePrimaria] NVARCHAR(1) NULL,
+  [Descrizione] NVARCHAR(255) NULL,
   [CampoAggiuntivo] NVARCHAR(1) NULL,
   [CampoDiSistema] NVARCHAR(1) NULL,
   [NascondiAdUtente] NVARCHAR(1) NULL,
-  [ChiavePrimaria] NVARCHAR(1) NULL,
-  [CodCampo] INT NULL,
   [CodScheda] INT NOT NULL,
-  [CodGruppo] INT NULL,
-  [CodTabella] INT NULL,
-  [Descrizione] NVARCHAR(255) NULL,
-  [Lunghezza] SMALLINT NULL,
   [Metadato] NVARCHAR(255) NULL,
   [Nome] NVARCHAR(255) NULL,
   [NumCampo] INT NOT NULL,
   [Obbligatorio] NVARCHAR(1) NULL,
-  [Posizione] INT NULL,
-  [Tipo] NVARCHAR(1) NULL,
   [Univoco] NVARCHAR(1) NULL,
   [Visibile] NVARCHAR(1) NULL,
   [ValDefault] NVARCHAR(255) NULL,
-  [TabellaBaseProvenienza] NVARCHAR(255) NULL,
   [CodCategoria] INT NULL,
   PRIMARY KEY ([CodScheda], [NumCampo])
 )
