@@ -361,10 +361,23 @@ namespace SqlServerStandIn
             {
                 var sets = qs.SelectElements.Cast<SelectSetVariable>().ToList();
                 string sql = tr.Emit(ss);
-                using (var c = Command(sql, tr.Vars)) using (var r = c.ExecuteReader())
+                // @v = @v + x over the rows: the query runs with @v as '' (or 0) and the row values are added up here
+                var acc = sets.Select(Translator.IsAcc).ToArray(); var saved = new Dictionary<Var, object>();
+                for (int i = 0; i < sets.Count; i++) if (acc[i] && sets[i].AssignmentKind == AssignmentKind.Equals) { var v = GetVar(sets[i].Variable.Name); saved[v] = v.Value; v.Value = SqlType.IsText(v.Type.Name) ? (object)"" : 0L; }
+                SqliteCommand cmd; try { cmd = Command(sql, tr.Vars); } finally { foreach (var kv in saved) kv.Key.Value = kv.Value; }
+                using (var c = cmd) using (var r = c.ExecuteReader())
                 {
                     long n = 0;
-                    while (r.Read()) { n++; for (int i = 0; i < sets.Count; i++) { var v = GetVar(sets[i].Variable.Name); v.Value = Values.Convert(r.IsDBNull(i) ? null : r.GetValue(i), v.Type); } }
+                    while (r.Read())
+                    {
+                        n++;
+                        for (int i = 0; i < sets.Count; i++)
+                        {
+                            var v = GetVar(sets[i].Variable.Name); object x = r.IsDBNull(i) ? null : r.GetValue(i);
+                            if (acc[i]) x = Functions.Add(Values.ToDb(v.Value), x);
+                            v.Value = Values.Convert(x, v.Type);
+                        }
+                    }
                     RowCount = n;
                 }
                 return;
@@ -382,13 +395,14 @@ namespace SqlServerStandIn
                 if (r.FieldCount == 0) continue;
                 var rows = new List<object[]>();
                 while (r.Read()) { var a = new object[r.FieldCount]; r.GetValues(a); for (int i = 0; i < a.Length; i++) if (a[i] is DBNull) a[i] = null; rows.Add(a); }
-                var cols = new List<Column>();
+                var cols = new List<Column>(); DataTable schema = null;
                 for (int i = 0; i < r.FieldCount; i++)
                 {
                     var h = hints != null && hints.Count == r.FieldCount ? hints[i] : (null, null);
                     string name = h.Item1 ?? r.GetName(i);
                     SqlType t = h.Item2;
                     if (t == null) t = Decl(DeclType(r, i), false);
+                    if (t != null && t.IsDecimal && t.Name != "money" && t.Name != "smallmoney" && !(DeclType(r, i) ?? "").Contains("(")) t = BaseDecimal(r, i, ref schema) ?? DecimalOf(rows, i);
                     if (t == null) t = FromValues(rows, i);
                     cols.Add(new Column(name, t));
                 }
@@ -404,6 +418,26 @@ namespace SqlServerStandIn
             if (string.IsNullOrWhiteSpace(decl)) return null;
             switch (decl.ToUpperInvariant()) { case "INTEGER": return integerIsInt ? new SqlType("int") : null; case "TEXT": case "REAL": case "BLOB": case "NUMERIC": case "ANY": return null; }
             return SqlType.Parse(decl);
+        }
+
+        /// <summary>decimal(p,s) of the table column behind a result column (the reader's type name leaves out p and s).</summary>
+        SqlType BaseDecimal(SqliteDataReader r, int i, ref DataTable schema)
+        {
+            try
+            {
+                schema = schema ?? r.GetSchemaTable();
+                var row = schema.Rows[i]; string t = row["BaseTableName"] as string, c = row["BaseColumnName"] as string;
+                if (string.IsNullOrEmpty(t) || string.IsNullOrEmpty(c)) return null;
+                var decl = Scalar("SELECT type FROM pragma_table_info(@t) WHERE name = @c", P("@t", t, "@c", c)) as string;
+                return decl != null && decl.Contains("(") ? SqlType.Parse(decl) : null;
+            }
+            catch (Exception) { return null; }
+        }
+        static SqlType DecimalOf(List<object[]> rows, int i)
+        {
+            int scale = 0;
+            foreach (var row in rows) if (row[i] is double d) { var s = d.ToString("0.##########", System.Globalization.CultureInfo.InvariantCulture); int k = s.IndexOf('.'); if (k >= 0) scale = Math.Max(scale, s.Length - k - 1); }
+            return new SqlType("decimal", 0, 38, scale);
         }
 
         static SqlType FromValues(List<object[]> rows, int i)

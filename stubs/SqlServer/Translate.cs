@@ -82,7 +82,7 @@ namespace SqlServerStandIn
             }
         }
         bool PrevIs(int i, TSqlTokenType tt) { for (int j = i - 1; j >= 0; j--) { if (toks[j].TokenType == TSqlTokenType.WhiteSpace) continue; return toks[j].TokenType == tt; } return false; }
-        public static string Q(string name) => "\"" + name.Replace("\"", "\"\"") + "\"";
+        public static string Q(string name) => "\"" + name.TrimEnd(' ').Replace("\"", "\"\"") + "\""; // SQL Server drops an identifier's trailing blanks
         public string Text(TSqlFragment f) { var sb = new StringBuilder(); for (int i = f.FirstTokenIndex; i <= f.LastTokenIndex; i++) sb.Append(toks[i].Text); return sb.ToString(); }
 
         /// <summary>The SQLite name of a table, view or catalog view.</summary>
@@ -176,6 +176,18 @@ namespace SqlServerStandIn
                     return Q(sc.Column.MultiPartIdentifier.Identifiers.Last().Value) + " = " + Emit(sc.NewValue);
             }
             return null;
+        }
+        /// <summary>SELECT @v = @v + x (or @v += x) adds up x over the rows.</summary>
+        public static bool IsAcc(SelectSetVariable sv)
+        {
+            if (sv.AssignmentKind == AssignmentKind.AddEquals) return true;
+            ScalarExpression e = sv.Expression;
+            while (true)
+            {
+                while (e is ParenthesisExpression p) e = p.Expression;
+                if (e is BinaryExpression b && b.BinaryExpressionType == BinaryExpressionType.Add) e = b.FirstExpression; else break;
+            }
+            return e is VariableReference v && v.Name.Equals(sv.Variable.Name, StringComparison.OrdinalIgnoreCase) && e != sv.Expression;
         }
         static string TargetAlias(TableReference target, FromClause from) => target is NamedTableReference nt ? Q(nt.SchemaObject.BaseIdentifier.Value) : "x";
         static string RealTable(TableReference target, FromClause from)
