@@ -27,7 +27,7 @@ namespace SqlServerStandIn
         public SqliteConnection Conn;
         public ISink Out;
         public Dictionary<string, Var> Frame = new Dictionary<string, Var>();
-        public object Identity; public long RowCount; public int TranCount; public bool NoCount;
+        public object Identity; public long RowCount; public int TranCount; public bool NoCount, FmtOnly;
         int errNum; string errMsg;
         static readonly Dictionary<string, TSqlFragment> parsed = new Dictionary<string, TSqlFragment>();
 
@@ -228,7 +228,10 @@ namespace SqlServerStandIn
                     }
                     Done(null); return;
                 case UseStatement us: Use(us.DatabaseName.Value); Out.Info("\u0001db:" + Database); return;
-                case PredicateSetStatement pss: if ((pss.Options & SetOptions.NoCount) != 0) NoCount = pss.IsOn; return;
+                case PredicateSetStatement pss:
+                    if ((pss.Options & SetOptions.NoCount) != 0) NoCount = pss.IsOn;
+                    if ((pss.Options & SetOptions.FmtOnly) != 0) FmtOnly = pss.IsOn;
+                    return;
                 case SetIdentityInsertStatement _: case SetTransactionIsolationLevelStatement _: case SetRowCountStatement _: case SetCommandStatement _:
                 case SetStatisticsStatement _: case SetOnOffStatement _: case AlterDatabaseStatement _: case CheckpointStatement _: case DbccStatement _:
                 case GrantStatement _: case DenyStatement _: case RevokeStatement _: case CreateUserStatement _: case CreateLoginStatement _: case AlterLoginStatement _: case CreateSchemaStatement _:
@@ -402,11 +405,13 @@ namespace SqlServerStandIn
                     string name = h.Item1 ?? r.GetName(i);
                     SqlType t = h.Item2;
                     if (t == null) t = Decl(DeclType(r, i), false);
-                    if (t != null && t.IsDecimal && t.Name != "money" && t.Name != "smallmoney" && !(DeclType(r, i) ?? "").Contains("(")) t = BaseDecimal(r, i, ref schema) ?? DecimalOf(rows, i);
+                    if (t != null && t.IsDecimal && t.Name != "money" && t.Name != "smallmoney" && !(DeclType(r, i) ?? "").Contains("(")) t = BaseType(r, i, ref schema) ?? DecimalOf(rows, i);
+                    else if (t != null && FmtOnly && (SqlType.IsText(t.Name) || SqlType.IsBinary(t.Name)) && !(DeclType(r, i) ?? "").Contains("(")) t = BaseType(r, i, ref schema) ?? t;
                     if (t == null) t = FromValues(rows, i);
                     cols.Add(new Column(name, t));
                 }
                 foreach (var row in rows) for (int i = 0; i < cols.Count; i++) row[i] = Values.Convert(row[i], cols[i].Type);
+                if (FmtOnly) rows.Clear();
                 RowCount = rows.Count;
                 Out.Rows(cols, rows);
             } while (r.NextResult());
@@ -420,8 +425,8 @@ namespace SqlServerStandIn
             return SqlType.Parse(decl);
         }
 
-        /// <summary>decimal(p,s) of the table column behind a result column (the reader's type name leaves out p and s).</summary>
-        SqlType BaseDecimal(SqliteDataReader r, int i, ref DataTable schema)
+        /// <summary>Full declared type (decimal(p,s), nvarchar(n)) of the table column behind a result column: the reader's type name leaves out the numbers.</summary>
+        SqlType BaseType(SqliteDataReader r, int i, ref DataTable schema)
         {
             try
             {
@@ -530,6 +535,7 @@ namespace SqlServerStandIn
 
         void Dml(TSqlStatement st)
         {
+            if (FmtOnly) return; // SET FMTONLY ON (CommandBehavior.SchemaOnly): metadata only
             var tr = new Translator(this, st);
             string sql = tr.Emit(st);
             int n; using (var c = Command(sql, tr.Vars)) n = c.ExecuteNonQuery();

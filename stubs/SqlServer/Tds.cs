@@ -31,7 +31,7 @@ namespace SqlServerStandIn
                     if (args.Length > 1 && int.TryParse(args[1].Trim(), out int b)) t.Scale = (byte)b;
                 }
             }
-            else if (IsText(n) || IsBinary(n)) t.Length = n == "text" || n == "ntext" || n == "image" || n == "xml" ? -1 : (n.StartsWith("n") ? 4000 : 8000);
+            else if (IsText(n) || IsBinary(n)) t.Length = n == "text" || n == "ntext" || n == "image" || n == "xml" ? -1 : (IsText(n) ? 4000 : 8000);
             if (n == "money") { t.Precision = 19; t.Scale = 4; }
             if (n == "smallmoney") { t.Precision = 10; t.Scale = 4; }
             if (n == "integer") t.Name = "int";
