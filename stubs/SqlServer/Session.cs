@@ -202,6 +202,13 @@ namespace SqlServerStandIn
         // ---------------------------------------------------------------- ISink
         public void Rows(List<Column> cols, List<object[]> rows)
         {
+            for (int i = 0; i < cols.Count; i++)
+            {
+                // SQLite keeps longer text than a column declares: announce the longest value
+                var t = cols[i].Type; if (!(SqlType.IsText(t.Name) || SqlType.IsBinary(t.Name)) || t.Length < 0) continue;
+                int longest = rows.Select(x => x[i] is string str ? str.Length : x[i] is byte[] b ? b.Length : 0).DefaultIfEmpty(0).Max();
+                if (longest > t.Length) cols[i] = new Column(cols[i].Name, new SqlType(t.Name, longest, t.Precision, t.Scale));
+            }
             var max = cols.Select((c, i) => TdsOut.NeedsMax(c.Type, rows.Select(x => x[i]))).ToArray();
             o.U8(0x81); o.U16(cols.Count);
             for (int i = 0; i < cols.Count; i++) { o.I32(0); o.U16(0x0001 | 0x0008); o.TypeInfo(cols[i].Type, max[i]); o.BVar(cols[i].Name); }

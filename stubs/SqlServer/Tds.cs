@@ -292,8 +292,8 @@ namespace SqlServerStandIn
             else if (t.IsDecimal) { U8(0x6A); U8(17); U8(Math.Max((int)t.Precision, 1)); U8(t.Scale); }
             else if (t.IsDate) { U8(0x6F); U8(8); }
             else if (n == "uniqueidentifier") { U8(0x24); U8(16); }
-            else if (SqlType.IsBinary(n)) { U8(0xA5); U16(isMax ? 0xFFFF : 8000); }
-            else { U8(0xE7); U16(isMax ? 0xFFFF : 8000); Raw(Collation); }
+            else if (SqlType.IsBinary(n)) { U8(0xA5); U16(isMax ? 0xFFFF : t.Length > 0 && t.Length < 8000 ? t.Length : 8000); }
+            else { U8(0xE7); U16(isMax ? 0xFFFF : t.Length > 0 && t.Length < 4000 ? t.Length * 2 : 8000); Raw(Collation); }
         }
         public static bool NeedsMax(SqlType t, IEnumerable<object> vals)
         {
