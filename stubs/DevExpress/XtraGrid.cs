@@ -271,7 +271,7 @@ namespace DevExpress.XtraGrid.Views.Base
         public event EventHandler DoubleClick;
         public event EventHandler Click;
 
-        internal DataGridView Dgv { get { return GridControl?.Grid; } }
+        protected internal DataGridView Dgv { get { return GridControl?.Grid; } }
 
         public override GridControl GridControl
         {

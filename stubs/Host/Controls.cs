@@ -1,0 +1,503 @@
+// Stands in for the host ERP's controls (NTS*): the DevExpress stand-in controls plus the host's
+// NTSSetParam* set-up (description, format, length, range, check values, combo lists), validation on
+// leaving a field (ValidatedAndChanged), data binding by NTSDbField and the grid view's row events.
+using System;
+using System.ComponentModel;
+using System.Data;
+using System.Drawing;
+using System.Globalization;
+using System.Linq;
+using System.Windows.Forms;
+using DevExpress.XtraEditors;
+using DevExpress.XtraEditors.Controls;
+using DevExpress.XtraEditors.Repository;
+using DevExpress.XtraGrid.Views.Base;
+
+namespace SytaVan
+{
+    public enum NTSBorderStyleKind { Default, None, Simple, Flat }
+
+    public class NTSLabel : Label, INTSBindable
+    {
+        public enum NTSBorderStyle { Default, None, Simple, Flat, HotFlat, Style3D }
+        public NTSBorderStyle NTSBordeStyle { get; set; }
+        public string NTSDbField { get; set; } = "";
+        public string BindingProperty { get { return "Text"; } }
+        public string Tooltip { get; set; }
+        public void NTSSetParam(CLE__MENU menu, string descr) { AccessibleDescription = descr; }
+        public void NTSSetToolTip() { }
+    }
+
+    public class NTSButton : SimpleButton
+    {
+        public ContextMenuStrip NTSContextMenu { get; set; }
+        public void NTSSetParam(CLE__MENU menu, string descr) { AccessibleDescription = descr; }
+        public void NTSSetToolTip() { }
+    }
+
+    // Text box base: the description and rules set by NTSSetParam*, the old value, and the
+    // ValidatedAndChanged event raised when the field is left with a changed value.
+    public class NTSTextBoxBase : ButtonEdit, INTSBindable, INTSZoomable
+    {
+        public string NTSDbField { get; set; } = "";
+        public virtual string BindingProperty { get { return "Text"; } }
+        public bool NTSForzaVisZoom { get; set; }
+        public string NTSOldValue { get; set; } = "";
+        public string NTSDescr { get; protected set; } = "";
+        public bool NTSAllowEmpty { get; protected set; } = true;
+        public bool NTSRichiesto { get; protected set; }
+        public int NTSZoomTable { get; protected set; }
+        public string NTSZoomName { get; protected set; } = "";
+        public CLE__MENU NTSMenu { get; protected set; }
+        public event EventHandler ValidatedAndChanged;
+        public event EventHandler NTSZoomClick;
+
+        public NTSTextBoxBase()
+        {
+            ButtonClick += (s, e) => NTSZoom();
+        }
+
+        public string NTSTextDB { get { return Text; } set { Text = value; NTSOldValue = value ?? ""; } }
+        public string NTSText { get { return Text; } set { Text = value; } }
+
+        public virtual void NTSZoom() { NTSZoomClick?.Invoke(this, EventArgs.Empty); }
+        public void NTSSetParamZoom(string zoomName) { NTSZoomName = zoomName ?? ""; }
+        public void NTSSetRichiesto() { NTSRichiesto = true; NTSAllowEmpty = false; }
+        public void NTSSetToolTip() { }
+
+        protected override void OnEnter(EventArgs e) { NTSOldValue = Text; base.OnEnter(e); }
+
+        protected override void OnValidating(CancelEventArgs e)
+        {
+            string err = Check(Text);
+            if (err != null)
+            {
+                e.Cancel = true;
+                if (NTSMenu?.App != null) NTSMenu.App.MsgBoxExclamation(err); else MessageBox.Show(err);
+            }
+            base.OnValidating(e);
+        }
+
+        protected override void OnValidated(EventArgs e)
+        {
+            base.OnValidated(e);
+            if (Text != NTSOldValue)
+            {
+                ValidatedAndChanged?.Invoke(this, EventArgs.Empty);
+                NTSOldValue = Text;
+            }
+        }
+
+        // The value's error message, or null when it is valid.
+        protected virtual string Check(string text)
+        {
+            if (!NTSAllowEmpty && string.IsNullOrWhiteSpace(text)) return "Il campo '" + NTSDescr + "' è obbligatorio";
+            return null;
+        }
+    }
+
+    public class NTSTextBoxStr : NTSTextBoxBase
+    {
+        public void NTSSetParam(CLE__MENU menu, string descr, int maxLen, bool allowEmpty = true)
+        {
+            NTSMenu = menu; NTSDescr = descr ?? ""; Properties.MaxLength = maxLen; NTSAllowEmpty = allowEmpty;
+        }
+        public void NTSSetParam(CLE__MENU menu, string descr) { NTSSetParam(menu, descr, 0, true); }
+        public void NTSSetParamSTR(CLE__MENU menu, string descr, int maxLen, bool allowEmpty = true) { NTSSetParam(menu, descr, maxLen, allowEmpty); }
+        public void NTSSetParamSTRTabe(CLE__MENU menu, string descr, int zoomTable, bool allowEmpty = true) { NTSSetParam(menu, descr, 0, allowEmpty); NTSZoomTable = zoomTable; }
+        public void NTSSetParamTabe(CLE__MENU menu, string descr, int zoomTable, bool allowEmpty = true) { NTSSetParamSTRTabe(menu, descr, zoomTable, allowEmpty); }
+    }
+
+    public class NTSTextBoxNum : NTSTextBoxBase
+    {
+        public string NTSFormat { get; private set; } = "0";
+        public int NTSDecimals { get; private set; }
+        public decimal NTSMin { get; private set; } = decimal.MinValue;
+        public decimal NTSMax { get; private set; } = decimal.MaxValue;
+
+        public NTSTextBoxNum() { Properties.Appearance.TextOptions.HAlignment = DevExpress.Utils.HorzAlignment.Far; }
+
+        public void NTSSetParam(CLE__MENU menu, string descr, string format, int maxLen = 0, decimal min = decimal.MinValue, decimal max = decimal.MaxValue)
+        {
+            NTSMenu = menu; NTSDescr = descr ?? ""; NTSFormat = string.IsNullOrEmpty(format) ? "0" : format;
+            int dot = NTSFormat.IndexOf('.'); NTSDecimals = dot < 0 ? 0 : NTSFormat.Length - dot - 1;
+            if (maxLen > 0) Properties.MaxLength = maxLen + (NTSDecimals > 0 ? NTSDecimals + 1 : 0) + 1;
+            NTSMin = min; NTSMax = max;
+        }
+        public void NTSSetParam(CLE__MENU menu, string descr) { NTSSetParam(menu, descr, "0"); }
+        public void NTSSetParamNUM(CLE__MENU menu, string descr, string format, int maxLen = 0, decimal min = decimal.MinValue, decimal max = decimal.MaxValue) { NTSSetParam(menu, descr, format, maxLen, min, max); }
+        public void NTSSetParamTabe(CLE__MENU menu, string descr, int zoomTable, bool allowEmpty = true) { NTSSetParam(menu, descr, "0"); NTSZoomTable = zoomTable; }
+        public void NTSSetParamNUMTabe(CLE__MENU menu, string descr, int zoomTable, bool allowEmpty = true) { NTSSetParamTabe(menu, descr, zoomTable, allowEmpty); }
+
+        public decimal Value { get { return CLN__STD.NTSCDec(Text); } set { Text = value.ToString(NTSFormat, CultureInfo.CurrentCulture); } }
+
+        protected override string Check(string text)
+        {
+            if (string.IsNullOrWhiteSpace(text)) { Text = 0m.ToString(NTSFormat, CultureInfo.CurrentCulture); return null; }
+            decimal d;
+            if (!decimal.TryParse(text, NumberStyles.Any, CultureInfo.CurrentCulture, out d)) return "Valore non numerico nel campo '" + NTSDescr + "'";
+            if (d < NTSMin || d > NTSMax) return "Valore fuori dai limiti nel campo '" + NTSDescr + "'";
+            Text = Math.Round(d, NTSDecimals).ToString(NTSFormat, CultureInfo.CurrentCulture);
+            return null;
+        }
+    }
+
+    public class NTSTextBoxData : NTSTextBoxBase
+    {
+        public void NTSSetParam(CLE__MENU menu, string descr, bool allowEmpty = true) { NTSMenu = menu; NTSDescr = descr ?? ""; NTSAllowEmpty = allowEmpty; }
+        public void NTSSetParamDATA(CLE__MENU menu, string descr, bool allowEmpty = true) { NTSSetParam(menu, descr, allowEmpty); }
+
+        public DateTime Value { get { return CLN__STD.NTSCDate(Text); } set { Text = value.ToShortDateString(); } }
+
+        protected override string Check(string text)
+        {
+            var err = base.Check(text);
+            if (err != null || string.IsNullOrWhiteSpace(text)) return err;
+            DateTime d = CLN__STD.NTSCDate(text);
+            if (d == CLN__STD.NullDate && !text.Contains("1900")) return "Data non valida nel campo '" + NTSDescr + "'";
+            Text = d.ToShortDateString();
+            return null;
+        }
+    }
+
+    public class NTSMemoBox : MemoEdit, INTSBindable
+    {
+        public string NTSDbField { get; set; } = "";
+        public string BindingProperty { get { return "Text"; } }
+        public string NTSOldValue { get; set; } = "";
+        public void NTSSetParam(CLE__MENU menu, string descr, int maxLen = 0, bool allowEmpty = true) { AccessibleDescription = descr; if (maxLen > 0) Properties.MaxLength = maxLen; }
+        public void NTSSetToolTip() { }
+    }
+
+    public class NTSComboBox : ComboBoxEdit, INTSBindable
+    {
+        public string NTSDbField { get; set; } = "";
+        public string BindingProperty { get { return "SelectedValue"; } }
+        public NTSComboBox() { combo.SelectedValueChanged += (s, e) => SelectedValueChanged?.Invoke(this, e); }
+        public event EventHandler SelectedValueChanged;
+        public object DataSource { get { return combo.DataSource; } set { combo.DataSource = value; } }
+        public string DisplayMember { get { return combo.DisplayMember; } set { combo.DisplayMember = value; } }
+        public string ValueMember { get { return combo.ValueMember; } set { combo.ValueMember = value; } }
+        public object SelectedValue { get { return combo.SelectedValue; } set { combo.SelectedValue = value ?? DBNull.Value; } }
+        public override object EditValue { get { return combo.DataSource != null ? combo.SelectedValue : combo.SelectedItem; } set { if (combo.DataSource != null) combo.SelectedValue = value; else combo.SelectedItem = value; } }
+        public void NTSSetParam(CLE__MENU menu, string descr) { AccessibleDescription = descr; }
+        public void NTSSetParamCMB(CLE__MENU menu, string descr, DataTable dt, string display, string value)
+        {
+            AccessibleDescription = descr;
+            combo.DisplayMember = display; combo.ValueMember = value; combo.DataSource = dt;
+        }
+        public void NTSSetToolTip() { }
+    }
+
+    public class NTSCheckBox : CheckEdit, INTSBindable
+    {
+        public string NTSDbField { get; set; } = "";
+        public string BindingProperty { get { return "EditValue"; } }
+        public NTSLabel.NTSBorderStyle NTSBordeStyle { get; set; }
+        public string NTSCheckValue { get { return Convert.ToString(Properties.ValueChecked); } set { Properties.ValueChecked = value; } }
+        public string NTSUnCheckValue { get { return Convert.ToString(Properties.ValueUnchecked); } set { Properties.ValueUnchecked = value; } }
+        public Image NTSPictureChecked { get; set; }
+        public Image NTSPictureUnchecked { get; set; }
+        public void NTSSetParam(CLE__MENU menu, string descr, string checkValue, string uncheckValue)
+        {
+            AccessibleDescription = descr; NTSCheckValue = checkValue; NTSUnCheckValue = uncheckValue;
+        }
+        public void NTSSetParam(CLE__MENU menu, string descr) { NTSSetParam(menu, descr, "S", "N"); }
+        public void NTSSetParamCHK(CLE__MENU menu, string descr, string checkValue, string uncheckValue) { NTSSetParam(menu, descr, checkValue, uncheckValue); }
+        public void NTSSetToolTip() { }
+    }
+
+    public class NTSRadioButton : NTSCheckBox
+    {
+        public NTSRadioButton() { Properties.CheckStyle = CheckStyles.Radio; CheckedChanged += (s, e) => UncheckSiblings(); }
+        void UncheckSiblings()
+        {
+            if (!Checked || Parent == null) return;
+            foreach (Control c in Parent.Controls) if (c != this && c is NTSRadioButton r) r.Checked = false;
+        }
+    }
+
+    public class NTSGroupBox : GroupControl
+    {
+        public int Tile { get; set; }
+        public int TileIndex { get; set; }
+    }
+
+    public class NTSPanel : PanelControl
+    {
+        public bool FreeLayout { get; set; }
+        public object Manager { get; set; }
+        public bool NTSActiveTrasparency { get; set; }
+        public bool NTSAutoScroll { get { return AutoScroll; } set { AutoScroll = value; } }
+    }
+
+    public class NTSFlowLayoutPanel : FlowLayoutPanel { }
+
+    public class NTSSplitter : SplitterControl { }
+
+    public class NTSListBox : ListBoxControl
+    {
+        public void NTSSetParam(string descr) { AccessibleDescription = descr; }
+        public void NTSSetParam(CLE__MENU menu, string descr) { AccessibleDescription = descr; }
+    }
+
+    public class NTSPictureBox : PictureEdit
+    {
+        public bool NTSEdit { get; set; }
+    }
+
+    public class NTSProgressBar : ProgressBarControl { }
+
+    public class NTSTabControl : DevExpress.XtraTab.XtraTabControl { }
+
+    public class NTSTabPage : DevExpress.XtraTab.XtraTabPage
+    {
+        public bool Enable { get { return Enabled; } set { Enabled = value; } }
+    }
+
+    // WinForms' WebBrowser needs a browser engine that Mono lacks here: the page's text is shown in
+    // a read-only text box (HTML tags removed); Navigating/DocumentCompleted are raised as usual.
+    public class NTSWebBrowser : Panel
+    {
+        readonly TextBox view = new TextBox { Dock = DockStyle.Fill, Multiline = true, ReadOnly = true, ScrollBars = ScrollBars.Both };
+        string html = "";
+        public NTSWebBrowser() { Controls.Add(view); }
+        public event WebBrowserNavigatingEventHandler Navigating;
+        public event WebBrowserDocumentCompletedEventHandler DocumentCompleted;
+        public Uri Url { get; private set; }
+        public bool ScriptErrorsSuppressed { get; set; }
+        public bool IsWebBrowserContextMenuEnabled { get; set; }
+        public bool WebBrowserShortcutsEnabled { get; set; }
+        public bool AllowWebBrowserDrop { get; set; }
+        public string DocumentText
+        {
+            get { return html; }
+            set { html = value ?? ""; view.Text = DevExpress.Internal.Html.ToText(html); DocumentCompleted?.Invoke(this, new WebBrowserDocumentCompletedEventArgs(Url)); }
+        }
+        public void Navigate(string url)
+        {
+            Uri u;
+            if (!Uri.TryCreate(url, UriKind.Absolute, out u)) u = new Uri(System.IO.Path.GetFullPath(url));
+            var e = new WebBrowserNavigatingEventArgs(u, "");
+            Navigating?.Invoke(this, e);
+            if (e.Cancel) return;
+            Url = u;
+            DocumentText = u.IsFile && System.IO.File.Exists(u.LocalPath) ? System.IO.File.ReadAllText(u.LocalPath) : "";
+        }
+        public void Navigate(Uri url) { Navigate(url.ToString()); }
+        public void Refresh_() { }
+        public object Document { get { return null; } }
+        public void ShowPrintDialog() { }
+        public void ShowPrintPreviewDialog() { }
+    }
+
+    public class NTSOpenFileDialog : Component
+    {
+        readonly OpenFileDialog d = new OpenFileDialog();
+        public string FileName { get { return d.FileName; } set { d.FileName = value; } }
+        public string[] FileNames { get { return d.FileNames; } }
+        public string Filter { get { return d.Filter; } set { d.Filter = value; } }
+        public string InitialDirectory { get { return d.InitialDirectory; } set { d.InitialDirectory = value; } }
+        public string Title { get { return d.Title; } set { d.Title = value; } }
+        public bool Multiselect { get { return d.Multiselect; } set { d.Multiselect = value; } }
+        public int FilterIndex { get { return d.FilterIndex; } set { d.FilterIndex = value; } }
+        public DialogResult ShowDialog() { return d.ShowDialog(); }
+        public DialogResult ShowDialog(IWin32Window owner) { return d.ShowDialog(owner); }
+    }
+
+    // ---- bars ----
+    public class NTSBarManager : DevExpress.XtraBars.BarManager
+    {
+        public NTSBarManager() { }
+        public NTSBarManager(IContainer c) : base(c) { }
+    }
+    public class NTSBar : DevExpress.XtraBars.Bar { }
+    public class NTSBarButtonItem : DevExpress.XtraBars.BarButtonItem
+    {
+        public string GlyphPath { get; set; }
+    }
+    public class NTSBarMenuItem : DevExpress.XtraBars.BarButtonItem
+    {
+        public string GlyphPath { get; set; }
+        bool isCheck;
+        public bool NTSIsCheckBox { get { return isCheck; } set { isCheck = value; ButtonStyle = value ? DevExpress.XtraBars.BarButtonStyle.Check : DevExpress.XtraBars.BarButtonStyle.Default; } }
+        public bool Checked { get { return Down; } set { Down = value; } }
+    }
+    public class NTSBarSubItem : DevExpress.XtraBars.BarSubItem
+    {
+        public string GlyphPath { get; set; }
+    }
+
+    // ---- grid ----
+    public class NTSGrid : DevExpress.XtraGrid.GridControl { }
+
+    public class NTSRowColChangeEventArgs : EventArgs
+    {
+        public NTSRowColChangeEventArgs(int oldRow, int newRow) { OldRow = oldRow; NewRow = newRow; }
+        public int OldRow { get; }
+        public int NewRow { get; }
+        public bool Cancel { get; set; }
+    }
+    public delegate void NTSRowColChangeEventHandler(object sender, ref NTSRowColChangeEventArgs e);
+
+    public class NTSGridColumn : DevExpress.XtraGrid.Columns.GridColumn
+    {
+        public bool Enabled { get { return OptionsColumn.AllowEdit; } set { OptionsColumn.AllowEdit = value; } }
+        public RepositoryItemComboBox NTSRepositoryComboBox { get; set; } = new RepositoryItemComboBox();
+        public RepositoryItemCheckEdit NTSRepositoryItemCheck { get; set; } = new RepositoryItemCheckEdit();
+        public RepositoryItemMemoEdit NTSRepositoryItemMemo { get; set; } = new RepositoryItemMemoEdit();
+        public RepositoryItemTextEdit NTSRepositoryItemText { get; set; } = new RepositoryItemTextEdit();
+        public string NTSTipoColonna { get; set; } = "";
+        public string NTSDescr { get; private set; } = "";
+
+        void Describe(string descr) { NTSDescr = descr ?? ""; if (string.IsNullOrEmpty(Caption)) Caption = descr; }
+
+        public void NTSSetParam(CLE__MENU menu, string descr) { Describe(descr); }
+        public void NTSSetParam(CLE__MENU menu, string descr, object p1, object p2 = null, object p3 = null, object p4 = null) { Describe(descr); }
+        public void NTSSetParamSTR(CLE__MENU menu, string descr, int maxLen = 0, bool allowEmpty = true)
+        {
+            Describe(descr); NTSTipoColonna = "STR"; NTSRepositoryItemText.MaxLength = maxLen; ColumnEdit = NTSRepositoryItemText;
+        }
+        public void NTSSetParamNUM(CLE__MENU menu, string descr, string format, int maxLen = 0, decimal min = decimal.MinValue, decimal max = decimal.MaxValue)
+        {
+            Describe(descr); NTSTipoColonna = "NUM"; DisplayFormat.FormatString = format; DisplayFormat.FormatType = DevExpress.Utils.FormatType.Numeric;
+            AppearanceCell.TextOptions.HAlignment = DevExpress.Utils.HorzAlignment.Far; ColumnEdit = NTSRepositoryItemText;
+        }
+        public void NTSSetParamDATA(CLE__MENU menu, string descr, bool allowEmpty = true)
+        {
+            Describe(descr); NTSTipoColonna = "DATA"; DisplayFormat.FormatString = "d"; DisplayFormat.FormatType = DevExpress.Utils.FormatType.DateTime; ColumnEdit = NTSRepositoryItemText;
+        }
+        public void NTSSetParamCHK(CLE__MENU menu, string descr, string checkValue, string uncheckValue)
+        {
+            Describe(descr); NTSTipoColonna = "CHK"; NTSRepositoryItemCheck.ValueChecked = checkValue; NTSRepositoryItemCheck.ValueUnchecked = uncheckValue; ColumnEdit = NTSRepositoryItemCheck;
+        }
+        public void NTSSetParamCMB(CLE__MENU menu, string descr, DataTable dt, string display, string value)
+        {
+            Describe(descr); NTSTipoColonna = "CMB";
+            ColumnEdit = new RepositoryItemLookUpEdit { DataSource = dt, DisplayMember = display, ValueMember = value };
+        }
+        public void NTSSetParamMEMO(CLE__MENU menu, string descr, int maxLen = 0) { Describe(descr); NTSTipoColonna = "MEMO"; ColumnEdit = NTSRepositoryItemMemo; }
+        public void NTSSetParamTabe(CLE__MENU menu, string descr, int zoomTable, bool allowEmpty = true) { NTSSetParamNUM(menu, descr, "0"); }
+        public void NTSSetParamNUMTabe(CLE__MENU menu, string descr, int zoomTable, bool allowEmpty = true) { NTSSetParamNUM(menu, descr, "0"); }
+        public void NTSSetParamSTRTabe(CLE__MENU menu, string descr, int zoomTable, bool allowEmpty = true) { NTSSetParamSTR(menu, descr, 0, allowEmpty); }
+        public void NTSSetParamZoom(string zoomName) { }
+        public void NTSSetToolTip() { }
+    }
+
+    // Grid view with the host's row protocol: NTSBeforeRowUpdate before leaving a changed row,
+    // NTSFocusedRowChanged / NTSRowColChange after moving, and the NTS row helpers.
+    public class NTSGridView : DevExpress.XtraGrid.Views.Grid.GridView
+    {
+        public bool NTSAllowDelete { get; set; } = true;
+        public bool NTSAllowInsert { get; set; } = true;
+        public bool NTSAllowUpdate { get; set; } = true;
+        public bool NTSForceShowGroupPanel { get; set; }
+        public ContextMenuStrip NTSMenuContext { get; set; }
+        public Image NTSPictureChecked { get; set; }
+        public Image NTSPictureUnchecked { get; set; }
+        public string NTSDescr { get; private set; } = "";
+        public CLE__MENU NTSMenu { get; private set; }
+
+        public event RowAllowEventHandler NTSBeforeRowUpdate;
+        public event FocusedRowChangedEventHandler NTSFocusedRowChanged;
+        public event CellValueChangedEventHandler NTSCellValueChanged;
+        public event NTSRowColChangeEventHandler NTSRowColChange;
+
+        public NTSGridView()
+        {
+            CellValueChanged += (s, e) => NTSCellValueChanged?.Invoke(this, e);
+            ValidateRow += (s, e) =>
+            {
+                if (NTSBeforeRowUpdate == null) return;
+                var a = new RowAllowEventArgs(e.RowHandle, true);
+                NTSBeforeRowUpdate(this, a);
+                e.Valid = a.Allow;
+            };
+        }
+
+        protected override void OnFocusedRowChanged(FocusedRowChangedEventArgs e)
+        {
+            base.OnFocusedRowChanged(e);
+            NTSFocusedRowChanged?.Invoke(this, e);
+            var a = new NTSRowColChangeEventArgs(e.PrevFocusedRowHandle, e.FocusedRowHandle);
+            NTSRowColChange?.Invoke(this, ref a);
+        }
+
+        public override bool Editable { get { return base.Editable && (NTSAllowUpdate || NTSAllowInsert); } }
+
+        public void NTSSetParam(CLE__MENU menu, string descr) { NTSMenu = menu; NTSDescr = descr ?? ""; }
+
+        public DataRow NTSGetCurrentDataRow() { return GetFocusedDataRow(); }
+
+        public void NTSMoveFirstRowColunn() { MoveFirst(); }
+        public void NTSMoveLastRow() { MoveLast(); }
+        public void NTSMoveNextColunn() { var g = Dgv; if (g?.CurrentCell != null && g.CurrentCell.ColumnIndex + 1 < g.ColumnCount) g.CurrentCell = g.Rows[g.CurrentCell.RowIndex].Cells[g.CurrentCell.ColumnIndex + 1]; }
+
+        // Adds a new row to the bound source (when inserts are allowed) and focuses it.
+        public bool NTSNuovo(string filler = "")
+        {
+            if (!NTSAllowInsert) return false;
+            AddNewRow();
+            return true;
+        }
+
+        public bool NTSSalvaRigaCorrente(BindingSource bs, bool changed, bool bFiller)
+        {
+            CloseEditor();
+            if (changed && NTSBeforeRowUpdate != null)
+            {
+                var a = new RowAllowEventArgs(FocusedRowHandle, true);
+                NTSBeforeRowUpdate(this, a);
+                if (!a.Allow) return false;
+            }
+            bs?.EndEdit();
+            return true;
+        }
+
+        public bool NTSSalvaCella() { return PostEditor(); }
+
+        public bool NTSDeleteRigaCorrente(BindingSource bs, bool bAsk = false)
+        {
+            if (!NTSAllowDelete || bs == null || bs.Current == null) return false;
+            if (bAsk && NTSMenu?.App != null && NTSMenu.App.MsgBoxInfoYesNo_DefNo("Cancellare la riga corrente?") != DialogResult.Yes) return false;
+            bs.RemoveCurrent();
+            return true;
+        }
+
+        // Undoes the focused row's pending changes: Before cancels the edit, After refreshes the view.
+        public bool NTSRipristinaRigaCorrenteBefore(BindingSource bs, bool bAsk = false)
+        {
+            CloseEditor();
+            bs?.CancelEdit();
+            if (bs?.Current is DataRowView drv && drv.Row.RowState != DataRowState.Unchanged)
+            {
+                if (drv.Row.RowState == DataRowState.Added) drv.Row.Delete(); else drv.Row.RejectChanges();
+            }
+            return true;
+        }
+
+        public void NTSRipristinaRigaCorrenteAfter() { RefreshData(); }
+
+        // Groups dtIn's rows (filtered) by the columns named in groupBy into dtOut, one row per group.
+        public void NTSGroupBy(DataTable dtIn, ref DataTable dtOut, string columns, string filter, string groupBy)
+        {
+            var cols = columns.Split(',').Select(c => c.Trim()).Where(c => c.Length > 0).ToArray();
+            var keys = (groupBy ?? "").Split(',').Select(c => c.Trim()).Where(c => c.Length > 0).ToArray();
+            dtOut = new DataView(dtIn, filter, "", DataViewRowState.CurrentRows).ToTable(true, keys.Length > 0 ? cols.Union(keys).ToArray() : cols);
+        }
+    }
+}
+
+namespace DevExpress.Internal
+{
+    internal static class Html
+    {
+        internal static string ToText(string html)
+        {
+            html = System.Text.RegularExpressions.Regex.Replace(html ?? "", @"<(script|style|head)[^>]*>.*?</\1\s*>", "", System.Text.RegularExpressions.RegexOptions.Singleline | System.Text.RegularExpressions.RegexOptions.IgnoreCase);
+            html = System.Text.RegularExpressions.Regex.Replace(html, @"<(br|/p|/div|/tr|/h\d|/li)[^>]*>", "\r\n", System.Text.RegularExpressions.RegexOptions.IgnoreCase);
+            html = System.Text.RegularExpressions.Regex.Replace(html, @"<[^>]+>", "");
+            return System.Net.WebUtility.HtmlDecode(html);
+        }
+    }
+}

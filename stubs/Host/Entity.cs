@@ -1,0 +1,130 @@
+// Stands in for the host ERP's entity base classes CLE__BASE and CLE__BASN: the Init life cycle that
+// loads the data class by name (strNomeDal, e.g. BDHHBUSF -> CLDHHBUSF), events to the form
+// (RemoteEvent), and for CLE__BASN the shared DataSet with column events, Nuovo/Salva/Ripristina.
+using System;
+using System.Data;
+
+namespace SytaVan
+{
+    public class CLE__BASE : IDisposable
+    {
+        public CLE__APP oApp;
+        public INT__SCRIPT oScript;
+        public object oCleComm;
+        public CLD__BASE ocldBase;
+        public string strNomeDal = "BD__BASE";
+        public string strDittaCorrente = "";
+        public string strTabella = "";
+        public object FormChiamante;
+        public event NTSEventHandler RemoteEvent;
+
+        public virtual bool Init(ref CLE__APP App, ref INT__SCRIPT oScriptEngine, ref object oCleLbmenu, string strTabella, bool bRemoting, string strRemoteServer, string strRemotePort)
+        {
+            oApp = App;
+            oScript = oScriptEngine;
+            oCleComm = oCleLbmenu;
+            this.strTabella = strTabella ?? "";
+            strDittaCorrente = App?.Ditta ?? "";
+            if (!string.IsNullOrEmpty(strNomeDal) && strNomeDal != "BD__BASE")
+                ocldBase = (CLD__BASE)CLN__STD.CreateByName(strNomeDal, "CL" + strNomeDal.Substring(1), App?.NetDir, App?.ServerDir);
+            else ocldBase = new CLD__BASE();
+            ocldBase.Init(App);
+            return true;
+        }
+
+        public bool Init(CLE__APP App, INT__SCRIPT oScriptEngine, object oCleLbmenu)
+        {
+            return Init(ref App, ref oScriptEngine, ref oCleLbmenu, "", false, "", "");
+        }
+
+        public virtual void ThrowRemoteEvent(NTSEventArgs e)
+        {
+            if (RemoteEvent != null) RemoteEvent(this, ref e);
+            else if (e != null && !string.IsNullOrEmpty(e.Message) && oApp != null)
+            {
+                if (e.TipoEvento.StartsWith("MSG_YESNO", StringComparison.OrdinalIgnoreCase))
+                    e.RetValue = oApp.MsgBoxInfoYesNo_DefNo(e.Message) == System.Windows.Forms.DialogResult.Yes ? "Y" : "N";
+                else oApp.MsgBoxInfo(e.Message);
+            }
+        }
+
+        public virtual void LogWrite(string text, bool bErr = false) { CLN__STD.WriteLog(oApp?.ErrorLogFile, text); }
+        public virtual void LogStart(string prog, string text = "") { LogWrite(prog + " start " + text); }
+        public virtual void LogStop() { LogWrite("stop"); }
+
+        public virtual void Dispose() { ocldBase?.Dispose(); }
+    }
+
+    public class CLE__BASN : CLE__BASE
+    {
+        public DataSet dsShared;
+        public bool bHasChanges;
+        public string strPrevCelValue = "";
+        public string NomeTabellaPrincipale = "";
+
+        public virtual bool Apri(string strDitta, ref DataSet ds)
+        {
+            strDittaCorrente = strDitta;
+            dsShared = ds;
+            AttachColumnEvents();
+            bHasChanges = false;
+            return true;
+        }
+
+        // Wires the shared tables' column events to BeforeColUpdate/AfterColUpdate.
+        protected void AttachColumnEvents()
+        {
+            if (dsShared == null) return;
+            foreach (DataTable t in dsShared.Tables)
+            {
+                t.ColumnChanging -= OnColumnChanging;
+                t.ColumnChanging += OnColumnChanging;
+                t.ColumnChanged -= OnColumnChanged;
+                t.ColumnChanged += OnColumnChanged;
+            }
+        }
+
+        void OnColumnChanging(object sender, DataColumnChangeEventArgs e) { BeforeColUpdate(sender, e); }
+        void OnColumnChanged(object sender, DataColumnChangeEventArgs e) { bHasChanges = true; AfterColUpdate(sender, e); }
+
+        public virtual void BeforeColUpdate(object sender, DataColumnChangeEventArgs e) { }
+        public virtual void AfterColUpdate(object sender, DataColumnChangeEventArgs e) { }
+        public virtual void SetDefaultValue(ref DataSet ds) { }
+        public virtual string ChiediAChild(string strAsk, string strParams) { return ""; }
+        public virtual bool TestPreSalva() { return true; }
+
+        public virtual bool NTSGetDataAutocompletamento(string strTabName, string strDescr, bool IsCrmUser, ref DataSet dsOut)
+        {
+            dsOut = new DataSet();
+            return false;
+        }
+
+        public virtual bool Nuovo()
+        {
+            if (dsShared == null) return false;
+            foreach (DataTable t in dsShared.Tables) t.Clear();
+            SetDefaultValue(ref dsShared);
+            bHasChanges = false;
+            return true;
+        }
+
+        // Commits the pending changes of the shared DataSet (the derived class writes them).
+        public virtual bool Salva(bool bDelete)
+        {
+            if (!bDelete && !TestPreSalva()) return false;
+            dsShared?.AcceptChanges();
+            bHasChanges = false;
+            return true;
+        }
+
+        public bool Salva() { return Salva(false); }
+
+        // Undoes the pending changes of the shared DataSet.
+        public virtual bool Ripristina(int nRow, string strFilter)
+        {
+            dsShared?.RejectChanges();
+            bHasChanges = false;
+            return true;
+        }
+    }
+}
