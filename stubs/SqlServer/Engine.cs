@@ -91,13 +91,12 @@ namespace SqlServerStandIn
 
         SqlError Map(SqliteException e)
         {
-            string m = e.Message; int k = m.IndexOf("SQLite Error"); 
-            string msg = e.SqliteErrorCode == 19 || m.Contains("constraint failed") ? m : m;
+            string m = e.Message;
             if (m.Contains("UNIQUE constraint failed")) return new SqlError(2627, "Violation of PRIMARY KEY constraint. Cannot insert duplicate key in object. (" + Tail(m) + ")", 14);
             if (m.Contains("NOT NULL constraint failed")) return new SqlError(515, "Cannot insert the value NULL into column '" + Tail(m).Split('.').Last() + "'; column does not allow nulls. INSERT fails.");
             if (m.Contains("no such table")) return new SqlError(208, "Invalid object name '" + Tail(m).Replace("main.", "") + "'.");
             if (m.Contains("no such column")) return new SqlError(207, "Invalid column name '" + Tail(m) + "'.");
-            if (m.Contains("already exists")) return new SqlError(2714, "There is already an object named '" + Tail(m) + "' in the database.");
+            if (m.Contains("already exists")) return new SqlError(2714, "There is already an object named '" + System.Text.RegularExpressions.Regex.Match(m, "\"([^\"]+)\"").Groups[1].Value + "' in the database.");
             if (m.Contains("locked") || m.Contains("busy")) return new SqlError(1205, "Transaction was deadlocked on lock resources (" + Tail(m) + ").", 13);
             return new SqlError(50000, "SQLite: " + Tail(m));
         }
@@ -515,7 +514,15 @@ namespace SqlServerStandIn
             return null;
         }
 
-        SqlType ColumnType(ColumnReferenceExpression cr, List<NamedTableReference> tables)
+        /// <summary>Names and declared types of a table's columns.</summary>
+        public List<(string, string)> TableColumns(string table)
+        {
+            var l = new List<(string, string)>();
+            using (var c = Conn.CreateCommand()) { c.CommandText = "SELECT name, type FROM pragma_table_info(@t)"; c.Parameters.AddWithValue("@t", table.TrimEnd(' ')); using (var r = c.ExecuteReader()) while (r.Read()) l.Add((r.GetString(0), r.GetString(1))); }
+            return l;
+        }
+
+        public SqlType ColumnType(ColumnReferenceExpression cr, List<NamedTableReference> tables)
         {
             var ids = cr.MultiPartIdentifier?.Identifiers; if (ids == null || ids.Count == 0) return null;
             string col = ids.Last().Value, qual = ids.Count > 1 ? ids[ids.Count - 2].Value : null;

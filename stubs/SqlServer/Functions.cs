@@ -139,6 +139,7 @@ namespace SqlServerStandIn
                 if (t.IsDate)
                 {
                     DateTime d;
+                    if (v is string e && e.Trim().Length == 0) return D(new DateTime(1900, 1, 1));
                     if (v is string s && st >= 0)
                     {
                         string f = Style(st); if (!DateTime.TryParseExact(s.Trim(), new[] { f, f.Split(' ')[0] }, CI, DateTimeStyles.None, out d) && !Values.TryDate(s, out d)) throw new FormatException();

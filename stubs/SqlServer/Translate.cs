@@ -14,9 +14,10 @@ namespace SqlServerStandIn
         readonly Dictionary<int, List<TSqlFragment>> starts = new Dictionary<int, List<TSqlFragment>>();
         readonly HashSet<TSqlFragment> active = new HashSet<TSqlFragment>();
         public readonly HashSet<string> Vars = new HashSet<string>();
+        readonly List<NamedTableReference> tables;
         public Translator(Engine e, TSqlFragment root)
         {
-            eng = e; toks = root.ScriptTokenStream;
+            eng = e; toks = root.ScriptTokenStream; tables = Tables(root).ToList();
             root.Accept(new Collector(this));
         }
         class Collector : TSqlFragmentVisitor
@@ -33,7 +34,7 @@ namespace SqlServerStandIn
             || n is BinaryExpression b && b.BinaryExpressionType == BinaryExpressionType.Add || n is GlobalVariableExpression || n is NamedTableReference
             || n is QuerySpecification || n is SelectScalarExpression || n is InsertSpecification || n is DeleteSpecification || n is AssignmentSetClause
             || n is ColumnReferenceExpression c && c.MultiPartIdentifier != null && c.MultiPartIdentifier.Count > 2 || n is ParameterlessCall
-            || n is IIfCall || n is BooleanComparisonExpression || n is SelectSetVariable || n is LeftFunctionCall || n is RightFunctionCall || n is TopRowFilter || n is TableHint || n is UpdateSpecification;
+            || n is IIfCall || n is BooleanComparisonExpression || n is BooleanTernaryExpression || n is SelectSetVariable || n is LeftFunctionCall || n is RightFunctionCall || n is TopRowFilter || n is TableHint || n is UpdateSpecification;
 
         public string Emit(TSqlFragment f)
         {
@@ -145,11 +146,17 @@ namespace SqlServerStandIn
                 case TopRowFilter _: return "";
                 case BooleanComparisonExpression bc:
                     {
+                        // dates are kept as 'yyyy-MM-dd HH:mm:ss.fff' text: a value compared with a date column is brought to that form
+                        if (IsDate(bc.FirstExpression) && !(bc.SecondExpression is ColumnReferenceExpression)) return Range(bc.FirstTokenIndex, bc.LastTokenIndex, new Dictionary<TSqlFragment, string> { [bc.SecondExpression] = AsDate(bc.SecondExpression) });
+                        if (IsDate(bc.SecondExpression) && !(bc.FirstExpression is ColumnReferenceExpression)) return Range(bc.FirstTokenIndex, bc.LastTokenIndex, new Dictionary<TSqlFragment, string> { [bc.FirstExpression] = AsDate(bc.FirstExpression) });
                         // text compares ignore case, as with SQL Server's default collation
                         bool num(ScalarExpression x) => x is IntegerLiteral || x is NumericLiteral || x is NullLiteral;
                         if (num(bc.FirstExpression) || num(bc.SecondExpression) || bc.FirstExpression is ColumnReferenceExpression && bc.SecondExpression is ColumnReferenceExpression) return null;
                         return Range(bc.FirstTokenIndex, bc.LastTokenIndex, new Dictionary<TSqlFragment, string> { [bc.SecondExpression] = "(" + Emit(bc.SecondExpression) + ") COLLATE NOCASE" });
                     }
+                case BooleanTernaryExpression te:
+                    if (!IsDate(te.FirstExpression)) return null;
+                    return Range(te.FirstTokenIndex, te.LastTokenIndex, new Dictionary<TSqlFragment, string> { [te.SecondExpression] = AsDate(te.SecondExpression), [te.ThirdExpression] = AsDate(te.ThirdExpression) });
                 case SelectSetVariable sv: return Emit(sv.Expression);
                 case TableHint _: return "";
                 case SelectScalarExpression se:
@@ -157,7 +164,23 @@ namespace SqlServerStandIn
                 case QuerySpecification qs: return Query(qs);
                 case InsertSpecification ins:
                     if (ins.OutputClause != null || ins.OutputIntoClause != null) throw new SqlError(40000, "OUTPUT clause is not supported by the stand-in.");
-                    return "INSERT INTO " + Emit(ins.Target) + (ins.Columns.Count > 0 ? " (" + string.Join(", ", ins.Columns.Select(c => Q(c.MultiPartIdentifier.Identifiers.Last().Value))) + ") " : " ") + Emit(ins.InsertSource);
+                    {
+                        string src = null;
+                        if (ins.InsertSource is ValuesInsertSource vs && ins.Target is NamedTableReference tt && !vs.IsDefaultValues)
+                        {
+                            var cols = eng.TableColumns(tt.SchemaObject.BaseIdentifier.Value);
+                            var names = ins.Columns.Count > 0 ? ins.Columns.Select(c => c.MultiPartIdentifier.Identifiers.Last().Value).ToList() : cols.Select(c => c.Item1).ToList();
+                            var repl = new Dictionary<TSqlFragment, string>();
+                            foreach (var row in vs.RowValues)
+                                for (int i = 0; i < row.ColumnValues.Count && i < names.Count; i++)
+                                {
+                                    var decl = cols.FirstOrDefault(c => c.Item1.Equals(names[i], StringComparison.OrdinalIgnoreCase)).Item2;
+                                    if (decl != null && SqlType.Parse(decl).IsDate) repl[row.ColumnValues[i]] = AsDate(row.ColumnValues[i]);
+                                }
+                            if (repl.Count > 0) src = Range(vs.FirstTokenIndex, vs.LastTokenIndex, repl);
+                        }
+                        return "INSERT INTO " + Emit(ins.Target) + (ins.Columns.Count > 0 ? " (" + string.Join(", ", ins.Columns.Select(c => Q(c.MultiPartIdentifier.Identifiers.Last().Value))) + ") " : " ") + (src ?? Emit(ins.InsertSource));
+                    }
                 case DeleteSpecification del:
                     if (del.FromClause != null) return "DELETE FROM " + Emit(del.Target) + " WHERE rowid IN (SELECT " + TargetAlias(del.Target, del.FromClause) + ".rowid " + Emit(del.FromClause) + " " + Emit(del.WhereClause) + ")";
                     return "DELETE FROM " + Emit(del.Target) + " " + Emit(del.WhereClause);
@@ -173,10 +196,13 @@ namespace SqlServerStandIn
                     return null;
                 case AssignmentSetClause sc:
                     if (sc.Variable != null) throw new SqlError(40000, "SET @variable = column in UPDATE is not supported by the stand-in.");
-                    return Q(sc.Column.MultiPartIdentifier.Identifiers.Last().Value) + " = " + Emit(sc.NewValue);
+                    return Q(sc.Column.MultiPartIdentifier.Identifiers.Last().Value) + " = " + (IsDate(sc.Column) ? AsDate(sc.NewValue) : Emit(sc.NewValue));
             }
             return null;
         }
+        bool IsDate(ScalarExpression e) => e is ColumnReferenceExpression c && c.ColumnType == ColumnType.Regular && eng.ColumnType(c, tables)?.IsDate == true;
+        string AsDate(ScalarExpression e) => e is NullLiteral ? "NULL" : "tsql_cast('datetime', " + Emit(e) + ", NULL)";
+
         /// <summary>SELECT @v = @v + x (or @v += x) adds up x over the rows.</summary>
         public static bool IsAcc(SelectSetVariable sv)
         {
