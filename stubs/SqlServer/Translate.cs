@@ -34,7 +34,7 @@ namespace SqlServerStandIn
             || n is BinaryExpression b && b.BinaryExpressionType == BinaryExpressionType.Add || n is GlobalVariableExpression || n is NamedTableReference
             || n is QuerySpecification || n is SelectScalarExpression || n is InsertSpecification || n is DeleteSpecification || n is AssignmentSetClause
             || n is ColumnReferenceExpression c && c.MultiPartIdentifier != null && c.MultiPartIdentifier.Count > 2 || n is ParameterlessCall
-            || n is IIfCall || n is BooleanComparisonExpression || n is BooleanTernaryExpression || n is SelectSetVariable || n is LeftFunctionCall || n is RightFunctionCall || n is TopRowFilter || n is TableHint || n is UpdateSpecification;
+            || n is IIfCall || n is BooleanComparisonExpression || n is QueryDerivedTable q && q.Columns.Count > 0 || n is BooleanTernaryExpression || n is SelectSetVariable || n is LeftFunctionCall || n is RightFunctionCall || n is TopRowFilter || n is TableHint || n is UpdateSpecification;
 
         public string Emit(TSqlFragment f)
         {
@@ -153,6 +153,12 @@ namespace SqlServerStandIn
                         bool num(ScalarExpression x) => x is IntegerLiteral || x is NumericLiteral || x is NullLiteral;
                         if (num(bc.FirstExpression) || num(bc.SecondExpression) || bc.FirstExpression is ColumnReferenceExpression && bc.SecondExpression is ColumnReferenceExpression) return null;
                         return Range(bc.FirstTokenIndex, bc.LastTokenIndex, new Dictionary<TSqlFragment, string> { [bc.SecondExpression] = "(" + Emit(bc.SecondExpression) + ") COLLATE NOCASE" });
+                    }
+                case QueryDerivedTable qd:
+                    {
+                        // (query) AS u(a, b): SQLite names no columns there, so the query is wrapped and its columns renamed
+                        string inner = Emit(qd.QueryExpression); var names = eng.Describe(inner, Vars);
+                        return "(SELECT " + string.Join(", ", names.Select((n, i) => Q(n.Item1) + (i < qd.Columns.Count ? " AS " + Q(qd.Columns[i].Value) : ""))) + " FROM (" + inner + ")) AS " + Q(qd.Alias.Value);
                     }
                 case BooleanTernaryExpression te:
                     if (!IsDate(te.FirstExpression)) return null;
