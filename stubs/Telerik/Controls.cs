@@ -29,6 +29,7 @@ namespace Telerik.WinControls.UI
     public bool BorderVisible { get; set; }
     public ContentAlignment TextAlignment { get { return TextAlign; } set { TextAlign = value; } }
     public bool TextWrap { get; set; }
+    public bool AutoScroll { get; set; }
     public new Image Image { get { return base.Image; } set { base.Image = value; } }
     // common
     readonly RadHost host; public RootRadElement RootElement { get { return host.Root; } } public RadElement GetChildAt(int i) { return host.Root.GetChildAt(i); }
@@ -48,7 +49,10 @@ namespace Telerik.WinControls.UI
     public string NullText { get { return element.NullText; } set { element.NullText = value; } }
     public bool ShowClearButton { get; set; }
     public bool ShowEmbeddedLabel { get; set; }
-    public bool AcceptsTab2 { get; set; }
+    public bool ShowItemToolTips { get; set; }
+    public event ToolTipTextNeededEventHandler ToolTipTextNeeded;
+    public event ScrollEventHandler Scroll;
+    public bool AutoScroll { get; set; }
     protected override void OnTextChanged(EventArgs e)
     {
       if (TextChanging != null && Text != lastText)
@@ -119,6 +123,7 @@ namespace Telerik.WinControls.UI
     public RadButtonElement ButtonElement { get { return element; } }
     public DisplayStyle DisplayStyle { get; set; } = DisplayStyle.ImageAndText;
     public ContentAlignment TextAlignment { get { return TextAlign; } set { TextAlign = value; } }
+    public ContentAlignment ImageAlignment { get { return ImageAlign; } set { ImageAlign = value; } }
     public bool IsPressed { get { return false; } }
     // common
     readonly RadHost host; public RootRadElement RootElement { get { return host.Root; } } public RadElement GetChildAt(int i) { return host.Root.GetChildAt(i); }
@@ -151,6 +156,7 @@ namespace Telerik.WinControls.UI
     public ToggleState ToggleState { get { return Toggle.ToggleState; } set { Toggle.ToggleState = value; } }
     public bool IsChecked { get { return Checked; } set { Checked = value; } }
     public bool IsThreeState { get { return ThreeState; } set { ThreeState = value; } }
+    public ContentAlignment TextAlignment { get { return TextAlign; } set { TextAlign = value; } }
     protected override void OnCheckStateChanged(EventArgs e)
     {
       base.OnCheckStateChanged(e);
@@ -182,9 +188,12 @@ namespace Telerik.WinControls.UI
     public RadRadioButtonElement ButtonElement { get { return element; } }
     public ToggleState ToggleState { get { return Checked ? ToggleState.On : ToggleState.Off; } set { Checked = value == ToggleState.On; } }
     public bool IsChecked { get { return Checked; } set { Checked = value; } }
+    public event EventHandler CheckStateChanged;
+    public CheckState CheckState { get { return Checked ? CheckState.Checked : CheckState.Unchecked; } set { Checked = value == CheckState.Checked; } }
     protected override void OnCheckedChanged(EventArgs e)
     {
       base.OnCheckedChanged(e);
+      CheckStateChanged?.Invoke(this, e);
       element.ToggleState = ToggleState;
       ToggleStateChanged?.Invoke(this, new StateChangedEventArgs(ToggleState));
     }
@@ -203,6 +212,7 @@ namespace Telerik.WinControls.UI
     readonly RadPanelElement element = new RadPanelElement();
     public RadGroupBox() { host = new RadHost(() => element); }
     public string HeaderText { get { return Text; } set { Text = value; } }
+    public Padding HeaderMargin { get; set; }
     public RadGroupBoxStyle GroupBoxStyle { get; set; }
     public HeaderAlignment HeaderAlignment { get; set; }
     public HeaderPosition HeaderPosition { get; set; }
@@ -222,6 +232,8 @@ namespace Telerik.WinControls.UI
     public RadPanel() { host = new RadHost(() => element); }
     public RadPanelElement PanelElement { get { return element; } }
     public ContentAlignment TextAlignment { get; set; }
+    public bool UseCompatibleTextRendering { get; set; }
+    public bool ShowItemToolTips { get; set; }
     [Browsable(true)] public override string Text { get { return base.Text; } set { base.Text = value; Invalidate(); } }
     protected override void OnPaint(PaintEventArgs e)
     {
@@ -260,7 +272,8 @@ namespace Telerik.WinControls.UI
     public RadSpinEditor() { host = new RadHost(() => new RadTextBoxElement()); }
     public bool ShowUpDownButtons { get { return Controls.Count == 0 || Controls[0].Visible; } set { if (Controls.Count > 0) Controls[0].Visible = value; } }
     public bool ShowBorder { get; set; }
-    public string NullableValue2 { get; set; }
+    public HorizontalAlignment TextAlignment { get { return TextAlign; } set { TextAlign = value; } }
+    public decimal? NullableValue { get { return string.IsNullOrEmpty(Text) ? (decimal?)null : Value; } set { if (value == null) Text = ""; else Value = Math.Max(Minimum, Math.Min(Maximum, value.Value)); } }
     public RadSpinEditor SpinElement { get { return this; } }
     protected override void OnValueChanged(EventArgs e)
     {
@@ -323,6 +336,10 @@ namespace Telerik.WinControls.UI
       box.Validated += (s, e) => OnValidated(e);
     }
     public BrowseEditorDialogType DialogType { get; set; }
+    public RadBrowseEditor BrowseElement { get { return this; } }
+    readonly RadTextBoxElement textElement = new RadTextBoxElement();
+    public RadTextBoxItem TextBoxItem { get { textElement.Owner = box; return textElement.TextBoxItem; } }
+    public CommonDialog Dialog { get { return DialogType == BrowseEditorDialogType.FolderBrowserDialog ? (CommonDialog)FolderBrowserDialog : DialogType == BrowseEditorDialogType.SaveFileDialog ? SaveFileDialog : OpenFileDialog; } }
     public bool ReadOnly { get { return box.ReadOnly; } set { box.ReadOnly = value; button.Enabled = !value; } }
     public string Value
     {
@@ -368,6 +385,10 @@ namespace Telerik.WinControls.UI
     public bool ShowProgressIndicators { get; set; }
     public bool Hatch { get; set; }
     public bool Dash { get; set; }
+    public int StepWidth { get; set; }
+    public int SweepAngle { get; set; }
+    public int SeparatorWidth { get; set; }
+    public Size ImageScalingSize { get; set; }
     [Browsable(true)] public override string Text { get { return base.Text; } set { base.Text = value; } }
     // common
     readonly RadHost host; public RootRadElement RootElement { get { return host.Root; } } public RadElement GetChildAt(int i) { return host.Root.GetChildAt(i); }
@@ -383,6 +404,8 @@ namespace Telerik.WinControls.UI
     public void StartWaiting() { IsWaiting = true; MarqueeAnimationSpeed = 30; }
     public void StopWaiting() { IsWaiting = false; MarqueeAnimationSpeed = 0; }
     public string ThemeName { get; set; }
+    public Size WaitingIndicatorSize { get; set; }
+    public RootRadElement RootElement { get; } = new RootRadElement();
     public void BeginInit() { } public void EndInit() { }
   }
 
@@ -394,6 +417,7 @@ namespace Telerik.WinControls.UI
     public new float Maximum { get { return base.Maximum; } set { base.Maximum = (int)value; } }
     public new TickStyles TickStyle { get { return (TickStyles)base.TickStyle; } set { base.TickStyle = (TickStyle)value; } }
     public bool ShowButtons { get; set; }
+    public Size ThumbSize { get; set; }
     public int LargeTickFrequency { get { return LargeChange; } set { LargeChange = value; } }
     public int SmallTickFrequency { get { return SmallChange; } set { SmallChange = value; } }
     // common

@@ -105,6 +105,8 @@ namespace Telerik.WinControls
     }
     public bool Visible { get { return visibility == ElementVisibility.Visible; } set { Visibility = value ? ElementVisibility.Visible : ElementVisibility.Collapsed; } }
     protected virtual void OnVisibilityChanged() { }
+    public event EventHandler Click;
+    protected virtual void OnClick(EventArgs e) { Click?.Invoke(this, e); }
     protected virtual void OnEnabledChanged(RadPropertyChangedEventArgs e) { }
     protected virtual Type ThemeEffectiveType { get { return GetType(); } }
     protected internal virtual void OnLoaded() { }
@@ -144,6 +146,7 @@ namespace Telerik.WinControls
     public bool DrawBorder { get; set; }
     public bool DrawFill { get; set; }
     public GradientStyles GradientStyle { get; set; }
+    public static readonly object ForeColorProperty = "ForeColor", BackColorProperty = "BackColor", FontProperty = "Font";
   }
 
   public class RootRadElement : VisualElement
@@ -151,6 +154,12 @@ namespace Telerik.WinControls
     public bool ApplyShapeToControl { get; set; }
     public bool EnableElementShadow { get; set; }
     public Size MinSize2 { get; set; }
+    public Rectangle ControlBounds { get; set; }
+    public Color BorderHighlightColor { get; set; }
+    public Color FocusBorderColor { get; set; }
+    public int FocusBorderWidth { get; set; }
+    public Size DefaultSize { get; set; }
+    public bool UseDefaultDisabledPaint { get; set; }
   }
 
   /// <summary>An element that the user works with: text, click and the native WinForms item that stands for it.</summary>
@@ -158,7 +167,6 @@ namespace Telerik.WinControls
   {
     string text = "";
     ToolStripItem native;
-    public event EventHandler Click;
     public event EventHandler DoubleClick;
     public event EventHandler TextChanged;
     public event MouseEventHandler MouseDown;
@@ -184,7 +192,6 @@ namespace Telerik.WinControls
     public void Focus() { if (native != null && native.Owner != null) native.Select(); }
     public void Select() { Focus(); }
     public virtual void PerformClick() { OnClick(EventArgs.Empty); }
-    protected virtual void OnClick(EventArgs e) { Click?.Invoke(this, e); }
     protected virtual void OnDoubleClick(EventArgs e) { DoubleClick?.Invoke(this, e); }
     protected virtual void OnTextChanged(EventArgs e) { TextChanged?.Invoke(this, e); }
     protected virtual void OnMouseDown(MouseEventArgs e) { MouseDown?.Invoke(this, e); }
@@ -344,6 +351,7 @@ namespace Telerik.WinControls.Primitives
     public float TopWidth { get; set; }
     public float RightWidth { get; set; }
     public float BottomWidth { get; set; }
+    public float Width { get { return BorderWidth; } set { BorderWidth = value; } }
     public Color ForeColor2 { get; set; }
   }
   public class FillPrimitive : BasePrimitive
@@ -357,11 +365,11 @@ namespace Telerik.WinControls.Primitives
 }
 
 namespace Telerik.WinControls.Layouts { public class StackLayoutPanel : RadElement { public Orientation Orientation { get; set; } } }
-namespace Telerik.WinControls.Styles { }
-namespace Telerik.WinControls.Themes { }
-namespace Telerik.WinControls.RadDock { }
-namespace Telerik.WinControls.RadForm { }
-namespace Telerik.WinControls.GridView { }
-namespace Telerik.WinControls.Export { }
-namespace Telerik.WinControls.UI.Gallery { }
-namespace Telerik.Charting { }
+// Namespaces that files import without using a type of them (a namespace exists only with a type in it).
+namespace Telerik.WinControls.Styles { internal static class NamespaceMarker { } }
+namespace Telerik.WinControls.Themes { internal static class NamespaceMarker { } }
+namespace Telerik.WinControls.RadDock { internal static class NamespaceMarker { } }
+namespace Telerik.WinControls.RadForm { internal static class NamespaceMarker { } }
+namespace Telerik.WinControls.GridView { internal static class NamespaceMarker { } }
+namespace Telerik.WinControls.UI.Gallery { internal static class NamespaceMarker { } }
+namespace Telerik.Charting { internal static class NamespaceMarker { } }

@@ -93,6 +93,7 @@ namespace Telerik.WinControls.UI
     public bool AutoCompleteSuggest { get; set; }
     public RadListDataItemCollection Items { get { return Owner.Items; } }
     public int ItemHeight { get; set; }
+    public RadListDataItem FindItemExact(string text, bool caseSensitive) { return Owner.FindItemExact(text, caseSensitive); }
     public object SelectedValue { get { return Owner.SelectedValue; } set { Owner.SelectedValue = value; } }
     public int SelectedIndex { get { return Owner.SelectedIndex; } set { Owner.SelectedIndex = value; } }
   }
@@ -136,6 +137,12 @@ namespace Telerik.WinControls.UI
       }
     }
     public string NullText { get; set; }
+    public string AutoCompleteValueMember { get; set; }
+    public string AutoCompleteDisplayMember { get; set; }
+    public IList<RadListDataItem> SelectedItems { get { List<RadListDataItem> l = new List<RadListDataItem>(); if (SelectedItem != null) l.Add(SelectedItem); return l; } }
+    public void Rebind() { object ds = DataSource; DataSource = null; DataSource = ds; }
+    object lastValue;
+    protected override void OnSelectedValueChanged(EventArgs e) { object now = SelectedValue; ValueChangedEventArgs a = new ValueChangedEventArgs(lastValue, now); lastValue = now; base.OnSelectedValueChanged(a); }
     public SortStyle SortStyle { get { return Sorted ? SortStyle.Ascending : SortStyle.None; } set { Sorted = value != SortStyle.None; } }
     public bool ShowImageInEditorArea { get; set; }
     public bool ReadOnly { get { return !Enabled; } set { Enabled = !value; } }

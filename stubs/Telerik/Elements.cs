@@ -28,6 +28,8 @@ namespace Telerik.WinControls.UI
     public bool ShowHorizontalLine { get; set; }
     public bool EnableImageTransparency { get; set; }
     public ImageLayout ImageLayout { get; set; }
+    public int NumberOfColors { get; set; }
+    public static readonly object NumberOfColorsProperty = "NumberOfColors", DrawFillProperty = "DrawFill", TextAlignmentProperty = "TextAlignment";
   }
   public enum BorderBoxStyle { SingleBorder, FourBorders, OuterInnerBorders }
 
@@ -56,11 +58,11 @@ namespace Telerik.WinControls.UI
     public BorderPrimitive Border { get; } = new BorderPrimitive();
     public FillPrimitive Fill { get; } = new FillPrimitive();
   }
-  public class RadTextBoxItem : RadItem
+  public class RadTextBoxItem : RadHostItem
   {
     readonly RadTextBoxElement owner;
-    internal RadTextBoxItem(RadTextBoxElement owner) { this.owner = owner; }
-    public TextBoxBase HostedControl { get { return owner.Owner; } }
+    internal RadTextBoxItem(RadTextBoxElement owner) : base(null) { this.owner = owner; }
+    public new TextBoxBase HostedControl { get { return owner.Owner; } }
     public string NullText { get { return owner.NullText; } set { owner.NullText = value; } }
     public bool ReadOnly { get { return owner.Owner != null && owner.Owner.ReadOnly; } set { if (owner.Owner != null) owner.Owner.ReadOnly = value; } }
     public override string Text { get { return owner.Owner?.Text ?? ""; } set { if (owner.Owner != null) owner.Owner.Text = value; } }
@@ -125,6 +127,19 @@ namespace Telerik.WinControls.UI
     public int Minimum { get { return Owner?.Minimum ?? 0; } set { if (Owner != null) Owner.Minimum = value; } }
     public int Maximum { get { return Owner?.Maximum ?? 100; } set { if (Owner != null) Owner.Maximum = value; } }
     public int Step { get; set; }
+    public int StepWidth { get; set; }
+    public int SweepAngle { get; set; }
+    public int SeparatorNumberOfColors { get; set; }
+    public float SeparatorGradientPercentage1 { get; set; }
+    public float SeparatorGradientPercentage2 { get; set; }
+    public float SeparatorGradientAngle { get; set; }
+    public Color SeparatorColor1 { get; set; }
+    public Color SeparatorColor2 { get; set; }
+    public Color SeparatorColor3 { get; set; }
+    public Color SeparatorColor4 { get; set; }
+    public bool DrawText { get; set; }
+    public System.Drawing.Text.TextRenderingHint DisabledTextRenderingHint { get; set; }
+    public Size DefaultSize { get; set; }
     public bool ShowProgressIndicators { get; set; }
     public LightVisualElement IndicatorElement1 { get; } = new LightVisualElement();
     public LightVisualElement TextElement { get; } = new LightVisualElement();

@@ -56,8 +56,9 @@ namespace Telerik.WinControls.UI.Data
   }
   public class ValueChangedEventArgs : EventArgs
   {
-    public ValueChangedEventArgs(object value) { Value = value; }
-    public object Value { get; private set; }
+    public ValueChangedEventArgs(object oldValue, object newValue) { OldValue = oldValue; NewValue = newValue; }
+    public object OldValue { get; private set; }
+    public object NewValue { get; private set; }
   }
 }
 

@@ -235,6 +235,8 @@ namespace Telerik.WinControls.UI
     public bool BeginEdit() { return Grid.BeginEdit(true); }
     public bool EndEdit() { return Grid.EndEdit(); }
     public bool CancelEdit() { return Grid.CancelEdit(); }
+    public void CloseEditor() { Grid.EndEdit(); }
+    public int RowCount { get { return Rows.Count; } }
     public void ClearSelection() { Grid.ClearSelection(); }
     public void SelectAll() { Grid.SelectAll(); }
     public void BestFitColumns() { template.BestFitColumns(); }
@@ -320,7 +322,7 @@ namespace Telerik.WinControls.UI
     public event EventHandler SelectionChanged;
     public event GridViewCellEventHandler CellClick;
     public event GridViewCellEventHandler CellDoubleClick;
-    public event GridViewCellEventHandler CommandCellClick;
+    public event CommandCellClickEventHandler CommandCellClick;
     public event GridViewCellCancelEventHandler CellBeginEdit;
     public event GridViewCellEventHandler CellEndEdit;
     public event GridViewCellEventHandler CellEditorInitialized;
@@ -459,6 +461,8 @@ namespace Telerik.WinControls.UI
     }
   }
   public class GridDataRowElement : GridRowElement { public GridDataRowElement(GridViewRowInfo row) : base(row) { } }
+  public class GridNewRowElement : GridRowElement { public GridNewRowElement(GridViewRowInfo row) : base(row) { } }
+  public delegate void CommandCellClickEventHandler(object sender, GridViewCellEventArgs e);
 
   // --- event arguments
   public delegate void CellFormattingEventHandler(object sender, CellFormattingEventArgs e);
@@ -644,6 +648,7 @@ namespace Telerik.WinControls.Data
     public FilterOperator Operator { get; set; }
     public object Value { get; set; }
     public bool IsFilterEditor { get; set; }
+    public string Expression { get { return ToRowFilter(n => n); } }
     public virtual string ToRowFilter(Func<string, string> field)
     {
       string f = "[" + field(PropertyName) + "]";
@@ -723,6 +728,7 @@ namespace Telerik.WinControls.Data
   public class GroupDescriptor
   {
     public GroupDescriptor() { }
+    public GroupDescriptor(SortDescriptor[] names) { foreach (SortDescriptor d in names) GroupNames.Add(d); }
     public GroupDescriptor(string propertyName) { GroupNames.Add(new SortDescriptor(propertyName, ListSortDirection.Ascending)); }
     public SortDescriptorCollection GroupNames { get; } = new SortDescriptorCollection();
   }

@@ -133,8 +133,28 @@ namespace Telerik.WinControls.UI
     readonly RadItemOwnerCollection items = new RadItemOwnerCollection();
     public RadDropDownMenu() { MenuItems.Bind(items, base.Items, this); }
     public RadDropDownMenu(RadElement owner) : this() { }
+    public event CancelEventHandler DropDownOpening { add { Opening += value; } remove { Opening -= value; } }
     public new RadItemOwnerCollection Items { get { return items; } }
     public string ThemeName { get; set; }
+    // Pop-up looks: kept as values.
+    public AlignmentCorrectionMode HorizontalAlignmentCorrectionMode { get; set; }
+    public AlignmentCorrectionMode VerticalAlignmentCorrectionMode { get; set; }
+    public bool RollOverItemSelection { get; set; }
+    public bool ProcessKeyboard { get; set; }
+    public new Size Minimum { get; set; }
+    public new Size Maximum { get; set; }
+    public SizeF LastShowDpiScaleFactor { get; set; }
+    public FitToScreenModes FitToScreenMode { get; set; }
+    public FadeAnimationType FadeAnimationType { get; set; }
+    public float FadeAnimationSpeed { get; set; }
+    public int FadeAnimationFrames { get; set; }
+    public bool EnableAeroEffects { get; set; }
+    public RadEasingType EasingType { get; set; }
+    public new bool DropShadow { get; set; }
+    public RadDirection DropDownAnimationDirection { get; set; }
+    public PopupAnimationTypes AnimationType { get; set; }
+    public int AnimationFrames { get; set; }
+    public bool AnimationEnabled { get; set; }
     public new void Show(Control control, Point location) { base.Show(control, location); }
     public void Show(Control control, int x, int y) { base.Show(control, new Point(x, y)); }
     public new void Show(Point screenLocation) { base.Show(screenLocation); }
@@ -142,6 +162,11 @@ namespace Telerik.WinControls.UI
     public void ClosePopup(RadPopupCloseReason reason) { Close(); }
     IHierarchicalItem IHierarchicalItem.HierarchyParent { get { return null; } }
   }
+  public enum AlignmentCorrectionMode { None, Smooth, SnapToEdges, SnapToOuterEdges }
+  [Flags] public enum FitToScreenModes { None = 0, FitWidth = 1, FitHeight = 2 }
+  public enum FadeAnimationType { None, FadeIn, FadeOut }
+  public enum RadDirection { Left, Right, Up, Down }
+  [Flags] public enum PopupAnimationTypes { None = 0, Fade = 1, Easing = 2 }
   public enum RadPopupCloseReason { Mouse, Keyboard, CloseCalled, AppFocusChange }
 
   public class RadContextMenu : Component

@@ -1,0 +1,340 @@
+// Stand-in for Telerik UI for WinForms: RadPanorama tiles (buttons on a flowing ToolStrip), RadLayoutControl
+// (controls placed at their items' bounds, scaled to the control), RadWizard (pages with Back / Next / Finish)
+// and grid export (CSV, HTML table, SpreadsheetML) written from the grid's rows.
+using System;
+using System.Collections.Generic;
+using System.ComponentModel;
+using System.Drawing;
+using System.IO;
+using System.Linq;
+using System.Text;
+using System.Windows.Forms;
+
+namespace Telerik.WinControls.UI
+{
+  public class RadTileElement : LightVisualElement
+  {
+    public int Row { get; set; }
+    public int Column { get { return (Parent as TileGroupElement)?.Items.IndexOf(this) ?? columnValue; } set { columnValue = value; } }
+    int columnValue;
+    public int RowSpan { get; set; } = 1;
+    public int ColSpan { get; set; } = 1;
+    public override Image Image { get { return base.Image; } set { base.Image = value; if (HasNative) Native.Image = value; } }
+    protected override ToolStripItem CreateNative()
+    {
+      return new ToolStripButton { AutoSize = false, Size = new Size(140, 110), TextImageRelation = TextImageRelation.ImageAboveText, ImageScaling = ToolStripItemImageScaling.None, Image = Image, Margin = new Padding(6) };
+    }
+  }
+  public class RadLiveTileElement : RadTileElement { }
+  public class TileGroupElement : LightVisualElement
+  {
+    internal RadPanoramaElement Owner;
+    public TileGroupElement()
+    {
+      Items.Inserted = (i, item) => { item.Parent = this; Owner?.Rebuild(); };
+      Items.Removed = item => Owner?.Rebuild();
+    }
+    public RadItemOwnerCollection Items { get; } = new RadItemOwnerCollection();
+    public int RowsCount { get; set; }
+    public Size CellSize { get; set; }
+  }
+  public class TileDragDropService
+  {
+    public TileDragDropService(RadElement owner) { Owner = owner; }
+    public RadElement Owner { get; private set; }
+    protected virtual void OnStopped() { }
+    protected virtual void OnStarted() { }
+  }
+  public class LayoutPanel2 : RadElement { }
+  public class RadPanoramaElement : LightVisualElement
+  {
+    internal readonly ToolStrip Strip = new ToolStrip { Dock = DockStyle.Fill, LayoutStyle = ToolStripLayoutStyle.Flow, GripStyle = ToolStripGripStyle.Hidden, BackColor = Color.Transparent, RenderMode = ToolStripRenderMode.System };
+    public RadPanoramaElement()
+    {
+      Groups.Inserted = (i, g) => { if (g is TileGroupElement t) t.Owner = this; Rebuild(); };
+      Groups.Removed = g => Rebuild();
+      Items.Inserted = (i, g) => Rebuild(); Items.Removed = g => Rebuild();
+    }
+    public RadItemOwnerCollection Groups { get; } = new RadItemOwnerCollection();
+    public RadItemOwnerCollection Items { get; } = new RadItemOwnerCollection();
+    public RadElement GroupLayout { get; } = new RadElement();
+    public TileDragDropService DragDropService { get; set; }
+    public bool ShowGroups { get; set; }
+    public int RowsCount { get; set; }
+    public Size CellSize { get; set; }
+    internal void Rebuild()
+    {
+      Strip.SuspendLayout(); Strip.Items.Clear();
+      foreach (RadItem g in Groups) if (g is TileGroupElement t && t.Visibility == ElementVisibility.Visible) foreach (RadItem i in t.Items) Strip.Items.Add(i.Native);
+      foreach (RadItem i in Items) Strip.Items.Add(i.Native);
+      Strip.ResumeLayout();
+    }
+  }
+  /// <summary>Tiles over a ToolStrip laid out as a flow.</summary>
+  public class RadPanorama : RadControl
+  {
+    RadPanoramaElement element;
+    public RadPanorama() { }
+    protected virtual RadPanoramaElement CreatePanoramaElement() { return new RadPanoramaElement(); }
+    public RadPanoramaElement PanoramaElement { get { if (element == null) { element = CreatePanoramaElement(); Controls.Add(element.Strip); } return element; } }
+    protected override void CreateChildItems(RadElement parent) { parent.Children.Add(PanoramaElement); }
+    public RadItemOwnerCollection Groups { get { return PanoramaElement.Groups; } }
+    public RadItemOwnerCollection Items { get { return PanoramaElement.Items; } }
+    public bool ShowGroups { get { return PanoramaElement.ShowGroups; } set { PanoramaElement.ShowGroups = value; } }
+    public int RowsCount { get { return PanoramaElement.RowsCount; } set { PanoramaElement.RowsCount = value; } }
+    public Size CellSize { get { return PanoramaElement.CellSize; } set { PanoramaElement.CellSize = value; } }
+    public bool AllowDragDrop { get; set; }
+    public bool EnableZooming { get; set; }
+    public ScrollBarAlignment ScrollBarAlignment { get; set; }
+    public int ScrollBarThickness { get; set; }
+    public bool ScrollingBackground { get; set; }
+    public Image PanelImage { get { return BackgroundImage; } set { BackgroundImage = value; } }
+  }
+  public enum ScrollBarAlignment { Top, Bottom }
+
+  // ---------------- layout control
+  public class LayoutControlItemBase : LightVisualElement
+  {
+    internal RadLayoutControl Owner;
+    Rectangle bounds;
+    public new Rectangle Bounds { get { return bounds; } set { bounds = value; Owner?.PerformLayout(); } }
+    protected override void OnTextChanged(EventArgs e) { base.OnTextChanged(e); Owner?.Invalidate(); }
+  }
+  public class LayoutControlItem : LayoutControlItemBase
+  {
+    public Control AssociatedControl { get; set; }
+    public LayoutItemTextPosition TextPosition { get; set; }
+    public int TextSizeMode2 { get; set; }
+    public float TextProportionalSize { get; set; }
+    public int TextFixedSize { get; set; }
+  }
+  public enum LayoutItemTextPosition { Left, Top, Right, Bottom }
+  public class LayoutControlLabelItem : LayoutControlItemBase { }
+  public class LayoutControlSeparatorItem : LayoutControlItemBase { }
+  public class LayoutControlSplitterItem : LayoutControlItemBase { }
+  public class LayoutControlGroupItem : LayoutControlItemBase { public RadItemOwnerCollection Items { get; } = new RadItemOwnerCollection(); }
+  /// <summary>Places each item's control (and paints each label) at the item's bounds, scaled to the control.</summary>
+  public class RadLayoutControl : RadControl
+  {
+    public RadLayoutControl()
+    {
+      Items.Inserted = (i, item) => { if (item is LayoutControlItemBase b) b.Owner = this; PerformLayout(); };
+      Items.Removed = item => PerformLayout();
+      SetStyle(ControlStyles.ResizeRedraw, true);
+    }
+    public RadItemOwnerCollection Items { get; } = new RadItemOwnerCollection();
+    public bool AllowCustomize { get; set; }
+    public bool DrawBorder { get; set; }
+    IEnumerable<LayoutControlItemBase> All { get { return Items.OfType<LayoutControlItemBase>(); } }
+    SizeF Scale2 { get { Rectangle ext = All.Select(i => i.Bounds).Aggregate(Rectangle.Empty, Rectangle.Union); return ext.Width <= 0 || ext.Height <= 0 ? new SizeF(1, 1) : new SizeF((float)ClientSize.Width / ext.Right, (float)ClientSize.Height / ext.Bottom); } }
+    Rectangle Scaled(Rectangle r, SizeF s) { return new Rectangle((int)(r.X * s.Width), (int)(r.Y * s.Height), (int)(r.Width * s.Width), (int)(r.Height * s.Height)); }
+    protected override void OnLayout(LayoutEventArgs e)
+    {
+      base.OnLayout(e);
+      SizeF s = Scale2;
+      foreach (LayoutControlItem i in All.OfType<LayoutControlItem>())
+        if (i.AssociatedControl != null && !i.Bounds.IsEmpty)
+        {
+          if (i.AssociatedControl.Parent != this) Controls.Add(i.AssociatedControl);
+          i.AssociatedControl.Bounds = Scaled(i.Bounds, s); i.AssociatedControl.Visible = i.Visibility == ElementVisibility.Visible;
+        }
+    }
+    protected override void OnPaint(PaintEventArgs e)
+    {
+      base.OnPaint(e);
+      SizeF s = Scale2;
+      foreach (LayoutControlItemBase i in All)
+        if (!(i is LayoutControlItem c && c.AssociatedControl != null) && i.Visibility == ElementVisibility.Visible && !string.IsNullOrEmpty(i.Text))
+          TextRenderer.DrawText(e.Graphics, i.Text, i.Font ?? Font, Scaled(i.Bounds, s), i.ForeColor.IsEmpty ? ForeColor : i.ForeColor, TextFormatFlags.VerticalCenter | TextFormatFlags.WordBreak);
+    }
+  }
+
+  // ---------------- wizard
+  public class WizardPage : LightVisualElement
+  {
+    public Panel ContentArea { get; set; }
+    public string Title { get; set; }
+    public string Header { get; set; }
+    public bool CustomizePageHeader { get; set; }
+  }
+  public class WizardCommandArea : LightVisualElement
+  {
+    readonly RadWizard owner;
+    internal WizardCommandArea(RadWizard owner) { this.owner = owner; }
+    public RadButtonElement NextButton { get { return owner.NextButton; } }
+    public RadButtonElement BackButton { get { return owner.BackButton; } }
+    public RadButtonElement FinishButton { get { return owner.FinishButton; } }
+    public RadButtonElement CancelButton { get { return owner.CancelButton; } }
+    public RadButtonElement HelpButton { get { return owner.HelpButton; } }
+  }
+  public delegate void SelectedPageChangedEventHandler(object sender, SelectedPageChangedEventArgs e);
+  public delegate void SelectedPageChangingEventHandler(object sender, SelectedPageChangingEventArgs e);
+  public delegate void WizardCancelEventHandler(object sender, WizardCancelEventArgs e);
+  public class WizardCancelEventArgs : CancelEventArgs { }
+  public class SelectedPageChangedEventArgs : EventArgs
+  {
+    public SelectedPageChangedEventArgs(WizardPage oldPage, WizardPage newPage) { SelectedPage = oldPage; NewPage = newPage; }
+    public WizardPage SelectedPage { get; private set; }
+    public WizardPage NewPage { get; private set; }
+  }
+  public class SelectedPageChangingEventArgs : CancelEventArgs
+  {
+    public SelectedPageChangingEventArgs(WizardPage page, WizardPage nextPage) { SelectedPage = page; NextPage = nextPage; }
+    public WizardPage SelectedPage { get; private set; }
+    public WizardPage NextPage { get; private set; }
+  }
+  public enum WizardMode { Wizard97, Aero }
+  /// <summary>Pages (each a panel) shown one at a time with the command buttons below.</summary>
+  public class RadWizard : RadControl
+  {
+    readonly Label title = new Label { Dock = DockStyle.Top, Height = 36, Font = new Font(SystemFonts.DefaultFont.FontFamily, 11, FontStyle.Bold), Padding = new Padding(8, 8, 0, 0) };
+    readonly ToolStrip commands = new ToolStrip { Dock = DockStyle.Bottom, GripStyle = ToolStripGripStyle.Hidden, RightToLeft = RightToLeft.Yes };
+    WizardPage selected;
+    public event WizardCancelEventHandler Next, Previous;
+    public event EventHandler Finish, Cancel, Help;
+    public event SelectedPageChangedEventHandler SelectedPageChanged;
+    public event SelectedPageChangingEventHandler SelectedPageChanging;
+    public RadWizard()
+    {
+      Controls.Add(title); Controls.Add(commands);
+      foreach (RadButtonElement b in new[] { CancelButton, FinishButton, NextButton, BackButton, HelpButton }) commands.Items.Add(b.Native);
+      HelpButton.Text = "Help"; BackButton.Text = "< Back"; NextButton.Text = "Next >"; FinishButton.Text = "Finish"; CancelButton.Text = "Cancel";
+      NextButton.Click += (s, e) => { WizardCancelEventArgs a = new WizardCancelEventArgs(); Next?.Invoke(this, a); if (!a.Cancel) SelectNextPage(); };
+      BackButton.Click += (s, e) => { WizardCancelEventArgs a = new WizardCancelEventArgs(); Previous?.Invoke(this, a); if (!a.Cancel) SelectPreviousPage(); };
+      FinishButton.Click += (s, e) => Finish?.Invoke(this, e);
+      CancelButton.Click += (s, e) => Cancel?.Invoke(this, e);
+      HelpButton.Click += (s, e) => Help?.Invoke(this, e);
+      Pages.Inserted = (i, p) => { if (selected == null) SelectedPage = (WizardPage)p; else Show(); };
+    }
+    public RadItemOwnerCollection Pages { get; } = new RadItemOwnerCollection();
+    public RadButtonElement BackButton { get; } = new WizardButton();
+    public RadButtonElement NextButton { get; } = new WizardButton();
+    public RadButtonElement FinishButton { get; } = new WizardButton();
+    public RadButtonElement CancelButton { get; } = new WizardButton();
+    public RadButtonElement HelpButton { get; } = new WizardButton();
+    public WizardCommandArea CommandArea { get { return new WizardCommandArea(this); } }
+    public WizardPage WelcomePage { get; set; }
+    public WizardPage CompletionPage { get; set; }
+    public WizardMode Mode { get; set; }
+    public bool EnableAeroStyle { get; set; }
+    public Image PageHeaderIcon { get; set; }
+    public bool HideWelcomeImage { get; set; }
+    public bool HideCompletionImage { get; set; }
+    public WizardPage SelectedPage
+    {
+      get { return selected; }
+      set
+      {
+        if (value == selected) return;
+        if (SelectedPageChanging != null) { SelectedPageChangingEventArgs a = new SelectedPageChangingEventArgs(selected, value); SelectedPageChanging(this, a); if (a.Cancel) return; }
+        WizardPage old = selected; selected = value; Show();
+        SelectedPageChanged?.Invoke(this, new SelectedPageChangedEventArgs(old, value));
+      }
+    }
+    void Show()
+    {
+      foreach (WizardPage p in Pages.OfType<WizardPage>())
+        if (p.ContentArea != null) { if (p.ContentArea.Parent != this) Controls.Add(p.ContentArea); p.ContentArea.Dock = DockStyle.Fill; p.ContentArea.Visible = p == selected; if (p == selected) p.ContentArea.BringToFront(); }
+      title.Text = selected?.Title ?? "";
+      int i = Pages.IndexOf(selected);
+      BackButton.Enabled = i > 0; NextButton.Enabled = i >= 0 && i < Pages.Count - 1;
+    }
+    public void SelectNextPage() { int i = Pages.IndexOf(selected); if (i + 1 < Pages.Count) SelectedPage = (WizardPage)Pages[i + 1]; }
+    public void SelectPreviousPage() { int i = Pages.IndexOf(selected); if (i > 0) SelectedPage = (WizardPage)Pages[i - 1]; }
+    class WizardButton : RadButtonElement { protected override ToolStripItem CreateNative() { return new ToolStripButton { DisplayStyle = ToolStripItemDisplayStyle.Text }; } }
+  }
+}
+
+namespace Telerik.WinControls.UI.Export
+{
+  public enum HiddenOption { DoNotExport, ExportAlways, ExportAsHidden }
+  public enum SummariesOption { ExportAll, ExportOnlyTop, ExportOnlyBottom, DoNotExport }
+  public enum ExcelMaxRows { _65536, _1048576 }
+  public enum ExportImageOption { None, ExportInHtml }
+
+  /// <summary>Common part of the grid exports: the visible (or all) columns and the rows of the grid.</summary>
+  public abstract class GridExportBase
+  {
+    protected readonly RadGridView Grid;
+    protected GridExportBase(RadGridView grid) { Grid = grid; }
+    public HiddenOption HiddenColumnOption { get; set; } = HiddenOption.DoNotExport;
+    public HiddenOption HiddenRowOption { get; set; } = HiddenOption.DoNotExport;
+    public SummariesOption SummariesExportOption { get; set; }
+    public bool ExportVisualSettings { get; set; }
+    public string SheetName { get; set; } = "Sheet1";
+    public ExcelMaxRows SheetMaxRows { get; set; }
+    public Encoding Encoding { get; set; } = Encoding.UTF8;
+    public string FileExtension { get; set; }
+    protected List<GridViewDataColumn> Columns { get { return Grid.Columns.Where(c => c.IsVisible || HiddenColumnOption != HiddenOption.DoNotExport).OrderBy(c => c.Native.DisplayIndex).ToList(); } }
+    protected IEnumerable<GridViewRowInfo> Rows { get { return Grid.Rows.Where(r => r.IsVisible || HiddenRowOption != HiddenOption.DoNotExport); } }
+    protected static string Text(GridViewRowInfo r, GridViewDataColumn c)
+    {
+      object v = r.Cells[c.Name].Value;
+      if (v == null || v == DBNull.Value) return "";
+      string f = c.Native.DefaultCellStyle.Format;
+      return v is IFormattable x && !string.IsNullOrEmpty(f) ? x.ToString(f, null) : Convert.ToString(v);
+    }
+    public abstract void RunExport(string fileName);
+  }
+  public class ExportToCSV : GridExportBase
+  {
+    public ExportToCSV(RadGridView grid) : base(grid) { }
+    public string Separator { get; set; } = ";";
+    static string Quote(string s, string sep) { return s.Contains(sep) || s.Contains("\"") || s.Contains("\n") ? "\"" + s.Replace("\"", "\"\"") + "\"" : s; }
+    public override void RunExport(string fileName)
+    {
+      List<GridViewDataColumn> cols = Columns;
+      StringBuilder sb = new StringBuilder();
+      sb.AppendLine(string.Join(Separator, cols.Select(c => Quote(c.HeaderText ?? "", Separator))));
+      foreach (GridViewRowInfo r in Rows) sb.AppendLine(string.Join(Separator, cols.Select(c => Quote(Text(r, c), Separator))));
+      File.WriteAllText(fileName, sb.ToString(), Encoding);
+    }
+  }
+  public class ExportToHTML : GridExportBase
+  {
+    public ExportToHTML(RadGridView grid) : base(grid) { }
+    public bool AutoSizeColumns { get; set; }
+    public ExportImageOption ImageOption { get; set; }
+    static string H(string s) { return System.Net.WebUtility.HtmlEncode(s); }
+    public override void RunExport(string fileName)
+    {
+      List<GridViewDataColumn> cols = Columns;
+      StringBuilder sb = new StringBuilder("<html><head><meta charset=\"utf-8\"><title>" + H(SheetName) + "</title></head><body><table border=\"1\">\n<tr>");
+      foreach (GridViewDataColumn c in cols) sb.Append("<th>" + H(c.HeaderText ?? "") + "</th>");
+      sb.Append("</tr>\n");
+      foreach (GridViewRowInfo r in Rows) { sb.Append("<tr>"); foreach (GridViewDataColumn c in cols) sb.Append("<td>" + H(Text(r, c)) + "</td>"); sb.Append("</tr>\n"); }
+      sb.Append("</table></body></html>");
+      File.WriteAllText(fileName, sb.ToString(), Encoding.UTF8);
+    }
+  }
+  /// <summary>Excel 2003 XML (SpreadsheetML) workbook.</summary>
+  public class ExportToExcelML : GridExportBase
+  {
+    public ExportToExcelML(RadGridView grid) : base(grid) { }
+    static string X(string s) { return System.Security.SecurityElement.Escape(s); }
+    public override void RunExport(string fileName)
+    {
+      List<GridViewDataColumn> cols = Columns;
+      StringBuilder sb = new StringBuilder("<?xml version=\"1.0\"?>\n<Workbook xmlns=\"urn:schemas-microsoft-com:office:spreadsheet\" xmlns:ss=\"urn:schemas-microsoft-com:office:spreadsheet\">\n");
+      sb.Append("<Worksheet ss:Name=\"" + X(string.IsNullOrEmpty(SheetName) ? "Sheet1" : SheetName) + "\"><Table>\n<Row>");
+      foreach (GridViewDataColumn c in cols) sb.Append("<Cell><Data ss:Type=\"String\">" + X(c.HeaderText ?? "") + "</Data></Cell>");
+      sb.Append("</Row>\n");
+      int max = SheetMaxRows == ExcelMaxRows._65536 ? 65535 : 1048575, n = 0;
+      foreach (GridViewRowInfo r in Rows)
+      {
+        if (++n > max) break;
+        sb.Append("<Row>");
+        foreach (GridViewDataColumn c in cols)
+        {
+          object v = r.Cells[c.Name].Value;
+          bool num = v is int || v is long || v is decimal || v is double || v is float || v is short;
+          sb.Append("<Cell><Data ss:Type=\"" + (num ? "Number" : "String") + "\">" + X(num ? Convert.ToString(v, System.Globalization.CultureInfo.InvariantCulture) : Text(r, c)) + "</Data></Cell>");
+        }
+        sb.Append("</Row>\n");
+      }
+      sb.Append("</Table></Worksheet></Workbook>");
+      File.WriteAllText(fileName, sb.ToString(), Encoding.UTF8);
+    }
+  }
+}
+namespace Telerik.ReportViewer.WinForms { internal static class NamespaceMarker { } }
