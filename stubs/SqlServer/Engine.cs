@@ -262,7 +262,7 @@ namespace SqlServerStandIn
             foreach (var c in def.ColumnDefinitions)
             {
                 string cn = c.ColumnIdentifier.Value;
-                if (c.ComputedColumnExpression != null) continue;
+                if (c.ComputedColumnExpression != null) { parts.Add(Translator.Q(cn) + " AS (" + tr.Emit(c.ComputedColumnExpression) + ")"); continue; }
                 var sb = new StringBuilder(Translator.Q(cn) + " ");
                 var t = SqlType.Parse(TypeText(c.DataType));
                 if (c.IdentityOptions != null) { identity = cn; sb.Append("INTEGER PRIMARY KEY AUTOINCREMENT"); }

@@ -1,4 +1,4 @@
-// Stands in for SQL Server: a TDS server on 127.0.0.1 for System.Data.SqlClient, storing each database in a SQLite file.
+// Stands in for SQL Server: a TDS server on 127.0.0.1 for System.Data.SqlClient, storing each database in a SQLite file (see README.md).
 //
 // Build and start (from the repository root):
 //   dotnet run --project stubs/SqlServer -- --port 14330 --data /tmp/sqldata --user sa --password 'BusinessFile!2026'
