@@ -188,16 +188,20 @@ namespace SqlServerStandIn
                         return "INSERT INTO " + Emit(ins.Target) + (ins.Columns.Count > 0 ? " (" + string.Join(", ", ins.Columns.Select(c => Q(c.MultiPartIdentifier.Identifiers.Last().Value))) + ") " : " ") + (src ?? Emit(ins.InsertSource));
                     }
                 case DeleteSpecification del:
-                    if (del.FromClause != null) return "DELETE FROM " + Emit(del.Target) + " WHERE rowid IN (SELECT " + TargetAlias(del.Target, del.FromClause) + ".rowid " + Emit(del.FromClause) + " " + Emit(del.WhereClause) + ")";
+                    if (del.FromClause != null)
+                    {
+                        string alias = TargetAlias(del.Target, del.FromClause), real = RealTable(del.Target, del.FromClause);
+                        return "DELETE FROM " + real + " WHERE rowid IN (SELECT " + alias + ".rowid " + Emit(del.FromClause) + " " + Emit(del.WhereClause) + ")";
+                    }
                     return "DELETE FROM " + Emit(del.Target) + " " + Emit(del.WhereClause);
                 case UpdateSpecification up:
                     if (up.FromClause != null)
                     {
-                        // UPDATE x SET ... FROM t x JOIN ...: rewritten with correlated subqueries on the target's rowid
+                        // UPDATE x SET ... FROM t x JOIN ...: each new value is a subquery on the target row's rowid
                         string alias = TargetAlias(up.Target, up.FromClause), real = RealTable(up.Target, up.FromClause);
-                        string from = Emit(up.FromClause) + " " + Emit(up.WhereClause);
-                        var sets = up.SetClauses.OfType<AssignmentSetClause>().Select(sc => Q(sc.Column.MultiPartIdentifier.Identifiers.Last().Value) + " = (SELECT " + Emit(sc.NewValue) + " " + from + " AND " + alias + ".rowid = " + real + ".rowid)");
-                        return "UPDATE " + real + " SET " + string.Join(", ", sets) + " WHERE rowid IN (SELECT " + alias + ".rowid " + from + ")";
+                        string from = Emit(up.FromClause) + " " + (up.WhereClause != null ? Emit(up.WhereClause) + " AND " : " WHERE ");
+                        var sets = up.SetClauses.OfType<AssignmentSetClause>().Select(sc => Q(sc.Column.MultiPartIdentifier.Identifiers.Last().Value) + " = (SELECT " + Emit(sc.NewValue) + " " + from + alias + ".rowid = __u.rowid)");
+                        return "UPDATE " + real + " AS __u SET " + string.Join(", ", sets) + " WHERE __u.rowid IN (SELECT " + alias + ".rowid " + Emit(up.FromClause) + " " + Emit(up.WhereClause) + ")";
                     }
                     return null;
                 case AssignmentSetClause sc:
