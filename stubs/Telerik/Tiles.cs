@@ -1,6 +1,5 @@
 // Stand-in for Telerik UI for WinForms: RadPanorama tiles (buttons on a flowing ToolStrip), RadLayoutControl
-// (controls placed at their items' bounds, scaled to the control), RadWizard (pages with Back / Next / Finish)
-// and grid export (CSV, HTML table, SpreadsheetML) written from the grid's rows.
+// (controls placed at their items' bounds, scaled to the control), RadWizard (pages with Back / Next / Finish).
 using System;
 using System.Collections.Generic;
 using System.ComponentModel;
@@ -245,96 +244,4 @@ namespace Telerik.WinControls.UI
   }
 }
 
-namespace Telerik.WinControls.UI.Export
-{
-  public enum HiddenOption { DoNotExport, ExportAlways, ExportAsHidden }
-  public enum SummariesOption { ExportAll, ExportOnlyTop, ExportOnlyBottom, DoNotExport }
-  public enum ExcelMaxRows { _65536, _1048576 }
-  public enum ExportImageOption { None, ExportInHtml }
-
-  /// <summary>Common part of the grid exports: the visible (or all) columns and the rows of the grid.</summary>
-  public abstract class GridExportBase
-  {
-    protected readonly RadGridView Grid;
-    protected GridExportBase(RadGridView grid) { Grid = grid; }
-    public HiddenOption HiddenColumnOption { get; set; } = HiddenOption.DoNotExport;
-    public HiddenOption HiddenRowOption { get; set; } = HiddenOption.DoNotExport;
-    public SummariesOption SummariesExportOption { get; set; }
-    public bool ExportVisualSettings { get; set; }
-    public string SheetName { get; set; } = "Sheet1";
-    public ExcelMaxRows SheetMaxRows { get; set; }
-    public Encoding Encoding { get; set; } = Encoding.UTF8;
-    public string FileExtension { get; set; }
-    protected List<GridViewDataColumn> Columns { get { return Grid.Columns.Where(c => c.IsVisible || HiddenColumnOption != HiddenOption.DoNotExport).OrderBy(c => c.Native.DisplayIndex).ToList(); } }
-    protected IEnumerable<GridViewRowInfo> Rows { get { return Grid.Rows.Where(r => r.IsVisible || HiddenRowOption != HiddenOption.DoNotExport); } }
-    protected static string Text(GridViewRowInfo r, GridViewDataColumn c)
-    {
-      object v = r.Cells[c.Name].Value;
-      if (v == null || v == DBNull.Value) return "";
-      string f = c.Native.DefaultCellStyle.Format;
-      return v is IFormattable x && !string.IsNullOrEmpty(f) ? x.ToString(f, null) : Convert.ToString(v);
-    }
-    public abstract void RunExport(string fileName);
-  }
-  public class ExportToCSV : GridExportBase
-  {
-    public ExportToCSV(RadGridView grid) : base(grid) { }
-    public string Separator { get; set; } = ";";
-    static string Quote(string s, string sep) { return s.Contains(sep) || s.Contains("\"") || s.Contains("\n") ? "\"" + s.Replace("\"", "\"\"") + "\"" : s; }
-    public override void RunExport(string fileName)
-    {
-      List<GridViewDataColumn> cols = Columns;
-      StringBuilder sb = new StringBuilder();
-      sb.AppendLine(string.Join(Separator, cols.Select(c => Quote(c.HeaderText ?? "", Separator))));
-      foreach (GridViewRowInfo r in Rows) sb.AppendLine(string.Join(Separator, cols.Select(c => Quote(Text(r, c), Separator))));
-      File.WriteAllText(fileName, sb.ToString(), Encoding);
-    }
-  }
-  public class ExportToHTML : GridExportBase
-  {
-    public ExportToHTML(RadGridView grid) : base(grid) { }
-    public bool AutoSizeColumns { get; set; }
-    public ExportImageOption ImageOption { get; set; }
-    static string H(string s) { return System.Net.WebUtility.HtmlEncode(s); }
-    public override void RunExport(string fileName)
-    {
-      List<GridViewDataColumn> cols = Columns;
-      StringBuilder sb = new StringBuilder("<html><head><meta charset=\"utf-8\"><title>" + H(SheetName) + "</title></head><body><table border=\"1\">\n<tr>");
-      foreach (GridViewDataColumn c in cols) sb.Append("<th>" + H(c.HeaderText ?? "") + "</th>");
-      sb.Append("</tr>\n");
-      foreach (GridViewRowInfo r in Rows) { sb.Append("<tr>"); foreach (GridViewDataColumn c in cols) sb.Append("<td>" + H(Text(r, c)) + "</td>"); sb.Append("</tr>\n"); }
-      sb.Append("</table></body></html>");
-      File.WriteAllText(fileName, sb.ToString(), Encoding.UTF8);
-    }
-  }
-  /// <summary>Excel 2003 XML (SpreadsheetML) workbook.</summary>
-  public class ExportToExcelML : GridExportBase
-  {
-    public ExportToExcelML(RadGridView grid) : base(grid) { }
-    static string X(string s) { return System.Security.SecurityElement.Escape(s); }
-    public override void RunExport(string fileName)
-    {
-      List<GridViewDataColumn> cols = Columns;
-      StringBuilder sb = new StringBuilder("<?xml version=\"1.0\"?>\n<Workbook xmlns=\"urn:schemas-microsoft-com:office:spreadsheet\" xmlns:ss=\"urn:schemas-microsoft-com:office:spreadsheet\">\n");
-      sb.Append("<Worksheet ss:Name=\"" + X(string.IsNullOrEmpty(SheetName) ? "Sheet1" : SheetName) + "\"><Table>\n<Row>");
-      foreach (GridViewDataColumn c in cols) sb.Append("<Cell><Data ss:Type=\"String\">" + X(c.HeaderText ?? "") + "</Data></Cell>");
-      sb.Append("</Row>\n");
-      int max = SheetMaxRows == ExcelMaxRows._65536 ? 65535 : 1048575, n = 0;
-      foreach (GridViewRowInfo r in Rows)
-      {
-        if (++n > max) break;
-        sb.Append("<Row>");
-        foreach (GridViewDataColumn c in cols)
-        {
-          object v = r.Cells[c.Name].Value;
-          bool num = v is int || v is long || v is decimal || v is double || v is float || v is short;
-          sb.Append("<Cell><Data ss:Type=\"" + (num ? "Number" : "String") + "\">" + X(num ? Convert.ToString(v, System.Globalization.CultureInfo.InvariantCulture) : Text(r, c)) + "</Data></Cell>");
-        }
-        sb.Append("</Row>\n");
-      }
-      sb.Append("</Table></Worksheet></Workbook>");
-      File.WriteAllText(fileName, sb.ToString(), Encoding.UTF8);
-    }
-  }
-}
 namespace Telerik.ReportViewer.WinForms { internal static class NamespaceMarker { } }
