@@ -92,6 +92,7 @@ namespace SqlServerStandIn
         SqlError Map(SqliteException e)
         {
             string m = e.Message;
+            if (m.Contains("Conversion failed")) return new SqlError(245, Tail(m));
             if (m.Contains("UNIQUE constraint failed")) return new SqlError(2627, "Violation of PRIMARY KEY constraint. Cannot insert duplicate key in object. (" + Tail(m) + ")", 14);
             if (m.Contains("NOT NULL constraint failed")) return new SqlError(515, "Cannot insert the value NULL into column '" + Tail(m).Split('.').Last() + "'; column does not allow nulls. INSERT fails.");
             if (m.Contains("no such table")) return new SqlError(208, "Invalid object name '" + Tail(m).Replace("main.", "") + "'.");
@@ -484,7 +485,13 @@ namespace SqlServerStandIn
                 case TryCastCall c: return SqlType.Parse(TypeText(c.DataType));
                 case TryConvertCall c: return SqlType.Parse(TypeText(c.DataType));
                 case VariableReference v: return VarType(v.Name);
-                case GlobalVariableExpression g: return g.Name.Equals("@@IDENTITY", StringComparison.OrdinalIgnoreCase) ? new SqlType("numeric", 0, 38, 0) : new SqlType("int");
+                case GlobalVariableExpression g:
+                    switch (g.Name.ToUpperInvariant())
+                    {
+                        case "@@IDENTITY": return new SqlType("numeric", 0, 38, 0);
+                        case "@@ROWCOUNT": case "@@TRANCOUNT": case "@@ERROR": case "@@SPID": case "@@FETCH_STATUS": case "@@LANGID": case "@@DATEFIRST": return new SqlType("int");
+                        default: return new SqlType("nvarchar", 128);
+                    }
                 case ParameterlessCall _: return new SqlType("datetime");
                 case CoalesceExpression co: return co.Expressions.Select(x => Hint(x, tables)).FirstOrDefault(x => x != null);
                 case SearchedCaseExpression sc: return sc.WhenClauses.Select(w => Hint(w.ThenExpression, tables)).FirstOrDefault(x => x != null) ?? Hint(sc.ElseExpression, tables);

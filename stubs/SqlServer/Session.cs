@@ -127,8 +127,8 @@ namespace SqlServerStandIn
             try { eng.ExecBatch(sql); }
             catch (SqlError e) { o.Error(e); err = true; }
             catch (ReturnEx) { }
-            catch (Exception e) when (e is Microsoft.Data.Sqlite.SqliteException || e is InvalidOperationException || e is FormatException || e is InvalidCastException || e is OverflowException || e is ArgumentException)
-            { o.Error(new SqlError(50000, e.Message)); err = true; }
+            catch (Exception e) when (!(e is IOException))
+            { if (opt.Log) Console.WriteLine("  failed: " + e); o.Error(new SqlError(50000, e.Message)); err = true; }
             o.Done(0xFD, err ? 2 : 0, 0);
             o.Send(s, packetSize);
         }
@@ -153,8 +153,9 @@ namespace SqlServerStandIn
                 bool err = false; object ret = 0; inProc = true;
                 try { ret = eng.CallProc(name, args.Select(x => x.a).ToList()); }
                 catch (SqlError e) { o.Error(e); err = true; }
-                catch (Exception e) when (e is Microsoft.Data.Sqlite.SqliteException || e is InvalidOperationException || e is FormatException || e is InvalidCastException || e is OverflowException || e is ArgumentException)
-                { o.Error(new SqlError(50000, e.Message)); err = true; }
+                catch (ReturnEx) { }
+                catch (Exception e) when (!(e is IOException))
+                { if (opt.Log) Console.WriteLine("  failed: " + e); o.Error(new SqlError(50000, e.Message)); err = true; }
                 inProc = false;
                 if (!err)
                 {

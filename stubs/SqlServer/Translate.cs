@@ -34,7 +34,7 @@ namespace SqlServerStandIn
             || n is BinaryExpression b && b.BinaryExpressionType == BinaryExpressionType.Add || n is GlobalVariableExpression || n is NamedTableReference
             || n is QuerySpecification || n is SelectScalarExpression || n is InsertSpecification || n is DeleteSpecification || n is AssignmentSetClause
             || n is ColumnReferenceExpression c && c.MultiPartIdentifier != null && c.MultiPartIdentifier.Count > 2 || n is ParameterlessCall
-            || n is IIfCall || n is BooleanComparisonExpression || n is QueryDerivedTable q && q.Columns.Count > 0 || n is BooleanTernaryExpression || n is SelectSetVariable || n is LeftFunctionCall || n is RightFunctionCall || n is TopRowFilter || n is TableHint || n is UpdateSpecification;
+            || n is IIfCall || n is VariableTableReference || n is BooleanComparisonExpression || n is QueryDerivedTable q && q.Columns.Count > 0 || n is BooleanTernaryExpression || n is SelectSetVariable || n is LeftFunctionCall || n is RightFunctionCall || n is TopRowFilter || n is TableHint || n is UpdateSpecification;
 
         public string Emit(TSqlFragment f)
         {
@@ -154,6 +154,7 @@ namespace SqlServerStandIn
                         if (num(bc.FirstExpression) || num(bc.SecondExpression) || bc.FirstExpression is ColumnReferenceExpression && bc.SecondExpression is ColumnReferenceExpression) return null;
                         return Range(bc.FirstTokenIndex, bc.LastTokenIndex, new Dictionary<TSqlFragment, string> { [bc.SecondExpression] = "(" + Emit(bc.SecondExpression) + ") COLLATE NOCASE" });
                     }
+                case VariableTableReference vt: return "temp." + Q(vt.Variable.Name.ToLowerInvariant()) + (vt.Alias != null ? " AS " + Q(vt.Alias.Value) : "");
                 case QueryDerivedTable qd:
                     {
                         // (query) AS u(a, b): SQLite names no columns there, so the query is wrapped and its columns renamed
