@@ -292,6 +292,10 @@ namespace SqlServerStandIn
                 case "COL_LENGTH": return "tsql_collength(" + Args(p) + ")";
                 case "COLUMNPROPERTY": return "tsql_columnproperty(" + Args(p) + ")";
                 case "OBJECTPROPERTY": return "NULL";
+                case "OBJECT_SCHEMA_NAME": return "(CASE WHEN " + Emit(p[0]) + " IS NULL THEN NULL ELSE 'dbo' END)";
+                case "SCHEMA_NAME": return "'dbo'";
+                case "SCHEMA_ID": return "1";
+                case "TYPE_NAME": return "(SELECT name FROM systypes WHERE xtype = " + Emit(p[0]) + ")";
                 case "SUSER_SNAME": case "SUSER_NAME": case "USER_NAME": case "CURRENT_USER": case "SYSTEM_USER": case "ORIGINAL_LOGIN": return Lit(eng.User);
                 case "HOST_NAME": return "'localhost'";
                 case "APP_NAME": return "''";
