@@ -21,6 +21,7 @@ namespace DevExpress.Utils
         public bool UseBorderColor { get; set; }
         public bool UseTextOptions { get; set; }
         public bool UseImage { get; set; }
+        public bool HighPriority { get; set; }
     }
 
     public class TextOptions
@@ -40,6 +41,7 @@ namespace DevExpress.Utils
         public Font Font { get; set; }
         public Image Image { get; set; }
         public System.Drawing.Drawing2D.LinearGradientMode GradientMode { get; set; }
+        public FontStyle FontStyleDelta { get; set; }
         public AppearanceOptions Options { get; } = new AppearanceOptions();
         public TextOptions TextOptions { get; } = new TextOptions();
         public void Assign(AppearanceObject a) { BackColor = a.BackColor; ForeColor = a.ForeColor; Font = a.Font; }
@@ -90,6 +92,8 @@ namespace DevExpress.LookAndFeel
         public bool UseDefaultLookAndFeel { get; set; } = true;
         public bool UseWindowsXPTheme { get; set; }
         public string SkinName { get; set; }
+        public Color SkinMaskColor { get; set; }
+        public Color SkinMaskColor2 { get; set; }
         public void SetSkinStyle(string skin) { SkinName = skin; }
         public static UserLookAndFeel Default { get; } = new UserLookAndFeel();
     }

@@ -13,7 +13,7 @@ namespace SytaVan
 {
     public class CLE__APP
     {
-        public enum DBTIPO { DBAZI, BD, DBGEN, DBPRC, DB_PC, MASTER, IMPORT_RICERCA, stringa_di_connessione }
+        public enum DBTIPO { DBAZI, BD, DBGEN, DBPRC, DB_PC, MASTER, GESCOM, ADO, IMPORT_RICERCA, stringa_di_connessione }
         public enum APP_ERR_LEVEL { Nessuno, Info, Warning, Errore }
 
         public static CLE__APP Current { get; private set; }
@@ -132,7 +132,7 @@ namespace SytaVan
         // ---- settings and recent values (table REGEDIT) ----
         static string Path_(string prog, string section, string sub) { return prog + "\\" + section + (string.IsNullOrEmpty(sub) || sub == "." ? "" : "\\" + sub); }
 
-        public string GetSettingBus(string prog, string section, string sub, string key, string strDefault, string ditta, string strDefault2)
+        public string GetSettingBus(string prog, string section, string sub, string key, string strDefault, string ditta = " ", string strDefault2 = "")
         {
             try
             {
@@ -150,7 +150,6 @@ namespace SytaVan
             }
         }
 
-        public string GetSettingBus(string prog, string section, string sub, string key, string strDefault, string ditta) { return GetSettingBus(prog, section, sub, key, strDefault, ditta, strDefault); }
 
         public string GetSettingBusDitt(string ditta, string prog, string section, string sub, string key, string strDefault, string flag, string strDefault2)
         {
@@ -158,7 +157,7 @@ namespace SytaVan
         }
 
         // bUser: the value belongs to the current user (else to all users).
-        public bool SaveSettingBus(string prog, string section, string sub, string key, string value, string ditta, bool bUser, bool bFiller)
+        public bool SaveSettingBus(string prog, string section, string sub, string key, string value, string ditta, bool bUser = false, bool bFiller = false, bool bFiller2 = false)
         {
             try
             {
@@ -177,18 +176,11 @@ namespace SytaVan
             }
         }
 
-        public bool SaveSettingBus(string prog, string section, string sub, string key, string value, string ditta) { return SaveSettingBus(prog, section, sub, key, value, ditta, false, false); }
 
         // ---- code validation against the host's tables ----
         public bool ValCodiceDb(string codice, string ditta, string tabella, string tipo, ref string descr, ref object dtt, string p1 = "", string p2 = "", string p3 = "")
         {
             return CLD__BASE.ValCodice(App, codice, ditta, tabella, tipo, ref descr, ref dtt);
-        }
-
-        public bool ValCodiceDb(string codice, string ditta, string tabella, string tipo, ref string descr)
-        {
-            object dtt = null;
-            return ValCodiceDb(codice, ditta, tabella, tipo, ref descr, ref dtt);
         }
 
         public int TrovaNdec(string format) { int i = (format ?? "").IndexOf('.'); return i < 0 ? 0 : format.Length - i - 1; }

@@ -19,7 +19,7 @@ namespace SytaVan
 
     public class NTSLabel : Label, INTSBindable
     {
-        public enum NTSBorderStyle { Default, None, Simple, Flat, HotFlat, Style3D }
+        public enum NTSBorderStyle { Default, None, Simple, Flat, HotFlat, Style3D, BAS, Bold, Bordered, Bugna, FixedSingle, GrigioScuro, GrigioScuro3D, Incassato, Incasso, LineExt, NESSUNO, NTSStd, No_Border, RIDOTTO, RoundBox, StileCella, StileNone, StileRect, Sunken, Tag, Triangle, inset, light_out }
         public NTSBorderStyle NTSBordeStyle { get; set; }
         public string NTSDbField { get; set; } = "";
         public string BindingProperty { get { return "Text"; } }
@@ -30,6 +30,7 @@ namespace SytaVan
 
     public class NTSButton : SimpleButton
     {
+        public bool ReadOnly { get; set; }
         public ContextMenuStrip NTSContextMenu { get; set; }
         public void NTSSetParam(CLE__MENU menu, string descr) { AccessibleDescription = descr; }
         public void NTSSetToolTip() { }
@@ -58,6 +59,11 @@ namespace SytaVan
         }
 
         public string NTSTextDB { get { return Text; } set { Text = value; NTSOldValue = value ?? ""; } }
+        public bool ReadOnly { get { return Properties.ReadOnly; } set { Properties.ReadOnly = value; } }
+        public bool SOLNONEXForzaVisZoom { get { return NTSForzaVisZoom; } set { NTSForzaVisZoom = value; } }
+        public string SOLNONEXOldValue { get { return NTSOldValue; } set { NTSOldValue = value; } }
+        public string SOLNONEXDbField { get { return NTSDbField; } set { NTSDbField = value; } }
+        public void SOLNONEXSetToolTip() { }
         public string NTSText { get { return Text; } set { Text = value; } }
 
         public virtual void NTSZoom() { NTSZoomClick?.Invoke(this, EventArgs.Empty); }
@@ -98,12 +104,14 @@ namespace SytaVan
 
     public class NTSTextBoxStr : NTSTextBoxBase
     {
+        public int nMaxLen { get { return Properties.MaxLength; } set { Properties.MaxLength = value; } }
+        public void SOLNONEXSetParam(CLE__MENU menu, string descr, int maxLen = 0, bool allowEmpty = true) { NTSSetParam(menu, descr, maxLen, allowEmpty); }
         public void NTSSetParam(CLE__MENU menu, string descr, int maxLen, bool allowEmpty = true)
         {
             NTSMenu = menu; NTSDescr = descr ?? ""; Properties.MaxLength = maxLen; NTSAllowEmpty = allowEmpty;
         }
         public void NTSSetParam(CLE__MENU menu, string descr) { NTSSetParam(menu, descr, 0, true); }
-        public void NTSSetParamSTR(CLE__MENU menu, string descr, int maxLen, bool allowEmpty = true) { NTSSetParam(menu, descr, maxLen, allowEmpty); }
+        public void NTSSetParamSTR(CLE__MENU menu, string descr, int maxLen, bool allowEmpty = true, bool bFiller = false) { NTSSetParam(menu, descr, maxLen, allowEmpty); }
         public void NTSSetParamSTRTabe(CLE__MENU menu, string descr, int zoomTable, bool allowEmpty = true) { NTSSetParam(menu, descr, 0, allowEmpty); NTSZoomTable = zoomTable; }
         public void NTSSetParamTabe(CLE__MENU menu, string descr, int zoomTable, bool allowEmpty = true) { NTSSetParamSTRTabe(menu, descr, zoomTable, allowEmpty); }
     }
@@ -130,6 +138,9 @@ namespace SytaVan
         public void NTSSetParamNUMTabe(CLE__MENU menu, string descr, int zoomTable, bool allowEmpty = true) { NTSSetParamTabe(menu, descr, zoomTable, allowEmpty); }
 
         public decimal Value { get { return CLN__STD.NTSCDec(Text); } set { Text = value.ToString(NTSFormat, CultureInfo.CurrentCulture); } }
+        public int TextInt { get { return CLN__STD.NTSCInt(Text); } set { Value = value; NTSOldValue = Text; } }
+        public decimal TextDec { get { return CLN__STD.NTSCDec(Text); } set { Value = value; NTSOldValue = Text; } }
+        public void SOLNONEXSetParam(CLE__MENU menu, string descr, string format, int maxLen = 0, decimal min = decimal.MinValue, decimal max = decimal.MaxValue) { NTSSetParam(menu, descr, format, maxLen, min, max); }
 
         protected override string Check(string text)
         {
@@ -148,6 +159,8 @@ namespace SytaVan
         public void NTSSetParamDATA(CLE__MENU menu, string descr, bool allowEmpty = true) { NTSSetParam(menu, descr, allowEmpty); }
 
         public DateTime Value { get { return CLN__STD.NTSCDate(Text); } set { Text = value.ToShortDateString(); } }
+        public DateTime TextData { get { return CLN__STD.NTSCDate(Text); } set { Text = value.ToShortDateString(); NTSOldValue = Text; } }
+        public void SOLNONEXSetParam(CLE__MENU menu, string descr, bool allowEmpty = true) { NTSSetParam(menu, descr, allowEmpty); }
 
         protected override string Check(string text)
         {
@@ -165,7 +178,9 @@ namespace SytaVan
         public string NTSDbField { get; set; } = "";
         public string BindingProperty { get { return "Text"; } }
         public string NTSOldValue { get; set; } = "";
+        public bool ReadOnly { get { return Properties.ReadOnly; } set { Properties.ReadOnly = value; } }
         public void NTSSetParam(CLE__MENU menu, string descr, int maxLen = 0, bool allowEmpty = true) { AccessibleDescription = descr; if (maxLen > 0) Properties.MaxLength = maxLen; }
+        public void SOLNONEXSetParam(CLE__MENU menu, string descr, int maxLen = 0, bool allowEmpty = true) { NTSSetParam(menu, descr, maxLen, allowEmpty); }
         public void NTSSetToolTip() { }
     }
 
@@ -181,6 +196,7 @@ namespace SytaVan
         public object SelectedValue { get { return combo.SelectedValue; } set { combo.SelectedValue = value ?? DBNull.Value; } }
         public override object EditValue { get { return combo.DataSource != null ? combo.SelectedValue : combo.SelectedItem; } set { if (combo.DataSource != null) combo.SelectedValue = value; else combo.SelectedItem = value; } }
         public void NTSSetParam(CLE__MENU menu, string descr) { AccessibleDescription = descr; }
+        public void NTSSetParam(string descr) { AccessibleDescription = descr; }
         public void NTSSetParamCMB(CLE__MENU menu, string descr, DataTable dt, string display, string value)
         {
             AccessibleDescription = descr;
@@ -191,6 +207,9 @@ namespace SytaVan
 
     public class NTSCheckBox : CheckEdit, INTSBindable
     {
+        public enum NTSBorderStyle { Default, None, Simple, Flat, HotFlat, Style3D, BAS, Bold, Bordered, Bugna, FixedSingle, GrigioScuro, GrigioScuro3D, Incassato, Incasso, LineExt, NESSUNO, NTSStd, No_Border, RIDOTTO, RoundBox, StileCella, StileNone, StileRect, Sunken, Tag, Triangle, inset, light_out }
+        public NTSCheckBox NTSText { get { return this; } }
+        public string SOLNONEXDbField { get { return NTSDbField; } set { NTSDbField = value; } }
         public string NTSDbField { get; set; } = "";
         public string BindingProperty { get { return "EditValue"; } }
         public NTSLabel.NTSBorderStyle NTSBordeStyle { get; set; }
@@ -203,6 +222,7 @@ namespace SytaVan
             AccessibleDescription = descr; NTSCheckValue = checkValue; NTSUnCheckValue = uncheckValue;
         }
         public void NTSSetParam(CLE__MENU menu, string descr) { NTSSetParam(menu, descr, "S", "N"); }
+        public void NTSSetParam(CLE__MENU menu, string descr, string checkValue) { NTSSetParam(menu, descr, checkValue, ""); }
         public void NTSSetParamCHK(CLE__MENU menu, string descr, string checkValue, string uncheckValue) { NTSSetParam(menu, descr, checkValue, uncheckValue); }
         public void NTSSetToolTip() { }
     }
@@ -219,6 +239,7 @@ namespace SytaVan
 
     public class NTSGroupBox : GroupControl
     {
+        public DevExpress.Utils.GroupElementLocation CaptionImageLocation { get; set; }
         public int Tile { get; set; }
         public int TileIndex { get; set; }
     }
@@ -231,7 +252,10 @@ namespace SytaVan
         public bool NTSAutoScroll { get { return AutoScroll; } set { AutoScroll = value; } }
     }
 
-    public class NTSFlowLayoutPanel : FlowLayoutPanel { }
+    public class NTSFlowLayoutPanel : FlowLayoutPanel
+    {
+        public void NTSSetParam(CLE__MENU menu, string descr) { AccessibleDescription = descr; }
+    }
 
     public class NTSSplitter : SplitterControl { }
 
@@ -265,6 +289,7 @@ namespace SytaVan
         public event WebBrowserNavigatingEventHandler Navigating;
         public event WebBrowserDocumentCompletedEventHandler DocumentCompleted;
         public Uri Url { get; private set; }
+        public string DocumentHtml { get { return DocumentText; } set { DocumentText = value; } }
         public bool ScriptErrorsSuppressed { get; set; }
         public bool IsWebBrowserContextMenuEnabled { get; set; }
         public bool WebBrowserShortcutsEnabled { get; set; }
@@ -293,6 +318,7 @@ namespace SytaVan
 
     public class NTSOpenFileDialog : Component
     {
+        public CLE__MENU oMenu { get; set; }
         readonly OpenFileDialog d = new OpenFileDialog();
         public string FileName { get { return d.FileName; } set { d.FileName = value; } }
         public string[] FileNames { get { return d.FileNames; } }
@@ -311,7 +337,11 @@ namespace SytaVan
         public NTSBarManager() { }
         public NTSBarManager(IContainer c) : base(c) { }
     }
-    public class NTSBar : DevExpress.XtraBars.Bar { }
+    public class NTSBar : DevExpress.XtraBars.Bar
+    {
+        public Size FloatSize { get; set; }
+        public void NTSSetToolTip() { }
+    }
     public class NTSBarButtonItem : DevExpress.XtraBars.BarButtonItem
     {
         public string GlyphPath { get; set; }
@@ -329,13 +359,19 @@ namespace SytaVan
     }
 
     // ---- grid ----
-    public class NTSGrid : DevExpress.XtraGrid.GridControl { }
+    public class NTSGrid : DevExpress.XtraGrid.GridControl
+    {
+        public bool IsFocused { get { return ContainsFocus; } }
+        public object MenuManager { get; set; }
+    }
 
     public class NTSRowColChangeEventArgs : EventArgs
     {
-        public NTSRowColChangeEventArgs(int oldRow, int newRow) { OldRow = oldRow; NewRow = newRow; }
+        public NTSRowColChangeEventArgs(int oldRow, int newRow, string prevCol, string newCol) { OldRow = oldRow; NewRow = newRow; PrevCol = prevCol; NewCol = newCol; }
         public int OldRow { get; }
         public int NewRow { get; }
+        public string PrevCol { get; }
+        public string NewCol { get; }
         public bool Cancel { get; set; }
     }
     public delegate void NTSRowColChangeEventHandler(object sender, ref NTSRowColChangeEventArgs e);
@@ -348,6 +384,11 @@ namespace SytaVan
         public RepositoryItemMemoEdit NTSRepositoryItemMemo { get; set; } = new RepositoryItemMemoEdit();
         public RepositoryItemTextEdit NTSRepositoryItemText { get; set; } = new RepositoryItemTextEdit();
         public string NTSTipoColonna { get; set; } = "";
+        public bool NTSForzaVisZoom { get; set; }
+        public bool NTSSmartArt { get; set; }
+        public bool NTSRichiesto { get; private set; }
+        public void NTSSetRichiesto() { NTSRichiesto = true; }
+        public bool SOLNONEXForzaVisZoom { get { return NTSForzaVisZoom; } set { NTSForzaVisZoom = value; } }
         public string NTSDescr { get; private set; } = "";
 
         void Describe(string descr) { NTSDescr = descr ?? ""; if (string.IsNullOrEmpty(Caption)) Caption = descr; }
@@ -402,6 +443,18 @@ namespace SytaVan
         public event FocusedRowChangedEventHandler NTSFocusedRowChanged;
         public event CellValueChangedEventHandler NTSCellValueChanged;
         public event NTSRowColChangeEventHandler NTSRowColChange;
+        public event FocusedRowChangedEventHandler SOLNONEXFocusedRowChanged { add { NTSFocusedRowChanged += value; } remove { NTSFocusedRowChanged -= value; } }
+        public DevExpress.XtraGrid.Views.Grid.GridViewAppearances AppearancePrint { get; } = new DevExpress.XtraGrid.Views.Grid.GridViewAppearances();
+        public int ColumnPanelRowHeight { get; set; } = -1;
+        public int DetailHeight { get; set; } = 350;
+        public bool Focused { get { return IsFocusedView; } }
+        public string RowFilter { get { return ActiveFilterString; } set { ActiveFilterString = value; } }
+        public System.Collections.Generic.List<DevExpress.XtraGrid.Columns.GridColumn> SortedColumns { get { return Columns.Where(c => c.SortOrder != DevExpress.Data.ColumnSortOrder.None).ToList(); } }
+        public void DisableColumnSortFilter() { foreach (var c in Columns) { c.OptionsColumn.AllowSort = DevExpress.Utils.DefaultBoolean.False; c.OptionsFilter.AllowFilter = false; } }
+        public void EnableColumnSortFilter() { foreach (var c in Columns) { c.OptionsColumn.AllowSort = DevExpress.Utils.DefaultBoolean.True; c.OptionsFilter.AllowFilter = true; } }
+        public void NTSHideMenuSx() { }
+        public DataRow SOLNONEXGetCurrentDataRow() { return NTSGetCurrentDataRow(); }
+        string lastCol = "";
 
         public NTSGridView()
         {
@@ -419,7 +472,9 @@ namespace SytaVan
         {
             base.OnFocusedRowChanged(e);
             NTSFocusedRowChanged?.Invoke(this, e);
-            var a = new NTSRowColChangeEventArgs(e.PrevFocusedRowHandle, e.FocusedRowHandle);
+            string col = FocusedColumn?.Name ?? "";
+            var a = new NTSRowColChangeEventArgs(e.PrevFocusedRowHandle, e.FocusedRowHandle, lastCol, col);
+            lastCol = col;
             NTSRowColChange?.Invoke(this, ref a);
         }
 
@@ -456,7 +511,7 @@ namespace SytaVan
 
         public bool NTSSalvaCella() { return PostEditor(); }
 
-        public bool NTSDeleteRigaCorrente(BindingSource bs, bool bAsk = false)
+        public bool NTSDeleteRigaCorrente(BindingSource bs, bool bAsk = false, object filler = null)
         {
             if (!NTSAllowDelete || bs == null || bs.Current == null) return false;
             if (bAsk && NTSMenu?.App != null && NTSMenu.App.MsgBoxInfoYesNo_DefNo("Cancellare la riga corrente?") != DialogResult.Yes) return false;

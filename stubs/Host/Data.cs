@@ -5,6 +5,7 @@ using System.Collections.Generic;
 using System.Data;
 using System.Data.Common;
 using System.Data.SqlClient;
+using System.Linq;
 
 namespace SytaVan
 {
@@ -14,16 +15,105 @@ namespace SytaVan
         public string strDittaCorrente = "";
 
         public virtual bool Init(CLE__APP App) { oApp = App; if (App != null) strDittaCorrente = App.Ditta; return true; }
-        public virtual bool Init(ref CLE__APP App) { return Init(App); }
 
         public virtual DbConnection ApriDB(CLE__APP.DBTIPO tipo = CLE__APP.DBTIPO.DBAZI) { return oApp.PrcConnect(tipo); }
 
-        static SqlCommand Command(string sql, DbConnection conn, DbTransaction tr)
+        // ---- transactions: ApriTrans opens the connection (when needed) and begins one ----
+        public DbTransaction traDb;
+        public virtual bool ApriTrans(ref DbConnection dbConn)
+        {
+            if (dbConn == null) dbConn = ApriDB();
+            if (dbConn.State != ConnectionState.Open) dbConn.Open();
+            traDb = dbConn.BeginTransaction();
+            return true;
+        }
+        public virtual bool ApriTrans() { DbConnection c = null; return ApriTrans(ref c); }
+        public virtual bool IsInTrans() { return traDb != null; }
+        public virtual bool ChiudiTrans() { if (traDb == null) return false; traDb.Commit(); traDb = null; return true; }
+        public virtual bool AnnullaTrans() { if (traDb == null) return false; try { traDb.Rollback(); } finally { traDb = null; } return true; }
+
+        public virtual DbProviderFactory GetFactory(CLE__APP.DBTIPO tipo = CLE__APP.DBTIPO.DBAZI) { return SqlClientFactory.Instance; }
+
+        public virtual DbParameter CreateParam(DbProviderFactory factory, string name, DbType type, int size, object value)
+        {
+            var p = (factory ?? SqlClientFactory.Instance).CreateParameter();
+            p.ParameterName = name;
+            p.DbType = type;
+            if (size > 0) p.Size = size;
+            p.Value = value ?? DBNull.Value;
+            return p;
+        }
+
+        // Runs a prepared command (stored procedure or text) on the given or a new connection.
+        public virtual int ExecuteSP(DbCommand cmd, CLE__APP.DBTIPO tipo = CLE__APP.DBTIPO.DBAZI, DbConnection dbConn = null)
+        {
+            bool own = dbConn == null && cmd.Connection == null;
+            if (dbConn != null) cmd.Connection = dbConn;
+            else if (cmd.Connection == null) cmd.Connection = ApriDB(tipo);
+            if (cmd.Connection.State != ConnectionState.Open) cmd.Connection.Open();
+            if (traDb != null && traDb.Connection == cmd.Connection) cmd.Transaction = traDb;
+            try { return cmd.ExecuteNonQuery(); }
+            finally { if (own) cmd.Connection.Dispose(); }
+        }
+
+        SqlCommand Command(string sql, DbConnection conn, DbTransaction tr)
         {
             var cmd = new SqlCommand(sql, (SqlConnection)conn) { CommandTimeout = 0 };
+            if (tr == null && traDb != null && traDb.Connection == conn) tr = traDb;
             if (tr != null) cmd.Transaction = (SqlTransaction)tr;
             return cmd;
         }
+
+        // ---- document numbering (table tabnuma: type, series, year -> last number) ----
+        public virtual int LegNuma(string ditta, string tipo, string serie, int anno, bool bFiller = false, DbConnection dbConn = null)
+        {
+            var t = OpenRecordset("SELECT tb_numprog FROM tabnuma WHERE codditt = " + CLN__STD.CStrSQL(ditta) + " AND tb_numtipo = " + CLN__STD.CStrSQL(tipo) +
+                " AND tb_numserie = " + CLN__STD.CStrSQL(serie) + " AND tb_numcodl = " + anno, CLE__APP.DBTIPO.DBAZI, dbConn);
+            return t.Rows.Count == 0 ? 0 : CLN__STD.NTSCInt(t.Rows[0][0]);
+        }
+
+        public virtual bool AggNuma(string ditta, string tipo, string serie, int anno, int numero, bool bFiller1 = false, bool bFiller2 = false, string strFiller = "", DbConnection dbConn = null)
+        {
+            string where = " WHERE codditt = " + CLN__STD.CStrSQL(ditta) + " AND tb_numtipo = " + CLN__STD.CStrSQL(tipo) + " AND tb_numserie = " + CLN__STD.CStrSQL(serie) + " AND tb_numcodl = " + anno;
+            if (Execute("UPDATE tabnuma SET tb_numprog = " + numero + where, CLE__APP.DBTIPO.DBAZI, dbConn) == 0)
+                Execute("INSERT INTO tabnuma (codditt, tb_numtipo, tb_numserie, tb_numcodl, tb_numprog) VALUES (" + CLN__STD.CStrSQL(ditta) + ", " + CLN__STD.CStrSQL(tipo) + ", " +
+                    CLN__STD.CStrSQL(serie) + ", " + anno + ", " + numero + ")", CLE__APP.DBTIPO.DBAZI, dbConn);
+            return true;
+        }
+
+        // ---- SQL text from a DataTable's columns (those starting with prefix) ----
+        static string Literal(object v)
+        {
+            if (v == null || v is DBNull) return "NULL";
+            if (v is DateTime d) return CLN__STD.CDataOraSQL(d);
+            if (v is bool b) return b ? "1" : "0";
+            if (v is string || v is char || v is Guid) return CLN__STD.CStrSQL(v);
+            return CLN__STD.CDblSQL(v);
+        }
+        static IEnumerable<DataColumn> Cols(DataTable t, string prefix)
+        {
+            foreach (DataColumn c in t.Columns) if (string.IsNullOrEmpty(prefix) || c.ColumnName.StartsWith(prefix, StringComparison.OrdinalIgnoreCase) || c.ColumnName == "codditt") yield return c;
+        }
+        public virtual string GetQueryInsertField(DataTable dtt, string prefix, string strFiller = "")
+        {
+            var l = new List<string>();
+            foreach (var c in Cols(dtt, prefix)) l.Add(c.ColumnName);
+            return "(" + string.Join(", ", l) + ")";
+        }
+        public virtual string GetQueryInsertValue(DataTable dtt, DataRow row, string prefix, string strFiller = "")
+        {
+            var l = new List<string>();
+            foreach (var c in Cols(dtt, prefix)) l.Add(Literal(row[c]));
+            return "(" + string.Join(", ", l) + ")";
+        }
+        public virtual string GetQueryUpdate(DataTable dtt, DataRow row, string prefix, string strFiller = "")
+        {
+            var l = new List<string>();
+            foreach (var c in Cols(dtt, prefix)) l.Add(c.ColumnName + " = " + Literal(row[c]));
+            return string.Join(", ", l);
+        }
+
+        public virtual int TrovaNdec(object n) { return oApp?.oMenu?.TrovaNdec(oApp.FormatImporti) ?? 2; }
 
         // Runs a query; on the given connection when one is passed (left open), else on a new one.
         public virtual DataTable OpenRecordset(string strSQL, CLE__APP.DBTIPO tipo = CLE__APP.DBTIPO.DBAZI, DbConnection dbConn = null, DbTransaction dbTrans = null)
@@ -41,20 +131,20 @@ namespace SytaVan
         }
 
         // Fills (or replaces) the table tableName of ds with the query's rows.
-        public virtual bool OpenRecordset(string strSQL, CLE__APP.DBTIPO tipo, string tableName, ref DataSet ds, DbConnection dbConn)
+        public virtual DataSet OpenRecordset(string strSQL, CLE__APP.DBTIPO tipo, string tableName, ref DataSet ds, DbConnection dbConn)
         {
             var t = OpenRecordset(strSQL, tipo, dbConn);
             t.TableName = tableName;
             if (ds == null) ds = new DataSet();
             if (ds.Tables.Contains(tableName)) ds.Tables.Remove(tableName);
             ds.Tables.Add(t);
-            return true;
+            return ds;
         }
 
         // The columns of a table, with no rows.
-        public virtual bool GetTableStructure(string tableName, bool bFiller, ref DataTable dtt)
+        public virtual bool GetTableStructure(string tableName, bool bFiller, ref DataTable dtt, DbConnection dbConn = null)
         {
-            dtt = OpenRecordset("SELECT * FROM " + tableName + " WHERE 1 = 0");
+            dtt = OpenRecordset("SELECT * FROM " + tableName + " WHERE 1 = 0", CLE__APP.DBTIPO.DBAZI, dbConn);
             dtt.TableName = tableName;
             return true;
         }
@@ -69,7 +159,7 @@ namespace SytaVan
             return oApp.oMenu.GetSettingBus(prog, section, sub, key, strDefault, ditta, strDefault2);
         }
 
-        public virtual bool SaveSettingBus(string prog, string section, string sub, string key, string value, string ditta, bool bUser, bool bFiller)
+        public virtual bool SaveSettingBus(string prog, string section, string sub, string key, string value, string ditta, bool bUser = false, bool bFiller = false, bool bFiller2 = false)
         {
             return oApp.oMenu.SaveSettingBus(prog, section, sub, key, value, ditta, bUser, bFiller);
         }
@@ -100,15 +190,9 @@ namespace SytaVan
             return t.Rows.Count > 0 && t.Columns.Count > 0 ? t.Rows[0][0] : null;
         }
 
-        public virtual bool ValCodiceDb(string codice, string ditta, string tabella, string tipo, ref string descr, ref object dtt, string p1 = "", string p2 = "", string p3 = "")
+        public virtual bool ValCodiceDb(string codice, string ditta, string tabella, string tipo, ref string descr, ref object dtt, string p1 = "", string p2 = "", string p3 = "", DbConnection dbConn = null)
         {
             return ValCodice(oApp, codice, ditta, tabella, tipo, ref descr, ref dtt);
-        }
-
-        public virtual bool ValCodiceDb(string codice, string ditta, string tabella, string tipo, ref string descr)
-        {
-            object dtt = null;
-            return ValCodiceDb(codice, ditta, tabella, tipo, ref descr, ref dtt);
         }
 
         // Key and description column of the host's code tables; TABxxxx tables follow tb_codxxxx/tb_desxxxx.
@@ -129,7 +213,7 @@ namespace SytaVan
         };
 
         // Looks the code up in the table; descr gets its description, dtt the row(s) found.
-        internal static bool ValCodice(CLE__APP app, string codice, string ditta, string tabella, string tipo, ref string descr, ref object dtt)
+        internal static void KeyOf(string tabella, out string key, out string descr, out bool perDitta)
         {
             string t = tabella.ToUpperInvariant();
             string[] k;
@@ -138,7 +222,16 @@ namespace SytaVan
                 string s = t.StartsWith("TAB") ? t.Substring(3).ToLowerInvariant() : t.ToLowerInvariant();
                 k = new[] { "tb_cod" + s, "tb_des" + s, "1" };
             }
-            bool perDitta = k[2] == "1" && !string.IsNullOrEmpty(ditta);
+            key = k[0]; descr = k[1]; perDitta = k[2] == "1";
+        }
+
+        internal static bool ValCodice(CLE__APP app, string codice, string ditta, string tabella, string tipo, ref string descr, ref object dtt)
+        {
+            string key, dcol;
+            bool perDitta;
+            KeyOf(tabella, out key, out dcol, out perDitta);
+            var k = new[] { key, dcol };
+            perDitta = perDitta && !string.IsNullOrEmpty(ditta);
             string sql = "SELECT * FROM " + tabella + " WHERE " + k[0] + " = @code" + (perDitta ? " AND codditt = @ditta" : "");
             var result = new DataTable(tabella);
             using (var c = app.PrcConnect())

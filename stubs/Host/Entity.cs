@@ -16,9 +16,12 @@ namespace SytaVan
         public string strDittaCorrente = "";
         public string strTabella = "";
         public object FormChiamante;
+        public DataSet dsShared;
+        public bool bHasChanges;
+        public string strPrevCelValue = "";
         public event NTSEventHandler RemoteEvent;
 
-        public virtual bool Init(ref CLE__APP App, ref INT__SCRIPT oScriptEngine, ref object oCleLbmenu, string strTabella, bool bRemoting, string strRemoteServer, string strRemotePort)
+        public virtual bool Init(ref CLE__APP App, ref INT__SCRIPT oScriptEngine, ref object oCleLbmenu, string strTabella = "", bool bRemoting = false, string strRemoteServer = "", string strRemotePort = "")
         {
             oApp = App;
             oScript = oScriptEngine;
@@ -32,10 +35,27 @@ namespace SytaVan
             return true;
         }
 
-        public bool Init(CLE__APP App, INT__SCRIPT oScriptEngine, object oCleLbmenu)
+        public virtual void BeforeColUpdate(object sender, DataColumnChangeEventArgs e) { }
+        public virtual void AfterColUpdate(object sender, DataColumnChangeEventArgs e) { }
+        public virtual void SetDefaultValue(ref DataSet ds) { }
+        public virtual string ChiediAChild(string strAsk, string strParams) { return ""; }
+        public virtual void GestisciEventiEntity(object sender, ref NTSEventArgs e) { ThrowRemoteEvent(e); }
+
+        public virtual bool NTSGetDataAutocompletamento(string strTabName, string strDescr, bool IsCrmUser, ref DataSet dsOut)
         {
-            return Init(ref App, ref oScriptEngine, ref oCleLbmenu, "", false, "", "");
+            dsOut = new DataSet();
+            return false;
         }
+
+        // Errors are passed on to the caller (the host rethrows them as NTSException).
+        public virtual bool GestErrorCallThrow() { return true; }
+
+        // Module masks of the company: from the host's settings (REGEDIT <profile>\ActKey, per
+        // company); nothing is active without them. No key is made here.
+        long Mask(string key, string ditta) { return oApp?.oMenu == null ? 0 : CLN__STD.NTSCLng(oApp.oMenu.GetSettingBus("Business", oApp.Profilo + "\\ActKey", ".", key, "0", ditta, "0")); }
+        public virtual long ModuliDittaDitt(string ditta) { return Mask("ModuliDitta", ditta); }
+        public virtual long ModuliExtDittaDitt(string ditta) { return Mask("ModuliExtDitta", ditta); }
+        public virtual long ModuliSupDittaDitt(string ditta) { return Mask("ModuliSupDitta", ditta); }
 
         public virtual void ThrowRemoteEvent(NTSEventArgs e)
         {
@@ -49,7 +69,7 @@ namespace SytaVan
         }
 
         public virtual void LogWrite(string text, bool bErr = false) { CLN__STD.WriteLog(oApp?.ErrorLogFile, text); }
-        public virtual void LogStart(string prog, string text = "") { LogWrite(prog + " start " + text); }
+        public virtual void LogStart(string prog, string text = "", bool bFiller = false) { LogWrite(prog + " start " + text); }
         public virtual void LogStop() { LogWrite("stop"); }
 
         public virtual void Dispose() { ocldBase?.Dispose(); }
@@ -57,9 +77,6 @@ namespace SytaVan
 
     public class CLE__BASN : CLE__BASE
     {
-        public DataSet dsShared;
-        public bool bHasChanges;
-        public string strPrevCelValue = "";
         public string NomeTabellaPrincipale = "";
 
         public virtual bool Apri(string strDitta, ref DataSet ds)
@@ -87,17 +104,7 @@ namespace SytaVan
         void OnColumnChanging(object sender, DataColumnChangeEventArgs e) { BeforeColUpdate(sender, e); }
         void OnColumnChanged(object sender, DataColumnChangeEventArgs e) { bHasChanges = true; AfterColUpdate(sender, e); }
 
-        public virtual void BeforeColUpdate(object sender, DataColumnChangeEventArgs e) { }
-        public virtual void AfterColUpdate(object sender, DataColumnChangeEventArgs e) { }
-        public virtual void SetDefaultValue(ref DataSet ds) { }
-        public virtual string ChiediAChild(string strAsk, string strParams) { return ""; }
         public virtual bool TestPreSalva() { return true; }
-
-        public virtual bool NTSGetDataAutocompletamento(string strTabName, string strDescr, bool IsCrmUser, ref DataSet dsOut)
-        {
-            dsOut = new DataSet();
-            return false;
-        }
 
         public virtual bool Nuovo()
         {

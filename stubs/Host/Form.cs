@@ -4,19 +4,55 @@
 using System;
 using System.ComponentModel;
 using System.Data;
+using System.Linq;
 using System.Windows.Forms;
 
 namespace SytaVan
 {
+    // The host's zoom (search) windows: ZoomStrIn shows the rows of the zoom's table (code and
+    // description, filtered as typed) and leaves the chosen code in strIn (unchanged on cancel).
     public static class NTSZOOM
     {
-        // Value handed back by the last zoom (search) window.
         public static string strIn = "";
-        public static string ZoomStrIn = "";
         public static string GetNomeProgForGest(string zoom) { return zoom; }
+
+        public static bool ZoomStrIn(string zoomName, string ditta, ref CLE__CLDP param)
+        {
+            var app = CLE__APP.Current;
+            if (app == null || app.Batch) return false;
+            string table = (zoomName ?? "").ToUpperInvariant();
+            if (table.StartsWith("ZOOM")) table = table.Substring(4);
+            string tipo = param?.strTipo ?? "";
+            if (table == "ANAGRAC" || table == "ANAGRAF") { tipo = table.Substring(6); table = "ANAGRA"; }
+            string key, descr;
+            bool perDitta;
+            CLD__BASE.KeyOf(table, out key, out descr, out perDitta);
+            string sql = "SELECT TOP 1000 " + key + " AS codice, " + descr + " AS descrizione FROM " + table + " WHERE 1 = 1" +
+                (perDitta ? " AND codditt = @ditta" : "") + (table == "ANAGRA" && tipo.Length == 1 ? " AND an_tipo = @tipo" : "") + " ORDER BY " + key;
+            DataTable t;
+            try { t = app.oMenu.Query(sql.Replace("@ditta", "@p0").Replace("@tipo", perDitta ? "@p1" : "@p0"), perDitta ? new object[] { ditta, tipo } : new object[] { tipo }); }
+            catch (Exception ex) { app.MsgBoxErr(ex.Message); return false; }
+            using (var f = new Form { Text = "Zoom " + zoomName, Width = 600, Height = 450, StartPosition = FormStartPosition.CenterParent })
+            {
+                var filter = new TextBox { Dock = DockStyle.Top };
+                var grid = new DataGridView { Dock = DockStyle.Fill, ReadOnly = true, AllowUserToAddRows = false, SelectionMode = DataGridViewSelectionMode.FullRowSelect, MultiSelect = false, DataSource = t };
+                f.Controls.Add(grid);
+                f.Controls.Add(filter);
+                filter.TextChanged += (s, e) => t.DefaultView.RowFilter = filter.Text.Length == 0 ? "" :
+                    "CONVERT(codice, 'System.String') LIKE '%" + filter.Text.Replace("'", "''").Replace("[", "[[]").Replace("%", "[%]").Replace("*", "[*]") + "%' OR descrizione LIKE '%" + filter.Text.Replace("'", "''").Replace("[", "[[]").Replace("%", "[%]").Replace("*", "[*]") + "%'";
+                string chosen = null;
+                Action pick = () => { if (grid.CurrentRow != null) { chosen = Convert.ToString(grid.CurrentRow.Cells[0].Value); f.DialogResult = DialogResult.OK; } };
+                grid.CellDoubleClick += (s, e) => pick();
+                grid.KeyDown += (s, e) => { if (e.KeyCode == Keys.Enter) { e.Handled = true; pick(); } };
+                f.KeyPreview = true;
+                f.KeyDown += (s, e) => { if (e.KeyCode == Keys.Escape) f.DialogResult = DialogResult.Cancel; };
+                if (f.ShowDialog() == DialogResult.OK && chosen != null) { strIn = chosen; return true; }
+            }
+            return false;
+        }
     }
 
-    public class FRM__CHIL : Form
+    public partial class FRM__CHIL : Form
     {
         public CLE__APP oApp;
         public CLE__MENU oMenu;
@@ -28,7 +64,107 @@ namespace SytaVan
         public DataTable dttSmartArt = new DataTable();
         public bool bBatch { get { return oApp != null && oApp.Batch; } }
 
+        public bool NTSActiveFirstOccured;
+        public event EventHandler ActivatedFirst;
+        public INT__SCRIPT NTSScript { get { return oScript; } set { oScript = value; } }
+
         public FRM__CHIL() { KeyPreview = true; }
+
+        protected override void OnActivated(EventArgs e)
+        {
+            base.OnActivated(e);
+            if (NTSActiveFirstOccured) return;
+            NTSActiveFirstOccured = true;
+            ActivatedFirst?.Invoke(this, e);
+        }
+
+        // Creates (without showing) a form of the plug-in by class name, initialised like this one.
+        public Form NTSNewFormModal(string className)
+        {
+            var t = GetType().Assembly.GetTypes().FirstOrDefault(x => string.Equals(x.Name, className, StringComparison.OrdinalIgnoreCase));
+            if (t == null) throw new TypeLoadException(className);
+            var f = (Form)Activator.CreateInstance(t);
+            if (f is FRM__CHIL c) { c.oApp = oApp; c.oMenu = oMenu; c.oScript = oScript; c.DittaCorrente = DittaCorrente; }
+            return f;
+        }
+
+        // Role-based customisation of controls (GCTL): no rules are defined in the stand-in, so the
+        // form's own visibility/enabled state stands.
+        public virtual void GctlSetVisible(Control ctl, bool bFiller = false) { }
+        public virtual void GctlSetEnable(Control ctl, bool bFiller = false) { }
+        public virtual void GctlSetVisEnab(object ctl, bool bFiller = false) { }
+        public virtual bool GctlControllaOutNotEqual() { return true; }
+
+        // The session is not a remote (SBC) client: files are opened locally by the plug-in.
+        public virtual bool IS_ShowFileOnSbc(string file) { return false; }
+
+        public virtual string ChiediAChild(string strAsk, string strParams) { return ""; }
+        public virtual bool NTSGetDataAutocompletamento(string strTabName, string strDescr, bool IsCrmUser, ref DataSet dsOut) { dsOut = new DataSet(); return false; }
+
+        // Tab order follows the controls' position (top to bottom, left to right).
+        public void NTSCorreggiTabIndex(Control root)
+        {
+            int i = 0;
+            foreach (Control c in root.Controls.Cast<Control>().OrderBy(c => c.Top).ThenBy(c => c.Left)) { c.TabIndex = i++; NTSCorreggiTabIndex(c); }
+        }
+
+        public void NTSFormClearDataBinding(Control root)
+        {
+            foreach (Control c in root.Controls) { if (c is INTSBindable) c.DataBindings.Clear(); NTSFormClearDataBinding(c); }
+        }
+
+        bool enterAsTab = true;
+        public void NTSDisableEnterComeTab() { enterAsTab = false; }
+        public void NTSKeyDownEnterNotEmulateTabNow() { skipEnterOnce = true; }
+        bool skipEnterOnce;
+        protected override bool ProcessDialogKey(Keys keyData)
+        {
+            if (keyData == Keys.Enter && enterAsTab && !(ActiveControl is Button) && !(ActiveControl is DataGridView) && !(ActiveControl is TextBoxBase tb && tb.Multiline))
+            {
+                if (skipEnterOnce) { skipEnterOnce = false; return base.ProcessDialogKey(keyData); }
+                return SelectNextControl(ActiveControl, true, true, true, true);
+            }
+            return base.ProcessDialogKey(keyData);
+        }
+
+        public Control NTSFindControlByName(Control root, string name)
+        {
+            var found = root.Controls.Find(name, true);
+            return found.Length > 0 ? found[0] : null;
+        }
+
+        public Control NTSFindControlForZoom()
+        {
+            var c = ActiveControl;
+            while (c is ContainerControl cc && cc.ActiveControl != null) c = cc.ActiveControl;
+            for (; c != null; c = c.Parent) if (c is INTSZoomable) return c;
+            return null;
+        }
+
+        // Shows the zoom of the focused field with a starting value.
+        public virtual bool SetFastZoom(string value, CLE__CLDP param) { NTSZOOM.strIn = value ?? ""; NTSCallStandardZoom(); return true; }
+
+        // Asks whether to save pending changes; returns the answer (Yes when there is nothing to save).
+        public DialogResult NTSChiediSalva(object sender = null, bool bChanged = true, bool bCancel = true, string strMsg = "")
+        {
+            if (!bChanged) return DialogResult.No;
+            if (oApp == null || oApp.Batch) return DialogResult.Yes;
+            return MessageBox.Show(string.IsNullOrEmpty(strMsg) ? "Salvare le modifiche?" : strMsg, Text, bCancel ? MessageBoxButtons.YesNoCancel : MessageBoxButtons.YesNo, MessageBoxIcon.Question);
+        }
+
+        public bool NTSRipristinaNuovoSenzaModifiche(bool bChanged, BindingSource bs)
+        {
+            if (bChanged || bs?.Current == null) return false;
+            if (bs.Current is DataRowView drv && drv.Row.RowState == DataRowState.Added) { bs.CancelEdit(); drv.Row.Delete(); return true; }
+            return false;
+        }
+
+        public bool TestSerieMaxLen(string serie, bool bMsg)
+        {
+            if ((serie ?? "").Length <= CLN__STD.SerieMaxLen) return true;
+            if (bMsg) oApp?.MsgBoxExclamation("La serie supera la lunghezza massima di " + CLN__STD.SerieMaxLen + " caratteri");
+            return false;
+        }
 
         public virtual void GestisciEventiEntity(object sender, ref NTSEventArgs e)
         {

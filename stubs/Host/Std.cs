@@ -64,6 +64,75 @@ namespace SytaVan
             return NullDate;
         }
 
+        public static short NTSCShort(object o) { return (short)Math.Max(short.MinValue, Math.Min(short.MaxValue, NTSCInt(o))); }
+
+        // Rounds half away from zero to the given decimals.
+        public static decimal ArrDbl(decimal value, int decimals) { return Math.Round(value, Math.Max(0, Math.Min(28, decimals)), MidpointRounding.AwayFromZero); }
+
+        public static DateTime FineMese(DateTime d) { return new DateTime(d.Year, d.Month, DateTime.DaysInMonth(d.Year, d.Month)); }
+        public static bool EstFineMese(DateTime d) { return d.Day == DateTime.DaysInMonth(d.Year, d.Month); }
+        public static DateTime IntSetDate(string s) { return NTSCDate(s); }
+
+        // Equal values: numbers compared as numbers, dates as dates, anything else as trimmed text.
+        public static bool ValoriUguali(object a, object b)
+        {
+            string x = NTSCStr(a).Trim(), y = NTSCStr(b).Trim();
+            decimal m, n;
+            if (decimal.TryParse(x, NumberStyles.Any, It, out m) && decimal.TryParse(y, NumberStyles.Any, It, out n)) return m == n;
+            return string.Equals(x, y, StringComparison.Ordinal);
+        }
+
+        // Checks that the proposed value fits the column (text length, Int16 range).
+        public static bool CheckCellaShort(DataColumnChangeEventArgs e, ref string strErr)
+        {
+            var c = e.Column;
+            var v = e.ProposedValue;
+            if (IsNull(v)) return true;
+            if (c.DataType == typeof(string) && c.MaxLength > 0 && NTSCStr(v).Length > c.MaxLength)
+            { strErr = "Il valore del campo '" + c.ColumnName + "' supera i " + c.MaxLength + " caratteri"; return false; }
+            if (c.DataType == typeof(short) && (NTSCDec(v) < short.MinValue || NTSCDec(v) > short.MaxValue))
+            { strErr = "Il valore del campo '" + c.ColumnName + "' è fuori dai limiti"; return false; }
+            return true;
+        }
+
+        // Renames the table and the column prefix of dt (TESTORD/td_ -> TESTA/et_).
+        public static bool CambiaPrefissoCampiDatatable(ref DataTable dt, string oldTable, string newTable, string oldPrefix, string newPrefix)
+        {
+            if (dt == null) return false;
+            if (string.Equals(dt.TableName, oldTable, StringComparison.OrdinalIgnoreCase) || string.IsNullOrEmpty(dt.TableName)) dt.TableName = newTable;
+            foreach (DataColumn c in dt.Columns)
+                if (c.ColumnName.StartsWith(oldPrefix, StringComparison.OrdinalIgnoreCase)) c.ColumnName = newPrefix + c.ColumnName.Substring(oldPrefix.Length);
+            return true;
+        }
+
+        // A text as a report formula string literal.
+        public static string ConvStrRpt(object o) { return "\"" + NTSCStr(o).Replace("\"", "\"\"") + "\""; }
+
+        // Check digit (modulo 10, recursive) of a payment-slip reference number.
+        public static string calcolaPVRCheck(string num)
+        {
+            int[] t = { 0, 9, 4, 6, 8, 2, 7, 1, 3, 5 };
+            int carry = 0;
+            foreach (char ch in num ?? "") if (char.IsDigit(ch)) carry = t[(carry + ch - '0') % 10];
+            return ((10 - carry) % 10).ToString(CultureInfo.InvariantCulture);
+        }
+
+        // Maximum length of a document series (tabinsg.tb_seriemaxlen; 1 when not set).
+        public static int SerieMaxLen
+        {
+            get
+            {
+                try
+                {
+                    var m = CLE__APP.Current?.oMenu;
+                    if (m == null) return 1;
+                    var t = m.Query("SELECT TOP 1 tb_seriemaxlen FROM tabinsg");
+                    return t.Rows.Count > 0 && NTSCInt(t.Rows[0][0]) > 0 ? NTSCInt(t.Rows[0][0]) : 1;
+                }
+                catch (Exception) { return 1; }
+            }
+        }
+
         public static string CStrSQL(object o) { return "'" + NTSCStr(o).Replace("'", "''") + "'"; }
         public static string CStrSQL(object o, int length) { return "'" + NTSCStr(o, length).Replace("'", "''") + "'"; }
         public static string CDataSQL(object o) { return "'" + NTSCDate(o).ToString("yyyyMMdd", CultureInfo.InvariantCulture) + "'"; }
@@ -76,12 +145,7 @@ namespace SytaVan
         // the program, or in netDir/serverDir) and in it the class SytaVan.CL + the name without its
         // "B" prefix (BEQQZNSO -> CLEQQZNSO, BDHHBUSF -> CLDHHBUSF). bnName names the form's assembly and
         // is not needed to make the class ("***" when there is none).
-        public static bool NTSIstanziaDll(string serverDir, string netDir, string bnName, string beName, ref object retVal, ref string strErr)
-        {
-            return NTSIstanziaDll(serverDir, netDir, bnName, beName, ref retVal, ref strErr, false, "", "");
-        }
-
-        public static bool NTSIstanziaDll(string serverDir, string netDir, string bnName, string beName, ref object retVal, ref string strErr, bool bRemoting, string strRemoteServer, string strRemotePort)
+        public static bool NTSIstanziaDll(string serverDir, string netDir, string bnName, string beName, ref object retVal, ref string strErr, bool bRemoting = false, string strRemoteServer = "", string strRemotePort = "")
         {
             try
             {
@@ -121,12 +185,8 @@ namespace SytaVan
             return Activator.CreateInstance(t);
         }
 
-        // Writes the error to the log file and returns its text; rethrows when bThrow says so.
-        public static string GestError(object ex, object sender) { return GestError(ex, sender, "", null, "", false); }
-        public static string GestError(object ex, object sender, string strExtra) { return GestError(ex, sender, strExtra, null, "", false); }
-        public static string GestError(object ex, object sender, string strExtra, object infoError) { return GestError(ex, sender, strExtra, infoError, "", false); }
-        public static string GestError(object ex, object sender, string strExtra, object infoError, string strLogFile) { return GestError(ex, sender, strExtra, infoError, strLogFile, false); }
-        public static string GestError(object ex, object sender, string strExtra, object infoError, string strLogFile, bool bThrow)
+        // Writes the error to the log file and returns its text.
+        public static string GestError(object ex, object sender, string strExtra = "", object infoError = null, string strLogFile = "", bool bThrow = false)
         {
             string msg;
             if (ex is Exception e) msg = e.Message;
@@ -148,8 +208,12 @@ namespace SytaVan
             catch (Exception) { }
         }
 
-        public static void GestErr(object ex, object sender) { GestErr(ex, sender, ""); }
-        public static void GestErr(object ex, object sender, string strExtra)
+        public static bool SOLNONEXIstanziaDll(string serverDir, string netDir, string bnName, string beName, ref object retVal, ref string strErr, bool bRemoting = false, string strRemoteServer = "", string strRemotePort = "")
+        {
+            return NTSIstanziaDll(serverDir, netDir, bnName, beName, ref retVal, ref strErr, bRemoting, strRemoteServer, strRemotePort);
+        }
+
+        public static void GestErr(object ex, object sender, string strExtra = "")
         {
             var text = GestError(ex, sender, strExtra);
             if (CLE__APP.Current == null || !CLE__APP.Current.Batch) MessageBox.Show(text, "Errore", MessageBoxButtons.OK, MessageBoxIcon.Error);
@@ -191,7 +255,7 @@ namespace SytaVan
     // Parameters passed between the host and a child form (CLE__CLDP).
     public class CLE__CLDP
     {
-        public string strNomProg = "", strPar1 = "", strPar2 = "", strPar3 = "", strPar4 = "", strPar5 = "", strDitta = "", strTipo = "", strAlfpar = "";
+        public string strNomProg = "", strPar1 = "", strPar2 = "", strPar3 = "", strPar4 = "", strPar5 = "", strTipo = "", strAlfpar = "";
         public int nPar1, nPar2, nPar3, nPar4, nPar5, nAnno, nNumero, nRiga;
         public int lContoCF, lPar1, lPar2, lPar3, lPar4, lPar5;
         public decimal dPar1, dPar2, dPar3, dPar4, dPar5;
@@ -199,6 +263,9 @@ namespace SytaVan
         public bool bPar1, bPar2, bPar3, bPar4, bPar5;
         public object ctlPar1, ctlPar2, ctlPar3, ctlPar4, ctlPar5;
         public object oParam;
+        public string Ditta = "", strCodPdc = "", strDatreg = "", strDescr = "", strOut = "", strParam = "";
+        public bool bFlag1, bTipoProposto, bVisGriglia;
+        public int lCommessa, lNumreg, nEscomp, nMastro;
         public DataSet dsPar;
     }
 
