@@ -157,9 +157,10 @@ namespace Telerik.WinControls.UI
     public bool IsChecked { get { return Checked; } set { Checked = value; } }
     public bool IsThreeState { get { return ThreeState; } set { ThreeState = value; } }
     public ContentAlignment TextAlignment { get { return TextAlign; } set { TextAlign = value; } }
-    protected override void OnCheckStateChanged(EventArgs e)
+    protected override void OnCheckStateChanged(EventArgs e) { base.OnCheckStateChanged(e); SyncToggle(); }
+    protected override void OnCheckedChanged(EventArgs e) { base.OnCheckedChanged(e); SyncToggle(); }
+    void SyncToggle()
     {
-      base.OnCheckStateChanged(e);
       if (syncing) return;
       ToggleState ts = CheckState == CheckState.Checked ? ToggleState.On : CheckState == CheckState.Unchecked ? ToggleState.Off : ToggleState.Indeterminate;
       syncing = true;

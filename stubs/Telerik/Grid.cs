@@ -611,10 +611,19 @@ namespace Telerik.WinControls.UI
     {
       IList list = BoundList;
       if (list == null) return G.Wrap(N.Rows[N.Rows.Add(values)]);
-      object item = ((IBindingList)list).AddNew();
-      int i = 0;
-      foreach (GridViewDataColumn c in G.Columns) { if (i >= values.Length) break; SetField(item, c.FieldName, values[i++]); }
-      EndNew(item);
+      return AddBound(list, item => { int i = 0; foreach (GridViewDataColumn c in G.Columns) { if (i >= values.Length) break; SetField(item, c.FieldName, values[i++]); } });
+    }
+    /// <summary>Adds a record to the bound list (a DataRow to the table behind a DataView) and returns its row.</summary>
+    GridViewRowInfo AddBound(IList list, Action<object> fill)
+    {
+      if (list is DataView dv)
+      {
+        DataRow r = dv.Table.NewRow(); fill(r); dv.Table.Rows.Add(r);
+        foreach (GridViewRowInfo x in this) if (x.DataBoundItem is DataRowView v && v.Row == r) return x;
+        return null;
+      }
+      object item = ((IBindingList)list).AddNew(); fill(item);
+      if (item is IEditableObject e) e.EndEdit();
       return FindByItem(item);
     }
     public void Add(GridViewRowInfo row)
@@ -627,10 +636,8 @@ namespace Telerik.WinControls.UI
       }
       else
       {
-        object item = ((IBindingList)list).AddNew();
-        foreach (KeyValuePair<string, object> p in row.Pending) { GridViewDataColumn c = G.Columns[p.Key]; SetField(item, c?.FieldName ?? p.Key, p.Value); }
-        EndNew(item);
-        GridViewRowInfo added = FindByItem(item); row.Native = added?.Native; row.View = G.MasterView;
+        GridViewRowInfo added = AddBound(list, item => { foreach (KeyValuePair<string, object> p in row.Pending) { GridViewDataColumn c = G.Columns[p.Key]; SetField(item, c?.FieldName ?? p.Key, p.Value); } });
+        row.Native = added?.Native; row.View = G.MasterView;
       }
       row.Pending.Clear();
     }
@@ -644,18 +651,23 @@ namespace Telerik.WinControls.UI
     static void SetField(object item, string field, object value)
     {
       if (string.IsNullOrEmpty(field)) return;
+      if (item is DataRow dr) { if (dr.Table.Columns.Contains(field)) dr[field] = value ?? DBNull.Value; return; }
       PropertyDescriptor p = TypeDescriptor.GetProperties(item).Find(field, true);
       if (p != null) p.SetValue(item, value ?? (item is DataRowView ? DBNull.Value : null));
     }
-    static void EndNew(object item) { if (item is IEditableObject e) e.EndEdit(); }
     GridViewRowInfo FindByItem(object item) { foreach (GridViewRowInfo r in this) if (ReferenceEquals(r.DataBoundItem, item) || (item is DataRowView v && r.DataBoundItem is DataRowView w && v.Row == w.Row)) return r; return null; }
     public bool Remove(GridViewRowInfo row)
     {
       if (row.Native == null || row.Native.DataGridView != N || row.Native.IsNewRow) return false;
       object item = row.Native.DataBoundItem;
+      int index = row.Native.Index, col = N.CurrentCell?.ColumnIndex ?? -1;
+      bool wasCurrent = N.CurrentRow == row.Native;
+      // Leave the row before it goes, so the DataGridView (Mono's too) holds no current cell in a removed row.
+      if (wasCurrent) N.CurrentCell = null;
       if (item is DataRowView v) v.Delete();
       else if (item != null && BoundList != null) BoundList.Remove(item);
       else N.Rows.Remove(row.Native);
+      if (wasCurrent && Count > 0 && col >= 0) G.CurrentRow = this[Math.Min(index, Count - 1)];
       return true;
     }
     public void RemoveAt(int index) { Remove(this[index]); }

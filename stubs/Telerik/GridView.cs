@@ -17,7 +17,7 @@ namespace Telerik.WinControls.UI
 {
   public class RadGridView : RadControl
   {
-    internal readonly DataGridView Grid = new DataGridView { Dock = DockStyle.Fill, AutoGenerateColumns = false, BackgroundColor = SystemColors.Window, BorderStyle = BorderStyle.None, SelectionMode = DataGridViewSelectionMode.FullRowSelect, AllowUserToDeleteRows = false, RowHeadersWidth = 24 };
+    internal readonly DataGridView Grid = new NativeGrid { Dock = DockStyle.Fill, AutoGenerateColumns = false, BackgroundColor = SystemColors.Window, BorderStyle = BorderStyle.None, SelectionMode = DataGridViewSelectionMode.FullRowSelect, AllowUserToDeleteRows = false, RowHeadersWidth = 24 };
     readonly MasterGridViewTemplate template; readonly GridViewInfo view;
     readonly GridViewElement element; readonly BaseGridEditor editor = new BaseGridEditor();
     int lastRow = -1; GridRowElement rowStyle; int rowStyleIndex = -1;
@@ -55,14 +55,14 @@ namespace Telerik.WinControls.UI
         }
       };
       Grid.CellValidated += (s, e) => { if (e.RowIndex >= 0 && e.ColumnIndex >= 0 && e.RowIndex < Grid.Rows.Count) CellValidated?.Invoke(this, new CellValidatedEventArgs(Wrap(Grid.Rows[e.RowIndex]), Column(e.ColumnIndex), Grid.Rows[e.RowIndex].Cells[e.ColumnIndex].Value)); };
-      Grid.RowValidating += (s, e) =>
+      ((NativeGrid)Grid).RowChanging = (oldIndex, newIndex) =>
       {
-        if (e.RowIndex < 0 || e.RowIndex >= Grid.Rows.Count) return;
-        GridViewRowInfo r = Wrap(Grid.Rows[e.RowIndex]);
-        if (RowValidating != null) { RowValidatingEventArgs a = new RowValidatingEventArgs(r); RowValidating(this, a); if (a.Cancel) { e.Cancel = true; return; } }
-        if (CurrentRowChanging != null && !Grid.Rows[e.RowIndex].IsNewRow) { CurrentRowChangingEventArgs a = new CurrentRowChangingEventArgs(r, null); CurrentRowChanging(this, a); e.Cancel = a.Cancel; }
+        GridViewRowInfo r = Wrap(Grid.Rows[oldIndex]), n = newIndex >= 0 && newIndex < Grid.Rows.Count ? Wrap(Grid.Rows[newIndex]) : null;
+        if (CurrentRowChanging != null) { CurrentRowChangingEventArgs a = new CurrentRowChangingEventArgs(r, n); CurrentRowChanging(this, a); if (a.Cancel) return false; }
+        if (RowValidating != null) { RowValidatingEventArgs a = new RowValidatingEventArgs(r); RowValidating(this, a); if (a.Cancel) return false; }
+        return true;
       };
-      Grid.RowValidated += (s, e) => { if (e.RowIndex >= 0 && e.RowIndex < Grid.Rows.Count) RowValidated?.Invoke(this, new RowValidatedEventArgs(Wrap(Grid.Rows[e.RowIndex]))); };
+      ((NativeGrid)Grid).RowChanged = oldIndex => { if (oldIndex < Grid.Rows.Count) RowValidated?.Invoke(this, new RowValidatedEventArgs(Wrap(Grid.Rows[oldIndex]))); };
       Grid.CurrentCellChanged += (s, e) =>
       {
         CurrentCellChanged?.Invoke(this, new CurrentCellChangedEventArgs(CurrentCell, CurrentCell));
@@ -226,6 +226,7 @@ namespace Telerik.WinControls.UI
         List<GridViewRowInfo> l = new List<GridViewRowInfo>();
         if (Grid.SelectionMode == DataGridViewSelectionMode.FullRowSelect) { foreach (DataGridViewRow r in Grid.SelectedRows) if (!r.IsNewRow) l.Add(Wrap(r)); l.Sort((a, b) => a.Index.CompareTo(b.Index)); }
         else { foreach (DataGridViewCell c in Grid.SelectedCells) { GridViewRowInfo r = Wrap(Grid.Rows[c.RowIndex]); if (!l.Contains(r) && !(r is GridViewNewRowInfo)) l.Add(r); } }
+        if (l.Count == 0 && Grid.CurrentRow != null && !Grid.CurrentRow.IsNewRow) l.Add(Wrap(Grid.CurrentRow));
         return new GridViewSelectedRowsCollection(l);
       }
     }
@@ -388,6 +389,24 @@ namespace Telerik.WinControls.UI
       }
     }
     static void AddMenu(RadDropDownMenu menu, string text, Action action) { RadMenuItem i = new RadMenuItem(text); i.Click += (s, e) => action(); menu.Items.Add(i); }
+  }
+  /// <summary>DataGridView that asks before the current row changes (row validation of the grid, raised here on every runtime).</summary>
+  internal sealed class NativeGrid : DataGridView
+  {
+    internal Func<int, int, bool> RowChanging; internal Action<int> RowChanged; bool busy;
+    protected override bool SetCurrentCellAddressCore(int columnIndex, int rowIndex, bool setAnchorCellAddress, bool validateCurrentCell, bool throughMouseClick)
+    {
+      int old = CurrentCellAddress.Y;
+      bool leaving = !busy && old >= 0 && old < Rows.Count && old != rowIndex && RowChanging != null;
+      if (leaving)
+      {
+        busy = true;
+        try { if (!RowChanging(old, rowIndex)) return false; } finally { busy = false; }
+      }
+      bool done = base.SetCurrentCellAddressCore(columnIndex, rowIndex, setAnchorCellAddress, validateCurrentCell, throughMouseClick);
+      if (leaving && done) RowChanged?.Invoke(old);
+      return done;
+    }
   }
   public enum RadGridViewEnterKeyMode { None, EnterMovesToNextCell, EnterMovesToNextRow, EnterMovesToLastAddedRow }
 
