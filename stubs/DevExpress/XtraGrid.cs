@@ -568,6 +568,7 @@ namespace DevExpress.XtraGrid.Views.Grid
         public AppearanceObject GroupPanel { get; } = new AppearanceObject();
         public AppearanceObject Empty { get; } = new AppearanceObject();
         public AppearanceObject FixedLine { get; } = new AppearanceObject();
+        public AppearanceObject Preview { get; } = new AppearanceObject();
         public AppearanceObject FooterPanel { get; } = new AppearanceObject();
         public AppearanceObject GroupRow { get; } = new AppearanceObject();
     }

@@ -13,7 +13,7 @@ namespace SytaVan
 {
     public class CLE__APP
     {
-        public enum DBTIPO { DBAZI, BD, DBGEN, DBPRC, DB_PC, MASTER, GESCOM, ADO, IMPORT_RICERCA, stringa_di_connessione }
+        public enum DBTIPO { DBAZI, BD, DBGEN, DBPRC, DB_PC, MASTER, GESCOM, ADO, BACKEND, IMPORT_RICERCA, stringa_di_connessione }
         public enum APP_ERR_LEVEL { Nessuno, Info, Warning, Errore }
 
         public static CLE__APP Current { get; private set; }
@@ -66,7 +66,8 @@ namespace SytaVan
         public string Tr(object sender, long id, string text) { return text; }
         public string Tr(object sender, double id, string text) { return text; }
 
-        public void ScriviActlogD(params object[] args) { CLN__STD.WriteLog(ErrorLogFile, string.Join(" ", Array.ConvertAll(args, Convert.ToString))); }
+        // Whether the activity log is written (off unless the launcher's settings say so).
+        public bool ScriviActlogD { get; set; }
 
         DialogResult Box(string text, MessageBoxButtons buttons, MessageBoxIcon icon, MessageBoxDefaultButton def, DialogResult batchAnswer)
         {
@@ -254,7 +255,7 @@ namespace SytaVan
         public int ReportPEVaiPDF(params object[] args) { return Unavailable("ReportPEVaiPDF"); }
         public int ReportPEClosePDF(params object[] args) { return 0; }
         public int ReportPDF(params object[] args) { return Unavailable("ReportPDF"); }
-        public bool ReportbPDF(params object[] args) { Unavailable("ReportbPDF"); return false; }
+        public bool ReportbPDF { get; set; }
         public bool PESetFormula(params object[] args) { return false; }
         public bool PESetSelectionFormula(params object[] args) { return false; }
 

@@ -15,7 +15,7 @@ using DevExpress.XtraGrid.Views.Base;
 
 namespace SytaVan
 {
-    public enum NTSBorderStyleKind { Default, None, Simple, Flat }
+    public enum NTSTextBoxTypeTabe { CODICE = 4, TABTPBF = 283, TABCENA = 97, INDDEST = 80, COMMESS = 90 }
 
     public class NTSLabel : Label, INTSBindable
     {
@@ -352,6 +352,7 @@ namespace SytaVan
         bool isCheck;
         public bool NTSIsCheckBox { get { return isCheck; } set { isCheck = value; ButtonStyle = value ? DevExpress.XtraBars.BarButtonStyle.Check : DevExpress.XtraBars.BarButtonStyle.Default; } }
         public bool Checked { get { return Down; } set { Down = value; } }
+        public event DevExpress.XtraBars.ItemClickEventHandler CheckedChanged { add { DownChanged += value; } remove { DownChanged -= value; } }
     }
     public class NTSBarSubItem : DevExpress.XtraBars.BarSubItem
     {
@@ -395,7 +396,7 @@ namespace SytaVan
 
         public void NTSSetParam(CLE__MENU menu, string descr) { Describe(descr); }
         public void NTSSetParam(CLE__MENU menu, string descr, object p1, object p2 = null, object p3 = null, object p4 = null) { Describe(descr); }
-        public void NTSSetParamSTR(CLE__MENU menu, string descr, int maxLen = 0, bool allowEmpty = true)
+        public void NTSSetParamSTR(CLE__MENU menu, string descr, int maxLen = 0, bool allowEmpty = true, bool bFiller = false)
         {
             Describe(descr); NTSTipoColonna = "STR"; NTSRepositoryItemText.MaxLength = maxLen; ColumnEdit = NTSRepositoryItemText;
         }
@@ -433,7 +434,7 @@ namespace SytaVan
         public bool NTSAllowInsert { get; set; } = true;
         public bool NTSAllowUpdate { get; set; } = true;
         public bool NTSForceShowGroupPanel { get; set; }
-        public ContextMenuStrip NTSMenuContext { get; set; }
+        public object NTSMenuContext { get; set; }
         public Image NTSPictureChecked { get; set; }
         public Image NTSPictureUnchecked { get; set; }
         public string NTSDescr { get; private set; } = "";

@@ -65,7 +65,7 @@ namespace SytaVan
         }
 
         // ---- document numbering (table tabnuma: type, series, year -> last number) ----
-        public virtual int LegNuma(string ditta, string tipo, string serie, int anno, bool bFiller = false, DbConnection dbConn = null)
+        public virtual int LegNuma(string ditta, string tipo, string serie = " ", int anno = 0, bool bFiller = false, DbConnection dbConn = null)
         {
             var t = OpenRecordset("SELECT tb_numprog FROM tabnuma WHERE codditt = " + CLN__STD.CStrSQL(ditta) + " AND tb_numtipo = " + CLN__STD.CStrSQL(tipo) +
                 " AND tb_numserie = " + CLN__STD.CStrSQL(serie) + " AND tb_numcodl = " + anno, CLE__APP.DBTIPO.DBAZI, dbConn);

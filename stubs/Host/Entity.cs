@@ -21,7 +21,16 @@ namespace SytaVan
         public string strPrevCelValue = "";
         public event NTSEventHandler RemoteEvent;
 
-        public virtual bool Init(ref CLE__APP App, ref INT__SCRIPT oScriptEngine, ref object oCleLbmenu, string strTabella = "", bool bRemoting = false, string strRemoteServer = "", string strRemotePort = "")
+        public string strNomeTabella { get { return strTabella; } set { strTabella = value; } }
+        public string strActLog = "", strActLogProg = "", strActLogNomOggLog = "", strActLogDesLog = "";
+        public string LogFileName = "";
+        public bool LogError;
+        public bool bInit;
+
+        public bool Init(CLE__APP App, INT__SCRIPT oScriptEngine, object oCleLbmenu) { return Init(ref App, ref oScriptEngine, ref oCleLbmenu, "", false, "", ""); }
+        public bool Init(CLE__APP App, INT__SCRIPT oScriptEngine, object oCleLbmenu, string strTabella, bool bRemoting = false) { return Init(ref App, ref oScriptEngine, ref oCleLbmenu, strTabella, bRemoting, "", ""); }
+
+        public virtual bool Init(ref CLE__APP App, ref INT__SCRIPT oScriptEngine, ref object oCleLbmenu, string strTabella, bool bRemoting, string strRemoteServer, string strRemotePort)
         {
             oApp = App;
             oScript = oScriptEngine;
@@ -68,15 +77,10 @@ namespace SytaVan
             }
         }
 
-        public virtual void LogWrite(string text, bool bErr = false) { CLN__STD.WriteLog(oApp?.ErrorLogFile, text); }
+        public virtual void LogWrite(string text, bool bErr = false) { if (bErr) LogError = true; CLN__STD.WriteLog(string.IsNullOrEmpty(LogFileName) ? oApp?.ErrorLogFile : LogFileName, text); }
         public virtual void LogStart(string prog, string text = "", bool bFiller = false) { LogWrite(prog + " start " + text); }
         public virtual void LogStop() { LogWrite("stop"); }
 
-        public virtual void Dispose() { ocldBase?.Dispose(); }
-    }
-
-    public class CLE__BASN : CLE__BASE
-    {
         public string NomeTabellaPrincipale = "";
 
         public virtual bool Apri(string strDitta, ref DataSet ds)
@@ -133,5 +137,11 @@ namespace SytaVan
             bHasChanges = false;
             return true;
         }
+
+        public virtual void Dispose() { ocldBase?.Dispose(); }
+    }
+
+    public class CLE__BASN : CLE__BASE
+    {
     }
 }

@@ -90,13 +90,13 @@ namespace SytaVan
 
         // Role-based customisation of controls (GCTL): no rules are defined in the stand-in, so the
         // form's own visibility/enabled state stands.
-        public virtual void GctlSetVisible(Control ctl, bool bFiller = false) { }
-        public virtual void GctlSetEnable(Control ctl, bool bFiller = false) { }
+        public virtual void GctlSetVisible(object ctl, bool bFiller = false) { }
+        public virtual void GctlSetEnable(object ctl, bool bFiller = false) { }
         public virtual void GctlSetVisEnab(object ctl, bool bFiller = false) { }
         public virtual bool GctlControllaOutNotEqual() { return true; }
 
         // The session is not a remote (SBC) client: files are opened locally by the plug-in.
-        public virtual bool IS_ShowFileOnSbc(string file) { return false; }
+        public virtual bool IS_ShowFileOnSbc(string file, params bool[] flags) { return false; }
 
         public virtual string ChiediAChild(string strAsk, string strParams) { return ""; }
         public virtual bool NTSGetDataAutocompletamento(string strTabName, string strDescr, bool IsCrmUser, ref DataSet dsOut) { dsOut = new DataSet(); return false; }
@@ -216,7 +216,10 @@ namespace SytaVan
             }
         }
 
-        public void GestErr(object ex, object sender, string strExtra = "") { CLN__STD.GestErr(ex, sender, strExtra); }
+        public string GestErr(object ex, object sender, string strExtra = "") { return CLN__STD.GestErr(ex, sender, strExtra); }
+
+        // Report selection formulas: the host's report engine is not available, the formula stays as written.
+        public string CrpeResolveFormula(object sender, string formula, string selection = "") { return string.IsNullOrEmpty(selection) ? formula : selection; }
 
         // Batch mode: the launcher has set oApp.Batch and oApp.AvvioProgrammaParametri; the form's
         // Load handler reads the parameters and does its work; the form is then closed.

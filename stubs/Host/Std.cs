@@ -64,6 +64,12 @@ namespace SytaVan
             return NullDate;
         }
 
+        // The stand-in host is not the "Bis" edition of the program.
+        public static bool IsBis() { return false; }
+
+        // Customisation hook: no custom classes are installed, so the standard code runs.
+        public static bool CheckInvokeCustomFunction(object customClass, object sender, MethodBase method, object[] args, ref string retName) { return false; }
+
         public static short NTSCShort(object o) { return (short)Math.Max(short.MinValue, Math.Min(short.MaxValue, NTSCInt(o))); }
 
         // Rounds half away from zero to the given decimals.
@@ -213,10 +219,11 @@ namespace SytaVan
             return NTSIstanziaDll(serverDir, netDir, bnName, beName, ref retVal, ref strErr, bRemoting, strRemoteServer, strRemotePort);
         }
 
-        public static void GestErr(object ex, object sender, string strExtra = "")
+        public static string GestErr(object ex, object sender, string strExtra = "")
         {
             var text = GestError(ex, sender, strExtra);
             if (CLE__APP.Current == null || !CLE__APP.Current.Batch) MessageBox.Show(text, "Errore", MessageBoxButtons.OK, MessageBoxIcon.Error);
+            return text;
         }
 
         // Host settings kept in the ERP database (table REGEDIT) when connected, else in memory.
