@@ -404,9 +404,10 @@ namespace SqlServerStandIn
                     var h = hints != null && hints.Count == r.FieldCount ? hints[i] : (null, null);
                     string name = h.Item1 ?? r.GetName(i);
                     SqlType t = h.Item2;
+                    bool fromDecl = t == null;
                     if (t == null) t = Decl(DeclType(r, i), false);
-                    if (t != null && t.IsDecimal && t.Name != "money" && t.Name != "smallmoney" && !(DeclType(r, i) ?? "").Contains("(")) t = BaseType(r, i, ref schema) ?? DecimalOf(rows, i);
-                    else if (t != null && FmtOnly && (SqlType.IsText(t.Name) || SqlType.IsBinary(t.Name)) && !(DeclType(r, i) ?? "").Contains("(")) t = BaseType(r, i, ref schema) ?? t;
+                    if (fromDecl && t != null && t.IsDecimal && t.Name != "money" && t.Name != "smallmoney" && !(DeclType(r, i) ?? "").Contains("(")) t = BaseType(r, i, ref schema) ?? DecimalOf(rows, i);
+                    else if (fromDecl && t != null && FmtOnly && (SqlType.IsText(t.Name) || SqlType.IsBinary(t.Name)) && !(DeclType(r, i) ?? "").Contains("(")) t = BaseType(r, i, ref schema) ?? t;
                     if (t == null) t = FromValues(rows, i);
                     cols.Add(new Column(name, t));
                 }
@@ -480,6 +481,28 @@ namespace SqlServerStandIn
             switch (e)
             {
                 case ParenthesisExpression p: return Hint(p.Expression, tables);
+                case UnaryExpression u: return Hint(u.Expression, tables);
+                case IntegerLiteral il: return new SqlType(long.TryParse(il.Value, out long lv) && (lv > int.MaxValue || lv < int.MinValue) ? "bigint" : "int");
+                case NumericLiteral nl: { int k = nl.Value.IndexOf('.'); int sc = k < 0 ? 0 : nl.Value.Length - k - 1; return new SqlType("decimal", 0, Math.Max(nl.Value.Replace(".", "").Length, sc + 1), sc); }
+                case RealLiteral _: return new SqlType("float");
+                case StringLiteral sl: return new SqlType(sl.IsNational ? "nvarchar" : "varchar", Math.Max(1, sl.Value.Length));
+                case BinaryExpression be:
+                    {
+                        // the type T-SQL gives arithmetic: text for +, then float, decimal, bigint, int
+                        SqlType a = Hint(be.FirstExpression, tables), b = Hint(be.SecondExpression, tables);
+                        if (a == null || b == null) return null;
+                        if (SqlType.IsText(a.Name) || SqlType.IsText(b.Name)) return be.BinaryExpressionType == BinaryExpressionType.Add && SqlType.IsText(a.Name) && SqlType.IsText(b.Name) ? new SqlType("nvarchar", -1) : null;
+                        if (a.IsFloat || b.IsFloat) return new SqlType("float");
+                        if (a.IsDecimal || b.IsDecimal)
+                        {
+                            int sa = a.IsDecimal ? a.Scale : 0, sb = b.IsDecimal ? b.Scale : 0;
+                            int sc = be.BinaryExpressionType == BinaryExpressionType.Multiply ? sa + sb : be.BinaryExpressionType == BinaryExpressionType.Divide ? Math.Max(6, sa + sb) : Math.Max(sa, sb);
+                            return new SqlType("decimal", 0, 38, Math.Min(sc, 12));
+                        }
+                        if (a.IsInt && b.IsInt) return new SqlType(a.Name == "bigint" || b.Name == "bigint" ? "bigint" : "int");
+                        if (a.IsDate && b.IsInt || a.IsInt && b.IsDate) return new SqlType("datetime");
+                        return null;
+                    }
                 case CastCall c: return SqlType.Parse(TypeText(c.DataType));
                 case ConvertCall c: return SqlType.Parse(TypeText(c.DataType));
                 case TryCastCall c: return SqlType.Parse(TypeText(c.DataType));

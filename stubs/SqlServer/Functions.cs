@@ -25,6 +25,8 @@ namespace SqlServerStandIn
             if (a is long x && b is long y) return x + y;
             if ((a is long || a is double) && (b is long || b is double)) return Convert.ToDouble(a) + Convert.ToDouble(b);
             if (a is string sa && b is string sb) return sa + sb;
+            if (a is string da && !(b is string) && da.Length >= 10 && da[4] == '-' && Values.TryDate(da, out var dd)) return D(dd.AddDays(Convert.ToDouble(b, CI))); // datetime + days
+            if (b is string db && !(a is string) && db.Length >= 10 && db[4] == '-' && Values.TryDate(db, out var de)) return D(de.AddDays(Convert.ToDouble(a, CI)));
             if (a is string s1 && Num(s1, out double p) && !(b is string)) return b is long l2 && p == Math.Floor(p) ? (object)((long)p + l2) : p + Convert.ToDouble(b);
             if (b is string s2 && Num(s2, out double q) && !(a is string)) return a is long l1 && q == Math.Floor(q) ? (object)((long)q + l1) : q + Convert.ToDouble(a);
             return S(a) + S(b);

@@ -3,6 +3,7 @@ using System;
 using System.Collections.Generic;
 using System.Globalization;
 using System.IO;
+using System.Linq;
 using System.Net.Sockets;
 using System.Text;
 
@@ -224,6 +225,28 @@ namespace SqlServerStandIn
                         return ty == 0x22 ? raw : ty == 0x63 ? Encoding.Unicode.GetString(raw) : (object)Encoding.Latin1.GetString(raw);
                     }
                 case 0xF1: { byte schema = U8(); if (schema != 0) { BVar(); BVar(); Ucs(U16()); } t.Name = "xml"; t.Length = -1; var raw = Plp(); return raw == null ? null : Encoding.Unicode.GetString(raw); }
+                case 0x62:
+                    {
+                        // sql_variant: base type, its properties, then the bare value
+                        I32(); t.Name = "sql_variant"; len = I32(); if (len == 0) return null;
+                        byte bt = U8(); int np = U8(); var props = Bytes(np); var raw = Bytes(len - 2 - np); var ci = CultureInfo.InvariantCulture;
+                        switch (bt)
+                        {
+                            case 0x30: return (long)raw[0];
+                            case 0x34: return (long)BitConverter.ToInt16(raw, 0);
+                            case 0x38: return (long)BitConverter.ToInt32(raw, 0);
+                            case 0x7F: return BitConverter.ToInt64(raw, 0);
+                            case 0x32: return raw[0] != 0;
+                            case 0x3E: return BitConverter.ToDouble(raw, 0);
+                            case 0x3B: return (double)BitConverter.ToSingle(raw, 0);
+                            case 0x24: return new Guid(raw);
+                            case 0x3D: return new DateTime(1900, 1, 1).AddDays(BitConverter.ToInt32(raw, 0)).AddMilliseconds(Math.Round(BitConverter.ToUInt32(raw, 4) * 10.0 / 3.0));
+                            case 0xE7: case 0xEF: return Encoding.Unicode.GetString(raw);
+                            case 0xA7: case 0xAF: return Encoding.Latin1.GetString(raw);
+                            case 0x6A: case 0x6C: { decimal m = (decimal)new System.Numerics.BigInteger(raw.Skip(1).ToArray().Concat0()); for (int i = 0; i < props[1]; i++) m /= 10; return raw[0] == 1 ? m : -m; }
+                            default: return raw;
+                        }
+                    }
                 default: throw new SqlError(8016, "Unsupported parameter type 0x" + ty.ToString("X2") + ".");
             }
         }

@@ -346,7 +346,7 @@ namespace SqlServerStandIn
                 while (end > qs.FirstTokenIndex && (toks[end].TokenType == TSqlTokenType.WhiteSpace || toks[end].TokenType == TSqlTokenType.For || toks[end].Text.Equals("XML", StringComparison.OrdinalIgnoreCase))) end--;
             }
             string body = Range(qs.FirstTokenIndex, end, repl);
-            if (qs.TopRowFilter != null) body += " LIMIT " + Emit(qs.TopRowFilter.Expression);
+            if (qs.TopRowFilter != null && !qs.TopRowFilter.Percent) body += " LIMIT " + Emit(qs.TopRowFilter.Expression);
             if (qs.OffsetClause != null) body += (qs.TopRowFilter == null ? " LIMIT " + (qs.OffsetClause.FetchExpression != null ? Emit(qs.OffsetClause.FetchExpression) : "-1") : "") + " OFFSET " + Emit(qs.OffsetClause.OffsetExpression);
             if (qs.ForClause is XmlForClause xml) return ForXml(qs, xml, body);
             if (qs.ForClause != null && !(qs.ForClause is BrowseForClause) && !(qs.ForClause is ReadOnlyForClause)) throw new SqlError(40000, "This FOR clause is not supported by the stand-in.");
