@@ -49,7 +49,7 @@ namespace SqlServerStandIn
             Conn = new SqliteConnection("Data Source=" + DbPath(DataDir, db) + ";Pooling=False");
             Conn.Open();
             Database = Path.GetFileNameWithoutExtension(DbPath(DataDir, db));
-            Exec("PRAGMA busy_timeout=15000; PRAGMA journal_mode=WAL; PRAGMA case_sensitive_like=OFF");
+            Exec("PRAGMA busy_timeout=15000; PRAGMA journal_mode=WAL; PRAGMA synchronous=NORMAL; PRAGMA case_sensitive_like=OFF");
             Functions.Register(this);
             Catalog.Create(this);
         }
