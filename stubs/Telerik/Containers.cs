@@ -127,10 +127,10 @@ namespace Telerik.WinControls.UI
   {
     readonly RadSplitContainer owner;
     internal SplitPanelCollection(RadSplitContainer owner) { this.owner = owner; }
-    List<SplitPanel> List { get { return owner.Controls.OfType<SplitPanel>().Reverse().ToList(); } }
+    List<SplitPanel> List { get { return owner.Controls.OfType<SplitPanel>().ToList(); } }
     public int Count { get { return List.Count; } }
     public SplitPanel this[int index] { get { return List[index]; } }
-    public void Add(SplitPanel panel) { owner.Controls.Add(panel); panel.SendToBack(); }
+    public void Add(SplitPanel panel) { owner.Controls.Add(panel); }
     public void AddRange(params SplitPanel[] panels) { foreach (SplitPanel p in panels) Add(p); }
     public void Remove(SplitPanel panel) { owner.Controls.Remove(panel); }
     public void Clear() { foreach (SplitPanel p in List) owner.Controls.Remove(p); }

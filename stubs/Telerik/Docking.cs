@@ -161,7 +161,8 @@ namespace Telerik.WinControls.UI.Docking
       if (position == DockPosition.Fill) { AddDocument(window); return; }
       ToolTabStrip strip = new ToolTabStrip();
       strip.SizeInfo.SizeMode = SplitPanelSizeMode.Absolute; strip.SizeInfo.AbsoluteSize = new Size(200, 200);
-      if (position == DockPosition.Left || position == DockPosition.Top) { Controls.Add(strip); } else { SplitPanels.Add(strip); strip.BringToFront(); }
+      Controls.Add(strip);
+      if (position == DockPosition.Left || position == DockPosition.Top) Controls.SetChildIndex(strip, 0);
       strip.Add(window); window.DockState = DockState.Docked;
     }
     public void DockControl(Control control, DockPosition position) { HostWindow h = new HostWindow(control); DockWindow(h, position); }
