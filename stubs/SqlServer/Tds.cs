@@ -152,6 +152,7 @@ namespace SqlServerStandIn
     public class TdsIn
     {
         public byte[] B; public int P;
+        public bool InRow;
         public TdsIn(byte[] b) { B = b; }
         public bool Eof => P >= B.Length;
         public byte U8() => B[P++];
@@ -165,70 +166,109 @@ namespace SqlServerStandIn
         public void SkipAllHeaders() { if (B.Length >= 4) { int n = BitConverter.ToInt32(B, 0); if (n >= 4 && n < B.Length) P = n; } }
 
         /// <summary>Reads TYPE_INFO and the value of an RPC parameter.</summary>
-        public object Param(out SqlType t)
+        public object Param(out SqlType t) { var ti = TypeInfo(); t = ti.T; return Value(ti); }
+
+        /// <summary>A TYPE_INFO as read: the type byte, its length (0xFFFF for PLP) and the T-SQL type.</summary>
+        public class TI { public byte Ty; public int Len; public SqlType T = new SqlType(); }
+
+        public TI TypeInfo()
         {
-            byte ty = U8(); t = new SqlType();
-            int len;
-            switch (ty)
+            var ti = new TI { Ty = U8() }; var t = ti.T;
+            switch (ti.Ty)
             {
-                case 0x26: len = U8(); t.Name = len == 1 ? "tinyint" : len == 2 ? "smallint" : len == 4 ? "int" : "bigint"; return FixedInt(U8());
-                case 0x30: t.Name = "tinyint"; return (long)U8();
-                case 0x34: t.Name = "smallint"; return FixedInt(2, true);
-                case 0x38: t.Name = "int"; return FixedInt(4, true);
-                case 0x7F: t.Name = "bigint"; return FixedInt(8, true);
-                case 0x32: t.Name = "bit"; return U8() != 0;
-                case 0x68: U8(); t.Name = "bit"; len = U8(); return len == 0 ? null : (object)(U8() != 0);
-                case 0x6D: U8(); t.Name = "float"; len = U8(); return len == 0 ? null : len == 4 ? (object)(double)BitConverter.ToSingle(Bytes(4), 0) : BitConverter.ToDouble(Bytes(8), 0);
-                case 0x3E: t.Name = "float"; return BitConverter.ToDouble(Bytes(8), 0);
-                case 0x3B: t.Name = "real"; return (double)BitConverter.ToSingle(Bytes(4), 0);
+                case 0x26: ti.Len = U8(); t.Name = ti.Len == 1 ? "tinyint" : ti.Len == 2 ? "smallint" : ti.Len == 4 ? "int" : "bigint"; break;
+                case 0x30: t.Name = "tinyint"; break;
+                case 0x34: t.Name = "smallint"; break;
+                case 0x38: t.Name = "int"; break;
+                case 0x7F: t.Name = "bigint"; break;
+                case 0x32: case 0x68: if (ti.Ty == 0x68) U8(); t.Name = "bit"; break;
+                case 0x6D: ti.Len = U8(); t.Name = "float"; break;
+                case 0x3E: t.Name = "float"; break;
+                case 0x3B: t.Name = "real"; break;
+                case 0x6A: case 0x6C: case 0x37: case 0x3F: U8(); t.Name = "decimal"; t.Precision = U8(); t.Scale = U8(); break;
+                case 0x6E: ti.Len = U8(); t.Name = "money"; t.Precision = 19; t.Scale = 4; break;
+                case 0x3C: case 0x7A: t.Name = "money"; t.Precision = 19; t.Scale = 4; break;
+                case 0x6F: ti.Len = U8(); t.Name = "datetime"; break;
+                case 0x3D: case 0x3A: t.Name = "datetime"; break;
+                case 0x28: t.Name = "date"; break;
+                case 0x29: case 0x2A: case 0x2B: t.Scale = U8(); t.Name = ti.Ty == 0x29 ? "time" : "datetime2"; break;
+                case 0x24: U8(); t.Name = "uniqueidentifier"; break;
+                case 0xA7: case 0xAF: case 0xE7: case 0xEF:
+                    {
+                        ti.Len = U16(); Bytes(5); bool uni = ti.Ty == 0xE7 || ti.Ty == 0xEF;
+                        t.Name = uni ? "nvarchar" : "varchar"; t.Length = ti.Len == 0xFFFF ? -1 : uni ? ti.Len / 2 : ti.Len; break;
+                    }
+                case 0xA5: case 0xAD: ti.Len = U16(); t.Name = "varbinary"; t.Length = ti.Len == 0xFFFF ? -1 : ti.Len; break;
+                case 0x23: case 0x63: case 0x22: I32(); if (ti.Ty != 0x22) Bytes(5); t.Name = ti.Ty == 0x63 ? "ntext" : ti.Ty == 0x23 ? "text" : "image"; t.Length = -1; break;
+                case 0xF1: { byte schema = U8(); if (schema != 0) { BVar(); BVar(); Ucs(U16()); } t.Name = "xml"; t.Length = -1; ti.Len = 0xFFFF; break; }
+                case 0x62: I32(); t.Name = "sql_variant"; break;
+                default: throw new SqlError(8016, "Unsupported parameter type 0x" + ti.Ty.ToString("X2") + ".");
+            }
+            return ti;
+        }
+
+        /// <summary>Reads one value of the given TYPE_INFO.</summary>
+        public object Value(TI ti)
+        {
+            var t = ti.T; int len;
+            switch (ti.Ty)
+            {
+                case 0x26: return FixedInt(U8());
+                case 0x30: return (long)U8();
+                case 0x34: return FixedInt(2);
+                case 0x38: return FixedInt(4);
+                case 0x7F: return FixedInt(8);
+                case 0x32: return U8() != 0;
+                case 0x68: len = U8(); return len == 0 ? null : (object)(U8() != 0);
+                case 0x6D: len = U8(); return len == 0 ? null : len == 4 ? (object)(double)BitConverter.ToSingle(Bytes(4), 0) : BitConverter.ToDouble(Bytes(8), 0);
+                case 0x3E: return BitConverter.ToDouble(Bytes(8), 0);
+                case 0x3B: return (double)BitConverter.ToSingle(Bytes(4), 0);
                 case 0x6A: case 0x6C: case 0x37: case 0x3F:
                     {
-                        U8(); t.Name = "decimal"; t.Precision = U8(); t.Scale = U8(); len = U8(); if (len == 0) return null;
-                        bool pos = U8() == 1; var mag = Bytes(len - 1); var big = new System.Numerics.BigInteger(mag.Concat0());
+                        len = U8(); if (len == 0) return null;
+                        bool pos = U8() == 1; var big = new System.Numerics.BigInteger(Bytes(len - 1).Concat0());
                         decimal m = (decimal)big; for (int i = 0; i < t.Scale; i++) m /= 10; return pos ? m : -m;
                     }
                 case 0x6E: case 0x3C: case 0x7A:
                     {
-                        len = ty == 0x6E ? (U8() > 0 ? U8() : 0) : ty == 0x3C ? 8 : 4; t.Name = "money"; t.Precision = 19; t.Scale = 4;
-                        if (len == 0) return null;
+                        len = ti.Ty == 0x6E ? U8() : ti.Ty == 0x3C ? 8 : 4; if (len == 0) return null;
                         long raw = len == 4 ? I32() : ((long)I32() << 32) | U32(); return raw / 10000m;
                     }
                 case 0x6F: case 0x3D: case 0x3A:
                     {
-                        len = ty == 0x6F ? (U8() > 0 ? U8() : 0) : ty == 0x3D ? 8 : 4; t.Name = "datetime"; if (len == 0) return null;
+                        len = ti.Ty == 0x6F ? U8() : ti.Ty == 0x3D ? 8 : 4; if (len == 0) return null;
                         if (len == 4) { int days = U16(), mins = U16(); return new DateTime(1900, 1, 1).AddDays(days).AddMinutes(mins); }
                         int dd = I32(); uint tk = U32(); return new DateTime(1900, 1, 1).AddDays(dd).AddMilliseconds(Math.Round(tk * 10.0 / 3.0));
                     }
-                case 0x28: t.Name = "date"; len = U8(); return len == 0 ? null : (object)DateN();
+                case 0x28: len = U8(); return len == 0 ? null : (object)DateN();
                 case 0x29: case 0x2A: case 0x2B:
                     {
-                        byte scale = U8(); t.Name = ty == 0x29 ? "time" : "datetime2"; len = U8(); if (len == 0) return null;
+                        len = U8(); if (len == 0) return null; int scale = t.Scale;
                         int tl = scale <= 2 ? 3 : scale <= 4 ? 4 : 5; var tb = Bytes(tl); long ticks = 0;
                         for (int i = tl - 1; i >= 0; i--) ticks = ticks * 256 + tb[i];
                         for (int i = scale; i < 7; i++) ticks *= 10;
-                        if (ty == 0x29) return new DateTime(1900, 1, 1).AddTicks(ticks);
-                        var d = DateN().AddTicks(ticks); if (ty == 0x2B) { short off = (short)U16(); d = d.AddMinutes(off); }
+                        if (ti.Ty == 0x29) return new DateTime(1900, 1, 1).AddTicks(ticks);
+                        var d = DateN().AddTicks(ticks); if (ti.Ty == 0x2B) { short off = (short)U16(); d = d.AddMinutes(off); }
                         return d;
                     }
-                case 0x24: U8(); t.Name = "uniqueidentifier"; len = U8(); return len == 0 ? null : (object)new Guid(Bytes(16));
+                case 0x24: len = U8(); return len == 0 ? null : (object)new Guid(Bytes(16));
                 case 0xA7: case 0xAF: case 0xE7: case 0xEF:
                     {
-                        int max = U16(); Bytes(5); bool uni = ty == 0xE7 || ty == 0xEF; t.Name = uni ? "nvarchar" : "varchar"; t.Length = max == 0xFFFF ? -1 : uni ? max / 2 : max;
-                        var raw = max == 0xFFFF ? Plp() : ShortBytes(); return raw == null ? null : uni ? Encoding.Unicode.GetString(raw) : Encoding.Latin1.GetString(raw);
+                        bool uni = ti.Ty == 0xE7 || ti.Ty == 0xEF;
+                        var raw = ti.Len == 0xFFFF ? Plp() : ShortBytes(); return raw == null ? null : uni ? Encoding.Unicode.GetString(raw) : Encoding.Latin1.GetString(raw);
                     }
-                case 0xA5: case 0xAD:
-                    { int max = U16(); t.Name = "varbinary"; t.Length = max == 0xFFFF ? -1 : max; return max == 0xFFFF ? Plp() : ShortBytes(); }
+                case 0xA5: case 0xAD: return ti.Len == 0xFFFF ? Plp() : ShortBytes();
                 case 0x23: case 0x63: case 0x22:
                     {
-                        I32(); if (ty != 0x22) Bytes(5); t.Name = ty == 0x63 ? "ntext" : ty == 0x23 ? "text" : "image"; t.Length = -1;
+                        if (InRow) { len = U8(); if (len == 0) return null; Bytes(len + 8); } // in a row: text pointer and timestamp first
                         len = I32(); if (len == -1) return null; var raw = Bytes(len);
-                        return ty == 0x22 ? raw : ty == 0x63 ? Encoding.Unicode.GetString(raw) : (object)Encoding.Latin1.GetString(raw);
+                        return ti.Ty == 0x22 ? raw : ti.Ty == 0x63 ? Encoding.Unicode.GetString(raw) : (object)Encoding.Latin1.GetString(raw);
                     }
-                case 0xF1: { byte schema = U8(); if (schema != 0) { BVar(); BVar(); Ucs(U16()); } t.Name = "xml"; t.Length = -1; var raw = Plp(); return raw == null ? null : Encoding.Unicode.GetString(raw); }
+                case 0xF1: { var raw = Plp(); return raw == null ? null : Encoding.Unicode.GetString(raw); }
                 case 0x62:
                     {
                         // sql_variant: base type, its properties, then the bare value
-                        I32(); t.Name = "sql_variant"; len = I32(); if (len == 0) return null;
+                        len = I32(); if (len == 0) return null;
                         byte bt = U8(); int np = U8(); var props = Bytes(np); var raw = Bytes(len - 2 - np); var ci = CultureInfo.InvariantCulture;
                         switch (bt)
                         {
@@ -247,7 +287,7 @@ namespace SqlServerStandIn
                             default: return raw;
                         }
                     }
-                default: throw new SqlError(8016, "Unsupported parameter type 0x" + ty.ToString("X2") + ".");
+                default: throw new SqlError(8016, "Unsupported parameter type 0x" + ti.Ty.ToString("X2") + ".");
             }
         }
         object FixedInt(int n, bool _ = false)
