@@ -27,6 +27,7 @@ namespace SqlServerStandIn
         public SqliteConnection Conn;
         public ISink Out;
         public Dictionary<string, Var> Frame = new Dictionary<string, Var>();
+        public (string table, bool keepIdentity)? Bulk; // INSERT BULK waiting for its rows
         public object Identity; public long RowCount; public int TranCount; public bool NoCount, FmtOnly;
         int errNum; string errMsg;
         static readonly Dictionary<string, TSqlFragment> parsed = new Dictionary<string, TSqlFragment>();
@@ -237,6 +238,9 @@ namespace SqlServerStandIn
                 case GrantStatement _: case DenyStatement _: case RevokeStatement _: case CreateUserStatement _: case CreateLoginStatement _: case AlterLoginStatement _: case CreateSchemaStatement _:
                 case WaitForStatement _: case DeallocateCursorStatement _: case ReconfigureStatement _:
                     return;
+                case InsertBulkStatement ib:
+                    Bulk = (ib.To.BaseIdentifier.Value, ib.Options.Any(o => o.OptionKind == BulkInsertOptionKind.KeepIdentity));
+                    Done(null); return;
                 case TruncateTableStatement tt: Exec("DELETE FROM " + Translator.Q(tt.TableName.BaseIdentifier.Value)); Done(null); return;
                 case GoToStatement _: case LabelStatement _: return;
                 default: throw new SqlError(40000, "Statement " + st.GetType().Name + " is not supported by the SQL Server stand-in.");
@@ -584,6 +588,28 @@ namespace SqlServerStandIn
             Done(n);
         }
 
+        /// <summary>The rows of a bulk load (after INSERT BULK) go into the table.</summary>
+        public long BulkRows(List<string> names, List<object[]> rows)
+        {
+            if (Bulk == null) throw new SqlError(4804, "While reading current row from host, a premature end-of-message was encountered.");
+            var (table, keepId) = Bulk.Value; Bulk = null;
+            string sql = Scalar("SELECT sql FROM sqlite_master WHERE name = @n", P("@n", table)) as string ?? "";
+            var idCol = sql.Contains("AUTOINCREMENT") ? TableColumns(table).FirstOrDefault(c => c.Item2 == "INTEGER").Item1 : null;
+            var use = names.Select((n, i) => (n, i)).Where(x => keepId || idCol == null || !x.n.Equals(idCol, StringComparison.OrdinalIgnoreCase)).ToList();
+            bool own = TranCount == 0; if (own) Exec("BEGIN");
+            try
+            {
+                using (var c = Conn.CreateCommand())
+                {
+                    c.CommandText = "INSERT INTO " + Translator.Q(table) + " (" + string.Join(", ", use.Select(x => Translator.Q(x.n))) + ") VALUES (" + string.Join(", ", use.Select(x => "@p" + x.i)) + ")";
+                    foreach (var row in rows) { c.Parameters.Clear(); foreach (var x in use) c.Parameters.AddWithValue("@p" + x.i, Values.ToDb(row[x.i])); c.ExecuteNonQuery(); }
+                }
+                if (own) Exec("COMMIT");
+            }
+            catch (SqliteException e) { if (own) Exec("ROLLBACK"); throw Map(e); }
+            RowCount = rows.Count; return rows.Count;
+        }
+
         // ---------------------------------------------------------------- procedures
         public TSqlFragment ProcBody(string name)
         {
@@ -647,6 +673,14 @@ namespace SqlServerStandIn
                         if (kind == "COLUMN") { var p = from.Split('.'); Exec("ALTER TABLE " + Translator.Q(p[p.Length - 2]) + " RENAME COLUMN " + Translator.Q(p.Last()) + " TO " + Translator.Q(to)); }
                         else if (kind == "OBJECT" || kind == null) { if (Scalar("SELECT 1 FROM __constraints WHERE name = @n", P("@n", from)) != null) Exec("UPDATE __constraints SET name = @t WHERE name = @n", P("@n", from, "@t", to)); else { Exec("PRAGMA legacy_alter_table=ON"); try { Exec("ALTER TABLE " + Translator.Q(from) + " RENAME TO " + Translator.Q(to)); } finally { Exec("PRAGMA legacy_alter_table=OFF"); } } }
                         Out.Info("Caution: Changing any part of an object name could break scripts and stored procedures.");
+                        return 0;
+                    }
+                case "sp_tablecollations_100": case "sp_tablecollations_90": case "sp_tablecollations":
+                    {
+                        // asked by SqlBulkCopy before it sends INSERT BULK
+                        string tn = Values.Text(args[0].Value).Replace("[", "").Replace("]", "").Split('.').Last();
+                        var rows = TableColumns(tn).Select((c, i) => new object[] { i + 1, c.Item1, SqlType.IsText(SqlType.Parse(c.Item2 == "INTEGER" ? "int" : c.Item2).Name) ? TdsOut.Collation : null, SqlType.IsText(SqlType.Parse(c.Item2 == "INTEGER" ? "int" : c.Item2).Name) ? "Latin1_General_CI_AS" : null }).ToList();
+                        Out.Rows(new List<Column> { new Column("colid", new SqlType("int")), new Column("name", new SqlType("nvarchar", 128)), new Column("tds_collation_100", new SqlType("varbinary", 5)), new Column("collation_name", new SqlType("nvarchar", 128)) }, rows);
                         return 0;
                     }
                 case "sp_addextendedproperty": case "sp_dropextendedproperty": case "sp_updatestats": case "sp_configure": case "sp_dboption": case "sp_changedbowner": case "sp_addrolemember": case "sp_grantdbaccess": case "sp_droprolemember": case "sp_recompile": case "sp_refreshview":

@@ -47,6 +47,7 @@ namespace SqlServerStandIn
                         case 1: Batch(data); break;
                         case 3: Rpc(data); break;
                         case 14: Tm(data); break;
+                        case 7: BulkLoad(data); break;
                         case 6: o.Done(0xFD, 0x20, 0); o.Send(s, packetSize); break;
                         default: o.Error(new SqlError(40000, "Unsupported request type " + type + ".")); o.Done(0xFD, 2, 0); o.Send(s, packetSize); break;
                     }
@@ -175,6 +176,35 @@ namespace SqlServerStandIn
             }
             o.Send(s, packetSize);
         }
+        void BulkLoad(byte[] d)
+        {
+            var r = new TdsIn(d) { InRow = true }; var names = new List<string>(); var types = new List<TdsIn.TI>(); var rows = new List<object[]>();
+            try
+            {
+                while (!r.Eof)
+                {
+                    byte tok = r.U8();
+                    if (tok == 0x81)
+                    {
+                        int n = r.U16(); if (n == 0xFFFF) n = 0;
+                        for (int i = 0; i < n; i++)
+                        {
+                            r.U32(); r.U16(); var ti = r.TypeInfo();
+                            if (ti.Ty == 0x23 || ti.Ty == 0x63 || ti.Ty == 0x22) { int parts = r.U8(); for (int k = 0; k < parts; k++) r.Ucs(r.U16()); }
+                            types.Add(ti); names.Add(r.BVar());
+                        }
+                    }
+                    else if (tok == 0xD1) rows.Add(types.Select(t => r.Value(t)).ToArray());
+                    else break; // DONE
+                }
+                long count = eng.BulkRows(names, rows);
+                o.Done(0xFD, 0x10, count, 0xC3);
+            }
+            catch (SqlError e) { o.Error(e); o.Done(0xFD, 2, 0); }
+            catch (Exception e) when (!(e is IOException)) { o.Error(new SqlError(4804, e.Message)); o.Done(0xFD, 2, 0); }
+            o.Send(s, packetSize);
+        }
+
         static string ProcName(int id) => id == 10 ? "sp_executesql" : id == 12 ? "sp_prepexec" : id == 13 ? "sp_execute" : id == 11 ? "sp_prepare" : id == 15 ? "sp_unprepare" : "sp_" + id;
 
         void Tm(byte[] d)
