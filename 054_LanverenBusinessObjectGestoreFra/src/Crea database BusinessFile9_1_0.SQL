@@ -17,32 +17,32 @@ CREATE TABLE [dbo].[Acquisizione_Profili] (
 )
 GO
 CREATE TABLE [dbo].[Acquisizione_ValoriCorrenti] (
-  [TipoAcquisizione] NVARCHAR(255) NULL,
-  [Alimentazione] NVARCHAR(255) NULL,
-  [TipoImmagine] NVARCHAR(255) NULL,
-  [Luminosita] NVARCHAR(255) NULL,
-  [Contrasto] NVARCHAR(255) NULL,
-  [Risoluzione] NVARCHAR(255) NULL,
+  [TipoAcquisizione] SMALLINT NULL,
+  [Alimentazione] SMALLINT NULL,
+  [TipoImmagine] SMALLINT NULL,
+  [Luminosita] INT NULL,
+  [Contrasto] INT NULL,
+  [Risoluzione] SMALLINT NULL,
   [FormatoPagina] NVARCHAR(255) NULL,
   [Deskew] NVARCHAR(255) NULL,
   [Duplex] NVARCHAR(255) NULL,
   [EliminaPagineBianche] NVARCHAR(255) NULL,
-  [CodiceProfilo] NVARCHAR(255) NULL,
+  [CodiceProfilo] SMALLINT NULL,
   [Utente] NVARCHAR(50) NULL
 )
 GO
 CREATE TABLE [dbo].[Acquisizione_ValoriDefault] (
-  [TipoAcquisizione] NVARCHAR(255) NULL,
-  [Alimentazione] NVARCHAR(255) NULL,
-  [TipoImmagine] NVARCHAR(255) NULL,
-  [Luminosita] NVARCHAR(255) NULL,
-  [Contrasto] NVARCHAR(255) NULL,
-  [Risoluzione] NVARCHAR(255) NULL,
+  [TipoAcquisizione] SMALLINT NULL,
+  [Alimentazione] SMALLINT NULL,
+  [TipoImmagine] SMALLINT NULL,
+  [Luminosita] INT NULL,
+  [Contrasto] INT NULL,
+  [Risoluzione] SMALLINT NULL,
   [FormatoPagina] NVARCHAR(255) NULL,
   [Deskew] NVARCHAR(255) NULL,
   [Duplex] NVARCHAR(255) NULL,
   [EliminaPagineBianche] NVARCHAR(255) NULL,
-  [CodiceProfilo] NVARCHAR(255) NULL,
+  [CodiceProfilo] SMALLINT NULL,
   [Utente] NVARCHAR(50) NULL
 )
 GO
@@ -81,7 +81,9 @@ CREATE TABLE [dbo].[AS_ClassiRaggruppamento] (
 )
 GO
 CREATE TABLE [dbo].[AS_DirittiLotti] (
-  [CodGruppo] NVARCHAR(255) NULL
+  [CodGruppo] NVARCHAR(50) NOT NULL,
+  [CodiceLotto] INT NOT NULL,
+  PRIMARY KEY ([CodiceLotto], [CodGruppo])
 )
 GO
 CREATE TABLE [dbo].[AS_FormatoConservazione] (
@@ -92,7 +94,7 @@ GO
 CREATE TABLE [dbo].[AS_IndiciConser] (
   [Id] INT NOT NULL PRIMARY KEY,
   [CodiceLotto] INT NULL,
-  [CodiceTipoDocumento] NVARCHAR(255) NULL,
+  [CodiceTipoDocumento] INT NULL,
   [NomeFile] NVARCHAR(255) NULL,
   [Id_Notifica] INT NULL,
   [Id_PadreNotifica] NVARCHAR(255) NULL,
@@ -577,7 +579,7 @@ CREATE TABLE [dbo].[BUS_LinkOggettiCategorie] (
   [AziendaBusiness] NVARCHAR(15) NULL,
   [CodCategoria] INT NULL,
   [CodOggetto] NVARCHAR(255) NULL,
-  [ProgressivoTipo] NVARCHAR(255) NULL,
+  [ProgressivoTipo] INT NULL,
   [Serie] NVARCHAR(255) NULL,
   [TipologiaOggetto] NVARCHAR(255) NULL,
   [Registro] NVARCHAR(255) NULL,
@@ -596,14 +598,6 @@ CREATE TABLE [dbo].[BUS_LinkTabBaseTabGestionale] (
 )
 GO
 CREATE TABLE [dbo].[BUS_Oggetti] (
-  [CampoRegistro] NVARCHAR(255) NULL,
-  [DescNomeCampoTabPrincipale] NVARCHAR(255) NULL,
-  [DescTabDecodifica] NVARCHAR(255) NULL,
-  [DescKeyTabDecodifica] NVARCHAR(255) NULL,
-  [DescNomeCampoTabDecodifica] NVARCHAR(255) NULL,
-  [DescNomeCampoRestituito] NVARCHAR(255) NULL,
-  [SelectCampiAggiuntivi] NVARCHAR(255) NULL,
-  [WhereFiltro] NVARCHAR(255) NULL,
   [AmmetteArchAuto] NVARCHAR(1) NULL,
   [AmmetteArchConBarcode] NVARCHAR(1) NULL,
   [AmmetteFascAuto] NVARCHAR(1) NULL,
@@ -620,7 +614,15 @@ CREATE TABLE [dbo].[BUS_Oggetti] (
   [CampoTipoDoc] NVARCHAR(255) NULL,
   [CampoSerie] NVARCHAR(255) NULL,
   [AmmetteWhere] NVARCHAR(1) NULL,
-  [FunzioneNomeFascicolo] NVARCHAR(255) NULL
+  [FunzioneNomeFascicolo] NVARCHAR(255) NULL,
+  [CampoRegistro] NVARCHAR(255) NULL,
+  [DescNomeCampoTabPrincipale] NVARCHAR(255) NULL,
+  [DescTabDecodifica] NVARCHAR(255) NULL,
+  [DescKeyTabDecodifica] NVARCHAR(255) NULL,
+  [DescNomeCampoTabDecodifica] NVARCHAR(255) NULL,
+  [DescNomeCampoRestituito] NVARCHAR(255) NULL,
+  [SelectCampiAggiuntivi] NVARCHAR(255) NULL,
+  [WhereFiltro] NVARCHAR(255) NULL
 )
 GO
 CREATE TABLE [dbo].[BUS_SalvataggioDoc] (
@@ -661,20 +663,20 @@ CREATE TABLE [dbo].[CampiNotifiche] (
 )
 GO
 CREATE TABLE [dbo].[CampiTabella] (
-  [Autoincrementante] NVARCHAR(1) NULL,
-  [ChiavePrimaria] NVARCHAR(1) NULL,
-  [CodCampo] INT NOT NULL,
   [CodTabella] INT NOT NULL,
-  [Lunghezza] SMALLINT NULL,
-  [Metadato] NVARCHAR(255) NULL,
-  [Nome] NVARCHAR(255) NULL,
-  [Obbligatorio] NVARCHAR(1) NULL,
+  [CodCampo] INT NOT NULL,
   [Posizione] INT NULL,
+  [Nome] NVARCHAR(255) NULL,
   [Tipo] NVARCHAR(1) NULL,
-  [Univoco] NVARCHAR(1) NULL,
-  [ValDefault] NVARCHAR(255) NULL,
-  [Visibile] NVARCHAR(1) NULL,
+  [Lunghezza] SMALLINT NULL,
+  [ChiavePrimaria] NVARCHAR(1) NULL,
   [CampoOggettoBus] NVARCHAR(255) NULL,
+  [ValDefault] NVARCHAR(255) NULL,
+  [Univoco] NVARCHAR(1) NULL,
+  [Obbligatorio] NVARCHAR(1) NULL,
+  [Visibile] NVARCHAR(1) NULL,
+  [Autoincrementante] NVARCHAR(1) NULL,
+  [Metadato] NVARCHAR(255) NULL,
   [CodScheda] INT NULL,
   [NumCampo] INT NULL,
   PRIMARY KEY ([CodTabella], [CodCampo])
@@ -822,10 +824,10 @@ CREATE TABLE [dbo].[ElencoParametriValori] (
 GO
 CREATE TABLE [dbo].[Fascicoli_Corpo] (
   [CodFascicolo] INT NULL,
-  [CodiceDitta] NVARCHAR(255) NULL,
+  [CodiceDitta] NVARCHAR(15) NULL,
   [CodProspettiva] INT NULL,
   [ChiaveProspettiva] INT NULL,
-  [DaFascicolazioneAutomatica] NVARCHAR(255) NULL
+  [DaFascicolazioneAutomatica] NVARCHAR(1) NULL
 )
 GO
 CREATE TABLE [dbo].[Fascicoli_DirittiGruppi_Temp] (
@@ -838,20 +840,20 @@ CREATE TABLE [dbo].[Fascicoli_DirittiGruppi_Temp] (
 GO
 CREATE TABLE [dbo].[Fascicoli_Testa] (
   [Codice] INT NOT NULL PRIMARY KEY,
-  [CodiceDitta] NVARCHAR(255) NULL,
+  [CodiceDitta] NVARCHAR(15) NULL,
   [Descrizione] NVARCHAR(255) NULL,
-  [UtenteCreatore] NVARCHAR(255) NULL,
-  [Automatico] NVARCHAR(255) NULL,
-  [Temporaneo] NVARCHAR(255) NULL,
+  [UtenteCreatore] NVARCHAR(50) NULL,
+  [Automatico] NVARCHAR(1) NULL,
+  [Temporaneo] NVARCHAR(1) NULL,
   [DataApertura] DATETIME NULL,
   [DataChiusura] DATETIME NULL,
-  [Note] NVARCHAR(255) NULL,
+  [Note] NVARCHAR(MAX) NULL,
   [Riferimento1] NVARCHAR(255) NULL,
   [Riferimento2] NVARCHAR(255) NULL,
   [Riferimento3] NVARCHAR(255) NULL,
   [idWorkFlow] INT NULL,
-  [Blocco] NVARCHAR(255) NULL,
-  [Completo] NVARCHAR(255) NULL,
+  [Blocco] NVARCHAR(1) NULL,
+  [Completo] NVARCHAR(1) NULL,
   [Alfa1] NVARCHAR(255) NULL,
   [Alfa2] NVARCHAR(255) NULL,
   [Alfa3] NVARCHAR(255) NULL,
@@ -877,8 +879,7 @@ CREATE TABLE [dbo].[Fascicoli_Testa] (
   [Float4] FLOAT NULL,
   [Float5] FLOAT NULL,
   [Float6] FLOAT NULL,
-  [Float7] FLOAT NULL,
-  [testaFascicolo] NVARCHAR(255) NULL
+  [Float7] FLOAT NULL
 )
 GO
 CREATE TABLE [dbo].[FE_Allineamento_Documenti] (
@@ -964,6 +965,16 @@ CREATE TABLE [dbo].[FE_Consolle_Notifiche_Passive] (
   [SyncroPec] NVARCHAR(1) NULL
 )
 GO
+CREATE TABLE [dbo].[FE_DEC_RegimeFiscale] (
+  [Codice] NVARCHAR(10) NOT NULL PRIMARY KEY,
+  [Descrizione] NVARCHAR(255) NULL
+)
+GO
+CREATE TABLE [dbo].[FE_DEC_TipoDocumento] (
+  [Codice] NVARCHAR(10) NOT NULL PRIMARY KEY,
+  [Descrizione] NVARCHAR(255) NULL
+)
+GO
 CREATE TABLE [dbo].[FE_FEPA_Fatture] (
   [ie_id_sdi] NVARCHAR(255) NULL,
   [ie_piva] NVARCHAR(255) NULL,
@@ -1040,7 +1051,7 @@ CREATE TABLE [dbo].[FE_Parametri] (
   [Cedente_AlboProfessionale] NVARCHAR(255) NULL,
   [Cedente_ProvinciaAlbo] NVARCHAR(255) NULL,
   [Cedente_NumeroIscrizioneAlbo] NVARCHAR(255) NULL,
-  [Cedente_DataIscrizioneAlbo] INT NULL,
+  [Cedente_DataIscrizioneAlbo] DATETIME NULL,
   [Cedente_RegimeFiscale] NVARCHAR(255) NULL,
   [Cedente_Indirizzo] NVARCHAR(255) NULL,
   [Cedente_NumeroCivico] NVARCHAR(255) NULL,
@@ -1048,25 +1059,25 @@ CREATE TABLE [dbo].[FE_Parametri] (
   [Cedente_Comune] NVARCHAR(255) NULL,
   [Cedente_Provincia] NVARCHAR(255) NULL,
   [Cedente_Nazione] NVARCHAR(255) NULL,
-  [Cedente_Organiz_Presente] NVARCHAR(255) NULL,
+  [Cedente_Organiz_Presente] BIT NULL,
   [Cedente_Organiz_Indirizzo] NVARCHAR(255) NULL,
   [Cedente_Organiz_NumeroCivico] NVARCHAR(255) NULL,
   [Cedente_Organiz_Cap] NVARCHAR(255) NULL,
   [Cedente_Organiz_Comune] NVARCHAR(255) NULL,
   [Cedente_Organiz_Provincia] NVARCHAR(255) NULL,
   [Cedente_Organiz_Nazione] NVARCHAR(255) NULL,
-  [Cedente_Rea_Presente] NVARCHAR(255) NULL,
+  [Cedente_Rea_Presente] BIT NULL,
   [Cedente_Rea_Ufficio] NVARCHAR(255) NULL,
   [Cedente_Rea_Numero] NVARCHAR(255) NULL,
-  [Cedente_Rea_Capitale] INT NULL,
+  [Cedente_Rea_Capitale] DECIMAL(18,4) NULL,
   [Cedente_Rea_SocioUnico] NVARCHAR(255) NULL,
   [Cedente_Rea_StatoLiquidazione] NVARCHAR(255) NULL,
-  [Cedente_Contatti_Presente] NVARCHAR(255) NULL,
+  [Cedente_Contatti_Presente] BIT NULL,
   [Cedente_Contatti_Telefono] NVARCHAR(255) NULL,
   [Cedente_Contatti_Fax] NVARCHAR(255) NULL,
   [Cedente_Contatti_Email] NVARCHAR(255) NULL,
   [Cedente_RifAmministrazione] NVARCHAR(255) NULL,
-  [Rappresent_Presente] NVARCHAR(255) NULL,
+  [Rappresent_Presente] BIT NULL,
   [Rappresent_IdPaese] NVARCHAR(255) NULL,
   [Rappresent_IdCodice] NVARCHAR(255) NULL,
   [Rappresent_CodiceFiscale] NVARCHAR(255) NULL,
@@ -1075,7 +1086,7 @@ CREATE TABLE [dbo].[FE_Parametri] (
   [Rappresent_Cognome] NVARCHAR(255) NULL,
   [Rappresent_Titolo] NVARCHAR(255) NULL,
   [Rappresent_CodEori] NVARCHAR(255) NULL,
-  [Terzo_Presente] NVARCHAR(255) NULL,
+  [Terzo_Presente] BIT NULL,
   [Terzo_IdPaese] NVARCHAR(255) NULL,
   [Terzo_IdCodice] NVARCHAR(255) NULL,
   [Terzo_CodiceFiscale] NVARCHAR(255) NULL,
@@ -1090,7 +1101,7 @@ CREATE TABLE [dbo].[FE_Parametri] (
   [portaPec] NVARCHAR(255) NULL,
   [smtpServer] NVARCHAR(255) NULL,
   [indirizzoMittente] NVARCHAR(255) NULL,
-  [maxDimInBytes] NVARCHAR(255) NULL,
+  [maxDimInBytes] INT NULL,
   [imapAddress] NVARCHAR(255) NULL,
   [imapPort] NVARCHAR(255) NULL,
   [mailbox] NVARCHAR(255) NULL,
@@ -1100,11 +1111,11 @@ CREATE TABLE [dbo].[FE_Parametri] (
   [userDocEasy] NVARCHAR(255) NULL,
   [UtenteDocEasyApi] NVARCHAR(50) NULL,
   [PasswordDocEasyApi] NVARCHAR(255) NULL,
-  [ProtSMTP] NVARCHAR(255) NULL,
+  [ProtSMTP] INT NULL,
   [CartellaPadre] NVARCHAR(255) NULL,
-  [IdTipoCartella] INT NULL,
+  [IdTipoCartella] NVARCHAR(255) NULL,
   [testoPreavvisoIsNonConsegna] NVARCHAR(255) NULL,
-  [Passive_MaxDimFattInBytes] NVARCHAR(255) NULL,
+  [Passive_MaxDimFattInBytes] INT NULL,
   [Passive_CodDest] NVARCHAR(255) NULL,
   [Passive_IndirizzoPecSdi] NVARCHAR(255) NULL,
   [Passive_IndirizzoPec] NVARCHAR(255) NULL,
@@ -1113,7 +1124,7 @@ CREATE TABLE [dbo].[FE_Parametri] (
   [Passive_Mailbox] NVARCHAR(255) NULL,
   [Passive_SmtpPec] NVARCHAR(255) NULL,
   [Passive_PortaPec] NVARCHAR(255) NULL,
-  [Passive_ProtocolloSmtp] NVARCHAR(255) NULL,
+  [Passive_ProtocolloSmtp] INT NULL,
   [Passive_ImapAddress] NVARCHAR(255) NULL,
   [Passive_ImapPort] NVARCHAR(255) NULL,
   [Passive_NomeAllegatoCert] NVARCHAR(255) NULL,
@@ -1226,7 +1237,8 @@ CREATE TABLE [dbo].[FE_TipoDocumento] (
   [NumCampoDocCliente] INT NULL,
   [NumCampoDocClienteRagioneSociale] INT NULL,
   [NumCampoDocSerie] INT NULL,
-  [idCartellaDocEasy] NVARCHAR(255) NULL
+  [idCartellaDocEasy] NVARCHAR(255) NULL,
+  [idTipoDocumento] INT NOT NULL PRIMARY KEY
 )
 GO
 CREATE TABLE [dbo].[FileNonVisibiliVisualizzatore] (
@@ -1400,16 +1412,16 @@ CREATE TABLE [dbo].[KEY_DatiLicenza] (
   [CodiceControllo] NVARCHAR(64) NULL,
   [ComuneCliente] NVARCHAR(255) NULL,
   [ComuneRivenditore] NVARCHAR(255) NULL,
-  [DataScadenza] DATETIME NULL,
+  [DataScadenza] NVARCHAR(50) NULL,
   [PartIvaCliente] NVARCHAR(255) NULL,
   [PartIvaRivenditore] NVARCHAR(255) NULL,
   [ProvCliente] NVARCHAR(255) NULL,
   [ProvRivenditore] NVARCHAR(255) NULL,
   [RagSocCliente] NVARCHAR(255) NULL,
   [RagSocRivenditore] NVARCHAR(255) NULL,
-  [VersioneProgramma] NVARCHAR(255) NULL,
+  [VersioneProgramma] NVARCHAR(50) NULL,
   [Id] INT NOT NULL PRIMARY KEY,
-  [Codice] NVARCHAR(255) NULL
+  [Codice] NVARCHAR(50) NULL
 )
 GO
 CREATE TABLE [dbo].[KEY_ModuliAcquistati] (
@@ -1487,7 +1499,6 @@ CREATE TABLE [dbo].[MultiFile_CategoriaTabBase] (
   [CodiceTabBase] INT NOT NULL,
   [CodiceCategoria] INT NOT NULL,
   [ordine] INT NULL,
-  [Rows] NVARCHAR(255) NULL,
   PRIMARY KEY ([CodiceCategoria], [CodiceTabBase])
 )
 GO
@@ -1540,7 +1551,7 @@ CREATE TABLE [dbo].[Outlook_Mappatura_Dettaglio] (
   [NumCampo] INT NOT NULL,
   [CampoOutlook] NVARCHAR(255) NULL,
   [nomeCampoCategoria] NVARCHAR(255) NULL,
-  [numCampoCategoria] NVARCHAR(255) NULL,
+  [numCampoCategoria] INT NULL,
   PRIMARY KEY ([Codicecategoria], [TipoEmail], [NumCampo])
 )
 GO
@@ -1645,13 +1656,13 @@ CREATE TABLE [dbo].[Progressivi] (
 GO
 CREATE TABLE [dbo].[Protocollo] (
   [NumeroProtocollo] BIGINT NULL,
-  [DisbilitaUnivocitaUpdate] NVARCHAR(1) NULL,
-  [DisabilitaUnivocitaInsert] NVARCHAR(1) NULL,
   [ProtocoloID] INT NOT NULL PRIMARY KEY,
   [Tipo] NVARCHAR(255) NULL,
   [Serie] NVARCHAR(255) NULL,
   [CodiceDitta] NVARCHAR(15) NULL,
-  [Anno] INT NULL
+  [Anno] INT NULL,
+  [DisbilitaUnivocitaUpdate] NVARCHAR(1) NULL,
+  [DisabilitaUnivocitaInsert] NVARCHAR(1) NULL
 )
 GO
 CREATE TABLE [dbo].[ProtocolloTipo] (
@@ -1804,8 +1815,7 @@ CREATE TABLE [dbo].[UtenteVisibilita] (
   [CodGruppo] NVARCHAR(50) NULL,
   [Operatore] NVARCHAR(255) NULL,
   [ValoreAttributo2] NVARCHAR(255) NULL,
-  [Ordinamento] SMALLINT NULL,
-  [Progessivo] NVARCHAR(255) NULL
+  [Ordinamento] SMALLINT NULL
 )
 GO
 CREATE TABLE [dbo].[Utenti] (
@@ -1838,10 +1848,10 @@ CREATE TABLE [dbo].[WF_Attivita] (
   [IdAttivitaWorkFlow] INT NOT NULL PRIMARY KEY,
   [IdAttivitaWorkFlowPadre] INT NULL,
   [CodiceDitta] NVARCHAR(15) NULL,
-  [wmt_Codice] NVARCHAR(255) NULL,
-  [codiceFascicolo] NVARCHAR(255) NULL,
-  [wmc_codice] NVARCHAR(255) NULL,
-  [wmc_CodicePadre] NVARCHAR(255) NULL,
+  [wmt_Codice] INT NULL,
+  [codiceFascicolo] INT NULL,
+  [wmc_codice] INT NULL,
+  [wmc_CodicePadre] INT NULL,
   [dataCreazione] DATETIME NULL,
   [dataPrevistaChiusura] DATETIME NULL,
   [dataChiusura] DATETIME NULL,
@@ -1873,8 +1883,8 @@ GO
 CREATE TABLE [dbo].[WF_Mod_Corpo] (
   [wmc_NomeSP] NVARCHAR(255) NULL,
   [wmc_CodGruppo] NVARCHAR(255) NULL,
-  [wmc_codice] INT NOT NULL PRIMARY KEY,
-  [wmc_CodiceWmt] INT NULL,
+  [wmc_codice] INT NOT NULL,
+  [wmc_CodiceWmt] INT NOT NULL,
   [wmc_descrAtt] NVARCHAR(255) NULL,
   [wmc_email] NVARCHAR(255) NULL,
   [wmc_flgAbiliNote] NVARCHAR(1) NULL,
@@ -1888,7 +1898,8 @@ CREATE TABLE [dbo].[WF_Mod_Corpo] (
   [wmc_nome] NVARCHAR(255) NULL,
   [wmc_CodiceEmail] NVARCHAR(255) NULL,
   [wmc_ggScosData1] INT NULL,
-  [wmc_ggScosData2] INT NULL
+  [wmc_ggScosData2] INT NULL,
+  PRIMARY KEY ([wmc_codice], [wmc_CodiceWmt])
 )
 GO
 CREATE TABLE [dbo].[WF_Mod_Corpo_Categorie] (
