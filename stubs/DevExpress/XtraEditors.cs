@@ -457,17 +457,26 @@ namespace DevExpress.XtraEditors
         public void EndInit() { if (Appearance.Options.UseBackColor && Appearance.BackColor != Color.Empty) BackColor = Appearance.BackColor; }
     }
 
-    public class GroupControl : GroupBox, ISupportInitialize
+    // A panel with a caption drawn on its top border.
+    public class GroupControl : PanelControl
     {
-        public AppearanceObject Appearance { get; } = new AppearanceObject();
         public AppearanceObject AppearanceCaption { get; } = new AppearanceObject();
         public bool ShowCaption { get; set; } = true;
-        public BorderStyles BorderStyle { get; set; }
-        public DevExpress.LookAndFeel.UserLookAndFeel LookAndFeel { get; } = new DevExpress.LookAndFeel.UserLookAndFeel();
         public GroupElementLocation CaptionLocation { get; set; }
         public string Caption { get { return Text; } set { Text = value; } }
-        public void BeginInit() { }
-        public void EndInit() { if (!ShowCaption) Text = ""; }
+        public GroupControl() { Padding = new Padding(2, 20, 2, 2); SetStyle(ControlStyles.ResizeRedraw, true); }
+        protected override void OnTextChanged(EventArgs e) { base.OnTextChanged(e); Invalidate(); }
+        protected override void OnPaint(PaintEventArgs e)
+        {
+            base.OnPaint(e);
+            var r = ClientRectangle;
+            if (!ShowCaption) { ControlPaint.DrawBorder(e.Graphics, r, SystemColors.ControlDark, ButtonBorderStyle.Solid); return; }
+            var f = AppearanceCaption.Font ?? Font;
+            int h = Math.Max(18, f.Height + 4);
+            e.Graphics.FillRectangle(SystemBrushes.ControlLight, 0, 0, r.Width, h);
+            TextRenderer.DrawText(e.Graphics, Text, f, new Rectangle(4, 0, r.Width - 8, h), ForeColor, TextFormatFlags.VerticalCenter | TextFormatFlags.Left);
+            ControlPaint.DrawBorder(e.Graphics, r, SystemColors.ControlDark, ButtonBorderStyle.Solid);
+        }
     }
 
     public class ListBoxControl : ListBox, ISupportInitialize

@@ -181,7 +181,7 @@ namespace SytaVan
         // ---- code validation against the host's tables ----
         public bool ValCodiceDb(string codice, string ditta, string tabella, string tipo, ref string descr, ref object dtt, string p1 = "", string p2 = "", string p3 = "")
         {
-            return CLD__BASE.ValCodice(App, codice, ditta, tabella, tipo, ref descr, ref dtt);
+            return CLD__BASE.ValCodice(App, codice, ditta, tabella, tipo, ref descr, ref dtt, p1);
         }
 
         public int TrovaNdec(string format) { int i = (format ?? "").IndexOf('.'); return i < 0 ? 0 : format.Length - i - 1; }

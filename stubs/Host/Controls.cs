@@ -38,7 +38,7 @@ namespace SytaVan
 
     // Text box base: the description and rules set by NTSSetParam*, the old value, and the
     // ValidatedAndChanged event raised when the field is left with a changed value.
-    public class NTSTextBoxBase : ButtonEdit, INTSBindable, INTSZoomable
+    public class NTSTextBox : ButtonEdit, INTSBindable, INTSZoomable
     {
         public string NTSDbField { get; set; } = "";
         public virtual string BindingProperty { get { return "Text"; } }
@@ -53,7 +53,7 @@ namespace SytaVan
         public event EventHandler ValidatedAndChanged;
         public event EventHandler NTSZoomClick;
 
-        public NTSTextBoxBase()
+        public NTSTextBox()
         {
             ButtonClick += (s, e) => NTSZoom();
         }
@@ -102,21 +102,20 @@ namespace SytaVan
         }
     }
 
-    public class NTSTextBoxStr : NTSTextBoxBase
+    public class NTSTextBoxStr : NTSTextBox
     {
         public int nMaxLen { get { return Properties.MaxLength; } set { Properties.MaxLength = value; } }
         public void SOLNONEXSetParam(CLE__MENU menu, string descr, int maxLen = 0, bool allowEmpty = true) { NTSSetParam(menu, descr, maxLen, allowEmpty); }
-        public void NTSSetParam(CLE__MENU menu, string descr, int maxLen, bool allowEmpty = true)
+        public void NTSSetParam(CLE__MENU menu, string descr, int maxLen = 0, bool allowEmpty = true)
         {
             NTSMenu = menu; NTSDescr = descr ?? ""; Properties.MaxLength = maxLen; NTSAllowEmpty = allowEmpty;
         }
-        public void NTSSetParam(CLE__MENU menu, string descr) { NTSSetParam(menu, descr, 0, true); }
         public void NTSSetParamSTR(CLE__MENU menu, string descr, int maxLen, bool allowEmpty = true, bool bFiller = false) { NTSSetParam(menu, descr, maxLen, allowEmpty); }
         public void NTSSetParamSTRTabe(CLE__MENU menu, string descr, int zoomTable, bool allowEmpty = true) { NTSSetParam(menu, descr, 0, allowEmpty); NTSZoomTable = zoomTable; }
         public void NTSSetParamTabe(CLE__MENU menu, string descr, int zoomTable, bool allowEmpty = true) { NTSSetParamSTRTabe(menu, descr, zoomTable, allowEmpty); }
     }
 
-    public class NTSTextBoxNum : NTSTextBoxBase
+    public class NTSTextBoxNum : NTSTextBox
     {
         public string NTSFormat { get; private set; } = "0";
         public int NTSDecimals { get; private set; }
@@ -153,7 +152,7 @@ namespace SytaVan
         }
     }
 
-    public class NTSTextBoxData : NTSTextBoxBase
+    public class NTSTextBoxData : NTSTextBox
     {
         public void NTSSetParam(CLE__MENU menu, string descr, bool allowEmpty = true) { NTSMenu = menu; NTSDescr = descr ?? ""; NTSAllowEmpty = allowEmpty; }
         public void NTSSetParamDATA(CLE__MENU menu, string descr, bool allowEmpty = true) { NTSSetParam(menu, descr, allowEmpty); }

@@ -131,7 +131,7 @@ namespace SytaVan
         }
 
         // Fills (or replaces) the table tableName of ds with the query's rows.
-        public virtual DataSet OpenRecordset(string strSQL, CLE__APP.DBTIPO tipo, string tableName, ref DataSet ds, DbConnection dbConn)
+        public virtual DataSet OpenRecordset(string strSQL, [System.Runtime.InteropServices.Optional, System.Runtime.InteropServices.DefaultParameterValue(CLE__APP.DBTIPO.DBAZI)] CLE__APP.DBTIPO tipo, string tableName, ref DataSet ds, DbConnection dbConn)
         {
             var t = OpenRecordset(strSQL, tipo, dbConn);
             t.TableName = tableName;
@@ -192,7 +192,7 @@ namespace SytaVan
 
         public virtual bool ValCodiceDb(string codice, string ditta, string tabella, string tipo, ref string descr, ref object dtt, string p1 = "", string p2 = "", string p3 = "", DbConnection dbConn = null)
         {
-            return ValCodice(oApp, codice, ditta, tabella, tipo, ref descr, ref dtt);
+            return ValCodice(oApp, codice, ditta, tabella, tipo, ref descr, ref dtt, p1);
         }
 
         // Key and description column of the host's code tables; TABxxxx tables follow tb_codxxxx/tb_desxxxx.
@@ -202,7 +202,7 @@ namespace SytaVan
             { "ANAGRAS", new[] { "an_conto", "an_descr1", "1" } },
             { "ANAGRAF", new[] { "an_conto", "an_descr1", "1" } },
             { "ANAGEN", new[] { "an_conto", "an_descr1", "1" } },
-            { "ANAGCA", new[] { "an_conto", "an_descr1", "1" } },
+            { "ANAGCA", new[] { "ac_conto", "ac_descr1", "1" } },
             { "ARTICO", new[] { "ar_codart", "ar_descr", "1" } },
             { "COMMESS", new[] { "co_comme", "co_descr1", "1" } },
             { "DESTDIV", new[] { "dd_coddest", "dd_nomdest", "1" } },
@@ -225,14 +225,16 @@ namespace SytaVan
             key = k[0]; descr = k[1]; perDitta = k[2] == "1";
         }
 
-        internal static bool ValCodice(CLE__APP app, string codice, string ditta, string tabella, string tipo, ref string descr, ref object dtt)
+        // extraWhere: a further condition written by the caller (e.g. "Opinuso='S'").
+        internal static bool ValCodice(CLE__APP app, string codice, string ditta, string tabella, string tipo, ref string descr, ref object dtt, string extraWhere = "")
         {
             string key, dcol;
             bool perDitta;
             KeyOf(tabella, out key, out dcol, out perDitta);
             var k = new[] { key, dcol };
             perDitta = perDitta && !string.IsNullOrEmpty(ditta);
-            string sql = "SELECT * FROM " + tabella + " WHERE " + k[0] + " = @code" + (perDitta ? " AND codditt = @ditta" : "");
+            string sql = "SELECT * FROM " + tabella + " WHERE " + k[0] + " = @code" + (perDitta ? " AND codditt = @ditta" : "") +
+                (string.IsNullOrWhiteSpace(extraWhere) ? "" : " AND (" + extraWhere + ")");
             var result = new DataTable(tabella);
             using (var c = app.PrcConnect())
             using (var cmd = new SqlCommand(sql, c))

@@ -11,7 +11,7 @@ namespace SytaVan
 {
     // The host's zoom (search) windows: ZoomStrIn shows the rows of the zoom's table (code and
     // description, filtered as typed) and leaves the chosen code in strIn (unchanged on cancel).
-    public static class NTSZOOM
+    public class NTSZOOM
     {
         public static string strIn = "";
         public static string GetNomeProgForGest(string zoom) { return zoom; }
@@ -65,6 +65,14 @@ namespace SytaVan
         public bool bBatch { get { return oApp != null && oApp.Batch; } }
 
         public bool NTSActiveFirstOccured;
+        public NTSZOOM NTSZOOM { get; } = new NTSZOOM();
+        public Control NTSLastControlFocussed { get; set; }
+
+        public DialogResult NTSChiediCancella(string strMsg = "")
+        {
+            if (oApp == null || oApp.Batch) return DialogResult.Yes;
+            return MessageBox.Show(string.IsNullOrEmpty(strMsg) ? "Confermi la cancellazione?" : strMsg, Text, MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2);
+        }
         public event EventHandler ActivatedFirst;
         public INT__SCRIPT NTSScript { get { return oScript; } set { oScript = value; } }
 

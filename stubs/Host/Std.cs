@@ -183,10 +183,18 @@ namespace SytaVan
 
         internal static object CreateByName(string assemblyName, string className, params string[] dirs)
         {
-            var asm = LoadAssembly(assemblyName, dirs);
-            var t = asm.GetType("SytaVan." + className, false, true) ?? asm.GetType(className, false, true);
-            if (t == null)
-                foreach (var x in asm.GetTypes()) if (string.Equals(x.Name, className, StringComparison.OrdinalIgnoreCase)) { t = x; break; }
+            Type t = null;
+            Assembly asm = null;
+            try { asm = LoadAssembly(assemblyName, dirs); }
+            catch (IOException) { }
+            if (asm != null)
+            {
+                t = asm.GetType("SytaVan." + className, false, true) ?? asm.GetType(className, false, true);
+                if (t == null)
+                    foreach (var x in asm.GetTypes()) if (string.Equals(x.Name, className, StringComparison.OrdinalIgnoreCase)) { t = x; break; }
+            }
+            // The host's own programs (BE__CLIE, BNVEBOLL...) are stood in for inside this assembly.
+            if (t == null) t = typeof(CLN__STD).Assembly.GetType("SytaVan." + className, false, true);
             if (t == null) throw new TypeLoadException("Class " + className + " not found in " + assemblyName);
             return Activator.CreateInstance(t);
         }
