@@ -143,7 +143,7 @@ namespace Telerik.WinControls.UI
       {
         if (s.Visibility != ElementVisibility.Visible) continue;
         if (Strip.Items.Count > 0) Strip.Items.Add(new ToolStripSeparator());
-        foreach (RadItem i in s.Items) Strip.Items.Add(i.Native);
+        foreach (RadItem i in s.Items) { i.Load(); Strip.Items.Add(i.Native); }
       }
       Strip.ResumeLayout();
     }

@@ -306,6 +306,7 @@ namespace Telerik.WinControls.UI
     public RadDateTimePicker() { host = new RadHost(() => element); }
     public RadDateTimePickerElement DateTimePickerElement { get { return element; } }
     public string NullText { get; set; }
+    public Size CalendarSize { get; set; }
     public CultureInfo Culture { get; set; } = CultureInfo.CurrentCulture;
     public DateTime? NullableValue
     {

@@ -110,7 +110,10 @@ namespace Telerik.WinControls
     protected virtual void OnEnabledChanged(RadPropertyChangedEventArgs e) { }
     protected virtual Type ThemeEffectiveType { get { return GetType(); } }
     protected internal virtual void OnLoaded() { }
-    internal void Load() { OnLoaded(); foreach (RadElement c in Children) c.Load(); }
+    bool loaded;
+    public bool IsElementLoaded { get { return loaded; } }
+    /// <summary>Runs OnLoaded once, when the control that shows the element is created (or the element joins a created one).</summary>
+    internal virtual void Load() { if (!loaded) { loaded = true; OnLoaded(); } foreach (RadElement c in Children) c.Load(); }
     protected virtual SizeF MeasureOverride(SizeF availableSize) { return availableSize; }
     protected virtual SizeF ArrangeOverride(SizeF finalSize) { return finalSize; }
     public void Arrange(RectangleF finalRect) { Bounds = Rectangle.Round(finalRect); ArrangeOverride(finalRect.Size); }

@@ -21,6 +21,7 @@ namespace Telerik.WinControls.UI
     public RadFormElement FormElement { get { return element; } }
     public bool AllowTheming { get; set; }
     public bool AllowResize { get; set; } = true;
+    public bool IsDesignMode { get { return DesignMode; } }
     // common
     readonly RadHost host; public RootRadElement RootElement { get { return host.Root; } } public RadElement GetChildAt(int i) { return host.Root.GetChildAt(i); }
     public virtual string ThemeClassName { get { return GetType().FullName; } set { } } public string ThemeName { get; set; }

@@ -102,6 +102,7 @@ namespace Telerik.WinControls.UI
       Grid.UserDeletedRow += (s, e) => UserDeletedRow?.Invoke(this, new GridViewRowEventArgs(new GridViewDataRowInfo(view, e.Row)));
       Grid.RowsAdded += (s, e) => RowsChanged?.Invoke(this, new GridViewCollectionChangedEventArgs(NotifyCollectionChangedAction.Add));
       Grid.RowsRemoved += (s, e) => RowsChanged?.Invoke(this, new GridViewCollectionChangedEventArgs(NotifyCollectionChangedAction.Remove));
+      Grid.DefaultValuesNeeded += (s, e) => DefaultValuesNeeded?.Invoke(this, new GridViewRowEventArgs(Wrap(e.Row)));
       Grid.DataBindingComplete += (s, e) => DataBindingComplete?.Invoke(this, new GridViewBindingCompleteEventArgs(e.ListChangedType));
       Grid.CellMouseClick += OnNativeCellMouseClick;
       Grid.CellToolTipTextNeeded += (s, e) => { if (ToolTipTextNeeded != null) { ToolTipTextNeededEventArgs a = new ToolTipTextNeededEventArgs(e.ToolTipText); ToolTipTextNeeded(this, a); e.ToolTipText = a.ToolTipText; } };
@@ -202,6 +203,7 @@ namespace Telerik.WinControls.UI
     string FieldOf(string name) { GridViewDataColumn c = Columns[name]; return c != null && !string.IsNullOrEmpty(c.FieldName) ? c.FieldName : name; }
     internal void ApplyFilter()
     {
+      FilterChanged?.Invoke(this, new GridViewCollectionChangedEventArgs(NotifyCollectionChangedAction.Reset));
       DataView dv = View;
       if (dv != null) { dv.RowFilter = template.FilterDescriptors.ToRowFilter(FieldOf); return; }
       foreach (DataGridViewRow r in Grid.Rows)
@@ -318,6 +320,12 @@ namespace Telerik.WinControls.UI
     public GridExpandAnimationType GroupExpandAnimationType { get; set; }
     public RadGridViewNewRowEnterKeyMode NewRowEnterKeyMode { get; set; }
     public RadGridViewEnterKeyMode EnterKeyMode { get; set; }
+    public RadSortOrder ColumnChooserSortOrder { get; set; }
+    public bool ShowGroupedColumns { get { return template.ShowGroupedColumns; } set { template.ShowGroupedColumns = value; } }
+    public bool EnableCustomFiltering { get { return template.EnableCustomFiltering; } set { template.EnableCustomFiltering = value; } }
+    public bool AutoGenerateHierarchy { get; set; }
+    public bool AllowShowFocusCues { get; set; }
+    public IDisposable DeferRefresh() { return template.DeferRefresh(); }
     public bool ShowItemToolTips { get { return Grid.ShowCellToolTips; } set { Grid.ShowCellToolTips = value; } }
 
     // --- events
@@ -346,6 +354,8 @@ namespace Telerik.WinControls.UI
     public event GridViewRowCancelEventHandler UserDeletingRow;
     public event GridViewRowEventHandler UserDeletedRow;
     public event GridViewCollectionChangedEventHandler RowsChanged;
+    public event GridViewCollectionChangedEventHandler FilterChanged;
+    public event GridViewRowEventHandler DefaultValuesNeeded;
     public event GridViewBindingCompleteEventHandler DataBindingComplete;
     public event ContextMenuOpeningEventHandler ContextMenuOpening;
     public event ToolTipTextNeededEventHandler ToolTipTextNeeded;

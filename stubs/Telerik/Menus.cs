@@ -61,6 +61,7 @@ namespace Telerik.WinControls.UI
       return t;
     }
     IHierarchicalItem IHierarchicalItem.HierarchyParent { get { return HierarchyParent; } }
+    internal override void Load() { base.Load(); foreach (RadItem i in items) i.Load(); }
   }
 
   public class RadMenuItem : RadMenuItemBase
@@ -76,6 +77,13 @@ namespace Telerik.WinControls.UI
     public string DescriptionText { get; set; }
     public string HintText { get; set; }
     public bool ShowArrow { get; set; }
+    public RadDirection PopupDirection { get; set; }
+    public Image DropDownHeaderImage { get; set; }
+    public Font DescriptionFont { get; set; }
+    public AccessibleRole AccessibleRole { get; set; }
+    public Color ShadowColor { get; set; }
+    public bool RightToLeft { get; set; }
+    public RadFitToSizeMode FitToSizeMode { get; set; }
     protected override void OnClick(EventArgs e) { if (CheckOnClick) IsChecked = !IsChecked; base.OnClick(e); }
     protected override void SyncNative(ToolStripItem item) { base.SyncNative(item); ((ToolStripMenuItem)item).Checked = isChecked; }
   }
@@ -100,6 +108,7 @@ namespace Telerik.WinControls.UI
     {
       items.Inserted = (i, item) =>
       {
+        if (parent is Control c && c.Created) item.Load();
         if (item is RadMenuItemBase m) { m.HierarchyParent = parent; m.OwnerItems = items; }
         target.Insert(Math.Min(i, target.Count), item.Native);
       };
@@ -121,6 +130,7 @@ namespace Telerik.WinControls.UI
     public bool IsMainMenu { get; set; }
     public new Orientation Orientation { get; set; }
     IHierarchicalItem IHierarchicalItem.HierarchyParent { get { return null; } }
+    protected override void OnCreateControl() { base.OnCreateControl(); foreach (RadItem i in items) i.Load(); }
     // common
     readonly RadHost host; public RootRadElement RootElement { get { return host.Root; } } public RadElement GetChildAt(int i) { return host.Root.GetChildAt(i); }
     public virtual string ThemeClassName { get { return GetType().FullName; } set { } } public string ThemeName { get; set; }
@@ -160,6 +170,7 @@ namespace Telerik.WinControls.UI
     public new void Show(Point screenLocation) { base.Show(screenLocation); }
     public void Show(RadItem item, int x, int y) { if (item.Native.Owner != null) base.Show(item.Native.Owner, new Point(item.Native.Bounds.X + x, item.Native.Bounds.Y + y)); }
     public void ClosePopup(RadPopupCloseReason reason) { Close(); }
+    protected override void OnOpening(CancelEventArgs e) { foreach (RadItem i in items) i.Load(); base.OnOpening(e); }
     IHierarchicalItem IHierarchicalItem.HierarchyParent { get { return null; } }
   }
   public enum AlignmentCorrectionMode { None, Smooth, SnapToEdges, SnapToOuterEdges }

@@ -64,8 +64,8 @@ namespace Telerik.WinControls.UI
     internal void Rebuild()
     {
       Strip.SuspendLayout(); Strip.Items.Clear();
-      foreach (RadItem g in Groups) if (g is TileGroupElement t && t.Visibility == ElementVisibility.Visible) foreach (RadItem i in t.Items) Strip.Items.Add(i.Native);
-      foreach (RadItem i in Items) Strip.Items.Add(i.Native);
+      foreach (RadItem g in Groups) if (g is TileGroupElement t && t.Visibility == ElementVisibility.Visible) foreach (RadItem i in t.Items) { i.Load(); Strip.Items.Add(i.Native); }
+      foreach (RadItem i in Items) { i.Load(); Strip.Items.Add(i.Native); }
       Strip.ResumeLayout();
     }
   }
