@@ -238,6 +238,18 @@ namespace SqlServerStandIn
                 case GrantStatement _: case DenyStatement _: case RevokeStatement _: case CreateUserStatement _: case CreateLoginStatement _: case AlterLoginStatement _: case CreateSchemaStatement _:
                 case WaitForStatement _: case DeallocateCursorStatement _: case ReconfigureStatement _:
                     return;
+                case BackupDatabaseStatement bk:
+                    {
+                        // BACKUP DATABASE x TO DISK = 'file': a copy of the SQLite file (VACUUM INTO)
+                        string db = bk.DatabaseName.Identifier?.Value ?? Values.Text(Eval(bk.DatabaseName.ValueExpression));
+                        if (!DbExists(DataDir, db)) throw new SqlError(911, "Database '" + db + "' does not exist. Make sure that the name is entered correctly.");
+                        string file = Values.Text(Eval(bk.Devices[0].PhysicalDevice)).Replace('\\', '/');
+                        Directory.CreateDirectory(Path.GetDirectoryName(Path.GetFullPath(file)));
+                        if (File.Exists(file)) File.Delete(file);
+                        using (var c = new SqliteConnection("Data Source=" + DbPath(DataDir, db) + ";Pooling=False")) { c.Open(); using (var k = c.CreateCommand()) { k.CommandText = "VACUUM INTO @f"; k.Parameters.AddWithValue("@f", file); k.ExecuteNonQuery(); } }
+                        Out.Info("BACKUP DATABASE successfully processed.");
+                        return;
+                    }
                 case InsertBulkStatement ib:
                     Bulk = (ib.To.BaseIdentifier.Value, ib.Options.Any(o => o.OptionKind == BulkInsertOptionKind.KeepIdentity));
                     Done(null); return;
@@ -673,6 +685,15 @@ namespace SqlServerStandIn
                         if (kind == "COLUMN") { var p = from.Split('.'); Exec("ALTER TABLE " + Translator.Q(p[p.Length - 2]) + " RENAME COLUMN " + Translator.Q(p.Last()) + " TO " + Translator.Q(to)); }
                         else if (kind == "OBJECT" || kind == null) { if (Scalar("SELECT 1 FROM __constraints WHERE name = @n", P("@n", from)) != null) Exec("UPDATE __constraints SET name = @t WHERE name = @n", P("@n", from, "@t", to)); else { Exec("PRAGMA legacy_alter_table=ON"); try { Exec("ALTER TABLE " + Translator.Q(from) + " RENAME TO " + Translator.Q(to)); } finally { Exec("PRAGMA legacy_alter_table=OFF"); } } }
                         Out.Info("Caution: Changing any part of an object name could break scripts and stored procedures.");
+                        return 0;
+                    }
+                case "xp_instance_regread": case "xp_regread":
+                    {
+                        // the server's backup folder is the data folder's Backup
+                        string key = args.Count > 2 ? Values.Text(args[2].Value) : "";
+                        var rows = new List<object[]>();
+                        if (key.Equals("BackupDirectory", StringComparison.OrdinalIgnoreCase)) { string dir = Path.Combine(DataDir, "Backup"); Directory.CreateDirectory(dir); rows.Add(new object[] { key, dir }); }
+                        Out.Rows(new List<Column> { new Column("Value", new SqlType("nvarchar", 128)), new Column("Data", new SqlType("nvarchar", 4000)) }, rows);
                         return 0;
                     }
                 case "sp_tablecollations_100": case "sp_tablecollations_90": case "sp_tablecollations":
