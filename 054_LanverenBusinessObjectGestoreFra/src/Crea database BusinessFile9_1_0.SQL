@@ -2,16 +2,15 @@
 -- Run by ClsGestioneDB.CreaNuovoDatabase on a new, empty database: batches split on lines holding only GO.
 -- Tables, columns and types as the entity classes (046) and the business code read and write them.
 -- Categories and base tables create their own data tables (P_*, B_*) at run time.
-GO
 CREATE TABLE [dbo].[Acquisizione_PreferenzeUtenti] (
   [Utente] NVARCHAR(50) NOT NULL PRIMARY KEY,
   [LastPeriferica] NVARCHAR(255) NULL,
-  [LastProfilo] SMALLINT NULL
+  [LastProfilo] INT NULL
 )
 GO
 CREATE TABLE [dbo].[Acquisizione_Profili] (
   [Utente] NVARCHAR(50) NOT NULL,
-  [Codice] SMALLINT NOT NULL,
+  [Codice] INT NOT NULL,
   [Descrizione] NVARCHAR(255) NULL,
   PRIMARY KEY ([Codice], [Utente])
 )
@@ -27,8 +26,9 @@ CREATE TABLE [dbo].[Acquisizione_ValoriCorrenti] (
   [Deskew] NVARCHAR(255) NULL,
   [Duplex] NVARCHAR(255) NULL,
   [EliminaPagineBianche] NVARCHAR(255) NULL,
-  [CodiceProfilo] SMALLINT NULL,
-  [Utente] NVARCHAR(50) NULL
+  [CodiceProfilo] SMALLINT NOT NULL,
+  [Utente] NVARCHAR(50) NOT NULL,
+  PRIMARY KEY ([CodiceProfilo], [Utente])
 )
 GO
 CREATE TABLE [dbo].[Acquisizione_ValoriDefault] (
@@ -42,8 +42,9 @@ CREATE TABLE [dbo].[Acquisizione_ValoriDefault] (
   [Deskew] NVARCHAR(255) NULL,
   [Duplex] NVARCHAR(255) NULL,
   [EliminaPagineBianche] NVARCHAR(255) NULL,
-  [CodiceProfilo] SMALLINT NULL,
-  [Utente] NVARCHAR(50) NULL
+  [CodiceProfilo] SMALLINT NOT NULL,
+  [Utente] NVARCHAR(50) NOT NULL,
+  PRIMARY KEY ([CodiceProfilo], [Utente])
 )
 GO
 CREATE TABLE [dbo].[AS_Allert] (
@@ -111,7 +112,7 @@ CREATE TABLE [dbo].[AS_IndiciPacchetti] (
   [Tipo] NVARCHAR(255) NULL,
   [Codicelotto] INT NULL,
   [CodiceDitta] NVARCHAR(15) NULL,
-  [TipoDocumento] NVARCHAR(255) NULL,
+  [TipoDocumento] INT NULL,
   [ClasseRaggruppamento] NVARCHAR(255) NULL,
   [Esito] NVARCHAR(255) NULL,
   [DataCreazione] DATETIME NULL,
@@ -123,7 +124,7 @@ CREATE TABLE [dbo].[AS_IndiciPacchetti] (
 )
 GO
 CREATE TABLE [dbo].[AS_LogConservazione] (
-  [LogConservazioneID] INT NOT NULL PRIMARY KEY,
+  [LogConservazioneID] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
   [Utente] NVARCHAR(50) NULL,
   [Ditta] NVARCHAR(15) NULL,
   [DittaZalveNixormatica] NVARCHAR(255) NULL,
@@ -393,7 +394,7 @@ CREATE TABLE [dbo].[AS_ZalveNix_DitteDelegati] (
 )
 GO
 CREATE TABLE [dbo].[AS_ZalveNix_TipiDocumento] (
-  [Codice] NVARCHAR(255) NULL,
+  [Codice] SMALLINT NOT NULL PRIMARY KEY,
   [Descrizione] NVARCHAR(255) NULL,
   [ValoreTagXml] NVARCHAR(MAX) NULL
 )
@@ -403,7 +404,7 @@ CREATE TABLE [dbo].[ASFD_Parametri] (
   [PathBaseFilePostel] NVARCHAR(255) NULL,
   [PathBaseLottiFirmati] NVARCHAR(255) NULL,
   [PathBaseLottiMasterizzati] NVARCHAR(255) NULL,
-  [id] INT NULL,
+  [id] INT NOT NULL PRIMARY KEY,
   [UltimaModificaTipiDocumento] DATETIME NULL,
   [CreazioneXmlPostelInChiusuraLotti] NVARCHAR(1) NULL,
   [ProgrNumericiDaUno] NVARCHAR(1) NULL,
@@ -421,7 +422,8 @@ CREATE TABLE [dbo].[ASFD_Parametri] (
   [CodGruppoVerificatore] NVARCHAR(50) NULL,
   [PercentualeControlloIntegrita] INT NULL,
   [AmmettiTutteLeEsten] NVARCHAR(1) NULL,
-  [ControlloValiditaCertificatoFirmaDigitale] NVARCHAR(1) NULL
+  [ControlloValiditaCertificatoFirmaDigitale] NVARCHAR(1) NULL,
+  [CodiceControllo] NVARCHAR(255) NULL
 )
 GO
 CREATE TABLE [dbo].[BackUpStorico] (
@@ -454,19 +456,21 @@ CREATE TABLE [dbo].[BackUpStorico] (
 )
 GO
 CREATE TABLE [dbo].[Barcode_CodificaOggetti] (
-  [CodicePerBarcode] NVARCHAR(255) NULL
+  [CodicePerBarcode] NVARCHAR(255) NULL,
+  [CodOggetto] NVARCHAR(255) NOT NULL PRIMARY KEY
 )
 GO
 CREATE TABLE [dbo].[Barcode_MappaturaCorpo] (
   [CodCampo] INT NULL,
   [CodCategoria] INT NULL,
-  [CodiceTestaMappatura] INT NULL,
+  [CodiceTestaMappatura] INT NOT NULL,
   [Inizio] INT NULL,
   [Lunghezza] INT NULL,
   [Note] NVARCHAR(MAX) NULL,
-  [Progressivo] INT NULL,
+  [Progressivo] INT NOT NULL,
   [TipoDato] NVARCHAR(255) NULL,
-  [Valore] NVARCHAR(255) NULL
+  [Valore] NVARCHAR(255) NULL,
+  PRIMARY KEY ([CodiceTestaMappatura], [Progressivo])
 )
 GO
 CREATE TABLE [dbo].[Barcode_MappaturaTesta] (
@@ -544,19 +548,26 @@ CREATE TABLE [dbo].[BUS_FascicoliAutomatici] (
   [ar_codart] NVARCHAR(255) NULL,
   [AziendaBusiness] NVARCHAR(15) NULL,
   [codditt] NVARCHAR(15) NULL,
-  [mo_vers] NVARCHAR(255) NULL
+  [mo_vers] NVARCHAR(255) NULL,
+  [CodCommessa] INT NULL,
+  [CodOppo] INT NULL,
+  [td_anno] SMALLINT NULL,
+  [td_numord] INT NULL,
+  [td_serie] NVARCHAR(255) NULL,
+  [td_tipork] NVARCHAR(255) NULL
 )
 GO
 CREATE TABLE [dbo].[BUS_Link_CampiOggetto_CampiCategoria] (
-  [AziendaBusiness] NVARCHAR(15) NULL,
-  [CodCategoria] INT NULL,
-  [CodiceCampoBed] INT NULL,
-  [CodOggetto] NVARCHAR(255) NULL,
+  [AziendaBusiness] NVARCHAR(15) NOT NULL,
+  [CodCategoria] INT NOT NULL,
+  [CodiceCampoBed] INT NOT NULL,
+  [CodOggetto] NVARCHAR(255) NOT NULL,
   [NomeCampoBus] NVARCHAR(255) NULL,
-  [ProgressivoTipo] INT NULL,
-  [Registro] NVARCHAR(255) NULL,
-  [Serie] NVARCHAR(255) NULL,
-  [TitoloForm] NVARCHAR(255) NULL
+  [ProgressivoTipo] INT NOT NULL,
+  [Registro] NVARCHAR(255) NOT NULL,
+  [Serie] NVARCHAR(255) NOT NULL,
+  [TitoloForm] NVARCHAR(255) NULL,
+  PRIMARY KEY ([AziendaBusiness], [CodOggetto], [ProgressivoTipo], [CodCategoria], [CodiceCampoBed], [Serie], [Registro])
 )
 GO
 CREATE TABLE [dbo].[BUS_LinkCampiTabBaseCampiGestionale] (
@@ -576,14 +587,15 @@ CREATE TABLE [dbo].[BUS_LinkOggettiCategorie] (
   [wmt_Codice] INT NULL,
   [ArchiviazioneAutomatica] NVARCHAR(1) NULL,
   [ArchiviazioneConBarcode] NVARCHAR(1) NULL,
-  [AziendaBusiness] NVARCHAR(15) NULL,
-  [CodCategoria] INT NULL,
-  [CodOggetto] NVARCHAR(255) NULL,
-  [ProgressivoTipo] INT NULL,
-  [Serie] NVARCHAR(255) NULL,
+  [AziendaBusiness] NVARCHAR(15) NOT NULL,
+  [CodCategoria] INT NOT NULL,
+  [CodOggetto] NVARCHAR(255) NOT NULL,
+  [ProgressivoTipo] INT NOT NULL,
+  [Serie] NVARCHAR(255) NOT NULL,
   [TipologiaOggetto] NVARCHAR(255) NULL,
-  [Registro] NVARCHAR(255) NULL,
-  [ArchiviazioneAutomaticaMassiva] NVARCHAR(1) NULL
+  [Registro] NVARCHAR(255) NOT NULL,
+  [ArchiviazioneAutomaticaMassiva] NVARCHAR(1) NULL,
+  PRIMARY KEY ([AziendaBusiness], [CodOggetto], [ProgressivoTipo], [CodCategoria], [Serie], [Registro])
 )
 GO
 CREATE TABLE [dbo].[BUS_LinkTabBaseTabGestionale] (
@@ -638,28 +650,33 @@ CREATE TABLE [dbo].[BUS_SalvataggioDoc] (
   [codditt] NVARCHAR(12) NULL,
   [IdMsg] INT NULL,
   [AziendaBusiness] NVARCHAR(100) NULL,
-  [pn_numreg] NVARCHAR(255) NULL
+  [pn_numreg] NVARCHAR(255) NULL,
+  [ChiaveEsterna1] NVARCHAR(255) NULL,
+  [ChiaveEsterna2] NVARCHAR(255) NULL,
+  [em_idmsgest] NVARCHAR(255) NULL
 )
 GO
 CREATE TABLE [dbo].[BUS_Utenti] (
-  [UtenteBed] NVARCHAR(50) NULL,
+  [UtenteBed] NVARCHAR(50) NOT NULL PRIMARY KEY,
   [UtenteBusiness] NVARCHAR(50) NULL
 )
 GO
 CREATE TABLE [dbo].[CampiCategoriaNonVisibiliWeb] (
-  [NumCampo] INT NULL,
-  [CodScheda] INT NULL
+  [NumCampo] INT NOT NULL,
+  [CodScheda] INT NOT NULL,
+  PRIMARY KEY ([CodScheda], [NumCampo])
 )
 GO
 CREATE TABLE [dbo].[CampiNotifiche] (
-  [CodiceDitta] NVARCHAR(15) NULL,
-  [CodScheda] INT NULL,
+  [CodiceDitta] NVARCHAR(15) NOT NULL,
+  [CodScheda] INT NOT NULL,
   [indirizziEmail] NVARCHAR(255) NULL,
-  [NumCampo] INT NULL,
-  [Progressivo] INT NULL,
+  [NumCampo] INT NOT NULL,
+  [Progressivo] INT NOT NULL,
   [ValoreCampo] NVARCHAR(255) NULL,
   [TestoOggetto] NVARCHAR(255) NULL,
-  [TestoEmail] NVARCHAR(255) NULL
+  [TestoEmail] NVARCHAR(255) NULL,
+  PRIMARY KEY ([CodiceDitta], [CodScheda], [NumCampo], [Progressivo])
 )
 GO
 CREATE TABLE [dbo].[CampiTabella] (
@@ -683,14 +700,20 @@ CREATE TABLE [dbo].[CampiTabella] (
 )
 GO
 CREATE TABLE [dbo].[ConnessioniAttive] (
-  [UtenteWindows] NVARCHAR(50) NULL,
-  [NomeMacchina] NVARCHAR(255) NULL,
-  [NomeModulo] NVARCHAR(255) NULL,
-  [PID] INT NULL,
-  [UID] INT NULL,
-  [NomeForm] NVARCHAR(255) NULL,
+  [UtenteWindows] NVARCHAR(50) NOT NULL,
+  [NomeMacchina] NVARCHAR(255) NOT NULL,
+  [NomeModulo] NVARCHAR(255) NOT NULL,
+  [PID] INT NOT NULL,
+  [UID] INT NOT NULL,
+  [NomeForm] NVARCHAR(255) NOT NULL,
   [Login] NVARCHAR(50) NULL,
-  [DataOraInizio] DATETIME NULL
+  [DataOraInizio] DATETIME NULL,
+  PRIMARY KEY ([UtenteWindows], [NomeMacchina], [NomeModulo], [PID], [UID], [NomeForm])
+)
+GO
+CREATE TABLE [dbo].[Decodifica] (
+  [Codice] NVARCHAR(50) NOT NULL PRIMARY KEY,
+  [Descrizione] NVARCHAR(255) NULL
 )
 GO
 CREATE TABLE [dbo].[DecodificaMagicNumber] (
@@ -715,17 +738,18 @@ CREATE TABLE [dbo].[DIFF_Link_CampiOggetto_CampiCategoria] (
 )
 GO
 CREATE TABLE [dbo].[DIFF_LinkOggettiCategorie] (
-  [AziendaBusiness] NVARCHAR(15) NULL,
-  [CodCategoria] INT NULL,
-  [CodOggetto] NVARCHAR(255) NULL,
-  [Serie] NVARCHAR(255) NULL,
-  [TipologiaOggetto] NVARCHAR(255) NULL,
-  [Registro] NVARCHAR(255) NULL,
+  [AziendaBusiness] NVARCHAR(15) NOT NULL,
+  [CodCategoria] INT NOT NULL,
+  [CodOggetto] NVARCHAR(255) NOT NULL,
+  [Serie] NVARCHAR(255) NOT NULL,
+  [TipologiaOggetto] NVARCHAR(255) NOT NULL,
+  [Registro] NVARCHAR(255) NOT NULL,
   [TabellaGestionale] NVARCHAR(255) NULL,
   [ProgressivoTipo] NVARCHAR(255) NULL,
   [ArchiviazioneAutomatica] NVARCHAR(255) NULL,
   [FascicoloAutomatico] NVARCHAR(255) NULL,
-  [ArchiviazioneConBarcode] NVARCHAR(255) NULL
+  [ArchiviazioneConBarcode] NVARCHAR(255) NULL,
+  PRIMARY KEY ([AziendaBusiness], [CodOggetto], [TipologiaOggetto], [CodCategoria], [Serie], [Registro])
 )
 GO
 CREATE TABLE [dbo].[DIFF_log] (
@@ -735,9 +759,11 @@ CREATE TABLE [dbo].[DIFF_log] (
   [Esito] NVARCHAR(255) NULL,
   [Note] NVARCHAR(MAX) NULL,
   [Utente] NVARCHAR(50) NULL,
-  [Id_Elab] INT NULL,
-  [NRiga] INT NULL,
-  [TipoElab] NVARCHAR(255) NULL
+  [Id_Elab] INT NOT NULL,
+  [NRiga] INT NOT NULL,
+  [TipoElab] NVARCHAR(255) NULL,
+  [AziendaBusiness] NVARCHAR(15) NULL,
+  PRIMARY KEY ([Id_Elab], [NRiga])
 )
 GO
 CREATE TABLE [dbo].[DIFF_Schedulazione] (
@@ -823,11 +849,12 @@ CREATE TABLE [dbo].[ElencoParametriValori] (
 )
 GO
 CREATE TABLE [dbo].[Fascicoli_Corpo] (
-  [CodFascicolo] INT NULL,
-  [CodiceDitta] NVARCHAR(15) NULL,
-  [CodProspettiva] INT NULL,
-  [ChiaveProspettiva] INT NULL,
-  [DaFascicolazioneAutomatica] NVARCHAR(1) NULL
+  [CodFascicolo] INT NOT NULL,
+  [CodiceDitta] NVARCHAR(15) NOT NULL,
+  [CodProspettiva] INT NOT NULL,
+  [ChiaveProspettiva] INT NOT NULL,
+  [DaFascicolazioneAutomatica] NVARCHAR(1) NULL,
+  PRIMARY KEY ([CodFascicolo], [CodiceDitta], [CodProspettiva], [ChiaveProspettiva])
 )
 GO
 CREATE TABLE [dbo].[Fascicoli_DirittiGruppi_Temp] (
@@ -873,13 +900,13 @@ CREATE TABLE [dbo].[Fascicoli_Testa] (
   [DateTime3] DATETIME NULL,
   [DateTime4] DATETIME NULL,
   [DateTime5] DATETIME NULL,
-  [Float1] FLOAT NULL,
-  [Float2] FLOAT NULL,
-  [Float3] FLOAT NULL,
-  [Float4] FLOAT NULL,
-  [Float5] FLOAT NULL,
-  [Float6] FLOAT NULL,
-  [Float7] FLOAT NULL
+  [Float1] DECIMAL(18,4) NULL,
+  [Float2] DECIMAL(18,4) NULL,
+  [Float3] DECIMAL(18,4) NULL,
+  [Float4] DECIMAL(18,4) NULL,
+  [Float5] DECIMAL(18,4) NULL,
+  [Float6] DECIMAL(18,4) NULL,
+  [Float7] DECIMAL(18,4) NULL
 )
 GO
 CREATE TABLE [dbo].[FE_Allineamento_Documenti] (
@@ -966,7 +993,17 @@ CREATE TABLE [dbo].[FE_Consolle_Notifiche_Passive] (
 )
 GO
 CREATE TABLE [dbo].[FE_DEC_RegimeFiscale] (
+  [Codice] NVARCHAR(255) NOT NULL PRIMARY KEY,
+  [Descrizione] NVARCHAR(255) NULL
+)
+GO
+CREATE TABLE [dbo].[FE_DEC_RegimeFiscale] (
   [Codice] NVARCHAR(10) NOT NULL PRIMARY KEY,
+  [Descrizione] NVARCHAR(255) NULL
+)
+GO
+CREATE TABLE [dbo].[FE_DEC_TipoDocumento] (
+  [Codice] NVARCHAR(255) NOT NULL PRIMARY KEY,
   [Descrizione] NVARCHAR(255) NULL
 )
 GO
@@ -980,11 +1017,11 @@ CREATE TABLE [dbo].[FE_FEPA_Fatture] (
   [ie_piva] NVARCHAR(255) NULL,
   [ID_Record] INT NULL,
   [NomeFileOriginale] NVARCHAR(255) NULL,
-  [ie_nome_fattura] NVARCHAR(255) NULL,
+  [ie_nome_fattura] NVARCHAR(255) NOT NULL,
   [ie_lotto_numFatt] NVARCHAR(255) NULL,
   [ie_lotto_annoFatt] SMALLINT NULL,
   [ie_lotto_posizFatt] SMALLINT NULL,
-  [dittabf] NVARCHAR(15) NULL,
+  [dittabf] NVARCHAR(15) NOT NULL,
   [ie_codfisc] NVARCHAR(255) NULL,
   [ie_ragSoc] NVARCHAR(255) NULL,
   [ie_nome] NVARCHAR(255) NULL,
@@ -1011,17 +1048,19 @@ CREATE TABLE [dbo].[FE_FEPA_Fatture] (
   [ie_id_doc_provider] NVARCHAR(255) NULL,
   [ie_anno_protocollo] INT NULL,
   [ie_progr_protocollo] INT NULL,
-  [ie_nome_lotto_rif] NVARCHAR(255) NULL
+  [ie_nome_lotto_rif] NVARCHAR(255) NULL,
+  PRIMARY KEY ([dittabf], [ie_nome_fattura])
 )
 GO
 CREATE TABLE [dbo].[FE_FEPA_Lotti] (
-  [lo_nome_fattura] NVARCHAR(255) NULL,
-  [lo_idSdi] NVARCHAR(255) NULL,
+  [lo_nome_fattura] NVARCHAR(255) NOT NULL,
+  [lo_idSdi] NVARCHAR(255) NOT NULL,
   [lo_versTracciato] NVARCHAR(255) NULL,
   [lo_file_name] NVARCHAR(255) NULL,
   [lo_id_provider] NVARCHAR(255) NULL,
   [lo_id_doc_provider] NVARCHAR(255) NULL,
-  [lo_fatt_firm] NVARCHAR(255) NULL
+  [lo_fatt_firm] VARBINARY(MAX) NULL,
+  PRIMARY KEY ([lo_nome_fattura], [lo_idSdi])
 )
 GO
 CREATE TABLE [dbo].[FE_Mappature_Dettaglio] (
@@ -1029,6 +1068,9 @@ CREATE TABLE [dbo].[FE_Mappature_Dettaglio] (
   [FE_Mappatura_Testata_ID] INT NOT NULL,
   [FE_Codice_Campo] INT NULL,
   [NumCampoCategoria] INT NOT NULL,
+  [nomeCampoCategoriaTmp] NVARCHAR(255) NULL,
+  [numCampoCategoriaTmp] INT NULL,
+  [Versione] NVARCHAR(255) NULL,
   PRIMARY KEY ([FE_Mappatura_Testata_ID], [CodiceCategoria], [NumCampoCategoria])
 )
 GO
@@ -1211,7 +1253,7 @@ CREATE TABLE [dbo].[FE_SoggettiEmittenti] (
   [idSoggettoEmittente] INT NULL,
   [SoggettoEmittente] NVARCHAR(255) NULL,
   [PartitaIva] NVARCHAR(255) NULL,
-  [FE_Codice_Campo] INT NULL
+  [FE_Codice_Campo] INT NOT NULL PRIMARY KEY
 )
 GO
 CREATE TABLE [dbo].[FE_Stati] (
@@ -1360,15 +1402,16 @@ CREATE TABLE [dbo].[GDPR_Parametri] (
 )
 GO
 CREATE TABLE [dbo].[GDPR_ParametriCategorie] (
-  [CodiceCategoria] INT NULL,
-  [CodiceGruppo] NVARCHAR(50) NULL,
+  [CodiceCategoria] INT NOT NULL,
+  [CodiceGruppo] NVARCHAR(50) NOT NULL,
   [EventoInserimento] NVARCHAR(1) NULL,
   [EventoVisualizzazione] NVARCHAR(1) NULL,
   [EventoModifica] NVARCHAR(1) NULL,
   [EventoCancellazione] NVARCHAR(1) NULL,
   [EventoExport] NVARCHAR(1) NULL,
   [EventoStampa] NVARCHAR(1) NULL,
-  [DescrizioneCategoria] NVARCHAR(255) NULL
+  [DescrizioneCategoria] NVARCHAR(255) NULL,
+  PRIMARY KEY ([CodiceCategoria], [CodiceGruppo])
 )
 GO
 CREATE TABLE [dbo].[Gruppi_Anagrafe] (
@@ -1439,8 +1482,19 @@ CREATE TABLE [dbo].[KEY_ModuliAttivati] (
   PRIMARY KEY ([Id], [NomeModulo], [Login])
 )
 GO
+CREATE TABLE [dbo].[LOG_ATTIVITA_BUSINESSFILE] (
+  [Id] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [CodiceDitta] NVARCHAR(15) NULL,
+  [DataOra] DATETIME NULL,
+  [Login] NVARCHAR(50) NULL,
+  [Messaggio] NVARCHAR(MAX) NULL,
+  [Origine] NVARCHAR(50) NULL,
+  [Query] NVARCHAR(MAX) NULL,
+  [TipoOperazione] INT NULL
+)
+GO
 CREATE TABLE [dbo].[LogExport] (
-  [ID_Log] INT NULL,
+  [ID_Log] INT NOT NULL PRIMARY KEY,
   [login] NVARCHAR(50) NULL,
   [DataEstrazione] DATETIME NULL,
   [NumeroFiles] INT NULL,
@@ -1694,24 +1748,26 @@ CREATE TABLE [dbo].[RecentValore] (
 )
 GO
 CREATE TABLE [dbo].[RegolaNomeFile] (
-  [CodCategoria] INT NULL,
+  [CodCategoria] INT NOT NULL,
   [Lunghezza] INT NULL,
   [NumCampo] INT NULL,
-  [Progressivo] INT NULL,
+  [Progressivo] INT NOT NULL,
   [Utilizzo] NVARCHAR(255) NULL,
-  [Valore] NVARCHAR(255) NULL
+  [Valore] NVARCHAR(255) NULL,
+  PRIMARY KEY ([CodCategoria], [Progressivo])
 )
 GO
 CREATE TABLE [dbo].[RicercaDettaglio] (
-  [IdProgressivo] INT NULL,
-  [IdTestataRicerca] INT NULL,
+  [IdProgressivo] INT NOT NULL,
+  [IdTestataRicerca] INT NOT NULL,
   [Tipo] NVARCHAR(255) NULL,
   [NomeMetadato] NVARCHAR(255) NULL,
   [ElencoCategorie] NVARCHAR(255) NULL,
   [NomeCampoSistema] NVARCHAR(255) NULL,
   [Operatore] NVARCHAR(255) NULL,
   [ValoreRicerca1] NVARCHAR(255) NULL,
-  [ValoreRicerca2] NVARCHAR(255) NULL
+  [ValoreRicerca2] NVARCHAR(255) NULL,
+  PRIMARY KEY ([IdTestataRicerca], [IdProgressivo])
 )
 GO
 CREATE TABLE [dbo].[RicercaTestata] (
@@ -1804,18 +1860,19 @@ CREATE TABLE [dbo].[TipiFileGestiti] (
 GO
 CREATE TABLE [dbo].[UtenteVisibilita] (
   [CodCampo] INT NULL,
-  [CodCategoria] INT NULL,
+  [CodCategoria] INT NOT NULL,
   [CodDitta] NVARCHAR(15) NULL,
   [CodUtente] NVARCHAR(50) NULL,
   [CopiaFile] NVARCHAR(1) NULL,
   [Lettura] NVARCHAR(1) NULL,
-  [Progressivo] INT NULL,
+  [Progressivo] INT NOT NULL,
   [Scrittura] NVARCHAR(1) NULL,
   [ValoreAttributo] NVARCHAR(255) NULL,
   [CodGruppo] NVARCHAR(50) NULL,
   [Operatore] NVARCHAR(255) NULL,
   [ValoreAttributo2] NVARCHAR(255) NULL,
-  [Ordinamento] SMALLINT NULL
+  [Ordinamento] SMALLINT NULL,
+  PRIMARY KEY ([CodCategoria], [Progressivo])
 )
 GO
 CREATE TABLE [dbo].[Utenti] (
@@ -1868,16 +1925,17 @@ CREATE TABLE [dbo].[WF_Attivita] (
 )
 GO
 CREATE TABLE [dbo].[WF_Attivita_Gruppi] (
-  [CodGruppo] NVARCHAR(50) NULL,
-  [wmc_codice] INT NULL,
+  [CodGruppo] NVARCHAR(50) NOT NULL,
+  [wmc_codice] INT NOT NULL,
   [Permesso] NVARCHAR(255) NULL,
-  [GruppoDescrizione] NVARCHAR(255) NULL
+  [GruppoDescrizione] NVARCHAR(255) NULL,
+  PRIMARY KEY ([wmc_codice], [CodGruppo])
 )
 GO
 CREATE TABLE [dbo].[WF_Email] (
   [Corpo] NVARCHAR(255) NULL,
   [Testo] NVARCHAR(MAX) NULL,
-  [wfe_CodiceEmail] NVARCHAR(255) NULL
+  [wfe_CodiceEmail] NVARCHAR(255) NOT NULL PRIMARY KEY
 )
 GO
 CREATE TABLE [dbo].[WF_Mod_Corpo] (
@@ -1904,8 +1962,9 @@ CREATE TABLE [dbo].[WF_Mod_Corpo] (
 GO
 CREATE TABLE [dbo].[WF_Mod_Corpo_Categorie] (
   [wmg_flgObblig] NVARCHAR(1) NULL,
-  [wmg_codiceTp] INT NULL,
-  [wmg_codiceWmc] INT NULL
+  [wmg_codiceTp] INT NOT NULL,
+  [wmg_codiceWmc] INT NOT NULL,
+  PRIMARY KEY ([wmg_codiceTp], [wmg_codiceWmc])
 )
 GO
 CREATE TABLE [dbo].[WF_Mod_Testa] (
@@ -1917,39 +1976,43 @@ CREATE TABLE [dbo].[WF_Mod_Testa] (
 )
 GO
 CREATE TABLE [dbo].[WF_Mod_Testa_Categorie] (
-  [wmp_CodiceWmt] INT NULL,
-  [wmp_CodiceTp] INT NULL,
-  [wmp_flgObblig] NVARCHAR(1) NULL
+  [wmp_CodiceWmt] INT NOT NULL,
+  [wmp_CodiceTp] INT NOT NULL,
+  [wmp_flgObblig] NVARCHAR(1) NULL,
+  PRIMARY KEY ([wmp_CodiceTp], [wmp_CodiceWmt])
 )
 GO
 CREATE TABLE [dbo].[XMLGest_LinkOggettiCategorie_Corpo] (
-  [CodOggetto] NVARCHAR(255) NULL,
-  [CodTipoDocumento] NVARCHAR(255) NULL,
-  [CodCampoCategoria] INT NULL,
+  [CodOggetto] NVARCHAR(255) NOT NULL,
+  [CodTipoDocumento] NVARCHAR(255) NOT NULL,
+  [CodCampoCategoria] INT NOT NULL,
   [TagXml] NVARCHAR(MAX) NULL,
   [ArchiviazioneAutomatica] NVARCHAR(1) NULL,
-  [CodCategoria] INT NULL,
-  [Key] NVARCHAR(255) NULL
+  [CodCategoria] INT NOT NULL,
+  [Key] NVARCHAR(255) NULL,
+  PRIMARY KEY ([CodOggetto], [CodTipoDocumento], [CodCategoria], [CodCampoCategoria])
 )
 GO
 CREATE TABLE [dbo].[XMLGest_LinkOggettiCategorie_Testa] (
-  [CodOggetto] NVARCHAR(255) NULL,
-  [CodTipoDocumento] NVARCHAR(255) NULL,
+  [CodOggetto] NVARCHAR(255) NOT NULL,
+  [CodTipoDocumento] NVARCHAR(255) NOT NULL,
   [CodCampoCategoria] INT NULL,
   [TagXml] NVARCHAR(MAX) NULL,
   [ArchiviazioneAutomatica] NVARCHAR(1) NULL,
-  [CodCategoria] INT NULL,
-  [Key] NVARCHAR(255) NULL
+  [CodCategoria] INT NOT NULL,
+  [Key] NVARCHAR(255) NULL,
+  PRIMARY KEY ([CodOggetto], [CodTipoDocumento], [CodCategoria])
 )
 GO
 CREATE TABLE [dbo].[XMLGest_MappaturaTagFiltri_CampiCategorie] (
   [CodOggetto] NVARCHAR(255) NULL,
   [CodTipoDocumento] NVARCHAR(255) NULL,
   [CodCampoCategoria] INT NULL,
-  [TagXml] NVARCHAR(MAX) NULL,
+  [TagXml] NVARCHAR(MAX) NOT NULL,
   [ArchiviazioneAutomatica] NVARCHAR(1) NULL,
-  [CodCategoria] INT NULL,
-  [Key] NVARCHAR(255) NULL
+  [CodCategoria] INT NOT NULL,
+  [Key] NVARCHAR(255) NULL,
+  PRIMARY KEY ([CodCategoria], [TagXml])
 )
 GO
 CREATE VIEW [dbo].[As_CategorieDocumentiCorpo] AS
