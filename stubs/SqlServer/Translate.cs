@@ -198,6 +198,8 @@ namespace SqlServerStandIn
                     }
                     return "DELETE FROM " + Emit(del.Target) + " " + Emit(del.WhereClause);
                 case UpdateSpecification up:
+                    if (up.FromClause != null && !InFrom(up.Target, up.FromClause))
+                        return null; // target not among the FROM tables: SQLite's own UPDATE ... FROM does it
                     if (up.FromClause != null)
                     {
                         // UPDATE x SET ... FROM t x JOIN ...: each new value is a subquery on the target row's rowid
@@ -227,6 +229,11 @@ namespace SqlServerStandIn
                 if (e is BinaryExpression b && b.BinaryExpressionType == BinaryExpressionType.Add) e = b.FirstExpression; else break;
             }
             return e is VariableReference v && v.Name.Equals(sv.Variable.Name, StringComparison.OrdinalIgnoreCase) && e != sv.Expression;
+        }
+        static bool InFrom(TableReference target, FromClause from)
+        {
+            string n = (target as NamedTableReference)?.SchemaObject.BaseIdentifier.Value;
+            return n != null && Tables(from).Any(t => n.Equals(t.Alias?.Value, StringComparison.OrdinalIgnoreCase) || t.Alias == null && n.Equals(t.SchemaObject.BaseIdentifier.Value, StringComparison.OrdinalIgnoreCase));
         }
         static string TargetAlias(TableReference target, FromClause from) => target is NamedTableReference nt ? Q(nt.SchemaObject.BaseIdentifier.Value) : "x";
         static string RealTable(TableReference target, FromClause from)
