@@ -993,17 +993,7 @@ CREATE TABLE [dbo].[FE_Consolle_Notifiche_Passive] (
 )
 GO
 CREATE TABLE [dbo].[FE_DEC_RegimeFiscale] (
-  [Codice] NVARCHAR(255) NOT NULL PRIMARY KEY,
-  [Descrizione] NVARCHAR(255) NULL
-)
-GO
-CREATE TABLE [dbo].[FE_DEC_RegimeFiscale] (
   [Codice] NVARCHAR(10) NOT NULL PRIMARY KEY,
-  [Descrizione] NVARCHAR(255) NULL
-)
-GO
-CREATE TABLE [dbo].[FE_DEC_TipoDocumento] (
-  [Codice] NVARCHAR(255) NOT NULL PRIMARY KEY,
   [Descrizione] NVARCHAR(255) NULL
 )
 GO
