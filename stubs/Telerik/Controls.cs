@@ -298,7 +298,7 @@ namespace Telerik.WinControls.UI
     public RadMaskedEditBoxElement TextBoxElement { get; } = new RadMaskedEditBoxElement();
   }
 
-  /// <summary>Date picker with a nullable value: null shows unchecked (empty).</summary>
+  /// <summary>Date picker with a nullable value: a null (or out-of-range, e.g. DateTime.MinValue) value shows empty.</summary>
   public class RadDateTimePicker : DateTimePicker, ISupportInitialize
   {
     readonly RadDateTimePickerElement element = new RadDateTimePickerElement();
@@ -308,12 +308,32 @@ namespace Telerik.WinControls.UI
     public string NullText { get; set; }
     public Size CalendarSize { get; set; }
     public CultureInfo Culture { get; set; } = CultureInfo.CurrentCulture;
-    public DateTime? NullableValue
+    bool isNull, settingNull; DateTimePickerFormat format = DateTimePickerFormat.Long; string customFormat;
+    public DateTime NullDate { get; set; } = DateTime.MinValue;
+    public new DateTime Value
     {
-      get { return ShowCheckBox && !Checked ? (DateTime?)null : Value; }
-      set { if (value == null) { ShowCheckBox = true; Checked = false; } else { Value = value.Value; if (ShowCheckBox) Checked = true; } }
+      get { return isNull ? NullDate : base.Value; }
+      set
+      {
+        bool toNull = value == NullDate || value < MinDate || value > MaxDate;
+        if (toNull ? isNull : !isNull && value == base.Value) return;
+        if (ValueChanging != null) { ValueChangingEventArgs a = new ValueChangingEventArgs(toNull ? (object)null : value, NullableValue); ValueChanging(this, a); if (a.Cancel) return; }
+        if (toNull) SetNull(); else { ClearNull(); base.Value = value; }
+      }
     }
+    public DateTime? NullableValue { get { return isNull ? (DateTime?)null : base.Value; } set { if (value == null) Value = NullDate; else Value = value.Value; } }
     public void SetToNullValue() { NullableValue = null; }
+    public new DateTimePickerFormat Format { get { return format; } set { format = value; if (!isNull) base.Format = value; } }
+    public new string CustomFormat { get { return customFormat; } set { customFormat = value; if (!isNull) base.CustomFormat = value; } }
+    public override string Text { get { return isNull ? "" : base.Text; } set { if (string.IsNullOrWhiteSpace(value)) SetNull(); else { DateTime d; if (DateTime.TryParse(value, Culture, DateTimeStyles.None, out d) || DateTime.TryParse(value, CultureInfo.CurrentCulture, DateTimeStyles.None, out d)) Value = d; } } }
+    void SetNull()
+    {
+      if (isNull) return;
+      isNull = true; settingNull = true;
+      try { base.Format = DateTimePickerFormat.Custom; base.CustomFormat = " "; OnValueChanged(EventArgs.Empty); } finally { settingNull = false; }
+    }
+    void ClearNull() { if (!isNull) return; isNull = false; base.Format = format; base.CustomFormat = customFormat; }
+    protected override void OnValueChanged(EventArgs e) { if (isNull && !settingNull) ClearNull(); base.OnValueChanged(e); }
     // common
     readonly RadHost host; public RootRadElement RootElement { get { return host.Root; } } public RadElement GetChildAt(int i) { return host.Root.GetChildAt(i); }
     public virtual string ThemeClassName { get { return GetType().FullName; } set { } } public string ThemeName { get; set; }

@@ -361,7 +361,7 @@ namespace Telerik.WinControls.UI
     public GridViewDecimalColumn() : base(new DataGridViewTextBoxColumn()) { DataType = typeof(decimal); }
     public GridViewDecimalColumn(string fieldName) : this() { Name = fieldName; FieldName = fieldName; }
     public GridViewDecimalColumn(string uniqueName, string fieldName) : this() { Name = uniqueName; FieldName = fieldName; }
-    public int DecimalPlaces { get { return decimals; } set { decimals = value; if (string.IsNullOrEmpty(FormatString)) Native.DefaultCellStyle.Format = "N" + value; } }
+    public int DecimalPlaces { get { return decimals; } set { decimals = value; } }
     public decimal Minimum { get; set; } = decimal.MinValue;
     public decimal Maximum { get; set; } = decimal.MaxValue;
     public decimal Step { get; set; } = 1;
@@ -498,6 +498,7 @@ namespace Telerik.WinControls.UI
   public class GridViewNewRowInfo : GridViewRowInfo
   {
     internal GridViewNewRowInfo(GridViewInfo v) : base(v) { }
+    public override int Index { get { return -1; } }
     public override bool IsCurrent
     {
       get { DataGridView g = Grid?.Grid; return g != null && g.CurrentRow != null && g.CurrentRow.IsNewRow; }
