@@ -93,7 +93,7 @@ namespace SytaVan
         }
 
         // Wires the shared tables' column events to BeforeColUpdate/AfterColUpdate.
-        protected void AttachColumnEvents()
+        protected internal void AttachColumnEvents()
         {
             if (dsShared == null) return;
             foreach (DataTable t in dsShared.Tables)
