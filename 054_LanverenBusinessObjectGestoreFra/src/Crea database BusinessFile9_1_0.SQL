@@ -2042,7 +2042,13 @@ END
 GO
 -- Rows the programs need to start. The Admin password is left empty with a change required:
 -- stored passwords are encrypted with the licence key, which a new database does not have.
-INSERT INTO [dbo].[Parametri] ([id], [Versione], [VersioneComp], [VersioneCompDb]) VALUES (1, 90100, 0, 0)
+-- Parametri: the defaults of a new Parametri entity, version 90100, automatic program updates off until set up.
+INSERT INTO [dbo].[Parametri] ([id], [Versione], [instid], [IdRicercaEstesa], [CartellaAppoggioBackupDb], [DestinazioneBackup], [MessaggioAvvenutaIndicizzazione], [PathBaseFileIndicizzati],
+  [MessaggioIndicizzazioneNonRiuscita], [Fascicoli_VisibilitaDefault], [MaxFileIndicizzatiSuCartella], [ComprimiFileInArchiviazione], [SogliaCompressione], [MessaggioCompressioneNonRiuscita],
+  [FiltroAutomaticoInRicercaInCategoria], [RicercaAutomaticamenteFascicoli], [ValidazioneUtentiBusiness], [CartellaAggiornamenti], [AggiornamentiAutomatici], [TopGriglia], [CancellaRevisioni],
+  [BloccaModificheRevisioni], [AbilitaActiveDirectory], [AggiornaStatoDocEasyAutomatico], [AbilitaCheckInOut], [AbilitaCheckInOutFileGrafici], [AbilitaCheckInOutMantieniTipoFile], [CodiceChk],
+  [VersioneComp], [VersioneCompDb], [AggiornaStatoAranciaAutomatico])
+  VALUES (1, 90100, 0, 0, N'', N'', N'S', N'', N'S', N'S', 1000, N'N', 10240, N'N', N'S', N'S', N'S', N'', N'N', 100, 1, N'S', N'N', N'S', N'N', N'N', N'N', N'', 0, 0, N'S')
 INSERT INTO [dbo].[Ditte] ([Codice], [Descrizione]) VALUES (N'DEFAULT', N'DEFAULT')
 INSERT INTO [dbo].[Gruppi_Anagrafe] ([CodGruppo], [DescrizioneEstesa], [flagAmministratore], [AbilitaWatermark]) VALUES (N'Amministratori', N'Amministratori', N'S', 0)
 INSERT INTO [dbo].[Utenti] ([Login], [Password], [CartellaSorgente], [CartellaScollegati], [CartellaReindicizzati], [CartellaModificati], [AttivoWeb], [Barcode_CartellaBase], [Barcode_CartellaInputSpezzamento], [Barcode_CartellaInputArchDiretta], [CartellaEstratti], [DataModificaPassword], [Disattivo], [ObbligoCambioPwd], [isWinUserToOutlook], [isWinUserToBFlive])
