@@ -108,7 +108,7 @@ namespace SytaVan
         public List<Form> OpenChildren { get; } = new List<Form>();
 
         // ---- database helpers ----
-        internal DataTable Query(string sql, params object[] args)
+        public DataTable Query(string sql, params object[] args)
         {
             using (var c = App.PrcConnect())
             using (var cmd = new SqlCommand(sql, c))
@@ -204,7 +204,6 @@ namespace SytaVan
             if (frm == null) return null;
             if (!string.IsNullOrEmpty(title)) frm.Text = title;
             if (frm is FRM__CHIL ch) ch.strComando = strComando ?? "";
-            if (App.Batch && frm is FRM__CHIL b) { b.RunBatch(); return frm; }
             if (bModal) frm.ShowDialog(MdiParent);
             else
             {

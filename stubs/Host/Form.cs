@@ -78,10 +78,13 @@ namespace SytaVan
 
         public FRM__CHIL() { KeyPreview = true; }
 
-        protected override void OnActivated(EventArgs e)
+        // ActivatedFirst: the first activation, or the first showing when no activation comes
+        // (a display without a window manager).
+        protected override void OnActivated(EventArgs e) { base.OnActivated(e); RaiseActivatedFirst(e); }
+        protected override void OnShown(EventArgs e) { base.OnShown(e); BeginInvoke((Action)(() => RaiseActivatedFirst(EventArgs.Empty))); }
+        void RaiseActivatedFirst(EventArgs e)
         {
-            base.OnActivated(e);
-            if (NTSActiveFirstOccured) return;
+            if (NTSActiveFirstOccured || IsDisposed) return;
             NTSActiveFirstOccured = true;
             ActivatedFirst?.Invoke(this, e);
         }
@@ -229,16 +232,6 @@ namespace SytaVan
         // Report selection formulas: the host's report engine is not available, the formula stays as written.
         public string CrpeResolveFormula(object sender, string formula, string selection = "") { return string.IsNullOrEmpty(selection) ? formula : selection; }
 
-        // Batch mode: the launcher has set oApp.Batch and oApp.AvvioProgrammaParametri; the form's
-        // Load handler reads the parameters and does its work; the form is then closed.
-        public virtual void RunBatch()
-        {
-            CreateControl();
-            OnLoad(EventArgs.Empty);
-            OnShown(EventArgs.Empty);
-            Close();
-            Dispose();
-        }
     }
 
     public interface INTSBindable

@@ -212,7 +212,7 @@ namespace SytaVan
             return text;
         }
 
-        internal static void WriteLog(string file, string text)
+        public static void WriteLog(string file, string text)
         {
             try
             {
