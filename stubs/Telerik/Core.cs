@@ -189,7 +189,8 @@ namespace Telerik.WinControls
     }
     public override string ToolTipText { get { return base.ToolTipText; } set { base.ToolTipText = value; if (native != null) native.ToolTipText = value; } }
     public Keys Shortcut { get; set; }
-    public RadShortcutCollection Shortcuts { get; } = new RadShortcutCollection();
+    RadShortcutCollection shortcuts;
+    public RadShortcutCollection Shortcuts { get { if (shortcuts == null) shortcuts = new RadShortcutCollection { Changed = UpdateNative }; return shortcuts; } }
     public bool CanFocus { get; set; }
     public bool IsFocused { get { return false; } }
     public void Focus() { if (native != null && native.Owner != null) native.Select(); }
@@ -246,7 +247,12 @@ namespace Telerik.WinControls
     public Keys Modifiers { get; private set; }
     public Keys[] KeyMappings { get; private set; }
   }
-  public class RadShortcutCollection : Collection<RadShortcut> { }
+  public class RadShortcutCollection : Collection<RadShortcut>
+  {
+    internal Action Changed;
+    protected override void InsertItem(int index, RadShortcut item) { base.InsertItem(index, item); Changed?.Invoke(); }
+    protected override void RemoveItem(int index) { base.RemoveItem(index); Changed?.Invoke(); }
+  }
 
   /// <summary>Items of an owner (menu, strip, item); the owner puts their native items in its WinForms collection.</summary>
   public class RadItemOwnerCollection : Collection<RadItem>

@@ -36,6 +36,8 @@ namespace Telerik.WinControls.UI.Docking
     [Browsable(true)] public override string Text { get { return base.Text; } set { base.Text = value; if (Parent is TabPage p) p.Text = value; } }
     public void Close() { DockManager?.CloseWindow(this); }
     public void EnsureVisible() { TabStrip?.Select(this); }
+    /// <summary>Brings the window's tab forward (and its form, for a host window).</summary>
+    public new void Select() { RadDock d = DockManager; if (d != null) d.ActivateWindow(this); else EnsureVisible(); base.Select(); }
     // common
     readonly RadHost host; public RootRadElement RootElement { get { return host.Root; } } public RadElement GetChildAt(int i) { return host.Root.GetChildAt(i); }
     public virtual string ThemeClassName { get { return GetType().FullName; } set { } } public string ThemeName { get; set; }
@@ -189,8 +191,24 @@ namespace Telerik.WinControls.UI.Docking
     void HostMdiChild(Form child)
     {
       if (child.IsDisposed || child.Parent is HostWindow) return;
-      child.MdiParent = null;
+      child.Visible = false;
+      DetachMdi(child);
       AddDocument(child);
+    }
+    /// <summary>Makes an MDI child an ordinary form again. Mono's MDI window manager leaves its form handlers
+    /// behind when MdiParent is cleared; they are taken off here (no-op where the field is not there).</summary>
+    static void DetachMdi(Form child)
+    {
+      const System.Reflection.BindingFlags Any = System.Reflection.BindingFlags.Instance | System.Reflection.BindingFlags.NonPublic | System.Reflection.BindingFlags.Public;
+      object wm = typeof(Form).GetField("window_manager", Any)?.GetValue(child);
+      child.MdiParent = null;
+      if (wm == null || wm.GetType().Name != "MdiWindowManager") return;
+      string[,] handlers = { { "Closed", "FormClosed" }, { "TextChanged", "FormTextChangedHandler" }, { "SizeChanged", "FormSizeChangedHandler" }, { "LocationChanged", "FormLocationChangedHandler" }, { "VisibleChanged", "FormVisibleChangedHandler" } };
+      for (int i = 0; i < handlers.GetLength(0); i++)
+      {
+        System.Reflection.MethodInfo m = wm.GetType().GetMethod(handlers[i, 1], Any);
+        if (m != null) typeof(Form).GetEvent(handlers[i, 0]).RemoveEventHandler(child, Delegate.CreateDelegate(typeof(EventHandler), wm, m));
+      }
     }
   }
   public enum ToolWindowInsertOrder { Default, InFront, ToBack }

@@ -266,6 +266,7 @@ namespace Telerik.WinControls.UI
     public void LoadLayout(System.IO.Stream stream) { GridLayout.Load(this, stream); }
     public void SaveLayout(System.IO.Stream stream) { GridLayout.Save(this, stream); }
     public new void Focus() { Grid.Focus(); }
+    protected override void OnGotFocus(EventArgs e) { base.OnGotFocus(e); Grid.Focus(); }
     public override bool Focused { get { return Grid.Focused || base.Focused; } }
 
     // --- settings forwarded to the master template

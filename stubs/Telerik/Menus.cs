@@ -85,7 +85,14 @@ namespace Telerik.WinControls.UI
     public bool RightToLeft { get; set; }
     public RadFitToSizeMode FitToSizeMode { get; set; }
     protected override void OnClick(EventArgs e) { if (CheckOnClick) IsChecked = !IsChecked; base.OnClick(e); }
-    protected override void SyncNative(ToolStripItem item) { base.SyncNative(item); ((ToolStripMenuItem)item).Checked = isChecked; }
+    protected override void SyncNative(ToolStripItem item)
+    {
+      base.SyncNative(item);
+      ToolStripMenuItem m = (ToolStripMenuItem)item;
+      m.Checked = isChecked;
+      // The first shortcut of the item becomes the menu item's shortcut keys (the form runs them).
+      if (Shortcuts.Count > 0 && Shortcuts[0].KeyMappings.Length > 0) try { m.ShortcutKeys = Shortcuts[0].Modifiers | Shortcuts[0].KeyMappings[0]; } catch (System.ComponentModel.InvalidEnumArgumentException) { }
+    }
   }
 
   public class RadMenuSeparatorItem : RadMenuItemBase
