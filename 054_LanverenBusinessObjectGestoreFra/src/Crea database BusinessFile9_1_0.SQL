@@ -644,16 +644,32 @@ CREATE TABLE [dbo].[BUS_SalvataggioDoc] (
   [DaArchiviazioneAutomatica] NVARCHAR(1) NULL,
   [DaAssociazioneDifferita] NVARCHAR(1) NULL,
   [DaArchiviazioneConBarcode] NVARCHAR(1) NULL,
-  [Principale] NVARCHAR(255) NULL,
-  [ar_codart] NVARCHAR(255) NULL,
-  [alo_codart] NVARCHAR(255) NULL,
+  [Principale] NVARCHAR(1) NULL,
+  [ar_codart] NVARCHAR(50) NULL,
+  [alo_codart] NVARCHAR(50) NULL,
   [codditt] NVARCHAR(12) NULL,
   [IdMsg] INT NULL,
   [AziendaBusiness] NVARCHAR(100) NULL,
-  [pn_numreg] NVARCHAR(255) NULL,
+  [pn_numreg] INT NULL,
   [ChiaveEsterna1] NVARCHAR(255) NULL,
   [ChiaveEsterna2] NVARCHAR(255) NULL,
-  [em_idmsgest] NVARCHAR(255) NULL
+  [em_idmsgest] NVARCHAR(255) NULL,
+  [IdAssociazioneMultifile] INT NULL,
+  [tm_tipork] NVARCHAR(50) NULL,
+  [tm_anno] INT NULL,
+  [tm_serie] NVARCHAR(50) NULL,
+  [tm_numdoc] INT NULL,
+  [td_tipork] NVARCHAR(50) NULL,
+  [td_anno] INT NULL,
+  [td_serie] NVARCHAR(50) NULL,
+  [td_numord] INT NULL,
+  [td_vers] INT NULL,
+  [alo_codalf] NVARCHAR(255) NULL,
+  [or_id] NVARCHAR(100) NULL,
+  [or_issue_date] DATETIME NULL,
+  [or_buyer_customer_party_endpoint_id] NVARCHAR(100) NULL,
+  [ie_nome_fattura] NVARCHAR(255) NULL,
+  [ie_id_sdi] NVARCHAR(50) NULL
 )
 GO
 CREATE TABLE [dbo].[BUS_Utenti] (
@@ -1812,7 +1828,8 @@ CREATE TABLE [dbo].[Tabelle] (
   [Generale] NVARCHAR(1) NULL,
   [Schedulazione] NVARCHAR(1) NULL,
   [CodiceOggettoBus] NVARCHAR(16) NULL,
-  [IdentificativoAssociazioneMultipla] NVARCHAR(500) NULL
+  [IdentificativoAssociazioneMultipla] NVARCHAR(500) NULL,
+  [CodiceDitta] NVARCHAR(15) NULL
 )
 GO
 CREATE TABLE [dbo].[Temi] (
