@@ -538,27 +538,27 @@ CREATE TABLE [dbo].[BUS_Connessioni] (
 GO
 CREATE TABLE [dbo].[BUS_Ditte] (
   [DittaBed] NVARCHAR(15) NOT NULL,
-  [AziendaBusiness] NVARCHAR(15) NOT NULL,
+  [AziendaBusiness] NVARCHAR(100) NOT NULL,
   [DittaBusiness] NVARCHAR(15) NOT NULL,
   PRIMARY KEY ([DittaBed], [AziendaBusiness], [DittaBusiness])
 )
 GO
 CREATE TABLE [dbo].[BUS_FascicoliAutomatici] (
   [CodFascicolo] INT NOT NULL PRIMARY KEY,
-  [ar_codart] NVARCHAR(255) NULL,
-  [AziendaBusiness] NVARCHAR(15) NULL,
-  [codditt] NVARCHAR(15) NULL,
-  [mo_vers] NVARCHAR(255) NULL,
+  [ar_codart] NVARCHAR(50) NULL,
+  [AziendaBusiness] NVARCHAR(100) NULL,
+  [codditt] NVARCHAR(12) NULL,
+  [mo_vers] INT NULL,
   [CodCommessa] INT NULL,
   [CodOppo] INT NULL,
-  [td_anno] SMALLINT NULL,
+  [td_anno] INT NULL,
   [td_numord] INT NULL,
-  [td_serie] NVARCHAR(255) NULL,
-  [td_tipork] NVARCHAR(255) NULL
+  [td_serie] NVARCHAR(50) NULL,
+  [td_tipork] NVARCHAR(50) NULL
 )
 GO
 CREATE TABLE [dbo].[BUS_Link_CampiOggetto_CampiCategoria] (
-  [AziendaBusiness] NVARCHAR(15) NOT NULL,
+  [AziendaBusiness] NVARCHAR(100) NOT NULL,
   [CodCategoria] INT NOT NULL,
   [CodiceCampoBed] INT NOT NULL,
   [CodOggetto] NVARCHAR(255) NOT NULL,
@@ -571,7 +571,7 @@ CREATE TABLE [dbo].[BUS_Link_CampiOggetto_CampiCategoria] (
 )
 GO
 CREATE TABLE [dbo].[BUS_LinkCampiTabBaseCampiGestionale] (
-  [AziendaBusiness] NVARCHAR(15) NOT NULL,
+  [AziendaBusiness] NVARCHAR(100) NOT NULL,
   [CodCampoTabBase] INT NOT NULL,
   [CodTabBase] INT NOT NULL,
   [DescrCampoTabBase] NVARCHAR(255) NULL,
@@ -587,7 +587,7 @@ CREATE TABLE [dbo].[BUS_LinkOggettiCategorie] (
   [wmt_Codice] INT NULL,
   [ArchiviazioneAutomatica] NVARCHAR(1) NULL,
   [ArchiviazioneConBarcode] NVARCHAR(1) NULL,
-  [AziendaBusiness] NVARCHAR(15) NOT NULL,
+  [AziendaBusiness] NVARCHAR(100) NOT NULL,
   [CodCategoria] INT NOT NULL,
   [CodOggetto] NVARCHAR(255) NOT NULL,
   [ProgressivoTipo] INT NOT NULL,
@@ -600,7 +600,7 @@ CREATE TABLE [dbo].[BUS_LinkOggettiCategorie] (
 GO
 CREATE TABLE [dbo].[BUS_LinkTabBaseTabGestionale] (
   [Attivo] NVARCHAR(1) NULL,
-  [AziendaBusiness] NVARCHAR(15) NOT NULL,
+  [AziendaBusiness] NVARCHAR(100) NOT NULL,
   [CampoCodiceDittaGestionale] NVARCHAR(255) NULL,
   [CodTabBase] INT NOT NULL,
   [DescrTabBase] NVARCHAR(255) NULL,
@@ -754,7 +754,7 @@ CREATE TABLE [dbo].[DIFF_Link_CampiOggetto_CampiCategoria] (
 )
 GO
 CREATE TABLE [dbo].[DIFF_LinkOggettiCategorie] (
-  [AziendaBusiness] NVARCHAR(15) NOT NULL,
+  [AziendaBusiness] NVARCHAR(100) NOT NULL,
   [CodCategoria] INT NOT NULL,
   [CodOggetto] NVARCHAR(255) NOT NULL,
   [Serie] NVARCHAR(255) NOT NULL,
@@ -778,7 +778,7 @@ CREATE TABLE [dbo].[DIFF_log] (
   [Id_Elab] INT NOT NULL,
   [NRiga] INT NOT NULL,
   [TipoElab] NVARCHAR(255) NULL,
-  [AziendaBusiness] NVARCHAR(15) NULL,
+  [AziendaBusiness] NVARCHAR(100) NULL,
   PRIMARY KEY ([Id_Elab], [NRiga])
 )
 GO
