@@ -2071,7 +2071,6 @@ INSERT INTO [dbo].[Gruppi_Anagrafe] ([CodGruppo], [DescrizioneEstesa], [flagAmmi
 INSERT INTO [dbo].[Utenti] ([Login], [Password], [CartellaSorgente], [CartellaScollegati], [CartellaReindicizzati], [CartellaModificati], [AttivoWeb], [Barcode_CartellaBase], [Barcode_CartellaInputSpezzamento], [Barcode_CartellaInputArchDiretta], [CartellaEstratti], [DataModificaPassword], [Disattivo], [ObbligoCambioPwd], [isWinUserToOutlook], [isWinUserToBFlive])
   VALUES (N'Admin', N'', N'', N'', N'', N'', N'N', N'', N'', N'', N'', '2000-01-01', N'N', N'S', 0, 0)
 INSERT INTO [dbo].[Gruppi_AssociazioneUtenti] ([CodGruppo], [Utente]) VALUES (N'Amministratori', N'Admin')
-INSERT INTO [dbo].[DirittiGruppiDitta] ([CodiceDitta], [CodGruppo], [Lettura], [Scrittura], [ConservazioneSost]) VALUES (N'DEFAULT', N'Amministratori', N'S', N'S', N'S')
 INSERT INTO [dbo].[FW_Lingue] ([CodLingua], [Descrizione], [Sigla], [FlItaliano], [Ordine]) VALUES (1, N'Italiano', N'it-IT', 1, 1)
 INSERT INTO [dbo].[FW_Lingue] ([CodLingua], [Descrizione], [Sigla], [FlItaliano], [Ordine]) VALUES (2, N'English', N'en-US', 0, 2)
 INSERT INTO [dbo].[GDPR_Parametri] ([ID], [ModuloGDPR], [PasswordStrong], [SchedulazioniCriptate], [TipologiaLogAccessi]) VALUES (1, N'N', N'N', N'N', 0)
