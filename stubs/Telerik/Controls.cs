@@ -51,6 +51,16 @@ namespace Telerik.WinControls.UI
     public bool ShowEmbeddedLabel { get; set; }
     public bool ShowItemToolTips { get; set; }
     public event ToolTipTextNeededEventHandler ToolTipTextNeeded;
+    ToolTip tip;
+    protected override void OnMouseHover(EventArgs e)
+    {
+      base.OnMouseHover(e);
+      if (!ShowItemToolTips || ToolTipTextNeeded == null) return;
+      ToolTipTextNeededEventArgs a = new ToolTipTextNeededEventArgs(Text);
+      ToolTipTextNeeded(this, a);
+      if (tip == null) tip = new ToolTip();
+      tip.SetToolTip(this, a.ToolTipText);
+    }
     public event ScrollEventHandler Scroll;
     public bool AutoScroll { get; set; }
     protected override void OnTextChanged(EventArgs e)

@@ -341,6 +341,8 @@ namespace Telerik.WinControls
       }
     }
   }
+  /// <summary>Tool tip: System.Windows.Forms.ToolTip.</summary>
+  public class RadToolTip : ToolTip { }
   public enum RadMessageIcon { None, Info, Question, Exclamation, Error }
 }
 
@@ -382,3 +384,4 @@ namespace Telerik.WinControls.RadForm { internal static class NamespaceMarker { 
 namespace Telerik.WinControls.GridView { internal static class NamespaceMarker { } }
 namespace Telerik.WinControls.UI.Gallery { internal static class NamespaceMarker { } }
 namespace Telerik.Charting { internal static class NamespaceMarker { } }
+namespace TelerikData { internal static class NamespaceMarker { } }
