@@ -2022,11 +2022,12 @@ CREATE TABLE [dbo].[XMLGest_MappaturaTagFiltri_CampiCategorie] (
   PRIMARY KEY ([CodCategoria], [TagXml])
 )
 GO
+-- Fields of each category (StrutturaProspettive) with their link to the storage document type fields.
 CREATE VIEW [dbo].[As_CategorieDocumentiCorpo] AS
 SELECT sp.Descrizione AS CategoriaDescrizione, sp.Tipo AS CategoriaTipo, sp.Lunghezza AS CategoriaLunghezza,
   tc.Descrizione, tc.Tipo, tc.Lunghezza, tc.ProgressivoNumerico, tc.ProgressivoDataDa, tc.ProgressivoDataA,
   sp.CodScheda, tb.Descrizione AS DescrizioneTabellaBase, sp.NumCampo, sp.CodGruppo,
-  cc.CodCategoria, cc.CodCampoCategoria, cc.CodCampoTipoDocumento, ac.CodTipoDocumento AS Expr10, tc.CodTipoDocumento,
+  sp.CodScheda AS CodCategoria, cc.CodCampoCategoria, cc.CodCampoTipoDocumento, ac.CodTipoDocumento AS Expr10, tc.CodTipoDocumento,
   sp.CampoDiSistema, sp.Visibile, tc.CampoRottura, tc.Obbligatorio, tc.CampoControlloProgrLottoPrecedenti, tc.CodiceMetadatoPostel,
   tc.DataInizioValiditaDocumenti, tc.DataFineValiditaDocumenti, tc.CodCampo, sp.Nome, sp.ValDefault, sp.CampoAggiuntivo, sp.Univoco,
   sp.Obbligatorio AS CampoCategoriaObbligatorio, sp.Metadato, sp.NascondiAdUtente, sp.CodTabella, sp.Posizione, sp.ChiavePrimaria,
