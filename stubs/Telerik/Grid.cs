@@ -387,10 +387,13 @@ namespace Telerik.WinControls.UI
   public enum GridViewDateTimeEditorType { DateTimePicker, TimePicker }
   public class GridViewCheckBoxColumn : GridViewDataColumn
   {
-    public GridViewCheckBoxColumn() : base(new DataGridViewCheckBoxColumn()) { DataType = typeof(bool); }
+    bool readOnly;
+    // The grid toggles the value itself on a click (see RadGridView), so the DataGridView column stays read-only.
+    public GridViewCheckBoxColumn() : this(new DataGridViewCheckBoxColumn()) { DataType = typeof(bool); }
+    public override bool ReadOnly { get { return readOnly; } set { readOnly = value; } }
     public GridViewCheckBoxColumn(string fieldName) : this() { Name = fieldName; FieldName = fieldName; }
     public GridViewCheckBoxColumn(string uniqueName, string fieldName) : this() { Name = uniqueName; FieldName = fieldName; }
-    internal GridViewCheckBoxColumn(DataGridViewColumn native) : base(native) { }
+    internal GridViewCheckBoxColumn(DataGridViewColumn native) : base(native) { readOnly = native.ReadOnly; native.ReadOnly = true; }
     public bool EnableHeaderCheckBox { get; set; }
     public bool ThreeState { get { return ((DataGridViewCheckBoxColumn)Native).ThreeState; } set { ((DataGridViewCheckBoxColumn)Native).ThreeState = value; } }
     public EditMode EditMode { get; set; }

@@ -19,7 +19,7 @@ namespace Telerik.WinControls.UI
   {
     internal readonly DataGridView Grid = new NativeGrid { Dock = DockStyle.Fill, AutoGenerateColumns = false, BackgroundColor = SystemColors.Window, BorderStyle = BorderStyle.None, SelectionMode = DataGridViewSelectionMode.FullRowSelect, MultiSelect = false, RowHeadersWidth = 24 };
     readonly MasterGridViewTemplate template; readonly GridViewInfo view;
-    readonly GridViewElement element; readonly BaseGridEditor editor = new BaseGridEditor();
+    readonly GridViewElement element;
     int lastRow = -1; GridRowElement rowStyle; int rowStyleIndex = -1;
 
     public RadGridView()
@@ -41,9 +41,13 @@ namespace Telerik.WinControls.UI
       Grid.CurrentCellDirtyStateChanged += (s, e) =>
       {
         if (!Grid.IsCurrentCellDirty) return;
-        ValueChanged?.Invoke(ActiveEditor, EventArgs.Empty);
-        editor.RaiseValueChanged();
-        if (Grid.CurrentCell is DataGridViewCheckBoxCell) Grid.CommitEdit(DataGridViewDataErrorContexts.Commit);
+        if (ValueChanging != null)
+        {
+          ValueChangingEventArgs a = new ValueChangingEventArgs(Grid.CurrentCell.EditedFormattedValue, Grid.CurrentCell.Value);
+          ValueChanging(this, a);
+          if (a.Cancel) { Grid.CancelEdit(); Grid.RefreshEdit(); return; }
+        }
+        if (Grid.CurrentCell is DataGridViewCheckBoxCell) { ValueChanged?.Invoke(ActiveEditor, EventArgs.Empty); Grid.CommitEdit(DataGridViewDataErrorContexts.Commit); }
       };
       Grid.CellValidating += (s, e) =>
       {
@@ -80,7 +84,7 @@ namespace Telerik.WinControls.UI
       Grid.CellDoubleClick += (s, e) => CellDoubleClick?.Invoke(this, CellArgs(e.RowIndex, e.ColumnIndex));
       Grid.CellContentClick += (s, e) => { if (e.RowIndex >= 0 && e.ColumnIndex >= 0 && Grid.Columns[e.ColumnIndex] is DataGridViewButtonColumn) CommandCellClick?.Invoke(this, CellArgs(e.RowIndex, e.ColumnIndex)); };
       Grid.CellBeginEdit += (s, e) => { if (CellBeginEdit != null) { GridViewCellCancelEventArgs a = new GridViewCellCancelEventArgs(Wrap(Grid.Rows[e.RowIndex]), Column(e.ColumnIndex), ActiveEditor); CellBeginEdit(this, a); e.Cancel = a.Cancel; } };
-      Grid.CellEndEdit += (s, e) => { CellEndEdit?.Invoke(this, CellArgs(e.RowIndex, e.ColumnIndex)); editor.EditorControl = null; };
+      Grid.CellEndEdit += (s, e) => { CellEndEdit?.Invoke(this, CellArgs(e.RowIndex, e.ColumnIndex)); if (activeEditor != null) activeEditor.EditorControl = null; };
       Grid.EditingControlShowing += (s, e) =>
       {
         DataGridViewColumn col = Grid.CurrentCell.OwningColumn;
@@ -88,7 +92,8 @@ namespace Telerik.WinControls.UI
         ed.Grid = Grid; ed.EditorControl = e.Control; activeEditor = ed;
         if (e.Control is ComboBox cb) { cb.SelectedIndexChanged -= EditorChanged; cb.SelectedIndexChanged += EditorChanged; }
         else { e.Control.TextChanged -= EditorChanged; e.Control.TextChanged += EditorChanged; }
-        CellEditorInitialized?.Invoke(this, CellArgs(Grid.CurrentCell.RowIndex, Grid.CurrentCell.ColumnIndex));
+        // The edit manager is the sender, as the handlers of the suite expect.
+        CellEditorInitialized?.Invoke(EditorManager, CellArgs(Grid.CurrentCell.RowIndex, Grid.CurrentCell.ColumnIndex));
       };
       Grid.UserAddedRow += (s, e) =>
       {
@@ -117,7 +122,7 @@ namespace Telerik.WinControls.UI
       Grid.Click += (s, e) => OnClick(e);
       Grid.Paint += (s, e) => { if (Grid.Rows.Count == 0 && !string.IsNullOrEmpty(element.TableElement.Text)) TextRenderer.DrawText(e.Graphics, element.TableElement.Text, Font, Grid.ClientRectangle, ForeColor); };
     }
-    void EditorChanged(object sender, EventArgs e) { editor.RaiseValueChanged(); activeEditor?.RaiseValueChanged(); }
+    void EditorChanged(object sender, EventArgs e) { activeEditor?.RaiseValueChanged(); ValueChanged?.Invoke(ActiveEditor, EventArgs.Empty); }
     void BeginInvokeSafe(Action a) { if (IsHandleCreated) BeginInvoke(a); else a(); }
     BaseGridEditor activeEditor;
 
@@ -248,7 +253,17 @@ namespace Telerik.WinControls.UI
     }
     public GridViewSelectedCellsCollection SelectedCells { get { List<GridViewCellInfo> l = new List<GridViewCellInfo>(); foreach (DataGridViewCell c in Grid.SelectedCells) l.Add(Wrap(Grid.Rows[c.RowIndex]).Cells[c.ColumnIndex]); return new GridViewSelectedCellsCollection(l); } }
     public bool IsInEditMode { get { return Grid.IsCurrentCellInEditMode; } }
-    public IInputEditor ActiveEditor { get { return Grid.IsCurrentCellInEditMode ? activeEditor : null; } }
+    RadCheckBoxEditor checkEditor;
+    bool toggling;
+    public IInputEditor ActiveEditor
+    {
+      get
+      {
+        // A check box cell edits in place (no editing control): its editor is made here.
+        if (toggling || Grid.CurrentCell is DataGridViewCheckBoxCell && Grid.IsCurrentCellInEditMode) return checkEditor ?? (checkEditor = new RadCheckBoxEditor { Grid = Grid });
+        return Grid.IsCurrentCellInEditMode ? activeEditor : null;
+      }
+    }
     public bool BeginEdit() { return Grid.BeginEdit(true); }
     public bool EndEdit() { return Grid.EndEdit(); }
     public bool CancelEdit() { return Grid.CancelEdit(); }
@@ -379,6 +394,7 @@ namespace Telerik.WinControls.UI
 
     void OnNativeCellMouseClick(object sender, DataGridViewCellMouseEventArgs e)
     {
+      if (e.Button == MouseButtons.Left) { ToggleCheckBox(e.RowIndex, e.ColumnIndex); return; }
       if (e.Button != MouseButtons.Right) return;
       if (e.RowIndex >= 0 && e.ColumnIndex >= 0 && Grid.CurrentCell?.RowIndex != e.RowIndex) try { Grid.CurrentCell = Grid.Rows[e.RowIndex].Cells[e.ColumnIndex]; } catch (InvalidOperationException) { }
       RadGridLocalizationProvider loc = LocalizationProvider<RadGridLocalizationProvider>.CurrentProvider;
@@ -412,6 +428,25 @@ namespace Telerik.WinControls.UI
         Rectangle cell = Grid.GetCellDisplayRectangle(e.ColumnIndex, e.RowIndex, false);
         a.ContextMenu.Show(Grid, new Point(cell.X + e.X, cell.Y + e.Y));
       }
+    }
+    /// <summary>A click on a check box cell sets the opposite value at once (ValueChanging can refuse it) and raises
+    /// ValueChanged / CellValueChanged, as the original grid does (Mono's DataGridView commits only on leaving the cell).</summary>
+    void ToggleCheckBox(int row, int column)
+    {
+      if (row < 0 || column < 0 || row >= Grid.Rows.Count || Grid.ReadOnly || Grid.Rows[row].IsNewRow) return;
+      GridViewCheckBoxColumn col = Column(column) as GridViewCheckBoxColumn;
+      if (col == null || col.ReadOnly) return;
+      GridViewRowInfo r = Wrap(Grid.Rows[row]);
+      object old = r.Cells[col.Name].Value;
+      bool now = !(old is bool b && b);
+      toggling = true;
+      try
+      {
+        if (ValueChanging != null) { ValueChangingEventArgs a = new ValueChangingEventArgs(now, old); ValueChanging(this, a); if (a.Cancel) return; }
+        r.Cells[col.Name].Value = now;
+        ValueChanged?.Invoke(ActiveEditor, EventArgs.Empty);
+      }
+      finally { toggling = false; }
     }
     static void AddMenu(RadDropDownMenu menu, string text, Action action) { RadMenuItem i = new RadMenuItem(text); i.Click += (s, e) => action(); menu.Items.Add(i); }
   }
