@@ -457,7 +457,7 @@ CREATE TABLE [dbo].[BackUpStorico] (
 GO
 CREATE TABLE [dbo].[Barcode_CodificaOggetti] (
   [CodicePerBarcode] NVARCHAR(255) NULL,
-  [CodOggetto] NVARCHAR(255) NOT NULL PRIMARY KEY
+  [CodOggetto] NVARCHAR(16) NOT NULL PRIMARY KEY
 )
 GO
 CREATE TABLE [dbo].[Barcode_MappaturaCorpo] (
@@ -513,9 +513,9 @@ CREATE TABLE [dbo].[BUS_BF00_Log] (
 GO
 CREATE TABLE [dbo].[BUS_CodificaInternaOggetti] (
   [CodificaInterna] NVARCHAR(255) NULL,
-  [CodOggetto] NVARCHAR(255) NOT NULL,
+  [CodOggetto] NVARCHAR(16) NOT NULL,
   [DescrizioneEstesa] NVARCHAR(255) NULL,
-  [TipologiaOggetto] NVARCHAR(255) NOT NULL,
+  [TipologiaOggetto] NVARCHAR(50) NOT NULL,
   PRIMARY KEY ([CodOggetto], [TipologiaOggetto])
 )
 GO
@@ -558,16 +558,15 @@ CREATE TABLE [dbo].[BUS_FascicoliAutomatici] (
 )
 GO
 CREATE TABLE [dbo].[BUS_Link_CampiOggetto_CampiCategoria] (
-  [AziendaBusiness] NVARCHAR(100) NOT NULL,
-  [CodCategoria] INT NOT NULL,
-  [CodiceCampoBed] INT NOT NULL,
-  [CodOggetto] NVARCHAR(255) NOT NULL,
+  [AziendaBusiness] NVARCHAR(100) NULL,
+  [CodCategoria] INT NULL,
+  [CodiceCampoBed] INT NULL,
+  [CodOggetto] NVARCHAR(16) NULL,
   [NomeCampoBus] NVARCHAR(255) NULL,
-  [ProgressivoTipo] INT NOT NULL,
-  [Registro] NVARCHAR(255) NOT NULL,
-  [Serie] NVARCHAR(255) NOT NULL,
-  [TitoloForm] NVARCHAR(255) NULL,
-  PRIMARY KEY ([AziendaBusiness], [CodOggetto], [ProgressivoTipo], [CodCategoria], [CodiceCampoBed], [Serie], [Registro])
+  [ProgressivoTipo] INT NULL,
+  [Registro] NVARCHAR(50) NULL,
+  [Serie] NVARCHAR(50) NULL,
+  [TitoloForm] NVARCHAR(255) NULL
 )
 GO
 CREATE TABLE [dbo].[BUS_LinkCampiTabBaseCampiGestionale] (
@@ -587,15 +586,14 @@ CREATE TABLE [dbo].[BUS_LinkOggettiCategorie] (
   [wmt_Codice] INT NULL,
   [ArchiviazioneAutomatica] NVARCHAR(1) NULL,
   [ArchiviazioneConBarcode] NVARCHAR(1) NULL,
-  [AziendaBusiness] NVARCHAR(100) NOT NULL,
-  [CodCategoria] INT NOT NULL,
-  [CodOggetto] NVARCHAR(255) NOT NULL,
-  [ProgressivoTipo] INT NOT NULL,
-  [Serie] NVARCHAR(255) NOT NULL,
-  [TipologiaOggetto] NVARCHAR(255) NULL,
-  [Registro] NVARCHAR(255) NOT NULL,
-  [ArchiviazioneAutomaticaMassiva] NVARCHAR(1) NULL,
-  PRIMARY KEY ([AziendaBusiness], [CodOggetto], [ProgressivoTipo], [CodCategoria], [Serie], [Registro])
+  [AziendaBusiness] NVARCHAR(100) NULL,
+  [CodCategoria] INT NULL,
+  [CodOggetto] NVARCHAR(16) NULL,
+  [ProgressivoTipo] INT NULL,
+  [Serie] NVARCHAR(50) NULL,
+  [TipologiaOggetto] NVARCHAR(50) NULL,
+  [Registro] NVARCHAR(50) NULL,
+  [ArchiviazioneAutomaticaMassiva] NVARCHAR(1) NULL
 )
 GO
 CREATE TABLE [dbo].[BUS_LinkTabBaseTabGestionale] (
@@ -684,15 +682,14 @@ CREATE TABLE [dbo].[CampiCategoriaNonVisibiliWeb] (
 )
 GO
 CREATE TABLE [dbo].[CampiNotifiche] (
-  [CodiceDitta] NVARCHAR(15) NOT NULL,
-  [CodScheda] INT NOT NULL,
+  [CodiceDitta] NVARCHAR(15) NULL,
+  [CodScheda] INT NULL,
   [indirizziEmail] NVARCHAR(255) NULL,
-  [NumCampo] INT NOT NULL,
-  [Progressivo] INT NOT NULL,
+  [NumCampo] INT NULL,
+  [Progressivo] INT NULL,
   [ValoreCampo] NVARCHAR(255) NULL,
   [TestoOggetto] NVARCHAR(255) NULL,
-  [TestoEmail] NVARCHAR(255) NULL,
-  PRIMARY KEY ([CodiceDitta], [CodScheda], [NumCampo], [Progressivo])
+  [TestoEmail] NVARCHAR(255) NULL
 )
 GO
 CREATE TABLE [dbo].[CampiTabella] (
@@ -716,15 +713,14 @@ CREATE TABLE [dbo].[CampiTabella] (
 )
 GO
 CREATE TABLE [dbo].[ConnessioniAttive] (
-  [UtenteWindows] NVARCHAR(50) NOT NULL,
-  [NomeMacchina] NVARCHAR(255) NOT NULL,
-  [NomeModulo] NVARCHAR(255) NOT NULL,
-  [PID] INT NOT NULL,
-  [UID] INT NOT NULL,
-  [NomeForm] NVARCHAR(255) NOT NULL,
+  [UtenteWindows] NVARCHAR(50) NULL,
+  [NomeMacchina] NVARCHAR(255) NULL,
+  [NomeModulo] NVARCHAR(255) NULL,
+  [PID] INT NULL,
+  [UID] INT NULL,
+  [NomeForm] NVARCHAR(255) NULL,
   [Login] NVARCHAR(50) NULL,
-  [DataOraInizio] DATETIME NULL,
-  PRIMARY KEY ([UtenteWindows], [NomeMacchina], [NomeModulo], [PID], [UID], [NomeForm])
+  [DataOraInizio] DATETIME NULL
 )
 GO
 CREATE TABLE [dbo].[Decodifica] (
@@ -754,18 +750,17 @@ CREATE TABLE [dbo].[DIFF_Link_CampiOggetto_CampiCategoria] (
 )
 GO
 CREATE TABLE [dbo].[DIFF_LinkOggettiCategorie] (
-  [AziendaBusiness] NVARCHAR(100) NOT NULL,
-  [CodCategoria] INT NOT NULL,
-  [CodOggetto] NVARCHAR(255) NOT NULL,
-  [Serie] NVARCHAR(255) NOT NULL,
-  [TipologiaOggetto] NVARCHAR(255) NOT NULL,
-  [Registro] NVARCHAR(255) NOT NULL,
+  [AziendaBusiness] NVARCHAR(100) NULL,
+  [CodCategoria] INT NULL,
+  [CodOggetto] NVARCHAR(16) NULL,
+  [Serie] NVARCHAR(50) NULL,
+  [TipologiaOggetto] NVARCHAR(50) NULL,
+  [Registro] NVARCHAR(50) NULL,
   [TabellaGestionale] NVARCHAR(255) NULL,
   [ProgressivoTipo] NVARCHAR(255) NULL,
   [ArchiviazioneAutomatica] NVARCHAR(255) NULL,
   [FascicoloAutomatico] NVARCHAR(255) NULL,
-  [ArchiviazioneConBarcode] NVARCHAR(255) NULL,
-  PRIMARY KEY ([AziendaBusiness], [CodOggetto], [TipologiaOggetto], [CodCategoria], [Serie], [Registro])
+  [ArchiviazioneConBarcode] NVARCHAR(255) NULL
 )
 GO
 CREATE TABLE [dbo].[DIFF_log] (
@@ -865,12 +860,11 @@ CREATE TABLE [dbo].[ElencoParametriValori] (
 )
 GO
 CREATE TABLE [dbo].[Fascicoli_Corpo] (
-  [CodFascicolo] INT NOT NULL,
-  [CodiceDitta] NVARCHAR(15) NOT NULL,
-  [CodProspettiva] INT NOT NULL,
-  [ChiaveProspettiva] INT NOT NULL,
-  [DaFascicolazioneAutomatica] NVARCHAR(1) NULL,
-  PRIMARY KEY ([CodFascicolo], [CodiceDitta], [CodProspettiva], [ChiaveProspettiva])
+  [CodFascicolo] INT NULL,
+  [CodiceDitta] NVARCHAR(15) NULL,
+  [CodProspettiva] INT NULL,
+  [ChiaveProspettiva] INT NULL,
+  [DaFascicolazioneAutomatica] NVARCHAR(1) NULL
 )
 GO
 CREATE TABLE [dbo].[Fascicoli_DirittiGruppi_Temp] (
@@ -991,7 +985,7 @@ CREATE TABLE [dbo].[FE_Consolle_Notifiche_Passive] (
   [Id_Notifica] INT NOT NULL PRIMARY KEY,
   [CodiceDitta] NVARCHAR(15) NULL,
   [NomeFattura] NVARCHAR(255) NULL,
-  [Id_Sdi] NVARCHAR(255) NULL,
+  [Id_Sdi] NVARCHAR(50) NULL,
   [CodiceCategoria] INT NULL,
   [ChiaveRecordCategoria] INT NULL,
   [Tipo] NVARCHAR(255) NULL,
@@ -1019,7 +1013,7 @@ CREATE TABLE [dbo].[FE_DEC_TipoDocumento] (
 )
 GO
 CREATE TABLE [dbo].[FE_FEPA_Fatture] (
-  [ie_id_sdi] NVARCHAR(255) NULL,
+  [ie_id_sdi] NVARCHAR(50) NULL,
   [ie_piva] NVARCHAR(255) NULL,
   [ID_Record] INT NULL,
   [NomeFileOriginale] NVARCHAR(255) NULL,
@@ -1060,7 +1054,7 @@ CREATE TABLE [dbo].[FE_FEPA_Fatture] (
 GO
 CREATE TABLE [dbo].[FE_FEPA_Lotti] (
   [lo_nome_fattura] NVARCHAR(255) NOT NULL,
-  [lo_idSdi] NVARCHAR(255) NOT NULL,
+  [lo_idSdi] NVARCHAR(50) NOT NULL,
   [lo_versTracciato] NVARCHAR(255) NULL,
   [lo_file_name] NVARCHAR(255) NULL,
   [lo_id_provider] NVARCHAR(255) NULL,
@@ -1278,7 +1272,7 @@ GO
 CREATE TABLE [dbo].[FE_TipoDocumento] (
   [CodFE] NVARCHAR(255) NULL,
   [CodiceCategoria] INT NULL,
-  [Serie] NVARCHAR(255) NULL,
+  [Serie] NVARCHAR(50) NULL,
   [NumCampoDocData] INT NULL,
   [NumCampoDocNum] INT NULL,
   [NumCampoDocTipo] INT NULL,
@@ -1598,8 +1592,8 @@ CREATE TABLE [dbo].[NSO_Mail] (
 GO
 CREATE TABLE [dbo].[Outlook_Business_Default] (
   [Codicecategoria] INT NOT NULL,
-  [TipoEmail] NVARCHAR(255) NOT NULL,
-  [CodiceBusOggetti] NVARCHAR(255) NOT NULL,
+  [TipoEmail] NVARCHAR(50) NOT NULL,
+  [CodiceBusOggetti] NVARCHAR(16) NOT NULL,
   [Descrizione] NVARCHAR(255) NULL,
   [Selezionato] NVARCHAR(255) NULL,
   PRIMARY KEY ([Codicecategoria], [TipoEmail], [CodiceBusOggetti])
@@ -1607,7 +1601,7 @@ CREATE TABLE [dbo].[Outlook_Business_Default] (
 GO
 CREATE TABLE [dbo].[Outlook_Mappatura_Dettaglio] (
   [Codicecategoria] INT NOT NULL,
-  [TipoEmail] NVARCHAR(255) NOT NULL,
+  [TipoEmail] NVARCHAR(50) NOT NULL,
   [NumCampo] INT NOT NULL,
   [CampoOutlook] NVARCHAR(255) NULL,
   [nomeCampoCategoria] NVARCHAR(255) NULL,
@@ -1617,7 +1611,7 @@ CREATE TABLE [dbo].[Outlook_Mappatura_Dettaglio] (
 GO
 CREATE TABLE [dbo].[Outlook_Mappatura_Testata] (
   [Codicecategoria] INT NOT NULL,
-  [TipoEmail] NVARCHAR(255) NOT NULL,
+  [TipoEmail] NVARCHAR(50) NOT NULL,
   [DefaultArchiviazioneManuale] NVARCHAR(255) NULL,
   PRIMARY KEY ([Codicecategoria], [TipoEmail])
 )
@@ -1718,7 +1712,7 @@ CREATE TABLE [dbo].[Protocollo] (
   [NumeroProtocollo] BIGINT NULL,
   [ProtocoloID] INT NOT NULL PRIMARY KEY,
   [Tipo] NVARCHAR(255) NULL,
-  [Serie] NVARCHAR(255) NULL,
+  [Serie] NVARCHAR(50) NULL,
   [CodiceDitta] NVARCHAR(15) NULL,
   [Anno] INT NULL,
   [DisbilitaUnivocitaUpdate] NVARCHAR(1) NULL,
@@ -1990,19 +1984,18 @@ CREATE TABLE [dbo].[WF_Mod_Testa_Categorie] (
 )
 GO
 CREATE TABLE [dbo].[XMLGest_LinkOggettiCategorie_Corpo] (
-  [CodOggetto] NVARCHAR(255) NOT NULL,
-  [CodTipoDocumento] NVARCHAR(255) NOT NULL,
-  [CodCampoCategoria] INT NOT NULL,
+  [CodOggetto] NVARCHAR(16) NULL,
+  [CodTipoDocumento] NVARCHAR(50) NULL,
+  [CodCampoCategoria] INT NULL,
   [TagXml] NVARCHAR(MAX) NULL,
   [ArchiviazioneAutomatica] NVARCHAR(1) NULL,
-  [CodCategoria] INT NOT NULL,
-  [Key] NVARCHAR(255) NULL,
-  PRIMARY KEY ([CodOggetto], [CodTipoDocumento], [CodCategoria], [CodCampoCategoria])
+  [CodCategoria] INT NULL,
+  [Key] NVARCHAR(255) NULL
 )
 GO
 CREATE TABLE [dbo].[XMLGest_LinkOggettiCategorie_Testa] (
-  [CodOggetto] NVARCHAR(255) NOT NULL,
-  [CodTipoDocumento] NVARCHAR(255) NOT NULL,
+  [CodOggetto] NVARCHAR(16) NOT NULL,
+  [CodTipoDocumento] NVARCHAR(50) NOT NULL,
   [CodCampoCategoria] INT NULL,
   [TagXml] NVARCHAR(MAX) NULL,
   [ArchiviazioneAutomatica] NVARCHAR(1) NULL,
@@ -2012,14 +2005,13 @@ CREATE TABLE [dbo].[XMLGest_LinkOggettiCategorie_Testa] (
 )
 GO
 CREATE TABLE [dbo].[XMLGest_MappaturaTagFiltri_CampiCategorie] (
-  [CodOggetto] NVARCHAR(255) NULL,
-  [CodTipoDocumento] NVARCHAR(255) NULL,
+  [CodOggetto] NVARCHAR(16) NULL,
+  [CodTipoDocumento] NVARCHAR(50) NULL,
   [CodCampoCategoria] INT NULL,
-  [TagXml] NVARCHAR(MAX) NOT NULL,
+  [TagXml] NVARCHAR(MAX) NULL,
   [ArchiviazioneAutomatica] NVARCHAR(1) NULL,
-  [CodCategoria] INT NOT NULL,
-  [Key] NVARCHAR(255) NULL,
-  PRIMARY KEY ([CodCategoria], [TagXml])
+  [CodCategoria] INT NULL,
+  [Key] NVARCHAR(255) NULL
 )
 GO
 -- Fields of each category (StrutturaProspettive) with their link to the storage document type fields.
