@@ -289,9 +289,11 @@ namespace DevExpress.XtraEditors
         public new RepositoryItemButtonEdit Properties { get { return (RepositoryItemButtonEdit)base.Properties; } }
         public event ButtonPressedEventHandler ButtonClick;
         public void PerformClick(EditorButton b) { ButtonClick?.Invoke(this, new ButtonPressedEventArgs(b)); }
+        // The editor button shows when a visible button is defined and someone handles its click.
+        protected virtual bool ShowButton { get { return Properties.Buttons.Exists(b => b.Visible && b.Kind != ButtonPredefines.Combo) && ButtonClick != null; } }
         protected override void OnLayout(LayoutEventArgs e)
         {
-            button.Visible = Properties.Buttons.Exists(b => b.Visible && b.Kind != ButtonPredefines.Combo) && ButtonClick != null;
+            button.Visible = ShowButton;
             box.ReadOnly = Properties.ReadOnly || Properties.TextEditStyle != TextEditStyles.Standard;
             base.OnLayout(e);
         }
@@ -435,10 +437,7 @@ namespace DevExpress.XtraEditors
     public class SimpleButton : Button, ISupportInitialize
     {
         public AppearanceObject Appearance { get; } = new AppearanceObject();
-        public Image ImageText { get; set; }
         public string ToolTip { get; set; }
-        public ButtonStyle_ ButtonStyle { get; set; }
-        public enum ButtonStyle_ { Default }
         public void BeginInit() { }
         public void EndInit() { }
         protected override void OnLayout(LayoutEventArgs e)

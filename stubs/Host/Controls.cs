@@ -30,6 +30,7 @@ namespace SytaVan
 
     public class NTSButton : SimpleButton
     {
+        public string ImageText { get; set; } = "";
         public bool ReadOnly { get; set; }
         public ContextMenuStrip NTSContextMenu { get; set; }
         public void NTSSetParam(CLE__MENU menu, string descr) { AccessibleDescription = descr; }
@@ -67,6 +68,8 @@ namespace SytaVan
         public string NTSText { get { return Text; } set { Text = value; } }
 
         public virtual void NTSZoom() { NTSZoomClick?.Invoke(this, EventArgs.Empty); }
+        // Only zoom fields show the editor button.
+        protected override bool ShowButton { get { return NTSForzaVisZoom || NTSZoomTable > 0 || NTSZoomName.Length > 0 || NTSZoomClick != null; } }
         public void NTSSetParamZoom(string zoomName) { NTSZoomName = zoomName ?? ""; }
         public void NTSSetRichiesto() { NTSRichiesto = true; NTSAllowEmpty = false; }
         public void NTSSetToolTip() { }
@@ -341,13 +344,25 @@ namespace SytaVan
         public Size FloatSize { get; set; }
         public void NTSSetToolTip() { }
     }
+    static class Glyphs
+    {
+        // The image file of a bar item (host paths use backslashes).
+        internal static Image Load(string path)
+        {
+            if (string.IsNullOrEmpty(path)) return null;
+            var p = System.IO.File.Exists(path) ? path : path.Replace('\\', System.IO.Path.DirectorySeparatorChar);
+            return System.IO.File.Exists(p) ? Image.FromFile(p) : null;
+        }
+    }
     public class NTSBarButtonItem : DevExpress.XtraBars.BarButtonItem
     {
-        public string GlyphPath { get; set; }
+        string glyphPath;
+        public string GlyphPath { get { return glyphPath; } set { glyphPath = value; var i = Glyphs.Load(value); if (i != null) Glyph = i; } }
     }
     public class NTSBarMenuItem : DevExpress.XtraBars.BarButtonItem
     {
-        public string GlyphPath { get; set; }
+        string glyphPath;
+        public string GlyphPath { get { return glyphPath; } set { glyphPath = value; var i = Glyphs.Load(value); if (i != null) Glyph = i; } }
         bool isCheck;
         public bool NTSIsCheckBox { get { return isCheck; } set { isCheck = value; ButtonStyle = value ? DevExpress.XtraBars.BarButtonStyle.Check : DevExpress.XtraBars.BarButtonStyle.Default; } }
         public bool Checked { get { return Down; } set { Down = value; } }
@@ -355,7 +370,8 @@ namespace SytaVan
     }
     public class NTSBarSubItem : DevExpress.XtraBars.BarSubItem
     {
-        public string GlyphPath { get; set; }
+        string glyphPath;
+        public string GlyphPath { get { return glyphPath; } set { glyphPath = value; var i = Glyphs.Load(value); if (i != null) Glyph = i; } }
     }
 
     // ---- grid ----

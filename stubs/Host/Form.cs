@@ -61,6 +61,7 @@ namespace SytaVan
         public string DittaCorrente = "";
         public string strComando = "";
         public string GctlTipoDoc = "";
+        public string HelpContext = "";
         public DataTable dttSmartArt = new DataTable();
         public bool bBatch { get { return oApp != null && oApp.Batch; } }
 
