@@ -53,7 +53,7 @@ CREATE TABLE [dbo].[AS_Allert] (
   [CodiceDitta] NVARCHAR(15) NULL,
   [DataAllert] DATETIME NULL,
   [TipoAllert] NVARCHAR(255) NULL,
-  [Messaggio] NVARCHAR(255) NULL
+  [Messaggio] NVARCHAR(MAX) NULL
 )
 GO
 CREATE TABLE [dbo].[AS_CampiCategorie] (
@@ -469,7 +469,7 @@ CREATE TABLE [dbo].[Barcode_MappaturaCorpo] (
   [Note] NVARCHAR(MAX) NULL,
   [Progressivo] INT NOT NULL,
   [TipoDato] NVARCHAR(255) NULL,
-  [Valore] NVARCHAR(255) NULL,
+  [Valore] NVARCHAR(MAX) NULL,
   PRIMARY KEY ([CodiceTestaMappatura], [Progressivo])
 )
 GO
@@ -631,8 +631,8 @@ CREATE TABLE [dbo].[BUS_Oggetti] (
   [DescKeyTabDecodifica] NVARCHAR(255) NULL,
   [DescNomeCampoTabDecodifica] NVARCHAR(255) NULL,
   [DescNomeCampoRestituito] NVARCHAR(255) NULL,
-  [SelectCampiAggiuntivi] NVARCHAR(255) NULL,
-  [WhereFiltro] NVARCHAR(255) NULL
+  [SelectCampiAggiuntivi] NVARCHAR(MAX) NULL,
+  [WhereFiltro] NVARCHAR(MAX) NULL
 )
 GO
 CREATE TABLE [dbo].[BUS_SalvataggioDoc] (
@@ -688,8 +688,8 @@ CREATE TABLE [dbo].[CampiNotifiche] (
   [NumCampo] INT NULL,
   [Progressivo] INT NULL,
   [ValoreCampo] NVARCHAR(255) NULL,
-  [TestoOggetto] NVARCHAR(255) NULL,
-  [TestoEmail] NVARCHAR(255) NULL
+  [TestoOggetto] NVARCHAR(MAX) NULL,
+  [TestoEmail] NVARCHAR(MAX) NULL
 )
 GO
 CREATE TABLE [dbo].[CampiTabella] (
@@ -1156,7 +1156,7 @@ CREATE TABLE [dbo].[FE_Parametri] (
   [ProtSMTP] INT NULL,
   [CartellaPadre] NVARCHAR(255) NULL,
   [IdTipoCartella] NVARCHAR(255) NULL,
-  [testoPreavvisoIsNonConsegna] NVARCHAR(255) NULL,
+  [testoPreavvisoIsNonConsegna] NVARCHAR(MAX) NULL,
   [Passive_MaxDimFattInBytes] INT NULL,
   [Passive_CodDest] NVARCHAR(255) NULL,
   [Passive_IndirizzoPecSdi] NVARCHAR(255) NULL,
@@ -1206,8 +1206,8 @@ GO
 CREATE TABLE [dbo].[FE_ProviderLogAccessi] (
   [CodiceProvider] INT NOT NULL,
   [idLog] BIGINT NOT NULL,
-  [LogChiamata] NVARCHAR(255) NULL,
-  [DettaglioLog] NVARCHAR(255) NULL,
+  [LogChiamata] NVARCHAR(MAX) NULL,
+  [DettaglioLog] NVARCHAR(MAX) NULL,
   [DataDocumento] NVARCHAR(255) NULL,
   [NumeroDocumento] NVARCHAR(255) NULL,
   [DataOperazione] DATETIME NULL,
@@ -1345,15 +1345,15 @@ CREATE TABLE [dbo].[FW_Messaggi] (
   [Livello3] NVARCHAR(255) NULL,
   [Tipo] NVARCHAR(255) NULL,
   [NomeProp] NVARCHAR(255) NULL,
-  [Testo] NVARCHAR(255) NULL,
+  [Testo] NVARCHAR(MAX) NULL,
   [IdProgr] INT NULL
 )
 GO
 CREATE TABLE [dbo].[FW_MessaggiLing] (
   [IdMessaggio] UNIQUEIDENTIFIER NOT NULL,
   [CodLingua] SMALLINT NOT NULL,
-  [Testo] NVARCHAR(255) NULL,
-  [TestoPers] NVARCHAR(255) NULL,
+  [Testo] NVARCHAR(MAX) NULL,
+  [TestoPers] NVARCHAR(MAX) NULL,
   PRIMARY KEY ([IdMessaggio], [CodLingua])
 )
 GO
@@ -1743,7 +1743,7 @@ CREATE TABLE [dbo].[RecentValore] (
   [Utente] NVARCHAR(100) NOT NULL,
   [NomeOggettoPadre] NVARCHAR(100) NOT NULL,
   [NomeOggetto] NVARCHAR(100) NOT NULL,
-  [Valore] NVARCHAR(255) NULL,
+  [Valore] NVARCHAR(MAX) NULL,
   PRIMARY KEY ([Utente], [NomeOggettoPadre], [NomeOggetto])
 )
 GO
@@ -1753,7 +1753,7 @@ CREATE TABLE [dbo].[RegolaNomeFile] (
   [NumCampo] INT NULL,
   [Progressivo] INT NOT NULL,
   [Utilizzo] NVARCHAR(255) NULL,
-  [Valore] NVARCHAR(255) NULL,
+  [Valore] NVARCHAR(MAX) NULL,
   PRIMARY KEY ([CodCategoria], [Progressivo])
 )
 GO
@@ -1762,7 +1762,7 @@ CREATE TABLE [dbo].[RicercaDettaglio] (
   [IdTestataRicerca] INT NOT NULL,
   [Tipo] NVARCHAR(255) NULL,
   [NomeMetadato] NVARCHAR(255) NULL,
-  [ElencoCategorie] NVARCHAR(255) NULL,
+  [ElencoCategorie] NVARCHAR(MAX) NULL,
   [NomeCampoSistema] NVARCHAR(255) NULL,
   [Operatore] NVARCHAR(255) NULL,
   [ValoreRicerca1] NVARCHAR(255) NULL,
@@ -1917,12 +1917,12 @@ CREATE TABLE [dbo].[WF_Attivita] (
   [UtenteChiusura] NVARCHAR(50) NULL,
   [UtenteApertura] NVARCHAR(50) NULL,
   [Stato] NVARCHAR(255) NULL,
-  [NotePerRespinta] NVARCHAR(255) NULL,
-  [NoteUtente] NVARCHAR(255) NULL,
+  [NotePerRespinta] NVARCHAR(MAX) NULL,
+  [NoteUtente] NVARCHAR(MAX) NULL,
   [DescrizioneFascicolo] NVARCHAR(255) NULL,
   [DataUtente1] DATETIME NULL,
   [DataUtente2] DATETIME NULL,
-  [NoteUtente2] NVARCHAR(255) NULL
+  [NoteUtente2] NVARCHAR(MAX) NULL
 )
 GO
 CREATE TABLE [dbo].[WF_Attivita_Gruppi] (
@@ -1934,7 +1934,7 @@ CREATE TABLE [dbo].[WF_Attivita_Gruppi] (
 )
 GO
 CREATE TABLE [dbo].[WF_Email] (
-  [Corpo] NVARCHAR(255) NULL,
+  [Corpo] NVARCHAR(MAX) NULL,
   [Testo] NVARCHAR(MAX) NULL,
   [wfe_CodiceEmail] NVARCHAR(255) NOT NULL PRIMARY KEY
 )
