@@ -565,11 +565,13 @@ namespace Telerik.WinControls.UI
             p.SetValue(item, v);
             if (item is DataRowView drv && drv.IsEdit) drv.EndEdit();
             row.Native.DataGridView.InvalidateCell(c);
-            if (!Equals(old, v)) row.Grid.RaiseCellValueChanged(row, column);
+            if (!Equals(old, v)) { RadGridView g = row.Grid; object prev = g.ValueSender; g.ValueSender = prev ?? this; try { g.RaiseCellValueChanged(row, column); } finally { g.ValueSender = prev; } }
             return;
           }
         }
-        c.Value = value;
+        RadGridView grid = row.Grid; object was = grid.ValueSender;
+        grid.ValueSender = was ?? this;
+        try { c.Value = value; } finally { grid.ValueSender = was; }
       }
     }
     public string ErrorText { get { return Cell?.ErrorText ?? ""; } set { if (Cell != null) Cell.ErrorText = value; } }

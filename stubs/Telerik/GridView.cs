@@ -376,7 +376,14 @@ namespace Telerik.WinControls.UI
     public event ContextMenuOpeningEventHandler ContextMenuOpening;
     public event ToolTipTextNeededEventHandler ToolTipTextNeeded;
 
-    internal void RaiseCellValueChanged(GridViewRowInfo row, GridViewDataColumn column) { CellValueChanged?.Invoke(this, new GridViewCellEventArgs(row, column, ActiveEditor)); }
+    /// <summary>Who changed the value, as the original reports it: the GridViewCellInfo for a value set in code,
+    /// the check box cell element for a click, the data cell element for an edit.</summary>
+    internal object ValueSender;
+    internal void RaiseCellValueChanged(GridViewRowInfo row, GridViewDataColumn column)
+    {
+      object sender = ValueSender ?? (column?.Native is DataGridViewCheckBoxColumn ? new GridCheckBoxCellElement(row, column) : (object)new GridDataCellElement(row, column));
+      CellValueChanged?.Invoke(sender, new GridViewCellEventArgs(row, column, ActiveEditor));
+    }
 
     void OnNativeCellFormatting(object sender, DataGridViewCellFormattingEventArgs e)
     {
@@ -443,7 +450,8 @@ namespace Telerik.WinControls.UI
       try
       {
         if (ValueChanging != null) { ValueChangingEventArgs a = new ValueChangingEventArgs(now, old); ValueChanging(this, a); if (a.Cancel) return; }
-        r.Cells[col.Name].Value = now;
+        ValueSender = new GridCheckBoxCellElement(r, col);
+        try { r.Cells[col.Name].Value = now; } finally { ValueSender = null; }
         ValueChanged?.Invoke(ActiveEditor, EventArgs.Empty);
       }
       finally { toggling = false; }
