@@ -80,8 +80,9 @@ namespace Telerik.WinControls.UI
         CurrentRowChanged?.Invoke(this, new CurrentRowChangedEventArgs(old, CurrentRow));
       };
       Grid.SelectionChanged += (s, e) => { SelectionChanged?.Invoke(this, e); };
-      Grid.CellClick += (s, e) => CellClick?.Invoke(this, CellArgs(e.RowIndex, e.ColumnIndex));
-      Grid.CellDoubleClick += (s, e) => CellDoubleClick?.Invoke(this, CellArgs(e.RowIndex, e.ColumnIndex));
+      // The sender of a cell click is the cell element, as in the original.
+      Grid.CellClick += (s, e) => { if (CellClick != null) { GridViewCellEventArgs a = CellArgs(e.RowIndex, e.ColumnIndex); CellClick(CellElementOf(a), a); } };
+      Grid.CellDoubleClick += (s, e) => { if (CellDoubleClick != null) { GridViewCellEventArgs a = CellArgs(e.RowIndex, e.ColumnIndex); CellDoubleClick(CellElementOf(a), a); } };
       Grid.CellContentClick += (s, e) => { if (e.RowIndex >= 0 && e.ColumnIndex >= 0 && Grid.Columns[e.ColumnIndex] is DataGridViewButtonColumn) CommandCellClick?.Invoke(this, CellArgs(e.RowIndex, e.ColumnIndex)); };
       Grid.CellBeginEdit += (s, e) => { if (CellBeginEdit != null) { GridViewCellCancelEventArgs a = new GridViewCellCancelEventArgs(Wrap(Grid.Rows[e.RowIndex]), Column(e.ColumnIndex), ActiveEditor); CellBeginEdit(this, a); e.Cancel = a.Cancel; } };
       Grid.CellEndEdit += (s, e) => { CellEndEdit?.Invoke(this, CellArgs(e.RowIndex, e.ColumnIndex)); if (activeEditor != null) activeEditor.EditorControl = null; };
@@ -110,7 +111,8 @@ namespace Telerik.WinControls.UI
       Grid.DefaultValuesNeeded += (s, e) => DefaultValuesNeeded?.Invoke(this, new GridViewRowEventArgs(Wrap(e.Row)));
       Grid.DataBindingComplete += (s, e) => DataBindingComplete?.Invoke(this, new GridViewBindingCompleteEventArgs(e.ListChangedType));
       Grid.CellMouseClick += OnNativeCellMouseClick;
-      Grid.CellToolTipTextNeeded += (s, e) => { if (ToolTipTextNeeded != null) { ToolTipTextNeededEventArgs a = new ToolTipTextNeededEventArgs(e.ToolTipText); ToolTipTextNeeded(this, a); e.ToolTipText = a.ToolTipText; } };
+      // The sender of a tool tip request is the cell element under the mouse, as in the original.
+      Grid.CellToolTipTextNeeded += (s, e) => { if (ToolTipTextNeeded != null && e.RowIndex >= 0 && e.ColumnIndex >= 0) { ToolTipTextNeededEventArgs a = new ToolTipTextNeededEventArgs(e.ToolTipText); ToolTipTextNeeded(CellElementOf(CellArgs(e.RowIndex, e.ColumnIndex)), a); e.ToolTipText = a.ToolTipText; } };
       Grid.KeyDown += (s, e) => OnKeyDown(e);
       Grid.KeyUp += (s, e) => OnKeyUp(e);
       Grid.KeyPress += (s, e) => OnKeyPress(e);
@@ -147,6 +149,13 @@ namespace Telerik.WinControls.UI
       return w;
     }
     GridViewDataColumn Column(int index) { return index >= 0 && index < Grid.Columns.Count ? GridViewDataColumn.Of(Grid.Columns[index]) : null; }
+    static GridCellElement CellElementOf(GridViewCellEventArgs a)
+    {
+      GridCellElement c = a.Row is GridViewTableHeaderRowInfo ? new GridHeaderCellElement(a.Row, a.Column) : a.Column == null ? new GridRowHeaderCellElement(a.Row, null)
+        : a.Column.Native is DataGridViewCheckBoxColumn ? new GridCheckBoxCellElement(a.Row, a.Column) : (GridCellElement)new GridDataCellElement(a.Row, a.Column);
+      c.SetValue(a.Value);
+      return c;
+    }
     GridViewCellEventArgs CellArgs(int row, int column)
     {
       GridViewRowInfo r = row >= 0 && row < Grid.Rows.Count ? Wrap(Grid.Rows[row]) : new GridViewTableHeaderRowInfo(view);
@@ -449,10 +458,13 @@ namespace Telerik.WinControls.UI
       toggling = true;
       try
       {
+        // The click edits the cell: CellBeginEdit can refuse it, CellEndEdit follows the change.
+        if (CellBeginEdit != null) { GridViewCellCancelEventArgs b = new GridViewCellCancelEventArgs(r, col, ActiveEditor); CellBeginEdit(this, b); if (b.Cancel) return; }
         if (ValueChanging != null) { ValueChangingEventArgs a = new ValueChangingEventArgs(now, old); ValueChanging(this, a); if (a.Cancel) return; }
         ValueSender = new GridCheckBoxCellElement(r, col);
         try { r.Cells[col.Name].Value = now; } finally { ValueSender = null; }
         ValueChanged?.Invoke(ActiveEditor, EventArgs.Empty);
+        CellEndEdit?.Invoke(this, new GridViewCellEventArgs(r, col, ActiveEditor));
       }
       finally { toggling = false; }
     }

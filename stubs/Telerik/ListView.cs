@@ -139,6 +139,8 @@ namespace Telerik.WinControls.UI
     public event EventHandler<ListViewVisualItemCreatingEventArgs> VisualItemCreating;
     public event EventHandler<ListViewCellFormattingEventArgs> CellFormatting;
     public event EventHandler SelectedItemChanged;
+    /// <summary>Raised with the list element as sender, as in the original.</summary>
+    public new event EventHandler SelectedIndexChanged;
     public event EventHandler ViewTypeChanged;
     public RadListView()
     {
@@ -275,7 +277,7 @@ namespace Telerik.WinControls.UI
     }
     protected override void OnMouseDoubleClick(MouseEventArgs e) { base.OnMouseDoubleClick(e); if (GetItemAt(e.X, e.Y) is ListViewDataItem d) ItemMouseDoubleClick?.Invoke(this, new ListViewItemEventArgs(d)); }
     protected override void OnMouseClick(MouseEventArgs e) { base.OnMouseClick(e); if (GetItemAt(e.X, e.Y) is ListViewDataItem d) ItemMouseClick?.Invoke(this, new ListViewItemEventArgs(d)); }
-    protected override void OnSelectedIndexChanged(EventArgs e) { base.OnSelectedIndexChanged(e); SelectedItemChanged?.Invoke(this, e); }
+    protected override void OnSelectedIndexChanged(EventArgs e) { base.OnSelectedIndexChanged(e); SelectedIndexChanged?.Invoke(element, e); SelectedItemChanged?.Invoke(this, e); }
     // common
     readonly RadHost host; public RootRadElement RootElement { get { return host.Root; } } public RadElement GetChildAt(int i) { return host.Root.GetChildAt(i); }
     public virtual string ThemeClassName { get { return GetType().FullName; } set { } } public string ThemeName { get; set; }
