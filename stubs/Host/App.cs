@@ -48,7 +48,10 @@ namespace SytaVan
         CLA__ACTKEY actKey;
         public CLA__ACTKEY ActKey { get { return actKey ?? (actKey = new CLA__ACTKEY(this)); } }
 
-        public SqlConnection PrcConnect(DBTIPO tipo = DBTIPO.DBAZI)
+        // The host's process connection string.
+        public string PrcConnect { get { return ConnectionString; } }
+
+        public SqlConnection OpenConnection(DBTIPO tipo = DBTIPO.DBAZI)
         {
             var c = new SqlConnection(ConnectionFor(tipo));
             c.Open();
@@ -110,7 +113,7 @@ namespace SytaVan
         // ---- database helpers ----
         public DataTable Query(string sql, params object[] args)
         {
-            using (var c = App.PrcConnect())
+            using (var c = App.OpenConnection())
             using (var cmd = new SqlCommand(sql, c))
             {
                 for (int i = 0; i < args.Length; i++) cmd.Parameters.AddWithValue("@p" + i, args[i] ?? DBNull.Value);
@@ -122,7 +125,7 @@ namespace SytaVan
 
         internal int Exec(string sql, params object[] args)
         {
-            using (var c = App.PrcConnect())
+            using (var c = App.OpenConnection())
             using (var cmd = new SqlCommand(sql, c))
             {
                 for (int i = 0; i < args.Length; i++) cmd.Parameters.AddWithValue("@p" + i, args[i] ?? DBNull.Value);

@@ -209,16 +209,19 @@ namespace SytaVan
 
     public class NTSCheckBox : CheckEdit, INTSBindable
     {
+        string picChecked = "", picUnchecked = "";
         public enum NTSBorderStyle { Default, None, Simple, Flat, HotFlat, Style3D, BAS, Bold, Bordered, Bugna, FixedSingle, GrigioScuro, GrigioScuro3D, Incassato, Incasso, LineExt, NESSUNO, NTSStd, No_Border, RIDOTTO, RoundBox, StileCella, StileNone, StileRect, Sunken, Tag, Triangle, inset, light_out }
-        public NTSCheckBox NTSText { get { return this; } }
+        // The host's check box keeps its data binding on an inner text part.
+        readonly NTSTextBox textPart = new NTSTextBox();
+        public NTSTextBox NTSText { get { return textPart; } }
         public string SOLNONEXDbField { get { return NTSDbField; } set { NTSDbField = value; } }
-        public string NTSDbField { get; set; } = "";
+        public string NTSDbField { get { return textPart.NTSDbField; } set { textPart.NTSDbField = value; } }
         public string BindingProperty { get { return "EditValue"; } }
         public NTSLabel.NTSBorderStyle NTSBordeStyle { get; set; }
         public string NTSCheckValue { get { return Convert.ToString(Properties.ValueChecked); } set { Properties.ValueChecked = value; } }
         public string NTSUnCheckValue { get { return Convert.ToString(Properties.ValueUnchecked); } set { Properties.ValueUnchecked = value; } }
-        public Image NTSPictureChecked { get; set; }
-        public Image NTSPictureUnchecked { get; set; }
+        public string NTSPictureChecked { get { return picChecked; } set { picChecked = value ?? ""; Properties.PictureChecked = Glyphs.Load(picChecked); } }
+        public string NTSPictureUnchecked { get { return picUnchecked; } set { picUnchecked = value ?? ""; Properties.PictureUnchecked = Glyphs.Load(picUnchecked); } }
         public void NTSSetParam(CLE__MENU menu, string descr, string checkValue, string uncheckValue)
         {
             AccessibleDescription = descr; NTSCheckValue = checkValue; NTSUnCheckValue = uncheckValue;
@@ -450,8 +453,8 @@ namespace SytaVan
         public bool NTSAllowUpdate { get; set; } = true;
         public bool NTSForceShowGroupPanel { get; set; }
         public object NTSMenuContext { get; set; }
-        public Image NTSPictureChecked { get; set; }
-        public Image NTSPictureUnchecked { get; set; }
+        public string NTSPictureChecked { get; set; } = "";
+        public string NTSPictureUnchecked { get; set; } = "";
         public string NTSDescr { get; private set; } = "";
         public CLE__MENU NTSMenu { get; private set; }
 

@@ -16,7 +16,7 @@ namespace SytaVan
 
         public virtual bool Init(CLE__APP App) { oApp = App; if (App != null) strDittaCorrente = App.Ditta; return true; }
 
-        public virtual DbConnection ApriDB(CLE__APP.DBTIPO tipo = CLE__APP.DBTIPO.DBAZI) { return oApp.PrcConnect(tipo); }
+        public virtual DbConnection ApriDB(CLE__APP.DBTIPO tipo = CLE__APP.DBTIPO.DBAZI) { return oApp.OpenConnection(tipo); }
 
         // ---- transactions: ApriTrans opens the connection (when needed) and begins one ----
         public DbTransaction traDb;
@@ -130,6 +130,12 @@ namespace SytaVan
             return t;
         }
 
+        public virtual DataSet OpenRecordset(string strSQL, [System.Runtime.InteropServices.Optional, System.Runtime.InteropServices.DefaultParameterValue(CLE__APP.DBTIPO.DBAZI)] CLE__APP.DBTIPO tipo, string tableName)
+        {
+            DataSet ds = null;
+            return OpenRecordset(strSQL, tipo, tableName, ref ds, null);
+        }
+
         // Fills (or replaces) the table tableName of ds with the query's rows.
         public virtual DataSet OpenRecordset(string strSQL, [System.Runtime.InteropServices.Optional, System.Runtime.InteropServices.DefaultParameterValue(CLE__APP.DBTIPO.DBAZI)] CLE__APP.DBTIPO tipo, string tableName, ref DataSet ds, DbConnection dbConn)
         {
@@ -236,7 +242,7 @@ namespace SytaVan
             string sql = "SELECT * FROM " + tabella + " WHERE " + k[0] + " = @code" + (perDitta ? " AND codditt = @ditta" : "") +
                 (string.IsNullOrWhiteSpace(extraWhere) ? "" : " AND (" + extraWhere + ")");
             var result = new DataTable(tabella);
-            using (var c = app.PrcConnect())
+            using (var c = app.OpenConnection())
             using (var cmd = new SqlCommand(sql, c))
             {
                 object code = codice ?? "";

@@ -207,7 +207,20 @@ namespace SytaVan
 
         public bool edConto_Validated(string value, ref string strErr, object filler = null, int codPaga = 0, int codBanc = 0) { CONTOCF_DOCUMENTO = CLN__STD.NTSCInt(value); strContoCF = value; return true; }
         public bool edNumdoc_Validated(object value, bool bFiller = false) { NUMERO_DOCUMENTO = CLN__STD.NTSCInt(value); return true; }
-        public bool edAlfdoc_Validated(object value, bool bFiller = false) { SERIE_DOCUMENTO = CLN__STD.NTSCStr(value); return true; }
+        public bool edAlfdoc_Validated(object value, bool bFiller = false, object filler = null) { SERIE_DOCUMENTO = CLN__STD.NTSCStr(value); return true; }
+
+        // Opens the journal entry (date, number) into ds: tables PRINOT and MOVIVA.
+        public bool Apri(string strDatreg, int numreg, bool bFiller, long moduli, long moduliExt, string escomp, ref DataSet ds, params object[] rest)
+        {
+            this.strDatreg = strDatreg; lNumeroReg = numreg;
+            string where = " WHERE codditt = " + CLN__STD.CStrSQL(strDittaCorrente) + " AND {0}_datreg = " + CLN__STD.CDataSQL(strDatreg) + " AND {0}_numreg = " + numreg;
+            var pn = ocldBase.OpenRecordset("SELECT * FROM prinot" + string.Format(where, "pn") + " ORDER BY pn_riga"); pn.TableName = "PRINOT";
+            var mi = ocldBase.OpenRecordset("SELECT * FROM moviva" + string.Format(where, "mi") + " ORDER BY mi_riga"); mi.TableName = "MOVIVA";
+            ds = new DataSet(); ds.Tables.Add(pn); ds.Tables.Add(mi);
+            dsShared = ds; bNew = pn.Rows.Count == 0;
+            AttachColumnEvents();
+            return true;
+        }
         public bool edNumpro1_Validated(object value, bool bFiller = false) { NUMPRO1_DOCUMENTO = CLN__STD.NTSCInt(value); return true; }
         public bool edNumpro2_Validated(object value, bool bFiller = false) { NUMPRO2_DOCUMENTO = CLN__STD.NTSCInt(value); return true; }
         public bool edAlfpro1_Validated(object value, bool bFiller = false) { ALFPRO1_DOCUMENTO = CLN__STD.NTSCStr(value); return true; }
@@ -257,6 +270,32 @@ namespace SytaVan
     public class CLECRLEAD : CLE__BASN { public bool bNew; }
     public class CLECROPPO : CLE__BASN { public bool bNew; }
     public class CLECRCRAC : CLE__BASN { }
+    // Host programs whose data the plug-ins read when they are integrated into them.
+    public class CLEORGSOR : CLE__BASN { public bool bNew; public bool RunQueryBeforePrint(params object[] args) { return true; } }
+    public class CLERAGRDA : CLE__BASN { }
+    public class CLERAGSRO : CLE__BASN { public DataSet dsTestrdoShared; }
+    public class CLECSGCHI : CLE__BASN { }
+    public class CLECSGSCO : CLE__BASN { }
+    public class CLESQVAFO : CLE__BASN { }
+    public class CLECEANCE : CLE__BASN { }
+    public class CLEMGSCHC : CLE__BASN { public DataSet dsSelect; public string strTipo = ""; }
+    public class CLEMGDOCU : CLE__BASN { }
+    public class CLEMGARTI : CLE__BASN { public bool bNew; }
+    public class CLEMGANLO : CLE__BASN { public bool RecordIsChanged; }
+    public class CLECGSTPN : CLE__BASN { public DataSet dsSharedPers; }
+    public class CLECGPART : CLE__BASN { public DataSet dsSharedPers; }
+    public class CLEVEFADI : CLEVEBOLL { public string strNoteFatture = ""; }
+    public class CLECSAMAT : CLE__BASN { public bool bNew; }
+    public class CLEXXWMAI : CLE__BASN { }
+    public class CLEXXCMAI : CLE__BASN { }
+    public class CLESQRAPP : CLE__BASN { }
+    public class CLEPRCAGE : CLE__BASN { }
+    public class CLEDBDIBA : CLE__BASN { }
+    public class CLECICOMM : CLE__BASN { }
+    public class CLEGROUPBY : CLE__BASN
+    {
+        public void NTSGroupBy(DataTable dtIn, ref DataTable dtOut, string columns, string filter, string groupBy) { new NTSGridView().NTSGroupBy(dtIn, ref dtOut, columns, filter, groupBy); }
+    }
     public class CLECRGLEA : CLE__BASN { }
     public class CLECRGSOF : CLE__BASN
     {
@@ -280,7 +319,7 @@ namespace SytaVan
         {
             var cols = new HashSet<string>(app.oMenu.Query("SELECT * FROM " + table + " WHERE 1 = 0").Columns.Cast<DataColumn>().Select(c => c.ColumnName), StringComparer.OrdinalIgnoreCase);
             var mine = t.Columns.Cast<DataColumn>().Where(c => cols.Contains(c.ColumnName)).ToList();
-            using (var c = app.PrcConnect())
+            using (var c = app.OpenConnection())
                 foreach (DataRow r in t.Rows)
                 {
                     if (r.RowState == DataRowState.Unchanged) continue;
@@ -336,12 +375,34 @@ namespace SytaVan
         }
     }
 
+    // The document window: its head as a record, its lines (CORPO) in grvRighe, the entity oCleBoll.
     public class FRMVEBOLL : HostRecordForm
     {
-        public FRMVEBOLL() { Table = "testmag"; Keys = new[] { "codditt", "tm_tipork", "tm_anno", "tm_serie", "tm_numdoc" }; }
+        public CLEVEBOLL oCleBoll = new CLEVEBOLL();
+        public DataSet dsBoll;
+        public NTSGrid grRighe = new NTSGrid { Dock = DockStyle.Bottom, Height = 200 };
+        public NTSGridView grvRighe = new NTSGridView();
+        public NTSBarManager NtsBarManager1 = new NTSBarManager();
+        public NTSBar tlbMain = new NTSBar { BarName = "tlbMain", Text = "tlbMain" };
+
+        public FRMVEBOLL()
+        {
+            Table = "testmag"; Keys = new[] { "codditt", "tm_tipork", "tm_anno", "tm_serie", "tm_numdoc" };
+            grRighe.MainView = grvRighe;
+            Controls.Add(grRighe);
+            NtsBarManager1.Bars.Add(tlbMain);
+            NtsBarManager1.Form = this;
+            Shown += (s, e) => NtsBarManager1.EndInit();
+        }
+
         protected override DataTable Query()
         {
             var p = oParam ?? new CLE__CLDP();
+            CLE__APP app = oApp; INT__SCRIPT scr = oScript; object comm = oMenu.oCleComm;
+            oCleBoll.Init(ref app, ref scr, ref comm, "", false, "", "");
+            oCleBoll.ApriDoc(DittaCorrente, false, p.strTipo, p.nAnno, p.strAlfpar, p.nNumero, ref dsBoll);
+            grRighe.DataSource = dsBoll.Tables["CORPO"];
+            grvRighe.PopulateColumns();
             return oMenu.Query("SELECT * FROM testmag WHERE codditt = @p0 AND tm_tipork = @p1 AND tm_anno = @p2 AND tm_serie = @p3 AND tm_numdoc = @p4",
                 DittaCorrente, p.strTipo, p.nAnno, p.strAlfpar, p.nNumero);
         }
