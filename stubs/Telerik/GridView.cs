@@ -459,7 +459,7 @@ namespace Telerik.WinControls.UI
       try
       {
         // The click edits the cell: CellBeginEdit can refuse it, CellEndEdit follows the change.
-        if (CellBeginEdit != null) { GridViewCellCancelEventArgs b = new GridViewCellCancelEventArgs(r, col, ActiveEditor); CellBeginEdit(this, b); if (b.Cancel) return; }
+        if (CellBeginEdit != null) { GridViewCellCancelEventArgs begin = new GridViewCellCancelEventArgs(r, col, ActiveEditor); CellBeginEdit(this, begin); if (begin.Cancel) return; }
         if (ValueChanging != null) { ValueChangingEventArgs a = new ValueChangingEventArgs(now, old); ValueChanging(this, a); if (a.Cancel) return; }
         ValueSender = new GridCheckBoxCellElement(r, col);
         try { r.Cells[col.Name].Value = now; } finally { ValueSender = null; }
