@@ -629,8 +629,13 @@ namespace Telerik.WinControls.UI
         foreach (GridViewRowInfo x in this) if (x.DataBoundItem is DataRowView v && v.Row == r) return x;
         return null;
       }
-      object item = ((IBindingList)list).AddNew(); fill(item);
-      if (item is IEditableObject e) e.EndEdit();
+      object item;
+      if (list is IBindingList bl && bl.AllowNew) { item = bl.AddNew(); fill(item); if (item is IEditableObject e) e.EndEdit(); }
+      else
+      {
+        // A plain list tells nobody of changes: the record is added and the grid bound again.
+        item = Activator.CreateInstance(RadGridView.ItemType(list)); fill(item); list.Add(item); G.Rebind();
+      }
       return FindByItem(item);
     }
     public void Add(GridViewRowInfo row)
@@ -672,7 +677,7 @@ namespace Telerik.WinControls.UI
       // Leave the row before it goes, so the DataGridView (Mono's too) holds no current cell in a removed row.
       if (wasCurrent) N.CurrentCell = null;
       if (item is DataRowView v) v.Delete();
-      else if (item != null && BoundList != null) BoundList.Remove(item);
+      else if (item != null && BoundList != null) { BoundList.Remove(item); if (!(BoundList is IBindingList)) G.Rebind(); }
       else N.Rows.Remove(row.Native);
       if (wasCurrent && Count > 0 && col >= 0) G.CurrentRow = this[Math.Min(index, Count - 1)];
       return true;
@@ -682,7 +687,7 @@ namespace Telerik.WinControls.UI
     {
       IList list = BoundList;
       if (list == null) { N.Rows.Clear(); return; }
-      if (list is DataView dv) dv.Table.Rows.Clear(); else list.Clear();
+      if (list is DataView dv) dv.Table.Rows.Clear(); else { list.Clear(); if (!(list is IBindingList)) G.Rebind(); }
     }
     public void Move(int oldIndex, int newIndex) { }
     public GridViewRowInfo NewRow() { return new GridViewDataRowInfo(G.MasterView); }

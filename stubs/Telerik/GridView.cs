@@ -197,11 +197,17 @@ namespace Telerik.WinControls.UI
     static PropertyDescriptorCollection ItemProperties(object list)
     {
       if (list is ITypedList t) return t.GetItemProperties(null);
-      Type item = list?.GetType().GetInterfaces().Where(i => i.IsGenericType && i.GetGenericTypeDefinition() == typeof(IList<>)).Select(i => i.GetGenericArguments()[0]).FirstOrDefault();
-      if (item != null && item != typeof(object)) return TypeDescriptor.GetProperties(item);
-      if (list is IList l && l.Count > 0) return TypeDescriptor.GetProperties(l[0]);
-      return PropertyDescriptorCollection.Empty;
+      Type item = ItemType(list);
+      return item != null && item != typeof(object) ? TypeDescriptor.GetProperties(item) : PropertyDescriptorCollection.Empty;
     }
+    internal static Type ItemType(object list)
+    {
+      Type item = list?.GetType().GetInterfaces().Where(i => i.IsGenericType && i.GetGenericTypeDefinition() == typeof(IList<>)).Select(i => i.GetGenericArguments()[0]).FirstOrDefault();
+      if ((item == null || item == typeof(object)) && list is IList l && l.Count > 0) item = l[0].GetType();
+      return item;
+    }
+    /// <summary>Binds the DataGridView to the same source again (after a change to a list that raises no events).</summary>
+    internal void Rebind() { object ds = Grid.DataSource; Grid.DataSource = null; Grid.DataSource = ds; }
     internal void UpdateAccess() { Grid.AllowUserToAddRows = template.AllowAddNewRow && !Grid.ReadOnly; }
 
     DataView View { get { object ds = Grid.DataSource; if (ds is DataTable t) return t.DefaultView; if (ds is DataSet s && !string.IsNullOrEmpty(Grid.DataMember)) return s.Tables[Grid.DataMember].DefaultView; return ds as DataView; } }
