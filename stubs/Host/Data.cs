@@ -130,10 +130,12 @@ namespace SytaVan
             return t;
         }
 
-        public virtual DataSet OpenRecordset(string strSQL, [System.Runtime.InteropServices.Optional, System.Runtime.InteropServices.DefaultParameterValue(CLE__APP.DBTIPO.DBAZI)] CLE__APP.DBTIPO tipo, string tableName)
+        // (sql, , table): the rows as table tableName of a new DataSet. tableName is typed Object so that
+        // the (sql, type, connection) form stays the more specific one when the third argument is Nothing.
+        public virtual DataSet OpenRecordset(string strSQL, [System.Runtime.InteropServices.Optional, System.Runtime.InteropServices.DefaultParameterValue(CLE__APP.DBTIPO.DBAZI)] CLE__APP.DBTIPO tipo, object tableName)
         {
             DataSet ds = null;
-            return OpenRecordset(strSQL, tipo, tableName, ref ds, null);
+            return OpenRecordset(strSQL, tipo, Convert.ToString(tableName), ref ds, null);
         }
 
         // Fills (or replaces) the table tableName of ds with the query's rows.
