@@ -7,7 +7,6 @@ using System.Diagnostics;
 using System.Windows.Forms;
 
 using Telerik.WinControls.UI;
-using Lanveren.BusinessObject.Translate;
 
 using Telerik.WinControls;
 using Telerik.WinControls.Export;

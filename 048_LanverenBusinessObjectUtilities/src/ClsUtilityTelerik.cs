@@ -268,7 +268,7 @@ namespace Lanveren.BusinessObject.Utilities
             {
                 ClsException.GestException(
                     ex.ToString(),
-                    enumErrorType.Fatal,
+                    enumErrorType.ERRORE,
                     "ImpostaLarghezza");
             }
         }
@@ -294,7 +294,7 @@ namespace Lanveren.BusinessObject.Utilities
                 {
                     ClsException.GestException(
                         "Selezionare un record nella griglia.",
-                        enumErrorType.Informativa,
+                        enumErrorType.INFORMAZIONE,
                         "ValidaCampoCorrente");
 
                 }
@@ -303,7 +303,7 @@ namespace Lanveren.BusinessObject.Utilities
             {
                 ClsException.GestException(
                     ex.ToString(),
-                    enumErrorType.Fatal,
+                    enumErrorType.ERRORE,
                     "ValidaCampoCorrente");
             }
 

@@ -3,7 +3,6 @@ using System.Drawing;
 using System.Windows.Forms;
 
 using Telerik.WinControls.UI;
-using Lanveren.BusinessObject.Translate;
 using Lanveren.BusinessObject.GestoreFramework;
 
 namespace Lanveren.BusinessObject.Utilities

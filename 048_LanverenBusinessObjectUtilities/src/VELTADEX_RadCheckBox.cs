@@ -1,7 +1,6 @@
 using System;
 
 using Telerik.WinControls.UI;
-using Lanveren.BusinessObject.Translate;
 using Lanveren.BusinessObject.GestoreFramework;
 
 namespace Lanveren.BusinessObject.Utilities

@@ -2,7 +2,6 @@ using System;
 using System.Windows.Forms;
 
 using Telerik.WinControls.UI;
-using Lanveren.BusinessObject.Translate;
 using Lanveren.BusinessObject.GestoreFramework;
 
 namespace Lanveren.BusinessObject.Utilities

@@ -79,7 +79,7 @@ namespace Lanveren.BusinessObject.Utilities
       }
       catch (Exception ex)
       {
-        ClsException.GestException(ex.ToString(), enumErrorType.Cool, "MenuItemDeactiveParent");
+        ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "MenuItemDeactiveParent");
       }
       finally
       {
@@ -110,7 +110,7 @@ namespace Lanveren.BusinessObject.Utilities
       }
       catch (Exception ex)
       {
-        ClsException.GestException(ex.ToString(), enumErrorType.Cool, "MenuItemActiveParent");
+        ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "MenuItemActiveParent");
       }
       finally
       {
@@ -310,7 +310,7 @@ namespace Lanveren.BusinessObject.Utilities
       }
       catch (Exception ex)
       {
-        ClsException.GestException(ex.ToString(), enumErrorType.Cool, "MenuItemReset");
+        ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "MenuItemReset");
       }
       finally
       {

@@ -204,7 +204,7 @@ namespace Lanveren.BusinessObject.Utilities
       }
       catch (Exception ex)
       {
-        ClsException.GestException(ex.ToString(), enumErrorType.Cool, "OnContextMenuExportToExcel");
+        ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "OnContextMenuExportToExcel");
       }
       finally
       {
@@ -236,7 +236,7 @@ namespace Lanveren.BusinessObject.Utilities
       }
       catch (Exception ex)
       {
-        ClsException.GestException(ex.ToString(), enumErrorType.Cool, "OnContextMenuExportToCsv");
+        ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "OnContextMenuExportToCsv");
       }
       finally
       {

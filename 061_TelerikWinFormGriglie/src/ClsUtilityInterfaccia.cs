@@ -14,15 +14,7 @@ using System.Collections.Generic;
 using System.Reflection;
 
 using Lanveren.BusinessObject.GestoreFramework;
-using Lanveren.BusinessObject.FW_Tabelle;
-using Lanveren.BusinessObject.GestoreDocumenti;
-using Lanveren.BusinessObject.GestorePagine;
-using Lanveren.BusinessObject.GestorePagine.MasterPages.RowDetail;
 using Lanveren.BusinessObject.Utilities.Utility;
-using Lanveren.BusinessObject.ControlliEsterni;
-using Lanveren.BusinessObject.GestorePagine.MasterPages.Base;
-using Lanveren.BusinessObject.GestorePagine.MasterPages.Setting;
-using Lanveren.BusinessObject.GestorePagine.MasterPages;
 using Lanveren.BusinessObject.GestoreFiles;
 
 using Image = System.Drawing.Image;
@@ -38,8 +30,6 @@ using Telerik.WinControls.UI.Docking;
 using Telerik.WinControls.Layouts;
 
 using Telerik.WinControls.Data;
-using ScannerTwain;
-using TelerikWinFormGriglie.Documenti;
 
 
 namespace TelerikWinFormGriglie
@@ -137,7 +127,7 @@ namespace TelerikWinFormGriglie
                 if (pathFileExcel.Equals(string.Empty))
                 {
                     Cursor.Current = Cursors.Default;
-                    Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore.io_essereConoscereIlFileExcel, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.INFORMATION);
+                    Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore.io_essereConoscereIlFileExcel, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.INFORMAZIONE);
                     return false;
                 }
 
@@ -145,7 +135,7 @@ namespace TelerikWinFormGriglie
                 if (!ClsGestoreFiles.EsistenzaFile(pathFileExcel))
                 {
                     Cursor.Current = Cursors.Default;
-                    Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore.ERRORE_FILENONTROVATO, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE_TOTALE, pathFileExcel);
+                    Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore.ERRORE_FILENONTROVATO, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, pathFileExcel);
                     return false;
                 }
 
@@ -163,7 +153,7 @@ namespace TelerikWinFormGriglie
                 if (!strExt.Equals(".xls") && !strExt.Equals(".xlsx"))
                 {
                     Cursor.Current = Cursors.Default;
-                    Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore.nonERRORE_ESTENSIONE_FILE_AMMESSA_MA_RINOMINATO, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.INFORMATION, pathFileExcel);
+                    Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore.nonERRORE_ESTENSIONE_FILE_AMMESSA_MA_RINOMINATO, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.INFORMAZIONE, pathFileExcel);
                     return false;
                 }
                 #endregion
@@ -200,7 +190,7 @@ namespace TelerikWinFormGriglie
                     if (!bFoglioDiLavoro)
                     {
                         Cursor.Current = Cursors.Default;
-                        Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore.errInExcelWorksheetNotFound, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.INFORMATION, "BusinessFile_Modello_Import");
+                        Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore.errInExcelWorksheetNotFound, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.INFORMAZIONE, "BusinessFile_Modello_Import");
                         ScaricaExcel(objExcel, objWoorkbook, objWoorksheet, objRange);
                         blnResult = true;
                     }
@@ -209,7 +199,7 @@ namespace TelerikWinFormGriglie
                 catch
                 {
                     Cursor.Current = Cursors.Default;
-                    Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore.errInExcelWorksheetNotFound, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.INFORMATION, "BusinessFile_Modello_Import");
+                    Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore.errInExcelWorksheetNotFound, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.INFORMAZIONE, "BusinessFile_Modello_Import");
                     ScaricaExcel(objExcel, objWoorkbook, objWoorksheet, objRange);
                     blnResult = true;
                 }
@@ -228,11 +218,11 @@ namespace TelerikWinFormGriglie
                 {
                     if (strTabKey.Equals(string.Empty))
                     {
-                        Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore.errNomeTabellaNonImpostatoInPaginaFoglioExcel, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE_TOTALE);
+                        Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore.errNomeTabellaNonImpostatoInPaginaFoglioExcel, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE);
                     }
                     else
                     {
-                        Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore.errNomeTabellaNonPresente, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE_TOTALE);
+                        Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore.errNomeTabellaNonPresente, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE);
                     }
                     blnResult = true;
                     EsciScaricaExcelEApriFile(pathFileExcel, objExcel, objWoorkbook, objWoorksheet, objRange);
@@ -273,7 +263,7 @@ namespace TelerikWinFormGriglie
                 // right stops it before rows are deleted or inserted.
                 if (ClsSecurity.GetPermesso(login, codiceDitta, Lanveren.BusinessObject.Utilities.Utility.ClsStrutture.enumTipoDiOggetto.ENTITY, Convert.ToInt32(clsTabBase.TestataTB.Codice)) != Lanveren.BusinessObject.Utilities.Utility.ClsStrutture.enumPermessi.FUL)
                 {
-                    Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore.ERR_PRIVILEGI, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE_TOTALE, strTabKey);
+                    Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore.ERR_PRIVILEGI, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, strTabKey);
                     EsciEScaricaExcel(objExcel, objWoorkbook, objWoorksheet, objRange);
                     blnResult = true;
                     return false;
@@ -417,13 +407,13 @@ namespace TelerikWinFormGriglie
                 // in both cases.
                 if (blnResult)
                 {
-                    Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore.msg_completatoErroriFileExcel, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.INFORMATION);
+                    Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore.msg_completatoErroriFileExcel, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.INFORMAZIONE);
                     objExcel.Quit();
                     ClsFramework.ApriFileCartellaConProgrammaPredefinito(pathFileExcel, true);
                 }
                 else
                 {
-                    Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore.msg_completatoDatiImportati, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.INFORMATION);
+                    Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore.msg_completatoDatiImportati, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.INFORMAZIONE);
                     EsciEScaricaExcel(objExcel, objWoorkbook, objWoorksheet, objRange);
                 }
 
@@ -433,7 +423,7 @@ namespace TelerikWinFormGriglie
             catch (Exception ex)
             {
                 Cursor.Current = Cursors.Default;
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore.msg_errInserimentoDatiNellaTabella, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE_RECUPERATO, ex.ToString());
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore.msg_errInserimentoDatiNellaTabella, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, ex.ToString());
 
                 EsciEScaricaExcel(objExcel, objWoorkbook, objWoorksheet, objRange);
                 return false;
@@ -496,14 +486,14 @@ namespace TelerikWinFormGriglie
                 // headers reports the expected count 5.
                 if (iNColVisibili != iContatoreLetture)
                 {
-                    Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore.errImpossibileImportareLeColonne, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE_TOTALE, iNColVisibili.ToString());
+                    Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore.errImpossibileImportareLeColonne, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, iNColVisibili.ToString());
                 }
 
                 blnResult = true;
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore.errInVerificaStrutturaTabellaBase, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE_RECUPERATO, ex.ToString());
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore.errInVerificaStrutturaTabellaBase, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, ex.ToString());
             }
             return blnResult;
         }
@@ -586,14 +576,14 @@ namespace TelerikWinFormGriglie
                 // Chiamo la funzione atta a scrivere sul foglio di excel.
                 if (CreaModelloExcel(clsTabBase, objExcel, objWoorkbook, objWoorksheet, objrange, pathFileExcel, out pathFileExcelGenerato) == false)
                 {
-                    Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore.errInCreazioneModelloPerExcel, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.INFORMATION, pathFileExcelGenerato);
+                    Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore.errInCreazioneModelloPerExcel, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.INFORMAZIONE, pathFileExcelGenerato);
                     return false;
                 }
                 return true;
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore.errInCreazioneModelloExcel, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE_RECUPERATO, ex.ToString());
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore.errInCreazioneModelloExcel, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, ex.ToString());
                 return false;
             }
         }
@@ -629,7 +619,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore.errInGenerazioneModelloExcel, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE_RECUPERATO, ex.ToString());
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore.errInGenerazioneModelloExcel, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, ex.ToString());
             }
             #endregion
             return blnResult;
@@ -705,7 +695,7 @@ namespace TelerikWinFormGriglie
                 // before returning.
                 if (corpoTabBase_Collection.Count == 0)
                 {
-                    Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore.errInImportNessunCampoTabellaBase, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE_TOTALE);
+                    Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore.errInImportNessunCampoTabellaBase, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE);
 
                     objWoorkbook.Close(Type.Missing, Type.Missing, Type.Missing);
                     objExcel.Quit();
@@ -1040,7 +1030,7 @@ namespace TelerikWinFormGriglie
             catch (Exception ex)
             {
                 Cursor.Current = Cursors.Default;
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore.errInImportFoglioDiExcelPresentePerColonneFrequenti, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE_RECUPERATO, ex.ToString());
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore.errInImportFoglioDiExcelPresentePerColonneFrequenti, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, ex.ToString());
                 objExcel.Quit();
                 ScaricaOggettiExcel(objExcel, objWoorkbook, objWoorksheet, objRange);
                 return false;
@@ -1085,7 +1075,7 @@ namespace TelerikWinFormGriglie
                 }
                 catch
                 {
-                    Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore.errInExcelNonQuantificabile, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE_TOTALE);
+                    Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore.errInExcelNonQuantificabile, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE);
                     return false;
                 }
 
@@ -1095,7 +1085,7 @@ namespace TelerikWinFormGriglie
                 {
                     if (bChiamatoDaCreazioneModello)
                     {
-                        Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore.errInExcelGiaPresente, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE_TOTALE, pathFileExcel);
+                        Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore.errInExcelGiaPresente, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, pathFileExcel);
                         return false;
                     }
                     ClsGestoreFiles.SetAttributesNormal(pathFileExcel);
@@ -1116,7 +1106,7 @@ namespace TelerikWinFormGriglie
                     {
                         objExcel.Quit();
                         ScaricaOggettiExcel(objExcel, objWoorkbook, objWoorksheet, objRange);
-                        Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore.errExcelReadOnly, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE_TOTALE, System.Array.Empty<string>());
+                        Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore.errExcelReadOnly, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, System.Array.Empty<string>());
                         return (false);
                     }
                 }
@@ -1126,7 +1116,7 @@ namespace TelerikWinFormGriglie
                     // free.
                     if (!bChiamatoDaCreazioneModello)
                     {
-                        Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore.errExcelFileNonTrovato, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE_TOTALE, pathFileExcel);
+                        Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore.errExcelFileNonTrovato, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, pathFileExcel);
                         return false;
                     }
                 }
@@ -1134,7 +1124,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE_RECUPERATO, "ControlliPreliminari");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, "ControlliPreliminari");
                 return false;
             }
         }
@@ -1163,7 +1153,7 @@ namespace TelerikWinFormGriglie
             }
             catch
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore.errInDialogForFile, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE_RECUPERATO);
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore.errInDialogForFile, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE);
             }
             return bRet;
         }
@@ -1183,7 +1173,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore.errInOpenFileDialog, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE_RECUPERATO, ex.ToString());
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore.errInOpenFileDialog, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, ex.ToString());
                 sStr = string.Empty;
             }
             return sStr;
@@ -1209,7 +1199,7 @@ namespace TelerikWinFormGriglie
             catch (Exception ex)            
             {
                 sStr = string.Empty;
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore.errInOpenFileDialog, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE_RECUPERATO,ex.ToString());
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore.errInOpenFileDialog, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE,ex.ToString());
             }
             return sStr;
         }

@@ -6,8 +6,6 @@ using Telerik.WinControls.UI;
 using Telerik.WinControls.Data;
 using Telerik.WinControls;
 using Telerik.WinControls.Primitives;
-using Lanveren.BusinessFile.BF_Std;
-using Lanveren.BusinessFile.GestoreFramework;
 using Telerik.WinControls.Layouts;
 using Lanveren.BusinessObject.Utilities.Utility;
 using Lanveren.BusinessObject.GestoreFramework;
@@ -190,7 +188,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception e)
             {
-                ClsException.GestException(e.ToString(), enumErrorType.ErrorTypeDeveloper, "OrdinaGrid");
+                ClsException.GestException(e.ToString(), enumErrorType.ERRORE, "OrdinaGrid");
                 return false;
             }
         }
@@ -217,7 +215,7 @@ namespace TelerikWinFormGriglie
             catch (Exception e)
             {
                 // Any exception is logged and reported as not sorted.
-                ClsException.GestException(e.ToString(), enumErrorType.ErrorTypeDeveloper, "IsGridOrdinato");
+                ClsException.GestException(e.ToString(), enumErrorType.ERRORE, "IsGridOrdinato");
                 return false;
             }
         }
@@ -242,7 +240,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception e)
             {
-                ClsException.GestException(e.ToString(), enumErrorType.ErrorTypeDeveloper, "AnnullaModifiche");
+                ClsException.GestException(e.ToString(), enumErrorType.ERRORE, "AnnullaModifiche");
 
             }
         }

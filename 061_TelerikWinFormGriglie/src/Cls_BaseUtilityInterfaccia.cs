@@ -1,7 +1,6 @@
-using Lanveren.BusinessFile.Utility;
+using Lanveren.BusinessObject.Utilities.Utility;
 using System.Windows.Forms;
 using Telerik.WinControls;
-using Lanveren.BusinessFile.TelerikWinFormGriglie;
 
 namespace TelerikWinFormGriglie 
 {

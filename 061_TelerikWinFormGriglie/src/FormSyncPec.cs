@@ -119,7 +119,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.Error, "InitializeDesignComponent");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "InitializeDesignComponent");
             }
             finally
             {
@@ -182,7 +182,7 @@ namespace TelerikWinFormGriglie
             {
                 string err;
                 if (!LeggiParametriDitteImpInf(_CodiceDitta, out err))
-                    ClsException.GestException(err, Utility.enumErrorType.Error, "LeggiDatiIniziali");
+                    ClsException.GestException(err, Utility.enumErrorType.ERRORE, "LeggiDatiIniziali");
 
                 if (OpPecFattureAttive.IsChecked &&
                     !String.IsNullOrEmpty(_CartellaImapAttivo))
@@ -213,7 +213,7 @@ namespace TelerikWinFormGriglie
                 // The warning appears only when moving is selected, because deleting needs no
                 // archive folder.
                 if (String.IsNullOrEmpty(_CartellaImapAttivo) && opSpostaEmail.IsChecked)
-                    ClsException.GestException(String.Format(NOOPZIONE, PARAMETRI_INVIO), Utility.enumErrorType.Warning, "Elaborazioni_Click");
+                    ClsException.GestException(String.Format(NOOPZIONE, PARAMETRI_INVIO), Utility.enumErrorType.ATTENZIONE, "Elaborazioni_Click");
 
                 if (String.IsNullOrEmpty(_CartellaImapAttivo))
                     LblNomeCartellaImap.Text = DACONFIGURARE;
@@ -223,7 +223,7 @@ namespace TelerikWinFormGriglie
             if ((sender as RadRadioButton).Name == "OpPecFatturePassive")
             {
                 if (String.IsNullOrEmpty(_CartellaImapPassivo) && opSpostaEmail.IsChecked)
-                    ClsException.GestException(String.Format(NOOPZIONE, PARAMETRI_RICEZIONE), Utility.enumErrorType.Warning, "Elaborazioni_Click");
+                    ClsException.GestException(String.Format(NOOPZIONE, PARAMETRI_RICEZIONE), Utility.enumErrorType.ATTENZIONE, "Elaborazioni_Click");
 
                 if (String.IsNullOrEmpty(_CartellaImapPassivo))
                     LblNomeCartellaImap.Text = DACONFIGURARE;
@@ -240,10 +240,10 @@ namespace TelerikWinFormGriglie
             if ((sender as RadRadioButton).Name == "opSpostaEmail")
             {
                 if (String.IsNullOrEmpty(_CartellaImapAttivo) && OpPecFattureAttive.IsChecked)
-                    ClsException.GestException(String.Format(NOOPZIONE, PARAMETRI_INVIO), Utility.enumErrorType.Warning, "Operazioni_Click");
+                    ClsException.GestException(String.Format(NOOPZIONE, PARAMETRI_INVIO), Utility.enumErrorType.ATTENZIONE, "Operazioni_Click");
 
                 if (String.IsNullOrEmpty(_CartellaImapPassivo) && OpPecFatturePassive.IsChecked)
-                    ClsException.GestException(String.Format(NOOPZIONE, PARAMETRI_RICEZIONE), Utility.enumErrorType.Warning, "Operazioni_Click");
+                    ClsException.GestException(String.Format(NOOPZIONE, PARAMETRI_RICEZIONE), Utility.enumErrorType.ATTENZIONE, "Operazioni_Click");
             }
         }
 
@@ -296,7 +296,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.Error, "BtnElabora_Click");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "BtnElabora_Click");
             }
         }
 
@@ -326,7 +326,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.Error, "BtnPregressoFePassive_Click");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "BtnPregressoFePassive_Click");
             }
         }
 
@@ -342,14 +342,14 @@ namespace TelerikWinFormGriglie
                     if (VerificaCollegamentoImap(out err))
                         ClsException.GestException(String.Format(GetMsg("34953184-F977-43E4-B4EB-9EB4B6C0DB14"),
                             (OpPecFattureAttive.IsChecked ? PARAMETRI_INVIO : PARAMETRI_RICEZIONE)),
-                            Utility.enumErrorType.Info, "BtnTestConnessione_Click");
+                            Utility.enumErrorType.INFORMAZIONE, "BtnTestConnessione_Click");
                     else
-                        ClsException.GestException(err, Utility.enumErrorType.Error, "BtnTestConnessione_Click");
+                        ClsException.GestException(err, Utility.enumErrorType.ERRORE, "BtnTestConnessione_Click");
                 }
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.Error, "BtnTestConnessione_Click");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "BtnTestConnessione_Click");
             }
             finally
             {
@@ -456,7 +456,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.Error, "VerificaCollegamentoImap");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "VerificaCollegamentoImap");
             }
             finally
             {
@@ -501,7 +501,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.Error, "LeggiParametriDitteImpInf");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "LeggiParametriDitteImpInf");
             }
             finally
             {
@@ -522,18 +522,18 @@ namespace TelerikWinFormGriglie
                 string err;
                 if (!VerificaCollegamentoImap(out err))
                 {
-                    Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(err, Utility.enumErrorType.Error, "TestPreSalva");
+                    Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(err, Utility.enumErrorType.ERRORE, "TestPreSalva");
                     return false;
                 }
 
                 if (OpPecFattureAttive.IsChecked && opSpostaEmail.IsChecked && String.IsNullOrEmpty(_CartellaImapAttivo))
                 {
-                    Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(String.Format(NOOPZIONE, PARAMETRI_INVIO), Utility.enumErrorType.Warning, "TestPreSalva");
+                    Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(String.Format(NOOPZIONE, PARAMETRI_INVIO), Utility.enumErrorType.ATTENZIONE, "TestPreSalva");
                     return false;
                 }
                 if (OpPecFatturePassive.IsChecked && opSpostaEmail.IsChecked && String.IsNullOrEmpty(_CartellaImapPassivo))
                 {
-                    Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(String.Format(NOOPZIONE, PARAMETRI_RICEZIONE), Utility.enumErrorType.Warning, "TestPreSalva");
+                    Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(String.Format(NOOPZIONE, PARAMETRI_RICEZIONE), Utility.enumErrorType.ATTENZIONE, "TestPreSalva");
                     return false;
                 }
             }
@@ -611,15 +611,15 @@ namespace TelerikWinFormGriglie
                         if (!CtrServ.ElaboraNotificheAttive(_CodiceDitta, worker, e, ref err))
                         {
                             CtrServ.ScriviLog("(" + DateTime.Now.ToString("HH:mm:ss") + ") Esecuzione ElaboraNotificheAttive() errore: " + err);
-                            Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(err, Utility.enumErrorType.Error, "BackgroundWorker1_DoWork");
+                            Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(err, Utility.enumErrorType.ERRORE, "BackgroundWorker1_DoWork");
                             result = false;
                         }
                         if (!CtrServ.LeggiLog(ref err))
-                            Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(err, Utility.enumErrorType.Error, "BackgroundWorker1_DoWork");
+                            Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(err, Utility.enumErrorType.ERRORE, "BackgroundWorker1_DoWork");
                         CtrServ.ScriviLog("(" + DateTime.Now.ToString("HH:mm:ss") + ") Esecuzione ElaboraNotificheAttive() terminata");
                         CtrServ.ScriviLog("****************************************************************************");
                         CtrServ.ScriviLog("");
-                        Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(GetMsg("0B0BCD0A-E089-47AB-B9CE-20BCE7189304"), Utility.enumErrorType.Info, "BackgroundWorker1_DoWork");
+                        Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(GetMsg("0B0BCD0A-E089-47AB-B9CE-20BCE7189304"), Utility.enumErrorType.INFORMAZIONE, "BackgroundWorker1_DoWork");
                     }
                     else if (OpPecFatturePassive.IsChecked)
                     {
@@ -628,23 +628,23 @@ namespace TelerikWinFormGriglie
                         if (!CtrServ.ElaboraNotifichePassive(_CodiceDitta, worker, e, ref err))
                         {
                             CtrServ.ScriviLog("(" + DateTime.Now.ToString("HH:mm:ss") + ") Esecuzione ElaboraNotifichePassive() errore: " + err);
-                            Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(err, Utility.enumErrorType.Error, "BackgroundWorker1_DoWork");
+                            Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(err, Utility.enumErrorType.ERRORE, "BackgroundWorker1_DoWork");
                             result = false;
                         }
                         if (!CtrServ.LeggiLog(ref err))
-                            Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(err, Utility.enumErrorType.Error, "BackgroundWorker1_DoWork");
+                            Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(err, Utility.enumErrorType.ERRORE, "BackgroundWorker1_DoWork");
                         CtrServ.ScriviLog("(" + DateTime.Now.ToString("HH:mm:ss") + ") Esecuzione ElaboraNotifichePassive() terminata");
                         CtrServ.ScriviLog("****************************************************************************");
                         CtrServ.ScriviLog("");
-                        Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(GetMsg("0B0BCD0A-E089-47AB-B9CE-20BCE7189304"), Utility.enumErrorType.Info, "BackgroundWorker1_DoWork");
+                        Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(GetMsg("0B0BCD0A-E089-47AB-B9CE-20BCE7189304"), Utility.enumErrorType.INFORMAZIONE, "BackgroundWorker1_DoWork");
                     }
                     if (!CtrServ.LeggiLog(ref err))
-                        Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(err, Utility.enumErrorType.Error, "BackgroundWorker1_DoWork");
+                        Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(err, Utility.enumErrorType.ERRORE, "BackgroundWorker1_DoWork");
                 }
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.Error, "BackgroundWorker1_DoWork");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "BackgroundWorker1_DoWork");
                 result = false;
             }
             e.Result = result;
@@ -677,26 +677,26 @@ namespace TelerikWinFormGriglie
                     if (!CtrServ.ElaboraArchiviazioneFePassive(_CodiceDitta, worker, e, out RecordTrovato, out err))
                     {
                         CtrServ.ScriviLog("(" + DateTime.Now.ToString("HH:mm:ss") + ") Esecuzione ElaboraArchiviazioneFePassive() errore: " + err);
-                        Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(err, Utility.enumErrorType.Error, "BackgroundWorker2_DoWork");
+                        Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(err, Utility.enumErrorType.ERRORE, "BackgroundWorker2_DoWork");
                         result = false;
                     }
                     else
                         if (RecordTrovato)
                     {
                         CtrServ.ScriviLog("(" + DateTime.Now.ToString("HH:mm:ss") + ") Nessun record trovato da elaborare!");
-                        Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException("Non ci sono record da elaborare. Tutte le notifiche risultano presenti in Business File", Utility.enumErrorType.Info, "BackgroundWorker2_DoWork");
+                        Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException("Non ci sono record da elaborare. Tutte le notifiche risultano presenti in Business File", Utility.enumErrorType.INFORMAZIONE, "BackgroundWorker2_DoWork");
                     }
                     CtrServ.ScriviLog("(" + DateTime.Now.ToString("HH:mm:ss") + ") Esecuzione ElaboraArchiviazioneFePassive() terminata");
                     CtrServ.ScriviLog("****************************************************************************");
                     CtrServ.ScriviLog("");
-                    Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(GetMsg("0B0BCD0A-E089-47AB-B9CE-20BCE7189304"), Utility.enumErrorType.Info, "BackgroundWorker2_DoWork");
+                    Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(GetMsg("0B0BCD0A-E089-47AB-B9CE-20BCE7189304"), Utility.enumErrorType.INFORMAZIONE, "BackgroundWorker2_DoWork");
                     if (!CtrServ.LeggiLog(ref err))
-                        Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(err, Utility.enumErrorType.Error, "BackgroundWorker2_DoWork");
+                        Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(err, Utility.enumErrorType.ERRORE, "BackgroundWorker2_DoWork");
                 }
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.Error, "BackgroundWorker2_DoWork");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "BackgroundWorker2_DoWork");
                 result = false;
             }
             e.Result = result;
@@ -730,7 +730,7 @@ namespace TelerikWinFormGriglie
                 if (e.Error != null)
                 {
                     LblStatusStripMessage.Text = GetMsg("939660D3-2592-4FF1-BD9A-C600D36AAA6C");
-                    Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(e.Error.Message, Utility.enumErrorType.Error, "WorkerCompleted");
+                    Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(e.Error.Message, Utility.enumErrorType.ERRORE, "WorkerCompleted");
                 }
                 else
                     LblStatusStripMessage.Text = GetMsg("D5110E70-FDBC-4ADB-A1E3-28710A847EF2");

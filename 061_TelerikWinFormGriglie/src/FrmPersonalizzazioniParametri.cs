@@ -1,7 +1,6 @@
 namespace TelerikWinFormGriglie
 {
     using Lanveren.BusinessObject.GestoreFramework;
-    using Lanveren.BusinessObject.ScriptUtility;
     using Lanveren.BusinessObject.Utilities;
     using Lanveren.BusinessObject.Utilities.Utility;
     using System;
@@ -55,7 +54,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.errore, MethodBase.GetCurrentMethod().Name);
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -72,7 +71,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.errore, MethodBase.GetCurrentMethod().Name);
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, MethodBase.GetCurrentMethod().Name);
             }
             finally
             {
@@ -168,7 +167,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.errore, MethodBase.GetCurrentMethod().Name);
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -182,7 +181,7 @@ namespace TelerikWinFormGriglie
             catch (Exception ex)
             {
                 // A size that cannot be saved is reported only as a warning.
-                ClsException.GestException(ex.ToString(), enumErrorType.warning, MethodBase.GetCurrentMethod().Name);
+                ClsException.GestException(ex.ToString(), enumErrorType.ATTENZIONE, MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -247,19 +246,19 @@ namespace TelerikWinFormGriglie
                     // The changes stay marked as pending, so the next filter change asks again
                     // whether to save.
                     this.bEffettuateModifiche = true;
-                    ClsException.GestException(appoggio, enumErrorType.avviso, MethodBase.GetCurrentMethod().Name);
+                    ClsException.GestException(appoggio, enumErrorType.ATTENZIONE, MethodBase.GetCurrentMethod().Name);
                     return false;
                 }
                 else
                 {
                     this.bEffettuateModifiche = false;
-                    ClsException.GestException("Salvataggio effettuato.", enumErrorType.avviso, MethodBase.GetCurrentMethod().Name);
+                    ClsException.GestException("Salvataggio effettuato.", enumErrorType.ATTENZIONE, MethodBase.GetCurrentMethod().Name);
                     return true;
                 }
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.errore, MethodBase.GetCurrentMethod().Name);
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, MethodBase.GetCurrentMethod().Name);
                 return false;
             }
         }
@@ -324,7 +323,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.errore, MethodBase.GetCurrentMethod().Name);
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -337,7 +336,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.errore, MethodBase.GetCurrentMethod().Name);
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -359,13 +358,13 @@ namespace TelerikWinFormGriglie
                 string strErrore = string.Empty;
                 if (!this.EliminaRiga(this.grd.MasterView.CurrentRow, out strErrore))
                 {
-                    ClsException.GestException("Cancellazione non effettuata - " + strErrore, enumErrorType.errore, MethodBase.GetCurrentMethod().Name);
+                    ClsException.GestException("Cancellazione non effettuata - " + strErrore, enumErrorType.ERRORE, MethodBase.GetCurrentMethod().Name);
                     return;
                 }
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.errore, MethodBase.GetCurrentMethod().Name);
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -497,7 +496,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.errore, MethodBase.GetCurrentMethod().Name);
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, MethodBase.GetCurrentMethod().Name);
             }
             finally
             {

@@ -3,7 +3,7 @@ using System.Collections.Generic;
 using System.Windows.Forms;
 
 using Lanveren.BusinessObject.Utilities;
-using static Lanveren.BusinessObject.Utilities.Utility;
+using Lanveren.BusinessObject.Utilities.Utility;
 using Lanveren.BusinessObject.GestoreFramework;
 
 namespace TelerikWinFormGriglie
@@ -39,7 +39,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.ERROR, "InitializeDesignComponent");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "InitializeDesignComponent");
             }
             finally
             {
@@ -128,7 +128,7 @@ namespace TelerikWinFormGriglie
                 // recupero id fascicolo destinazione
                 if (!int.TryParse(ddlFascicoliImportabili.SelectedValue.ToString(), out nIdFascicoloDestinazione))
                 {
-                    ClsException.GestException(enumErrore.G30, enumErrorType.WARNING);
+                    ClsException.GestException(enumErrore.G30, enumErrorType.ATTENZIONE);
                     return;
                 }
                 // FASCICOLO destinazione
@@ -151,13 +151,13 @@ namespace TelerikWinFormGriglie
                     // On success a non-empty message is still shown as an error, but the form
                     // closes anyway.
                     if (!String.IsNullOrEmpty(strMsgRetVal))
-                        ClsException.GestException(strMsgRetVal, enumErrorType.ERROR, "btnSalva_Click");
+                        ClsException.GestException(strMsgRetVal, enumErrorType.ERRORE, "btnSalva_Click");
 
                     this.Close();
                 }
                 else
                 {
-                    ClsException.GestException(strMsgRetVal, enumErrorType.ERROR, "btnSalva_Click");
+                    ClsException.GestException(strMsgRetVal, enumErrorType.ERRORE, "btnSalva_Click");
                     return;
                 }
             }
@@ -165,7 +165,7 @@ namespace TelerikWinFormGriglie
             {
                 // Reports the inner exception when there is one, since it usually carries the real
                 // cause.
-                ClsException.GestException("Errore: " + (ex.InnerException ?? ex).ToString(), enumErrorType.ERROR, "btnSalva_Click");
+                ClsException.GestException("Errore: " + (ex.InnerException ?? ex).ToString(), enumErrorType.ERRORE, "btnSalva_Click");
                 return;
             }
         }
@@ -176,14 +176,14 @@ namespace TelerikWinFormGriglie
             // aggiungono o no l'informazione per l'utente
             if (lstCategorieDImportare.Count == 0)
             {
-                ClsException.GestException(enumErrore.G13, enumErrorType.WARNING);
+                ClsException.GestException(enumErrore.G13, enumErrorType.ATTENZIONE);
                 return false;
             }
 
             TestaFascicolo objFascicolo = TestaFascicolo.GetByPk(IdFascicolo);
             if (objFascicolo == null)
             {
-                ClsException.GestException(enumErrore.SELECT_ROW, enumErrorType.WARNING);
+                ClsException.GestException(enumErrore.SELECT_ROW, enumErrorType.ATTENZIONE);
                 return false;
             }
 
@@ -205,7 +205,7 @@ namespace TelerikWinFormGriglie
                         // category count as not foreseen.
                         if (lstCategoriePrevWFD == null)
                         {
-                            ClsException.GestException(enumErrore.G338, enumErrorType.WARNING);
+                            ClsException.GestException(enumErrore.G338, enumErrorType.ATTENZIONE);
                             return false;
                         }
 
@@ -222,7 +222,7 @@ namespace TelerikWinFormGriglie
 
                         if (!string.IsNullOrEmpty(msgCatnonprevista))
                         {
-                            ClsException.GestException(enumErrore.G401, enumErrorType.WARNING, msgCatnonprevista);
+                            ClsException.GestException(enumErrore.G401, enumErrorType.ATTENZIONE, msgCatnonprevista);
                             return false;
                         }
                     }
@@ -249,7 +249,7 @@ namespace TelerikWinFormGriglie
                     // drop-down, so the user cannot switch back to the earlier list.
                     if (this.IdFascicolo == objFasc.Codice.Value)
                     {
-                        ClsException.GestException("Attenzione il fascicolo di origine e destinazione non possono essere coincidenti. ", Utility.enumErrorType.ERROR, "btnSelezionaFascicolo_Click");
+                        ClsException.GestException("Attenzione il fascicolo di origine e destinazione non possono essere coincidenti. ", Utility.enumErrorType.ERRORE, "btnSelezionaFascicolo_Click");
                         return;
                     }
 

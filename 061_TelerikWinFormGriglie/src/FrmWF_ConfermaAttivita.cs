@@ -97,7 +97,7 @@ namespace TelerikWinFormGriglie
             catch (Exception ex)
             {
                 ClsException.GestException(ex.ToString(),
-                                                         enumErrorType.Warning,
+                                                         enumErrorType.ATTENZIONE,
                                                          "InitializeDesignComponent");
             }
             finally
@@ -167,7 +167,7 @@ namespace TelerikWinFormGriglie
             catch (Exception ex)
             {
                 ClsException.GestException(ex.ToString(),
-                                                         enumErrorType.Warning,
+                                                         enumErrorType.ATTENZIONE,
                                                          "FrmWF_ConfermaAttivita_Load");
             }
 
@@ -254,7 +254,7 @@ namespace TelerikWinFormGriglie
             catch (Exception ex)
             {
                 ClsException.GestException(ex.ToString(),
-                                                         enumErrorType.Critical,
+                                                         enumErrorType.ERRORE,
                                                          "FrmWF_ConfermaAttivita_FormClosed");
             }
         }
@@ -276,7 +276,7 @@ namespace TelerikWinFormGriglie
                 // untrimmed.
                 if (this.bNoteObbligatorie && string.IsNullOrEmpty(this.txtNote.Text.Trim()))
                 {
-                    ClsException.GestException(Guids.FrmWF_ConfermaAttivita_NoteObbligatorie, enumErrorType.Critical);
+                    ClsException.GestException(Guids.FrmWF_ConfermaAttivita_NoteObbligatorie, enumErrorType.ERRORE);
                     return;
                 }
 

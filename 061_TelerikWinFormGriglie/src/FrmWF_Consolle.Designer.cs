@@ -6,7 +6,6 @@ namespace TelerikWinFormGriglie
     using System.Windows.Forms;
     using Lanveren.BusinessObject.GestoreFiles;
     using Lanveren.BusinessObject.GestoreFramework;
-    using Lanveren.BusinessObject.GestoreParametri;
     using Lanveren.BusinessObject.Utilities;
     using Lanveren.BusinessObject.Utilities.Utility;
     using Telerik.WinControls.Localization;

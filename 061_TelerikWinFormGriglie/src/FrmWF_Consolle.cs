@@ -5,7 +5,6 @@ using System.Resources;
 using System.Windows.Forms;
 using Lanveren.BusinessObject.GestoreFiles;
 using Lanveren.BusinessObject.GestoreFramework;
-using Lanveren.BusinessObject.GestoreParametri;
 using Lanveren.BusinessObject.Utilities;
 using Lanveren.BusinessObject.Utilities.Utility;
 using Telerik.WinControls.Localization;
@@ -68,7 +67,7 @@ namespace TelerikWinFormGriglie
 
             if (ClsUtenti.IsSuperUtenteWorkFlow(ref bSuperUserWF, ref msgErrore) == false)
             {
-                ClsException.GestException(msgErrore, enumErrorType.Err, ".ctor");
+                ClsException.GestException(msgErrore, enumErrorType.ERRORE, ".ctor");
             }
             btnCambiaGruppo.Enabled = bSuperUserWF;
             btnSelezionaNuovoFlusso.Enabled = bSuperUserWF;
@@ -127,7 +126,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.SysErr, "InitializeDesignComponent");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "InitializeDesignComponent");
             }
             finally
             {
@@ -166,7 +165,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.SysErr, "FrmWF_Consolle_Load");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "FrmWF_Consolle_Load");
             }
         }
 
@@ -182,7 +181,7 @@ namespace TelerikWinFormGriglie
             }
             catch (System.Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Err, "FrmWF_Consolle_FormClosed");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "FrmWF_Consolle_FormClosed");
             }
 
             if (currentFormClose != null)
@@ -248,7 +247,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Err, "LoadGriglia");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "LoadGriglia");
             }
             finally
             {
@@ -278,7 +277,7 @@ namespace TelerikWinFormGriglie
                 // refuses any other state.
                 if ((((ClsWF_Attivita)clsWFAttivitaCollectionBindingSource.Current).Stato != "A"))
                 {
-                    ClsException.GestException(enumErrore.attivitaLibera_Attivita_Chiusa, enumErrorType.Err);
+                    ClsException.GestException(enumErrore.attivitaLibera_Attivita_Chiusa, enumErrorType.ERRORE);
                     return;
                 }
 
@@ -311,12 +310,12 @@ namespace TelerikWinFormGriglie
                 }
                 else
                 {
-                    ClsException.GestException(sMsgErr, enumErrorType.Err, "btnCambiaGruppo_Click");
+                    ClsException.GestException(sMsgErr, enumErrorType.ERRORE, "btnCambiaGruppo_Click");
                 }
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Err, "btnCambiaGruppo_Click");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "btnCambiaGruppo_Click");
             }
         }
 
@@ -338,7 +337,7 @@ namespace TelerikWinFormGriglie
 
                 if (grdConsolle.SelectedRows.Count == 0)
                 {
-                    ClsException.GestException(enumErrore.NessunaAttivitaSelezionata, enumErrorType.Err);
+                    ClsException.GestException(enumErrore.NessunaAttivitaSelezionata, enumErrorType.ERRORE);
                     return;
                 }
 
@@ -379,7 +378,7 @@ namespace TelerikWinFormGriglie
                     }
                     else
                     {
-                        ClsException.GestException(enumErrore.IdCorpoNonPresente, enumErrorType.SysErr);
+                        ClsException.GestException(enumErrore.IdCorpoNonPresente, enumErrorType.ERRORE);
                         return;
                     }
                 }
@@ -388,7 +387,7 @@ namespace TelerikWinFormGriglie
                 // is closed.
                 if (bCheckChiudi == false)
                 {
-                    ClsException.GestException(sMsgErr, enumErrorType.Err, "cmdChiudiAttivita_Click");
+                    ClsException.GestException(sMsgErr, enumErrorType.ERRORE, "cmdChiudiAttivita_Click");
                     return;
                 }
 
@@ -440,7 +439,7 @@ namespace TelerikWinFormGriglie
 
                 if (string.IsNullOrEmpty(strMsgTol) == false)
                 {
-                    ClsException.GestException(strMsgTol, enumErrorType.Err, "cmdChiudiAttivita_Click");
+                    ClsException.GestException(strMsgTol, enumErrorType.ERRORE, "cmdChiudiAttivita_Click");
                 }
 
                 // Reloads even when some closures failed, so the grid shows the real state of each
@@ -449,7 +448,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Err, "cmdChiudiAttivita_Click");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "cmdChiudiAttivita_Click");
             }
         }
 
@@ -489,7 +488,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Err, "btnVisualizzaFascicolo_Click");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "btnVisualizzaFascicolo_Click");
             }
         }
 
@@ -505,7 +504,7 @@ namespace TelerikWinFormGriglie
                 // Indexing is only offered for open activities.
                 if ((((ClsWF_Attivita)clsWFAttivitaCollectionBindingSource.Current).Stato != "A"))
                 {
-                    ClsException.GestException(enumErrore.mess_AttivitaNonPiuEditabile, enumErrorType.Err);
+                    ClsException.GestException(enumErrore.mess_AttivitaNonPiuEditabile, enumErrorType.ERRORE);
                     return;
                 }
 
@@ -532,7 +531,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Err, "btnIndicizzazione_Click");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "btnIndicizzazione_Click");
             }
         }
 
@@ -554,7 +553,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Err, "btnVisualizzaAttivitaPerFascicolo_Click");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "btnVisualizzaAttivitaPerFascicolo_Click");
             }
         }
 
@@ -577,7 +576,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Err, "btnNote_Click");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "btnNote_Click");
             }
         }
 
@@ -596,7 +595,7 @@ namespace TelerikWinFormGriglie
 
                 if ((((ClsWF_Attivita)clsWFAttivitaCollectionBindingSource.Current).Stato != "A"))
                 {
-                    ClsException.GestException(enumErrore.AttivitaJaChiusa, enumErrorType.Err);
+                    ClsException.GestException(enumErrore.AttivitaJaChiusa, enumErrorType.ERRORE);
                     return;
                 }
 
@@ -604,7 +603,7 @@ namespace TelerikWinFormGriglie
 
                 if (wf_codice.HasValue == false)
                 {
-                    ClsException.GestException(enumErrore.mess_WFNonValidoPerAttivita, enumErrorType.SysErr);
+                    ClsException.GestException(enumErrore.mess_WFNonValidoPerAttivita, enumErrorType.ERRORE);
                     return;
                 }
 
@@ -612,7 +611,7 @@ namespace TelerikWinFormGriglie
 
                 if (workFlow.flgAbiliAttPer == false)
                 {
-                    ClsException.GestException(enumErrore.mess_WFNonPrevedeAttLibere, enumErrorType.Err, workFlow.Descrizione);
+                    ClsException.GestException(enumErrore.mess_WFNonPrevedeAttLibere, enumErrorType.ERRORE, workFlow.Descrizione);
                     return;
                 }
 
@@ -621,7 +620,7 @@ namespace TelerikWinFormGriglie
 
                 if (attLibereAmesse == null || attLibereAmesse.Count == 0)
                 {
-                    ClsException.GestException(enumErrore.NessunaAttivitaLibereAmessa, enumErrorType.Err);
+                    ClsException.GestException(enumErrore.NessunaAttivitaLibereAmessa, enumErrorType.ERRORE);
                     return;
                 }
 
@@ -645,20 +644,20 @@ namespace TelerikWinFormGriglie
                         // before the reload.
                         if (sMsgOut != string.Empty)
                         {
-                            ClsException.GestException(sMsgOut, enumErrorType.Err, "btnChiudiApriLibera_Click");
+                            ClsException.GestException(sMsgOut, enumErrorType.ERRORE, "btnChiudiApriLibera_Click");
                         }
 
                         LoadGriglia();
                     }
                     else
                     {
-                        ClsException.GestException(sMsgErr, enumErrorType.Err, "btnChiudiApriLibera_Click");
+                        ClsException.GestException(sMsgErr, enumErrorType.ERRORE, "btnChiudiApriLibera_Click");
                     }
                 }
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Err, "btnChiudiApriLibera_Click");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "btnChiudiApriLibera_Click");
             }
         }
 
@@ -673,7 +672,7 @@ namespace TelerikWinFormGriglie
 
                 if ((((ClsWF_Attivita)clsWFAttivitaCollectionBindingSource.Current).Stato != "A"))
                 {
-                    ClsException.GestException(enumErrore.mess_AttivitaNonValidaPerRinvia, enumErrorType.Err);
+                    ClsException.GestException(enumErrore.mess_AttivitaNonValidaPerRinvia, enumErrorType.ERRORE);
                     return;
                 }
 
@@ -686,7 +685,7 @@ namespace TelerikWinFormGriglie
                 // flgCancPrevTask.
                 if (y.flgCancPrevTask == false)
                 {
-                    ClsException.GestException(enumErrore.RinviaNonconsentitaDefinizione, enumErrorType.Err, y.descrAtt);
+                    ClsException.GestException(enumErrore.RinviaNonconsentitaDefinizione, enumErrorType.ERRORE, y.descrAtt);
                     return;
                 }
 
@@ -716,19 +715,19 @@ namespace TelerikWinFormGriglie
                 {
                     if (msgPerUtente != string.Empty)
                     {
-                        ClsException.GestException(msgPerUtente, enumErrorType.Err, "btnRinvia_Click");
+                        ClsException.GestException(msgPerUtente, enumErrorType.ERRORE, "btnRinvia_Click");
                     }
 
                     LoadGriglia();
                 }
                 else
                 {
-                    ClsException.GestException(sMsgErr, enumErrorType.Err, "btnRinvia_Click");
+                    ClsException.GestException(sMsgErr, enumErrorType.ERRORE, "btnRinvia_Click");
                 }
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Err, "btnRinvia_Click");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "btnRinvia_Click");
             }
         }
 
@@ -771,7 +770,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Err, "GetCategorieFiltroPerIndicizzazione");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetCategorieFiltroPerIndicizzazione");
                 return null;
             }
         }
@@ -919,7 +918,7 @@ namespace TelerikWinFormGriglie
 
                 if ((((ClsWF_Attivita)clsWFAttivitaCollectionBindingSource.Current).Stato != "A"))
                 {
-                    ClsException.GestException(enumErrore.AttivitaJaChiusa, enumErrorType.Err);
+                    ClsException.GestException(enumErrore.AttivitaJaChiusa, enumErrorType.ERRORE);
                     return;
                 }
 
@@ -927,7 +926,7 @@ namespace TelerikWinFormGriglie
 
                 if (workFlowCodice.HasValue == false)
                 {
-                    ClsException.GestException(enumErrore.mess_WFNonValidoPerAttivita, enumErrorType.Err);
+                    ClsException.GestException(enumErrore.mess_WFNonValidoPerAttivita, enumErrorType.ERRORE);
                     return;
                 }
 
@@ -953,20 +952,20 @@ namespace TelerikWinFormGriglie
                         // before the reload.
                         if (sMsgOut != string.Empty)
                         {
-                            ClsException.GestException(sMsgOut, enumErrorType.Err, "btnSelezionaNuovoFlusso_Click");
+                            ClsException.GestException(sMsgOut, enumErrorType.ERRORE, "btnSelezionaNuovoFlusso_Click");
                         }
 
                         LoadGriglia();
                     }
                     else
                     {
-                        ClsException.GestException(sMsgErr, enumErrorType.Err, "btnSelezionaNuovoFlusso_Click");
+                        ClsException.GestException(sMsgErr, enumErrorType.ERRORE, "btnSelezionaNuovoFlusso_Click");
                     }
                 }
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Err, "btnSelezionaNuovoFlusso_Click");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "btnSelezionaNuovoFlusso_Click");
             }
         }
     }

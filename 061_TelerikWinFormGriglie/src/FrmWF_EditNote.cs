@@ -62,7 +62,7 @@ namespace TelerikWinFormGriglie
             {
                 // Errors are reported and swallowed, so the form can still open with some fields
                 // unfilled.
-                ClsException.GestException(e.ToString(), enumErrorType.BF_FMW_ERR_ERROR_TRY);
+                ClsException.GestException(e.ToString(), enumErrorType.ERRORE);
             }
         }
 
@@ -83,7 +83,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception e)
             {
-                ClsException.GestException(e.ToString(), enumErrorType.BF_FMW_ERR_ERROR_TRY);
+                ClsException.GestException(e.ToString(), enumErrorType.ERRORE);
             }
             finally
             {
@@ -111,7 +111,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception e1)
             {
-                ClsException.GestException(e1.ToString(), enumErrorType.BF_FMW_ERR_ERROR_TRY);
+                ClsException.GestException(e1.ToString(), enumErrorType.ERRORE);
             }
         }
 
@@ -125,7 +125,7 @@ namespace TelerikWinFormGriglie
             catch (Exception e1)
             {
 
-                ClsException.GestException(e1.ToString(), enumErrorType.BF_FMW_ERR_WARNING);
+                ClsException.GestException(e1.ToString(), enumErrorType.ATTENZIONE);
             }
         }
 
@@ -146,7 +146,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception e1)
             {
-                ClsException.GestException(e1.ToString(), enumErrorType.BF_FMW_ERR_ERROR_TRY);
+                ClsException.GestException(e1.ToString(), enumErrorType.ERRORE);
             }
             finally
             {
@@ -214,7 +214,7 @@ namespace TelerikWinFormGriglie
 
                 string _sErrore = "";
                 if (!clsCorrente.Update(ref _sErrore))
-                    ClsException.GestException(enumErrore.TELERIKGRID_ERR_UPDATE_RIGA_ERROR, enumErrorType.BF_FMW_ER_USER);
+                    ClsException.GestException(enumErrore.TELERIKGRID_ERR_UPDATE_RIGA_ERROR, enumErrorType.ERRORE);
             }
             catch (Exception)
             {

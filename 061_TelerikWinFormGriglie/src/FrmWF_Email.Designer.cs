@@ -57,7 +57,7 @@ namespace TelerikWinFormGriglie
             catch (System.Exception ex)
             {
                 // Errore Caricamento iniziale della form
-                ClsException.GestException(ex.ToString(), enumErrorType.Critical, "InitializeDesignComponent");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "InitializeDesignComponent");
             }
             finally
             {
@@ -94,7 +94,7 @@ namespace TelerikWinFormGriglie
             }
             catch (System.Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Critical, "FrmWF_Email_Load");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "FrmWF_Email_Load");
             }
         }
 
@@ -137,7 +137,7 @@ namespace TelerikWinFormGriglie
             }
             catch (System.Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Critical, "ddlTipolgiaEmail_SelectedIndexChanged");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "ddlTipolgiaEmail_SelectedIndexChanged");
 
             }
         }
@@ -199,7 +199,7 @@ namespace TelerikWinFormGriglie
                 if (elencoFlussi != null && elencoFlussi.Count > 0)
                 {
                     // se trovo la tipologia email associata ad almeno un flusso non posso procedere con la cancellazione.
-                    ClsException.GestException(Utility.enumErrore.errore_CancellaTipoEmail_trovata_flusso, enumErrorType.Error);
+                    ClsException.GestException(Utility.enumErrore.errore_CancellaTipoEmail_trovata_flusso, enumErrorType.ERRORE);
                     return;
                 }
 
@@ -226,7 +226,7 @@ namespace TelerikWinFormGriglie
 
                 if (string.IsNullOrEmpty(this.clsEmail.Corpo) || string.IsNullOrEmpty(this.clsEmail.Testo))
                 {
-                    ClsException.GestException(Utility.enumErrore.ErroreControlloSalvataggio, enumErrorType.Error);
+                    ClsException.GestException(Utility.enumErrore.ErroreControlloSalvataggio, enumErrorType.ERRORE);
                 }
                 else
                 {
@@ -234,13 +234,13 @@ namespace TelerikWinFormGriglie
                     {
                         if (string.IsNullOrEmpty(this.txtNuovo.Text.Trim()))
                         {
-                            ClsException.GestException(Utility.enumErrore.errore_CampoCodiceEmail_Vuoto, enumErrorType.Error);
+                            ClsException.GestException(Utility.enumErrore.errore_CampoCodiceEmail_Vuoto, enumErrorType.ERRORE);
                             return;
                         }
 
                         if (ClsWF_Email.GetByPk(this.txtNuovo.Text.Trim()) != null)
                         {
-                            ClsException.GestException(Utility.enumErrore.errore_ChiaveDuplicata, enumErrorType.Critical);
+                            ClsException.GestException(Utility.enumErrore.errore_ChiaveDuplicata, enumErrorType.ERRORE);
                             return;
                         }
 
@@ -262,12 +262,12 @@ namespace TelerikWinFormGriglie
                     this.txtNuovo.Visible = false;
                     this.ddlTipolgiaEmail.Visible = true;
 
-                    ClsException.GestException(Utility.enumErrore.SalvataggioEffettuato, enumErrorType.Info);
+                    ClsException.GestException(Utility.enumErrore.SalvataggioEffettuato, enumErrorType.INFORMAZIONE);
                 }
             }
             catch (System.Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Critical, "btnSalva_Click");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "btnSalva_Click");
             }
         }
 

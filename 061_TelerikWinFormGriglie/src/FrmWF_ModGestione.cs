@@ -33,7 +33,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.GESTIONE_ECCEZIONE, ".ctor");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, ".ctor");
             }
         }
         /// <summary>
@@ -75,7 +75,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.GESTIONE_ECCEZIONE, "InitializeDesignComponent");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "InitializeDesignComponent");
                 return;
             }
             finally
@@ -111,7 +111,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.GESTIONE_DATABASE, "FrmWF_ModGestione_Load");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "FrmWF_ModGestione_Load");
             }
         }
         /// <summary>
@@ -126,7 +126,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.GESTIONE_DATABASE, "FrmWF_ModGestione_FormClosed");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "FrmWF_ModGestione_FormClosed");
             }
         }
         /// <summary>
@@ -175,7 +175,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.GESTIONE_ECCEZIONE, "btnModifica_Click");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "btnModifica_Click");
             }
         }
         /// <summary>
@@ -208,7 +208,7 @@ namespace TelerikWinFormGriglie
                     }
                     else
                     {
-                        ClsException.GestException(enumErrore.Errore_Salvataggio, enumErrorType.GESTIONE_DATABASE);
+                        ClsException.GestException(enumErrore.Errore_Salvataggio, enumErrorType.ERRORE);
                     }
                 }
             }
@@ -264,7 +264,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.GESTIONE_ECCEZIONE, "btnRipristina_Click");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "btnRipristina_Click");
             }
         }
         /// <summary>
@@ -287,7 +287,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.GESTIONE_ECCEZIONE, "btnElimina_Click");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "btnElimina_Click");
             }
         }
 
@@ -323,7 +323,7 @@ namespace TelerikWinFormGriglie
                 // the detail controls stay unbound.
                 if (BindingModelli.DataSource == null)
                 {
-                    ClsException.GestException(enumErrore.Lista_vuota, enumErrorType.WARNING);
+                    ClsException.GestException(enumErrore.Lista_vuota, enumErrorType.ATTENZIONE);
                     return;
 
                 }
@@ -363,7 +363,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.GESTIONE_ECCEZIONE, "InitDataControl");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "InitDataControl");
             }
         }
         private void loadCombo()
@@ -610,7 +610,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.GESTIONE_ECCEZIONE, "btnNuovoRiga_Click");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "btnNuovoRiga_Click");
             }
         }
         private void btnSalvaRiga_Click(object sender, EventArgs e)
@@ -662,7 +662,7 @@ namespace TelerikWinFormGriglie
                         }
                         else
                         {
-                            ClsException.GestException(enumErrore.CANCELLAZIONE_CHE_ROMPE_INTEGRITA, enumErrorType.GESTIONE_DATABASE);
+                            ClsException.GestException(enumErrore.CANCELLAZIONE_CHE_ROMPE_INTEGRITA, enumErrorType.ERRORE);
                             return;
                         }
 
@@ -1001,7 +1001,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.GESTIONE_DATABASE, "ntsNavi1_click");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "ntsNavi1_click");
             }
         }
 
@@ -1116,7 +1116,7 @@ namespace TelerikWinFormGriglie
             if (bCancelAddNewRow==false)
                 if (e.Row.Cells["codiceTp"].Value == null)
                 {
-                    ClsException.GestException("Categoria non impostata", enumErrorType.WARNING, "gridCorpoCatego_RowValidating");
+                    ClsException.GestException("Categoria non impostata", enumErrorType.ATTENZIONE, "gridCorpoCatego_RowValidating");
                     this.bCancelAddNewRow = true;
                     this.gridCorpoCatego.MasterView.TableAddNewRow.CancelAddNewRow();
                     this.bCancelAddNewRow = false;
@@ -1128,7 +1128,7 @@ namespace TelerikWinFormGriglie
             if (this.bCancelAddNewRow==false)
                 if (e.Row.Cells["codiceTp"].Value == null)
                 {
-                    ClsException.GestException("Categoria non impostata", enumErrorType.WARNING, "gridTestaCatego_RowValidating");
+                    ClsException.GestException("Categoria non impostata", enumErrorType.ATTENZIONE, "gridTestaCatego_RowValidating");
                     this.bCancelAddNewRow = true;
                     gridTestaCatego.MasterView.TableAddNewRow.CancelAddNewRow();
                     this.bCancelAddNewRow = false;
@@ -1152,7 +1152,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.GESTIONE_DATABASE, "SelDesCategoriaTesta");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "SelDesCategoriaTesta");
             }
         }
 
@@ -1182,7 +1182,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.Message, enumErrorType.GESTIONE_ECCEZIONE, "radMenuCancella_Click");
+                ClsException.GestException(ex.Message, enumErrorType.ERRORE, "radMenuCancella_Click");
             }
         }
         private void radMenuCatCampoSelAll_Click(object sender, EventArgs e)
@@ -1208,7 +1208,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.Message, enumErrorType.GESTIONE_ECCEZIONE, "radMenuCatCampoElimina_Click");
+                ClsException.GestException(ex.Message, enumErrorType.ERRORE, "radMenuCatCampoElimina_Click");
             }
         }
 
@@ -1231,7 +1231,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.Message, enumErrorType.GESTIONE_ECCEZIONE, "radMenuCatRipristina_Click");
+                ClsException.GestException(ex.Message, enumErrorType.ERRORE, "radMenuCatRipristina_Click");
             }
             finally
             {
@@ -1247,7 +1247,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.Message, enumErrorType.GESTIONE_ECCEZIONE, "radMenuTestaCatRipristina_Click");
+                ClsException.GestException(ex.Message, enumErrorType.ERRORE, "radMenuTestaCatRipristina_Click");
             }
             finally
             {
@@ -1272,7 +1272,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.Message, enumErrorType.GESTIONE_ECCEZIONE, "SelDeseCorpoCategorie");
+                ClsException.GestException(ex.Message, enumErrorType.ERRORE, "SelDeseCorpoCategorie");
             }
         }
 

@@ -45,7 +45,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Errore, "InitializeDesignComponent");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "InitializeDesignComponent");
 
             }
             finally
@@ -75,7 +75,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Errore, "FrmWF_SelezionaAttivitaLibera_Load");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "FrmWF_SelezionaAttivitaLibera_Load");
             }
         }
    
@@ -87,7 +87,7 @@ namespace TelerikWinFormGriglie
             rec.SetRecent(ClsFramework.Login, "FORM_WF_SELEZIONA_ATTIVITA_LIBERA", this.Width, this.Height);
 
             }
-            catch (Exception ex) { ClsException.GestException(ex.ToString(), enumErrorType.Avviso, "FrmWF_SelezionaAttivitaLibera_FormClosed"); }
+            catch (Exception ex) { ClsException.GestException(ex.ToString(), enumErrorType.ATTENZIONE, "FrmWF_SelezionaAttivitaLibera_FormClosed"); }
         }
 
         private void LoadGriglia()
@@ -100,7 +100,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Avviso, "LoadGriglia");
+                ClsException.GestException(ex.ToString(), enumErrorType.ATTENZIONE, "LoadGriglia");
             }
         }
 

@@ -87,7 +87,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.INFORMATION, ".ctor");
+                ClsException.GestException(ex.ToString(), enumErrorType.INFORMAZIONE, ".ctor");
             }
         }
 
@@ -126,7 +126,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.INFORMATION, "InitializeDesignComponent");
+                ClsException.GestException(ex.ToString(), enumErrorType.INFORMAZIONE, "InitializeDesignComponent");
             }
             finally
             {
@@ -156,7 +156,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.ERROR, "FrmWF_TaskGestione_Load");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "FrmWF_TaskGestione_Load");
             }
         }
         /// <summary>
@@ -176,7 +176,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.ERROR, "FrmWF_TaskGestione_FormClosed");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "FrmWF_TaskGestione_FormClosed");
             }
         }
 
@@ -218,7 +218,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.INFORMATION, "btnModifica_Click");
+                ClsException.GestException(ex.ToString(), enumErrorType.INFORMAZIONE, "btnModifica_Click");
             }
         }
 
@@ -250,7 +250,7 @@ namespace TelerikWinFormGriglie
                 }
                 else
                 {
-                    ClsException.GestException(enumErrore.ERRb751bc9d_62f0_4607_a2c1_f50af58b8357, enumErrorType.ERROR);
+                    ClsException.GestException(enumErrore.ERRb751bc9d_62f0_4607_a2c1_f50af58b8357, enumErrorType.ERRORE);
                 }
             }
         }
@@ -386,7 +386,7 @@ namespace TelerikWinFormGriglie
                 // field bindings are added. Load still goes on to Status(0).
                 if (BindingModelli.DataSource == null)
                 {
-                    ClsException.GestException(enumErrore.ERR_d9d8d470_2ad6_45a7_b5c6_f9c06f79081f, enumErrorType.GENERIC_ERROR);
+                    ClsException.GestException(enumErrore.ERR_d9d8d470_2ad6_45a7_b5c6_f9c06f79081f, enumErrorType.ERRORE);
                     return;
                 }
 
@@ -424,7 +424,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.INFORMATION, "InitDataControl");
+                ClsException.GestException(ex.ToString(), enumErrorType.INFORMAZIONE, "InitDataControl");
             }
         }
 
@@ -516,7 +516,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.INFORMATION, "btnNuovo_Click");
+                ClsException.GestException(ex.ToString(), enumErrorType.INFORMAZIONE, "btnNuovo_Click");
             }
         }
 
@@ -559,7 +559,7 @@ namespace TelerikWinFormGriglie
                     {
                         if (m_WF_MManage.ocol_Corpo.Exists(x => x.padreId == m_WF_MManage.ocol_Corpo[i].codice))
                         {
-                            ClsException.GestException(enumErrore.ERR_TaskConFigli, enumErrorType.ERROR);
+                            ClsException.GestException(enumErrore.ERR_TaskConFigli, enumErrorType.ERRORE);
                             return;
                         }
                         m_WF_MManage.EliminaRiga(r);
@@ -654,7 +654,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.INFORMATION, "btnElimina_Click");
+                ClsException.GestException(ex.ToString(), enumErrorType.INFORMAZIONE, "btnElimina_Click");
             }
         }
 

@@ -7,7 +7,6 @@ using TelerikWinFormGriglie;
 using Lanveren.BusinessObject.Utilities;
 using Lanveren.BusinessObject.Utilities.Utility;
 using Lanveren.BusinessObject.GestoreFramework;
-using Lanveren.BusinessObject.Utilities.Resources;
 using Telerik.WinControls.UI;
 
 namespace TelerikWinFormGriglie
@@ -51,7 +50,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.FORMFATAL);
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE);
             }
         }
 
@@ -64,7 +63,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.FORMFATAL);
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE);
             }
             finally
             {
@@ -108,7 +107,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.FORMFATAL);
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE);
             }
         }
 
@@ -124,7 +123,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.FORMFATAL);
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE);
             }
             finally
             {
@@ -141,7 +140,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.FORMFATAL);
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE);
             }
         }
 
@@ -173,7 +172,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.FORMFATAL);
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE);
             }
         }
 
@@ -188,7 +187,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.FORMFATAL);
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE);
             }
         }
 
@@ -209,7 +208,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.FORMFATAL);
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE);
             }
         }
 
@@ -240,7 +239,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.FORMFATAL);
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE);
                 res = false;
             }
             return res;
@@ -286,7 +285,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.FORMFATAL);
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE);
             }
         }
 
@@ -314,7 +313,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.FORMFATAL);
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE);
             }
         }
 

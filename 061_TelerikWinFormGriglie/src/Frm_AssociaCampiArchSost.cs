@@ -5,7 +5,6 @@ using Lanveren.BusinessObject.Utilities;
 using Lanveren.BusinessObject.GestoreFramework;
 using Telerik.WinControls.Data;
 using Telerik.WinControls.UI;
-using TelerikData;
 using Telerik.WinControls;
 
 namespace TelerikWinFormGriglie
@@ -72,7 +71,7 @@ namespace TelerikWinFormGriglie
             catch (Exception ex)
             {
                 // Errors are only reported, so the form is still created.
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.FAST, ".ctor");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, ".ctor");
             }
         }
 
@@ -91,7 +90,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.FAST, "InitializeDesignComponent");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "InitializeDesignComponent");
             }
             finally
             {
@@ -143,7 +142,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.FAST, "Frm_AssociaCampiArchSost_FormClosed");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "Frm_AssociaCampiArchSost_FormClosed");
             }
         }
 
@@ -166,7 +165,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.FAST, "Frm_AssociaCampiArchSost_Load");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "Frm_AssociaCampiArchSost_Load");
             }
         }
         #endregion
@@ -199,7 +198,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.FAST, "LoadTipoDocumento");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "LoadTipoDocumento");
                 result = false;
             }
             return result;
@@ -228,7 +227,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.FAST, "LoadClasseRaggruppamento");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "LoadClasseRaggruppamento");
                 result = false;
             }
             return result;
@@ -250,7 +249,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.FAST, "btnSalvaEsci_Click");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "btnSalvaEsci_Click");
             }
         }
 
@@ -262,7 +261,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.FAST, "btnSalvaRiga_Click");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "btnSalvaRiga_Click");
             }
         }
 
@@ -297,7 +296,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.FAST, "ReloadGrid");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "ReloadGrid");
             }
         }
 
@@ -368,7 +367,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.FAST, "ValorizzaDataSource");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "ValorizzaDataSource");
             }
         }
 
@@ -482,7 +481,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.FAST, "ImpostazioniGriglia");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "ImpostazioniGriglia");
             }
         }
 
@@ -498,7 +497,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.FAST, "Salva");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "Salva");
                 result = false;
             }
             return result;
@@ -522,7 +521,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.FAST, "EliminaRiga");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "EliminaRiga");
             }
         }
 

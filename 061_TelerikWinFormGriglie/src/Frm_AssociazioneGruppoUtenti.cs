@@ -9,7 +9,7 @@ using Telerik.WinControls.UI;
 using Lanveren.BusinessObject.Utilities;
 using Lanveren.BusinessObject.GestoreFramework;
 using Lanveren.BusinessObject.Utilities.Utility;
-using Lanveren.BusinessObject.Utilities.Utility.ClsStrutture;
+using static Lanveren.BusinessObject.Utilities.Utility.ClsStrutture;
 
 
 namespace TelerikWinFormGriglie
@@ -73,7 +73,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception e)
             {
-                ClsException.GestException(e.ToString(), enumErrorType.ERROR, ".ctor");
+                ClsException.GestException(e.ToString(), enumErrorType.ERRORE, ".ctor");
             }
 
         }
@@ -133,7 +133,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception exc)
             {
-                ClsException.GestException(exc.ToString(), enumErrorType.ERROR, "Frm_AssociazioneGruppoUtenti_Load");
+                ClsException.GestException(exc.ToString(), enumErrorType.ERRORE, "Frm_AssociazioneGruppoUtenti_Load");
             }
 
         }
@@ -165,7 +165,7 @@ namespace TelerikWinFormGriglie
             }
             catch(Exception exc)
             {
-                ClsException.GestException(exc.ToString(), enumErrorType.ERROR, "Frm_AssociazioneGruppoUtenti_FormClosed");
+                ClsException.GestException(exc.ToString(), enumErrorType.ERRORE, "Frm_AssociazioneGruppoUtenti_FormClosed");
             }
            
         }
@@ -184,7 +184,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception exc)
             {
-                ClsException.GestException(exc.ToString(), enumErrorType.ERROR, "btnSalva_Click");
+                ClsException.GestException(exc.ToString(), enumErrorType.ERRORE, "btnSalva_Click");
             }
 
             finally
@@ -207,7 +207,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception exc)
             {
-                ClsException.GestException(exc.ToString(), enumErrorType.ERROR, "btnNuovaRiga_Click");
+                ClsException.GestException(exc.ToString(), enumErrorType.ERRORE, "btnNuovaRiga_Click");
             }
 
             finally
@@ -227,7 +227,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception exc)
             {
-                ClsException.GestException(exc.ToString(), enumErrorType.ERROR, "btnRipristina_Click");
+                ClsException.GestException(exc.ToString(), enumErrorType.ERRORE, "btnRipristina_Click");
             }
 
             finally
@@ -247,7 +247,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception exc)
             {
-                ClsException.GestException(exc.ToString(), enumErrorType.ERROR, "btnEliminaRiga_Click");
+                ClsException.GestException(exc.ToString(), enumErrorType.ERRORE, "btnEliminaRiga_Click");
             }
 
             finally
@@ -281,7 +281,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception e)
             {
-                ClsException.GestException(e.ToString(), enumErrorType.ERROR, "AnnullaModifiche");
+                ClsException.GestException(e.ToString(), enumErrorType.ERRORE, "AnnullaModifiche");
             }
         }
         #endregion
@@ -324,7 +324,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception e)
             {
-                ClsException.GestException(e.ToString(), enumErrorType.ERROR, "ImpostazioniGriglia");
+                ClsException.GestException(e.ToString(), enumErrorType.ERRORE, "ImpostazioniGriglia");
             }
         }
         #endregion
@@ -345,7 +345,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception e)
             {
-                ClsException.GestException(e.ToString(), enumErrorType.ERROR, "ReloadGrid");
+                ClsException.GestException(e.ToString(), enumErrorType.ERRORE, "ReloadGrid");
             }
         }
         #endregion        
@@ -380,7 +380,7 @@ namespace TelerikWinFormGriglie
                                 utente.ToLower() == ClsFramework.Login.ToLower())
                             {
                                 // Non puoi toglierti l'amministrazione da te stesso...
-                                ClsException.GestException(enumErrore.E053, enumErrorType.INFO);
+                                ClsException.GestException(enumErrore.E053, enumErrorType.INFORMAZIONE);
                                 // Returns before SetAssociazioneUtenti, so none of the changes in
                                 // the list are saved, not just the admin row.
                                 return false;
@@ -401,7 +401,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception e)
             {
-                ClsException.GestException(e.ToString(), enumErrorType.ERROR, "Salva");
+                ClsException.GestException(e.ToString(), enumErrorType.ERRORE, "Salva");
             }
 
             return false;
@@ -424,7 +424,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception e)
             {
-                ClsException.GestException(e.ToString(), enumErrorType.ERROR, "EliminaRiga");
+                ClsException.GestException(e.ToString(), enumErrorType.ERRORE, "EliminaRiga");
             }
         }
 

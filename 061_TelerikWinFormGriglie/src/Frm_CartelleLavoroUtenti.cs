@@ -49,7 +49,7 @@ namespace TelerikWinFormGriglie
             {
                 // Constructor failures are logged and not rethrown, so the caller still gets a
                 // form, possibly only partly set up.
-                ClsException.GestException(ex.ToString(), enumErrorType.ApplicationThrow, ".ctor");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, ".ctor");
             }
         }
 
@@ -98,7 +98,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.ApplicationThrow, "InitializeDesignComponent");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "InitializeDesignComponent");
             }
             finally
             {
@@ -117,7 +117,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.ApplicationThrow, "btnRipristina_Click");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "btnRipristina_Click");
             }
         }
 
@@ -151,7 +151,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.ApplicationThrow, "btnSalvaEsci_Click");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "btnSalvaEsci_Click");
             }
         }
 
@@ -169,7 +169,7 @@ namespace TelerikWinFormGriglie
                     {
                         // The message goes through the shared error handler. The method then
                         // returns false and nothing is saved.
-                        ClsException.GestException(txtCartellaSorgente.Text + " non esiste", enumErrorType.ApplicationThrow, "ControllaEsistenzaCartelle");
+                        ClsException.GestException(txtCartellaSorgente.Text + " non esiste", enumErrorType.ERRORE, "ControllaEsistenzaCartelle");
                         txtCartellaSorgente.Focus();
                         return false;
                     }
@@ -179,7 +179,7 @@ namespace TelerikWinFormGriglie
                 {
                     if (!ClsGestoreFiles.EsistenzaCartella(txtScollegati.Text, false))
                     {
-                        ClsException.GestException(txtScollegati.Text + " non esiste", enumErrorType.ApplicationThrow, "ControllaEsistenzaCartelle");
+                        ClsException.GestException(txtScollegati.Text + " non esiste", enumErrorType.ERRORE, "ControllaEsistenzaCartelle");
                         txtScollegati.Focus();
                         return false;
                     }
@@ -189,7 +189,7 @@ namespace TelerikWinFormGriglie
                 {
                     if (!ClsGestoreFiles.EsistenzaCartella(txtReindicizzati.Text, false))
                     {
-                        ClsException.GestException(txtReindicizzati.Text + " non esiste", enumErrorType.ApplicationThrow, "ControllaEsistenzaCartelle");
+                        ClsException.GestException(txtReindicizzati.Text + " non esiste", enumErrorType.ERRORE, "ControllaEsistenzaCartelle");
                         txtReindicizzati.Focus();
                         return false;
                     }
@@ -199,7 +199,7 @@ namespace TelerikWinFormGriglie
                 {
                     if (!ClsGestoreFiles.EsistenzaCartella(txtModificati.Text, false))
                     {
-                        ClsException.GestException(txtModificati.Text + " non esiste", enumErrorType.ApplicationThrow, "ControllaEsistenzaCartelle");
+                        ClsException.GestException(txtModificati.Text + " non esiste", enumErrorType.ERRORE, "ControllaEsistenzaCartelle");
                         txtModificati.Focus();
                         return false;
                     }
@@ -209,7 +209,7 @@ namespace TelerikWinFormGriglie
                 {
                     if (!ClsGestoreFiles.EsistenzaCartella(txtBaseLavoro.Text, false))
                     {
-                        ClsException.GestException(txtBaseLavoro.Text + " non esiste", enumErrorType.ApplicationThrow, "ControllaEsistenzaCartelle");
+                        ClsException.GestException(txtBaseLavoro.Text + " non esiste", enumErrorType.ERRORE, "ControllaEsistenzaCartelle");
                         txtBaseLavoro.Focus();
                         return false;
                     }
@@ -219,7 +219,7 @@ namespace TelerikWinFormGriglie
                 {
                     if (!ClsGestoreFiles.EsistenzaCartella(txtSpezzamentoFile.Text, false))
                     {
-                        ClsException.GestException(txtSpezzamentoFile.Text + " non esiste", enumErrorType.ApplicationThrow, "ControllaEsistenzaCartelle");
+                        ClsException.GestException(txtSpezzamentoFile.Text + " non esiste", enumErrorType.ERRORE, "ControllaEsistenzaCartelle");
                         txtSpezzamentoFile.Focus();
                         return false;
                     }
@@ -229,7 +229,7 @@ namespace TelerikWinFormGriglie
                 {
                     if (!ClsGestoreFiles.EsistenzaCartella(txtFileEstratti.Text, false))
                     {
-                        ClsException.GestException(txtFileEstratti.Text + " non esiste", enumErrorType.ApplicationThrow, "ControllaEsistenzaCartelle");
+                        ClsException.GestException(txtFileEstratti.Text + " non esiste", enumErrorType.ERRORE, "ControllaEsistenzaCartelle");
                         txtFileEstratti.Focus();
                         return false;
                     }
@@ -239,7 +239,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.ApplicationThrow, "ControllaEsistenzaCartelle");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "ControllaEsistenzaCartelle");
                 // Any exception during the check counts as a failed check, so nothing is saved.
                 return false;
             }
@@ -266,7 +266,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.ApplicationThrow, "btnCartellaSorgente_Click");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "btnCartellaSorgente_Click");
             }
         }
 
@@ -282,7 +282,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.ApplicationThrow, "btnScollegati_Click");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "btnScollegati_Click");
             }
         }
 
@@ -298,7 +298,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.ApplicationThrow, "btnReindicizzati_Click");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "btnReindicizzati_Click");
             }
         }
 
@@ -314,7 +314,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.ApplicationThrow, "btnModificati_Click");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "btnModificati_Click");
             }
         }
 
@@ -330,7 +330,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.ApplicationThrow, "btnEstratti_Click");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "btnEstratti_Click");
             }
         }
 
@@ -342,7 +342,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.ApplicationThrow, "btnBaseLavoro_Click");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "btnBaseLavoro_Click");
             }
         }
 
@@ -354,7 +354,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.ApplicationThrow, "btnPartenzaSpezzamentoFile_Click");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "btnPartenzaSpezzamentoFile_Click");
             }
         }
 
@@ -381,7 +381,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.ApplicationThrow, "Frm_CartelleLavoroUtenti_Load");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "Frm_CartelleLavoroUtenti_Load");
             }
         }
 
@@ -394,7 +394,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.ApplicationThrow, "Frm_CartelleLavoroUtenti_FormClosed");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "Frm_CartelleLavoroUtenti_FormClosed");
             }
         }
 
@@ -416,7 +416,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.ApplicationThrow, "ImpostaForm");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "ImpostaForm");
             }
         }
 
@@ -439,7 +439,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.ApplicationThrow, "ImpostaForm");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "ImpostaForm");
             }
         }
 
@@ -471,7 +471,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.ApplicationThrow, "btnCopiaImpostazioniDaAltroUtente_Click");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "btnCopiaImpostazioniDaAltroUtente_Click");
             }
         }
 

@@ -64,7 +64,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.critico);
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE);
             }
         }
         public void InitializeDesignComponent()
@@ -98,7 +98,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.critico);
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE);
             }
             finally
             {
@@ -139,7 +139,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.avviso);
+                ClsException.GestException(ex.ToString(), enumErrorType.ATTENZIONE);
             }
 
         }
@@ -152,7 +152,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.avviso);
+                ClsException.GestException(ex.ToString(), enumErrorType.ATTENZIONE);
             }
         }
         private void cmbCategoria_SelectedIndexChanged(object sender, Telerik.WinControls.UI.Data.PositionChangedEventArgs e)
@@ -232,7 +232,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.critico);
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE);
             }
         }
         private void grdCategoria_CellEndEdit(object? sender, Telerik.WinControls.UI.GridViewCellEventArgs e)
@@ -252,7 +252,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.critico);
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE);
             }
         }
         private void grdCategoria_RowValidating(object? sender, Telerik.WinControls.UI.RowValidatingEventArgs e)
@@ -327,7 +327,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.critico);
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE);
             }
         }
         private void grdCategoria_CellValidating(object? sender, Telerik.WinControls.UI.CellValidatingEventArgs e)
@@ -366,7 +366,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.critico);
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE);
             }
         }
         private void grdCategoria_CellFormatting(object? sender, CellFormattingEventArgs e)
@@ -419,7 +419,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.critico);
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE);
             }
         }
         private void SpostaCampo(enumDirezioni direzione)
@@ -463,7 +463,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.critico);
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE);
             }
             finally
             {
@@ -493,7 +493,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.critico);
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE);
             }
         }
         private void SvuotaClsCategoria(bool bDuplica)
@@ -593,7 +593,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.critico);
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE);
             }
         }
         /// <summary>
@@ -622,7 +622,7 @@ namespace TelerikWinFormGriglie
                 {
                     if (txtNomeCategoria.Text == null || txtNomeCategoria.Text.Equals(string.Empty))
                     {
-                        ClsException.GestException(enumErrore.ErroreCampoRequisito, enumErrorType.avviso);
+                        ClsException.GestException(enumErrore.ErroreCampoRequisito, enumErrorType.ATTENZIONE);
                         return false;
                     }
                     filtro = txtNomeCategoria.Text;
@@ -631,7 +631,7 @@ namespace TelerikWinFormGriglie
                 {
                     if (cmbCategoria.SelectedItem.Text == null || cmbCategoria.SelectedItem.Text.Equals(string.Empty))
                     {
-                        ClsException.GestException(enumErrore.ErroreCampoRequisito, enumErrorType.critico);
+                        ClsException.GestException(enumErrore.ErroreCampoRequisito, enumErrorType.ERRORE);
                         return false;
                     }
                     filtro = cmbCategoria.SelectedItem.Text;
@@ -697,7 +697,7 @@ namespace TelerikWinFormGriglie
                 // At least one field row is required before a category can be saved.
                 if (this.grdCategoria.Rows.Count <= 0)
                 {
-                    ClsException.GestException("Per proseguire occorre specificare almeno un campo per la categoria corrente.", enumErrorType.avviso);
+                    ClsException.GestException("Per proseguire occorre specificare almeno un campo per la categoria corrente.", enumErrorType.ATTENZIONE);
                     return false;
                 }
                 // The grid, not the current CorpoCAT, is what gets saved: the body is rebuilt from
@@ -732,7 +732,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.critico);
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE);
                 return false;
             }
         }
@@ -758,7 +758,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.critico);
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE);
                 return null;
             }
         }
@@ -784,7 +784,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.critico);
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE);
                 return null;
             }
         }
@@ -823,7 +823,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.critico);
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE);
                 return null;
             }
         }
@@ -876,7 +876,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.critico);
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE);
             }
             return false;
         }
@@ -889,7 +889,7 @@ namespace TelerikWinFormGriglie
                 {
                     if (cmbCategoria.SelectedItem == null || cmbCategoria.SelectedItem.Value.ToString() == "")
                     {
-                        ClsException.GestException(enumErrore.SelezionareUnaCategoriaPerProsecutoOperazione, enumErrorType.loggato);
+                        ClsException.GestException(enumErrore.SelezionareUnaCategoriaPerProsecutoOperazione, enumErrorType.ERRORE);
                         return;
                     }
                 }
@@ -915,7 +915,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException("Si è verificata la seguente eccezione nella routine di lancio form per impostare i diritti ditta associati alla tabella base attuale:" + ex.ToString(), enumErrorType.critico);
+                ClsException.GestException("Si è verificata la seguente eccezione nella routine di lancio form per impostare i diritti ditta associati alla tabella base attuale:" + ex.ToString(), enumErrorType.ERRORE);
             }
         }
         public void ImpostaDirittiGruppo()
@@ -926,7 +926,7 @@ namespace TelerikWinFormGriglie
                 {
                     if (cmbCategoria.SelectedItem == null || cmbCategoria.SelectedItem.Value.ToString() == "")
                     {
-                        ClsException.GestException(enumErrore.SelezionareUnaCategoriaPerProsecutoOperazione, enumErrorType.avviso);
+                        ClsException.GestException(enumErrore.SelezionareUnaCategoriaPerProsecutoOperazione, enumErrorType.ATTENZIONE);
                         return;
                     }
                 }
@@ -951,7 +951,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.critico);
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE);
             }
         }
         public bool SalvaModificaCategoria()
@@ -998,7 +998,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.critico);
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE);
             }
             return false;
         }
@@ -1028,7 +1028,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.critico);
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE);
             }
         }
         public void GestioneWatermark()
@@ -1039,7 +1039,7 @@ namespace TelerikWinFormGriglie
                 {
                     if (cmbCategoria.SelectedItem == null || cmbCategoria.SelectedItem.Value.ToString() == "")
                     {
-                        ClsException.GestException(enumErrore.SelezionareUnaCategoriaPerProsecutoOperazione, enumErrorType.loggato);
+                        ClsException.GestException(enumErrore.SelezionareUnaCategoriaPerProsecutoOperazione, enumErrorType.ERRORE);
                         return;
                     }
                 }
@@ -1047,7 +1047,7 @@ namespace TelerikWinFormGriglie
                 // Watermarks require a saved category.
                 if (this.bIsNuovo)
                 {
-                    ClsException.GestException(enumErrore.OperazioneNonDisponibilePerNuovaCategoria, enumErrorType.avviso);
+                    ClsException.GestException(enumErrore.OperazioneNonDisponibilePerNuovaCategoria, enumErrorType.ATTENZIONE);
                     return;
                 }
                 frmGestioneWatermark frm = new frmGestioneWatermark(clsCat);
@@ -1057,7 +1057,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex, enumErrorType.critico);
+                ClsException.GestException(ex, enumErrorType.ERRORE);
             }
         }
 
@@ -1071,7 +1071,7 @@ namespace TelerikWinFormGriglie
             {
                 if (cmbCategoria.SelectedItem == null || cmbCategoria.SelectedItem.Value.ToString() == "")
                 {
-                    ClsException.GestException(enumErrore.SpecificareGruppoPerProsecutoOperazione, enumErrorType.avviso);//"Specificare un gruppo per procedere con l'operazione richiesta."
+                    ClsException.GestException(enumErrore.SpecificareGruppoPerProsecutoOperazione, enumErrorType.ATTENZIONE);//"Specificare un gruppo per procedere con l'operazione richiesta."
                     return;
                 }
             }
@@ -1093,7 +1093,7 @@ namespace TelerikWinFormGriglie
             {
                 if (cmbCategoria.SelectedItem == null || cmbCategoria.SelectedItem.Value.ToString() == "")
                 {
-                    ClsException.GestException(enumErrore.SpecificareGruppoPerProsecutoOperazione, enumErrorType.avviso);//"Specificare un gruppo per procedere con l'operazione richiesta."
+                    ClsException.GestException(enumErrore.SpecificareGruppoPerProsecutoOperazione, enumErrorType.ATTENZIONE);//"Specificare un gruppo per procedere con l'operazione richiesta."
                     return;
                 }
             }
@@ -1129,7 +1129,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.critico);
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE);
             }
         }
         private void btnSalva_Click(object? sender, EventArgs e)
@@ -1138,7 +1138,7 @@ namespace TelerikWinFormGriglie
             {
                 if (cmbCategoria.SelectedItem == null || cmbCategoria.SelectedItem.Value.ToString() == "")
                 {
-                    ClsException.GestException(enumErrore.SelezionareUnaCategoriaPerProsecutoOperazione, enumErrorType.loggato);
+                    ClsException.GestException(enumErrore.SelezionareUnaCategoriaPerProsecutoOperazione, enumErrorType.ERRORE);
                     return;
                 }
             }
@@ -1155,7 +1155,7 @@ namespace TelerikWinFormGriglie
                 {
                     if (SalvaModificaCategoria())
                     {
-                        ClsException.GestException(enumErrore.OperazioneEseguitaCorrettamente, enumErrorType.loggato);
+                        ClsException.GestException(enumErrore.OperazioneEseguitaCorrettamente, enumErrorType.ERRORE);
                         ReloadComboCategoria();
                     }
                 }
@@ -1220,7 +1220,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.critico);
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE);
             }
         }
         private void btnDirittiGruppo_Click(object? sender, EventArgs e)
@@ -1232,7 +1232,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.critico);
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE);
             }
             finally
             {
@@ -1248,7 +1248,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.critico);
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE);
             }
             finally
             {
@@ -1264,7 +1264,7 @@ namespace TelerikWinFormGriglie
                 {
                     if (cmbCategoria.SelectedItem == null || cmbCategoria.SelectedItem.Value.ToString() == "")
                     {
-                        ClsException.GestException(enumErrore.SelezionareUnaCategoriaPerProsecutoOperazione, enumErrorType.avviso);
+                        ClsException.GestException(enumErrore.SelezionareUnaCategoriaPerProsecutoOperazione, enumErrorType.ATTENZIONE);
                         return;
                     }
                 }
@@ -1272,7 +1272,7 @@ namespace TelerikWinFormGriglie
                 // Barcode mapping requires a saved category.
                 if (bIsNuovo)
                 {
-                    ClsException.GestException(enumErrore.SalvareCategoriaCorrentePerProsecutoModifiche, enumErrorType.avviso);
+                    ClsException.GestException(enumErrore.SalvareCategoriaCorrentePerProsecutoModifiche, enumErrorType.ATTENZIONE);
                     return;
                 }
                 Frm_MappaturaBarcode frm = new Frm_MappaturaBarcode();
@@ -1288,7 +1288,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.critico);
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE);
             }
         }
 
@@ -1299,7 +1299,7 @@ namespace TelerikWinFormGriglie
             {
                 if (cmbCategoria.SelectedItem == null || cmbCategoria.SelectedItem.Value.ToString() == "")
                 {
-                    ClsException.GestException(enumErrore.SelezionareUnaCategoriaPerProsecutoOperazione, enumErrorType.avviso);
+                    ClsException.GestException(enumErrore.SelezionareUnaCategoriaPerProsecutoOperazione, enumErrorType.ATTENZIONE);
                     return;
                 }
             }
@@ -1326,21 +1326,21 @@ namespace TelerikWinFormGriglie
                         if (clsCat.EliminaCategoria(bEliminaArchiviStorici, bEliminaIterAssociato, bEliminaDocumentiArchiviati))
                         {
                             //OPERAZIONE EFFETTUATA CON SUCCESSO
-                            ClsException.GestException(enumErrore.OperazioneEffettuataConSuccesso, enumErrorType.loggato);
+                            ClsException.GestException(enumErrore.OperazioneEffettuataConSuccesso, enumErrorType.ERRORE);
                             AbilitaGestioneModificaCategoria();
                             ReloadComboCategoria();
                         }
                         else
                         {
                             //Effettuare un'altra operazione prima di eliminare questa categoria
-                            ClsException.GestException(enumErrore.EffettuareUnAltraOperazione, enumErrorType.avviso);
+                            ClsException.GestException(enumErrore.EffettuareUnAltraOperazione, enumErrorType.ATTENZIONE);
                         }
                     }
                 }
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.critico);
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE);
             }
         }
         private void chkRinomina_ToggleStateChanged(object sender, Telerik.WinControls.UI.StateChangedEventArgs args)
@@ -1367,13 +1367,13 @@ namespace TelerikWinFormGriglie
                 {
                     if (cmbCategoria.SelectedItem == null || cmbCategoria.SelectedItem.Value.ToString() == "")
                     {
-                        ClsException.GestException(enumErrore.SelezionareUnaCategoriaPerProsecutoOperazione, enumErrorType.avviso);
+                        ClsException.GestException(enumErrore.SelezionareUnaCategoriaPerProsecutoOperazione, enumErrorType.ATTENZIONE);
                         return;
                     }
                 }
                 if (this.bIsNuovo)
                 {
-                    ClsException.GestException(enumErrore.OperazioneNonDisponibilePerNuovaCategoria, enumErrorType.avviso);
+                    ClsException.GestException(enumErrore.OperazioneNonDisponibilePerNuovaCategoria, enumErrorType.ATTENZIONE);
                 }
                 else
                 {
@@ -1391,13 +1391,13 @@ namespace TelerikWinFormGriglie
                     }
                     else
                     {
-                        ClsException.GestException(enumErrore.ErroreNonGestito, enumErrorType.avviso);
+                        ClsException.GestException(enumErrore.ErroreNonGestito, enumErrorType.ATTENZIONE);
                     }
                 }
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.critico);
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE);
             }
         }
 
@@ -1409,14 +1409,14 @@ namespace TelerikWinFormGriglie
                 {
                     if (cmbCategoria.SelectedItem == null || cmbCategoria.SelectedItem.Value.ToString() == "")
                     {
-                        ClsException.GestException(enumErrore.SpecificareGruppoPerProsecutoOperazione, enumErrorType.avviso);//"Specificare un gruppo per procedere con l'operazione richiesta."
+                        ClsException.GestException(enumErrore.SpecificareGruppoPerProsecutoOperazione, enumErrorType.ATTENZIONE);//"Specificare un gruppo per procedere con l'operazione richiesta."
                         return;
                     }
                 }
 
                 if (this.bIsNuovo)
                 {
-                    ClsException.GestException(enumErrore.SalvareCategoriaCorrentePerProsecutoModifiche, enumErrorType.avviso);
+                    ClsException.GestException(enumErrore.SalvareCategoriaCorrentePerProsecutoModifiche, enumErrorType.ATTENZIONE);
                     return;
                 }
                 Frm_UtenteGruppiVisibilita frm = new Frm_UtenteGruppiVisibilita(iCodiceCategoria);
@@ -1431,7 +1431,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.critico);
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE);
             }
         }
         private void btnGestioneCampiTabellaBase_Click(object? sender, EventArgs e)
@@ -1442,7 +1442,7 @@ namespace TelerikWinFormGriglie
                 {
                     if (cmbCategoria.SelectedItem == null || cmbCategoria.SelectedItem.Value.ToString() == "")
                     {
-                        ClsException.GestException(enumErrore.SelezionareUnaCategoriaPerProsecutoOperazione, enumErrorType.loggato);
+                        ClsException.GestException(enumErrore.SelezionareUnaCategoriaPerProsecutoOperazione, enumErrorType.ERRORE);
                         return;
                     }
                 }
@@ -1492,7 +1492,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.critico);
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE);
             }
         }
         private void btnGestioneCampiPersonalizzati_Click(object? sender, EventArgs e)
@@ -1503,7 +1503,7 @@ namespace TelerikWinFormGriglie
                 {
                     if (cmbCategoria.SelectedItem == null || cmbCategoria.SelectedItem.Value.ToString() == "")
                     {
-                        ClsException.GestException(enumErrore.SelezionareUnaCategoriaPerProsecutoOperazione, enumErrorType.avviso);
+                        ClsException.GestException(enumErrore.SelezionareUnaCategoriaPerProsecutoOperazione, enumErrorType.ATTENZIONE);
                         return;
                     }
                 }
@@ -1532,7 +1532,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.critico);
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE);
             }
         }
 
@@ -1544,14 +1544,14 @@ namespace TelerikWinFormGriglie
                 {
                     if (cmbCategoria.SelectedItem == null || cmbCategoria.SelectedItem.Value.ToString() == "")
                     {
-                        ClsException.GestException(enumErrore.SpecificareGruppoPerProsecutoOperazione, enumErrorType.loggato);//"Specificare un gruppo per procedere con l'operazione richiesta."
+                        ClsException.GestException(enumErrore.SpecificareGruppoPerProsecutoOperazione, enumErrorType.ERRORE);//"Specificare un gruppo per procedere con l'operazione richiesta."
                         return;
                     }
                 }
                 // The base-table association requires a saved category code.
                 if (this.bIsNuovo)
                 {
-                    ClsException.GestException(enumErrore.SalvareCategoriaCorrentePerProsecutoModifiche, enumErrorType.loggato);
+                    ClsException.GestException(enumErrore.SalvareCategoriaCorrentePerProsecutoModifiche, enumErrorType.ERRORE);
                     return;
                 }
                 frmCategoriaTabBase frm = new frmCategoriaTabBase();
@@ -1562,7 +1562,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.critico);
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE);
             }
         }
 
@@ -1621,7 +1621,7 @@ namespace TelerikWinFormGriglie
                     // In edit mode only one field can be deleted at a time.
                     if (this.grdCategoria.SelectedRows.Count > 1)
                     {
-                        ClsException.GestException(enumErrore.ImpossibileEliminareDatiGruppiPerCategoria, enumErrorType.avviso);
+                        ClsException.GestException(enumErrore.ImpossibileEliminareDatiGruppiPerCategoria, enumErrorType.ATTENZIONE);
                         return;
                     }
                     if ((ClsMessaggioCustom.show(enumErrore.DesiderateEliminareRigheSelezionate, MessageBoxButtonsBF.OKCancel).Equals(DialogResultBF.OK)))
@@ -1658,7 +1658,7 @@ namespace TelerikWinFormGriglie
 
                                     if (bCampoSistema)
                                     {
-                                        ClsException.GestException(enumErrore.ImpossibileEliminareCampiSistema, enumErrorType.critico);
+                                        ClsException.GestException(enumErrore.ImpossibileEliminareCampiSistema, enumErrorType.ERRORE);
                                     }
                                 }
                             }
@@ -1671,7 +1671,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.critico);
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE);
             }
         }
 
@@ -1695,7 +1695,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.critico);
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE);
             }
             finally
             {
@@ -1869,7 +1869,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.critico);
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE);
                 return false;
             }
         }

@@ -1,5 +1,3 @@
-using Lanveren.BusinessFile.BF_Std.Utility;
-using Lanveren.BusinessFile.GestoreBF.Utility;
 using Telerik.WinControls;
 using Telerik.WinControls.Data;
 using Telerik.WinControls.UI;
@@ -188,7 +186,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.DB_ERRORE_GENERICO, "NuovaRiga");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "NuovaRiga");
             }
         }
         #endregion
@@ -248,7 +246,7 @@ namespace TelerikWinFormGriglie
             }   
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.DB_ERRORE_GENERICO, "Salva");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "Salva");
             }
 
             return bFlagFatto;
@@ -302,7 +300,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.DB_ERRORE_GENERICO, "SalvaRighe");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "SalvaRighe");
             }
 
             return bFlagFatto;
@@ -350,7 +348,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.DB_ERRORE_GENERICO, "ReloadGrids");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "ReloadGrids");
             }
         }
 
@@ -424,7 +422,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.DB_ERRORE_GENERICO, "ValorizzaDataSource");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "ValorizzaDataSource");
             }
 
         }//Fine metodo ValorizzaDataSource
@@ -515,7 +513,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.DB_ERRORE_GENERICO, "grd_CellBeginEdit");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "grd_CellBeginEdit");
             }
         }
 
@@ -558,7 +556,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.DB_ERRORE_GENERICO, "ImpostazioniGrigliaBusConnessione");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "ImpostazioniGrigliaBusConnessione");
             }
         }
 
@@ -596,7 +594,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.DB_ERRORE_GENERICO, "AnnullaModifiche");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "AnnullaModifiche");
             }
         }
 
@@ -640,7 +638,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.INFORMATION, "EliminaRigheSelezionate");
+                ClsException.GestException(ex.ToString(), enumErrorType.INFORMAZIONE, "EliminaRigheSelezionate");
 
             }
         }
@@ -741,7 +739,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.INFORMATION, "ValorizzaByRecordGriglia");
+                ClsException.GestException(ex.ToString(), enumErrorType.INFORMAZIONE, "ValorizzaByRecordGriglia");
                 return clsBusConnessioni;
             }
         }
@@ -779,7 +777,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.INFORMATION, "Frm_ConnessioneGestionale_Load");
+                ClsException.GestException(ex.ToString(), enumErrorType.INFORMAZIONE, "Frm_ConnessioneGestionale_Load");
 
 
             }
@@ -799,7 +797,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.INFORMATION, "Frm_ConnessioneGestionale_FormClosed");
+                ClsException.GestException(ex.ToString(), enumErrorType.INFORMAZIONE, "Frm_ConnessioneGestionale_FormClosed");
             }
         }
 
@@ -848,7 +846,7 @@ namespace TelerikWinFormGriglie
             }
             catch ( Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.DB_ERRORE_GENERICO, "InitializeDesignComponent");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "InitializeDesignComponent");
             }
             finally
             {
@@ -865,13 +863,13 @@ namespace TelerikWinFormGriglie
                 // message is shown.
                 if (this.grdDatabaseBusiness.IsInEditMode)
                 {
-                    ClsException.GestException(enumErrore.DATA_NOT_SAVED, enumErrorType.INFORMATION);
+                    ClsException.GestException(enumErrore.DATA_NOT_SAVED, enumErrorType.INFORMAZIONE);
                     return;
                 }
 
                 if (this.grdDatabaseBusiness.SelectedRows.Count != 1)
                 {
-                    ClsException.GestException(enumErrore.SELECT_ONLY_ONE_ROW, enumErrorType.INFORMATION);
+                    ClsException.GestException(enumErrore.SELECT_ONLY_ONE_ROW, enumErrorType.INFORMAZIONE);
                     return;
                 }
 
@@ -884,22 +882,22 @@ namespace TelerikWinFormGriglie
                 // row is rejected here.
                 if (clsConn == null)
                 {
-                    ClsException.GestException(enumErrore.MSG_NO_DATABASE, enumErrorType.ALERT);
+                    ClsException.GestException(enumErrore.MSG_NO_DATABASE, enumErrorType.ATTENZIONE);
                     return;
                 }
                 
                 if (clsBusCon.CreaCollegamentiDatabaseBusiness(strDataBaseCreaColl) == true)
                 {
-                    ClsException.GestException(enumErrore.MSG_IMPORT_USER_SUCCESS, enumErrorType.ALERT);
+                    ClsException.GestException(enumErrore.MSG_IMPORT_USER_SUCCESS, enumErrorType.ATTENZIONE);
                 }
                 else
                 {
-                    ClsException.GestException(enumErrore.MSG_IMPORT_USER_FAIL, enumErrorType.DB_ERRORE_GENERICO);
+                    ClsException.GestException(enumErrore.MSG_IMPORT_USER_FAIL, enumErrorType.ERRORE);
                 }
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.DB_ERRORE_GENERICO, "CreaCollegamenti");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "CreaCollegamenti");
             }
         }
 
@@ -909,25 +907,25 @@ namespace TelerikWinFormGriglie
             {
                 if (this.grdDatabaseArcProc.IsInEditMode)
                 {
-                    ClsException.GestException(enumErrore.MSG_DATA_NOT_SAVED, enumErrorType.INFORMATION);
+                    ClsException.GestException(enumErrore.MSG_DATA_NOT_SAVED, enumErrorType.INFORMAZIONE);
                     return;
                 }
 
                 if (this.grdDatabaseArcProc.SelectedRows.Count != 1)
                 {
-                    ClsException.GestException(enumErrore.MSG_SELECT_ONLY_ONE_ROW, enumErrorType.INFORMATION);
+                    ClsException.GestException(enumErrore.MSG_SELECT_ONLY_ONE_ROW, enumErrorType.INFORMAZIONE);
                     return;
                 }
 
                 // A null key and an empty key are both reported as a selection problem.
                 if (this.grdDatabaseArcProc.SelectedRows[0].Cells["AziendaBusiness"].Value == null)
                 {
-                    ClsException.GestException(enumErrore.MSG_SELECT_ONLY_ONE_ROW, enumErrorType.INFORMATION);
+                    ClsException.GestException(enumErrore.MSG_SELECT_ONLY_ONE_ROW, enumErrorType.INFORMAZIONE);
                     return;
                 }
                 if (string.IsNullOrEmpty(this.grdDatabaseArcProc.SelectedRows[0].Cells["AziendaBusiness"].Value.ToString()))
                 {
-                    ClsException.GestException(enumErrore.MSG_SELECT_ONLY_ONE_ROW, enumErrorType.DB_ERRORE_GENERICO);
+                    ClsException.GestException(enumErrore.MSG_SELECT_ONLY_ONE_ROW, enumErrorType.ERRORE);
                     return;
                 }
 
@@ -946,11 +944,11 @@ namespace TelerikWinFormGriglie
                     string strCodAzeUtenti = this.grdDatabaseArcProc.SelectedRows[0].Cells["AziendaBusiness"].Value.ToString();
                     if (clsOperat.ImportUtenti(strCodAzeUtenti, strUtenteSel) == true)
                     {
-                        ClsException.GestException(enumErrore.MSG_IMPORT_USER_SUCCESS, enumErrorType.ALERT);
+                        ClsException.GestException(enumErrore.MSG_IMPORT_USER_SUCCESS, enumErrorType.ATTENZIONE);
                     }
                     else
                     {
-                        ClsException.GestException(enumErrore.MSG_IMPORT_USER_FAIL, enumErrorType.DB_ERRORE_GENERICO);
+                        ClsException.GestException(enumErrore.MSG_IMPORT_USER_FAIL, enumErrorType.ERRORE);
                     }
                 }
                 else
@@ -961,7 +959,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.DB_ERRORE_GENERICO, "ImportUtenti");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "ImportUtenti");
             }
         }
 
@@ -990,7 +988,7 @@ namespace TelerikWinFormGriglie
 
             if (grid.SelectedRows.Count != 1)
             {
-                ClsException.GestException(enumErrore.SELECT_ONLY_ONE_ROW, enumErrorType.INFORMATION);
+                ClsException.GestException(enumErrore.SELECT_ONLY_ONE_ROW, enumErrorType.INFORMAZIONE);
                 return;
             }
 
@@ -999,7 +997,7 @@ namespace TelerikWinFormGriglie
             bool boolGestitaPwd = false;
             if(clsconntemp.TestConnessione(ref boolGestitaPwd) == true)
             {
-                ClsException.GestException(enumErrore.MSG_CONNECT_DB_SUCCESS, enumErrorType.ALERT);
+                ClsException.GestException(enumErrore.MSG_CONNECT_DB_SUCCESS, enumErrorType.ATTENZIONE);
             }
             else
             {
@@ -1007,11 +1005,11 @@ namespace TelerikWinFormGriglie
                 // authentication message, and true gives the generic connection failure.
                 if (boolGestitaPwd == false)
                 {
-                    ClsException.GestException(enumErrore.MSG_CONNECT_DB_MANCATAUTENTICAZIONE, enumErrorType.DB_ERRORE_GENERICO);
+                    ClsException.GestException(enumErrore.MSG_CONNECT_DB_MANCATAUTENTICAZIONE, enumErrorType.ERRORE);
                 }
                 else
                 {
-                    ClsException.GestException(enumErrore.MSG_CONNECT_DB_FAIL, enumErrorType.INFORMATION);
+                    ClsException.GestException(enumErrore.MSG_CONNECT_DB_FAIL, enumErrorType.INFORMAZIONE);
                 }
             }
             }
@@ -1019,7 +1017,7 @@ namespace TelerikWinFormGriglie
             {
                 // Any exception is reported as ERROR_GENERIC_ROLLBACK, and its detail is
                 // discarded.
-                ClsException.GestException(enumErrore.ERROR_GENERIC_ROLLBACK, enumErrorType.DB_ERRORE_GENERICO);
+                ClsException.GestException(enumErrore.ERROR_GENERIC_ROLLBACK, enumErrorType.ERRORE);
             }
 
         }
@@ -1113,13 +1111,13 @@ namespace TelerikWinFormGriglie
             {
                 if (this.grdDatabaseBusiness.IsInEditMode)
                 {
-                    ClsException.GestException(enumErrore.DATA_NOT_SAVED, enumErrorType.INFORMATION);
+                    ClsException.GestException(enumErrore.DATA_NOT_SAVED, enumErrorType.INFORMAZIONE);
                     return;
                 }
 
                 if (this.grdDatabaseBusiness.SelectedRows.Count != 1)
                 {
-                    ClsException.GestException(enumErrore.SELECT_ONLY_ONE_ROW, enumErrorType.INFORMATION);
+                    ClsException.GestException(enumErrore.SELECT_ONLY_ONE_ROW, enumErrorType.INFORMAZIONE);
                     return;
                 }
 
@@ -1134,7 +1132,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.DB_ERRORE_GENERICO, "btnAggiornaBusiness_Click");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "btnAggiornaBusiness_Click");
             }
         }
 
@@ -1145,25 +1143,25 @@ namespace TelerikWinFormGriglie
                 radMenu1.Focus();
                 if (this.grdDatabaseArcProc.IsInEditMode)
                 {
-                    ClsException.GestException(enumErrore.MSG_DATA_NOT_SAVED, enumErrorType.INFORMATION);
+                    ClsException.GestException(enumErrore.MSG_DATA_NOT_SAVED, enumErrorType.INFORMAZIONE);
                     return;
                 }
 
                 if (this.grdDatabaseArcProc.SelectedRows.Count != 1)
                 {
-                    ClsException.GestException(enumErrore.MSG_SELECT_ONLY_ONE_ROW, enumErrorType.INFORMATION);
+                    ClsException.GestException(enumErrore.MSG_SELECT_ONLY_ONE_ROW, enumErrorType.INFORMAZIONE);
                     return;
                 }
 
                 ClsBusConnessioni clsConnessioni = new ClsBusConnessioni();
                 if (this.grdDatabaseArcProc.SelectedRows[0].Cells["AziendaBusiness"].Value == null)
                 {
-                    ClsException.GestException(enumErrore.MSG_SELECT_ONLY_ONE_ROW, enumErrorType.INFORMATION);
+                    ClsException.GestException(enumErrore.MSG_SELECT_ONLY_ONE_ROW, enumErrorType.INFORMAZIONE);
                     return;
                 }
                 if (string.IsNullOrEmpty(this.grdDatabaseArcProc.SelectedRows[0].Cells["AziendaBusiness"].Value.ToString()))
                 {
-                    ClsException.GestException(enumErrore.MSG_SELECT_ONLY_ONE_ROW, enumErrorType.INFORMATION);
+                    ClsException.GestException(enumErrore.MSG_SELECT_ONLY_ONE_ROW, enumErrorType.INFORMAZIONE);
                     return;
                 }
 
@@ -1186,16 +1184,16 @@ namespace TelerikWinFormGriglie
                 // passed as false, and aux is filled by reference but not read afterwards.
                 if (clsConnessioni.AggiornamentoBusiness(strDataBaseAggiorna, bSendToServer, true, ref aux) == true)
                 {
-                    ClsException.GestException(enumErrore.MSG_AGG_OK_G, enumErrorType.ALERT);
+                    ClsException.GestException(enumErrore.MSG_AGG_OK_G, enumErrorType.ATTENZIONE);
                 }
                 else
                 {
-                    ClsException.GestException(enumErrore.MSG_AGG_KO_GANDNOTRANS, enumErrorType.DB_ERRORE_GENERICO);
+                    ClsException.GestException(enumErrore.MSG_AGG_KO_GANDNOTRANS, enumErrorType.ERRORE);
                 }
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.DB_ERRORE_GENERICO, "btnAggiornaArcProc_Click");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "btnAggiornaArcProc_Click");
             }
         }
 

@@ -78,7 +78,7 @@ namespace TelerikWinFormGriglie
             {
                 // Errors are reported, not rethrown, so the caller still gets a form that may be
                 // only partly set up.
-                ClsException.GestException(ex.ToString(), enumErrorType.errFatal, ".ctor");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, ".ctor");
             }
         }
         #endregion constructor
@@ -108,7 +108,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.errFatal, "InitializeDesignComponent");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "InitializeDesignComponent");
             }
             finally
             {
@@ -139,7 +139,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.errFatal, "Frm_DirittiGruppi_FormClosed");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "Frm_DirittiGruppi_FormClosed");
             }
         }
 
@@ -171,7 +171,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.errFatal, "Frm_DirittiGruppo_Load");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "Frm_DirittiGruppo_Load");
 
             }
         }
@@ -195,7 +195,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.errFatal, "btnSalva_Click");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "btnSalva_Click");
             }
             finally
             {
@@ -217,7 +217,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.errFatal, "rdmRipristina_Click");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "rdmRipristina_Click");
             }
             finally
             {
@@ -335,7 +335,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.errFatal, "ImpostazioniGriglia");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "ImpostazioniGriglia");
             }
         }
 
@@ -364,7 +364,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.errFatal, "Salva");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "Salva");
             }
         }
 
@@ -404,7 +404,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.errFatal, "ReloadGrid");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "ReloadGrid");
             }
         }
 
@@ -478,7 +478,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.errFatal, "GetListaGruppiByGrid");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetListaGruppiByGrid");
                 return null;
             }
         }

@@ -275,7 +275,7 @@ namespace TelerikWinFormGriglie
             {
                 // Errors during construction are shown and not rethrown, so the caller still gets
                 // a form instance.
-                ClsException.GestException(ex.Message, enumErrorType.Messagebox, MethodBase.GetCurrentMethod().Name);
+                ClsException.GestException(ex.Message, enumErrorType.INFORMAZIONE, MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -313,7 +313,7 @@ namespace TelerikWinFormGriglie
 
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Messagebox, MethodBase.GetCurrentMethod().Name);
+                ClsException.GestException(ex.ToString(), enumErrorType.INFORMAZIONE, MethodBase.GetCurrentMethod().Name);
             }
             finally
             {
@@ -330,7 +330,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Messagebox, MethodBase.GetCurrentMethod().Name);
+                ClsException.GestException(ex.ToString(), enumErrorType.INFORMAZIONE, MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -400,7 +400,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Messagebox, MethodBase.GetCurrentMethod().Name);
+                ClsException.GestException(ex.ToString(), enumErrorType.INFORMAZIONE, MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -520,7 +520,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Messagebox, MethodBase.GetCurrentMethod().Name);
+                ClsException.GestException(ex.ToString(), enumErrorType.INFORMAZIONE, MethodBase.GetCurrentMethod().Name);
             }
             finally
             {
@@ -581,7 +581,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Messagebox, MethodBase.GetCurrentMethod().Name);
+                ClsException.GestException(ex.ToString(), enumErrorType.INFORMAZIONE, MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -743,7 +743,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Messagebox, MethodBase.GetCurrentMethod().Name);
+                ClsException.GestException(ex.ToString(), enumErrorType.INFORMAZIONE, MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -779,7 +779,7 @@ namespace TelerikWinFormGriglie
                     if (!retVal)
                     {
                         //il metodo mi restituisce un msg
-                        ClsException.GestException(motivazione, enumErrorType.Messagebox, MethodBase.GetCurrentMethod().Name);
+                        ClsException.GestException(motivazione, enumErrorType.INFORMAZIONE, MethodBase.GetCurrentMethod().Name);
                     }
                 }
                 else if (provenienzaChiamata == enumProvenienzaChiamataMascheraDirittiAnagrafeCategorie.DitteDaTabellebase)
@@ -800,7 +800,7 @@ namespace TelerikWinFormGriglie
                     if (!retVal)
                     {
                         //il metodo mi restituisce un msg
-                        ClsException.GestException(motivazione, enumErrorType.Messagebox, MethodBase.GetCurrentMethod().Name);
+                        ClsException.GestException(motivazione, enumErrorType.INFORMAZIONE, MethodBase.GetCurrentMethod().Name);
                     }
                 }
 
@@ -812,7 +812,7 @@ namespace TelerikWinFormGriglie
                     if (!ClsDirittiGruppi.SetDirittiGruppoDaGruppo(listaDirittiGruppi, identificatoreTipologia, codGruppo))
                     {
                         //il metodo mi restituisce un msg
-                        ClsException.GestException(motivazione, enumErrorType.Messagebox, MethodBase.GetCurrentMethod().Name);
+                        ClsException.GestException(motivazione, enumErrorType.INFORMAZIONE, MethodBase.GetCurrentMethod().Name);
                     }
                 }
                 else if (provenienzaChiamata == enumProvenienzaChiamataMascheraDirittiAnagrafeCategorie.Ditte)
@@ -823,13 +823,13 @@ namespace TelerikWinFormGriglie
                     if (!ClsDirittiDitta.SetDirittiDittaDaDitta(listaDirittiDitta, identificatoreTipologia, codDitta, ref motivazione))
                     {
                         //il metodo mi restituisce un msg
-                        ClsException.GestException(motivazione, enumErrorType.Messagebox, MethodBase.GetCurrentMethod().Name);
+                        ClsException.GestException(motivazione, enumErrorType.INFORMAZIONE, MethodBase.GetCurrentMethod().Name);
                     }
                 }
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Messagebox, MethodBase.GetCurrentMethod().Name);
+                ClsException.GestException(ex.ToString(), enumErrorType.INFORMAZIONE, MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -862,7 +862,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Messagebox, MethodBase.GetCurrentMethod().Name);
+                ClsException.GestException(ex.ToString(), enumErrorType.INFORMAZIONE, MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -981,7 +981,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Messagebox, MethodBase.GetCurrentMethod().Name);
+                ClsException.GestException(ex.ToString(), enumErrorType.INFORMAZIONE, MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -1017,7 +1017,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Messagebox, MethodBase.GetCurrentMethod().Name);
+                ClsException.GestException(ex.ToString(), enumErrorType.INFORMAZIONE, MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -1054,7 +1054,7 @@ namespace TelerikWinFormGriglie
 
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Messagebox, MethodBase.GetCurrentMethod().Name);
+                ClsException.GestException(ex.ToString(), enumErrorType.INFORMAZIONE, MethodBase.GetCurrentMethod().Name);
                 return null;
             }
         }
@@ -1087,7 +1087,7 @@ namespace TelerikWinFormGriglie
 
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Messagebox, MethodBase.GetCurrentMethod().Name);
+                ClsException.GestException(ex.ToString(), enumErrorType.INFORMAZIONE, MethodBase.GetCurrentMethod().Name);
                 return null;
             }
         }
@@ -1114,7 +1114,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Messagebox, MethodBase.GetCurrentMethod().Name);
+                ClsException.GestException(ex.ToString(), enumErrorType.INFORMAZIONE, MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -1243,7 +1243,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Messagebox, MethodBase.GetCurrentMethod().Name);
+                ClsException.GestException(ex.ToString(), enumErrorType.INFORMAZIONE, MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -1296,7 +1296,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Messagebox, MethodBase.GetCurrentMethod().Name);
+                ClsException.GestException(ex.ToString(), enumErrorType.INFORMAZIONE, MethodBase.GetCurrentMethod().Name);
             }
         }
 

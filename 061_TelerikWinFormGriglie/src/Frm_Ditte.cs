@@ -57,7 +57,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception e)
             {
-                ClsException.GestException("Eccezione nel caricamento della form:" + Environment.NewLine + e.ToString(), enumErrorType.Error, ".ctor");
+                ClsException.GestException("Eccezione nel caricamento della form:" + Environment.NewLine + e.ToString(), enumErrorType.ERRORE, ".ctor");
             }
         }
 
@@ -80,7 +80,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception e)
             {
-                ClsException.GestException(e.ToString(), enumErrorType.Error, "InitializeDesignComponent");
+                ClsException.GestException(e.ToString(), enumErrorType.ERRORE, "InitializeDesignComponent");
             }
             finally
             {
@@ -101,7 +101,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception se)
             {
-                ClsException.GestException(se.ToString(), enumErrorType.Error, "Frm_Ditte_FormClosed");
+                ClsException.GestException(se.ToString(), enumErrorType.ERRORE, "Frm_Ditte_FormClosed");
             }
         }
 
@@ -129,7 +129,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception se)
             {
-                ClsException.GestException(se.ToString(), enumErrorType.Error, "Frm_Ditte_Load");
+                ClsException.GestException(se.ToString(), enumErrorType.ERRORE, "Frm_Ditte_Load");
             }
         }
 
@@ -162,7 +162,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception se)
             {
-                ClsException.GestException("Errore in nuova riga:" + Environment.NewLine + se.ToString(), enumErrorType.Error, "btnNuovaRiga_Click");
+                ClsException.GestException("Errore in nuova riga:" + Environment.NewLine + se.ToString(), enumErrorType.ERRORE, "btnNuovaRiga_Click");
             }
         }
 
@@ -178,12 +178,12 @@ namespace TelerikWinFormGriglie
                 this.grd.Columns[0].IsCurrent = true;
                 if (SalvaRiga(this.grd.CurrentRow))
                 {
-                    ClsException.GestException(enumErrore.SALVATAGGIOOK, enumErrorType.Information);
+                    ClsException.GestException(enumErrore.SALVATAGGIOOK, enumErrorType.INFORMAZIONE);
                 }
             }
             catch (Exception se)
             {
-                ClsException.GestException(se.ToString(), enumErrorType.Error, "btnSalvaRiga_Click");
+                ClsException.GestException(se.ToString(), enumErrorType.ERRORE, "btnSalvaRiga_Click");
             }
             finally
             {
@@ -200,7 +200,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception se)
             {
-                ClsException.GestException(se.ToString(), enumErrorType.Error, "btnRipristina_Click");
+                ClsException.GestException(se.ToString(), enumErrorType.ERRORE, "btnRipristina_Click");
             }
         }
 
@@ -212,7 +212,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception se)
             {
-                ClsException.GestException(se.ToString(), enumErrorType.Error, "btnEliminaRiga_Click");
+                ClsException.GestException(se.ToString(), enumErrorType.ERRORE, "btnEliminaRiga_Click");
             }
         }
 
@@ -239,13 +239,13 @@ namespace TelerikWinFormGriglie
                     }
                     else
                     {
-                        ClsException.GestException(messaggioErrore, enumErrorType.Error, "btnAssociaAnagDittaImpInf_Click");
+                        ClsException.GestException(messaggioErrore, enumErrorType.ERRORE, "btnAssociaAnagDittaImpInf_Click");
                     }
                 }
             }
             catch (Exception se)
             {
-                ClsException.GestException(se.ToString(), enumErrorType.Error, "btnAssociaAnagDittaImpInf_Click");
+                ClsException.GestException(se.ToString(), enumErrorType.ERRORE, "btnAssociaAnagDittaImpInf_Click");
             }
         }
 
@@ -257,7 +257,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception se)
             {
-                ClsException.GestException(se.ToString(), enumErrorType.Error, "btnDirittiTabellaBase_Click");
+                ClsException.GestException(se.ToString(), enumErrorType.ERRORE, "btnDirittiTabellaBase_Click");
             }
         }
 
@@ -269,7 +269,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception se)
             {
-                ClsException.GestException(se.ToString(), enumErrorType.Error, "btnDirittiCategoria_Click");
+                ClsException.GestException(se.ToString(), enumErrorType.ERRORE, "btnDirittiCategoria_Click");
             }
         }
 
@@ -281,7 +281,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception se)
             {
-                ClsException.GestException(se.ToString(), enumErrorType.Error, "btnDirittiGruppi_Click");
+                ClsException.GestException(se.ToString(), enumErrorType.ERRORE, "btnDirittiGruppi_Click");
             }
         }
 
@@ -304,7 +304,7 @@ namespace TelerikWinFormGriglie
                 if (!SalvaRiga(this.grd.CurrentRow))
                 {
                     result = false;
-                    ClsException.GestException(enumErrore.SALVADITTAANTEPERMODIFICADIRITTI, enumErrorType.Error);
+                    ClsException.GestException(enumErrore.SALVADITTAANTEPERMODIFICADIRITTI, enumErrorType.ERRORE);
                 }
                 else
                 {
@@ -322,7 +322,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception se)
             {
-                ClsException.GestException("Si è verificata la seguente eccezione nella routine di lancio form impostazione diritti gruppo su tabella di base, categorie o fascicoli:" + Environment.NewLine + se.ToString(), enumErrorType.Error, "ImpostaDirittiGruppi_Ditte");
+                ClsException.GestException("Si è verificata la seguente eccezione nella routine di lancio form impostazione diritti gruppo su tabella di base, categorie o fascicoli:" + Environment.NewLine + se.ToString(), enumErrorType.ERRORE, "ImpostaDirittiGruppi_Ditte");
             }
             return result;
         }
@@ -344,7 +344,7 @@ namespace TelerikWinFormGriglie
                 if (!SalvaRiga(this.grd.CurrentRow))
                 {
                     result = false;
-                    ClsException.GestException(enumErrore.SALVADITTAANTEPERMODIFICADIRITTI, enumErrorType.Error);
+                    ClsException.GestException(enumErrore.SALVADITTAANTEPERMODIFICADIRITTI, enumErrorType.ERRORE);
                 }
                 else
                 {
@@ -377,7 +377,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception se)
             {
-                ClsException.GestException("Si è verificata la seguente eccezione nella routine di lancio form impostazione diritti gruppo su tabella di base, categorie o fascicoli:" + Environment.NewLine + se.ToString(), enumErrorType.Error, "ImpostaDirittiTabellaBase_Categorie");
+                ClsException.GestException("Si è verificata la seguente eccezione nella routine di lancio form impostazione diritti gruppo su tabella di base, categorie o fascicoli:" + Environment.NewLine + se.ToString(), enumErrorType.ERRORE, "ImpostaDirittiTabellaBase_Categorie");
             }
             return result;
         }
@@ -392,7 +392,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception se)
             {
-                ClsException.GestException("Errore in impostazione griglia" + se.ToString(), enumErrorType.Error, "ImpostazioniGriglia");
+                ClsException.GestException("Errore in impostazione griglia" + se.ToString(), enumErrorType.ERRORE, "ImpostazioniGriglia");
             }
         }
 
@@ -423,7 +423,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception se)
             {
-                ClsException.GestException(se.ToString(), enumErrorType.Error, "ReloadGrid");
+                ClsException.GestException(se.ToString(), enumErrorType.ERRORE, "ReloadGrid");
             }
         }
 
@@ -474,7 +474,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception se)
             {
-                ClsException.GestException(se.ToString(), enumErrorType.Error, "SalvaRiga");
+                ClsException.GestException(se.ToString(), enumErrorType.ERRORE, "SalvaRiga");
                 result = false;
             }
             return result;
@@ -495,7 +495,7 @@ namespace TelerikWinFormGriglie
                     ClsBusDitte byDittaBed = ClsBusDitte.GetByDittaBed(this.grd.CurrentRow.Cells["Codice"].Value);
                     if (byDittaBed != null)
                     {
-                        ClsException.GestException(enumErrore.IMPOSSIBILECANCELLAREDITTASUAZIENDA, enumErrorType.Warning, new string[]
+                        ClsException.GestException(enumErrore.IMPOSSIBILECANCELLAREDITTASUAZIENDA, enumErrorType.ATTENZIONE, new string[]
 						{
 							byDittaBed.AziendaBusiness
 						});
@@ -539,7 +539,7 @@ namespace TelerikWinFormGriglie
                                 }
                                 else
                                 {
-                                    ClsException.GestException(enumErrore.ERRORECANCELLAZIONEDITTA, enumErrorType.Error);
+                                    ClsException.GestException(enumErrore.ERRORECANCELLAZIONEDITTA, enumErrorType.ERRORE);
                                 }
                             }
                             else
@@ -552,7 +552,7 @@ namespace TelerikWinFormGriglie
                 }
                 else
                 {
-                    ClsException.GestException(enumErrore.CANCELLADITTAEMPTY, enumErrorType.Error);
+                    ClsException.GestException(enumErrore.CANCELLADITTAEMPTY, enumErrorType.ERRORE);
                 }
             }
             // This runs after every path except the linked-company refusal, including when nothing
@@ -601,7 +601,7 @@ namespace TelerikWinFormGriglie
                     if ((e.Row is GridViewNewRowInfo) && ((e.Row.Cells["Codice"].Value == null) || e.Row.Cells["Codice"].Value.Equals(string.Empty)))
                     {
                         e.Cancel = true;
-                        ClsException.GestException(enumErrore.COMPILACAMPOCODICE, enumErrorType.Warning);
+                        ClsException.GestException(enumErrore.COMPILACAMPOCODICE, enumErrorType.ATTENZIONE);
                         return;
                     }
                     if (e.Row is GridViewNewRowInfo)
@@ -609,7 +609,7 @@ namespace TelerikWinFormGriglie
                         if ((e.Row.Cells["Descrizione"].Value == null) || e.Row.Cells["Descrizione"].Value.Equals(string.Empty))
                         {
                             e.Cancel = true;
-                            ClsException.GestException(enumErrore.COMPILACAMPODESCRIZIONE, enumErrorType.Warning);
+                            ClsException.GestException(enumErrore.COMPILACAMPODESCRIZIONE, enumErrorType.ATTENZIONE);
                             e.Row.Cells["Descrizione"].BeginEdit();
                         }
                     }
@@ -633,7 +633,7 @@ namespace TelerikWinFormGriglie
                 // and reopens the editor.
                 if (((e.Column != null) && e.Column.FieldName.Equals("Codice")) && ((e.Row.Cells["Codice"].Value != null) && !(e.Row.Cells["Codice"].Value.ToString() == string.Empty) && e.Row.Cells["Codice"].Value.ToString().Length > 15))
                 {
-                    ClsException.GestException(enumErrore.DIMENSIONEMASSIMACAMPO, enumErrorType.Warning);
+                    ClsException.GestException(enumErrore.DIMENSIONEMASSIMACAMPO, enumErrorType.ATTENZIONE);
                     e.Row.ErrorText = clsErrori.GetErrorDescription(Lanveren.BusinessObject.Utilities.Utility.enumErrore.DIMENSIONEMASSIMACAMPO, new string[0]);
                     e.Row.Cells["Codice"].BeginEdit();
                 }
@@ -644,7 +644,7 @@ namespace TelerikWinFormGriglie
                     {
                         if (ditta.IsEsistente(this.lstDitte))
                         {
-                            ClsException.GestException("Codice esistente.", enumErrorType.Warning, "grd_CellValidated");
+                            ClsException.GestException("Codice esistente.", enumErrorType.ATTENZIONE, "grd_CellValidated");
                             e.Row.ErrorText = "Codice esistente.";
                             e.Row.Cells["Codice"].Value = string.Empty;
                             e.Row.Cells["Codice"].BeginEdit();
@@ -652,7 +652,7 @@ namespace TelerikWinFormGriglie
                     }
                     else if ((e.Row != null) && ditta.IsEsistente(this.lstDitte))
                     {
-                        ClsException.GestException(enumErrore.CODICEESISTENTE, enumErrorType.Warning);
+                        ClsException.GestException(enumErrore.CODICEESISTENTE, enumErrorType.ATTENZIONE);
                         e.Row.ErrorText = clsErrori.GetErrorDescription(Lanveren.BusinessObject.Utilities.Utility.enumErrore.CODICEESISTENTE, new string[0]);
                         e.Row.Cells["Codice"].BeginEdit();
                     }
@@ -664,7 +664,7 @@ namespace TelerikWinFormGriglie
                     {
                         if (ditta.IsEsistente(this.lstDitte))
                         {
-                            ClsException.GestException(enumErrore.DESCRIZIONEESISTENTE, enumErrorType.Warning);
+                            ClsException.GestException(enumErrore.DESCRIZIONEESISTENTE, enumErrorType.ATTENZIONE);
                             e.Row.ErrorText = clsErrori.GetErrorDescription(Lanveren.BusinessObject.Utilities.Utility.enumErrore.DESCRIZIONEESISTENTE, new string[0]);
                             e.Row.Cells["Descrizione"].BeginEdit();
                             return;
@@ -672,7 +672,7 @@ namespace TelerikWinFormGriglie
                     }
                     else if ((e.Row != null) && ditta.IsEsistente(this.lstDitte))
                     {
-                        ClsException.GestException(enumErrore.DESCRIZIONEESISTENTE, enumErrorType.Warning);
+                        ClsException.GestException(enumErrore.DESCRIZIONEESISTENTE, enumErrorType.ATTENZIONE);
                         e.Row.ErrorText = clsErrori.GetErrorDescription(Lanveren.BusinessObject.Utilities.Utility.enumErrore.DESCRIZIONEESISTENTE, new string[0]);
                         e.Row.Cells["Descrizione"].BeginEdit();
                     }

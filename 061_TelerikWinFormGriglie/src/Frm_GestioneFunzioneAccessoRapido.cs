@@ -2,10 +2,9 @@ using System;
 using System.Linq;
 using System.Windows.Forms;
 using Lanveren.BusinessObject.GestoreFramework;
-using Lanveren.BusinessObject.TelerikHelper;
 using Lanveren.BusinessObject.Utilities;
 using Telerik.WinControls.UI;
-using static Lanveren.BusinessObject.Utilities.Utility;
+using Lanveren.BusinessObject.Utilities.Utility;
 
 namespace TelerikWinFormGriglie
 {
@@ -33,7 +32,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), (Utility.enumErrorType)enumErrorType.Exception, ".ctor");
+                ClsException.GestException(ex.ToString(), (Utility.enumErrorType)enumErrorType.ERRORE, ".ctor");
             }
         }
 
@@ -56,7 +55,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), (Utility.enumErrorType)enumErrorType.Exception, "btnChiudi_Click");
+                ClsException.GestException(ex.ToString(), (Utility.enumErrorType)enumErrorType.ERRORE, "btnChiudi_Click");
             }
             finally
             {
@@ -79,7 +78,7 @@ namespace TelerikWinFormGriglie
                 // controllo max 10 funzioni di accesso Rapido
                 if (this.lstViewFunzioniAccessoRapido.CheckedItems.Count() > 10)
                 {
-                    ClsException.GestException(enumErrore.MAX10FUNZACCRAPID, enumErrorType.Alert);
+                    ClsException.GestException(enumErrore.MAX10FUNZACCRAPID, enumErrorType.ATTENZIONE);
                     return;
                 }
                 // Shared by every call below; the failing call fills it with its message.
@@ -87,7 +86,7 @@ namespace TelerikWinFormGriglie
                 //1. Cancello tutte le funzioni utente accesso rapido
                 if (!Cls_FW_UtenteFunzioneAccessoRapido.DeleteAll(ref messaggioErrore))
                 {
-                    ClsException.GestException(messaggioErrore, (Utility.enumErrorType)enumErrorType.Exception, "btnSalva_Click");
+                    ClsException.GestException(messaggioErrore, (Utility.enumErrorType)enumErrorType.ERRORE, "btnSalva_Click");
                     return;
                 }
                 //2. Per ogni funzione di accesso rapido, inserisco le funzioni checkate. 
@@ -97,7 +96,7 @@ namespace TelerikWinFormGriglie
                     // DataSource must hold only objects of that type.
                     if (!((Cls_FW_UtenteFunzioneAccessoRapido)clsFunz.DataBoundItem).Insert(ref messaggioErrore))
                     {
-                        ClsException.GestException(messaggioErrore, (Utility.enumErrorType)enumErrorType.Exception, "btnSalva_Click");
+                        ClsException.GestException(messaggioErrore, (Utility.enumErrorType)enumErrorType.ERRORE, "btnSalva_Click");
                         return;
                     }
                 }
@@ -105,7 +104,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), (Utility.enumErrorType)enumErrorType.Exception, "btnSalva_Click");
+                ClsException.GestException(ex.ToString(), (Utility.enumErrorType)enumErrorType.ERRORE, "btnSalva_Click");
             }
             finally
             {
@@ -137,7 +136,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Exception, "Frm_GestioneFunzioneAccessoRapido_Load");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "Frm_GestioneFunzioneAccessoRapido_Load");
             }
         }
 
@@ -155,7 +154,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Exception, "Frm_GestioneFunzioneAccessoRapido_FormClosed");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "Frm_GestioneFunzioneAccessoRapido_FormClosed");
             }
         }
         #endregion
@@ -224,7 +223,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), (Utility.enumErrorType)enumErrorType.Exception, "GetVisibilita");
+                ClsException.GestException(ex.ToString(), (Utility.enumErrorType)enumErrorType.ERRORE, "GetVisibilita");
             }
             finally
             {
@@ -270,7 +269,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), (Utility.enumErrorType)enumErrorType.Exception, "CaricaGridViewFunzioniUtente");
+                ClsException.GestException(ex.ToString(), (Utility.enumErrorType)enumErrorType.ERRORE, "CaricaGridViewFunzioniUtente");
             }
             finally
             {

@@ -58,7 +58,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.SYSTEM_EXCEPTION, ".ctor");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, ".ctor");
             }
         }
 
@@ -76,7 +76,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.SYSTEM_EXCEPTION, "btnSalva_Click");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "btnSalva_Click");
             }
             finally
             {
@@ -97,7 +97,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.SYSTEM_EXCEPTION, "btnRipristinaRiga_Click");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "btnRipristinaRiga_Click");
             }
             finally
             {
@@ -129,7 +129,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.SYSTEM_EXCEPTION, "Frm_GestioneLingua_Load");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "Frm_GestioneLingua_Load");
             }
         }
         /// <summary>
@@ -148,7 +148,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.SYSTEM_EXCEPTION, "Frm_GestioneLingua_FormClosed");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "Frm_GestioneLingua_FormClosed");
             }
         }
         /// <summary>
@@ -165,7 +165,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.SYSTEM_EXCEPTION, "btnChiudi_Click");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "btnChiudi_Click");
             }
             finally
             {
@@ -244,7 +244,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.SYSTEM_EXCEPTION, "InitializeDesignComponent");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "InitializeDesignComponent");
             }
             finally
             {
@@ -282,7 +282,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.SYSTEM_EXCEPTION, "InizializzaBinding");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "InizializzaBinding");
             }
             finally
             {
@@ -321,7 +321,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.SYSTEM_EXCEPTION, "Save");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "Save");
             }
             finally
             {
@@ -364,7 +364,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.SYSTEM_EXCEPTION, "Cancel");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "Cancel");
             }
             finally
             {

@@ -47,7 +47,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex, enumErrorType.SHOW_ERR);
+                ClsException.GestException(ex, enumErrorType.ERRORE);
             }
         }
 
@@ -72,7 +72,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex, enumErrorType.SHOW_ERR);
+                ClsException.GestException(ex, enumErrorType.ERRORE);
             }
             finally
             {
@@ -94,7 +94,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException("Errore in chiusura form: " + Environment.NewLine + ex.ToString(), enumErrorType.SHOW_ERR);
+                ClsException.GestException("Errore in chiusura form: " + Environment.NewLine + ex.ToString(), enumErrorType.ERRORE);
             }
         }
 
@@ -121,7 +121,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.SHOW_ERR);
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE);
             }
         }
 
@@ -140,7 +140,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.SHOW_ERR);
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE);
             }
         }
 
@@ -157,7 +157,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.SHOW_ERR);
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE);
             }
         }
 
@@ -192,7 +192,7 @@ namespace TelerikWinFormGriglie
                     gruppoCorrente = ClsGruppi.GetByPk(codGruppoCorrente);
                     if (gruppoCorrente == null)
                     {
-                        ClsException.GestException(enumErrore._572, enumErrorType.WARNING_MSG_ERR);
+                        ClsException.GestException(enumErrore._572, enumErrorType.ERRORE);
                         return;
                     }
                     AssociazioneUtentiAlGruppo();
@@ -201,13 +201,13 @@ namespace TelerikWinFormGriglie
                 {
                     if (strErrore != string.Empty)
                     {
-                        ClsException.GestException(strErrore, enumErrorType.SHOW_ERR);
+                        ClsException.GestException(strErrore, enumErrorType.ERRORE);
                     }
                 }
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.SHOW_ERR);
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE);
             }
         }
 
@@ -224,7 +224,7 @@ namespace TelerikWinFormGriglie
                     gruppoCorrente = ClsGruppi.GetByPk(codGruppoCorrente);
                     if (gruppoCorrente == null)
                     {
-                        ClsException.GestException(enumErrore._572, enumErrorType.WARNING_MSG_ERR);
+                        ClsException.GestException(enumErrore._572, enumErrorType.ERRORE);
                         return;
                     }
 
@@ -232,12 +232,12 @@ namespace TelerikWinFormGriglie
                 }
                 else
                 {
-                    ClsException.GestException(strErrore, enumErrorType.SHOW_ERR);
+                    ClsException.GestException(strErrore, enumErrorType.ERRORE);
                 }
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.SHOW_ERR);
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE);
             }
         }
 
@@ -251,19 +251,19 @@ namespace TelerikWinFormGriglie
                     gruppoCorrente = ClsGruppi.GetByPk(codGruppoCorrente);
                     if (gruppoCorrente == null)
                     {
-                        ClsException.GestException(enumErrore._572, enumErrorType.WARNING_MSG_ERR);
+                        ClsException.GestException(enumErrore._572, enumErrorType.ERRORE);
                         return;
                     }
                     ImpostaDirittiGruppo(ClsStrutture.enumOggettiPerDiritti.CATEGORIE);
                 }
                 else
                 {
-                    ClsException.GestException(strErrore, enumErrorType.SHOW_ERR);
+                    ClsException.GestException(strErrore, enumErrorType.ERRORE);
                 }
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.SHOW_ERR);
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE);
             }
         }
 
@@ -277,7 +277,7 @@ namespace TelerikWinFormGriglie
                     gruppoCorrente = ClsGruppi.GetByPk(codGruppoCorrente);
                     if (gruppoCorrente == null)
                     {
-                        ClsException.GestException(enumErrore._572, enumErrorType.WARNING_MSG_ERR);
+                        ClsException.GestException(enumErrore._572, enumErrorType.ERRORE);
                         return;
                     }
                     ImpostaDirittiGruppo(ClsStrutture.enumOggettiPerDiritti.TABELLA_BASE);
@@ -286,13 +286,13 @@ namespace TelerikWinFormGriglie
                 {
                     if (strErrore != string.Empty)
                     {
-                        ClsException.GestException(strErrore, enumErrorType.SHOW_ERR);
+                        ClsException.GestException(strErrore, enumErrorType.ERRORE);
                     }
                 }
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.SHOW_ERR);
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE);
             }
         }
 
@@ -306,7 +306,7 @@ namespace TelerikWinFormGriglie
                     gruppoCorrente = ClsGruppi.GetByPk(codGruppoCorrente);
                     if (gruppoCorrente == null)
                     {
-                        ClsException.GestException(enumErrore._572, enumErrorType.WARNING_MSG_ERR);
+                        ClsException.GestException(enumErrore._572, enumErrorType.ERRORE);
                         return;
                     }
                     ImpostaDirittiGruppo(ClsStrutture.enumOggettiPerDiritti.FASCICOLI);
@@ -315,13 +315,13 @@ namespace TelerikWinFormGriglie
                 {
                     if (strErrore != string.Empty)
                     {
-                        ClsException.GestException(strErrore, enumErrorType.SHOW_ERR);
+                        ClsException.GestException(strErrore, enumErrorType.ERRORE);
                     }
                 }
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.SHOW_ERR);
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE);
             }
         }
 
@@ -341,12 +341,12 @@ namespace TelerikWinFormGriglie
                 }
                 else
                 {
-                    ClsException.GestException(strErrore, enumErrorType.SHOW_ERR);
+                    ClsException.GestException(strErrore, enumErrorType.ERRORE);
                 }
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.SHOW_ERR);
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE);
             }
         }
 
@@ -360,7 +360,7 @@ namespace TelerikWinFormGriglie
                     gruppoCorrente = ClsGruppi.GetByPk(codGruppoCorrente);
                     if (gruppoCorrente == null)
                     {
-                        ClsException.GestException(enumErrore._572, enumErrorType.WARNING_MSG_ERR);
+                        ClsException.GestException(enumErrore._572, enumErrorType.ERRORE);
                         return;
                     }
 
@@ -370,13 +370,13 @@ namespace TelerikWinFormGriglie
                 {
                     if (strErrore != string.Empty)
                     {
-                        ClsException.GestException(strErrore, enumErrorType.SHOW_ERR);
+                        ClsException.GestException(strErrore, enumErrorType.ERRORE);
                     }
                 }
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.SHOW_ERR);
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE);
             }
         }
 
@@ -390,25 +390,25 @@ namespace TelerikWinFormGriglie
                     gruppoCorrente = ClsGruppi.GetByPk(codGruppoCorrente);
                     if (gruppoCorrente == null)
                     {
-                        ClsException.GestException(enumErrore._572, enumErrorType.WARNING_MSG_ERR);
+                        ClsException.GestException(enumErrore._572, enumErrorType.ERRORE);
                         return;
                     }
                     if (!CopiaImpostazioniDaAltroGruppo())
                     {
                         if (strErrore != string.Empty)
                         {
-                            ClsException.GestException(strErrore, enumErrorType.SHOW_ERR);
+                            ClsException.GestException(strErrore, enumErrorType.ERRORE);
                         }
                     }
                 }
                 else
                 {
-                    ClsException.GestException(strErrore, enumErrorType.SHOW_ERR);
+                    ClsException.GestException(strErrore, enumErrorType.ERRORE);
                 }
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.SHOW_ERR);
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE);
             }
         }
         #endregion
@@ -469,7 +469,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.SHOW_ERR);
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE);
             }
             return lsb;
         }
@@ -493,7 +493,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.SHOW_ERR);
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE);
             }
         }
 
@@ -528,11 +528,11 @@ namespace TelerikWinFormGriglie
                         //copia impostazioni
                         if (!ClsCopiaImpostazioniGruppo.CopiaImpostazioniGruppo(lstDirittiGruppiDitta, lstDirittiGruppi, lstTipiFileGestiti, gruppoCorrente.CodGruppo))
                         {
-                            ClsException.GestException(enumErrore._2031, enumErrorType.SHOW_ERR);
+                            ClsException.GestException(enumErrore._2031, enumErrorType.ERRORE);
                         }
                         else
                         {
-                            ClsException.GestException(enumErrore._1317, enumErrorType.MESS_INFO);
+                            ClsException.GestException(enumErrore._1317, enumErrorType.INFORMAZIONE);
                             blnReturn = true;
                         }
                     }
@@ -542,7 +542,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.SHOW_ERR);
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE);
             }
             return blnReturn;
         }
@@ -589,7 +589,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.SHOW_ERR);
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE);
             }
             return blnReturn;
         }
@@ -615,7 +615,7 @@ namespace TelerikWinFormGriglie
 
                 if (grd.CurrentRow != null && grd.CurrentRow.Cells["IsAmministratore"].Value != null && Convert.ToBoolean(grd.CurrentRow.Cells["IsAmministratore"].Value))
                 {
-                    ClsException.GestException(enumErrore._1351, enumErrorType.SHOW_ERR);
+                    ClsException.GestException(enumErrore._1351, enumErrorType.ERRORE);
                 }
                 else
                 {
@@ -630,7 +630,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.SHOW_ERR);
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE);
             }
             return blnReturn;
         }
@@ -658,12 +658,12 @@ namespace TelerikWinFormGriglie
 
                 if (grd.CurrentRow != null && grd.CurrentRow.Cells["IsAmministratore"].Value != null && Convert.ToBoolean(grd.CurrentRow.Cells["IsAmministratore"].Value))
                 {
-                    ClsException.GestException(enumErrore._1351, enumErrorType.SHOW_ERR);
+                    ClsException.GestException(enumErrore._1351, enumErrorType.ERRORE);
                 }
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.SHOW_ERR);
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE);
             }
             return blnReturn;
         }
@@ -704,7 +704,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.SHOW_ERR);
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE);
             }
         }
 
@@ -741,7 +741,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.SHOW_ERR);
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE);
                 bErr = false;
             }
             return bErr;
@@ -770,23 +770,23 @@ namespace TelerikWinFormGriglie
                     }
                     else
                     {
-                        ClsException.GestException(enumErrore._2086, enumErrorType.SHOW_ERR);
+                        ClsException.GestException(enumErrore._2086, enumErrorType.ERRORE);
                         return;
                     }
                 }
                 else
                 {
-                    ClsException.GestException(enumErrore._1063, enumErrorType.SHOW_ERR);
+                    ClsException.GestException(enumErrore._1063, enumErrorType.ERRORE);
                     return;
                 }
             }
             else if (grd.SelectedRows.Count == 0)
             {
-                ClsException.GestException(enumErrore._303, enumErrorType.WARNING_MSG_ERR);
+                ClsException.GestException(enumErrore._303, enumErrorType.ERRORE);
             }
             else
             {
-                ClsException.GestException(enumErrore._1214, enumErrorType.WARNING_MSG_ERR);
+                ClsException.GestException(enumErrore._1214, enumErrorType.ERRORE);
             }
         }
 
@@ -815,7 +815,7 @@ namespace TelerikWinFormGriglie
                 // method still returns true.
                 if (grd.CurrentRow != null && grd.CurrentRow.Cells["IsAmministratore"].Value != null && Convert.ToBoolean(grd.CurrentRow.Cells["IsAmministratore"].Value))
                 {
-                    ClsException.GestException(enumErrore._860, enumErrorType.SHOW_ERR);
+                    ClsException.GestException(enumErrore._860, enumErrorType.ERRORE);
                 }
                 else
                 {
@@ -851,7 +851,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.SHOW_ERR);
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE);
             }
             return blnReturn;
         }

@@ -44,7 +44,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Error, ".ctor");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, ".ctor");
             }
         }
         #endregion
@@ -63,7 +63,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Error, "InitializeDesignComponent");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "InitializeDesignComponent");
 
             }
             finally
@@ -116,7 +116,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Error, "grd_CellClick");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "grd_CellClick");
             }
         }
 
@@ -209,7 +209,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Error, "grd_CellValidating");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "grd_CellValidating");
             }
         }
 
@@ -276,7 +276,7 @@ namespace TelerikWinFormGriglie
                                                     bAnnullaModifiche = true;
                                                     e.Cancel = true;
                                                     e.Row.ErrorText += clsErrori.GetErrorDescription(enumErrore.Errore1193);
-                                                    ClsException.GestException(enumErrore.Errore1193, enumErrorType.Error);
+                                                    ClsException.GestException(enumErrore.Errore1193, enumErrorType.ERRORE);
                                                     break;
                                                 }
                                             }
@@ -296,7 +296,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Error, "grd_RowValidating");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "grd_RowValidating");
             }
         }
 
@@ -366,7 +366,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Error, "GetListaCorpoCategoriaByGridViewRows");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetListaCorpoCategoriaByGridViewRows");
                 return null;
             }
         }
@@ -429,7 +429,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Error, "GetCorpoCategoriaByInterfaccia");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetCorpoCategoriaByInterfaccia");
                 return null;
             }
         }
@@ -517,7 +517,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Error, "ImpostazioniGrigliaCategoria");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "ImpostazioniGrigliaCategoria");
             }
         }
 
@@ -553,7 +553,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Error, "AnnullaModifiche");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "AnnullaModifiche");
 
             }
         }
@@ -580,7 +580,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Error, "Salva");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "Salva");
             }
             return false;
         }
@@ -609,7 +609,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Error, "btnNuovoCampo_Click");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "btnNuovoCampo_Click");
             }
             finally
             {
@@ -642,7 +642,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Error, "btnRipristinaCampo_Click");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "btnRipristinaCampo_Click");
             }
             finally
             {
@@ -760,7 +760,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Error, "ValorizzaDataSource");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "ValorizzaDataSource");
             }
         }
         #endregion
@@ -787,7 +787,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Error, "Frm_InserCampiExtraCategoria_Load");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "Frm_InserCampiExtraCategoria_Load");
 
             }
         }
@@ -803,7 +803,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Error, "Frm_InserCampiExtraCategoria_FormClosed");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "Frm_InserCampiExtraCategoria_FormClosed");
             }
         }
         #endregion

@@ -62,7 +62,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.Critico, ".ctor");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, ".ctor");
             }
         }
         /// <summary>
@@ -85,7 +85,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.Critico, "InitializeDesignComponent");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, "InitializeDesignComponent");
             }
             finally
             {
@@ -194,7 +194,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.Critico, "btnSalva_Click");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, "btnSalva_Click");
             }
         }
         /// <summary>
@@ -216,7 +216,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.Critico, "btnNuovo_Click");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, "btnNuovo_Click");
             }
         }
         /// <summary>
@@ -266,7 +266,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.Critico, "btnRipristina_Click");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, "btnRipristina_Click");
             }
         }
         /// <summary>
@@ -353,7 +353,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.Critico, "btnEsci_Click");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, "btnEsci_Click");
             }
         }
         #endregion
@@ -387,7 +387,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.Critico, "VerificaCambiamenti");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, "VerificaCambiamenti");
                 return true;
             }
         }
@@ -436,7 +436,7 @@ namespace TelerikWinFormGriglie
                         {
                             AbilitaInserimentoNuovaMappatura();
                         }
-                        Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore.SUCCESSO_OPERAZIONE_1, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.Allarme);
+                        Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore.SUCCESSO_OPERAZIONE_1, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ATTENZIONE);
                         LoadCombo();
                         return true;
                     }
@@ -445,7 +445,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.Critico, "EliminaMappatura");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, "EliminaMappatura");
                 return false;
             }
         }
@@ -478,14 +478,14 @@ namespace TelerikWinFormGriglie
                 // its mappings, not just this one.
                 if (categoriaCorrente.ValidaMappatureBarcode())
                 {
-                    Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore.SUCCESSO_OPERAZIONE_0, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.Allarme, new string[] { this.mappaturacorrente.TestaMappaBarcode?.Descrizione });
+                    Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore.SUCCESSO_OPERAZIONE_0, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ATTENZIONE, new string[] { this.mappaturacorrente.TestaMappaBarcode?.Descrizione });
                     return true;
                 }
                 return false;
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.Critico, "Salva");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, "Salva");
                 return false;
             }
         }
@@ -532,7 +532,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.Critico, "GetByInterfaccia");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, "GetByInterfaccia");
                 // On failure null is returned, and the callers that collect rows add it to their
                 // list as it is.
                 return null;
@@ -564,7 +564,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.Critico, "GetByCls");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, "GetByCls");
                 return null;
             }
         }
@@ -587,7 +587,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.Critico, "EliminaRiga");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, "EliminaRiga");
                 return false;
             }
         }
@@ -605,7 +605,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.Critico, "ReloadGrid");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, "ReloadGrid");
             }
         }
         /// <summary>
@@ -673,7 +673,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.Critico, "ValorizzaDataSource");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, "ValorizzaDataSource");
             }
         }
         /// <summary>
@@ -708,7 +708,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.Critico, "ImpostazioniGriglia");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, "ImpostazioniGriglia");
             }
         }
         #endregion
@@ -734,7 +734,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.Critico, "AbilitaInserimentoNuovaMappatura");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, "AbilitaInserimentoNuovaMappatura");
             }
         }
         /// <summary>
@@ -756,7 +756,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.Critico, "AbilitaModificaMappatureEsistenti");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, "AbilitaModificaMappatureEsistenti");
             }
         }
         #endregion
@@ -794,7 +794,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.Critico, "grd_CellValueChanged");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, "grd_CellValueChanged");
             }
         }
         /// <summary>
@@ -828,7 +828,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.Critico, "grd_CellValidating");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, "grd_CellValidating");
             }
         }
         /// <summary>
@@ -888,7 +888,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.Critico, "grd_RowValidating");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, "grd_RowValidating");
             }
         }
 
@@ -942,7 +942,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.Critico, "cmbTestaMappatura_SelectedIndexChanged");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, "cmbTestaMappatura_SelectedIndexChanged");
             }
         }
         #endregion
@@ -956,7 +956,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.Critico, "Frm_MappaturaBarcode_FormClosed");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, "Frm_MappaturaBarcode_FormClosed");
             }
         }
 
@@ -980,7 +980,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.Critico, "Frm_MappaturaBarcode_Load");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, "Frm_MappaturaBarcode_Load");
                 return;
             }
         }
@@ -1016,13 +1016,13 @@ namespace TelerikWinFormGriglie
                     }
                     catch
                     {
-                        Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore.LUNGHEZZA_0_MAGGIORE_LUNGHEZZA_BARCODE, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.Critico, new string[] { corpo.Lunghezza.ToString() });
+                        Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore.LUNGHEZZA_0_MAGGIORE_LUNGHEZZA_BARCODE, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, new string[] { corpo.Lunghezza.ToString() });
                         // Rows after the failing one get no extracted text. The success message
                         // below is still shown.
                         break;
                     }
                 }
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore.SUCCESSO_OPERAZIONE_2, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.Allarme);
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore.SUCCESSO_OPERAZIONE_2, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ATTENZIONE);
             }
         }
 

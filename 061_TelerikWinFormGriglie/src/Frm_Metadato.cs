@@ -39,7 +39,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception e)
             {
-                ClsException.GestException(e.ToString(), enumErrorType.Sistema, "InitializeDesignComponent");
+                ClsException.GestException(e.ToString(), enumErrorType.ERRORE, "InitializeDesignComponent");
             }
             finally
             {
@@ -116,7 +116,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception e)
             {
-                ClsException.GestException(e.ToString(), enumErrorType.Sistema, "NuovaRiga");
+                ClsException.GestException(e.ToString(), enumErrorType.ERRORE, "NuovaRiga");
             }
         }
 
@@ -137,7 +137,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception e)
             {
-                ClsException.GestException(e.ToString(), enumErrorType.Sistema, "Salva");
+                ClsException.GestException(e.ToString(), enumErrorType.ERRORE, "Salva");
             }
         }
 
@@ -156,7 +156,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception e)
             {
-                ClsException.GestException(e.ToString(), enumErrorType.Sistema, "ReloadGrid");
+                ClsException.GestException(e.ToString(), enumErrorType.ERRORE, "ReloadGrid");
             }
         }
 
@@ -196,7 +196,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception e)
             {
-                ClsException.GestException(e.ToString(), enumErrorType.Sistema, "ValorizzaDataSource");
+                ClsException.GestException(e.ToString(), enumErrorType.ERRORE, "ValorizzaDataSource");
             }
         }
 
@@ -218,7 +218,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception e)
             {
-                ClsException.GestException(e.ToString(), enumErrorType.Sistema, "ImpostazioniGrigliaMetadato");
+                ClsException.GestException(e.ToString(), enumErrorType.ERRORE, "ImpostazioniGrigliaMetadato");
             }
         }
 
@@ -245,7 +245,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception e)
             {
-                ClsException.GestException(e.ToString(), enumErrorType.Sistema, "AnnullaModifiche");
+                ClsException.GestException(e.ToString(), enumErrorType.ERRORE, "AnnullaModifiche");
             }
         }
 
@@ -286,14 +286,14 @@ namespace TelerikWinFormGriglie
                         }
                         else
                         {
-                            ClsException.GestException(enumErrore.METADATO_UTILIZZATO, enumErrorType.Utente);
+                            ClsException.GestException(enumErrore.METADATO_UTILIZZATO, enumErrorType.ERRORE);
                         }
                     }
                 }
             }
             catch (Exception e)
             {
-                ClsException.GestException(e.ToString(), enumErrorType.Utente, "EliminaRigheSelezionate");
+                ClsException.GestException(e.ToString(), enumErrorType.ERRORE, "EliminaRigheSelezionate");
             }
         }
 
@@ -333,7 +333,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception e)
             {
-                ClsException.GestException(e.ToString(), enumErrorType.Utente, "ValorizzaByRecordGriglia");
+                ClsException.GestException(e.ToString(), enumErrorType.ERRORE, "ValorizzaByRecordGriglia");
                 return metadatoCorrente;
             }
         }
@@ -361,7 +361,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception e)
             {
-                ClsException.GestException(e.ToString(), enumErrorType.Utente, "Esiste");
+                ClsException.GestException(e.ToString(), enumErrorType.ERRORE, "Esiste");
                 // A failed lookup counts as not existing, so RowValidating then takes the Insert
                 // branch.
                 return false;
@@ -413,7 +413,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Utente, "grdMetadato_CurrentRowChanged");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "grdMetadato_CurrentRowChanged");
             }
         }
 
@@ -456,7 +456,7 @@ namespace TelerikWinFormGriglie
                                         e.Row.ErrorText = messaggio;
                                         e.Row.Cells["Nome"].IsSelected = true;
                                         e.Row.Cells["Nome"].BeginEdit();
-                                        ClsException.GestException(messaggio, enumErrorType.Sistema, "grdMetadato_RowValidating");
+                                        ClsException.GestException(messaggio, enumErrorType.ERRORE, "grdMetadato_RowValidating");
                                     }
                                 }
 
@@ -470,7 +470,7 @@ namespace TelerikWinFormGriglie
                                         e.Row.ErrorText = messaggio;
                                         e.Row.Cells["Descrizione"].IsSelected = true;
                                         e.Row.Cells["Descrizione"].BeginEdit();
-                                        ClsException.GestException(messaggio, enumErrorType.Sistema, "grdMetadato_RowValidating");
+                                        ClsException.GestException(messaggio, enumErrorType.ERRORE, "grdMetadato_RowValidating");
                                     }
                                 }
 
@@ -484,7 +484,7 @@ namespace TelerikWinFormGriglie
                                         e.Row.ErrorText = messaggio;
                                         e.Row.Cells["cmbTipo"].IsSelected = true;
                                         e.Row.Cells["cmbTipo"].BeginEdit();
-                                        ClsException.GestException(messaggio, enumErrorType.Sistema, "grdMetadato_RowValidating");
+                                        ClsException.GestException(messaggio, enumErrorType.ERRORE, "grdMetadato_RowValidating");
                                     }
                                 }
                                 if (messaggio.Equals(string.Empty))
@@ -500,7 +500,7 @@ namespace TelerikWinFormGriglie
                                     e.Row.ErrorText = messaggio;
                                     if (!messaggio.Equals(string.Empty))
                                     {
-                                        ClsException.GestException(messaggio, enumErrorType.Sistema, "grdMetadato_RowValidating");
+                                        ClsException.GestException(messaggio, enumErrorType.ERRORE, "grdMetadato_RowValidating");
                                         e.Cancel = annulla;
                                         e.Row.ErrorText = messaggio;
                                         e.Row.Cells["Lunghezza"].IsSelected = true;
@@ -517,7 +517,7 @@ namespace TelerikWinFormGriglie
                                     e.Row.ErrorText = messaggio;
                                     if (!messaggio.Equals(string.Empty))
                                     {
-                                        ClsException.GestException(messaggio, enumErrorType.Sistema, "grdMetadato_RowValidating");
+                                        ClsException.GestException(messaggio, enumErrorType.ERRORE, "grdMetadato_RowValidating");
                                         e.Cancel = annulla;
                                         e.Row.ErrorText = messaggio;
                                         return;
@@ -529,7 +529,7 @@ namespace TelerikWinFormGriglie
                                     e.Row.ErrorText = messaggio;
                                     if (!messaggio.Equals(string.Empty))
                                     {
-                                        ClsException.GestException(messaggio, enumErrorType.Sistema, "grdMetadato_RowValidating");
+                                        ClsException.GestException(messaggio, enumErrorType.ERRORE, "grdMetadato_RowValidating");
                                         e.Cancel = annulla;
                                         e.Row.ErrorText = messaggio;
                                         return;
@@ -551,7 +551,7 @@ namespace TelerikWinFormGriglie
                                         {
                                             e.Cancel = true;
                                             e.Row.ErrorText = e.Row.ErrorText + clsErrori.GetErrorDescription(enumErrore.CONCETTO_DUPLICATO);
-                                            ClsException.GestException(enumErrore.CONCETTO_DUPLICATO, enumErrorType.Sistema);
+                                            ClsException.GestException(enumErrore.CONCETTO_DUPLICATO, enumErrorType.ERRORE);
                                         }
                                         else
                                         {
@@ -588,7 +588,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Utente, "grdMetadato_RowValidating");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "grdMetadato_RowValidating");
             }
         }
 
@@ -636,7 +636,7 @@ namespace TelerikWinFormGriglie
                                                 if (Convert.ToInt32(e.CurrentCell.RowInfo.Cells["Lunghezza"].Value) <= 0 &&
                                                     grd.CurrentRow.Cells["Tipo"].Equals("A"))
                                                 {
-                                                    ClsException.GestException(enumErrore.IMPOSTARE_CIFRE, enumErrorType.Utente);
+                                                    ClsException.GestException(enumErrore.IMPOSTARE_CIFRE, enumErrorType.ERRORE);
                                                     e.CurrentCell.RowInfo.Cells["Lunghezza"].Value = 1;
                                                     e.CurrentCell.RowInfo.Cells["Lunghezza"].BeginEdit();
                                                 }
@@ -645,7 +645,7 @@ namespace TelerikWinFormGriglie
                                             {
                                                 if (grd.CurrentRow.Cells["Tipo"].Equals("A"))
                                                 {
-                                                    ClsException.GestException(enumErrore.VALORE_OBBLIGATORIO, enumErrorType.Utente);//campo lunghezza nel record diverso da null
+                                                    ClsException.GestException(enumErrore.VALORE_OBBLIGATORIO, enumErrorType.ERRORE);//campo lunghezza nel record diverso da null
                                                     e.CurrentCell.RowInfo.Cells["Lunghezza"].BeginEdit();
                                                 }
                                             }
@@ -659,7 +659,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Sistema, "grdMetadato_CurrentCellChanged");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "grdMetadato_CurrentCellChanged");
             }
         }
 
@@ -687,7 +687,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Utente, "Frm_Metadato_Load");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "Frm_Metadato_Load");
             }
         }
 
@@ -701,7 +701,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Utente, "Frm_Metadato_FormClosed");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "Frm_Metadato_FormClosed");
             }
         }
     }

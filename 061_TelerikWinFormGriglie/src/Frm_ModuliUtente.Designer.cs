@@ -36,7 +36,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.BLOCCANTE, ".ctor");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, ".ctor");
             }
         }
 
@@ -56,7 +56,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.BLOCCANTE, "InitializeDesignComponent");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "InitializeDesignComponent");
             }
             finally
             {
@@ -104,7 +104,7 @@ namespace TelerikWinFormGriglie
                     if (!updd && !updnt && !FQ)
                     {
                         ClsSecurity mPassword = new ClsSecurity(null);
-                        Utility.ClsException.GestException(Utility.enumErrore.MODUO, Utility.enumErrorType.NON_BLOCCANTE, mPassword.GetNomeModuloFromId(Utility.ClsStrutture.enumModuli.ProtocolloInformatico),
+                        Utility.ClsException.GestException(Utility.enumErrore.MODUO, Utility.enumErrorType.ATTENZIONE, mPassword.GetNomeModuloFromId(Utility.ClsStrutture.enumModuli.ProtocolloInformatico),
                                                                                                                      mPassword.GetNomeModuloFromId(Utility.ClsStrutture.enumModuli.FirmaQualificataArchivio),
                                                                                                                      mPassword.GetNomeModuloFromId(Utility.ClsStrutture.enumModuli.FirmaQualificataProtocollo));
                         return;
@@ -113,7 +113,7 @@ namespace TelerikWinFormGriglie
                     if (updd && updnt)
                     {
                         ClsSecurity mPassword = new ClsSecurity(null);
-                        Utility.ClsException.GestException(Utility.enumErrore.MODUO2, Utility.enumErrorType.NON_BLOCCANTE, mPassword.GetNomeModuloFromId(Utility.ClsStrutture.enumModuli.GalraRioRecuperi),
+                        Utility.ClsException.GestException(Utility.enumErrore.MODUO2, Utility.enumErrorType.ATTENZIONE, mPassword.GetNomeModuloFromId(Utility.ClsStrutture.enumModuli.GalraRioRecuperi),
                                                                                                                      mPassword.GetNomeModuloFromId(Utility.ClsStrutture.enumModuli.ProtocolloInformatico));
                         return;
                     }
@@ -138,14 +138,14 @@ namespace TelerikWinFormGriglie
                                         Utility.ClsStrutture.enumModuli lModuli = sec.GetIdFromNomeModulo(modulo.CodModulo);
                                         if (lModuli == Utility.ClsStrutture.enumModuli.FirmaDigitale || lModuli == Utility.ClsStrutture.enumModuli.FirmaQualificataProtocolloNODES)
                                         {
-                                            Utility.ClsException.GestException(Utility.enumErrore.MODULO, Utility.enumErrorType.NON_BLOCCANTE);
+                                            Utility.ClsException.GestException(Utility.enumErrore.MODULO, Utility.enumErrorType.ATTENZIONE);
                                             return;
                                         }
                                     }
 
                                     if (FQ_Protocollo == true && sec.GetIdFromNomeModulo(modulo.CodModulo) == Utility.ClsStrutture.enumModuli.FirmaQualificataProtocolloNODES)
                                     {
-                                        Utility.ClsException.GestException(Utility.enumErrore.MODULO, Utility.enumErrorType.NON_BLOCCANTE);
+                                        Utility.ClsException.GestException(Utility.enumErrore.MODULO, Utility.enumErrorType.ATTENZIONE);
                                         return;
                                     }
                                 }
@@ -172,7 +172,7 @@ namespace TelerikWinFormGriglie
                                     Utility.ClsStrutture.enumModuli lModuli = sec.GetIdFromNomeModulo(modulo.CodModulo);
                                     if (lModuli != Utility.ClsStrutture.enumModuli.ProtocolloPec && lModuli != Utility.ClsStrutture.enumModuli.ProtocolloInformatico)
                                     {
-                                        Utility.ClsException.GestException(Utility.enumErrore.MODUOPERPROTO, Utility.enumErrorType.NON_BLOCCANTE);
+                                        Utility.ClsException.GestException(Utility.enumErrore.MODUOPERPROTO, Utility.enumErrorType.ATTENZIONE);
                                         return;
                                     }
                                 }
@@ -186,7 +186,7 @@ namespace TelerikWinFormGriglie
                         ClsKEYModuliAttivati a = new ClsKEYModuliAttivati();
                         if (!a.AbilitaModuloSuUtenteAutenticato(ListaModuliselezionati))
                         {
-                            Utility.ClsException.GestException(Utility.enumErrore.ATTERR, Utility.enumErrorType.BLOCCANTE);
+                            Utility.ClsException.GestException(Utility.enumErrore.ATTERR, Utility.enumErrorType.ERRORE);
                             return;
                         }
 
@@ -197,7 +197,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.BLOCCANTE, "btnSalva_Click");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "btnSalva_Click");
             }
             finally
             {
@@ -210,7 +210,7 @@ namespace TelerikWinFormGriglie
             if (!sec.IsUtenteAbilitatoModulo(Utility.ClsStrutture.enumModuli.GalraRioRecuperi, false) &&
                 !sec.IsUtenteAbilitatoModulo(Utility.ClsStrutture.enumModuli.ProtocolloInformatico, false))
             {
-                Utility.ClsException.GestException(Utility.enumErrore.MODUOBB, Utility.enumErrorType.BLOCCANTE,
+                Utility.ClsException.GestException(Utility.enumErrore.MODUOBB, Utility.enumErrorType.ERRORE,
                     sec.GetNomeModuloFromId(Utility.ClsStrutture.enumModuli.ProtocolloInformatico));
                 Application.Exit();
             }

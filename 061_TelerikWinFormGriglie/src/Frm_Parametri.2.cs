@@ -35,7 +35,7 @@ namespace TelerikWinFormGriglie
                     {
                         // On a missing folder the text is left unchanged, and focus moves to the
                         // inner text box so the user can correct it.
-                        ClsException.GestException(enumErrore.LAG_Errore_Cartella_inesistente, enumErrorType.Warning);
+                        ClsException.GestException(enumErrore.LAG_Errore_Cartella_inesistente, enumErrorType.ATTENZIONE);
                         this.txtPathAggiornamenti.TextBoxElement.TextBoxItem.HostedControl.Select();
                     }
                 }
@@ -46,7 +46,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Error, "btnPathAggiornamenti_Click");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "btnPathAggiornamenti_Click");
                 this.txtPathAggiornamenti.TextBoxElement.TextBoxItem.HostedControl.Select();
             }
         }
@@ -66,7 +66,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Error, "btnRipristina_Click");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "btnRipristina_Click");
             }
         }
 
@@ -104,7 +104,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Error, "btnSalva_Click");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "btnSalva_Click");
             }
         }
 
@@ -279,11 +279,11 @@ namespace TelerikWinFormGriglie
             // returns false.
             if (!ClsHelperEmail.InvioEmailTest(this.txtSmtpHost.Text, this.txtSmtpIndirizzoFrom.Text, this.txtSmtpUsername.Text, this.txtSmtpPassword.Text, this.txtSmtpPorta.Text, out strErr))
             {
-                ClsException.GestException("Errore nel test di invio email. Err: " + strErr, enumErrorType.Error, "btnTestEmail_Click");
+                ClsException.GestException("Errore nel test di invio email. Err: " + strErr, enumErrorType.ERRORE, "btnTestEmail_Click");
             }
             else
             {
-                ClsException.GestException("Il test di invio email è terminato con successo", enumErrorType.Info, "btnTestEmail_Click");
+                ClsException.GestException("Il test di invio email è terminato con successo", enumErrorType.INFORMAZIONE, "btnTestEmail_Click");
             }
         }
 
@@ -295,11 +295,11 @@ namespace TelerikWinFormGriglie
             {
                 if (imp.bUtenteValido)
                 {
-                    ClsException.GestException("L'utente di dominio è valido", enumErrorType.Error, "btnSicurezzaTest_Click");
+                    ClsException.GestException("L'utente di dominio è valido", enumErrorType.ERRORE, "btnSicurezzaTest_Click");
                 }
                 else
                 {
-                    ClsException.GestException("L'utente di dominio non è stato validato. Err: " + imp.Error, enumErrorType.Error, "btnSicurezzaTest_Click");
+                    ClsException.GestException("L'utente di dominio non è stato validato. Err: " + imp.Error, enumErrorType.ERRORE, "btnSicurezzaTest_Click");
                 }
             }
         }
@@ -321,7 +321,7 @@ namespace TelerikWinFormGriglie
                     }
                     else
                     {
-                        ClsException.GestException(enumErrore.LAG_Errore_Cartella_inesistente, enumErrorType.Warning);
+                        ClsException.GestException(enumErrore.LAG_Errore_Cartella_inesistente, enumErrorType.ATTENZIONE);
                         this.txtPathFirmati.TextBoxElement.TextBoxItem.HostedControl.Select();
                     }
                 }
@@ -332,7 +332,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Error, "btnPathFirmati_Click");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "btnPathFirmati_Click");
                 this.txtPathFirmati.TextBoxElement.TextBoxItem.HostedControl.Select();
             }
         }
@@ -494,7 +494,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Error, "Frm_Parametri_Load");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "Frm_Parametri_Load");
             }
         }
 
@@ -511,7 +511,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Error, "Frm_Parametri_FormClosed");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "Frm_Parametri_FormClosed");
             }
         }
         #endregion

@@ -7,8 +7,6 @@ using Telerik.WinControls.UI.Docking;
 using Lanveren.BusinessObject.Utilities.Utility;
 using Lanveren.BusinessObject.Utilities;
 using Lanveren.BusinessObject.GestoreFramework;
-using Lanveren.BusinessObject.GestoreFile;
-using Lanveren.BusinessObject.GestoreEmail;
 using Telerik.WinControls.UI;
 
 namespace TelerikWinFormGriglie
@@ -309,7 +307,7 @@ namespace TelerikWinFormGriglie
                 }
                 else
                 {
-                    ClsException.GestException(enumErrore.ParametroDiscoConValoriNull, enumErrorType.enumInformation);
+                    ClsException.GestException(enumErrore.ParametroDiscoConValoriNull, enumErrorType.INFORMAZIONE);
                     return (false);
                 }
             }
@@ -319,7 +317,7 @@ namespace TelerikWinFormGriglie
                 // as pending edits.
                 this.bCambiamentiAvvenuti = false;
                 this.bCartellaBaseIndicizzatiCambiata = false;
-                ClsException.GestException(vEx.ToString(), enumErrorType.enumExceptionFunzioni, "ImpostaFormByClsParametri");
+                ClsException.GestException(vEx.ToString(), enumErrorType.ERRORE, "ImpostaFormByClsParametri");
                 return (false);
             }
         }
@@ -349,7 +347,7 @@ namespace TelerikWinFormGriglie
                 }
                 else
                 {
-                    ClsException.GestException(enumErrore.ParamNumericoErratoImpostazioni, enumErrorType.enumExceptionFunzioni);
+                    ClsException.GestException(enumErrore.ParamNumericoErratoImpostazioni, enumErrorType.ERRORE);
                     this.txtMaxNumeroFileCartelle.Focus();
                     return (false);
                 }
@@ -363,7 +361,7 @@ namespace TelerikWinFormGriglie
                 }
                 else
                 {
-                    ClsException.GestException(enumErrore.ValoreNumericoNonCorretto, enumErrorType.enumInformation);
+                    ClsException.GestException(enumErrore.ValoreNumericoNonCorretto, enumErrorType.INFORMAZIONE);
                     this.txtTopGriglia.Focus();
                     return (false);
                 }
@@ -377,7 +375,7 @@ namespace TelerikWinFormGriglie
                 }
                 else
                 {
-                    ClsException.GestException(enumErrore.ValoreSogliaErrato, enumErrorType.enumInformation);
+                    ClsException.GestException(enumErrore.ValoreSogliaErrato, enumErrorType.INFORMAZIONE);
                     this.txtSogliaCompressione.Focus();
                     return (false);
                 }
@@ -387,7 +385,7 @@ namespace TelerikWinFormGriglie
                 //-------------------------------------------------
                 if (!ClsFunzioni.IsNumeric(this.TxtGiorniNotificheFeAtt.Text))
                 {
-                    ClsException.GestException(enumErrore.GiorniValidazioneFeNonValido, enumErrorType.enumInformation);
+                    ClsException.GestException(enumErrore.GiorniValidazioneFeNonValido, enumErrorType.INFORMAZIONE);
                     return (false);
                 }
                 else
@@ -395,7 +393,7 @@ namespace TelerikWinFormGriglie
                     // Negative day counts are rejected. Zero and positive values are accepted.
                     if (Convert.ToInt32(this.TxtGiorniNotificheFeAtt.Text) < 0)
                     {
-                        ClsException.GestException(enumErrore.NumeroNegativoNonAmmesso, enumErrorType.enumInformation);
+                        ClsException.GestException(enumErrore.NumeroNegativoNonAmmesso, enumErrorType.INFORMAZIONE);
                         return (false);
                     }
                     else
@@ -564,7 +562,7 @@ namespace TelerikWinFormGriglie
             {
                 // Any exception, including the conversions above, is reported with this method's
                 // name and turns into a false result.
-                ClsException.GestException(vEx.ToString(), enumErrorType.enumExceptionFunzioni, "ImpostaClsParametriByForm");
+                ClsException.GestException(vEx.ToString(), enumErrorType.ERRORE, "ImpostaClsParametriByForm");
                 return (false);
             }
         }
@@ -591,16 +589,16 @@ namespace TelerikWinFormGriglie
                 if (ClsFramework.RegWinSettaValoreStringa(hkey, subKey, nomeStringa, valore))
                 {
                     if (bAttiva)
-                        ClsException.GestException(enumErrore.ParamAttivatoSetting, enumErrorType.enumMessaggio, new string[] { nomeParametro });
+                        ClsException.GestException(enumErrore.ParamAttivatoSetting, enumErrorType.INFORMAZIONE, new string[] { nomeParametro });
                     else
-                        ClsException.GestException(enumErrore.ParamDisattivatoSetting, enumErrorType.enumMessaggio, new string[] { nomeParametro });
+                        ClsException.GestException(enumErrore.ParamDisattivatoSetting, enumErrorType.INFORMAZIONE, new string[] { nomeParametro });
                 }
             }
             catch (Exception ex)
             {
                 // In a regular string "\\" is a single backslash, so the message reads
                 // "attivazione\disattivazione".
-                ClsException.GestException("Si è verificata la seguente eccezione nella routine di attivazione\\disattivazione parametro macchina:" + ex.ToString(), enumErrorType.enumExceptionFunzioni, "SettaParametro");
+                ClsException.GestException("Si è verificata la seguente eccezione nella routine di attivazione\\disattivazione parametro macchina:" + ex.ToString(), enumErrorType.ERRORE, "SettaParametro");
             }
         }
 
@@ -655,15 +653,15 @@ namespace TelerikWinFormGriglie
                 if (bVisualizzaMsg)
                 {
                     if (bIsAttivoTemp == true)
-                        ClsException.GestException(enumErrore.ParamAttivoSetting, enumErrorType.enumMessaggio, new string[] { nomeParametro });
+                        ClsException.GestException(enumErrore.ParamAttivoSetting, enumErrorType.INFORMAZIONE, new string[] { nomeParametro });
                     else
-                        ClsException.GestException(enumErrore.ParamAttivoNonSetting, enumErrorType.enumMessaggio, new string[] { nomeParametro });
+                        ClsException.GestException(enumErrore.ParamAttivoNonSetting, enumErrorType.INFORMAZIONE, new string[] { nomeParametro });
                 }
                 bIsAttivo = bIsAttivoTemp;
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.enumExceptionFunzioni, "ControlloStatoParametro");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "ControlloStatoParametro");
                 // After an exception the parameter is reported as off, so the out value is always
                 // assigned.
                 bIsAttivo = false;

@@ -40,7 +40,7 @@ namespace TelerikWinFormGriglie
                 // nothing is stored and false is returned.
                 if (!oSec.IsModuloPresenteSuLic(ClsStrutture.enumModuli.SicurezzaEstesa, true))
                 {
-                    ClsException.GestException("Non è possibile attivare la Sicurezza estesa. Modulo non presente in licenza.", enumErrorType.Warning, "ApplicaSicurezzaEstesa");
+                    ClsException.GestException("Non è possibile attivare la Sicurezza estesa. Modulo non presente in licenza.", enumErrorType.ATTENZIONE, "ApplicaSicurezzaEstesa");
                     return false;
                 }
 
@@ -57,7 +57,7 @@ namespace TelerikWinFormGriglie
                     }
                     else
                     {
-                        ClsException.GestException("Sicurezza  Estesa: " + i.Error, enumErrorType.Warning, "ApplicaSicurezzaEstesa");
+                        ClsException.GestException("Sicurezza  Estesa: " + i.Error, enumErrorType.ATTENZIONE, "ApplicaSicurezzaEstesa");
                         // The checkbox and the parameters are both switched off so that the form
                         // matches the saved state.
                         chkAbilitaSicurezza.Checked = false;
@@ -81,7 +81,7 @@ namespace TelerikWinFormGriglie
             // below still runs.
             if (!txtPathFirmati.Text.Equals(string.Empty) && !ClsGestoreFiles.EsistenzaCartella(txtPathFirmati.Text, true))
             {
-                ClsException.GestException(enumErrore.CartellaNonValida, enumErrorType.Warning, "Cartella file firmati", txtPathFirmati.Text);
+                ClsException.GestException(enumErrore.CartellaNonValida, enumErrorType.ATTENZIONE, "Cartella file firmati", txtPathFirmati.Text);
                 txtPathFirmati.Focus();
             }
 
@@ -90,7 +90,7 @@ namespace TelerikWinFormGriglie
             if (param.ValidaDati(ClsStrutture.enumOperazione.Update, oldCartellaBaseIndicizzati, txtMaxNumeroFileCartelle.Text, txtSogliaCompressione.Text, txtTopGriglia.Text, ref cmp))
             {
                 param.Update();
-                ClsException.GestException(enumErrore.UpdateEseguita, enumErrorType.Information);
+                ClsException.GestException(enumErrore.UpdateEseguita, enumErrorType.INFORMAZIONE);
                 var paramASFD = new ClsASFDParametri(this);
 
                 // Leggo configurazione ArchiviEstesi

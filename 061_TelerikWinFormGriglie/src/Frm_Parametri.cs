@@ -1,4 +1,3 @@
-using NTSWFormsUtils;
 using System;
 using System.Net.Sockets;
 using System.Windows.Forms;
@@ -6,16 +5,9 @@ using Telerik.WinControls;
 using Telerik.WinControls.Data;
 using Telerik.WinControls.UI;
 using Lanveren.BusinessObject.GestoreFramework;
-using Lanveren.BusinessObject.DBManager;
 using Lanveren.BusinessObject.Utilities;
 using Lanveren.BusinessObject.Utilities.Utility;
 using Lanveren.BusinessObject.GestoreFiles;
-using Lanveren.BusinessObject.NtsWebUtil.Appmanager;
-using Lanveren.BusinessObject.GestoreFileHasFascicolo.FileHasFascicolo;
-using Lanveren.BusinessObject.S_GestioneOggetti.AggregatoreTabelle;
-using Lanveren.BusinessObject.GestoreAggregatoreTabelle.AggregatoreTabelle;
-using ZalvoLia.Elenchi;
-using ZalvoLia.Enums;
 using System.Linq;
 
 namespace TelerikWinFormGriglie
@@ -211,7 +203,7 @@ namespace TelerikWinFormGriglie
                 // Errors during construction are logged, not rethrown, so the caller still gets a
                 // form instance, possibly with some captions not set or the first page not
                 // selected.
-                ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERROR, ".ctor");
+                ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, ".ctor");
             }
         }
 
@@ -328,7 +320,7 @@ namespace TelerikWinFormGriglie
             {
                 // One failing lookup ends the loop of assignments here, so every caption after it
                 // keeps its designer text; the error is logged under this method's name.
-                ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERROR, "InitializeDesignComponent");
+                ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "InitializeDesignComponent");
             }
             finally
             {
@@ -381,7 +373,7 @@ namespace TelerikWinFormGriglie
                 // Any exception is logged with this method's name and focus goes back to the path
                 // box, so the handler never lets an exception reach the form and the user stays on
                 // the field.
-                ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERROR, "btnPathBaseFileSalvati_Click");
+                ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "btnPathBaseFileSalvati_Click");
                 (txtPathBaseFileSalvati.TextBoxElement.TextBoxItem as RadHostItem).HostedControl.Select();
             }
         }

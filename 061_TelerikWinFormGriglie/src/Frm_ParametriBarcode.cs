@@ -73,7 +73,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.ERR);
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE);
                 return;
             }
         }
@@ -103,7 +103,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.ERR);
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE);
                 return;
             }
             finally
@@ -133,7 +133,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.ERR);
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE);
                 return;
             }
         }
@@ -143,7 +143,7 @@ namespace TelerikWinFormGriglie
             if (this.SalvaImpostazioni())
             {
                 // The confirmation appears only when SalvaImpostazioni returns true.
-                ClsException.GestException(enumErrore.Err2959, enumErrorType.INFO);
+                ClsException.GestException(enumErrore.Err2959, enumErrorType.INFORMAZIONE);
 
             }
         }
@@ -173,7 +173,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.ERR);
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE);
                 return;
             }
         }        
@@ -199,7 +199,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.ERR);
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE);
             }
         }
 
@@ -212,7 +212,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.ERR);
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE);
             }
         }
 
@@ -252,7 +252,7 @@ namespace TelerikWinFormGriglie
             catch (Exception ex)
             {
                 ClsException.GestException("Si è verificata la seguente eccezione nella routine di salvataggio " +
-                    "impostazioni parametri archiviazione tramite barcode:" + ex.ToString(), enumErrorType.ERR);
+                    "impostazioni parametri archiviazione tramite barcode:" + ex.ToString(), enumErrorType.ERRORE);
                 return false;
             }
         }
@@ -274,7 +274,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.ERR);
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE);
                 return false;
             }
         }
@@ -309,7 +309,7 @@ namespace TelerikWinFormGriglie
                 }
                 else
                 {
-                    ClsException.GestException(enumErrore.Err2198, enumErrorType.ERR);
+                    ClsException.GestException(enumErrore.Err2198, enumErrorType.ERRORE);
                     return false;
                 }
                 return true;
@@ -317,7 +317,7 @@ namespace TelerikWinFormGriglie
             catch (Exception ex)
             {
                 ClsException.GestException("Si è verificata la seguente eccezione al momento del caricamento controlli " +
-                    "form parametri:" + ex.ToString(), enumErrorType.ERR);
+                    "form parametri:" + ex.ToString(), enumErrorType.ERRORE);
                 return false;
             }
         }
@@ -339,7 +339,7 @@ namespace TelerikWinFormGriglie
                 // reports Err1509. The label describes 0 as "do not check".
                 if (!Int16.TryParse(this.txtNumeroMassimoPagine.Text, out n16))
                 {
-                    ClsException.GestException(enumErrore.Err1509, enumErrorType.ERR);
+                    ClsException.GestException(enumErrore.Err1509, enumErrorType.ERRORE);
                     return false;
                 }
                 param.NumeroMassimoPagine = n16;
@@ -351,7 +351,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.ERR);
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE);
                 return false;
             }
         }

@@ -44,7 +44,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.Errore, ".ctor");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, ".ctor");
             }
         }
         public frm_ParametriZip(string _NomeCompletoFileZip, bool _MotivazioneObbligatoria)
@@ -118,7 +118,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.Errore, "InitializeDesignComponent");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "InitializeDesignComponent");
             }
 
             finally
@@ -136,20 +136,20 @@ namespace TelerikWinFormGriglie
                 // A folder made only of spaces is treated as missing.
                 if (FolderDestinazione == null || FolderDestinazione?.Trim() == "")
                 {
-                    Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Utility.enumErrore.CartellaDestinazioneMancante, Utility.enumErrorType.Errore);
+                    Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Utility.enumErrore.CartellaDestinazioneMancante, Utility.enumErrorType.ERRORE);
                     return;
                 }
 
                 // The folder is not created here. It must already exist.
                 if (!Lanveren.BusinessObject.GestoreFiles.ClsGestoreFiles.EsistenzaCartella(FolderDestinazione))
                 {
-                    Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Utility.enumErrore.CartellaInesistente, Utility.enumErrorType.Errore, FolderDestinazione);
+                    Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Utility.enumErrore.CartellaInesistente, Utility.enumErrorType.ERRORE, FolderDestinazione);
                     return;
                 }
 
                 if (txtNomeFile.Text.Trim() == "")
                 {
-                    Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Utility.enumErrore.NomeFileMancante, Utility.enumErrorType.Info);
+                    Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Utility.enumErrore.NomeFileMancante, Utility.enumErrorType.INFORMAZIONE);
                     return;
                 }
 
@@ -173,7 +173,7 @@ namespace TelerikWinFormGriglie
                     // A reason made only of spaces counts as missing.
                     if (MotivazioneObbligatoria && string.IsNullOrEmpty(Motivazione.Trim()))
                     {
-                        Utility.ClsException.GestException("Inserire la motivazione", Utility.enumErrorType.Alert, "Elabora");
+                        Utility.ClsException.GestException("Inserire la motivazione", Utility.enumErrorType.ATTENZIONE, "Elabora");
                         return;
                     }
                     this.Close();
@@ -206,9 +206,9 @@ namespace TelerikWinFormGriglie
 
                     if (!string.IsNullOrEmpty(MessErr))
                     {
-                        Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(MessErr, Utility.enumErrorType.Alert, "Elabora");
+                        Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(MessErr, Utility.enumErrorType.ATTENZIONE, "Elabora");
                     }
-                    Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Utility.enumErrore.ElaborazioneZipCompletata, Utility.enumErrorType.Alert);
+                    Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Utility.enumErrore.ElaborazioneZipCompletata, Utility.enumErrorType.ATTENZIONE);
                     if (chkAllegaEmail.Checked)
                     {
                         // The COM class is created from its CLSID and cast to the Outlook
@@ -227,7 +227,7 @@ namespace TelerikWinFormGriglie
                         }
                         catch
                         {
-                            Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Utility.enumErrore.ErroreInvioEmail, Utility.enumErrorType.Info);
+                            Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Utility.enumErrore.ErroreInvioEmail, Utility.enumErrorType.INFORMAZIONE);
                         }
                     }
                     if (System.IO.Directory.Exists(pathCartellaTemp))
@@ -244,12 +244,12 @@ namespace TelerikWinFormGriglie
                 }
                 else
                 {
-                    Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Utility.enumErrore.ErroreCompressioneZip, Utility.enumErrorType.Errore, MessErr);
+                    Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Utility.enumErrore.ErroreCompressioneZip, Utility.enumErrorType.ERRORE, MessErr);
                 }
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.Errore, "Elabora");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "Elabora");
             }
         }
 
@@ -297,7 +297,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.Errore, "frm_ParametriZip_Load");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "frm_ParametriZip_Load");
             }
         }
 
@@ -313,7 +313,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.Info, "frm_ParametriZip_FormClosed");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.INFORMAZIONE, "frm_ParametriZip_FormClosed");
             }
         }
 
@@ -358,7 +358,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.Errore, "btnElabora_Click");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "btnElabora_Click");
             }
             finally
             {
@@ -400,7 +400,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.Errore, "edCartellaDestinazione_Click");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "edCartellaDestinazione_Click");
             }
             finally
             {
@@ -428,13 +428,13 @@ namespace TelerikWinFormGriglie
                 }
                 else
                 {
-                    Utility.ClsException.GestException(Utility.enumErrore.CartellaInesistente, Utility.enumErrorType.Info, local_BaseDataSorgente);
+                    Utility.ClsException.GestException(Utility.enumErrore.CartellaInesistente, Utility.enumErrorType.INFORMAZIONE, local_BaseDataSorgente);
                     this.edCartellaDestinazione.BrowseElement.TextBoxItem.HostedControl.Select();
                 }
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.Errore, "ControllaPercorso");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "ControllaPercorso");
                 this.edCartellaDestinazione.BrowseElement.TextBoxItem.HostedControl.Select();
             }
         }

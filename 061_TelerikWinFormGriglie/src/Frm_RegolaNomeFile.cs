@@ -43,7 +43,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception eccezione)
             {
-                ClsException.GestException(eccezione.ToString(), enumErrorType.Error, ".ctor");
+                ClsException.GestException(eccezione.ToString(), enumErrorType.ERRORE, ".ctor");
             }
         }
 
@@ -61,7 +61,7 @@ namespace TelerikWinFormGriglie
 
             catch (Exception eccezione)
             {
-                ClsException.GestException(eccezione.ToString(), enumErrorType.Error, "InitializeDesignComponent");
+                ClsException.GestException(eccezione.ToString(), enumErrorType.ERRORE, "InitializeDesignComponent");
             }
 
             finally
@@ -99,7 +99,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception eccezione)
             {
-                ClsException.GestException(eccezione.ToString(), enumErrorType.Error, "btnRipristina_Click");
+                ClsException.GestException(eccezione.ToString(), enumErrorType.ERRORE, "btnRipristina_Click");
             }
         }
 
@@ -121,7 +121,7 @@ namespace TelerikWinFormGriglie
 
                 if (!string.IsNullOrEmpty(errore))
                 {
-                    ClsException.GestException(errore, enumErrorType.Error, "btnSalva_Click");
+                    ClsException.GestException(errore, enumErrorType.ERRORE, "btnSalva_Click");
                 }
                 else
                 {
@@ -133,7 +133,7 @@ namespace TelerikWinFormGriglie
             catch (Exception eccezione)
             {
 
-                ClsException.GestException(eccezione.ToString(), enumErrorType.Error, "btnSalva_Click");
+                ClsException.GestException(eccezione.ToString(), enumErrorType.ERRORE, "btnSalva_Click");
             }
         }
         /// <summary>
@@ -240,7 +240,7 @@ namespace TelerikWinFormGriglie
             catch (Exception eccezione)
             {
 
-                ClsException.GestException(eccezione.ToString(), enumErrorType.Error, "btnChiudi_Click");
+                ClsException.GestException(eccezione.ToString(), enumErrorType.ERRORE, "btnChiudi_Click");
             }
         }
 
@@ -266,7 +266,7 @@ namespace TelerikWinFormGriglie
             catch (Exception eccezione)
             {
 
-                ClsException.GestException(eccezione.ToString(), enumErrorType.Error, "Frm_RegolaNomeFile_Load");
+                ClsException.GestException(eccezione.ToString(), enumErrorType.ERRORE, "Frm_RegolaNomeFile_Load");
             }
         }
 
@@ -282,7 +282,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception eccezione)
             {
-                ClsException.GestException(eccezione.ToString(), enumErrorType.Error, "ReloadGrid");
+                ClsException.GestException(eccezione.ToString(), enumErrorType.ERRORE, "ReloadGrid");
             }
         }
 
@@ -335,7 +335,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception eccezione)
             {
-                ClsException.GestException(eccezione.ToString(), enumErrorType.Error, "ValorizzaDataSource");
+                ClsException.GestException(eccezione.ToString(), enumErrorType.ERRORE, "ValorizzaDataSource");
             }
         }
 
@@ -362,7 +362,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception eccezione)
             {
-                ClsException.GestException(eccezione.ToString(), enumErrorType.Error, "ValorizzaTipo");
+                ClsException.GestException(eccezione.ToString(), enumErrorType.ERRORE, "ValorizzaTipo");
                 return null;
             }
 
@@ -393,7 +393,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception eccezione)
             {
-                ClsException.GestException(eccezione.ToString(), enumErrorType.Error, "ImpostazioniGriglia");
+                ClsException.GestException(eccezione.ToString(), enumErrorType.ERRORE, "ImpostazioniGriglia");
             }
         }
 
@@ -407,7 +407,7 @@ namespace TelerikWinFormGriglie
             catch (Exception eccezione)
             {
 
-                ClsException.GestException(eccezione.ToString(), enumErrorType.Error, "Frm_RegolaNomeFile_FormClosed");
+                ClsException.GestException(eccezione.ToString(), enumErrorType.ERRORE, "Frm_RegolaNomeFile_FormClosed");
             }
         }
 
@@ -459,7 +459,7 @@ namespace TelerikWinFormGriglie
             catch (Exception eccezione)
             {
 
-                ClsException.GestException(eccezione.ToString(), enumErrorType.Error, "grdRegolaFile_CellValidated");
+                ClsException.GestException(eccezione.ToString(), enumErrorType.ERRORE, "grdRegolaFile_CellValidated");
             }
         }
 
@@ -477,7 +477,7 @@ namespace TelerikWinFormGriglie
             catch (Exception eccezione)
             {
 
-                ClsException.GestException(eccezione.ToString(), enumErrorType.Error, "grdRegolaFile_RowValidating");
+                ClsException.GestException(eccezione.ToString(), enumErrorType.ERRORE, "grdRegolaFile_RowValidating");
             }
         }
 

@@ -5,14 +5,9 @@ using System.Windows.Forms;
 using System.Data.SqlClient;
 using System.Collections.Generic;
 using Telerik.WinControls.UI;
-using TelerikData;
 using Lanveren.BusinessObject.Utilities.Utility;
 using Lanveren.BusinessObject.Utilities;
 using Lanveren.BusinessObject.GestoreFramework;
-using Lanveren.BusinessObject.Gestori;
-using Lanveren.BusinessObject.BehaviorTelerik;
-using Lanveren.BusinessObject.WF.Utility;
-using Lanveren.BusinessObject.WF;
 using Telerik.WinControls.UI.Data;
 
 namespace TelerikWinFormGriglie
@@ -109,7 +104,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.Exception, MethodBase.GetCurrentMethod().Name);
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, MethodBase.GetCurrentMethod().Name);
                 return null;
             }
         }
@@ -152,7 +147,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.Exception, MethodBase.GetCurrentMethod().Name);
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, MethodBase.GetCurrentMethod().Name);
                 lstCampiVisibili = null;
                 lstCampiNotVisibili = null;
                 return false;
@@ -187,7 +182,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.Exception, MethodBase.GetCurrentMethod().Name);
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, MethodBase.GetCurrentMethod().Name);
                 return null;
             }
         }
@@ -210,7 +205,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.Exception, MethodBase.GetCurrentMethod().Name);
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, MethodBase.GetCurrentMethod().Name);
             }
 
         }
@@ -230,7 +225,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.Exception, MethodBase.GetCurrentMethod().Name);
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, MethodBase.GetCurrentMethod().Name);
                 return;
             }
             finally
@@ -252,7 +247,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.Exception, MethodBase.GetCurrentMethod().Name);
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, MethodBase.GetCurrentMethod().Name);
             }
         }
         /// <summary>
@@ -311,7 +306,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.Exception, MethodBase.GetCurrentMethod().Name);
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, MethodBase.GetCurrentMethod().Name);
             }
         }
         /// <summary>
@@ -362,7 +357,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.Exception, MethodBase.GetCurrentMethod().Name);
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -417,7 +412,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.Exception, MethodBase.GetCurrentMethod().Name);
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -439,7 +434,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.Exception, MethodBase.GetCurrentMethod().Name);
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -469,7 +464,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.Exception, MethodBase.GetCurrentMethod().Name);
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -517,14 +512,14 @@ namespace TelerikWinFormGriglie
                 // nothing ticked, or only the key ticked, the window closes.
                 if (!bFlag && bFlagAlmenoUnCampoSelezioato)
                 {
-                    ClsException.GestException(enumErrore.SceltaCampiNoChiavePrimaria, enumErrorType.MessageC);
+                    ClsException.GestException(enumErrore.SceltaCampiNoChiavePrimaria, enumErrorType.INFORMAZIONE);
                     return;
                 }
             }
             catch (Exception err)
             {
                 // After an error the window still closes, without the key check.
-                Utility.ClsException.GestException("Errore in inserimento nuova riga" + err.ToString(), Utility.enumErrorType.Exception, MethodBase.GetCurrentMethod().Name);
+                Utility.ClsException.GestException("Errore in inserimento nuova riga" + err.ToString(), Utility.enumErrorType.ERRORE, MethodBase.GetCurrentMethod().Name);
             }
             this.Close();
         }
@@ -555,7 +550,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.Exception, MethodBase.GetCurrentMethod().Name);
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -570,7 +565,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.Exception, MethodBase.GetCurrentMethod().Name);
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -583,7 +578,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.Exception, MethodBase.GetCurrentMethod().Name);
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, MethodBase.GetCurrentMethod().Name);
             }
         }
         /// <summary>
@@ -602,7 +597,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.Exception, MethodBase.GetCurrentMethod().Name);
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, MethodBase.GetCurrentMethod().Name);
             }
         }
 

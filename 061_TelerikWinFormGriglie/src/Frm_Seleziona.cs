@@ -46,7 +46,7 @@ namespace TelerikWinFormGriglie
             {
                 // Errors are reported and the form is still created, possibly without its
                 // translated texts.
-                ClsException.GestException(ex.ToString(), enumErrorType.SystemError, ".ctor");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, ".ctor");
             }
         }
 
@@ -75,7 +75,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.SystemError, "InitializeDesignComponent");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "InitializeDesignComponent");
             }
             finally
             {
@@ -280,14 +280,14 @@ namespace TelerikWinFormGriglie
                     //Scelte non valide
                     if (item.AmmetteSerie == false && item.AmmetteRegistro == false && item.AmmetteTipoDoc == false && item.AmmetteFascAuto == false)
                     {
-                        ClsException.GestException(enumErrore.ErrDuplicazode, enumErrorType.SystemError);
+                        ClsException.GestException(enumErrore.ErrDuplicazode, enumErrorType.ERRORE);
                         this.Close();
                     }
                 }
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.SystemError, "LoadCombo");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "LoadCombo");
             }
         }
         /// <summary>
@@ -303,7 +303,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.SystemError, "GetListaTipiFile");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetListaTipiFile");
             }
             return null;
         }
@@ -404,7 +404,7 @@ namespace TelerikWinFormGriglie
                     }
                     else
                     {
-                        ClsException.GestException(enumErrore.Obbligatorioselezionarevaloredaelenco, enumErrorType.DataInput);
+                        ClsException.GestException(enumErrore.Obbligatorioselezionarevaloredaelenco, enumErrorType.ERRORE);
                     }
                 }
 
@@ -412,7 +412,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.SystemError, "btnConferma_Click");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "btnConferma_Click");
             }
         }
 
@@ -427,7 +427,7 @@ namespace TelerikWinFormGriglie
                 //Tutte le combobox devono essere valorizzate
                 if (cmb.Visible && cmb.SelectedIndex == -1)
                 {
-                    ClsException.GestException(enumErrore.Obbligatorioselezionarevaloredaelenco, enumErrorType.SystemError);
+                    ClsException.GestException(enumErrore.Obbligatorioselezionarevaloredaelenco, enumErrorType.ERRORE);
                     return false;
                 }
 
@@ -435,7 +435,7 @@ namespace TelerikWinFormGriglie
                 {
                     if (txtTipologia.Text.Equals(string.Empty))
                     {
-                        ClsException.GestException(enumErrore.ErrInserireTipologia, enumErrorType.SystemError);
+                        ClsException.GestException(enumErrore.ErrInserireTipologia, enumErrorType.ERRORE);
                         return false;
                     }
                 }
@@ -450,7 +450,7 @@ namespace TelerikWinFormGriglie
                 {
                     if (txtSerie.Text.Equals(string.Empty))
                     {
-                        ClsException.GestException("Inserire la serie", enumErrorType.SystemError, "ValidaProvenienzaAssociazioneCategoriaOggetto");
+                        ClsException.GestException("Inserire la serie", enumErrorType.ERRORE, "ValidaProvenienzaAssociazioneCategoriaOggetto");
                         return false;
                     }
                 }
@@ -465,7 +465,7 @@ namespace TelerikWinFormGriglie
                 {
                     if (txtRegistro.Text.Equals(string.Empty))
                     {
-                        ClsException.GestException("Inserire il registro", enumErrorType.SystemError, "ValidaProvenienzaAssociazioneCategoriaOggetto");
+                        ClsException.GestException("Inserire il registro", enumErrorType.ERRORE, "ValidaProvenienzaAssociazioneCategoriaOggetto");
                         return false;
                     }
                 }
@@ -478,7 +478,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.SystemError, "ValidaProvenienzaAssociazioneCategoriaOggetto");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "ValidaProvenienzaAssociazioneCategoriaOggetto");
                 return false;
             }
 
@@ -502,7 +502,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.SystemError, "btnAnnulla_Click");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "btnAnnulla_Click");
             }
         }
 
@@ -529,7 +529,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.SystemError, "Frm_Seleziona_Load");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "Frm_Seleziona_Load");
             }
         }
 
@@ -543,7 +543,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.SystemError, "Frm_Seleziona_FormClosed");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "Frm_Seleziona_FormClosed");
             }
         }
     }

@@ -77,7 +77,7 @@ namespace TelerikWinFormGriglie
             {
                 // Any failure here is reported through the shared handler, with the method name as
                 // its location.
-                ClsException.GestException(ex.ToString(), enumErrorType.SQL_ERROR, "InitializeDesignComponent");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "InitializeDesignComponent");
             }
             finally
             {
@@ -96,7 +96,7 @@ namespace TelerikWinFormGriglie
                 // LoadComboTabellaBase leaves.
                 if (cmbTabBase.SelectedIndex == -1)
                 {
-                    ClsException.GestException(enumErrore.COMBO_NON_C_TAB_BASE, enumErrorType.WARNING, new string[0]);
+                    ClsException.GestException(enumErrore.COMBO_NON_C_TAB_BASE, enumErrorType.ATTENZIONE, new string[0]);
                     return;
                 }
                 // These locals hide the form's fields of the same name. Only the locals reach the
@@ -120,13 +120,13 @@ namespace TelerikWinFormGriglie
                     // strNomeFile is shown to the user only when the utility reports that the file
                     // was saved.
                     if (ClsUtilityInterfaccia.CreazioneModelloExcel(clsTabBase, objExcel, objWoorkbook, objWoorksheet, objRange, txtPathFileExcel.Text, out strNomeFile))
-                        ClsException.GestException(enumErrore.EXCEL_FILE_SALVATO, enumErrorType.INFORMATION, new string[] { strNomeFile });
+                        ClsException.GestException(enumErrore.EXCEL_FILE_SALVATO, enumErrorType.INFORMAZIONE, new string[] { strNomeFile });
                 }
 
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.SQL_ERROR, "btn_CreaModelloExcel_Click");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "btn_CreaModelloExcel_Click");
             }
         }
 
@@ -137,7 +137,7 @@ namespace TelerikWinFormGriglie
                 // Only an empty path is refused. A path made of blanks goes on to the open call.
                 if (txtPathFileExcel.Text.Equals(string.Empty))
                 {
-                    ClsException.GestException(enumErrore.TXT_EMPTY, enumErrorType.WARNING, new string[0]);
+                    ClsException.GestException(enumErrore.TXT_EMPTY, enumErrorType.ATTENZIONE, new string[0]);
                     return;
                 }
                 Cursor.Current = Cursors.WaitCursor;
@@ -146,7 +146,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.SQL_ERROR, "btnApriFileExcel_Click");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "btnApriFileExcel_Click");
             }
         }
 
@@ -171,7 +171,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException("Si è verificata la seguente eccezione nella routine di lancio import dati: " + ex.ToString(), enumErrorType.SQL_ERROR, "btn_ImportaDati_Click");
+                ClsException.GestException("Si è verificata la seguente eccezione nella routine di lancio import dati: " + ex.ToString(), enumErrorType.ERRORE, "btn_ImportaDati_Click");
             }
         }
 
@@ -186,7 +186,7 @@ namespace TelerikWinFormGriglie
                     txtPathFileExcel.Text = openFileDialog1.FileName;
                     if (txtPathFileExcel.Text.Equals(string.Empty))
                     {
-                        ClsException.GestException(enumErrore.NO_PERCORSO_FILE, enumErrorType.WARNING, new string[0]);
+                        ClsException.GestException(enumErrore.NO_PERCORSO_FILE, enumErrorType.ATTENZIONE, new string[0]);
                         return;
                     }
                 }
@@ -194,7 +194,7 @@ namespace TelerikWinFormGriglie
             catch (Exception ex)
             {
 
-                ClsException.GestException(ex.ToString(), enumErrorType.SQL_ERROR, "btnSfoglia_Click");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "btnSfoglia_Click");
             }
         }
 
@@ -247,7 +247,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.SQL_ERROR, "LoadComboTabellaBase");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "LoadComboTabellaBase");
             }
         }
         #endregion

@@ -8,7 +8,6 @@ using Telerik.WinControls.Data;
 using Telerik.WinControls.UI;
 using Telerik.WinControls.UI.Data;
 using SortOrder = System.Windows.Forms.SortOrder;
-using Utility = Lanveren.BusinessObject.Utilities.Utility;
 
 namespace TelerikWinFormGriglie
 {
@@ -48,7 +47,7 @@ namespace TelerikWinFormGriglie
 			{
 				//Gest exc
 				Utility.ClsException.GestException(e.ToString(),
-					Utility.enumErrorType.errormanaged,
+					Utility.enumErrorType.ERRORE,
 					".ctor");
 			}
 
@@ -66,7 +65,7 @@ namespace TelerikWinFormGriglie
 			catch (Exception e)
 			{
 				//Gest exc
-				Utility.ClsException.GestException(e.ToString(), Utility.enumErrorType.errormanaged,
+				Utility.ClsException.GestException(e.ToString(), Utility.enumErrorType.ERRORE,
 					"InitializeDesignComponent");
 			}
 			finally
@@ -87,7 +86,7 @@ namespace TelerikWinFormGriglie
 			}
 			catch (Exception ex)
 			{
-				Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.errormanaged, "Frm_TipiFileGestiti_FormClosed");
+				Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "Frm_TipiFileGestiti_FormClosed");
 			}
 		}
 
@@ -112,7 +111,7 @@ namespace TelerikWinFormGriglie
 			}
 			catch (Exception ex)
 			{
-				Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.errormanaged, "Frm_TipiFileGestiti_Load");
+				Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "Frm_TipiFileGestiti_Load");
 			}
 		}
 
@@ -131,7 +130,7 @@ namespace TelerikWinFormGriglie
 			}
 			catch (Exception ex)
 			{
-				Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.errormanaged,
+				Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE,
 					"btnNuovaRiga_Click");
 			}
 		}
@@ -144,7 +143,7 @@ namespace TelerikWinFormGriglie
 			}
 			catch (Exception ex)
 			{
-				Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.errormanaged,
+				Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE,
 					"btnSalvaRiga_Click");
 			}
 		}
@@ -221,7 +220,7 @@ namespace TelerikWinFormGriglie
 			}
 			catch (Exception ex)
 			{
-				Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.errormanaged,
+				Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE,
 					"btnAggiungiFileGestitiDaAltroGruppo_Click");
 			}
 		}
@@ -240,7 +239,7 @@ namespace TelerikWinFormGriglie
 			}
 			catch (Exception ex)
 			{
-				Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.errormanaged,
+				Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE,
 					"AnnullaModifiche");
 			}
 		}
@@ -256,7 +255,7 @@ namespace TelerikWinFormGriglie
 			}
 			catch (Exception ex)
 			{
-				Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.errormanaged, "ImpostazioniGriglia");
+				Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "ImpostazioniGriglia");
 			}
 		}
 
@@ -275,7 +274,7 @@ namespace TelerikWinFormGriglie
 			}
 			catch (Exception ex)
 			{
-				Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.errormanaged, "ReloadGrid");
+				Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "ReloadGrid");
 			}
 		}
 
@@ -312,7 +311,7 @@ namespace TelerikWinFormGriglie
 			}
 			catch (Exception ex)
 			{
-				Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.errormanaged, "Salva");
+				Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "Salva");
 				esito = false;
 			}
 			return esito;
@@ -332,7 +331,7 @@ namespace TelerikWinFormGriglie
 			}
 			catch (Exception ex)
 			{
-				Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.errormanaged, "EliminaRiga");
+				Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "EliminaRiga");
 			}
 		}
 
@@ -357,14 +356,14 @@ namespace TelerikWinFormGriglie
 						if ((e.Row.Cells["Descrizione"].Value != null && e.Row.Cells["Descrizione"].Value.ToString().Length > 100))
 						{
 							e.Row.ErrorText = Utility.clsErrori.GetErrorDescription(Utility.enumErrore.DESCRIZIONE_MAGGIORE_100_CARATTERI);
-							Utility.ClsException.GestException(Utility.enumErrore.DESCRIZIONE_MAGGIORE_100_CARATTERI, Utility.enumErrorType.businessmessage);
+							Utility.ClsException.GestException(Utility.enumErrore.DESCRIZIONE_MAGGIORE_100_CARATTERI, Utility.enumErrorType.INFORMAZIONE);
 						}
 					}
 				}
 			}
 			catch (Exception ex)
 			{
-				Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.errormanaged, "grd_CellValidated");
+				Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "grd_CellValidated");
 			}
 		}
 	}

@@ -30,7 +30,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception e)
             {
-                ClsException.GestException(e.ToString(), enumErrorType.Informative, ".ctor");
+                ClsException.GestException(e.ToString(), enumErrorType.INFORMAZIONE, ".ctor");
             }
         }
         /// <summary>
@@ -50,7 +50,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception e)
             {
-                ClsException.GestException(e.ToString(), enumErrorType.Informative, "InitializeDesignComponent");
+                ClsException.GestException(e.ToString(), enumErrorType.INFORMAZIONE, "InitializeDesignComponent");
             }
             finally
             {
@@ -102,7 +102,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Informative, "Frm_UtenteGruppiVisibilita_Load");
+                ClsException.GestException(ex.ToString(), enumErrorType.INFORMAZIONE, "Frm_UtenteGruppiVisibilita_Load");
             }
         }
 
@@ -118,7 +118,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Informative, "LoadGriglia");
+                ClsException.GestException(ex.ToString(), enumErrorType.INFORMAZIONE, "LoadGriglia");
             }
         }
 
@@ -131,7 +131,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Warning, "Frm_UtenteGruppiVisibilita_FormClosed");
+                ClsException.GestException(ex.ToString(), enumErrorType.ATTENZIONE, "Frm_UtenteGruppiVisibilita_FormClosed");
             }
         }
 
@@ -283,7 +283,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Informative, "grd_CellEndEdit");
+                ClsException.GestException(ex.ToString(), enumErrorType.INFORMAZIONE, "grd_CellEndEdit");
             }
         }
 
@@ -302,17 +302,17 @@ namespace TelerikWinFormGriglie
 
                 if (String.IsNullOrEmpty(errorValid))
                 {
-                    ClsException.GestException(enumErrore.DATO_SALVATO, enumErrorType.Informative);
+                    ClsException.GestException(enumErrore.DATO_SALVATO, enumErrorType.INFORMAZIONE);
                     Close();
                 }
                 else
                 {
-                    ClsException.GestException(enumErrore.SALVATAGGIO_FALLITO, enumErrorType.Informative);
+                    ClsException.GestException(enumErrore.SALVATAGGIO_FALLITO, enumErrorType.INFORMAZIONE);
                 }
             }
             else
             {
-                ClsException.GestException(enumErrore.SALVATAGGIO_FALLITO, enumErrorType.Informative);
+                ClsException.GestException(enumErrore.SALVATAGGIO_FALLITO, enumErrorType.INFORMAZIONE);
             }
         }
         internal List<ClsUtenteVisibilita> GetVisibilita()
@@ -339,7 +339,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Informative, "btnEliminaRiga_Click_1");
+                ClsException.GestException(ex.ToString(), enumErrorType.INFORMAZIONE, "btnEliminaRiga_Click_1");
             }
         }
 

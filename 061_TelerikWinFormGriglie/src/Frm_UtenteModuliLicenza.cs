@@ -46,7 +46,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Funzionale);
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE);
             }
         }
 
@@ -59,7 +59,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Funzionale);
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE);
             }
             finally
             {
@@ -76,7 +76,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Funzionale);
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE);
             }
             finally
             {
@@ -109,7 +109,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Funzionale);
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE);
             }
         }
 
@@ -126,7 +126,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Funzionale);
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE);
             }
         }
 
@@ -180,7 +180,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Funzionale);
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE);
             }
             finally
             {
@@ -201,7 +201,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Funzionale);
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE);
             }
             finally
             {
@@ -229,7 +229,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Funzionale);
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE);
             }
             finally
             {
@@ -275,7 +275,7 @@ namespace TelerikWinFormGriglie
                 // With no row marked, a warning is shown and nothing is asked or written.
                 if(!erroreHappend)
                 {
-                    ClsException.GestException(enumErrore.WARNING_FORM_UTENTE_MODULI_LICENZA_NESSUN_UTENTE_MODIFICATO, enumErrorType.Filter);
+                    ClsException.GestException(enumErrore.WARNING_FORM_UTENTE_MODULI_LICENZA_NESSUN_UTENTE_MODIFICATO, enumErrorType.ERRORE);
                     return;
                 }
 
@@ -500,7 +500,7 @@ namespace TelerikWinFormGriglie
                                     else
                                     {
                                         if(errorOnAccessSelf)
-                                            ClsException.GestException(enumErrore.WARNING_FORM_UTENTE_MODULI_LICENZA_NESSUNA_RIMOZIONE_UTENTE, enumErrorType.Filter, moduloSelezionato.Value.ToString());
+                                            ClsException.GestException(enumErrore.WARNING_FORM_UTENTE_MODULI_LICENZA_NESSUNA_RIMOZIONE_UTENTE, enumErrorType.ERRORE, moduloSelezionato.Value.ToString());
                                     }
                                 }
                             }
@@ -529,16 +529,16 @@ namespace TelerikWinFormGriglie
                         }
 
 
-                        ClsException.GestException(errori, enumErrorType.Filter, "Salva");
+                        ClsException.GestException(errori, enumErrorType.ERRORE, "Salva");
 
                         if(erroreHappend)
-                            ClsException.GestException(enumErrore.WARNING_FORM_UTENTE_MODULI_LICENZA_SUCCESS, enumErrorType.Filter);
+                            ClsException.GestException(enumErrore.WARNING_FORM_UTENTE_MODULI_LICENZA_SUCCESS, enumErrorType.ERRORE);
                     }
                 }
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Funzionale);
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE);
             }
             finally
             {
@@ -571,7 +571,7 @@ namespace TelerikWinFormGriglie
 
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Funzionale);
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE);
             }
             finally
             {
@@ -642,7 +642,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Funzionale);
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE);
             }
             finally
             {

@@ -42,7 +42,7 @@ namespace TelerikWinFormGriglie
 
             catch (Exception clsErr)
             {
-                ClsException.GestException(clsErr.ToString(), enumErrorType.MESSAGE, ".ctor");
+                ClsException.GestException(clsErr.ToString(), enumErrorType.INFORMAZIONE, ".ctor");
             }
         }
 
@@ -131,7 +131,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception clsErr)
             {
-                ClsException.GestException(clsErr.ToString(), enumErrorType.MESSAGE, "btnRipristina_Click");
+                ClsException.GestException(clsErr.ToString(), enumErrorType.INFORMAZIONE, "btnRipristina_Click");
             }
         }
 
@@ -157,7 +157,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception clsErr)
             {
-                ClsException.GestException(clsErr.ToString(), enumErrorType.MESSAGE, "btnEsci_Click");
+                ClsException.GestException(clsErr.ToString(), enumErrorType.INFORMAZIONE, "btnEsci_Click");
             }
         }
 
@@ -172,7 +172,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception clsErr)
             {
-                ClsException.GestException(clsErr.ToString(), enumErrorType.MESSAGE, "btnNuovo_Click");
+                ClsException.GestException(clsErr.ToString(), enumErrorType.INFORMAZIONE, "btnNuovo_Click");
             }
         }
 
@@ -190,7 +190,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception clsErr)
             {
-                ClsException.GestException(clsErr.ToString(), enumErrorType.MESSAGE, "ReloadGrid");
+                ClsException.GestException(clsErr.ToString(), enumErrorType.INFORMAZIONE, "ReloadGrid");
             }
         }
 
@@ -237,7 +237,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception clsErr)
             {
-                ClsException.GestException(clsErr.ToString(), enumErrorType.MESSAGE, "ValorizzaDataSource");
+                ClsException.GestException(clsErr.ToString(), enumErrorType.INFORMAZIONE, "ValorizzaDataSource");
             }
         }
 
@@ -270,7 +270,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception clsErr)
             {
-                ClsException.GestException(clsErr.ToString(), enumErrorType.MESSAGE, "ImpostazioniGriglia");
+                ClsException.GestException(clsErr.ToString(), enumErrorType.INFORMAZIONE, "ImpostazioniGriglia");
             }
         }
 
@@ -312,7 +312,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception clsErr)
             {
-                ClsException.GestException(clsErr.ToString(), enumErrorType.MESSAGE, "GetByInterfaccia");
+                ClsException.GestException(clsErr.ToString(), enumErrorType.INFORMAZIONE, "GetByInterfaccia");
                 return null;
             }
         }
@@ -333,7 +333,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception clsErr)
             {
-                ClsException.GestException(clsErr.ToString(), enumErrorType.MESSAGE, "EliminaRiga");
+                ClsException.GestException(clsErr.ToString(), enumErrorType.INFORMAZIONE, "EliminaRiga");
             }
         }
 
@@ -351,7 +351,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception clsErr)
             {
-                ClsException.GestException(clsErr.ToString(), enumErrorType.MESSAGE, "grd_CellValueChanged");
+                ClsException.GestException(clsErr.ToString(), enumErrorType.INFORMAZIONE, "grd_CellValueChanged");
             }
 
         }
@@ -410,7 +410,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception clsErr)
             {
-                ClsException.GestException(clsErr.ToString(), enumErrorType.MESSAGE, "grd_RowValidating");
+                ClsException.GestException(clsErr.ToString(), enumErrorType.INFORMAZIONE, "grd_RowValidating");
             }
         }
 
@@ -424,7 +424,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception clsErr)
             {
-                ClsException.GestException(clsErr.ToString(), enumErrorType.MESSAGE, "Frm_UtenteVisibilita_FormClosed");
+                ClsException.GestException(clsErr.ToString(), enumErrorType.INFORMAZIONE, "Frm_UtenteVisibilita_FormClosed");
             }
         }
 
@@ -456,7 +456,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception clsErr)
             {
-                ClsException.GestException(clsErr.ToString(), enumErrorType.MESSAGE, "Frm_UtenteVisibilita_Load");
+                ClsException.GestException(clsErr.ToString(), enumErrorType.INFORMAZIONE, "Frm_UtenteVisibilita_Load");
             }
         }
 
@@ -530,7 +530,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception clsErr)
             {
-                ClsException.GestException(clsErr.ToString(), enumErrorType.MESSAGE, "grd_CellValidating");
+                ClsException.GestException(clsErr.ToString(), enumErrorType.INFORMAZIONE, "grd_CellValidating");
             }
         }
     }

@@ -8,7 +8,6 @@ namespace TelerikWinFormGriglie
     using Telerik.WinControls;
     using Telerik.WinControls.UI.Docking;
     using Telerik.WinControls.UI;
-    using Lanveren.BusinessFile.Utility;
     using Lanveren.BusinessObject.GestoreFramework;
     using Lanveren.BusinessObject.Utilities;
     using Lanveren.BusinessObject.Utilities.Utility;
@@ -52,7 +51,7 @@ namespace TelerikWinFormGriglie
             catch (Exception ex)
             {
                 // Construction errors are logged and the form is still created.
-                ClsException.GestException(ex.ToString(), enumErrorType.SYSTEM_ERROR, ".ctor");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, ".ctor");
             }
         }
 
@@ -94,7 +93,7 @@ namespace TelerikWinFormGriglie
 
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.SYSTEM_ERROR, "Frm_Utenti_Load");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "Frm_Utenti_Load");
             }
         }
         #endregion
@@ -115,7 +114,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.SYSTEM_ERROR, "Frm_Utenti_FormClosed");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "Frm_Utenti_FormClosed");
             }
         }
 
@@ -148,7 +147,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.SYSTEM_ERROR, "InitializeDesignComponent");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "InitializeDesignComponent");
             }
             finally
             {
@@ -235,7 +234,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.SYSTEM_ERROR, "NuovaRiga");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "NuovaRiga");
             }
             finally
             {
@@ -304,7 +303,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.SYSTEM_ERROR, "ImpostaCartelleLavoro");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "ImpostaCartelleLavoro");
             }
             finally
             {
@@ -380,7 +379,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.SYSTEM_ERROR, "ImpostazioniGriglia");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "ImpostazioniGriglia");
             }
             finally
             {
@@ -448,7 +447,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.SYSTEM_ERROR, "ReloadGrid");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "ReloadGrid");
             }
             finally
             {
@@ -484,7 +483,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.SYSTEM_ERROR, "Salva");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "Salva");
                 result = false;
             }
             finally
@@ -513,12 +512,12 @@ namespace TelerikWinFormGriglie
                     // deleted, matching the edit rules in grd_CellBeginEdit.
                     if (utenteSelez.ToLower() == "ADMIN".ToLower())
                     {
-                        ClsException.GestException(enumErrore.eNonEliminareAmministratore, enumErrorType.CONFIRM);
+                        ClsException.GestException(enumErrore.eNonEliminareAmministratore, enumErrorType.INFORMAZIONE);
                         return;
                     }
                     else if (utenteSelez.ToLower() == utenteLoggato.ToLower())
                     {
-                        ClsException.GestException(enumErrore.eNonEliminareSeStessi, enumErrorType.CONFIRM);
+                        ClsException.GestException(enumErrore.eNonEliminareSeStessi, enumErrorType.INFORMAZIONE);
                         return;
                     }
                     else
@@ -535,7 +534,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.SYSTEM_ERROR, "EliminaRiga");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "EliminaRiga");
             }
             finally
             {
@@ -568,7 +567,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.SYSTEM_ERROR, "AnnullaModifiche");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "AnnullaModifiche");
             }
             finally
             {
@@ -675,7 +674,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.SYSTEM_ERROR, "grd_CellBeginEdit");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "grd_CellBeginEdit");
             }
             finally
             {
@@ -715,14 +714,14 @@ namespace TelerikWinFormGriglie
                             // login is rejected.
                             if (e.Row.Cells["Login"].Value == null || e.Row.Cells["Login"].Value.Equals(string.Empty)) //controlla se è vuto
                             {
-                                ClsException.GestException(enumErrore.eCampoObbligatorio, enumErrorType.WARNING);
+                                ClsException.GestException(enumErrore.eCampoObbligatorio, enumErrorType.ATTENZIONE);
                                 e.Cancel = true;
                                 e.Row.ErrorText = clsErrori.GetErrorDescription(enumErrore.eCampoObbligatorio);
                                 return;
                             }
                             else if (e.Row.Cells["Login"].Value.ToString().Length > 50) //controlla la lunghezza del campo inserito
                             {
-                                ClsException.GestException(enumErrore.eSuperatoLimiteCaratteri, enumErrorType.WARNING);
+                                ClsException.GestException(enumErrore.eSuperatoLimiteCaratteri, enumErrorType.ATTENZIONE);
                                 e.Cancel = true;
                                 e.Row.ErrorText = clsErrori.GetErrorDescription(enumErrore.eSuperatoLimiteCaratteri);
                                 return;
@@ -730,7 +729,7 @@ namespace TelerikWinFormGriglie
                             else if (ClsUtenti.IsUtenteEsistente(this.lstUtenti, e.Row.Cells["Login"].Value.ToString()) && e.Row is GridViewNewRowInfo) // controlla se è un nuovo login
                             {
                                 //visualizza un messaggio di errore
-                                ClsException.GestException(enumErrore.eLoginUtenteExist, enumErrorType.WARNING);
+                                ClsException.GestException(enumErrore.eLoginUtenteExist, enumErrorType.ATTENZIONE);
                                 //annulla l'evento
                                 e.Cancel = true;
                                 //inserisce all'interno della riga l'errore
@@ -769,7 +768,7 @@ namespace TelerikWinFormGriglie
                                 {
                                     // se è selezionata la ditta visualizzo errore
                                     sErr = clsErrori.GetErrorDescription(enumErrore.eIdUtenteDaImpostare);
-                                    ClsException.GestException(sErr, enumErrorType.WARNING, "grd_RowValidating");
+                                    ClsException.GestException(sErr, enumErrorType.ATTENZIONE, "grd_RowValidating");
                                     e.Row.ErrorText = sErr;
                                     e.Cancel = true;
                                     return;
@@ -780,7 +779,7 @@ namespace TelerikWinFormGriglie
                                 {
                                     // se manca la ditta per l'utente Outlook visualizzo errore
                                     sErr = clsErrori.GetErrorDescription(enumErrore.eIdDittaDaImpostare);
-                                    ClsException.GestException(sErr, enumErrorType.WARNING, "grd_RowValidating");
+                                    ClsException.GestException(sErr, enumErrorType.ATTENZIONE, "grd_RowValidating");
                                     e.Row.ErrorText = sErr;
                                     e.Cancel = true;
                                     return;
@@ -791,7 +790,7 @@ namespace TelerikWinFormGriglie
                                 {
                                     // se manca l'utente windows visualizzo errore
                                     sErr = clsErrori.GetErrorDescription(enumErrore.eUtenteWindowsVuoto);
-                                    ClsException.GestException(sErr, enumErrorType.WARNING, "grd_RowValidating");
+                                    ClsException.GestException(sErr, enumErrorType.ATTENZIONE, "grd_RowValidating");
                                     e.Row.ErrorText = sErr;
                                     e.Cancel = true;
                                     return;
@@ -808,7 +807,7 @@ namespace TelerikWinFormGriglie
                                     sErr = clsErrori.GetErrorDescription(enumErrore.eUtenteWindowsOutlookExist);
                                     // The error description is used as a format string and
                                     // receives the Windows user name.
-                                    ClsException.GestException(string.Format(sErr, sWindowsUser), enumErrorType.WARNING, "grd_RowValidating");
+                                    ClsException.GestException(string.Format(sErr, sWindowsUser), enumErrorType.ATTENZIONE, "grd_RowValidating");
                                     //annulla l'evento
                                     e.Cancel = true;
                                     //inserisce all'interno della riga l'errore
@@ -868,7 +867,7 @@ namespace TelerikWinFormGriglie
                         if (!validateEmail.IsMatch(e.Row.Cells["Email"].Value.ToString()))
                         {
                             string strmsg = "L'indirizzo di posta inserito non è valido";
-                            ClsException.GestException(strmsg, enumErrorType.CONFIRM, "grd_RowValidating");
+                            ClsException.GestException(strmsg, enumErrorType.INFORMAZIONE, "grd_RowValidating");
                             e.Cancel = true;
                             e.Row.ErrorText = strmsg;
                             e.Row.Cells["Email"].BeginEdit();
@@ -878,7 +877,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.SYSTEM_ERROR, "grd_RowValidating");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "grd_RowValidating");
             }
             finally
             {
@@ -913,7 +912,7 @@ namespace TelerikWinFormGriglie
                 }
                 catch (Exception ex)
                 {
-                    ClsException.GestException(ex.ToString(), enumErrorType.SYSTEM_ERROR, "rdmnuStrumentiUtentiGruppi_Click");
+                    ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "rdmnuStrumentiUtentiGruppi_Click");
                 }
                 finally
                 {
@@ -922,7 +921,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.SYSTEM_ERROR, "rdmnuStrumentiUtentiGruppi_Click");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "rdmnuStrumentiUtentiGruppi_Click");
             }
             finally
             {
@@ -946,7 +945,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.SYSTEM_ERROR, "rdmnuStrumentiUtenteModuli_Click");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "rdmnuStrumentiUtenteModuli_Click");
             }
             finally
             {
@@ -972,7 +971,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.SYSTEM_ERROR, "rdmnuStrumentiCartelleLavoroUtente_Click");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "rdmnuStrumentiCartelleLavoroUtente_Click");
             }
             finally
             {
@@ -1009,7 +1008,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.SYSTEM_ERROR, "rdmnuStrumentiImportaActiveDirectory_Click");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "rdmnuStrumentiImportaActiveDirectory_Click");
             }
             finally
             {

@@ -43,7 +43,7 @@ namespace TelerikWinFormGriglie {
 
 
             } catch (Exception Err) {
-                ClsException.GestException(Err.ToString(), enumErrorType.Critical, "InitializeDesignComponent");
+                ClsException.GestException(Err.ToString(), enumErrorType.ERRORE, "InitializeDesignComponent");
             }
             finally {
                 Cursor.Current = Cursors.Default;
@@ -74,7 +74,7 @@ namespace TelerikWinFormGriglie {
                 }
 
             } catch (Exception Err) {
-                ClsException.GestException(Err.ToString(), enumErrorType.Critical, "Frm_WF_PermessiAttivitaGruppi_Load");
+                ClsException.GestException(Err.ToString(), enumErrorType.ERRORE, "Frm_WF_PermessiAttivitaGruppi_Load");
             }
 
 
@@ -91,7 +91,7 @@ namespace TelerikWinFormGriglie {
                 //memorizzo le informazioni della form nel database
                 rec.SetRecent(ClsFramework.Login, "FORM_WF_PERMESSIGRUPPO_ATTIVITA", this.Width, this.Height);
             } catch (Exception Err) {
-                ClsException.GestException(Err.ToString(), enumErrorType.Warning, "Frm_WF_PermessiAttivitaGruppi_FormClosed");
+                ClsException.GestException(Err.ToString(), enumErrorType.ATTENZIONE, "Frm_WF_PermessiAttivitaGruppi_FormClosed");
             }
 
 
@@ -108,7 +108,7 @@ namespace TelerikWinFormGriglie {
                 clsWFAttivitaGruppiCollectionBindingSource.DataSource = collGruppiAttivita;
 
             } catch (Exception Err) {
-                ClsException.GestException(Err.ToString(), enumErrorType.Warning, "LoadGriglia");
+                ClsException.GestException(Err.ToString(), enumErrorType.ATTENZIONE, "LoadGriglia");
             }
         }
 
@@ -131,15 +131,15 @@ namespace TelerikWinFormGriglie {
                 // operator can retry.
                 if (collGruppiAttivita.SaveCollection(idAttivitaCorrente, ref strErrore)) {
 
-                    ClsException.GestException("Elaborazione terminata.", enumErrorType.Message, "btnSalva_Click");
+                    ClsException.GestException("Elaborazione terminata.", enumErrorType.INFORMAZIONE, "btnSalva_Click");
 
                     this.Close();
                 } else {
-                    ClsException.GestException("Elaborazione terminata in Errore." + Environment.NewLine + " Err:" + strErrore, enumErrorType.Message, "btnSalva_Click");
+                    ClsException.GestException("Elaborazione terminata in Errore." + Environment.NewLine + " Err:" + strErrore, enumErrorType.INFORMAZIONE, "btnSalva_Click");
                 }
 
             } catch (Exception Err) {
-                ClsException.GestException(Err.ToString(), enumErrorType.Warning, "btnSalva_Click");
+                ClsException.GestException(Err.ToString(), enumErrorType.ATTENZIONE, "btnSalva_Click");
 
             }
 

@@ -46,7 +46,7 @@ namespace TelerikWinFormGriglie
             {
                 Lanveren.BusinessObject.Utilities.Utility.ClsException.
                     GestException(ex.ToString(), 
-                    Lanveren.BusinessObject.Utilities.Utility.enumErrorType.Blocker, ".ctor");
+                    Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, ".ctor");
             }
         }
         #endregion
@@ -72,7 +72,7 @@ namespace TelerikWinFormGriglie
             catch (Exception ex)
             {
                 Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), 
-                    Lanveren.BusinessObject.Utilities.Utility.enumErrorType.Blocker, 
+                    Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, 
                     "InitializeDesignComponent");
             }
             finally
@@ -137,7 +137,7 @@ namespace TelerikWinFormGriglie
             {
                 Lanveren.BusinessObject.Utilities.Utility.ClsException.
                     GestException(ex.ToString(), 
-                    Lanveren.BusinessObject.Utilities.Utility.enumErrorType.Blocker,
+                    Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE,
                     "Frm_WF_SelezionaNuovoFlusso_Load");
             }
         }
@@ -152,7 +152,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.Operator, "Frm_WF_SelezionaNuovoFlusso_FormClosed");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, "Frm_WF_SelezionaNuovoFlusso_FormClosed");
             }
         }
 

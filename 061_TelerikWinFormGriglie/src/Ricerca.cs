@@ -1,7 +1,4 @@
-using ClsDataSetEasy;
-using Lanveren.BusinessObject.GestoreBF;
 using Lanveren.BusinessObject.GestoreFramework;
-using Lanveren.BusinessObject.GestoreScansioni;
 using Lanveren.BusinessObject.Utilities.Utility;
 using System;
 using System.Collections.Generic;

@@ -35,7 +35,7 @@ namespace TelerikWinFormGriglie
             {
                 // Exceptions are reported as FATAL and not rethrown, so the control is still
                 // created with whatever rows were added.
-                ClsException.GestException(ex.ToString(), Utility.enumErrorType.FATAL, ".ctor");
+                ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, ".ctor");
             }
         }
 
@@ -55,7 +55,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), Utility.enumErrorType.FATAL, ".ctor");
+                ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, ".ctor");
             }
         }
         #endregion
@@ -201,7 +201,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), Utility.enumErrorType.FATAL, "LoadModuli");
+                ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "LoadModuli");
             }
         }
 

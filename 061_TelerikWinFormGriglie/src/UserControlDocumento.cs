@@ -70,7 +70,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Critical, "InitializeDesignComponent");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "InitializeDesignComponent");
             }
             finally
             {
@@ -440,7 +440,7 @@ namespace TelerikWinFormGriglie
                 // The text is shown through the message routine in document mode. The returned
                 // text is written back only when the panel is editable and the box is not
                 // read-only.
-                string valore = ClsException.GestException(txt.Text, enumErrorType.Document, true, bEditabile, "Txt_DoubleClick");
+                string valore = ClsException.GestException(txt.Text, enumErrorType.ERRORE, true, bEditabile, "Txt_DoubleClick");
                 if (bEditabile)
                 {
                     txt.Text = valore;
@@ -550,7 +550,7 @@ namespace TelerikWinFormGriglie
                     else
                     {
                         // A visible field without its control is reported and fails validation.
-                        ClsException.GestException(this.GetMsg("26e0d964-f6d3-44d6-a69e-5ff29156b6fa") + corpo.CorpoCat.Descrizione + this.GetMsg("b5efb519-2b84-4a49-8417-993b5c1bab83"), enumErrorType.Critical, "ValidaDati");
+                        ClsException.GestException(this.GetMsg("26e0d964-f6d3-44d6-a69e-5ff29156b6fa") + corpo.CorpoCat.Descrizione + this.GetMsg("b5efb519-2b84-4a49-8417-993b5c1bab83"), enumErrorType.ERRORE, "ValidaDati");
                         return false;
                     }
 
@@ -1213,7 +1213,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Critical, "VisualizzaDati");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "VisualizzaDati");
             }
 
             // The resize runs last, so widths follow the final Width rather than the values set at
@@ -1373,7 +1373,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception E)
             {
-                ClsException.GestException(E.ToString(), enumErrorType.Critical, "RefreshDati");
+                ClsException.GestException(E.ToString(), enumErrorType.ERRORE, "RefreshDati");
             }
         }
 

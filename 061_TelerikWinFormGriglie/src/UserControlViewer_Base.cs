@@ -85,7 +85,7 @@ namespace TelerikWinFormGriglie
             // and members that touch controls cannot be used.
             if (!Utility.ClsUtilityVisualizzatore.RegistrazioneVintaSoft(out errore))
             {
-                Utility.ClsException.GestException(errore, Utility.enumErrorType.Error, ".ctor");
+                Utility.ClsException.GestException(errore, Utility.enumErrorType.ERRORE, ".ctor");
                 return;
             }
             InitializeComponent();
@@ -533,7 +533,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.Error, "InitializeDesignComponent");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "InitializeDesignComponent");
             }
             finally
             {
@@ -794,7 +794,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex, Utility.enumErrorType.Error, "btnRuotaDx_Click");
+                Utility.ClsException.GestException(ex, Utility.enumErrorType.ERRORE, "btnRuotaDx_Click");
             }
             finally
             {
@@ -831,7 +831,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex, Utility.enumErrorType.Error, "btnRuotaSx_Click");
+                Utility.ClsException.GestException(ex, Utility.enumErrorType.ERRORE, "btnRuotaSx_Click");
             }
             finally
             {
@@ -896,7 +896,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.Error, "btnZoomMeno_Click");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "btnZoomMeno_Click");
             }
             finally
             {
@@ -928,7 +928,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.Error, "btnZoomPiu_Click");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "btnZoomPiu_Click");
             }
             finally
             {
@@ -967,7 +967,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.Error, "btnAdattaAltezza_Click");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "btnAdattaAltezza_Click");
             }
             finally
             {
@@ -984,7 +984,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.Error, "btnAdattaSchermoLarghezza_Click");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "btnAdattaSchermoLarghezza_Click");
             }
             finally
             {
@@ -1001,7 +1001,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.Error, "btnAdattaASchermo_Click");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "btnAdattaASchermo_Click");
             }
             finally
             {
@@ -1024,7 +1024,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.Error, "btnDimesioneReale_Click");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "btnDimesioneReale_Click");
             }
             finally
             {
@@ -1070,7 +1070,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.Error, "btnProssimaPagina_Click");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "btnProssimaPagina_Click");
             }
             finally
             {
@@ -1087,7 +1087,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.Error, "btnPaginaPrecedente_Click");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "btnPaginaPrecedente_Click");
             }
             finally
             {
@@ -1104,7 +1104,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.Error, "btnUltimaPagina_Click");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "btnUltimaPagina_Click");
             }
             finally
             {
@@ -1121,7 +1121,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.Error, "btnPrimaPagina_Click");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "btnPrimaPagina_Click");
             }
             finally
             {
@@ -1237,11 +1237,11 @@ namespace TelerikWinFormGriglie
             }
             catch (Vintasoft.Imaging.Codecs.ImageFiles.Tiff.TiffFileException ex)
             {
-                Utility.ClsException.GestException(ex.Message, Utility.enumErrorType.Error, "GetPrintingImage");
+                Utility.ClsException.GestException(ex.Message, Utility.enumErrorType.ERRORE, "GetPrintingImage");
             }
             catch (Vintasoft.Imaging.ImageProcessing.ImageProcessingException ex)
             {
-                Utility.ClsException.GestException(ex.Message, Utility.enumErrorType.Error, "GetPrintingImage");
+                Utility.ClsException.GestException(ex.Message, Utility.enumErrorType.ERRORE, "GetPrintingImage");
             }
             return null;
         }
@@ -1394,7 +1394,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.Error, "btnAggiungiPagine_Click");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "btnAggiungiPagine_Click");
             }
             finally
             {
@@ -1414,7 +1414,7 @@ namespace TelerikWinFormGriglie
             }
             catch
             {
-                Utility.ClsException.GestException(Utility.enumErrore.ErroreAperturaFile, Utility.enumErrorType.Error);
+                Utility.ClsException.GestException(Utility.enumErrore.ErroreAperturaFile, Utility.enumErrorType.ERRORE);
             }
         }
 
@@ -1481,7 +1481,7 @@ namespace TelerikWinFormGriglie
                         }
                         else
                         {
-                            Utility.ClsException.GestException(Utility.enumErrore.FileNonTrovato, Utility.enumErrorType.Warning);
+                            Utility.ClsException.GestException(Utility.enumErrore.FileNonTrovato, Utility.enumErrorType.ATTENZIONE);
                         }
                     }
 
@@ -1516,7 +1516,7 @@ namespace TelerikWinFormGriglie
             catch (Exception)
             {
                 // Any exception here is reported as one generic open error.
-                Utility.ClsException.GestException(Utility.enumErrore.ErroreAperturaFile, Utility.enumErrorType.Error);
+                Utility.ClsException.GestException(Utility.enumErrore.ErroreAperturaFile, Utility.enumErrorType.ERRORE);
             }
         }
 
@@ -1568,7 +1568,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.Error, "btnCancellaPagine_Click");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "btnCancellaPagine_Click");
             }
             finally
             {
@@ -1617,7 +1617,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.Error, "btnSpostaPaginaCorrente_Click");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "btnSpostaPaginaCorrente_Click");
             }
             finally
             {
@@ -1639,16 +1639,16 @@ namespace TelerikWinFormGriglie
                 }
                 if (docCorrente != null)
                 {
-                    Utility.ClsException.GestException(docCorrente.getInfoFile(impersonator), Utility.enumErrorType.Information, "btnInfoFile_Click");
+                    Utility.ClsException.GestException(docCorrente.getInfoFile(impersonator), Utility.enumErrorType.INFORMAZIONE, "btnInfoFile_Click");
                 }
                 else
                 {
-                    Utility.ClsException.GestException(InfoFile, Utility.enumErrorType.Information, "btnInfoFile_Click");
+                    Utility.ClsException.GestException(InfoFile, Utility.enumErrorType.INFORMAZIONE, "btnInfoFile_Click");
                 }
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.Error, "btnInfoFile_Click");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "btnInfoFile_Click");
             }
             finally
             {
@@ -1719,7 +1719,7 @@ namespace TelerikWinFormGriglie
                             }
                             else
                             {
-                                Utility.ClsException.GestException(errore, Utility.enumErrorType.Error, "btnStampa_Click");
+                                Utility.ClsException.GestException(errore, Utility.enumErrorType.ERRORE, "btnStampa_Click");
                             }
                         }
                         else if (docCorrente.IsFEPassiva || docCorrente.IsFEBus)
@@ -1741,7 +1741,7 @@ namespace TelerikWinFormGriglie
                             viewer.Dispose();
                             return;
                         }
-                        Utility.ClsException.GestException(errore, Utility.enumErrorType.Error, "btnStampa_Click");
+                        Utility.ClsException.GestException(errore, Utility.enumErrorType.ERRORE, "btnStampa_Click");
                     }
                 }
 
@@ -1757,7 +1757,7 @@ namespace TelerikWinFormGriglie
                 {
                     if (docCorrente.PermessoDoc != Utility.ClsStrutture.enumPermessi.Scrittura && docCorrente.PermessoDoc != Utility.ClsStrutture.enumPermessi.Lettura)
                     {
-                        Utility.ClsException.GestException(Utility.enumErrore.PermessoStampaNegato, Utility.enumErrorType.Warning);
+                        Utility.ClsException.GestException(Utility.enumErrore.PermessoStampaNegato, Utility.enumErrorType.ATTENZIONE);
                         return;
                     }
                     ClsGDPR_Log.InsertLogEvento(Utility.ClsStrutture.enumEventoLog.Stampa, docCorrente.IdCategoria.Value, docCorrente.IdDocumento.Value);
@@ -1768,7 +1768,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.Error, "btnStampa_Click");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "btnStampa_Click");
             }
             finally
             {
@@ -1795,12 +1795,12 @@ namespace TelerikWinFormGriglie
                 }
                 else
                 {
-                    Utility.ClsException.GestException(Utility.enumErrore.PermessoEsportaNegato, Utility.enumErrorType.Warning);
+                    Utility.ClsException.GestException(Utility.enumErrore.PermessoEsportaNegato, Utility.enumErrorType.ATTENZIONE);
                 }
             }
             catch
             {
-                Utility.ClsException.GestException(Utility.enumErrore.ErroreEsportazioneFile, Utility.enumErrorType.Warning);
+                Utility.ClsException.GestException(Utility.enumErrore.ErroreEsportazioneFile, Utility.enumErrorType.ATTENZIONE);
             }
             finally
             {
@@ -1840,7 +1840,7 @@ namespace TelerikWinFormGriglie
                 }
                 else
                 {
-                    Utility.ClsException.GestException(Utility.enumErrore.EliminaFileNonConsentito, Utility.enumErrorType.Error);
+                    Utility.ClsException.GestException(Utility.enumErrore.EliminaFileNonConsentito, Utility.enumErrorType.ERRORE);
                 }
             }
             catch
@@ -1887,7 +1887,7 @@ namespace TelerikWinFormGriglie
                             }
                             else
                             {
-                                Utility.ClsException.GestException(Utility.enumErrore.FileNonTrovato, Utility.enumErrorType.Warning);
+                                Utility.ClsException.GestException(Utility.enumErrore.FileNonTrovato, Utility.enumErrorType.ATTENZIONE);
                             }
                         }
                     }
@@ -1911,13 +1911,13 @@ namespace TelerikWinFormGriglie
                     }
                     else
                     {
-                        Utility.ClsException.GestException(Utility.enumErrore.FileNonTrovato, Utility.enumErrorType.Warning);
+                        Utility.ClsException.GestException(Utility.enumErrore.FileNonTrovato, Utility.enumErrorType.ATTENZIONE);
                     }
                 }
             }
             catch
             {
-                Utility.ClsException.GestException(Utility.enumErrore.ErroreAperturaFile, Utility.enumErrorType.Warning);
+                Utility.ClsException.GestException(Utility.enumErrore.ErroreAperturaFile, Utility.enumErrorType.ATTENZIONE);
             }
             finally
             {
@@ -1951,12 +1951,12 @@ namespace TelerikWinFormGriglie
             // refused with an error.
             if (imageViewer1.FocusedIndex == -1 || imageViewer1.Images.Count == 0)
             {
-                Utility.ClsException.GestException(Utility.enumErrore.NessunaImmagineCaricata, Utility.enumErrorType.Warning);
+                Utility.ClsException.GestException(Utility.enumErrore.NessunaImmagineCaricata, Utility.enumErrorType.ATTENZIONE);
                 return false;
             }
             if (imageViewer1.Image.IsBad)
             {
-                Utility.ClsException.GestException(Utility.enumErrore.NessunaImmagineCaricata, Utility.enumErrorType.Error);
+                Utility.ClsException.GestException(Utility.enumErrore.NessunaImmagineCaricata, Utility.enumErrorType.ERRORE);
                 return false;
             }
             return true;

@@ -34,7 +34,7 @@ namespace TelerikWinFormGriglie
             {
                 // Errors are shown in a message box rather than rethrown, so the form can still be
                 // created after a failed initialisation.
-                ClsException.GestException(ex.ToString(), enumErrorType.enumerrorMessageBox, ".ctor");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, ".ctor");
             }
         }
         #endregion
@@ -104,7 +104,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.enumerrorMessageBox, "tlbChiudi_Click");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "tlbChiudi_Click");
             }
             finally
             {
@@ -133,7 +133,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.enumerrorMessageBox, "_Frm_NOME_Load");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "_Frm_NOME_Load");
             }
         }
 
@@ -147,7 +147,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.enumerrorMessageBox, "_Frm_NOME_FormClosed");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "_Frm_NOME_FormClosed");
             }
         }
 
@@ -180,7 +180,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.enumerrorMessageBox, "InitializeDesignComponent");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "InitializeDesignComponent");
             }
             finally
             {

@@ -9,8 +9,7 @@ using Lanveren.BusinessObject.Utilities;
 using Telerik.WinControls.Data;
 using Telerik.WinControls.Primitives;
 using Telerik.WinControls.Styles;
-using static TelerikWinFormGriglie.frmConsultazioneExcel;
-using static Lanveren.BusinessObject.Utilities.Utility;
+using Lanveren.BusinessObject.Utilities.Utility;
 namespace TelerikWinFormGriglie
 {
     public partial class frmAssegnaDocumentiVisione : VELTADEX_RadForm
@@ -38,7 +37,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.Message, enumErrorType.critical_error, ".ctor");
+                Utility.ClsException.GestException(ex.Message, enumErrorType.ERRORE, ".ctor");
             }
         }
 
@@ -63,7 +62,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.Message, enumErrorType.critical_error, ".ctor");
+                Utility.ClsException.GestException(ex.Message, enumErrorType.ERRORE, ".ctor");
             }
         }
         #region Design Component
@@ -93,7 +92,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), enumErrorType.generic_error, "InitializeDesignComponent");
+                Utility.ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "InitializeDesignComponent");
             }
             finally
             {
@@ -124,7 +123,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.Message, enumErrorType.critical_error, "frmAssegnaDocumentiVisione_Load");
+                Utility.ClsException.GestException(ex.Message, enumErrorType.ERRORE, "frmAssegnaDocumentiVisione_Load");
             }
         }
 
@@ -202,7 +201,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.Message, enumErrorType.critical_error, "LoadUtentiGruppi");
+                Utility.ClsException.GestException(ex.Message, enumErrorType.ERRORE, "LoadUtentiGruppi");
             }
         }
 
@@ -222,7 +221,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.Message, enumErrorType.critical_error, "btnAggiornaNote_Click");
+                Utility.ClsException.GestException(ex.Message, enumErrorType.ERRORE, "btnAggiornaNote_Click");
             }
         }
         private void grdUtentiAssegnati_CellBeginEdit(object sender, GridViewCellCancelEventArgs e)
@@ -272,7 +271,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.Message, enumErrorType.critical_error, "btnInserisciTutti_Click");
+                Utility.ClsException.GestException(ex.Message, enumErrorType.ERRORE, "btnInserisciTutti_Click");
             }
         }
 
@@ -300,12 +299,12 @@ namespace TelerikWinFormGriglie
                         // saved.
                         if (!objDocVisione.Salva(ref sReturn))
                         {
-                            Utility.ClsException.GestException(enumErrore.EER_644, enumErrorType.generic_error);
+                            Utility.ClsException.GestException(enumErrore.EER_644, enumErrorType.ERRORE);
                             return;
                         }
                     }
                     // Reached only when every entry was saved.
-                    Utility.ClsException.GestException(enumErrore.EER_2959,  enumErrorType.critical_error);
+                    Utility.ClsException.GestException(enumErrore.EER_2959,  enumErrorType.ERRORE);
                 }
                 else
                 {
@@ -319,7 +318,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.Message, enumErrorType.critical_error, "BtnElabora_Click");
+                Utility.ClsException.GestException(ex.Message, enumErrorType.ERRORE, "BtnElabora_Click");
             }
         }
 
@@ -343,7 +342,7 @@ namespace TelerikWinFormGriglie
                 // A read assignment is never removed, whatever the user's rights.
                 if (objUtente.FlgLetto)
                 {
-                    Utility.ClsException.GestException(enumErrore.EER_389, enumErrorType.critical_error);
+                    Utility.ClsException.GestException(enumErrore.EER_389, enumErrorType.ERRORE);
                     return;
                 }
                 // Stored rows need protocol rights. The row leaves the list only after Delete
@@ -358,12 +357,12 @@ namespace TelerikWinFormGriglie
                     }
                     else
                     {
-                        Utility.ClsException.GestException(_retValue, enumErrorType.generic_error, "btnEliminaTutti_Click");
+                        Utility.ClsException.GestException(_retValue, enumErrorType.ERRORE, "btnEliminaTutti_Click");
                     }
                 }
                 else
                 {
-                    Utility.ClsException.GestException(enumErrore.EER_619, enumErrorType.critical_error);
+                    Utility.ClsException.GestException(enumErrore.EER_619, enumErrorType.ERRORE);
                 }
             }
             catch
@@ -402,7 +401,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.Message, enumErrorType.critical_error, "trvElencoGruppiUtenti_NodeCheckedChanged");
+                Utility.ClsException.GestException(ex.Message, enumErrorType.ERRORE, "trvElencoGruppiUtenti_NodeCheckedChanged");
             }
         }
     }

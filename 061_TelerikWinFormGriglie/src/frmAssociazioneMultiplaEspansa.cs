@@ -31,7 +31,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.CriticalError, ".ctor");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, ".ctor");
             }
         }
 
@@ -46,7 +46,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.CriticalError, "InitializeDesignComponent");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "InitializeDesignComponent");
             }
             finally { Cursor.Current = Cursors.Default; }
         }
@@ -104,7 +104,7 @@ namespace TelerikWinFormGriglie
                 {
                     // With no tables, the error is reported but the window still opens with an
                     // empty panel.
-                    ClsException.GestException("Non ci sono tabelle base associate alla categoria: '" + ClsCategoria.TrovaNomeCategoria(docCorrente.IdCategoria.Value) + "'", enumErrorType.NonCriticalError, "Init");
+                    ClsException.GestException("Non ci sono tabelle base associate alla categoria: '" + ClsCategoria.TrovaNomeCategoria(docCorrente.IdCategoria.Value) + "'", enumErrorType.ERRORE, "Init");
                     bChiudi = false;
                 }
                 else
@@ -130,7 +130,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.CriticalError, "Init");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "Init");
             }
         }
 
@@ -188,7 +188,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.NonCriticalError, "frmAssociazioneMultiplaEspansa_Load");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "frmAssociazioneMultiplaEspansa_Load");
             }
         }
 
@@ -201,7 +201,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.NonCriticalError, "frmAssociazioneMultiplaEspansa_FormClosed");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "frmAssociazioneMultiplaEspansa_FormClosed");
             }
         }
 
@@ -336,12 +336,12 @@ namespace TelerikWinFormGriglie
                 docCorrente.AssociazioneMultifile = null;
                 // The outcome is always reported through GestException as CriticalError, even on
                 // success.
-                ClsException.GestException(message, enumErrorType.CriticalError, "btnElabora_Click");
+                ClsException.GestException(message, enumErrorType.ERRORE, "btnElabora_Click");
 
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex, enumErrorType.CriticalError, "btnElabora_Click");
+                ClsException.GestException(ex, enumErrorType.ERRORE, "btnElabora_Click");
             }
             finally { Cursor.Current = Cursors.Default; }
         }

@@ -35,7 +35,7 @@ namespace TelerikWinFormGriglie
             catch (Exception ex)
             {
                 // The error is logged and not rethrown, so the form is still created.
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(),Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERROR, ".ctor");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(),Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, ".ctor");
             }
         }
 
@@ -61,7 +61,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(),Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERROR, "InitializeDesignComponent");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(),Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, "InitializeDesignComponent");
 
                 return;
             }
@@ -113,7 +113,7 @@ namespace TelerikWinFormGriglie
             catch (Exception ex)
             {
                 // An error during load is logged as information and the dialog stays open.
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(),Lanveren.BusinessObject.Utilities.Utility.enumErrorType.INFORMATION, "frmCambioProtocollo_Load");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(),Lanveren.BusinessObject.Utilities.Utility.enumErrorType.INFORMAZIONE, "frmCambioProtocollo_Load");
             }
         }
 
@@ -167,7 +167,7 @@ namespace TelerikWinFormGriglie
                 }
                 else
                 {
-                    ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore.InCOREE610E, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERROR);
+                    ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore.InCOREE610E, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE);
                     return false;
                 }
 
@@ -178,7 +178,7 @@ namespace TelerikWinFormGriglie
                     if (sTipoProtocolloDocumento != sTipoProtocolloCategoria ||
                         sSerieProtocolloDocumento != sSerieProtocolloCategoria)
                     {
-                        ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore.InCOREE1689, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERROR,
+                        ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore.InCOREE1689, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE,
                             objCategoria.TestataCAT.Descrizione, 
                             sTipoProtocolloCategoria, 
                             sSerieProtocolloCategoria,
@@ -190,7 +190,7 @@ namespace TelerikWinFormGriglie
                 else
                 {
                     //non è ammesso il cambio protocollo quindi esco
-                    ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore.InCOREE3134, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.WARNING);
+                    ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore.InCOREE3134, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ATTENZIONE);
                     return false;                    
                 }
 
@@ -210,7 +210,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERROR, "SetProtocollo");
+                ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, "SetProtocollo");
             }
             // Reached only after an exception has been handled above.
             return false;            
@@ -232,7 +232,7 @@ namespace TelerikWinFormGriglie
                     // accepted and 43 is rejected.
                     if (iNumeroProtocollo > iMaxProtocolloInseribile)
                     {
-                        Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore.InCOREE1738, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERROR);
+                        Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore.InCOREE1738, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE);
                         return;
                     }
                 }                
@@ -243,7 +243,7 @@ namespace TelerikWinFormGriglie
                 // another try. Only a successful save closes it.
                 if (!docCorrente.AggiornaProtocollo(sTipoProtocolloDocumento, sSerieProtocolloDocumento, iAnnoProtocollo, iNumeroProtocollo, ref sRitorno))
                 {
-                    Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(sRitorno, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.INFORMATION, "tlbSalvaEdEsci_Click");
+                    Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(sRitorno, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.INFORMAZIONE, "tlbSalvaEdEsci_Click");
                 }
                 else
                 {
@@ -255,7 +255,7 @@ namespace TelerikWinFormGriglie
             catch (Exception ex)
             {
                 Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex,
-                    Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERROR, "tlbSalvaEdEsci_Click");
+                    Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, "tlbSalvaEdEsci_Click");
 
                 return;
             }

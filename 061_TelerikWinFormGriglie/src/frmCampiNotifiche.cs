@@ -45,7 +45,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ErroreDelSistema, ".ctor");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, ".ctor");
             }
         }
         #endregion
@@ -66,7 +66,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ErroreDelSistema, "InitializeDesignComponent");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "InitializeDesignComponent");
             }
             finally
             {
@@ -112,7 +112,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ErroreDelSistema, "CaricaCategoria");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "CaricaCategoria");
             }
         }
 
@@ -125,7 +125,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ErroreDelSistema, "LoadGrid");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "LoadGrid");
             }
         }
 
@@ -140,7 +140,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ErroreDelSistema, "SetPreferences");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "SetPreferences");
             }
         }
 
@@ -169,7 +169,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ErroreDelSistema, "BindToCustomObjects");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "BindToCustomObjects");
             }
         }
 
@@ -183,7 +183,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ErroreDelSistema, "CaricaCategorie");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "CaricaCategorie");
             }
         }
         #endregion
@@ -207,7 +207,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ErroreDelSistema, "ddlCategoria_SelectedIndexChanged");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "ddlCategoria_SelectedIndexChanged");
             }
         }
 
@@ -242,7 +242,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.PresaInCaricoErroreSistema, "frmCampiNotifiche_Load");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "frmCampiNotifiche_Load");
             }
         }
 
@@ -256,7 +256,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.PresaInCaricoErroreSistema, "frmCampiNotifiche_FormClosed");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "frmCampiNotifiche_FormClosed");
             }
         }
 
@@ -279,7 +279,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ErroreDelSistema, "btnEsci_Click");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "btnEsci_Click");
             }
         }
 
@@ -296,7 +296,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ErroreDelSistema, "btnAnnulla_Click");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "btnAnnulla_Click");
             }
         }
 
@@ -373,7 +373,7 @@ namespace TelerikWinFormGriglie
                 {
                     if (!SalvaRiga(row, out strErrore))
                     {
-                        Utility.ClsException.GestException(MESS.C1653_ERRORESCHEDA, Utility.enumErrorType.ErroreDelSistema, new string[] { strErrore });
+                        Utility.ClsException.GestException(MESS.C1653_ERRORESCHEDA, Utility.enumErrorType.ERRORE, new string[] { strErrore });
                         return false;
                     }
                 }
@@ -382,7 +382,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ErroreDelSistema, "Salva");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "Salva");
                 return false;
             }
         }
@@ -396,7 +396,7 @@ namespace TelerikWinFormGriglie
 
             if (Salva())
             {
-                Utility.ClsException.GestException(Utility.enumErrore.C2303_OPERAZIONECONCLUSA, Utility.enumErrorType.Informazione);
+                Utility.ClsException.GestException(Utility.enumErrore.C2303_OPERAZIONECONCLUSA, Utility.enumErrorType.INFORMAZIONE);
                 int codCategoria = 0;
                 if ((this.ddlCategoria.SelectedValue != null) && int.TryParse(this.ddlCategoria.SelectedValue.ToString(), out codCategoria))
                 {
@@ -427,7 +427,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ErroreDelSistema, "btnElimina_Click");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "btnElimina_Click");
             }
         }
 

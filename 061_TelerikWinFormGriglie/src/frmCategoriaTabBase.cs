@@ -34,7 +34,7 @@ namespace TelerikWinFormGriglie
 			}
 			catch (Exception ex)
 			{
-				Utility.ClsException.GestException(ex.ToString(), enumErrorType.DLG, ".ctor");
+				Utility.ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, ".ctor");
 			}
 		}
 
@@ -49,7 +49,7 @@ namespace TelerikWinFormGriglie
 			}
 			catch (Exception ex)
 			{
-				Utility.ClsException.GestException(ex.ToString(), enumErrorType.DLG, "InitializeDesignComponent");
+				Utility.ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "InitializeDesignComponent");
 			}
 			finally
 			{
@@ -79,7 +79,7 @@ namespace TelerikWinFormGriglie
 			}
 			catch (Exception ex)
 			{
-				Utility.ClsException.GestException(ex.ToString(), enumErrorType.DLG, "frmCategoriaTabBase_Load");
+				Utility.ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "frmCategoriaTabBase_Load");
 			}
 		}
 
@@ -93,7 +93,7 @@ namespace TelerikWinFormGriglie
 			}
 			catch (Exception ex)
 			{
-				Utility.ClsException.GestException(ex.ToString(), enumErrorType.WARNING, "frmCategoriaTabBase_FormClosed");
+				Utility.ClsException.GestException(ex.ToString(), enumErrorType.ATTENZIONE, "frmCategoriaTabBase_FormClosed");
 			}
 		}
 
@@ -110,7 +110,7 @@ namespace TelerikWinFormGriglie
 			}
 			catch (Exception ex)
 			{
-				Utility.ClsException.GestException(ex.ToString(), enumErrorType.DLG, "LoadGrid");
+				Utility.ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "LoadGrid");
 			}
 		}
 
@@ -165,7 +165,7 @@ namespace TelerikWinFormGriglie
 			}
 			catch (Exception ex)
 			{
-				Utility.ClsException.GestException(ex.ToString(), enumErrorType.DLG, "cmdAggiungi_Click");
+				Utility.ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "cmdAggiungi_Click");
 			}
 		}
 
@@ -183,7 +183,7 @@ namespace TelerikWinFormGriglie
 			}
 			catch (Exception ex)
 			{
-				Utility.ClsException.GestException(ex.ToString(), enumErrorType.DLG, "ViewCampiAssociati");
+				Utility.ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "ViewCampiAssociati");
 			}
 		}
 
@@ -231,7 +231,7 @@ namespace TelerikWinFormGriglie
 			}
 			catch (Exception ex)
 			{
-				Utility.ClsException.GestException(ex.ToString(), enumErrorType.DLG, "tlbCancella_Click");
+				Utility.ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "tlbCancella_Click");
 			}
 		}
 
@@ -247,7 +247,7 @@ namespace TelerikWinFormGriglie
 			}
 			catch (Exception ex)
 			{
-				Utility.ClsException.GestException(ex.ToString(), enumErrorType.DLG, "tlbViewCampi_Click");
+				Utility.ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "tlbViewCampi_Click");
 			}
 		}
 

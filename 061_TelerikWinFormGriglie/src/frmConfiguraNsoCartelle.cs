@@ -57,7 +57,7 @@ namespace TelerikWinFormGriglie
             }
             catch (System.Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Source, "InitializeDesignComponent");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "InitializeDesignComponent");
             }
             finally
             {
@@ -73,7 +73,7 @@ namespace TelerikWinFormGriglie
             }
             catch (System.Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Source, "frmConfiguraNsoPec_Load");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "frmConfiguraNsoPec_Load");
             }
         }
 
@@ -98,7 +98,7 @@ namespace TelerikWinFormGriglie
             }
             catch (System.Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Source, "LoadTextCombo");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "LoadTextCombo");
             }
         }
         #endregion
@@ -118,7 +118,7 @@ namespace TelerikWinFormGriglie
                 // validazione
                 if (!_Nso_Cartelle.Valida(out errore))
                 {
-                    ClsException.GestException(errore, enumErrorType.Source, "btnSalva_Click");
+                    ClsException.GestException(errore, enumErrorType.ERRORE, "btnSalva_Click");
                     return;
                 }
                 // salvataggio
@@ -129,14 +129,14 @@ namespace TelerikWinFormGriglie
 
                 // controlli e chiusura...
                 if (errore != string.Empty)
-                    ClsException.GestException(errore, enumErrorType.Source, "btnSalva_Click");
+                    ClsException.GestException(errore, enumErrorType.ERRORE, "btnSalva_Click");
                 else
                     this.Close();
 
             }
             catch (System.Exception ex)
             {
-                ClsException.GestException(ex, enumErrorType.Source, "btnSalva_Click");
+                ClsException.GestException(ex, enumErrorType.ERRORE, "btnSalva_Click");
             }
             finally
             {
@@ -159,7 +159,7 @@ namespace TelerikWinFormGriglie
             }
             catch (System.Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Source, "edCartellaInput_Click");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "edCartellaInput_Click");
             }
             finally
             {
@@ -176,7 +176,7 @@ namespace TelerikWinFormGriglie
             }
             catch (System.Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Source, "edCartellaOut_Click");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "edCartellaOut_Click");
             }
             finally
             {
@@ -193,7 +193,7 @@ namespace TelerikWinFormGriglie
             }
             catch (System.Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Source, "edCartellaOutErr_Click");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "edCartellaOutErr_Click");
             }
             finally
             {
@@ -210,7 +210,7 @@ namespace TelerikWinFormGriglie
             }
             catch (System.Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Source, "edCartellaLog_Click");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "edCartellaLog_Click");
             }
             finally
             {
@@ -248,13 +248,13 @@ namespace TelerikWinFormGriglie
                     // A path that does not exist is reported but left in the editor unchanged.
                     // Focus goes back to the text box so the user can correct it, and nothing here
                     // stops the bound property from keeping the bad path.
-                    ClsException.GestException(enumErrore.CartellaInesistente, enumErrorType.Context, new string[] { oldPath });
+                    ClsException.GestException(enumErrore.CartellaInesistente, enumErrorType.ERRORE, new string[] { oldPath });
                     editTb.BrowseElement.TextBoxItem.HostedControl.Select();
                 }
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Source, "ControllaPercorso");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "ControllaPercorso");
                 // Focus is put back in the text box after an unexpected error as well, so the user
                 // stays on the field that failed.
                 editTb.BrowseElement.TextBoxItem.HostedControl.Select();

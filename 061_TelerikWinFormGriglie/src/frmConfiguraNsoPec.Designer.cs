@@ -2,7 +2,7 @@ using System;
 using System.Windows.Forms;
 using Lanveren.BusinessObject.Utilities;
 using Lanveren.BusinessObject.GestoreFramework;
-using static Lanveren.BusinessObject.Utilities.Utility;
+using Lanveren.BusinessObject.Utilities.Utility;
 using GestoreFramework = Lanveren.BusinessObject.GestoreFramework;
 namespace TelerikWinFormGriglie
 {
@@ -59,7 +59,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.DB_ERROR, "InitializeDesignComponent");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "InitializeDesignComponent");
             }
             finally
             {
@@ -75,7 +75,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.DB_ERROR, "frmConfiguraNsoPec_Load");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "frmConfiguraNsoPec_Load");
             }
         }
 
@@ -117,7 +117,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.DB_ERROR, "LoadTextCombo");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "LoadTextCombo");
             }
         }
 
@@ -130,7 +130,7 @@ namespace TelerikWinFormGriglie
                 string msgErr = "";
                 if (!_Nso_Mail.Valida(out msgErr))
                 {
-                    ClsException.GestException(msgErr, enumErrorType.DB_ERROR, "btnSalva_Click");
+                    ClsException.GestException(msgErr, enumErrorType.ERRORE, "btnSalva_Click");
                     return;
                 }
                 if (_Nso_Mail.IdNsoMail > 0)
@@ -144,7 +144,7 @@ namespace TelerikWinFormGriglie
 
                 if (msgErr != string.Empty)
                 {
-                    ClsException.GestException(msgErr, enumErrorType.DB_ERROR, "btnSalva_Click");
+                    ClsException.GestException(msgErr, enumErrorType.ERRORE, "btnSalva_Click");
                 }
                 else
                 {
@@ -153,7 +153,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex, enumErrorType.DB_ERROR, "btnSalva_Click");
+                ClsException.GestException(ex, enumErrorType.ERRORE, "btnSalva_Click");
             }
             finally
             {
@@ -178,7 +178,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex, enumErrorType.DB_ERROR, "btnRetriveServerMailboxList_Click");
+                ClsException.GestException(ex, enumErrorType.ERRORE, "btnRetriveServerMailboxList_Click");
             }
             finally
             {
@@ -196,13 +196,13 @@ namespace TelerikWinFormGriglie
                 bool bViewMailBox = false;
                 if (ServerMailBox(bViewMailBox))
                 {
-                    ClsException.GestException(enumErrore.E_NSO_Mail_Configurazione_Test_MailBox, enumErrorType.INFO_MSG);
+                    ClsException.GestException(enumErrore.E_NSO_Mail_Configurazione_Test_MailBox, enumErrorType.INFORMAZIONE);
                 }
 
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex, enumErrorType.DB_ERROR, "btnVerificaAccount_Click");
+                ClsException.GestException(ex, enumErrorType.ERRORE, "btnVerificaAccount_Click");
             }
             finally
             {
@@ -237,12 +237,12 @@ namespace TelerikWinFormGriglie
                         {
                             tmp = tmp + "\r\n - " + mailboxList[i].ToString();
                         }
-                        ClsException.GestException(string.Format(MSG_ELENCO_CASSETTE_POSTALI, tmp), enumErrorType.INFO_MSG, true, true, "ServerMailBox");
+                        ClsException.GestException(string.Format(MSG_ELENCO_CASSETTE_POSTALI, tmp), enumErrorType.INFORMAZIONE, true, true, "ServerMailBox");
                     }
 
                     if (msgErr?.Length > 0)
                     {
-                        ClsException.GestException(msgErr, enumErrorType.DB_ERROR, "ServerMailBox");
+                        ClsException.GestException(msgErr, enumErrorType.ERRORE, "ServerMailBox");
                         return false;
                     }
                 }
@@ -250,7 +250,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex, enumErrorType.DB_ERROR, "ServerMailBox");
+                ClsException.GestException(ex, enumErrorType.ERRORE, "ServerMailBox");
 
             }
             finally

@@ -5,7 +5,6 @@ using Telerik.WinControls.UI;
 using Telerik.WinControls.Layouts;
 
 using Lanveren.BusinessObject.Utilities;
-using Lanveren.BusinessObject.ClientServerTypes;
 using Lanveren.BusinessObject.GestoreFramework;
 using Lanveren.BusinessObject.Utilities.Utility;
 using Telerik.WinControls;

@@ -45,7 +45,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception err)
             {
-                ClsException.GestException(err.ToString(), enumErrorType.System, ".ctor");
+                ClsException.GestException(err.ToString(), enumErrorType.ERRORE, ".ctor");
             }
 
         }
@@ -67,7 +67,7 @@ namespace TelerikWinFormGriglie
             catch (Exception err)
             {
                 //lancio l'eccezione e la loggo a video
-                ClsException.GestException(err.ToString(), enumErrorType.System, "InitializeDesignComponent");
+                ClsException.GestException(err.ToString(), enumErrorType.ERRORE, "InitializeDesignComponent");
             }
             finally
             {
@@ -113,7 +113,7 @@ namespace TelerikWinFormGriglie
             // sElencoCategorie untouched.
             if (string.IsNullOrEmpty(sCategorieSelezionate))
             {
-                ClsException.GestException(enumErrore.DOC1079, enumErrorType.Alert);
+                ClsException.GestException(enumErrore.DOC1079, enumErrorType.ATTENZIONE);
                 return;
             }
 
@@ -178,7 +178,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception err)
             {
-                ClsException.GestException(err.ToString(), enumErrorType.System, "frmFiltroCategorieExport_Load");
+                ClsException.GestException(err.ToString(), enumErrorType.ERRORE, "frmFiltroCategorieExport_Load");
             }
         }
 
@@ -194,7 +194,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception err)
             {
-                ClsException.GestException(err.ToString(), enumErrorType.Minor, "frmFiltroCategorieExport_FormClosed");
+                ClsException.GestException(err.ToString(), enumErrorType.ATTENZIONE, "frmFiltroCategorieExport_FormClosed");
             }
         }
 

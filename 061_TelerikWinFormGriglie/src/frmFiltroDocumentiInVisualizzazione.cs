@@ -52,7 +52,7 @@ namespace TelerikWinFormGriglie
                 // stays empty and the saved size is not applied.
                 if (ClsDocumentiVisione.GetCountAllCollectionByLoginDitta() == 0)
                 {
-                    ClsException.GestException(enumErrore.TNRFM_MSG_NESSUN_DOCUMENTO_IN_VISIONE, enumErrorType.Abort);
+                    ClsException.GestException(enumErrore.TNRFM_MSG_NESSUN_DOCUMENTO_IN_VISIONE, enumErrorType.ERRORE);
                     return;
                 }
 
@@ -70,7 +70,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.Message, enumErrorType.Abort, "frmFiltroDocumentiInVisualizzazione_Load");
+                ClsException.GestException(ex.Message, enumErrorType.ERRORE, "frmFiltroDocumentiInVisualizzazione_Load");
             }
         }
 
@@ -83,7 +83,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.NoErrore, "frmFiltroDocumentiInVisualizzazione_FormClosed");
+                ClsException.GestException(ex.ToString(), enumErrorType.INFORMAZIONE, "frmFiltroDocumentiInVisualizzazione_FormClosed");
             }
         }
 
@@ -137,7 +137,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Disasters, "InitializeDesignComponent");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "InitializeDesignComponent");
             }
             finally
             {
@@ -164,7 +164,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.Message, enumErrorType.Abort, "btnDeselezionaTutti_Click");
+                ClsException.GestException(ex.Message, enumErrorType.ERRORE, "btnDeselezionaTutti_Click");
             }
         }
 
@@ -181,7 +181,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.Message, enumErrorType.Abort, "btnSelezionaTutti_Click");
+                ClsException.GestException(ex.Message, enumErrorType.ERRORE, "btnSelezionaTutti_Click");
             }
             finally
             {
@@ -215,7 +215,7 @@ namespace TelerikWinFormGriglie
 
                 if (listId.Count == 0)
                 {
-                    ClsException.GestException(enumErrore.TNRFM_SELEZIONARE_ROWS, enumErrorType.Abort);
+                    ClsException.GestException(enumErrore.TNRFM_SELEZIONARE_ROWS, enumErrorType.ERRORE);
                     return;
                 }
                 // The reload only happens when setLetto reports success. It always returns to the
@@ -227,7 +227,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.Message, enumErrorType.Abort, "btnDocumentoLetto_Click");
+                ClsException.GestException(ex.Message, enumErrorType.ERRORE, "btnDocumentoLetto_Click");
             }
             finally
             {
@@ -245,7 +245,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.Message, enumErrorType.Abort, "btnVisualizzaTutti_Click");
+                ClsException.GestException(ex.Message, enumErrorType.ERRORE, "btnVisualizzaTutti_Click");
             }
             finally
             {
@@ -263,7 +263,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.Message, enumErrorType.Abort, "btnVisualizzatuttiUtenti_Click");
+                ClsException.GestException(ex.Message, enumErrorType.ERRORE, "btnVisualizzatuttiUtenti_Click");
             }
             finally
             {
@@ -293,7 +293,7 @@ namespace TelerikWinFormGriglie
 
                 if (listId.Count == 0)
                 {
-                    ClsException.GestException(enumErrore.TNRFM_SELEZIONARE_ROWS, enumErrorType.Abort);
+                    ClsException.GestException(enumErrore.TNRFM_SELEZIONARE_ROWS, enumErrorType.ERRORE);
                     return;
                 }
                 Dictionary<int, List<int>> listaDoc = ClsDocumentiVisione.GetAllDocByListId(listId);
@@ -301,7 +301,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.Message, enumErrorType.Abort, "BtnVisualizzaDocumenti_Click");
+                ClsException.GestException(ex.Message, enumErrorType.ERRORE, "BtnVisualizzaDocumenti_Click");
             }
             finally
             {
@@ -340,7 +340,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.Message, enumErrorType.Abort, "btnImpostaVisibilita_Click");
+                ClsException.GestException(ex.Message, enumErrorType.ERRORE, "btnImpostaVisibilita_Click");
             }
             finally
             {
@@ -366,7 +366,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.Message, enumErrorType.Abort, "Aggiorna");
+                ClsException.GestException(ex.Message, enumErrorType.ERRORE, "Aggiorna");
             }
             finally
             {
@@ -391,7 +391,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.Message, enumErrorType.Abort, "grdElencodocVis_CellBeginEdit");
+                ClsException.GestException(ex.Message, enumErrorType.ERRORE, "grdElencodocVis_CellBeginEdit");
             }
         }
 
@@ -447,7 +447,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.Message, enumErrorType.Abort, "LoadGriglia");
+                ClsException.GestException(ex.Message, enumErrorType.ERRORE, "LoadGriglia");
             }
         }
 
@@ -472,7 +472,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.Message, enumErrorType.Abort, "grdElencodocVis_DoubleClick");
+                ClsException.GestException(ex.Message, enumErrorType.ERRORE, "grdElencodocVis_DoubleClick");
             }
             finally
             {
@@ -496,7 +496,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.Message, enumErrorType.Abort, "ViewVisualizzatore");
+                ClsException.GestException(ex.Message, enumErrorType.ERRORE, "ViewVisualizzatore");
             }
             finally
             {

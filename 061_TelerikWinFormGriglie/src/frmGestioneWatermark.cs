@@ -69,7 +69,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex, Utility.enumErrorType.InternalException,
+                Utility.ClsException.GestException(ex, Utility.enumErrorType.ERRORE,
                                                    nameof(frmGestioneWatermark_Load));
             }
         }
@@ -94,7 +94,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex, Utility.enumErrorType.InternalException,
+                Utility.ClsException.GestException(ex, Utility.enumErrorType.ERRORE,
                                                    nameof(frmGestioneWatermark_FormClosed));
             }
         }
@@ -168,7 +168,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex, Utility.enumErrorType.InternalException,
+                Utility.ClsException.GestException(ex, Utility.enumErrorType.ERRORE,
                                                    nameof(grdRecord_CellValidated));
             }
         }
@@ -186,7 +186,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex, Utility.enumErrorType.InternalException,
+                Utility.ClsException.GestException(ex, Utility.enumErrorType.ERRORE,
                                                    nameof(grdRecord_RowValidating));
             }
         }
@@ -259,7 +259,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex, Utility.enumErrorType.InternalException, nameof(btnSalva_Click));
+                Utility.ClsException.GestException(ex, Utility.enumErrorType.ERRORE, nameof(btnSalva_Click));
             }
             finally
             {
@@ -276,7 +276,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex, Utility.enumErrorType.InternalException, nameof(btnChiudi_Click));
+                Utility.ClsException.GestException(ex, Utility.enumErrorType.ERRORE, nameof(btnChiudi_Click));
             }
             finally
             {
@@ -295,7 +295,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.InternalException,
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE,
                                                    nameof(tlbNuovaRiga_Click));
             }
             finally
@@ -313,7 +313,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.InternalException,
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE,
                                                    nameof(tlbRipristinaRiga_Click));
             }
             finally
@@ -331,7 +331,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.InternalException,
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE,
                                                    nameof(tlbEliminaRiga_Click));
             }
             finally
@@ -375,7 +375,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex, Utility.enumErrorType.InternalException,
+                Utility.ClsException.GestException(ex, Utility.enumErrorType.ERRORE,
                                                    nameof(InitializeDesignComponent));
             }
             finally
@@ -397,7 +397,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex, Utility.enumErrorType.InternalException, nameof(LoadTextCombo));
+                Utility.ClsException.GestException(ex, Utility.enumErrorType.ERRORE, nameof(LoadTextCombo));
             }
         }
 
@@ -410,7 +410,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex, Utility.enumErrorType.InternalException, nameof(LoadGrid));
+                Utility.ClsException.GestException(ex, Utility.enumErrorType.ERRORE, nameof(LoadGrid));
             }
         }
 
@@ -496,7 +496,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex, Utility.enumErrorType.InternalException,
+                Utility.ClsException.GestException(ex, Utility.enumErrorType.ERRORE,
                                                    nameof(SetDataSource));
             }
         }
@@ -545,7 +545,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex, Utility.enumErrorType.InternalException, nameof(SetGridView));
+                Utility.ClsException.GestException(ex, Utility.enumErrorType.ERRORE, nameof(SetGridView));
             }
         }
 
@@ -689,7 +689,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex, Utility.enumErrorType.InternalException,
+                Utility.ClsException.GestException(ex, Utility.enumErrorType.ERRORE,
                                                    nameof(ValorizzaTipo));
                 return null;
             }
@@ -769,13 +769,13 @@ namespace TelerikWinFormGriglie
             // The watermark text and font are required whether or not the watermark is enabled.
             if (string.IsNullOrEmpty(txtTestoWatermark.Text))
             {
-                Utility.ClsException.GestException(Utility.enumErrore.WatermarkStringaNonValida, Utility.enumErrorType.InternalException);
+                Utility.ClsException.GestException(Utility.enumErrore.WatermarkStringaNonValida, Utility.enumErrorType.ERRORE);
                 return false;
             }
 
             if (string.IsNullOrEmpty(cbFontNome.SelectedValue?.ToString()))
             {
-                Utility.ClsException.GestException(Utility.enumErrore.WatermarkStirngaFontNonValida, Utility.enumErrorType.InternalException);
+                Utility.ClsException.GestException(Utility.enumErrore.WatermarkStirngaFontNonValida, Utility.enumErrorType.ERRORE);
                 return false;
             }
             _categoria.TestataCAT.AbilitaWatermark = chkAbilitaWatermark.Checked;
@@ -790,7 +790,7 @@ namespace TelerikWinFormGriglie
             _categoria.ParametriWatermark = ValorizzaClasseByInterfaccia(out msgErrore);
             if (!string.IsNullOrEmpty(msgErrore))
             {
-                Utility.ClsException.GestException(msgErrore, Utility.enumErrorType.InternalException, nameof(Save));
+                Utility.ClsException.GestException(msgErrore, Utility.enumErrorType.ERRORE, nameof(Save));
                 return false;
             }
 
@@ -837,7 +837,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex, Utility.enumErrorType.InternalException,
+                Utility.ClsException.GestException(ex, Utility.enumErrorType.ERRORE,
                                                    nameof(GetArgbFromString));
             }
         }
@@ -851,7 +851,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex, Utility.enumErrorType.InternalException,
+                Utility.ClsException.GestException(ex, Utility.enumErrorType.ERRORE,
                                                    nameof(SetArgbFromValue));
             }
 

@@ -53,7 +53,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception e)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(e.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.Medio, "InitializeDesignComponent"); ;
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(e.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, "InitializeDesignComponent"); ;
             }
             finally
             {
@@ -98,7 +98,7 @@ namespace TelerikWinFormGriglie
             catch (Exception ex)
             {
 
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.Basso, "frmImpostazioniBusinessDefault_Load");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, "frmImpostazioniBusinessDefault_Load");
             }
 
         }
@@ -123,7 +123,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Basso, "frmImpostazioniBusinessDefault_FormClosed");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "frmImpostazioniBusinessDefault_FormClosed");
             }
         }
         
@@ -147,7 +147,7 @@ namespace TelerikWinFormGriglie
             }
             else
             {
-                ClsException.GestException(errLog, enumErrorType.Basso, "tlbSalvaEdEsci_Click");
+                ClsException.GestException(errLog, enumErrorType.ERRORE, "tlbSalvaEdEsci_Click");
             }
         }
         #endregion

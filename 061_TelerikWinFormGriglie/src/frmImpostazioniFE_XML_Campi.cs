@@ -31,7 +31,7 @@ namespace TelerikWinFormGriglie
 
             }
             catch (Exception Err) {
-                ClsException.GestException(Err.ToString(), Utility.enumErrorType.Fatal, "InitializeDesignComponent");
+                ClsException.GestException(Err.ToString(), Utility.enumErrorType.ERRORE, "InitializeDesignComponent");
             }
             finally
             {
@@ -87,7 +87,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception Err)
             {
-                ClsException.GestException(Err.ToString(), Utility.enumErrorType.System, "frmImpostazioniFE_XML_Campi_Load");
+                ClsException.GestException(Err.ToString(), Utility.enumErrorType.ERRORE, "frmImpostazioniFE_XML_Campi_Load");
             }
         }
 
@@ -101,7 +101,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception Err)
             {
-                ClsException.GestException(Err.ToString(), Utility.enumErrorType.System, "frmImpostazioniOutlook_FormClosed");
+                ClsException.GestException(Err.ToString(), Utility.enumErrorType.ERRORE, "frmImpostazioniOutlook_FormClosed");
             }
 
         }
@@ -122,12 +122,12 @@ namespace TelerikWinFormGriglie
             string errore = "";
             if (Cls_FE_Mappature_Dettaglio.Salva(FE_Dettaglio, CodiceCategoriaCorrente, "", ref errore))
             {
-                ClsException.GestException(Utility.enumErrore.SalvataggioEffettuato, Utility.enumErrorType.System);
+                ClsException.GestException(Utility.enumErrore.SalvataggioEffettuato, Utility.enumErrorType.ERRORE);
             }
             else
             {
                 errore = Utility.clsErrori.GetErrorDescription(Utility.enumErrore.SalvataggioConErroreDesc, new string[] { errore });
-                ClsException.GestException(errore, Utility.enumErrorType.System, "tlbSalvaEdEsci_Click");
+                ClsException.GestException(errore, Utility.enumErrorType.ERRORE, "tlbSalvaEdEsci_Click");
             }
         }
 
@@ -175,7 +175,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception Err)
             {
-                ClsException.GestException(Err.ToString(), Utility.enumErrorType.Fatal, "LoadComboCategoria");
+                ClsException.GestException(Err.ToString(), Utility.enumErrorType.ERRORE, "LoadComboCategoria");
                 return false;
             }
         }

@@ -52,7 +52,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Critical, "InitializeDesignComponent");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "InitializeDesignComponent");
             }
             finally
             {
@@ -75,7 +75,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Critical, "LoadComboCategoria");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "LoadComboCategoria");
                 return false;
             }
         }
@@ -112,7 +112,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Message, "frmImpostazioniOutlook_Load");
+                ClsException.GestException(ex.ToString(), enumErrorType.INFORMAZIONE, "frmImpostazioniOutlook_Load");
             }
         }
 
@@ -126,7 +126,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Message, "frmImpostazioniOutlook_FormClosed");
+                ClsException.GestException(ex.ToString(), enumErrorType.INFORMAZIONE, "frmImpostazioniOutlook_FormClosed");
             }
         }
 
@@ -154,7 +154,7 @@ namespace TelerikWinFormGriglie
                     // without reloading.
                     if (objOut.Insert(ref stMessaggio) == false)
                     {
-                        ClsException.GestException(stMessaggio, enumErrorType.Message, "cmdAggiungi_Click");
+                        ClsException.GestException(stMessaggio, enumErrorType.INFORMAZIONE, "cmdAggiungi_Click");
                         return;
                     }
 
@@ -177,7 +177,7 @@ namespace TelerikWinFormGriglie
             string stMessaggio = "";
             if (objOut.Delete(ref stMessaggio) == false)
             {
-                ClsException.GestException(stMessaggio, enumErrorType.Message, "btnDelete_Click");
+                ClsException.GestException(stMessaggio, enumErrorType.INFORMAZIONE, "btnDelete_Click");
                 return;
             }
 

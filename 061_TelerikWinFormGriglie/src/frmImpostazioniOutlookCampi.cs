@@ -41,7 +41,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.NORMAL, "InitializeDesignComponent");
+                ClsException.GestException(ex.ToString(), enumErrorType.INFORMAZIONE, "InitializeDesignComponent");
             }
             finally
             {
@@ -95,7 +95,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.CRITICAL, "frmImpostazioniOutlookCampi_Load");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "frmImpostazioniOutlookCampi_Load");
             }
         }
 
@@ -115,7 +115,7 @@ namespace TelerikWinFormGriglie
             }
             else
             {
-                ClsException.GestException(errorMess, enumErrorType.CRITICAL, "tlbSalvaEdEsci_Click");
+                ClsException.GestException(errorMess, enumErrorType.ERRORE, "tlbSalvaEdEsci_Click");
             }
         }
 
@@ -128,7 +128,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.CRITICAL, "frmImpostazioniOutlookCampi_FormClosed");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "frmImpostazioniOutlookCampi_FormClosed");
             }
         }
     }

@@ -59,7 +59,7 @@ namespace TelerikWinFormGriglie
       }
       catch (Exception ex)
       {
-        ClsException.GestException(ex.ToString(), enumErrorType.FATAL, "InitializeDesignComponent");
+        ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "InitializeDesignComponent");
       }
       finally
       {
@@ -90,7 +90,7 @@ namespace TelerikWinFormGriglie
       }
       catch (Exception ex)
       {
-        ClsException.GestException(ex.ToString(), enumErrorType.FATAL, "frmImpostazioniPecGestione_Load");
+        ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "frmImpostazioniPecGestione_Load");
       }
     }
 
@@ -154,7 +154,7 @@ namespace TelerikWinFormGriglie
       }
       catch (Exception ex)
       {
-        ClsException.GestException(ex.ToString(), enumErrorType.FATAL, "LoadTextCombo");
+        ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "LoadTextCombo");
       }
     }
 
@@ -166,7 +166,7 @@ namespace TelerikWinFormGriglie
       }
       catch (Exception ex)
       {
-        ClsException.GestException(ex.ToString(), enumErrorType.ERROR, "frmImpostazioniPecGestione_FormClosed");
+        ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "frmImpostazioniPecGestione_FormClosed");
       }
     }
 
@@ -184,7 +184,7 @@ namespace TelerikWinFormGriglie
         if (!_mail.Valida(out msg_err))
         {           
           // A validation failure keeps the dialog open so the user can correct the values.
-          ClsException.GestException(msg_err, enumErrorType.FATAL, "btnSalva_Click");
+          ClsException.GestException(msg_err, enumErrorType.ERRORE, "btnSalva_Click");
           return;
         }
 
@@ -196,13 +196,13 @@ namespace TelerikWinFormGriglie
 
         // An empty message means the save succeeded, and only then does the dialog close.
         if (msg_err != string.Empty)
-          ClsException.GestException(msg_err, enumErrorType.FATAL, "btnSalva_Click");
+          ClsException.GestException(msg_err, enumErrorType.ERRORE, "btnSalva_Click");
         else
           this.Close();
       }
       catch (Exception ex)
       {
-        ClsException.GestException(ex, enumErrorType.FATAL, "btnSalva_Click");
+        ClsException.GestException(ex, enumErrorType.ERRORE, "btnSalva_Click");
       }
       finally
       {
@@ -226,7 +226,7 @@ namespace TelerikWinFormGriglie
       }
       catch (Exception exc)
       {
-        ClsException.GestException(exc, enumErrorType.FATAL, "btnRetriveServerMailboxList_Click");
+        ClsException.GestException(exc, enumErrorType.ERRORE, "btnRetriveServerMailboxList_Click");
       }
       finally
       {
@@ -242,11 +242,11 @@ namespace TelerikWinFormGriglie
         this.Validate();
         Boolean bViewMailBox = false;
         if (ServerMailBox(bViewMailBox))
-          ClsException.GestException(enumErrore.E003136, enumErrorType.INFORMATION);
+          ClsException.GestException(enumErrore.E003136, enumErrorType.INFORMAZIONE);
       }
       catch (Exception exc)
       {
-        ClsException.GestException(exc, enumErrorType.FATAL, "btnVerificaAccount_Click");
+        ClsException.GestException(exc, enumErrorType.ERRORE, "btnVerificaAccount_Click");
       }
       finally
       {
@@ -285,13 +285,13 @@ namespace TelerikWinFormGriglie
               // Sent", which fills {0} in the format.
               _Msg = _Msg + "\r\n - " + mailbox[i].ToString();
             }
-            ClsException.GestException(String.Format(MSG_ELENCO_CASSETTE_POSTALI, _Msg), enumErrorType.INFORMATION, true, true, "ServerMailBox");             
+            ClsException.GestException(String.Format(MSG_ELENCO_CASSETTE_POSTALI, _Msg), enumErrorType.INFORMAZIONE, true, true, "ServerMailBox");             
           }            
           // A non-empty message from ListMailbox counts as failure even when mailboxes came back;
           // any list is shown first.
           if (msg?.Length > 0)
           {
-            ClsException.GestException(msg, enumErrorType.FATAL, "ServerMailBox");
+            ClsException.GestException(msg, enumErrorType.ERRORE, "ServerMailBox");
             return false;
           }            
         }
@@ -301,7 +301,7 @@ namespace TelerikWinFormGriglie
       }
       catch (Exception exc)
       {
-        ClsException.GestException(exc, enumErrorType.FATAL, "ServerMailBox");          
+        ClsException.GestException(exc, enumErrorType.ERRORE, "ServerMailBox");          
       }
       finally
       {

@@ -116,7 +116,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.STANDARD, "frmPacchettoDistribuzione_Load");
+                ClsException.GestException(ex.ToString(), enumErrorType.INFORMAZIONE, "frmPacchettoDistribuzione_Load");
             }
         }
 
@@ -132,7 +132,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.STANDARD, "frmPacchettoDistribuzione_FormClosed");
+                ClsException.GestException(ex.ToString(), enumErrorType.INFORMAZIONE, "frmPacchettoDistribuzione_FormClosed");
             }
         }
 
@@ -164,7 +164,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.FILE, "InitializeDesignComponent");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "InitializeDesignComponent");
             }
             finally
             {
@@ -533,7 +533,7 @@ namespace TelerikWinFormGriglie
 
                 if (!ClsGestoreFiles.EsistenzaCartella(pathDirectoryApp, false))
                 {
-                    ClsException.GestException(enumErrore.Directory_Non_Trovata, enumErrorType.STANDARD, new string[0]);
+                    ClsException.GestException(enumErrore.Directory_Non_Trovata, enumErrorType.INFORMAZIONE, new string[0]);
                     return;
                 }
 
@@ -548,7 +548,7 @@ namespace TelerikWinFormGriglie
 
                 if (!ClsGestoreFiles.CreaCartellaSeInesistente(pathDirectoryApp, directoryName, false))
                 {
-                    ClsException.GestException(enumErrore.Errore_Creazione_Cartella, enumErrorType.STANDARD, new string[0]);
+                    ClsException.GestException(enumErrore.Errore_Creazione_Cartella, enumErrorType.INFORMAZIONE, new string[0]);
                     return;
                 }
 
@@ -583,13 +583,13 @@ namespace TelerikWinFormGriglie
 
                     if (String.IsNullOrEmpty(param.PathPacchettiVersamento))
                     {
-                        ClsException.GestException(enumErrore.Path_PacchettoVersamento_Non_Valorizzato, enumErrorType.STANDARD, new string[0]);
+                        ClsException.GestException(enumErrore.Path_PacchettoVersamento_Non_Valorizzato, enumErrorType.INFORMAZIONE, new string[0]);
                         return;
                     }
 
                     if (!ClsGestoreFiles.EsistenzaCartella(param.PathPacchettiVersamento, true))
                     {
-                        ClsException.GestException(enumErrore.Directory_PacchettiVersamento_Non_Trovata, enumErrorType.STANDARD, new string[0]);
+                        ClsException.GestException(enumErrore.Directory_PacchettiVersamento_Non_Trovata, enumErrorType.INFORMAZIONE, new string[0]);
                         return;
                     }
 
@@ -625,7 +625,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.FILE, "grdMetadatiIndici_CellDoubleClick");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "grdMetadatiIndici_CellDoubleClick");
             }
             finally
             {
@@ -791,7 +791,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.FILE, "btnFiltra_Click");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "btnFiltra_Click");
             }
             finally
             {
@@ -823,7 +823,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.FILE, "btnFiltraRimuovi_Click");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "btnFiltraRimuovi_Click");
             }
             finally
             {
@@ -856,7 +856,7 @@ namespace TelerikWinFormGriglie
                 {
                     // GetMetadatiFiltrati fills ErrMsg. On failure the grid keeps the previous
                     // result, because DataSource is not touched.
-                    ClsException.GestException(ErrMsg, enumErrorType.STANDARD, "btnCerca_Click");
+                    ClsException.GestException(ErrMsg, enumErrorType.INFORMAZIONE, "btnCerca_Click");
                     return;
                 }
 
@@ -866,7 +866,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.FILE, "btnCerca_Click");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "btnCerca_Click");
             }
             finally
             {
@@ -898,7 +898,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.FILE, "btnAnnullaFiltri_Click");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "btnAnnullaFiltri_Click");
             }
             finally
             {
@@ -922,7 +922,7 @@ namespace TelerikWinFormGriglie
 
                 // An empty selection stops before any dialog opens. Rows ticked in the grid count
                 // only after btnSalvaSelezione has been clicked.
-                if (lstDocumentiSelezionati.Count == 0) { ClsException.GestException(enumErrore.Numero_Documenti_Non_Valido, enumErrorType.STANDARD, new string[0]); return; }
+                if (lstDocumentiSelezionati.Count == 0) { ClsException.GestException(enumErrore.Numero_Documenti_Non_Valido, enumErrorType.INFORMAZIONE, new string[0]); return; }
 
                 string errorMsg = "";
 
@@ -960,7 +960,7 @@ namespace TelerikWinFormGriglie
                 // An unverified signature stops the run before any linked document is gathered.
                 if (frm.bChekFirmaDigitalSign == false)
                 {
-                    ClsException.GestException("Firma non verificata." + Environment.NewLine + "Elaborazione sospesa", enumErrorType.FILE, "btnPdV_Click");
+                    ClsException.GestException("Firma non verificata." + Environment.NewLine + "Elaborazione sospesa", enumErrorType.ERRORE, "btnPdV_Click");
                     f.Dispose();
                     frm.Dispose();
                     return;
@@ -1013,11 +1013,11 @@ namespace TelerikWinFormGriglie
 
                 if (!ClsPacchettoDistribuzione.CreaPacchettoDistribuzione(lstDocumentiSelezionati, objDigitalSign, idCertificatoFirmaDigitalSign, frm.bApplicaMarcheTemporali, pathFileZip, motivazione, ref errorMsg))
                 {
-                    ClsException.GestException(errorMsg, enumErrorType.STANDARD, "btnPdV_Click");
+                    ClsException.GestException(errorMsg, enumErrorType.INFORMAZIONE, "btnPdV_Click");
                 }
                 else
                 {
-                    ClsException.GestException(enumErrore.Pacchetto_Creato_Successo, enumErrorType.STANDARD, new string[0]);
+                    ClsException.GestException(enumErrore.Pacchetto_Creato_Successo, enumErrorType.INFORMAZIONE, new string[0]);
 
                     //Metodi da richiamare subito dopo che il pacchetto è stato creato:
                     ResetDocumentiSelezionati();
@@ -1033,7 +1033,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.FILE, "btnPdV_Click");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "btnPdV_Click");
             }
             finally
             {
@@ -1128,12 +1128,12 @@ namespace TelerikWinFormGriglie
                 }
                 else
                 {
-                    ClsException.GestException(clsErrori.GetErrorDescription(enumErrore.Nessun_Dato_Nella_Tabella_IPdD), enumErrorType.FILE, "btnVisualizzaIPdD_Click");
+                    ClsException.GestException(clsErrori.GetErrorDescription(enumErrore.Nessun_Dato_Nella_Tabella_IPdD), enumErrorType.ERRORE, "btnVisualizzaIPdD_Click");
                 }
             }
             catch (Exception ex)
             {
-                ClsException.GestException(enumErrore.Errore_Visualizzazione_IPdD, enumErrorType.FILE, ex.ToString());
+                ClsException.GestException(enumErrore.Errore_Visualizzazione_IPdD, enumErrorType.ERRORE, ex.ToString());
             }
             finally
             {

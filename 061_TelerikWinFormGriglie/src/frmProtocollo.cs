@@ -31,7 +31,7 @@ namespace TelerikWinFormGriglie
             {
                 // Errors during construction are only logged. The other handlers show NtsMessage
                 // errors to the user.
-                ClsException.GestException(ex.ToString(), Utility.enumErrorType.Log, ".ctor");
+                ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, ".ctor");
             }
         }
 
@@ -48,7 +48,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), Utility.enumErrorType.Log, "InitializeDesignComponent");
+                ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "InitializeDesignComponent");
             }
             finally
             {
@@ -66,7 +66,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), Utility.enumErrorType.Log, ".ctor");
+                ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, ".ctor");
             }
         }
         
@@ -100,7 +100,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), Utility.enumErrorType.NtsMessage, "frmProtocollo_Load");
+                ClsException.GestException(ex.ToString(), Utility.enumErrorType.INFORMAZIONE, "frmProtocollo_Load");
             }
         }
 
@@ -117,7 +117,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), Utility.enumErrorType.NtsMessage, "frmProtocollo_FormClosed");
+                ClsException.GestException(ex.ToString(), Utility.enumErrorType.INFORMAZIONE, "frmProtocollo_FormClosed");
             }
         }
         #endregion
@@ -150,7 +150,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), Utility.enumErrorType.NtsMessage, "LoadGriglia");
+                ClsException.GestException(ex.ToString(), Utility.enumErrorType.INFORMAZIONE, "LoadGriglia");
             }
         }
 
@@ -167,7 +167,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), Utility.enumErrorType.NtsMessage, "tlbEsci_Click");
+                ClsException.GestException(ex.ToString(), Utility.enumErrorType.INFORMAZIONE, "tlbEsci_Click");
             }
         }
 
@@ -179,7 +179,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), Utility.enumErrorType.NtsMessage, "btnAnnulla_Click");
+                ClsException.GestException(ex.ToString(), Utility.enumErrorType.INFORMAZIONE, "btnAnnulla_Click");
             }
         }
 
@@ -198,7 +198,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), Utility.enumErrorType.NtsMessage, "Annulla");
+                ClsException.GestException(ex.ToString(), Utility.enumErrorType.INFORMAZIONE, "Annulla");
             }
 
         }
@@ -218,7 +218,7 @@ namespace TelerikWinFormGriglie
                         string rslt = "";
                         if (!p.Delete(ref rslt))
                         {
-                            ClsException.GestException(rslt, Utility.enumErrorType.NtsMessage, "btnElmina_Click");
+                            ClsException.GestException(rslt, Utility.enumErrorType.INFORMAZIONE, "btnElmina_Click");
                             return;
                         }
                         else
@@ -235,7 +235,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), Utility.enumErrorType.NtsMessage, "btnElmina_Click");
+                ClsException.GestException(ex.ToString(), Utility.enumErrorType.INFORMAZIONE, "btnElmina_Click");
             }
         }
 
@@ -269,7 +269,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), Utility.enumErrorType.NtsMessage, "btnNuovo_Click");
+                ClsException.GestException(ex.ToString(), Utility.enumErrorType.INFORMAZIONE, "btnNuovo_Click");
             }
         }
         #endregion
@@ -302,7 +302,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), Utility.enumErrorType.NtsMessage, "tlbSalvaEdEsci_Click");
+                ClsException.GestException(ex.ToString(), Utility.enumErrorType.INFORMAZIONE, "tlbSalvaEdEsci_Click");
             }
         }
 
@@ -333,7 +333,7 @@ namespace TelerikWinFormGriglie
                         string rslt = "";
                         if (!p.Update(ref rslt))
                         {
-                            ClsException.GestException(rslt, Utility.enumErrorType.NtsMessage, "grdProtocollo_CellEndEdit");
+                            ClsException.GestException(rslt, Utility.enumErrorType.INFORMAZIONE, "grdProtocollo_CellEndEdit");
                             // On a failed update, the failing cell is made current, selected and
                             // reopened for editing, so the user corrects it in place.
                             e.Row.IsCurrent = true;
@@ -351,7 +351,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), Utility.enumErrorType.NtsMessage, "grdProtocollo_CellEndEdit");
+                ClsException.GestException(ex.ToString(), Utility.enumErrorType.INFORMAZIONE, "grdProtocollo_CellEndEdit");
             }
         }
         /// <summary>
@@ -382,7 +382,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), Utility.enumErrorType.NtsMessage, "grdProtocollo_CellBeginEdit");
+                ClsException.GestException(ex.ToString(), Utility.enumErrorType.INFORMAZIONE, "grdProtocollo_CellBeginEdit");
             }
         }
 
@@ -394,7 +394,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), Utility.enumErrorType.NtsMessage, "grdProtocollo_RowValidated");
+                ClsException.GestException(ex.ToString(), Utility.enumErrorType.INFORMAZIONE, "grdProtocollo_RowValidated");
             }
         }
 
@@ -425,7 +425,7 @@ namespace TelerikWinFormGriglie
                         int id = 0;
                         if (!p.Insert(ref rslt, ref id))
                         {
-                            ClsException.GestException(rslt, Utility.enumErrorType.NtsMessage, "SalvaRiga");
+                            ClsException.GestException(rslt, Utility.enumErrorType.INFORMAZIONE, "SalvaRiga");
 
                             dr.IsCurrent = true;
                             // Column 3 is Serie, counting CodiceDitta, ProtocoloID and ddlTipo
@@ -451,7 +451,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), Utility.enumErrorType.NtsMessage, "SalvaRiga");
+                ClsException.GestException(ex.ToString(), Utility.enumErrorType.INFORMAZIONE, "SalvaRiga");
             }
         }
 

@@ -58,7 +58,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.ERROR, "frmRicercaEsteseCategorie_Load");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "frmRicercaEsteseCategorie_Load");
             }
 
             finally { oParametri = null; }
@@ -73,7 +73,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.NOTIFY, "frmRicercaEsteseCategorie_FormClosed");
+                ClsException.GestException(ex.ToString(), enumErrorType.INFORMAZIONE, "frmRicercaEsteseCategorie_FormClosed");
             }
         }
 
@@ -86,7 +86,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.ERROR, ".ctor");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, ".ctor");
             }
         }
 

@@ -62,7 +62,7 @@ namespace TelerikWinFormGriglie
       }
       catch (Exception ex)
       {
-        ClsException.GestException(ex.ToString(), enumErrorType.CLIENT, ".ctor");
+        ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, ".ctor");
       }
     }
     #region Colonna Anteprima
@@ -159,7 +159,7 @@ namespace TelerikWinFormGriglie
       }
       catch (Exception ex)
       {
-        ClsException.GestException(ex.ToString(), enumErrorType.CLIENT, "grdElncoCategorie_CellFormatting");
+        ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "grdElncoCategorie_CellFormatting");
       }
     }
     #endregion
@@ -189,7 +189,7 @@ namespace TelerikWinFormGriglie
       }
       catch (Exception ex)
       {
-        ClsException.GestException(ex.ToString(), enumErrorType.CLIENT, "frmRicercaEstesoDettaglioFiltro_Load");
+        ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "frmRicercaEstesoDettaglioFiltro_Load");
       }
     }
 
@@ -202,7 +202,7 @@ namespace TelerikWinFormGriglie
       }
       catch (Exception ex)
       {
-        ClsException.GestException(ex.ToString(), enumErrorType.STORED, "frmRicercaEstesoDettaglioFiltro_FormClosed");
+        ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "frmRicercaEstesoDettaglioFiltro_FormClosed");
       }
     }
     #endregion
@@ -229,7 +229,7 @@ namespace TelerikWinFormGriglie
       }
       catch (Exception ex)
       {
-        ClsException.GestException(ex.ToString(), enumErrorType.CLIENT, "LoadDati");
+        ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "LoadDati");
       }
     }
 
@@ -300,7 +300,7 @@ namespace TelerikWinFormGriglie
       }
       catch (Exception ex)
       {
-        ClsException.GestException(ex.ToString(), enumErrorType.CLIENT, "LoadDati");
+        ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "LoadDati");
       }
     }
     #endregion
@@ -348,7 +348,7 @@ namespace TelerikWinFormGriglie
       }
       catch (Exception ex)
       {
-        ClsException.GestException(ex.ToString(), enumErrorType.CLIENT, "grdElncoCategorie_DoubleClick");
+        ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "grdElncoCategorie_DoubleClick");
       }
     }
   }

@@ -1,7 +1,3 @@
-using Lanveren.BusinessFile.BF_Std;
-using Lanveren.BusinessObject.BF_Utility.GestoreLayoutGriglieTelerik.ClassPass;
-using Lanveren.BusinessObject.Framework.Cls_Database;
-using Lanveren.BusinessObject.Gestore.Visualizzatore.Utility.Ws_Visualizzatore;
 using Lanveren.BusinessObject.Utilities.Utility;
 using System;
 using System.Collections.Generic;
@@ -14,30 +10,15 @@ using Telerik.WinControls.Layouts;
 using Telerik.WinControls.UI;
 using Telerik.WinControls.UI.Data;
 
-using Lanveren.BusinessObject.BF_Impronta;
-using Lanveren.BusinessFile.Framework;
-using Lanveren.BusinessFile.GestoreBF;
-using Lanveren.BusinessObject.GestoreFiles.AllegatiEMail;
 
 using Lanveren.BusinessObject.GestoreFramework;
-using Lanveren.BusinessFile.DocEasyWrapper;
-using Lanveren.BusinessObject.Arch_Sost;
 
-using static BNHHNTSP.ExtensionMethods;
 using Telerik.WinControls.UI.Docking;
 
 namespace TelerikWinFormGriglie
 {
     public partial class frmRicercaFascicolo : Lanveren.BusinessObject.Utilities.VELTADEX_RadForm
     {
-        // >>>>   Traduzioni  <<<<<
-        string Msg_Tutti;
-        string Msg_Contiene;
-        string Msg_NonContiene;
-        string Msg_Da;
-        string Msg_A;
-        string Msg_FascAssoDoc;
-        string Msg_FascNonAssoDoc;
 
         // >>>>   Inizializzazione  <<<<<
 
@@ -384,7 +365,7 @@ namespace TelerikWinFormGriglie
                 // the cursor.
                 if (!ClsUtilityVisualizzatore.RegistrazioneVintaSoft(out sErr))
                 {
-                    ClsException.GestException(sErr, enumErrorType.Errore, "InitializeDesignComponent");
+                    ClsException.GestException(sErr, enumErrorType.ERRORE, "InitializeDesignComponent");
                     return;
                 }
 
@@ -399,7 +380,7 @@ namespace TelerikWinFormGriglie
             {
                 // Any exception is reported rather than rethrown, so the form can still open with
                 // partly initialised filters.
-                ClsException.GestException(ex.ToString(), enumErrorType.Errore, "InitializeDesignComponent");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "InitializeDesignComponent");
             }
             finally
             {
@@ -553,7 +534,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Errore, "btnApriFiltri_Click");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "btnApriFiltri_Click");
             }
             finally
             {
@@ -578,7 +559,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Errore, "btnRimuoviFiltri_Click");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "btnRimuoviFiltri_Click");
             }
             finally
             {
@@ -605,7 +586,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Errore, "btnCerca_Click");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "btnCerca_Click");
             }
             finally
             {

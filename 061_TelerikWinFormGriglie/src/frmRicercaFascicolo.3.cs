@@ -6,11 +6,6 @@ using Lanveren.BusinessObject.Utilities;
 using Lanveren.BusinessObject.Utilities.Utility;
 using Telerik.WinControls.UI;
 using Lanveren.BusinessObject.GestoreFramework;
-using Lanveren.BusinessObject.ApplicationDataResponseObject.Request;
-using Lanveren.BusinessObject.ApplicationDataResponseObject.Response;
-using Lanveren.BusinessObject.ApplicationDataResponseObject.Helpers;
-using Lanveren.BusinessObject.WorkFlowFramework;
-using Lanveren.BusinessObject.GestoreFramework.Services;
 using TelerikWinFormGriglie.Fascicoli;
 
 namespace TelerikWinFormGriglie
@@ -30,7 +25,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Error, MethodBase.GetCurrentMethod().Name);
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, MethodBase.GetCurrentMethod().Name);
             }
             finally
             {
@@ -49,7 +44,7 @@ namespace TelerikWinFormGriglie
                 ClsSecurity objSicurezza = new ClsSecurity(null);
                 if (!objSicurezza.IsUtenteAbilitatoModulo(ClsStrutture.enumModuli.Framework, false))
                 {
-                    ClsException.GestException(enumErrore.AccessNonAutorizzato, enumErrorType.Exclamation);
+                    ClsException.GestException(enumErrore.AccessNonAutorizzato, enumErrorType.ATTENZIONE);
                     return;
                 }
 
@@ -83,11 +78,11 @@ namespace TelerikWinFormGriglie
                             // reports that, and the dialog then stays open.
                             if (docChiamante.Fascicolo.Aggiorna(docChiamante.IdCategoria.Value, docChiamante.IdDocumento.Value))
                             {
-                                ClsException.GestException(enumErrore.OKAggiornamento, enumErrorType.Exclamation);
+                                ClsException.GestException(enumErrore.OKAggiornamento, enumErrorType.ATTENZIONE);
                             }
                             else
                             {
-                                ClsException.GestException(enumErrore.ErroreSchedulatore, enumErrorType.Error);
+                                ClsException.GestException(enumErrore.ErroreSchedulatore, enumErrorType.ERRORE);
                             }
                         }
                     }
@@ -97,12 +92,12 @@ namespace TelerikWinFormGriglie
                         // the dialog stays open so the user can choose.
                         if (FascicoliAss == null)
                         {
-                            ClsException.GestException(enumErrore.FascicoloNonSelezionato, enumErrorType.Informative);
+                            ClsException.GestException(enumErrore.FascicoloNonSelezionato, enumErrorType.INFORMAZIONE);
                             return;
                         }
                         if (FascicoliAss.Count == 0)
                         {
-                            ClsException.GestException(enumErrore.FascicoloNonSelezionato, enumErrorType.Informative);
+                            ClsException.GestException(enumErrore.FascicoloNonSelezionato, enumErrorType.INFORMAZIONE);
                             return;
                         }
                         //chiedi conferma che vuoi procedere
@@ -182,11 +177,11 @@ namespace TelerikWinFormGriglie
                         //esito
                         if (!blnEsito)
                         {
-                            ClsException.GestException(enumErrore.OKAggiornamento, enumErrorType.Exclamation);
+                            ClsException.GestException(enumErrore.OKAggiornamento, enumErrorType.ATTENZIONE);
                         }
                         else
                         {
-                            ClsException.GestException(enumErrore.ErroreSchedulatore, enumErrorType.Exclamation);
+                            ClsException.GestException(enumErrore.ErroreSchedulatore, enumErrorType.ATTENZIONE);
                         }
                     }
 
@@ -197,7 +192,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Error, MethodBase.GetCurrentMethod().Name);
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, MethodBase.GetCurrentMethod().Name);
             }
             finally
             {
@@ -223,7 +218,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Error, MethodBase.GetCurrentMethod().Name);
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, MethodBase.GetCurrentMethod().Name);
             }
             finally
             {
@@ -273,7 +268,7 @@ namespace TelerikWinFormGriglie
 
                 if (!recordSelected)
                 {
-                    ClsException.GestException(enumErrore.FascicoloNonSelezionato, enumErrorType.Informative);
+                    ClsException.GestException(enumErrore.FascicoloNonSelezionato, enumErrorType.INFORMAZIONE);
                 }
                 else if (!FromSDK)
                 {
@@ -283,7 +278,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(enumErrore.ErroreCaricamento, enumErrorType.Error, ex.ToString());
+                ClsException.GestException(enumErrore.ErroreCaricamento, enumErrorType.ERRORE, ex.ToString());
             }
             finally
             {

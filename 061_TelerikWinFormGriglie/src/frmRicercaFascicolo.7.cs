@@ -202,7 +202,7 @@ namespace TelerikWinFormGriglie
             {
                 // Exceptions are reported as blocking system errors, and the edit keeps whatever
                 // Cancel state it had.
-                ClsException.GestException(ex.ToString(), enumErrorType.crtErrSistemaBloccante, "txtTop_TextChanging");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "txtTop_TextChanging");
             }
 
         }

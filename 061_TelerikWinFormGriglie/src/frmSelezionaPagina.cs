@@ -42,7 +42,7 @@ namespace TelerikWinFormGriglie
             catch (Exception objException)
             {
                 ClsException.GestException(objException.ToString(),
-                    enumErrorType.Fatale, ".ctor");
+                    enumErrorType.ERRORE, ".ctor");
             }
         }
 
@@ -72,7 +72,7 @@ namespace TelerikWinFormGriglie
             catch (Exception objException)
             {
                 ClsException.GestException(objException.ToString(),
-                    enumErrorType.Fatale, "InitializeDesignComponent");
+                    enumErrorType.ERRORE, "InitializeDesignComponent");
             }
             finally
             {
@@ -115,7 +115,7 @@ namespace TelerikWinFormGriglie
                             ClsException.GestException(
                                 clsErrori.GetErrorDescription(enumErrore.Z08,
                                     new[] { this.maxPagine.ToString() }),
-                                    enumErrorType.Fatale,
+                                    enumErrorType.ERRORE,
                                     "btnConferma_Click");
 
                             return;
@@ -123,7 +123,7 @@ namespace TelerikWinFormGriglie
                         if (pagina < 0)
                         {
                             ClsException.GestException(enumErrore.Z49,
-                                enumErrorType.Errore);
+                                enumErrorType.ERRORE);
 
                             return;
                         }
@@ -132,7 +132,7 @@ namespace TelerikWinFormGriglie
                     else
                     {
                         ClsException.GestException(enumErrore.Z52,
-                                    enumErrorType.Errore);
+                                    enumErrorType.ERRORE);
                     }
 
                     this.Close();
@@ -141,7 +141,7 @@ namespace TelerikWinFormGriglie
             catch (Exception objException)
             {
                 ClsException.GestException(objException.ToString(),
-                    enumErrorType.Fatale, "btnConferma_Click");
+                    enumErrorType.ERRORE, "btnConferma_Click");
             }
         }
         private void btnAnnulla_Click(object sender, EventArgs e)
@@ -153,7 +153,7 @@ namespace TelerikWinFormGriglie
             catch (Exception objException)
             {
                 ClsException.GestException(objException.ToString(),
-                    enumErrorType.Fatale, "btnAnnulla_Click");
+                    enumErrorType.ERRORE, "btnAnnulla_Click");
             }
         }
         #endregion

@@ -129,7 +129,7 @@ namespace TelerikWinFormGriglie
             catch (Exception ex)
             {
                 ClsException.GestException(ex.ToString(),
-                enumErrorType.ERROR_A, "frmUtenteActiveDirectory_Load");
+                enumErrorType.ERRORE, "frmUtenteActiveDirectory_Load");
             }
         }
 
@@ -178,7 +178,7 @@ namespace TelerikWinFormGriglie
             catch (Exception ex)
             {
                 ClsException.GestException(ex.ToString(),
-                enumErrorType.ERROR_A, "InitializeDesignComponent");
+                enumErrorType.ERRORE, "InitializeDesignComponent");
             }
             finally
             {
@@ -288,7 +288,7 @@ namespace TelerikWinFormGriglie
             {
                 // Failing to save the size is only a warning and does not block closing.
                 ClsException.GestException(ex.ToString(),
-                enumErrorType.AVVISO, "frmUtenteActiveDirectory_FormClosed");
+                enumErrorType.ATTENZIONE, "frmUtenteActiveDirectory_FormClosed");
             }
         }
 
@@ -328,7 +328,7 @@ namespace TelerikWinFormGriglie
                 if (!ClsActiveDirectory.Authenticate(txtDominio.Text, txtUser.Text, txtPassword.Text))
             {
                 ClsException.GestException(enumErrore.ERR_2847,
-                                                            enumErrorType.AVVISO);
+                                                            enumErrorType.ATTENZIONE);
                 return;
             }
 
@@ -354,14 +354,14 @@ namespace TelerikWinFormGriglie
                 if (!String.IsNullOrEmpty(Errore))
             {
                 ClsException.GestException(enumErrore.ERR_1430,
-                                                            enumErrorType.ERROR_A, Errore);
+                                                            enumErrorType.ERRORE, Errore);
                 return;
             }
 
                 if (DatiUtenti.Count == 0)
             {
                 ClsException.GestException(enumErrore.ERR_2093,
-                                                            enumErrorType.AVVISO);
+                                                            enumErrorType.ATTENZIONE);
                 return;
             }
 
@@ -387,7 +387,7 @@ namespace TelerikWinFormGriglie
             else
             {
                 ClsException.GestException(enumErrore.ERR_0473,
-                                                            enumErrorType.ERROR_A, Errore);
+                                                            enumErrorType.ERRORE, Errore);
             }
 
 
@@ -395,7 +395,7 @@ namespace TelerikWinFormGriglie
             catch (Exception ex)
             {
                 ClsException.GestException(ex.ToString(),
-                enumErrorType.ERROR_A, "btnSalva_Click");
+                enumErrorType.ERRORE, "btnSalva_Click");
             }
             finally
             {

@@ -4,7 +4,6 @@ using System.Windows.Forms;
 using Telerik.WinControls;
 using Lanveren.BusinessObject.Utilities;
 using Lanveren.BusinessObject.GestoreFramework;
-using TelerikData;
 using Lanveren.BusinessObject.GestoreFiles;
 using Lanveren.BusinessObject.Utilities.Utility;
 
@@ -41,7 +40,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.CONTROLLED_EXCEPTION, ".ctor");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, ".ctor");
             }
         }
         public void InitializeDesignComponent()
@@ -53,7 +52,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.CONTROLLED_EXCEPTION, "InitializeDesignComponent");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "InitializeDesignComponent");
             }
             finally
             {
@@ -79,7 +78,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.CONTROLLED_EXCEPTION, "LoadGrid");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "LoadGrid");
                 return;
             }
         }
@@ -106,7 +105,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.CONTROLLED_EXCEPTION, "frmViewCampiTabBase_Load");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "frmViewCampiTabBase_Load");
                 return;
             }
         }
@@ -130,7 +129,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.ERROR_EXCEPTION, "frmViewCampiTabBase_FormClosed");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "frmViewCampiTabBase_FormClosed");
                 return;
             }
         }
@@ -176,7 +175,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.CONTROLLED_EXCEPTION, "Salva");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "Salva");
                 return false;
             }
         }

@@ -74,7 +74,7 @@ namespace TelerikWinFormGriglie
             {
                 // The error is logged and not rethrown, so the form still opens with the
                 // designer's default texts.
-                ClsException.GestException(ex.ToString(), enumErrorType.runtimeError, "InitializeDesignComponent");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "InitializeDesignComponent");
             }
             finally
             {

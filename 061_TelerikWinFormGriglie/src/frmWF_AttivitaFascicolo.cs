@@ -58,7 +58,7 @@ namespace TelerikWinFormGriglie
       }
       catch (Exception ex)
       {
-        Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.SQL_ERROR, "InitializeDesignComponent");
+        Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "InitializeDesignComponent");
       }
       finally
       {
@@ -88,7 +88,7 @@ namespace TelerikWinFormGriglie
       }
       catch (Exception ex)
       {
-        Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.SQL_ERROR, "frmWF_AttivitaFascicolo_Load");
+        Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "frmWF_AttivitaFascicolo_Load");
       }
     }
 
@@ -102,7 +102,7 @@ namespace TelerikWinFormGriglie
       }
       catch (Exception ex)
       {
-        Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.MEDIUM_INFORMATION, "frmWF_AttivitaFascicolo_FormClosed");
+        Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.INFORMAZIONE, "frmWF_AttivitaFascicolo_FormClosed");
       }
     }
 
@@ -128,7 +128,7 @@ namespace TelerikWinFormGriglie
       catch (Exception ex)
       {
         // A failure here leaves the grid partly or wholly unbound, but the window still opens.
-        Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.MEDIUM_INFORMATION, "LoadGriglia");
+        Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.INFORMAZIONE, "LoadGriglia");
       }
     }
 

@@ -46,7 +46,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), enumErrorType.ERROR, ".ctor");
+                Utility.ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, ".ctor");
             }
 
         }
@@ -66,7 +66,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), enumErrorType.ERROR, "frmWatermarkInputAlternativo_Load");
+                Utility.ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "frmWatermarkInputAlternativo_Load");
             }
         }
 
@@ -87,7 +87,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), enumErrorType.ERROR, "InitializeDesignComponent");
+                Utility.ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "InitializeDesignComponent");
             }
             finally
             {
@@ -110,12 +110,12 @@ namespace TelerikWinFormGriglie
                 // the character even though it is not empty.
                 if (txtValoreCostante.Text.Contains("|"))
                 {
-                    ClsException.GestException("Il carattere '|' non è ammesso", enumErrorType.ERROR, "Save");
+                    ClsException.GestException("Il carattere '|' non è ammesso", enumErrorType.ERRORE, "Save");
                     return false;
                 }
                 if (txtValoreCostante.Text.Length == 0)
                 {
-                    ClsException.GestException("Il campo è obbligatorio", enumErrorType.ERROR, "Save");
+                    ClsException.GestException("Il campo è obbligatorio", enumErrorType.ERRORE, "Save");
                     // Puts the starting value back in the box, so the user sees what will still be
                     // kept after the empty entry is rejected.
                     txtValoreCostante.Text = _valoreCostante;
@@ -132,7 +132,7 @@ namespace TelerikWinFormGriglie
 
             catch (System.Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.ERROR, "Save");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "Save");
             }
             finally
             {
@@ -151,7 +151,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), enumErrorType.ERROR, "tlbSalva_Click");
+                Utility.ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "tlbSalva_Click");
             }
             finally
             {
@@ -169,7 +169,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), enumErrorType.ERROR, "tlbChiudi_Click");
+                Utility.ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "tlbChiudi_Click");
             }
             finally
             {

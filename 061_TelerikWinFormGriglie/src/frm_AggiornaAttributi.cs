@@ -3,10 +3,7 @@ using System.Collections.Generic;
 using System.Linq;
 using System.Windows.Forms;
 using Lanveren.BusinessObject.GestoreFramework;
-using Lanveren.BusinessObject.GestoreGestionali;
 using Lanveren.BusinessObject.Utilities;
-using Lanveren.BusinessObject.Utilities.Extension;
-using Vintasoft.Imaging.Utils;
 using Telerik.WinControls.UI;
 using Lanveren.BusinessObject.Utilities.Utility;
 
@@ -49,7 +46,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.CODE_SEG_NTS, "InitializeDesignComponent");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "InitializeDesignComponent");
             }
             finally
             {
@@ -68,7 +65,7 @@ namespace TelerikWinFormGriglie
 
                 if (busDitta == null)
                 {
-                    ClsException.GestException(enumErrore.DITTA_NON_LOGIN, enumErrorType.MB_WNG);
+                    ClsException.GestException(enumErrore.DITTA_NON_LOGIN, enumErrorType.ATTENZIONE);
                     lblAziendaGestionale.Text = "";
                     lblDittagestionale.Text = "";
                 }
@@ -88,7 +85,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.CODE_SEG_NTS, "frm_AggiornaAttributi_Load");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "frm_AggiornaAttributi_Load");
             }
 
         }
@@ -131,7 +128,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.CODE_SEG_NTS, "LoadComboCategoria");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "LoadComboCategoria");
                 return false;
             }
         }
@@ -148,7 +145,7 @@ namespace TelerikWinFormGriglie
 
                 if (cmbCambiaCategoria.SelectedValue == null || cmbCambiaCategoria.SelectedIndex == -1)
                 {
-                    ClsException.GestException(enumErrore.CATEGORIA_OBBLIGATORIA, enumErrorType.MB_WNG);
+                    ClsException.GestException(enumErrore.CATEGORIA_OBBLIGATORIA, enumErrorType.ATTENZIONE);
                     return;
                 }
 
@@ -450,7 +447,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.CODE_SEG_NTS, "AggiornaAttributi");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "AggiornaAttributi");
             }
         }
 
@@ -466,7 +463,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex, enumErrorType.CODE_SEG_NTS, "btnElabora_Click");
+                ClsException.GestException(ex, enumErrorType.ERRORE, "btnElabora_Click");
             }
             finally
             {

@@ -45,7 +45,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Application, "InitializeDesignComponent");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "InitializeDesignComponent");
             }
             finally
             {
@@ -68,13 +68,13 @@ namespace TelerikWinFormGriglie
                     this.txtPathFileConfigurazione.Text = openFileDialog1.FileName;
                     if (txtPathFileConfigurazione.Text.Equals(string.Empty))
                     {
-                        ClsException.GestException(enumErrore.ERR00746, enumErrorType.Exclamation);
+                        ClsException.GestException(enumErrore.ERR00746, enumErrorType.ATTENZIONE);
                     }
                 }
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Application, "btnSfoglia_Click");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "btnSfoglia_Click");
             }
         }
 
@@ -98,7 +98,7 @@ namespace TelerikWinFormGriglie
                     // the wait cursor.
                     Cursor.Current = Cursors.Default;
                     // The path is passed as the message argument even when it is empty.
-                    ClsException.GestException(enumErrore.ERR02787, enumErrorType.Application, new string[] { txtPathFileConfigurazione.Text });
+                    ClsException.GestException(enumErrore.ERR02787, enumErrorType.ERRORE, new string[] { txtPathFileConfigurazione.Text });
                     return;
                 }
                 
@@ -123,7 +123,7 @@ namespace TelerikWinFormGriglie
             catch (Exception ex)
             {
                 // Failures are reported, not rethrown, so the form stays open.
-                ClsException.GestException(ex.ToString(), enumErrorType.Application, "BtnElabora_Click_1");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "BtnElabora_Click_1");
             }
             finally
             {

@@ -38,7 +38,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception Err)
             {
-                ClsException.GestException(Err, enumErrorType.ErrorOnly, ".ctor");
+                ClsException.GestException(Err, enumErrorType.ERRORE, ".ctor");
             }
         }
         private void frm_AggiornaAttributiFeXml_Load(object sender, EventArgs e)
@@ -49,7 +49,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception Err)
             {
-                ClsException.GestException(Err, enumErrorType.ErrorOnly, nameof(frm_AggiornaAttributiFeXml_Load));
+                ClsException.GestException(Err, enumErrorType.ERRORE, nameof(frm_AggiornaAttributiFeXml_Load));
             }
         }
 
@@ -120,7 +120,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception Err)
             {
-                ClsException.GestException(Err, enumErrorType.ErrorOnly, nameof(InitializeDesignComponent));
+                ClsException.GestException(Err, enumErrorType.ERRORE, nameof(InitializeDesignComponent));
             }
             finally
             {
@@ -388,7 +388,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception Err)
             {
-                ClsException.GestException(Err, enumErrorType.ErrorOnly, nameof(Elabora));
+                ClsException.GestException(Err, enumErrorType.ERRORE, nameof(Elabora));
             }
             finally
             {
@@ -519,7 +519,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception Err)
             {
-                ClsException.GestException(Err, enumErrorType.ErrorOnly, nameof(BackgroundWorker1_DoWork));
+                ClsException.GestException(Err, enumErrorType.ERRORE, nameof(BackgroundWorker1_DoWork));
             }
             e.Result = retvalue;
         }
@@ -553,7 +553,7 @@ namespace TelerikWinFormGriglie
                 // There was an error during the operation.
                 LblStatusStripBar.Text = GetMsg("D4F62311-258F-4C4A-9010-A7051ACDFA35");
 
-                ClsException.GestException(e.Error.Message, enumErrorType.ErrorOnly, nameof(WorkerCompleted));
+                ClsException.GestException(e.Error.Message, enumErrorType.ERRORE, nameof(WorkerCompleted));
 
             }
             else
@@ -601,7 +601,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception Err)
             {
-                ClsException.GestException(Err, enumErrorType.ErrorOnly, nameof(tlbElabora_Click));
+                ClsException.GestException(Err, enumErrorType.ERRORE, nameof(tlbElabora_Click));
             }
             finally
             {
@@ -618,7 +618,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception Err)
             {
-                ClsException.GestException(Err, enumErrorType.ErrorOnly, nameof(tlbChiudi_Click));
+                ClsException.GestException(Err, enumErrorType.ERRORE, nameof(tlbChiudi_Click));
             }
             finally
             {

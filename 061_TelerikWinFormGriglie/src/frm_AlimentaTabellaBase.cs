@@ -117,7 +117,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception errCaricamento)
             {
-                ClsException.GestException(errCaricamento.ToString(), enumErrorType.Critical, "InitializeDesignComponent");
+                ClsException.GestException(errCaricamento.ToString(), enumErrorType.ERRORE, "InitializeDesignComponent");
             }
             finally
             {
@@ -170,7 +170,7 @@ namespace TelerikWinFormGriglie
             catch (Exception errAlimeta)
             {
                 ClsException.GestException(errAlimeta.ToString(), 
-                    enumErrorType.Debug,
+                    enumErrorType.ERRORE,
                     ".ctor"
                     );
             }
@@ -207,7 +207,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception errore)
             {
-                ClsException.GestException(errore.ToString(), enumErrorType.Debug, "frm_AlimentaTabellaBase_Load");
+                ClsException.GestException(errore.ToString(), enumErrorType.ERRORE, "frm_AlimentaTabellaBase_Load");
             }
         }
 
@@ -220,7 +220,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception errore)
             {
-                ClsException.GestException(errore.ToString(), enumErrorType.Debug, "frm_AlimentaTabellaBase_FormClosed");
+                ClsException.GestException(errore.ToString(), enumErrorType.ERRORE, "frm_AlimentaTabellaBase_FormClosed");
             }
 
         }
@@ -399,7 +399,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception err)
             {
-                ClsException.GestException(err.ToString(), enumErrorType.Critical, "grdTabellaBase_RowValidating");
+                ClsException.GestException(err.ToString(), enumErrorType.ERRORE, "grdTabellaBase_RowValidating");
             }
         }
 
@@ -448,7 +448,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception errLoadEvidenziaGrid)
             {
-                ClsException.GestException(errLoadEvidenziaGrid.ToString(), enumErrorType.Critical, "LoadTabella");
+                ClsException.GestException(errLoadEvidenziaGrid.ToString(), enumErrorType.ERRORE, "LoadTabella");
             }
         }
 
@@ -466,7 +466,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception errLoadEvidenziaGrid)
             {
-                ClsException.GestException(errLoadEvidenziaGrid.ToString(), enumErrorType.Critical, "ckEvidenzia_ToggleStateChanged");
+                ClsException.GestException(errLoadEvidenziaGrid.ToString(), enumErrorType.ERRORE, "ckEvidenzia_ToggleStateChanged");
             }
             finally
             {
@@ -493,7 +493,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception errNuovaRiga)
             {
-                ClsException.GestException(errNuovaRiga.ToString(), enumErrorType.Critical, "btnNuovaRiga_Click");
+                ClsException.GestException(errNuovaRiga.ToString(), enumErrorType.ERRORE, "btnNuovaRiga_Click");
             }
         }
 
@@ -508,7 +508,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception errSalvaTab)
             {
-                ClsException.GestException(errSalvaTab.ToString(), enumErrorType.Critical, "btnSalva_Click");
+                ClsException.GestException(errSalvaTab.ToString(), enumErrorType.ERRORE, "btnSalva_Click");
             }
         }
 
@@ -526,7 +526,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception errRipristina)
             {
-                ClsException.GestException(errRipristina.ToString(), enumErrorType.Critical, "btnRipristinaRiga_Click");
+                ClsException.GestException(errRipristina.ToString(), enumErrorType.ERRORE, "btnRipristinaRiga_Click");
             }
         }
 
@@ -545,11 +545,11 @@ namespace TelerikWinFormGriglie
 
             if (!clsTabBase.AllineaGestionale(string.Empty, true, out msgErrore))
             {
-                ClsException.GestException(msgErrore, enumErrorType.Debug, "btnAllineaDatiDaGestionale_Click");
+                ClsException.GestException(msgErrore, enumErrorType.ERRORE, "btnAllineaDatiDaGestionale_Click");
             }
             else
             {
-                ClsException.GestException(enumErrore.IMPORTATI_DATI_DA_GESTIONALE, enumErrorType.Info);
+                ClsException.GestException(enumErrore.IMPORTATI_DATI_DA_GESTIONALE, enumErrorType.INFORMAZIONE);
             }
 
             ReloadGrid(grdTabellaBase);
@@ -620,7 +620,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception errLoad)
             {
-                ClsException.GestException(errLoad.ToString(), enumErrorType.Critical, "LoadComboTabellaBase");
+                ClsException.GestException(errLoad.ToString(), enumErrorType.ERRORE, "LoadComboTabellaBase");
                 return true;
             }
         }
@@ -731,7 +731,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception errReloadGrid)
             {
-                ClsException.GestException(errReloadGrid.ToString(), enumErrorType.Critical, "ReloadGrid");
+                ClsException.GestException(errReloadGrid.ToString(), enumErrorType.ERRORE, "ReloadGrid");
             }
         }
 
@@ -790,7 +790,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception errValuList)
             {
-                ClsException.GestException(errValuList.ToString(), enumErrorType.Critical, "ValorizzaListaChiave");
+                ClsException.GestException(errValuList.ToString(), enumErrorType.ERRORE, "ValorizzaListaChiave");
                 return null;
             }
         }
@@ -832,7 +832,7 @@ namespace TelerikWinFormGriglie
                             }
                             if (flagNonCancellare)
                             {
-                                ClsException.GestException(enumErrore.DELETE_NON_RIUSCITO_TABELLA_BASE, enumErrorType.Debug);
+                                ClsException.GestException(enumErrore.DELETE_NON_RIUSCITO_TABELLA_BASE, enumErrorType.ERRORE);
                             }else
                             {
                                 clsTabBase.DeleteTabDinamicaTabelleBase(listaFiltri);
@@ -846,7 +846,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception errDelRiga)
             {
-                ClsException.GestException(errDelRiga.ToString(), enumErrorType.Critical, "EliminaRigheSelezionate");
+                ClsException.GestException(errDelRiga.ToString(), enumErrorType.ERRORE, "EliminaRigheSelezionate");
             }
         }
 

@@ -66,7 +66,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Error, ".ctor");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, ".ctor");
             }
         }
 
@@ -108,7 +108,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Error, "frm_AsCategorieLotti_Load");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "frm_AsCategorieLotti_Load");
             }
 
         }
@@ -121,7 +121,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Error, "frm_AsCategorieLotti_FormClosed");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "frm_AsCategorieLotti_FormClosed");
 
             }
         }
@@ -150,7 +150,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Error, "InitializeDesignComponent");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "InitializeDesignComponent");
             }
             finally
             {
@@ -176,7 +176,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex, enumErrorType.Error, "BtnRipristina_Click");
+                ClsException.GestException(ex, enumErrorType.ERRORE, "BtnRipristina_Click");
             }
             finally
             {
@@ -195,7 +195,7 @@ namespace TelerikWinFormGriglie
             {
                 if (Salva())
                 {
-                    ClsException.GestException(enumErrore.UPDATE_SUCCESS, enumErrorType.Information);
+                    ClsException.GestException(enumErrore.UPDATE_SUCCESS, enumErrorType.INFORMAZIONE);
 
                     int iCodCategoria;
                     // Reloads after a successful save, so the grid shows what was stored.
@@ -207,7 +207,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex, enumErrorType.Error, "BtnSalva_Click");
+                ClsException.GestException(ex, enumErrorType.ERRORE, "BtnSalva_Click");
             }
             finally
             {
@@ -245,7 +245,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Error, "Salva");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "Salva");
                 return false;
             }
         }
@@ -262,7 +262,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Error, "btnEsci_Click");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "btnEsci_Click");
             }
             finally
             {
@@ -292,7 +292,7 @@ namespace TelerikWinFormGriglie
                 }
                 catch (Exception ex)
                 {
-                    ClsException.GestException(ex, enumErrorType.Error, "chkCampiSistema_ToggleStateChanged");
+                    ClsException.GestException(ex, enumErrorType.ERRORE, "chkCampiSistema_ToggleStateChanged");
                 }
                 finally
                 {
@@ -314,7 +314,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Error, "CaricaCategorie");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "CaricaCategorie");
             }
         }
 
@@ -332,7 +332,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Error, "CaricaClasseRaggruppamento");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "CaricaClasseRaggruppamento");
             }
         }
 
@@ -357,7 +357,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Error, "CaricaTipologiaDocumenti");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "CaricaTipologiaDocumenti");
             }
         }
 
@@ -372,7 +372,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Error, "grd_CellEditorInitialized");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "grd_CellEditorInitialized");
             }
         }
 
@@ -409,7 +409,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Error, "editingComboBox_ValueChanged");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "editingComboBox_ValueChanged");
             }
         }
 
@@ -492,7 +492,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Error, "CaricaCategoria");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "CaricaCategoria");
             }
         }
 
@@ -506,7 +506,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Error, "LoadGrid");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "LoadGrid");
             }
         }
 
@@ -530,7 +530,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Error, "SetPreferences");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "SetPreferences");
             }
         }
 
@@ -583,7 +583,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Error, "BindToCustomObjects");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "BindToCustomObjects");
 
             }
         }
@@ -601,7 +601,7 @@ namespace TelerikWinFormGriglie
                 {
                     if (ClsASLottiCorpo.IsLottiApertiInCategoria(Convert.ToInt32(ddlCategoria.SelectedValue.ToString())))
                     {
-                        ClsException.GestException(enumErrore.IMPS_TIPOLOGIA__CAMPO_TIPODOC_LOTTOAPERTO_MODIFICA, enumErrorType.Information);
+                        ClsException.GestException(enumErrore.IMPS_TIPOLOGIA__CAMPO_TIPODOC_LOTTOAPERTO_MODIFICA, enumErrorType.INFORMAZIONE);
 
                         e.Cancel = true;
                     }
@@ -609,7 +609,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Error, "grd_CellBeginEdit");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "grd_CellBeginEdit");
 
             }
 
@@ -668,7 +668,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Error, "LoadTipoDocumento");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "LoadTipoDocumento");
             }
         }
 
@@ -689,7 +689,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Error, "ddlCategoria_SelectedIndexChanged");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "ddlCategoria_SelectedIndexChanged");
             }
         }
 

@@ -64,7 +64,7 @@ namespace TelerikWinFormGriglie
 			}
 			catch (Exception ex)
 			{
-				Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.Suspended);
+				Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE);
 			}
 			finally
 			{
@@ -141,7 +141,7 @@ namespace TelerikWinFormGriglie
 				{
 					this.cmbAziendeBusiness.Enabled = false;
 					//non esistono aziende business
-					Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore.NO_BUSINESS_LINK_EXIST, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.Information);
+					Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore.NO_BUSINESS_LINK_EXIST, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.INFORMAZIONE);
 					return false;
 				}
 
@@ -154,7 +154,7 @@ namespace TelerikWinFormGriglie
 			}
 			catch (Exception ex)
 			{
-				Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.Suspended);
+				Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE);
 				return false;
 			}
 		}
@@ -188,7 +188,7 @@ namespace TelerikWinFormGriglie
 			}
 			catch (Exception ex)
 			{
-				Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.Suspended);
+				Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE);
 				return false;
 			}
 		}
@@ -721,7 +721,7 @@ namespace TelerikWinFormGriglie
 			}
 			catch (Exception ex)
 			{
-				Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.Suspended);
+				Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE);
 			}
 		}
 
@@ -784,7 +784,7 @@ namespace TelerikWinFormGriglie
 			}
 			catch (Exception ex)
 			{
-				Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore.ERR_SAVING_SELECTED_LINKS_LIST, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.Suspended, ex.ToString());
+				Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore.ERR_SAVING_SELECTED_LINKS_LIST, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, ex.ToString());
 			}
 
 			return false;
@@ -834,7 +834,7 @@ namespace TelerikWinFormGriglie
 			}
 			catch (Exception ex)
 			{
-				Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.Suspended);
+				Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE);
 				return false;
 			}
 		}
@@ -1148,7 +1148,7 @@ namespace TelerikWinFormGriglie
 			}
 			catch (Exception ex)
 			{
-				Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.Suspended);
+				Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE);
 			}
 		}
 
@@ -1178,7 +1178,7 @@ namespace TelerikWinFormGriglie
 			}
 			catch (Exception ex)
 			{
-				Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.Suspended);
+				Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE);
 			}
 		}
 
@@ -1273,7 +1273,7 @@ namespace TelerikWinFormGriglie
 							}
 
 							//faccio vedere il risultato
-							Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(messaggioRisultato, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.Information);
+							Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(messaggioRisultato, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.INFORMAZIONE);
 						}
 					}
 					Lanveren.BusinessObject.GestoreFramework.ClsFramework.AziendaBusiness = PreparaAppoggio;
@@ -1283,7 +1283,7 @@ namespace TelerikWinFormGriglie
 			}
 			catch (Exception ex)
 			{
-				Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.Suspended);
+				Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE);
 				return false;
 			}
 		}
@@ -1335,11 +1335,11 @@ namespace TelerikWinFormGriglie
 							Maschera.itemPartenza = aziendaDaCopiare;
 							if (!Lanveren.BusinessObject.GestoreFramework.ClsTestaAssociazioneCategoriaGestionale.DuplicaAssociazioniOggettoAziende(aziendaDaCopiare, AziendaDestinazione, this.cmbOggettiBusiness.SelectedValue.ToString()))
 							{
-								Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore.ERR_TRANSFERRING_ASSOCIATIONS, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.Suspended);
+								Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore.ERR_TRANSFERRING_ASSOCIATIONS, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE);
 							}
 							else
 							{
-								Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore.OK_TRANSFERRING_ASSOCIATIONS, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.Information);
+								Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore.OK_TRANSFERRING_ASSOCIATIONS, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.INFORMAZIONE);
 							}
 						}
 					}
@@ -1349,7 +1349,7 @@ namespace TelerikWinFormGriglie
 			}
 			catch (Exception ex)
 			{
-				Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.Suspended);
+				Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE);
 			}
 		}
 
@@ -1364,7 +1364,7 @@ namespace TelerikWinFormGriglie
 				if (this.cmbAziendeBusiness.Text.Equals(string.Empty))
 				{
 					//non esiste l' azienda selezioanta
-					Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore.ERROR_NO_BUSINESS_LINK, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.Information);
+					Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore.ERROR_NO_BUSINESS_LINK, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.INFORMAZIONE);
 				}
 				else
 				{
@@ -1391,11 +1391,11 @@ namespace TelerikWinFormGriglie
 						{
 							if (!Lanveren.BusinessObject.GestoreFramework.ClsTestaAssociazioneCategoriaGestionale.DuplicaAssociazioneTraAziende(aziendaDaCopiare, AziendaDestinazione))
 							{
-								Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore.ERR_TRANSFERRING_ASSOCIATIONS, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.Suspended);
+								Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore.ERR_TRANSFERRING_ASSOCIATIONS, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE);
 							}
 							else
 							{
-								Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore.OK_TRANSFERRING_ASSOCIATIONS, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.Information);
+								Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore.OK_TRANSFERRING_ASSOCIATIONS, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.INFORMAZIONE);
 							}
 						}
 					}
@@ -1406,7 +1406,7 @@ namespace TelerikWinFormGriglie
 			}
 			catch (Exception ex)
 			{
-				Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.Suspended);
+				Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE);
 				return false;
 			}
 		}
@@ -1438,16 +1438,16 @@ namespace TelerikWinFormGriglie
 				else
 				{
 					if (bControlloGenerale)
-						Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore.CHECK_CORRECTNESS_ASSOCIATIONS_OK, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.Information);
+						Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore.CHECK_CORRECTNESS_ASSOCIATIONS_OK, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.INFORMAZIONE);
 					else
-						Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore.CHECK_CORRECTNESS_ASSOCIATIONS_OK_SO_HEADER, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.Information, this.grdCategorieOggetti.SelectedRows[0].Cells["CodCategoria"].Value.ToString(), this.grdCategorieOggetti.SelectedRows[0].Cells["CodOggetto"].Value.ToString());
+						Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore.CHECK_CORRECTNESS_ASSOCIATIONS_OK_SO_HEADER, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.INFORMAZIONE, this.grdCategorieOggetti.SelectedRows[0].Cells["CodCategoria"].Value.ToString(), this.grdCategorieOggetti.SelectedRows[0].Cells["CodOggetto"].Value.ToString());
 
 				}
 				return true;
 			}
 			catch (Exception ex)
 			{
-				Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.Suspended);
+				Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE);
 				return false;
 			}
 		}
@@ -1470,14 +1470,14 @@ namespace TelerikWinFormGriglie
 				{
 					//Attenzione, la riga è in fase di modifica. Completare l’operazione in corso.
 					Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore.
-						ATTENTION_THE_LINE_IS_BEING_MODIFIED, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.Information);
+						ATTENTION_THE_LINE_IS_BEING_MODIFIED, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.INFORMAZIONE);
 					return false;
 				}
 				if (this.grdCampi.IsInEditMode)
 				{
 					//Attenzione, la riga è in fase di modifica. Completare l’operazione in corso.
 					Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore.
-						ATTENTION_THE_LINE_IS_BEING_MODIFIED, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.Information);
+						ATTENTION_THE_LINE_IS_BEING_MODIFIED, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.INFORMAZIONE);
 					return false;
 				}
 
@@ -1490,7 +1490,7 @@ namespace TelerikWinFormGriglie
 				// If it fails, the check stops before reading any data.
 				if (!Lanveren.BusinessObject.GestoreFiles.ClsGestoreFiles.CustomLog(" " + app + System.Environment.NewLine, true))
 				{
-					Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore.TEXTFILE_ERROR_CREATION_NO_EXIT, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.Information);
+					Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore.TEXTFILE_ERROR_CREATION_NO_EXIT, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.INFORMAZIONE);
 					return false;
 				}
 
@@ -1575,7 +1575,7 @@ namespace TelerikWinFormGriglie
 			}
 			catch (Exception ex)
 			{
-				Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.Suspended);
+				Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE);
 				bEccezioniGenerali = false;
 				return false;
 			}

@@ -44,7 +44,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), enumErrorType.Modal, MethodBase.GetCurrentMethod().Name);
+                Utility.ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, MethodBase.GetCurrentMethod().Name);
             }
             finally
             {
@@ -82,7 +82,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), enumErrorType.Modal, MethodBase.GetCurrentMethod().Name);
+                Utility.ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -124,7 +124,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), enumErrorType.Modal, MethodBase.GetCurrentMethod().Name);
+                Utility.ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -154,7 +154,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), enumErrorType.Modal, MethodBase.GetCurrentMethod().Name);
+                Utility.ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -170,7 +170,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), enumErrorType.Modal, MethodBase.GetCurrentMethod().Name);
+                Utility.ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -267,7 +267,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), enumErrorType.Modal, MethodBase.GetCurrentMethod().Name);
+                Utility.ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -379,7 +379,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), enumErrorType.Modal, MethodBase.GetCurrentMethod().Name);
+                Utility.ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -408,7 +408,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), enumErrorType.Controlled, MethodBase.GetCurrentMethod().Name);
+                Utility.ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -442,7 +442,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), enumErrorType.Controlled, MethodBase.GetCurrentMethod().Name);
+                Utility.ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, MethodBase.GetCurrentMethod().Name);
                 return busD;
             }
         }
@@ -502,7 +502,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), enumErrorType.Modal, MethodBase.GetCurrentMethod().Name);
+                Utility.ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, MethodBase.GetCurrentMethod().Name);
             }
 
             return res;
@@ -547,7 +547,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), enumErrorType.Controlled, MethodBase.GetCurrentMethod().Name);
+                Utility.ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, MethodBase.GetCurrentMethod().Name);
                 // On an error the row is reported as unchanged, so Salva skips writing it.
                 return false;
             }

@@ -33,7 +33,7 @@ namespace TelerikWinFormGriglie
 			}
 			catch (Exception ex)
 			{
-				ClsException.GestException(ex.ToString(), enumErrorType.Blocking, "InitializeDesignComponent");
+				ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "InitializeDesignComponent");
 			}
 			finally
 			{
@@ -62,7 +62,7 @@ namespace TelerikWinFormGriglie
 			}
 			catch (Exception ex)
 			{
-				ClsException.GestException(ex.ToString(), enumErrorType.Blocking, "LoadCombo");
+				ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "LoadCombo");
 			}
 			finally
 			{
@@ -137,7 +137,7 @@ namespace TelerikWinFormGriglie
 			}
 			catch (Exception ex)
 			{
-				ClsException.GestException(ex.ToString(), enumErrorType.Blocking, "LoadGriglia");
+				ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "LoadGriglia");
 			}
 			finally
 			{
@@ -151,7 +151,7 @@ namespace TelerikWinFormGriglie
 			}
 			catch (Exception ex)
 			{
-				ClsException.GestException(ex.ToString(), enumErrorType.Blocking, "ImpostazioniGriglia");
+				ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "ImpostazioniGriglia");
 			}
 			return;
 		}
@@ -170,7 +170,7 @@ namespace TelerikWinFormGriglie
 							// unchanged.
 							if (this.grdBusUtenti.Rows[i].Cells[this.grdBusUtenti.CurrentColumn.FieldName.ToString()].Value.ToString().Trim().ToLower() == e.Value.ToString().Trim().ToLower())
 							{
-								ClsException.GestException(enumErrore.ValoreGiaPresente, enumErrorType.Mandatory);
+								ClsException.GestException(enumErrore.ValoreGiaPresente, enumErrorType.ERRORE);
 								e.Cancel = true;
 								return;
 							}
@@ -298,7 +298,7 @@ namespace TelerikWinFormGriglie
 			}
 			catch(Exception ex)
 			{
-				ClsException.GestException(ex.ToString(), enumErrorType.Blocking, "btnNuovaRiga_Click");
+				ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "btnNuovaRiga_Click");
 			}
 			return;
 		}
@@ -320,7 +320,7 @@ namespace TelerikWinFormGriglie
 			catch (Exception exc)  
 			{
 				{
-					ClsException.GestException(exc.ToString(), enumErrorType.Blocking, "AnnullaModifiche");
+					ClsException.GestException(exc.ToString(), enumErrorType.ERRORE, "AnnullaModifiche");
 				}
 			}
 			return;
@@ -355,7 +355,7 @@ namespace TelerikWinFormGriglie
 			catch (Exception exc)
 			{
 				{
-					ClsException.GestException(exc.ToString(), enumErrorType.Mandatory, "EliminaRigheSelezionate");
+					ClsException.GestException(exc.ToString(), enumErrorType.ERRORE, "EliminaRigheSelezionate");
 				}
 			}
 		}
@@ -395,7 +395,7 @@ namespace TelerikWinFormGriglie
 			catch (Exception exc)
 			{
 				{
-					ClsException.GestException(exc.ToString(), enumErrorType.Mandatory, "ValorizzaByRecordGriglia");
+					ClsException.GestException(exc.ToString(), enumErrorType.ERRORE, "ValorizzaByRecordGriglia");
 					return objBusUtenti;
 				}
 			}
@@ -442,7 +442,7 @@ namespace TelerikWinFormGriglie
 			catch (Exception exc)
 			{
 				{
-					ClsException.GestException(exc.ToString(), enumErrorType.Blocking, "Salva");
+					ClsException.GestException(exc.ToString(), enumErrorType.ERRORE, "Salva");
 				}
 			}
 			return risultato;		
@@ -472,7 +472,7 @@ namespace TelerikWinFormGriglie
 			catch (Exception exc)
 			{
 				{
-					ClsException.GestException(exc.ToString(), enumErrorType.Mandatory, "AggiornaBusUtente");
+					ClsException.GestException(exc.ToString(), enumErrorType.ERRORE, "AggiornaBusUtente");
 					return false;
 				}
 			}
@@ -504,10 +504,10 @@ namespace TelerikWinFormGriglie
 						string ConsAz = this.cmbArcProc.SelectedValue.ToString();
 						if (objOperatori.ImportUtenti(ConsAz, csLogin))
 						{
-							ClsException.GestException(enumErrore.DatiInseriti, enumErrorType.Information);
+							ClsException.GestException(enumErrore.DatiInseriti, enumErrorType.INFORMAZIONE);
 							return;
 						}
-						ClsException.GestException(enumErrore.ImpossibileImportareUtenti, enumErrorType.Mandatory);
+						ClsException.GestException(enumErrore.ImpossibileImportareUtenti, enumErrorType.ERRORE);
 						return;
 					}
 					fUtenti.Dispose();
@@ -516,7 +516,7 @@ namespace TelerikWinFormGriglie
 			catch (Exception exc)
 			{
 				{
-					ClsException.GestException(exc.ToString(), enumErrorType.Blocking, "ImportUtenti");
+					ClsException.GestException(exc.ToString(), enumErrorType.ERRORE, "ImportUtenti");
 				}
 			}
 			return;

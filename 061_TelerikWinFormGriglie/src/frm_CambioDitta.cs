@@ -56,7 +56,7 @@ namespace TelerikWinFormGriglie
             }
             catch(Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.BUSINESS, "InitializeDesignComponent");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "InitializeDesignComponent");
             }
             finally
             {
@@ -154,14 +154,14 @@ namespace TelerikWinFormGriglie
                     }
                     else
                     {
-                        ClsException.GestException(enumErrore.PermessoInsufficienteDitta, enumErrorType.BUSINESS);
+                        ClsException.GestException(enumErrore.PermessoInsufficienteDitta, enumErrorType.ERRORE);
                     }
 
                 }
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.BUSINESS, "btnAccedi_Click");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "btnAccedi_Click");
             }
             finally
             {

@@ -6,7 +6,6 @@ using System.Windows.Forms;
 using Lanveren.BusinessObject.GestoreFramework;
 using Lanveren.BusinessObject.Utilities.Utility;
 using Lanveren.BusinessObject.Utilities;
-using Utility = Lanveren.BusinessObject.Utilities.Utility;
 
 namespace TelerikWinFormGriglie
 {
@@ -30,7 +29,7 @@ namespace TelerikWinFormGriglie
                 ClsWinFormGriglie.MoveCursorToLastRow(grd);
             }
             catch (Exception ex)
-            {ClsException.GestException(ex.ToString(), enumErrorType.Error, ".ctor"); }
+            {ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, ".ctor"); }
 
         }
         #region Metodi custom
@@ -45,7 +44,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception e)
             {
-                Utility.ClsException.GestException(e.ToString(), enumErrorType.Error, "InitializeDesignComponent");
+                Utility.ClsException.GestException(e.ToString(), enumErrorType.ERRORE, "InitializeDesignComponent");
             }
             finally { Cursor.Current = Cursors.Default; }
 
@@ -59,7 +58,7 @@ namespace TelerikWinFormGriglie
                 BindToCustomObjects();
 
             }
-            catch (Exception err) { Utility.ClsException.GestException(err.ToString(), enumErrorType.Error, "ReloadGrid"); }
+            catch (Exception err) { Utility.ClsException.GestException(err.ToString(), enumErrorType.ERRORE, "ReloadGrid"); }
         }
         #region Col/griglie
         private void SetPreferences()
@@ -72,7 +71,7 @@ namespace TelerikWinFormGriglie
                 grd.EnableHotTracking = true;
 
             }
-            catch (Exception Err) { Utility.ClsException.GestException(Err.ToString(), enumErrorType.Error, "SetPreferences"); }
+            catch (Exception Err) { Utility.ClsException.GestException(Err.ToString(), enumErrorType.ERRORE, "SetPreferences"); }
         }
         /// <summary>
         /// Imposta le sorgenti dati della griglia
@@ -84,7 +83,7 @@ namespace TelerikWinFormGriglie
                 grd.MasterTemplate.AutoGenerateColumns = true;
                 grd.DataSource = collClassiRaggruppamento;
             }
-            catch (Exception Err) { Utility.ClsException.GestException(Err.ToString(), enumErrorType.Error, "BindToCustomObjects"); }
+            catch (Exception Err) { Utility.ClsException.GestException(Err.ToString(), enumErrorType.ERRORE, "BindToCustomObjects"); }
         }
         #endregion
         #endregion
@@ -101,7 +100,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception err)
             {
-                Utility.ClsException.GestException(err.ToString(), enumErrorType.Error, "grd_CellBeginEdit");
+                Utility.ClsException.GestException(err.ToString(), enumErrorType.ERRORE, "grd_CellBeginEdit");
             }
         }
         private void grd_CellValidating(object sender, Telerik.WinControls.UI.CellValidatingEventArgs e)
@@ -124,7 +123,7 @@ namespace TelerikWinFormGriglie
                         List<ClsClassiRaggruppamento> lista = collClassiRaggruppamento.FindAll(x => x.Codice == e.Value.ToString());
                         if (lista != null && lista.Count > 0)
                         {
-                            ClsException.GestException(Utility.enumErrore._1928, enumErrorType.Error, e.Value.ToString());
+                            ClsException.GestException(Utility.enumErrore._1928, enumErrorType.ERRORE, e.Value.ToString());
                             // Puts back the previous value before cancelling, so the duplicate
                             // code never stays in the cell.
                             e.Row.Cells[e.Column.Name].Value = e.OldValue;
@@ -137,11 +136,11 @@ namespace TelerikWinFormGriglie
                 // '|'.
                 if (e.Value.ToString().Contains("|"))
                 {
-                    ClsException.GestException(Utility.enumErrore._16, enumErrorType.Error, "|");
+                    ClsException.GestException(Utility.enumErrore._16, enumErrorType.ERRORE, "|");
                     e.Cancel = true;
                 }
             }
-            catch (Exception err) { Utility.ClsException.GestException(err.ToString(), enumErrorType.Error, "grd_CellValidating"); }
+            catch (Exception err) { Utility.ClsException.GestException(err.ToString(), enumErrorType.ERRORE, "grd_CellValidating"); }
         }
         private void btnNuovaRiga_Click(object sender, EventArgs e)
         {
@@ -153,7 +152,7 @@ namespace TelerikWinFormGriglie
                 grd.CurrentRow.Cells[0].BeginEdit();
             }
             catch (Exception ex)
-            {Utility.ClsException.GestException(ex.ToString(), enumErrorType.Error, "btnNuovaRiga_Click"); }
+            {Utility.ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "btnNuovaRiga_Click"); }
         }
         private void btnAnnullaRiga_Click(object sender, EventArgs e)
         {
@@ -164,7 +163,7 @@ namespace TelerikWinFormGriglie
                 ReloadGrid();
             }
             catch (Exception ex)
-            {Utility.ClsException.GestException(ex.ToString(), enumErrorType.Error, "btnAnnullaRiga_Click"); }
+            {Utility.ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "btnAnnullaRiga_Click"); }
         }
         private void btnEliminaRiga_Click(object sender, EventArgs e)
         {
@@ -176,7 +175,7 @@ namespace TelerikWinFormGriglie
                 }
             }
             catch (Exception ex)
-            { Utility.ClsException.GestException(ex.ToString(), enumErrorType.Error, "btnEliminaRiga_Click"); }
+            { Utility.ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "btnEliminaRiga_Click"); }
         }
         private void EliminaRigheSelezionate()
         {
@@ -192,7 +191,7 @@ namespace TelerikWinFormGriglie
                         // is deleted.
                         if (obj.IsInCategoria() || obj.IsInLotto())
                         {
-                            Utility.ClsException.GestException(clsErrori.GetErrorDescription(Utility.enumErrore._1046, obj.Codice), enumErrorType.Error, "EliminaRigheSelezionate");
+                            Utility.ClsException.GestException(clsErrori.GetErrorDescription(Utility.enumErrore._1046, obj.Codice), enumErrorType.ERRORE, "EliminaRigheSelezionate");
                         }
                         else
                         {
@@ -210,7 +209,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception err)
             {
-                Utility.ClsException.GestException(err.ToString(), enumErrorType.Error, "EliminaRigheSelezionate");
+                Utility.ClsException.GestException(err.ToString(), enumErrorType.ERRORE, "EliminaRigheSelezionate");
             }
         }
         private void btnSalvaEsci_Click(object sender, EventArgs e)
@@ -221,7 +220,7 @@ namespace TelerikWinFormGriglie
                 if (Salva()) { this.Close(); }
             }
             catch (Exception ex)
-            {Utility.ClsException.GestException(ex.ToString(), enumErrorType.Error, "btnSalvaEsci_Click"); }
+            {Utility.ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "btnSalvaEsci_Click"); }
         }
 
         private void btnSalvaRiga_Click(object sender, EventArgs e)
@@ -276,7 +275,7 @@ namespace TelerikWinFormGriglie
                     // it are not attempted.
                     if (!SalvaRiga(row, out strErrore))
                     {
-                        Utility.ClsException.GestException(Utility.enumErrore._1653, enumErrorType.Error);
+                        Utility.ClsException.GestException(Utility.enumErrore._1653, enumErrorType.ERRORE);
                         return false;
                     }
                 }
@@ -284,7 +283,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception e)
             {
-                Utility.ClsException.GestException(e.ToString(), enumErrorType.Error, "Salva");
+                Utility.ClsException.GestException(e.ToString(), enumErrorType.ERRORE, "Salva");
                 return false;
             }
         }
@@ -315,7 +314,7 @@ namespace TelerikWinFormGriglie
 
             }
             catch (Exception ex)
-            {Utility.ClsException.GestException(ex.ToString(), enumErrorType.Error, "frm_ClassiRaggruppamento_Load"); }
+            {Utility.ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "frm_ClassiRaggruppamento_Load"); }
         }
         private void frm_ClassiRaggruppamento_FormClosed(object sender, FormClosedEventArgs e)
         {
@@ -325,7 +324,7 @@ namespace TelerikWinFormGriglie
                 // as a warning, so closing is not blocked.
                 rec.SetRecent(ClsFramework.Login, "FORM_CLASSI_RAGGRUPPAMENTO", this.Width, this.Height);
             }
-            catch (Exception er) { Utility.ClsException.GestException(er.ToString(), enumErrorType.Warning, "frm_ClassiRaggruppamento_FormClosed"); }
+            catch (Exception er) { Utility.ClsException.GestException(er.ToString(), enumErrorType.ATTENZIONE, "frm_ClassiRaggruppamento_FormClosed"); }
         }
         #endregion
     }

@@ -36,7 +36,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.System, ".ctor");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, ".ctor");
             }
         }
         #endregion
@@ -55,7 +55,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.System, "InitializeDesignComponent");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "InitializeDesignComponent");
             }
             finally
             {
@@ -87,7 +87,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.System, "frm_ConfermaAggiornamentoBusiness_Load");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "frm_ConfermaAggiornamentoBusiness_Load");
             }
         }
 
@@ -100,7 +100,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Management, "frm_ConfermaAggiornamentoBusiness_FormClosed");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "frm_ConfermaAggiornamentoBusiness_FormClosed");
             }
         }
         #endregion
@@ -123,25 +123,25 @@ namespace TelerikWinFormGriglie
                 if (chkFE.Checked)
                     if (!conn.AggiornamentoBusiness(idDataBaseBusiness, false, false, ref msg))
                     {
-                        ClsException.GestException(enumErrore.AziendaBAKReadOnlyorOffline, enumErrorType.Generic);
+                        ClsException.GestException(enumErrore.AziendaBAKReadOnlyorOffline, enumErrorType.ERRORE);
                         return;
                     }
                 if (chkBarcode.Checked)
                     if (!conn.AggiornamentoBusinessBarcode(idDataBaseBusiness, false, false, ref msg))
                     {
-                        ClsException.GestException(enumErrore.AziendaBAKReadOnlyorOffline, enumErrorType.Generic);
+                        ClsException.GestException(enumErrore.AziendaBAKReadOnlyorOffline, enumErrorType.ERRORE);
                         return;
                     }
                 // With neither box ticked nothing runs and the form stays open.
                 if (chkBarcode.Checked || chkFE.Checked)
                 {
-                    ClsException.GestException(enumErrore.ACQUISIZIONEINCLASSE, enumErrorType.Info);
+                    ClsException.GestException(enumErrore.ACQUISIZIONEINCLASSE, enumErrorType.INFORMAZIONE);
                     this.Close();
                 }
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.System, "tlbSalva_Click");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "tlbSalva_Click");
             }
         }
         #endregion

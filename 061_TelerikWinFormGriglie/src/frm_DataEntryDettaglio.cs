@@ -78,7 +78,7 @@ namespace TelerikWinFormGriglie
             catch (Exception errore)
             {
                 ClsException.GestException(errore.ToString(),
-                                    enumErrorType.MsgBoxError, "InitializeDesignComponent");
+                                    enumErrorType.ERRORE, "InitializeDesignComponent");
             }
             finally
             {
@@ -166,7 +166,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception errore)
             {
-                ClsException.GestException(errore, enumErrorType.MsgBoxError, "btnEsci_Click");
+                ClsException.GestException(errore, enumErrorType.ERRORE, "btnEsci_Click");
             }
             finally
             {
@@ -228,7 +228,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception errore)
             {
-                ClsException.GestException(errore, enumErrorType.MsgBoxError, "btnSalvaEsci_Click");
+                ClsException.GestException(errore, enumErrorType.ERRORE, "btnSalvaEsci_Click");
             }
             finally
             {
@@ -247,7 +247,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception errore)
             {
-                ClsException.GestException(errore, enumErrorType.MsgBoxError, "btnRipristina_Click");
+                ClsException.GestException(errore, enumErrorType.ERRORE, "btnRipristina_Click");
             }
             finally
             {

@@ -31,7 +31,7 @@ namespace TelerikWinFormGriglie
             catch (Exception caught)
             {
                 // Errors are logged and the form is still created.
-                ClsException.GestException(caught.ToString(), enumErrorType.ErroreInterno, ".ctor");
+                ClsException.GestException(caught.ToString(), enumErrorType.ERRORE, ".ctor");
             }
         }
 
@@ -55,7 +55,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception caught)
             {
-                ClsException.GestException(caught.ToString(), enumErrorType.ErroreInterno, "frm_DelegatiConservazione_Load");
+                ClsException.GestException(caught.ToString(), enumErrorType.ERRORE, "frm_DelegatiConservazione_Load");
             }
         }
 
@@ -70,7 +70,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception caught)
             {
-                ClsException.GestException(caught.ToString(), enumErrorType.ErroreGestito, "frm_DelegatiConservazione_FormClosed");
+                ClsException.GestException(caught.ToString(), enumErrorType.ERRORE, "frm_DelegatiConservazione_FormClosed");
             }
         }
 
@@ -87,7 +87,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception caught)
             {
-                ClsException.GestException(caught.ToString(), enumErrorType.ErroreInterno, "InitializeDesignComponent");
+                ClsException.GestException(caught.ToString(), enumErrorType.ERRORE, "InitializeDesignComponent");
             }
             finally
             {
@@ -111,7 +111,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception caught)
             {
-                ClsException.GestException(caught.ToString(), enumErrorType.ErroreInterno, "ReloadGrid");
+                ClsException.GestException(caught.ToString(), enumErrorType.ERRORE, "ReloadGrid");
             }
         }
 
@@ -128,7 +128,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception caught)
             {
-                ClsException.GestException(caught.ToString(), enumErrorType.ErroreInterno, "SetPreferences");
+                ClsException.GestException(caught.ToString(), enumErrorType.ERRORE, "SetPreferences");
             }
         }
 
@@ -164,7 +164,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception caught)
             {
-                ClsException.GestException(caught.ToString(), enumErrorType.ErroreInterno, "BindToCustomObjects");
+                ClsException.GestException(caught.ToString(), enumErrorType.ERRORE, "BindToCustomObjects");
             }
         }
 
@@ -180,7 +180,7 @@ namespace TelerikWinFormGriglie
                 }
                 if (e.Value.ToString().Contains(","))
                 {
-                    ClsException.GestException(enumErrore.VirgolaNonConsentita, enumErrorType.ErroreInterno, new string[] { "," });
+                    ClsException.GestException(enumErrore.VirgolaNonConsentita, enumErrorType.ERRORE, new string[] { "," });
                     e.Cancel = true;
                 }
             }
@@ -208,7 +208,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception caught)
             {
-                ClsException.GestException(caught, enumErrorType.ErroreInterno, "btnEliminaRiga_Click");
+                ClsException.GestException(caught, enumErrorType.ERRORE, "btnEliminaRiga_Click");
             }
             finally
             {
@@ -225,7 +225,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception caught)
             {
-                ClsException.GestException(caught.ToString(), enumErrorType.ErroreInterno, "btnSalva_Click");
+                ClsException.GestException(caught.ToString(), enumErrorType.ERRORE, "btnSalva_Click");
             }
             finally
             {
@@ -245,7 +245,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception caught)
             {
-                ClsException.GestException(caught.ToString(), enumErrorType.ErroreInterno, "btnRipristina_Click");
+                ClsException.GestException(caught.ToString(), enumErrorType.ERRORE, "btnRipristina_Click");
             }
         }
 
@@ -259,7 +259,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception caught)
             {
-                ClsException.GestException(caught.ToString(), enumErrorType.ErroreInterno, "btnNuovaRiga_Click");
+                ClsException.GestException(caught.ToString(), enumErrorType.ERRORE, "btnNuovaRiga_Click");
             }
         }
 
@@ -278,7 +278,7 @@ namespace TelerikWinFormGriglie
                         // are never deleted.
                         if (locDelegatoToDelete.IsDelegatoAssociatoADitta())
                         {
-                            ClsException.GestException(clsErrori.GetErrorDescription(enumErrore.DelegatoAssociatoADitta), enumErrorType.Informativa, "EliminaRigheSelezionate");
+                            ClsException.GestException(clsErrori.GetErrorDescription(enumErrore.DelegatoAssociatoADitta), enumErrorType.INFORMAZIONE, "EliminaRigheSelezionate");
                         }
                         else
                         {
@@ -295,7 +295,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception caught)
             {
-                ClsException.GestException(caught, enumErrorType.ErroreInterno, "EliminaRigheSelezionate");
+                ClsException.GestException(caught, enumErrorType.ERRORE, "EliminaRigheSelezionate");
             }
         }
 
@@ -319,20 +319,20 @@ namespace TelerikWinFormGriglie
                         // plain -1 from Insert or Update returns false with no message here.
                         if (locDescrizione?.Length > 0)
                         {
-                            ClsException.GestException(enumErrore.SalvataggioInErrore, enumErrorType.ErroreInterno, new string[] { locDescrizione });
+                            ClsException.GestException(enumErrore.SalvataggioInErrore, enumErrorType.ERRORE, new string[] { locDescrizione });
                         }
                         return false;
                     }
                 }
 
                 // The description is always empty here, because every row succeeded.
-                ClsException.GestException(enumErrore.SalvataggioCompletato, enumErrorType.Informativa, new string[] { locDescrizione });
+                ClsException.GestException(enumErrore.SalvataggioCompletato, enumErrorType.INFORMAZIONE, new string[] { locDescrizione });
 
                 return true;
             }
             catch (Exception caught)
             {
-                ClsException.GestException(caught, enumErrorType.ErroreInterno, "Salva");
+                ClsException.GestException(caught, enumErrorType.ERRORE, "Salva");
             }
 
             return false;

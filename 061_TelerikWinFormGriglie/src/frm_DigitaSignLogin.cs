@@ -174,7 +174,7 @@ namespace TelerikWinFormGriglie
 			catch (Exception ex)
 			{
 				// Gestione errore
-				ClsException.GestException(ex.ToString(), enumErrorType.ERRORMESSAGE, "InitializeDesignComponent");
+				ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "InitializeDesignComponent");
 				return;
 			}
 			finally
@@ -278,7 +278,7 @@ namespace TelerikWinFormGriglie
 								"File firmati: " + iDocFirmati.ToString() + Environment.NewLine +
 								"File NON firmati: " + iDocNonFirmati.ToString()
 							),
-							enumErrorType.INFO_MESSAGE,
+							enumErrorType.INFORMAZIONE,
 							"cmdOK_Click"
 						);
 
@@ -294,7 +294,7 @@ namespace TelerikWinFormGriglie
 			catch (Exception ex)
 			{
 				// Gestione errore
-				ClsException.GestException(ex.ToString(), enumErrorType.ERRORMESSAGE, "cmdOK_Click");
+				ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "cmdOK_Click");
 				return;
 			}
 
@@ -330,7 +330,7 @@ namespace TelerikWinFormGriglie
 				{
 					if (objDoc.IsLockFileEstratto)
 					{
-						ClsException.GestException(string.Format("Il documento '{0}' non può essere firmato perché estratto da utente '{1}'", objDoc.getNomeFile(), objDoc.UtenteFileEstratto), enumErrorType.ERRORMESSAGE, "FirmaElencoFile");
+						ClsException.GestException(string.Format("Il documento '{0}' non può essere firmato perché estratto da utente '{1}'", objDoc.getNomeFile(), objDoc.UtenteFileEstratto), enumErrorType.ERRORE, "FirmaElencoFile");
 						iDocNonFirmati++;
 						continue;
 					}
@@ -435,7 +435,7 @@ namespace TelerikWinFormGriglie
 					ClsException.GestException(String.Join(
 						Environment.NewLine
 						, lstMessaggi.Select<ClsErrore, string>(x => x.Descrizione.ToString()).ToArray())
-						, enumErrorType.ERRORMESSAGE
+						, enumErrorType.ERRORE
 						, "FirmaElencoFile");
 
 					return;
@@ -510,7 +510,7 @@ namespace TelerikWinFormGriglie
 							string sErrApriLotto = "";
 							if (!objLotto.ApriLotto(ref sErrApriLotto))
 							{
-								ClsException.GestException("Non è stato possibile aprire il lotto. Err: " + sErrApriLotto + Environment.NewLine, enumErrorType.ERRORMESSAGE, "FirmaListaLotti");
+								ClsException.GestException("Non è stato possibile aprire il lotto. Err: " + sErrApriLotto + Environment.NewLine, enumErrorType.ERRORE, "FirmaListaLotti");
 								bConsenti = false;
 							}
 
@@ -526,7 +526,7 @@ namespace TelerikWinFormGriglie
 										{
 											if (!ClsASLottiTestata.FirmaFileLotto(lDocsFirmare, this.idCertificatoFirmaDigitalSign, this.objDigitalSign, ref sErrApriLotto))
 											{
-												ClsException.GestException("Non è stato possibile firmare i documenti nel lotto. Err: " + sErrApriLotto + Environment.NewLine, enumErrorType.ERRORMESSAGE, "FirmaListaLotti");
+												ClsException.GestException("Non è stato possibile firmare i documenti nel lotto. Err: " + sErrApriLotto + Environment.NewLine, enumErrorType.ERRORE, "FirmaListaLotti");
 												bConsenti = false;
 											}
 										}
@@ -540,7 +540,7 @@ namespace TelerikWinFormGriglie
 									// already false, so the archive below is not prepared.
 									if (!objLotto.ChiudiLotto(ref lDocsFirmare, ref sErrore, ref sErrApriLotto))
 									{
-										ClsException.GestException("Non è stato possibile chiudere il lotto. Err:  " + sErrApriLotto + Environment.NewLine, enumErrorType.ERRORMESSAGE, "FirmaListaLotti");
+										ClsException.GestException("Non è stato possibile chiudere il lotto. Err:  " + sErrApriLotto + Environment.NewLine, enumErrorType.ERRORE, "FirmaListaLotti");
 										bConsenti = false;
 									}
 								}
@@ -551,7 +551,7 @@ namespace TelerikWinFormGriglie
 						{
 							if (!objLotto.PreparaFirmaLotto(ref sPathFileDaFirmare, ref sPathFile, ref sErr))
 							{
-								ClsException.GestException(sErr, enumErrorType.ERRORMESSAGE, "FirmaListaLotti");
+								ClsException.GestException(sErr, enumErrorType.ERRORE, "FirmaListaLotti");
 							}
 							else
 							{
@@ -572,7 +572,7 @@ namespace TelerikWinFormGriglie
 									{
 										System.Windows.Forms.Application.UseWaitCursor = false;
 										// Se tutto è andato a buon fine visualizza un messaggio al'utente
-										ClsException.GestException(enumErrore.MSGINFO_DIGSIGN_DOC_OK, enumErrorType.INFO_MESSAGE);
+										ClsException.GestException(enumErrore.MSGINFO_DIGSIGN_DOC_OK, enumErrorType.INFORMAZIONE);
 									}
 								}
 							}
@@ -629,7 +629,7 @@ namespace TelerikWinFormGriglie
 					if ((Convert.ToDateTime(sScadenzaCertificato) > DateTime.Now)) // caso certificato non valido
 					{
 						// esci dalla funzione con messaggio
-						ClsException.GestException(enumErrore.DIG_SIGN_CRT_NON_VALIDO, enumErrorType.ERRORMESSAGE, sScadenzaCertificato);
+						ClsException.GestException(enumErrore.DIG_SIGN_CRT_NON_VALIDO, enumErrorType.ERRORE, sScadenzaCertificato);
 						return false;
 					}
 
@@ -644,7 +644,7 @@ namespace TelerikWinFormGriglie
 					if ((Convert.ToDateTime(sScadenzaCertificato) < DateTime.Now)) // caso certificato scaduto
 					{
 						// esci dalla funzione con messaggio
-						ClsException.GestException(enumErrore.DIG_SIGN_CRT_SCADUTO, enumErrorType.ERRORMESSAGE, sScadenzaCertificato);
+						ClsException.GestException(enumErrore.DIG_SIGN_CRT_SCADUTO, enumErrorType.ERRORE, sScadenzaCertificato);
 						return false;
 					}
 
@@ -669,7 +669,7 @@ namespace TelerikWinFormGriglie
 			}
 			catch (Exception ex)
 			{
-				ClsException.GestException(enumErrore.ERRORE_YELLOWBOX, enumErrorType.ERRORMESSAGE, ex.ToString());
+				ClsException.GestException(enumErrore.ERRORE_YELLOWBOX, enumErrorType.ERRORE, ex.ToString());
 				return false;
 			}
 		}
@@ -742,7 +742,7 @@ namespace TelerikWinFormGriglie
                     }
                     else
                     {
-                        ClsException.GestException("File precedentemente firmato", enumErrorType.ERRORMESSAGE, "FirmaFile");
+                        ClsException.GestException("File precedentemente firmato", enumErrorType.ERRORE, "FirmaFile");
 
                         bFirmaEffettuata = false;
                         pathFileDaFirmareFiltered = "";
@@ -807,7 +807,7 @@ namespace TelerikWinFormGriglie
 			}
 			catch (Exception ex)
 			{
-				ClsException.GestException(enumErrore.ERRORE_YELLOWBOX, enumErrorType.ERRORMESSAGE, ex.ToString());
+				ClsException.GestException(enumErrore.ERRORE_YELLOWBOX, enumErrorType.ERRORE, ex.ToString());
 			}
 		}
 
@@ -871,7 +871,7 @@ namespace TelerikWinFormGriglie
             }
             else
             {
-                ClsException.GestException(enumErrore.DIG_SIGN_NO_INIT, enumErrorType.ERRORMESSAGE);
+                ClsException.GestException(enumErrore.DIG_SIGN_NO_INIT, enumErrorType.ERRORE);
                 this.Close();
             } // Chiude blocco  "if this.digitaSign.IstanziaOggettoFirmaDigitale()"
 		}

@@ -105,7 +105,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception e)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(e.ToString(), enumErrorType.Failure, ".ctor");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(e.ToString(), enumErrorType.ERRORE, ".ctor");
             }
         }
     }

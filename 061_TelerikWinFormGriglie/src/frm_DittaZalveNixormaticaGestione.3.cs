@@ -2,26 +2,13 @@ using System;
 using System.Windows.Forms;
 
 using Lanveren.BusinessObject.Utilities;
-using BNHHLanveRen;
-using Lanveren.BusinessObject.Gestione_Griglie;
-using Lanveren.BusinessObject.Utilities.Telerik;
 using Lanveren.BusinessObject.Utilities.Utility;
-using Lanveren.BusinessFile.GestoreFiles;
-using Lanveren.BusinessFile.GestoreFiles.Controller;
+using Lanveren.BusinessObject.GestoreFiles;
 
 
 using Telerik.WinControls.UI;
 using Telerik.WinControls.UI.Gallery;
-using TelerikData;
-using TelerikWinFormGriglie.Classi_Telerik;
 using Lanveren.BusinessObject.GestoreFramework;
-using TelerikWinFormGriglie.Gestione_Griglie_FE;
-using TelerikWinFormGriglie.Gestione_Griglie_PEC_CONF_SMTP;
-using TelerikWinFormGriglie.Classi_Telerik.Gestione_Griglie_FE;
-using TelerikWinFormGriglie.Telerik;
-using TelerikWinFormGriglie.Classi_Telerik.Gestione_Griglie_PEC_CONF_SMTP;
-using TelerikWinFormGriglie.Classi_Telerik.Gestione_Griglie_NSO_CARTELLE;
-using TelerikWinFormGriglie.Classi_Telerik.Gestione_Griglie_NSO_PEC;
 
 namespace TelerikWinFormGriglie
 {
@@ -112,7 +99,7 @@ namespace TelerikWinFormGriglie
          }
          catch (Exception ex)
          {
-            Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.Error, "frm_DittaZalveNixormaticaGestione_Load");
+            Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "frm_DittaZalveNixormaticaGestione_Load");
          }
         }
 
@@ -154,7 +141,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-               Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.Error, "frm_DittaZalveNixormaticaGestione_FormClosed");
+               Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "frm_DittaZalveNixormaticaGestione_FormClosed");
             }
         }
 

@@ -1,20 +1,11 @@
 using System;
 using System.Data.SqlClient;
-using Lanveren.BusinessObject.Utilities.Controls;
 using Lanveren.BusinessObject.Utilities.Utility;
 using System.Windows.Forms;
-using Lanveren.BusinessFile.Funzioni;
 using Lanveren.BusinessObject.Utilities;
-using Lanveren.BusinessObject.Utilities.Utility.WinForm;
 using Lanveren.BusinessObject.GestoreFramework;
-using Lanveren.BusinessObject.TipologiaEditControl;
-using TelerikWinFormGriglie.Funzioni;
 using Telerik.WinControls.Data;
 using Telerik.WinControls;
-using TelerikWinFormGriglie.Ditta.Parametri;
-using Lanveren.BusinessObject.Framework.GestoreFile;
-using Lanveren.BusinessObject.GestoreArchSost;
-using Lanveren.BusinessObject.BusinessLayer.Framework.SottoSoggettoFrm;
 using System.Runtime.CompilerServices;
 using System;
 using Telerik.WinControls;
@@ -22,21 +13,9 @@ using Telerik.WinControls.Primitives;
 using Telerik.WinControls.UI;
 using Telerik.WinControls.UI.Data;
 using Telerik.ReportViewer.WinForms;
-using Vintasoft.Imaging.Biometrics.Dicom;
-using Vintasoft.Twain;
-using Lanveren.BusinessFile.ScannerTwain;
-using ImageProcessingBasic_WinControls;
-using ImageProcessingBasic_WinControls.TwainWinForm;
 using Telerik.Charting;
 using Telerik.WinControls.Styles;
-using Lanveren.BusinessObject.BussinesLayer.UtilityPubbliche;
-using Lanveren.BusinessFile.Utility;
 using Telerik.WinControls.RadDock;
-using WinFormGriglie.Ditta.Esteri;
-using WinFormGriglie;
-using ntspDocEasyService;
-using Lanveren.BusinessFile.DocEasyWrapper;
-using WinFormGriglie.Funzioni.ImpostaCodicePrivileggi;
 
 namespace TelerikWinFormGriglie
 {
@@ -607,7 +586,7 @@ namespace TelerikWinFormGriglie
             {
                 // Any error is logged as fatal under this method's name and is not rethrown.
                 // Bindings added before the failure stay in place, and the rest are not set.
-                ClsException.GestException(ex.ToString(), enumErrorType.Fatal, "VisualizzaDitta");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "VisualizzaDitta");
                 // The flag is turned back on here so that a failure before the end of the block
                 // does not leave it false.
                 bGestisciEditabilita = true;

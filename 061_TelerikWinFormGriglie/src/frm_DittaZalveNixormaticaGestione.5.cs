@@ -1,10 +1,5 @@
-using Lanveren.BusinessFile.BF_Std;
-using Lanveren.BusinessFile.Framework;
-using Lanveren.BusinessFile.GestoreArchSost;
-using Lanveren.BusinessFile.GestoreBF;
-using Lanveren.BusinessFile.GestoreFiles;
-using Lanveren.BusinessFile.ScannerTwain;
-using Lanveren.BusinessFile.Utility;
+using Lanveren.BusinessObject.GestoreFiles;
+using Lanveren.BusinessObject.Utilities.Utility;
 using Lanveren.BusinessObject.Utilities;
 using System;
 using System.Security.Cryptography;

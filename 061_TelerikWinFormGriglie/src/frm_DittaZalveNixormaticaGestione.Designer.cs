@@ -234,7 +234,7 @@ namespace TelerikWinFormGriglie
             catch (System.Exception ex)
             {
                 Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(),
-                    Lanveren.BusinessObject.Utilities.Utility.enumErrorType.Critical,
+                    Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE,
                     "InitializeDesignComponent");
             }
             finally

@@ -6,7 +6,6 @@ using System.Collections.Generic;
 using System.ComponentModel;
 using System.Globalization;
 
-using BusinessFile;
 using Telerik.WinControls;
 using Telerik.WinControls.UI;
 using Telerik.WinControls.Primitives;
@@ -15,8 +14,6 @@ using Telerik.WinControls.Styles;
 
 using Lanveren.BusinessObject.Utilities;
 
-using TelerikWinFormGriglie.Anagrafiche.DittaImpronta;
-using TelerikWinFormGriglie.ImpronteInformatiche.Upload;
 
 namespace TelerikWinFormGriglie
 {

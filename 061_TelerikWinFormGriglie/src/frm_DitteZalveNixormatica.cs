@@ -28,7 +28,7 @@ namespace TelerikWinFormGriglie
             }
             catch (System.Exception Err)
             {
-                ClsException.GestException(Err.ToString(), enumErrorType.IMMEDIATO, ".ctor");
+                ClsException.GestException(Err.ToString(), enumErrorType.ERRORE, ".ctor");
             }
         }
 
@@ -49,7 +49,7 @@ namespace TelerikWinFormGriglie
             }
             catch (System.Exception Err)
             {
-                ClsException.GestException(Err.ToString(), enumErrorType.IMMEDIATO, "ReloadGrid");
+                ClsException.GestException(Err.ToString(), enumErrorType.ERRORE, "ReloadGrid");
 
             }
         }
@@ -73,7 +73,7 @@ namespace TelerikWinFormGriglie
             }
             catch (System.Exception Err)
             {
-                ClsException.GestException(Err.ToString(), enumErrorType.IMMEDIATO, "SetPreferences");
+                ClsException.GestException(Err.ToString(), enumErrorType.ERRORE, "SetPreferences");
 
             }
         }
@@ -90,7 +90,7 @@ namespace TelerikWinFormGriglie
             }
             catch (System.Exception Err)
             {
-                ClsException.GestException(Err.ToString(), enumErrorType.IMMEDIATO, "BindToCustomObjects");
+                ClsException.GestException(Err.ToString(), enumErrorType.ERRORE, "BindToCustomObjects");
 
             }
         }
@@ -120,7 +120,7 @@ namespace TelerikWinFormGriglie
             }
             catch (System.Exception Err)
             {
-                ClsException.GestException(Err.ToString(), enumErrorType.IMMEDIATO, "InitializeDesignComponent");
+                ClsException.GestException(Err.ToString(), enumErrorType.ERRORE, "InitializeDesignComponent");
             }
             finally
             {
@@ -152,7 +152,7 @@ namespace TelerikWinFormGriglie
             }
             catch (System.Exception Err)
             {
-                ClsException.GestException(Err.ToString(), enumErrorType.AVVISO, "frm_DitteZalveNixormatica_Load");
+                ClsException.GestException(Err.ToString(), enumErrorType.ATTENZIONE, "frm_DitteZalveNixormatica_Load");
             }
         }
 
@@ -166,7 +166,7 @@ namespace TelerikWinFormGriglie
             }
             catch (System.Exception Err)
             {
-                ClsException.GestException(Err.ToString(), enumErrorType.AVVISO, "frm_DitteZalveNixormatica_FormClosed");
+                ClsException.GestException(Err.ToString(), enumErrorType.ATTENZIONE, "frm_DitteZalveNixormatica_FormClosed");
             }
         }
 
@@ -192,7 +192,7 @@ namespace TelerikWinFormGriglie
             }
             catch (System.Exception Err)
             {
-                ClsException.GestException(Err.ToString(), enumErrorType.IMMEDIATO, "btnNuova_Click");
+                ClsException.GestException(Err.ToString(), enumErrorType.ERRORE, "btnNuova_Click");
             }
         }
 
@@ -234,7 +234,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception Err)
             {
-                ClsException.GestException(Err.ToString(), enumErrorType.IMMEDIATO, "btnElimina_Click");
+                ClsException.GestException(Err.ToString(), enumErrorType.ERRORE, "btnElimina_Click");
             }
         }
 
@@ -289,7 +289,7 @@ namespace TelerikWinFormGriglie
             }
             catch (System.Exception Err)
             {
-                ClsException.GestException(Err.ToString(), enumErrorType.IMMEDIATO, "btnDuplicaDittaImpInf_Click");
+                ClsException.GestException(Err.ToString(), enumErrorType.ERRORE, "btnDuplicaDittaImpInf_Click");
             }
         }
 
@@ -321,7 +321,7 @@ namespace TelerikWinFormGriglie
             }
             catch (System.Exception Err)
             {
-                ClsException.GestException(Err.ToString(), enumErrorType.IMMEDIATO, "btnDuplicaPec_Click");
+                ClsException.GestException(Err.ToString(), enumErrorType.ERRORE, "btnDuplicaPec_Click");
             }
         }
 
@@ -364,7 +364,7 @@ namespace TelerikWinFormGriglie
             }
             catch (System.Exception Err)
             {
-                ClsException.GestException(Err.ToString(), enumErrorType.IMMEDIATO, "ApriDitta");
+                ClsException.GestException(Err.ToString(), enumErrorType.ERRORE, "ApriDitta");
             }
         }
         #endregion

@@ -30,7 +30,7 @@ namespace TelerikWinFormGriglie
             catch (Exception Err)
             {
                 Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Err.ToString(),
-                    Utility.enumErrorType.Bloccante, ".ctor");
+                    Utility.enumErrorType.ERRORE, ".ctor");
             }
         }
 
@@ -52,7 +52,7 @@ namespace TelerikWinFormGriglie
             catch (Exception Err)
             {
                 Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Err.ToString(),
-                    Utility.enumErrorType.Bloccante, "InitializeDesignComponent");
+                    Utility.enumErrorType.ERRORE, "InitializeDesignComponent");
             }
             finally
             {
@@ -134,14 +134,14 @@ namespace TelerikWinFormGriglie
             if (Almeno_duno_in_errore)
             {
                 Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore.dont_duplicate_Pec,
-                    Lanveren.BusinessObject.Utilities.Utility.enumErrorType.Bloccante);
+                    Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE);
 
 
             }
             else
             {
                 Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore.Duplicazione_riuscita,
-                    Lanveren.BusinessObject.Utilities.Utility.enumErrorType.Info);
+                    Lanveren.BusinessObject.Utilities.Utility.enumErrorType.INFORMAZIONE);
 
 
               

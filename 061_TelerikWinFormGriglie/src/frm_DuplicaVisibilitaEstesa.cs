@@ -70,7 +70,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.System, "InitializeDesignComponent");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "InitializeDesignComponent");
             }
             finally
             {

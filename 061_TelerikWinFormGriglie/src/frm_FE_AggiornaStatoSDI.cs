@@ -23,7 +23,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), Utility.enumErrorType.CRITICAL_ERROR, MethodBase.GetCurrentMethod().Name);
+                ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -40,7 +40,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), Utility.enumErrorType.CRITICAL_ERROR, MethodBase.GetCurrentMethod().Name);
+                ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, MethodBase.GetCurrentMethod().Name);
             }
             finally
             {
@@ -58,7 +58,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), Utility.enumErrorType.CRITICAL_ERROR, MethodBase.GetCurrentMethod().Name);
+                ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, MethodBase.GetCurrentMethod().Name);
             }
         }
 

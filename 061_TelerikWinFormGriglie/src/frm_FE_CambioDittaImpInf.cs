@@ -27,7 +27,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), Utility.enumErrorType.CRITICAL_ERROR, MethodBase.GetCurrentMethod().Name);
+                ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -41,7 +41,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), Utility.enumErrorType.CRITICAL_ERROR, MethodBase.GetCurrentMethod().Name);
+                ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, MethodBase.GetCurrentMethod().Name);
             }
             finally
             {
@@ -114,11 +114,11 @@ namespace TelerikWinFormGriglie
 
             if(!string.IsNullOrEmpty(CodErr))
             {
-                ClsException.GestException(Utility.enumErrore.EXE_PROCEDURE_ERR_FE, Utility.enumErrorType.CRITICAL_ERROR);
+                ClsException.GestException(Utility.enumErrore.EXE_PROCEDURE_ERR_FE, Utility.enumErrorType.ERRORE);
                 return;
             }
 
-            ClsException.GestException(Utility.enumErrore.SUCCESSO_OPERAZIONE_C, Utility.enumErrorType.MESSAGE);
+            ClsException.GestException(Utility.enumErrore.SUCCESSO_OPERAZIONE_C, Utility.enumErrorType.INFORMAZIONE);
             this.Close();
         }
 

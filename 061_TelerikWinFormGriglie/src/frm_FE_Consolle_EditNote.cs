@@ -33,7 +33,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception Err)
             {
-                Utility.ClsException.GestException(Err.ToString(), Utility.enumErrorType.STOP_PRG, ".ctor");
+                Utility.ClsException.GestException(Err.ToString(), Utility.enumErrorType.ERRORE, ".ctor");
             }
         }
 
@@ -47,7 +47,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception Err)
             {
-                Utility.ClsException.GestException(Err.ToString(), Utility.enumErrorType.STOP_PRG, "InitializeDesignComponent");
+                Utility.ClsException.GestException(Err.ToString(), Utility.enumErrorType.ERRORE, "InitializeDesignComponent");
             }
             finally
             {
@@ -75,7 +75,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception Err)
             {
-                Utility.ClsException.GestException(Err.ToString(), Utility.enumErrorType.STOP_PRG, "frm_FE_Consolle_EditNote_Load");
+                Utility.ClsException.GestException(Err.ToString(), Utility.enumErrorType.ERRORE, "frm_FE_Consolle_EditNote_Load");
             }
         }
 
@@ -88,7 +88,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception Err)
             {
-                Utility.ClsException.GestException(Err.ToString(), Utility.enumErrorType.STOP_BOX, "frm_FE_Consolle_EditNote_FormClosed");
+                Utility.ClsException.GestException(Err.ToString(), Utility.enumErrorType.ERRORE, "frm_FE_Consolle_EditNote_FormClosed");
             }
         }
 
@@ -112,7 +112,7 @@ namespace TelerikWinFormGriglie
                 string sRetMessage = "";
                 if (!this.clsCorrente.Update(ref sRetMessage))
                 {
-                    Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException((Lanveren.BusinessObject.Utilities.Utility.enumErrore)1123, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.STOP_PRG);
+                    Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException((Lanveren.BusinessObject.Utilities.Utility.enumErrore)1123, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE);
                 }
             }
             catch (System.Exception)

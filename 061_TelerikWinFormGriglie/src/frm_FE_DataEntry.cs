@@ -28,7 +28,7 @@ namespace TelerikWinFormGriglie
 			}
 			catch (Exception ex)
 			{
-				Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.Critical, ".ctor");
+				Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, ".ctor");
 			}
 		}
 
@@ -39,7 +39,7 @@ namespace TelerikWinFormGriglie
 			{
 				this.Text = GetMsg("87694F86-0CA7-4B91-95C8-CCFCA3585FEC");
 			}
-			catch (Exception ex) { Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.Critical, "InitializeDesignComponent"); }
+			catch (Exception ex) { Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "InitializeDesignComponent"); }
 			finally { Cursor.Current = Cursors.Default; }
 		}
 
@@ -62,7 +62,7 @@ namespace TelerikWinFormGriglie
 			}
 			catch (Exception ex)
 			{
-				Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.Critical, "frm_FE_DataEntry_Load");
+				Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "frm_FE_DataEntry_Load");
 			}
 		}
 
@@ -74,7 +74,7 @@ namespace TelerikWinFormGriglie
 			}
 			catch (Exception ex)
 			{
-				Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.Warning, "frm_FE_DataEntry_FormClosed");
+				Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ATTENZIONE, "frm_FE_DataEntry_FormClosed");
 			}
 		}
 
@@ -150,7 +150,7 @@ namespace TelerikWinFormGriglie
 			}
 			catch (Exception ex)
 			{
-				Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.Critical, "btnSalvaEsci_Click");
+				Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "btnSalvaEsci_Click");
 			}
 		}
 
@@ -165,7 +165,7 @@ namespace TelerikWinFormGriglie
 			}
 			catch (Exception ex)
 			{
-				Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.Critical, "btnNuovaRiga_Click");
+				Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "btnNuovaRiga_Click");
 			}
 		}
 
@@ -184,16 +184,16 @@ namespace TelerikWinFormGriglie
 				string GestError = string.Empty;
 				if (SalvaRiga(this.grd.MasterView.CurrentRow, out GestError))
 				{
-					Utility.ClsException.GestException(Utility.enumErrore.GD_DatiSalvatiCorrettamente, Utility.enumErrorType.Info);
+					Utility.ClsException.GestException(Utility.enumErrore.GD_DatiSalvatiCorrettamente, Utility.enumErrorType.INFORMAZIONE);
 				}
 				else
 				{
-					Utility.ClsException.GestException(Utility.enumErrore.GD_ErroriRilevatiRiga, Utility.enumErrorType.Critical);
+					Utility.ClsException.GestException(Utility.enumErrore.GD_ErroriRilevatiRiga, Utility.enumErrorType.ERRORE);
 				}
 			}
 			catch (Exception ex)
 			{
-				Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.Critical, "btnSalvaRiga_Click");
+				Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "btnSalvaRiga_Click");
 			}
 		}
 
@@ -204,12 +204,12 @@ namespace TelerikWinFormGriglie
 				string GestError = string.Empty;
 				if (!EliminaRiga(this.grd.MasterView.CurrentRow, out GestError))
 				{
-					Utility.ClsException.GestException(Utility.enumErrore.GD_EliminaTuttoEFE, Utility.enumErrorType.Critical);
+					Utility.ClsException.GestException(Utility.enumErrore.GD_EliminaTuttoEFE, Utility.enumErrorType.ERRORE);
 				}
 			}
 			catch (Exception ex)
 			{
-				Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.Critical, "btnElimina_Click");
+				Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "btnElimina_Click");
 			}
 		}
 
@@ -274,7 +274,7 @@ namespace TelerikWinFormGriglie
 				{
 					// The flag stays set so that closing still asks about unsaved changes.
 					bEffettuateModifiche = true;
-					Utility.ClsException.GestException(msg, Utility.enumErrorType.Info, "Salva");
+					Utility.ClsException.GestException(msg, Utility.enumErrorType.INFORMAZIONE, "Salva");
 					return false;
 				}
 				else
@@ -285,7 +285,7 @@ namespace TelerikWinFormGriglie
 			}
 			catch (Exception ex)
 			{
-				Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.Critical, "Salva");
+				Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "Salva");
 				return false;
 			}
 		}
@@ -463,7 +463,7 @@ namespace TelerikWinFormGriglie
 			}
 			catch (Exception ex)
 			{
-				Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.Warning, "frm_FE_DataEntry_FormClosing");
+				Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ATTENZIONE, "frm_FE_DataEntry_FormClosing");
 			}
 		}
 

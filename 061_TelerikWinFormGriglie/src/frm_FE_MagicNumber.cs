@@ -26,7 +26,7 @@ public partial class frm_FE_MagicNumber : VELTADEX_RadForm
         catch (Exception exception)
         {
             // Failures are logged and the form is still created, possibly without data.
-            Utility.ClsException.GestException(exception.ToString(), enumErrorType.EXCEPTION, ".ctor");
+            Utility.ClsException.GestException(exception.ToString(), enumErrorType.ERRORE, ".ctor");
         }
     }
 
@@ -97,7 +97,7 @@ public partial class frm_FE_MagicNumber : VELTADEX_RadForm
         }
         catch (Exception exception)
         {
-            Utility.ClsException.GestException(exception.ToString(), enumErrorType.EXCEPTION, "frm_FE_MagicNumber_Load");
+            Utility.ClsException.GestException(exception.ToString(), enumErrorType.ERRORE, "frm_FE_MagicNumber_Load");
         }
     }
 
@@ -126,7 +126,7 @@ public partial class frm_FE_MagicNumber : VELTADEX_RadForm
         }
         catch (Exception exception)
         {
-            Utility.ClsException.GestException(exception.ToString(), enumErrorType.EXCEPTION, "frm_FE_MagicNumber_FormClosed");
+            Utility.ClsException.GestException(exception.ToString(), enumErrorType.ERRORE, "frm_FE_MagicNumber_FormClosed");
         }
     }
     #endregion
@@ -253,7 +253,7 @@ public partial class frm_FE_MagicNumber : VELTADEX_RadForm
         // Sistema column, this keeps system entries fixed.
         if ((ritem != null) && (ritem.Sistema.ToUpper() == "S"))
         {
-            Utility.ClsException.GestException(MSG_MODIFICA_RIGA_SELEZIONATA, enumErrorType.WARNING, "grdRecord_CellBeginEdit");
+            Utility.ClsException.GestException(MSG_MODIFICA_RIGA_SELEZIONATA, enumErrorType.ATTENZIONE, "grdRecord_CellBeginEdit");
             e.Cancel = true;
             return;
         }
@@ -312,7 +312,7 @@ public partial class frm_FE_MagicNumber : VELTADEX_RadForm
         }
         catch (Exception exception)
         {
-            Utility.ClsException.GestException(exception.ToString(), enumErrorType.EXCEPTION, "InitializeDesignComponent");
+            Utility.ClsException.GestException(exception.ToString(), enumErrorType.ERRORE, "InitializeDesignComponent");
         }
         finally
         {
@@ -340,7 +340,7 @@ public partial class frm_FE_MagicNumber : VELTADEX_RadForm
         }
         catch (Exception exception)
         {
-            Utility.ClsException.GestException(exception.ToString(), enumErrorType.EXCEPTION, "InizializzaBinding");
+            Utility.ClsException.GestException(exception.ToString(), enumErrorType.ERRORE, "InizializzaBinding");
         }
         finally
         {
@@ -433,7 +433,7 @@ public partial class frm_FE_MagicNumber : VELTADEX_RadForm
         }
         catch (Exception exception)
         {
-            Utility.ClsException.GestException(exception.ToString(), enumErrorType.EXCEPTION, "Insert");
+            Utility.ClsException.GestException(exception.ToString(), enumErrorType.ERRORE, "Insert");
         }
         finally
         {
@@ -475,7 +475,7 @@ public partial class frm_FE_MagicNumber : VELTADEX_RadForm
         }
         catch (Exception exception)
         {
-            Utility.ClsException.GestException(exception.ToString(), enumErrorType.EXCEPTION, "Save");
+            Utility.ClsException.GestException(exception.ToString(), enumErrorType.ERRORE, "Save");
         }
         finally
         {
@@ -508,7 +508,7 @@ public partial class frm_FE_MagicNumber : VELTADEX_RadForm
                             // processed.
                             if (ritem.Sistema.ToUpper() == "S")
                             {
-                                Utility.ClsException.GestException(MSG_ELIMINA_RIGA_SELEZIONATA, enumErrorType.WARNING, "Delete");
+                                Utility.ClsException.GestException(MSG_ELIMINA_RIGA_SELEZIONATA, enumErrorType.ATTENZIONE, "Delete");
                             }
                             else
                             {
@@ -528,7 +528,7 @@ public partial class frm_FE_MagicNumber : VELTADEX_RadForm
         }
         catch (Exception exception)
         {
-            Utility.ClsException.GestException(exception.ToString(), enumErrorType.EXCEPTION, "Delete");
+            Utility.ClsException.GestException(exception.ToString(), enumErrorType.ERRORE, "Delete");
         }
         finally
         {
@@ -578,7 +578,7 @@ public partial class frm_FE_MagicNumber : VELTADEX_RadForm
         }
         catch (Exception exception)
         {
-            Utility.ClsException.GestException(exception.ToString(), enumErrorType.EXCEPTION, "Cancel");
+            Utility.ClsException.GestException(exception.ToString(), enumErrorType.ERRORE, "Cancel");
         }
         finally
         {
@@ -634,7 +634,7 @@ public partial class frm_FE_MagicNumber : VELTADEX_RadForm
         }
         catch (Exception exception)
         {
-            Utility.ClsException.GestException(exception.ToString(), enumErrorType.EXCEPTION, "tlbSalva_Click");
+            Utility.ClsException.GestException(exception.ToString(), enumErrorType.ERRORE, "tlbSalva_Click");
         }
         finally
         {
@@ -652,7 +652,7 @@ public partial class frm_FE_MagicNumber : VELTADEX_RadForm
         }
         catch (Exception exception)
         {
-            Utility.ClsException.GestException(exception.ToString(), enumErrorType.EXCEPTION, "tlbNuovaRiga_Click");
+            Utility.ClsException.GestException(exception.ToString(), enumErrorType.ERRORE, "tlbNuovaRiga_Click");
         }
         finally
         {
@@ -670,7 +670,7 @@ public partial class frm_FE_MagicNumber : VELTADEX_RadForm
         }
         catch (Exception exception)
         {
-            Utility.ClsException.GestException(exception.ToString(), enumErrorType.EXCEPTION, "tlbRipristinaRiga_Click");
+            Utility.ClsException.GestException(exception.ToString(), enumErrorType.ERRORE, "tlbRipristinaRiga_Click");
         }
         finally
         {
@@ -688,7 +688,7 @@ public partial class frm_FE_MagicNumber : VELTADEX_RadForm
         }
         catch (Exception exception)
         {
-            Utility.ClsException.GestException(exception.ToString(), enumErrorType.EXCEPTION, "tlbEliminaRiga_Click");
+            Utility.ClsException.GestException(exception.ToString(), enumErrorType.ERRORE, "tlbEliminaRiga_Click");
         }
         finally
         {
@@ -706,7 +706,7 @@ public partial class frm_FE_MagicNumber : VELTADEX_RadForm
         }
         catch (Exception exception)
         {
-            Utility.ClsException.GestException(exception.ToString(), enumErrorType.EXCEPTION, "tlbChiudi_Click");
+            Utility.ClsException.GestException(exception.ToString(), enumErrorType.ERRORE, "tlbChiudi_Click");
         }
         finally
         {

@@ -29,7 +29,7 @@ namespace TelerikWinFormGriglie
 			}
 			catch (Exception ex)
 			{
-				ClsException.GestException(ex.ToString(), enumErrorType.Manageable, ".ctor");
+				ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, ".ctor");
 			}
 		}
 
@@ -47,7 +47,7 @@ namespace TelerikWinFormGriglie
 			}
 			catch (Exception ex)
 			{
-				ClsException.GestException(ex.ToString(), enumErrorType.Manageable, "InitializeDesignComponent");
+				ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "InitializeDesignComponent");
 			}
 			finally
 			{
@@ -78,7 +78,7 @@ namespace TelerikWinFormGriglie
 			}
 			catch (Exception ex) 
 			{ 
-				ClsException.GestException(ex.ToString(),enumErrorType.Manageable,"frm_FE_Notifiche_Load");
+				ClsException.GestException(ex.ToString(),enumErrorType.ERRORE,"frm_FE_Notifiche_Load");
 			}
 		}
 
@@ -130,7 +130,7 @@ namespace TelerikWinFormGriglie
 			}
 			catch (Exception ex)
             {
-				ClsException.GestException(ex.ToString(), enumErrorType.Severe,"frm_FE_Notifiche_FormClosed");
+				ClsException.GestException(ex.ToString(), enumErrorType.ERRORE,"frm_FE_Notifiche_FormClosed");
 			}
 		}
 
@@ -152,7 +152,7 @@ namespace TelerikWinFormGriglie
                 }
                 else
                 {
-                    ClsException.GestException(clsErrori.GetErrorDescription(enumErrore.errSelezioneRiga), enumErrorType.Manageable, nameof(btnVisualizza_Click));
+                    ClsException.GestException(clsErrori.GetErrorDescription(enumErrore.errSelezioneRiga), enumErrorType.ERRORE, nameof(btnVisualizza_Click));
                 }
 
 
@@ -160,7 +160,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(enumErrore.UnhandleException, enumErrorType.Manageable, new string[] { ex.ToString() });
+                ClsException.GestException(enumErrore.UnhandleException, enumErrorType.ERRORE, new string[] { ex.ToString() });
             }
         }
 
@@ -250,7 +250,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(enumErrore.errGetDoc, enumErrorType.Manageable, new string[] { ex.ToString() });
+                ClsException.GestException(enumErrore.errGetDoc, enumErrorType.ERRORE, new string[] { ex.ToString() });
                 return new Dictionary<int, List<int>>();
             }
         }
@@ -299,14 +299,14 @@ namespace TelerikWinFormGriglie
                 }
                 if (lst.Count == 0)
                 {
-                    ClsException.GestException(clsErrori.GetErrorDescription(enumErrore.errDocNonEliminabile), enumErrorType.Manageable, nameof(GetListaSelezionatiForDelete));
+                    ClsException.GestException(clsErrori.GetErrorDescription(enumErrore.errDocNonEliminabile), enumErrorType.ERRORE, nameof(GetListaSelezionatiForDelete));
                     return null;
                 }
                 return lst;
             }
             catch (Exception ex)
             {
-                ClsException.GestException(enumErrore.UnhandleException, enumErrorType.Manageable, new string[] { ex.ToString() });
+                ClsException.GestException(enumErrore.UnhandleException, enumErrorType.ERRORE, new string[] { ex.ToString() });
                 return new List<Documento>();
             }
         }
@@ -348,19 +348,19 @@ namespace TelerikWinFormGriglie
                         }
                     }
                     if (!bEsito)
-                        ClsException.GestException(enumErrore.errEliminazioneDoc, enumErrorType.Severe);
+                        ClsException.GestException(enumErrore.errEliminazioneDoc, enumErrorType.ERRORE);
 
                     // Reloads even after a partial failure, so the grid shows only what remains.
                     LoadGriglia();
                 }
                 else
                 {
-                    ClsException.GestException(clsErrori.GetErrorDescription(enumErrore.errSelezioneRiga), enumErrorType.Manageable, nameof(btnDelete_Click));
+                    ClsException.GestException(clsErrori.GetErrorDescription(enumErrore.errSelezioneRiga), enumErrorType.ERRORE, nameof(btnDelete_Click));
                 }
             }
             catch (Exception ex)
             {
-                ClsException.GestException(enumErrore.UnhandleException, enumErrorType.Manageable, new string[] { ex.ToString() });
+                ClsException.GestException(enumErrore.UnhandleException, enumErrorType.ERRORE, new string[] { ex.ToString() });
             }
         }
         #endregion

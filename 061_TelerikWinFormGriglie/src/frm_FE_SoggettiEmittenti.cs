@@ -2,12 +2,9 @@ namespace TelerikWinFormGriglie
 {
     using System;
     using System.Windows.Forms;
-    using Lanveren.BusinessObject.GestoreReport;
     using Lanveren.BusinessObject.GestoreFramework;
-    using Lanveren.BusinessObject.GestoreEsportazioni;
     using Lanveren.BusinessObject.Utilities;
     using Lanveren.BusinessObject.Utilities.Utility;
-    using ControlLibrary;
     using Telerik.WinControls.UI;
     using Telerik.WinControls;
     using System.Data;
@@ -112,7 +109,7 @@ namespace TelerikWinFormGriglie
                     // Some rows are still unsaved, so closing the form must still ask for
                     // confirmation.
                     bEffettuateModifiche = true;
-                    ClsException.GestException(strMessaggio, enumErrorType.AVVISO, "Salva");                
+                    ClsException.GestException(strMessaggio, enumErrorType.ATTENZIONE, "Salva");                
                     return false;
                 }
                 else
@@ -571,7 +568,7 @@ namespace TelerikWinFormGriglie
                 string strErrore = string.Empty;
                 if (SalvaRiga(grd.MasterView.CurrentRow, out strErrore))
                 {
-                    ClsException.GestException(enumErrore.ERR_700, enumErrorType.AVVISO);
+                    ClsException.GestException(enumErrore.ERR_700, enumErrorType.ATTENZIONE);
                 }
                 else
                 {

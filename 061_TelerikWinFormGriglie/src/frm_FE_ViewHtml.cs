@@ -26,7 +26,7 @@ namespace TelerikWinFormGriglie
             }
             catch(Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.MSG_DEVELOPER, ".ctor");
+                ClsException.GestException(ex.ToString(), enumErrorType.INFORMAZIONE, ".ctor");
             }
         }
 
@@ -46,7 +46,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.MSG_DEVELOPER, ".ctor");
+                ClsException.GestException(ex.ToString(), enumErrorType.INFORMAZIONE, ".ctor");
             }
         }
 
@@ -66,7 +66,7 @@ namespace TelerikWinFormGriglie
             catch (Exception e)
             {
 
-                ClsException.GestException(e.ToString(), enumErrorType.MSG_DEVELOPER, "InitializeDesignComponent");
+                ClsException.GestException(e.ToString(), enumErrorType.INFORMAZIONE, "InitializeDesignComponent");
             }
             finally
             {
@@ -102,7 +102,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.MSG_DEVELOPER, "frm_FE_ViewHtml_Load");
+                ClsException.GestException(ex.ToString(), enumErrorType.INFORMAZIONE, "frm_FE_ViewHtml_Load");
             }
         }
 
@@ -118,7 +118,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.MSG_USER, "frm_FE_ViewHtml_FormClosed");
+                ClsException.GestException(ex.ToString(), enumErrorType.INFORMAZIONE, "frm_FE_ViewHtml_FormClosed");
             }
         }
 

@@ -38,7 +38,7 @@ namespace TelerikWinFormGriglie {
                 this.InitializeDesignComponent();
             }
             catch (System.Exception ex) {
-                ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ddlWarning, ".ctor");
+                ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ATTENZIONE, ".ctor");
             }
 
         }
@@ -49,7 +49,7 @@ namespace TelerikWinFormGriglie {
                 this.Close();
             }
             catch (System.Exception ex) {
-                ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ddlWarning, "tlbChiudi_Click");
+                ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ATTENZIONE, "tlbChiudi_Click");
             }
             finally {
                 Cursor.Current = Cursors.Default;
@@ -68,7 +68,7 @@ namespace TelerikWinFormGriglie {
                 }
             }
             catch (System.Exception ex) {
-                ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ddlWarning, "frm_FE_VisualizzaAllegati_Load");
+                ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ATTENZIONE, "frm_FE_VisualizzaAllegati_Load");
             }
         }
 
@@ -92,7 +92,7 @@ namespace TelerikWinFormGriglie {
             }
             catch (System.Exception ex)
             {
-                ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ddlWarning, "frm_FE_VisualizzaAllegati_FormClosed");
+                ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ATTENZIONE, "frm_FE_VisualizzaAllegati_FormClosed");
             }
         }
 
@@ -116,7 +116,7 @@ namespace TelerikWinFormGriglie {
 			}
 			catch (System.Exception ex)
 			{
-				ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ddlWarning, "InitializeDesignComponent");
+				ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ATTENZIONE, "InitializeDesignComponent");
 			}
 			finally
 			{
@@ -177,7 +177,7 @@ namespace TelerikWinFormGriglie {
 
                             File.WriteAllBytes(_pathSaveFile, _item.Attachment);
 
-                            ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore.frmStampaFatturaPDFUtilityErrConservaPDF, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ddlInformational);
+                            ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore.frmStampaFatturaPDFUtilityErrConservaPDF, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.INFORMAZIONE);
                         }
                         catch
                         {
@@ -187,7 +187,7 @@ namespace TelerikWinFormGriglie {
             }
             catch (System.Exception ex)
             {
-                ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ddlWarning, "grdAllegati_CommandCellClick");
+                ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ATTENZIONE, "grdAllegati_CommandCellClick");
             }
             finally
             {

@@ -29,7 +29,7 @@ namespace TelerikWinFormGriglie {
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE_GENERICO);
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE);
             }
         }
 
@@ -47,7 +47,7 @@ namespace TelerikWinFormGriglie {
 				#endregion
 			}
 			catch (Exception ex) {
-				Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE_GENERICO);
+				Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE);
 			}
 			finally {
 				Cursor.Current = Cursors.Default;
@@ -67,7 +67,7 @@ namespace TelerikWinFormGriglie {
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE_GENERICO);
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE);
             }
         }
         /// <summary>
@@ -93,7 +93,7 @@ namespace TelerikWinFormGriglie {
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE_GENERICO);
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE);
             }
         }
         /// <summary>
@@ -116,7 +116,7 @@ namespace TelerikWinFormGriglie {
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE_GENERICO);
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE);
             }
         }
 
@@ -135,7 +135,7 @@ namespace TelerikWinFormGriglie {
 				grdFormatoFogli.CurrentRow.Cells[0].BeginEdit();
 			}
 			catch (Exception ex) {
-				Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE_GENERICO);
+				Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE);
 			}
 		}
 
@@ -154,7 +154,7 @@ namespace TelerikWinFormGriglie {
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE_GENERICO);
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE);
             }
         }
 
@@ -171,7 +171,7 @@ namespace TelerikWinFormGriglie {
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE_GENERICO);
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE);
             }
         }
 
@@ -193,7 +193,7 @@ namespace TelerikWinFormGriglie {
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE_GENERICO);
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE);
             }
         }
 
@@ -231,7 +231,7 @@ namespace TelerikWinFormGriglie {
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE_GENERICO);
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE);
                 result = false;
             }
             return result;
@@ -264,7 +264,7 @@ namespace TelerikWinFormGriglie {
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE_GENERICO);
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE);
             }
         }
 
@@ -287,7 +287,7 @@ namespace TelerikWinFormGriglie {
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE_GENERICO);
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE);
             }
         }
 
@@ -312,7 +312,7 @@ namespace TelerikWinFormGriglie {
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE_GENERICO);
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE);
             }
         }
 
@@ -334,7 +334,7 @@ namespace TelerikWinFormGriglie {
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE_GENERICO);
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE);
             }
         }
 
@@ -363,7 +363,7 @@ namespace TelerikWinFormGriglie {
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE_GENERICO);
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE);
                 return null;
             }
 
@@ -407,7 +407,7 @@ namespace TelerikWinFormGriglie {
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE_GENERICO);
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE);
                 return false;
             }
         }
@@ -431,7 +431,7 @@ namespace TelerikWinFormGriglie {
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE_GENERICO);
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE);
                 return false;
             }
         }
@@ -467,7 +467,7 @@ namespace TelerikWinFormGriglie {
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE_GENERICO);
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE);
                 return false;
             }
         }
@@ -491,7 +491,7 @@ namespace TelerikWinFormGriglie {
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException("Errore in nuova riga:" + Environment.NewLine + ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE_GENERICO);
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException("Errore in nuova riga:" + Environment.NewLine + ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE);
             }
         }
         /// <summary>
@@ -528,7 +528,7 @@ namespace TelerikWinFormGriglie {
                     {
                         e.Cancel = bAnnullare;
                         e.Row.ErrorText = outErrore;
-                        Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(outErrore, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE_GENERICO);
+                        Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(outErrore, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE);
                     }
 
                     // ValoreCapabilityTwain is checked only after Descrizione passes, so at most
@@ -543,7 +543,7 @@ namespace TelerikWinFormGriglie {
                                                 "Colonna ValoreCapabilityTwain: " +
                                                 "E' obbligatorio inserire un valore.";
 
-                            Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore.VALORE_NON_INSERITO, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.AVVISO);
+                            Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore.VALORE_NON_INSERITO, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ATTENZIONE);
                         }
                         else
                         {
@@ -567,7 +567,7 @@ namespace TelerikWinFormGriglie {
                                     {
                                         e.Cancel = true;
                                         e.Row.ErrorText += " Record esistente";
-                                        Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore.RECORD_ESISTENTE, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.AVVISO);
+                                        Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore.RECORD_ESISTENTE, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ATTENZIONE);
                                     }
                                     else
                                     {
@@ -604,7 +604,7 @@ namespace TelerikWinFormGriglie {
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE_GENERICO);
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE);
             }
         }
 	}

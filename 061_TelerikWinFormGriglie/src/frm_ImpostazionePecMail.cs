@@ -42,7 +42,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception Err)
             {
-                ClsException.GestException(Err, enumErrorType.Stop);
+                ClsException.GestException(Err, enumErrorType.ERRORE);
             }
         }
 
@@ -64,7 +64,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception Err)
             {
-                ClsException.GestException(Err, enumErrorType.Stop);
+                ClsException.GestException(Err, enumErrorType.ERRORE);
             }
             finally
             {
@@ -118,7 +118,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception Err)
             {
-                ClsException.GestException(Err, enumErrorType.Stop);
+                ClsException.GestException(Err, enumErrorType.ERRORE);
             }
         }
 
@@ -138,7 +138,7 @@ namespace TelerikWinFormGriglie
             {
                 // A failure while saving the size is only reported as a message, so closing still
                 // completes.
-                ClsException.GestException(Err, enumErrorType.Messaggio);
+                ClsException.GestException(Err, enumErrorType.INFORMAZIONE);
             }
         }
 
@@ -174,7 +174,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception Err)
             {
-                ClsException.GestException(Err, enumErrorType.Stop);
+                ClsException.GestException(Err, enumErrorType.ERRORE);
             }
         }
 
@@ -239,7 +239,7 @@ namespace TelerikWinFormGriglie
                 else
                 {
                     // With no row selected an error is shown and the grid is not reloaded.
-                    ClsException.GestException(clsErrori.GetErrorDescription(enumErrore.ErroreGenerico), enumErrorType.Stop);
+                    ClsException.GestException(clsErrori.GetErrorDescription(enumErrore.ErroreGenerico), enumErrorType.ERRORE);
                     return;
                 }
 
@@ -250,7 +250,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception Err)
             {
-                ClsException.GestException(Err, enumErrorType.Stop);
+                ClsException.GestException(Err, enumErrorType.ERRORE);
             }
         }
 
@@ -327,7 +327,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception Err)
             {
-                ClsException.GestException(Err, enumErrorType.Stop);
+                ClsException.GestException(Err, enumErrorType.ERRORE);
             }
         }
 
@@ -374,7 +374,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception Err)
             {
-                ClsException.GestException(Err, enumErrorType.Stop);
+                ClsException.GestException(Err, enumErrorType.ERRORE);
             }
         }
 
@@ -402,7 +402,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception Err)
             {
-                ClsException.GestException(Err, enumErrorType.Stop);
+                ClsException.GestException(Err, enumErrorType.ERRORE);
             }
         }
 
@@ -477,7 +477,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception Err)
             {
-                ClsException.GestException(Err, enumErrorType.Stop);
+                ClsException.GestException(Err, enumErrorType.ERRORE);
             }
         }
     }

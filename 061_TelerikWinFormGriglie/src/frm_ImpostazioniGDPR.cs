@@ -39,7 +39,7 @@ namespace TelerikWinFormGriglie
       catch (Exception ex)
       {
         // A failure is reported and the form is still returned to the caller.
-        ClsException.GestException(ex.ToString(), enumErrorType.EXCEPTION, ".ctor");
+        ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, ".ctor");
       }
     }
 
@@ -74,7 +74,7 @@ namespace TelerikWinFormGriglie
       }
       catch (Exception ex)
       {
-        ClsException.GestException(ex.ToString(), enumErrorType.EXCEPTION, "InitializeDesignComponent");
+        ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "InitializeDesignComponent");
       }
       finally
       { Cursor.Current = Cursors.Default; }
@@ -139,7 +139,7 @@ namespace TelerikWinFormGriglie
       }
       catch (Exception ex)
       {
-        ClsException.GestException(ex.ToString(), enumErrorType.EXCEPTION, "frm_ImpostazioniGDPR_Load");
+        ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "frm_ImpostazioniGDPR_Load");
       }
     }
     #endregion
@@ -165,7 +165,7 @@ namespace TelerikWinFormGriglie
         //Salva le impostazioni
         if (!SalvaImpostazioniCategorie(true, true, ref strErrore))
         {
-          ClsException.GestException(strErrore, enumErrorType.EXCEPTION, "frm_ImpostazioniGDPR_FormClosed");
+          ClsException.GestException(strErrore, enumErrorType.ERRORE, "frm_ImpostazioniGDPR_FormClosed");
           return;
         }
         
@@ -185,7 +185,7 @@ namespace TelerikWinFormGriglie
       }
       catch (Exception ex)
       {
-        ClsException.GestException(ex.ToString(), enumErrorType.EXCEPTION, "frm_ImpostazioniGDPR_FormClosed");
+        ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "frm_ImpostazioniGDPR_FormClosed");
       }
     }
 
@@ -203,7 +203,7 @@ namespace TelerikWinFormGriglie
       // cleared. During load GDPR_Param already matches the value being set, so nothing is shown.
       if (GDPR_Param.ModuloGDPR && !chkModuloGDPR.Checked)
       {
-        ClsException.GestException(enumErrore.GDPR_CAMBIO_DISATTIVAZIONE, enumErrorType.INFORMATION);
+        ClsException.GestException(enumErrore.GDPR_CAMBIO_DISATTIVAZIONE, enumErrorType.INFORMAZIONE);
       }
     }
 
@@ -425,7 +425,7 @@ namespace TelerikWinFormGriglie
         }
 
         if (bMessaggio)
-          ClsException.GestException(enumErrore.OPERAZIONE_COMPLETATA, enumErrorType.INFORMATION);
+          ClsException.GestException(enumErrore.OPERAZIONE_COMPLETATA, enumErrorType.INFORMAZIONE);
         
 
         return bEsito;
@@ -468,7 +468,7 @@ namespace TelerikWinFormGriglie
       // with the rows of the new group. When saving fails the grid is not reloaded.
       if (!SalvaImpostazioniCategorie(true, true, ref strErrore))
       {
-        ClsException.GestException(strErrore, enumErrorType.EXCEPTION, "cmbGruppi_SelectedIndexChanged");
+        ClsException.GestException(strErrore, enumErrorType.ERRORE, "cmbGruppi_SelectedIndexChanged");
         return;
       }
 
@@ -540,7 +540,7 @@ namespace TelerikWinFormGriglie
         //Creo il record con le impostazioni
         if (!GetGDPR_Parametri(ref strErrore))
         {
-          ClsException.GestException(strErrore, enumErrorType.EXCEPTION, "Salva");
+          ClsException.GestException(strErrore, enumErrorType.ERRORE, "Salva");
           return false;
         }
 
@@ -557,7 +557,7 @@ namespace TelerikWinFormGriglie
             ClsParametri recParametri = ClsParametri.GetRecordParametri();
             if (string.IsNullOrEmpty(recParametri.SmtpHost) || string.IsNullOrEmpty(recParametri.SmtpEmailFrom) || string.IsNullOrEmpty(recParametri.SmtpPorta))
             {
-              ClsException.GestException(enumErrore.INSERISCI_PARAMETRI_SMTP, enumErrorType.INFORMATION);
+              ClsException.GestException(enumErrore.INSERISCI_PARAMETRI_SMTP, enumErrorType.INFORMAZIONE);
               return false;
             }
 
@@ -567,14 +567,14 @@ namespace TelerikWinFormGriglie
               int pInt = 0;
               if (!int.TryParse(recParametri.SmtpPorta, out pInt))
               {
-                ClsException.GestException(enumErrore.INSERISCI_PARAMETRI_SMTP, enumErrorType.INFORMATION);
+                ClsException.GestException(enumErrore.INSERISCI_PARAMETRI_SMTP, enumErrorType.INFORMAZIONE);
                 return false;
               }
             }
 
             if (ClsUtenti.ExistUserNoEmail())
             {
-              ClsException.GestException(enumErrore.UTENTI_CON_MAIL_NON_PRESENTE, enumErrorType.INFORMATION);
+              ClsException.GestException(enumErrore.UTENTI_CON_MAIL_NON_PRESENTE, enumErrorType.INFORMAZIONE);
               return false;
             }
 
@@ -586,7 +586,7 @@ namespace TelerikWinFormGriglie
         {
           if (!GDPR_Param.Insert(ref strErrore))
           {
-            ClsException.GestException(strErrore, enumErrorType.EXCEPTION, "Salva");
+            ClsException.GestException(strErrore, enumErrorType.ERRORE, "Salva");
             return false;
           }
         }
@@ -594,7 +594,7 @@ namespace TelerikWinFormGriglie
         {
           if (!GDPR_Param.Update(ref strErrore))
           {
-            ClsException.GestException(strErrore, enumErrorType.EXCEPTION, "Salva");
+            ClsException.GestException(strErrore, enumErrorType.ERRORE, "Salva");
             return false;
           }
 
@@ -606,7 +606,7 @@ namespace TelerikWinFormGriglie
 
         if (!SalvaImpostazioniCategorieDocumenti(ref strErrore))
         {
-          ClsException.GestException(strErrore, enumErrorType.EXCEPTION, "Salva");
+          ClsException.GestException(strErrore, enumErrorType.ERRORE, "Salva");
           return false;
         }
         bModificheEffettuateCriptaggio = false;
@@ -615,7 +615,7 @@ namespace TelerikWinFormGriglie
         //Salva le impostazioni
         if (!SalvaImpostazioniCategorie(false, false, ref strErrore))
         {
-          ClsException.GestException(strErrore, enumErrorType.EXCEPTION, "Salva");
+          ClsException.GestException(strErrore, enumErrorType.ERRORE, "Salva");
           return false;
         }
         bModificheEffettuateCategorie = false;
@@ -623,7 +623,7 @@ namespace TelerikWinFormGriglie
       }
       catch (Exception ex)
       {
-        ClsException.GestException(ex.ToString(), enumErrorType.EXCEPTION, "Salva");
+        ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "Salva");
         return false;
       }
     }
@@ -639,11 +639,11 @@ namespace TelerikWinFormGriglie
         // Re-reads the current group's rows from the store and clears the category change flag.
         LoadGriglia();
 
-        ClsException.GestException(enumErrore.OPERAZIONE_COMPLETATA, enumErrorType.INFORMATION);
+        ClsException.GestException(enumErrore.OPERAZIONE_COMPLETATA, enumErrorType.INFORMAZIONE);
       }
       catch (Exception ex)
       {
-        ClsException.GestException(ex.ToString(), enumErrorType.EXCEPTION, "btnSalva_Click");
+        ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "btnSalva_Click");
       }
     }
 
@@ -709,7 +709,7 @@ namespace TelerikWinFormGriglie
       }
       catch (Exception ex)
       {
-        ClsException.GestException(ex.ToString(), enumErrorType.EXCEPTION, "btnCriptoDescripto_Click");
+        ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "btnCriptoDescripto_Click");
         return;
       }
 
@@ -726,7 +726,7 @@ namespace TelerikWinFormGriglie
         // way.
         if (!Categoria.DocumentiCriptati)
         {
-          ClsException.GestException(clsErrori.GetErrorDescription(enumErrore.GDPR_DOCUMENTI_GIA_CRIPTATI, Categoria.Descrizione), enumErrorType.INFORMATION, "btnCriptoDescripto_Click");
+          ClsException.GestException(clsErrori.GetErrorDescription(enumErrore.GDPR_DOCUMENTI_GIA_CRIPTATI, Categoria.Descrizione), enumErrorType.INFORMAZIONE, "btnCriptoDescripto_Click");
           return;
         }
         
@@ -734,11 +734,11 @@ namespace TelerikWinFormGriglie
         string sError = "";
         if (!ClsCategoria.CriptaCategoria(Categoria.Codice.Value, ref nrTotale, ref nrElaborati, ref sError))
         {
-          ClsException.GestException(clsErrori.GetErrorDescription(enumErrore.GDPR_CRIPTO_ERRORE, Categoria.Descrizione, nrElaborati.ToString(), nrTotale.ToString()) + System.Environment.NewLine + sError, enumErrorType.INFORMATION, "btnCriptoDescripto_Click");
+          ClsException.GestException(clsErrori.GetErrorDescription(enumErrore.GDPR_CRIPTO_ERRORE, Categoria.Descrizione, nrElaborati.ToString(), nrTotale.ToString()) + System.Environment.NewLine + sError, enumErrorType.INFORMAZIONE, "btnCriptoDescripto_Click");
           return;
         }
 
-        ClsException.GestException(clsErrori.GetErrorDescription(enumErrore.GDPR_CRIPTO_OPERAZIONE_COMPLETATA, Categoria.Descrizione, nrElaborati.ToString(), nrTotale.ToString()) + System.Environment.NewLine + sError, enumErrorType.INFORMATION, "btnCriptoDescripto_Click");
+        ClsException.GestException(clsErrori.GetErrorDescription(enumErrore.GDPR_CRIPTO_OPERAZIONE_COMPLETATA, Categoria.Descrizione, nrElaborati.ToString(), nrTotale.ToString()) + System.Environment.NewLine + sError, enumErrorType.INFORMAZIONE, "btnCriptoDescripto_Click");
         return;
       }
 
@@ -767,7 +767,7 @@ namespace TelerikWinFormGriglie
         if (!bTrovato)
           sMessagio += clsErrori.GetErrorDescription(enumErrore.GDPR_NESSUNA_CATEGORIA_PRESENTE);
 
-        ClsException.GestException(sMessagio, enumErrorType.INFORMATION, "btnCriptoDescripto_Click");
+        ClsException.GestException(sMessagio, enumErrorType.INFORMAZIONE, "btnCriptoDescripto_Click");
       }
 
 
@@ -794,7 +794,7 @@ namespace TelerikWinFormGriglie
       }
       catch (Exception ex)
       {
-        ClsException.GestException(ex.ToString(), enumErrorType.EXCEPTION, "btnDecryp_Click");
+        ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "btnDecryp_Click");
         return;
       }
 
@@ -810,18 +810,18 @@ namespace TelerikWinFormGriglie
       {
         if (Categoria.DocumentiCriptati)
         {
-          ClsException.GestException(clsErrori.GetErrorDescription(enumErrore.GDPR_DOCUMENTI_GIA_DECRIPTATI, Categoria.Descrizione), enumErrorType.INFORMATION, "btnDecryp_Click");
+          ClsException.GestException(clsErrori.GetErrorDescription(enumErrore.GDPR_DOCUMENTI_GIA_DECRIPTATI, Categoria.Descrizione), enumErrorType.INFORMAZIONE, "btnDecryp_Click");
           return;
         }
 
         string sError = "";
         if (!ClsCategoria.DECriptaCategoria(Categoria.Codice.Value, ref nrTotale, ref nrElaborati, ref sError))
         {
-          ClsException.GestException(clsErrori.GetErrorDescription(enumErrore.GDPR_DECRIPTO_ERRORE, Categoria.Descrizione, nrElaborati.ToString(), nrTotale.ToString()) + System.Environment.NewLine + sError, enumErrorType.INFORMATION, "btnDecryp_Click");
+          ClsException.GestException(clsErrori.GetErrorDescription(enumErrore.GDPR_DECRIPTO_ERRORE, Categoria.Descrizione, nrElaborati.ToString(), nrTotale.ToString()) + System.Environment.NewLine + sError, enumErrorType.INFORMAZIONE, "btnDecryp_Click");
         }
         else
         {
-          ClsException.GestException(clsErrori.GetErrorDescription(enumErrore.GDPR_DECRIPTO_OPERAZIONE_COMPLETATA, Categoria.Descrizione, nrElaborati.ToString(), nrTotale.ToString()) + System.Environment.NewLine + sError, enumErrorType.INFORMATION, "btnDecryp_Click");
+          ClsException.GestException(clsErrori.GetErrorDescription(enumErrore.GDPR_DECRIPTO_OPERAZIONE_COMPLETATA, Categoria.Descrizione, nrElaborati.ToString(), nrTotale.ToString()) + System.Environment.NewLine + sError, enumErrorType.INFORMAZIONE, "btnDecryp_Click");
         }
 
         prBarElaborazione.Text = " ";
@@ -862,7 +862,7 @@ namespace TelerikWinFormGriglie
         if (!bTrovato)
           sMessagio += clsErrori.GetErrorDescription(enumErrore.GDPR_NESSUNA_CATEGORIA_PRESENTE);
 
-        ClsException.GestException(sMessagio, enumErrorType.INFORMATION, "btnDecryp_Click");
+        ClsException.GestException(sMessagio, enumErrorType.INFORMAZIONE, "btnDecryp_Click");
       }
 
       prBarElaborazione.Text = " ";
@@ -886,7 +886,7 @@ namespace TelerikWinFormGriglie
       }
       catch (Exception ex)
       {
-        ClsException.GestException(ex.ToString(), enumErrorType.EXCEPTION, "btnVerificaCategoria_Click");
+        ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "btnVerificaCategoria_Click");
         return;
       }
 
@@ -901,11 +901,11 @@ namespace TelerikWinFormGriglie
         string sError = "";
         if (!ClsCategoria.VerificaCategoria(Categoria.Codice.Value, ref sError))
         {
-          ClsException.GestException(sError, enumErrorType.INFORMATION, "btnVerificaCategoria_Click");
+          ClsException.GestException(sError, enumErrorType.INFORMAZIONE, "btnVerificaCategoria_Click");
           return;
         }
 
-        ClsException.GestException(clsErrori.GetErrorDescription(enumErrore.GDPR_OPERAZIONE_COMPLETATA, Categoria.Descrizione) + System.Environment.NewLine + sError, enumErrorType.INFORMATION, "btnVerificaCategoria_Click");
+        ClsException.GestException(clsErrori.GetErrorDescription(enumErrore.GDPR_OPERAZIONE_COMPLETATA, Categoria.Descrizione) + System.Environment.NewLine + sError, enumErrorType.INFORMAZIONE, "btnVerificaCategoria_Click");
         return;
       }
 
@@ -934,7 +934,7 @@ namespace TelerikWinFormGriglie
         if (!bTrovato)
           sMessagio += clsErrori.GetErrorDescription(enumErrore.GDPR_NESSUNA_CATEGORIA_PRESENTE);
 
-        ClsException.GestException(sMessagio, enumErrorType.INFORMATION, "btnVerificaCategoria_Click");
+        ClsException.GestException(sMessagio, enumErrorType.INFORMAZIONE, "btnVerificaCategoria_Click");
       }
 
       prBarElaborazione.Text = " ";

@@ -102,7 +102,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.ErrorFramework, ".ctor");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, ".ctor");
             }
         }
         #endregion //Costruttore
@@ -127,7 +127,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.ErrorFramework, nameof(this.frm_Newform_Load));
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, nameof(this.frm_Newform_Load));
             }
         }
 
@@ -161,7 +161,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.ErrorFramework, nameof(this.frm_Newform_FormClosed));
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, nameof(this.frm_Newform_FormClosed));
             }
         }
         #endregion
@@ -314,7 +314,7 @@ namespace TelerikWinFormGriglie
             if (currentObject != null &&
                 currentObject.Sistema.ToUpper() == "S")
             {
-                ClsException.GestException(MSG_MODIFICA_RIGA_SELEZIONATA, enumErrorType.ErrorInformation, nameof(this.grdRecord_CellBeginEdit));
+                ClsException.GestException(MSG_MODIFICA_RIGA_SELEZIONATA, enumErrorType.ERRORE, nameof(this.grdRecord_CellBeginEdit));
                 e.Cancel = true;
             }
         }
@@ -382,7 +382,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.ErrorFramework, nameof(this.InitializeDesignComponent));
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, nameof(this.InitializeDesignComponent));
             }
             finally
             {
@@ -410,7 +410,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.ErrorFramework, nameof(this.InizializzaBinding));
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, nameof(this.InizializzaBinding));
             }
             finally
             {
@@ -528,7 +528,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.ErrorFramework, nameof(this.Insert));
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, nameof(this.Insert));
             }
             finally
             {
@@ -574,7 +574,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.ErrorFramework, nameof(this.Save));
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, nameof(this.Save));
             }
             finally
             {
@@ -609,7 +609,7 @@ namespace TelerikWinFormGriglie
                                 // is shown for each of them.
                                 if (cls.Sistema.ToUpper() == "S")
                                 {
-                                    ClsException.GestException(MSG_ELIMINA_RIGA_SELEZIONATA, enumErrorType.ErrorInformation, nameof(this.Delete));
+                                    ClsException.GestException(MSG_ELIMINA_RIGA_SELEZIONATA, enumErrorType.ERRORE, nameof(this.Delete));
                                 }
                                 else
                                 {
@@ -630,7 +630,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.ErrorFramework, nameof(this.Delete));
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, nameof(this.Delete));
             }
             finally
             {
@@ -686,7 +686,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.ErrorFramework, nameof(this.Cancel));
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, nameof(this.Cancel));
             }
             finally
             {
@@ -754,7 +754,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.ErrorFramework, nameof(this.tlbSalva_Click));
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, nameof(this.tlbSalva_Click));
             }
             finally
             {
@@ -775,7 +775,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.ErrorFramework, nameof(this.tlbNuovaRiga_Click));
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, nameof(this.tlbNuovaRiga_Click));
             }
             finally
             {
@@ -796,7 +796,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.ErrorFramework, nameof(this.tlbRipristinaRiga_Click));
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, nameof(this.tlbRipristinaRiga_Click));
             }
             finally
             {
@@ -817,7 +817,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.ErrorFramework, nameof(this.tlbEliminaRiga_Click));
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, nameof(this.tlbEliminaRiga_Click));
             }
             finally
             {
@@ -837,7 +837,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.ErrorFramework, nameof(this.tlbChiudi_Click));
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, nameof(this.tlbChiudi_Click));
             }
             finally
             {

@@ -9,7 +9,6 @@ using Lanveren.BusinessObject.Utilities;
 using Lanveren.BusinessObject.GestoreFramework;
 using Lanveren.BusinessObject.Utilities.Utility;
 using Lanveren.BusinessObject.GestoreFiles;
-using Lanveren.BusinessObject.BF_DocEasyWrapper;
 
 namespace TelerikWinFormGriglie
 {
@@ -27,7 +26,7 @@ namespace TelerikWinFormGriglie
             catch (Exception ex)
             {
 
-                ClsException.GestException(ex.ToString(), enumErrorType.Fatal);
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE);
             }
         }
 
@@ -140,7 +139,7 @@ namespace TelerikWinFormGriglie
                 if (oParam.Valida())
                 {
                     oParam.Update();
-                    ClsException.GestException(enumErrore.OPE_SUCCESS, enumErrorType.Info);
+                    ClsException.GestException(enumErrore.OPE_SUCCESS, enumErrorType.INFORMAZIONE);
                     return true;
                 }
                 else
@@ -152,7 +151,7 @@ namespace TelerikWinFormGriglie
             {
                 // Any conversion or update failure ends here. It is reported as Fatal and returns
                 // false, so the exit button does not close the form.
-                ClsException.GestException(ex.ToString(), enumErrorType.Fatal);
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE);
                 return false;
             }
             finally
@@ -204,7 +203,7 @@ namespace TelerikWinFormGriglie
                     {
                         // The message receives the path before the text is replaced below, so this
                         // call must come first.
-                        ClsException.GestException(enumErrore.PERCORSO_NON_EFFETTIVO, enumErrorType.Critical, txt.Text);
+                        ClsException.GestException(enumErrore.PERCORSO_NON_EFFETTIVO, enumErrorType.ERRORE, txt.Text);
                         // The RadTextBox wraps an inner hosted control, and selecting that control
                         // puts the caret back in the field.
                         var host = (RadHostItem)txt.TextBoxElement.TextBoxItem;
@@ -219,7 +218,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Fatal);
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE);
             }
         }
 
@@ -235,7 +234,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Fatal);
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE);
             }
         }
 
@@ -247,7 +246,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Fatal);
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE);
             }
         }
 
@@ -290,7 +289,7 @@ namespace TelerikWinFormGriglie
             catch (Exception ex)
             {
 
-                ClsException.GestException(ex.ToString(), enumErrorType.Fatal);
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE);
             }
             finally
             {
@@ -466,7 +465,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Fatal);
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE);
             }
             finally
             {
@@ -500,7 +499,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Fatal);
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE);
             }
         }
     }

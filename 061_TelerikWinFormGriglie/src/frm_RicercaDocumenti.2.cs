@@ -32,7 +32,7 @@ namespace TelerikWinFormGriglie
                 // blocking warning otherwise.
                 if (selDocs.Count == 0)
                 {
-                    ClsException.GestException(clsErrori.GetErrorDescription(enumErrore.DocumentoNonSel), enumErrorType.AvvisoBloccante, "BtnFirma_Click");
+                    ClsException.GestException(clsErrori.GetErrorDescription(enumErrore.DocumentoNonSel), enumErrorType.ERRORE, "BtnFirma_Click");
                     return;
                 }
                 List<Documento> docDaFirmare = new List<Documento>();
@@ -55,7 +55,7 @@ namespace TelerikWinFormGriglie
                 // rest. If all were excluded, the login form receives an empty list.
                 if (!string.IsNullOrEmpty(msg))
                 {
-                    ClsException.GestException(clsErrori.GetErrorDescription(enumErrore.DocConDistintaPec), enumErrorType.AvvisoBloccante, "BtnFirma_Click");
+                    ClsException.GestException(clsErrori.GetErrorDescription(enumErrore.DocConDistintaPec), enumErrorType.ERRORE, "BtnFirma_Click");
                 }
                 frm_DigitaSignLogin frm = new frm_DigitaSignLogin(docDaFirmare, false, true);
                 frm.ShowDialog();
@@ -63,7 +63,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.AvvisoBloccante, "BtnFirma_Click");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "BtnFirma_Click");
             }
             finally
             {
@@ -118,7 +118,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception x)
             {
-                ClsException.GestException(x.ToString(), enumErrorType.AvvisoBloccante, "SelezionaDeseleziona");
+                ClsException.GestException(x.ToString(), enumErrorType.ERRORE, "SelezionaDeseleziona");
             }
             finally
             {
@@ -139,7 +139,7 @@ namespace TelerikWinFormGriglie
                 List<Documento> selDocs = GetDocumentiSelezionati();
                 if (selDocs.Count == 0)
                 {
-                    ClsException.GestException(clsErrori.GetErrorDescription(enumErrore.DocumentoNonSel), enumErrorType.AvvisoBloccante, "btnApriVisualizzatore_Click");
+                    ClsException.GestException(clsErrori.GetErrorDescription(enumErrore.DocumentoNonSel), enumErrorType.ERRORE, "btnApriVisualizzatore_Click");
                     return;
                 }
 
@@ -165,7 +165,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception x)
             {
-                ClsException.GestException(x.ToString(), enumErrorType.AvvisoBloccante, "btnApriVisualizzatore_Click");
+                ClsException.GestException(x.ToString(), enumErrorType.ERRORE, "btnApriVisualizzatore_Click");
             }
             finally
             {
@@ -187,7 +187,7 @@ namespace TelerikWinFormGriglie
                 List<Documento> selDocs = GetDocumentiSelezionati();
                 if (selDocs.Count == 0)
                 {
-                    ClsException.GestException(clsErrori.GetErrorDescription(enumErrore.DocumentoNonSel), enumErrorType.AvvisoBloccante, "BtnExport_Click");
+                    ClsException.GestException(clsErrori.GetErrorDescription(enumErrore.DocumentoNonSel), enumErrorType.ERRORE, "BtnExport_Click");
                     return;
                 }
                 string directorySource = "";
@@ -201,7 +201,7 @@ namespace TelerikWinFormGriglie
                 // unlike the blocking warnings used elsewhere.
                 if (!Lanveren.BusinessObject.GestoreFramework.ClsZip.ControlliPreliminariZip("exportFile", out directorySource, out directoryDestination, out namefileZIP, out csvSeparator, out ParametriDocEasy, out messageresult))
                 {
-                    ClsException.GestException(messageresult, enumErrorType.GravissimoConChiusuraForzata, "BtnExport_Click");
+                    ClsException.GestException(messageresult, enumErrorType.ERRORE, "BtnExport_Click");
                     return;
                 }
                 // Distinct categories, so each permission lookup runs once per category rather
@@ -257,7 +257,7 @@ namespace TelerikWinFormGriglie
                 // notice is shown instead of the parameters form.
                 if (selDocs.Count == 0)
                 {
-                    ClsException.GestException(enumErrore.NessunDocCopiaFisicaFile, enumErrorType.Avviso);
+                    ClsException.GestException(enumErrore.NessunDocCopiaFisicaFile, enumErrorType.ATTENZIONE);
                     return;
                 }
 
@@ -268,7 +268,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception md)
             {
-                ClsException.GestException(md.ToString(), enumErrorType.AvvisoBloccante, "BtnExport_Click");
+                ClsException.GestException(md.ToString(), enumErrorType.ERRORE, "BtnExport_Click");
             }
             finally
             {
@@ -289,7 +289,7 @@ namespace TelerikWinFormGriglie
                 List<Documento> selDocs = GetDocumentiSelezionati();
                 if (selDocs.Count == 0)
                 {
-                    ClsException.GestException(clsErrori.GetErrorDescription(enumErrore.DocumentoNonSel), enumErrorType.AvvisoBloccante, "btnInsLotto_Click");
+                    ClsException.GestException(clsErrori.GetErrorDescription(enumErrore.DocumentoNonSel), enumErrorType.ERRORE, "btnInsLotto_Click");
                     return;
                 }
                 string msg = "Elaborazione: " + Environment.NewLine;
@@ -334,7 +334,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception k)
             {
-                ClsException.GestException(k.ToString(), enumErrorType.AvvisoBloccante, "btnInsLotto_Click");
+                ClsException.GestException(k.ToString(), enumErrorType.ERRORE, "btnInsLotto_Click");
             }
             finally
             {
@@ -358,7 +358,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception x)
             {
-                ClsException.GestException(x.ToString(), enumErrorType.AvvisoBloccante, "btnCerca_Click");
+                ClsException.GestException(x.ToString(), enumErrorType.ERRORE, "btnCerca_Click");
             }
             finally
             {
@@ -384,7 +384,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception x)
             {
-                ClsException.GestException(x.ToString(), enumErrorType.AvvisoBloccante, "btnFiltri_Click");
+                ClsException.GestException(x.ToString(), enumErrorType.ERRORE, "btnFiltri_Click");
             }
             finally
             {
@@ -409,7 +409,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception x)
             {
-                ClsException.GestException(x.ToString(), enumErrorType.AvvisoBloccante, "btnRimuoviFiltri_Click");
+                ClsException.GestException(x.ToString(), enumErrorType.ERRORE, "btnRimuoviFiltri_Click");
             }
             finally
             {
@@ -426,7 +426,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception x)
             {
-                ClsException.GestException(x.ToString(), enumErrorType.AvvisoBloccante, "btnFiltriApplicaFiltro_Click");
+                ClsException.GestException(x.ToString(), enumErrorType.ERRORE, "btnFiltriApplicaFiltro_Click");
             }
             finally
             {
@@ -450,7 +450,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception x)
             {
-                ClsException.GestException(x.ToString(), enumErrorType.AvvisoBloccante, "btnFiltriAnnullaFiltro_Click");
+                ClsException.GestException(x.ToString(), enumErrorType.ERRORE, "btnFiltriAnnullaFiltro_Click");
             }
             finally
             {
@@ -503,7 +503,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception x)
             {
-                ClsException.GestException(x.ToString(), enumErrorType.AvvisoBloccante, "cmbRaggruppaListView_SelectedIndexChanged");
+                ClsException.GestException(x.ToString(), enumErrorType.ERRORE, "cmbRaggruppaListView_SelectedIndexChanged");
             }
             finally
             {
@@ -560,7 +560,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception x)
             {
-                ClsException.GestException(x.ToString(), enumErrorType.AvvisoBloccante, "CmbCategoriaFiltro_SelectedIndexChanged");
+                ClsException.GestException(x.ToString(), enumErrorType.ERRORE, "CmbCategoriaFiltro_SelectedIndexChanged");
             }
             finally
             {
@@ -626,7 +626,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception x)
             {
-                ClsException.GestException(x.ToString(), enumErrorType.AvvisoBloccante, "CambioFiltriCategoria");
+                ClsException.GestException(x.ToString(), enumErrorType.ERRORE, "CambioFiltriCategoria");
             }
             finally
             {

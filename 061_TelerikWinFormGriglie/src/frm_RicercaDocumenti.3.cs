@@ -272,7 +272,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception exc)
             {
-                Utility.ClsException.GestException(exc.ToString(), Utility.enumErrorType.NON_BLOCCANTE, "GetListComboA");
+                Utility.ClsException.GestException(exc.ToString(), Utility.enumErrorType.ATTENZIONE, "GetListComboA");
                 return new List<string>();
             }
         }
@@ -335,7 +335,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception exc)
             {
-                Utility.ClsException.GestException(exc.ToString(), Utility.enumErrorType.NON_BLOCCANTE, "getListaOperatore");
+                Utility.ClsException.GestException(exc.ToString(), Utility.enumErrorType.ATTENZIONE, "getListaOperatore");
                 return null;
             }
         }
@@ -374,7 +374,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception exc)
             {
-                Utility.ClsException.GestException(exc.ToString(), Utility.enumErrorType.NON_BLOCCANTE, "GetCtl");
+                Utility.ClsException.GestException(exc.ToString(), Utility.enumErrorType.ATTENZIONE, "GetCtl");
                 return null;
             }
         }
@@ -393,7 +393,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception exc)
             {
-                Utility.ClsException.GestException(exc.ToString(), Utility.enumErrorType.NON_BLOCCANTE, "GetProgressivo");
+                Utility.ClsException.GestException(exc.ToString(), Utility.enumErrorType.ATTENZIONE, "GetProgressivo");
                 return -1;
             }
         }
@@ -413,7 +413,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception exc)
             {
-                Utility.ClsException.GestException(exc.ToString(), Utility.enumErrorType.NON_BLOCCANTE, "GetRigaFiltro");
+                Utility.ClsException.GestException(exc.ToString(), Utility.enumErrorType.ATTENZIONE, "GetRigaFiltro");
             }
             return null;
         }
@@ -439,7 +439,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception exc)
             {
-                Utility.ClsException.GestException(exc.ToString(), Utility.enumErrorType.NON_BLOCCANTE, "DeleteRow");
+                Utility.ClsException.GestException(exc.ToString(), Utility.enumErrorType.ATTENZIONE, "DeleteRow");
             }
         }
         /// <summary>
@@ -480,7 +480,7 @@ namespace TelerikWinFormGriglie
                         }
                         else
                         {
-                            Utility.ClsException.GestException(Utility.enumErrore.SALVATAGGIO_NON_RIUSCITO, Utility.enumErrorType.NON_BLOCCANTE);
+                            Utility.ClsException.GestException(Utility.enumErrore.SALVATAGGIO_NON_RIUSCITO, Utility.enumErrorType.ATTENZIONE);
                         }
                     }
                     else
@@ -505,7 +505,7 @@ namespace TelerikWinFormGriglie
                         }
                         else
                         {
-                            Utility.ClsException.GestException(Utility.enumErrore.SALVATAGGIO_NON_RIUSCITO, Utility.enumErrorType.NON_BLOCCANTE);
+                            Utility.ClsException.GestException(Utility.enumErrore.SALVATAGGIO_NON_RIUSCITO, Utility.enumErrorType.ATTENZIONE);
                         }
                     }
                 }
@@ -514,7 +514,7 @@ namespace TelerikWinFormGriglie
             {
                 // A failure here is reported as blocking, while every other helper reports its
                 // errors as non-blocking.
-                Utility.ClsException.GestException(exc.ToString(), Utility.enumErrorType.BLOCCANTE, "SalvaFiltro");
+                Utility.ClsException.GestException(exc.ToString(), Utility.enumErrorType.ERRORE, "SalvaFiltro");
             }
         }
 

@@ -6,7 +6,6 @@ using System.Windows.Forms;
 using Telerik.WinControls.Data;
 using Telerik.WinControls.UI;
 using Telerik.WinControls.UI.Data;
-using Lanveren.BusinessObject.GestoreArchSost;
 using Lanveren.BusinessObject.GestoreFramework;
 using Lanveren.BusinessObject.Utilities;
 
@@ -145,7 +144,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERROR, "ReadFiltri");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "ReadFiltri");
                 return false;
             }
 
@@ -169,13 +168,13 @@ namespace TelerikWinFormGriglie
             {
                 if (ricercaCorrente == null)
                 {
-                    Utility.ClsException.GestException(Utility.enumErrore.ric_RicercaNonSelezionata, Utility.enumErrorType.INFORMATIVE);
+                    Utility.ClsException.GestException(Utility.enumErrore.ric_RicercaNonSelezionata, Utility.enumErrorType.INFORMAZIONE);
                     return;
                 }
                 // A header without an id is accepted only while the new-search text box is shown.
                 if (ricercaCorrente.IdTestataRicerca == null && this.txtNuovaRicerca.Visible == false)
                 {
-                    Utility.ClsException.GestException(Utility.enumErrore.ric_RicercaNonSelezionata, Utility.enumErrorType.INFORMATIVE);
+                    Utility.ClsException.GestException(Utility.enumErrore.ric_RicercaNonSelezionata, Utility.enumErrorType.INFORMAZIONE);
                     return;
                 }
                 if (ReadFiltri())
@@ -201,7 +200,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERROR, "ElaboraRicercaEstesa");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "ElaboraRicercaEstesa");
             }
             finally
             {
@@ -237,7 +236,7 @@ namespace TelerikWinFormGriglie
 
                 if (grdRisultatiRicercaEstesa.CurrentRow == null)
                 {
-                    Utility.ClsException.GestException(Utility.enumErrore.globale_RigaNonSelezionata, Utility.enumErrorType.INFORMATIVE);
+                    Utility.ClsException.GestException(Utility.enumErrore.globale_RigaNonSelezionata, Utility.enumErrorType.INFORMAZIONE);
                     return;
                 }
 
@@ -249,7 +248,7 @@ namespace TelerikWinFormGriglie
                 // With zero documents the user is informed, but the category search below is still
                 // built.
                 if (numRis <= 0)
-                    Utility.ClsException.GestException(Utility.enumErrore.ric_NoDocumentiTrovati, Utility.enumErrorType.INFORMATIVE);
+                    Utility.ClsException.GestException(Utility.enumErrore.ric_NoDocumentiTrovati, Utility.enumErrorType.INFORMAZIONE);
 
                 int iTop = 0;
                 Int32.TryParse(this.txtTop.Text, out iTop);
@@ -261,7 +260,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERROR, "grdRisultatiRicercaEstesa_DoubleClick");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "grdRisultatiRicercaEstesa_DoubleClick");
             }
             finally
             {
@@ -316,7 +315,7 @@ namespace TelerikWinFormGriglie
                     {
                         // Nothing is exported when no category table had an IdCampo column with
                         // rows.
-                        Utility.ClsException.GestException(Utility.enumErrore.ric_ListaIdCampiEmpty, Utility.enumErrorType.INFORMATIVE);
+                        Utility.ClsException.GestException(Utility.enumErrore.ric_ListaIdCampiEmpty, Utility.enumErrorType.INFORMAZIONE);
                         return;
                     }
 
@@ -333,7 +332,7 @@ namespace TelerikWinFormGriglie
                     // holds the message shown.
                     if (!ClsZip.ControlliPreliminariZip("Export", out pathExport, out programUtility, out parExport, out parUtility, out programFolder, out errore))
                     {
-                        Utility.ClsException.GestException(errore, Utility.enumErrorType.WARNING, "btnExportRisultati_Click");
+                        Utility.ClsException.GestException(errore, Utility.enumErrorType.ATTENZIONE, "btnExportRisultati_Click");
                         return;
                     }
 
@@ -347,7 +346,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERROR, "btnExportRisultati_Click");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "btnExportRisultati_Click");
             }
         }
 
@@ -359,17 +358,17 @@ namespace TelerikWinFormGriglie
                 // A search still being typed has never been saved, so there is nothing to delete.
                 if (this.txtNuovaRicerca.Visible)
                 {
-                    Utility.ClsException.GestException("La ricerca corrente non è stata salvata, non è possibile eliminarla.", Utility.enumErrorType.ERROR, "btnEliminaRicerca_Click");
+                    Utility.ClsException.GestException("La ricerca corrente non è stata salvata, non è possibile eliminarla.", Utility.enumErrorType.ERRORE, "btnEliminaRicerca_Click");
                     return;
                 }
                 if (ricercaCorrente == null)
                 {
-                    Utility.ClsException.GestException("La ricerca corrente non è stata stata selezionata, non è possibile eliminarla.", Utility.enumErrorType.ERROR, "btnEliminaRicerca_Click");
+                    Utility.ClsException.GestException("La ricerca corrente non è stata stata selezionata, non è possibile eliminarla.", Utility.enumErrorType.ERRORE, "btnEliminaRicerca_Click");
                     return;
                 }
                 if (ricercaCorrente.IdTestataRicerca == null)
                 {
-                    Utility.ClsException.GestException("La ricerca corrente non è stata stata selezionata, non è possibile eliminarla.", Utility.enumErrorType.ERROR, "btnEliminaRicerca_Click");
+                    Utility.ClsException.GestException("La ricerca corrente non è stata stata selezionata, non è possibile eliminarla.", Utility.enumErrorType.ERRORE, "btnEliminaRicerca_Click");
                     return;
                 }
 
@@ -377,9 +376,9 @@ namespace TelerikWinFormGriglie
                 {
                     // Only -1 is treated as failure, and any other return is reported as done.
                     if (ricercaCorrente.Delete() != -1)
-                        Utility.ClsException.GestException("Cancellazione effettuata.", Utility.enumErrorType.ERROR, "btnEliminaRicerca_Click");
+                        Utility.ClsException.GestException("Cancellazione effettuata.", Utility.enumErrorType.ERRORE, "btnEliminaRicerca_Click");
                     else
-                        Utility.ClsException.GestException("Cancellazione non effettuata.", Utility.enumErrorType.ERROR, "btnEliminaRicerca_Click");
+                        Utility.ClsException.GestException("Cancellazione non effettuata.", Utility.enumErrorType.ERRORE, "btnEliminaRicerca_Click");
 
                     RimuoviControlli();
 
@@ -393,7 +392,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERROR, "btnEliminaRicerca_Click");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "btnEliminaRicerca_Click");
             }
         }
 
@@ -403,12 +402,12 @@ namespace TelerikWinFormGriglie
             {
                 if (ricercaCorrente == null)
                 {
-                    Utility.ClsException.GestException(Utility.enumErrore.ric_RicercaNonSelezionata, Utility.enumErrorType.WARNING);
+                    Utility.ClsException.GestException(Utility.enumErrore.ric_RicercaNonSelezionata, Utility.enumErrorType.ATTENZIONE);
                     return;
                 }
                 if (ricercaCorrente.IdTestataRicerca == null && this.txtNuovaRicerca.Visible == false)
                 {
-                    Utility.ClsException.GestException(Utility.enumErrore.CampoNonImpostato, Utility.enumErrorType.INFORMATIVE);
+                    Utility.ClsException.GestException(Utility.enumErrore.CampoNonImpostato, Utility.enumErrorType.INFORMAZIONE);
                     return;
                 }
 
@@ -417,7 +416,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERROR, "btnSalvaRicerca_Click");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "btnSalvaRicerca_Click");
             }
         }
 
@@ -448,7 +447,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERROR, "btnNuovaRicerca_Click");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "btnNuovaRicerca_Click");
             }
         }
 
@@ -458,12 +457,12 @@ namespace TelerikWinFormGriglie
             {
                 if (ricercaCorrente == null)
                 {
-                    Utility.ClsException.GestException(Utility.enumErrore.ric_RicercaNonSelezionata, Utility.enumErrorType.WARNING);
+                    Utility.ClsException.GestException(Utility.enumErrore.ric_RicercaNonSelezionata, Utility.enumErrorType.ATTENZIONE);
                     return;
                 }
                 if (ricercaCorrente.IdTestataRicerca == null && this.txtNuovaRicerca.Visible == false)
                 {
-                    Utility.ClsException.GestException(Utility.enumErrore.ric_RicercaNonSelezionata, Utility.enumErrorType.WARNING);
+                    Utility.ClsException.GestException(Utility.enumErrore.ric_RicercaNonSelezionata, Utility.enumErrorType.ATTENZIONE);
                     return;
                 }
                 // The panel is hidden while the row's controls are created and placed, then
@@ -515,7 +514,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERROR, "btnAddRiga_Click");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "btnAddRiga_Click");
             }
         }
 
@@ -533,7 +532,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERROR, "ddlRicerche_SelectedIndexChanged");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "ddlRicerche_SelectedIndexChanged");
             }
         }
 
@@ -576,7 +575,7 @@ namespace TelerikWinFormGriglie
                         // repeat the message. It is reattached afterwards.
                         txtTmp.LostFocus -= new System.EventHandler(txtPrimoValore1_LostFocus);
 
-                        Utility.ClsException.GestException(Utility.enumErrore.ric_TestoNumerico, Utility.enumErrorType.INFORMATIVE);
+                        Utility.ClsException.GestException(Utility.enumErrore.ric_TestoNumerico, Utility.enumErrorType.INFORMAZIONE);
                         txtTmp.Select();
 
                         txtTmp.LostFocus += new System.EventHandler(txtPrimoValore1_LostFocus);
@@ -590,7 +589,7 @@ namespace TelerikWinFormGriglie
                     {
                         txtTmp.LostFocus -= new System.EventHandler(txtPrimoValore1_LostFocus);
 
-                        Utility.ClsException.GestException(Utility.enumErrore.ric_TestoNonData, Utility.enumErrorType.INFORMATIVE);
+                        Utility.ClsException.GestException(Utility.enumErrore.ric_TestoNonData, Utility.enumErrorType.INFORMAZIONE);
                         txtTmp.Select();
 
                         txtTmp.LostFocus += new System.EventHandler(txtPrimoValore1_LostFocus);
@@ -601,7 +600,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.INFORMATIVE, "txtPrimoValore1_LostFocus");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.INFORMAZIONE, "txtPrimoValore1_LostFocus");
             }
         }
 
@@ -624,7 +623,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.INFORMATIVE, "txtPrimoValore1_TextChanged");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.INFORMAZIONE, "txtPrimoValore1_TextChanged");
             }
         }
 
@@ -651,7 +650,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERROR, "btnEliminaRiga1_Click");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "btnEliminaRiga1_Click");
             }
         }
 

@@ -8,14 +8,8 @@ using Telerik.WinControls.GridView;
 
 using Lanveren.BusinessObject.Utilities;
 using Lanveren.BusinessObject.Utilities.Utility;
-using Lanveren.BusinessObject.DocEasyWrapper;
-using Lanveren.BusinessObject.GestoreBF;
-using Lanveren.BusinessObject.GestoreBF.GestoreCategorie;
-using Lanveren.BusinessObject.GestoreArchSost;
 using Lanveren.BusinessObject.GestoreFiles;
 using Lanveren.BusinessObject.GestoreFramework;
-using Lanveren.BusinessObject.GestoreUtenti;
-using Lanveren.BusinessObject.ScannerTwain;
 
 using Telerik.WinControls.Layouts;
 using Telerik.WinControls.Data;
@@ -58,7 +52,7 @@ namespace TelerikWinFormGriglie
                     {
                         if (curRiga.Tipo == "C" && curRiga.IdProgressivo != ctlX)
                         {
-                            ClsException.GestException(enumErrore.NO_SAME_TIPO_FILTRO_ELEM, enumErrorType.All);
+                            ClsException.GestException(enumErrore.NO_SAME_TIPO_FILTRO_ELEM, enumErrorType.ERRORE);
                             // Cancelling keeps the previous item selected, so SelectedValueChanged
                             // does not run for the rejected choice.
                             e.Cancel = true;
@@ -69,7 +63,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.All, "ddlRicercaRiga1_SelectedIndexChanging");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "ddlRicercaRiga1_SelectedIndexChanging");
             }
         }
         private void ddlPrimoOperatore1_SelectedValueChanged(object sender, EventArgs e)
@@ -99,7 +93,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.All, "ddlPrimoOperatore1_SelectedValueChanged");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "ddlPrimoOperatore1_SelectedValueChanged");
             }
         }
 
@@ -161,7 +155,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.All, "ddlCampoSistema1_SelectedValueChanged");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "ddlCampoSistema1_SelectedValueChanged");
             }
         }
         private void ddlMetadato1_SelectedValueChanged(object sender, EventArgs e)
@@ -180,7 +174,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.All, "ddlMetadato1_SelectedValueChanged");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "ddlMetadato1_SelectedValueChanged");
             }
         }
         private void ddlRicercaRiga1_SelectedValueChanged(object sender, EventArgs e)
@@ -227,7 +221,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.All, "ddlRicercaRiga1_SelectedValueChanged");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "ddlRicercaRiga1_SelectedValueChanged");
             }
         }
         protected override void Dispose(bool disposing)

@@ -4,13 +4,10 @@ using System.ComponentModel;
 using System.Drawing;
 using System.Linq;
 using System.Windows.Forms;
-using Lanveren.BusinessObject.GestoreDocumentale;
 using Lanveren.BusinessObject.Utilities;
-using Lanveren.BusinessObject.Utilities.BackgroundWorkers;
 using Lanveren.BusinessObject.Utilities.Utility;
 using Lanveren.BusinessObject.GestoreFramework;
 using Lanveren.BusinessObject.GestoreFiles;
-using Lanveren.BusinessObject.GestioneScanner;
 using System.Data;
 using Telerik.WinControls.UI;
 using Telerik.WinControls;
@@ -134,7 +131,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Ce, "InitializeDesignComponent");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "InitializeDesignComponent");
             }
             finally
             {
@@ -232,7 +229,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Ce, "LoadComboCategoria");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "LoadComboCategoria");
                 return false;
             }
         }
@@ -357,7 +354,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Ce, "FiltroCategoria");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "FiltroCategoria");
             }
             finally
             {
@@ -415,7 +412,7 @@ namespace TelerikWinFormGriglie
 
                     if (!ClsDocumento.GetDocumentiRicercaLike(_ultimaRicercaAttiva.testoRicerca, _ultimaRicercaAttiva.codiceCategoria, _ultimaRicercaAttiva.iTop, false, ref dt, ref sError))
                     {
-                        ClsException.GestException(sError, enumErrorType.Ce, "AggiornaRicerca");
+                        ClsException.GestException(sError, enumErrorType.ERRORE, "AggiornaRicerca");
                         return;
                     }
 
@@ -567,7 +564,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Ce, "AggiornaRicerca");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "AggiornaRicerca");
             }
             
         }
@@ -595,7 +592,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Ce, "FiltroTesto");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "FiltroTesto");
             }
             return false;
         }

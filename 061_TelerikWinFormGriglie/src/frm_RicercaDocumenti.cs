@@ -6,8 +6,6 @@ using System.Drawing;
 using System.Linq;
 using System.Timers;
 using System.Windows.Forms;
-using LanveRen.BusinessObject.Utilities.Applications;
-using lanverenSessionLibrary;
 using Lanveren.BusinessObject.GestoreFramework;
 using Lanveren.BusinessObject.Utilities;
 using Lanveren.BusinessObject.Utilities.Utility;
@@ -17,7 +15,6 @@ using Telerik.WinControls.Primitives;
 using Telerik.WinControls.UI;
 using Telerik.WinControls.UI.Docking;
 using Telerik.WinControls.UI.Localization;
-using TelerikWinFormGriglie.Classes;
 using TelerikWinFormGriglie.Visualizzatore;
 
 namespace TelerikWinFormGriglie {
@@ -258,7 +255,7 @@ namespace TelerikWinFormGriglie {
 
       }
       catch (Exception ex){
-        ClsException.GestException(ex.ToString(), Utility.enumErrorType.f, "frm_RicercaDocumenti_Load");
+        ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "frm_RicercaDocumenti_Load");
       }
     }
     #endregion
@@ -274,7 +271,7 @@ namespace TelerikWinFormGriglie {
         this.toolTabStrip1.SizeInfo.AbsoluteSize.Height);
       }
       catch (Exception ex){
-        ClsException.GestException(ex.ToString(), Utility.enumErrorType.f, "frm_RicercaDocumenti_FormClosed");
+        ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "frm_RicercaDocumenti_FormClosed");
       }
      
     }
@@ -324,7 +321,7 @@ namespace TelerikWinFormGriglie {
       catch (Exception ex){
         ClsException.GestException(
           ex.ToString(),
-          Utility.enumErrorType.f,
+          Utility.enumErrorType.ERRORE,
           "btnApriRicerche_Click");
       }
       finally{
@@ -356,7 +353,7 @@ namespace TelerikWinFormGriglie {
       try{
         var listaDocumenti = GetDocumentiSelezionati();
         if (listaDocumenti.Count == 0){
-          ClsException.GestException(Utility.clsErrori.GetErrorDescription(Utility.enumErrore.Nessun_documento_selezionato), Utility.enumErrorType.f, "btnElimina_Click");
+          ClsException.GestException(Utility.clsErrori.GetErrorDescription(Utility.enumErrore.Nessun_documento_selezionato), Utility.enumErrorType.ERRORE, "btnElimina_Click");
           return;
         }
 
@@ -391,14 +388,14 @@ namespace TelerikWinFormGriglie {
         // A failed deletion only reports strError. The search still refreshes afterwards, so
         // documents removed before the failure drop out of the results.
         if (!ClsDocumento.CancellaListaDocumenti(listaDocumenti,deleteInBatch, out strError)){
-          ClsException.GestException(Utility.enumErrore.Elimina_documento_fallita, Utility.enumErrorType.e, new string[] { strError });
+          ClsException.GestException(Utility.enumErrore.Elimina_documento_fallita, Utility.enumErrorType.ERRORE, new string[] { strError });
         }
         // The refresh runs after any deletion attempt that gets past the password, whether it
         // succeeds or fails.
         AggiornaRicerca();
       }
       catch (Exception ex){
-        ClsException.GestException(ex.ToString(), Utility.enumErrorType.f, "btnElimina_Click");
+        ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "btnElimina_Click");
       }
       finally{
         Cursor.Current = Cursors.Default;
@@ -414,7 +411,7 @@ namespace TelerikWinFormGriglie {
       try{
         var listaDocumenti = GetDocumentiSelezionati();
         if (listaDocumenti.Count == 0){
-          ClsException.GestException(Utility.clsErrori.GetErrorDescription(Utility.enumErrore.Nessun_documento_selezionato), Utility.enumErrorType.f, "btnInsFascicolo_Click");
+          ClsException.GestException(Utility.clsErrori.GetErrorDescription(Utility.enumErrore.Nessun_documento_selezionato), Utility.enumErrorType.ERRORE, "btnInsFascicolo_Click");
           return;
         }
 
@@ -428,7 +425,7 @@ namespace TelerikWinFormGriglie {
             frm = new frmRicercaFascicolo(doc, MdiParent, false);
           }
           else{
-            ClsException.GestException(Utility.enumErrore.PermessoNegato, Utility.enumErrorType.e);
+            ClsException.GestException(Utility.enumErrore.PermessoNegato, Utility.enumErrorType.ERRORE);
             return;
           }
         }
@@ -444,7 +441,7 @@ namespace TelerikWinFormGriglie {
         }
       }
       catch (Exception ex){
-        ClsException.GestException(ex.ToString(), Utility.enumErrorType.f, "btnInsFascicolo_Click");
+        ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "btnInsFascicolo_Click");
       }
       finally{
         Cursor.Current = Cursors.Default;
@@ -463,7 +460,7 @@ namespace TelerikWinFormGriglie {
         if (listaDocumenti.Count == 0){
           // An empty selection is reported here with error type i. The delete and dossier actions
           // report the same case with type f.
-          ClsException.GestException(Utility.clsErrori.GetErrorDescription(Utility.enumErrore.Nessun_documento_selezionato), Utility.enumErrorType.i, "BtnAggiornaAttributi_Click");
+          ClsException.GestException(Utility.clsErrori.GetErrorDescription(Utility.enumErrore.Nessun_documento_selezionato), Utility.enumErrorType.ERRORE, "BtnAggiornaAttributi_Click");
           return;
         }
 
@@ -476,7 +473,7 @@ namespace TelerikWinFormGriglie {
           }
         }
         if (categorie.Count>1){
-          ClsException.GestException(Utility.enumErrore.Documenti_appartenenti_a_categorie_diverse, Utility.enumErrorType.i);
+          ClsException.GestException(Utility.enumErrore.Documenti_appartenenti_a_categorie_diverse, Utility.enumErrorType.ERRORE);
           return;
         }
         using (var frm = new frm_AggiornaAttributi(listaDocumenti)){
@@ -484,7 +481,7 @@ namespace TelerikWinFormGriglie {
         }
       }
       catch (Exception ex){
-        ClsException.GestException(ex.ToString(), Utility.enumErrorType.f, "BtnAggiornaAttributi_Click");
+        ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "BtnAggiornaAttributi_Click");
       }
       finally{
         Cursor.Current = Cursors.Default;
@@ -503,7 +500,7 @@ namespace TelerikWinFormGriglie {
         var listaDocumenti = GetDocumentiSelezionati();
         if (listaDocumenti.Count == 0)
         {
-          ClsException.GestException(Utility.clsErrori.GetErrorDescription(Utility.enumErrore.Nessun_documento_selezionato), Utility.enumErrorType.i, "btnAggiornaAttributiFEXml_Click");
+          ClsException.GestException(Utility.clsErrori.GetErrorDescription(Utility.enumErrore.Nessun_documento_selezionato), Utility.enumErrorType.ERRORE, "btnAggiornaAttributiFEXml_Click");
           return;
         }
 
@@ -517,7 +514,7 @@ namespace TelerikWinFormGriglie {
         }
         if (categorie.Count > 1)
         {
-          ClsException.GestException(Utility.enumErrore.Documenti_appartenenti_a_categorie_diverse, Utility.enumErrorType.i);
+          ClsException.GestException(Utility.enumErrore.Documenti_appartenenti_a_categorie_diverse, Utility.enumErrorType.ERRORE);
           return;
         }
         // The using block disposes the modal form after it closes, whatever result it returns.
@@ -528,7 +525,7 @@ namespace TelerikWinFormGriglie {
       }
       catch (Exception ex)
       {
-        ClsException.GestException(ex.ToString(), Utility.enumErrorType.f, "btnAggiornaAttributiFEXml_Click");
+        ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "btnAggiornaAttributiFEXml_Click");
       }
       finally
       {

@@ -28,7 +28,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception e)
             {
-                Utility.ClsException.GestException(e.ToString(), Utility.enumErrorType.Errore, ".ctor");
+                Utility.ClsException.GestException(e.ToString(), Utility.enumErrorType.ERRORE, ".ctor");
             }
         }
 
@@ -82,7 +82,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception e)
             {
-                Utility.ClsException.GestException(e.ToString(), Utility.enumErrorType.Errore, "InitializeDesignComponent");
+                Utility.ClsException.GestException(e.ToString(), Utility.enumErrorType.ERRORE, "InitializeDesignComponent");
             }
             finally
             {
@@ -115,7 +115,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.Errore, "frm_RicercaLog_Load");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "frm_RicercaLog_Load");
             }
 
         }
@@ -135,7 +135,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.Errore, "frm_RicercaLog_FormClosed");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "frm_RicercaLog_FormClosed");
             }
         }
 
@@ -368,11 +368,11 @@ namespace TelerikWinFormGriglie
 
                     if (result)
                     {
-                        Utility.ClsException.GestException(Utility.enumErrore.Export_OK, Utility.enumErrorType.Messaggio);
+                        Utility.ClsException.GestException(Utility.enumErrore.Export_OK, Utility.enumErrorType.INFORMAZIONE);
                     }
                     else
                     {
-                        Utility.ClsException.GestException(msgErrore, Utility.enumErrorType.Errore, "btnEsporta_Click");
+                        Utility.ClsException.GestException(msgErrore, Utility.enumErrorType.ERRORE, "btnEsporta_Click");
                     }
 
                     this.btnEsporta.Enabled = true;

@@ -2,17 +2,12 @@ using System;
 using System.ComponentModel;
 using System.Drawing;
 using System.Windows.Forms;
-using Lanveren.BusinessObject.GestoreBF;
-using LanveRen;
-using Lanveren.BusinessObject.BusinessObject.GestoreStampe;
 using Lanveren.BusinessObject.Utilities;
 using Lanveren.BusinessObject.Utilities.Utility;
 using Telerik.WinControls;
 using Telerik.WinControls.Data;
 using Telerik.WinControls.UI;
-using Lanveren.BusinessObject.Custom_DBTable;
 using Lanveren.BusinessObject.GestoreFramework;
-using TelerikWinFormGriglie.Properties;
 
 namespace TelerikWinFormGriglie
 {
@@ -48,7 +43,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.CriticalWarning, "InitializeDesignComponent");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "InitializeDesignComponent");
             }
             finally
             {
@@ -75,7 +70,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.CriticalWarning, "frm_RiepilogoDatiConservazione_Load");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "frm_RiepilogoDatiConservazione_Load");
             }
             finally
             {
@@ -92,7 +87,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.CriticalWarning, "frm_RiepilogoDatiConservazione_FormClosed");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "frm_RiepilogoDatiConservazione_FormClosed");
             }
             finally
             {
@@ -134,7 +129,7 @@ namespace TelerikWinFormGriglie
             catch (Exception ex)
             {
                 // On failure the grid keeps whatever it showed before.
-                ClsException.GestException(ex.ToString(), enumErrorType.CriticalWarning, "BindGridView");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "BindGridView");
             }
             finally
             {

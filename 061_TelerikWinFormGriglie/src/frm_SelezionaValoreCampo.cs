@@ -35,7 +35,7 @@ namespace TelerikWinFormGriglie
             catch (Exception err)
             {
                 // Errors are reported and the form is still built, with an empty or partial grid.
-                ClsException.GestException(err, enumErrorType.GENERIC, ".ctor");
+                ClsException.GestException(err, enumErrorType.ERRORE, ".ctor");
             }
         }
 
@@ -84,7 +84,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception err)
             {
-                ClsException.GestException(err, enumErrorType.GENERIC, ".ctor");
+                ClsException.GestException(err, enumErrorType.ERRORE, ".ctor");
             }
 
         }
@@ -128,7 +128,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception err)
             {
-                ClsException.GestException(err, enumErrorType.GENERIC, ".ctor");
+                ClsException.GestException(err, enumErrorType.ERRORE, ".ctor");
             }
         }
 
@@ -154,7 +154,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception err)
             {
-                ClsException.GestException(err, enumErrorType.GENERIC, "frm_SelezionaValoreCampo_Load");
+                ClsException.GestException(err, enumErrorType.ERRORE, "frm_SelezionaValoreCampo_Load");
             }
         }
 
@@ -229,7 +229,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception err)
             {
-                ClsException.GestException(err, enumErrorType.GENERIC, "InitializeDesignComponent");
+                ClsException.GestException(err, enumErrorType.ERRORE, "InitializeDesignComponent");
             }
             finally
             {

@@ -36,7 +36,7 @@ namespace TelerikWinFormGriglie
 
 
                 //GESTIONE DELLE ECCEZIONI
-                ClsException.GestException(exc.ToString(), enumErrorType.LOAD, ".ctor");
+                ClsException.GestException(exc.ToString(), enumErrorType.ERRORE, ".ctor");
             }
         }
 
@@ -66,7 +66,7 @@ namespace TelerikWinFormGriglie
 
 
                 //GESTIONE DELLE ECCEZIONI
-                ClsException.GestException(exc.ToString(), enumErrorType.LOAD, "InitializeDesignComponent");
+                ClsException.GestException(exc.ToString(), enumErrorType.ERRORE, "InitializeDesignComponent");
             }
             finally
             {

@@ -27,7 +27,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.StackTrace, ".ctor");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, ".ctor");
             }
         }
 
@@ -42,7 +42,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.StackTrace, "InitializeDesignComponent");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "InitializeDesignComponent");
             }
             finally
             {
@@ -81,7 +81,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.StackTrace, "frm_TabelleBaseOggetti_Load");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "frm_TabelleBaseOggetti_Load");
             }
         }
 
@@ -96,7 +96,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.StackTrace, "ddlTabellaBase_SelectedIndexChanged");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "ddlTabellaBase_SelectedIndexChanged");
             }
         }
 
@@ -137,7 +137,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.ApplicationError, "frm_TabelleBaseOggetti_FormClosed");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "frm_TabelleBaseOggetti_FormClosed");
             }
         }
  
@@ -149,7 +149,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.StackTrace, "tlbAnnullaModifiche_Click");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "tlbAnnullaModifiche_Click");
             }
         }
 
@@ -170,7 +170,7 @@ namespace TelerikWinFormGriglie
         {
             if(Salva(ddlTabellaBase.SelectedValue.ToString()))
             {
-                ClsException.GestException(enumErrore.ERR_SALVATAGGIO_TABELLA, enumErrorType.Information);
+                ClsException.GestException(enumErrore.ERR_SALVATAGGIO_TABELLA, enumErrorType.INFORMAZIONE);
             }
         }
 
@@ -193,7 +193,7 @@ namespace TelerikWinFormGriglie
                     // stored.
                     if (!collection.ValidaAssociazioneOggetto(codice, ddlOggetto.SelectedValue.ToString(), ref errore))
                     {
-                        ClsException.GestException(errore, enumErrorType.ApplicationError, "Salva");
+                        ClsException.GestException(errore, enumErrorType.ERRORE, "Salva");
                         return false;
                     }
 
@@ -233,7 +233,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.StackTrace, "Salva");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "Salva");
                 return false;
             }
         }
@@ -246,7 +246,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.StackTrace, "btnEsci_Click");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "btnEsci_Click");
             }
         }
 
@@ -260,7 +260,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.StackTrace, "CaricaTabelleDiBase");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "CaricaTabelleDiBase");
             }
         }
 
@@ -280,7 +280,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.StackTrace, "CaricaOggetti");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "CaricaOggetti");
             }
         }
 
@@ -319,7 +319,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.StackTrace, "LoadGrid");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "LoadGrid");
             }
         }
 
@@ -336,7 +336,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.StackTrace, "SetPreferences");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "SetPreferences");
             }
         }
 
@@ -363,7 +363,7 @@ namespace TelerikWinFormGriglie
 			}
 			catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.StackTrace, "ddlTabellaBase_SelectedIndexChanging");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "ddlTabellaBase_SelectedIndexChanging");
             }
         }
 
@@ -376,7 +376,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.StackTrace, "grd_CellEndEdit");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "grd_CellEndEdit");
             }
         }
 
@@ -403,7 +403,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.StackTrace, "frm_TabelleBaseOggetti_FormClosing");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "frm_TabelleBaseOggetti_FormClosing");
             }
         }
 
@@ -432,7 +432,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.StackTrace, "ddlOggetto_SelectedValueChanged");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "ddlOggetto_SelectedValueChanged");
             }
         }
 

@@ -48,7 +48,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.EXCEPTION, ".ctor");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, ".ctor");
             }
         }
 
@@ -74,7 +74,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.EXCEPTION, "frm_TipologieDocumento_Load");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "frm_TipologieDocumento_Load");
             }
         }
 
@@ -87,7 +87,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.WARNING, "frm_TipologieDocumento_FormClosed");
+                ClsException.GestException(ex.ToString(), enumErrorType.ATTENZIONE, "frm_TipologieDocumento_FormClosed");
             }
         }
 
@@ -110,7 +110,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.EXCEPTION, "InitializeDesignComponent");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "InitializeDesignComponent");
             }
             finally
             {
@@ -130,7 +130,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.EXCEPTION, "LoadGrigliaTestata");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "LoadGrigliaTestata");
             }
         }
 
@@ -145,7 +145,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.EXCEPTION, "SetPreferences");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "SetPreferences");
             }
         }
 
@@ -185,7 +185,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.EXCEPTION, "BindToCustomObjectsTestata");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "BindToCustomObjectsTestata");
             }
         }
 
@@ -266,7 +266,7 @@ namespace TelerikWinFormGriglie
                 {
                     if (((TestaTipoDocumento)row.DataBoundItem) != null && !((TestaTipoDocumento)row.DataBoundItem).IsNew && IsTipologiaDocumentoAssociatoACategorie((TestaTipoDocumento)row.DataBoundItem))
                     {
-                        ClsException.GestException(enumErrore._2151, enumErrorType.AVVISO);
+                        ClsException.GestException(enumErrore._2151, enumErrorType.ATTENZIONE);
                         e.Cancel = true;
                         return;
                     }
@@ -275,7 +275,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.EXCEPTION, "grdTipologia_CellBeginEdit");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "grdTipologia_CellBeginEdit");
             }
         }
 
@@ -315,7 +315,7 @@ namespace TelerikWinFormGriglie
                         List<TestaTipoDocumento> l = collTipiDocumento_Testata.FindAll(delegate (TestaTipoDocumento x) { return x.Codice.Value == Convert.ToInt16(valore); });
                         if (l != null && l.Count > 0)
                         {
-                            ClsException.GestException(enumErrore._409, enumErrorType.EXCEPTION);
+                            ClsException.GestException(enumErrore._409, enumErrorType.ERRORE);
                             e.Row.Cells[e.Column.Name].Value = e.OldValue;
                             e.Cancel = true;
                             return;
@@ -329,13 +329,13 @@ namespace TelerikWinFormGriglie
                         }
                         if (string.IsNullOrEmpty(e.Value.ToString()))
                         {
-                            ClsException.GestException(enumErrore._555, enumErrorType.WARNING);
+                            ClsException.GestException(enumErrore._555, enumErrorType.ATTENZIONE);
                             e.Cancel = true;
                             return;
                         }
                         if (e.Value.ToString().Contains("|"))
                         {
-                            ClsException.GestException(enumErrore._16, enumErrorType.EXCEPTION);
+                            ClsException.GestException(enumErrore._16, enumErrorType.ERRORE);
                             e.Cancel = true;
                             return;
                         }
@@ -343,7 +343,7 @@ namespace TelerikWinFormGriglie
                         List<TestaTipoDocumento> l = collTipiDocumento_Testata.FindAll(delegate (TestaTipoDocumento x) { return x.Descrizione == e.Value.ToString(); });
                         if (l != null && l.Count > 1)
                         {
-                            ClsException.GestException(enumErrore._1231, enumErrorType.EXCEPTION);
+                            ClsException.GestException(enumErrore._1231, enumErrorType.ERRORE);
                             e.Row.Cells[e.Column.Name].Value = e.OldValue;
                             e.Cancel = true;
                             return;
@@ -353,7 +353,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.EXCEPTION, "grdTipologia_CellValidating");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "grdTipologia_CellValidating");
             }
         }
 
@@ -375,7 +375,7 @@ namespace TelerikWinFormGriglie
                     {
                         if (strErr.Length > 0)
                         {
-                            ClsException.GestException(strErr, enumErrorType.EXCEPTION, "grdTipologia_CurrentRowChanging");
+                            ClsException.GestException(strErr, enumErrorType.ERRORE, "grdTipologia_CurrentRowChanging");
                         }
                         // On failure the flag stays set and SalvaCorpo is skipped, so the prompt
                         // appears again on the next row change.
@@ -432,7 +432,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.EXCEPTION, "LoadGrigliaCampi");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "LoadGrigliaCampi");
             }
         }
 
@@ -489,7 +489,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.EXCEPTION, "BindToCustomObjectsCampi");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "BindToCustomObjectsCampi");
             }
         }
 
@@ -527,7 +527,7 @@ namespace TelerikWinFormGriglie
                 // description.
                 if (e.Value != null && e.Value.ToString().Contains("|"))
                 {
-                    ClsException.GestException(enumErrore._16, enumErrorType.EXCEPTION);
+                    ClsException.GestException(enumErrore._16, enumErrorType.ERRORE);
                     e.Cancel = true;
                     return;
                 }
@@ -548,7 +548,7 @@ namespace TelerikWinFormGriglie
                     List<CorpoTipoDocumento> l = collTipiDocumento_Campi.FindAll(delegate (CorpoTipoDocumento x) { return (x.Descrizione != null && x.Descrizione?.ToUpper().Trim() == desc); });
                     if (l != null && l.Count > 1)
                     {
-                        ClsException.GestException(string.Format("Attenzione! Il valore {0} della colonna {1} è già presente per il tipo documento.", e.Value, e.Column.Name), enumErrorType.EXCEPTION, "grdCampi_CellValidating");
+                        ClsException.GestException(string.Format("Attenzione! Il valore {0} della colonna {1} è già presente per il tipo documento.", e.Value, e.Column.Name), enumErrorType.ERRORE, "grdCampi_CellValidating");
                         e.Row.Cells[e.Column.Name].Value = e.OldValue;
                         e.Cancel = true;
                         return;
@@ -566,7 +566,7 @@ namespace TelerikWinFormGriglie
 
                     if (corpoTipoDocumento != null && IsCampoAssociatoACategorie(corpoTipoDocumento.CodCampo, corpoTipoDocumento.CodTipoDocumento))
                     {
-                        ClsException.GestException(enumErrore._450, enumErrorType.EXCEPTION);
+                        ClsException.GestException(enumErrore._450, enumErrorType.ERRORE);
                         e.Row.Cells[e.Column.Name].Value = e.OldValue;
                         e.Cancel = true;
                     }
@@ -603,7 +603,7 @@ namespace TelerikWinFormGriglie
             {
                 if (grdTipologia.MasterView.CurrentRow.DataBoundItem == null)
                 {
-                    ClsException.GestException(enumErrore._2714, enumErrorType.WARNING);
+                    ClsException.GestException(enumErrore._2714, enumErrorType.ATTENZIONE);
                     e.Cancel = true;
                     return;
                 }
@@ -760,7 +760,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.EXCEPTION, "grdCampi_CellBeginEdit");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "grdCampi_CellBeginEdit");
             }
         }
 
@@ -857,7 +857,7 @@ namespace TelerikWinFormGriglie
                     {
                         if (bstampaMessaggio)
                         {
-                            ClsException.GestException(enumErrore._2929, enumErrorType.EXCEPTION, testaTipoDocumento.Descrizione);
+                            ClsException.GestException(enumErrore._2929, enumErrorType.ERRORE, testaTipoDocumento.Descrizione);
                         }
                         return false;
                     }
@@ -867,7 +867,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.EXCEPTION, "ControlloNewRow");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "ControlloNewRow");
                 return false;
             }
         }
@@ -907,7 +907,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.EXCEPTION, "tlbCancellaRiga_Click");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "tlbCancellaRiga_Click");
             }
         }
 
@@ -932,13 +932,13 @@ namespace TelerikWinFormGriglie
                         {
                             msg = clsErrori.GetErrorDescription(enumErrore._2666, testa.Descrizione);
                         }
-                        ClsException.GestException(msg, enumErrorType.AVVISO, "tlbCategorieAssociate_Click");
+                        ClsException.GestException(msg, enumErrorType.ATTENZIONE, "tlbCategorieAssociate_Click");
                     }
                 }
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.EXCEPTION, "tlbCategorieAssociate_Click");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "tlbCategorieAssociate_Click");
             }
         }
 
@@ -975,7 +975,7 @@ namespace TelerikWinFormGriglie
                     {
                         if (corpo.CodCampoObbligatorietaAlternativa != null)
                         {
-                            ClsException.GestException("Il valore della colonna 'Metadato Documento Informatico' è univoco. Non è possibile impostare un valore nella colonna 'Campo Obbligatorieta Alternativa' per il campo '" + corpo.Descrizione + "' ", enumErrorType.EXCEPTION, "PreSalvaCampi");
+                            ClsException.GestException("Il valore della colonna 'Metadato Documento Informatico' è univoco. Non è possibile impostare un valore nella colonna 'Campo Obbligatorieta Alternativa' per il campo '" + corpo.Descrizione + "' ", enumErrorType.ERRORE, "PreSalvaCampi");
                             return false;
                         }
                         CampiUnivocitaTrovati.Add(aS_MetadatiDocumentoInformatico.MetadatoDocumentoInformatico);
@@ -986,7 +986,7 @@ namespace TelerikWinFormGriglie
                 var conta = CampiUnivocitaTrovati.GroupBy(x => x).Where(g => g.Count() > 1).Select(y => y.Key).ToList();
                 if (conta.Count > 0)
                 {
-                    ClsException.GestException("Attenzione! Il valore " + String.Join(Environment.NewLine, conta) + " della colonna 'Metadato Documento Informatico' può essere inserito una sola volta per questo tipo documento", enumErrorType.EXCEPTION, "PreSalvaCampi");
+                    ClsException.GestException("Attenzione! Il valore " + String.Join(Environment.NewLine, conta) + " della colonna 'Metadato Documento Informatico' può essere inserito una sola volta per questo tipo documento", enumErrorType.ERRORE, "PreSalvaCampi");
                     return false;
                 }
                 //controllo i campi obbligatoria trovati
@@ -1000,7 +1000,7 @@ namespace TelerikWinFormGriglie
                 }
                 if (error.Length > 0)
                 {
-                    ClsException.GestException(string.Format("I campi:\r\n{0} sono obbligatori e devono essere inseriti nella colonna 'Metadato Documento Informatico'", error), enumErrorType.EXCEPTION, "PreSalvaCampi");
+                    ClsException.GestException(string.Format("I campi:\r\n{0} sono obbligatori e devono essere inseriti nella colonna 'Metadato Documento Informatico'", error), enumErrorType.ERRORE, "PreSalvaCampi");
                     return false;
                 }
                 StringBuilder errorCampiDipendenti = new StringBuilder();
@@ -1016,7 +1016,7 @@ namespace TelerikWinFormGriglie
                     }
                     if (errorCampiDipendenti.Length > 0)
                     {
-                        ClsException.GestException(string.Format("I campi con obbligatorietà dipendente da altri campi: \r\n{0} \r\nnon sono stati inseriti nella colonna 'Metadato Documento Informatico'", errorCampiDipendenti), enumErrorType.EXCEPTION, "PreSalvaCampi");
+                        ClsException.GestException(string.Format("I campi con obbligatorietà dipendente da altri campi: \r\n{0} \r\nnon sono stati inseriti nella colonna 'Metadato Documento Informatico'", errorCampiDipendenti), enumErrorType.ERRORE, "PreSalvaCampi");
                         return false;
                     }
                 }
@@ -1024,7 +1024,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex, enumErrorType.EXCEPTION, "PreSalvaCampi");
+                ClsException.GestException(ex, enumErrorType.ERRORE, "PreSalvaCampi");
             }
             return false;
         }
@@ -1042,7 +1042,7 @@ namespace TelerikWinFormGriglie
                     var ListCampiObbligatoriNonTrovati = ListTuttiCampiObbligaroriTrovati.Where(x => x.MetadatoDocumentoInformatico == corpoTipoDocumento.MetadatoDocumentoInformatico);
                     if (ListCampiObbligatoriNonTrovati != null && ListCampiObbligatoriNonTrovati.Count() > 0)
                     {
-                        ClsException.GestException("Attenzione! La riga contiene il campo obbligatorio:\r\n" + corpoTipoDocumento.MetadatoDocumentoInformatico + " per il tipo documento selezionato. Non può essere eliminata dalla configurazione", enumErrorType.EXCEPTION, "PreEliminaCampi");
+                        ClsException.GestException("Attenzione! La riga contiene il campo obbligatorio:\r\n" + corpoTipoDocumento.MetadatoDocumentoInformatico + " per il tipo documento selezionato. Non può essere eliminata dalla configurazione", enumErrorType.ERRORE, "PreEliminaCampi");
                         return false;
                     }
                     var ListCampiObbligatorietaDipendeteNonTrovati = ListTuttiCampiObbligatorietaDipendenteTrovati.Where(x => x.MetadatoDocumentoInformatico == corpoTipoDocumento.MetadatoDocumentoInformatico);
@@ -1055,7 +1055,7 @@ namespace TelerikWinFormGriglie
                             // PreSalvaCampi requires it.
                             if (((CorpoTipoDocumento)row.DataBoundItem).MetadatoDocumentoInformatico?.ToUpper() == "VERSIONEDELDOCUMENTO")
                             {
-                                ClsException.GestException("Attenzione! La riga contiene il campo:\r\n" + corpoTipoDocumento.MetadatoDocumentoInformatico + " con obbligatorietà dipendente da altri campi per il tipo documento selezionato. Non può essere eliminata dalla configurazione", enumErrorType.EXCEPTION, "PreEliminaCampi");
+                                ClsException.GestException("Attenzione! La riga contiene il campo:\r\n" + corpoTipoDocumento.MetadatoDocumentoInformatico + " con obbligatorietà dipendente da altri campi per il tipo documento selezionato. Non può essere eliminata dalla configurazione", enumErrorType.ERRORE, "PreEliminaCampi");
                                 return false;
                             }
                         }
@@ -1065,7 +1065,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex, enumErrorType.EXCEPTION, "PreEliminaCampi");
+                ClsException.GestException(ex, enumErrorType.ERRORE, "PreEliminaCampi");
             }
             return false;
         }
@@ -1180,7 +1180,7 @@ namespace TelerikWinFormGriglie
                     {
                         if (IsTipologiaDocumentoAssociatoACategorie(testa))
                         {
-                            ClsException.GestException(enumErrore._2151, enumErrorType.EXCEPTION);
+                            ClsException.GestException(enumErrore._2151, enumErrorType.ERRORE);
                             return false;
                         }
                         testa.Delete();
@@ -1188,11 +1188,11 @@ namespace TelerikWinFormGriglie
                         // disappear from view.
                         LoadGrigliaTestata();
                         LoadGrigliaCampi();
-                        ClsException.GestException(enumErrore._2650, enumErrorType.AVVISO);//eliminato correttamente
+                        ClsException.GestException(enumErrore._2650, enumErrorType.ATTENZIONE);//eliminato correttamente
                     }
                     else
                     {
-                        ClsException.GestException(enumErrore._1345, enumErrorType.AVVISO);//non cancellabile
+                        ClsException.GestException(enumErrore._1345, enumErrorType.ATTENZIONE);//non cancellabile
                         return false;
                     }
                 }
@@ -1200,7 +1200,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.Message, enumErrorType.AVVISO, "DeleteRiga");
+                ClsException.GestException(ex.Message, enumErrorType.ATTENZIONE, "DeleteRiga");
                 return false;
             }
         }
@@ -1228,7 +1228,7 @@ namespace TelerikWinFormGriglie
                     {
                         if (strErrore.Length > 0)
                         {
-                            ClsException.GestException(strErrore, enumErrorType.EXCEPTION, "SalvaTestata");
+                            ClsException.GestException(strErrore, enumErrorType.ERRORE, "SalvaTestata");
                         }
                         return false;
                     }
@@ -1237,7 +1237,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.EXCEPTION, "SalvaTestata");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "SalvaTestata");
                 return false;
             }
         }
@@ -1259,7 +1259,7 @@ namespace TelerikWinFormGriglie
 
                     if (this.grdTipologia.CurrentRow == null)
                     {
-                        ClsException.GestException(enumErrore._2714, enumErrorType.WARNING);
+                        ClsException.GestException(enumErrore._2714, enumErrorType.ATTENZIONE);
                     }
 
                     // A field added before its type was saved has no CodTipoDocumento; it takes
@@ -1307,12 +1307,12 @@ namespace TelerikWinFormGriglie
                     // PreEliminaCampi then guards mandatory metadata.
                     if (c.Obbligatorio)
                     {
-                        ClsException.GestException(enumErrore._1345, enumErrorType.AVVISO);//non cancellabile
+                        ClsException.GestException(enumErrore._1345, enumErrorType.ATTENZIONE);//non cancellabile
                         return false;
                     }
                     else if (IsCampoAssociatoACategorie(c.CodCampo, c.CodTipoDocumento))
                     {
-                        ClsException.GestException(enumErrore._2309, enumErrorType.AVVISO);//'Attenzione! Il campo non può essere cancellato poichè associato ad una o più categorie.
+                        ClsException.GestException(enumErrore._2309, enumErrorType.ATTENZIONE);//'Attenzione! Il campo non può essere cancellato poichè associato ad una o più categorie.
                         return false;
                     }
                     else
@@ -1321,7 +1321,7 @@ namespace TelerikWinFormGriglie
                         {
                             c.Delete();
                             LoadGrigliaCampi();
-                            ClsException.GestException(enumErrore._2650, enumErrorType.AVVISO);//eliminato correttamente
+                            ClsException.GestException(enumErrore._2650, enumErrorType.ATTENZIONE);//eliminato correttamente
                         }
                     }
                 }
@@ -1329,7 +1329,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.Message, enumErrorType.AVVISO, "DeleteRigaCampo");
+                ClsException.GestException(ex.Message, enumErrorType.ATTENZIONE, "DeleteRigaCampo");
             }
             return false;
         }
@@ -1350,7 +1350,7 @@ namespace TelerikWinFormGriglie
                         {
                             if (strErrore.Length > 0)
                             {
-                                ClsException.GestException(strErrore, enumErrorType.EXCEPTION, "SalvaCorpo");
+                                ClsException.GestException(strErrore, enumErrorType.ERRORE, "SalvaCorpo");
                             }
                             return false;
                         }
@@ -1361,7 +1361,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.EXCEPTION, "SalvaCorpo");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "SalvaCorpo");
             }
             return false;
         }
@@ -1383,7 +1383,7 @@ namespace TelerikWinFormGriglie
                 RefresCampiSelezTestata();
                 if (SalvaCorpo())
                 {
-                    ClsException.GestException(enumErrore._984, enumErrorType.EXCEPTION);// Operazione completata con successo.
+                    ClsException.GestException(enumErrore._984, enumErrorType.ERRORE);// Operazione completata con successo.
                     return true;
                 }
             }

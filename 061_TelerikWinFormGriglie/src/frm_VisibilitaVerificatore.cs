@@ -4,7 +4,6 @@ using System.Windows.Forms;
 using Lanveren.BusinessObject.Utilities;
 using Lanveren.BusinessObject.Utilities.Utility;
 using Lanveren.BusinessObject.GestoreFramework;
-using Lanveren.BusinessObject.GestoreArgomenti;
 using Telerik.WinControls.UI;
 
 namespace TelerikWinFormGriglie
@@ -45,7 +44,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Error, "frm_VisibilitaVerificatore_Load");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "frm_VisibilitaVerificatore_Load");
             }
         }
 
@@ -58,7 +57,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Error, "frm_VisibilitaVerificatore_FormClosed");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "frm_VisibilitaVerificatore_FormClosed");
             }
         }
 
@@ -88,7 +87,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Fatal, "InitializeDesignComponent");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "InitializeDesignComponent");
             }
             finally
             {
@@ -112,7 +111,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Fatal, "LoadComboTipologia");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "LoadComboTipologia");
                 return false;
             }
         }
@@ -202,7 +201,7 @@ namespace TelerikWinFormGriglie
                         // contents.
                         if (!visibilita.Insert(ref sqlErr))
                         {
-                            ClsException.GestException(sqlErr, enumErrorType.Fatal, "cmdAggiungi_Click");
+                            ClsException.GestException(sqlErr, enumErrorType.ERRORE, "cmdAggiungi_Click");
                             return;
                         }
 
@@ -225,7 +224,7 @@ namespace TelerikWinFormGriglie
 
                     if (!visibilita.Delete(ref sqlErr))
                     {
-                        ClsException.GestException(sqlErr, enumErrorType.Fatal, "btnEliminaTutte_Click");
+                        ClsException.GestException(sqlErr, enumErrorType.ERRORE, "btnEliminaTutte_Click");
                     }
                 }
 
@@ -233,7 +232,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Fatal, "btnEliminaTutte_Click");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "btnEliminaTutte_Click");
             }
         }
 
@@ -252,7 +251,7 @@ namespace TelerikWinFormGriglie
 
             if (!visibilita.Delete(ref sqlErr))
             {
-                ClsException.GestException(sqlErr, enumErrorType.Error, "tlbCancella_Click");
+                ClsException.GestException(sqlErr, enumErrorType.ERRORE, "tlbCancella_Click");
                 return;
             }
 

@@ -118,7 +118,7 @@ namespace TelerikWinFormGriglie
             {
                 // Nessun documento trovato
                 Application.UseWaitCursor = false;
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(enumErrore.NESSUN_DOCUMENTO_TROVATO, enumErrorType.INFORMATION_MESSAGE);
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(enumErrore.NESSUN_DOCUMENTO_TROVATO, enumErrorType.INFORMAZIONE);
                 bRicercaMultipla = false;
             }
             Application.UseWaitCursor = false;
@@ -183,7 +183,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(enumErrore.ERRORE_RECUPERO_DATI, enumErrorType.INFORMATION_MESSAGE);
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(enumErrore.ERRORE_RECUPERO_DATI, enumErrorType.INFORMAZIONE);
             }
             return listaDocs;
         }
@@ -219,13 +219,13 @@ namespace TelerikWinFormGriglie
                 {
                     if (string.IsNullOrEmpty(fileXmlImportSerializzabile))
                     {
-                        Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(enumErrore.ERRORE_COPIA_FILE, enumErrorType.CRITICAL_ERROR);
+                        Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(enumErrore.ERRORE_COPIA_FILE, enumErrorType.ERRORE);
                         return false;
                     }
                 }
                 else
                 {
-                    Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(enumErrore.NON_CAMBIARE_ESTENSIONE, enumErrorType.CRITICAL_ERROR);
+                    Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(enumErrore.NON_CAMBIARE_ESTENSIONE, enumErrorType.ERRORE);
                     return false;
                 }
 
@@ -243,18 +243,18 @@ namespace TelerikWinFormGriglie
             {
                 if (listaDocumenti == null)
                 {
-                    Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(enumErrore.NESSUN_DOCUMENTO_SELEZIONATO, enumErrorType.INFORMATION_MESSAGE);
+                    Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(enumErrore.NESSUN_DOCUMENTO_SELEZIONATO, enumErrorType.INFORMAZIONE);
                     return;
                 }
                 if (listaDocumenti.Count == 0)
                 {
-                    Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(enumErrore.NESSUN_DOCUMENTO_SELEZIONATO, enumErrorType.INFORMATION_MESSAGE);
+                    Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(enumErrore.NESSUN_DOCUMENTO_SELEZIONATO, enumErrorType.INFORMAZIONE);
                     return;
                 }
 
                 if (cmbCambiaCategoria.SelectedValue == null || cmbCambiaCategoria.SelectedIndex == -1)
                 {
-                    Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(enumErrore.SEL_NEW_TEST_OBBLIGATORIA, enumErrorType.CRITICAL_ERROR);
+                    Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(enumErrore.SEL_NEW_TEST_OBBLIGATORIA, enumErrorType.ERRORE);
                     return;
                 }
                 string codCategoriaString = cmbCambiaCategoria.SelectedValue.ToString();
@@ -265,7 +265,7 @@ namespace TelerikWinFormGriglie
                 // code at 0.
                 if (Lanveren.BusinessObject.GestoreFramework.ClsCategoria.GetTestateVisibiliOrderBy("Descrizione", true, codCategoria).Count == 0)
                 {
-                    Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(enumErrore.NESSUN_PERMESSO_UTENTE, enumErrorType.CRITICAL_ERROR);
+                    Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(enumErrore.NESSUN_PERMESSO_UTENTE, enumErrorType.ERRORE);
                     return;
                 }
 
@@ -277,13 +277,13 @@ namespace TelerikWinFormGriglie
                 listaDocumentiPerCategoria = listaDocumenti.FindAll(delegate (Documento x) { return x.idCategoria == codCategoria; });
                 if (listaDocumentiPerCategoria == null)
                 {
-                    Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(enumErrore.NESSUN_DOCUMENTO_SELEZIONATO, enumErrorType.INFORMATION_MESSAGE);
+                    Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(enumErrore.NESSUN_DOCUMENTO_SELEZIONATO, enumErrorType.INFORMAZIONE);
                     return;
                 }
 
                 if (listaDocumentiPerCategoria.Count == 0)
                 {
-                    Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(enumErrore.NESSUN_DOCUMENTO_SELEZIONATO, enumErrorType.INFORMATION_MESSAGE);
+                    Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(enumErrore.NESSUN_DOCUMENTO_SELEZIONATO, enumErrorType.INFORMAZIONE);
                     return;
                 }
 
@@ -297,18 +297,18 @@ namespace TelerikWinFormGriglie
                 // Aggiorna gli attributi specifici della categoria FE Notifiche Passive
                 if (Lanveren.BusinessObject.GestoreFramework.ClsDocumento.AggiornaAttributiFENotifichePassive(listaDocumentiPerCategoria, ref messaggio))
                 {
-                    Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(enumErrore.AGGIORNAMENTO_ATTR_FE_NOTIFICHE_COMPLETATO, enumErrorType.CRITICAL_ERROR);
+                    Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(enumErrore.AGGIORNAMENTO_ATTR_FE_NOTIFICHE_COMPLETATO, enumErrorType.ERRORE);
                 }
                 else
                 {
                     // The message filled in by the update call is passed on so the error shows its
                     // detail.
-                    Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(enumErrore.ERRORE_AGGIORNAMENTO_ATTR_FE_NOTIFICHE, enumErrorType.ERROR_MESSAGE, messaggio);
+                    Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(enumErrore.ERRORE_AGGIORNAMENTO_ATTR_FE_NOTIFICHE, enumErrorType.ERRORE, messaggio);
                 }
             }
             catch (Exception e)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(e.ToString(), enumErrorType.ERROR_MESSAGE, "AggiornaAttributiFENotifichePassive");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(e.ToString(), enumErrorType.ERRORE, "AggiornaAttributiFENotifichePassive");
             }
         }
 
@@ -341,7 +341,7 @@ namespace TelerikWinFormGriglie
                         // extensions also count as equal.
                         if (estensioneF?.ToUpper() != estensioneMigliore?.ToUpper())
                         {
-                            Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(enumErrore.FILE_DIVERSE_ESTENSIONE, enumErrorType.ERROR_MESSAGE, estensioneF);
+                            Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(enumErrore.FILE_DIVERSE_ESTENSIONE, enumErrorType.ERRORE, estensioneF);
                             return false;
                         }                            
                     }                        
@@ -349,7 +349,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), enumErrorType.ERROR_MESSAGE, "VerificaCongruEstensioneFileRevisioni");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "VerificaCongruEstensioneFileRevisioni");
             }
             finally
             {

@@ -422,7 +422,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.System, "LoadComboCategoria");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "LoadComboCategoria");
             }
 
             return false;
@@ -451,7 +451,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.System, "cmbCambiaCategoria_SelectedIndexChanging");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "cmbCambiaCategoria_SelectedIndexChanging");
             }
             finally
             {
@@ -481,7 +481,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.System, "cmbCambiaCategoria_SelectedIndexChanged");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "cmbCambiaCategoria_SelectedIndexChanged");
             }
             finally
             {
@@ -548,7 +548,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.System, "CaricaCategoria");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "CaricaCategoria");
             }
         }
         #endregion
@@ -563,7 +563,7 @@ namespace TelerikWinFormGriglie
                 {
                     if (!AttivaVisualizzazioneInserimento)
                     {
-                        ClsException.GestException(enumErrore.ErroreSelezioneCategoria, enumErrorType.User);
+                        ClsException.GestException(enumErrore.ErroreSelezioneCategoria, enumErrorType.ERRORE);
                     }
                     return;
                 }
@@ -577,7 +577,7 @@ namespace TelerikWinFormGriglie
                 // insert into it.
                 if (ClsCategoria.GetTestateVisibiliOrderBy("Descrizione", true, result).Count == 0)
                 {
-                    ClsException.GestException(enumErrore.SenzaPermessoInserimentoCategorie, enumErrorType.User);
+                    ClsException.GestException(enumErrore.SenzaPermessoInserimentoCategorie, enumErrorType.ERRORE);
                     return;
                 }
 
@@ -598,7 +598,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.System, "btnInserimento_Click");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "btnInserimento_Click");
             }
             finally
             {
@@ -609,7 +609,7 @@ namespace TelerikWinFormGriglie
         {
             if (cmbCambiaCategoria.SelectedValue == null || cmbCambiaCategoria.SelectedIndex == -1)
             {
-                ClsException.GestException(enumErrore.ErroreSelezioneCategoria, enumErrorType.User);
+                ClsException.GestException(enumErrore.ErroreSelezioneCategoria, enumErrorType.ERRORE);
                 return;
             }
 
@@ -645,7 +645,7 @@ namespace TelerikWinFormGriglie
                 {
                     if (docCorrente.PermessoDoc != ClsStrutture.enumPermessi.Modifica)
                     {
-                        ClsException.GestException(enumErrore.SenzaPermessoModifica, enumErrorType.Advice);
+                        ClsException.GestException(enumErrore.SenzaPermessoModifica, enumErrorType.ATTENZIONE);
                         return;
                     }
 
@@ -655,7 +655,7 @@ namespace TelerikWinFormGriglie
                         // Revisione" blocks editing.
                         if (docCorrente.ValoriCorpo.Find(c => c.CorpoCat.Nome.Equals("Ultima Revisione")).Valore == "N")
                         {
-                            ClsException.GestException(enumErrore.NonEUltimaRevisione, enumErrorType.Advice);
+                            ClsException.GestException(enumErrore.NonEUltimaRevisione, enumErrorType.ATTENZIONE);
                             return;
                         }
                     }
@@ -695,7 +695,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.System, "btnEntraModifica_Click");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "btnEntraModifica_Click");
             }
             finally
             {
@@ -732,7 +732,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.System, "btnAnnulla_Click");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "btnAnnulla_Click");
             }
             finally
             {
@@ -761,7 +761,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.System, "btnFiltraDocumenti_Click");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "btnFiltraDocumenti_Click");
             }
             finally
             {
@@ -784,7 +784,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.System, "btnAnnullaFiltri_Click");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "btnAnnullaFiltri_Click");
             }
             finally
             {

@@ -10,9 +10,6 @@ using Lanveren.BusinessObject.Utilities.Utility;
 using Lanveren.BusinessObject.GestoreFramework;
 using Vintasoft.Imaging;
 using Lanveren.BusinessObject.Utilities;
-using Lanveren.BusinessObject.ArchSost;
-using BusinessObject.Utilita;
-using Lanveren.BusinessObject.UserInterface;
 
 using Vintasoft.Imaging.UI.Printing.WinForms;
 using Vintasoft.Imaging.ImageProcessing.Filters;
@@ -20,14 +17,9 @@ using Vintasoft.Imaging.Filters;
 
 using Vintasoft.Imaging.Collections.Concurrent;
 
-using Bnhhntsp.BusinessObject.FEPA;
 
-using Lanveren.BusinessObject.UtilitaFile;
 
-using Lanveren.DiagnosticaBF.UserInterface;
 
-using Lanveren.DocEasyWrapper;
-using Lanveren.DocEasyWrapper.RISCHMULTIPLI.CONVERSIONE;
 
 
 namespace TelerikWinFormGriglie
@@ -281,7 +273,7 @@ namespace TelerikWinFormGriglie
                 {
                     if (!bSdk)//sdk
                     {
-                        ClsException.GestException(enumErrore.NESSUN_FILE_TROVATO_D, enumErrorType.ERR_VIS);
+                        ClsException.GestException(enumErrore.NESSUN_FILE_TROVATO_D, enumErrorType.ERRORE);
                     }
 
                     // An empty result unloads the current document; the "no file found" message is
@@ -418,7 +410,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.ERR_APP, "btnSalva_Click");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "btnSalva_Click");
             }
             finally
             {
@@ -446,13 +438,13 @@ namespace TelerikWinFormGriglie
             {
                 if (listaDocumenti == null)
                 {
-                    ClsException.GestException(enumErrore.LISTA_NULLA, enumErrorType.ERR_INFO);
+                    ClsException.GestException(enumErrore.LISTA_NULLA, enumErrorType.ERRORE);
                     return;
                 }
 
                 if (listaDocumenti.Count == 0)
                 {
-                    ClsException.GestException(enumErrore.LISTA_NULLA, enumErrorType.ERR_INFO);
+                    ClsException.GestException(enumErrore.LISTA_NULLA, enumErrorType.ERRORE);
                     return;
                 }
 
@@ -501,7 +493,7 @@ namespace TelerikWinFormGriglie
                 {
                     // A false result reports the documents skipped because of revisions; the
                     // filters and category are reloaded either way.
-                    ClsException.GestException(enumErrore.DOCUMENTI_NON_CANCELLATI, enumErrorType.ERR_INFO, listaDocEsclusiConRevisione);
+                    ClsException.GestException(enumErrore.DOCUMENTI_NON_CANCELLATI, enumErrorType.ERRORE, listaDocEsclusiConRevisione);
                 }
 
                 AnnullaFiltri();
@@ -509,7 +501,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.ERR_APP, "btnEliminaTutti_Click");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "btnEliminaTutti_Click");
             }
             finally
             {
@@ -592,7 +584,7 @@ namespace TelerikWinFormGriglie
                         {
                             this.EliminaConcorrenzadb();
 
-                            ClsException.GestException(enumErrore.ELIMINAZIONE_DOCUMENTO, enumErrorType.ERR_APP);
+                            ClsException.GestException(enumErrore.ELIMINAZIONE_DOCUMENTO, enumErrorType.ERRORE);
 
 
                             if (bCallRicEstesa)
@@ -626,14 +618,14 @@ namespace TelerikWinFormGriglie
                         }
                         else
                         {
-                            ClsException.GestException(enumErrore.ELIMINAZIONE_DOCUMENTO_FALLITA, enumErrorType.ERR_APP);
+                            ClsException.GestException(enumErrore.ELIMINAZIONE_DOCUMENTO_FALLITA, enumErrorType.ERRORE);
                         }
                     }
                 }
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.ERR_APP, "btnElimina_Click");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "btnElimina_Click");
             }
             finally
             {
@@ -656,7 +648,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.ERR_APP, "btnPrimoDocumento_Click");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "btnPrimoDocumento_Click");
             }
             finally
             {
@@ -695,7 +687,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.ERR_APP, "btnPrevDocumento_Click");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "btnPrevDocumento_Click");
             }
             finally
             {
@@ -731,7 +723,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.ERR_APP, "btnNextDocumento_Click");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "btnNextDocumento_Click");
             }
             finally
             {
@@ -755,7 +747,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.ERR_APP, "btnUltimoDocumento_Click");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "btnUltimoDocumento_Click");
             }
             finally
             {
@@ -899,7 +891,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), enumErrorType.ERR_APP, "txtFilterListView_TextChanging");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "txtFilterListView_TextChanging");
             }
             finally
             {

@@ -5,14 +5,9 @@ using System.Linq;
 using System.Windows.Forms;
 using System.IO;
 using Lanveren.BusinessObject.GestoreFramework;
-using Lanveren.BusinessObject.Utilities.TypeConverter;
 using Lanveren.BusinessObject.Utilities.Utility;
 using Lanveren.BusinessObject.GestoreFiles;
 using System.Xml;
-using Lanveren.BusinessObject.GestoreArchSost;
-using FattElettr_1_1;
-using FattElettr_1_2_1;
-using FattElettr_Semplificata_1_0_1;
 using Telerik.WinControls.UI;
 
 namespace TelerikWinFormGriglie
@@ -53,7 +48,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.TECHNICAL_ERROR, "lvFiles_SelectedIndexChanged");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, "lvFiles_SelectedIndexChanged");
             }
             finally
             {
@@ -167,7 +162,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.TECHNICAL_ERROR, "CaricaListView");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, "CaricaListView");
             }
             finally
             {
@@ -205,7 +200,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.TECHNICAL_ERROR, "btnRicaricaFiles_Click");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, "btnRicaricaFiles_Click");
             }
             finally
             {
@@ -246,7 +241,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.TECHNICAL_ERROR, "btnOpen_Click");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, "btnOpen_Click");
             }
             finally
             {
@@ -264,7 +259,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.TECHNICAL_ERROR, "btnSfogliaFile_Click");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, "btnSfogliaFile_Click");
             }
             finally
             {
@@ -390,7 +385,7 @@ namespace TelerikWinFormGriglie
             }
             catch
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore.GENERICO, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.WARNING);
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore.GENERICO, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ATTENZIONE);
                 return false;
             }
         }
@@ -436,7 +431,7 @@ namespace TelerikWinFormGriglie
                 // deserialized.
                 if (!Utility.ClsVersione.GetVersioneXmlFatturaElettr(fileImport, out versione))
                 {
-                    ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore.INCOMPATTIBILE_FATT_ELETT_VERSION, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.TECHNICAL_ERROR);
+                    ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore.INCOMPATTIBILE_FATT_ELETT_VERSION, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE);
                     return;
                 }
 
@@ -452,7 +447,7 @@ namespace TelerikWinFormGriglie
                     {
                         if (!objXml.ValidazioneXml(fileImport, objXml.XsdFatturaElettronica_v1_1, ref esitoValidazione))
                         {
-                            ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore.ERRORI_VALIDAZIONE, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.TECHNICAL_ERROR, new string[] { esitoValidazione });
+                            ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore.ERRORI_VALIDAZIONE, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, new string[] { esitoValidazione });
                             return;
                         }
                     }
@@ -468,7 +463,7 @@ namespace TelerikWinFormGriglie
                     {
                         //Non ho trovato l'informazione richiesta nel nodo Data o TipoDocumento o Numero
                         esitoValidazione += Lanveren.BusinessObject.Utilities.Utility.clsErrori.GetErrorDescription(Lanveren.BusinessObject.Utilities.Utility.enumErrore.ELEMENTS_DOCUMENT_INFO_NOT_FOUND);
-                        Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(esitoValidazione, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.TECHNICAL_ERROR, "btnValorizzaAttributi_FE_Click");
+                        Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(esitoValidazione, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, "btnValorizzaAttributi_FE_Click");
                         return;
                     }
 
@@ -488,7 +483,7 @@ namespace TelerikWinFormGriglie
                     {
                         if (!objXml.ValidazioneXml(fileImport, objXml.XsdFatturaElettronica_v1_2_1, ref esitoValidazione))
                         {
-                            ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore.ERRORI_VALIDAZIONE, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.TECHNICAL_ERROR, new string[] { esitoValidazione });
+                            ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore.ERRORI_VALIDAZIONE, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, new string[] { esitoValidazione });
                             return;
                         }
                     }
@@ -502,7 +497,7 @@ namespace TelerikWinFormGriglie
                     {
                         //Non ho trovato l'informazione richiesta nel nodo Data o TipoDocumento o Numero
                         esitoValidazione += Lanveren.BusinessObject.Utilities.Utility.clsErrori.GetErrorDescription(Lanveren.BusinessObject.Utilities.Utility.enumErrore.ELEMENTS_DOCUMENT_INFO_NOT_FOUND);
-                        Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(esitoValidazione, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.TECHNICAL_ERROR, "btnValorizzaAttributi_FE_Click");
+                        Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(esitoValidazione, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, "btnValorizzaAttributi_FE_Click");
                         return;
                     }
 
@@ -523,7 +518,7 @@ namespace TelerikWinFormGriglie
                     {
                         if (!objXml.ValidazioneXml(fileImport, objXml.XsdFatturaElettronica_FSM10, ref esitoValidazione))
                         {
-                            ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore.ERRORI_VALIDAZIONE, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.TECHNICAL_ERROR, new string[] { esitoValidazione });
+                            ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore.ERRORI_VALIDAZIONE, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, new string[] { esitoValidazione });
                             return;
                         }
                     }
@@ -536,7 +531,7 @@ namespace TelerikWinFormGriglie
                     {
                         //Non ho trovato l'informazione richiesta nel nodo Data o TipoDocumento o Numero
                         esitoValidazione += Lanveren.BusinessObject.Utilities.Utility.clsErrori.GetErrorDescription(Lanveren.BusinessObject.Utilities.Utility.enumErrore.ELEMENTS_DOCUMENT_INFO_NOT_FOUND);
-                        Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(esitoValidazione, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.TECHNICAL_ERROR, "btnValorizzaAttributi_FE_Click");
+                        Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(esitoValidazione, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, "btnValorizzaAttributi_FE_Click");
                         return;
                     }
 
@@ -559,7 +554,7 @@ namespace TelerikWinFormGriglie
                 {
                     if (!String.IsNullOrEmpty(esito))
                     {
-                        ClsException.GestException(esito, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.TECHNICAL_ERROR, "btnValorizzaAttributi_FE_Click");
+                        ClsException.GestException(esito, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, "btnValorizzaAttributi_FE_Click");
                     }
                 }
 
@@ -595,12 +590,12 @@ namespace TelerikWinFormGriglie
                     //verifico se è ultima revisione
                     if (!docCorrente.IsUltimaRevisione().HasValue)
                     {
-                        ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore.DOC_NO_VISIBLE_VISUALIZZA, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.INFO);
+                        ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore.DOC_NO_VISIBLE_VISUALIZZA, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.INFORMAZIONE);
                         return;
                     }
                     if (!docCorrente.IsUltimaRevisione().Value)
                     {
-                        ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore.DOC_NO_VISIBLE_VISUALIZZA, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.INFO);
+                        ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore.DOC_NO_VISIBLE_VISUALIZZA, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.INFORMAZIONE);
                         return;
                     }
                     using (frmAssegnaDocumentiVisione objFrm = new frmAssegnaDocumentiVisione(docCorrente.IdCategoria.Value, docCorrente.IdDocumento.Value))
@@ -675,7 +670,7 @@ namespace TelerikWinFormGriglie
                         Utility.ClsVersione.VersioneFatturaElettronica versione = Utility.ClsVersione.VersioneFatturaElettronica.NonConpatibile;
                         if (!Utility.ClsVersione.GetVersioneXmlFatturaElettr(fileImport, out versione))
                         {
-                            ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore.INCOMPATTIBILE_FATT_ELETT_VERSION, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.TECHNICAL_ERROR);
+                            ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore.INCOMPATTIBILE_FATT_ELETT_VERSION, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE);
                             return;
                         }
 
@@ -745,7 +740,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.TECHNICAL_ERROR, "btnVisualizzaAllegati_FE_Click");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, "btnVisualizzaAllegati_FE_Click");
             }
             finally
             {
@@ -763,13 +758,13 @@ namespace TelerikWinFormGriglie
                     // associated with the document's category.
                     if (ClsMultiFile_CategoriaTabBase.GetTabelleAssocibiliMultifile(docCorrente.IdCategoria.Value).Count == 0)
                     {
-                        ClsException.GestException("Non ci sono tabelle base associate alla categoria: '" + Lanveren.BusinessObject.GestoreFramework.ClsCategoria.TrovaNomeCategoria(docCorrente.IdCategoria.Value) + "'", Lanveren.BusinessObject.Utilities.Utility.enumErrorType.WARNING, "btnVisualizzaAssociazioneMultipla_Click");
+                        ClsException.GestException("Non ci sono tabelle base associate alla categoria: '" + Lanveren.BusinessObject.GestoreFramework.ClsCategoria.TrovaNomeCategoria(docCorrente.IdCategoria.Value) + "'", Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ATTENZIONE, "btnVisualizzaAssociazioneMultipla_Click");
                         return;
                     }
 
                     if (docCorrente.AssociazioneMultifile == null)
                     {
-                        ClsException.GestException("Documento non associato a nessun record di tabelle multifile.", Lanveren.BusinessObject.Utilities.Utility.enumErrorType.WARNING, "btnVisualizzaAssociazioneMultipla_Click");
+                        ClsException.GestException("Documento non associato a nessun record di tabelle multifile.", Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ATTENZIONE, "btnVisualizzaAssociazioneMultipla_Click");
                         return;
                     }
                     // MdiParent is cast with "as", so a parent of another type arrives as null.

@@ -9,12 +9,8 @@ using Telerik.WinControls.Data;
 using Telerik.WinControls.Enumerations;
 using Telerik.WinControls.UI;
 using Telerik.WinControls.UI.Docking;
-using Lanveren.BusinessFile.BF_Std;
-using Lanveren.BusinessFile.Framework;
-using Lanveren.BusinessFile.GestoreBF;
-using Lanveren.BusinessFile.GestoreFiles;
+using Lanveren.BusinessObject.GestoreFiles;
 using Lanveren.BusinessObject.GestoreFramework;
-using Lanveren.BusinessObject.ScanMan32.WinFormGriglie;
 using Lanveren.BusinessObject.Utilities;
 using Lanveren.BusinessObject.Utilities.Utility;
 using Vintasoft.Imaging;
@@ -77,7 +73,7 @@ namespace TelerikWinFormGriglie {
                         // found. Without a series the button does nothing silently.
                         if (!ClsUtenti.IsUtenteAbilitatoProtocollo())
                         {
-                            ClsException.GestException(enumErrore.UTentenutilizzabile, enumErrorType.Information);
+                            ClsException.GestException(enumErrore.UTentenutilizzabile, enumErrorType.INFORMAZIONE);
                             return;
                         }
 
@@ -186,12 +182,12 @@ namespace TelerikWinFormGriglie {
                         mess = GetMsg("E4BF3E0A-6285-4A68-8BD2-881BE2D2AD95");
                     }
 
-                    ClsException.GestException(mess, enumErrorType.Information, "btnRiepilogo_Click");
+                    ClsException.GestException(mess, enumErrorType.INFORMAZIONE, "btnRiepilogo_Click");
                 }
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Error, "btnRiepilogo_Click");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "btnRiepilogo_Click");
             }
         }
   
@@ -201,14 +197,14 @@ namespace TelerikWinFormGriglie {
             {
                 if (listaDocumenti == null)
                 {
-                    ClsException.GestException(enumErrore.ErrPrgltributi, enumErrorType.Information);
+                    ClsException.GestException(enumErrore.ErrPrgltributi, enumErrorType.INFORMAZIONE);
                     return;
                 }
 
                 // A null list and an empty list both get the same message.
                 if (listaDocumenti.Count == 0)
                 {
-                    ClsException.GestException(enumErrore.ErrPrgltributi, enumErrorType.Information);
+                    ClsException.GestException(enumErrore.ErrPrgltributi, enumErrorType.INFORMAZIONE);
                     return;
                 }
 
@@ -226,7 +222,7 @@ namespace TelerikWinFormGriglie {
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Error, "btnAggiornaAttributi_Click");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "btnAggiornaAttributi_Click");
             }
         }
 
@@ -243,7 +239,7 @@ namespace TelerikWinFormGriglie {
                         // associate, so the dialog is not opened.
                         if (ClsMultiFile_CategoriaTabBase.GetTabelleAssocibiliMultifile((int)docCorrente.IdCategoria).Count == 0)
                         {
-                            ClsException.GestException("Non ci sono tabelle base associate alla categoria: '" + ClsCategoria.TrovaNomeCategoria((int)docCorrente.IdCategoria) + "'", enumErrorType.Warning, "btnAssociazioneMultipla_Click");
+                            ClsException.GestException("Non ci sono tabelle base associate alla categoria: '" + ClsCategoria.TrovaNomeCategoria((int)docCorrente.IdCategoria) + "'", enumErrorType.ATTENZIONE, "btnAssociazioneMultipla_Click");
                             return;
                         }
 
@@ -328,7 +324,7 @@ namespace TelerikWinFormGriglie {
                     }
                     else
                     {
-                        ClsException.GestException("selezionare un documento.", enumErrorType.Error, "btnAssociazioneMultipla_Click");
+                        ClsException.GestException("selezionare un documento.", enumErrorType.ERRORE, "btnAssociazioneMultipla_Click");
                     }
                 }
 
@@ -341,12 +337,12 @@ namespace TelerikWinFormGriglie {
                 // Removing and adding a signature both need the execute permission.
                 if (docCorrente.PermessoDoc != enumPermessi.FC_Eseguire)
                 {
-                    ClsException.GestException(enumErrore.UTPermessoFunz, enumErrorType.Warning);
+                    ClsException.GestException(enumErrore.UTPermessoFunz, enumErrorType.ATTENZIONE);
                     return;
                 }
                 if (docCorrente.IsFirmato == false)
                 {
-                    ClsException.GestException(enumErrore.A1989_DocumentoNonFirmato, enumErrorType.Warning);
+                    ClsException.GestException(enumErrore.A1989_DocumentoNonFirmato, enumErrorType.ATTENZIONE);
                     return;
                 }
 
@@ -362,7 +358,7 @@ namespace TelerikWinFormGriglie {
             }
             catch
             {
-                ClsException.GestException(enumErrore.OpCanc, enumErrorType.Error);
+                ClsException.GestException(enumErrore.OpCanc, enumErrorType.ERRORE);
             }
         }
 
@@ -372,7 +368,7 @@ namespace TelerikWinFormGriglie {
             {
                 if (docCorrente.PermessoDoc != enumPermessi.FC_Eseguire)
                 {
-                    ClsException.GestException(enumErrore.UTPermessoFunz, enumErrorType.Warning);
+                    ClsException.GestException(enumErrore.UTPermessoFunz, enumErrorType.ATTENZIONE);
                     return;
                 }
                 ClsASFDParametri clsParam = new ClsASFDParametri();
@@ -419,7 +415,7 @@ namespace TelerikWinFormGriglie {
                             sNuovoPath = docCorrente.PathCompletoFileDowload + ".p7m.p7x";
                             if (!ClsGestoreFiles.EsistenzaFile(sNuovoPath))
                             {
-                                ClsException.GestException(enumErrore.A2787_ErrFileNoTsd, enumErrorType.Error, docCorrente.PathCompletoFileDowload + ".p7m");
+                                ClsException.GestException(enumErrore.A2787_ErrFileNoTsd, enumErrorType.ERRORE, docCorrente.PathCompletoFileDowload + ".p7m");
                                 return;
                             }
                         }
@@ -441,7 +437,7 @@ namespace TelerikWinFormGriglie {
             }
             catch (Exception ex)
             {
-                ClsException.GestException(enumErrore.OpCanc, enumErrorType.Error, ex.ToString());
+                ClsException.GestException(enumErrore.OpCanc, enumErrorType.ERRORE, ex.ToString());
             }
         }
 
@@ -485,7 +481,7 @@ namespace TelerikWinFormGriglie {
                         }
                         catch (Exception)
                         {
-                            ClsException.GestException(enumErrore.AZFileNonTrovato, enumErrorType.Warning);
+                            ClsException.GestException(enumErrore.AZFileNonTrovato, enumErrorType.ATTENZIONE);
                         }
                         VisualizzaInfoFile();
                     }

@@ -12,13 +12,9 @@ using static Lanveren.BusinessObject.GestoreFramework.ClsDocumento;
 using System.Windows.Forms;
 using static Lanveren.BusinessObject.Utilities.Utility.ClsFiltroGenerico;
 using Lanveren.BusinessObject.GestoreFiles;
-using Lanveren.DocEasyWrapper;
-using Lanveren.BusinessObject.GestoreFatturazioneElettronica;
 using System.Xml.Serialization;
 using System.Linq;
-using Lanveren.BusinessObject.GestoreFramework.ModeloDocumento;
 using Lanveren.BusinessObject.Utilities;
-using Lanveren.BusinessObject.Lanveren.BusinessObject.Utilities;
 #endregion
 namespace TelerikWinFormGriglie
 {
@@ -401,7 +397,7 @@ namespace TelerikWinFormGriglie
             if (cmbCambiaCategoria.SelectedValue == null || cmbCambiaCategoria.SelectedIndex == -1)
             {
                 if (!this.AttivaVisualizzazioneInserimento)
-                    ClsException.GestException(enumErrore.INSERIMENTO_SENZA_CATEGORIA, enumErrorType.AVVISO);
+                    ClsException.GestException(enumErrore.INSERIMENTO_SENZA_CATEGORIA, enumErrorType.ATTENZIONE);
                 return;
             }
 
@@ -690,12 +686,12 @@ namespace TelerikWinFormGriglie
                 string error = "";
                 if (this.docCorrente == null)
                 {
-                    ClsException.GestException(enumErrore.SELEZIONA_DOCUMENTO_NELLA_LISTA, enumErrorType.AVVISO);
+                    ClsException.GestException(enumErrore.SELEZIONA_DOCUMENTO_NELLA_LISTA, enumErrorType.ATTENZIONE);
                     return;
                 }
                 if (this.docCorrente.PermessoDoc == enumPermessi.NESSUNO)
                 {
-                    ClsException.GestException(enumErrore.CATEGORIA_UTENTE_NON_ABILITATA, enumErrorType.AVVISO);
+                    ClsException.GestException(enumErrore.CATEGORIA_UTENTE_NON_ABILITATA, enumErrorType.ATTENZIONE);
                     return;
                 }
                 if (this.docCorrente.DeleteFromLotto(ref error) == false)
@@ -723,12 +719,12 @@ namespace TelerikWinFormGriglie
             {
                 if (this.listaDocumenti == null)
                 {
-                    ClsException.GestException(enumErrore.SELEZIONA_DOCUMENTO_NELLA_LISTA, enumErrorType.AVVISO);
+                    ClsException.GestException(enumErrore.SELEZIONA_DOCUMENTO_NELLA_LISTA, enumErrorType.ATTENZIONE);
                     return;
                 }
                 if (this.listaDocumenti.Count == 0)
                 {
-                    ClsException.GestException(enumErrore.SELEZIONA_DOCUMENTO_NELLA_LISTA, enumErrorType.AVVISO);
+                    ClsException.GestException(enumErrore.SELEZIONA_DOCUMENTO_NELLA_LISTA, enumErrorType.ATTENZIONE);
                     return;
                 }
                 // The confirmation shows how many documents will be removed; answering No leaves

@@ -1,39 +1,7 @@
-using Lanveren.BusinessObject.DocEasyWrapper.ClassiDaspec;
-using Lanveren.BusinessObject.GestoreAntivirus;
-using Lanveren.BusinessObject.GestoreArchiviRibalta;
-using Lanveren.BusinessObject.GestoreArchSost;
-using Lanveren.BusinessObject.GestoreBF;
-using Lanveren.BusinessObject.GestoreConvalida;
-using Lanveren.BusinessObject.GestoreDocArchiviati;
-using Lanveren.BusinessObject.GestoreFatture;
-using Lanveren.BusinessObject.GestoreFatture.Hub24ServiceGestioneCentroRaccoltaFatture;
-using Lanveren.BusinessObject.GestoreFattureElettroniche;
-using Lanveren.BusinessObject.GestoreFattureElettroniche.Classi;
-using Lanveren.BusinessObject.GestoreFattureElettroniche.Options;
-using Lanveren.BusinessObject.GestoreFattureElettroniche.Tipi;
-using Lanveren.BusinessObject.GestoreFattureZalritia;
-using Lanveren.BusinessObject.GestoreFileFascicolo;
 using Lanveren.BusinessObject.GestoreFiles;
-using Lanveren.BusinessObject.GestoreFirme;
 using Lanveren.BusinessObject.GestoreFramework;
-using Lanveren.BusinessObject.GestoreGeo;
-using Lanveren.BusinessObject.GestoreLibreria;
-using Lanveren.BusinessObject.GestoreLogDocumento;
-using Lanveren.BusinessObject.GestoreLogVisualizzazioneFile;
-using Lanveren.BusinessObject.GestorePratiche;
-using Lanveren.BusinessObject.GestoreProcessiDB;
-using Lanveren.BusinessObject.GestoreProtocollo;
-using Lanveren.BusinessObject.GestoreScarti;
-using Lanveren.BusinessObject.GestoreStampeModelli;
-using Lanveren.BusinessObject.GestoreTargets;
-using Lanveren.BusinessObject.GestoreVarie;
-using Lanveren.BusinessObject.Interfacce;
-using Lanveren.BusinessObject.ScannerTwain;
 using Lanveren.BusinessObject.Utilities;
 using Lanveren.BusinessObject.Utilities.Utility;
-using Lanveren.DocEasyWrapper;
-using Lanveren.Framework.UserControls.TaskmanUC;
-using Lanveren.Framework.UserControls.TwainUC;
 using System;
 using System.Collections.Generic;
 using System.IO;
@@ -43,7 +11,6 @@ using Telerik.WinControls.Primitives;
 using Telerik.WinControls.UI;
 using Vintasoft.Imaging;
 using Vintasoft.Imaging.UI;
-using static TelerikWinFormGriglie.frm_RiassegnaPerMancataCompetenza;
 
 namespace TelerikWinFormGriglie
 {
@@ -78,19 +45,19 @@ namespace TelerikWinFormGriglie
 
                 if(!docCorrente.InsertIntoLotto(ref errore))
                 {
-                    Utility.ClsException.GestException(errore, Utility.enumErrorType.Uno, "btnAssociaFileCorrenteaLotto_Click");
+                    Utility.ClsException.GestException(errore, Utility.enumErrorType.ERRORE, "btnAssociaFileCorrenteaLotto_Click");
                 }
                 else
                 {
                     // Success is shown as a message of type Due and the file info is refreshed to
                     // show the new lot link.
-                    Utility.ClsException.GestException(enumErrore.EER_MESSAGGIO_ASSOCIAZIONE_LOTTO, Utility.enumErrorType.Due);
+                    Utility.ClsException.GestException(enumErrore.EER_MESSAGGIO_ASSOCIAZIONE_LOTTO, Utility.enumErrorType.ERRORE);
                     VisualizzaInfoFile();
                 }
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.Uno, "btnAssociaFileCorrenteaLotto_Click");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "btnAssociaFileCorrenteaLotto_Click");
             }
         }
 
@@ -115,7 +82,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.Uno, "btnInLotto_Click");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "btnInLotto_Click");
             }
             finally
             {
@@ -150,7 +117,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.Uno, "btnAcquisisciDocumenti_Click");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "btnAcquisisciDocumenti_Click");
             }
             finally
             {
@@ -235,7 +202,7 @@ namespace TelerikWinFormGriglie
                         }
                         else
                         {
-                            Utility.ClsException.GestException(Utility.enumErrore.ERE_CARTELLA_ESTRATTIPKJ, Utility.enumErrorType.IN_FORM);
+                            Utility.ClsException.GestException(Utility.enumErrore.ERE_CARTELLA_ESTRATTIPKJ, Utility.enumErrorType.ERRORE);
                         }
                       
                     }
@@ -724,7 +691,7 @@ namespace TelerikWinFormGriglie
                     string ris = "";
                     if (!protoCorrente.Insert(ref ris, ref rowsAffect))
                     {
-                        ClsException.GestException(ris, Utility.enumErrorType.IN_FORM, "btnProtocolloImp_Click");
+                        ClsException.GestException(ris, Utility.enumErrorType.ERRORE, "btnProtocolloImp_Click");
                     }
                 }
                 else
@@ -734,13 +701,13 @@ namespace TelerikWinFormGriglie
                     string ris = "";
                     if (!protoCorrente.Update(ref ris))
                     {
-                        ClsException.GestException(ris, Utility.enumErrorType.IN_FORM, "btnProtocolloImp_Click");
+                        ClsException.GestException(ris, Utility.enumErrorType.ERRORE, "btnProtocolloImp_Click");
                     }
                 }
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.Uno, "btnProtocolloImp_Click");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "btnProtocolloImp_Click");
             }
         }
         #endregion
@@ -760,7 +727,7 @@ namespace TelerikWinFormGriglie
                 if (!ClsGestoreFiles.EsistenzaFile(pathCompletoFile, false) && ucVisualizzatore.IsDocScaricabile)
                 {
                     // Chiedo all'utente di fornire un nuovo file se quello estratto non fosse piu esistente
-                    ClsException.GestException("Attenzione! Il file precedentemente estratto non è stato trovato. Fornire un file da archiviare", Utility.enumErrorType.Due, "btnArchiviaFile_Click");
+                    ClsException.GestException("Attenzione! Il file precedentemente estratto non è stato trovato. Fornire un file da archiviare", Utility.enumErrorType.ERRORE, "btnArchiviaFile_Click");
                     // Edit mode is switched on only for the length of the file dialog and switched
                     // off again right after.
                     bInModifica = true;
@@ -803,7 +770,7 @@ namespace TelerikWinFormGriglie
             }
             else
             {
-                Utility.ClsException.GestException(Utility.enumErrore.ERE_ARCHIVIA_NO_LOCK, Utility.enumErrorType.Uno, new string[] { docCorrente.UtenteFileEstratto.ToLower() });
+                Utility.ClsException.GestException(Utility.enumErrore.ERE_ARCHIVIA_NO_LOCK, Utility.enumErrorType.ERRORE, new string[] { docCorrente.UtenteFileEstratto.ToLower() });
             }
         }
         #endregion

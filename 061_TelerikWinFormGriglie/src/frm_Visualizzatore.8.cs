@@ -130,7 +130,7 @@ namespace TelerikWinFormGriglie
             {
                 // Any failure while reading the category is reported as a blocking error. The
                 // finally block still restores the cursor.
-                ClsException.GestException(ex, enumErrorType.BLOCK, "AbilitaWatermark");
+                ClsException.GestException(ex, enumErrorType.ERRORE, "AbilitaWatermark");
             }
             finally
             {
@@ -346,7 +346,7 @@ namespace TelerikWinFormGriglie
                             // case the save is blocked with an error.
                             if (ElencoFilesCartella.Count <= indexFileCorrente)
                             {
-                                ClsException.GestException(enumErrore.ERRORE_TRANSAZIONE, enumErrorType.BLOCK, new string[] { "selezionare un file" });
+                                ClsException.GestException(enumErrore.ERRORE_TRANSAZIONE, enumErrorType.ERRORE, new string[] { "selezionare un file" });
                                 return;
                             }
                             string nomeOrigineFile = ClsGestoreFiles.GetNomeFilesFromPath(ElencoFilesCartella[indexFileCorrente].Percorso);
@@ -419,7 +419,7 @@ namespace TelerikWinFormGriglie
                         if (docCorrente.SalvaDocumento())   // FM
                         {
                             if (isMostraMessaggioAggiorna)
-                                ClsException.GestException(enumErrore.MESS_DOCUM_CORRETTAMENTE_INDICIZZATO, enumErrorType.LOG);
+                                ClsException.GestException(enumErrore.MESS_DOCUM_CORRETTAMENTE_INDICIZZATO, enumErrorType.ERRORE);
                             this.Close();
                         }
                         return;
@@ -468,7 +468,7 @@ namespace TelerikWinFormGriglie
 
                         if (ClsParametri.GetRecordParametri().MessaggioAvvenutaIndicizzazione && isMostraMessaggioAggiorna)
                         {
-                            ClsException.GestException(enumErrore.MESS_DOCUM_CORRETTAMENTE_INDICIZZATO, enumErrorType.LOG);
+                            ClsException.GestException(enumErrore.MESS_DOCUM_CORRETTAMENTE_INDICIZZATO, enumErrorType.ERRORE);
                         }
 
 
@@ -480,7 +480,7 @@ namespace TelerikWinFormGriglie
                 // Errors are shown only while a category is selected. Otherwise the exception is
                 // dropped without a message.
                 if (cmbCambiaCategoria.SelectedValue != null)
-                    ClsException.GestException(enumErrore.ERRORE_TRANSAZIONE, enumErrorType.BLOCK, new string[] { ex.ToString() });
+                    ClsException.GestException(enumErrore.ERRORE_TRANSAZIONE, enumErrorType.ERRORE, new string[] { ex.ToString() });
             }
             finally
             {

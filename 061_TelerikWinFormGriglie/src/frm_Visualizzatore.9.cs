@@ -646,7 +646,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.GestErrori, "ImpostaCommandBar");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "ImpostaCommandBar");
             }
         }
 

@@ -135,7 +135,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.FATALERROR, "InitializeDesignComponent");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "InitializeDesignComponent");
             }
             finally
             {
@@ -175,7 +175,7 @@ namespace TelerikWinFormGriglie
             else
             {
                 //-4- Lotto senza documenti. 
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore.ERR_2363, enumErrorType.WARNING);
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore.ERR_2363, enumErrorType.ATTENZIONE);
             }
             if (bPulisci)
             {
@@ -223,7 +223,7 @@ namespace TelerikWinFormGriglie
             else
             {
                 //-5- Fascicolo senza documenti. 
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore.ERR_2363, enumErrorType.WARNING);
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore.ERR_2363, enumErrorType.ATTENZIONE);
             }
             if (bPulisci)
             {

@@ -10,9 +10,7 @@ using Telerik.WinControls.UI;
 using Lanveren.BusinessObject.GestoreFramework;
 using Lanveren.BusinessObject.Utilities;
 using System.Reflection;
-using Lanveren.BusinessObject.GestoreFramework.FonteAggiuntiva;
 using Lanveren.BusinessObject.Utilities.Utility;
-using Lanveren.BusinessObject.Utilities.ExcelManager;
 using TelerikWinFormGriglie.Fascicoli;
 
 namespace TelerikWinFormGriglie
@@ -684,7 +682,7 @@ namespace TelerikWinFormGriglie
                         returnFatto = AggiornaFascicolo(returnFatto, fascicoloCorrente);
                     }
                     else
-                        ClsException.GestException(enumErrore.ERR_FASC_TOGLI_DOC, enumErrorType.NESSUN_MESSAGGIO);
+                        ClsException.GestException(enumErrore.ERR_FASC_TOGLI_DOC, enumErrorType.INFORMAZIONE);
                 }
             }
         }
@@ -702,7 +700,7 @@ namespace TelerikWinFormGriglie
                         (docCorrente.IdDocumento == 0)
                     )
                 {
-                    ClsException.GestException(enumErrore.ERRORE_RETRIVAL_MANCATA, enumErrorType.NESSUN_MESSAGGIO);
+                    ClsException.GestException(enumErrore.ERRORE_RETRIVAL_MANCATA, enumErrorType.INFORMAZIONE);
                     return;
                 }
                 frmRicercaFascicolo fr = new frmRicercaFascicolo(docCorrente, this.MdiParent, bSdk);
@@ -736,7 +734,7 @@ namespace TelerikWinFormGriglie
             }
             else
             {
-                ClsException.GestException(enumErrore.ERRORE_RETRIVAL_MANCATA, enumErrorType.NESSUN_MESSAGGIO);
+                ClsException.GestException(enumErrore.ERRORE_RETRIVAL_MANCATA, enumErrorType.INFORMAZIONE);
             }
         }
 
@@ -755,7 +753,7 @@ namespace TelerikWinFormGriglie
                 // filtered; on failure only a warning is shown.
                 if (!ClsZip.ControlliPreliminariZip("exportFile", out pathZipFile, out nomePathFolderTemp, out nomePathFolderAssistente, out nomePathFolderExport, out path, out msg))
                 {
-                    ClsException.GestException(msg, enumErrorType.AVVISO, "btnExportAll_Click");
+                    ClsException.GestException(msg, enumErrorType.ATTENZIONE, "btnExportAll_Click");
                     return;
                 }
                 // lDocumenti is the same list object as listaDocumenti unless replaced by the SDK
@@ -828,7 +826,7 @@ namespace TelerikWinFormGriglie
                 // shown.
                 if (lDocumenti.Count == 0)
                 {
-                    ClsException.GestException(enumErrore.EL_DOC_SENZA_PERMESSI, enumErrorType.NESSUN_MESSAGGIO);
+                    ClsException.GestException(enumErrore.EL_DOC_SENZA_PERMESSI, enumErrorType.INFORMAZIONE);
                     return;
                 }
 
@@ -839,7 +837,7 @@ namespace TelerikWinFormGriglie
             }
             else
             {
-                ClsException.GestException(enumErrore.ERRORE_RETRIVAL_MANCATA, enumErrorType.NESSUN_MESSAGGIO);
+                ClsException.GestException(enumErrore.ERRORE_RETRIVAL_MANCATA, enumErrorType.INFORMAZIONE);
             }
         }
 

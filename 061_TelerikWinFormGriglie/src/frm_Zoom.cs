@@ -6,10 +6,7 @@ using System.Windows.Forms;
 using Telerik.WinControls;
 using Telerik.WinControls.Data;
 using Telerik.WinControls.UI;
-using Lanveren.BusinessObject.GestoreDocumentale;
 using Telerik.WinControls.UI.Data;
-using Lanveren.BusinessObject.DbobjectFileLogic;
-using NtsGestioneFormDb;
 using Lanveren.BusinessObject.Utilities;
 
 namespace TelerikWinFormGriglie
@@ -55,7 +52,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.Critical, "InitializeDesignComponent");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, "InitializeDesignComponent");
             }
             finally
             {
@@ -229,7 +226,7 @@ namespace TelerikWinFormGriglie
                         // descriptors were added.
                         if (!SetFilterDescriptionForm(listaFiltri))
                         {
-                            Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore.GestioneFiltriFormException, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.Critical);
+                            Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore.GestioneFiltriFormException, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE);
                         }
 
                         this.grd.DataSource = Lanveren.BusinessObject.GestoreFramework.TestaFascicolo.GetAllCollection();
@@ -253,7 +250,7 @@ namespace TelerikWinFormGriglie
             {
                 // Any failure while loading is logged, and the form still opens, set up only as
                 // far as it got.
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.Critical, ".ctor");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, ".ctor");
             }
         }
 
@@ -278,7 +275,7 @@ namespace TelerikWinFormGriglie
             }
             catch(Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.Critical, "SetFilterDescriptionForm");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, "SetFilterDescriptionForm");
 
                 return false;
             }
@@ -342,7 +339,7 @@ namespace TelerikWinFormGriglie
 
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.Critical, "SetFiltri");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, "SetFiltri");
 
                 return null;
             }
@@ -412,7 +409,7 @@ namespace TelerikWinFormGriglie
                         Lanveren.BusinessObject.GestoreFramework.CorpoFascicoli_Collection coll = Lanveren.BusinessObject.GestoreFramework.CorpoFascicolo.GetByCodice(GetFascicoloSelezionato(), Lanveren.BusinessObject.GestoreFramework.ClsFramework.CodiceDitta);
                         if (coll == null || coll.Count == 0)
                         {
-                            Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore.FascicoloNonSelezionato, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.WarningBlock);
+                            Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore.FascicoloNonSelezionato, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE);
 
                             return;
                         }
@@ -421,7 +418,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.Critical, "btnConferma_Click");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, "btnConferma_Click");
             }
         }
         #endregion
@@ -451,7 +448,7 @@ namespace TelerikWinFormGriglie
                     }
                     else
                     {
-                        Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore.NessunaScheda, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.Warning);
+                        Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore.NessunaScheda, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ATTENZIONE);
                     }
                 }
                 else
@@ -465,7 +462,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.Critical, "GetTabellaBaseSelezionata");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, "GetTabellaBaseSelezionata");
 
                 return 0;
             }
@@ -491,7 +488,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.Critical, "GetItemSelezionato");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, "GetItemSelezionato");
 
                 return String.Empty;
             }
@@ -518,7 +515,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.Critical, "GetFascicoloSelezionato");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, "GetFascicoloSelezionato");
 
                 return 0;
             }
@@ -556,7 +553,7 @@ namespace TelerikWinFormGriglie
                     }
                     else
                     {
-                        Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore.NessunaScheda, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.Warning);
+                        Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore.NessunaScheda, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ATTENZIONE);
                     }
 
 
@@ -574,7 +571,7 @@ namespace TelerikWinFormGriglie
                 lstFiltri = null;
                 codiceDocCorrente = null;
 
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.Critical, "GetCategoria");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, "GetCategoria");
 
                 return 0;
             }
@@ -597,7 +594,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.Critical, "btnAzzeraFiltri_Click");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, "btnAzzeraFiltri_Click");
             }
         }
 
@@ -617,7 +614,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.Critical, "btnAnnulla_Click");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, "btnAnnulla_Click");
             }
         }
 
@@ -636,7 +633,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.Critical, "btnAlimenta_Click");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, "btnAlimenta_Click");
             }
 
         }
@@ -649,7 +646,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.Critical, "btnAggiornaRicerca_Click");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, "btnAggiornaRicerca_Click");
             }
         }
 
@@ -678,7 +675,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.Critical, "AggiornaRicerca");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, "AggiornaRicerca");
             }
         }
 

@@ -141,7 +141,7 @@ public class frm_exportFile : VELTADEX_RadForm
         catch (Exception e)
         {
             // Errors are reported and the form is still created, possibly half-filled.
-            ClsException.GestException(e.ToString(), enumErrorType.System, ".ctor");
+            ClsException.GestException(e.ToString(), enumErrorType.ERRORE, ".ctor");
         }
     }
 
@@ -167,7 +167,7 @@ public class frm_exportFile : VELTADEX_RadForm
         }
         catch (Exception e)
         {
-            ClsException.GestException(e.ToString(), enumErrorType.System, nameof(InitializeDesignComponent));
+            ClsException.GestException(e.ToString(), enumErrorType.ERRORE, nameof(InitializeDesignComponent));
         }
         finally
         {
@@ -206,7 +206,7 @@ public class frm_exportFile : VELTADEX_RadForm
         }
         catch (Exception e2)
         {
-            ClsException.GestException(e2.ToString(), enumErrorType.System, nameof(frm_exportFile_Load));
+            ClsException.GestException(e2.ToString(), enumErrorType.ERRORE, nameof(frm_exportFile_Load));
         }
     }
 
@@ -224,7 +224,7 @@ public class frm_exportFile : VELTADEX_RadForm
         }
         catch (Exception e)
         {
-            ClsException.GestException(e.ToString(), enumErrorType.System, nameof(btnInviaEmail_ToggleStateChanged));
+            ClsException.GestException(e.ToString(), enumErrorType.ERRORE, nameof(btnInviaEmail_ToggleStateChanged));
         }
         finally
         {
@@ -243,7 +243,7 @@ public class frm_exportFile : VELTADEX_RadForm
         }
         catch (Exception e2)
         {
-            ClsException.GestException(e2.ToString(), enumErrorType.System, nameof(btnElabora_Click));
+            ClsException.GestException(e2.ToString(), enumErrorType.ERRORE, nameof(btnElabora_Click));
         }
         finally
         {
@@ -260,7 +260,7 @@ public class frm_exportFile : VELTADEX_RadForm
         }
         catch (Exception e2)
         {
-            ClsException.GestException(e2.ToString(), enumErrorType.System, nameof(edCartellaDestinazione_Click));
+            ClsException.GestException(e2.ToString(), enumErrorType.ERRORE, nameof(edCartellaDestinazione_Click));
         }
         finally
         {
@@ -277,7 +277,7 @@ public class frm_exportFile : VELTADEX_RadForm
         }
         catch (Exception e)
         {
-            ClsException.GestException(e.ToString(), enumErrorType.System, nameof(optSalvaSuDisco_ToggleStateChanged));
+            ClsException.GestException(e.ToString(), enumErrorType.ERRORE, nameof(optSalvaSuDisco_ToggleStateChanged));
         }
         finally
         {
@@ -308,7 +308,7 @@ public class frm_exportFile : VELTADEX_RadForm
         }
         catch (Exception e2)
         {
-            ClsException.GestException(e2.ToString(), enumErrorType.System, nameof(cmbPagine_SelectedIndexChanged));
+            ClsException.GestException(e2.ToString(), enumErrorType.ERRORE, nameof(cmbPagine_SelectedIndexChanged));
         }
         finally
         {
@@ -346,7 +346,7 @@ public class frm_exportFile : VELTADEX_RadForm
         }
         catch (Exception e)
         {
-            ClsException.GestException(e, enumErrorType.System, nameof(Elabora));
+            ClsException.GestException(e, enumErrorType.ERRORE, nameof(Elabora));
         }
         finally
         {
@@ -371,13 +371,13 @@ public class frm_exportFile : VELTADEX_RadForm
             }
             else
             {
-                ClsException.GestException(enumErrore.ERROR_CARTELLA_NON_TROVATA, enumErrorType.Warning, text);
+                ClsException.GestException(enumErrore.ERROR_CARTELLA_NON_TROVATA, enumErrorType.ATTENZIONE, text);
                 edCartellaDestinazione.BrowseElement.TextBoxItem.HostedControl.Select();
             }
         }
         catch (Exception e)
         {
-            ClsException.GestException(e.ToString(), enumErrorType.System, nameof(ControllaPercorso));
+            ClsException.GestException(e.ToString(), enumErrorType.ERRORE, nameof(ControllaPercorso));
             edCartellaDestinazione.BrowseElement.TextBoxItem.HostedControl.Select();
         }
     }
@@ -390,19 +390,19 @@ public class frm_exportFile : VELTADEX_RadForm
         string value = edCartellaDestinazione.Value;
         if (string.IsNullOrEmpty(value))
         {
-            ClsException.GestException(enumErrore.ERROR_DEFAULT, enumErrorType.Warning);
+            ClsException.GestException(enumErrore.ERROR_DEFAULT, enumErrorType.ATTENZIONE);
         }
         else if (ClsGestoreFiles.EsistenzaCartella(value, showMsg: false))
         {
             if (SalvaFileAs(value))
             {
-                ClsException.GestException(enumErrore.STAMPA_ESPORTA_FILE, enumErrorType.Information);
+                ClsException.GestException(enumErrore.STAMPA_ESPORTA_FILE, enumErrorType.INFORMAZIONE);
                 Close();
             }
         }
         else
         {
-            ClsException.GestException(enumErrore.ERROR_CARTELLA_NON_TROVATA, enumErrorType.System, value);
+            ClsException.GestException(enumErrore.ERROR_CARTELLA_NON_TROVATA, enumErrorType.ERRORE, value);
         }
     }
 
@@ -428,7 +428,7 @@ public class frm_exportFile : VELTADEX_RadForm
         docCorrente.LoadStreamFromfile(docCorrente.PathCompletoFile, true);
         if (!ClsGestoreFiles.SalvaFileByPathAssoluto(docCorrente.StreamFile, text, showMsg: false, insertLogMove: false))
         {
-            ClsException.GestException(enumErrore.ERROR_CREAZIONE_FILE, enumErrorType.System, text);
+            ClsException.GestException(enumErrore.ERROR_CREAZIONE_FILE, enumErrorType.ERRORE, text);
             return;
         }
 
@@ -465,12 +465,12 @@ public class frm_exportFile : VELTADEX_RadForm
             }
             catch
             {
-                ClsException.GestException(enumErrore.ERROR_INVIO_E_MAIL, enumErrorType.Warning);
+                ClsException.GestException(enumErrore.ERROR_INVIO_E_MAIL, enumErrorType.ATTENZIONE);
             }
         }
         else
         {
-            ClsException.GestException(enumErrore.ERROR_GENERICO, enumErrorType.System, msgErrore);
+            ClsException.GestException(enumErrore.ERROR_GENERICO, enumErrorType.ERRORE, msgErrore);
         }
     }
 
@@ -542,7 +542,7 @@ public class frm_exportFile : VELTADEX_RadForm
         EncoderBase imageEncoder = AvailableEncoders.CreateEncoder(_destFilename);
         if (imageEncoder == null)
         {
-            ClsException.GestException(enumErrore.ERROR_ENCODER, enumErrorType.System);
+            ClsException.GestException(enumErrore.ERROR_ENCODER, enumErrorType.ERRORE);
             return false;
         }
 

@@ -59,7 +59,7 @@ namespace TelerikWinFormGriglie
                 // The exception is swallowed here, so RunWorkerCompleted sees e.Error as null and
                 // WorkerCompleted reports "Stato: terminato" rather than the error branch; only
                 // the log shows the failure.
-                Utility.ClsException.GestException(errore.ToString(), Utility.enumErrorType.Errore, "BackgroundWorker1_DoWork");
+                Utility.ClsException.GestException(errore.ToString(), Utility.enumErrorType.ERRORE, "BackgroundWorker1_DoWork");
             }
             // Risultato finale restituito alla fine del background
             e.Result = bSuccess;
@@ -105,7 +105,7 @@ namespace TelerikWinFormGriglie
                 {
                     //Eventuale errore
                     prBarElaborazione.Text = "Stato: Errore";
-                    Utility.ClsException.GestException(e.Error.Message.ToString(), Utility.enumErrorType.Errore, "WorkerCompleted");
+                    Utility.ClsException.GestException(e.Error.Message.ToString(), Utility.enumErrorType.ERRORE, "WorkerCompleted");
                    
                 }
                 else
@@ -136,7 +136,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception errore)
             {
-                Utility.ClsException.GestException(errore.ToString(), Utility.enumErrorType.Errore, "WorkerCompleted");
+                Utility.ClsException.GestException(errore.ToString(), Utility.enumErrorType.ERRORE, "WorkerCompleted");
             }
             finally
             {
@@ -272,7 +272,7 @@ namespace TelerikWinFormGriglie
                              else
                              {
                                  //Altrimenti messaggio di fine chiusura
-                                 ClsException.GestException(enumErrore.msgOperazioneRiuscita, enumErrorType.Messaggio);
+                                 ClsException.GestException(enumErrore.msgOperazioneRiuscita, enumErrorType.INFORMAZIONE);
                                  //Rendo pulito il filtro
                                  FiltroCodLotti = null;
                                  // An empty filter makes ReloadGrid use GetLottiFiltrati instead
@@ -299,7 +299,7 @@ namespace TelerikWinFormGriglie
                 else
                 {
                     //Altrimenti messaggio di fine chiusura
-                    ClsException.GestException(enumErrore.msgOperazioneRiuscita, enumErrorType.Messaggio);
+                    ClsException.GestException(enumErrore.msgOperazioneRiuscita, enumErrorType.INFORMAZIONE);
                     //Rendo pulito il filtro
                     FiltroCodLotti = null;
                     bUpdateGridFinale = true;
@@ -313,7 +313,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception errore)
             {
-                Utility.ClsException.GestException(errore.ToString(), Utility.enumErrorType.Errore, "ChiudiLottoBeginInvoke");
+                Utility.ClsException.GestException(errore.ToString(), Utility.enumErrorType.ERRORE, "ChiudiLottoBeginInvoke");
             }
             finally
             {
@@ -350,7 +350,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.Errore, "grd_DefaultValuesNeeded");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "grd_DefaultValuesNeeded");
             }
         }
 
@@ -372,7 +372,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception errore)
             {
-                Utility.ClsException.GestException(errore.ToString(), Utility.enumErrorType.Errore, "ReloadGrid");
+                Utility.ClsException.GestException(errore.ToString(), Utility.enumErrorType.ERRORE, "ReloadGrid");
             }
         }
 
@@ -387,7 +387,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception errore)
             {
-                Utility.ClsException.GestException(errore.ToString(), Utility.enumErrorType.Errore, "SetPreferences");
+                Utility.ClsException.GestException(errore.ToString(), Utility.enumErrorType.ERRORE, "SetPreferences");
             }
         }
 
@@ -436,7 +436,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception errore)
             {
-                Utility.ClsException.GestException(errore.ToString(), Utility.enumErrorType.Errore, "BindToCustomObjects");
+                Utility.ClsException.GestException(errore.ToString(), Utility.enumErrorType.ERRORE, "BindToCustomObjects");
             }
         }
 
@@ -502,13 +502,13 @@ namespace TelerikWinFormGriglie
 
                 if (iRighe == 0)
                 {
-                    Utility.ClsException.GestException(enumErrore.msgSelezioneNonValida, Utility.enumErrorType.AttenzioneRiprova, "");
+                    Utility.ClsException.GestException(enumErrore.msgSelezioneNonValida, Utility.enumErrorType.ATTENZIONE, "");
                     return;
                 }
 
                 if (iRighe > 1)
                 {
-                    Utility.ClsException.GestException(enumErrore.stApoi0097_0, Utility.enumErrorType.AttenzioneRiprova);
+                    Utility.ClsException.GestException(enumErrore.stApoi0097_0, Utility.enumErrorType.ATTENZIONE);
                     return;
                 }
 
@@ -517,7 +517,7 @@ namespace TelerikWinFormGriglie
                 if (!objASLottiTestata.Codice.HasValue)
                 {
                     //deve esserci un codice
-                    Utility.ClsException.GestException(enumErrore.stApoi0099_0, Utility.enumErrorType.AttenzioneRiprova, new string[] { });
+                    Utility.ClsException.GestException(enumErrore.stApoi0099_0, Utility.enumErrorType.ATTENZIONE, new string[] { });
                     return;
                 }
 
@@ -527,7 +527,7 @@ namespace TelerikWinFormGriglie
                 {
                     if(objASLottiTestata.PDA_Stato == Enum.GetName(typeof(StatoPacchettoVersato), StatoPacchettoVersato.EsitoPositivo))
                     {
-                        Utility.ClsException.GestException(enumErrore.msgOperazioneNonValida, Utility.enumErrorType.AttenzioneRiprova, Array.Empty<string>());
+                        Utility.ClsException.GestException(enumErrore.msgOperazioneNonValida, Utility.enumErrorType.ATTENZIONE, Array.Empty<string>());
                         return;
                     }                    
                 }
@@ -545,7 +545,7 @@ namespace TelerikWinFormGriglie
                 // PreparaFirmaLotto fills both paths. The login form receives sPathFileUSR with
                 // ".p7m" appended, e.g. path P becomes P + ".p7m".
                 if (!objASLottiTestata.PreparaFirmaLotto(ref sPathFileUSR, ref sPathFileP7M, ref sMsgErr))
-                    Utility.ClsException.GestException(sMsgErr, Utility.enumErrorType.Errore, "btnFirmaLotto_Click");
+                    Utility.ClsException.GestException(sMsgErr, Utility.enumErrorType.ERRORE, "btnFirmaLotto_Click");
                 else
                 {
                     //Firma passiva preparata, richiedo le credenziali per la firma attiva
@@ -559,7 +559,7 @@ namespace TelerikWinFormGriglie
                             // The application-wide wait cursor is reset only when the batch was
                             // marked as signed.
                             System.Windows.Forms.Application.UseWaitCursor = false;
-                            Utility.ClsException.GestException(enumErrore.msgOperazioneRiuscita, Utility.enumErrorType.Messaggio);
+                            Utility.ClsException.GestException(enumErrore.msgOperazioneRiuscita, Utility.enumErrorType.INFORMAZIONE);
                         }
                     }
                     else
@@ -575,7 +575,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception errore)
             {
-                Utility.ClsException.GestException(errore.ToString(), Utility.enumErrorType.Errore, "btnFirmaLotto_Click");
+                Utility.ClsException.GestException(errore.ToString(), Utility.enumErrorType.ERRORE, "btnFirmaLotto_Click");
             }
             finally
             {
@@ -614,19 +614,19 @@ namespace TelerikWinFormGriglie
 
                 if (iRighe == 0)
                 {
-                    Utility.ClsException.GestException(enumErrore.msgSelezioneNonValida, Utility.enumErrorType.AttenzioneRiprova);
+                    Utility.ClsException.GestException(enumErrore.msgSelezioneNonValida, Utility.enumErrorType.ATTENZIONE);
                     return;
                 }
 
                 if (iRighe > 1)
                 {
-                    Utility.ClsException.GestException(enumErrore.stApoi0097_0, Utility.enumErrorType.AttenzioneRiprova);
+                    Utility.ClsException.GestException(enumErrore.stApoi0097_0, Utility.enumErrorType.ATTENZIONE);
                     return;
                 }
 
                 if (!objASLottiTestata.Codice.HasValue)
                 {
-                    Utility.ClsException.GestException(enumErrore.stApoi0099_0, Utility.enumErrorType.Messaggio, new string[] { });
+                    Utility.ClsException.GestException(enumErrore.stApoi0099_0, Utility.enumErrorType.INFORMAZIONE, new string[] { });
                     return;
                 }
 
@@ -634,7 +634,7 @@ namespace TelerikWinFormGriglie
                 {
                     if (objASLottiTestata.PDA_Stato == Enum.GetName(typeof(StatoPacchettoVersato), StatoPacchettoVersato.EsitoPositivo))
                     {
-                        Utility.ClsException.GestException(enumErrore.msgOperazioneNonValida, Utility.enumErrorType.Messaggio, Array.Empty<string>());
+                        Utility.ClsException.GestException(enumErrore.msgOperazioneNonValida, Utility.enumErrorType.INFORMAZIONE, Array.Empty<string>());
                         return;
                     }
                 }
@@ -660,7 +660,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception errore)
             {
-                Utility.ClsException.GestException((errore.ToString()), Utility.enumErrorType.Errore, "btnChiudiLotto_Click");
+                Utility.ClsException.GestException((errore.ToString()), Utility.enumErrorType.ERRORE, "btnChiudiLotto_Click");
             }
         }
 
@@ -678,7 +678,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception errore)
             {
-                Utility.ClsException.GestException((errore.ToString()), Utility.enumErrorType.Errore, "btnNuovaRiga_Click");
+                Utility.ClsException.GestException((errore.ToString()), Utility.enumErrorType.ERRORE, "btnNuovaRiga_Click");
             }
         }
 
@@ -693,7 +693,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception errore)
             {
-                Utility.ClsException.GestException((errore.ToString()), Utility.enumErrorType.Errore, "btnAnnullaRiga_Click");
+                Utility.ClsException.GestException((errore.ToString()), Utility.enumErrorType.ERRORE, "btnAnnullaRiga_Click");
             }
         }
 
@@ -715,7 +715,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception errore)
             {
-                Utility.ClsException.GestException((errore.ToString()), Utility.enumErrorType.Errore, "btnSalvaEsci_Click");
+                Utility.ClsException.GestException((errore.ToString()), Utility.enumErrorType.ERRORE, "btnSalvaEsci_Click");
             }
         }
 
@@ -732,19 +732,19 @@ namespace TelerikWinFormGriglie
                 ClsWinFormGriglie.MoveCursorToNextRow(grdLottiGestione);
 
                 if (SalvaRiga(grdLottiGestione.MasterView.CurrentRow, out sMsgErr) == true)
-                    ClsException.GestException(enumErrore.msgOperazioneRiuscita, Utility.enumErrorType.Messaggio);
+                    ClsException.GestException(enumErrore.msgOperazioneRiuscita, Utility.enumErrorType.INFORMAZIONE);
                 else
                 {
                     // A failed save with an empty message shows nothing.
                     if (!String.IsNullOrEmpty(sMsgErr))
                     {
-                        Utility.ClsException.GestException(enumErrore.stApoi0102_0, Utility.enumErrorType.Errore, new string[] { sMsgErr });
+                        Utility.ClsException.GestException(enumErrore.stApoi0102_0, Utility.enumErrorType.ERRORE, new string[] { sMsgErr });
                     }
                 }
             }
             catch (Exception errore)
             {
-                Utility.ClsException.GestException((errore.ToString()), Utility.enumErrorType.Errore, "btnSalvaRiga_Click");
+                Utility.ClsException.GestException((errore.ToString()), Utility.enumErrorType.ERRORE, "btnSalvaRiga_Click");
             }
         }
 
@@ -787,13 +787,13 @@ namespace TelerikWinFormGriglie
 
                 if (iRighe == 0)
                 {
-                    Utility.ClsException.GestException(enumErrore.msgSelezioneNonValida, Utility.enumErrorType.AttenzioneRiprova, "");
+                    Utility.ClsException.GestException(enumErrore.msgSelezioneNonValida, Utility.enumErrorType.ATTENZIONE, "");
                     return;
                 }
 
                 if (iRighe > 1)
                 {
-                    Utility.ClsException.GestException(enumErrore.stApoi0097_0, Utility.enumErrorType.AttenzioneRiprova);
+                    Utility.ClsException.GestException(enumErrore.stApoi0097_0, Utility.enumErrorType.ATTENZIONE);
                     return;
                 }
 
@@ -803,7 +803,7 @@ namespace TelerikWinFormGriglie
 
                 if (objASLottiTestata == null)
                 {
-                    Utility.ClsException.GestException(enumErrore.stApoi0101_0, Utility.enumErrorType.AttenzioneRiprova, new string[] { });
+                    Utility.ClsException.GestException(enumErrore.stApoi0101_0, Utility.enumErrorType.ATTENZIONE, new string[] { });
                     return;
                 }
 
@@ -811,7 +811,7 @@ namespace TelerikWinFormGriglie
                 if (!objASLottiTestata.Codice.HasValue)
                 {
                     //deve esserci un codice
-                    Utility.ClsException.GestException(enumErrore.stApoi0099_0, Utility.enumErrorType.AttenzioneRiprova, new string[] { });
+                    Utility.ClsException.GestException(enumErrore.stApoi0099_0, Utility.enumErrorType.ATTENZIONE, new string[] { });
                     return;
                 }
 
@@ -825,7 +825,7 @@ namespace TelerikWinFormGriglie
                 //Se è chiuso, ed è naturay chiudi, no si può aprire se e stato incluso in un lotto di naturay
                 if (ClsSistema.Naturay && objASLottiTestata.CodiceLottoNaturay != null)
                 {
-                    Utility.ClsException.GestException(enumErrore.LottoIntegratoNaturay, Utility.enumErrorType.AttenzioneRiprova);
+                    Utility.ClsException.GestException(enumErrore.LottoIntegratoNaturay, Utility.enumErrorType.ATTENZIONE);
                     return;
                 }
 
@@ -836,7 +836,7 @@ namespace TelerikWinFormGriglie
                 // reopen.
                 if (objASLottiTestata.Stato == "C" && objASLottiTestata.StatoDocEasy == enumAVDocEasyStatoLotto.STATO_INVIATO.GetDescription())
                 {
-                    Utility.ClsException.GestException(enumErrore.LottoInvioDocEasy, Utility.enumErrorType.AttenzioneRiprova);
+                    Utility.ClsException.GestException(enumErrore.LottoInvioDocEasy, Utility.enumErrorType.ATTENZIONE);
                     return;
                 }
 
@@ -845,7 +845,7 @@ namespace TelerikWinFormGriglie
                 {
                     if (objASLottiTestata.StatoArancia == enumAVArchiviaLista.STATO_INVIATO.GetDescription() || objASLottiTestata.StatoArancia == enumAVArchiviaLista.STATO_ATTESA.GetDescription() || objASLottiTestata.StatoArancia == enumAVArchiviaLista.STATO_ARCHIVIATO.GetDescription())
                     {
-                        Utility.ClsException.GestException(enumErrore.msgOperazioneNonRiuscita, Utility.enumErrorType.AttenzioneRiprova, Array.Empty<string>());
+                        Utility.ClsException.GestException(enumErrore.msgOperazioneNonRiuscita, Utility.enumErrorType.ATTENZIONE, Array.Empty<string>());
                         return;
                     }
                 }
@@ -854,7 +854,7 @@ namespace TelerikWinFormGriglie
                 {
                     if (objASLottiTestata.PDA_Stato == Enum.GetName(typeof(StatoPacchettoVersato), StatoPacchettoVersato.EsitoPositivo))
                     {
-                        Utility.ClsException.GestException(enumErrore.msgOperazioneNonValida, Utility.enumErrorType.AttenzioneRiprova, Array.Empty<string>());
+                        Utility.ClsException.GestException(enumErrore.msgOperazioneNonValida, Utility.enumErrorType.ATTENZIONE, Array.Empty<string>());
                         return;
                     }
 
@@ -862,7 +862,7 @@ namespace TelerikWinFormGriglie
 
                 if (objASLottiTestata.Stato.ToUpper().Trim() == ClsASLottiTestata.enumStatoLotto.Chiuso.GetDescription() && objASLottiTestata.Stato.ToUpper().Trim() ==  ClsASLottiTestata.enumStatoLotto.Firmato.GetDescription())
                 {
-                    Utility.ClsException.GestException(enumErrore.ErrAperturaLoto, Utility.enumErrorType.AttenzioneRiprova, Array.Empty<string>());
+                    Utility.ClsException.GestException(enumErrore.ErrAperturaLoto, Utility.enumErrorType.ATTENZIONE, Array.Empty<string>());
                     return;
                 }
                 
@@ -905,10 +905,10 @@ namespace TelerikWinFormGriglie
                     // On failure ApriLotto's message is shown. The grid reloads only after a
                     // successful reopen.
                     if (!objASLottiTestata.ApriLotto(out sMsgErr))
-                        Utility.ClsException.GestException(sMsgErr, Utility.enumErrorType.Errore, "btnApriLotto_Click");
+                        Utility.ClsException.GestException(sMsgErr, Utility.enumErrorType.ERRORE, "btnApriLotto_Click");
                     else
                     {
-                        Utility.ClsException.GestException(enumErrore.msgOperazioneRiuscita, Utility.enumErrorType.Messaggio);
+                        Utility.ClsException.GestException(enumErrore.msgOperazioneRiuscita, Utility.enumErrorType.INFORMAZIONE);
                         ReloadGrid();
 
                     }
@@ -917,7 +917,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception errore)
             {
-                Utility.ClsException.GestException(errore.ToString(), Utility.enumErrorType.Errore, "btnApriLotto_Click");
+                Utility.ClsException.GestException(errore.ToString(), Utility.enumErrorType.ERRORE, "btnApriLotto_Click");
             }
             finally
             {

@@ -9,13 +9,10 @@ using Telerik.WinControls.UI.Docking;
 
 using Lanveren.BusinessObject.GestoreFramework;
 using Lanveren.BusinessObject.Utilities;
-using Lanveren.BusinessObject.Utilities.LogHelper;
 using System.Data;
 using Lanveren.BusinessObject.Utilities.Utility;
 using System.Windows.Forms;
 using System.IO;
-using Lanveren.BusinessObject.GestoreSostitutiva;
-using Lanveren.BusinessObject.GestoreDocEasy;
 using Lanveren.BusinessObject.GestoreFiles;
 
 namespace TelerikWinFormGriglie
@@ -69,14 +66,14 @@ namespace TelerikWinFormGriglie
                 // the count is one.
                 if (objLotto == null)
                 {
-                    Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(enumErrore.NoSelection, enumErrorType.Warning);
+                    Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(enumErrore.NoSelection, enumErrorType.ATTENZIONE);
                     return;
                 }
                 // A lot without Codice is not yet saved, so there is nothing to open in the
                 // viewer.
                 if(objLotto.Codice == null)
                 {
-                    Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(enumErrore.ErroreCodiceLottoNonPresente, enumErrorType.Warning);
+                    Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(enumErrore.ErroreCodiceLottoNonPresente, enumErrorType.ATTENZIONE);
                     return;
                 }
                 // The viewer opens as a child of the same MDI parent and is not modal, so this
@@ -89,7 +86,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.Message, enumErrorType.Error, "btnViewDoc_Click");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.Message, enumErrorType.ERRORE, "btnViewDoc_Click");
             }
             finally
             {
@@ -127,7 +124,7 @@ namespace TelerikWinFormGriglie
 
             if (iTotDaElaborare == 0)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(enumErrore.NoSelection, enumErrorType.Warning);
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(enumErrore.NoSelection, enumErrorType.ATTENZIONE);
                 return;
             }
             // While sending, messages go to the text box and collect in a fresh list. The list is
@@ -145,7 +142,7 @@ namespace TelerikWinFormGriglie
                 // are then shown together on the status bar, one per line.
                 ScriviFileLog_ConservazioneSostitutiva(TxtLogging.Text, false);
                 Lanveren.BusinessObject.Utilities.Utility.ClsException.TipoMessaggio = ClsStrutture.enumMessaggeType.StautsBar;
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(string.Join(Environment.NewLine, objErrori.Select(x => x.Descrizione.ToString()).ToArray()), enumErrorType.Warning, "ElaboraLottiSelezionati");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(string.Join(Environment.NewLine, objErrori.Select(x => x.Descrizione.ToString()).ToArray()), enumErrorType.ATTENZIONE, "ElaboraLottiSelezionati");
             }
         }
         /// <summary>
@@ -230,7 +227,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.Message, enumErrorType.Error, "btnSpezzaLotto_Click");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.Message, enumErrorType.ERRORE, "btnSpezzaLotto_Click");
             }
             finally
             {
@@ -253,7 +250,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), enumErrorType.Error, "btnResetFiltri_Click");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "btnResetFiltri_Click");
             }
             finally
             {
@@ -272,7 +269,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), enumErrorType.Error, "btnFiltra_Click");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "btnFiltra_Click");
             }
             finally
             {
@@ -334,7 +331,7 @@ namespace TelerikWinFormGriglie
 
                 if (objLotto.Codice == null)
                 {
-                    Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(enumErrore.ErroreCodiceLottoNonPresente, enumErrorType.Warning);
+                    Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(enumErrore.ErroreCodiceLottoNonPresente, enumErrorType.ATTENZIONE);
                     return;
                 }
 
@@ -351,7 +348,7 @@ namespace TelerikWinFormGriglie
                 }
                 else
                 {
-                    Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(clsErrori.GetErrorDescription(enumErrore.ErroreDatiAllegatiNotaNonPresenti), enumErrorType.Error, "btnVisualizzaRicevute_Click");
+                    Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(clsErrori.GetErrorDescription(enumErrore.ErroreDatiAllegatiNotaNonPresenti), enumErrorType.ERRORE, "btnVisualizzaRicevute_Click");
                 }
 
             }
@@ -359,7 +356,7 @@ namespace TelerikWinFormGriglie
             {
                 // Any exception here is reported under the other-users error code, with the
                 // exception text as its detail.
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(enumErrore.ErroriAltriUtenti, enumErrorType.Error, ex.ToString());
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(enumErrore.ErroriAltriUtenti, enumErrorType.ERRORE, ex.ToString());
             }
             finally
             {
@@ -392,7 +389,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), enumErrorType.Error, "btnFiltri_Click");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "btnFiltri_Click");
             }
             finally
             {
@@ -414,7 +411,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), enumErrorType.Error, "btnRimuoviFiltri_Click");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "btnRimuoviFiltri_Click");
             }
             finally
             {
@@ -554,17 +551,17 @@ namespace TelerikWinFormGriglie
                         }
                         // This message is raised once after the whole loop, even when some
                         // notifications failed. The individual failures are already in the log.
-                        Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(enumErrore.FineElaborazioneOperazione, enumErrorType.Warning);
+                        Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(enumErrore.FineElaborazioneOperazione, enumErrorType.ATTENZIONE);
                     }
                     else
                     {
-                        Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(enumErrore.RagioneSocialeNonPresente, enumErrorType.Warning);
+                        Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(enumErrore.RagioneSocialeNonPresente, enumErrorType.ATTENZIONE);
                     }                        
                 }
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), enumErrorType.Error, "btnFileNotificaAgg_Click");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "btnFileNotificaAgg_Click");
             }
             finally
             {
@@ -652,18 +649,18 @@ namespace TelerikWinFormGriglie
                         // A validation failure leaves errore empty. In that case no generic error
                         // is shown here, only the false result.
                         if (!string.IsNullOrEmpty(errore))
-                            Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(enumErrore.ErroreGenericoConParametro, enumErrorType.Error, errore);
+                            Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(enumErrore.ErroreGenericoConParametro, enumErrorType.ERRORE, errore);
                         return false;
                     }
                 }
                 // The success message appears only when every row has been saved.
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(enumErrore.ElaborazioneOperazioneConclusaCorrettamente, enumErrorType.Warning);
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(enumErrore.ElaborazioneOperazioneConclusaCorrettamente, enumErrorType.ATTENZIONE);
                 return true;
 
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), enumErrorType.Error, "Salva");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "Salva");
                 return false;
             }
         }
@@ -721,7 +718,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), enumErrorType.Error, "EliminaRigheSelezionate");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "EliminaRigheSelezionate");
             }
             finally
             {

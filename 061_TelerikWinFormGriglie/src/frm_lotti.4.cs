@@ -72,7 +72,7 @@ namespace TelerikWinFormGriglie
                 // nothing is copied.
                 if (strReturn != string.Empty)
                 {
-                    ClsException.GestException(strReturn, enumErrorType.HALT, "CopiaLottiFirmati");
+                    ClsException.GestException(strReturn, enumErrorType.ERRORE, "CopiaLottiFirmati");
                     return;
                 }
                 else
@@ -89,12 +89,12 @@ namespace TelerikWinFormGriglie
                     if (string.IsNullOrEmpty(MsgRep))
                     {
                         MsgRep = clsErrori.GetErrorDescription(enumErrore.ASLottoFirmatiNonPresenti);
-                        ClsException.GestException(MsgRep, enumErrorType.HALT, "CopiaLottiFirmati");
+                        ClsException.GestException(MsgRep, enumErrorType.ERRORE, "CopiaLottiFirmati");
                     }
                     else
                     {
                         // Messaggio di termine visto che non sono stati sollevati errori
-                        ClsException.GestException(enumErrore.ASLottiOpDone, enumErrorType.CONFIRMATION);
+                        ClsException.GestException(enumErrore.ASLottiOpDone, enumErrorType.INFORMAZIONE);
                     }
 
                 }
@@ -104,7 +104,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.HALT, "CopiaLottiFirmati");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "CopiaLottiFirmati");
                 return;
             }
             finally
@@ -188,7 +188,7 @@ namespace TelerikWinFormGriglie
 
             if (intRighe == 0)
             {
-                ClsException.GestException(enumErrore.NoSelezione, enumErrorType.CONFIRMATION);
+                ClsException.GestException(enumErrore.NoSelezione, enumErrorType.INFORMAZIONE);
                 return;
             }
 
@@ -222,7 +222,7 @@ namespace TelerikWinFormGriglie
                 // Switched back before raising the combined text, so it is handled as a final
                 // message rather than collected again.
                 ClsException.TipoMessaggio = ClsStrutture.enumMessaggeType.FINALMESSAGE;
-                ClsException.GestException(string.Join(Environment.NewLine, listaErrori.Select(x => x.Descrizione.ToString()).ToArray()), enumErrorType.HALT, "ElaboraLottiSelezionati");
+                ClsException.GestException(string.Join(Environment.NewLine, listaErrori.Select(x => x.Descrizione.ToString()).ToArray()), enumErrorType.ERRORE, "ElaboraLottiSelezionati");
             }
         }
 
@@ -248,7 +248,7 @@ namespace TelerikWinFormGriglie
 
             if (intRighe == 0)
             {
-                ClsException.GestException(enumErrore.NoSelezione, enumErrorType.CONFIRMATION);
+                ClsException.GestException(enumErrore.NoSelezione, enumErrorType.INFORMAZIONE);
                 return;
             }
 
@@ -271,7 +271,7 @@ namespace TelerikWinFormGriglie
                 ScriviFileLog_ElaborazioneLotti(listaErrori, false);
 
                 ClsException.TipoMessaggio = ClsStrutture.enumMessaggeType.FINALMESSAGE;
-                ClsException.GestException(string.Join(Environment.NewLine, listaErrori.Select(x => x.Descrizione.ToString()).ToArray()), enumErrorType.HALT, "ElaboraLottiSelezionatiPdV");
+                ClsException.GestException(string.Join(Environment.NewLine, listaErrori.Select(x => x.Descrizione.ToString()).ToArray()), enumErrorType.ERRORE, "ElaboraLottiSelezionatiPdV");
             }
         }
 
@@ -372,7 +372,7 @@ namespace TelerikWinFormGriglie
                         ClsASLottiTestata objLotto = (ClsASLottiTestata)row.DataBoundItem;
                         if (objLotto.PDA_Stato == StatoPacchettoVersato.ERROR.ToString())
                         {
-                            ClsException.GestException(enumErrore.ASLottoNonInErrore, enumErrorType.CONFIRMATION, objLotto.CodDescrittivo);
+                            ClsException.GestException(enumErrore.ASLottoNonInErrore, enumErrorType.INFORMAZIONE, objLotto.CodDescrittivo);
                             return;
                         }
                     }
@@ -399,7 +399,7 @@ namespace TelerikWinFormGriglie
                     // Se l'utente non ha firmato esce
                     if (!frm.bChekFirmaDigitalSign)
                     {
-                        ClsException.GestException(enumErrore.FD_UtenteFirmaNegata, enumErrorType.HALT);
+                        ClsException.GestException(enumErrore.FD_UtenteFirmaNegata, enumErrorType.ERRORE);
                         frm.Dispose();
                         return;
                     }
@@ -423,7 +423,7 @@ namespace TelerikWinFormGriglie
 
                             if (!origLotto.Codice.HasValue)
                             {
-                                ClsException.GestException(enumErrore.ASIdMancante, enumErrorType.CONFIRMATION);
+                                ClsException.GestException(enumErrore.ASIdMancante, enumErrorType.INFORMAZIONE);
                                 return;
                             }
 
@@ -432,7 +432,7 @@ namespace TelerikWinFormGriglie
                             // missing-code check above behaves the same way.
                             if (origLotto.PDA_Stato == StatoPacchettoVersato.ERROR.ToString())
                             {
-                                ClsException.GestException(enumErrore.ASLottoNonInErrore, enumErrorType.CONFIRMATION, origLotto.CodDescrittivo);
+                                ClsException.GestException(enumErrore.ASLottoNonInErrore, enumErrorType.INFORMAZIONE, origLotto.CodDescrittivo);
                                 return;
                             }
 
@@ -453,11 +453,11 @@ namespace TelerikWinFormGriglie
                             // these messages are gathered in the list read after the run.
                             if (ClsPacchettoVersamento.Crea(origLotto.Codice.Value, objDigitalSign, idCertificatoFirmaDigitalSign, frm.bApplicaMarcheTemporali, ref strRepErrore))
                             {
-                                ClsException.GestException(enumErrore.ASCreaPacchettoOk, enumErrorType.CONFIRMATION);
+                                ClsException.GestException(enumErrore.ASCreaPacchettoOk, enumErrorType.INFORMAZIONE);
                             }
                             else
                             {
-                                ClsException.GestException(strRepErrore, enumErrorType.HALT, "InvioLottiPdV");
+                                ClsException.GestException(strRepErrore, enumErrorType.ERRORE, "InvioLottiPdV");
                             }
 
                             origLotto = null;
@@ -472,7 +472,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.HALT, "InvioLottiPdV");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "InvioLottiPdV");
                 return;
             }
             finally
@@ -503,7 +503,7 @@ namespace TelerikWinFormGriglie
 
                 if (!origLotto.Codice.HasValue)
                 {
-                    ClsException.GestException(enumErrore.ASIdMancante, enumErrorType.HALT);
+                    ClsException.GestException(enumErrore.ASIdMancante, enumErrorType.ERRORE);
                     return;
                 }
 
@@ -513,7 +513,7 @@ namespace TelerikWinFormGriglie
                 {
                     if (origLotto.PDA_Stato == StatoPacchettoVersato.ERROR.ToString())
                     {
-                        ClsException.GestException(enumErrore.ASLottoNonInErrore, enumErrorType.HALT, origLotto.CodDescrittivo);
+                        ClsException.GestException(enumErrore.ASLottoNonInErrore, enumErrorType.ERRORE, origLotto.CodDescrittivo);
                         return;
                     }
                 }
@@ -524,7 +524,7 @@ namespace TelerikWinFormGriglie
                 TestaTipoDocumento objTestaTipoDoc = TestaTipoDocumento.GetByPk(origLotto.TipoDocumento.Value);
                 if (!objTestaTipoDoc.flgDocEasy)
                 {
-                    ClsException.GestException(enumErrore.ASDocEasyAbilitato, enumErrorType.HALT, origLotto.CodDescrittivo);
+                    ClsException.GestException(enumErrore.ASDocEasyAbilitato, enumErrorType.ERRORE, origLotto.CodDescrittivo);
                     return;
                 }
 
@@ -532,7 +532,7 @@ namespace TelerikWinFormGriglie
                 // ERROR test above only applies to state "C".
                 if (origLotto.Stato != "C")
                 {
-                    ClsException.GestException(enumErrore.ASInviaLottoNonFirmatiDocEasy, enumErrorType.HALT, origLotto.CodDescrittivo);
+                    ClsException.GestException(enumErrore.ASInviaLottoNonFirmatiDocEasy, enumErrorType.ERRORE, origLotto.CodDescrittivo);
                     return;
                 }
 
@@ -542,14 +542,14 @@ namespace TelerikWinFormGriglie
                 documentiDaInviare = ClsASLottiTestata.GetDocumentiPerLotto(origLotto.Codice.Value);
                 if (documentiDaInviare == null)
                 {
-                    ClsException.GestException(enumErrore.ASNoDocumentiInLotto, enumErrorType.HALT);
+                    ClsException.GestException(enumErrore.ASNoDocumentiInLotto, enumErrorType.ERRORE);
                     return;
                 }
                 else
                 {
                     if (documentiDaInviare.Count == 0)
                     {
-                        ClsException.GestException(enumErrore.ASNoDocumentiInLotto, enumErrorType.HALT);
+                        ClsException.GestException(enumErrore.ASNoDocumentiInLotto, enumErrorType.ERRORE);
                         return;
                     }
                 }
@@ -557,14 +557,14 @@ namespace TelerikWinFormGriglie
                 // Determino l'azienda dal lotto
                 if (String.IsNullOrEmpty(origLotto.CodiceAnagraficaDittaZalveNix))
                 {
-                    ClsException.GestException(enumErrore.ASAziendaAssegnataDocEasyMancante, enumErrorType.HALT);
+                    ClsException.GestException(enumErrore.ASAziendaAssegnataDocEasyMancante, enumErrorType.ERRORE);
                     return;
                 }
 
                 // E' già stato inviato a DocEasy
                 if (!String.IsNullOrEmpty(origLotto.StatoDocEasy))
                 {
-                    ClsException.GestException(enumErrore.ASLottoGiaInviatoDocEasy, enumErrorType.HALT);
+                    ClsException.GestException(enumErrore.ASLottoGiaInviatoDocEasy, enumErrorType.ERRORE);
                     return;
                 }
 
@@ -572,13 +572,13 @@ namespace TelerikWinFormGriglie
                 ClsFE_Parametri objCredenziali = ClsFE_Parametri.GetByPk(origLotto.CodiceAnagraficaDittaZalveNix);
                 if (objCredenziali == null)
                 {
-                    ClsException.GestException(enumErrore.AzFENonTrovato, enumErrorType.HALT);
+                    ClsException.GestException(enumErrore.AzFENonTrovato, enumErrorType.ERRORE);
                     return;
                 }
 
                 if (String.IsNullOrEmpty(objCredenziali.UtenteDocEasyApi) || String.IsNullOrEmpty(objCredenziali.PasswordDocEasyApi))
                 {
-                    ClsException.GestException(enumErrore.ASAziendaCredenzialiMancanti, enumErrorType.HALT);
+                    ClsException.GestException(enumErrore.ASAziendaCredenzialiMancanti, enumErrorType.ERRORE);
                     return;
                 }
 
@@ -586,7 +586,7 @@ namespace TelerikWinFormGriglie
                 ClsASZalveNixAnagrafiDitte zalveNixAnagrafiDitte = ClsASZalveNixAnagrafiDitte.GetByPk(origLotto.CodiceAnagraficaDittaZalveNix);
                 if (zalveNixAnagrafiDitte == null)
                 {
-                    ClsException.GestException(enumErrore.AzFENonTrovato, enumErrorType.HALT);
+                    ClsException.GestException(enumErrore.AzFENonTrovato, enumErrorType.ERRORE);
                     return;
                 }
 
@@ -594,7 +594,7 @@ namespace TelerikWinFormGriglie
                 // below.
                 if (String.IsNullOrEmpty(zalveNixAnagrafiDitte.TitContab_PartitaIva.Trim()))
                 {
-                    ClsException.GestException(enumErrore.ASAziendaPartitaIvaMancante, enumErrorType.HALT);
+                    ClsException.GestException(enumErrore.ASAziendaPartitaIvaMancante, enumErrorType.ERRORE);
                     return;
                 }
 
@@ -635,11 +635,11 @@ namespace TelerikWinFormGriglie
                     origLotto.ScartiDocEasy = strStatoDocEasy;
                     origLotto.Update();
 
-                    ClsException.GestException(enumErrore.ASLottoDocEasyOk, enumErrorType.HALT, new[] { origLotto.CodDescrittivo, intInviati.ToString() });
+                    ClsException.GestException(enumErrore.ASLottoDocEasyOk, enumErrorType.ERRORE, new[] { origLotto.CodDescrittivo, intInviati.ToString() });
                 }
                 else
                 {
-                    ClsException.GestException(strRepErrore, enumErrorType.HALT, new[] { "DocEasy_InvioDocumenti", origLotto.CodDescrittivo });
+                    ClsException.GestException(strRepErrore, enumErrorType.ERRORE, new[] { "DocEasy_InvioDocumenti", origLotto.CodDescrittivo });
                 }
 
 
@@ -650,7 +650,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.HALT, "InvioDocumentiDocEasy");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "InvioDocumentiDocEasy");
                 return;
             }
             finally

@@ -1,20 +1,15 @@
 using Lanveren.BusinessObject.GestoreFiles;
 using Lanveren.BusinessObject.GestoreFramework;
 using Lanveren.BusinessObject.Utilities;
-using Lanveren.BusinessObject.Utilities.Interfaces;
-using Lanveren.BusinessObject.Utilities.Interfaces.Interactivity;
 using Lanveren.BusinessObject.Utilities.Utility;
 using System;
 using System.Collections.Generic;
 using System.Linq;
 using System.Windows.Forms;
 using Telerik.WinControls.UI;
-using Lanveren.BusinessObject.GestoreArchSost;
 using static Lanveren.BusinessObject.Utilities.Utility.ClsStrutture;
 using System.Data;
 using static Lanveren.BusinessObject.GestoreFramework.ClsAS_IndiciPacchetti;
-using static Lanveren.BusinessObject.GestoreFramework.ClsAS_IndiciPacchetti.ClsMetadatoXDoc;
-using static Lanveren.BusinessObject.Utilities.Utility.ClsErrori;
 using Telerik.WinControls;
 using System.IO;
 
@@ -25,38 +20,8 @@ namespace TelerikWinFormGriglie
     /// opening the archive index documents of one ticked batch. Both buttons act on exactly one row
     /// whose "Seleziona" cell is checked.
     /// </summary>
-    public class frm_lotti : Lanveren.BusinessObject.Utilities.VELTADEX_RadForm
+    public partial class frm_lotti : Lanveren.BusinessObject.Utilities.VELTADEX_RadForm
     {
-        Lanveren.BusinessObject.Utilities.VELTADEX_RadGridView grdLottiGestione;
-        RadDropDownList ddlOperatoreAnnoImp;
-        RadDropDownList ddlOperatoreDitta;
-        RadDropDownList ddlDitta;
-        RadDropDownList ddlOperatoreClasse;
-        RadDropDownList ddlClasse;
-        RadDropDownList ddlAnnoA;
-        RadDropDownList ddlAnno;
-        RadDropDownList ddlOperatoreTipoDocumento;
-        RadDropDownList ddlOperatoreStatoDoceasy;
-        RadDropDownList ddlOperatoreStato;
-        RadDropDownList ddlTipoDocumento;
-        Lanveren.BusinessObject.Utilities.VELTADEX_RadDateTimePicker dtDataFirmaA;
-        Lanveren.BusinessObject.Utilities.VELTADEX_RadDateTimePicker dtDataFirmaDa;
-        RadDropDownList ddlOperatoreDataFirma;
-        Lanveren.BusinessObject.Utilities.VELTADEX_RadDateTimePicker dtDataChiusuraA;
-        Lanveren.BusinessObject.Utilities.VELTADEX_RadDateTimePicker dtDataChiusuraDa;
-        RadDropDownList ddlOperatoreDatatChiusura;
-        Lanveren.BusinessObject.Utilities.VELTADEX_RadDateTimePicker dtDataCreazionaA;
-        Lanveren.BusinessObject.Utilities.VELTADEX_RadDateTimePicker dtDataCreazioneDa;
-        RadDropDownList ddlOperatoreDatatCreazione;
-        RadDropDownList ddlStatoDoceasy;
-        RadDropDownList ddlStato;
-        RadTextBox txtCodice;
-        RadDropDownList ddlOperatoreCodici;
-        RadDropDownList ddlOperatoreStatoConservazione;
-        RadDropDownList ddlStatoConservazione;
-        RadDropDownList ddlStatoArancia;
-        RadDropDownList ddlOperatoreStatoArancia;
-
         /// <summary>
         /// Rebinds every filter list and resets the code box and all date pickers to now, so it can
         /// be called again to clear the filters. Each operator list binds Key to a TipoFiltro value
@@ -380,7 +345,7 @@ namespace TelerikWinFormGriglie
 
             string[] strErrori = lstErrori.Select(x => x.Descrizione.ToString()).ToArray() as string[];
             // The errors are written one per line. With an empty list the joined text is empty.
-            ClsException.GestException(string.Join(Environment.NewLine, strErrori), enumErrorType.Error, "ScriviFileLog_ElaborazioneLotti");
+            ClsException.GestException(string.Join(Environment.NewLine, strErrori), enumErrorType.ERRORE, "ScriviFileLog_ElaborazioneLotti");
 
             //Apro il file
             if (bOpenOutput)
@@ -401,7 +366,7 @@ namespace TelerikWinFormGriglie
             ClsException.CreateFileLog(sFileLog);
 
             //Riporto gli errori
-            ClsException.GestException(content, enumErrorType.Error, "ScriviFileLog_ConservazioneSostitutiva");
+            ClsException.GestException(content, enumErrorType.ERRORE, "ScriviFileLog_ConservazioneSostitutiva");
 
             //Apro il file
             if (bOpenOutput)
@@ -442,12 +407,12 @@ namespace TelerikWinFormGriglie
 
                 if (nRigheSelezionate == 0)
                 {
-                    ClsException.GestException(enumErrore.INT_SELEZIONARE_UN_LOTTO, enumErrorType.Information);
+                    ClsException.GestException(enumErrore.INT_SELEZIONARE_UN_LOTTO, enumErrorType.INFORMAZIONE);
                     return;
                 }
                 else if (nRigheSelezionate > 1)
                 {
-                    ClsException.GestException(enumErrore.INT_SELEZIONARE_UNA_SOLA_RIGA, enumErrorType.Information);
+                    ClsException.GestException(enumErrore.INT_SELEZIONARE_UNA_SOLA_RIGA, enumErrorType.INFORMAZIONE);
                     return;
                 }
 
@@ -456,14 +421,14 @@ namespace TelerikWinFormGriglie
                 // DataBoundItem of a ticked row may be null or not a batch.
                 if (objlotto == null)
                 {
-                    ClsException.GestException(enumErrore.INT_SELEZIONARE_UN_LOTTO, enumErrorType.Information);
+                    ClsException.GestException(enumErrore.INT_SELEZIONARE_UN_LOTTO, enumErrorType.INFORMAZIONE);
                     return;
                 }
 
                 // Codice is nullable, and its value is needed below.
                 if (objlotto.Codice == null)
                 {
-                    ClsException.GestException(enumErrore.INT_INDICIPACCHETTI_IDENTIFICATIVO_DA_PROPIETA_INVALORIZZATA_OBBLIGATORIO, enumErrorType.Information);
+                    ClsException.GestException(enumErrore.INT_INDICIPACCHETTI_IDENTIFICATIVO_DA_PROPIETA_INVALORIZZATA_OBBLIGATORIO, enumErrorType.INFORMAZIONE);
                     return;
                 }
 
@@ -473,7 +438,7 @@ namespace TelerikWinFormGriglie
                     //Verifico se non ho gia conservato
                     if (objlotto.PDA_Stato == StatoPacchettoVersato.VELTADEX_CONVERSATO.ToString())
                     {
-                        ClsException.GestException(enumErrore.NONVISUALIZZABILELOTTOCONSERVATO, enumErrorType.Information);
+                        ClsException.GestException(enumErrore.NONVISUALIZZABILELOTTOCONSERVATO, enumErrorType.INFORMAZIONE);
                         return;
                     }
 
@@ -513,7 +478,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Warning, "btnCheck_Click");
+                ClsException.GestException(ex.ToString(), enumErrorType.ATTENZIONE, "btnCheck_Click");
             }
             finally
             {
@@ -546,18 +511,18 @@ namespace TelerikWinFormGriglie
 
                 if (nRigheSelezionate == 0)
                 {
-                    ClsException.GestException(enumErrore.INT_SELEZIONARE_UN_LOTTO, enumErrorType.Information);
+                    ClsException.GestException(enumErrore.INT_SELEZIONARE_UN_LOTTO, enumErrorType.INFORMAZIONE);
                     return;
                 }
                 else if (nRigheSelezionate > 1)
                 {
-                    ClsException.GestException(enumErrore.INT_SELEZIONARE_UNA_SOLA_RIGA, enumErrorType.Information);
+                    ClsException.GestException(enumErrore.INT_SELEZIONARE_UNA_SOLA_RIGA, enumErrorType.INFORMAZIONE);
                     return;
                 }
 
                 if (objlotto.Codice == null)
                 {
-                    ClsException.GestException(enumErrore.INT_INDICIPACCHETTI_IDENTIFICATIVO_DA_PROPIETA_INVALORIZZATA_OBBLIGATORIO, enumErrorType.Information);
+                    ClsException.GestException(enumErrore.INT_INDICIPACCHETTI_IDENTIFICATIVO_DA_PROPIETA_INVALORIZZATA_OBBLIGATORIO, enumErrorType.INFORMAZIONE);
                     return;
                 }
 
@@ -575,12 +540,12 @@ namespace TelerikWinFormGriglie
                 }
                 else
                 {
-                    ClsException.GestException(clsErrori.GetErrorDescription(enumErrore.INT_NO_IPDV_PER_L_ELEMENTO_SELEZIONATO), enumErrorType.Warning, "btnVisualizzaIPdV_Click");
+                    ClsException.GestException(clsErrori.GetErrorDescription(enumErrore.INT_NO_IPDV_PER_L_ELEMENTO_SELEZIONATO), enumErrorType.ATTENZIONE, "btnVisualizzaIPdV_Click");
                 }
             }
             catch (Exception ex)
             {
-                ClsException.GestException(enumErrore.BF_VISUALIZZA_FILE_LOCALE_ERRORE, enumErrorType.Warning, ex.ToString());
+                ClsException.GestException(enumErrore.BF_VISUALIZZA_FILE_LOCALE_ERRORE, enumErrorType.ATTENZIONE, ex.ToString());
             }
             finally
             {

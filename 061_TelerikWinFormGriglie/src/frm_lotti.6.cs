@@ -1,4 +1,3 @@
-using Lanveren.BusinessObject.Scanner;
 using Lanveren.BusinessObject.Utilities;
 using Lanveren.BusinessObject.Utilities.Utility;
 using Lanveren.BusinessObject.GestoreFramework;
@@ -9,16 +8,10 @@ using System.Text;
 using System.Windows.Forms;
 using Telerik.WinControls.UI;
 using Telerik.WinControls.UI.Docking;
-using Lanveren.BusinessFile.DocEasyWrapper;
 using System.IO;
-using VintaSoftConfiguration;
 using Environment = System.Environment;
 using Keys = System.Windows.Forms.Keys;
-using ZalvoLia.Entities;
 using ZalvoLia;
-using ZalvoLia.Enums.SIGI;
-using TelerikWinFormGriglie.PersonalizzazioniCliente.SYVENO;
-using TelerikWinFormGriglie.Template;
 using Button = System.Windows.Forms.Button;
 using ContextMenuStrip = System.Windows.Forms.ContextMenuStrip;
 using Encoding = System.Text.Encoding;
@@ -30,7 +23,6 @@ using MessageBoxOptions = System.Windows.Forms.MessageBoxOptions;
 using Path = System.IO.Path;
 using TabControl = System.Windows.Forms.TabControl;
 using Telerik.WinControls;
-using Lanveren.BusinessObject.Utilities.Zensarel;
 using Telerik.WinControls.RadForm;
 
 namespace TelerikWinFormGriglie
@@ -98,13 +90,13 @@ namespace TelerikWinFormGriglie
                     }
                     else
                     {
-                        ClsException.GestException(clsErrori.GetErrorDescription(enumErrore.BF812), enumErrorType.Warning, "btnViewIControlloPeriodico_Click");
+                        ClsException.GestException(clsErrori.GetErrorDescription(enumErrore.BF812), enumErrorType.ATTENZIONE, "btnViewIControlloPeriodico_Click");
                     }
                 }
             }
             catch
             {
-                ClsException.GestException(enumErrore.BF2176, enumErrorType.Warning);
+                ClsException.GestException(enumErrore.BF2176, enumErrorType.ATTENZIONE);
             }
             finally
             {
@@ -130,12 +122,12 @@ namespace TelerikWinFormGriglie
                 }
                 else
                 {
-                    ClsException.GestException(clsErrori.GetErrorDescription(enumErrore.BF812), enumErrorType.Warning, "btnIPdD_Click");
+                    ClsException.GestException(clsErrori.GetErrorDescription(enumErrore.BF812), enumErrorType.ATTENZIONE, "btnIPdD_Click");
                 }
             }
             catch (Exception ex)
             {
-                ClsException.GestException(enumErrore.BF2176, enumErrorType.Warning, ex.ToString());
+                ClsException.GestException(enumErrore.BF2176, enumErrorType.ATTENZIONE, ex.ToString());
             }
         }
 
@@ -161,7 +153,7 @@ namespace TelerikWinFormGriglie
                 }
                 if (Selezioni == 0)
                 {
-                    ClsException.GestException(enumErrore.BF712, enumErrorType.Informational);
+                    ClsException.GestException(enumErrore.BF712, enumErrorType.INFORMAZIONE);
                     return;
                 }
                 else
@@ -180,7 +172,7 @@ namespace TelerikWinFormGriglie
                         // harmless because the using block disposes the form as well.
                         if (!frmDigitalSignLogin.bChekFirmaDigitalSign)
                         {
-                            ClsException.GestException(enumErrore.BF1276, enumErrorType.Warning);
+                            ClsException.GestException(enumErrore.BF1276, enumErrorType.ATTENZIONE);
                             frmDigitalSignLogin.Dispose();
                             return;
                         }
@@ -195,7 +187,7 @@ namespace TelerikWinFormGriglie
                                 ClsASLottiTestata CurrentLotto = (ClsASLottiTestata)rw.DataBoundItem;
                                 if (CurrentLotto.Codice == null)
                                 {
-                                    ClsException.GestException(enumErrore.BF713, enumErrorType.Informational);
+                                    ClsException.GestException(enumErrore.BF713, enumErrorType.INFORMAZIONE);
                                     // A selected lot without Codice ends the whole run: results
                                     // gathered so far are not shown and the grid is not reloaded.
                                     return;
@@ -237,11 +229,11 @@ namespace TelerikWinFormGriglie
                         }
                         if (!string.IsNullOrEmpty(EsitoTestoControllo))
                         {
-                            ClsException.GestException(EsitoTestoControllo, enumErrorType.Warning, "btnVerificaIntegritaperiodica_Click");
+                            ClsException.GestException(EsitoTestoControllo, enumErrorType.ATTENZIONE, "btnVerificaIntegritaperiodica_Click");
                         }
                         else
                         {
-                            ClsException.GestException("Elaborazione Terminata", enumErrorType.Warning, "btnVerificaIntegritaperiodica_Click");
+                            ClsException.GestException("Elaborazione Terminata", enumErrorType.ATTENZIONE, "btnVerificaIntegritaperiodica_Click");
                         }
                         Cursor.Current = Cursors.Default;
                         ReloadGrid();
@@ -250,7 +242,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Warning, "btnVerificaIntegritaperiodica_Click");
+                ClsException.GestException(ex.ToString(), enumErrorType.ATTENZIONE, "btnVerificaIntegritaperiodica_Click");
             }
             finally
             {
@@ -274,59 +266,59 @@ namespace TelerikWinFormGriglie
             {
                 if (grdLottiGestione.MasterView.CurrentRow == null)
                 {
-                    ClsException.GestException(enumErrore.BF712, enumErrorType.Informational);
+                    ClsException.GestException(enumErrore.BF712, enumErrorType.INFORMAZIONE);
                     return;
                 }
                 ClsASLottiTestata lottoSelezionato = (ClsASLottiTestata)grdLottiGestione.MasterView.CurrentRow.DataBoundItem;
                 if (lottoSelezionato == null)
                 {
-                    ClsException.GestException(enumErrore.BF712, enumErrorType.Informational);
+                    ClsException.GestException(enumErrore.BF712, enumErrorType.INFORMAZIONE);
                     return;
                 }
                 if (lottoSelezionato.Codice == null)
                 {
-                    ClsException.GestException(enumErrore.BF713, enumErrorType.Informational);
+                    ClsException.GestException(enumErrore.BF713, enumErrorType.INFORMAZIONE);
                     return;
                 }
                 lottoSelezionato.senderPerGestore = this;
                 TestaTipoDocumento tipoDocumentoDelLotto = TestaTipoDocumento.GetByPk(lottoSelezionato.TipoDocumento.Value);
                 if (TestaTipoDocumento.GetflgFenberia(tipoDocumentoDelLotto.Codice) == false)
                 {
-                    ClsException.GestException(enumErrore.BF59, enumErrorType.Informational, lottoSelezionato.CodDescrittivo);
+                    ClsException.GestException(enumErrore.BF59, enumErrorType.INFORMAZIONE, lottoSelezionato.CodDescrittivo);
                     return;
                 }
                 if (lottoSelezionato.Stato != "C")
                 {
-                    ClsException.GestException(enumErrore.BF949, enumErrorType.Informational);
+                    ClsException.GestException(enumErrore.BF949, enumErrorType.INFORMAZIONE);
                     return;
                 }
                 List<Documento> lstDocumenti = new List<Documento>();
                 lstDocumenti = ClsASLottiTestata.GetDocumentiPerLotto(lottoSelezionato.Codice.Value);
                 if (lstDocumenti == null)
                 {
-                    ClsException.GestException(enumErrore.BF1756, enumErrorType.Informational);
+                    ClsException.GestException(enumErrore.BF1756, enumErrorType.INFORMAZIONE);
                     return;
                 }
                 else if (lstDocumenti.Count == 0)
                 {
-                    ClsException.GestException(enumErrore.BF1756, enumErrorType.Informational);
+                    ClsException.GestException(enumErrore.BF1756, enumErrorType.INFORMAZIONE);
                     return;
                 }
                 if (string.IsNullOrEmpty(lottoSelezionato.CodiceAnagraficaDittaZalveNix))
                 {
-                    ClsException.GestException(enumErrore.BF635, enumErrorType.Informational, lottoSelezionato.CodDescrittivo);
+                    ClsException.GestException(enumErrore.BF635, enumErrorType.INFORMAZIONE, lottoSelezionato.CodDescrittivo);
                     return;
                 }
                 // A lot that already has a service state has been sent already and is not exported
                 // again.
                 if (!string.IsNullOrEmpty(ClsASLottiTestata.GetStatoFenberia(lottoSelezionato.Codice)))
                 {
-                    ClsException.GestException(enumErrore.BF885, enumErrorType.Informational, lottoSelezionato.CodDescrittivo);
+                    ClsException.GestException(enumErrore.BF885, enumErrorType.INFORMAZIONE, lottoSelezionato.CodDescrittivo);
                     return;
                 }
                 if (ClsFE_Parametri.GetByPk(lottoSelezionato.CodiceAnagraficaDittaZalveNix) == null)
                 {
-                    ClsException.GestException(enumErrore.BF1045, enumErrorType.Informational);
+                    ClsException.GestException(enumErrore.BF1045, enumErrorType.INFORMAZIONE);
                     return;
 
                 }
@@ -352,11 +344,11 @@ namespace TelerikWinFormGriglie
                     Cls_Pers_HH_Parametri_Fenberia.Fenberia_InvioDocumenti(lstDocumenti, tipoDocumentoDelLotto, bAllegaDatiRDV, Path, lottoSelezionato.CodiceAnagraficaDittaZalveNix, lottoSelezionato.CodDescrittivo, ref ris, ref err, ref lottototali);
                     if (string.IsNullOrEmpty(err))
                     {
-                        ClsException.GestException(enumErrore.BF1831, enumErrorType.Informational);
+                        ClsException.GestException(enumErrore.BF1831, enumErrorType.INFORMAZIONE);
                     }
                     else
                     {
-                        ClsException.GestException(err, enumErrorType.Warning, "EsportaPdV_Zip");
+                        ClsException.GestException(err, enumErrorType.ATTENZIONE, "EsportaPdV_Zip");
                     }
                     // Clearing FiltroCodLotti after the export drops any lot filter currently
                     // applied.
@@ -365,7 +357,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Warning, "EsportaPdV_Zip");
+                ClsException.GestException(ex.ToString(), enumErrorType.ATTENZIONE, "EsportaPdV_Zip");
             }
             finally
             {
@@ -440,12 +432,12 @@ namespace TelerikWinFormGriglie
             {
                 if (oLottoCorrente == null)
                 {
-                    ClsException.GestException(enumErrore.BF712, enumErrorType.Informational);
+                    ClsException.GestException(enumErrore.BF712, enumErrorType.INFORMAZIONE);
                     return false;
                 }
                 if (oLottoCorrente.Codice == null)
                 {
-                    ClsException.GestException(enumErrore.BF713, enumErrorType.Informational);
+                    ClsException.GestException(enumErrore.BF713, enumErrorType.INFORMAZIONE);
                     return false;
                 }
 
@@ -454,31 +446,31 @@ namespace TelerikWinFormGriglie
                 TestaTipoDocumento tipoDocumentoDelLotto = TestaTipoDocumento.GetByPk(oLottoCorrente.TipoDocumento.Value);
                 if (TestaTipoDocumento.GetflgFenberia(tipoDocumentoDelLotto.Codice) == false)
                 {
-                    ClsException.GestException(enumErrore.BF59, enumErrorType.Informational);
+                    ClsException.GestException(enumErrore.BF59, enumErrorType.INFORMAZIONE);
                     return false;
                 }
 
                 if (oLottoCorrente.Stato != "C")
                 {
-                    ClsException.GestException(enumErrore.BF2171, enumErrorType.Informational);
+                    ClsException.GestException(enumErrore.BF2171, enumErrorType.INFORMAZIONE);
                     return false;
                 }
                 List<Documento> lstDocumenti = new List<Documento>();
                 lstDocumenti = ClsASLottiTestata.GetDocumentiPerLotto(oLottoCorrente.Codice.Value);
                 if (lstDocumenti == null)
                 {
-                    ClsException.GestException(enumErrore.BF1756, enumErrorType.Informational);
+                    ClsException.GestException(enumErrore.BF1756, enumErrorType.INFORMAZIONE);
                     return false;
                 }
                 else if (lstDocumenti.Count == 0)
                 {
-                    ClsException.GestException(enumErrore.BF1756, enumErrorType.Informational);
+                    ClsException.GestException(enumErrore.BF1756, enumErrorType.INFORMAZIONE);
                     return false;
                 }
 
                 if (string.IsNullOrEmpty(oLottoCorrente.CodiceAnagraficaDittaZalveNix))
                 {
-                    ClsException.GestException(enumErrore.BF635, enumErrorType.Informational);
+                    ClsException.GestException(enumErrore.BF635, enumErrorType.INFORMAZIONE);
                     return false;
                 }
                 // An empty stored state means the lot has never been sent to the service, so there
@@ -486,19 +478,19 @@ namespace TelerikWinFormGriglie
                 // check.
                 if (ClsASLottiTestata.GetStatoFenberia(oLottoCorrente.Codice) == "")
                 {
-                    ClsException.GestException(enumErrore.BF2301, enumErrorType.Informational);
+                    ClsException.GestException(enumErrore.BF2301, enumErrorType.INFORMAZIONE);
                     return false;
                 }
                 if (ClsFE_Parametri.GetByPk(oLottoCorrente.CodiceAnagraficaDittaZalveNix) == null)
                 {
-                    ClsException.GestException(enumErrore.BF1045, enumErrorType.Informational);
+                    ClsException.GestException(enumErrore.BF1045, enumErrorType.INFORMAZIONE);
                     return false;
                 }
                 // Both the service user and the password must be configured for the company before
                 // the service is contacted.
                 if (string.IsNullOrEmpty(ClsFE_Parametri.GetuserFenberia(oLottoCorrente.CodiceAnagraficaDittaZalveNix)) || string.IsNullOrEmpty(ClsFE_Parametri.GetpasswordFenberia(oLottoCorrente.CodiceAnagraficaDittaZalveNix)))
                 {
-                    ClsException.GestException(enumErrore.BF1045, enumErrorType.Informational);
+                    ClsException.GestException(enumErrore.BF1045, enumErrorType.INFORMAZIONE);
                     return false;
                 }
 
@@ -566,7 +558,7 @@ namespace TelerikWinFormGriglie
                             obj = Cls_Pers_HH_Parametri_Fenberia.Fenberia_GetRdV(id_pdv, codice_fe_dittaGenerataInformatica);
                             if (obj == null || obj.Risultato == null || obj.Risultato.RdV == null)
                             {
-                                ClsException.GestException("Errore", enumErrorType.Warning, "AggiornaStatoFenberia");
+                                ClsException.GestException("Errore", enumErrorType.ATTENZIONE, "AggiornaStatoFenberia");
 
                             }
                             else
@@ -594,7 +586,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Warning, "AggiornaStatoFenberia");
+                ClsException.GestException(ex.ToString(), enumErrorType.ATTENZIONE, "AggiornaStatoFenberia");
                 Cursor.Current = Cursors.Default;
                 return false;
             }

@@ -12,9 +12,6 @@ using Telerik.WinControls.RadDock;
 using Telerik.WinControls.UI;
 using Lanveren.BusinessObject.Utilities;
 using Telerik.WinControls;
-using GestoreActaSignWeb;
-using DocEasyConverter;
-using BNHHNTSP;
 namespace TelerikWinFormGriglie
 {
     public partial class frm_lotti : VELTADEX_RadForm
@@ -130,11 +127,11 @@ namespace TelerikWinFormGriglie
                     if (rtCodice > 0 && idPacchettoFenberia != 0)
                     {
                         ClsASLottiTestata.UpdateStatoFenberiaIniziale(idPacchettoFenberia, "INVIATO", lotto.Codice);
-                        ClsException.GestException(Utility.enumErrore.PdV_FenberiaInvioOK, Utility.enumErrorType.Informazione, rtCodice.ToString());
+                        ClsException.GestException(Utility.enumErrore.PdV_FenberiaInvioOK, Utility.enumErrorType.INFORMAZIONE, rtCodice.ToString());
                     }
                 }
                 else
-                    ClsException.GestException(erroreInvio, Utility.enumErrorType.Errore, "InvioDocumentiFenberia");
+                    ClsException.GestException(erroreInvio, Utility.enumErrorType.ERRORE, "InvioDocumentiFenberia");
                 #endregion
 
                 // Cleared after every completed attempt, whatever the result, but not on the early
@@ -143,7 +140,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), Utility.enumErrorType.Errore, "InvioDocumentiFenberia");
+                ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "InvioDocumentiFenberia");
             }
             finally
             {
@@ -199,13 +196,13 @@ namespace TelerikWinFormGriglie
                 TestaTipoDocumento testa_TipoDocumento = TestaTipoDocumento.GetByPk((int)lotto.TipoDocumento);
                 if (!testa_TipoDocumento.flgArancia)
                 {
-                    ClsException.GestException(Utility.enumErrore.PdV_ArancNoAbilitati, Utility.enumErrorType.Default, lotto.CodDescrittivo);
+                    ClsException.GestException(Utility.enumErrore.PdV_ArancNoAbilitati, Utility.enumErrorType.ERRORE, lotto.CodDescrittivo);
                     return;
                 }
 
                 if (lotto.Stato != "C")
                 {
-                    ClsException.GestException(Utility.enumErrore.lotto_nonChiuso, Utility.enumErrorType.Default, lotto.CodDescrittivo);
+                    ClsException.GestException(Utility.enumErrore.lotto_nonChiuso, Utility.enumErrorType.ERRORE, lotto.CodDescrittivo);
                     return;
                 }
 
@@ -235,7 +232,7 @@ namespace TelerikWinFormGriglie
                 {
                     if (lotto.StatoArancia == "INVIATO" || lotto.StatoArancia == "ARCHIVIATO" || lotto.StatoArancia == "ATTESA")
                     {
-                        ClsException.GestException(Utility.enumErrore.Arancia_statoPdV, Utility.enumErrorType.Default, lotto.CodDescrittivo);
+                        ClsException.GestException(Utility.enumErrore.Arancia_statoPdV, Utility.enumErrorType.ERRORE, lotto.CodDescrittivo);
                         return;
                     }
                 }
@@ -278,19 +275,19 @@ namespace TelerikWinFormGriglie
                         lotto.Update();
                         #endregion
 
-                        ClsException.GestException(Utility.enumErrore.PdV_ArancInvioOK, Utility.enumErrorType.Default, lotto.CodDescrittivo, rtCodice.ToString());
+                        ClsException.GestException(Utility.enumErrore.PdV_ArancInvioOK, Utility.enumErrorType.ERRORE, lotto.CodDescrittivo, rtCodice.ToString());
                         isProcedi = true;
                     }
                 }
                 else
-                    ClsException.GestException(erroreInvio, Utility.enumErrorType.Errore, "InvioDocumentiArancia");
+                    ClsException.GestException(erroreInvio, Utility.enumErrorType.ERRORE, "InvioDocumentiArancia");
                 #endregion
 
                 FiltroCodLotti = null;
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), Utility.enumErrorType.Errore, "InvioDocumentiArancia");
+                ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "InvioDocumentiArancia");
             }
             finally
             {
@@ -445,13 +442,13 @@ namespace TelerikWinFormGriglie
                         ClsException.GestException(Utility.enumErrore.FE_ZipOK);
                     }
                     else
-                        ClsException.GestException(erroreInvio, Utility.enumErrorType.Errore, "EsportaPdV_ZipArancia");
+                        ClsException.GestException(erroreInvio, Utility.enumErrorType.ERRORE, "EsportaPdV_ZipArancia");
                     FiltroCodLotti = null;
                 }
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), Utility.enumErrorType.Errore, "EsportaPdV_ZipArancia");
+                ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "EsportaPdV_ZipArancia");
             }
             finally
             {
@@ -516,7 +513,7 @@ namespace TelerikWinFormGriglie
                 if (errori.Count > 0)
                 {
                     ClsException.TipoMessaggio = Utility.ClsStrutture.enumMessaggeType.Conferma;
-                    ClsException.GestException(string.Join(Environment.NewLine, errori.Select(x => x.Descrizione.ToString()).ToArray()), Utility.enumErrorType.Default, "ElaboraLottiSelezionatiArancia");
+                    ClsException.GestException(string.Join(Environment.NewLine, errori.Select(x => x.Descrizione.ToString()).ToArray()), Utility.enumErrorType.ERRORE, "ElaboraLottiSelezionatiArancia");
                 }
             }
         }

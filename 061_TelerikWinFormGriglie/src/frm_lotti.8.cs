@@ -9,18 +9,11 @@ using Lanveren.BusinessObject.GestoreFramework;
 
 
 
-using Lanveren.BusinessObject.GestioneLib;
-using Lanveren.BusinessObject.GestioneUtenti;
-using Lanveren.BusinessObject.SupportObjects.Framework;
-using Lanveren.BusinessObject.GestoreBF;
-using Lanveren.BusinessObject.GestoreUtenti;
 
 
 
 
 
-using BF_Libreria = Lanveren.BusinessObject.GestioneLib;
-using BF_Utenti = Lanveren.BusinessObject.GestioneUtenti;
 using Lanveren.BusinessObject.Utilities.Utility;
 using Lanveren.BusinessObject.Utilities;
 
@@ -43,12 +36,12 @@ namespace TelerikWinFormGriglie
 
                 if (oLottoCorrente == null)
                 {
-                    ClsException.GestException(enumErrore.ERR_GENERICO_GENERALE, enumErrorType.Exclamation);
+                    ClsException.GestException(enumErrore.ERR_GENERICO_GENERALE, enumErrorType.ATTENZIONE);
                     return false;
                 }
                 if (oLottoCorrente.Codice == null)
                 {
-                    ClsException.GestException(enumErrore.ERR_GENERICO_GENERALE_Lotto_non_trovato, enumErrorType.Exclamation);
+                    ClsException.GestException(enumErrore.ERR_GENERICO_GENERALE_Lotto_non_trovato, enumErrorType.ATTENZIONE);
                     return false;
                 }
                 oLottoCorrente.senderPerGestore = this;
@@ -63,7 +56,7 @@ namespace TelerikWinFormGriglie
                 var tipodocumento = TestaTipoDocumento.GetByPk(oLottoCorrente.TipoDocumento.Value);
                 if (!tipodocumento.flgArancia)
                 {
-                    ClsException.GestException(enumErrore.ERR_GENERICO_GENERALE_TipoDocumento_non_archiviabile_In_Arancia, enumErrorType.Exclamation);
+                    ClsException.GestException(enumErrore.ERR_GENERICO_GENERALE_TipoDocumento_non_archiviabile_In_Arancia, enumErrorType.ATTENZIONE);
                     return false;
                 }
                 #endregion
@@ -72,7 +65,7 @@ namespace TelerikWinFormGriglie
                 // Only closed batches ("C") have a deposit package to query.
                 if (oLottoCorrente.Stato != "C")
                 {
-                    ClsException.GestException(enumErrore.ERR_GENERICO_GENERALE_Invio_Possibile_Solo_A_Lotti_Chiusi, enumErrorType.Exclamation);
+                    ClsException.GestException(enumErrore.ERR_GENERICO_GENERALE_Invio_Possibile_Solo_A_Lotti_Chiusi, enumErrorType.ATTENZIONE);
                     return false;
                 }
                 #endregion controllo che il lotto sia chiuso
@@ -84,12 +77,12 @@ namespace TelerikWinFormGriglie
                 // A null list and an empty list give the same message.
                 if (dtDocs == null)
                 {
-                    ClsException.GestException(enumErrore.ERR_GENERICO_GENERALE_Attenzione_Nessun_Documento_Caricato_Nel_Lotto, enumErrorType.Exclamation);
+                    ClsException.GestException(enumErrore.ERR_GENERICO_GENERALE_Attenzione_Nessun_Documento_Caricato_Nel_Lotto, enumErrorType.ATTENZIONE);
                     return false;
                 }
                 if (dtDocs.Count == 0)
                 {
-                    ClsException.GestException(enumErrore.ERR_GENERICO_GENERALE_Attenzione_Nessun_Documento_Caricato_Nel_Lotto, enumErrorType.Exclamation);
+                    ClsException.GestException(enumErrore.ERR_GENERICO_GENERALE_Attenzione_Nessun_Documento_Caricato_Nel_Lotto, enumErrorType.ATTENZIONE);
                     return false;
                 }
                 #endregion controllo che i documenti ci siano
@@ -97,18 +90,18 @@ namespace TelerikWinFormGriglie
                 #region controllo che i parametri del lotto siano sufficienti x archiviare
                 if (string.IsNullOrEmpty(oLottoCorrente.CodiceAnagraficaDittaZalveNix))
                 {
-                    ClsException.GestException(enumErrore.ERR_GENERICO_GENERALE_Non_Presente_Codice_Anagraf_Ditta_Arancia, enumErrorType.Exclamation);
+                    ClsException.GestException(enumErrore.ERR_GENERICO_GENERALE_Non_Presente_Codice_Anagraf_Ditta_Arancia, enumErrorType.ATTENZIONE);
                     return false;
                 }
                 if (string.IsNullOrEmpty(oLottoCorrente.NomePacchettoVersamentoArancia))
                 {
-                    ClsException.GestException(enumErrore.ERR_GENERICO_GENERALE_Lotto_Senza_Nome_PDV, enumErrorType.Exclamation);
+                    ClsException.GestException(enumErrore.ERR_GENERICO_GENERALE_Lotto_Senza_Nome_PDV, enumErrorType.ATTENZIONE);
                     return false;
                 }
                 // The company code must match a parameter record before the service is called.
                 if (ClsFE_Parametri.GetByPk(oLottoCorrente.CodiceAnagraficaDittaZalveNix) == null)
                 {
-                    ClsException.GestException(enumErrore.ERR_GENERICO_GENERALE_Parametri_Arancia_Non_Presenti, enumErrorType.Exclamation);
+                    ClsException.GestException(enumErrore.ERR_GENERICO_GENERALE_Parametri_Arancia_Non_Presenti, enumErrorType.ATTENZIONE);
                     return false;
                 }
                 #endregion
@@ -153,7 +146,7 @@ namespace TelerikWinFormGriglie
 
                         if (oRetInfoLotto == null || Stato.Equals("error"))
                         {
-                            ClsException.GestException("Errore", enumErrorType.Critical, "AggiornaStatoArancia");
+                            ClsException.GestException("Errore", enumErrorType.ERRORE, "AggiornaStatoArancia");
                             return false;
                         }
 
@@ -196,7 +189,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Critical, "AggiornaStatoArancia");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "AggiornaStatoArancia");
                 Cursor.Current = Cursors.Default;
                 return false;
             }

@@ -195,7 +195,7 @@ public partial class frm_lotti : Lanveren.BusinessObject.Utilities.VELTADEX_RadF
 			}
 			catch (Exception ex)
 			{
-				Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.NotificaErrore, ".ctor");
+				Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, ".ctor");
 			}
 		}
 
@@ -228,7 +228,7 @@ public partial class frm_lotti : Lanveren.BusinessObject.Utilities.VELTADEX_RadF
 			}
 			catch (Exception ex)
 			{
-				Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.NotificaErrore, ".ctor");
+				Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, ".ctor");
 			}
 		}
 
@@ -308,7 +308,7 @@ public partial class frm_lotti : Lanveren.BusinessObject.Utilities.VELTADEX_RadF
 			}
 			catch (Exception ex)
 			{
-				Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.Critico, "frm_lotti_Load");
+				Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, "frm_lotti_Load");
 			}
 		}
 
@@ -342,7 +342,7 @@ public partial class frm_lotti : Lanveren.BusinessObject.Utilities.VELTADEX_RadF
 			}
 			catch (Exception ex)
 			{
-				Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.Critico, "frm_lotti_FormClosed");
+				Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, "frm_lotti_FormClosed");
 			}
 			finally
 			{
@@ -562,7 +562,7 @@ public partial class frm_lotti : Lanveren.BusinessObject.Utilities.VELTADEX_RadF
 			}
 			catch (Exception ex)
 			{
-				Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(),Lanveren.BusinessObject.Utilities.Utility.enumErrorType.NotificaErrore, "InitializeDesignComponent");
+				Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(),Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, "InitializeDesignComponent");
 			}
 			finally
 			{

@@ -2,11 +2,9 @@ using System;
 using System.ComponentModel;
 using System.Drawing;
 using System.Windows.Forms;
-using Lanveren.BusinessObject.GestoreBF;
 using Lanveren.BusinessObject.Utilities;
 using Lanveren.BusinessObject.Utilities.Utility;
 using Telerik.WinControls.UI;
-using TelerikWinFormGriglie.Properties;
 using Lanveren.BusinessObject.GestoreFramework;
 
 namespace TelerikWinFormGriglie
@@ -39,7 +37,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.CriticalWarning, ".ctor");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, ".ctor");
             }
         }
         
@@ -55,7 +53,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.CriticalWarning, "InitializeDesignComponent");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "InitializeDesignComponent");
             }
             finally
             {
@@ -68,7 +66,7 @@ namespace TelerikWinFormGriglie
             {
                 if(String.IsNullOrEmpty(this.txtCodice.Text))
                 {
-                    ClsException.GestException(enumErrore.ERR335, enumErrorType.Warning);
+                    ClsException.GestException(enumErrore.ERR335, enumErrorType.ATTENZIONE);
                     return;
                 }
                 // The lookup and the stored value both use the trimmed text, so the duplicate
@@ -76,7 +74,7 @@ namespace TelerikWinFormGriglie
                 if(ClsASZalveNixAnagrafiDitte.GetByPk(this.txtCodice.Text.Trim()) != null)
                 {
                     // The dialog stays open after a warning so the code can be corrected.
-                    ClsException.GestException(enumErrore.ERR2036, enumErrorType.Warning);
+                    ClsException.GestException(enumErrore.ERR2036, enumErrorType.ATTENZIONE);
                     return;
                 }
                 this.CodiceNew = this.txtCodice.Text.Trim();
@@ -84,7 +82,7 @@ namespace TelerikWinFormGriglie
             }
             catch(Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.CriticalWarning, "btnConferma_Click");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "btnConferma_Click");
             }
         }
         private void btnAnnulla_Click(object sender, EventArgs e)

@@ -5,7 +5,6 @@ using Telerik.WinControls.UI;
 using Lanveren.BusinessObject.Utilities;
 using Lanveren.BusinessObject.GestoreFramework;
 using Lanveren.BusinessObject.Utilities.Utility;
-using Lanveren.BusinessObject.Utilities.Utility.Coll;
 
 namespace TelerikWinFormGriglie.ArchiviazioneSostitutiva
 {

@@ -5,7 +5,6 @@ using Telerik.WinControls.UI;
 using Lanveren.BusinessObject.Utilities;
 using Lanveren.BusinessObject.GestoreFramework;
 using Lanveren.BusinessObject.Utilities.Utility;
-using Lanveren.BusinessObject.Utilities.Utility.Coll;
 
 namespace TelerikWinFormGriglie.ArchiviazioneSostitutiva
 {
@@ -53,7 +52,7 @@ namespace TelerikWinFormGriglie.ArchiviazioneSostitutiva
 			}
 			catch (Exception ex)
 			{
-				ClsException.GestException(ex.ToString(), enumErrorType.TECHNICAL_ERROR, "InitializeDesignComponent");
+				ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "InitializeDesignComponent");
 			}
 			finally
 			{

@@ -4,7 +4,6 @@ using System.Windows.Forms;
 using Lanveren.BusinessObject.Utilities;
 using Lanveren.BusinessObject.GestoreFramework;
 using Lanveren.BusinessObject.Utilities.Utility;
-using Lanveren.BusinessObject.Utilities.Utility.Coll;
 
 namespace TelerikWinFormGriglie.Fascicoli
 {

@@ -7,7 +7,7 @@ using System.Collections.Generic;
 using System.ComponentModel;
 using System.Drawing;
 using System.Windows.Forms;
-using Lanveren.BusinessFile.GestoreFiles;
+using Lanveren.BusinessObject.GestoreFiles;
 using Telerik.WinControls.UI;
 using Telerik.WinControls.Data;
 using System.Reflection;
@@ -35,7 +35,7 @@ namespace TelerikWinFormGriglie.Fascicoli
             string szMsgErrore = "";
             if (!ClsUtilityVisualizzatore.RegistrazioneVintaSoft(out szMsgErrore))
             {
-                Utility.ClsException.GestException(szMsgErrore, enumErrorType.Errore, ".ctor");
+                Utility.ClsException.GestException(szMsgErrore, enumErrorType.ERRORE, ".ctor");
                 return;
             }
             
@@ -365,7 +365,7 @@ namespace TelerikWinFormGriglie.Fascicoli
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Errore, "InitializeDesignComponent");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "InitializeDesignComponent");
             }
             finally
             {
@@ -1226,7 +1226,7 @@ namespace TelerikWinFormGriglie.Fascicoli
 					if (ClsMessaggioCustom.showOptionSiNo(enumErrore.AvvertenzaEliminazioneNuovoFasciolo, fascicoloCorrente.Descrizione) == DialogResultBF.Yes)
 					{
 						fascicoloCorrente.Delete();
-						ClsException.GestException(enumErrore.FascicoloEliminato, enumErrorType.Info);
+						ClsException.GestException(enumErrore.FascicoloEliminato, enumErrorType.INFORMAZIONE);
 					}
 					else
 					{
@@ -1235,7 +1235,7 @@ namespace TelerikWinFormGriglie.Fascicoli
 				}
 				catch
 				{
-					ClsException.GestException(enumErrore.NessunFascicoloSelezionato, enumErrorType.Errore);
+					ClsException.GestException(enumErrore.NessunFascicoloSelezionato, enumErrorType.ERRORE);
 				}
 			}
 			ResetFascicolo();
@@ -1277,7 +1277,7 @@ namespace TelerikWinFormGriglie.Fascicoli
 								//Devo inserire attività ed attività Iniziali
 								if (!ClsWF_Attivita_Funzionalita.GeneraPrimaAttivita(fascicoloCorrente.idWorkFlow.Value, fascicoloCorrente.Codice.Value, ref szMessaggio))
 								{
-									ClsException.GestException(szMessaggio, enumErrorType.Errore, System.Reflection.MethodInfo.GetCurrentMethod().Name);
+									ClsException.GestException(szMessaggio, enumErrorType.ERRORE, System.Reflection.MethodInfo.GetCurrentMethod().Name);
 								}
 								ddlWF.Enabled = false;
 							}
@@ -1285,7 +1285,7 @@ namespace TelerikWinFormGriglie.Fascicoli
 							if (fascicoloCorrente.Update() > 0)
 							{
 								//messaggio
-								ClsException.GestException(enumErrore.FascicoloSalvato, enumErrorType.Info);
+								ClsException.GestException(enumErrore.FascicoloSalvato, enumErrorType.INFORMAZIONE);
 							}
 						}
 						else
@@ -1325,23 +1325,23 @@ namespace TelerikWinFormGriglie.Fascicoli
 							// After an insert the form returns to a blank new fascicolo. After an
 							// update it keeps showing the saved record.
 							ResetFascicolo();
-							ClsException.GestException(enumErrore.FascicoloAggiunto, enumErrorType.Info);
+							ClsException.GestException(enumErrore.FascicoloAggiunto, enumErrorType.INFORMAZIONE);
 						}
 					}
 					catch (Exception exc)
 					{
-						ClsException.GestException(enumErrore.errFascicoliSalva, enumErrorType.Errore, exc.ToString());
+						ClsException.GestException(enumErrore.errFascicoliSalva, enumErrorType.ERRORE, exc.ToString());
 					}
 				}
 				else
 				{
-					ClsException.GestException(szMessaggio, enumErrorType.Errore, "btnSalvaRiga_Click");
+					ClsException.GestException(szMessaggio, enumErrorType.ERRORE, "btnSalvaRiga_Click");
 				}
 
 			}
 			catch (Exception ex)
 			{
-				ClsException.GestException(ex.ToString(), enumErrorType.Errore, "btnSalvaRiga_Click");
+				ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "btnSalvaRiga_Click");
 			}
 			finally
 			{
@@ -1361,7 +1361,7 @@ namespace TelerikWinFormGriglie.Fascicoli
 			}
 			catch (Exception ex)
 			{
-				ClsException.GestException(ex.ToString(), enumErrorType.Errore, "btnNuovaRiga_Click");
+				ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "btnNuovaRiga_Click");
 			}
 			finally
 			{
@@ -1438,10 +1438,10 @@ namespace TelerikWinFormGriglie.Fascicoli
 					}
 				}
 				else
-					ClsException.GestException(enumErrore.NoFileDaStampare, enumErrorType.Warning);
+					ClsException.GestException(enumErrore.NoFileDaStampare, enumErrorType.ATTENZIONE);
 			}
 			else
-				ClsException.GestException(enumErrore.SelezFasSource, enumErrorType.Info);
+				ClsException.GestException(enumErrore.SelezFasSource, enumErrorType.INFORMAZIONE);
 		}
 		#endregion
 
@@ -1514,7 +1514,7 @@ namespace TelerikWinFormGriglie.Fascicoli
 			}
 			catch (Exception ex)
 			{
-				ClsException.GestException(ex.ToString(), enumErrorType.Errore, "btnRicerca_Click");
+				ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "btnRicerca_Click");
 			}
 			finally
 			{
@@ -1552,7 +1552,7 @@ namespace TelerikWinFormGriglie.Fascicoli
 					// ControlliPreliminariZip and the parameters form.
 					if (corpiFas == null)
 					{
-						ClsException.GestException(enumErrore.FascicoloVuotoNoDataInserimento, enumErrorType.Warning);
+						ClsException.GestException(enumErrore.FascicoloVuotoNoDataInserimento, enumErrorType.ATTENZIONE);
 						return;
 					}
 
@@ -1579,19 +1579,19 @@ namespace TelerikWinFormGriglie.Fascicoli
 					}
 					else
 					{
-						ClsException.GestException(_szMessaggioTemp, enumErrorType.Info, "btnCreaZip_Click");
+						ClsException.GestException(_szMessaggioTemp, enumErrorType.INFORMAZIONE, "btnCreaZip_Click");
 						return;
 					}
 
 				}
 				else
 				{
-					ClsException.GestException(enumErrore.NoFascicoloSelezionato, enumErrorType.Info);
+					ClsException.GestException(enumErrore.NoFascicoloSelezionato, enumErrorType.INFORMAZIONE);
 				}
 			}
 			catch (System.Exception ex)
 			{
-				ClsException.GestException("Si è verificata la seguente eccezione nella routine di avvio processo per creazione file zip. Err: " + ex.Message, enumErrorType.Info, "btnCreaZip_Click");
+				ClsException.GestException("Si è verificata la seguente eccezione nella routine di avvio processo per creazione file zip. Err: " + ex.Message, enumErrorType.INFORMAZIONE, "btnCreaZip_Click");
 			}
 
 		}
@@ -1621,7 +1621,7 @@ namespace TelerikWinFormGriglie.Fascicoli
 			}
 			else
 			{
-				ClsException.GestException(enumErrore.NoFascicoloSelezionato, enumErrorType.Warning);
+				ClsException.GestException(enumErrore.NoFascicoloSelezionato, enumErrorType.ATTENZIONE);
 			}
 		}
 		/// <summary>
@@ -1771,11 +1771,11 @@ namespace TelerikWinFormGriglie.Fascicoli
 			}
 			catch (Vintasoft.Imaging.Codecs.ImageFiles.Tiff.TiffFileException ex)
 			{
-				Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.Message, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.Warning, "GetPrintingImage");
+				Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.Message, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ATTENZIONE, "GetPrintingImage");
 			}
 			catch (Vintasoft.Imaging.ImageProcessing.ImageProcessingException ex)
 			{
-				Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.Message, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.Warning, "GetPrintingImage");
+				Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.Message, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ATTENZIONE, "GetPrintingImage");
 			}
 			return null;
 			

@@ -144,7 +144,7 @@ namespace TelerikWinFormGriglie.FatturaElettronica
             }
             catch (Exception exception)
             {
-                ClsException.GestException(exception.ToString(), enumErrorType.Error, "InitializeDesignComponent");
+                ClsException.GestException(exception.ToString(), enumErrorType.ERRORE, "InitializeDesignComponent");
             }
             finally
             {

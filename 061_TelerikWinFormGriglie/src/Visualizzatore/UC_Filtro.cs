@@ -972,7 +972,7 @@ namespace TelerikWinFormGriglie.Visualizzatore
 					// warning is shown.
 					if (((Telerik.WinControls.UI.RadDropDownList)panel.Controls[strCmb]).SelectedValue == null)
 					{
-						BusinessObject.Utilities.Utility.ClsException.GestException(BusinessObject.Utilities.Utility.enumErrore.ENUM_INSERIRE_ALMENO_UN_CRITERIO, BusinessObject.Utilities.Utility.enumErrorType.WARNING);
+						BusinessObject.Utilities.Utility.ClsException.GestException(BusinessObject.Utilities.Utility.enumErrore.ENUM_INSERIRE_ALMENO_UN_CRITERIO, BusinessObject.Utilities.Utility.enumErrorType.ATTENZIONE);
 						return;
 					}
 				}
