@@ -22,7 +22,14 @@ namespace Telerik.WinControls.UI.Docking
   {
     public DockWindow() { host = new RadHost(() => new RadPanelElement()); }
     public DockWindow(string text) : this() { Text = text; }
-    public DockState DockState { get; set; }
+    DockState dockState;
+    internal DockTabStrip Home;
+    /// <summary>Hidden takes the window's tab away (its strip goes when it has none left); the other states show it docked.</summary>
+    public DockState DockState
+    {
+      get { return dockState; }
+      set { if (dockState == value) return; PreviousDockState = dockState; dockState = value; Home?.UpdateWindow(this); }
+    }
     public DockState PreviousDockState { get; set; }
     public virtual DockType DockType { get { return DockType.ToolWindow; } }
     public DockWindowCloseAction CloseAction { get; set; }
@@ -79,9 +86,20 @@ namespace Telerik.WinControls.UI.Docking
     internal void Add(DockWindow w)
     {
       TabPage p = new TabPage(w.Text) { Name = w.Name };
-      w.Dock = DockStyle.Fill; p.Controls.Add(w); Tabs.TabPages.Add(p);
+      w.Dock = DockStyle.Fill; p.Controls.Add(w); w.Home = this;
+      if (w.DockState != DockState.Hidden) Tabs.TabPages.Add(p);
+      Visible = Tabs.TabCount > 0 || this is DocumentTabStrip;
     }
-    internal bool Remove(DockWindow w) { TabPage p = w.Parent as TabPage; if (p == null || p.Parent != Tabs) return false; Tabs.TabPages.Remove(p); p.Controls.Remove(w); return true; }
+    internal void UpdateWindow(DockWindow w)
+    {
+      TabPage p = w.Parent as TabPage;
+      if (p == null) return;
+      bool shown = p.Parent == Tabs;
+      if (w.DockState == DockState.Hidden && shown) Tabs.TabPages.Remove(p);
+      else if (w.DockState != DockState.Hidden && !shown) { Tabs.TabPages.Add(p); Tabs.SelectedTab = p; }
+      Visible = Tabs.TabCount > 0 || this is DocumentTabStrip;
+    }
+    internal bool Remove(DockWindow w) { TabPage p = w.Parent as TabPage; if (p == null || p.Parent != Tabs) return false; Tabs.TabPages.Remove(p); p.Controls.Remove(w); w.Home = null; Visible = Tabs.TabCount > 0 || this is DocumentTabStrip; return true; }
     internal void Select(DockWindow w) { if (w.Parent is TabPage p) Tabs.SelectedTab = p; }
     public IEnumerable<DockWindow> Windows { get { return Tabs.TabPages.Cast<TabPage>().SelectMany(p => p.Controls.OfType<DockWindow>()); } }
     public DockWindow ActiveWindow { get { return Tabs.SelectedTab?.Controls.OfType<DockWindow>().FirstOrDefault(); } set { if (value != null) Select(value); } }
