@@ -1,4 +1,4 @@
-// Stands in for the host ERP's entity base classes CLE__BASE and CLE__BASN: the Init life cycle that
+// Stands in for the host ERP's entity base classes CLE__BASN and CLE__BASE: the Init life cycle that
 // loads the data class by name (strNomeDal, e.g. BDHHBUSF -> CLDHHBUSF), events to the form
 // (RemoteEvent), and for CLE__BASN the shared DataSet with column events, Nuovo/Salva/Ripristina.
 using System;
@@ -6,7 +6,7 @@ using System.Data;
 
 namespace SytaVan
 {
-    public class CLE__BASE : IDisposable
+    public class CLE__BASN : IDisposable
     {
         public CLE__APP oApp;
         public INT__SCRIPT oScript;
@@ -55,6 +55,9 @@ namespace SytaVan
             dsOut = new DataSet();
             return false;
         }
+
+        // Script hook that may veto an action: no scripts are installed, so nothing is vetoed.
+        public virtual bool Eval(string action) { return true; }
 
         // Errors are passed on to the caller (the host rethrows them as NTSException).
         public virtual bool GestErrorCallThrow() { return true; }
@@ -141,7 +144,8 @@ namespace SytaVan
         public virtual void Dispose() { ocldBase?.Dispose(); }
     }
 
-    public class CLE__BASN : CLE__BASE
+    // Entities of both kinds share one base: CLE__BASE is a CLE__BASN (code casts either way up).
+    public class CLE__BASE : CLE__BASN
     {
     }
 }

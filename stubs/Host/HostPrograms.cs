@@ -21,6 +21,21 @@ namespace SytaVan
         public decimal[] dImpsca = new decimal[100], dImpscaval = new decimal[100];
         public CLE__APP oApp;
 
+        public class ParamCalcScad
+        {
+            public int nCodpaga;
+            public string strDatrif = "";
+            public decimal dTotfat, dTotfatval, dIva, dIvaval, dSpese, dSpeseval;
+            public string[] strDatsca = new string[100];
+            public decimal[] dImpsca = new decimal[100], dImpscaval = new decimal[100];
+        }
+
+        // Document totals handed back by the host's calculations.
+        public class OutTestata
+        {
+            public decimal dTotimpocontr, dTotimporighe, dTotimpon, dTotiva, dTotdoc, dTotmerce, dTotomag;
+        }
+
         // Splits the document total into instalments by the payment terms (tabpaga): number of
         // instalments, days to the first and between them, end of month, VAT on the first one.
         // The arrays are 1-based; returns the number of instalments (0 when the terms are unknown).
@@ -128,7 +143,7 @@ namespace SytaVan
     }
 
     // Warehouse documents (testmag/movmag as TESTA/CORPO with the et_/ec_ column names).
-    public class CLEVEBOLL : CLE__BASN
+    public class CLEVEBOLL : CLEMGDOCU
     {
         public bool bGestPVR, bNew, bUsaKeyMag, bHasChangesET, bFlag1;
         public DataTable dttET = new DataTable("ET");
