@@ -405,6 +405,8 @@ namespace SytaVan
         public string NTSTipoColonna { get; set; } = "";
         public bool NTSForzaVisZoom { get; set; }
         public bool NTSSmartArt { get; set; }
+        // The item column a phase column belongs to.
+        public DevExpress.XtraGrid.Columns.GridColumn ArtiPerFase { get; set; }
         public bool NTSRichiesto { get; private set; }
         public void NTSSetRichiesto() { NTSRichiesto = true; }
         public bool SOLNONEXForzaVisZoom { get { return NTSForzaVisZoom; } set { NTSForzaVisZoom = value; } }
@@ -552,12 +554,81 @@ namespace SytaVan
 
         public void NTSRipristinaRigaCorrenteAfter() { RefreshData(); }
 
-        // Groups dtIn's rows (filtered) by the columns named in groupBy into dtOut, one row per group.
-        public void NTSGroupBy(DataTable dtIn, ref DataTable dtOut, string columns, string filter, string groupBy)
+        public bool NTSGroupBy(DataTable dtIn, ref DataTable dtOut, string select, string filter, string groupBy) { return GroupBy.Run(dtIn, ref dtOut, select, filter, groupBy); }
+    }
+}
+
+namespace SytaVan
+{
+    // GROUP BY over a DataTable: select items "col [AS alias]" or "SUM|COUNT|MIN|MAX|AVG(col) [AS alias]",
+    // rows filtered by a DataColumn expression, one output row per distinct value of the groupBy columns.
+    static class GroupBy
+    {
+        static System.Collections.Generic.List<string> Split(string list)
         {
-            var cols = columns.Split(',').Select(c => c.Trim()).Where(c => c.Length > 0).ToArray();
-            var keys = (groupBy ?? "").Split(',').Select(c => c.Trim()).Where(c => c.Length > 0).ToArray();
-            dtOut = new DataView(dtIn, filter, "", DataViewRowState.CurrentRows).ToTable(true, keys.Length > 0 ? cols.Union(keys).ToArray() : cols);
+            var r = new System.Collections.Generic.List<string>();
+            int depth = 0, start = 0;
+            for (int i = 0; i < list.Length; i++)
+            {
+                if (list[i] == '(') depth++;
+                else if (list[i] == ')') depth--;
+                else if (list[i] == ',' && depth == 0) { r.Add(list.Substring(start, i - start).Trim()); start = i + 1; }
+            }
+            if (list.Trim().Length > 0) r.Add(list.Substring(start).Trim());
+            return r;
+        }
+
+        internal static bool Run(DataTable dtIn, ref DataTable dtOut, string select, string filter, string groupBy)
+        {
+            var items = Split(select ?? "").Select(it =>
+            {
+                var m = System.Text.RegularExpressions.Regex.Match(it, @"^(?:(\w+)\s*\(\s*([\w*]+)\s*\)|([\w]+))(?:\s+AS\s+(\w+))?$", System.Text.RegularExpressions.RegexOptions.IgnoreCase);
+                if (!m.Success) throw new ArgumentException("Select item not understood: " + it);
+                string agg = m.Groups[1].Success ? m.Groups[1].Value.ToUpperInvariant() : "";
+                string col = m.Groups[2].Success ? m.Groups[2].Value : m.Groups[3].Value;
+                string alias = m.Groups[4].Success ? m.Groups[4].Value : col;
+                return new { agg, col, alias };
+            }).ToList();
+            var keys = Split(groupBy ?? "");
+            var outT = new DataTable(dtIn.TableName);
+            foreach (var it in items)
+            {
+                Type t = it.agg == "COUNT" ? typeof(int) : it.agg == "SUM" || it.agg == "AVG" ? typeof(decimal) : dtIn.Columns.Contains(it.col) ? dtIn.Columns[it.col].DataType : typeof(object);
+                outT.Columns.Add(it.alias, t);
+            }
+            var groups = new System.Collections.Generic.Dictionary<string, System.Collections.Generic.List<DataRow>>();
+            var order = new System.Collections.Generic.List<string>();
+            foreach (var r in dtIn.Select(string.IsNullOrWhiteSpace(filter) ? null : filter))
+            {
+                string k = string.Join("\u0001", keys.Select(c => Convert.ToString(r[c])));
+                System.Collections.Generic.List<DataRow> g;
+                if (!groups.TryGetValue(k, out g)) { groups[k] = g = new System.Collections.Generic.List<DataRow>(); order.Add(k); }
+                g.Add(r);
+            }
+            foreach (var k in order)
+            {
+                var g = groups[k];
+                var row = outT.NewRow();
+                foreach (var it in items)
+                {
+                    var vals = it.col == "*" ? g.Select(r => (object)1) : g.Select(r => r[it.col]).Where(v => !(v is DBNull));
+                    object v;
+                    switch (it.agg)
+                    {
+                        case "SUM": v = vals.Sum(x => CLN__STD.NTSCDec(x)); break;
+                        case "AVG": v = vals.Any() ? vals.Average(x => CLN__STD.NTSCDec(x)) : 0m; break;
+                        case "COUNT": v = vals.Count(); break;
+                        case "MIN": v = vals.Any() ? vals.Min() : DBNull.Value; break;
+                        case "MAX": v = vals.Any() ? vals.Max() : DBNull.Value; break;
+                        default: v = g[0][it.col]; break;
+                    }
+                    row[it.alias] = v ?? DBNull.Value;
+                }
+                outT.Rows.Add(row);
+            }
+            outT.AcceptChanges();
+            dtOut = outT;
+            return true;
         }
     }
 }

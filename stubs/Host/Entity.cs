@@ -18,6 +18,7 @@ namespace SytaVan
         public object FormChiamante;
         public DataSet dsShared;
         public bool bHasChanges;
+        public bool RecordIsChanged { get { return bHasChanges; } set { bHasChanges = value; } }
         public string strPrevCelValue = "";
         public event NTSEventHandler RemoteEvent;
 

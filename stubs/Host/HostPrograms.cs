@@ -212,7 +212,8 @@ namespace SytaVan
         public int gnCrighe, lCurContiva1, lNumeroReg;
 
         public void ResetVar() { bNew = false; bHasChanges = false; PrinIsChanged = false; }
-        public void CalcolaDtcomiva() { if (string.IsNullOrEmpty(strDtcomiva)) strDtcomiva = strDatreg; }
+        // The VAT competence date: the registration date unless one is set.
+        public string CalcolaDtcomiva() { if (string.IsNullOrEmpty(strDtcomiva)) strDtcomiva = strDatreg; return strDtcomiva; }
 
         // Next protocol number of the VAT register (numbering type "P<register type>", series, year).
         public int RitornaNumPro(string tregiva, string serie, int regiva, int n)
@@ -258,6 +259,8 @@ namespace SytaVan
         }
 
         // VAT totals of the entry: the MOVIVA rows' taxable amount and tax.
+        public decimal dTotImponib, dTotImposta;
+        public bool CalcolaTotGriIVA(DataSet ds) { return CalcolaTotGriIVA(ds, ref dTotImponib, ref dTotImposta); }
         public bool CalcolaTotGriIVA(DataSet ds, ref decimal dImponib, ref decimal dImposta)
         {
             dImponib = 0; dImposta = 0;
@@ -294,9 +297,14 @@ namespace SytaVan
     public class CLESQVAFO : CLE__BASN { }
     public class CLECEANCE : CLE__BASN { }
     public class CLEMGSCHC : CLE__BASN { public DataSet dsSelect; public string strTipo = ""; }
-    public class CLEMGDOCU : CLE__BASN { }
+    public class CLEMGDOCU : CLE__BASN
+    {
+        public bool bModuloCRM, bIsCRMUser;
+        public string strContrFidoInsolinInsDoc = "";
+        public virtual bool InitExt() { return true; }
+    }
     public class CLEMGARTI : CLE__BASN { public bool bNew; }
-    public class CLEMGANLO : CLE__BASN { public bool RecordIsChanged; }
+    public class CLEMGANLO : CLE__BASN { }
     public class CLECGSTPN : CLE__BASN { public DataSet dsSharedPers; }
     public class CLECGPART : CLE__BASN { public DataSet dsSharedPers; }
     public class CLEVEFADI : CLEVEBOLL { public string strNoteFatture = ""; }
@@ -309,7 +317,7 @@ namespace SytaVan
     public class CLECICOMM : CLE__BASN { }
     public class CLEGROUPBY : CLE__BASN
     {
-        public void NTSGroupBy(DataTable dtIn, ref DataTable dtOut, string columns, string filter, string groupBy) { new NTSGridView().NTSGroupBy(dtIn, ref dtOut, columns, filter, groupBy); }
+        public bool NTSGroupBy(DataTable dtIn, ref DataTable dtOut, string select, string filter, string groupBy) { return GroupBy.Run(dtIn, ref dtOut, select, filter, groupBy); }
     }
     public class CLECRGLEA : CLE__BASN { }
     public class CLECRGSOF : CLE__BASN
