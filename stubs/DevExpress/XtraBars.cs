@@ -242,8 +242,23 @@ namespace DevExpress.XtraBars
         public BarOptions OptionsBar { get; } = new BarOptions();
         public AppearanceObject Appearance { get; } = new AppearanceObject();
         public BarManager Manager { get; internal set; }
-        public BarItemLink AddItem(BarItem item) { LinksPersistInfo.Add(new LinkPersistInfo(item)); var l = new BarItemLink(item); ItemLinks.Add(l); return l; }
+        public BarItemLink AddItem(BarItem item)
+        {
+            LinksPersistInfo.Add(new LinkPersistInfo(item));
+            var l = new BarItemLink(item);
+            ItemLinks.Add(l);
+            if (Strip != null) Strip.Items.Add(item.CreateStripItem(Strip is MenuStrip));
+            return l;
+        }
         public void AddItems(BarItem[] items) { foreach (var i in items) AddItem(i); }
+
+        public void RemoveLink(BarItemLink link)
+        {
+            if (link == null) return;
+            ItemLinks.Remove(link);
+            LinksPersistInfo.RemoveAll(p => p.Item == link.Item);
+            if (Strip != null && link.Item.Strip != null) Strip.Items.Remove(link.Item.Strip);
+        }
 
         internal ToolStrip Build(bool mainMenu)
         {

@@ -450,6 +450,19 @@ namespace SytaVan
         public NTSXXVMAI() { Controls.Add(pnAllegati); }
     }
 
+    // Key of a host document (company, type, year, series, number).
+    public class NTSDoc
+    {
+        public NTSDoc(string ditta, string tipork, int anno, string serie, int numdoc) { strDitta = ditta; strTipork = tipork; nAnno = anno; strSerie = serie; lNumdoc = numdoc; }
+        public string strDitta, strTipork, strSerie;
+        public int nAnno, lNumdoc;
+    }
+
+    public class CLE__BCON : CLE__BASN
+    {
+        public enum TIPO_ACQUISIZIONE { nessuna }
+    }
+
     public class NTSFolderBrowserDialog : System.ComponentModel.Component
     {
         readonly FolderBrowserDialog d = new FolderBrowserDialog();
