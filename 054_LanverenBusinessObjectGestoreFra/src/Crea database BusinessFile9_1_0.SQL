@@ -554,7 +554,8 @@ CREATE TABLE [dbo].[BUS_FascicoliAutomatici] (
   [td_anno] INT NULL,
   [td_numord] INT NULL,
   [td_serie] NVARCHAR(50) NULL,
-  [td_tipork] NVARCHAR(50) NULL
+  [td_tipork] NVARCHAR(50) NULL,
+  [tm_anno] SMALLINT NULL
 )
 GO
 CREATE TABLE [dbo].[BUS_Link_CampiOggetto_CampiCategoria] (
@@ -649,25 +650,26 @@ CREATE TABLE [dbo].[BUS_SalvataggioDoc] (
   [IdMsg] INT NULL,
   [AziendaBusiness] NVARCHAR(100) NULL,
   [pn_numreg] INT NULL,
+  [alo_codalf] NVARCHAR(255) NULL,
+  [co_comme] INT NULL,
+  [em_idmsgest] NVARCHAR(255) NULL,
+  [ie_id_sdi] NVARCHAR(50) NULL,
+  [ie_nome_fattura] NVARCHAR(255) NULL,
+  [or_buyer_customer_party_endpoint_id] NVARCHAR(255) NULL,
+  [or_id] NVARCHAR(255) NULL,
+  [or_issue_date] DATETIME NULL,
+  [td_anno] SMALLINT NULL,
+  [td_numord] INT NULL,
+  [td_serie] NVARCHAR(255) NULL,
+  [td_tipork] NVARCHAR(255) NULL,
+  [tm_anno] SMALLINT NULL,
+  [tm_numdoc] INT NULL,
+  [tm_serie] NVARCHAR(255) NULL,
+  [tm_tipork] NVARCHAR(255) NULL,
+  [IdAssociazioneMultifile] INT NULL,
   [ChiaveEsterna1] NVARCHAR(255) NULL,
   [ChiaveEsterna2] NVARCHAR(255) NULL,
-  [em_idmsgest] NVARCHAR(255) NULL,
-  [IdAssociazioneMultifile] INT NULL,
-  [tm_tipork] NVARCHAR(50) NULL,
-  [tm_anno] INT NULL,
-  [tm_serie] NVARCHAR(50) NULL,
-  [tm_numdoc] INT NULL,
-  [td_tipork] NVARCHAR(50) NULL,
-  [td_anno] INT NULL,
-  [td_serie] NVARCHAR(50) NULL,
-  [td_numord] INT NULL,
-  [td_vers] INT NULL,
-  [alo_codalf] NVARCHAR(255) NULL,
-  [or_id] NVARCHAR(100) NULL,
-  [or_issue_date] DATETIME NULL,
-  [or_buyer_customer_party_endpoint_id] NVARCHAR(100) NULL,
-  [ie_nome_fattura] NVARCHAR(255) NULL,
-  [ie_id_sdi] NVARCHAR(50) NULL
+  [td_vers] INT NULL
 )
 GO
 CREATE TABLE [dbo].[BUS_Utenti] (
