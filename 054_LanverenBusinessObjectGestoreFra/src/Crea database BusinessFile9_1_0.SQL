@@ -555,7 +555,7 @@ CREATE TABLE [dbo].[BUS_FascicoliAutomatici] (
   [td_numord] INT NULL,
   [td_serie] NVARCHAR(50) NULL,
   [td_tipork] NVARCHAR(50) NULL,
-  [tm_anno] SMALLINT NULL
+  [tm_anno] INT NULL
 )
 GO
 CREATE TABLE [dbo].[BUS_Link_CampiOggetto_CampiCategoria] (
