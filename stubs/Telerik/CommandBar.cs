@@ -170,6 +170,6 @@ namespace Telerik.WinControls.UI
     public RadCommandBarElement CommandBarElement { get { return element; } }
     public CommandBarRowElementCollection Rows { get { return element.Rows; } }
     public RadDropDownMenu CustomizeContextMenu { get; } = new RadDropDownMenu();
-    public override Size GetPreferredSize(Size proposedSize) { int h = 0; foreach (CommandBarRowElement r in Rows) h += r.Strip.PreferredSize.Height; return new Size(proposedSize.Width, Math.Max(h, 1)); }
+    public override Size GetPreferredSize(Size proposedSize) { int h = 0, w = 0; foreach (CommandBarRowElement r in Rows) { h += r.Strip.PreferredSize.Height; w = Math.Max(w, r.Strip.PreferredSize.Width); } return new Size(Dock == DockStyle.None ? w : Width, Math.Max(h, 1)); }
   }
 }

@@ -131,7 +131,16 @@ namespace Telerik.WinControls.UI
     readonly RadButtonElement element = new RadButtonElement();
     public RadButton() { host = new RadHost(() => element); }
     public RadButtonElement ButtonElement { get { return element; } }
-    public DisplayStyle DisplayStyle { get; set; } = DisplayStyle.ImageAndText;
+    DisplayStyle displayStyle = DisplayStyle.ImageAndText; string text = ""; Image image;
+    /// <summary>Image shows only the image, Text only the text (the WinForms button draws what is left).</summary>
+    public DisplayStyle DisplayStyle { get { return displayStyle; } set { displayStyle = value; Show(); } }
+    [Browsable(true)] public override string Text { get { return text; } set { text = value ?? ""; Show(); } }
+    public new Image Image { get { return image; } set { image = value; Show(); } }
+    void Show()
+    {
+      base.Text = displayStyle == DisplayStyle.Image || displayStyle == DisplayStyle.None ? "" : text;
+      base.Image = displayStyle == DisplayStyle.Text || displayStyle == DisplayStyle.None ? null : image;
+    }
     public ContentAlignment TextAlignment { get { return TextAlign; } set { TextAlign = value; } }
     public ContentAlignment ImageAlignment { get { return ImageAlign; } set { ImageAlign = value; } }
     public bool IsPressed { get { return false; } }
