@@ -21,8 +21,8 @@ namespace SytaVan
 
         // The ERP database connection (set by the launcher from its settings).
         public string ConnectionString { get; set; } = "";
-        public CLA__DBAS Db { get; set; } = new CLA__DBAS();
-        public CLA__DBAS DbAp { get; set; } = new CLA__DBAS();
+        public CLA__DBAS Db { get; set; } = new CLS.CLDserver.CLA__DBAS();
+        public CLA__DBAS DbAp { get; set; } = new CLS.CLDserver.CLA__DBAS();
         public CLA__USER User { get; set; } = new CLA__USER();
         public CLE__MENU oMenu { get; set; }
         public string Ditta { get; set; } = "";

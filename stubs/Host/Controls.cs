@@ -126,6 +126,8 @@ namespace SytaVan
         public decimal NTSMax { get; private set; } = decimal.MaxValue;
 
         public NTSTextBoxNum() { Properties.Appearance.TextOptions.HAlignment = DevExpress.Utils.HorzAlignment.Far; }
+        // The customer field a destination field belongs to.
+        public Control CliePerDestdiv { get; set; }
 
         public void NTSSetParam(CLE__MENU menu, string descr, string format, int maxLen = 0, decimal min = decimal.MinValue, decimal max = decimal.MaxValue)
         {

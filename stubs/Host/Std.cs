@@ -255,13 +255,18 @@ namespace SytaVan
         public NTSException(string message, Exception inner) : base(message, inner) { }
     }
 
-    public class NTSEventArgs : EventArgs
+    // The answer part of a host event/message.
+    public class CLE__RETX : EventArgs
+    {
+        public string RetValue { get; set; } = "";
+    }
+
+    public class NTSEventArgs : CLE__RETX
     {
         public NTSEventArgs() { }
         public NTSEventArgs(string tipoEvento, string message) { TipoEvento = tipoEvento; Message = message; }
         public string TipoEvento { get; set; } = "";
         public string Message { get; set; } = "";
-        public string RetValue { get; set; } = "";
         public object Tag { get; set; }
     }
 
@@ -299,7 +304,8 @@ namespace SytaVan
         public object ExecScript(string name, params object[] args) { return null; }
     }
 
-    // Describes one database of the host: name, server, the company (ditta) it serves.
+    // Describes one database of the host: name, server, the company (ditta) it serves (also named
+    // CLS.CLDserver.CLA__DBAS by some callers: the instances are of that subclass).
     public class CLA__DBAS
     {
         public string Nome { get; set; } = "";
@@ -317,5 +323,47 @@ namespace SytaVan
         public int Gruppo { get; set; }
         public bool Admin { get; set; }
         public string Lingua { get; set; } = "ITA";
+    }
+}
+
+namespace CLS.CLDserver
+{
+    public class CLA__DBAS : SytaVan.CLA__DBAS { }
+}
+
+namespace NTSConvPdf
+{
+    // The host's HTML to PDF converter: the page's text laid out by the DevExpress stand-in's
+    // document preview (text only).
+    public class PdfDocument
+    {
+        public string Url { get; set; } = "";
+        public string Html { get; set; } = "";
+    }
+
+    public class PdfOutput
+    {
+        public string OutputFilePath { get; set; } = "";
+        public System.IO.Stream OutputStream { get; set; }
+    }
+
+    public static class PdfConvert
+    {
+        public static void ConvertHtmlToPdf(PdfDocument document, PdfOutput output)
+        {
+            string html = document.Html;
+            if (string.IsNullOrEmpty(html) && !string.IsNullOrEmpty(document.Url))
+            {
+                System.Uri u;
+                string path = System.Uri.TryCreate(document.Url, System.UriKind.Absolute, out u) && u.IsFile ? u.LocalPath : document.Url;
+                html = System.IO.File.ReadAllText(path);
+            }
+            using (var server = new DevExpress.XtraRichEdit.RichEditDocumentServer())
+            {
+                server.LoadDocument(new System.IO.MemoryStream(System.Text.Encoding.UTF8.GetBytes(html ?? "")), DevExpress.XtraRichEdit.DocumentFormat.Html);
+                if (output.OutputStream != null) server.ExportToPdf(output.OutputStream, null);
+                else using (var fs = System.IO.File.Create(output.OutputFilePath)) server.ExportToPdf(fs, null);
+            }
+        }
     }
 }
