@@ -72,7 +72,7 @@ namespace Telerik.WinControls.UI
     public event EventHandler SelectedPageChanged;
     public event EventHandler<RadPageViewCancelEventArgs> SelectedPageChanging;
     public event EventHandler<RadPageViewEventArgs> PageRemoved;
-    public RadPageView() { element.Owner = this; Pages = new RadPageViewPageCollection(this); host = new RadHost(() => element); }
+    public RadPageView() { element.Owner = this; Pages = new RadPageViewPageCollection(this); host = new RadHost(this, () => element); }
     public RadPageViewPageCollection Pages { get; private set; }
     public RadPageViewPage SelectedPage { get { return SelectedTab as RadPageViewPage; } set { SelectedTab = value; } }
     public RadPageViewStripElement ViewElement { get { return element; } }
@@ -109,7 +109,7 @@ namespace Telerik.WinControls.UI
   /// <summary>A pane of a RadSplitContainer.</summary>
   public class SplitPanel : Panel, ISupportInitialize
   {
-    public SplitPanel() { SizeInfo.Changed = () => Parent?.PerformLayout(); host = new RadHost(() => new RadPanelElement()); }
+    public SplitPanel() { SizeInfo.Changed = () => Parent?.PerformLayout(); host = new RadHost(this, () => new RadPanelElement()); }
     public SplitPanelSizeInfo SizeInfo { get; } = new SplitPanelSizeInfo();
     public bool Collapsed { get { return !Visible; } set { Visible = !value; } }
     public RadSplitContainer SplitContainer { get { return Parent as RadSplitContainer; } }
@@ -281,7 +281,7 @@ namespace Telerik.WinControls.UI
     public event TreeNodeCheckedEventHandler NodeCheckedChanged;
     public event RadTreeViewEventHandler SelectedNodeChanged;
     public event RadTreeViewEventHandler NodeMouseDoubleClick2;
-    public RadTreeView() { element.Owner = this; host = new RadHost(() => element); }
+    public RadTreeView() { element.Owner = this; host = new RadHost(this, () => element); }
     public RadTreeViewElement TreeViewElement { get { return element; } }
     public new RadTreeNodeCollection Nodes { get { return new RadTreeNodeCollection(base.Nodes); } }
     public new RadTreeNode SelectedNode { get { return base.SelectedNode as RadTreeNode; } set { base.SelectedNode = value; } }

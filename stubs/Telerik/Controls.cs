@@ -15,16 +15,16 @@ namespace Telerik.WinControls.UI
   /// <summary>Builds the element tree and runs OnLoad once for a control that is not a RadControl.</summary>
   internal sealed class RadHost
   {
-    RootRadElement root; readonly Func<RadElement> main; bool loaded;
-    public RadHost(Func<RadElement> main) { this.main = main; }
-    public RootRadElement Root { get { if (root == null) { root = new RootRadElement(); RadElement m = main?.Invoke(); if (m != null) root.Children.Add(m); } return root; } }
+    RootRadElement root; readonly Func<RadElement> main; readonly Control owner; bool loaded;
+    public RadHost(Control owner, Func<RadElement> main) { this.owner = owner; this.main = main; }
+    public RootRadElement Root { get { if (root == null) { root = new RootRadElement { Owner = owner }; RadElement m = main?.Invoke(); if (m != null) root.Children.Add(m); } return root; } }
     public bool Load() { if (loaded) return false; loaded = true; Root.Load(); return true; }
   }
 
   public class RadLabel : Label, ISupportInitialize
   {
     readonly RadLabelElement element = new RadLabelElement();
-    public RadLabel() { element.Owner = this; AutoSize = true; host = new RadHost(() => element); }
+    public RadLabel() { element.Owner = this; AutoSize = true; host = new RadHost(this, () => element); }
     public RadLabelElement LabelElement { get { return element; } }
     public bool BorderVisible { get; set; }
     public ContentAlignment TextAlignment { get { return TextAlign; } set { TextAlign = value; } }
@@ -43,7 +43,7 @@ namespace Telerik.WinControls.UI
     readonly RadTextBoxElement element;
     public event TextChangingEventHandler TextChanging;
     string lastText = "";
-    public RadTextBoxBase() { element = CreateTextBoxElement(); element.Owner = this; host = new RadHost(() => element); }
+    public RadTextBoxBase() { element = CreateTextBoxElement(); element.Owner = this; host = new RadHost(this, () => element); }
     protected virtual RadTextBoxElement CreateTextBoxElement() { return new RadTextBoxElement(); }
     public RadTextBoxElement TextBoxElement { get { return element; } }
     public string NullText { get { return element.NullText; } set { element.NullText = value; } }
@@ -91,7 +91,7 @@ namespace Telerik.WinControls.UI
     MaskType maskType; string mask = "";
     public event CancelEventHandler ValueChanging;
     public event EventHandler ValueChanged;
-    public RadMaskedEditBox() { host = new RadHost(() => element); }
+    public RadMaskedEditBox() { host = new RadHost(this, () => element); }
     public RadMaskedEditBoxElement MaskedEditBoxElement { get { return element; } }
     public MaskType MaskType { get { return maskType; } set { maskType = value; element.MaskType = value; ApplyMask(); } }
     public new string Mask { get { return mask; } set { mask = value ?? ""; element.Mask = mask; ApplyMask(); } }
@@ -129,7 +129,7 @@ namespace Telerik.WinControls.UI
   public class RadButton : Button, ISupportInitialize
   {
     readonly RadButtonElement element = new RadButtonElement();
-    public RadButton() { host = new RadHost(() => element); }
+    public RadButton() { element.Owner = this; host = new RadHost(this, () => element); }
     public RadButtonElement ButtonElement { get { return element; } }
     DisplayStyle displayStyle = DisplayStyle.ImageAndText; string text = ""; Image image;
     /// <summary>Image shows only the image, Text only the text (the WinForms button draws what is left).</summary>
@@ -160,7 +160,7 @@ namespace Telerik.WinControls.UI
     public RadCheckBox()
     {
       element = CreateButtonElement();
-      host = new RadHost(() => element);
+      host = new RadHost(this, () => element);
       if (element is RadToggleButtonElement t)
         t.ToggleStateChanging += (s, e) => OnToggleStateChanging(e);
     }
@@ -204,7 +204,7 @@ namespace Telerik.WinControls.UI
     readonly RadRadioButtonElement element = new RadRadioButtonElement();
     public event StateChangedEventHandler ToggleStateChanged;
     public event StateChangingEventHandler ToggleStateChanging;
-    public RadRadioButton() { host = new RadHost(() => element); }
+    public RadRadioButton() { host = new RadHost(this, () => element); }
     public RadRadioButtonElement ButtonElement { get { return element; } }
     public ToggleState ToggleState { get { return Checked ? ToggleState.On : ToggleState.Off; } set { Checked = value == ToggleState.On; } }
     public bool IsChecked { get { return Checked; } set { Checked = value; } }
@@ -230,7 +230,7 @@ namespace Telerik.WinControls.UI
   public class RadGroupBox : GroupBox, ISupportInitialize
   {
     readonly RadPanelElement element = new RadPanelElement();
-    public RadGroupBox() { host = new RadHost(() => element); }
+    public RadGroupBox() { host = new RadHost(this, () => element); }
     public string HeaderText { get { return Text; } set { Text = value; } }
     public Padding HeaderMargin { get; set; }
     public RadGroupBoxStyle GroupBoxStyle { get; set; }
@@ -249,7 +249,7 @@ namespace Telerik.WinControls.UI
   public class RadPanel : Panel, ISupportInitialize
   {
     readonly RadPanelElement element = new RadPanelElement();
-    public RadPanel() { host = new RadHost(() => element); }
+    public RadPanel() { host = new RadHost(this, () => element); }
     public RadPanelElement PanelElement { get { return element; } }
     public ContentAlignment TextAlignment { get; set; }
     public bool UseCompatibleTextRendering { get; set; }
@@ -269,7 +269,7 @@ namespace Telerik.WinControls.UI
 
   public class RadScrollablePanel : Panel, ISupportInitialize
   {
-    public RadScrollablePanel() { AutoScroll = true; host = new RadHost(() => new RadPanelElement()); }
+    public RadScrollablePanel() { AutoScroll = true; host = new RadHost(this, () => new RadPanelElement()); }
     public Panel PanelContainer { get { return this; } }
     // common
     readonly RadHost host; public RootRadElement RootElement { get { return host.Root; } } public RadElement GetChildAt(int i) { return host.Root.GetChildAt(i); }
@@ -289,7 +289,7 @@ namespace Telerik.WinControls.UI
   {
     decimal last;
     public event ValueChangingEventHandler ValueChanging;
-    public RadSpinEditor() { host = new RadHost(() => new RadTextBoxElement()); }
+    public RadSpinEditor() { host = new RadHost(this, () => new RadTextBoxElement()); }
     public bool ShowUpDownButtons { get { return Controls.Count == 0 || Controls[0].Visible; } set { if (Controls.Count > 0) Controls[0].Visible = value; } }
     public bool ShowBorder { get; set; }
     public HorizontalAlignment TextAlignment { get { return TextAlign; } set { TextAlign = value; } }
@@ -322,7 +322,7 @@ namespace Telerik.WinControls.UI
   {
     readonly RadDateTimePickerElement element = new RadDateTimePickerElement();
     public event ValueChangingEventHandler ValueChanging;
-    public RadDateTimePicker() { host = new RadHost(() => element); }
+    public RadDateTimePicker() { host = new RadHost(this, () => element); }
     public RadDateTimePickerElement DateTimePickerElement { get { return element; } }
     public string NullText { get; set; }
     public Size CalendarSize { get; set; }
@@ -419,7 +419,7 @@ namespace Telerik.WinControls.UI
   public class RadProgressBar : ProgressBar, ISupportInitialize
   {
     readonly RadProgressBarElement element = new RadProgressBarElement();
-    public RadProgressBar() { element.Owner = this; host = new RadHost(() => element); }
+    public RadProgressBar() { element.Owner = this; host = new RadHost(this, () => element); }
     public RadProgressBarElement ProgressBarElement { get { return element; } }
     public int Value1 { get { return element.Value1; } set { element.Value1 = value; } }
     public int Value2 { get; set; }
@@ -452,7 +452,7 @@ namespace Telerik.WinControls.UI
 
   public class RadTrackBar : TrackBar, ISupportInitialize
   {
-    public RadTrackBar() { host = new RadHost(() => new LightVisualElement()); }
+    public RadTrackBar() { host = new RadHost(this, () => new LightVisualElement()); }
     public new float Value { get { return base.Value; } set { base.Value = (int)Math.Max(Minimum, Math.Min(Maximum, value)); } }
     public new float Minimum { get { return base.Minimum; } set { base.Minimum = (int)value; } }
     public new float Maximum { get { return base.Maximum; } set { base.Maximum = (int)value; } }

@@ -154,6 +154,9 @@ namespace Telerik.WinControls
 
   public class RootRadElement : VisualElement
   {
+    /// <summary>The control of the tree: enabling the root enables the control.</summary>
+    internal Control Owner;
+    protected override void OnEnabledChanged(RadPropertyChangedEventArgs e) { base.OnEnabledChanged(e); if (Owner != null) Owner.Enabled = Enabled; }
     public bool ApplyShapeToControl { get; set; }
     public bool EnableElementShadow { get; set; }
     public Size MinSize2 { get; set; }
@@ -285,7 +288,7 @@ namespace Telerik.WinControls
     bool loaded;
     public RadControl() { ElementTree = new RadElementTree(this); }
     public RadElementTree ElementTree { get; private set; }
-    public RootRadElement RootElement { get { if (root == null) { root = new RootRadElement(); ElementTree.RootElement = root; CreateChildItems(root); } return root; } }
+    public RootRadElement RootElement { get { if (root == null) { root = new RootRadElement { Owner = this }; ElementTree.RootElement = root; CreateChildItems(root); } return root; } }
     protected virtual void CreateChildItems(RadElement parent) { }
     public RadElement GetChildAt(int index) { return RootElement.GetChildAt(index); }
     public virtual string ThemeClassName { get { return GetType().FullName; } set { } }

@@ -20,7 +20,7 @@ namespace Telerik.WinControls.UI.Docking
   /// <summary>A window of the dock (a panel shown as a tab of its strip).</summary>
   public class DockWindow : Panel, ISupportInitialize
   {
-    public DockWindow() { host = new RadHost(() => new RadPanelElement()); }
+    public DockWindow() { host = new RadHost(this, () => new RadPanelElement()); }
     public DockWindow(string text) : this() { Text = text; }
     DockState dockState;
     internal DockTabStrip Home;

@@ -110,7 +110,7 @@ namespace Telerik.WinControls.UI
     {
       element.Owner = this;
       items = new RadListDataItemCollection(this, () => base.Items);
-      host = new RadHost(() => element);
+      host = new RadHost(this, () => element);
       base.DropDownStyle = ComboBoxStyle.DropDown;
     }
     public RadDropDownListElement DropDownListElement { get { return element; } }
@@ -180,7 +180,7 @@ namespace Telerik.WinControls.UI
   {
     readonly RadListDataItemCollection items;
     public new event PositionChangedEventHandler SelectedIndexChanged;
-    public RadListControl() { items = new RadListDataItemCollection(this, () => base.Items); host = new RadHost(() => new LightVisualElement()); }
+    public RadListControl() { items = new RadListDataItemCollection(this, () => base.Items); host = new RadHost(this, () => new LightVisualElement()); }
     public new RadListDataItemCollection Items { get { return items; } }
     public new RadListDataItem SelectedItem
     {

@@ -70,6 +70,9 @@ namespace Telerik.WinControls.UI
 
   public class RadButtonElement : LightVisualElement
   {
+    internal static readonly ToolTip Tips = new ToolTip();
+    internal Control Owner;
+    public override string ToolTipText { get { return base.ToolTipText; } set { base.ToolTipText = value; if (Owner != null) Tips.SetToolTip(Owner, value); } }
     public BorderPrimitive BorderElement { get; } = new BorderPrimitive();
     public FillPrimitive ButtonFillElement { get; } = new FillPrimitive();
     public bool ShowBorder { get; set; }

@@ -17,7 +17,7 @@ namespace Telerik.WinControls.UI
   public class RadForm : Form, ISupportInitialize
   {
     readonly RadFormElement element = new RadFormElement();
-    public RadForm() { host = new RadHost(() => element); }
+    public RadForm() { host = new RadHost(this, () => element); }
     public RadFormElement FormElement { get { return element; } }
     public bool AllowTheming { get; set; }
     public bool AllowResize { get; set; } = true;

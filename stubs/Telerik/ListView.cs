@@ -145,7 +145,7 @@ namespace Telerik.WinControls.UI
     public RadListView()
     {
       Columns = new ListViewColumnCollection(this); Items = new ListViewDataItemCollection(this);
-      element.Owner = this; host = new RadHost(() => element); View = View.List; FullRowSelect = true; HideSelection = false;
+      element.Owner = this; host = new RadHost(this, () => element); View = View.List; FullRowSelect = true; HideSelection = false;
       SortDescriptors.Changed += () => RefreshView();
     }
     internal ListViewItemCollection NativeItems { get { return base.Items; } }

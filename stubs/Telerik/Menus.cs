@@ -130,7 +130,7 @@ namespace Telerik.WinControls.UI
   {
     readonly RadItemOwnerCollection items = new RadItemOwnerCollection();
     readonly RadMenuElement element = new RadMenuElement();
-    public RadMenu() { MenuItems.Bind(items, base.Items, this); host = new RadHost(() => element); }
+    public RadMenu() { MenuItems.Bind(items, base.Items, this); host = new RadHost(this, () => element); }
     public new RadItemOwnerCollection Items { get { return items; } }
     public RadMenuElement MenuElement { get { return element; } }
     public bool AllItemsEqualHeight { get; set; }
@@ -213,7 +213,7 @@ namespace Telerik.WinControls.UI
   public class RadStatusStrip : StatusStrip, ISupportInitialize
   {
     readonly RadItemOwnerCollection items = new RadItemOwnerCollection();
-    public RadStatusStrip() { items.BindTo(base.Items); host = new RadHost(() => new LightVisualElement()); }
+    public RadStatusStrip() { items.BindTo(base.Items); host = new RadHost(this, () => new LightVisualElement()); }
     public new RadItemOwnerCollection Items { get { return items; } }
     public bool SizingGrip2 { get; set; }
     public void SetSpring(RadItem item, bool spring) { if (item.Native is ToolStripStatusLabel l) l.Spring = spring; }
