@@ -19,6 +19,7 @@ namespace SytaVan
         public DataSet dsShared;
         public bool bHasChanges;
         public bool RecordIsChanged { get { return bHasChanges; } set { bHasChanges = value; } }
+        public CLU__CLIE.Enum_ModoClasse nEditMode;
         public string strPrevCelValue = "";
         public event NTSEventHandler RemoteEvent;
 

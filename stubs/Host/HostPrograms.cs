@@ -291,6 +291,13 @@ namespace SytaVan
     // Host programs whose data the plug-ins read when they are integrated into them.
     public class CLEORGSOR : CLE__BASN { public bool bNew; public bool RunQueryBeforePrint(params object[] args) { return true; } }
     public class CLERAGRDA : CLE__BASN { }
+    public class CLECGSCAD : CLE__BASN { }
+
+    // Host class utilities: the editing mode of an entity.
+    public class CLU__CLIE
+    {
+        public enum Enum_ModoClasse { Browse, Edit, Add, EditAddGrid }
+    }
     public class CLERAGSRO : CLE__BASN { public DataSet dsTestrdoShared; }
     public class CLECSGCHI : CLE__BASN { }
     public class CLECSGSCO : CLE__BASN { }
