@@ -1,8 +1,8 @@
-using Lanveren.BusinessFile.Utility;
+using Lanveren.BusinessObject.Utilities.Utility;
 using Lanveren.BusinessObject.GestoreFramework;
 using Lanveren.BusinessObject.GestoreFiles;
 using Lanveren.BusinessObject.Utilities.Utility;
-using SelmeNix.Models;
+using WelreNia.Json;
 using System;
 using System.Collections.Generic;
 using System.Data;

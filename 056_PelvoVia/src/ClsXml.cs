@@ -1,4 +1,3 @@
-using DallaRiaSDK.Strutture;
 using Lanveren.BusinessObject.GestoreFiles;
 using Lanveren.BusinessObject.GestoreFramework;
 using Lanveren.BusinessObject.Utilities.Utility;
@@ -7,7 +6,7 @@ using System.Collections.Generic;
 using System.Linq;
 using System.Xml.Linq;
 using System.IO;
-using Utility;
+using Utility = Lanveren.BusinessObject.Utilities.Utility;
 
 namespace PelvoVia
 {

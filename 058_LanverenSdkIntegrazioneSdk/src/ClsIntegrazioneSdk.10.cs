@@ -5,12 +5,8 @@ using System.Linq;
 using System.Data;
 using Lanveren.BusinessObject.GestoreFramework;
 using Lanveren.BusinessObject.GestoreFiles;
-using Lanveren.BusinessObject.Framework;
-using Lanveren.BusinessObject.DocEasyWrapper;
 using Lanveren.BusinessObject.Utilities;
 using Lanveren.BusinessObject.Utilities.Utility;
-using Lanveren.BusinessObject.GestoreArchSost;
-using Lanveren.BusinessObject.GestoreXML;
 
 namespace Lanveren.Sdk.IntegrazioneSdk
 {

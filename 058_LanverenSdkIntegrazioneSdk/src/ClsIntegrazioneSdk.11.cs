@@ -9,8 +9,6 @@ using Lanveren.BusinessObject.GestoreFiles;
 
 using System.Linq;
 using TelerikWinFormGriglie;
-using Lanveren.BusinessObject.Utilities.Log;
-using Lanveren.BusinessObject.GestoreBF;
 
 namespace Lanveren.Sdk.IntegrazioneSdk
 {

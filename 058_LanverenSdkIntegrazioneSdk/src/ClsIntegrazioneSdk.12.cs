@@ -1,24 +1,14 @@
 using System;
 using System.Collections.Generic;
 using System.Linq;
-using Lanveren.BusinessFile.TelerikWinFormGriglie;
-using Lanveren.BusinessObject.GestoreDB;
 using System.Data;
-using Lanveren.BusinessObject.GestoreArchiviSostitutiva;
 using Lanveren.BusinessObject.GestoreFramework;
 using Lanveren.BusinessObject.Utilities.Utility;
-using Lanveren.BusinessObject.GestoreFile;
 using System.IO;
 using Lanveren.BusinessObject.GestoreFiles;
-using BNHHNTSP;
-using BNHHNTSP.DOCEASY;
-using Lanveren.BusinessObject.GestoreFileXML;
-using Lanveren.BusinessObject.TelerikWinFormGriglie;
-using Lanveren.BusinessObject.GestoreArchSost;
+using TelerikWinFormGriglie;
 using ZalvoLia;
-using Lanveren.BusinessObject.ProviderWrapper;
 using System.Windows.Forms;
-using Lanveren.BusinessObject.GestoreDB.Fatture.spJetFormatoRigaProdotti;
 
 namespace Lanveren.Sdk.IntegrazioneSdk
 {

@@ -6,16 +6,12 @@ using System.Xml.XPath;
 using System.Windows.Forms;
 using System.Data.SqlClient;
 
-using BFVariabiliPassaggioProvider = Lanveren.BusinessObject.ProviderWrapper.Declare.VariabiliPassaggioProvider;
-using clsSecurity = Lanveren.BusinessObject.Framework.ClsApiSecurity;
 
-using Lanveren.BusinessObject.Framework;
 using BFBusinessObject_GestoreFramework = Lanveren.BusinessObject.GestoreFramework;
 using Telerik.WinControls.UI;
-using BFBusinessObject_Framework = Lanveren.BusinessObject.Framework;
+using BFBusinessObject_Framework = Lanveren.BusinessObject.GestoreFramework;
 using Lanveren.BusinessObject.GestoreFramework;
-using static Lanveren.BusinessObject.Utilities.Utility;
-using Lanveren.BusinessObject.SDK_Ws2.WsBusIntegrazioneSdk;
+using Lanveren.BusinessObject.Utilities.Utility;
 using Lanveren.BusinessObject.GestoreFiles;
 
 namespace Lanveren.Sdk.IntegrazioneSdk
@@ -627,7 +623,7 @@ namespace Lanveren.Sdk.IntegrazioneSdk
                 pathTmpAss = Path.Combine(pathTmpAss, nomeFile);
                 // This check must come before SalvaFileByPathAssoluto, so that no file is written
                 // outside PathTmp.
-                if (!PercorsoInCartella(PathTmp, pathTmpAss))
+                if (PercorsoInCartella(PathTmp, nomeFile) == null) // throws ArgumentException outside PathTmp (one copy, in ClsIntegrazioneSDK.19.cs)
                 {
                     Errore = "Nome file non valido : " + nomeFile;
                     return false;
@@ -705,7 +701,7 @@ namespace Lanveren.Sdk.IntegrazioneSdk
                     // The same containment rule applies as for tickets: the combined path must
                     // resolve inside PathTmp before anything is written.
                     pathTmpAss = Path.Combine(pathTmpAss, nomeFile);
-                    if (!PercorsoInCartella(PathTmp, pathTmpAss))
+                    if (PercorsoInCartella(PathTmp, nomeFile) == null) // throws ArgumentException outside PathTmp (one copy, in ClsIntegrazioneSDK.19.cs)
                     {
                         Errore = "Nome file non valido : " + nomeFile;
                         return false;
@@ -950,25 +946,6 @@ namespace Lanveren.Sdk.IntegrazioneSdk
         }
         #endregion
 
-        /// <summary>
-        /// Verifica che il percorso indicato si trovi all'interno della cartella
-        /// </summary>
-        private static bool PercorsoInCartella(string cartella, string percorso)
-        {
-            // Resolve both paths to absolute form first, so that ".." segments in the file name
-            // are collapsed before comparing. An empty or null folder is treated as the current
-            // working directory.
-            string cartellaAss = Path.GetFullPath(string.IsNullOrEmpty(cartella) ? "." : cartella);
-            // The trailing separator stops a sibling folder with the same prefix from passing. For
-            // example, with folder "C:\tmp", the path "C:\tmp2\a.pdf" would match "C:\tmp" but not
-            // "C:\tmp\".
-            if (!cartellaAss.EndsWith(Path.DirectorySeparatorChar.ToString()))
-                cartellaAss += Path.DirectorySeparatorChar;
-            string percorsoAss = Path.GetFullPath(percorso);
-            // The comparison ignores case, as Windows paths do. A path equal to the folder itself,
-            // with no file name, fails because of the added separator.
-            return percorsoAss.StartsWith(cartellaAss, StringComparison.OrdinalIgnoreCase);
-        }
 
 
 

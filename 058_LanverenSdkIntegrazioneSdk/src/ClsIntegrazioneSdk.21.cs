@@ -8,20 +8,11 @@ using System.IO;
 using System.Windows.Forms;
 
 using Lanveren.BusinessObject.GestoreFramework;
-using Lanveren.BusinessFile.BF_Std;
 
 
-using BNHHNTSP;
 using Lanveren.BusinessObject.Utilities.Utility;
-using Lanveren.BusinessObject.GestoreXML;
 
-using Lanveren.BusinessFile.Telerik.WinFormGriglie;
-using Lanveren.BusinessFile.Telerik.AreaDocFacility;
-using Lanveren.BusinessFile.SolutionWeb.Funzioni;
-using Lanveren.BusinessFile.Allegati;
 using Lanveren.BusinessObject.GestoreFiles;
-using Lanveren.BusinessFile.Dal;
-using Lanveren.BusinessFile.DocEasyWrapper;
 
 namespace Lanveren.Sdk.IntegrazioneSdk
 {

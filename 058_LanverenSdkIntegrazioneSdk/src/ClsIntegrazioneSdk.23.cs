@@ -5,7 +5,7 @@ using System.Windows.Forms;
 using UtilitySDK = Lanveren.BusinessObject.Utilities.Utility;
 using FrameWorkSDK = Lanveren.BusinessObject.GestoreFramework;
 using GestoreFilesSDK = Lanveren.BusinessObject.GestoreFiles;
-using GestoreArchivioSostitutivoSDK = Lanveren.BusinessObject.GestoreArchSost;
+using GestoreArchivioSostitutivoSDK = Lanveren.BusinessObject.GestoreFramework;
 using Lanveren.BusinessObject.Utilities.Utility;
 
 namespace Lanveren.Sdk.IntegrazioneSdk

@@ -1,37 +1,11 @@
-using DocsPaDocumentale_Services;
-using DocsPaFatturazione_Utils;
 using FattElettr_Semplificata_1_0_1;
-using FattElettScambio_v_1_2;
 using FattElettrScambio;
-using FattElettrSemplificata;
 using log4net;
-using Lanveren.BusinessFile.BusinessML.BusinessMLDocumenti;
-using Lanveren.BusinessFile.BusinessML.BusinessMLFatturazione;
-using Lanveren.BusinessObject.GestoreCasellaElettronica;
 using Lanveren.BusinessObject.GestoreFramework;
-using Lanveren.BusinessObject.GestoreOperazioni;
-using Lanveren.BusinessObject.GestoreRubrica;
-using Lanveren.BusinessObject.GestoreTS;
-using Lanveren.BusinessObject.IntegrazioneSdk;
+using Lanveren.BusinessObject.Utilities.Utility;
 using Lanveren.BusinessObject.Utilities;
-using Lanveren.BusinessObject.Utilities.ServiziFattureNTS;
-using Lanveren.BusinessObject.Wrapper;
-using Lanveren.Class.Utility;
-using Lanveren.DAL.DALSettings;
-using Lanveren.DAL.Gateway.GestioneLocale;
-using Lanveren.DAL.Gateway.Rubrica;
-using Lanveren.DAL.InfoMessage;
-using Lanveren.Data.Data_Collector;
-using Lanveren.Data.Data_UnitOfWork;
-using Lanveren.Document.Relations;
-using Lanveren.Document.WSSDK;
 using System;
 using System.Xml.Serialization;
-using static Lanveren.BusinessObject.Utilities.ClsFemuaUtility;
-using static Lanveren.BusinessObject.Utilities.Utility;
-using static Lanveren.DAL.DALSettings.Settings;
-using static Lanveren.DAL.Gateway.GestioneLocale.ClsDbConnectionManager;
-using static WPFLanveRen.Win.FormFornitore;
 
 namespace Lanveren.Sdk.IntegrazioneSdk
 {

@@ -4,9 +4,9 @@ using System.Data;
 using System.Linq;
 using System.Windows.Forms;
 using Lanveren.BusinessObject.GestoreFramework;
+using Lanveren.BusinessObject.Utilities.Utility;
+using Utility = Lanveren.BusinessObject.Utilities.Utility;
 using Lanveren.BusinessObject.Utilities;
-using static Lanveren.BusinessObject.Utilities.Utility;
-using Lanveren.BusinessObject.GestoreXml;
 namespace Lanveren.Sdk.IntegrazioneSdk
 {
     public partial class ClsIntegrazioneSdk : IDisposable

@@ -9,7 +9,7 @@ using Lanveren.BusinessObject.Utilities;
 
 using Lanveren.BusinessObject.Utilities.Utility;
 
-using Lanveren.TelerikWinFormGriglie;
+using TelerikWinFormGriglie;
 
 namespace Lanveren.Sdk.IntegrazioneSdk
 {

@@ -608,6 +608,26 @@ namespace WelreNia
 
         #endregion
 
+        #region Membri di I_ProviderFe non serviti da ARCHIVA
+        /// <summary>
+        /// ARCHIVA gives no status service for the invoices sent: the call is refused with a message.
+        /// </summary>
+        public bool Provider_LetturaStato(List<DocumentoFE> ltRet, string codiceDittaImprInf, ref string err)
+        {
+            err = "Il provider ARCHIVA non fornisce la lettura dello stato delle fatture inviate";
+            return false;
+        }
+
+        /// <summary>
+        /// ARCHIVA passive invoices are read through Provider_LetturaElencoFile: the call is refused with a message.
+        /// </summary>
+        public bool Provider_ScaricoFatturePassive(string codiceDittaImprInf, string PathFEScaricate, string folderBackUp, string sDateRaggruppamentoLog, ref List<string> ElencoPathCreate, ref string err)
+        {
+            err = "Il provider ARCHIVA riceve le fatture passive tramite Provider_LetturaElencoFile";
+            return false;
+        }
+        #endregion
+
         #region IDisposable Support
         /// <summary>
         /// This class holds no unmanaged resources. The flag only records that Dispose has run.

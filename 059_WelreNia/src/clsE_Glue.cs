@@ -237,6 +237,41 @@ namespace WelreNia
             }
         }
 
+        /// <summary>
+        /// EGLUE gives no status service for the invoices sent: the call is refused with a message.
+        /// </summary>
+        public bool Provider_LetturaStato(List<DocumentoFE> ltRet, string codiceDittaImprInf, ref string err)
+        {
+            err = "Il provider EGLUE non fornisce la lettura dello stato delle fatture inviate";
+            return false;
+        }
+
+        #region Membri di I_ProviderFe serviti solo da ARCHIVA
+        /// <summary>
+        /// The file list, parameters and deletion calls are served by ARCHIVA only (see
+        /// clsProvider_FE_Passive.Provider_IsArchivaProviderAbilitato): EGLUE refuses them with a message.
+        /// </summary>
+        public bool Provider_LetturaElencoFile(string codiceDittaImprInf, string sDateRaggruppamento, out List<string> ElencoFile, ref string errors)
+        {
+            ElencoFile = null;
+            errors = "Il provider EGLUE non gestisce l'elenco dei file";
+            return false;
+        }
+
+        public bool Provider_LetturaParametri(string codiceDittaImprInf, string sDateRaggruppamento, out string urlWs, out string backupFolder, out string elaboratiFolder, out string scartoFolder, out string downloadFolder, ref string errors)
+        {
+            urlWs = null; backupFolder = null; elaboratiFolder = null; scartoFolder = null; downloadFolder = null;
+            errors = "Il provider EGLUE non gestisce la lettura dei parametri";
+            return false;
+        }
+
+        public bool Provider_EliminaFile(string codiceDittaImprInf, string sDateRaggruppamento, string nomeFile, ref string errors)
+        {
+            errors = "Il provider EGLUE non gestisce l'eliminazione dei file";
+            return false;
+        }
+        #endregion
+
         #region FE RIEVUTE
         /// <summary>
         /// Downloads every ZIP in the remote folder, unpacks each against its CSV index, and copies

@@ -10,7 +10,7 @@ using Lanveren.Model.DB;
 using ChilkatWrapper;
 using FattElettr_1_1;
 using FattElettr_1_2_1;
-using Utility;
+using Utility = Lanveren.BusinessObject.Utilities.Utility;
 using GestoreFramework = Lanveren.BusinessObject.GestoreFramework;
 
 namespace WelreNia

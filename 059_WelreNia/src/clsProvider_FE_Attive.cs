@@ -3,14 +3,12 @@ using System.Collections.Generic;
 using System.Reflection;
 using System.Reflection.Emit;
 
-using XsdParser;
 using System.Data.SqlClient;
 
-using Lanveren.Utilities;
 using Lanveren.BusinessObject.Utilities.Utility;
 
 using Lanveren.BusinessObject.GestoreFramework;
-using Utility;
+using Utility = Lanveren.BusinessObject.Utilities.Utility;
 
 namespace WelreNia
 {

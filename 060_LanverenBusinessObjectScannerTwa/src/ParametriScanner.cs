@@ -5,7 +5,6 @@ using Telerik.WinControls.UI;
 using Lanveren.BusinessObject;
 using Lanveren.BusinessObject.Utilities;
 using Lanveren.BusinessObject.Utilities.Utility;
-using Lanveren.BusinessObject.Utilities.Classi;
 using Lanveren.BusinessObject.GestoreFramework;
 
 namespace Lanveren.BusinessObject.ScannerTwain

@@ -1,7 +1,5 @@
 using System;
 using System.Xml.Serialization;
-using BusinessFile.BarcodeManager;
-using Common;
 using System.Xml;
 
 namespace BusinessFile.ArchiviazioneBarcode

@@ -1,0 +1,78 @@
+// FatturaPA 1.1 as XmlSerializer types: the elements the code reads (document type, attachments).
+using System;
+using System.Xml.Serialization;
+
+namespace FattElettr_1_1
+{
+    [Serializable]
+    [XmlType(Namespace = "http://www.fatturapa.gov.it/sdi/fatturapa/v1.1")]
+    [XmlRoot("FatturaElettronica", Namespace = "http://www.fatturapa.gov.it/sdi/fatturapa/v1.1", IsNullable = false)]
+    public partial class FatturaElettronicaType
+    {
+        [XmlElement("FatturaElettronicaBody", Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
+        public FatturaElettronicaBodyType[] FatturaElettronicaBody { get; set; }
+        [XmlAttribute]
+        public string versione { get; set; }
+    }
+
+    [Serializable]
+    [XmlType(Namespace = "http://www.fatturapa.gov.it/sdi/fatturapa/v1.1")]
+    public partial class FatturaElettronicaBodyType
+    {
+        [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
+        public DatiGeneraliType DatiGenerali { get; set; }
+        [XmlElement("Allegati", Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
+        public AllegatiType[] Allegati { get; set; }
+    }
+
+    [Serializable]
+    [XmlType(Namespace = "http://www.fatturapa.gov.it/sdi/fatturapa/v1.1")]
+    public partial class DatiGeneraliType
+    {
+        [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
+        public DatiGeneraliDocumentoType DatiGeneraliDocumento { get; set; }
+    }
+
+    [Serializable]
+    [XmlType(Namespace = "http://www.fatturapa.gov.it/sdi/fatturapa/v1.1")]
+    public partial class DatiGeneraliDocumentoType
+    {
+        [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
+        public TipoDocumentoType TipoDocumento { get; set; }
+        [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
+        public string Divisa { get; set; }
+        [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified, DataType = "date")]
+        public DateTime Data { get; set; }
+        [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
+        public string Numero { get; set; }
+    }
+
+    [Serializable]
+    [XmlType(Namespace = "http://www.fatturapa.gov.it/sdi/fatturapa/v1.1")]
+    public partial class AllegatiType
+    {
+        [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
+        public string NomeAttachment { get; set; }
+        [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
+        public string AlgoritmoCompressione { get; set; }
+        [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
+        public string FormatoAttachment { get; set; }
+        [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
+        public string DescrizioneAttachment { get; set; }
+        [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified, DataType = "base64Binary")]
+        public byte[] Attachment { get; set; }
+    }
+
+    [Serializable]
+    [XmlType(Namespace = "http://www.fatturapa.gov.it/sdi/fatturapa/v1.1")]
+    public enum TipoDocumentoType
+    {
+        TD01,
+        TD02,
+        TD03,
+        TD04,
+        TD05,
+        TD06,
+    }
+
+}
