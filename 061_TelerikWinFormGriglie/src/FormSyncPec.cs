@@ -391,7 +391,7 @@ namespace TelerikWinFormGriglie
                     // ELABORO FATTURE ATTIVE
                     //=======================
                     List<ClsFE_Parametri> clsFe_Parametri = null;
-                    if (CtrServ.LeggiParametriDitteImpInf(_CodiceDitta, ref clsFe_Parametri, ref err))
+                    if (CtrServ.LeggiParametriDitteImpInf(_CodiceDitta, out clsFe_Parametri, out err))
                     {
                         foreach (ClsFE_Parametri Rec in clsFe_Parametri)
                         {
@@ -416,7 +416,7 @@ namespace TelerikWinFormGriglie
                                     oImpInf.UserName = Rec.userNamePec.Trim();
                                     oImpInf.Password = Rec.passwordPec.Trim();
 
-                                    if (!CtrServ.VerificaCollegamentoImap(oImpInf, ref err))
+                                    if (!CtrServ.VerificaCollegamentoImap(oImpInf, out err))
                                         return false;
                                 }
                             }
@@ -442,7 +442,7 @@ namespace TelerikWinFormGriglie
                                     oImpInf.UserName = Rec.Passive_UsernamePec.Trim();
                                     oImpInf.Password = Rec.Passive_PasswordPec.Trim();
 
-                                    if (!CtrServ.VerificaCollegamentoImap(oImpInf, ref err))
+                                    if (!CtrServ.VerificaCollegamentoImap(oImpInf, out err))
                                         return false;
                                 }
                             }
@@ -482,7 +482,7 @@ namespace TelerikWinFormGriglie
                 using (ClsSyncPec CtrServ = new ClsSyncPec(null))
                 {
                     List<ClsFE_Parametri> clsFe_Parametri = null;
-                    if (CtrServ.LeggiParametriDitteImpInf(codiceDitta, ref clsFe_Parametri, ref err))
+                    if (CtrServ.LeggiParametriDitteImpInf(codiceDitta, out clsFe_Parametri, out err))
                     {
                         foreach (ClsFE_Parametri Rec in clsFe_Parametri)
                         {
@@ -608,13 +608,13 @@ namespace TelerikWinFormGriglie
                         CtrServ.ScriviLog("****************************************************************************");
                         // Log lines carry a 24-hour time of day, for example "(14:05:09)".
                         CtrServ.ScriviLog("(" + DateTime.Now.ToString("HH:mm:ss") + ") Esecuzione ElaboraNotificheAttive() iniziata");
-                        if (!CtrServ.ElaboraNotificheAttive(_CodiceDitta, worker, e, ref err))
+                        if (!CtrServ.ElaboraNotificheAttive(_CodiceDitta, worker, e, out err))
                         {
                             CtrServ.ScriviLog("(" + DateTime.Now.ToString("HH:mm:ss") + ") Esecuzione ElaboraNotificheAttive() errore: " + err);
                             Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(err, Utility.enumErrorType.ERRORE, "BackgroundWorker1_DoWork");
                             result = false;
                         }
-                        if (!CtrServ.LeggiLog(ref err))
+                        if (!CtrServ.LeggiLog(out err))
                             Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(err, Utility.enumErrorType.ERRORE, "BackgroundWorker1_DoWork");
                         CtrServ.ScriviLog("(" + DateTime.Now.ToString("HH:mm:ss") + ") Esecuzione ElaboraNotificheAttive() terminata");
                         CtrServ.ScriviLog("****************************************************************************");
@@ -625,20 +625,20 @@ namespace TelerikWinFormGriglie
                     {
                         CtrServ.ScriviLog("****************************************************************************");
                         CtrServ.ScriviLog("(" + DateTime.Now.ToString("HH:mm:ss") + ") Esecuzione ElaboraNotifichePassive() iniziata");
-                        if (!CtrServ.ElaboraNotifichePassive(_CodiceDitta, worker, e, ref err))
+                        if (!CtrServ.ElaboraNotifichePassive(_CodiceDitta, worker, e, out err))
                         {
                             CtrServ.ScriviLog("(" + DateTime.Now.ToString("HH:mm:ss") + ") Esecuzione ElaboraNotifichePassive() errore: " + err);
                             Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(err, Utility.enumErrorType.ERRORE, "BackgroundWorker1_DoWork");
                             result = false;
                         }
-                        if (!CtrServ.LeggiLog(ref err))
+                        if (!CtrServ.LeggiLog(out err))
                             Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(err, Utility.enumErrorType.ERRORE, "BackgroundWorker1_DoWork");
                         CtrServ.ScriviLog("(" + DateTime.Now.ToString("HH:mm:ss") + ") Esecuzione ElaboraNotifichePassive() terminata");
                         CtrServ.ScriviLog("****************************************************************************");
                         CtrServ.ScriviLog("");
                         Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(GetMsg("0B0BCD0A-E089-47AB-B9CE-20BCE7189304"), Utility.enumErrorType.INFORMAZIONE, "BackgroundWorker1_DoWork");
                     }
-                    if (!CtrServ.LeggiLog(ref err))
+                    if (!CtrServ.LeggiLog(out err))
                         Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(err, Utility.enumErrorType.ERRORE, "BackgroundWorker1_DoWork");
                 }
             }
@@ -690,7 +690,7 @@ namespace TelerikWinFormGriglie
                     CtrServ.ScriviLog("****************************************************************************");
                     CtrServ.ScriviLog("");
                     Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(GetMsg("0B0BCD0A-E089-47AB-B9CE-20BCE7189304"), Utility.enumErrorType.INFORMAZIONE, "BackgroundWorker2_DoWork");
-                    if (!CtrServ.LeggiLog(ref err))
+                    if (!CtrServ.LeggiLog(out err))
                         Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(err, Utility.enumErrorType.ERRORE, "BackgroundWorker2_DoWork");
                 }
             }

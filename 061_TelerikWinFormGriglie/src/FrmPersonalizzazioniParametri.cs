@@ -88,7 +88,7 @@ namespace TelerikWinFormGriglie
 
             // Carica elenco Utenti
             List<ClsUtenti> elencoUtenti = new List<ClsUtenti>();
-            ClsUtenti.GetUtenti(ref elencoUtenti);
+            ClsUtenti.GetUtenti(out elencoUtenti);
             // "*" and the blank login are added as selectable filter values, and the blank one is
             // selected at first.
             ClsUtenti nuovoUtentiAll0 = new ClsUtenti();
@@ -105,7 +105,7 @@ namespace TelerikWinFormGriglie
             // Carica elenco ditte
             List<ClsDitte> elencoDitte = new List<ClsDitte>();
             ClsDitte ditte = new ClsDitte();
-            ditte.GetDitte(ref elencoDitte);
+            ditte.GetDitte(out elencoDitte);
             ClsDitte nuovaDitta0 = new ClsDitte();
             nuovaDitta0.Codice = "*";
             nuovaDitta0.Descrizione = "*";
@@ -278,7 +278,7 @@ namespace TelerikWinFormGriglie
                         strErrore = this.GetMsg("2AE38A6B-89B0-4385-8E35-E1E12039F623");
                         return false;
                     }
-                    if (oggettoCorrente.Valida(ref strErrore))
+                    if (oggettoCorrente.Valida(out strErrore))
                     {
                         if (oggettoCorrente.IsNew)
                         {
@@ -374,7 +374,7 @@ namespace TelerikWinFormGriglie
             // The parameter column gets no id 0 entry. These lists are rebuilt on every reload.
             GridViewComboBoxColumn cbUser = this.grd.Columns["ddlUtente"] as GridViewComboBoxColumn;
             List<ClsUtenti> elencoUtenti = new List<ClsUtenti>();
-            ClsUtenti.GetUtenti(ref elencoUtenti);
+            ClsUtenti.GetUtenti(out elencoUtenti);
             ClsUtenti nuovoUtenti = new ClsUtenti();
             nuovoUtenti.Login = "*";
             elencoUtenti.Add(nuovoUtenti);
@@ -383,7 +383,7 @@ namespace TelerikWinFormGriglie
             GridViewComboBoxColumn cbDitte = this.grd.Columns["ddlDitta"] as GridViewComboBoxColumn;
             List<ClsDitte> elencoDitte = new List<ClsDitte>();
             ClsDitte ditte = new ClsDitte();
-            ditte.GetDitte(ref elencoDitte);
+            ditte.GetDitte(out elencoDitte);
             ClsDitte nuovaDitta0 = new ClsDitte();
             nuovaDitta0.Codice = "*";
             nuovaDitta0.Descrizione = "*";

@@ -142,7 +142,7 @@ namespace TelerikWinFormGriglie
                 String strMsgRetVal = "";
                 // The file picked in the drop-down goes first and the form's own file second; the
                 // confirmation above names the form's own file.
-                if (ClsFascicolo.ImportFascicolo(lstCategorieDImportare, nIdFascicoloDestinazione, IdFascicolo, this.chDuplicaFile.Checked, false, ref strMsgRetVal))
+                if (ClsFascicolo.ImportFascicolo(lstCategorieDImportare, nIdFascicoloDestinazione, IdFascicolo, this.chDuplicaFile.Checked, false, out strMsgRetVal))
                 {
                     // Set before the message check, so a success that also returns a message is
                     // still reported as an import to the caller.

@@ -267,7 +267,7 @@ namespace TelerikWinFormGriglie
             bool Amministratore = false;
             bool Supervisore = false;
             bool UserISystem = false;
-            bool bValido = ClsSecurity.ValidaLogin(ClsFramework.Login, txtPassword.Text, ref bIsAdmin, true, ClsStrutture.enumTipoProvenienzaLog.MAIN,
+            bool bValido = ClsSecurity.ValidaLogin(ClsFramework.Login, txtPassword.Text, out bIsAdmin, true, ClsStrutture.enumTipoProvenienzaLog.MAIN,
                                                     ref Amministratore, ref Supervisore, ref UserISystem);
             // A wrong password does nothing: the form stays open and no result changes.
             if (bValido)

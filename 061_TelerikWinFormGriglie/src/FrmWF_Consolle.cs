@@ -65,7 +65,7 @@ namespace TelerikWinFormGriglie
 
             string msgErrore = "";
 
-            if (ClsUtenti.IsSuperUtenteWorkFlow(ref bSuperUserWF, ref msgErrore) == false)
+            if (ClsUtenti.IsSuperUtenteWorkFlow(out bSuperUserWF, out msgErrore) == false)
             {
                 ClsException.GestException(msgErrore, enumErrorType.ERRORE, ".ctor");
             }
@@ -304,7 +304,7 @@ namespace TelerikWinFormGriglie
                     return;
                 }
 
-                if (ClsWF_Attivita_Funzionalita.CambiaGruppo(x, frm.GetGruppoSelezionato(), ref sMsgErr) == true)
+                if (ClsWF_Attivita_Funzionalita.CambiaGruppo(x, frm.GetGruppoSelezionato(), out sMsgErr) == true)
                 {
                     this.LoadGriglia();
                 }
@@ -368,7 +368,7 @@ namespace TelerikWinFormGriglie
                         else
                         {
                             ClsWF_Attivita_Funzionalita.CheckEsistenzaAttivitaSuccessivePerGruppo(x.wmt_Codice.Value,
-                                x.codiceFascicolo.Value, x.wmc_CodicePadre.Value, ref sGruppo);
+                                x.codiceFascicolo.Value, x.wmc_CodicePadre.Value, out sGruppo);
 
                             msgGruppiAttivi +=
                                 clsErrori.GetErrorDescription(enumErrore.AttivitaChiusaNelProssimStep,
@@ -419,7 +419,7 @@ namespace TelerikWinFormGriglie
                         string strMsg = clsErrori.GetErrorDescription(enumErrore.AttivitaChiusaNelProssimStep, y.descrAtt, x.DescrizioneFascicolo, "");
 
                         if (ClsWF_Attivita_Funzionalita.ChiudiAttivita(x, frm.GetNote(), frm.GetResetGruppi(),
-                                frm.GetForzaChiusura(), ref msgPerUtente, ref sMsgErr1) == true)
+                                frm.GetForzaChiusura(), out msgPerUtente, out sMsgErr1) == true)
                         {
                             if (string.IsNullOrEmpty(sMsgErr1) == false)
                             {
@@ -638,7 +638,7 @@ namespace TelerikWinFormGriglie
                     if (ClsWF_Attivita_Funzionalita.ChiudiAttivitaApriLibera(
                         clsWFAttivitaCollectionBindingSource.Current as ClsWF_Attivita,
                         frmAttLibere.id_Attivita_Libera.Value, frmAttLibere.noteInserite,
-                        frmAttLibere.bForzaChiusura, ref sMsgErr, ref sMsgOut) == true)
+                        frmAttLibere.bForzaChiusura, out sMsgErr, out sMsgOut) == true)
                     {
                         // A successful call can still return a message for the user. It is shown
                         // before the reload.
@@ -711,7 +711,7 @@ namespace TelerikWinFormGriglie
                 string msgPerUtente = "";
 
                 if (ClsWF_Attivita_Funzionalita.RinviaAttivita(x, frm.GetNote(), frm.GetAnnullaFratelliAperti(),
-                        ref sMsgErr, ref msgPerUtente) == true)
+                        out sMsgErr, out msgPerUtente) == true)
                 {
                     if (msgPerUtente != string.Empty)
                     {
@@ -946,7 +946,7 @@ namespace TelerikWinFormGriglie
                     if (ClsWF_Attivita_Funzionalita.ChiudiAttivitaApriNuovaDaFlusso(
                         clsWFAttivitaCollectionBindingSource.Current as ClsWF_Attivita,
                         frmFlussiSelect.CodiceFlusso, frmFlussiSelect.CodiceAttivita,
-                        frmFlussiSelect.bForzaChiusura, frmFlussiSelect.sNote, ref sMsgErr, ref sMsgOut) == true)
+                        frmFlussiSelect.bForzaChiusura, frmFlussiSelect.sNote, out sMsgErr, out sMsgOut) == true)
                     {
                         // A successful call can still return a message for the user. It is shown
                         // before the reload.

@@ -116,7 +116,7 @@ namespace TelerikWinFormGriglie
 
             // Outputs are set only after the password check passes; on failure the dialog stays
             // open and id_Attivita_Libera keeps its previous value.
-            if (ClsSecurity.ValidaLogin(ClsFramework.Login, txtPassword.Text, out ret1, true, ClsStrutture.enumTipoProvenienzaLog.login, out bPwdScaduta, out bPrimoAccesso, out bPwdMigliorabile))
+            if (ClsSecurity.ValidaLogin(ClsFramework.Login, txtPassword.Text, out ret1, true, ClsStrutture.enumTipoProvenienzaLog.login, ref bPwdScaduta, ref bPrimoAccesso, ref bPwdMigliorabile))
             {
                 id_Attivita_Libera = ((Lanveren.BusinessObject.GestoreFramework.clsWF_MCorpo)(this.clsWFMCorpoCollectionBindingSource.Current)).codice;
                 noteInserite = txtNote.Text;

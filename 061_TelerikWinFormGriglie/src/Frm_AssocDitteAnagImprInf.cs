@@ -89,7 +89,7 @@ namespace TelerikWinFormGriglie
                 // GetAssociazione fills lstAssociazione through ref, replacing any list set by
                 // SetListaAssociazioneGruppoUtenti. The grid is bound only when the call returns
                 // true.
-                if(rawcls.GetAssociazione(codDitta, ref lstAssociazione)){
+                if(rawcls.GetAssociazione(codDitta, out lstAssociazione)){
 					ReloadGrid();
 				}
 				int formWidth = 0;

@@ -5,6 +5,7 @@ using Lanveren.BusinessObject.Utilities;
 using Lanveren.BusinessObject.GestoreFramework;
 using Telerik.WinControls.Data;
 using Telerik.WinControls.UI;
+using TelerikData;
 using Telerik.WinControls;
 
 namespace TelerikWinFormGriglie

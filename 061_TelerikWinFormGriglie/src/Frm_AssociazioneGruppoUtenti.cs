@@ -106,14 +106,14 @@ namespace TelerikWinFormGriglie
                 {
                     // lstAssociazione is passed by ref, so the list bound here is whatever the
                     // call leaves in it. The grid is bound only when the call returns true.
-                    if (ClsAssociazioneGruppiUtenti.GetAssociazioneGruppi(codGruppo, ref lstAssociazione))
+                    if (ClsAssociazioneGruppiUtenti.GetAssociazioneGruppi(codGruppo, out lstAssociazione))
                     {
                         ReloadGrid(grd, lstAssociazione);
                     }
                 }
                 if (provenienza == enumProvenienzaFormAssociazioneGruppi.Utenti)
                 {
-                    if (ClsAssociazioneGruppiUtenti.GetAssociazioneUtenti(utente, ref lstAssociazione))
+                    if (ClsAssociazioneGruppiUtenti.GetAssociazioneUtenti(utente, out lstAssociazione))
                     {
                         ReloadGrid(grd, lstAssociazione);
                     }
@@ -306,7 +306,7 @@ namespace TelerikWinFormGriglie
 
                     // Loaded after the column defaults above, so a saved personal layout overrides
                     // them.
-                    ClsUtilityLayoutGrid.LoadLayoutPersonalizzato(this.grd, this.Name, "gruppi", ref ID_Key_Griglia_Layout);
+                    ClsUtilityLayoutGrid.LoadLayoutPersonalizzato(this.grd, this.Name, "gruppi", out ID_Key_Griglia_Layout);
                 }
                 if (provenienza == enumProvenienzaFormAssociazioneGruppi.Utenti)
                 {
@@ -319,7 +319,7 @@ namespace TelerikWinFormGriglie
                     grd.Columns["IsAssociato"].HeaderText = "Associato";
                     grd.Columns["NoteUtente"].IsVisible = false;
 
-                    ClsUtilityLayoutGrid.LoadLayoutPersonalizzato(this.grd, this.Name, "utenti", ref ID_Key_Griglia_Layout);
+                    ClsUtilityLayoutGrid.LoadLayoutPersonalizzato(this.grd, this.Name, "utenti", out ID_Key_Griglia_Layout);
                 }
             }
             catch (Exception e)

@@ -284,7 +284,7 @@ namespace TelerikWinFormGriglie
                         if (corpoAppValidazione != null)
                         {
                             corpoAppValidazione.senderPerGestore = this;
-                            if (corpoAppValidazione.ValidaRigaCorpoCategoria(ref MessaggioErrore) == false)
+                            if (corpoAppValidazione.ValidaRigaCorpoCategoria(out MessaggioErrore) == false)
                             {
                                 e.Cancel = true;
                                 bAnnullaModifiche = true;

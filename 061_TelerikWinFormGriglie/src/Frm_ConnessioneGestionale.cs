@@ -995,7 +995,7 @@ namespace TelerikWinFormGriglie
             // The test uses the row's current grid values, whether saved or not.
             ClsBusConnessioni clsconntemp = this.ValorizzaByRecordGriglia(grid.SelectedRows[0],isArcProc);
             bool boolGestitaPwd = false;
-            if(clsconntemp.TestConnessione(ref boolGestitaPwd) == true)
+            if(clsconntemp.TestConnessione(out boolGestitaPwd) == true)
             {
                 ClsException.GestException(enumErrore.MSG_CONNECT_DB_SUCCESS, enumErrorType.ATTENZIONE);
             }

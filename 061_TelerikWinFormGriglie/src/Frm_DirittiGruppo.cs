@@ -790,11 +790,11 @@ namespace TelerikWinFormGriglie
                     bool retVal = false;
                     if (tipoGestito == enumOggettiPerDiritti.TabelleDiBase)
                     {
-                        retVal = ClsDirittiDitta.SetDirittiDittaDaOggetto(listaDirittiDitta, identificatoreTipologia, iCodiceTabellaBase, ref motivazione);
+                        retVal = ClsDirittiDitta.SetDirittiDittaDaOggetto(listaDirittiDitta, identificatoreTipologia, iCodiceTabellaBase, out motivazione);
                     }
                     else if (tipoGestito == enumOggettiPerDiritti.Categorie)
                     {
-                        retVal = ClsDirittiDitta.SetDirittiDittaDaOggetto(listaDirittiDitta, identificatoreTipologia, iCodiceCategoria, ref motivazione);
+                        retVal = ClsDirittiDitta.SetDirittiDittaDaOggetto(listaDirittiDitta, identificatoreTipologia, iCodiceCategoria, out motivazione);
                     }
 
                     if (!retVal)
@@ -820,7 +820,7 @@ namespace TelerikWinFormGriglie
                     listaDirittiDitta = GetListaDitteByGrid(grd);
 
                     ClsDirittiDitta.senderStatico = this;
-                    if (!ClsDirittiDitta.SetDirittiDittaDaDitta(listaDirittiDitta, identificatoreTipologia, codDitta, ref motivazione))
+                    if (!ClsDirittiDitta.SetDirittiDittaDaDitta(listaDirittiDitta, identificatoreTipologia, codDitta, out motivazione))
                     {
                         //il metodo mi restituisce un msg
                         ClsException.GestException(motivazione, enumErrorType.INFORMAZIONE, MethodBase.GetCurrentMethod().Name);

@@ -111,7 +111,7 @@ namespace TelerikWinFormGriglie
             {
                 List<ClsDitte> dit = new List<ClsDitte>();
                 ClsDitte ditta = new ClsDitte();
-                if (ditta.GetDitte(ref dit))
+                if (ditta.GetDitte(out dit))
                 {
                     lstDitte = dit;
                     ReloadGrid(this.grd);
@@ -229,7 +229,7 @@ namespace TelerikWinFormGriglie
                 string messaggioErrore = string.Empty;
                 // The dialog opens only when ValidaCampoCorrente returns true; it fills
                 // codiceDittaCorrente from the Codice column.
-                if (ClsUtilityTelerik.ValidaCampoCorrente(this.grd, "Codice", ref this.codiceDittaCorrente))
+                if (ClsUtilityTelerik.ValidaCampoCorrente(this.grd, "Codice", out this.codiceDittaCorrente))
                 {
                     if (messaggioErrore == string.Empty)
                     {
@@ -409,7 +409,7 @@ namespace TelerikWinFormGriglie
             {
                 List<ClsDitte> dit = new List<ClsDitte>();
                 ClsDitte ditta = new ClsDitte();
-                if (ditta.GetDitte(ref dit))
+                if (ditta.GetDitte(out dit))
                 {
                     this.lstDitte = dit;
                     this.grd.DataSource = this.lstDitte;

@@ -187,7 +187,7 @@ namespace TelerikWinFormGriglie
                 string strErrore = string.Empty;
 
                 radMenuMetadato.Focus();
-                if (ClsUtilityTelerik.ValidaCampoCorrente(grd, "CodGruppo", ref codGruppoCorrente))
+                if (ClsUtilityTelerik.ValidaCampoCorrente(grd, "CodGruppo", out codGruppoCorrente))
                 {
                     gruppoCorrente = ClsGruppi.GetByPk(codGruppoCorrente);
                     if (gruppoCorrente == null)
@@ -219,7 +219,7 @@ namespace TelerikWinFormGriglie
                 // ValidaCampoCorrente fills codGruppoCorrente from the current row. The group is
                 // then reloaded from the store, and a null result means the code is not found, so
                 // the action stops with a warning.
-                if (ClsUtilityTelerik.ValidaCampoCorrente(grd, "CodGruppo", ref codGruppoCorrente))
+                if (ClsUtilityTelerik.ValidaCampoCorrente(grd, "CodGruppo", out codGruppoCorrente))
                 {
                     gruppoCorrente = ClsGruppi.GetByPk(codGruppoCorrente);
                     if (gruppoCorrente == null)
@@ -246,7 +246,7 @@ namespace TelerikWinFormGriglie
             string strErrore = string.Empty;
             try
             {
-                if (ClsUtilityTelerik.ValidaCampoCorrente(grd, "CodGruppo", ref codGruppoCorrente))
+                if (ClsUtilityTelerik.ValidaCampoCorrente(grd, "CodGruppo", out codGruppoCorrente))
                 {
                     gruppoCorrente = ClsGruppi.GetByPk(codGruppoCorrente);
                     if (gruppoCorrente == null)
@@ -272,7 +272,7 @@ namespace TelerikWinFormGriglie
             string strErrore = string.Empty;
             try
             {
-                if (ClsUtilityTelerik.ValidaCampoCorrente(grd, "CodGruppo", ref codGruppoCorrente))
+                if (ClsUtilityTelerik.ValidaCampoCorrente(grd, "CodGruppo", out codGruppoCorrente))
                 {
                     gruppoCorrente = ClsGruppi.GetByPk(codGruppoCorrente);
                     if (gruppoCorrente == null)
@@ -301,7 +301,7 @@ namespace TelerikWinFormGriglie
             string strErrore = string.Empty;
             try
             {
-                if (ClsUtilityTelerik.ValidaCampoCorrente(grd, "CodGruppo", ref codGruppoCorrente))
+                if (ClsUtilityTelerik.ValidaCampoCorrente(grd, "CodGruppo", out codGruppoCorrente))
                 {
                     gruppoCorrente = ClsGruppi.GetByPk(codGruppoCorrente);
                     if (gruppoCorrente == null)
@@ -334,7 +334,7 @@ namespace TelerikWinFormGriglie
             string strErrore = string.Empty;
             try
             {
-                if (ClsUtilityTelerik.ValidaCampoCorrente(grd, "CodGruppo", ref codGruppoCorrente))
+                if (ClsUtilityTelerik.ValidaCampoCorrente(grd, "CodGruppo", out codGruppoCorrente))
                 {
                     gruppoCorrente = ClsGruppi.GetByPk(codGruppoCorrente);
                     ImpostaDirittiGruppoLotti(ClsStrutture.enumProvenienzaChiamataDirittiLotti.GRUPPO_GRID);
@@ -355,7 +355,7 @@ namespace TelerikWinFormGriglie
             string strErrore = string.Empty;
             try
             {
-                if (ClsUtilityTelerik.ValidaCampoCorrente(grd, "CodGruppo", ref codGruppoCorrente))
+                if (ClsUtilityTelerik.ValidaCampoCorrente(grd, "CodGruppo", out codGruppoCorrente))
                 {
                     gruppoCorrente = ClsGruppi.GetByPk(codGruppoCorrente);
                     if (gruppoCorrente == null)
@@ -385,7 +385,7 @@ namespace TelerikWinFormGriglie
             string strErrore = string.Empty;
             try
             {
-                if (ClsUtilityTelerik.ValidaCampoCorrente(grd, "CodGruppo", ref codGruppoCorrente))
+                if (ClsUtilityTelerik.ValidaCampoCorrente(grd, "CodGruppo", out codGruppoCorrente))
                 {
                     gruppoCorrente = ClsGruppi.GetByPk(codGruppoCorrente);
                     if (gruppoCorrente == null)
@@ -509,7 +509,7 @@ namespace TelerikWinFormGriglie
 
             try
             {
-                if (ClsUtilityTelerik.ValidaCampoCorrente(grd, "CodGruppo", ref codGruppoCorrente))
+                if (ClsUtilityTelerik.ValidaCampoCorrente(grd, "CodGruppo", out codGruppoCorrente))
                 {
                     gruppoCorrente = ClsGruppi.GetByPk(codGruppoCorrente);
                 }
@@ -569,7 +569,7 @@ namespace TelerikWinFormGriglie
                 lstDirittiGruppi.AddRange(ClsDirittiGruppi.GetDirittiGruppiDaGruppi("C", codGruppoDaCopiare));
                 lstDirittiGruppi.AddRange(ClsDirittiGruppi.GetDirittiGruppiDaGruppi("F", codGruppoDaCopiare));
                 lstDirittiGruppiDitta = ClsDirittiGruppiDitta.GetDirittiGruppiDittaDaGruppi(codGruppoDaCopiare);
-                ClsTipiFileGestiti.GetTipiFile(codGruppoDaCopiare, ref lstTipiFileGestiti);
+                ClsTipiFileGestiti.GetTipiFile(codGruppoDaCopiare, out lstTipiFileGestiti);
                 // The loaded records are changed in place. Copying from group "A" into group "B"
                 // turns every CodGruppo "A" into "B", and those same objects are what
                 // CopiaImpostazioniGruppo then writes.
@@ -675,7 +675,7 @@ namespace TelerikWinFormGriglie
         {
             // The association dialog opens only when the lookup succeeds. The list comes back
             // through the field passed by ref.
-            if (ClsAssociazioneGruppiUtenti.GetAssociazioneGruppi(gruppoCorrente.CodGruppo, ref lstAssociazioneGruppiUtenti))
+            if (ClsAssociazioneGruppiUtenti.GetAssociazioneGruppi(gruppoCorrente.CodGruppo, out lstAssociazioneGruppiUtenti))
             {
                 Frm_AssociazioneGruppoUtenti formAssociazioneUtenti = new Frm_AssociazioneGruppoUtenti();
                 formAssociazioneUtenti.SetProvenienza(ClsStrutture.enumProvenienzaFormAssociazioneGruppi.FORM_GRUPPO);
@@ -862,7 +862,7 @@ namespace TelerikWinFormGriglie
             fTipiFile.SetGruppo(gruppoCorrente.CodGruppo);
             // Unlike the rights methods, this neither skips the new row nor saves first, and it
             // does not check the administrator flag.
-            ClsTipiFileGestiti.GetTipiFile(gruppoCorrente.CodGruppo, ref lstTipiFileGestiti);
+            ClsTipiFileGestiti.GetTipiFile(gruppoCorrente.CodGruppo, out lstTipiFileGestiti);
             fTipiFile.SetListaTipiFileGestiti(lstTipiFileGestiti);
             fTipiFile.StartPosition = FormStartPosition.CenterScreen;
             fTipiFile.ShowDialog();

@@ -236,7 +236,7 @@ namespace TelerikWinFormGriglie
                                     CorpoCategoria cat = GetCorpoCategoriaByInterfaccia(e.Row);
                                     cat.senderPerGestore = this;
                                     string message = string.Empty;
-                                    bool bSonoValorizzatiVareCampi = cat.ValidaRigaCorpoCategoria(ref message);
+                                    bool bSonoValorizzatiVareCampi = cat.ValidaRigaCorpoCategoria(out message);
 
                                     if (!bSonoValorizzatiVareCampi)
                                     {

@@ -87,7 +87,7 @@ namespace TelerikWinFormGriglie
 
             // On failure cmp receives the name of the invalid field, which the else branch uses to
             // move focus.
-            if (param.ValidaDati(ClsStrutture.enumOperazione.Update, oldCartellaBaseIndicizzati, txtMaxNumeroFileCartelle.Text, txtSogliaCompressione.Text, txtTopGriglia.Text, ref cmp))
+            if (param.ValidaDati(ClsStrutture.enumOperazione.Update, oldCartellaBaseIndicizzati, txtMaxNumeroFileCartelle.Text, txtSogliaCompressione.Text, txtTopGriglia.Text, out cmp))
             {
                 param.Update();
                 ClsException.GestException(enumErrore.UpdateEseguita, enumErrorType.INFORMAZIONE);

@@ -226,7 +226,7 @@ namespace TelerikWinFormGriglie
                     var msg = string.Empty;
                     // ValidaDati returns the name of the failing field in msg, and the else branch
                     // uses that name to move focus.
-                    if (param.ValidaDati(ClsStrutture.enumOperazione.Update, ref msg))
+                    if (param.ValidaDati(ClsStrutture.enumOperazione.Update, out msg))
                     {
                         //Aggiorna i parametri di archiviazione
                         param.Update();

@@ -201,7 +201,7 @@ namespace TelerikWinFormGriglie
                 string pathCartellaTemp = "";
                 // MessErr can be filled even when the call succeeds, so it is shown as an alert
                 // before the completion message.
-                if (Lanveren.BusinessObject.GestoreFramework.ClsZip.ComprimiCartella(elencoDoc, NomeFileZip, chkConservaSeparazioneCategorie.Checked, chkPassword.Checked, txtPassword.Text, chkCommento.Checked, txtCommento.Text, bIncludiFileFirmato, ref pathCartellaTemp, ref MessErr))
+                if (Lanveren.BusinessObject.GestoreFramework.ClsZip.ComprimiCartella(elencoDoc, NomeFileZip, chkConservaSeparazioneCategorie.Checked, chkPassword.Checked, txtPassword.Text, chkCommento.Checked, txtCommento.Text, bIncludiFileFirmato, out pathCartellaTemp, out MessErr))
                 {
 
                     if (!string.IsNullOrEmpty(MessErr))

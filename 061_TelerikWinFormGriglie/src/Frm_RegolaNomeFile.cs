@@ -195,7 +195,7 @@ namespace TelerikWinFormGriglie
                     regolaFile.NumCampo = numCampo;
 
                     string err = "";
-                    if (regolaFile.ValidaRegola(categoriaCorrente.CorpoCAT, ref err))
+                    if (regolaFile.ValidaRegola(categoriaCorrente.CorpoCAT, out err))
                     {
                         lst.Add(regolaFile);
                     }

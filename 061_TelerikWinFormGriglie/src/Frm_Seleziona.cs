@@ -90,7 +90,7 @@ namespace TelerikWinFormGriglie
                 if (provenienza == ClsStrutture.enumProvenienzaFormSeleziona.GRUPPO)//Gruppo
                 {
                     List<ClsGruppi> lstGruppi = new List<ClsGruppi>();
-                    if (new ClsGruppi().GetGruppiTranneCorrente(codGruppoPartenza, ref lstGruppi))
+                    if (new ClsGruppi().GetGruppiTranneCorrente(codGruppoPartenza, out lstGruppi))
                     {
                         // Overrides the designer width of 273 whenever a list is bound.
                         cmb.Width = 200;
@@ -111,7 +111,7 @@ namespace TelerikWinFormGriglie
                     // This local list hides the public lstUtenti field, so the field is not filled
                     // here.
                     List<ClsUtenti> lstUtenti = new List<ClsUtenti>();
-                    if (new ClsUtenti().GetUtentiTranneCorrente(utentePartenza, ref lstUtenti))
+                    if (new ClsUtenti().GetUtentiTranneCorrente(utentePartenza, out lstUtenti))
                     {
                         cmb.Width = 200;
                         cmb.DisplayMember = "Login";
@@ -130,7 +130,7 @@ namespace TelerikWinFormGriglie
                 if (provenienza == ClsStrutture.enumProvenienzaFormSeleziona.GRUPPO_DA_GRUPPO)//Gruppo-duplica gruppo
                 {
                     List<ClsGruppi> lstGruppi = new List<ClsGruppi>();
-                    if (new ClsGruppi().GetGruppiTranneCorrente(codGruppoPartenza, ref lstGruppi))
+                    if (new ClsGruppi().GetGruppiTranneCorrente(codGruppoPartenza, out lstGruppi))
                     {
                         cmb.Width = 200;
                         // Duplicating a group shows group codes instead of descriptions. The
@@ -298,7 +298,7 @@ namespace TelerikWinFormGriglie
         {
             try
             {
-                ClsTipiFileGestiti.GetTipiFile(codGruppoSelezionato, ref lstTipiFile);
+                ClsTipiFileGestiti.GetTipiFile(codGruppoSelezionato, out lstTipiFile);
                 return lstTipiFile;
             }
             catch (Exception ex)
@@ -384,7 +384,7 @@ namespace TelerikWinFormGriglie
                             codGruppoSelezionato = cmb.SelectedValue.ToString();
                             // Fills lstTipiFile for the chosen group so the caller can read it
                             // after the form closes.
-                            ClsTipiFileGestiti.GetTipiFile(codGruppoSelezionato, ref lstTipiFile);
+                            ClsTipiFileGestiti.GetTipiFile(codGruppoSelezionato, out lstTipiFile);
                             this.Close();
                         }
                         else if (provenienza == ClsStrutture.enumProvenienzaFormSeleziona.MODELLO_UTENTE || provenienza == ClsStrutture.enumProvenienzaFormSeleziona.UTENTE)//Utente

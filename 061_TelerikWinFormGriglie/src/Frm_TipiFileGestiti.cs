@@ -95,7 +95,7 @@ namespace TelerikWinFormGriglie
 			try
 			{
 				// When loading fails, the grid stays unbound and the column setup is skipped.
-				if (ClsTipiFileGestiti.GetTipiFile(codGruppo, ref lstTipiFileGestiti))
+				if (ClsTipiFileGestiti.GetTipiFile(codGruppo, out lstTipiFileGestiti))
 				{
 					ReloadGrid(grd, lstTipiFileGestiti);
 				}

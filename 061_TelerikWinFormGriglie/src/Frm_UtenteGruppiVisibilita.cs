@@ -70,7 +70,7 @@ namespace TelerikWinFormGriglie
 
                 // Both fields refer to the same list object.
                 collUtenteVisibilitaOriginale = collUtenteVisibilita;
-                ClsUtenti.GetUtenti(ref lstUtenti);
+                ClsUtenti.GetUtenti(out lstUtenti);
                 // An empty user at index 0 gives the combo a blank choice. "*" is appended as a
                 // choice for every user.
                 lstUtenti.Insert(0, new ClsUtenti());
@@ -199,6 +199,14 @@ namespace TelerikWinFormGriglie
             }
         }
 
+        private void grd_CellEditorInitialized(object sender, Telerik.WinControls.UI.GridViewCellEventArgs e)
+        {
+            // The lists of users, groups, fields and operators take only the values they hold.
+            Telerik.WinControls.UI.GridViewComboBoxColumn col = e.Column as Telerik.WinControls.UI.GridViewComboBoxColumn;
+            if (col != null)
+                col.DropDownStyle = Telerik.WinControls.RadDropDownStyle.DropDownList;
+        }
+
         private void grd_CellEndEdit(object sender, Telerik.WinControls.UI.GridViewCellEventArgs e)
         {
             try
@@ -297,7 +305,7 @@ namespace TelerikWinFormGriglie
             ClsWinFormGriglie.MoveCursorToNextRow(grd);
             // Saving succeeds only when the call returns true and leaves errorValid empty. The
             // form closes only in that case; otherwise it stays open with the rows as edited.
-            if (ClsUtenteVisibilita.SalvaUtentiVisibilitaCategoria(IdCategoriaCorrente, collUtenteVisibilita, ref errorValid))
+            if (ClsUtenteVisibilita.SalvaUtentiVisibilitaCategoria(IdCategoriaCorrente, collUtenteVisibilita, out errorValid))
             {
 
                 if (String.IsNullOrEmpty(errorValid))

@@ -579,6 +579,13 @@ namespace TelerikWinFormGriglie
             }
         }
 
+        private void grdViewUtenti_ValueChanged(object sender, EventArgs e)
+        {
+            // A ticked or unticked assignment is committed at once, so the row is formatted again.
+            if (grdViewUtenti.ActiveEditor is RadCheckBoxEditor)
+                grdViewUtenti.EndEdit();
+        }
+
         /// <summary>
         /// Runs for each row as it is formatted. ModuliAssegnati must not be null, since ToString
         /// is called on it; an empty string means no modules are assigned. A row marked Assegna

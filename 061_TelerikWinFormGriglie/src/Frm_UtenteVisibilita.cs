@@ -438,7 +438,7 @@ namespace TelerikWinFormGriglie
                 List<ClsUtenti> lstUtenti = new List<ClsUtenti>();
                 // Users are loaded before the grid because ValorizzaDataSource binds the user
                 // combo to this list. If loading fails, the combo keeps the empty list.
-                if (ClsUtenti.GetUtenti(ref lstUtenti))
+                if (ClsUtenti.GetUtenti(out lstUtenti))
                 {
                     this.lstUtenti = lstUtenti;
                 }

@@ -71,7 +71,7 @@ namespace TelerikWinFormGriglie
 
 
                 //carica la lista di oggetti nella griglia
-                if (ClsUtenti.GetUtenti(ref this.lstUtenti))
+                if (ClsUtenti.GetUtenti(out this.lstUtenti))
                 {
                     //carica le intestazioni
                     bool AddColumn = true;
@@ -404,7 +404,7 @@ namespace TelerikWinFormGriglie
                 List<ClsDitte> lstDitte = new List<ClsDitte>();
                 using (ClsDitte ditte = new ClsDitte())
                 {
-                    ditte.GetDitte(ref lstDitte);
+                    ditte.GetDitte(out lstDitte);
                 }
 
                 // aggiunta del valore vuoto
@@ -899,7 +899,7 @@ namespace TelerikWinFormGriglie
                 try
                 {
                     //Lista delle associazioni utenti-gruppi-permessi
-                    if (ClsAssociazioneGruppiUtenti.GetAssociazioneUtenti(this.grdUtenti.CurrentRow.Cells["Login"].Value.ToString(), ref this.lstAssociazioneGruppiUtenti))
+                    if (ClsAssociazioneGruppiUtenti.GetAssociazioneUtenti(this.grdUtenti.CurrentRow.Cells["Login"].Value.ToString(), out this.lstAssociazioneGruppiUtenti))
                     {
                         Frm_AssociazioneGruppoUtenti frm = new Frm_AssociazioneGruppoUtenti();
                         frm.SetProvenienza(enumProvenienzaFormAssociazioneGruppi.FrmUtenti);
@@ -1000,7 +1000,7 @@ namespace TelerikWinFormGriglie
                 // The import dialog may have added accounts, so the list is read again from the
                 // database. It replaces lstUtenti only if the read succeeds; replacing it drops
                 // any unsaved grid edits.
-                if (ClsUtenti.GetUtenti(ref lstUt))
+                if (ClsUtenti.GetUtenti(out lstUt))
                 {
                     this.lstUtenti = lstUt;
                     this.ReloadGrid(this.grdUtenti, false);

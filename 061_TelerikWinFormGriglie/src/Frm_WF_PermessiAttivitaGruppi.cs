@@ -129,7 +129,7 @@ namespace TelerikWinFormGriglie {
                 // SaveCollection fills strErrore on failure. The form closes only after a
                 // successful save; on failure it stays open with the choices intact so the
                 // operator can retry.
-                if (collGruppiAttivita.SaveCollection(idAttivitaCorrente, ref strErrore)) {
+                if (collGruppiAttivita.SaveCollection(idAttivitaCorrente, out strErrore)) {
 
                     ClsException.GestException("Elaborazione terminata.", enumErrorType.INFORMAZIONE, "btnSalva_Click");
 

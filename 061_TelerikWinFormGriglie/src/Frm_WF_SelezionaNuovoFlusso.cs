@@ -180,7 +180,7 @@ namespace TelerikWinFormGriglie
             bool bFirmaOTP = false;
 
             // Effettuo il controllo della password che l'utente passa in input:
-            if (Lanveren.BusinessObject.GestoreFramework.ClsSecurity.ValidaLogin(Lanveren.BusinessObject.GestoreFramework.ClsFramework.Login, this.txtPassword.Text, ref bContenutoFirmatoDigitalmente, true, Lanveren.BusinessObject.Utilities.Utility.ClsStrutture.enumTipoProvenienzaLog.CMD_OpenDocument, ref bFirmaPerValiditaCarta, ref bFirmaBusiness, ref bFirmaOTP) == true)
+            if (Lanveren.BusinessObject.GestoreFramework.ClsSecurity.ValidaLogin(Lanveren.BusinessObject.GestoreFramework.ClsFramework.Login, this.txtPassword.Text, out bContenutoFirmatoDigitalmente, true, Lanveren.BusinessObject.Utilities.Utility.ClsStrutture.enumTipoProvenienzaLog.CMD_OpenDocument, ref bFirmaPerValiditaCarta, ref bFirmaBusiness, ref bFirmaOTP) == true)
             {
                 if (this.BSTestaWF.Current != null)
                 {

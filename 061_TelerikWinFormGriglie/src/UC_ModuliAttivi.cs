@@ -216,7 +216,7 @@ namespace TelerikWinFormGriglie
 
             try
             {
-                if (ClsCrypt.Decrypt(valoreCrypt, ref strTot, false))
+                if (ClsCrypt.Decrypt(valoreCrypt, out strTot, false))
                 {
                     // The decrypted text must parse as a double under the current culture;
                     // otherwise it is returned in the error message.

@@ -556,12 +556,12 @@ namespace TelerikWinFormGriglie
 
                     // The type check runs first, so the field's value rules only see text of the
                     // right type.
-                    if (!newCorpo.ValidaTipoDato(ref retVal, true))
+                    if (!newCorpo.ValidaTipoDato(out retVal, true))
                     {
                         return false;
                     }
 
-                    if (!newCorpo.CorpoCat.ValidaValore(newCorpo.Valore, ref retVal, true))
+                    if (!newCorpo.CorpoCat.ValidaValore(newCorpo.Valore, out retVal, true))
                     {
                         return false;
                     }

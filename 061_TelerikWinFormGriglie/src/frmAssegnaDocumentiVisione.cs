@@ -175,7 +175,7 @@ namespace TelerikWinFormGriglie
                 Codice = "ALL_USER";
                 Descrizione = string.Empty;
                 _listautenti = new List<ClsUtenti>();
-                ClsUtenti.GetUtenti(ref _listautenti);
+                ClsUtenti.GetUtenti(out _listautenti);
 
                 _listachild = new List<Child>();
                 for (int j = 0; j < _listautenti.Count; j++)

@@ -141,7 +141,7 @@ namespace TelerikWinFormGriglie
             radMenu.Focus(); //Per forzare l'indicazione di modifica delle celle
 
             // On failure the form stays open and errLog is reported.
-            if (ClsOutlook_Business_Default.Salva(colloutlookBusiness, outlookTestata.Codicecategoria, outlookTestata.TipoEmail, ref errLog))
+            if (ClsOutlook_Business_Default.Salva(colloutlookBusiness, outlookTestata.Codicecategoria, outlookTestata.TipoEmail, out errLog))
             {
                 this.Close();
             }

@@ -120,7 +120,7 @@ namespace TelerikWinFormGriglie
         {
             // Salva
             string errore = "";
-            if (Cls_FE_Mappature_Dettaglio.Salva(FE_Dettaglio, CodiceCategoriaCorrente, "", ref errore))
+            if (Cls_FE_Mappature_Dettaglio.Salva(FE_Dettaglio, CodiceCategoriaCorrente, "", out errore))
             {
                 ClsException.GestException(Utility.enumErrore.SalvataggioEffettuato, Utility.enumErrorType.ERRORE);
             }

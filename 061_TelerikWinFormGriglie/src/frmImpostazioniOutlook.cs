@@ -152,7 +152,7 @@ namespace TelerikWinFormGriglie
                     string stMessaggio = "";
                     // On failure the message is reported and the grid keeps its current rows
                     // without reloading.
-                    if (objOut.Insert(ref stMessaggio) == false)
+                    if (objOut.Insert(out stMessaggio) == false)
                     {
                         ClsException.GestException(stMessaggio, enumErrorType.INFORMAZIONE, "cmdAggiungi_Click");
                         return;
@@ -175,7 +175,7 @@ namespace TelerikWinFormGriglie
             ClsOutlook_Mappatura_Testata objOut = (ClsOutlook_Mappatura_Testata)this.grGrid.CurrentRow.DataBoundItem;
 
             string stMessaggio = "";
-            if (objOut.Delete(ref stMessaggio) == false)
+            if (objOut.Delete(out stMessaggio) == false)
             {
                 ClsException.GestException(stMessaggio, enumErrorType.INFORMAZIONE, "btnDelete_Click");
                 return;

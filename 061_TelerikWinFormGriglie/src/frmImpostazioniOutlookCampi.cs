@@ -109,7 +109,7 @@ namespace TelerikWinFormGriglie
             string errorMess = "";
 
             // On failure the window stays open so the user can retry; Salva fills errorMess.
-            if (ClsOutlook_Mappatura_Dettaglio.Salva(outlookDettaglio, outlookTestata.Codicecategoria, outlookTestata.TipoEmail, chkDefault.Checked, ref errorMess))
+            if (ClsOutlook_Mappatura_Dettaglio.Salva(outlookDettaglio, outlookTestata.Codicecategoria, outlookTestata.TipoEmail, chkDefault.Checked, out errorMess))
             {
                 this.Close();
             }

@@ -604,10 +604,10 @@ namespace TelerikWinFormGriglie {
             if (btnNuovoFascicolo.Enabled) {
                 // The layout is loaded before binding, so the columns are in place when the rows
                 // arrive.
-                ClsUtilityLayoutGrid.LoadLayoutPersonalizzato(this.grdRisultati, this.Name,"1",ref ID_Key_Griglia_Layout);
+                ClsUtilityLayoutGrid.LoadLayoutPersonalizzato(this.grdRisultati, this.Name,"1",out ID_Key_Griglia_Layout);
             }
             else {
-                ClsUtilityLayoutGrid.LoadLayoutPersonalizzato(this.grdRisultati, this.Name,"2", ref ID_Key_Griglia_Layout);
+                ClsUtilityLayoutGrid.LoadLayoutPersonalizzato(this.grdRisultati, this.Name,"2", out ID_Key_Griglia_Layout);
             }
             #endregion
 

@@ -178,6 +178,13 @@ namespace TelerikWinFormGriglie
             }
         }
 
+        private void grdRisultati_ValueChanged(object sender, EventArgs e)
+        {
+            // A selection that grdRisultati_ValueChanging let through is committed at once.
+            if (grdRisultati.ActiveEditor is RadCheckBoxEditor)
+                grdRisultati.EndEdit();
+        }
+
         private void txtTop_TextChanging(object sender, Telerik.WinControls.TextChangingEventArgs e)
         {
             try

@@ -197,7 +197,7 @@ namespace TelerikWinFormGriglie
             ClsUtenti Tmp = new ClsUtenti();
             // If this returns false, cmb stays unbound and every save stops at the missing
             // template user.
-            if (Tmp.GetUtentiTranneCorrente("", ref LstUtenti))
+            if (Tmp.GetUtentiTranneCorrente("", out LstUtenti))
             {
                 cmb.DisplayMember = "Login";
                 cmb.ValueMember = "Login";
@@ -347,7 +347,7 @@ namespace TelerikWinFormGriglie
                                                                    txtUser.Text,
                                                                    txtPassword.Text,
                                                                    FiltroGruppi,
-                                                                   ref Errore);
+                                                                   out Errore);
 
                 // Errore is tested before the count, so a failed query is reported as an error
                 // rather than as an empty result.
@@ -376,7 +376,7 @@ namespace TelerikWinFormGriglie
                 if (ClsUtenti.ImportUtentiDaActiveDirectory(DatiUtenti,
                                                         cmb.SelectedValue.ToString(),
                                                         CodGruppoDestinazione,
-                                                        ref Errore))
+                                                        out Errore))
             {
                 ClsException.GestException(enumErrore.ERR_2896,
                                                             enumErrorType.INFORMAZIONE);

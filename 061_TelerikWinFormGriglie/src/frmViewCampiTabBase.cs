@@ -4,6 +4,7 @@ using System.Windows.Forms;
 using Telerik.WinControls;
 using Lanveren.BusinessObject.Utilities;
 using Lanveren.BusinessObject.GestoreFramework;
+using TelerikData;
 using Lanveren.BusinessObject.GestoreFiles;
 using Lanveren.BusinessObject.Utilities.Utility;
 

@@ -105,7 +105,7 @@ namespace TelerikWinFormGriglie
 
                 // FileTemp is passed by ref, so the lines below use whatever path the helper
                 // leaves in it, not necessarily the one built above.
-                Lanveren.BusinessObject.GestoreFramework.ClsHelperFirmati.EstraiFileOriginarioDaFileFirmatoCw(PathFileLocale, ref FileTemp, Estensione, true, false);
+                Lanveren.BusinessObject.GestoreFramework.ClsHelperFirmati.EstraiFileOriginarioDaFileFirmatoCw(PathFileLocale, out FileTemp, Estensione, true, false);
                 System.IO.Stream sStream = ClsGestoreFiles.GetStreamDaPathAbs(FileTemp, false, false);
                 string infoFile = System.IO.Path.GetFileName(FileTemp) + Environment.NewLine + ClsGestoreFiles.GetInfoFileSystem(FileTemp,false);
                 userControlViewer_Base1.AbilitaButtonToolbarVintaSoft = false;

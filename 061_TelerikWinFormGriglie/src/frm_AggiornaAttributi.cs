@@ -223,7 +223,7 @@ namespace TelerikWinFormGriglie
 
                             //calcolo tipologia e serie e registro from testataoggetto
                             var tipOGG = -1;
-                            var testataOGG = ClsTestaAssociazioneCategoriaGestionale.GetTipoOggettoBF(_doc.BusSalvataggio.AziendaBus, _doc.BusSalvataggio.CodiceOggetto, doc.idCategoria, doc.idDocumento, ref tipOGG);
+                            var testataOGG = ClsTestaAssociazioneCategoriaGestionale.GetTipoOggettoBF(_doc.BusSalvataggio.AziendaBus, _doc.BusSalvataggio.CodiceOggetto, doc.idCategoria, doc.idDocumento, out tipOGG);
                             if (testataOGG != null)
                             {
                                 _doc.BusSalvataggio.TipoOggetto = testataOGG.TipologiaOggetto;
@@ -343,7 +343,7 @@ namespace TelerikWinFormGriglie
                                 {
                                     docerrmapp++;
                                     var getErrMssg = "";
-                                    if (_doc.AggiornaAtributiDaTabelleBase(ref getErrMssg))
+                                    if (_doc.AggiornaAtributiDaTabelleBase(out getErrMssg))
                                     {
                                         strErrore += Environment.NewLine + text_MsgError;
                                     }
@@ -362,7 +362,7 @@ namespace TelerikWinFormGriglie
                         {
                             // This is the path for documents without save info, or when no
                             // business object is chosen.
-                            bret = _doc.AggiornaAtributiDaTabelleBase(ref strErrore);
+                            bret = _doc.AggiornaAtributiDaTabelleBase(out strErrore);
                             if (bret)
                             {
                                 docokda++;

@@ -267,7 +267,7 @@ namespace TelerikWinFormGriglie
                                     // The validator's message in err3 is wrapped into the logged
                                     // error, and the other two branches follow the same pattern.
                                     if (Lanveren.BusinessObject.GestoreFramework.ClsParametri.getControllaValidazioneXml() &&
-                                        !xml.ValidazioneXml(_fileXmlImportSerializzabile, xml.XsdFatturaElettronica_v1_1, out err3))
+                                        !xml.ValidazioneXml(_fileXmlImportSerializzabile, xml.XsdFatturaElettronica_v1_1, ref err3))
                                     {
                                         err += Lanveren.BusinessObject.Utilities.Utility.clsErrori.GetErrorDescription(enumErrore.FileFEVersione3NotValid, new string[] { err3 });
                                     }
@@ -292,7 +292,7 @@ namespace TelerikWinFormGriglie
 
                                     Lanveren.BusinessObject.GestoreFramework.ClsXml xml = new Lanveren.BusinessObject.GestoreFramework.ClsXml();
                                     if (Lanveren.BusinessObject.GestoreFramework.ClsParametri.getControllaValidazioneXml() &&
-                                        !xml.ValidazioneXml(_fileXmlImportSerializzabile, xml.XsdFatturaElettronica_v1_2_1, out err3))
+                                        !xml.ValidazioneXml(_fileXmlImportSerializzabile, xml.XsdFatturaElettronica_v1_2_1, ref err3))
                                     {
                                         err += Lanveren.BusinessObject.Utilities.Utility.clsErrori.GetErrorDescription(enumErrore.FileFEVersione3NotValid, new string[] { err3 });
                                     }
@@ -313,7 +313,7 @@ namespace TelerikWinFormGriglie
 
                                     Lanveren.BusinessObject.GestoreFramework.ClsXml xml = new Lanveren.BusinessObject.GestoreFramework.ClsXml();
                                     if (Lanveren.BusinessObject.GestoreFramework.ClsParametri.getControllaValidazioneXml() &&
-                                        !xml.ValidazioneXml(_fileXmlImportSerializzabile, xml.XsdFatturaElettronica_FSM10, out err3))
+                                        !xml.ValidazioneXml(_fileXmlImportSerializzabile, xml.XsdFatturaElettronica_FSM10, ref err3))
                                     {
                                         err += Lanveren.BusinessObject.Utilities.Utility.clsErrori.GetErrorDescription(enumErrore.FileFEVersione3NotValid, new string[] { err3 });
                                     }
@@ -339,9 +339,9 @@ namespace TelerikWinFormGriglie
                                 // This refreshes the attributes on DocumentoAperto from the XML
                                 // file; SalvaDocumento below persists them.
                                 DocumentoAperto.ValorizzaAttributiFEdaFile("", _fileXmlImportSerializzabile, false,
-                                    out localData_Documento, out localNumero_Documento, out localMese_Competenza,
-                                    out localAnno_Competenza, out localCodiceFiscale_Fornitore, out localPartitaIva_Fornitore,
-                                    out errXml);
+                                    ref localData_Documento, ref localNumero_Documento, ref localMese_Competenza,
+                                    ref localAnno_Competenza, ref localCodiceFiscale_Fornitore, ref localPartitaIva_Fornitore,
+                                    ref errXml);
                             }
                             else
                             { err += Lanveren.BusinessObject.Utilities.Utility.clsErrori.GetErrorDescription(enumErrore.FileXmlVersioneFENonGestita); }

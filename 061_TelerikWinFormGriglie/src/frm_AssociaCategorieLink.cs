@@ -743,7 +743,7 @@ namespace TelerikWinFormGriglie
 						if (classe.ValidaDati())
 						{
 							int newIndice = -1;
-							if (Lanveren.BusinessObject.GestoreFramework.ClsTestaAssociazioneCategoriaGestionale.TrovaNextProgressivo(classe.AziendaBusiness, classe.CodOggetto, ref newIndice))
+							if (Lanveren.BusinessObject.GestoreFramework.ClsTestaAssociazioneCategoriaGestionale.TrovaNextProgressivo(classe.AziendaBusiness, classe.CodOggetto, out newIndice))
 							{
 								classe.ProgressivoTipo = newIndice;
 							}

@@ -508,7 +508,7 @@ namespace TelerikWinFormGriglie
 						if (lDocsFirmare.Count > 0)
 						{ 
 							string sErrApriLotto = "";
-							if (!objLotto.ApriLotto(ref sErrApriLotto))
+							if (!objLotto.ApriLotto(out sErrApriLotto))
 							{
 								ClsException.GestException("Non è stato possibile aprire il lotto. Err: " + sErrApriLotto + Environment.NewLine, enumErrorType.ERRORE, "FirmaListaLotti");
 								bConsenti = false;
@@ -538,7 +538,7 @@ namespace TelerikWinFormGriglie
 								{
 									// Runs even when FirmaFileLotto failed; bConsenti is then
 									// already false, so the archive below is not prepared.
-									if (!objLotto.ChiudiLotto(ref lDocsFirmare, ref sErrore, ref sErrApriLotto))
+									if (!objLotto.ChiudiLotto(out lDocsFirmare, ref sErrore, out sErrApriLotto))
 									{
 										ClsException.GestException("Non è stato possibile chiudere il lotto. Err:  " + sErrApriLotto + Environment.NewLine, enumErrorType.ERRORE, "FirmaListaLotti");
 										bConsenti = false;
@@ -549,7 +549,7 @@ namespace TelerikWinFormGriglie
 
 						if (bConsenti)
 						{
-							if (!objLotto.PreparaFirmaLotto(ref sPathFileDaFirmare, ref sPathFile, ref sErr))
+							if (!objLotto.PreparaFirmaLotto(out sPathFileDaFirmare, out sPathFile, out sErr))
 							{
 								ClsException.GestException(sErr, enumErrorType.ERRORE, "FirmaListaLotti");
 							}

@@ -9,6 +9,7 @@ using Lanveren.BusinessObject.GestoreFiles;
 using Telerik.WinControls.UI;
 using Telerik.WinControls.UI.Gallery;
 using Lanveren.BusinessObject.GestoreFramework;
+using TelerikData;
 
 namespace TelerikWinFormGriglie
 {

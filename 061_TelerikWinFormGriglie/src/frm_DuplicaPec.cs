@@ -117,7 +117,7 @@ namespace TelerikWinFormGriglie
 
                     // Each target is copied on its own, and a failed copy does not stop the
                     // remaining ones.
-                    bool OK = Lanveren.BusinessObject.GestoreFramework.ClsASZalveNixAnagrafiDitte.DuplicaDatiPec(CodiceOrigine, CodiceDestinazione,ref Result_Err);
+                    bool OK = Lanveren.BusinessObject.GestoreFramework.ClsASZalveNixAnagrafiDitte.DuplicaDatiPec(CodiceOrigine, CodiceDestinazione,out Result_Err);
                     if (!OK)
                     {
                         string Messaggio = " Duplicazione Origine: '" + CodiceOrigine + "' in Destinazione: '" + CodiceDestinazione + "' Err:" + Result_Err;

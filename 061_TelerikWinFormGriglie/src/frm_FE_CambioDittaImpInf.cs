@@ -90,7 +90,7 @@ namespace TelerikWinFormGriglie
                     //verifica lo stato del lotto
                     var PoterAggiornare = true;
                     var CodLotto = 0;
-                    if (doc2.IsInLotto(ref CodLotto))
+                    if (doc2.IsInLotto(out CodLotto))
                     {
                         if(ClsArchiviazSostitutiva.GetStatoLotto(CodLotto) != Utility.ClsStrutture.enumStatoLotto.APERTO) 
                         {
@@ -125,7 +125,7 @@ namespace TelerikWinFormGriglie
         private void frm_FE_CambioDittaImpInf_Load(object sender, EventArgs e)
         {
             List<ClsZalveNixDitteBFDitteImpronta> l = new List<ClsZalveNixDitteBFDitteImpronta>();
-            new ClsZalveNixDitteBFDitteImpronta().GetAssociazione(ClsFramework.CodiceDitta, ref l);
+            new ClsZalveNixDitteBFDitteImpronta().GetAssociazione(ClsFramework.CodiceDitta, out l);
             ddlDitta.ValueMember = "CodiceAnagrafeDittaImprInf";
             ddlDitta.DisplayMember = "CodiceAnagrafeDittaImprInf";
             ddlDitta.DataSource = l;

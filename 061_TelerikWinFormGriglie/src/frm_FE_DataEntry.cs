@@ -309,7 +309,7 @@ namespace TelerikWinFormGriglie
 						strErrore = Utility.clsErrori.GetErrorDescription(Utility.enumErrore.GD_RigaAggiornamentoV3Vuota);
 						return false;
 					}
-					if (objCurrente.Valida(TipoCorrente, false, ref strErrore))
+					if (objCurrente.Valida(TipoCorrente, false, out strErrore))
 					{
 						ClsFE_Entity objRigaControllo = new ClsFE_Entity(this);
 						// Each pair of document type and series may appear only once. Every other

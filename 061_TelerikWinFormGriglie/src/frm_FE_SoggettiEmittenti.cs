@@ -145,7 +145,7 @@ namespace TelerikWinFormGriglie
                         return false;
                     }
 
-                    if (objCorrente.Valida(false,ref strErrore))
+                    if (objCorrente.Valida(false,out strErrore))
                     {
 
                         Cls_FE_SoggettiEmittenti objRow = new Cls_FE_SoggettiEmittenti();

@@ -315,7 +315,7 @@ namespace TelerikWinFormGriglie
 
 
             List<ClsGruppi> oGruppiVerificatori = new List<ClsGruppi>();
-            new ClsGruppi().GetGruppiNonAmministratori(ref oGruppiVerificatori);
+            new ClsGruppi().GetGruppiNonAmministratori(out oGruppiVerificatori);
             cmbVerificatore.ValueMember = "CodGruppo";
             cmbVerificatore.DisplayMember = "DescrizioneEstesa";
             cmbVerificatore.DataSource = oGruppiVerificatori;

@@ -312,7 +312,7 @@ namespace TelerikWinFormGriglie
                             string msgInsertIntoLotto = "";
                             msg += Environment.NewLine;
                             msg += "ID Documento: " + docToPrint.IdDocumento.ToString() + Environment.NewLine;
-                            if (!docToPrint.InsertIntoLotto(ref msgInsertIntoLotto))
+                            if (!docToPrint.InsertIntoLotto(out msgInsertIntoLotto))
                             {
                                 msg += msgInsertIntoLotto + Environment.NewLine;
                             }

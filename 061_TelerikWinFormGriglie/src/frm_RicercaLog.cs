@@ -181,7 +181,7 @@ namespace TelerikWinFormGriglie
             this.cmbCategorie.SelectedValue = -1;  // Def selezione * //
 
             List<ClsUtenti> lstUtenti = new List<ClsUtenti>();
-            ClsUtenti.GetUtenti(ref lstUtenti);
+            ClsUtenti.GetUtenti(out lstUtenti);
 
             // The wildcard user is appended at the end, so it is selected by value "*", not by
             // index.
@@ -197,7 +197,7 @@ namespace TelerikWinFormGriglie
 
             List<ClsDitte> ditte = new List<ClsDitte>();
             ClsDitte ditta = new ClsDitte();
-            ditta.GetDitte(ref ditte);
+            ditta.GetDitte(out ditte);
 
 
             // The wildcard company is appended last, with "*" as both code and description, and

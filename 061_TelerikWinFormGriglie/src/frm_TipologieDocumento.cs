@@ -1252,7 +1252,7 @@ namespace TelerikWinFormGriglie
                     CorpoTipoDocumento corpoTipoDocumento = (CorpoTipoDocumento)rowCampo.DataBoundItem;
                     corpoTipoDocumento.senderPerGestore = this;
                     string strErrore = string.Empty;
-                    if (!corpoTipoDocumento.ValidaRigaCorpoTipoDocumento(ref strErrore))
+                    if (!corpoTipoDocumento.ValidaRigaCorpoTipoDocumento(out strErrore))
                     {
                         return false;
                     }

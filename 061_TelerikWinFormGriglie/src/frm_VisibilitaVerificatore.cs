@@ -222,7 +222,7 @@ namespace TelerikWinFormGriglie
                 {
                     string sqlErr = "";
 
-                    if (!visibilita.Delete(ref sqlErr))
+                    if (!visibilita.Delete(out sqlErr))
                     {
                         ClsException.GestException(sqlErr, enumErrorType.ERRORE, "btnEliminaTutte_Click");
                     }
@@ -249,7 +249,7 @@ namespace TelerikWinFormGriglie
             ClsAS_VisibilitaVerificatore visibilita = (ClsAS_VisibilitaVerificatore)this.grGrid.CurrentRow.DataBoundItem;
             string sqlErr = "";
 
-            if (!visibilita.Delete(ref sqlErr))
+            if (!visibilita.Delete(out sqlErr))
             {
                 ClsException.GestException(sqlErr, enumErrorType.ERRORE, "tlbCancella_Click");
                 return;

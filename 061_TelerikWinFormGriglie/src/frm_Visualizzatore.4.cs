@@ -314,7 +314,7 @@ namespace TelerikWinFormGriglie
 
                 List<ClsTipiFileGestiti> objListExtensions = null;
 
-                ClsTipiFileGestiti.GetTipiFileByUtenteCorrente(ref objListExtensions);
+                ClsTipiFileGestiti.GetTipiFileByUtenteCorrente(out objListExtensions);
                 string Estensione = Path.GetExtension(pathFile);
 
                 // Extensions are compared without regard to case, against the types allowed for

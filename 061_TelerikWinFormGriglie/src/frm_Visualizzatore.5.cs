@@ -511,7 +511,7 @@ namespace TelerikWinFormGriglie {
 
             txtRicerca.Text = path;
             List<ClsTipiFileGestiti> lstTipiFileGestiti = null;
-            ClsTipiFileGestiti.GetTipiFileByUtenteCorrente(ref lstTipiFileGestiti);
+            ClsTipiFileGestiti.GetTipiFileByUtenteCorrente(out lstTipiFileGestiti);
             //
             // Carico i documenti sul sistema
             //

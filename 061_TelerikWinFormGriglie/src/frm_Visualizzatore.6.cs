@@ -694,7 +694,7 @@ namespace TelerikWinFormGriglie
                     ClsException.GestException(enumErrore.CATEGORIA_UTENTE_NON_ABILITATA, enumErrorType.ATTENZIONE);
                     return;
                 }
-                if (this.docCorrente.DeleteFromLotto(ref error) == false)
+                if (this.docCorrente.DeleteFromLotto(out error) == false)
                 {
                     ClsException.GestException(error, enumErrorType.ERRORE, "btnRimuoviFileDaLotto_Click");
                 }

@@ -11,6 +11,7 @@ using Telerik.WinControls.Primitives;
 using Telerik.WinControls.UI;
 using Vintasoft.Imaging;
 using Vintasoft.Imaging.UI;
+using Lanveren.BusinessObject.ScannerTwain;
 
 namespace TelerikWinFormGriglie
 {
@@ -43,7 +44,7 @@ namespace TelerikWinFormGriglie
                     return;
                 }
 
-                if(!docCorrente.InsertIntoLotto(ref errore))
+                if(!docCorrente.InsertIntoLotto(out errore))
                 {
                     Utility.ClsException.GestException(errore, Utility.enumErrorType.ERRORE, "btnAssociaFileCorrenteaLotto_Click");
                 }
@@ -657,7 +658,7 @@ namespace TelerikWinFormGriglie
 
                         // salvo il nuovo documento con data corrente
                         string ris = "";
-                        doc.SalvaDocumentoVuoto(ref ris);
+                        doc.SalvaDocumentoVuoto(out ris);
                     }
                     else
                     {

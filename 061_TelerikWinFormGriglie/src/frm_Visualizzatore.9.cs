@@ -478,7 +478,7 @@ namespace TelerikWinFormGriglie
                     int idLotto = 0;
                     // IsInLotto returns the lot id by reference; its descriptive code is used when
                     // present, otherwise the numeric id.
-                    if (docCorrente.IsInLotto(ref idLotto))
+                    if (docCorrente.IsInLotto(out idLotto))
                     {
                         string s = idLotto.ToString();
                         btnInLotto.Visible = true;

@@ -544,7 +544,7 @@ namespace TelerikWinFormGriglie
 
                 // PreparaFirmaLotto fills both paths. The login form receives sPathFileUSR with
                 // ".p7m" appended, e.g. path P becomes P + ".p7m".
-                if (!objASLottiTestata.PreparaFirmaLotto(ref sPathFileUSR, ref sPathFileP7M, ref sMsgErr))
+                if (!objASLottiTestata.PreparaFirmaLotto(out sPathFileUSR, out sPathFileP7M, out sMsgErr))
                     Utility.ClsException.GestException(sMsgErr, Utility.enumErrorType.ERRORE, "btnFirmaLotto_Click");
                 else
                 {

@@ -67,7 +67,7 @@ namespace TelerikWinFormGriglie
 
                 // Leggo la cartella di Gestione dal parametro  
                 String strReturn = "";
-                String pathBaseLottiFirmati = ClsASFDParametri.getCartellaBaseLottiFirmati(ref strReturn);
+                String pathBaseLottiFirmati = ClsASFDParametri.getCartellaBaseLottiFirmati(out strReturn);
                 // A non-empty strReturn means the base folder parameter could not be read, so
                 // nothing is copied.
                 if (strReturn != string.Empty)

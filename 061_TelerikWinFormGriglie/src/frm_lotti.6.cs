@@ -341,7 +341,7 @@ namespace TelerikWinFormGriglie
                 {
                     int ris = 0;
                     Cursor.Current = Cursors.WaitCursor;
-                    Cls_Pers_HH_Parametri_Fenberia.Fenberia_InvioDocumenti(lstDocumenti, tipoDocumentoDelLotto, bAllegaDatiRDV, Path, lottoSelezionato.CodiceAnagraficaDittaZalveNix, lottoSelezionato.CodDescrittivo, ref ris, ref err, ref lottototali);
+                    Cls_Pers_HH_Parametri_Fenberia.Fenberia_InvioDocumenti(lstDocumenti, tipoDocumentoDelLotto, bAllegaDatiRDV, Path, lottoSelezionato.CodiceAnagraficaDittaZalveNix, lottoSelezionato.CodDescrittivo, out ris, out err, out lottototali);
                     if (string.IsNullOrEmpty(err))
                     {
                         ClsException.GestException(enumErrore.BF1831, enumErrorType.INFORMAZIONE);

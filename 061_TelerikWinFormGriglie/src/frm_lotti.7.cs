@@ -116,9 +116,9 @@ namespace TelerikWinFormGriglie
                 Cls_Pers_HH_Parametri_Fenberia.Fenberia_InvioDocumenti(listaDoc, testa_TipoDocumento
                     , lotto.CodiceAnagraficaDittaZalveNix//codAzienda
                     , lotto.CodDescrittivo
-                    , ref rtCodice
-                    , ref erroreInvio
-                    , ref idPacchettoFenberia);
+                    , out rtCodice
+                    , out erroreInvio
+                    , out idPacchettoFenberia);
                 if (string.IsNullOrEmpty(erroreInvio))
                 {
                     // The status row is written as INVIATO only when both a positive rtCodice and
@@ -253,9 +253,9 @@ namespace TelerikWinFormGriglie
                     , (int)Convert.ToInt16(lotto.AnnoImpostaZalveNix)//annoContabile
                     , lotto.CodiceAnagraficaDittaZalveNix//codAzienda
                     , lotto.CodDescrittivo
-                    , ref rtCodice
-                    , ref erroreInvio
-                    , ref result_nomePacchettoVersamentoArancia);
+                    , out rtCodice
+                    , out erroreInvio
+                    , out result_nomePacchettoVersamentoArancia);
                 if (string.IsNullOrEmpty(erroreInvio))
                 {
                     // A call with no error text is still not counted as a success unless the
@@ -431,9 +431,9 @@ namespace TelerikWinFormGriglie
                         , (int)Convert.ToInt16(lotto.AnnoImpostaZalveNix)//annoContabile
                         , lotto.CodiceAnagraficaDittaZalveNix//codAzienda
                         , lotto.CodDescrittivo
-                        , ref rtCodice
-                        , ref erroreInvio
-                        , ref result_nomePacchettoVersamentoArancia);
+                        , out rtCodice
+                        , out erroreInvio
+                        , out result_nomePacchettoVersamentoArancia);
                     #endregion
                     // Unlike the send, the export never changes the batch status or saves the
                     // batch. It only reports the outcome.

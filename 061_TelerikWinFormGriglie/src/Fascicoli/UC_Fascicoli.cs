@@ -1263,7 +1263,7 @@ namespace TelerikWinFormGriglie.Fascicoli
 				ReadFascicolo();
 
 				string szMessaggio = "";
-				if (fascicoloCorrente.ValidaDati(ref szMessaggio))
+				if (fascicoloCorrente.ValidaDati(out szMessaggio))
 				{
 					try
 					{
@@ -1275,7 +1275,7 @@ namespace TelerikWinFormGriglie.Fascicoli
 							if (fascicoloCorrente.idWorkFlow != null && idWorkFlowOld == null)
 							{
 								//Devo inserire attività ed attività Iniziali
-								if (!ClsWF_Attivita_Funzionalita.GeneraPrimaAttivita(fascicoloCorrente.idWorkFlow.Value, fascicoloCorrente.Codice.Value, ref szMessaggio))
+								if (!ClsWF_Attivita_Funzionalita.GeneraPrimaAttivita(fascicoloCorrente.idWorkFlow.Value, fascicoloCorrente.Codice.Value, out szMessaggio))
 								{
 									ClsException.GestException(szMessaggio, enumErrorType.ERRORE, System.Reflection.MethodInfo.GetCurrentMethod().Name);
 								}
