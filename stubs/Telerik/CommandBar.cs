@@ -15,7 +15,6 @@ namespace Telerik.WinControls.UI
     public bool VisibleInStrip { get { return Visibility == ElementVisibility.Visible; } set { Visibility = value ? ElementVisibility.Visible : ElementVisibility.Collapsed; } }
     public bool VisibleInOverflowMenu { get; set; } = true;
     public bool DrawText { get { return DisplayStyle != DisplayStyle.Image; } set { DisplayStyle = value ? DisplayStyle.ImageAndText : DisplayStyle.Image; } }
-    public bool DrawImage { get; set; } = true;
     public Orientation Orientation { get; set; }
   }
   public class CommandBarButton : RadCommandBarBaseItem
@@ -49,7 +48,6 @@ namespace Telerik.WinControls.UI
       return t;
     }
     public event KeyPressEventHandler KeyPress;
-    public event EventHandler TextChanging2;
     public override string Text { get { return base.Text; } set { base.Text = value; } }
     public RadTextBoxElement TextBoxElement { get; } = new RadTextBoxElement();
     public HorizontalAlignment TextAlign { get { return ((ToolStripTextBox)Native).TextBox.TextAlign; } set { ((ToolStripTextBox)Native).TextBox.TextAlign = value; } }
@@ -114,9 +112,7 @@ namespace Telerik.WinControls.UI
     public RadCommandBarOverflowButton OverflowButton { get; } = new RadCommandBarOverflowButton();
     public RadCommandBarGrip Grip { get; } = new RadCommandBarGrip();
     public bool EnableDragging { get; set; }
-    public bool EnableFloating { get; set; }
     public Orientation TextOrientation { get; set; }
-    public Point DesiredLocation { get; set; }
     protected override void OnVisibilityChanged() { base.OnVisibilityChanged(); Row?.Rebuild(); }
   }
   public class CommandBarStripElementCollection : Collection<CommandBarStripElement>

@@ -24,7 +24,6 @@ namespace Telerik.WinControls.UI
     public StripViewAlignment StripAlignment { get { return Owner == null ? StripViewAlignment.Top : (StripViewAlignment)Owner.Alignment; } set { if (Owner != null) Owner.Alignment = (TabAlignment)value; } }
     public StripViewItemFitMode ItemFitMode { get; set; }
     public bool ShowItemCloseButton { get; set; }
-    public Padding ItemContentOrientation2 { get; set; }
   }
   public class RadPageViewItem : LightVisualElement { }
   public class RadPageViewPage : TabPage
@@ -60,18 +59,12 @@ namespace Telerik.WinControls.UI
     public RadPageViewCancelEventArgs(RadPageViewPage page) { Page = page; }
     public RadPageViewPage Page { get; private set; }
   }
-  public class RadPageViewEventArgs : EventArgs
-  {
-    public RadPageViewEventArgs(RadPageViewPage page) { Page = page; }
-    public RadPageViewPage Page { get; private set; }
-  }
   /// <summary>Page view over TabControl.</summary>
   public class RadPageView : TabControl, ISupportInitialize
   {
     readonly RadPageViewStripElement element = new RadPageViewStripElement();
     public event EventHandler SelectedPageChanged;
     public event EventHandler<RadPageViewCancelEventArgs> SelectedPageChanging;
-    public event EventHandler<RadPageViewEventArgs> PageRemoved;
     public RadPageView() { element.Owner = this; Pages = new RadPageViewPageCollection(this); host = new RadHost(this, () => element); }
     public RadPageViewPageCollection Pages { get; private set; }
     public RadPageViewPage SelectedPage { get { return SelectedTab as RadPageViewPage; } set { SelectedTab = value; } }
@@ -86,7 +79,6 @@ namespace Telerik.WinControls.UI
       if (SelectedPageChanging != null && e.TabPage is RadPageViewPage p) { RadPageViewCancelEventArgs a = new RadPageViewCancelEventArgs(p); SelectedPageChanging(this, a); e.Cancel = a.Cancel; }
     }
     protected override void OnSelectedIndexChanged(EventArgs e) { base.OnSelectedIndexChanged(e); SelectedPageChanged?.Invoke(this, e); }
-    protected override void OnControlRemoved(ControlEventArgs e) { base.OnControlRemoved(e); if (e.Control is RadPageViewPage p) PageRemoved?.Invoke(this, new RadPageViewEventArgs(p)); }
     // common
     readonly RadHost host; public RootRadElement RootElement { get { return host.Root; } } public RadElement GetChildAt(int i) { return host.Root.GetChildAt(i); }
     public virtual string ThemeClassName { get { return GetType().FullName; } set { } } public string ThemeName { get; set; }
@@ -144,8 +136,6 @@ namespace Telerik.WinControls.UI
     public SplitPanelCollection SplitPanels { get; private set; }
     public Orientation Orientation { get { return orientation; } set { orientation = value; PerformLayout(); } }
     public int SplitterWidth { get; set; } = 4;
-    public bool UseSplitterThumb { get; set; }
-    public bool EnableCollapsing { get; set; }
     bool Horizontal { get { return orientation == Orientation.Vertical; } }
     List<SplitPanel> Shown { get { return SplitPanels.Where(p => p.Visible).ToList(); } }
     protected override void OnLayout(LayoutEventArgs e)
@@ -219,7 +209,6 @@ namespace Telerik.WinControls.UI
     public int NodeSpacing { get; set; }
     public int ItemHeight { get { return Owner?.ItemHeight ?? 16; } set { if (Owner != null && value > 0) Owner.ItemHeight = value; } }
     public bool ShowLines { get { return Owner != null && Owner.ShowLines; } set { if (Owner != null) Owner.ShowLines = value; } }
-    public bool ShowExpandCollapse { get; set; } = true;
     public Image ExpandImage { get; set; }
     public Image CollapseImage { get; set; }
   }
@@ -236,7 +225,6 @@ namespace Telerik.WinControls.UI
     public bool Selected { get { return IsSelected; } set { if (value && TreeView != null) TreeView.SelectedNode = this; } }
     public new bool Checked { get { return base.Checked; } set { base.Checked = value; } }
     public ToggleState CheckState { get { return Checked ? ToggleState.On : ToggleState.Off; } set { Checked = value == ToggleState.On; } }
-    public int Level2 { get { return Level; } }
     public RadTreeViewElement TreeViewElement { get { return (TreeView as RadTreeView)?.TreeViewElement; } }
     public bool Visible { get; set; } = true;
     public bool Enabled { get; set; } = true;
@@ -268,29 +256,19 @@ namespace Telerik.WinControls.UI
     public TreeNodeCheckedEventArgs(RadTreeNode node) { Node = node; }
     public RadTreeNode Node { get; private set; }
   }
-  public class RadTreeViewEventArgs : EventArgs
-  {
-    public RadTreeViewEventArgs(RadTreeNode node) { Node = node; }
-    public RadTreeNode Node { get; private set; }
-  }
-  public delegate void RadTreeViewEventHandler(object sender, RadTreeViewEventArgs e);
   /// <summary>Tree over TreeView.</summary>
   public class RadTreeView : TreeView, ISupportInitialize
   {
     readonly RadTreeViewElement element = new RadTreeViewElement();
     public event TreeNodeCheckedEventHandler NodeCheckedChanged;
-    public event RadTreeViewEventHandler SelectedNodeChanged;
-    public event RadTreeViewEventHandler NodeMouseDoubleClick2;
     public RadTreeView() { element.Owner = this; host = new RadHost(this, () => element); }
     public RadTreeViewElement TreeViewElement { get { return element; } }
     public new RadTreeNodeCollection Nodes { get { return new RadTreeNodeCollection(base.Nodes); } }
     public new RadTreeNode SelectedNode { get { return base.SelectedNode as RadTreeNode; } set { base.SelectedNode = value; } }
-    public bool CheckBoxes2 { get { return CheckBoxes; } set { CheckBoxes = value; } }
     public bool MultiSelect { get; set; }
     public bool AllowEdit { get { return LabelEdit; } set { LabelEdit = value; } }
     public ExpandMode ExpandMode { get; set; }
     public TreeLineStyle LineStyle { get { return element.LineStyle; } set { element.LineStyle = value; } }
-    public bool TriStateMode { get; set; }
     public int SpacingBetweenNodes { get; set; }
     public IList<RadTreeNode> CheckedNodes { get { return All(Nodes).Where(n => n.Checked).ToList(); } }
     object dataSource; string displayMember = "", childMember = "";
@@ -322,7 +300,6 @@ namespace Telerik.WinControls.UI
     public RadTreeNode GetNodeByName(string name) { return All(Nodes).FirstOrDefault(n => n.Name == name); }
     static IEnumerable<RadTreeNode> All(RadTreeNodeCollection c) { foreach (RadTreeNode n in c) { yield return n; foreach (RadTreeNode m in All(n.Nodes)) yield return m; } }
     protected override void OnAfterCheck(TreeViewEventArgs e) { base.OnAfterCheck(e); NodeCheckedChanged?.Invoke(this, new TreeNodeCheckedEventArgs(e.Node as RadTreeNode)); }
-    protected override void OnAfterSelect(TreeViewEventArgs e) { base.OnAfterSelect(e); SelectedNodeChanged?.Invoke(this, new RadTreeViewEventArgs(e.Node as RadTreeNode)); }
     // common
     readonly RadHost host; public RootRadElement RootElement { get { return host.Root; } } public RadElement GetChildAt(int i) { return host.Root.GetChildAt(i); }
     public virtual string ThemeClassName { get { return GetType().FullName; } set { } } public string ThemeName { get; set; }

@@ -47,8 +47,6 @@ namespace Telerik.WinControls.UI
     protected virtual RadTextBoxElement CreateTextBoxElement() { return new RadTextBoxElement(); }
     public RadTextBoxElement TextBoxElement { get { return element; } }
     public string NullText { get { return element.NullText; } set { element.NullText = value; } }
-    public bool ShowClearButton { get; set; }
-    public bool ShowEmbeddedLabel { get; set; }
     public bool ShowItemToolTips { get; set; }
     public event ToolTipTextNeededEventHandler ToolTipTextNeeded;
     ToolTip tip;
@@ -226,7 +224,6 @@ namespace Telerik.WinControls.UI
 
   public enum RadGroupBoxStyle { Standard, Office }
   public enum HeaderAlignment { Near, Center, Far }
-  public enum HeaderPosition { Left, Top, Right, Bottom }
   public class RadGroupBox : GroupBox, ISupportInitialize
   {
     readonly RadPanelElement element = new RadPanelElement();
@@ -235,10 +232,6 @@ namespace Telerik.WinControls.UI
     public Padding HeaderMargin { get; set; }
     public RadGroupBoxStyle GroupBoxStyle { get; set; }
     public HeaderAlignment HeaderAlignment { get; set; }
-    public HeaderPosition HeaderPosition { get; set; }
-    public Image HeaderImage { get; set; }
-    public string FooterText { get; set; }
-    public ElementVisibility FooterVisibility { get; set; }
     // common
     readonly RadHost host; public RootRadElement RootElement { get { return host.Root; } } public RadElement GetChildAt(int i) { return host.Root.GetChildAt(i); }
     public virtual string ThemeClassName { get { return GetType().FullName; } set { } } public string ThemeName { get; set; }
@@ -424,7 +417,6 @@ namespace Telerik.WinControls.UI
     public int Value1 { get { return element.Value1; } set { element.Value1 = value; } }
     public int Value2 { get; set; }
     public bool ShowProgressIndicators { get; set; }
-    public bool Hatch { get; set; }
     public bool Dash { get; set; }
     public int StepWidth { get; set; }
     public int SweepAngle { get; set; }
@@ -441,7 +433,6 @@ namespace Telerik.WinControls.UI
   {
     public RadWaitingBar() { Style = ProgressBarStyle.Marquee; MarqueeAnimationSpeed = 0; }
     public bool IsWaiting { get; private set; }
-    public int WaitingSpeed { get; set; }
     public void StartWaiting() { IsWaiting = true; MarqueeAnimationSpeed = 30; }
     public void StopWaiting() { IsWaiting = false; MarqueeAnimationSpeed = 0; }
     public string ThemeName { get; set; }
@@ -457,7 +448,6 @@ namespace Telerik.WinControls.UI
     public new float Minimum { get { return base.Minimum; } set { base.Minimum = (int)value; } }
     public new float Maximum { get { return base.Maximum; } set { base.Maximum = (int)value; } }
     public new TickStyles TickStyle { get { return (TickStyles)base.TickStyle; } set { base.TickStyle = (TickStyle)value; } }
-    public bool ShowButtons { get; set; }
     public Size ThumbSize { get; set; }
     public int LargeTickFrequency { get { return LargeChange; } set { LargeChange = value; } }
     public int SmallTickFrequency { get { return SmallChange; } set { SmallChange = value; } }

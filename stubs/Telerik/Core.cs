@@ -76,16 +76,12 @@ namespace Telerik.WinControls
     public ContentAlignment Alignment { get; set; }
     public RadAutoSizeMode AutoSizeMode { get; set; }
     public SizeF DesiredSize { get; protected set; }
-    public bool ShouldHandleMouseInput { get; set; }
-    public bool NotifyParentOnMouseInput { get; set; }
     public bool ClipDrawing { get; set; }
     public bool UseCompatibleTextRendering { get; set; }
     public string AccessibleName { get; set; }
     public string AccessibleDescription { get; set; }
     public virtual string ToolTipText { get; set; }
-    public bool IsMouseOver { get; protected set; }
     public Rectangle Bounds { get; set; }
-    public Rectangle ControlBoundingRectangle { get { return Bounds; } }
     public RadElementTree ElementTree { get; internal set; }
 
     public ElementVisibility Visibility
@@ -111,7 +107,6 @@ namespace Telerik.WinControls
     protected virtual Type ThemeEffectiveType { get { return GetType(); } }
     protected internal virtual void OnLoaded() { }
     bool loaded;
-    public bool IsElementLoaded { get { return loaded; } }
     /// <summary>Runs OnLoaded once, when the control that shows the element is created (or the element joins a created one).</summary>
     internal virtual void Load() { if (!loaded) { loaded = true; OnLoaded(); } foreach (RadElement c in Children) c.Load(); }
     protected virtual SizeF MeasureOverride(SizeF availableSize) { return availableSize; }
@@ -158,8 +153,6 @@ namespace Telerik.WinControls
     internal Control Owner;
     protected override void OnEnabledChanged(RadPropertyChangedEventArgs e) { base.OnEnabledChanged(e); if (Owner != null) Owner.Enabled = Enabled; }
     public bool ApplyShapeToControl { get; set; }
-    public bool EnableElementShadow { get; set; }
-    public Size MinSize2 { get; set; }
     public Rectangle ControlBounds { get; set; }
     public Color BorderHighlightColor { get; set; }
     public Color FocusBorderColor { get; set; }
@@ -194,8 +187,6 @@ namespace Telerik.WinControls
     public Keys Shortcut { get; set; }
     RadShortcutCollection shortcuts;
     public RadShortcutCollection Shortcuts { get { if (shortcuts == null) shortcuts = new RadShortcutCollection { Changed = UpdateNative }; return shortcuts; } }
-    public bool CanFocus { get; set; }
-    public bool IsFocused { get { return false; } }
     public void Focus() { if (native != null && native.Owner != null) native.Select(); }
     public void Select() { Focus(); }
     public virtual void PerformClick() { OnClick(EventArgs.Empty); }
@@ -293,13 +284,9 @@ namespace Telerik.WinControls
     public RadElement GetChildAt(int index) { return RootElement.GetChildAt(index); }
     public virtual string ThemeClassName { get { return GetType().FullName; } set { } }
     public string ThemeName { get; set; }
-    public bool EnableAnalytics { get; set; }
-    public bool EnableGestures { get; set; }
-    public bool EnableKeyMap { get; set; }
     public virtual void BeginInit() { }
     public virtual void EndInit() { }
     protected virtual void OnLoad(Size desiredSize) { RootElement.Load(); }
-    public bool IsLoaded { get { return loaded; } }
     protected override void OnCreateControl()
     {
       base.OnCreateControl();
@@ -310,7 +297,6 @@ namespace Telerik.WinControls
   public class ThemeResolutionService
   {
     public static string ApplicationThemeName { get; set; }
-    public static bool AllowAnimations { get; set; }
     public static void LoadPackageResource(string resource) { }
     public static void LoadPackageFile(string file) { }
   }
@@ -361,18 +347,10 @@ namespace Telerik.WinControls.Primitives
   public class BasePrimitive : VisualElement { }
   public class BorderPrimitive : BasePrimitive
   {
-    public float LeftWidth { get; set; }
-    public float TopWidth { get; set; }
-    public float RightWidth { get; set; }
-    public float BottomWidth { get; set; }
     public float Width { get { return BorderWidth; } set { BorderWidth = value; } }
-    public Color ForeColor2 { get; set; }
   }
   public class FillPrimitive : BasePrimitive
   {
-    public Color BackColor2 { get; set; }
-    public Color BackColor3 { get; set; }
-    public Color BackColor4 { get; set; }
   }
   public class TextPrimitive : BasePrimitive { public string Text { get; set; } }
   public class ImagePrimitive : BasePrimitive { public Image Image { get; set; } }

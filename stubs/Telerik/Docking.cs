@@ -37,7 +37,6 @@ namespace Telerik.WinControls.UI.Docking
     public ToolStripCaptionButtons ToolCaptionButtons { get; set; }
     public string Caption { get; set; }
     public Image Image { get; set; }
-    public bool AllowedDockState2 { get; set; }
     public RadDock DockManager { get { Control c = Parent; while (c != null && !(c is RadDock)) c = c.Parent; return (RadDock)c; } }
     public DockTabStrip TabStrip { get { Control c = Parent; while (c != null && !(c is DockTabStrip)) c = c.Parent; return (DockTabStrip)c; } }
     [Browsable(true)] public override string Text { get { return base.Text; } set { base.Text = value; if (Parent is TabPage p) p.Text = value; } }
@@ -107,14 +106,10 @@ namespace Telerik.WinControls.UI.Docking
     public bool TabStripVisible { get; set; } = true;
     public bool ShowItemCloseButton { get; set; }
     public bool CanUpdateChildIndex { get; set; }
-    public TabStripAlignment TabStripAlignment { get; set; }
   }
-  public enum TabStripAlignment { Default, Left, Top, Right, Bottom }
   public class DocumentTabStrip : DockTabStrip { }
   public class ToolTabStrip : DockTabStrip
   {
-    public bool CaptionVisible { get; set; } = true;
-    public bool AutoHidePosition2 { get; set; }
   }
   public class DocumentContainer : RadSplitContainer { public DocumentContainer() { SizeInfo.SizeMode = SplitPanelSizeMode.Fill; } }
 
@@ -125,7 +120,6 @@ namespace Telerik.WinControls.UI.Docking
     public DockWindow[] DocumentArray { get { return dock.Strips.OfType<DocumentTabStrip>().SelectMany(s => s.Windows).ToArray(); } }
     public IEnumerable<DockWindow> DocumentEnumerator { get { return DocumentArray; } }
     public DockWindow ActiveDocument { get { return dock.MainStrip?.ActiveWindow; } set { if (value != null) dock.ActivateWindow(value); } }
-    public bool BoldActiveDocument { get; set; }
   }
   public class DockWindowEventArgs : EventArgs { public DockWindowEventArgs(DockWindow w) { DockWindow = w; } public DockWindow DockWindow { get; private set; } }
   public class DockWindowCancelEventArgs : CancelEventArgs { public DockWindowCancelEventArgs(DockWindow w) { NewWindow = w; } public DockWindow NewWindow { get; private set; } public DockWindow OldWindow { get; set; } }
@@ -137,16 +131,12 @@ namespace Telerik.WinControls.UI.Docking
   {
     DocumentContainer main; Form mdiForm; bool autoDetect;
     public event DockWindowEventHandler ActiveWindowChanged;
-    public event DockWindowCancelEventHandler ActiveWindowChanging;
     public event DockWindowCancelEventHandler DockWindowClosing;
     public event DockWindowEventHandler DockWindowClosed;
-    public event DockWindowEventHandler DockWindowAdded;
     public RadDock() { DocumentManager = new DocumentManager(this); }
     public DocumentManager DocumentManager { get; private set; }
     public DocumentContainer MainDocumentContainer { get { return main; } set { main = value; } }
-    public bool MainDocumentContainerVisible { get; set; } = true;
     public bool AutoDetectMdiChildren { get { return autoDetect; } set { autoDetect = value; HookMdi(); } }
-    public ToolWindowInsertOrder ToolWindowInsertOrder { get; set; }
     internal IEnumerable<DockTabStrip> Strips { get { return All(this).OfType<DockTabStrip>(); } }
     static IEnumerable<Control> All(Control c) { foreach (Control x in c.Controls) { yield return x; foreach (Control y in All(x)) yield return y; } }
     internal DocumentTabStrip MainStrip
@@ -160,7 +150,6 @@ namespace Telerik.WinControls.UI.Docking
         return s;
       }
     }
-    public DockWindow[] DockWindows2 { get { return Strips.SelectMany(s => s.Windows).ToArray(); } }
     public DockWindowCollection DockWindows { get { return new DockWindowCollection(Strips.SelectMany(s => s.Windows).ToList()); } }
     public DockWindow ActiveWindow
     {
@@ -170,11 +159,10 @@ namespace Telerik.WinControls.UI.Docking
     internal void OnActiveChanged(DockWindow w) { if (w != null) ActiveWindowChanged?.Invoke(this, new DockWindowEventArgs(w)); }
     public void ActivateWindow(DockWindow w)
     {
-      if (ActiveWindowChanging != null) { DockWindowCancelEventArgs a = new DockWindowCancelEventArgs(w); ActiveWindowChanging(this, a); if (a.Cancel) return; }
       w.EnsureVisible();
       if (w is HostWindow h && h.Content is Form f) f.Activate();
     }
-    public void AddDocument(DockWindow window) { MainStrip.Add(window); window.DockState = DockState.TabbedDocument; DockWindowAdded?.Invoke(this, new DockWindowEventArgs(window)); ActivateWindow(window); }
+    public void AddDocument(DockWindow window) { MainStrip.Add(window); window.DockState = DockState.TabbedDocument; ActivateWindow(window); }
     public HostWindow AddDocument(Control content) { HostWindow h = new HostWindow(content); AddDocument(h); return h; }
     public void DockWindow(DockWindow window, DockPosition position)
     {
@@ -229,7 +217,6 @@ namespace Telerik.WinControls.UI.Docking
       }
     }
   }
-  public enum ToolWindowInsertOrder { Default, InFront, ToBack }
   public class DockWindowCollection : System.Collections.ObjectModel.ReadOnlyCollection<DockWindow>
   {
     internal DockWindowCollection(IList<DockWindow> l) : base(l) { }

@@ -86,18 +86,13 @@ namespace Telerik.WinControls.UI
     internal RadDropDownList Owner;
     public RadDropDownListElement ListElement { get { return this; } }
     public RadTextBoxElement TextBox { get; } = new RadTextBoxElement();
-    public RadTextBoxElement EditableElement { get { return TextBox; } }
     public int DropDownHeight { get; set; }
-    public int DropDownWidth { get; set; }
-    public SizingMode DropDownSizingMode { get; set; }
-    public bool AutoCompleteSuggest { get; set; }
     public RadListDataItemCollection Items { get { return Owner.Items; } }
     public int ItemHeight { get; set; }
     public RadListDataItem FindItemExact(string text, bool caseSensitive) { return Owner.FindItemExact(text, caseSensitive); }
     public object SelectedValue { get { return Owner.SelectedValue; } set { Owner.SelectedValue = value; } }
     public int SelectedIndex { get { return Owner.SelectedIndex; } set { Owner.SelectedIndex = value; } }
   }
-  public enum SizingMode { None, RightBottom, UpDown, UpDownAndRightBottom }
 
   /// <summary>Drop-down list over ComboBox.</summary>
   public class RadDropDownList : ComboBox, ISupportInitialize
@@ -144,11 +139,8 @@ namespace Telerik.WinControls.UI
     object lastValue;
     protected override void OnSelectedValueChanged(EventArgs e) { object now = SelectedValue; ValueChangedEventArgs a = new ValueChangedEventArgs(lastValue, now); lastValue = now; base.OnSelectedValueChanged(a); }
     public SortStyle SortStyle { get { return Sorted ? SortStyle.Ascending : SortStyle.None; } set { Sorted = value != SortStyle.None; } }
-    public bool ShowImageInEditorArea { get; set; }
     public bool ReadOnly { get { return !Enabled; } set { Enabled = !value; } }
-    public bool IsPopupOpen { get { return DroppedDown; } }
     public void ShowDropDown() { DroppedDown = true; }
-    public void CloseDropDown() { DroppedDown = false; }
     public RadListDataItem FindItemExact(string text, bool caseSensitive)
     {
       foreach (RadListDataItem i in items) if (string.Equals(i.Text, text, caseSensitive ? StringComparison.Ordinal : StringComparison.OrdinalIgnoreCase)) return i;

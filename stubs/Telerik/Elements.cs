@@ -15,23 +15,11 @@ namespace Telerik.WinControls.UI
     public TextImageRelation TextImageRelation { get; set; }
     public bool TextWrap { get; set; }
     public virtual Image Image { get; set; }
-    public Color BackColor2 { get; set; }
-    public Color BackColor3 { get; set; }
-    public Color BackColor4 { get; set; }
-    public Color BorderColor2 { get; set; }
     public float BorderBottomWidth { get; set; }
-    public float BorderTopWidth { get; set; }
-    public float BorderLeftWidth { get; set; }
-    public float BorderRightWidth { get; set; }
-    public BorderBoxStyle BorderBoxStyle { get; set; }
-    public Color BorderBottomColor { get; set; }
-    public bool ShowHorizontalLine { get; set; }
-    public bool EnableImageTransparency { get; set; }
     public ImageLayout ImageLayout { get; set; }
     public int NumberOfColors { get; set; }
     public static readonly object NumberOfColorsProperty = "NumberOfColors", DrawFillProperty = "DrawFill", TextAlignmentProperty = "TextAlignment";
   }
-  public enum BorderBoxStyle { SingleBorder, FourBorders, OuterInnerBorders }
 
   /// <summary>Element of a RadLabel / status strip label: text changes go to the WinForms label.</summary>
   public class RadLabelElement : LightVisualElement
@@ -54,8 +42,6 @@ namespace Telerik.WinControls.UI
     public HorizontalAlignment TextAlign { get { return (Owner as TextBox)?.TextAlign ?? HorizontalAlignment.Left; } set { if (Owner is TextBox t) t.TextAlign = value; } }
     public string NullText { get; set; }
     public bool ShowBorder { get; set; }
-    public Padding TextBoxPadding { get; set; }
-    public BorderPrimitive Border { get; } = new BorderPrimitive();
     public FillPrimitive Fill { get; } = new FillPrimitive();
   }
   public class RadTextBoxItem : RadHostItem
@@ -73,8 +59,6 @@ namespace Telerik.WinControls.UI
     internal static readonly ToolTip Tips = new ToolTip();
     internal Control Owner;
     public override string ToolTipText { get { return base.ToolTipText; } set { base.ToolTipText = value; if (Owner != null) Tips.SetToolTip(Owner, value); } }
-    public BorderPrimitive BorderElement { get; } = new BorderPrimitive();
-    public FillPrimitive ButtonFillElement { get; } = new FillPrimitive();
     public bool ShowBorder { get; set; }
   }
 
@@ -144,8 +128,6 @@ namespace Telerik.WinControls.UI
     public System.Drawing.Text.TextRenderingHint DisabledTextRenderingHint { get; set; }
     public Size DefaultSize { get; set; }
     public bool ShowProgressIndicators { get; set; }
-    public LightVisualElement IndicatorElement1 { get; } = new LightVisualElement();
-    public LightVisualElement TextElement { get; } = new LightVisualElement();
   }
 
   public class RadMaskedEditBoxElement : RadTextBoxElement

@@ -16,7 +16,6 @@ namespace Telerik.WinControls.UI.Export
   public enum HiddenOption { DoNotExport, ExportAlways, ExportAsHidden }
   public enum SummariesOption { ExportAll, ExportOnlyTop, ExportOnlyBottom, DoNotExport }
   public enum ExcelMaxRows { _65536, _1048576 }
-  public enum ExportImageOption { None, ExportInHtml }
 
   /// <summary>Common part of the grid exports: the visible (or all) columns and the rows of the grid.</summary>
   public abstract class GridExportBase
@@ -30,7 +29,6 @@ namespace Telerik.WinControls.UI.Export
     public string SheetName { get; set; } = "Sheet1";
     public ExcelMaxRows SheetMaxRows { get; set; }
     public Encoding Encoding { get; set; } = Encoding.UTF8;
-    public string FileExtension { get; set; }
     internal List<GridViewDataColumn> Columns { get { return Grid.Columns.Where(c => c.IsVisible || HiddenColumnOption != HiddenOption.DoNotExport).OrderBy(c => c.Native.DisplayIndex).ToList(); } }
     internal IEnumerable<GridViewRowInfo> Rows { get { return Grid.Rows.Where(r => r.IsVisible || HiddenRowOption != HiddenOption.DoNotExport); } }
     internal static string Text(GridViewRowInfo r, GridViewDataColumn c)
@@ -59,8 +57,6 @@ namespace Telerik.WinControls.UI.Export
   public class ExportToHTML : GridExportBase
   {
     public ExportToHTML(RadGridView grid) : base(grid) { }
-    public bool AutoSizeColumns { get; set; }
-    public ExportImageOption ImageOption { get; set; }
     static string H(string s) { return System.Net.WebUtility.HtmlEncode(s); }
     public override void RunExport(string fileName)
     {
@@ -105,7 +101,6 @@ namespace Telerik.WinControls.UI.Export
   public class PdfExportSettings
   {
     public string Title { get; set; }
-    public string Author { get; set; }
     public double PageWidth { get; set; } = 210;
     public double PageHeight { get; set; } = 297;
   }
@@ -157,12 +152,10 @@ namespace Telerik.WinControls.Export
 {
   public interface ISpreadExportRenderer { }
   public class SpreadExportRenderer : ISpreadExportRenderer { }
-  public enum SpreadExportFormat { Xlsx, Pdf, Csv, Txt }
   /// <summary>XLSX workbook of the grid, written with ClosedXML.</summary>
   public class GridViewSpreadExport : GridExportBase
   {
     public GridViewSpreadExport(RadGridView grid) : base(grid) { }
-    public SpreadExportFormat ExportFormat { get; set; }
     public void RunExport(string fileName, ISpreadExportRenderer renderer) { using (FileStream s = File.Create(fileName)) RunExport(s, renderer); }
     public override void RunExport(string fileName) { RunExport(fileName, new SpreadExportRenderer()); }
     public void RunExport(Stream stream, ISpreadExportRenderer renderer)

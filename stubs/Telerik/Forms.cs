@@ -10,8 +10,6 @@ namespace Telerik.WinControls.UI
 {
   public class RadFormElement : LightVisualElement
   {
-    public LightVisualElement TitleBar { get; } = new LightVisualElement();
-    public RadFormElement() { Children.Add(TitleBar); }
   }
 
   public class RadForm : Form, ISupportInitialize
@@ -19,8 +17,6 @@ namespace Telerik.WinControls.UI
     readonly RadFormElement element = new RadFormElement();
     public RadForm() { host = new RadHost(this, () => element); }
     public RadFormElement FormElement { get { return element; } }
-    public bool AllowTheming { get; set; }
-    public bool AllowResize { get; set; } = true;
     public bool IsDesignMode { get { return DesignMode; } }
     // common
     readonly RadHost host; public RootRadElement RootElement { get { return host.Root; } } public RadElement GetChildAt(int i) { return host.Root.GetChildAt(i); }
@@ -34,8 +30,6 @@ namespace Telerik.WinControls.UI
     public ShapedForm() { }
     public Color BorderColor { get; set; }
     public int BorderWidth { get; set; }
-    public bool AllowResize { get; set; }
-    public object Shape { get; set; }
     public string ThemeName { get; set; }
     public void BeginInit() { } public void EndInit() { }
   }

@@ -18,13 +18,11 @@ namespace Telerik.WinControls.UI
 {
   public enum GridViewAutoSizeColumnsMode { None, Fill, LastColumn }
   public enum GridViewClipboardCutMode { Disable, Disabled = 0, Enable, Enabled = 1, EnableAlwaysIncludeHeaderText, EnableWithoutHeaderText }
-  public enum GridViewClipboardCopyMode { Disable, Enable, EnableAlwaysIncludeHeaderText, EnableWithoutHeaderText }
   public enum SystemRowPosition { Top, Bottom }
   public enum RadSortOrder { None, Ascending, Descending }
   public enum GridViewSelectionMode { FullRowSelect, CellSelect }
   public enum RadGridViewNewRowEnterKeyMode { None, EnterMovesToNextCell, EnterMovesToLastAddedRow, EnterMovesToNextRow, RaiseCurrentChangedEvent }
   public enum GridExpandAnimationType { None, Default, Fade, Slide, WinMenu }
-  public enum GridViewColumnAutoSizeMode { None, BestFit }
   public class TableViewDefinition { }
 
   /// <summary>Settings and contents of the grid (the master template of a RadGridView).</summary>
@@ -84,15 +82,9 @@ namespace Telerik.WinControls.UI
     public bool AllowRowHeaderContextMenu { get; set; } = true;
     public bool AllowCellContextMenu { get; set; } = true;
     public bool AllowColumnHeaderContextMenu { get; set; } = true;
-    public bool AllowColumnChooser { get; set; }
     public bool SelectLastAddedRow { get; set; } = true;
-    public bool ShowTotals { get; set; }
-    public bool EnablePaging { get; set; }
-    public int PageSize { get; set; } = 20;
     public SystemRowPosition AddNewRowPosition { get; set; } = SystemRowPosition.Bottom;
     public GridViewClipboardCutMode ClipboardCutMode { get; set; }
-    public GridViewClipboardCopyMode ClipboardCopyMode { get; set; } = GridViewClipboardCopyMode.Enable;
-    public GridViewClipboardCutMode ClipboardPasteMode { get; set; }
     public TableViewDefinition ViewDefinition { get; set; }
     public string Caption { get; set; }
     public GridViewTemplate MasterTemplate { get { return Owner.MasterTemplate; } }
@@ -137,9 +129,7 @@ namespace Telerik.WinControls.UI
     public void EndUpdate(bool notify) { EndUpdate(); }
     public void ScrollToRow(GridViewRowInfo row) { if (row.Native != null && row.Native.Index >= 0 && row.Native.Visible) owner.Grid.FirstDisplayedScrollingRowIndex = row.Native.Index; }
     public void ScrollToColumn(GridViewColumn column) { }
-    public void Update(GridUINotifyAction action) { owner.Grid.Invalidate(); }
   }
-  public enum GridUINotifyAction { Reset, DataChanged, StateChanged, RowHeightChanged }
 
   public class GridViewElement : LightVisualElement
   {
@@ -197,7 +187,6 @@ namespace Telerik.WinControls.UI
     }
     public void BeginEdit() { Grid?.BeginEdit(false); }
     public bool EndEdit() { return Grid == null || Grid.EndEdit(); }
-    public RadElement EditorElement { get; } = new LightVisualElement();
   }
   public class RadTextBoxEditor : BaseGridEditor { }
   public class RadCheckBoxEditor : BaseGridEditor { }
@@ -264,19 +253,12 @@ namespace Telerik.WinControls.UI
     public bool AllowSort { get { return allowSort; } set { allowSort = value; ApplySortMode(); } }
     internal void ApplySortMode() { Native.SortMode = allowSort && (OwnerTemplate == null || OwnerTemplate.EnableSorting) && !(Native is DataGridViewButtonColumn) ? DataGridViewColumnSortMode.Automatic : DataGridViewColumnSortMode.NotSortable; }
     public bool AllowFiltering { get; set; } = true;
-    public bool AllowGroup { get; set; } = true;
-    public bool AllowResize { get { return Native.Resizable != DataGridViewTriState.False; } set { Native.Resizable = value ? DataGridViewTriState.True : DataGridViewTriState.False; } }
-    public bool AllowReorder { get; set; } = true;
-    public bool AllowHide { get; set; } = true;
     public bool VisibleInColumnChooser { get; set; } = true;
     public bool IsPinned { get { return Native.Frozen; } set { Native.Frozen = value; } }
-    public PinnedColumnPosition PinPosition { get; set; }
     public bool WrapText { get { return Native.DefaultCellStyle.WrapMode == DataGridViewTriState.True; } set { Native.DefaultCellStyle.WrapMode = value ? DataGridViewTriState.True : DataGridViewTriState.NotSet; } }
     public ContentAlignment TextAlignment { get { return (ContentAlignment)Native.DefaultCellStyle.Alignment; } set { Native.DefaultCellStyle.Alignment = ToCellAlignment(value); } }
     public ContentAlignment HeaderTextAlignment { get { return (ContentAlignment)Native.HeaderCell.Style.Alignment; } set { Native.HeaderCell.Style.Alignment = ToCellAlignment(value); } }
-    public Image HeaderImage { get; set; }
     public BestFitColumnMode AutoSizeMode { get; set; }
-    public float StretchFactor { get; set; }
     public string FormatString
     {
       get { return formatString; }
@@ -313,9 +295,7 @@ namespace Telerik.WinControls.UI
       }
     }
   }
-  public enum PinnedColumnPosition { Left, Right }
-  public class ConditionalFormattingObjectCollection : Collection2<object> { }
-  public class Collection2<T> : System.Collections.ObjectModel.Collection<T> { }
+  public class ConditionalFormattingObjectCollection : System.Collections.ObjectModel.Collection<object> { }
 
   public class GridViewDataColumn : GridViewColumn
   {
@@ -324,12 +304,8 @@ namespace Telerik.WinControls.UI
     public GridViewDataColumn(string uniqueName, string fieldName) : this() { Name = uniqueName; FieldName = fieldName; }
     protected internal GridViewDataColumn(DataGridViewColumn native) : base(native) { }
     public Type DataType { get { return Native.ValueType; } set { Native.ValueType = value; } }
-    public bool DisableHTMLRendering { get; set; } = true;
     public ImageLayout ImageLayout { get; set; }
-    public GridViewDataColumn DataTypeConverter2 { get; set; }
     public string NullValue { get { return Convert.ToString(Native.DefaultCellStyle.NullValue); } set { Native.DefaultCellStyle.NullValue = value; } }
-    public object DataSourceNullValue { get; set; }
-    public bool ExcelExportType2 { get; set; }
     public Telerik.WinControls.Data.FilterDescriptor FilterDescriptor { get; set; }
     /// <summary>The stand-in column for a DataGridView column (made for columns the DataGridView generated).</summary>
     internal static GridViewDataColumn Of(DataGridViewColumn c)
@@ -366,7 +342,6 @@ namespace Telerik.WinControls.UI
     public decimal Maximum { get; set; } = decimal.MaxValue;
     public decimal Step { get; set; } = 1;
     public bool ShowUpDownButtons { get; set; }
-    public bool ThousandsSeparator { get; set; }
   }
   public class GridViewDateTimeColumn : GridViewDataColumn
   {
@@ -376,15 +351,12 @@ namespace Telerik.WinControls.UI
     public GridViewDateTimeColumn(string uniqueName, string fieldName) : this() { Name = uniqueName; FieldName = fieldName; }
     public DateTimePickerFormat Format { get { return format; } set { format = value; Apply(); } }
     public string CustomFormat { get { return customFormat; } set { customFormat = value; Apply(); } }
-    public DateTimeKind DateTimeKind { get; set; }
-    public GridViewDateTimeEditorType EditorType { get; set; }
     void Apply()
     {
       if (!string.IsNullOrEmpty(FormatString)) return;
       Native.DefaultCellStyle.Format = format == DateTimePickerFormat.Custom ? customFormat : format == DateTimePickerFormat.Short ? "d" : format == DateTimePickerFormat.Time ? "T" : "D";
     }
   }
-  public enum GridViewDateTimeEditorType { DateTimePicker, TimePicker }
   public class GridViewCheckBoxColumn : GridViewDataColumn
   {
     bool readOnly;
@@ -481,7 +453,6 @@ namespace Telerik.WinControls.UI
     public bool IsPinned { get; set; }
     public bool IsOdd { get { return Index % 2 == 1; } }
     public bool IsEditable { get { return Native == null || !Native.ReadOnly; } }
-    public bool AllowSelect2 { get; set; }
     public GridViewRowInfo Parent { get { return null; } }
     public int HierarchyLevel { get { return 0; } }
     public GridViewRowInfo[] ChildRows { get { return new GridViewRowInfo[0]; } }

@@ -105,11 +105,7 @@ namespace Telerik.WinControls.UI
         UserAddedRow?.Invoke(this, new GridViewRowEventArgs(r));
       };
       Grid.UserDeletingRow += (s, e) => { if (UserDeletingRow != null) { GridViewRowCancelEventArgs a = new GridViewRowCancelEventArgs(Wrap(e.Row)); UserDeletingRow(this, a); e.Cancel = a.Cancel; } };
-      Grid.UserDeletedRow += (s, e) => UserDeletedRow?.Invoke(this, new GridViewRowEventArgs(new GridViewDataRowInfo(view, e.Row)));
-      Grid.RowsAdded += (s, e) => RowsChanged?.Invoke(this, new GridViewCollectionChangedEventArgs(NotifyCollectionChangedAction.Add));
-      Grid.RowsRemoved += (s, e) => RowsChanged?.Invoke(this, new GridViewCollectionChangedEventArgs(NotifyCollectionChangedAction.Remove));
       Grid.DefaultValuesNeeded += (s, e) => DefaultValuesNeeded?.Invoke(this, new GridViewRowEventArgs(Wrap(e.Row)));
-      Grid.DataBindingComplete += (s, e) => DataBindingComplete?.Invoke(this, new GridViewBindingCompleteEventArgs(e.ListChangedType));
       Grid.CellMouseClick += OnNativeCellMouseClick;
       // The sender of a tool tip request is the cell element under the mouse, as in the original.
       Grid.CellToolTipTextNeeded += (s, e) => { if (ToolTipTextNeeded != null && e.RowIndex >= 0 && e.ColumnIndex >= 0) { ToolTipTextNeededEventArgs a = new ToolTipTextNeededEventArgs(e.ToolTipText); ToolTipTextNeeded(CellElementOf(CellArgs(e.RowIndex, e.ColumnIndex)), a); e.ToolTipText = a.ToolTipText; } };
@@ -317,14 +313,12 @@ namespace Telerik.WinControls.UI
     public bool AllowColumnHeaderContextMenu { get { return template.AllowColumnHeaderContextMenu; } set { template.AllowColumnHeaderContextMenu = value; } }
     public bool AllowCellContextMenu { get { return template.AllowCellContextMenu; } set { template.AllowCellContextMenu = value; } }
     public bool AllowRowHeaderContextMenu { get { return template.AllowRowHeaderContextMenu; } set { template.AllowRowHeaderContextMenu = value; } }
-    public bool AllowColumnChooser { get { return template.AllowColumnChooser; } set { template.AllowColumnChooser = value; } }
     public bool ShowRowHeaderColumn { get { return template.ShowRowHeaderColumn; } set { template.ShowRowHeaderColumn = value; } }
     public bool ShowColumnHeaders { get { return template.ShowColumnHeaders; } set { template.ShowColumnHeaders = value; } }
     public GridViewAutoSizeColumnsMode AutoSizeColumnsMode { get { return template.AutoSizeColumnsMode; } set { template.AutoSizeColumnsMode = value; } }
     public GridViewSelectionMode SelectionMode { get { return template.SelectionMode; } set { template.SelectionMode = value; } }
     public SystemRowPosition AddNewRowPosition { get { return template.AddNewRowPosition; } set { template.AddNewRowPosition = value; } }
     public GridViewClipboardCutMode ClipboardCutMode { get { return template.ClipboardCutMode; } set { template.ClipboardCutMode = value; } }
-    public GridViewClipboardCopyMode ClipboardCopyMode { get { return template.ClipboardCopyMode; } set { template.ClipboardCopyMode = value; } }
     public RadGridViewBeginEditMode BeginEditMode
     {
       get { return beginEditMode; }
@@ -338,19 +332,12 @@ namespace Telerik.WinControls.UI
     RadGridViewBeginEditMode beginEditMode = RadGridViewBeginEditMode.BeginEditOnKeystrokeOrF2;
     // Looks without a DataGridView counterpart: kept as values.
     public bool ShowGroupPanel { get; set; }
-    public bool ShowNoDataText { get; set; } = true;
     public bool ShowCellErrors { get { return Grid.ShowCellErrors; } set { Grid.ShowCellErrors = value; } }
     public bool ShowRowErrors { get { return Grid.ShowRowErrors; } set { Grid.ShowRowErrors = value; } }
     public bool EnableHotTracking { get; set; }
-    public bool EnableFastScrolling { get; set; }
-    public bool EnableCustomDrawing { get; set; }
-    public bool EnableKineticScrolling { get; set; }
-    public bool UseScrollbarsInHierarchy { get; set; }
-    public bool EnterKeyMode2 { get; set; }
     public bool StandardTab { get { return Grid.StandardTab; } set { Grid.StandardTab = value; } }
     public GridExpandAnimationType GroupExpandAnimationType { get; set; }
     public RadGridViewNewRowEnterKeyMode NewRowEnterKeyMode { get; set; }
-    public RadGridViewEnterKeyMode EnterKeyMode { get; set; }
     public RadSortOrder ColumnChooserSortOrder { get; set; }
     public bool ShowGroupedColumns { get { return template.ShowGroupedColumns; } set { template.ShowGroupedColumns = value; } }
     public bool EnableCustomFiltering { get { return template.EnableCustomFiltering; } set { template.EnableCustomFiltering = value; } }
@@ -361,7 +348,6 @@ namespace Telerik.WinControls.UI
 
     // --- events
     public event CellFormattingEventHandler CellFormatting;
-    public event CellFormattingEventHandler ViewCellFormatting;
     public event RowFormattingEventHandler RowFormatting;
     public event GridViewCellEventHandler CellValueChanged;
     public event EventHandler ValueChanged;
@@ -383,11 +369,8 @@ namespace Telerik.WinControls.UI
     public event GridViewRowCancelEventHandler UserAddingRow;
     public event GridViewRowEventHandler UserAddedRow;
     public event GridViewRowCancelEventHandler UserDeletingRow;
-    public event GridViewRowEventHandler UserDeletedRow;
-    public event GridViewCollectionChangedEventHandler RowsChanged;
     public event GridViewCollectionChangedEventHandler FilterChanged;
     public event GridViewRowEventHandler DefaultValuesNeeded;
-    public event GridViewBindingCompleteEventHandler DataBindingComplete;
     public event ContextMenuOpeningEventHandler ContextMenuOpening;
     public event ToolTipTextNeededEventHandler ToolTipTextNeeded;
 
@@ -404,12 +387,11 @@ namespace Telerik.WinControls.UI
     {
       if (e.RowIndex < 0 || e.ColumnIndex < 0 || e.RowIndex >= Grid.Rows.Count) return;
       if (rowStyle != null && rowStyleIndex == e.RowIndex) rowStyle.ApplyTo(e.CellStyle);
-      if (CellFormatting == null && ViewCellFormatting == null) return;
+      if (CellFormatting == null) return;
       GridDataCellElement cell = Grid.Columns[e.ColumnIndex] is DataGridViewCheckBoxColumn ? new GridCheckBoxCellElement(Wrap(Grid.Rows[e.RowIndex]), Column(e.ColumnIndex)) : new GridDataCellElement(Wrap(Grid.Rows[e.RowIndex]), Column(e.ColumnIndex));
       cell.SetValue(e.Value);
       CellFormattingEventArgs a = new CellFormattingEventArgs(cell);
       CellFormatting?.Invoke(this, a);
-      ViewCellFormatting?.Invoke(this, a);
       cell.ApplyTo(e.CellStyle);
       if (cell.TextSet) { e.Value = cell.Text; e.FormattingApplied = true; }
     }
@@ -494,7 +476,6 @@ namespace Telerik.WinControls.UI
       return done;
     }
   }
-  public enum RadGridViewEnterKeyMode { None, EnterMovesToNextCell, EnterMovesToNextRow, EnterMovesToLastAddedRow }
 
   /// <summary>Saves and loads the columns' order, width and visibility as XML.</summary>
   internal static class GridLayout
@@ -681,12 +662,6 @@ namespace Telerik.WinControls.UI
     public NotifyCollectionChangedAction Action { get; private set; }
     public IList NewItems { get; } = new ArrayList();
     public IList OldItems { get; } = new ArrayList();
-  }
-  public delegate void GridViewBindingCompleteEventHandler(object sender, GridViewBindingCompleteEventArgs e);
-  public class GridViewBindingCompleteEventArgs : EventArgs
-  {
-    public GridViewBindingCompleteEventArgs(ListChangedType t) { ListChangedType = t; }
-    public ListChangedType ListChangedType { get; private set; }
   }
   public delegate void ContextMenuOpeningEventHandler(object sender, ContextMenuOpeningEventArgs e);
   public class ContextMenuOpeningEventArgs : CancelEventArgs

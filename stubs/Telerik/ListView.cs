@@ -133,12 +133,10 @@ namespace Telerik.WinControls.UI
     readonly RadListViewElement element = new RadListViewElement();
     object dataSource; ListViewType viewType; bool refreshing;
     public event ListViewItemEventHandler ItemMouseDoubleClick;
-    public event ListViewItemEventHandler ItemMouseClick;
     public event ListViewItemEventHandler ItemCheckedChanged;
     public event EventHandler<ListViewVisualItemEventArgs> VisualItemFormatting;
     public event EventHandler<ListViewVisualItemCreatingEventArgs> VisualItemCreating;
     public event EventHandler<ListViewCellFormattingEventArgs> CellFormatting;
-    public event EventHandler SelectedItemChanged;
     /// <summary>Raised with the list element as sender, as in the original.</summary>
     public new event EventHandler SelectedIndexChanged;
     public event EventHandler ViewTypeChanged;
@@ -276,8 +274,7 @@ namespace Telerik.WinControls.UI
       SortDescriptors.Clear(); SortDescriptors.Add(name, dir);
     }
     protected override void OnMouseDoubleClick(MouseEventArgs e) { base.OnMouseDoubleClick(e); if (GetItemAt(e.X, e.Y) is ListViewDataItem d) ItemMouseDoubleClick?.Invoke(this, new ListViewItemEventArgs(d)); }
-    protected override void OnMouseClick(MouseEventArgs e) { base.OnMouseClick(e); if (GetItemAt(e.X, e.Y) is ListViewDataItem d) ItemMouseClick?.Invoke(this, new ListViewItemEventArgs(d)); }
-    protected override void OnSelectedIndexChanged(EventArgs e) { base.OnSelectedIndexChanged(e); SelectedIndexChanged?.Invoke(element, e); SelectedItemChanged?.Invoke(this, e); }
+    protected override void OnSelectedIndexChanged(EventArgs e) { base.OnSelectedIndexChanged(e); SelectedIndexChanged?.Invoke(element, e); }
     // common
     readonly RadHost host; public RootRadElement RootElement { get { return host.Root; } } public RadElement GetChildAt(int i) { return host.Root.GetChildAt(i); }
     public virtual string ThemeClassName { get { return GetType().FullName; } set { } } public string ThemeName { get; set; }

@@ -18,7 +18,6 @@ namespace Telerik.WinControls.UI
     public ContentAlignment TextAlignment { get; set; }
     public Color BorderHighlightColor { get; set; }
     public int ImageIndex { get; set; } = -1;
-    public string ImageKey { get; set; }
     public bool IsPressed { get; protected set; }
     protected override void SyncNative(ToolStripItem item)
     {
@@ -45,12 +44,8 @@ namespace Telerik.WinControls.UI
     public IHierarchicalItem HierarchyParent { get; internal set; }
     internal RadItemOwnerCollection OwnerItems;
     public bool IsRootItem { get { return !(HierarchyParent is RadMenuItemBase); } }
-    public bool HasChildren { get { return items.Count > 0; } }
     public RadItem Next { get { int i = OwnerItems == null ? -1 : OwnerItems.IndexOf(this); return i >= 0 && i + 1 < OwnerItems.Count ? OwnerItems[i + 1] : null; } }
     public RadItem Previous { get { int i = OwnerItems == null ? -1 : OwnerItems.IndexOf(this); return i > 0 ? OwnerItems[i - 1] : null; } }
-    public bool IsPopupShown { get { return HasNative && Native is ToolStripMenuItem t && t.DropDown.Visible; } }
-    public void ShowChildItems() { if (Native is ToolStripMenuItem t) t.ShowDropDown(); }
-    public void HideChildItems() { if (Native is ToolStripMenuItem t) t.HideDropDown(); }
     protected override ToolStripItem CreateNative()
     {
       ToolStripMenuItem t = new ToolStripMenuItem();
@@ -73,10 +68,6 @@ namespace Telerik.WinControls.UI
     public event StateChangedEventHandler ToggleStateChanged;
     public bool IsChecked { get { return isChecked; } set { if (isChecked == value) return; isChecked = value; UpdateNative(); ToggleStateChanged?.Invoke(this, new StateChangedEventArgs(ToggleState)); } }
     public ToggleState ToggleState { get { return isChecked ? ToggleState.On : ToggleState.Off; } set { IsChecked = value == ToggleState.On; } }
-    public bool CheckOnClick { get; set; }
-    public string DescriptionText { get; set; }
-    public string HintText { get; set; }
-    public bool ShowArrow { get; set; }
     public RadDirection PopupDirection { get; set; }
     public Image DropDownHeaderImage { get; set; }
     public Font DescriptionFont { get; set; }
@@ -84,7 +75,6 @@ namespace Telerik.WinControls.UI
     public Color ShadowColor { get; set; }
     public bool RightToLeft { get; set; }
     public RadFitToSizeMode FitToSizeMode { get; set; }
-    protected override void OnClick(EventArgs e) { if (CheckOnClick) IsChecked = !IsChecked; base.OnClick(e); }
     protected override void SyncNative(ToolStripItem item)
     {
       base.SyncNative(item);
@@ -123,7 +113,7 @@ namespace Telerik.WinControls.UI
     }
   }
 
-  public class RadMenuElement : LightVisualElement { public bool AllItemsEqualHeight { get; set; } }
+  public class RadMenuElement : LightVisualElement { }
 
   /// <summary>Main menu over MenuStrip.</summary>
   public class RadMenu : MenuStrip, ISupportInitialize, IHierarchicalItem
@@ -133,8 +123,6 @@ namespace Telerik.WinControls.UI
     public RadMenu() { MenuItems.Bind(items, base.Items, this); host = new RadHost(this, () => element); }
     public new RadItemOwnerCollection Items { get { return items; } }
     public RadMenuElement MenuElement { get { return element; } }
-    public bool AllItemsEqualHeight { get; set; }
-    public bool IsMainMenu { get; set; }
     public new Orientation Orientation { get; set; }
     IHierarchicalItem IHierarchicalItem.HierarchyParent { get { return null; } }
     protected override void OnCreateControl() { base.OnCreateControl(); foreach (RadItem i in items) i.Load(); }
@@ -215,7 +203,6 @@ namespace Telerik.WinControls.UI
     readonly RadItemOwnerCollection items = new RadItemOwnerCollection();
     public RadStatusStrip() { items.BindTo(base.Items); host = new RadHost(this, () => new LightVisualElement()); }
     public new RadItemOwnerCollection Items { get { return items; } }
-    public bool SizingGrip2 { get; set; }
     public void SetSpring(RadItem item, bool spring) { if (item.Native is ToolStripStatusLabel l) l.Spring = spring; }
     // common
     readonly RadHost host; public RootRadElement RootElement { get { return host.Root; } } public RadElement GetChildAt(int i) { return host.Root.GetChildAt(i); }

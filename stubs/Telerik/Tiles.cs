@@ -16,8 +16,6 @@ namespace Telerik.WinControls.UI
     public int Row { get; set; }
     public int Column { get { return (Parent as TileGroupElement)?.Items.IndexOf(this) ?? columnValue; } set { columnValue = value; } }
     int columnValue;
-    public int RowSpan { get; set; } = 1;
-    public int ColSpan { get; set; } = 1;
     public override Image Image { get { return base.Image; } set { base.Image = value; if (HasNative) Native.Image = value; } }
     protected override ToolStripItem CreateNative()
     {
@@ -35,7 +33,6 @@ namespace Telerik.WinControls.UI
     }
     public RadItemOwnerCollection Items { get; } = new RadItemOwnerCollection();
     public int RowsCount { get; set; }
-    public Size CellSize { get; set; }
   }
   public class TileDragDropService
   {
@@ -44,7 +41,6 @@ namespace Telerik.WinControls.UI
     protected virtual void OnStopped() { }
     protected virtual void OnStarted() { }
   }
-  public class LayoutPanel2 : RadElement { }
   public class RadPanoramaElement : LightVisualElement
   {
     internal readonly ToolStrip Strip = new ToolStrip { Dock = DockStyle.Fill, LayoutStyle = ToolStripLayoutStyle.Flow, GripStyle = ToolStripGripStyle.Hidden, BackColor = Color.Transparent, RenderMode = ToolStripRenderMode.System };
@@ -60,7 +56,6 @@ namespace Telerik.WinControls.UI
     public TileDragDropService DragDropService { get; set; }
     public bool ShowGroups { get; set; }
     public int RowsCount { get; set; }
-    public Size CellSize { get; set; }
     internal void Rebuild()
     {
       Strip.SuspendLayout(); Strip.Items.Clear();
@@ -81,15 +76,8 @@ namespace Telerik.WinControls.UI
     public RadItemOwnerCollection Items { get { return PanoramaElement.Items; } }
     public bool ShowGroups { get { return PanoramaElement.ShowGroups; } set { PanoramaElement.ShowGroups = value; } }
     public int RowsCount { get { return PanoramaElement.RowsCount; } set { PanoramaElement.RowsCount = value; } }
-    public Size CellSize { get { return PanoramaElement.CellSize; } set { PanoramaElement.CellSize = value; } }
     public bool AllowDragDrop { get; set; }
-    public bool EnableZooming { get; set; }
-    public ScrollBarAlignment ScrollBarAlignment { get; set; }
-    public int ScrollBarThickness { get; set; }
-    public bool ScrollingBackground { get; set; }
-    public Image PanelImage { get { return BackgroundImage; } set { BackgroundImage = value; } }
   }
-  public enum ScrollBarAlignment { Top, Bottom }
 
   // ---------------- layout control
   public class LayoutControlItemBase : LightVisualElement
@@ -102,12 +90,7 @@ namespace Telerik.WinControls.UI
   public class LayoutControlItem : LayoutControlItemBase
   {
     public Control AssociatedControl { get; set; }
-    public LayoutItemTextPosition TextPosition { get; set; }
-    public int TextSizeMode2 { get; set; }
-    public float TextProportionalSize { get; set; }
-    public int TextFixedSize { get; set; }
   }
-  public enum LayoutItemTextPosition { Left, Top, Right, Bottom }
   public class LayoutControlLabelItem : LayoutControlItemBase { }
   public class LayoutControlSeparatorItem : LayoutControlItemBase { }
   public class LayoutControlSplitterItem : LayoutControlItemBase { }
@@ -122,15 +105,14 @@ namespace Telerik.WinControls.UI
       SetStyle(ControlStyles.ResizeRedraw, true);
     }
     public RadItemOwnerCollection Items { get; } = new RadItemOwnerCollection();
-    public bool AllowCustomize { get; set; }
     public bool DrawBorder { get; set; }
     IEnumerable<LayoutControlItemBase> All { get { return Items.OfType<LayoutControlItemBase>(); } }
-    SizeF Scale2 { get { Rectangle ext = All.Select(i => i.Bounds).Aggregate(Rectangle.Empty, Rectangle.Union); return ext.Width <= 0 || ext.Height <= 0 ? new SizeF(1, 1) : new SizeF((float)ClientSize.Width / ext.Right, (float)ClientSize.Height / ext.Bottom); } }
+    SizeF ItemScale { get { Rectangle ext = All.Select(i => i.Bounds).Aggregate(Rectangle.Empty, Rectangle.Union); return ext.Width <= 0 || ext.Height <= 0 ? new SizeF(1, 1) : new SizeF((float)ClientSize.Width / ext.Right, (float)ClientSize.Height / ext.Bottom); } }
     Rectangle Scaled(Rectangle r, SizeF s) { return new Rectangle((int)(r.X * s.Width), (int)(r.Y * s.Height), (int)(r.Width * s.Width), (int)(r.Height * s.Height)); }
     protected override void OnLayout(LayoutEventArgs e)
     {
       base.OnLayout(e);
-      SizeF s = Scale2;
+      SizeF s = ItemScale;
       foreach (LayoutControlItem i in All.OfType<LayoutControlItem>())
         if (i.AssociatedControl != null && !i.Bounds.IsEmpty)
         {
@@ -141,7 +123,7 @@ namespace Telerik.WinControls.UI
     protected override void OnPaint(PaintEventArgs e)
     {
       base.OnPaint(e);
-      SizeF s = Scale2;
+      SizeF s = ItemScale;
       foreach (LayoutControlItemBase i in All)
         if (!(i is LayoutControlItem c && c.AssociatedControl != null) && i.Visibility == ElementVisibility.Visible && !string.IsNullOrEmpty(i.Text))
           TextRenderer.DrawText(e.Graphics, i.Text, i.Font ?? Font, Scaled(i.Bounds, s), i.ForeColor.IsEmpty ? ForeColor : i.ForeColor, TextFormatFlags.VerticalCenter | TextFormatFlags.WordBreak);
@@ -154,7 +136,6 @@ namespace Telerik.WinControls.UI
     public Panel ContentArea { get; set; }
     public string Title { get; set; }
     public string Header { get; set; }
-    public bool CustomizePageHeader { get; set; }
   }
   public class WizardCommandArea : LightVisualElement
   {
@@ -182,7 +163,6 @@ namespace Telerik.WinControls.UI
     public WizardPage SelectedPage { get; private set; }
     public WizardPage NextPage { get; private set; }
   }
-  public enum WizardMode { Wizard97, Aero }
   /// <summary>Pages (each a panel) shown one at a time with the command buttons below.</summary>
   public class RadWizard : RadControl
   {
@@ -214,11 +194,8 @@ namespace Telerik.WinControls.UI
     public WizardCommandArea CommandArea { get { return new WizardCommandArea(this); } }
     public WizardPage WelcomePage { get; set; }
     public WizardPage CompletionPage { get; set; }
-    public WizardMode Mode { get; set; }
     public bool EnableAeroStyle { get; set; }
     public Image PageHeaderIcon { get; set; }
-    public bool HideWelcomeImage { get; set; }
-    public bool HideCompletionImage { get; set; }
     public WizardPage SelectedPage
     {
       get { return selected; }
