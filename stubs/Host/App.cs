@@ -66,8 +66,7 @@ namespace SytaVan
         }
 
         // Translation hook: texts are shown as written.
-        public string Tr(object sender, long id, string text) { return text; }
-        public string Tr(object sender, double id, string text) { return text; }
+        public string Tr(ref object sender, long id, string text) { return text; }
 
         // Whether the activity log is written (off unless the launcher's settings say so).
         public bool ScriviActlogD { get; set; }

@@ -259,6 +259,32 @@ namespace SytaVan
             return true;
         }
 
+        // Sets the default value of each column of ds.Tables(table) from the database column's default.
+        public virtual bool SetTableDefaultValueFromDB(string table, ref DataSet ds)
+        {
+            if (ds == null || !ds.Tables.Contains(table)) return false;
+            var t = ds.Tables[table];
+            var defs = OpenRecordset("SELECT COLUMN_NAME, COLUMN_DEFAULT FROM INFORMATION_SCHEMA.COLUMNS WHERE TABLE_NAME = " + CLN__STD.CStrSQL(table));
+            foreach (DataRow r in defs.Rows)
+            {
+                string col = CLN__STD.NTSCStr(r[0]);
+                if (!t.Columns.Contains(col) || r[1] is DBNull) continue;
+                string d = CLN__STD.NTSCStr(r[1]).Trim();
+                while (d.StartsWith("(") && d.EndsWith(")")) d = d.Substring(1, d.Length - 2).Trim();
+                if (d.StartsWith("N'")) d = d.Substring(1);
+                if (d.StartsWith("'") && d.EndsWith("'") && d.Length >= 2) d = d.Substring(1, d.Length - 2).Replace("''", "'");
+                var c = t.Columns[col];
+                try
+                {
+                    if (d.Equals("getdate()", StringComparison.OrdinalIgnoreCase)) c.DefaultValue = DateTime.Now;
+                    else if (c.DataType == typeof(DateTime)) c.DefaultValue = CLN__STD.NTSCDate(d);
+                    else c.DefaultValue = Convert.ChangeType(d, c.DataType, System.Globalization.CultureInfo.InvariantCulture);
+                }
+                catch (Exception) { }
+            }
+            return true;
+        }
+
         public virtual void Dispose() { }
     }
 }

@@ -50,7 +50,7 @@ namespace SytaVan
         public virtual void AfterColUpdate(object sender, DataColumnChangeEventArgs e) { }
         public virtual void SetDefaultValue(ref DataSet ds) { }
         public virtual string ChiediAChild(string strAsk, string strParams) { return ""; }
-        public virtual void GestisciEventiEntity(object sender, ref NTSEventArgs e) { ThrowRemoteEvent(e); }
+        public virtual void GestisciEventiEntity(object sender, ref NTSEventArgs e) { ThrowRemoteEvent(ref e); }
 
         public virtual bool NTSGetDataAutocompletamento(string strTabName, string strDescr, bool IsCrmUser, ref DataSet dsOut)
         {
@@ -60,6 +60,11 @@ namespace SytaVan
 
         // Script hook that may veto an action: no scripts are installed, so nothing is vetoed.
         public virtual bool Eval(string action) { return true; }
+
+        public string GestError(object ex, object sender, string strExtra = "", object infoError = null, string strLogFile = "", bool bThrow = false)
+        {
+            return CLN__STD.GestError(ex, sender, strExtra, infoError ?? oApp?.InfoError, string.IsNullOrEmpty(strLogFile) ? oApp?.ErrorLogFile : strLogFile, bThrow);
+        }
 
         // Errors are passed on to the caller (the host rethrows them as NTSException).
         public virtual bool GestErrorCallThrow() { return true; }
@@ -71,7 +76,7 @@ namespace SytaVan
         public virtual long ModuliExtDittaDitt(string ditta) { return Mask("ModuliExtDitta", ditta); }
         public virtual long ModuliSupDittaDitt(string ditta) { return Mask("ModuliSupDitta", ditta); }
 
-        public virtual void ThrowRemoteEvent(NTSEventArgs e)
+        public virtual void ThrowRemoteEvent(ref NTSEventArgs e)
         {
             if (RemoteEvent != null) RemoteEvent(this, ref e);
             else if (e != null && !string.IsNullOrEmpty(e.Message) && oApp != null)

@@ -228,7 +228,7 @@ namespace SytaVan
             }
         }
 
-        public string GestErr(object ex, object sender, string strExtra = "") { return CLN__STD.GestErr(ex, sender, strExtra); }
+        public string GestErr(object ex, object sender, string strExtra = "") { return CLN__STD.GestErr(ex, ref sender, strExtra); }
 
         // Report selection formulas: the host's report engine is not available, the formula stays as written.
         public string CrpeResolveFormula(object sender, string formula, string selection = "") { return string.IsNullOrEmpty(selection) ? formula : selection; }

@@ -89,7 +89,7 @@ namespace SytaVan
         }
 
         // Checks that the proposed value fits the column (text length, Int16 range).
-        public static bool CheckCellaShort(DataColumnChangeEventArgs e, ref string strErr)
+        public static bool CheckCellaShort(ref DataColumnChangeEventArgs e, ref string strErr)
         {
             var c = e.Column;
             var v = e.ProposedValue;
@@ -227,7 +227,7 @@ namespace SytaVan
             return NTSIstanziaDll(serverDir, netDir, bnName, beName, ref retVal, ref strErr, bRemoting, strRemoteServer, strRemotePort);
         }
 
-        public static string GestErr(object ex, object sender, string strExtra = "")
+        public static string GestErr(object ex, ref object sender, string strExtra = "")
         {
             var text = GestError(ex, sender, strExtra);
             if (CLE__APP.Current == null || !CLE__APP.Current.Batch) MessageBox.Show(text, "Errore", MessageBoxButtons.OK, MessageBoxIcon.Error);
