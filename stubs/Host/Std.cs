@@ -60,6 +60,8 @@ namespace SytaVan
             DateTime r;
             var s = Convert.ToString(o, It).Trim();
             if (DateTime.TryParse(s, It, DateTimeStyles.None, out r)) return r;
+            // The host writes dates day first (dd/MM/yyyy) whatever the machine's culture.
+            if (DateTime.TryParse(s, CultureInfo.GetCultureInfo("it-IT"), DateTimeStyles.None, out r)) return r;
             if (DateTime.TryParseExact(s, new[] { "yyyyMMdd", "ddMMyyyy", "ddMMyy", "yyyy-MM-dd" }, CultureInfo.InvariantCulture, DateTimeStyles.None, out r)) return r;
             return NullDate;
         }
