@@ -676,7 +676,7 @@ namespace SelmeNix
                         {
                             if (DocEasy_DocReq.DowloadFileFirmatoAs(nomeFileOriginale, ref fileOriginaleDocumentoFirmatoReq))
                             {
-                                ClsGestoreFiles.TrovaEstensione( fileOriginaleDocumentoFirmatoReq, ref estensioneDocumentoFirmatoReq);
+                                ClsGestoreFiles.TrovaEstensione( fileOriginaleDocumentoFirmatoReq, out estensioneDocumentoFirmatoReq);
                                 // The signature extension is cut at its first occurrence in the
                                 // name. For example, with extension ".p7m", "IT01_X.xml.p7m"
                                 // becomes "IT01_X.xml". If the extension does not occur in the
@@ -2042,7 +2042,7 @@ namespace SelmeNix
 
                 // Only the three versions below are handled. Any other version passes with an
                 // empty document type and is resolved through the wildcard series.
-                if (!ClsVersione.GetVersioneXmlFatturaElettr(fileName, ref versXML))
+                if (!ClsVersione.GetVersioneXmlFatturaElettr(fileName, out versXML))
                     return false;
                 if (versXML == ClsVersione.VersioneFatturaElettronica.FeFormatoAttivoV1 )
                 {
@@ -2118,7 +2118,7 @@ namespace SelmeNix
                 // no code.
                 if (ClsFE_TipoDocumento.IsPresenteSerieNoAsterisco(strTipoDocGest))
                 {
-                    if (!ClsFE_TipoDocumento.EstraiSerie(fileName, true, ref strSerie, ref err))
+                    if (!ClsFE_TipoDocumento.EstraiSerie(fileName, true, out strSerie, out err))
                     {
                         err = "Errore durante l'estrazione della serie dal file " + fileName + Environment.NewLine + err;
                         return false;

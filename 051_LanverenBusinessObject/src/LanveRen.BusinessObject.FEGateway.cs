@@ -176,11 +176,11 @@ namespace Lanveren.BusinessObject
                 ImpostaFlussoElabDati = EnumTipoElabSemaforo.FE_EMESSE;
                 SDK_ScriviLog("--------------------Initialize(). Inizializzazione SDK completata con successo");
                 //Inizializzo l'oggetto SDK e FunzioniGestione
-                if (oSdk.SDK_FEGateway_Initialize(Setting_Username, Setting_Password, Setting_Ditta, ref err)
+                if (oSdk.SDK_FEGateway_Initialize(Setting_Username, Setting_Password, Setting_Ditta, out err)
                     && ControlloSemaforoBloccoElaborazione(ImpostaFlussoElabDati, EnumTipoOperSemaforo.CREA, out err))
                 {   
                     //Lettura parametri della ditta della stringa di connessione
-                    if (oSdk.SDK_FEGateway_GetParametriDitteImpInf(ref fe_parametri, ref err))
+                    if (oSdk.SDK_FEGateway_GetParametriDitteImpInf(out fe_parametri, out err))
                     {   
                         SDK_ScriviLog("LetturaParametriDitteImpInf(). Lettura dati Ditte Impronta Informatica completata con successo");
                         if (ElaboraFattureEmesse(fe_parametri, out err))
@@ -281,11 +281,11 @@ namespace Lanveren.BusinessObject
                 ImpostaFlussoElabDati = EnumTipoElabSemaforo.FE_EMESSE;
                 SDK_ScriviLog("--------------------Initialize(). Inizializzazione SDK completata con successo");
                 //Inizializzo l'oggetto SDK e FunzioniGestione
-                if (oSdk.SDK_FEGateway_Initialize(Setting_Username, Setting_Password, Setting_Ditta, ref err)
+                if (oSdk.SDK_FEGateway_Initialize(Setting_Username, Setting_Password, Setting_Ditta, out err)
                     && ControlloSemaforoBloccoElaborazione(ImpostaFlussoElabDati, EnumTipoOperSemaforo.CREA, out err))
                 {   
                     //Lettura parametri della ditta della stringa di connessione
-                    if (oSdk.SDK_FEGateway_GetParametriDitteImpInf(ref fe_parametri, ref err))
+                    if (oSdk.SDK_FEGateway_GetParametriDitteImpInf(out fe_parametri, out err))
                     {   
                         SDK_ScriviLog("LetturaParametriDitteImpInf(). Lettura dati Ditte Impronta Informatica completata con successo");
                         //lettura fatture inviate a doceasy da verificare per ottenere Id Sdi e data accettazione
@@ -376,12 +376,12 @@ namespace Lanveren.BusinessObject
                 SDK_ScriviLog("--------------------Initialize(). Inizializzazione SDK completata con successo");
 
                 //Inizializzo l'oggetto SDK
-                if (oSdk.SDK_FEGateway_Initialize(Setting_Username, Setting_Password, Setting_Ditta, ref err)
+                if (oSdk.SDK_FEGateway_Initialize(Setting_Username, Setting_Password, Setting_Ditta, out err)
                     && ControlloSemaforoBloccoElaborazione(ImpostaFlussoElabDati, EnumTipoOperSemaforo.CREA, out err))
                 {   
                     //Lettura parametri della ditta della stringa di connessione 
 
-                    if (oSdk.SDK_FEGateway_GetParametriDitteImpInf(ref fe_parametri, ref err))
+                    if (oSdk.SDK_FEGateway_GetParametriDitteImpInf(out fe_parametri, out err))
                     {   
                         SDK_ScriviLog("LetturaParametriDitteImpInf(). Lettura dati Ditte Impronta Informatica completata con successo");
                         foreach (var dit in fe_parametri)
@@ -511,11 +511,11 @@ namespace Lanveren.BusinessObject
                 ImpostaFlussoElabDati = EnumTipoElabSemaforo.FE_RICEVUTE;
                 SDK_ScriviLog("--------------------Initialize(). Inizializzazione SDK completata con successo");
                 //Inizializzo l'oggetto SDK
-                if (oSdk.SDK_FEGateway_Initialize(Setting_Username, Setting_Password, Setting_Ditta, ref err)
+                if (oSdk.SDK_FEGateway_Initialize(Setting_Username, Setting_Password, Setting_Ditta, out err)
                     && ControlloSemaforoBloccoElaborazione(ImpostaFlussoElabDati, EnumTipoOperSemaforo.CREA, out err))
                 {   
                     //Lettura parametri della ditta della stringa di connessione 
-                    if (oSdk.SDK_FEGateway_GetParametriDitteImpInf(ref fe_parametri, ref err))
+                    if (oSdk.SDK_FEGateway_GetParametriDitteImpInf(out fe_parametri, out err))
                     {   
                         SDK_ScriviLog("LetturaParametriDitteImpInf(). Lettura dati Ditte Impronta Informatica completata con successo");
                         //Rielaborazione delle fatture presenti nella cartella delle ricevute scartate
@@ -570,7 +570,7 @@ namespace Lanveren.BusinessObject
                 ImpostaFlussoElabDati = EnumTipoElabSemaforo.FE_RICEVUTE;
                 SDK_ScriviLog("--------------------Initialize(). Inizializzazione SDK completata con successo");
                 //Inizializzo l'oggetto SDK
-                if (oSdk.SDK_FEGateway_Initialize(Setting_Username, Setting_Password, Setting_Ditta, ref err)
+                if (oSdk.SDK_FEGateway_Initialize(Setting_Username, Setting_Password, Setting_Ditta, out err)
                     && ControlloSemaforoBloccoElaborazione(ImpostaFlussoElabDati, EnumTipoOperSemaforo.CREA, out err))
                 {   
                     if (EliminaFatturaRicevuta(Setting_Ditta, nomeFattura, out err))
@@ -616,7 +616,7 @@ namespace Lanveren.BusinessObject
                 ImpostaFlussoElabDati = EnumTipoElabSemaforo.FE_RICEVUTE;
                 SDK_ScriviLog("--------------------Initialize(). Inizializzazione SDK completata con successo");
                 //Inizializzo l'oggetto SDK
-                if (oSdk.SDK_FEGateway_Initialize(Setting_Username, Setting_Password, Setting_Ditta, ref err)
+                if (oSdk.SDK_FEGateway_Initialize(Setting_Username, Setting_Password, Setting_Ditta, out err)
                     && ControlloSemaforoBloccoElaborazione(ImpostaFlussoElabDati, EnumTipoOperSemaforo.CREA, out err))
                 {   
                     if (SincronizzaFatture_RicevuteXml(Setting_Ditta, dataRicezione, out err))
@@ -653,11 +653,11 @@ namespace Lanveren.BusinessObject
             var ditte = new ClsDitte.Ditte_Collection();
             try
             {   
-                if (oSdk.SDK_FEGateway_Initialize(Setting_Username, Setting_Password, Setting_Ditta, ref err))
+                if (oSdk.SDK_FEGateway_Initialize(Setting_Username, Setting_Password, Setting_Ditta, out err))
                 {   
                     SDK_ScriviLog("--------------------Initialize(). Inizializzazione SDK completata con successo");
                     // lettura dell'elenco delle ditte di Business File
-                    if (oSdk.SDK_BFile_GetElencoDitte(ref ditte, ref err))
+                    if (oSdk.SDK_BFile_GetElencoDitte(out ditte, out err))
                     {   
                         SDK_ScriviLog("SDK_Handshake(). Collegamento con Ambiente di Business File avvenuto con successo");
                         if (ditte != null && ditte.Count > 0)
@@ -679,7 +679,7 @@ namespace Lanveren.BusinessObject
             err = null;
             try
             {   
-                esito = oSdk.SDK_FEGateway_Initialize(username, password, ditta, ref err);
+                esito = oSdk.SDK_FEGateway_Initialize(username, password, ditta, out err);
             }catch (Exception ex)
             {   
                 GestException(ex.ToString(), Utilities.Utility.enumErrorType.ERROR);
@@ -1106,7 +1106,7 @@ namespace Lanveren.BusinessObject
             {   
                 if (FattElettr_GetXmlFattElettrFromP7m(pathFileP7m, ref pathXml, ref err))
                 {   
-                    if (!Utility.ClsVersione.GetVersioneXmlFatturaElettr(pathXml, ref versione))
+                    if (!Utility.ClsVersione.GetVersioneXmlFatturaElettr(pathXml, out versione))
                     {   
                         return false;
                     }
@@ -1168,7 +1168,7 @@ namespace Lanveren.BusinessObject
                 {   
                     //leggo il file xml in byte per controllo DocEasy
                     streamFatturaFirmata = Encoding.UTF8.GetBytes(File.ReadAllText(pathFile));
-                    if (!Utility.ClsVersione.GetVersioneXmlFatturaElettr(pathFile, ref tipo))
+                    if (!Utility.ClsVersione.GetVersioneXmlFatturaElettr(pathFile, out tipo))
                     {   
                         SDK_ScriviLog("Errore estrazione tipo fattura elettronica Sdi/Pec da .xml " + err);
                         return false;
@@ -1324,7 +1324,7 @@ namespace Lanveren.BusinessObject
                     }
                     // A protocol number is drawn only after extraction succeeds, so a file that
                     // fails earlier uses up no number.
-                    if (!ClsFEGateway.LeggiNuovoProtocollo(dittabf, annoProtocollo, ref progrProtocollo, ref err))
+                    if (!ClsFEGateway.LeggiNuovoProtocollo(dittabf, annoProtocollo, out progrProtocollo, out err))
                     {   
                         err = "Errore nella lettura del db per il protocollo interno: " + err;
                         SDK_ScriviLog(err);
@@ -1337,7 +1337,7 @@ namespace Lanveren.BusinessObject
                             numDoc, 0, "", dataDoc, numPar, 0, "", dataPar, Totale, dataRicezione, "N", "N", Path.GetFileName(pathFile), versioneTracciato,
                             fatturaPassivaNote,
                             enumTipoProvider.ToString(), idDocProvider,
-                            annoProtocollo, progrProtocollo, notifica, ref err)
+                            annoProtocollo, progrProtocollo, notifica, out err)
                     )
                     {   
                         err = "Errore nella scrittura della fattura nel db: " + err;
@@ -1349,7 +1349,7 @@ namespace Lanveren.BusinessObject
                     // body.
                     if (ciclaPerLoop && i == 0)
                     {   
-                        if (!ClsFEGateway.ScriviLottoImportato(nomeFattura, idSdi, streamFile, Path.GetFileName(pathFile), enumTipoProvider.ToString(), idDocProvider, versioneTracciato, ref err))
+                        if (!ClsFEGateway.ScriviLottoImportato(nomeFattura, idSdi, streamFile, Path.GetFileName(pathFile), enumTipoProvider.ToString(), idDocProvider, versioneTracciato, out err))
                         {   
                             err = "Errore nella scrittura del lotto nel db: " + err;
                             SDK_ScriviLog(err);
@@ -1503,7 +1503,7 @@ namespace Lanveren.BusinessObject
                         SDK_ScriviFepaLog(nomeFattSolaXml, i, partIva, dataRicezione, "KO", err, annoProtocollo, progrProtocollo, GetNomeFileLog);
                         return false;
                     }
-                    if (!ClsFEGateway.LeggiNuovoProtocollo(dittabf, annoProtocollo, ref progrProtocollo, ref err))
+                    if (!ClsFEGateway.LeggiNuovoProtocollo(dittabf, annoProtocollo, out progrProtocollo, out err))
                     {   
                         err = "Errore nella lettura del db per il protocollo interno: " + err;
                         SDK_ScriviLog(err);
@@ -1515,7 +1515,7 @@ namespace Lanveren.BusinessObject
                             cognome, 0, "" + tipoDoc.ToString(), "",
                             numDoc, 0, "", dataDoc, numPar, 0, "", dataPar, Totale, dataRicezione, "N", "N", Path.GetFileName(pathFile), versioneTracciato,
                             fatturaPassivaNote, enumTipoProvider.ToString(), idDocProvider,
-                            annoProtocollo, progrProtocollo, notifica, ref err)
+                            annoProtocollo, progrProtocollo, notifica, out err)
                     )
                     {   
                         err = "Errore nella scrittura della fattura nel db: " + err;
@@ -1525,7 +1525,7 @@ namespace Lanveren.BusinessObject
                     }
                     if (ciclaPerLoop && i == 0)
                     {   
-                        if (!ClsFEGateway.ScriviLottoImportato(nomeFattura, idSdi, streamFile, Path.GetFileName(pathFile), enumTipoProvider.ToString(), idDocProvider, versioneTracciato, ref err))
+                        if (!ClsFEGateway.ScriviLottoImportato(nomeFattura, idSdi, streamFile, Path.GetFileName(pathFile), enumTipoProvider.ToString(), idDocProvider, versioneTracciato, out err))
                         {   
                             err = "Errore nella scrittura del lotto nel db: " + err;
                             SDK_ScriviLog(err);
@@ -1866,7 +1866,7 @@ namespace Lanveren.BusinessObject
             try
             {   
                 if (oSdk.SDK_FEGateway_ArchiviaDocumento(dittabf, utenteBf, codCateg, pathFile, pathFileXmlChiaro,
-                        vAnnoProtocollo, vNumProtocollo, numCampoAnnoProtocollo, numCampoNumProtocollo, ref idDocumento, ref err))
+                        vAnnoProtocollo, vNumProtocollo, numCampoAnnoProtocollo, numCampoNumProtocollo, out idDocumento, out err))
                 {   
                     return true;
                 }
@@ -2605,7 +2605,7 @@ namespace Lanveren.BusinessObject
                         nomeEstReportMaskered = Path.GetFileNameWithoutExtension(nomeEst);
                     }
                     //Lettura dei dati della fattura scartata dal db
-                    if (ClsFEGateway.LeggiFattureScartate(dittabf, nomeEstReportMaskered, ref idSdi, ref annoProtocollo, ref progrProtocollo, ref piva, ref dataDbInLettura, ref err))
+                    if (ClsFEGateway.LeggiFattureScartate(dittabf, nomeEstReportMaskered, out idSdi, out annoProtocollo, out progrProtocollo, out piva, out dataDbInLettura, out err))
                     {   
                         SDK_ScriviLog("Fattura: " + nomeEstReportMaskered + " Ditta: " + dittabf + " idSdi: " + idSdi + " Anno Protocollo: " + annoProtocollo
                                       + " Progr Protocollo: " + progrProtocollo + " in elaborazione");
@@ -2746,7 +2746,7 @@ namespace Lanveren.BusinessObject
                         {   
                             var dittaBf = parametroDittImpInf[0].DittaBfCod;
                             var utenteBfEm = Setting_Username;
-                            if (ClsFEGateway.VerificaEsistenzaFattElettrEmessa(dittaBf, nomeEstReport, ref idConsolleEsistenza, ref esistenzaFattElettr, ref isAbilitaArchiviazioneDoceasy, ref err))
+                            if (ClsFEGateway.VerificaEsistenzaFattElettrEmessa(dittaBf, nomeEstReport, out idConsolleEsistenza, out esistenzaFattElettr, out isAbilitaArchiviazioneDoceasy, out err))
                             {   
                                 if (!esistenzaFattElettr)
                                 {   
@@ -2861,12 +2861,12 @@ namespace Lanveren.BusinessObject
                 }
                 Console.WriteLine("CMD -> ({0}) Fattura: {1} in elaborazione", DateTime.Now.ToString("HH:mm:ss"), nomeFattura);
                 //Elimino la fattura dal database consolle
-                if (ClsFEGateway.EliminaFattElettrRicevuta(nomeFattura, ref idSdi, ref eliminaFatturaElettronica, ref err))
+                if (ClsFEGateway.EliminaFattElettrRicevuta(nomeFattura, out idSdi, out eliminaFatturaElettronica, out err))
                 {   //Fattura trovata
                     if (eliminaFatturaElettronica)
                     {   
                         //Cancellazione in Business File dell'oggetto
-                        if (ClsFEGateway.VerificaEsistenzaInBf(dittabf, idSdi, Setting_IdCategFeRicevute, true, ref eliminaArchiviazioneBf, ref err))
+                        if (ClsFEGateway.VerificaEsistenzaInBf(dittabf, idSdi, Setting_IdCategFeRicevute, true, out eliminaArchiviazioneBf, out err))
                         {   
                             if (eliminaArchiviazioneBf)
                             {   
@@ -2905,7 +2905,7 @@ namespace Lanveren.BusinessObject
                 SDK_ScriviLog("----------Inizio elaborazione Fatture Elettroniche da sincronizzare");
                 //Lettura delle fatture dal database consolle
                 ClsFE_FEPA_Fatture_Collection fatture = new ClsFE_FEPA_Fatture_Collection();
-                if (ClsFEGateway.SincronizzaFatture_RicevuteXmlConsolle(dittabf, dataRicezione, ref fatture, ref err))
+                if (ClsFEGateway.SincronizzaFatture_RicevuteXmlConsolle(dittabf, dataRicezione, out fatture, out err))
                 {   
                     if (fatture.Count > 0)
                     {   
@@ -2962,7 +2962,7 @@ namespace Lanveren.BusinessObject
                             //Intervallo di attesa per l'invio di ogni singolo file fattura elettronica
                             if (Setting_IntervalloRitSecInvioFattureEmessa > 0)
                                 System.Threading.Thread.Sleep(Setting_IntervalloRitSecInvioFattureEmessa * 1000);
-                            if (!oSdk.SDK_FEGateway_InviaFattElettSdi(dittaBf, utenteBf, idConsolle, ref fattElettrInviate, ref err))
+                            if (!oSdk.SDK_FEGateway_InviaFattElettSdi(dittaBf, utenteBf, idConsolle, out fattElettrInviate, out err))
                             {   
                                 err = "Errore invio a Sdi da consolle: " + err;
                                 return false;
@@ -2979,7 +2979,7 @@ namespace Lanveren.BusinessObject
                         }
                         break;
                     case EnumTipoDriverFornitore.DOC:
-                        if (!oSdk.SDK_FEGateway_InviaFattElettDocEasy(dittaBf, utenteBf, idConsolle, ref fattElettrInviate, ref err))
+                        if (!oSdk.SDK_FEGateway_InviaFattElettDocEasy(dittaBf, utenteBf, idConsolle, out fattElettrInviate, out err))
                         {   
                             err = "Errore invio a DocEasy da consolle: " + err;
                             return false;
@@ -3037,7 +3037,7 @@ namespace Lanveren.BusinessObject
             idConsolle = 0;
             try
             {   
-                if (!oSdk.SDK_FEGateway_ImportaFattElettManuale(dittaBf, utenteBf, nomeFatturaCompleto, nomeFatturaEstensione, ref idConsolle, ref err))
+                if (!oSdk.SDK_FEGateway_ImportaFattElettManuale(dittaBf, utenteBf, nomeFatturaCompleto, nomeFatturaEstensione, out idConsolle, out err))
                 {   
                     err = "Errore importazione manuale nella consolle: " + err;
                     return false;
@@ -3056,7 +3056,7 @@ namespace Lanveren.BusinessObject
             fE_Consolle = null;
             try
             {   
-                return oSdk.SDK_FEGateway_LeggiFattElettEmesseAggiornareConsolle(dittaBf, utenteBf, isPubbAmm, elaboraTuttiStati, ref fE_Consolle, ref err);
+                return oSdk.SDK_FEGateway_LeggiFattElettEmesseAggiornareConsolle(dittaBf, utenteBf, isPubbAmm, elaboraTuttiStati, out fE_Consolle, out err);
             }
             catch (Exception ex)
             {   
@@ -3174,7 +3174,7 @@ namespace Lanveren.BusinessObject
                         // the db, so the record always has an idSdi.
                         if (String.IsNullOrEmpty(identificativoSdI))
                         {   
-                            if (!ClsFEGateway.LeggiNuovoIdSdi(GetDittaBfCod, ref identificativoSdI, ref err))
+                            if (!ClsFEGateway.LeggiNuovoIdSdi(GetDittaBfCod, out identificativoSdI, out err))
                             {   
                                 err = "Errore lettura nuovo Id SDI " + err;
                                 SDK_ScriviLog(err);
@@ -3184,7 +3184,7 @@ namespace Lanveren.BusinessObject
                         }
                         // An invoice already imported is deleted from the working folder and not
                         // processed again.
-                        if (!ClsFEGateway.VerificaGiaImportataProvider(GetDittaBfCod, nomeEstChiave, ref gia_importata, ref err))
+                        if (!ClsFEGateway.VerificaGiaImportataProvider(GetDittaBfCod, nomeEstChiave, out gia_importata, out err))
                         {   
                             err = "Errore nel controllo esistenza fattura importata. " + err;
                             SDK_ScriviLog(err);
@@ -3246,12 +3246,12 @@ namespace Lanveren.BusinessObject
             SDK_ScriviLog("----------Inizio elaborazione Stato DocEasy Fatture Elettroniche Emesse");
             try
             {   
-                if (!oSdk.SDK_FEGateway_ControllaStatoDocEasy(dittaBf, utenteBf, idConsolle, ref err))
+                if (!oSdk.SDK_FEGateway_ControllaStatoDocEasy(dittaBf, utenteBf, idConsolle, out err))
                 {   
                     SDK_ScriviLog("ControllaStatoDocEasy(). Errore nel controllo stato DocEasy " + err);
                     return false;
                 }
-                if (!ClsFEGateway.LeggiStatoDocEasy(dittaBf, nomeFatturaEstensione, ref statoDocEasy, ref ultimoMessaggioDocEasy, ref err))
+                if (!ClsFEGateway.LeggiStatoDocEasy(dittaBf, nomeFatturaEstensione, out statoDocEasy, out ultimoMessaggioDocEasy, out err))
                 {   
                     SDK_ScriviLog("LeggiStatoDocEasy(). Errore nella lettura stato DocEasy " + err);
                     return false;
@@ -3367,7 +3367,7 @@ namespace Lanveren.BusinessObject
             {   
                 // With scaricaTutte false the list starts after the last provider id stored for
                 // the company; with true, idNotifica stays 0 and the whole list is requested.
-                if (!ClsFEGateway.LeggiNuovoIdDocProvider(GetDittaBfCod, EnumTipoDriverFornitore.DOC.ToString(), ref idNotifica, ref err))
+                if (!ClsFEGateway.LeggiNuovoIdDocProvider(GetDittaBfCod, EnumTipoDriverFornitore.DOC.ToString(), out idNotifica, out err))
                 {   
                     return false;
                 }
@@ -3555,7 +3555,7 @@ namespace Lanveren.BusinessObject
                             // The key is the name up to its first dot, the same key
                             // LeggiFattureRicevuteDocEasy later stores in NomeFile.
                             nomeEstSoloChiave = dpm.NomeFile.Substring(0, dpm.NomeFile.IndexOf("."));
-                            if (ClsFEGateway.VerificaGiaImportataProvider(GetDittaBfCod, nomeEstSoloChiave, ref giaImportata, ref err))
+                            if (ClsFEGateway.VerificaGiaImportataProvider(GetDittaBfCod, nomeEstSoloChiave, out giaImportata, out err))
                             {   //La fattura non è mai stata importata
                                 // When the db check fails, the document is neither kept nor
                                 // reported; it drops out of the list.
@@ -3735,7 +3735,7 @@ namespace Lanveren.BusinessObject
                     identificativoSdI = dc.idSdi;
                     Console.WriteLine("CMD -> ({0}) Fattura: {1}. ID: {2} in elaborazione", DateTime.Now.ToString("HH:mm:ss"),  String.IsNullOrEmpty(Path.GetFileName(fatture.pathFile)) ? "non presente" : Path.GetFileName(fatture.pathFile), identificativoSdI);
                     SDK_ScriviLog("Fattura: " + (String.IsNullOrEmpty(Path.GetFileName(fatture.pathFile)) ? "non presente" : Path.GetFileName(fatture.pathFile)) + ". ID: " + identificativoSdI + " in elaborazione");
-                    if (!ClsFEGateway.VerificaGiaImportata(GetDittaBfCod, nomeEstChiave, identificativoSdI, ref gia_importata, ref err))
+                    if (!ClsFEGateway.VerificaGiaImportata(GetDittaBfCod, nomeEstChiave, identificativoSdI, out gia_importata, out err))
                     {   
                         err = "Errore nel controllo esistenza fattura importata " + err;
                         SDK_ScriviLog(err);
@@ -4286,7 +4286,7 @@ namespace Lanveren.BusinessObject
             SDK_ScriviLog("----------Inizio elaborazione Notifiche Fatture Elettroniche Emesse Pec/Sdi");
             try
             {   
-                if (oSdk.InitFunzioniGestione(utenteBf, "", dittaBf, false, ref err))
+                if (oSdk.InitFunzioniGestione(utenteBf, "", dittaBf, false, out err))
                 {   
                     if (!LetturaNotificheFattElettrEmessePecSdi(out err))
                     {   

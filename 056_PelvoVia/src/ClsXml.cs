@@ -661,7 +661,7 @@ namespace PelvoVia
                         // type is used.
                         if (ClsFE_TipoDocumento.IsPresenteSerieNoAsterisco(strTipoDoc))
                         {
-                            if (!ClsFE_TipoDocumento.EstraiSerie(pathFileDaArchiviare, true, ref serie, ref strMsgErroreValXml))
+                            if (!ClsFE_TipoDocumento.EstraiSerie(pathFileDaArchiviare, true, out serie, out strMsgErroreValXml))
                             {
                                 strMsgErrore = "Errore durante l'estrazione della serie. " + Environment.NewLine + strMsgErroreValXml;
                                 return false;
@@ -718,7 +718,7 @@ namespace PelvoVia
 
                     doc.BusSalvataggio = clsBusSalvataggio;
                     string strErrors = "";
-                    if (doc.ControllaMappatura(doc.BusSalvataggio, false, ref strErrors))
+                    if (doc.ControllaMappatura(doc.BusSalvataggio, false, out strErrors))
                     {
                         doc.BusSalvataggio = clsBusSalvataggio;
                         var dati_ricerca = doc.BusSalvataggio.GetRicercaDocumenti(false);
@@ -772,7 +772,7 @@ namespace PelvoVia
                                 _documento.MantieniFileOriginale = !bCancellaFileDaArchiviare;
 
                                 string strErrori = string.Empty;
-                                if (!_documento.AggiornaAtributiDaMappatura(ref strErrori)) { return false; }
+                                if (!_documento.AggiornaAtributiDaMappatura(out strErrori)) { return false; }
                                 if (!_documento.SalvaDocumento()) { return false; }
 
 
@@ -861,7 +861,7 @@ namespace PelvoVia
 
                                     // A document already placed in a preservation batch, whether
                                     // open, closed or signed, is never overwritten.
-                                    if (_documento.IsInLotto(ref IdLotto))
+                                    if (_documento.IsInLotto(out IdLotto))
                                     {
                                         strMsgErrore = "Impossibile effettuare l'archiviazione automatica per l'oggetto in esame." + Environment.NewLine + "Il file già archiviato in modo automatico risulta essere associato a lotti aperti, chiusi o firmati";
                                         return false;
@@ -888,7 +888,7 @@ namespace PelvoVia
 
 
                                         //Qui deve effettuare l'aggiornamento
-                                        if (!_documento.AggiornaAtributiDaMappatura(ref strErrors))
+                                        if (!_documento.AggiornaAtributiDaMappatura(out strErrors))
                                     {
                                             strMsgErrore = "Aggiornamento non effettuato, errore nella mappatura degli attributi." + strErrors;
                                         return false;
@@ -1044,7 +1044,7 @@ namespace PelvoVia
                     _documento.MantieniFileOriginale = !bCancellaFileDaArchiviare;
 
                     string strErrori = string.Empty;
-                    if (!_documento.AggiornaAtributiDaMappatura(ref strErrori)) { return false; }
+                    if (!_documento.AggiornaAtributiDaMappatura(out strErrori)) { return false; }
                     // The save container is cleared after the attribute mapping has been applied
                     // and before saving.
                     _documento.BusSalvataggio = null;
@@ -1145,7 +1145,7 @@ namespace PelvoVia
 
                 doc.BusSalvataggio = clsBusSalvataggio;
                 string strErrors = "";
-                if (doc.ControllaMappatura(doc.BusSalvataggio, false, ref strErrors))
+                if (doc.ControllaMappatura(doc.BusSalvataggio, false, out strErrors))
                 {
                     doc.BusSalvataggio = clsBusSalvataggio;
                     var dati_ricerca = doc.BusSalvataggio.GetRicercaDocumenti(false);
@@ -1182,7 +1182,7 @@ namespace PelvoVia
                             _documento.MantieniFileOriginale = !bCancellaFileDaArchiviare;
 
                             string strErrori = string.Empty;
-                            if (!_documento.AggiornaAtributiDaMappatura(ref strErrori)) { return false; }
+                            if (!_documento.AggiornaAtributiDaMappatura(out strErrori)) { return false; }
                             if (!_documento.SalvaDocumento()) { return false; }
 
                             listaInfoFileArchiviati = new List<object>();
@@ -1244,7 +1244,7 @@ namespace PelvoVia
                                 //Controllo non sia associato a lotti aperti, chiusi e firmati
                                 int IdLotto = 0;
 
-                                if (_documento.IsInLotto(ref IdLotto))
+                                if (_documento.IsInLotto(out IdLotto))
                                 {
                                     strMsgErrore = "Impossibile effettuare l'archiviazione automatica per l'oggetto in esame." + Environment.NewLine + "Il file già archiviato in modo automatico risulta essere associato a lotti aperti, chiusi o firmati";
                                     return false;
@@ -1263,7 +1263,7 @@ namespace PelvoVia
                                 _documento.MantieniFileOriginale = !bCancellaFileDaArchiviare;
                                 _documento.PathCompletoFile = pathFileDaArchiviare;
                                 //Qui deve effettuare l'aggiornamento
-                                if (!_documento.AggiornaAtributiDaMappatura(ref strErrors))
+                                if (!_documento.AggiornaAtributiDaMappatura(out strErrors))
                                 {
                                     strMsgErrore = "Aggiornamento non effettuato, errore nella mappatura degli attributi." + strErrors;
                                     return false;
@@ -1611,7 +1611,7 @@ namespace PelvoVia
                         else if (lottoAdesso.Stato  =="C" )
                         {
                             //riapro il lotto
-                            if(!lottoAdesso.ApriLotto(ref strMsgErrore))
+                            if(!lottoAdesso.ApriLotto(out strMsgErrore))
                             {
                                 strMsgErrore = "Non è stasto possibile riaprire il  il lotto chiuso. " + strMsgErrore + Environment.NewLine;
                                 ClsGestoreFiles.CustomLog(strMsgErrore + Environment.NewLine);
@@ -1674,7 +1674,7 @@ namespace PelvoVia
                                         strMsgErrore = strMsgErrore + Environment.NewLine;
                                         strMsgErrore = strMsgErrore + "Documento -  id:" + documento.IdDocumento + Environment.NewLine;
                                         //provo a fare l'inserimento in lotto
-                                        if (!documento.InsertIntoLotto(ref strErr))
+                                        if (!documento.InsertIntoLotto(out strErr))
                                         {
                                             strMsgErrore = strMsgErrore + strErr + Environment.NewLine;
                                             bErroriInsert = true;
@@ -1700,7 +1700,7 @@ namespace PelvoVia
                             lottoAdesso = ClsASLottiTestata.GetByPk(lottoAdesso.Codice);
                             List<Lanveren.BusinessObject.Utilities.Utility.Documento>  listaDocsNonFirmati = new List<Lanveren.BusinessObject.Utilities.Utility.Documento>();
                            string log = "";
-                             if(!lottoAdesso.ChiudiLotto(ref listaDocsNonFirmati,ref log,ref strMsgErrore)    )
+                             if(!lottoAdesso.ChiudiLotto(out listaDocsNonFirmati,ref log,out strMsgErrore)    )
                             {
                                 ClsGestoreFiles.CustomLog(strMsgErrore + Environment.NewLine);
                             }

@@ -246,7 +246,7 @@ namespace Lanveren.Sdk.IntegrazioneSdk
                 string PathFileZipCanc = "";
                 // Calls the compressor with empty arguments only to show what error or exception
                 // it raises. The text is returned to the caller.
-                ClsZip.ComprimiCartella(null, "", false, false, "", false, "", false, ref PathFileZipCanc, ref Errore);
+                ClsZip.ComprimiCartella(null, "", false, false, "", false, "", false, out PathFileZipCanc, out Errore);
                 return Errore;
             }
             catch (Exception Err)
@@ -787,7 +787,7 @@ namespace Lanveren.Sdk.IntegrazioneSdk
                 int n = 0;
                 // Each order row is then bundled on its own under ORDINI_RIGHE, with fresh save
                 // information per row.
-                if (ord.Ordini_Righe(DittaBUS, tipoOggetto, anno, serie, numeroOrdine, ref dtRighe, ref Errore))
+                if (ord.Ordini_Righe(DittaBUS, tipoOggetto, anno, serie, numeroOrdine, out dtRighe, out Errore))
                 {
                     if (dtRighe != null)
                     {

@@ -33,7 +33,7 @@ namespace Lanveren.Sdk.IntegrazioneSdk
                 // The mapping check fills in Serie and Registro on the BusSalvataggio. They are
                 // copied back onto busSalvataggio before it is reassigned so the searches below
                 // use them.
-                ret = _Doc1.ControllaMappatura(_Doc1.BusSalvataggio, false, false,ref MsgError);
+                ret = _Doc1.ControllaMappatura(_Doc1.BusSalvataggio, false, false,out MsgError);
 
                 if (ret)
                 {
@@ -364,7 +364,7 @@ namespace Lanveren.Sdk.IntegrazioneSdk
                             }
                             // Folders are deleted only when GetFascicoli reports success.
                             // Otherwise the folder step is skipped without changing bret.
-                            if (doc1.BusSalvataggio.GetFascicoli(ref elFascicoli, bFascicoloSoloInserimento))
+                            if (doc1.BusSalvataggio.GetFascicoli(out elFascicoli, bFascicoloSoloInserimento))
                             {
                                 foreach (int itemIDFasc in elFascicoli)
                                 {

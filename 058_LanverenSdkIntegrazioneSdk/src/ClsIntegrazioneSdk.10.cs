@@ -38,7 +38,7 @@ namespace Lanveren.Sdk.IntegrazioneSdk
                 objClsDoc.BusSalvataggio = busSalvataggio;
                 // The two flags select an overload of ControllaMappatura different from the one
                 // used by the other methods in this class.
-                bResult = objClsDoc.ControllaMappatura(objClsDoc.BusSalvataggio, true, false, ref MsgError);
+                bResult = objClsDoc.ControllaMappatura(objClsDoc.BusSalvataggio, true, false, out MsgError);
                 if (bResult)
                 {
                     busSalvataggio.Serie = objClsDoc.BusSalvataggio.Serie;
@@ -288,7 +288,7 @@ namespace Lanveren.Sdk.IntegrazioneSdk
                                     MsgError = clsErrori.GetErrorDescription(enumErrore.eErroreAggiornamentoAtributiArchiviazione,MsgError);
                                     return false;
                                 }
-                                if (!selFile.SalvaDocumento(ref MsgError))
+                                if (!selFile.SalvaDocumento(out MsgError))
                                 {
                                     MsgError = clsErrori.GetErrorDescription(enumErrore.eErroreSalvataggiFileArchiviazione,MsgError);
                                     return false;
@@ -734,7 +734,7 @@ namespace Lanveren.Sdk.IntegrazioneSdk
                     }
 
                     categorie = objClsDoc.BusSalvataggio.GetCategorieArchiviazione(
-                                                                ref strSerie, ref strRegistro, 
+                                                                out strSerie, out strRegistro, 
                                                                 bIsDocFiscale, bIsTrasferimentoFiegAfam, primaNota, 
                                                                 bArchiviazioneMassiva, b_BypassSerieRegistroPrimaNota);
 

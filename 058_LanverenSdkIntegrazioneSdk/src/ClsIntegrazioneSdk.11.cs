@@ -209,7 +209,7 @@ namespace Lanveren.Sdk.IntegrazioneSdk
                 ClsInfoBus busSalvataggioUpdate = busSalvataggio;
                 doc.BusSalvataggio = busSalvataggio;
                 //Richiamo il metodo per aggiornare i documenti                
-                esito = doc.ControllaMappatura(doc.BusSalvataggio, false, false, ref MsgError);
+                esito = doc.ControllaMappatura(doc.BusSalvataggio, false, false, out MsgError);
                 if (esito)
                 {
                     busSalvataggio.Serie = doc.BusSalvataggio.Serie;

@@ -456,7 +456,7 @@ namespace Lanveren.Sdk.IntegrazioneSdk
                 // When bBypassaControlliMappature is set, a failed mapping check still updates the
                 // bus data below. The method still returns false in that case, because the result
                 // follows _indicizzaOK alone.
-                _indicizzaOK = doc.ControllaMappatura(doc.BusSalvataggio, true, bVisualizzaMsgMappaturaNonPresente, bArchiviazioneMassiva, ref MsgError);
+                _indicizzaOK = doc.ControllaMappatura(doc.BusSalvataggio, true, bVisualizzaMsgMappaturaNonPresente, bArchiviazioneMassiva, out MsgError);
                 if (_indicizzaOK == true || bBypassaControlliMappature == true)
                 {
                     BusSalvataggiotemp.Serie = doc.BusSalvataggio.Serie;
@@ -485,7 +485,7 @@ namespace Lanveren.Sdk.IntegrazioneSdk
             try
             {
                 ClsBusConnessioni busCon = new ClsBusConnessioni();
-                return busCon.CKIN_GetBUS_AllConnessioniDettagliate(ref dttBusConnessioni, ref MsgError);
+                return busCon.CKIN_GetBUS_AllConnessioniDettagliate(out dttBusConnessioni, out MsgError);
             }
             catch (Exception e)
             {
@@ -512,12 +512,12 @@ namespace Lanveren.Sdk.IntegrazioneSdk
 
                 // A failed connection test gives the same "database does not exist" error as a
                 // missing record. The Connesso value is not checked.
-                if (!busCon.TestConnessione(ref Connesso))
+                if (!busCon.TestConnessione(out Connesso))
                 {
                     strMsgError = clsErrori.GetErrorDescription(enumErrore.err_SDK_DatabaseInesistente);
                     return false;
                 }
-                if (!busCon.CKIN_GetBusTabCheck(BusTabCheckName, ref dttBusTabCheck, ref strMsgError))
+                if (!busCon.CKIN_GetBusTabCheck(BusTabCheckName, out dttBusTabCheck, ref strMsgError))
                 {
                     dttBusTabCheck = null;
                     return false;

@@ -276,7 +276,7 @@ namespace Lanveren.Sdk.IntegrazioneSdk
                         {
                             if (bIsDocCancellabile)
                             {
-                                if (!d.BusSalvataggio.delete(d.IdDocumento.Value, d.IdCategoria.Value, ref errore))
+                                if (!d.BusSalvataggio.delete(d.IdDocumento.Value, d.IdCategoria.Value, out errore))
                                     return false;
                             }
                         }

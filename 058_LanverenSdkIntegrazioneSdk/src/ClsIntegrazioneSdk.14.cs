@@ -331,12 +331,12 @@ namespace Lanveren.Sdk.IntegrazioneSdk
                     if (bFileZip)
                     {
                         bRit = Lanveren.BusinessObject.GestoreFramework.ClsDocumento.GetFileByCategoria(Lanveren.BusinessObject.GestoreFramework.ClsFramework.Login, busSalvataggioSDK.DittaBUS, busSalvataggioSDK.AziendaBus, CodCategoria,
-                                                                 lFiltriExt, PathFile, bTutti, bPrimo, ref ElencoFile, ref MsgError);
+                                                                 lFiltriExt, PathFile, bTutti, bPrimo, out ElencoFile, ref MsgError);
                     }
                     else
                     {
                         bRit = Lanveren.BusinessObject.GestoreFramework.ClsDocumento.GetFileByCategoriaInPath(Lanveren.BusinessObject.GestoreFramework.ClsFramework.Login, busSalvataggioSDK.DittaBUS, busSalvataggioSDK.AziendaBus, CodCategoria,
-                                                                     lFiltriExt, PathFile, bTutti, bPrimo, ref ElencoFile, ref MsgError);
+                                                                     lFiltriExt, PathFile, bTutti, bPrimo, out ElencoFile, ref MsgError);
                     }
                     return bRit;
                 }
@@ -420,7 +420,7 @@ namespace Lanveren.Sdk.IntegrazioneSdk
 
                 if (Login(Bus_Utente, BUS_Azienda, BUS_Ditta))
                 {
-                    return Lanveren.BusinessObject.GestoreFramework.ClsFiltro.GetListaDocumentiByCommessa(BUS_Ditta, BUS_Azienda,codCommessa, idcategoria, ref Errore);
+                    return Lanveren.BusinessObject.GestoreFramework.ClsFiltro.GetListaDocumentiByCommessa(BUS_Ditta, BUS_Azienda,codCommessa, idcategoria, out Errore);
                 }
                 else
                 {

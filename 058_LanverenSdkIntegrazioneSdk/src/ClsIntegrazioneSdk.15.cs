@@ -449,7 +449,7 @@ namespace Lanveren.Sdk.IntegrazioneSdk
             // The out value is zeroed first because the utility takes it by ref. If reading fails,
             // the caller sees 0.
             numeroBarcodePrevisti = 0;
-            return ClsBarcodeUtility.GetNumeroBarcodePrevisti(ref numeroBarcodePrevisti, ref strErrori);
+            return ClsBarcodeUtility.GetNumeroBarcodePrevisti(out numeroBarcodePrevisti, ref strErrori);
         }
 
         public bool GetIntervalloScansione(out short intervalloScansione, ref string strErrori)
@@ -457,7 +457,7 @@ namespace Lanveren.Sdk.IntegrazioneSdk
             // Zeroed for the same reason: the utility takes a ref, and 0 is what remains on
             // failure.
             intervalloScansione = 0;
-            return ClsBarcodeUtility.GetIntervalloScansione(ref intervalloScansione, ref strErrori);
+            return ClsBarcodeUtility.GetIntervalloScansione(out intervalloScansione, ref strErrori);
         }
 
         public bool IsFileInUso(string fileName)
@@ -553,7 +553,7 @@ namespace Lanveren.Sdk.IntegrazioneSdk
             if (IsFatturaDifferita)
             {
                 ClsMovmag mv = new ClsMovmag();
-                if (!mv.DocMag_DistinctArticoli(codditt, tipork, anno, serie, numero, ref dtArticoli, ref msgErrore))
+                if (!mv.DocMag_DistinctArticoli(codditt, tipork, anno, serie, numero, out dtArticoli, out msgErrore))
                     return false;
             }
             else
@@ -594,7 +594,7 @@ namespace Lanveren.Sdk.IntegrazioneSdk
             if (IsFatturaDifferita)
             {
                 ClsMovmag mv = new ClsMovmag();
-                if (!mv.DocMag_DistinctCommesse(codditt, tipork, anno, serie, numero, ref dtCommesse, ref msgErrore))
+                if (!mv.DocMag_DistinctCommesse(codditt, tipork, anno, serie, numero, out dtCommesse, out msgErrore))
                     return false;
             }
             else
@@ -627,7 +627,7 @@ namespace Lanveren.Sdk.IntegrazioneSdk
             if (IsFatturaDifferita)
             {
                 ClsMovmag mv = new ClsMovmag();
-                if (!mv.DocMag_DistinctCentri(codditt, tipork, anno, serie, numero, ref dtCentri, ref msgErrore))
+                if (!mv.DocMag_DistinctCentri(codditt, tipork, anno, serie, numero, out dtCentri, out msgErrore))
                     return false;
             }
             else
@@ -645,7 +645,7 @@ namespace Lanveren.Sdk.IntegrazioneSdk
             // 0.
             conto = 0;
             ClsTestord t = new ClsTestord();
-            if (!t.Ordini_ClienteFornitore(codditt, tipork, anno, serie, numero, ref conto, ref msgErrore))
+            if (!t.Ordini_ClienteFornitore(codditt, tipork, anno, serie, numero, out conto, ref msgErrore))
                 return false;
             else
                 return true;
@@ -664,7 +664,7 @@ namespace Lanveren.Sdk.IntegrazioneSdk
         {
             conto = 0;
             ClsTestord t = new ClsTestord();
-            if (!t.GetByPK_FOR_CS_Matricole(codditt, codart, codmat, ref conto, ref msgError))
+            if (!t.GetByPK_FOR_CS_Matricole(codditt, codart, codmat, out conto, ref msgError))
                 return false;
             else
                 return true;
@@ -676,7 +676,7 @@ namespace Lanveren.Sdk.IntegrazioneSdk
             conto = 0;
             commessa = 0;
             ClsTestord t = new ClsTestord();
-            if (!t.CS_Contratti_ClienteFornitoreCommessa(codditt, numero, ref conto, ref commessa, ref msgErrore))
+            if (!t.CS_Contratti_ClienteFornitoreCommessa(codditt, numero, out conto, out commessa, ref msgErrore))
                 return false;
             else
                 return true;
@@ -686,7 +686,7 @@ namespace Lanveren.Sdk.IntegrazioneSdk
         {
             codDest = 0;
             ClsTestord t = new ClsTestord();
-            if (!t.Ordini_Destinazione(codditt, tipork, anno, serie, numero, ref codDest, ref msgErrore))
+            if (!t.Ordini_Destinazione(codditt, tipork, anno, serie, numero, out codDest, ref msgErrore))
                 return false;
             else
                 return true;
@@ -695,7 +695,7 @@ namespace Lanveren.Sdk.IntegrazioneSdk
                                                                         ref DataTable dtArticoli, ref string msgErrore)
         {
             ClsMovord m = new ClsMovord();
-            if (!m.Ordini_DistinctArticoli(codditt, tipork, anno, serie, numero, ref dtArticoli, ref msgErrore))
+            if (!m.Ordini_DistinctArticoli(codditt, tipork, anno, serie, numero, out dtArticoli, out msgErrore))
                 return false;
             else
                 return true;
@@ -725,7 +725,7 @@ namespace Lanveren.Sdk.IntegrazioneSdk
                                                                         ref DataTable dtCommesse, ref string msgErrore)
         {
             ClsMovord m = new ClsMovord();
-            if (!m.Ordini_DistinctCommesse(codditt, tipork, anno, serie, numero, ref dtCommesse, ref msgErrore))
+            if (!m.Ordini_DistinctCommesse(codditt, tipork, anno, serie, numero, out dtCommesse, out msgErrore))
                 return false;
             else
                 return true;
@@ -734,7 +734,7 @@ namespace Lanveren.Sdk.IntegrazioneSdk
                                                                         ref DataTable dtCentri, ref string msgErrore)
         {
             ClsMovord m = new ClsMovord();
-            if (!m.Ordini_DistinctCentri(codditt, tipork, anno, serie, numero, ref dtCentri, ref msgErrore))
+            if (!m.Ordini_DistinctCentri(codditt, tipork, anno, serie, numero, out dtCentri, out msgErrore))
                 return false;
             else
                 return true;
@@ -803,7 +803,7 @@ namespace Lanveren.Sdk.IntegrazioneSdk
             // the entry has no leads or the lookup fails.
             ltLeads = new List<Int32>();
             ClsPrinot p = new ClsPrinot();
-            if (!p.GetLeadsPrimaNota(codditt, dataReg, numReg, ref ltLeads, ref msgErrore))
+            if (!p.GetLeadsPrimaNota(codditt, dataReg, numReg, out ltLeads, ref msgErrore))
                 return false;
             else
                 return true;
@@ -815,7 +815,7 @@ namespace Lanveren.Sdk.IntegrazioneSdk
         {
             conto = 0;
             ClsTabvett t = new ClsTabvett();
-            if (!t.Vettori_Fornitore(codditt, codVettore, ref conto, ref msgErrore))
+            if (!t.Vettori_Fornitore(codditt, codVettore, out conto, ref msgErrore))
                 return false;
             else
                 return true;
@@ -826,7 +826,7 @@ namespace Lanveren.Sdk.IntegrazioneSdk
             // 0 is the value left when no lead is found or the lookup fails.
             lead = 0;
             ClsTestOff t = new ClsTestOff();
-            if (!t.CRM_Offerte_Lead(codditt, tipork, anno, serie, numero, versione, ref lead, ref msgErrore))
+            if (!t.CRM_Offerte_Lead(codditt, tipork, anno, serie, numero, versione, out lead, ref msgErrore))
                 return false;
             else
                 return true;
@@ -838,7 +838,7 @@ namespace Lanveren.Sdk.IntegrazioneSdk
         {
             ClsMovoff m = new ClsMovoff();
             if (!m.Offerte_DistinctArticoli(codditt, tipork, anno, serie, numero, versione, 
-                                             ref dtArticoli, ref msgErrore))
+                                             out dtArticoli, out msgErrore))
                 return false;
             else
                 return true;
@@ -847,7 +847,7 @@ namespace Lanveren.Sdk.IntegrazioneSdk
         {
             lead = 0;
             ClsOpportun o = new ClsOpportun();
-            if (!o.Opportunita_Lead(codditt, opportunita, ref lead, ref msgErrore))
+            if (!o.Opportunita_Lead(codditt, opportunita, out lead, ref msgErrore))
                 return false;
             else
                 return true;
@@ -858,7 +858,7 @@ namespace Lanveren.Sdk.IntegrazioneSdk
             // An empty string is what the caller sees if the lookup fails.
             codArt = String.Empty;
             ClsOpportun o = new ClsOpportun();
-            if (!o.Opportunita_Articolo(codditt, opportunita, ref codArt, ref msgErrore))
+            if (!o.Opportunita_Articolo(codditt, opportunita, out codArt, ref msgErrore))
                 return false;
             else
                 return true;

@@ -180,7 +180,7 @@ namespace Lanveren.Sdk.IntegrazioneSdk
 
                 // This step can append text to MsgError and still let the save go ahead. A true
                 // result may therefore come with a non-empty MsgError.
-                objDoc.AggiornaAtributiDaTabelleBase(ref MsgError);
+                objDoc.AggiornaAtributiDaTabelleBase(out MsgError);
                 // A failed save returns false, and idDoc stays -1.
                 if (!objDoc.SalvaDocumento())
                 {
@@ -405,7 +405,7 @@ namespace Lanveren.Sdk.IntegrazioneSdk
             {
                 // codiceFascicolo is assigned whatever the lookup returns, even when it also
                 // reports an error. Check the return value before using it.
-                codiceFascicolo = ClsFascicolo.GetCodiceFascicoloByCodCommessa(codDitta, codAzBusiness, codCommessa, ref errore);
+                codiceFascicolo = ClsFascicolo.GetCodiceFascicoloByCodCommessa(codDitta, codAzBusiness, codCommessa, out errore);
 
                 // Success means only that no error text came back. An exception leaves isExecuted
                 // false, with the message in errore.
@@ -444,7 +444,7 @@ namespace Lanveren.Sdk.IntegrazioneSdk
             {
                 // Same rule as the lookup by commessa: success means errore is still empty after
                 // the call.
-                codiceFascicolo = ClsFascicolo.GetCodiceFascicoloByCodOppo(codDitta, codAzBusiness, codOppo, ref errore);
+                codiceFascicolo = ClsFascicolo.GetCodiceFascicoloByCodOppo(codDitta, codAzBusiness, codOppo, out errore);
 
                 if (string.IsNullOrEmpty(errore))
                 {
@@ -483,7 +483,7 @@ namespace Lanveren.Sdk.IntegrazioneSdk
             {
                 // Same rule: a non-empty errore makes the result false, even though
                 // codiceFascicolo has been assigned.
-                codiceFascicolo = ClsFascicolo.GetCodiceFascicoloByCodOfferta(codDitta, codAzBusiness, td_anno, td_numord, td_serie, td_tipork, ref errore);
+                codiceFascicolo = ClsFascicolo.GetCodiceFascicoloByCodOfferta(codDitta, codAzBusiness, td_anno, td_numord, td_serie, td_tipork, out errore);
 
                 if (string.IsNullOrEmpty(errore))
                 {
@@ -516,7 +516,7 @@ namespace Lanveren.Sdk.IntegrazioneSdk
             {
                 // The result comes straight from SetBloccoFascicolo. An exception turns it into
                 // false, with the message in errore.
-                isExecuted = ClsFascicolo.SetBloccoFascicolo(fascicolo_testa_ID, isBloccato, ref errore);
+                isExecuted = ClsFascicolo.SetBloccoFascicolo(fascicolo_testa_ID, isBloccato, out errore);
             }
             catch (Exception ex)
             {
@@ -544,7 +544,7 @@ namespace Lanveren.Sdk.IntegrazioneSdk
             {
                 // IsDuplica true duplicates the dossier and false clones it, as the parameter
                 // describes. Exceptions become false plus a message.
-                isExecuted = ClsFascicolo.DuplicaFascicolo(codFasc, idFascicoloDestinazione, IsDuplica, ref errore);
+                isExecuted = ClsFascicolo.DuplicaFascicolo(codFasc, idFascicoloDestinazione, IsDuplica, out errore);
             }
             catch (Exception ex)
             {
@@ -1031,7 +1031,7 @@ namespace Lanveren.Sdk.IntegrazioneSdk
                 {
                     // streamOut and pages are filled by the file manager. pages counts the pages
                     // of the source file, and only PDF files report it.
-                    ClsGestoreFiles.GeneraThumbnail(streamIn, ref streamOut, estensioneFile, numPagePdf, maxWidth, maxHeight, ref pages);
+                    ClsGestoreFiles.GeneraThumbnail(streamIn, out streamOut, estensioneFile, numPagePdf, maxWidth, maxHeight, out pages);
                 }
                 // The return value is always true, whether or not a thumbnail was made. Callers
                 // must check errore and streamOut.
@@ -1070,7 +1070,7 @@ namespace Lanveren.Sdk.IntegrazioneSdk
                     // version. The preview below is built from that result. The TXT flag is not
                     // used afterwards.
                     ClsGestoreFiles.ElaboraAnteprimaDocumento(ref streamIn, estensioneFile, out TXT);
-                    ClsGestoreFiles.GeneraAnteprimaDocumento(streamIn, ref streamOut, estensioneFile);
+                    ClsGestoreFiles.GeneraAnteprimaDocumento(streamIn, out streamOut, estensioneFile);
                 }
                 // The result is always true. Check errore and streamOut for the outcome.
                 return isSuccess;

@@ -136,7 +136,7 @@ namespace Lanveren.Sdk.IntegrazioneSdk
                                     docOrig.SetNomeFile(ClsGestoreFiles.GetNomeFilesFromPath(pathFileDaArchiviare));
                                     docOrig.PathCompletoFileDowload = pathFileDaArchiviare;
 
-                                    if (!docOrig.AggiornaAtributiDaMappatura(busSalvataggio.CodiceOggetto, ref error))
+                                    if (!docOrig.AggiornaAtributiDaMappatura(busSalvataggio.CodiceOggetto, out error))
                                     {
                                         error = clsErrori.GetErrorDescription(enumErrore.DocumentoNonSalvato, new string[] { error });
                                         result = false;
@@ -180,7 +180,7 @@ namespace Lanveren.Sdk.IntegrazioneSdk
 
             try
             {
-                ClsGestoreFiles.GeneraThumbDocNonVisualizzabile(ref streamOut, estensioneFile, maxWidth, maxHeight);
+                ClsGestoreFiles.GeneraThumbDocNonVisualizzabile(out streamOut, estensioneFile, maxWidth, maxHeight);
                 return result;
             }
             catch (Exception exception)
@@ -651,7 +651,7 @@ namespace Lanveren.Sdk.IntegrazioneSdk
                         return false;
                     }
 
-                    return doc.CancellaDocumento(true, false, false, ref msgErrore);
+                    return doc.CancellaDocumento(true, false, false, out msgErrore);
                 }
 
                 msgErrore = clsErrori.GetErrorDescription(enumErrore.ImpossibileTrovareDocumentoCodiceCategoriaIdDoc, new string[] { idCategoria.ToString(), idDocumento.ToString() });

@@ -530,7 +530,7 @@ namespace Lanveren.Sdk.IntegrazioneSdk
                     List<ClsUtenti> list = new List<ClsUtenti>();
                     // A false return from GetUtenti is reported as an error. A null list after a
                     // true return gives success with an empty result.
-                    bool flag = !ClsUtenti.GetUtenti(ref list);
+                    bool flag = !ClsUtenti.GetUtenti(out list);
                     if (flag)
                     {
                         Errore = "Attenzione non è stato possibile restituire l'elenco degli utenti.";

@@ -60,7 +60,7 @@ namespace Lanveren.Sdk.IntegrazioneSdk
                 ClsTestord cClsTestord = new ClsTestord();
                 // The customer/supplier key is added only when the lookup succeeds. On failure,
                 // sErrore is set but ignored, and the method goes on.
-                if (cClsTestord.Ordini_ClienteFornitore(codditt, tipork, anno, serie, numero, out codCliForn, out sErrore))
+                if (cClsTestord.Ordini_ClienteFornitore(codditt, tipork, anno, serie, numero, out codCliForn, ref sErrore))
                 {
                     infoSalvataggio = new ClsInfoSalvataggio();
                     infoSalvataggio.bPrincipale = false;
@@ -188,7 +188,7 @@ namespace Lanveren.Sdk.IntegrazioneSdk
                 int codCliForn = 0;
                 String sErrore = "";
                 ClsTestord cClsTestord = new ClsTestord();
-                if (cClsTestord.Ordini_ClienteFornitore(codditt, tipork, anno, serie, numero, out codCliForn, out sErrore))
+                if (cClsTestord.Ordini_ClienteFornitore(codditt, tipork, anno, serie, numero, out codCliForn, ref sErrore))
                 {
                     infoSalvataggio = new ClsInfoSalvataggio();
                     infoSalvataggio.bPrincipale = false;
@@ -292,7 +292,7 @@ namespace Lanveren.Sdk.IntegrazioneSdk
                 int codCliForn = 0;
                 String sErrore = "";
                 ClsTestord cClsTestord = new ClsTestord();
-                if (cClsTestord.Ordini_ClienteFornitore(codditt, tipork, anno, serie, numero, out codCliForn, out sErrore))
+                if (cClsTestord.Ordini_ClienteFornitore(codditt, tipork, anno, serie, numero, out codCliForn, ref sErrore))
                 {
                     infoSalvataggio = new ClsInfoSalvataggio();
                     infoSalvataggio.bPrincipale = false;
@@ -371,7 +371,7 @@ namespace Lanveren.Sdk.IntegrazioneSdk
                     Errore = "Errore in fase di autenticazione";
                     return false;
                 }
-                return BusinessObject.GestoreFramework.ClsFiltro.SDK_Gestione_GetElencoCategorieTicket_MSG(AziendaBusiness, DittaBusiness, par_idMsg, out dtRet, out Errore);
+                return BusinessObject.GestoreFramework.ClsFiltro.SDK_Gestione_GetElencoCategorieTicket_MSG(AziendaBusiness, DittaBusiness, par_idMsg, ref dtRet, ref Errore);
             }
             catch (Exception ex)
             {
@@ -406,7 +406,7 @@ namespace Lanveren.Sdk.IntegrazioneSdk
                 }
                 // The list overload returns documents for several ticket ids in one query,
                 // filtered by category.
-                return BusinessObject.GestoreFramework.ClsFiltro.GetListaDocumentiByTicketMsg(AziendaBusiness, DittaBusiness, par_Categoria, list_idMsg, out dtRet, out Errore);
+                return BusinessObject.GestoreFramework.ClsFiltro.GetListaDocumentiByTicketMsg(AziendaBusiness, DittaBusiness, par_Categoria, list_idMsg, ref dtRet, ref Errore);
             }
             catch (Exception ex)
             {
@@ -439,7 +439,7 @@ namespace Lanveren.Sdk.IntegrazioneSdk
                     Errore = "Errore in fase di autenticazione";
                     return false;
                 }
-                return BusinessObject.GestoreFramework.ClsFiltro.GetListaDocumentiByTicketMsg(AziendaBusiness, DittaBusiness, par_Categoria, par_idMsg, out dtRet, out Errore);
+                return BusinessObject.GestoreFramework.ClsFiltro.GetListaDocumentiByTicketMsg(AziendaBusiness, DittaBusiness, par_Categoria, par_idMsg, ref dtRet, ref Errore);
             }
             catch (Exception ex)
             {
@@ -539,7 +539,7 @@ namespace Lanveren.Sdk.IntegrazioneSdk
 
 
                 // The query uses the mapped company and ditta, not the codes received.
-                return BusinessObject.GestoreFramework.ClsFiltro.GetListaDocumentiByTicketMsg(AziendaBusiness, DittaBusiness, par_Categoria, par_idMsg, out dtRet, out Errore);
+                return BusinessObject.GestoreFramework.ClsFiltro.GetListaDocumentiByTicketMsg(AziendaBusiness, DittaBusiness, par_Categoria, par_idMsg, ref dtRet, ref Errore);
 
             }
             catch (Exception ex)

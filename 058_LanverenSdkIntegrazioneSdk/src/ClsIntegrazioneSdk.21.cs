@@ -667,9 +667,9 @@ namespace Lanveren.Sdk.IntegrazioneSdk
                                 // update della stringa criptata
                                 if (EncryptTotMega(totaleMegabyteScaricati, out crypted, out errore))
                                 {
-                                    if (ClsASFDParametri.SetCodiceControllo(crypted, ref errore))
+                                    if (ClsASFDParametri.SetCodiceControllo(crypted, out errore))
                                     {
-                                        ClsParametri.SetCodiceControllo(crypted, ref errore);
+                                        ClsParametri.SetCodiceControllo(crypted, out errore);
                                         return true;
                                     }
                                 }
@@ -765,7 +765,7 @@ namespace Lanveren.Sdk.IntegrazioneSdk
 
             try
             {
-                ClsGestoreFiles.TrovaCartellaBaseFileIndicizzati(ref archivioFisico);
+                ClsGestoreFiles.TrovaCartellaBaseFileIndicizzati(out archivioFisico);
 
                 string percorsoFile = archivioFisico + @"\" + pathFile;
                 string cartellaBase = Path.GetFullPath(archivioFisico + @"\");
@@ -780,7 +780,7 @@ namespace Lanveren.Sdk.IntegrazioneSdk
                     return false;
                 }
 
-                return ClsGestoreFiles.GetMD5Checksum(percorsoFile, bMantieniFileOriginale, ref md5checksum, ref dimensioneByte, ref errore);
+                return ClsGestoreFiles.GetMD5Checksum(percorsoFile, bMantieniFileOriginale, out md5checksum, out dimensioneByte, out errore);
             }
             catch (Exception ex)
             {

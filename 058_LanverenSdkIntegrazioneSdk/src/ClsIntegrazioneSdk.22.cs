@@ -181,7 +181,7 @@ namespace Lanveren.Sdk.IntegrazioneSdk
             try
             {
                 // When decryption fails, false is returned with an empty error.
-                if (ClsCrypt.Decrypt(valoreCrypt, ref valoreDaCriptare, false))
+                if (ClsCrypt.Decrypt(valoreCrypt, out valoreDaCriptare, false))
                 {
                     // Parsing uses the current culture, so the decimal separator must match the
                     // one used when the value was encrypted in EncryptTotMega.
@@ -215,7 +215,7 @@ namespace Lanveren.Sdk.IntegrazioneSdk
             {
                 // ToString() is culture-dependent, and DecryptTotMega parses the result with the
                 // same culture rules.
-                if (ClsCrypt.Crypta(totMegabytes.ToString(), ref valoreCrypt2, false))
+                if (ClsCrypt.Crypta(totMegabytes.ToString(), out valoreCrypt2, false))
                 {
                     valoreCrypt = valoreCrypt2;
                     return true;
@@ -760,7 +760,7 @@ namespace Lanveren.Sdk.IntegrazioneSdk
                     // elaboraTuttiStati also processes invoices whose state does not call for
                     // reading. The updated console rows are returned in fE_Consolle.
                     if (!ClsFEGateway.LeggiFattElettEmesseAggiornareConsolle(dittaBf, isPubbAmm, elaboraTuttiStati
-                                                                            , ref fE_Consolle, ref err))
+                                                                            , out fE_Consolle, out err))
                     {
                         err = "SDK_FEGateway_LeggiFattElettEmesseAggiornareConsolle(). Errore lettura fatture elettroniche emesse consolle: " + err;
                         return false;

@@ -131,7 +131,7 @@ namespace Lanveren.Sdk.IntegrazioneSdk
                 if (estensione.Equals(".p7m", StringComparison.CurrentCultureIgnoreCase) ||
                     estensione.Equals(".tsd", StringComparison.CurrentCultureIgnoreCase))
                 {
-                    if (!ClsHelperFirmati.EstraiFileOriginarioDaFileFirmatoCw(pathFileFirmatoAbs, ref pathFileDaArchiviareAbs, estensione, true, false))
+                    if (!ClsHelperFirmati.EstraiFileOriginarioDaFileFirmatoCw(pathFileFirmatoAbs, out pathFileDaArchiviareAbs, estensione, true, false))
                     {
                         errore = clsErrori.GetErrorDescription(enumErrore.ERR_2321);
                         return false;
@@ -449,7 +449,7 @@ namespace Lanveren.Sdk.IntegrazioneSdk
                     ClsDocumento clsDoc = new ClsDocumento();
                     int idErrore = 0;
                     int numRecord = 0;
-                    if (!clsDoc.FirmaElencoFile(false, false, true, true, true, ref selectedFiles, ref lDocsFirmati, ref objFirma, ref strErrori, ref idErrore, ref numRecord))
+                    if (!clsDoc.FirmaElencoFile(false, false, true, true, true, ref selectedFiles, ref lDocsFirmati, ref objFirma, out strErrori, out idErrore, out numRecord))
                     {
                         firmaOk = false;
 

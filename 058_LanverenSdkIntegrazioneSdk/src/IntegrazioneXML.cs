@@ -191,7 +191,7 @@ namespace Lanveren.Sdk.IntegrazioneSdk
                 objCls.TipoDatabase = "SQLSERVER";
                 bool Connesso = false;
 
-                if (!objCls.TestConnessione(ref Connesso))
+                if (!objCls.TestConnessione(out Connesso))
                 {
                     return false;
                 }
@@ -269,7 +269,7 @@ namespace Lanveren.Sdk.IntegrazioneSdk
                     // found, not that it was closed.
                     if (clslotto.Stato == "C" && bRiapriLotto)
                     {
-                        if (!clslotto.ApriLotto(ref strMsgErrore))
+                        if (!clslotto.ApriLotto(out strMsgErrore))
                         {
                             strMsgErrore = "Non è stasto possibile riaprire il  il lotto chiuso. " + strMsgErrore + Environment.NewLine;
                             ClsGestoreFiles.CustomLog(strMsgErrore + Environment.NewLine);
@@ -287,7 +287,7 @@ namespace Lanveren.Sdk.IntegrazioneSdk
                     string MessaggioAllegati = "";
                     // A failed close is only logged. The method still returns true, and
                     // strMsgErrore holds the close error or the reopen message.
-                    if (!clslotto.ChiudiLotto(ref SelDocList, ref MessaggioAllegati, ref strMsgErrore))
+                    if (!clslotto.ChiudiLotto(out SelDocList, ref MessaggioAllegati, out strMsgErrore))
                     {
                         ClsGestoreFiles.CustomLog(strMsgErrore + Environment.NewLine);
                     }
@@ -490,7 +490,7 @@ namespace Lanveren.Sdk.IntegrazioneSdk
                     clslotto.senderPerGestore = null;
                     // The result of ApriLotto is not checked. True only means the batch was found,
                     // and strMsgErrore holds any reopen error.
-                    clslotto.ApriLotto(ref strMsgErrore);
+                    clslotto.ApriLotto(out strMsgErrore);
                     return true;
                 }
                 else
@@ -852,7 +852,7 @@ namespace Lanveren.Sdk.IntegrazioneSdk
             // whose documents are all signed goes straight to the close step.
             if(ListaDocumenti.Count > 0)
             {
-                if (!clsLottoCorrente.ApriLotto(ref sErroreLotto))
+                if (!clsLottoCorrente.ApriLotto(out sErroreLotto))
                 {
                     ClsException.GestException("Non è stato possibile aprire il lotto. Err: " + sErroreLotto + Environment.NewLine, enumErrorType.MSGBOX, "Chiudi_E_Firma_Lotto");
                     bret = false;
@@ -875,7 +875,7 @@ namespace Lanveren.Sdk.IntegrazioneSdk
             if (clsLottoCorrente.Stato != "C")
             {
                 string Avviso = "";
-                if (!clsLottoCorrente.ChiudiLotto(ref ListaDocumenti, ref Avviso, ref sErroreLotto))
+                if (!clsLottoCorrente.ChiudiLotto(out ListaDocumenti, ref Avviso, out sErroreLotto))
                 {
                     ClsException.GestException("Non è stato possibile chiudere il lotto. Err:  " + sErroreLotto + Environment.NewLine, enumErrorType.MSGBOX, "Chiudi_E_Firma_Lotto");
                     bret = false;

@@ -92,7 +92,7 @@ namespace Lanveren.Sdk.IntegrazioneSdk
 
                 if (Login(BusinessUser, busSalvataggioSDK.AziendaBus, BusinessDitta))
                 {
-                    return SetBusSalvataggioClone(busSalvataggioSDK).AggiornamentoVersioneFascicolazioneAutomatica(newVersion, ref MsgError);
+                    return SetBusSalvataggioClone(busSalvataggioSDK).AggiornamentoVersioneFascicolazioneAutomatica(newVersion, out MsgError);
                 }
                 else
                 {
@@ -262,7 +262,7 @@ namespace Lanveren.Sdk.IntegrazioneSdk
                             dicCampiValore.Add("codditt", Ditta);
                         }
                         string strDescrizione = "";
-                        if (!TestaFascicolo.getDescrizioneDefaultSDK(busSalvataggioSDK.CodiceOggetto, busSalvataggioSDK.TipoOggetto, dicCampiValore, ref MsgError, ref strDescrizione))
+                        if (!TestaFascicolo.getDescrizioneDefaultSDK(busSalvataggioSDK.CodiceOggetto, busSalvataggioSDK.TipoOggetto, dicCampiValore, out MsgError, out strDescrizione))
                         {
                             return false;
                         }
@@ -289,7 +289,7 @@ namespace Lanveren.Sdk.IntegrazioneSdk
                         // and permissions are not ignored; it fills IDTask and NomeFunzioneEvento,
                         // which are used later to run the task.
                         if (!bIgnoraCheckPermessi && IDTipoEvento > 0)
-                            OFascicolo.Insert(IDTipoEvento, false, ref IDTask, ref NomeFunzioneEvento);
+                            OFascicolo.Insert(IDTipoEvento, false, out IDTask, out NomeFunzioneEvento);
                         else
                             OFascicolo.Insert();
                         // A null Codice after Insert means the dossier row was not created;
@@ -322,13 +322,13 @@ namespace Lanveren.Sdk.IntegrazioneSdk
                     // stored procedure and the workflow task below are not run for it.
                     if (!bCheckFascPN)
                     {
-                        if (!infoBusiness.AssociaFascicoloAutomaticoAOggetto(CodFascicolo, bDocAnag, ref MsgError))
+                        if (!infoBusiness.AssociaFascicoloAutomaticoAOggetto(CodFascicolo, bDocAnag, out MsgError))
                         {
                             return false;
                         }
                         clsWF_MManage wf_M = new clsWF_MManage();
 
-                        if (!wf_M.EseguiSpFascicolazioneAutom(busSalvataggioSDK, CodFascicolo, ref MsgError))
+                        if (!wf_M.EseguiSpFascicolazioneAutom(busSalvataggioSDK, CodFascicolo, out MsgError))
                         {
                             return false;
                         }
@@ -340,7 +340,7 @@ namespace Lanveren.Sdk.IntegrazioneSdk
                     }
                     else
                     {
-                        bool bRes = infoBusiness.AddKeyBusToFascicolo(CodFascicolo, ref MsgError);
+                        bool bRes = infoBusiness.AddKeyBusToFascicolo(CodFascicolo, out MsgError);
                         // Without the forced check the method ends here with the result of
                         // AddKeyBusToFascicolo, so the cleanup and document insertion further down
                         // never run for a dossier found by the secondary lookup.
@@ -746,7 +746,7 @@ namespace Lanveren.Sdk.IntegrazioneSdk
             {
                 // TestConnessione returning false is reported as a failed connection, while a
                 // missing record gets its own error.
-                if (connessione.TestConnessione(ref chekExist) == true)
+                if (connessione.TestConnessione(out chekExist) == true)
                 {
                     return true;
                 }

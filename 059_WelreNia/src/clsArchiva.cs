@@ -100,7 +100,7 @@ namespace WelreNia
                     FileToSend = "";
                     _sNomeFileOriginario = item.NomeFileOriginario;
                     string _sEstensioneFileOriginale = "";
-                    ClsGestoreFiles.TrovaEstensione(_sNomeFileOriginario, ref _sEstensioneFileOriginale);
+                    ClsGestoreFiles.TrovaEstensione(_sNomeFileOriginario, out _sEstensioneFileOriginale);
                     if (_loClsDocumento.DowloadFileAs(_sNomeFileOriginario, ref FileToSend))
                     {
                         byte[] FileContent = null;

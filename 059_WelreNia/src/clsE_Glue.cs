@@ -153,7 +153,7 @@ namespace WelreNia
                     // dovrà anche catalogarlo in consolle in modo che all'utente non faccia vedere tutti i campi xkè mentre li scodo questi possono eseere in uso
                     string sNomeFileOriginaleFileSigned = QueryCustom.GetNomeFileFEAttiveProvider(ClsFramework.CodiceDitta, f.IdRecord);
                     string sEstensioneFleToCopyRemote = "";
-                    ClsGestoreFiles.TrovaEstensione(sNomeFileOriginaleFileSigned, ref sEstensioneFleToCopyRemote);
+                    ClsGestoreFiles.TrovaEstensione(sNomeFileOriginaleFileSigned, out sEstensioneFleToCopyRemote);
 
                     if (owDocumento.DowloadFileAs(sNomeFileOriginaleFileSigned, ref sPathFileDaInviare))
                     {

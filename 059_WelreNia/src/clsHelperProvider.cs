@@ -131,7 +131,7 @@ namespace WelreNia
                         msg = string.Format("Elaborazione file: '{0}'.", fileName);
                         string fileFullName = "";
                         string estFileName = "";
-                        ClsGestoreFiles.TrovaEstensione(fileName, ref estFileName);
+                        ClsGestoreFiles.TrovaEstensione(fileName, out estFileName);
                         // The document is written to a local file first, and fileFullName receives
                         // its path. The upload sends that local copy.
                         bool flEsitoDowload = docFattura.DowloadFileAs(fileName, ref fileFullName);
@@ -265,7 +265,7 @@ namespace WelreNia
 
                 // When detection fails, this returns false without setting Error here. Any message
                 // comes from the version check itself.
-                if (!Utility.ClsVersione.GetVersioneXmlFatturaElettr(fileName, ref ver))
+                if (!Utility.ClsVersione.GetVersioneXmlFatturaElettr(fileName, out ver))
                 {
                     return false;
                 }
@@ -328,7 +328,7 @@ namespace WelreNia
                 // tried first.
                 if (ClsFE_TipoDocumento.IsPresenteSerieNoAsterisco(gestionaleTipoDoc))
                 {
-                    if (!ClsFE_TipoDocumento.EstraiSerie(fileName, true, ref serie, ref Error))
+                    if (!ClsFE_TipoDocumento.EstraiSerie(fileName, true, out serie, out Error))
                     {
                         Error = "Errore durante l'estrazione della serie. " + Environment.NewLine + Error;
                         return false;

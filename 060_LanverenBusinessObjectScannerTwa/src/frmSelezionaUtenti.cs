@@ -32,7 +32,7 @@ namespace Lanveren.BusinessObject.ScannerTwain
             {
                 List<ClsUtenti> ltUtenti = new List<ClsUtenti>();
 
-                ClsUtenti.GetUtenti(ref ltUtenti);
+                ClsUtenti.GetUtenti(out ltUtenti);
 
                 // Case-insensitive, trimmed match, so "abc " equals "ABC". Only the first match is
                 // removed.

@@ -1053,27 +1053,27 @@ namespace Lanveren.BusinessObject
                             return false;
                         }
 
-                        if (!objSdk.SDK_BAR_DocMag_ClienteFornitore(ditta, tipoOggetto, anno, serie, codiceDdt, IsNotePrelievo(tipoOggetto), ref codiceAnaClieFor2, ref msgErrore))
+                        if (!objSdk.SDK_BAR_DocMag_ClienteFornitore(ditta, tipoOggetto, anno, serie, codiceDdt, IsNotePrelievo(tipoOggetto), out codiceAnaClieFor2, out msgErrore))
                         {
                             return false;
                         }
 
-                        if (!objSdk.SDK_BAR_DocMag_Destinazione(ditta, tipoOggetto, anno, serie, codiceDdt, IsNotePrelievo(tipoOggetto), ref codiceAnaDest, ref msgErrore))
+                        if (!objSdk.SDK_BAR_DocMag_Destinazione(ditta, tipoOggetto, anno, serie, codiceDdt, IsNotePrelievo(tipoOggetto), out codiceAnaDest, out msgErrore))
                         {
                             return false;
                         }
 
-                        if (!objSdk.SDK_BAR_DocMag_DistinctArticoli(IsFatturaDifferita(tipoOggetto), ditta, tipoOggetto, anno, serie, codiceDdt, ref arArticoli, ref msgErrore))
+                        if (!objSdk.SDK_BAR_DocMag_DistinctArticoli(IsFatturaDifferita(tipoOggetto), ditta, tipoOggetto, anno, serie, codiceDdt, out arArticoli, ref msgErrore))
                         {
                             return false;
                         }
 
-                        if (!objSdk.SDK_BAR_DocMag_DistinctCommesse(IsFatturaDifferita(tipoOggetto), ditta, tipoOggetto, anno, serie, codiceDdt, ref arCommesse, ref msgErrore))
+                        if (!objSdk.SDK_BAR_DocMag_DistinctCommesse(IsFatturaDifferita(tipoOggetto), ditta, tipoOggetto, anno, serie, codiceDdt, out arCommesse, ref msgErrore))
                         {
                             return false;
                         }
 
-                        if (!objSdk.SDK_BAR_DocMag_DistinctCentri(IsFatturaDifferita(tipoOggetto), ditta, tipoOggetto, anno, serie, codiceDdt, ref arCentri, ref msgErrore))
+                        if (!objSdk.SDK_BAR_DocMag_DistinctCentri(IsFatturaDifferita(tipoOggetto), ditta, tipoOggetto, anno, serie, codiceDdt, out arCentri, ref msgErrore))
                         {
                             return false;
                         }
@@ -1160,12 +1160,12 @@ namespace Lanveren.BusinessObject
                             return false;
                         }
 
-                        if (!objSdk.SDK_BAR_Ordini_ClienteFornitore(ditta, tipoOggetto, annoOr, serie, codiceOrdine, ref codiceAnaClieFor3, ref msgErrore))
+                        if (!objSdk.SDK_BAR_Ordini_ClienteFornitore(ditta, tipoOggetto, annoOr, serie, codiceOrdine, out codiceAnaClieFor3, ref msgErrore))
                         {
                             return false;
                         }
 
-                        if (!objSdk.SDK_BAR_Ordini_Destinazione(ditta, tipoOggetto, annoOr, serie, codiceOrdine, ref codiceAnaDest2, ref msgErrore))
+                        if (!objSdk.SDK_BAR_Ordini_Destinazione(ditta, tipoOggetto, annoOr, serie, codiceOrdine, out codiceAnaDest2, ref msgErrore))
                         {
                             return false;
                         }
@@ -1252,7 +1252,7 @@ namespace Lanveren.BusinessObject
                             return false;
                         }
 
-                        if (!objSdk.SDK_BAR_CS_Contratti_ClienteFornitore_Commessa(ditta, codiceContratto, ref codAnaClieFor, ref commAnag, ref msgErrore))
+                        if (!objSdk.SDK_BAR_CS_Contratti_ClienteFornitore_Commessa(ditta, codiceContratto, out codAnaClieFor, out commAnag, ref msgErrore))
                         {
                             return false;
                         }
@@ -1308,12 +1308,12 @@ namespace Lanveren.BusinessObject
                             return false;
                         }
 
-                        if (!objSdk.SDK_BAR_PrimaNota_GetDocumentiDiMagazzino(ditta, dataPrimaNota, numRegistrazione, ref arTable_DocMag, ref msgErrore))
+                        if (!objSdk.SDK_BAR_PrimaNota_GetDocumentiDiMagazzino(ditta, dataPrimaNota, numRegistrazione, out arTable_DocMag, out msgErrore))
                         {
                             return false;
                         }
 
-                        if (!objSdk.SDK_BAR_PrimaNota_GetLeads(ditta, dataPrimaNota, numRegistrazione, ref arLeadID4, ref msgErrore))
+                        if (!objSdk.SDK_BAR_PrimaNota_GetLeads(ditta, dataPrimaNota, numRegistrazione, out arLeadID4, ref msgErrore))
                         {
                             return false;
                         }
@@ -1389,7 +1389,7 @@ namespace Lanveren.BusinessObject
 
                         int codFor = 0;
 
-                        if (!objSdk.SDK_BAR_Vettori_GetFornitore(ditta, codiceVettore, ref codFor, ref msgErrore))
+                        if (!objSdk.SDK_BAR_Vettori_GetFornitore(ditta, codiceVettore, out codFor, ref msgErrore))
                         {
                             return false;
                         }
@@ -1454,7 +1454,7 @@ namespace Lanveren.BusinessObject
                             return false;
                         }
 
-                        if (!objSdk.SDK_BAR_CRM_Offerte_Lead(ditta, tipoOggetto, annoOfferta, serie, codiceOfferta, off_ver, ref codLead, ref msgErrore))
+                        if (!objSdk.SDK_BAR_CRM_Offerte_Lead(ditta, tipoOggetto, annoOfferta, serie, codiceOfferta, off_ver, out codLead, ref msgErrore))
                         {
                             return false;
                         }
@@ -1524,14 +1524,14 @@ namespace Lanveren.BusinessObject
                         tipoOggetto = "";
                         int codLead5 = 0;
 
-                        if (!objSdk.SDK_BAR_CRM_Opportunita_Lead(ditta, codiceOpportunita, ref codLead5, ref msgErrore))
+                        if (!objSdk.SDK_BAR_CRM_Opportunita_Lead(ditta, codiceOpportunita, out codLead5, ref msgErrore))
                         {
                             return false;
                         }
 
                         string IDart = null;
 
-                        if (!objSdk.SDK_BAR_CRM_Opportunita_Articolo(ditta, codiceOpportunita, ref IDart, ref msgErrore))
+                        if (!objSdk.SDK_BAR_CRM_Opportunita_Articolo(ditta, codiceOpportunita, out IDart, ref msgErrore))
                         {
                             return false;
                         }
@@ -1571,7 +1571,7 @@ namespace Lanveren.BusinessObject
 
                         int codLead6 = 0;
 
-                        if (!objSdk.SDK_BAR_CRM_Attivita_Lead(ditta, codiceAttivita, ref codLead6, ref msgErrore))
+                        if (!objSdk.SDK_BAR_CRM_Attivita_Lead(ditta, codiceAttivita, out codLead6, ref msgErrore))
                         {
                             return false;
                         }
@@ -1621,7 +1621,7 @@ namespace Lanveren.BusinessObject
                             return false;
                         }
 
-                        if (!objSdk.SDK_BAR_CS_Matricole_GetConto(ditta, numMatricola, ordine, ref codConto, ref msgErrore))
+                        if (!objSdk.SDK_BAR_CS_Matricole_GetConto(ditta, numMatricola, ordine, out codConto, ref msgErrore))
                         {
                             return false;
                         }
@@ -1668,7 +1668,7 @@ namespace Lanveren.BusinessObject
 
                         DataTable dtCollaudi = new DataTable();
                         string msgErroreImg = "";
-                        objSdk.SDK_BAR_COLLAUDO_GetDocumento(ditta, annoint, numint, ref dtCollaudi, ref msgErroreImg);
+                        objSdk.SDK_BAR_COLLAUDO_GetDocumento(ditta, annoint, numint, out dtCollaudi, out msgErroreImg);
 
                         SytaVan.CLEHHCRAR.Collaudi_CreaArrayValoriChiavi(azienda, ditta, annoint, numint, dtCollaudi, ref listaInfoSalvataggio);
 
@@ -1722,12 +1722,12 @@ namespace Lanveren.BusinessObject
                             return false;
                         }
 
-                        if (!objSdk.SDK_BAR_Ordini_ClienteFornitore(ditta, tipoOggetto, annoOrRiga, serie, codiceOrdineRiga, ref codiceAnaClieFor5, ref msgErrore))
+                        if (!objSdk.SDK_BAR_Ordini_ClienteFornitore(ditta, tipoOggetto, annoOrRiga, serie, codiceOrdineRiga, out codiceAnaClieFor5, ref msgErrore))
                         {
                             return false;
                         }
 
-                        if (!objSdk.SDK_BAR_Ordini_Destinazione(ditta, tipoOggetto, annoOrRiga, serie, codiceOrdineRiga, ref codiceAnaDest3, ref msgErrore))
+                        if (!objSdk.SDK_BAR_Ordini_Destinazione(ditta, tipoOggetto, annoOrRiga, serie, codiceOrdineRiga, out codiceAnaDest3, ref msgErrore))
                         {
                             return false;
                         }
@@ -1841,12 +1841,12 @@ namespace Lanveren.BusinessObject
                             return false;
                         }
 
-                        if (!objSdk.SDK_BAR_DocMag_ClienteFornitore(ditta, tipoOggetto, annoDocRiga, serie, codiceDocRiga, IsNotePrelievo(tipoOggetto), ref codiceAnaClieFor6, ref msgErrore))
+                        if (!objSdk.SDK_BAR_DocMag_ClienteFornitore(ditta, tipoOggetto, annoDocRiga, serie, codiceDocRiga, IsNotePrelievo(tipoOggetto), out codiceAnaClieFor6, out msgErrore))
                         {
                             return false;
                         }
 
-                        if (!objSdk.SDK_BAR_DocMag_Destinazione(ditta, tipoOggetto, annoDocRiga, serie, codiceDocRiga, IsNotePrelievo(tipoOggetto), ref codiceAnaDest4, ref msgErrore))
+                        if (!objSdk.SDK_BAR_DocMag_Destinazione(ditta, tipoOggetto, annoDocRiga, serie, codiceDocRiga, IsNotePrelievo(tipoOggetto), out codiceAnaDest4, out msgErrore))
                         {
                             return false;
                         }
@@ -1863,7 +1863,7 @@ namespace Lanveren.BusinessObject
                         arLeadID6.Add(leadID5);
 
                         //Singola Riga da piano dei conti
-                        DataTable dtRiga = objSdk.SDK_BAR_DocMagRighe_GetByPkDT(ditta, tipoOggetto, annoDocRiga, serie, codiceDocRiga, numRigaDoc, ref msgErrore);
+                        DataTable dtRiga = objSdk.SDK_BAR_DocMagRighe_GetByPkDT(ditta, tipoOggetto, annoDocRiga, serie, codiceDocRiga, numRigaDoc, out msgErrore);
                         string mmCodart = "";
                         int mmCommeca = 0;
                         int mmCodcena = 0;
@@ -1974,7 +1974,7 @@ namespace Lanveren.BusinessObject
                 #endregion
 
 
-                if (!objSdk.SDKGetCategorieAssociate(objSalvataggio, false, bAnticipoClienteArchiviazione, ref codiceCategoriaAssociato, ref msgEccezioni))
+                if (!objSdk.SDKGetCategorieAssociate(objSalvataggio, false, out bAnticipoClienteArchiviazione, ref codiceCategoriaAssociato, out msgEccezioni))
                 {
                     msgErrore = "Non è stata trovata una categoria per l'archiviazione tramite barcode per l'oggetto='" + codiceOggettoCategoria + "' - tipo oggetto='" + tipoOggetto + "' - serie='" + serie + "' - registro='" + registro + "' " + msgEccezioni;
                     return false;
@@ -2031,7 +2031,7 @@ namespace Lanveren.BusinessObject
                     //vecchiFilesArchiviati passati in byRef
                     msgEccezioni = "";
 
-                    if (!objSdk.SDKCheckVecchiFilesArchiviatiAutomaticamente(objSalvataggio, codiceCategoria, ref arCodDoc_Old, ref bAlmenoUnoFirmato, ref bLogiaco, ref bDocAssociatoDistinta, ref msgEccezioni))
+                    if (!objSdk.SDKCheckVecchiFilesArchiviatiAutomaticamente(objSalvataggio, codiceCategoria, out arCodDoc_Old, out bAlmenoUnoFirmato, out bLogiaco, out bDocAssociatoDistinta, out msgEccezioni))
                     {
                         msgErrore += "Il sistema non è riuscito a verificare se c'erano già altri file archiviati per l'oggetto in esame " + msgEccezioni;
                         bRisultatoArchiviazionePrimaCategoria = false;
@@ -2103,7 +2103,7 @@ namespace Lanveren.BusinessObject
                             msgEccezioni = "";
                             int codicedocumento = -1;
 
-                            if (!objSdk.SDKIndicizzazioneAutomatica(objSalvataggio, file, false, codiceCategoria, null, barcode, bAnticipoClienteArchiviazione, bArchiviaSpezzature, bEliminaPrimaPagina, ref codicedocumento, ref msgEccezioni))
+                            if (!objSdk.SDKIndicizzazioneAutomatica(objSalvataggio, file, false, codiceCategoria, null, barcode, bAnticipoClienteArchiviazione, bArchiviaSpezzature, bEliminaPrimaPagina, out codicedocumento, out msgEccezioni))
                             {
                                 msgErrore += "Il sistema non è riuscito ad archiviare automaticamente il file " + msgEccezioni;
                                 bRisultatoArchiviazionePrimaCategoria = false;
@@ -2118,7 +2118,7 @@ namespace Lanveren.BusinessObject
                             Dictionary<int, string> dictAggiorna = new Dictionary<int, string>();
                             dictAggiorna.Add(arCodDoc_Old[0], file);
                             msgEccezioni = "";
-                            if (!objSdk.SDKAggiornaPrecedenteArchiviazioneAutomatica(objSalvataggio, codiceCategoria, dictAggiorna, ref msgEccezioni))
+                            if (!objSdk.SDKAggiornaPrecedenteArchiviazioneAutomatica(objSalvataggio, codiceCategoria, dictAggiorna, out msgEccezioni))
                             {
                                 msgErrore += "Il sistema non è riuscito ad sostituire automaticamente il file che era già associato " + msgEccezioni;
                                 bRisultatoArchiviazionePrimaCategoria = false;
@@ -2160,7 +2160,7 @@ namespace Lanveren.BusinessObject
                 dictCampiNtsp.Add(ClsIntegrazioneSdk.CampoBarcodeNtsp, barcode);
 
                 //archiviazione tramite indicizzazione automatica
-                if (!objSdk.SDKArchiviaDocumentoInCategoria(codCategoriaArchBarcodeGenerici, dictCampiNtsp, file, false, ref codDoc, ref msgErrore))
+                if (!objSdk.SDKArchiviaDocumentoInCategoria(codCategoriaArchBarcodeGenerici, dictCampiNtsp, file, false, out codDoc, out msgErrore))
                 {
                     msgErrore = "Il sistema non è riuscito ad archiviare il file" + msgErrore;
                     return false;
@@ -2185,7 +2185,7 @@ namespace Lanveren.BusinessObject
                 int codDoc = 0;
 
                 if (!objSdk.SDK_ArchiviaDocumentoInCategoriaDaBarcode(objSdk.UtenteBusiness, objSdk.AziendaBusiness, objSdk.DittaBusiness,
-                     barcode.CodCategoria, barcode.CodMappatura, barcode.Barcode, file, false, true, nSostituisciIlFileSePresente, ref codDoc, ref msgErrore))
+                     barcode.CodCategoria, barcode.CodMappatura, barcode.Barcode, file, false, true, nSostituisciIlFileSePresente, out codDoc, out msgErrore))
                 {
 
                     msgErrore = "Il sistema non è riuscito ad archiviare il file " + msgErrore;
@@ -2238,7 +2238,7 @@ namespace Lanveren.BusinessObject
             {
                 string categoriaTrascod = "";
 
-                if (!objSdk.GetCategoriaGenericaBarcode(ref codCategoria, ref categoriaTrascod, ref msgErrore))
+                if (!objSdk.GetCategoriaGenericaBarcode(out codCategoria, out categoriaTrascod, out msgErrore))
                 {
                     msgErrore = "Errore della procedura dell'oggetto barcode " + msgErrore;
                     return false;
@@ -2280,7 +2280,7 @@ namespace Lanveren.BusinessObject
                     }
 
 
-                    if (!objSdk.ChekConnessione(objSdk.AziendaBusiness, ref msgErrore))
+                    if (!objSdk.ChekConnessione(objSdk.AziendaBusiness, out msgErrore))
                     {
                         msgErrore = "Il sistema non è riuscito a trovare i parametri di connessione al database del gestionale per l'azienda con codice " + objSdk.AziendaBusiness + " " + msgErrore;
                         return false;
@@ -2621,7 +2621,7 @@ namespace Lanveren.BusinessObject
 
                             //se il controllo infragruppi è attivo controllo che il barcode sia gestito
                             if (objSdk.SDK_GetCategoriaBarcodePersonalizzati(objSdk.UtenteBusiness, objSdk.AziendaBusiness, objSdk.DittaBusiness,
-                                text, ref codCategoria, ref codMappatura, ref descrCategoria, ref msgErrore))
+                                text, out codCategoria, out codMappatura, out descrCategoria, ref msgErrore))
                             {
                                 barcode.Barcode = text;
                                 barcode.CodCategoria = codCategoria;
@@ -2709,7 +2709,7 @@ namespace Lanveren.BusinessObject
                 reader.Settings.AutomaticRecognition = true;
                 reader.Settings.ThresholdMode = ThresholdMode.Automatic;
 
-                if (!objSdk.GetIntervalloScansione(ref intervalloScansione, ref msgErrore))
+                if (!objSdk.GetIntervalloScansione(out intervalloScansione, ref msgErrore))
                 {
                     msgErrore = "Errore in fase di ottenimento intervallo di scansione " + msgErrore;
                     return false;
@@ -2717,7 +2717,7 @@ namespace Lanveren.BusinessObject
 
                 reader.Settings.ScanInterval = intervalloScansione;
 
-                if (!objSdk.GetNumeroBarcodePrevisti(ref numBarcodeAtteso, ref msgErrore))
+                if (!objSdk.GetNumeroBarcodePrevisti(out numBarcodeAtteso, ref msgErrore))
                 {
                     msgErrore = "Errore in fase di ottenimento numero barcode previsti " + msgErrore;
                     return false;
@@ -3024,7 +3024,7 @@ namespace Lanveren.BusinessObject
         {
             string indirizzo = "";
 
-            if (!objSdk.GetDestinatariEmailProblemiArchBarcode(ClsIntegrazioneSdk.LoginBF, ClsIntegrazioneSdk.DittaBF, ref indirizzo))
+            if (!objSdk.GetDestinatariEmailProblemiArchBarcode(ClsIntegrazioneSdk.LoginBF, ClsIntegrazioneSdk.DittaBF, out indirizzo))
             {
                 return;
             }
