@@ -34,7 +34,6 @@ namespace Telerik.WinControls.UI
     public string Description { get; set; }
     public Image Image { get; set; }
     public RadPageViewItem Item { get; } = new RadPageViewItem();
-    public bool IsContentVisible { get { return Parent is TabControl t && t.SelectedTab == this; } }
     public Size ItemSize { get; set; }
   }
   public class RadPageViewPageCollection : IEnumerable<RadPageViewPage>
@@ -200,7 +199,6 @@ namespace Telerik.WinControls.UI
 
   // ---------------- tree view
   public enum TreeLineStyle { Solid, Dot, Dash, DashDot, DashDotDot }
-  public enum ExpandMode { Multiple, Single }
   public class RadTreeViewElement : LightVisualElement
   {
     internal TreeView Owner;
@@ -208,7 +206,6 @@ namespace Telerik.WinControls.UI
     public Color LineColor { get { return Owner?.LineColor ?? Color.Empty; } set { if (Owner != null) Owner.LineColor = value; } }
     public int NodeSpacing { get; set; }
     public int ItemHeight { get { return Owner?.ItemHeight ?? 16; } set { if (Owner != null && value > 0) Owner.ItemHeight = value; } }
-    public bool ShowLines { get { return Owner != null && Owner.ShowLines; } set { if (Owner != null) Owner.ShowLines = value; } }
     public Image ExpandImage { get; set; }
     public Image CollapseImage { get; set; }
   }
@@ -267,7 +264,6 @@ namespace Telerik.WinControls.UI
     public new RadTreeNode SelectedNode { get { return base.SelectedNode as RadTreeNode; } set { base.SelectedNode = value; } }
     public bool MultiSelect { get; set; }
     public bool AllowEdit { get { return LabelEdit; } set { LabelEdit = value; } }
-    public ExpandMode ExpandMode { get; set; }
     public TreeLineStyle LineStyle { get { return element.LineStyle; } set { element.LineStyle = value; } }
     public int SpacingBetweenNodes { get; set; }
     public IList<RadTreeNode> CheckedNodes { get { return All(Nodes).Where(n => n.Checked).ToList(); } }
@@ -297,7 +293,6 @@ namespace Telerik.WinControls.UI
       if (items != null) add(items, base.Nodes, 0);
     }
     public RadTreeNode Find(Predicate<RadTreeNode> match) { return All(Nodes).FirstOrDefault(n => match(n)); }
-    public RadTreeNode GetNodeByName(string name) { return All(Nodes).FirstOrDefault(n => n.Name == name); }
     static IEnumerable<RadTreeNode> All(RadTreeNodeCollection c) { foreach (RadTreeNode n in c) { yield return n; foreach (RadTreeNode m in All(n.Nodes)) yield return m; } }
     protected override void OnAfterCheck(TreeViewEventArgs e) { base.OnAfterCheck(e); NodeCheckedChanged?.Invoke(this, new TreeNodeCheckedEventArgs(e.Node as RadTreeNode)); }
     // common

@@ -172,7 +172,6 @@ namespace Telerik.WinControls.UI
     RadToggleButtonElement Toggle { get { return (RadToggleButtonElement)element; } }
     public ToggleState ToggleState { get { return Toggle.ToggleState; } set { Toggle.ToggleState = value; } }
     public bool IsChecked { get { return Checked; } set { Checked = value; } }
-    public bool IsThreeState { get { return ThreeState; } set { ThreeState = value; } }
     public ContentAlignment TextAlignment { get { return TextAlign; } set { TextAlign = value; } }
     protected override void OnCheckStateChanged(EventArgs e) { base.OnCheckStateChanged(e); SyncToggle(); }
     protected override void OnCheckedChanged(EventArgs e) { base.OnCheckedChanged(e); SyncToggle(); }
@@ -450,7 +449,6 @@ namespace Telerik.WinControls.UI
     public new TickStyles TickStyle { get { return (TickStyles)base.TickStyle; } set { base.TickStyle = (TickStyle)value; } }
     public Size ThumbSize { get; set; }
     public int LargeTickFrequency { get { return LargeChange; } set { LargeChange = value; } }
-    public int SmallTickFrequency { get { return SmallChange; } set { SmallChange = value; } }
     // common
     readonly RadHost host; public RootRadElement RootElement { get { return host.Root; } } public RadElement GetChildAt(int i) { return host.Root.GetChildAt(i); }
     public virtual string ThemeClassName { get { return GetType().FullName; } set { } } public string ThemeName { get; set; }

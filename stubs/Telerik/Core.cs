@@ -117,7 +117,6 @@ namespace Telerik.WinControls
     public void ResetValue(object property, ValueResetFlags flags) { }
     public void SetValue(object property, object value) { }
     public virtual void Invalidate() { }
-    public void InvalidateMeasure() { }
     public void UpdateLayout() { }
     public void SuspendLayout() { }
     public void ResumeLayout(bool performLayout) { }
@@ -170,8 +169,6 @@ namespace Telerik.WinControls
     public event EventHandler TextChanged;
     public event MouseEventHandler MouseDown;
     public event MouseEventHandler MouseUp;
-    public event EventHandler MouseEnter;
-    public event EventHandler MouseLeave;
     public event KeyEventHandler KeyDown;
     public virtual string Text
     {
@@ -211,8 +208,6 @@ namespace Telerik.WinControls
           native.DoubleClick += (s, e) => OnDoubleClick(e);
           native.MouseDown += (s, e) => OnMouseDown(e);
           native.MouseUp += (s, e) => OnMouseUp(e);
-          native.MouseEnter += (s, e) => MouseEnter?.Invoke(this, e);
-          native.MouseLeave += (s, e) => MouseLeave?.Invoke(this, e);
           SyncNative(native);
         }
         return native;
@@ -298,41 +293,15 @@ namespace Telerik.WinControls
   {
     public static string ApplicationThemeName { get; set; }
     public static void LoadPackageResource(string resource) { }
-    public static void LoadPackageFile(string file) { }
   }
 
   public class RadThemeManager
   {
     public static RadThemeManager Instance { get; } = new RadThemeManager();
-    public void LoadTheme(object theme) { }
   }
 
-  /// <summary>Message box: shows System.Windows.Forms.MessageBox.</summary>
-  public static class RadMessageBox
-  {
-    public static string ThemeName { get; set; }
-    public static void SetThemeName(string themeName) { ThemeName = themeName; }
-    public static DialogResult Show(string text) { return MessageBox.Show(text); }
-    public static DialogResult Show(string text, string caption) { return MessageBox.Show(text, caption); }
-    public static DialogResult Show(string text, string caption, MessageBoxButtons buttons) { return MessageBox.Show(text, caption, buttons); }
-    public static DialogResult Show(string text, string caption, MessageBoxButtons buttons, RadMessageIcon icon) { return MessageBox.Show(text, caption, buttons, ToIcon(icon)); }
-    public static DialogResult Show(IWin32Window owner, string text, string caption, MessageBoxButtons buttons, RadMessageIcon icon) { return MessageBox.Show(owner, text, caption, buttons, ToIcon(icon)); }
-    public static DialogResult Show(IWin32Window owner, string text, string caption, MessageBoxButtons buttons, RadMessageIcon icon, MessageBoxDefaultButton def) { return MessageBox.Show(owner, text, caption, buttons, ToIcon(icon), def); }
-    static MessageBoxIcon ToIcon(RadMessageIcon icon)
-    {
-      switch (icon)
-      {
-        case RadMessageIcon.Info: return MessageBoxIcon.Information;
-        case RadMessageIcon.Question: return MessageBoxIcon.Question;
-        case RadMessageIcon.Exclamation: return MessageBoxIcon.Exclamation;
-        case RadMessageIcon.Error: return MessageBoxIcon.Error;
-        default: return MessageBoxIcon.None;
-      }
-    }
-  }
   /// <summary>Tool tip: System.Windows.Forms.ToolTip.</summary>
   public class RadToolTip : ToolTip { }
-  public enum RadMessageIcon { None, Info, Question, Exclamation, Error }
 }
 
 namespace Telerik.WinControls.Enumerations

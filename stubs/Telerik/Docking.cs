@@ -118,7 +118,6 @@ namespace Telerik.WinControls.UI.Docking
     readonly RadDock dock;
     internal DocumentManager(RadDock dock) { this.dock = dock; }
     public DockWindow[] DocumentArray { get { return dock.Strips.OfType<DocumentTabStrip>().SelectMany(s => s.Windows).ToArray(); } }
-    public IEnumerable<DockWindow> DocumentEnumerator { get { return DocumentArray; } }
     public DockWindow ActiveDocument { get { return dock.MainStrip?.ActiveWindow; } set { if (value != null) dock.ActivateWindow(value); } }
   }
   public class DockWindowEventArgs : EventArgs { public DockWindowEventArgs(DockWindow w) { DockWindow = w; } public DockWindow DockWindow { get; private set; } }
@@ -173,7 +172,6 @@ namespace Telerik.WinControls.UI.Docking
       if (position == DockPosition.Left || position == DockPosition.Top) Controls.SetChildIndex(strip, 0);
       strip.Add(window); window.DockState = DockState.Docked;
     }
-    public void DockControl(Control control, DockPosition position) { HostWindow h = new HostWindow(control); DockWindow(h, position); }
     public bool CloseWindow(DockWindow window)
     {
       if (DockWindowClosing != null) { DockWindowCancelEventArgs a = new DockWindowCancelEventArgs(window); DockWindowClosing(this, a); if (a.Cancel) return false; }
@@ -184,8 +182,6 @@ namespace Telerik.WinControls.UI.Docking
     }
     internal void RemoveWindow(DockWindow window) { foreach (DockTabStrip s in Strips.ToList()) if (s.Remove(window)) { DockWindowClosed?.Invoke(this, new DockWindowEventArgs(window)); break; } }
     public bool CloseAllWindows() { foreach (DockWindow w in DocumentManager.DocumentArray.ToList()) if (!CloseWindow(w)) return false; return true; }
-    public void CloseWindows(IEnumerable<DockWindow> windows) { foreach (DockWindow w in windows.ToList()) CloseWindow(w); }
-    public DockWindow GetWindow(string name) { return Strips.SelectMany(s => s.Windows).FirstOrDefault(w => w.Name == name); }
     protected override void OnParentChanged(EventArgs e) { base.OnParentChanged(e); HookMdi(); }
     void HookMdi()
     {
@@ -221,8 +217,6 @@ namespace Telerik.WinControls.UI.Docking
   {
     internal DockWindowCollection(IList<DockWindow> l) : base(l) { }
     public DockWindow this[string name] { get { return this.FirstOrDefault(w => w.Name == name); } }
-    public DockWindow[] DocumentWindows { get { return this.Where(w => w.DockType == DockType.Document).ToArray(); } }
-    public DockWindow[] ToolWindows { get { return this.Where(w => w.DockType == DockType.ToolWindow).ToArray(); } }
   }
 }
 

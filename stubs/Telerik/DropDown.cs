@@ -140,7 +140,6 @@ namespace Telerik.WinControls.UI
     protected override void OnSelectedValueChanged(EventArgs e) { object now = SelectedValue; ValueChangedEventArgs a = new ValueChangedEventArgs(lastValue, now); lastValue = now; base.OnSelectedValueChanged(a); }
     public SortStyle SortStyle { get { return Sorted ? SortStyle.Ascending : SortStyle.None; } set { Sorted = value != SortStyle.None; } }
     public bool ReadOnly { get { return !Enabled; } set { Enabled = !value; } }
-    public void ShowDropDown() { DroppedDown = true; }
     public RadListDataItem FindItemExact(string text, bool caseSensitive)
     {
       foreach (RadListDataItem i in items) if (string.Equals(i.Text, text, caseSensitive ? StringComparison.Ordinal : StringComparison.OrdinalIgnoreCase)) return i;

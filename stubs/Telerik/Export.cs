@@ -43,7 +43,7 @@ namespace Telerik.WinControls.UI.Export
   public class ExportToCSV : GridExportBase
   {
     public ExportToCSV(RadGridView grid) : base(grid) { }
-    public string Separator { get; set; } = ";";
+    const string Separator = ";";
     static string Quote(string s, string sep) { return s.Contains(sep) || s.Contains("\"") || s.Contains("\n") ? "\"" + s.Replace("\"", "\"\"") + "\"" : s; }
     public override void RunExport(string fileName)
     {

@@ -110,7 +110,6 @@ namespace Telerik.WinControls.UI
     internal RadGridView Owner { get { return owner; } }
     public GridViewRowInfo CurrentRow { get { return owner.CurrentRow; } set { owner.CurrentRow = value; } }
     public GridViewRowCollection Rows { get { return owner.Rows; } }
-    public GridViewRowCollection ChildRows { get { return owner.Rows; } }
     public GridViewNewRowInfo TableAddNewRow { get; private set; }
     public GridViewTemplate ViewTemplate { get { return owner.MasterTemplate; } }
     public void Refresh() { owner.Grid.Refresh(); }
@@ -122,13 +121,11 @@ namespace Telerik.WinControls.UI
     internal GridTableElement(RadGridView owner) { this.owner = owner; }
     public override string Text { get { return base.Text; } set { base.Text = value; owner.Grid.Invalidate(); } }
     public int RowHeight { get { return owner.Grid.RowTemplate.Height; } set { owner.Grid.RowTemplate.Height = value; } }
-    public int TableHeaderHeight { get { return owner.Grid.ColumnHeadersHeight; } set { owner.Grid.ColumnHeadersHeight = Math.Max(4, value); } }
     public GridViewRowInfo CurrentRow { get { return owner.CurrentRow; } }
     public void BeginUpdate() { owner.Grid.SuspendLayout(); }
     public void EndUpdate() { owner.Grid.ResumeLayout(); owner.Grid.Invalidate(); }
     public void EndUpdate(bool notify) { EndUpdate(); }
     public void ScrollToRow(GridViewRowInfo row) { if (row.Native != null && row.Native.Index >= 0 && row.Native.Visible) owner.Grid.FirstDisplayedScrollingRowIndex = row.Native.Index; }
-    public void ScrollToColumn(GridViewColumn column) { }
   }
 
   public class GridViewElement : LightVisualElement
@@ -240,7 +237,6 @@ namespace Telerik.WinControls.UI
     protected GridViewColumn(DataGridViewColumn native) { Native = native; native.Tag = this; native.SortMode = DataGridViewColumnSortMode.Automatic; }
     public GridViewTemplate OwnerTemplate { get; internal set; }
     public string Name { get { return Native.Name; } set { Native.Name = value; if (string.IsNullOrEmpty(Native.HeaderText) && headerText == null) Native.HeaderText = value; } }
-    public string UniqueName { get { return Name; } }
     public string HeaderText { get { return Native.HeaderText; } set { headerText = value; Native.HeaderText = value; } }
     public int Width { get { return Native.Width; } set { Native.Width = Math.Max(Native.MinimumWidth, value); Native.FillWeight = Math.Max(1, value); } }
     public int MinWidth { get { return Native.MinimumWidth; } set { Native.MinimumWidth = Math.Max(2, value); } }
@@ -254,7 +250,6 @@ namespace Telerik.WinControls.UI
     internal void ApplySortMode() { Native.SortMode = allowSort && (OwnerTemplate == null || OwnerTemplate.EnableSorting) && !(Native is DataGridViewButtonColumn) ? DataGridViewColumnSortMode.Automatic : DataGridViewColumnSortMode.NotSortable; }
     public bool AllowFiltering { get; set; } = true;
     public bool VisibleInColumnChooser { get; set; } = true;
-    public bool IsPinned { get { return Native.Frozen; } set { Native.Frozen = value; } }
     public bool WrapText { get { return Native.DefaultCellStyle.WrapMode == DataGridViewTriState.True; } set { Native.DefaultCellStyle.WrapMode = value ? DataGridViewTriState.True : DataGridViewTriState.NotSet; } }
     public ContentAlignment TextAlignment { get { return (ContentAlignment)Native.DefaultCellStyle.Alignment; } set { Native.DefaultCellStyle.Alignment = ToCellAlignment(value); } }
     public ContentAlignment HeaderTextAlignment { get { return (ContentAlignment)Native.HeaderCell.Style.Alignment; } set { Native.HeaderCell.Style.Alignment = ToCellAlignment(value); } }
@@ -277,7 +272,6 @@ namespace Telerik.WinControls.UI
       set { sortOrder = value; if (OwnerTemplate != null && value != RadSortOrder.None) OwnerTemplate.SortDescriptors.Add(Name, value == RadSortOrder.Ascending ? ListSortDirection.Ascending : ListSortDirection.Descending); }
     }
     public void BestFit() { Native.DataGridView?.AutoResizeColumn(Native.Index, DataGridViewAutoSizeColumnMode.AllCells); }
-    public ConditionalFormattingObjectCollection ConditionalFormattingObjectList { get; } = new ConditionalFormattingObjectCollection();
     static DataGridViewContentAlignment ToCellAlignment(ContentAlignment a)
     {
       switch (a)
@@ -295,7 +289,6 @@ namespace Telerik.WinControls.UI
       }
     }
   }
-  public class ConditionalFormattingObjectCollection : System.Collections.ObjectModel.Collection<object> { }
 
   public class GridViewDataColumn : GridViewColumn
   {
@@ -367,7 +360,6 @@ namespace Telerik.WinControls.UI
     public GridViewCheckBoxColumn(string uniqueName, string fieldName) : this() { Name = uniqueName; FieldName = fieldName; }
     internal GridViewCheckBoxColumn(DataGridViewColumn native) : base(native) { readOnly = native.ReadOnly; native.ReadOnly = true; }
     public bool EnableHeaderCheckBox { get; set; }
-    public bool ThreeState { get { return ((DataGridViewCheckBoxColumn)Native).ThreeState; } set { ((DataGridViewCheckBoxColumn)Native).ThreeState = value; } }
     public EditMode EditMode { get; set; }
     public ContentAlignment HeaderCheckBoxAlignment { get; set; }
   }
@@ -385,15 +377,6 @@ namespace Telerik.WinControls.UI
     public RadDropDownStyle DropDownStyle { get; set; }
     public AutoCompleteMode AutoCompleteMode { get; set; }
     public bool DisplayMemberSort { get { return C.Sorted; } set { C.Sorted = value; } }
-    public object GetLookupValue(object value)
-    {
-      if (C.DataSource == null) return value;
-      CurrencyManager cm = (CurrencyManager)new BindingContext()[C.DataSource];
-      PropertyDescriptorCollection props = cm.GetItemProperties();
-      PropertyDescriptor v = props.Find(C.ValueMember, true), d = props.Find(C.DisplayMember, true);
-      foreach (object o in cm.List) if (v != null && Equals(v.GetValue(o), value)) return d?.GetValue(o);
-      return null;
-    }
   }
   public class GridViewCommandColumn : GridViewDataColumn
   {
@@ -442,7 +425,6 @@ namespace Telerik.WinControls.UI
     public object Tag { get; set; }
     public string ErrorText { get { return Native?.ErrorText ?? ""; } set { if (Native != null) Native.ErrorText = value; } }
     public int Height { get { return Native?.Height ?? 0; } set { if (Native != null) Native.Height = value; } }
-    public int MinHeight { get { return Native?.MinimumHeight ?? 0; } set { if (Native != null) Native.MinimumHeight = value; } }
     public bool IsSelected { get { return Native != null && Native.Index >= 0 && Native.Selected; } set { if (Native != null && Native.Index >= 0) Native.Selected = value; } }
     public virtual bool IsCurrent { get { return Native != null && Native.DataGridView?.CurrentRow == Native; } set { if (value && Grid != null) Grid.CurrentRow = this; } }
     public bool IsVisible { get { return Native == null || Native.Visible; } set { if (Native != null && Native.Index >= 0) try { Native.Visible = value; } catch (InvalidOperationException) { } } }
@@ -450,12 +432,7 @@ namespace Telerik.WinControls.UI
     public bool IsModified { get { return Native != null && Native.DataGridView != null && (Native.IsNewRow ? Native.DataGridView.IsCurrentRowDirty : Native.DataBoundItem is DataRowView v && v.Row.RowState != DataRowState.Unchanged); } }
     public Type RowElementType { get { return this is GridViewNewRowInfo ? typeof(GridNewRowElement) : typeof(GridDataRowElement); } }
     public void Dispose() { }
-    public bool IsPinned { get; set; }
-    public bool IsOdd { get { return Index % 2 == 1; } }
-    public bool IsEditable { get { return Native == null || !Native.ReadOnly; } }
     public GridViewRowInfo Parent { get { return null; } }
-    public int HierarchyLevel { get { return 0; } }
-    public GridViewRowInfo[] ChildRows { get { return new GridViewRowInfo[0]; } }
     public void Delete() { Grid?.Rows.Remove(this); }
     public void InvalidateRow() { if (Native != null && Native.Index >= 0) Native.DataGridView?.InvalidateRow(Native.Index); }
     public void EnsureVisible() { if (Native != null && Native.Index >= 0 && Native.Visible && Native.DataGridView != null) Native.DataGridView.FirstDisplayedScrollingRowIndex = Native.Index; }
@@ -669,9 +646,5 @@ namespace Telerik.WinControls.UI
   {
     internal GridViewSelectedRowsCollection(IList<GridViewRowInfo> rows) : base(rows) { }
     public GridViewRowInfo[] ToArray() { return this.ToList().ToArray(); }
-  }
-  public class GridViewSelectedCellsCollection : System.Collections.ObjectModel.ReadOnlyCollection<GridViewCellInfo>
-  {
-    internal GridViewSelectedCellsCollection(IList<GridViewCellInfo> cells) : base(cells) { }
   }
 }

@@ -262,7 +262,6 @@ namespace Telerik.WinControls.UI
         return new GridViewSelectedRowsCollection(l);
       }
     }
-    public GridViewSelectedCellsCollection SelectedCells { get { List<GridViewCellInfo> l = new List<GridViewCellInfo>(); foreach (DataGridViewCell c in Grid.SelectedCells) l.Add(Wrap(Grid.Rows[c.RowIndex]).Cells[c.ColumnIndex]); return new GridViewSelectedCellsCollection(l); } }
     public bool IsInEditMode { get { return Grid.IsCurrentCellInEditMode; } }
     RadCheckBoxEditor checkEditor;
     bool toggling;
@@ -335,7 +334,6 @@ namespace Telerik.WinControls.UI
     public bool ShowCellErrors { get { return Grid.ShowCellErrors; } set { Grid.ShowCellErrors = value; } }
     public bool ShowRowErrors { get { return Grid.ShowRowErrors; } set { Grid.ShowRowErrors = value; } }
     public bool EnableHotTracking { get; set; }
-    public bool StandardTab { get { return Grid.StandardTab; } set { Grid.StandardTab = value; } }
     public GridExpandAnimationType GroupExpandAnimationType { get; set; }
     public RadGridViewNewRowEnterKeyMode NewRowEnterKeyMode { get; set; }
     public RadSortOrder ColumnChooserSortOrder { get; set; }
@@ -517,7 +515,6 @@ namespace Telerik.WinControls.UI
     public int ColumnIndex { get { return ColumnInfo?.Index ?? -1; } }
     public bool IsSelected { get { return RowInfo != null && RowInfo.IsSelected; } }
     public bool IsCurrent { get { return RowInfo != null && RowInfo.IsCurrent; } }
-    public bool IsCurrentRow { get { return IsCurrent; } }
     public int NumberOfColors { get; set; }
     public GridTableElement TableElement { get; set; }
     internal void ApplyTo(DataGridViewCellStyle style)

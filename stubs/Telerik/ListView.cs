@@ -165,7 +165,6 @@ namespace Telerik.WinControls.UI
     public bool EnableColumnSort { get; set; }
     public bool AllowArbitraryItemHeight { get; set; }
     public bool AllowColumnResize { get; set; } = true;
-    public bool ShowGridLines { get { return GridLines; } set { GridLines = value; } }
     public Size ItemSize { get; set; }
     public Size GroupItemSize { get; set; }
     public int ItemSpacing { get; set; }

@@ -164,7 +164,6 @@ namespace Telerik.WinControls.UI
     public void Show(Control control, int x, int y) { base.Show(control, new Point(x, y)); }
     public new void Show(Point screenLocation) { base.Show(screenLocation); }
     public void Show(RadItem item, int x, int y) { if (item.Native.Owner != null) base.Show(item.Native.Owner, new Point(item.Native.Bounds.X + x, item.Native.Bounds.Y + y)); }
-    public void ClosePopup(RadPopupCloseReason reason) { Close(); }
     protected override void OnOpening(CancelEventArgs e) { foreach (RadItem i in items) i.Load(); base.OnOpening(e); }
     IHierarchicalItem IHierarchicalItem.HierarchyParent { get { return null; } }
   }
@@ -173,7 +172,6 @@ namespace Telerik.WinControls.UI
   public enum FadeAnimationType { None, FadeIn, FadeOut }
   public enum RadDirection { Left, Right, Up, Down }
   [Flags] public enum PopupAnimationTypes { None = 0, Fade = 1, Easing = 2 }
-  public enum RadPopupCloseReason { Mouse, Keyboard, CloseCalled, AppFocusChange }
 
   public class RadContextMenu : Component
   {
