@@ -274,7 +274,7 @@ namespace SytaVan
             return true;
         }
 
-        public bool TestPresalva(string filler = "") { return TestPreSalva(); }
+        public bool TestPreSalva(string filler) { return TestPreSalva(); }
 
         public override bool Salva(bool bDelete)
         {
