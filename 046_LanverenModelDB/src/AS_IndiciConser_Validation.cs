@@ -1,5 +1,5 @@
 using System.Data.SqlClient;
-using Lanveren.BusinessFile.Utility;
+using Lanveren.BusinessObject.Utilities.Utility;
 
 namespace Lanveren.Model.DB
 {

@@ -1,7 +1,6 @@
 using System;
 using System.Data;
 using System.Data.SqlClient;
-using TnetDal;
 using System.Collections.Generic;
 using System.Linq;
 using System.Reflection;

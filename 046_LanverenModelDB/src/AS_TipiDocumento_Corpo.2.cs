@@ -1,4 +1,4 @@
-using Lanveren.BusinessFile.Utility;
+using Lanveren.BusinessObject.Utilities.Utility;
 using System;
 using System.Collections.Generic;
 using System.Data;

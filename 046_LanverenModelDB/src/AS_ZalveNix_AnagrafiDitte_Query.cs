@@ -1,7 +1,7 @@
 using System;
 using System.Data;
 using System.Linq.Expressions;
-using Lanveren.BusinessFile.Utility;
+using Lanveren.BusinessObject.Utilities.Utility;
 
 namespace Lanveren.Model.DB {
     /// <summary>

@@ -1,5 +1,5 @@
 using System;
-using Lanveren.BusinessFile.Utility;
+using Lanveren.BusinessObject.Utilities.Utility;
 using System.Data;
 
 namespace Lanveren.Model.DB

@@ -1,9 +1,8 @@
 using System;
 using System.Data;
 using System.Data.SqlClient;
-using TnetDataService;
 using Lanveren.Model.DB;
-using Lanveren.BusinessFile.UtilityCrypt;
+using Lanveren.BusinessObject.Utilities.Utility;
 using System.IO;
 
 namespace Lanveren.Model.DB{

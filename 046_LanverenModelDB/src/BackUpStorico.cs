@@ -4,9 +4,8 @@ using System.Data;
 using System.Data.SqlClient;
 using System.Linq;
 using Lanveren.BusinessObject.Utilities.Utility;
-using Lanveren.BusinessFile.Librerie;
+using Lanveren.BusinessObject.GestoreFramework;
 using System.IO;
-using Utility;
 using System.Security.Principal;
 
 namespace Lanveren.Model.DB

@@ -1,7 +1,6 @@
 using System;
 using System.Collections.Generic;
-using Lanveren.BusinessFile.Core;
-using Lanveren.BusinessFile.Core.Data;
+using Lanveren.BusinessObject.GestoreFramework;
 using System.IO;
 using System.Reflection;
 using System.Text.RegularExpressions;

@@ -2,17 +2,10 @@ using System;
 using System.Collections.Generic;
 using System.Linq;
 using Lanveren.BusinessObject.Utilities.Utility;
-using BNHHNTSP;
 using System.Data;
 using System.Data.SqlClient;
-using Lanveren.BusinessFile.Utility;
-using Lanveren.BusinessFile.BusinessObject;
+using Lanveren.BusinessObject.GestoreFramework;
 using Lanveren.Model.DB;
-using Lanveren.Model.DB.UltDettTable;
-using Lanveren.Model.DB.CBLTable;
-using Lanveren.BusinessFile.Utility.BED.BedSP;
-using Lanveren.BusinessFile.Utility.BED.BedFunction;
-using Lanveren.BusinessFile.Utility.SchedaNsoDocumentoES;
 
 namespace Lanveren.Model.DB
 {

@@ -1,8 +1,7 @@
 namespace Lanveren.Model.DB {
     using System;
     using System.Data.SqlClient;
-    using BNHHNTSP;
-    using Lanveren.Utility;
+    using Lanveren.BusinessObject.Utilities.Utility;
     
     
     /// <summary>

@@ -1,7 +1,6 @@
 namespace Lanveren.Model.DB
 {
     using System.Data.SqlClient;
-    using BNHHNTSP;
 
     /// <summary>
     /// Empty class with only a default constructor; it holds no rules.

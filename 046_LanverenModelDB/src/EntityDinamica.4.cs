@@ -4,11 +4,7 @@ using System.Data;
 using System.Data.SqlTypes;
 using System.Data.SqlClient;
 
-using TnetSql;
 
-using ZENLETECTipoGenerico;
-using ZENLETECStrutture;
-using ZENLETECEntity;
 using Lanveren.BusinessObject.Utilities.Utility;
 using Lanveren.Model.DB;
 

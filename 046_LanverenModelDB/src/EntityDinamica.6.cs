@@ -1,21 +1,10 @@
-using LanveRen.Data;
-using Lanveren.BusinessFile.Utility.Entity;
 using Lanveren.BusinessObject.Utilities.Utility;
-using Lanveren.BusinessObject.Utilities.Utility.Helpers;
 using Lanveren.Model.DB;
-using Lanveren.Model.DB.ARGO;
-using Lanveren.Model.DB.Mapping;
-using Lanveren.Model.DB.Tscha;
-using Lanveren.Model.Utilities;
-using Lanveren.ModelEF;
-using Lanveren.Utility.ExcelOleDb;
 using System;
 using System.Collections.Generic;
 using System.Data;
-using System.Data.Entity;
 using System.Linq;
 using System.Linq.Expressions;
-using Lanveren.Model.UtilityEF;
 
 namespace Lanveren.Model.DB
 {

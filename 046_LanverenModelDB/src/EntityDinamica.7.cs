@@ -1,5 +1,4 @@
 using Lanveren.BusinessObject.Utilities.Utility;
-using Lanveren.BusinessObject.Utilities.Utility.LOG_TYPES;
 using Lanveren.Model.DB;
 using System;
 using System.Collections.Generic;

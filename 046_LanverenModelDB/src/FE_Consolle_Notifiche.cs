@@ -3,9 +3,7 @@ using System.Collections.Generic;
 using System.Text;
 using System.Data;
 using System.Data.SqlClient;
-using LanveRen.BusinessFile;
-using VelmenexDMS;
-using TPNouve;
+using Lanveren.BusinessObject.GestoreFramework;
 
 namespace Lanveren.Model.DB
 {
@@ -43,7 +41,7 @@ namespace Lanveren.Model.DB
         /// The string form reads and writes the same field as DataArrivoMail. An unparsable string
         /// is expected to leave the date null.
         /// </summary>
-        public string DataArrivoMail_Str { get { return BranotorConvert.ToDataString(_DataArrivoMail); } set { _DataArrivoMail = BranotorConvert.ToDatetimeOrNull(value); } }
+        public string DataArrivoMail_Str { get { return TnetConvert.ToDataString(_DataArrivoMail); } set { _DataArrivoMail = TnetConvert.ToDatetimeOrNull(value); } }
 		public string FileXml { get { return _FileXml; } set { _FileXml = value; } }
 		public short? TipoPec { get { return _TipoPec; } set { _TipoPec = value; } }
 		public string Oggetto { get { return _Oggetto; } set { _Oggetto = value; } }
@@ -177,9 +175,9 @@ namespace Lanveren.Model.DB
 			// empty list rather than a deserialisation error.
 			cmd.CommandText = "SELECT '<ArrayOfFE_Consolle_Notifiche>' + ISNULL((" + cmd.CommandText + " FOR XML RAW ('FE_Consolle_Notifiche'), ELEMENTS), '') + '</ArrayOfFE_Consolle_Notifiche>' array";
 			
-			string str = Convert.ToString(BranotorSql.ExecuteScalar(cmd));
+			string str = Convert.ToString(TnetSql.ExecuteScalar(cmd));
 
-            List<FE_Consolle_Notifiche> ret =  (List<FE_Consolle_Notifiche>)BranotorByteArray.StringToObject(typeof(List<FE_Consolle_Notifiche>), str);
+            List<FE_Consolle_Notifiche> ret =  (List<FE_Consolle_Notifiche>)TnetByteArray.StringToObject(typeof(List<FE_Consolle_Notifiche>), str);
             // FOR XML RAW with ELEMENTS leaves out NULL columns, so those properties stay null
             // after deserialising. Every row is marked as not new, so Save on it runs an UPDATE.
             ret.ForEach(delegate(FE_Consolle_Notifiche a) { a.IsNew = false; });
@@ -201,9 +199,9 @@ namespace Lanveren.Model.DB
             // runs through ExecuteScalarNoTimeout.
             cmd.CommandText = "SELECT '<ArrayOfFE_Consolle_Notifiche>' + ISNULL((" + cmd.CommandText + " FOR XML RAW ('FE_Consolle_Notifiche'), ELEMENTS), '') + '</ArrayOfFE_Consolle_Notifiche>' array";
 
-            string str = Convert.ToString(BranotorSql.ExecuteScalarNoTimeout(cmd));
+            string str = Convert.ToString(TnetSql.ExecuteScalarNoTimeout(cmd));
 
-            List<FE_Consolle_Notifiche> ret = (List<FE_Consolle_Notifiche>)BranotorByteArray.StringToObject(typeof(List<FE_Consolle_Notifiche>), str);
+            List<FE_Consolle_Notifiche> ret = (List<FE_Consolle_Notifiche>)TnetByteArray.StringToObject(typeof(List<FE_Consolle_Notifiche>), str);
             ret.ForEach(delegate(FE_Consolle_Notifiche a) { a.IsNew = false; });
 
             return ret;
@@ -302,12 +300,12 @@ namespace Lanveren.Model.DB
 
         public static DataTable GetAllDatatable()
         {
-            return BranotorSql.ExecuteReader ("SELECT * FROM FE_Consolle_Notifiche"); 
+            return TnetSql.ExecuteReader ("SELECT * FROM FE_Consolle_Notifiche"); 
         }
         
         public static DataTable GetAllDatatable_Ord(string ColsOrder)
         {
-            return BranotorSql.ExecuteReader ("SELECT * FROM FE_Consolle_Notifiche ORDER BY " + ComponiOrdinamento(ColsOrder) + " "); 
+            return TnetSql.ExecuteReader ("SELECT * FROM FE_Consolle_Notifiche ORDER BY " + ComponiOrdinamento(ColsOrder) + " "); 
         }
         #endregion
         #endregion
@@ -322,7 +320,7 @@ namespace Lanveren.Model.DB
 		public static FE_Consolle_Notifiche_Collection GetByDataReader(SqlCommand cmd)
 		{
 		    FE_Consolle_Notifiche_Collection ret = new FE_Consolle_Notifiche_Collection();
-		    SqlConnection conn = new SqlConnection (BranotorSql.ConnectionString);
+		    SqlConnection conn = new SqlConnection (TnetSql.ConnectionString);
 		    SqlDataReader rd = null;
             
             cmd.Connection = conn;
@@ -633,7 +631,7 @@ namespace Lanveren.Model.DB
 		/// </summary>
 		public int Insert()
 		{
-			return Convert.ToInt32(BranotorSql.ExecuteScalar (GetInsertCommand()).ToString()); 
+			return Convert.ToInt32(TnetSql.ExecuteScalar (GetInsertCommand()).ToString()); 
 		}
 		
 		public SqlCommand GetUpdateCommand()
@@ -647,7 +645,7 @@ namespace Lanveren.Model.DB
 		
 		public int Update()
 		{
-			return BranotorSql.ExecuteNonQuery(GetUpdateCommand ()); 
+			return TnetSql.ExecuteNonQuery(GetUpdateCommand ()); 
 		}
 		
 		/// <summary>
@@ -677,7 +675,7 @@ namespace Lanveren.Model.DB
 		
 		public int Delete()
 		{
-			return BranotorSql.ExecuteNonQuery(GetDeleteCommand ()); 
+			return TnetSql.ExecuteNonQuery(GetDeleteCommand ()); 
 		}
 		
 		/// <summary>
@@ -745,7 +743,7 @@ namespace Lanveren.Model.DB
 
             cmd.Parameters.Add("@ID_Record", System.Data.SqlDbType.Int).Value = ID_Record;
 
-            BranotorSql.ExecuteNonQuery(cmd);
+            TnetSql.ExecuteNonQuery(cmd);
         }
 
         /// <summary>
@@ -804,8 +802,8 @@ namespace Lanveren.Model.DB
                     this.FileXML64 = res;
                 }
 
-                BranotorSqlCommandCollection cmdColl;
-                cmdColl = new BranotorSqlCommandCollection();
+                TnetSqlCommandCollection cmdColl;
+                cmdColl = new TnetSqlCommandCollection();
                 // Both inserts go in one transaction, so the consolle row is never saved without
                 // the notice. Any exception is returned in Err and gives false.
                 cmdColl.AddCommand(this.GetInsertCommand1());
@@ -813,7 +811,7 @@ namespace Lanveren.Model.DB
                 
                 if (bAggiornaConsolle == true) cmdColl.AddCommand(_fe_consolle.GetInsertCommand());
 
-                BranotorSql.ExecuteTransaction(cmdColl);
+                TnetSql.ExecuteTransaction(cmdColl);
            
                 return true;
             }
@@ -927,7 +925,7 @@ namespace Lanveren.Model.DB
           {
               // MAX over an empty table is NULL. Its string is empty, TryParse fails, and 0 is
               // returned.
-              DataTable _dt=BranotorSql.ExecuteReader("SELECT max(Id_Notifica) AS massimo FROM  [FE_Consolle_Notifiche] ");
+              DataTable _dt=TnetSql.ExecuteReader("SELECT max(Id_Notifica) AS massimo FROM  [FE_Consolle_Notifiche] ");
               int massimo=0;
               if (_dt!=null && _dt.Rows.Count > 0) int.TryParse(_dt.Rows[0]["massimo"].ToString() , out massimo);
               return massimo;
@@ -946,7 +944,7 @@ namespace Lanveren.Model.DB
               cmd.Parameters.Add("@idRecordNew", System.Data.SqlDbType.Int).Value = idRecordNew;
               cmd.Parameters.Add("@idRecordOld", System.Data.SqlDbType.Int).Value = idRecordOld;
 
-              BranotorSql.ExecuteNonQuery(cmd);
+              TnetSql.ExecuteNonQuery(cmd);
           }
 
           public static System.Data.DataTable GetNotificheByIdRecord(Object par_ID_Record,Boolean bViewObsolete)
@@ -959,7 +957,7 @@ namespace Lanveren.Model.DB
               SqlCommand cmd = new SqlCommand() { CommandText = sSql };
               cmd.Parameters.Add("@idRecord", System.Data.SqlDbType.Int).Value = par_ID_Record;
 
-              return BranotorSql.ExecuteReader(cmd);
+              return TnetSql.ExecuteReader(cmd);
 
           }
 
@@ -1000,7 +998,7 @@ namespace Lanveren.Model.DB
               cmd.Parameters.Add(param);
 
 
-              System.Data.DataTable dt = BranotorSql.ExecuteReader(cmd);
+              System.Data.DataTable dt = TnetSql.ExecuteReader(cmd);
 
               if (dt != null && dt.Rows.Count > 0)
               { 
@@ -1055,7 +1053,7 @@ namespace Lanveren.Model.DB
               cmd.Parameters.Add(param);
 
 
-              System.Data.DataTable dt = BranotorSql.ExecuteReader(cmd);
+              System.Data.DataTable dt = TnetSql.ExecuteReader(cmd);
               // An empty result gives null, not an empty table.
               if (dt != null && dt.Rows.Count > 0)
               {

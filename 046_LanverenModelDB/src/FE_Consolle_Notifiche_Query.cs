@@ -1,5 +1,5 @@
 using System;
-using Lanveren.Utility;
+using Lanveren.BusinessObject.Utilities.Utility;
 using System.Data;
 
 using System.Data.SqlClient;

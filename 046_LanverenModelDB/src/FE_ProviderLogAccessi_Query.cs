@@ -1,10 +1,8 @@
 using System;
 using System.Data.SqlClient;
 using System.Data;
-using TNS.LoggerErrore;
-using TNS.FatturaElettronica;
 
-using Lanveren.BusinessFile;
+using Lanveren.BusinessObject.GestoreFramework;
 
 
 

@@ -3,9 +3,7 @@ using System.Data;
 using System.Data.SqlClient;
 using System.Collections.Generic;
 using System.Text.RegularExpressions;
-using Lanveren.Model.DBBase;
-using Lanveren.Model.Helper;
-using Lanveren.Model.Validation;
+using Lanveren.BusinessObject.Utilities.Utility;
 
 namespace Lanveren.Model.DB
 {

@@ -1,9 +1,7 @@
 using System.Data.SqlClient;
 using System.Data;
-using TNS.LoggerErrore;
-using TNS.FatturaElettronica;
 
-using Lanveren.BusinessFile;
+using Lanveren.BusinessObject.GestoreFramework;
 
 
 

@@ -1,7 +1,5 @@
 using System.Data.SqlClient;
-using Lanveren.Model.DBBase;
-using Lanveren.Model.Helper;
-using Lanveren.Model.Validation;
+using Lanveren.BusinessObject.Utilities.Utility;
 
 namespace Lanveren.Model.DB
 {

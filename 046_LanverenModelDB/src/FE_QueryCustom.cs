@@ -4,8 +4,7 @@ using System.Data.SqlClient;
 
 using Lanveren.Model;
 using Lanveren.Model.DB;
-using Lanveren.BusinessFile;
-using BNHH.Utility;
+using Lanveren.BusinessObject.GestoreFramework;
 using System.Xml.Serialization;
 
 namespace Lanveren.Model.DB

@@ -4,7 +4,7 @@ using System.Data.SqlClient;
 using System.Xml.Serialization;
 using System.Xml.Schema;
 using System.Collections.Generic;
-using Lanveren.BusinessFile.Utility;
+using Lanveren.BusinessObject.Utilities.Utility;
 
 namespace Lanveren.Model.DB
 {

@@ -2,8 +2,7 @@ using System;
 using System.Data;
 using System.Data.SqlClient;
 using System.Collections.Generic;
-using Lanveren.BusinessFile.Core.Data;
-using Lanveren.BusinessFile.Core;
+using Lanveren.BusinessObject.GestoreFramework;
 
 namespace Lanveren.Model.DB
 {

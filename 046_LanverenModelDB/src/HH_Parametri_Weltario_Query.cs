@@ -1,7 +1,6 @@
 using System.Data;
 using System.Data.SqlClient;
-using Lanveren.BusinessFile.Core.Data;
-using Lanveren.BusinessFile.Core;
+using Lanveren.BusinessObject.GestoreFramework;
 
 namespace Lanveren.Model.DB
 {

@@ -1,6 +1,6 @@
 using System.Data.SqlClient;
 
-using Lanveren.BusinessFile.Core;
+using Lanveren.BusinessObject.GestoreFramework;
 
 namespace Lanveren.Model.DB
 {

@@ -1,6 +1,6 @@
 using System.Data.SqlClient;
 using System.Data.OleDb;
-using Lanveren.Model.UTILITY;
+using Lanveren.BusinessObject.Utilities.Utility;
 
 namespace Lanveren.Model.DB
 {

@@ -2,9 +2,8 @@ using System;
 using System.Collections.Generic;
 using System.Data;
 using System.Data.SqlClient;
-using BNHHNTSP;
 using System.Xml.Serialization;
-using BusinessFile.Utility;
+using Lanveren.BusinessObject.Utilities.Utility;
 
 namespace Lanveren.Model.DB
 {

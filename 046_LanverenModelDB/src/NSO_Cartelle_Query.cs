@@ -1,8 +1,7 @@
 using System.Data;
 using System.Data.SqlClient;
-using BNHHNTSP;
 using System.Xml.Serialization;
-using BusinessFile.Utility;
+using Lanveren.BusinessObject.Utilities.Utility;
 
 namespace Lanveren.Model.DB
 {

@@ -2,8 +2,7 @@ using System;
 using System.Data;
 using System.Data.SqlClient;
 using System.Data.OleDb;
-using Lanveren.DTO;
-using Lanveren.Utility;
+using Lanveren.BusinessObject.Utilities.Utility;
 using System.Collections.Generic;
 using System.Text.RegularExpressions;
 
@@ -232,9 +231,9 @@ namespace Lanveren.Model.DB {
             // call failing. The caller's SELECT must not already end in FOR XML or ORDER BY
             // without TOP, because it is placed inside a subquery.
             cmd.CommandText = "SELECT '<ArrayOfNSO_Mail>' + ISNULL((" + cmd.CommandText + " FOR XML RAW ('NSO_Mail'), ELEMENTS), '') + '</ArrayOfNSO_Mail>' array";
-            string xml = System.Convert.ToString(Lanveren.Utility.TnetSql.ExecuteScalar(cmd));
+            string xml = System.Convert.ToString(TnetSql.ExecuteScalar(cmd));
 
-            List<NSO_Mail> list = (List<NSO_Mail>)Lanveren.Utility.TnetByteArray.StringToObject(typeof(List<NSO_Mail>), xml);
+            List<NSO_Mail> list = (List<NSO_Mail>)TnetByteArray.StringToObject(typeof(List<NSO_Mail>), xml);
             // Rows built by deserialization run through the constructor, so IsNew would stay true.
             // It is reset so that Save on a loaded record issues an UPDATE and not an INSERT.
             list.ForEach(item => item.IsNew = false);
@@ -257,9 +256,9 @@ namespace Lanveren.Model.DB {
         {
             // Same XML wrapping as GetBySerialization. Only the execution call differs.
             cmd.CommandText = "SELECT '<ArrayOfNSO_Mail>' + ISNULL((" + cmd.CommandText + " FOR XML RAW ('NSO_Mail'), ELEMENTS), '') + '</ArrayOfNSO_Mail>' array";
-            string xml = System.Convert.ToString(Lanveren.Utility.TnetSql.ExecuteScalarNoTimeout(cmd));
+            string xml = System.Convert.ToString(TnetSql.ExecuteScalarNoTimeout(cmd));
 
-            List<NSO_Mail> list = (List<NSO_Mail>)Lanveren.Utility.TnetByteArray.StringToObject(typeof(List<NSO_Mail>), xml);
+            List<NSO_Mail> list = (List<NSO_Mail>)TnetByteArray.StringToObject(typeof(List<NSO_Mail>), xml);
             
             // Reset for the same reason as in GetBySerialization: loaded rows must save as
             // updates.
@@ -344,12 +343,12 @@ namespace Lanveren.Model.DB {
 
         public static DataTable GetAllDatatable()
         {
-            return Lanveren.Utility.TnetSql.ExecuteReader("SELECT * FROM NSO_Mail");
+            return TnetSql.ExecuteReader("SELECT * FROM NSO_Mail");
         }
 
         public static DataTable GetAllDatatable_Ord(string ColsOrder)
         {
-            return Lanveren.Utility.TnetSql.ExecuteReader("SELECT * FROM NSO_Mail ORDER BY " + VerificaOrdinamento(ColsOrder) + " ");
+            return TnetSql.ExecuteReader("SELECT * FROM NSO_Mail ORDER BY " + VerificaOrdinamento(ColsOrder) + " ");
         }
 
         /// <summary>
@@ -373,7 +372,7 @@ namespace Lanveren.Model.DB {
         {
             NSO_Mail_Collection collection = new NSO_Mail_Collection();
 
-            SqlConnection conn = new SqlConnection(Lanveren.Utility.TnetSql.ConnectionString);
+            SqlConnection conn = new SqlConnection(TnetSql.ConnectionString);
             SqlDataReader rd = null;
             
             cmd.Connection = conn;
@@ -716,7 +715,7 @@ namespace Lanveren.Model.DB {
 
             // Computes the next key as highest + 1, with 1 for an empty table: rows 1, 2 and 5
             // give 6. Two callers running at the same time can get the same value.
-            System.Data.DataTable dt = Lanveren.Utility.TnetSql.ExecuteReader("SELECT isnull (max(idNsoMail),0)+1 AS massimo FROM [NSO_Mail] ");
+            System.Data.DataTable dt = TnetSql.ExecuteReader("SELECT isnull (max(idNsoMail),0)+1 AS massimo FROM [NSO_Mail] ");
             int max = 0;
             if (dt != null)
             {

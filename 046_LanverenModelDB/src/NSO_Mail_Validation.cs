@@ -1,6 +1,5 @@
 using System.Data.SqlClient;
-using BNHHNTSP;
-using BusinessFile.Utility;
+using Lanveren.BusinessObject.Utilities.Utility;
 
 namespace Lanveren.Model.DB
 {

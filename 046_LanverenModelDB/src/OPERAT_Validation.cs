@@ -1,6 +1,6 @@
 using System.Data.SqlClient;
 
-using Lanveren.BusinessFile.Utility;
+using Lanveren.BusinessObject.Utilities.Utility;
 
 namespace Lanveren.Model.DB
 {

@@ -3,7 +3,6 @@ using System.Data;
 using System.Collections.Generic;
 using System.Data.SqlClient;
 using System.Text.RegularExpressions;
-using TnetQuery;
 using Lanveren.BusinessObject.Utilities.Utility;
 
 namespace Lanveren.Model.DB

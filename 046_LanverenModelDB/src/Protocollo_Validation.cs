@@ -1,6 +1,5 @@
 using System.Data.SqlClient;
-using Lanveren.BusinessFile.Utilityes;
-using Lanveren.BusinessFile.UtilityCrypt;
+using Lanveren.BusinessObject.Utilities.Utility;
 
 namespace Lanveren.Model.DB
 {

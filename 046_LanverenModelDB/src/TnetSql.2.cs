@@ -2,12 +2,8 @@ using System;
 using System.Data;
 using System.Data.SqlClient;
 using System.Text.RegularExpressions;
-using BnhhntspExec;
 using Lanveren.BusinessObject.Utilities;
 using Lanveren.BusinessObject.Utilities.Utility;
-using Lanveren.BusinessObject.Utilities.Enums;
-using Lanveren.BusinessObject.Utilities.Classes;
-using Lanveren.BusinessObject.Utilities.Wrappers;
 using Lanveren.Model.DB;
 
 public static class TnetSql

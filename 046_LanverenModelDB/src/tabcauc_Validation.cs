@@ -1,4 +1,4 @@
-using Lanveren.BusinessFile.Tool;
+using Lanveren.BusinessObject.GestoreFramework;
 
 namespace Lanveren.Model.DB
 {

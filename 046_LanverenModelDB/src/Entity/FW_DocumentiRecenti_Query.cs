@@ -1,8 +1,5 @@
 using System;
 using System.Data;
-using BNHHNTSP;
-using BNHHNTSP.Common;
-using BNHHNTSP.Framework.DataSource;
 using Lanveren.Model.DB;
 using Lanveren.Model.DB.Entity;
 

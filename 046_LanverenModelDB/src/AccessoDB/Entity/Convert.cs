@@ -1,7 +1,6 @@
 using System.Data.SqlClient;
 using Lanveren.Model.DB;
-using Lanveren.BusinessFile.UtilityCrypt;
-using Lanveren.BusinessFile.Utility;
+using Lanveren.BusinessObject.Utilities.Utility;
 
 namespace AccessoDB.Entity
 {

@@ -2,7 +2,6 @@ using System;
 using System.Data.SqlClient;
 using System.IO;
 using AccessoDB;
-using MIDENIA;
 using System.Data;
 
 
