@@ -1,0 +1,36 @@
+using System;
+using System.Collections.Generic;
+using System.Data;
+using System.Data.SqlClient;
+
+namespace Lanveren.Model.DB
+{
+	/// <summary>
+	/// A row of the AS_ZalveNix_TipiDocumento table.
+	/// </summary>
+	public partial class AS_ZalveNix_TipiDocumento : EntityTabella<AS_ZalveNix_TipiDocumento, AS_ZalveNix_TipiDocumento_Collection>
+	{
+		protected override string NomeTabella { get { return "AS_ZalveNix_TipiDocumento"; } }
+		protected override string[] ChiaviPrimarie { get { return new string[] {  }; } }
+
+		public short? Codice { get; set; }
+		public string Descrizione { get; set; }
+		public string ValoreTagXml { get; set; }
+
+		public struct Columns
+		{
+			public const string Codice = "Codice";
+			public const string Descrizione = "Descrizione";
+			public const string ValoreTagXml = "ValoreTagXml";
+		}
+	}
+
+	[Serializable]
+	public class AS_ZalveNix_TipiDocumento_Collection : EntityTabella_Collection<AS_ZalveNix_TipiDocumento>
+	{
+	}
+
+	public class AS_ZalveNix_TipiDocumento_Query : EntityTabella_Query<AS_ZalveNix_TipiDocumento, AS_ZalveNix_TipiDocumento_Collection>
+	{
+	}
+}

@@ -1,0 +1,54 @@
+using System;
+using System.Collections.Generic;
+using System.Data;
+using System.Data.SqlClient;
+
+namespace Lanveren.Model.DB
+{
+	/// <summary>
+	/// A row of the Acquisizione_ValoriCorrenti table.
+	/// </summary>
+	public partial class Acquisizione_ValoriCorrenti : EntityTabella<Acquisizione_ValoriCorrenti, Acquisizione_ValoriCorrenti_Collection>
+	{
+		protected override string NomeTabella { get { return "Acquisizione_ValoriCorrenti"; } }
+		protected override string[] ChiaviPrimarie { get { return new string[] {  }; } }
+
+		public short? Alimentazione { get; set; }
+		public short? CodiceProfilo { get; set; }
+		public int? Contrasto { get; set; }
+		public string Deskew { get; set; }
+		public string Duplex { get; set; }
+		public string EliminaPagineBianche { get; set; }
+		public string FormatoPagina { get; set; }
+		public int? Luminosita { get; set; }
+		public short? Risoluzione { get; set; }
+		public short? TipoAcquisizione { get; set; }
+		public short? TipoImmagine { get; set; }
+		public string Utente { get; set; }
+
+		public struct Columns
+		{
+			public const string Alimentazione = "Alimentazione";
+			public const string CodiceProfilo = "CodiceProfilo";
+			public const string Contrasto = "Contrasto";
+			public const string Deskew = "Deskew";
+			public const string Duplex = "Duplex";
+			public const string EliminaPagineBianche = "EliminaPagineBianche";
+			public const string FormatoPagina = "FormatoPagina";
+			public const string Luminosita = "Luminosita";
+			public const string Risoluzione = "Risoluzione";
+			public const string TipoAcquisizione = "TipoAcquisizione";
+			public const string TipoImmagine = "TipoImmagine";
+			public const string Utente = "Utente";
+		}
+	}
+
+	[Serializable]
+	public class Acquisizione_ValoriCorrenti_Collection : EntityTabella_Collection<Acquisizione_ValoriCorrenti>
+	{
+	}
+
+	public class Acquisizione_ValoriCorrenti_Query : EntityTabella_Query<Acquisizione_ValoriCorrenti, Acquisizione_ValoriCorrenti_Collection>
+	{
+	}
+}

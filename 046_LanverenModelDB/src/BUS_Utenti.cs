@@ -1,0 +1,34 @@
+using System;
+using System.Collections.Generic;
+using System.Data;
+using System.Data.SqlClient;
+
+namespace Lanveren.Model.DB
+{
+	/// <summary>
+	/// A row of the BUS_Utenti table.
+	/// </summary>
+	public partial class BUS_Utenti : EntityTabella<BUS_Utenti, BUS_Utenti_Collection>
+	{
+		protected override string NomeTabella { get { return "BUS_Utenti"; } }
+		protected override string[] ChiaviPrimarie { get { return new string[] {  }; } }
+
+		public string UtenteBed { get; set; }
+		public string UtenteBusiness { get; set; }
+
+		public struct Columns
+		{
+			public const string UtenteBed = "UtenteBed";
+			public const string UtenteBusiness = "UtenteBusiness";
+		}
+	}
+
+	[Serializable]
+	public class BUS_Utenti_Collection : EntityTabella_Collection<BUS_Utenti>
+	{
+	}
+
+	public class BUS_Utenti_Query : EntityTabella_Query<BUS_Utenti, BUS_Utenti_Collection>
+	{
+	}
+}

@@ -1,0 +1,48 @@
+using System;
+using System.Collections.Generic;
+using System.Data;
+using System.Data.SqlClient;
+
+namespace Lanveren.Model.DB
+{
+	/// <summary>
+	/// A row of the Barcode_MappaturaCorpo table.
+	/// </summary>
+	public partial class Barcode_MappaturaCorpo : EntityTabella<Barcode_MappaturaCorpo, Barcode_MappaturaCorpo_Collection>
+	{
+		protected override string NomeTabella { get { return "Barcode_MappaturaCorpo"; } }
+		protected override string[] ChiaviPrimarie { get { return new string[] {  }; } }
+
+		public int? CodCampo { get; set; }
+		public int? CodCategoria { get; set; }
+		public int? CodiceTestaMappatura { get; set; }
+		public int? Inizio { get; set; }
+		public int? Lunghezza { get; set; }
+		public string Note { get; set; }
+		public int? Progressivo { get; set; }
+		public string TipoDato { get; set; }
+		public string Valore { get; set; }
+
+		public struct Columns
+		{
+			public const string CodCampo = "CodCampo";
+			public const string CodCategoria = "CodCategoria";
+			public const string CodiceTestaMappatura = "CodiceTestaMappatura";
+			public const string Inizio = "Inizio";
+			public const string Lunghezza = "Lunghezza";
+			public const string Note = "Note";
+			public const string Progressivo = "Progressivo";
+			public const string TipoDato = "TipoDato";
+			public const string Valore = "Valore";
+		}
+	}
+
+	[Serializable]
+	public class Barcode_MappaturaCorpo_Collection : EntityTabella_Collection<Barcode_MappaturaCorpo>
+	{
+	}
+
+	public class Barcode_MappaturaCorpo_Query : EntityTabella_Query<Barcode_MappaturaCorpo, Barcode_MappaturaCorpo_Collection>
+	{
+	}
+}

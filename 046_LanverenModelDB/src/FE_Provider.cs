@@ -1,0 +1,42 @@
+using System;
+using System.Collections.Generic;
+using System.Data;
+using System.Data.SqlClient;
+
+namespace Lanveren.Model.DB
+{
+	/// <summary>
+	/// A row of the FE_Provider table.
+	/// </summary>
+	public partial class FE_Provider : EntityTabella<FE_Provider, FE_Provider_Collection>
+	{
+		protected override string NomeTabella { get { return "FE_Provider"; } }
+		protected override string[] ChiaviPrimarie { get { return new string[] {  }; } }
+
+		public int? Codice { get; set; }
+		public string Descrizione { get; set; }
+		public string classe { get; set; }
+		public string flServizioFirma { get; set; }
+		public string flServizioInvio { get; set; }
+		public string flServizioRicezione { get; set; }
+
+		public struct Columns
+		{
+			public const string Codice = "Codice";
+			public const string Descrizione = "Descrizione";
+			public const string classe = "classe";
+			public const string flServizioFirma = "flServizioFirma";
+			public const string flServizioInvio = "flServizioInvio";
+			public const string flServizioRicezione = "flServizioRicezione";
+		}
+	}
+
+	[Serializable]
+	public class FE_Provider_Collection : EntityTabella_Collection<FE_Provider>
+	{
+	}
+
+	public class FE_Provider_Query : EntityTabella_Query<FE_Provider, FE_Provider_Collection>
+	{
+	}
+}

@@ -1,0 +1,36 @@
+using System;
+using System.Collections.Generic;
+using System.Data;
+using System.Data.SqlClient;
+
+namespace Lanveren.Model.DB
+{
+	/// <summary>
+	/// A row of the WF_Mod_Corpo_Categorie table.
+	/// </summary>
+	public partial class WF_Mod_Corpo_Categorie : EntityTabella<WF_Mod_Corpo_Categorie, WF_Mod_Corpo_Categorie_Collection>
+	{
+		protected override string NomeTabella { get { return "WF_Mod_Corpo_Categorie"; } }
+		protected override string[] ChiaviPrimarie { get { return new string[] {  }; } }
+
+		public int wmg_codiceTp { get; set; }
+		public int wmg_codiceWmc { get; set; }
+		public string wmg_flgObblig { get; set; }
+
+		public struct Columns
+		{
+			public const string wmg_codiceTp = "wmg_codiceTp";
+			public const string wmg_codiceWmc = "wmg_codiceWmc";
+			public const string wmg_flgObblig = "wmg_flgObblig";
+		}
+	}
+
+	[Serializable]
+	public class WF_Mod_Corpo_Categorie_Collection : EntityTabella_Collection<WF_Mod_Corpo_Categorie>
+	{
+	}
+
+	public class WF_Mod_Corpo_Categorie_Query : EntityTabella_Query<WF_Mod_Corpo_Categorie, WF_Mod_Corpo_Categorie_Collection>
+	{
+	}
+}

@@ -1,0 +1,36 @@
+using System;
+using System.Collections.Generic;
+using System.Data;
+using System.Data.SqlClient;
+
+namespace Lanveren.Model.DB
+{
+	/// <summary>
+	/// A row of the WF_Mod_Testa_Categorie table.
+	/// </summary>
+	public partial class WF_Mod_Testa_Categorie : EntityTabella<WF_Mod_Testa_Categorie, WF_Mod_Testa_Categorie_Collection>
+	{
+		protected override string NomeTabella { get { return "WF_Mod_Testa_Categorie"; } }
+		protected override string[] ChiaviPrimarie { get { return new string[] {  }; } }
+
+		public int wmp_CodiceTp { get; set; }
+		public int wmp_CodiceWmt { get; set; }
+		public string wmp_flgObblig { get; set; }
+
+		public struct Columns
+		{
+			public const string wmp_CodiceTp = "wmp_CodiceTp";
+			public const string wmp_CodiceWmt = "wmp_CodiceWmt";
+			public const string wmp_flgObblig = "wmp_flgObblig";
+		}
+	}
+
+	[Serializable]
+	public class WF_Mod_Testa_Categorie_Collection : EntityTabella_Collection<WF_Mod_Testa_Categorie>
+	{
+	}
+
+	public class WF_Mod_Testa_Categorie_Query : EntityTabella_Query<WF_Mod_Testa_Categorie, WF_Mod_Testa_Categorie_Collection>
+	{
+	}
+}
