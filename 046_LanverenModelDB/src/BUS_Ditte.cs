@@ -11,17 +11,37 @@ namespace Lanveren.Model.DB
 	public partial class BUS_Ditte : EntityTabella<BUS_Ditte, BUS_Ditte_Collection>
 	{
 		protected override string NomeTabella { get { return "BUS_Ditte"; } }
-		protected override string[] ChiaviPrimarie { get { return new string[] {  }; } }
+		protected override string[] ChiaviPrimarie { get { return new string[] { "DittaBed", "AziendaBusiness", "DittaBusiness" }; } }
 
-		public string AziendaBusiness { get; set; }
 		public string DittaBed { get; set; }
+		public string AziendaBusiness { get; set; }
 		public string DittaBusiness { get; set; }
 
 		public struct Columns
 		{
-			public const string AziendaBusiness = "AziendaBusiness";
 			public const string DittaBed = "DittaBed";
+			public const string AziendaBusiness = "AziendaBusiness";
 			public const string DittaBusiness = "DittaBusiness";
+		}
+
+		public static BUS_Ditte GetByPk(object par_DittaBed, object par_AziendaBusiness, object par_DittaBusiness)
+		{
+			return GetByChiavi(par_DittaBed, par_AziendaBusiness, par_DittaBusiness);
+		}
+
+		public static BUS_Ditte GetByDittaBed(object par_DittaBed)
+		{
+			return Primo(Seleziona("DittaBed = @DittaBed", "@DittaBed", par_DittaBed));
+		}
+
+		public static BUS_Ditte GetByDittaBusiness(object par_DittaBusiness, object par_AziendaBusiness)
+		{
+			return Primo(Seleziona("DittaBusiness = @DittaBusiness AND AziendaBusiness = @AziendaBusiness", "@DittaBusiness", par_DittaBusiness, "@AziendaBusiness", par_AziendaBusiness));
+		}
+
+		public static BUS_Ditte_Collection GetByPkAziendaBusiness(object par_AziendaBusiness)
+		{
+			return Seleziona("AziendaBusiness = @AziendaBusiness", "@AziendaBusiness", par_AziendaBusiness);
 		}
 	}
 

@@ -11,21 +11,36 @@ namespace Lanveren.Model.DB
 	public partial class DirittiDitta : EntityTabella<DirittiDitta, DirittiDitta_Collection>
 	{
 		protected override string NomeTabella { get { return "DirittiDitta"; } }
-		protected override string[] ChiaviPrimarie { get { return new string[] {  }; } }
+		protected override string[] ChiaviPrimarie { get { return new string[] { "Ditta", "Tipo", "Codice" }; } }
 
-		public int? Codice { get; set; }
 		public string Ditta { get; set; }
+		public string Tipo { get; set; }
+		public int? Codice { get; set; }
 		public string Lettura { get; set; }
 		public string Scrittura { get; set; }
-		public string Tipo { get; set; }
 
 		public struct Columns
 		{
-			public const string Codice = "Codice";
 			public const string Ditta = "Ditta";
+			public const string Tipo = "Tipo";
+			public const string Codice = "Codice";
 			public const string Lettura = "Lettura";
 			public const string Scrittura = "Scrittura";
-			public const string Tipo = "Tipo";
+		}
+
+		public static DirittiDitta GetByPk(object par_Ditta, object par_Tipo, object par_Codice)
+		{
+			return GetByChiavi(par_Ditta, par_Tipo, par_Codice);
+		}
+
+		public static DirittiDitta_Collection GetByTipoCodice(object par_Tipo, object par_Codice)
+		{
+			return Seleziona("Tipo = @Tipo AND Codice = @Codice", "@Tipo", par_Tipo, "@Codice", par_Codice);
+		}
+
+		public static DirittiDitta_Collection GetByTipoDitta(object par_Tipo, object par_Ditta)
+		{
+			return Seleziona("Tipo = @Tipo AND Ditta = @Ditta", "@Tipo", par_Tipo, "@Ditta", par_Ditta);
 		}
 	}
 

@@ -33,6 +33,7 @@ namespace Lanveren.Model.DB
 		}
 
 		private static T _modello;
+		private static PropertyInfo[] _proprieta;
 		private static PropertyInfo[] _colonne;
 
 		protected static T Modello
@@ -45,16 +46,28 @@ namespace Lanveren.Model.DB
 			get { return Modello.NomeTabella; }
 		}
 
+		/// <summary>Properties filled from a row read (table columns and values a query adds).</summary>
+		internal static PropertyInfo[] Proprieta
+		{
+			get
+			{
+				if (_proprieta == null)
+				{
+					_proprieta = typeof(T).GetProperties(BindingFlags.Public | BindingFlags.Instance | BindingFlags.DeclaredOnly)
+						.Where(p => p.CanRead && p.CanWrite && p.GetIndexParameters().Length == 0 && TipoSql(p.PropertyType).HasValue)
+						.ToArray();
+				}
+				return _proprieta;
+			}
+		}
+
+		/// <summary>Properties that are columns of the table.</summary>
 		internal static PropertyInfo[] Colonne
 		{
 			get
 			{
 				if (_colonne == null)
-				{
-					_colonne = typeof(T).GetProperties(BindingFlags.Public | BindingFlags.Instance | BindingFlags.DeclaredOnly)
-						.Where(p => p.CanRead && p.CanWrite && p.GetIndexParameters().Length == 0 && TipoSql(p.PropertyType).HasValue)
-						.ToArray();
-				}
+					_colonne = Proprieta.Where(p => !p.IsDefined(typeof(NonColonnaAttribute), false)).ToArray();
 				return _colonne;
 			}
 		}
@@ -76,21 +89,33 @@ namespace Lanveren.Model.DB
 			return null;
 		}
 
-		private static T GetByReaderRow(SqlDataReader rd)
+		private static T GetByReaderRow(Func<string, bool> ha, Func<string, object> val)
 		{
 			T obj = new T();
-			foreach (PropertyInfo p in Colonne)
+			foreach (PropertyInfo p in Proprieta)
 			{
-				if (!SqlDataReaderHasColumn(rd, p.Name) || rd[p.Name] == DBNull.Value)
+				if (!ha(p.Name) || val(p.Name) == DBNull.Value)
 					continue;
 				Type t = Nullable.GetUnderlyingType(p.PropertyType) ?? p.PropertyType;
-				object v = rd[p.Name];
+				object v = val(p.Name);
 				if (t == typeof(Guid)) v = v is Guid ? v : new Guid(v.ToString());
+				else if (t == typeof(bool) && v is string) v = ((string)v).Trim().ToUpper() == "S" || ((string)v).Trim() == "1" || ((string)v).Trim().ToUpper() == "TRUE";
 				else if (t != typeof(byte[])) v = System.Convert.ChangeType(v, t);
 				p.SetValue(obj, v, null);
 			}
 			obj.IsNew = false;
 			return obj;
+		}
+
+		/// <summary>Rows of a table already read (for instance from the business database).</summary>
+		public static C GetByDataTable(DataTable dt)
+		{
+			C coll = new C();
+			if (dt == null)
+				return coll;
+			foreach (DataRow r in dt.Rows)
+				coll.Add(GetByReaderRow(c => r.Table.Columns.Contains(c), c => r[c]));
+			return coll;
 		}
 
 		public static C GetByDataReader(SqlCommand cmd)
@@ -114,7 +139,7 @@ namespace Lanveren.Model.DB
 						if (tot != null && SqlDataReaderHasColumn(rd, "totaleRigheQuery"))
 							tot.SetValue(recordCollection, System.Convert.ToInt32(rd["totaleRigheQuery"]), null);
 					}
-					recordCollection.Add(GetByReaderRow(rd));
+					recordCollection.Add(GetByReaderRow(c => SqlDataReaderHasColumn(rd, c), c => rd[c]));
 				}
 			}
 			catch (Exception exc)
@@ -138,6 +163,67 @@ namespace Lanveren.Model.DB
 		public static DataTable GetAllDatatable()
 		{
 			return TnetSql.ExecuteReader("SELECT * FROM " + Tabella);
+		}
+
+		public static C GetAllCollection_Ord(string ColsOrder)
+		{
+			ControllaOrdinamento(ColsOrder);
+			return GetByDataReader(new SqlCommand("SELECT * FROM " + Tabella + " ORDER BY " + ColsOrder));
+		}
+
+		protected static void ControllaOrdinamento(string ColsOrder)
+		{
+			// Only names, commas, dots, brackets and ASC/DESC pass before the text joins ORDER BY.
+			if (ColsOrder != null && !System.Text.RegularExpressions.Regex.IsMatch(ColsOrder, @"^[A-Za-z0-9_\s,\.\[\]]*$"))
+				throw new ArgumentException("Ordinamento non valido", "ColsOrder");
+		}
+
+		/// <summary>Command with the text given and its parameters as pairs name, value.</summary>
+		protected static SqlCommand Comando(string sql, params object[] nomiValori)
+		{
+			SqlCommand cmd = new SqlCommand(sql);
+			for (int i = 0; i + 1 < nomiValori.Length; i += 2)
+				cmd.Parameters.AddWithValue((string)nomiValori[i], nomiValori[i + 1] ?? DBNull.Value);
+			return cmd;
+		}
+
+		/// <summary>Rows of the table matching the WHERE text, parameters as pairs name, value.</summary>
+		protected static C Seleziona(string where, params object[] nomiValori)
+		{
+			return GetByDataReader(Comando("SELECT * FROM " + Tabella + (string.IsNullOrEmpty(where) ? "" : " WHERE " + where), nomiValori));
+		}
+
+		protected static T Primo(C coll)
+		{
+			return coll != null && coll.Count > 0 ? coll[0] : null;
+		}
+
+		protected static DataTable Leggi(string sql, params object[] nomiValori)
+		{
+			return TnetSql.ExecuteReader(Comando(sql, nomiValori));
+		}
+
+		/// <summary>Query on a business (ERP) database known by its id.</summary>
+		protected static DataTable LeggiBus(string idDb, string sql, params object[] nomiValori)
+		{
+			return TnetSql.ExecuteReaderBus(Comando(sql, nomiValori), idDb);
+		}
+
+		protected static object Scalare(string sql, params object[] nomiValori)
+		{
+			return TnetSql.ExecuteScalar(Comando(sql, nomiValori));
+		}
+
+		protected static int Esegui(string sql, params object[] nomiValori)
+		{
+			return TnetSql.ExecuteNonQuery(Comando(sql, nomiValori));
+		}
+
+		/// <summary>Highest value of an integer column (0 on an empty table), optionally filtered.</summary>
+		protected static int Massimo(string colonna, string where = null, params object[] nomiValori)
+		{
+			object o = Scalare("SELECT MAX(" + colonna + ") FROM " + Tabella + (string.IsNullOrEmpty(where) ? "" : " WHERE " + where), nomiValori);
+			return o == null || o == DBNull.Value ? 0 : System.Convert.ToInt32(o);
 		}
 
 		/// <summary>Rows whose columns equal the values given (pairs column, value).</summary>
@@ -266,6 +352,12 @@ namespace Lanveren.Model.DB
 		{
 			return IsNew ? GetInsertCommand() : GetUpdateCommand();
 		}
+	}
+
+	/// <summary>Marks a property read from a query that is not a column of the entity's table.</summary>
+	[AttributeUsage(AttributeTargets.Property)]
+	public class NonColonnaAttribute : Attribute
+	{
 	}
 
 	/// <summary>

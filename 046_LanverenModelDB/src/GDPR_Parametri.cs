@@ -11,11 +11,11 @@ namespace Lanveren.Model.DB
 	public partial class GDPR_Parametri : EntityTabella<GDPR_Parametri, GDPR_Parametri_Collection>
 	{
 		protected override string NomeTabella { get { return "GDPR_Parametri"; } }
-		protected override string[] ChiaviPrimarie { get { return new string[] {  }; } }
+		protected override string[] ChiaviPrimarie { get { return new string[] { "ID" }; } }
 
+		public int? ID { get; set; }
 		public int? GiorniMaxNoLogin { get; set; }
 		public int? GiorniScadenzaPassword { get; set; }
-		public int? ID { get; set; }
 		public int? LunghezzaMinimaPassword { get; set; }
 		public string ModuloGDPR { get; set; }
 		public int? NumeroPasswordUsate { get; set; }
@@ -26,9 +26,9 @@ namespace Lanveren.Model.DB
 
 		public struct Columns
 		{
+			public const string ID = "ID";
 			public const string GiorniMaxNoLogin = "GiorniMaxNoLogin";
 			public const string GiorniScadenzaPassword = "GiorniScadenzaPassword";
-			public const string ID = "ID";
 			public const string LunghezzaMinimaPassword = "LunghezzaMinimaPassword";
 			public const string ModuloGDPR = "ModuloGDPR";
 			public const string NumeroPasswordUsate = "NumeroPasswordUsate";
@@ -36,6 +36,21 @@ namespace Lanveren.Model.DB
 			public const string PathCestinoCondiviso = "PathCestinoCondiviso";
 			public const string SchedulazioniCriptate = "SchedulazioniCriptate";
 			public const string TipologiaLogAccessi = "TipologiaLogAccessi";
+		}
+
+		public static GDPR_Parametri GetByPk(object par_ID)
+		{
+			return GetByChiavi(par_ID);
+		}
+
+		public static GDPR_Parametri GetFirst()
+		{
+			return Primo(Seleziona("1 = 1 ORDER BY ID"));
+		}
+
+		public static int GetMax()
+		{
+			return Massimo("ID");
 		}
 	}
 

@@ -11,11 +11,11 @@ namespace Lanveren.Model.DB
 	public partial class GDPR_ParametriCategorie : EntityTabella<GDPR_ParametriCategorie, GDPR_ParametriCategorie_Collection>
 	{
 		protected override string NomeTabella { get { return "GDPR_ParametriCategorie"; } }
-		protected override string[] ChiaviPrimarie { get { return new string[] {  }; } }
+		protected override string[] ChiaviPrimarie { get { return new string[] { "CodiceCategoria", "CodiceGruppo" }; } }
 
 		public int? CodiceCategoria { get; set; }
 		public string CodiceGruppo { get; set; }
-		public string DescrizioneCategoria { get; set; }
+		[NonColonna] public string DescrizioneCategoria { get; set; }
 		public string EventoCancellazione { get; set; }
 		public string EventoExport { get; set; }
 		public string EventoInserimento { get; set; }
@@ -34,6 +34,22 @@ namespace Lanveren.Model.DB
 			public const string EventoModifica = "EventoModifica";
 			public const string EventoStampa = "EventoStampa";
 			public const string EventoVisualizzazione = "EventoVisualizzazione";
+		}
+
+		public static GDPR_ParametriCategorie GetByPk(object par_CodiceCategoria, object par_CodiceGruppo)
+		{
+			return GetByChiavi(par_CodiceCategoria, par_CodiceGruppo);
+		}
+
+		/// <summary>All rows with the description of their category.</summary>
+		public static GDPR_ParametriCategorie_Collection GetAllCollectionDecodifica()
+		{
+			return GetByDataReader(Comando("SELECT p.*, t.Descrizione AS DescrizioneCategoria FROM GDPR_ParametriCategorie p LEFT OUTER JOIN TestataProspettiva t ON t.Codice = p.CodiceCategoria ORDER BY t.Descrizione"));
+		}
+
+		public static GDPR_ParametriCategorie_Collection GetAllByCodiceGruppo(object par_CodiceGruppo)
+		{
+			return GetByDataReader(Comando("SELECT p.*, t.Descrizione AS DescrizioneCategoria FROM GDPR_ParametriCategorie p LEFT OUTER JOIN TestataProspettiva t ON t.Codice = p.CodiceCategoria WHERE p.CodiceGruppo = @CodiceGruppo ORDER BY t.Descrizione", "@CodiceGruppo", par_CodiceGruppo));
 		}
 	}
 

@@ -6,12 +6,12 @@ using System.Data.SqlClient;
 namespace Lanveren.Model.DB
 {
 	/// <summary>
-	/// A row of the KEY_ModuliAcquistati table.
+	/// Purchased modules of the stored licence (read by the licence check).
 	/// </summary>
 	public partial class KEY_ModuliAcquistati : EntityTabella<KEY_ModuliAcquistati, KEY_ModuliAcquistati_Collection>
 	{
 		protected override string NomeTabella { get { return "KEY_ModuliAcquistati"; } }
-		protected override string[] ChiaviPrimarie { get { return new string[] {  }; } }
+		protected override string[] ChiaviPrimarie { get { return new string[] { "Id" }; } }
 
 		public int? Id { get; set; }
 		public string NomeModulo { get; set; }
@@ -22,6 +22,11 @@ namespace Lanveren.Model.DB
 			public const string Id = "Id";
 			public const string NomeModulo = "NomeModulo";
 			public const string UtentiAcquistati = "UtentiAcquistati";
+		}
+
+		public static KEY_ModuliAcquistati GetByPk(object par_Id)
+		{
+			return GetByChiavi(par_Id);
 		}
 	}
 
