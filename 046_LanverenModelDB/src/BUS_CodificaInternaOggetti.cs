@@ -11,19 +11,34 @@ namespace Lanveren.Model.DB
 	public partial class BUS_CodificaInternaOggetti : EntityTabella<BUS_CodificaInternaOggetti, BUS_CodificaInternaOggetti_Collection>
 	{
 		protected override string NomeTabella { get { return "BUS_CodificaInternaOggetti"; } }
-		protected override string[] ChiaviPrimarie { get { return new string[] {  }; } }
+		protected override string[] ChiaviPrimarie { get { return new string[] { "CodOggetto", "TipologiaOggetto" }; } }
 
 		public string CodOggetto { get; set; }
+		public string TipologiaOggetto { get; set; }
 		public string CodificaInterna { get; set; }
 		public string DescrizioneEstesa { get; set; }
-		public string TipologiaOggetto { get; set; }
 
 		public struct Columns
 		{
 			public const string CodOggetto = "CodOggetto";
+			public const string TipologiaOggetto = "TipologiaOggetto";
 			public const string CodificaInterna = "CodificaInterna";
 			public const string DescrizioneEstesa = "DescrizioneEstesa";
-			public const string TipologiaOggetto = "TipologiaOggetto";
+		}
+
+		public static BUS_CodificaInternaOggetti GetByPk(object par_CodOggetto, object par_TipologiaOggetto)
+		{
+			return GetByChiavi(par_CodOggetto, par_TipologiaOggetto);
+		}
+
+		public static BUS_CodificaInternaOggetti_Collection GetByCodOggetto(object par_CodOggetto)
+		{
+			return Seleziona("CodOggetto = @CodOggetto", "@CodOggetto", par_CodOggetto);
+		}
+
+		public static BUS_CodificaInternaOggetti_Collection GetByTipologiaOggetto(object par_TipologiaOggetto)
+		{
+			return Seleziona("TipologiaOggetto = @Tipologia", "@Tipologia", par_TipologiaOggetto);
 		}
 	}
 
