@@ -6,16 +6,18 @@ using System.Data.SqlClient;
 namespace Lanveren.Model.DB
 {
 	/// <summary>
-	/// A row of the ASFD_Parametri table.
+	/// Parameters of substitute storage and digital signature (one row).
 	/// </summary>
 	public partial class ASFD_Parametri : EntityTabella<ASFD_Parametri, ASFD_Parametri_Collection>
 	{
 		protected override string NomeTabella { get { return "ASFD_Parametri"; } }
-		protected override string[] ChiaviPrimarie { get { return new string[] {  }; } }
+		protected override string[] ChiaviPrimarie { get { return new string[] { "id" }; } }
 
+		public int? id { get; set; }
 		public string AmmettiTutteLeEsten { get; set; }
 		public string CodGruppo { get; set; }
 		public string CodGruppoVerificatore { get; set; }
+		public string CodiceControllo { get; set; }
 		public string ControlloValiditaCertificatoFirmaDigitale { get; set; }
 		public string CreazioneXmlPostelInChiusuraLotti { get; set; }
 		public short? NumGGAvviso { get; set; }
@@ -31,7 +33,6 @@ namespace Lanveren.Model.DB
 		public string ServizioArchiviazioneSostitutiva { get; set; }
 		public DateTime? UltimaModificaTipiDocumento { get; set; }
 		public string VerificaCRL { get; set; }
-		public int? id { get; set; }
 		public int? idCatIndicePdD { get; set; }
 		public int? idCatIndicePdV { get; set; }
 		public int? idCatRappContrInteg { get; set; }
@@ -39,9 +40,11 @@ namespace Lanveren.Model.DB
 
 		public struct Columns
 		{
+			public const string id = "id";
 			public const string AmmettiTutteLeEsten = "AmmettiTutteLeEsten";
 			public const string CodGruppo = "CodGruppo";
 			public const string CodGruppoVerificatore = "CodGruppoVerificatore";
+			public const string CodiceControllo = "CodiceControllo";
 			public const string ControlloValiditaCertificatoFirmaDigitale = "ControlloValiditaCertificatoFirmaDigitale";
 			public const string CreazioneXmlPostelInChiusuraLotti = "CreazioneXmlPostelInChiusuraLotti";
 			public const string NumGGAvviso = "NumGGAvviso";
@@ -57,11 +60,53 @@ namespace Lanveren.Model.DB
 			public const string ServizioArchiviazioneSostitutiva = "ServizioArchiviazioneSostitutiva";
 			public const string UltimaModificaTipiDocumento = "UltimaModificaTipiDocumento";
 			public const string VerificaCRL = "VerificaCRL";
-			public const string id = "id";
 			public const string idCatIndicePdD = "idCatIndicePdD";
 			public const string idCatIndicePdV = "idCatIndicePdV";
 			public const string idCatRappContrInteg = "idCatRappContrInteg";
 			public const string idCategorieRicevute = "idCategorieRicevute";
+		}
+
+		public static ASFD_Parametri GetByPk(object par_id)
+		{
+			return GetByChiavi(par_id);
+		}
+
+		private static ASFD_Parametri Riga()
+		{
+			return Primo(Seleziona("1 = 1 ORDER BY id"));
+		}
+
+		public static string GetPathBaseFileFirmati()
+		{
+			ASFD_Parametri p = Riga();
+			return p == null ? "" : p.PathBaseFileFirmati ?? "";
+		}
+
+		public static string GetPathBaseLottiFirmati()
+		{
+			ASFD_Parametri p = Riga();
+			return p == null ? "" : p.PathBaseLottiFirmati ?? "";
+		}
+
+		public static string GetCodiceControllo()
+		{
+			ASFD_Parametri p = Riga();
+			return p == null ? "" : p.CodiceControllo ?? "";
+		}
+
+		public static bool SetCodiceControllo(string codice, out string errore)
+		{
+			errore = "";
+			try
+			{
+				Esegui("UPDATE ASFD_Parametri SET CodiceControllo = @Codice", "@Codice", codice);
+				return true;
+			}
+			catch (Exception ex)
+			{
+				errore = ex.Message;
+				return false;
+			}
 		}
 	}
 

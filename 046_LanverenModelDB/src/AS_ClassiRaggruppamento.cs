@@ -11,7 +11,7 @@ namespace Lanveren.Model.DB
 	public partial class AS_ClassiRaggruppamento : EntityTabella<AS_ClassiRaggruppamento, AS_ClassiRaggruppamento_Collection>
 	{
 		protected override string NomeTabella { get { return "AS_ClassiRaggruppamento"; } }
-		protected override string[] ChiaviPrimarie { get { return new string[] {  }; } }
+		protected override string[] ChiaviPrimarie { get { return new string[] { "Codice" }; } }
 
 		public string Codice { get; set; }
 		public string Descrizione { get; set; }
@@ -20,6 +20,16 @@ namespace Lanveren.Model.DB
 		{
 			public const string Codice = "Codice";
 			public const string Descrizione = "Descrizione";
+		}
+
+		public static AS_ClassiRaggruppamento GetByPk(object par_Codice)
+		{
+			return GetByChiavi(par_Codice);
+		}
+
+		public static AS_ClassiRaggruppamento_Collection GetByDescrizione(object par_Descrizione)
+		{
+			return Seleziona("Descrizione = @Descrizione", "@Descrizione", par_Descrizione);
 		}
 	}
 

@@ -6,13 +6,14 @@ using System.Data.SqlClient;
 namespace Lanveren.Model.DB
 {
 	/// <summary>
-	/// A row of the AS_RicevutePacchetti table.
+	/// Receipt of a storage package of a lot.
 	/// </summary>
 	public partial class AS_RicevutePacchetti : EntityTabella<AS_RicevutePacchetti, AS_RicevutePacchetti_Collection>
 	{
 		protected override string NomeTabella { get { return "AS_RicevutePacchetti"; } }
-		protected override string[] ChiaviPrimarie { get { return new string[] {  }; } }
+		protected override string[] ChiaviPrimarie { get { return new string[] { "Id_Ricevuta" }; } }
 
+		public int? Id_Ricevuta { get; set; }
 		public string ClasseRaggruppamento { get; set; }
 		public string CodiceAnagraficaDittaZalveNix { get; set; }
 		public int? CodiceCategoria { get; set; }
@@ -22,12 +23,12 @@ namespace Lanveren.Model.DB
 		public string Esito { get; set; }
 		public string FileXml { get; set; }
 		public int? IdCampo { get; set; }
-		public int? Id_Ricevuta { get; set; }
 		public int? TipoDocumento { get; set; }
 		public string TipoRicevuta { get; set; }
 
 		public struct Columns
 		{
+			public const string Id_Ricevuta = "Id_Ricevuta";
 			public const string ClasseRaggruppamento = "ClasseRaggruppamento";
 			public const string CodiceAnagraficaDittaZalveNix = "CodiceAnagraficaDittaZalveNix";
 			public const string CodiceCategoria = "CodiceCategoria";
@@ -37,9 +38,23 @@ namespace Lanveren.Model.DB
 			public const string Esito = "Esito";
 			public const string FileXml = "FileXml";
 			public const string IdCampo = "IdCampo";
-			public const string Id_Ricevuta = "Id_Ricevuta";
 			public const string TipoDocumento = "TipoDocumento";
 			public const string TipoRicevuta = "TipoRicevuta";
+		}
+
+		public static AS_RicevutePacchetti GetByPk(object par_Id_Ricevuta)
+		{
+			return GetByChiavi(par_Id_Ricevuta);
+		}
+
+		public static int GetMaxCodice()
+		{
+			return Massimo("Id_Ricevuta");
+		}
+
+		public static AS_RicevutePacchetti_Collection GetByCodicelotto(object par_Codicelotto)
+		{
+			return Seleziona("Codicelotto = @Lotto ORDER BY Id_Ricevuta", "@Lotto", par_Codicelotto);
 		}
 	}
 

@@ -11,7 +11,7 @@ namespace Lanveren.Model.DB
 	public partial class AS_ZalveNix_TipiDocumento : EntityTabella<AS_ZalveNix_TipiDocumento, AS_ZalveNix_TipiDocumento_Collection>
 	{
 		protected override string NomeTabella { get { return "AS_ZalveNix_TipiDocumento"; } }
-		protected override string[] ChiaviPrimarie { get { return new string[] {  }; } }
+		protected override string[] ChiaviPrimarie { get { return new string[] { "Codice" }; } }
 
 		public short? Codice { get; set; }
 		public string Descrizione { get; set; }
@@ -22,6 +22,18 @@ namespace Lanveren.Model.DB
 			public const string Codice = "Codice";
 			public const string Descrizione = "Descrizione";
 			public const string ValoreTagXml = "ValoreTagXml";
+		}
+
+		public static AS_ZalveNix_TipiDocumento GetByPk(object par_Codice)
+		{
+			return GetByChiavi(par_Codice);
+		}
+
+		/// <summary>Document types with documents in the fiscal year's lots of the company and registry entry.</summary>
+		public static AS_ZalveNix_TipiDocumento_Collection GetListaTipiDocZalveNixPerGenerazZalveNixormatica(int annoFiscale, string codiceDitta, string codAnagrafeDittaImprInf)
+		{
+			return Seleziona("Codice IN (SELECT TipoDocumento FROM AS_Lotti_Testata WHERE AnnoImpostaZalveNix = @Anno AND CodiceDitta = @Ditta AND CodiceAnagraficaDittaZalveNix = @Anag) ORDER BY Codice",
+				"@Anno", annoFiscale, "@Ditta", codiceDitta, "@Anag", codAnagrafeDittaImprInf);
 		}
 	}
 

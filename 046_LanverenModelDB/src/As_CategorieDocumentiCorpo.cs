@@ -6,13 +6,15 @@ using System.Data.SqlClient;
 namespace Lanveren.Model.DB
 {
 	/// <summary>
-	/// A row of the As_CategorieDocumentiCorpo table.
+	/// Read-only view: the category fields with the storage metadata they fill.
 	/// </summary>
 	public partial class As_CategorieDocumentiCorpo : EntityTabella<As_CategorieDocumentiCorpo, As_CategorieDocumentiCorpo_Collection>
 	{
 		protected override string NomeTabella { get { return "As_CategorieDocumentiCorpo"; } }
-		protected override string[] ChiaviPrimarie { get { return new string[] {  }; } }
+		protected override string[] ChiaviPrimarie { get { return new string[] { "CodCategoria", "NumCampo" }; } }
 
+		public int? CodCategoria { get; set; }
+		public int? NumCampo { get; set; }
 		public string CampoAggiuntivo { get; set; }
 		public string CampoCategoriaObbligatorio { get; set; }
 		public string CampoControlloProgrLottoPrecedenti { get; set; }
@@ -25,7 +27,6 @@ namespace Lanveren.Model.DB
 		public int? CodCampo { get; set; }
 		public int? CodCampoCategoria { get; set; }
 		public int? CodCampoTipoDocumento { get; set; }
-		public int? CodCategoria { get; set; }
 		public int? CodGruppo { get; set; }
 		public int? CodScheda { get; set; }
 		public int? CodTabella { get; set; }
@@ -40,7 +41,6 @@ namespace Lanveren.Model.DB
 		public string Metadato { get; set; }
 		public string NascondiAdUtente { get; set; }
 		public string Nome { get; set; }
-		public int? NumCampo { get; set; }
 		public string Obbligatorio { get; set; }
 		public int? Posizione { get; set; }
 		public string ProgressivoDataA { get; set; }
@@ -54,6 +54,8 @@ namespace Lanveren.Model.DB
 
 		public struct Columns
 		{
+			public const string CodCategoria = "CodCategoria";
+			public const string NumCampo = "NumCampo";
 			public const string CampoAggiuntivo = "CampoAggiuntivo";
 			public const string CampoCategoriaObbligatorio = "CampoCategoriaObbligatorio";
 			public const string CampoControlloProgrLottoPrecedenti = "CampoControlloProgrLottoPrecedenti";
@@ -66,7 +68,6 @@ namespace Lanveren.Model.DB
 			public const string CodCampo = "CodCampo";
 			public const string CodCampoCategoria = "CodCampoCategoria";
 			public const string CodCampoTipoDocumento = "CodCampoTipoDocumento";
-			public const string CodCategoria = "CodCategoria";
 			public const string CodGruppo = "CodGruppo";
 			public const string CodScheda = "CodScheda";
 			public const string CodTabella = "CodTabella";
@@ -81,7 +82,6 @@ namespace Lanveren.Model.DB
 			public const string Metadato = "Metadato";
 			public const string NascondiAdUtente = "NascondiAdUtente";
 			public const string Nome = "Nome";
-			public const string NumCampo = "NumCampo";
 			public const string Obbligatorio = "Obbligatorio";
 			public const string Posizione = "Posizione";
 			public const string ProgressivoDataA = "ProgressivoDataA";
@@ -92,6 +92,16 @@ namespace Lanveren.Model.DB
 			public const string ValDefault = "ValDefault";
 			public const string Visibile = "Visibile";
 			public const string ammettiSpazio = "ammettiSpazio";
+		}
+
+		public static As_CategorieDocumentiCorpo GetByPk(object par_CodCategoria, object par_NumCampo)
+		{
+			return GetByChiavi(par_CodCategoria, par_NumCampo);
+		}
+
+		public static As_CategorieDocumentiCorpo_Collection GetByCodiceCategoria(object par_CodCategoria, bool bVisualizzaCampoSistema)
+		{
+			return Seleziona("CodCategoria = @Cat" + (bVisualizzaCampoSistema ? "" : " AND ISNULL(CampoDiSistema, 'N') <> 'S'") + " ORDER BY Posizione", "@Cat", par_CodCategoria);
 		}
 	}
 
