@@ -6,22 +6,27 @@ using System.Data.SqlClient;
 namespace Lanveren.Model.DB
 {
 	/// <summary>
-	/// A row of the Acquisizione_PreferenzeUtenti table.
+	/// Last scan profile and device a user chose.
 	/// </summary>
 	public partial class Acquisizione_PreferenzeUtenti : EntityTabella<Acquisizione_PreferenzeUtenti, Acquisizione_PreferenzeUtenti_Collection>
 	{
 		protected override string NomeTabella { get { return "Acquisizione_PreferenzeUtenti"; } }
-		protected override string[] ChiaviPrimarie { get { return new string[] {  }; } }
+		protected override string[] ChiaviPrimarie { get { return new string[] { "Utente" }; } }
 
+		public string Utente { get; set; }
 		public string LastPeriferica { get; set; }
 		public int? LastProfilo { get; set; }
-		public string Utente { get; set; }
 
 		public struct Columns
 		{
+			public const string Utente = "Utente";
 			public const string LastPeriferica = "LastPeriferica";
 			public const string LastProfilo = "LastProfilo";
-			public const string Utente = "Utente";
+		}
+
+		public static Acquisizione_PreferenzeUtenti GetByPk(object par_Utente)
+		{
+			return GetByChiavi(par_Utente);
 		}
 	}
 

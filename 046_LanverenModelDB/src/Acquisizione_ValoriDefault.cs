@@ -6,15 +6,16 @@ using System.Data.SqlClient;
 namespace Lanveren.Model.DB
 {
 	/// <summary>
-	/// A row of the Acquisizione_ValoriDefault table.
+	/// Default scan settings of a profile.
 	/// </summary>
 	public partial class Acquisizione_ValoriDefault : EntityTabella<Acquisizione_ValoriDefault, Acquisizione_ValoriDefault_Collection>
 	{
 		protected override string NomeTabella { get { return "Acquisizione_ValoriDefault"; } }
-		protected override string[] ChiaviPrimarie { get { return new string[] {  }; } }
+		protected override string[] ChiaviPrimarie { get { return new string[] { "CodiceProfilo", "Utente" }; } }
 
-		public short? Alimentazione { get; set; }
 		public short? CodiceProfilo { get; set; }
+		public string Utente { get; set; }
+		public short? Alimentazione { get; set; }
 		public int? Contrasto { get; set; }
 		public string Deskew { get; set; }
 		public string Duplex { get; set; }
@@ -24,12 +25,12 @@ namespace Lanveren.Model.DB
 		public short? Risoluzione { get; set; }
 		public short? TipoAcquisizione { get; set; }
 		public short? TipoImmagine { get; set; }
-		public string Utente { get; set; }
 
 		public struct Columns
 		{
-			public const string Alimentazione = "Alimentazione";
 			public const string CodiceProfilo = "CodiceProfilo";
+			public const string Utente = "Utente";
+			public const string Alimentazione = "Alimentazione";
 			public const string Contrasto = "Contrasto";
 			public const string Deskew = "Deskew";
 			public const string Duplex = "Duplex";
@@ -39,7 +40,11 @@ namespace Lanveren.Model.DB
 			public const string Risoluzione = "Risoluzione";
 			public const string TipoAcquisizione = "TipoAcquisizione";
 			public const string TipoImmagine = "TipoImmagine";
-			public const string Utente = "Utente";
+		}
+
+		public static Acquisizione_ValoriDefault GetByPk(object par_CodiceProfilo, object par_Utente)
+		{
+			return GetByChiavi(par_CodiceProfilo, par_Utente);
 		}
 	}
 

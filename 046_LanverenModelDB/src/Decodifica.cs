@@ -11,7 +11,7 @@ namespace Lanveren.Model.DB
 	public partial class Decodifica : EntityTabella<Decodifica, Decodifica_Collection>
 	{
 		protected override string NomeTabella { get { return "Decodifica"; } }
-		protected override string[] ChiaviPrimarie { get { return new string[] {  }; } }
+		protected override string[] ChiaviPrimarie { get { return new string[] { "Codice" }; } }
 
 		public string Codice { get; set; }
 		public string Descrizione { get; set; }
@@ -20,6 +20,11 @@ namespace Lanveren.Model.DB
 		{
 			public const string Codice = "Codice";
 			public const string Descrizione = "Descrizione";
+		}
+
+		public static Decodifica GetByPk(object par_Codice)
+		{
+			return GetByChiavi(par_Codice);
 		}
 	}
 
