@@ -234,7 +234,7 @@ namespace Lanveren.Model.DB
 			for (int i = 0; i + 1 < colonneValori.Length; i += 2)
 			{
 				string col = (string)colonneValori[i];
-				where.Add(col + " = @" + col);
+				where.Add("[" + col + "] = @" + col);
 				cmd.Parameters.AddWithValue("@" + col, colonneValori[i + 1] ?? DBNull.Value);
 			}
 			cmd.CommandText = "SELECT * FROM " + Tabella + (where.Count > 0 ? " WHERE " + string.Join(" AND ", where) : "");
@@ -278,7 +278,7 @@ namespace Lanveren.Model.DB
 				cols.Add(p.Name);
 				cmd.Parameters.Add(Parametro(p));
 			}
-			cmd.CommandText = "INSERT INTO " + NomeTabella + "(" + string.Join(", ", cols) + ") VALUES (" + string.Join(", ", cols.Select(c => "@" + c)) + ")"
+			cmd.CommandText = "INSERT INTO " + NomeTabella + "(" + string.Join(", ", cols.Select(c => "[" + c + "]")) + ") VALUES (" + string.Join(", ", cols.Select(c => "@" + c)) + ")"
 				+ (ColonnaIdentity != null ? " SELECT @@IDENTITY " : "");
 			return cmd;
 		}
@@ -300,7 +300,7 @@ namespace Lanveren.Model.DB
 			List<string> where = new List<string>();
 			foreach (PropertyInfo p in Colonne.Where(c => IsChiave(c.Name)))
 			{
-				where.Add(p.Name + " = @" + p.Name);
+				where.Add("[" + p.Name + "] = @" + p.Name);
 				if (!cmd.Parameters.Contains("@" + p.Name))
 					cmd.Parameters.Add(Parametro(p));
 			}
@@ -314,7 +314,7 @@ namespace Lanveren.Model.DB
 			foreach (PropertyInfo p in Colonne.Where(c => !IsChiave(c.Name)
 				&& !string.Equals(c.Name, ColonnaIdentity, StringComparison.OrdinalIgnoreCase)))
 			{
-				set.Add(p.Name + " = @" + p.Name);
+				set.Add("[" + p.Name + "] = @" + p.Name);
 				cmd.Parameters.Add(Parametro(p));
 			}
 			cmd.CommandText = "UPDATE " + NomeTabella + " SET " + string.Join(", ", set) + WhereChiavi(cmd);

@@ -6,13 +6,26 @@ using System.Data.SqlClient;
 namespace Lanveren.Model.DB
 {
 	/// <summary>
-	/// A row of the FE_DEC_RegimeFiscale table.
+	/// Decoding of the tax regimes.
 	/// </summary>
 	public partial class FE_DEC_RegimeFiscale : EntityTabella<FE_DEC_RegimeFiscale, FE_DEC_RegimeFiscale_Collection>
 	{
 		protected override string NomeTabella { get { return "FE_DEC_RegimeFiscale"; } }
-		protected override string[] ChiaviPrimarie { get { return new string[] {  }; } }
+		protected override string[] ChiaviPrimarie { get { return new string[] { "Codice" }; } }
 
+		public string Codice { get; set; }
+		public string Descrizione { get; set; }
+
+		public struct Columns
+		{
+			public const string Codice = "Codice";
+			public const string Descrizione = "Descrizione";
+		}
+
+		public static FE_DEC_RegimeFiscale GetByPk(object par_Codice)
+		{
+			return GetByChiavi(par_Codice);
+		}
 	}
 
 	[Serializable]

@@ -6,14 +6,19 @@ using System.Data.SqlClient;
 namespace Lanveren.Model.DB
 {
 	/// <summary>
-	/// A row of the FE_FEPA_Fatture table.
+	/// A received electronic invoice.
 	/// </summary>
 	public partial class FE_FEPA_Fatture : EntityTabella<FE_FEPA_Fatture, FE_FEPA_Fatture_Collection>
 	{
 		protected override string NomeTabella { get { return "FE_FEPA_Fatture"; } }
-		protected override string[] ChiaviPrimarie { get { return new string[] {  }; } }
+		protected override string[] ChiaviPrimarie { get { return new string[] { "dittabf", "ie_nome_fattura" }; } }
 
+		public const string odittabf = "dittabf";
+		public const string oie_dataScarico = "ie_dataScarico";
+		public const string oie_id_provider = "ie_id_provider";
+		public const string oie_nome_fattura = "ie_nome_fattura";
 		public string dittabf { get; set; }
+		public string ie_nome_fattura { get; set; }
 		public string ie_accettatoDaSdi { get; set; }
 		public int? ie_anno_protocollo { get; set; }
 		public string ie_codfisc { get; set; }
@@ -30,7 +35,6 @@ namespace Lanveren.Model.DB
 		public string ie_lotto_numFatt { get; set; }
 		public short ie_lotto_posizFatt { get; set; }
 		public string ie_nome { get; set; }
-		public string ie_nome_fattura { get; set; }
 		public string ie_nome_lotto_rif { get; set; }
 		public string ie_note { get; set; }
 		public string ie_numDoc { get; set; }
@@ -47,10 +51,6 @@ namespace Lanveren.Model.DB
 		public string ie_tipoDocBus { get; set; }
 		public decimal ie_totale { get; set; }
 		public string ie_versTracciato { get; set; }
-		public string odittabf { get; set; }
-		public string oie_dataScarico { get; set; }
-		public string oie_id_provider { get; set; }
-		public string oie_nome_fattura { get; set; }
 		public int NN_ie_anno_protocollo { get { return ie_anno_protocollo ?? default(int); } }
 		public DateTime NN_ie_dataScarico { get { return ie_dataScarico ?? default(DateTime); } }
 		public int NN_ie_progr_protocollo { get { return ie_progr_protocollo ?? default(int); } }
@@ -58,6 +58,7 @@ namespace Lanveren.Model.DB
 		public struct Columns
 		{
 			public const string dittabf = "dittabf";
+			public const string ie_nome_fattura = "ie_nome_fattura";
 			public const string ie_accettatoDaSdi = "ie_accettatoDaSdi";
 			public const string ie_anno_protocollo = "ie_anno_protocollo";
 			public const string ie_codfisc = "ie_codfisc";
@@ -74,7 +75,6 @@ namespace Lanveren.Model.DB
 			public const string ie_lotto_numFatt = "ie_lotto_numFatt";
 			public const string ie_lotto_posizFatt = "ie_lotto_posizFatt";
 			public const string ie_nome = "ie_nome";
-			public const string ie_nome_fattura = "ie_nome_fattura";
 			public const string ie_nome_lotto_rif = "ie_nome_lotto_rif";
 			public const string ie_note = "ie_note";
 			public const string ie_numDoc = "ie_numDoc";
@@ -91,10 +91,11 @@ namespace Lanveren.Model.DB
 			public const string ie_tipoDocBus = "ie_tipoDocBus";
 			public const string ie_totale = "ie_totale";
 			public const string ie_versTracciato = "ie_versTracciato";
-			public const string odittabf = "odittabf";
-			public const string oie_dataScarico = "oie_dataScarico";
-			public const string oie_id_provider = "oie_id_provider";
-			public const string oie_nome_fattura = "oie_nome_fattura";
+		}
+
+		public static FE_FEPA_Fatture GetByPk(object par_dittabf, object par_ie_nome_fattura)
+		{
+			return GetByChiavi(par_dittabf, par_ie_nome_fattura);
 		}
 	}
 

@@ -6,28 +6,53 @@ using System.Data.SqlClient;
 namespace Lanveren.Model.DB
 {
 	/// <summary>
-	/// A row of the FE_Mappature_Dettaglio table.
+	/// Which category field an invoice field fills.
 	/// </summary>
 	public partial class FE_Mappature_Dettaglio : EntityTabella<FE_Mappature_Dettaglio, FE_Mappature_Dettaglio_Collection>
 	{
 		protected override string NomeTabella { get { return "FE_Mappature_Dettaglio"; } }
-		protected override string[] ChiaviPrimarie { get { return new string[] {  }; } }
+		protected override string[] ChiaviPrimarie { get { return new string[] { "FE_Mappatura_Testata_ID", "CodiceCategoria", "NumCampoCategoria" }; } }
 
-		public int? CodiceCategoria { get; set; }
-		public int? FE_Codice_Campo { get; set; }
 		public int? FE_Mappatura_Testata_ID { get; set; }
+		public int? CodiceCategoria { get; set; }
 		public int? NumCampoCategoria { get; set; }
+		public int? FE_Codice_Campo { get; set; }
+		public string Versione { get; set; }
 		public string nomeCampoCategoriaTmp { get; set; }
 		public int numCampoCategoriaTmp { get; set; }
 
 		public struct Columns
 		{
-			public const string CodiceCategoria = "CodiceCategoria";
-			public const string FE_Codice_Campo = "FE_Codice_Campo";
 			public const string FE_Mappatura_Testata_ID = "FE_Mappatura_Testata_ID";
+			public const string CodiceCategoria = "CodiceCategoria";
 			public const string NumCampoCategoria = "NumCampoCategoria";
+			public const string FE_Codice_Campo = "FE_Codice_Campo";
+			public const string Versione = "Versione";
 			public const string nomeCampoCategoriaTmp = "nomeCampoCategoriaTmp";
 			public const string numCampoCategoriaTmp = "numCampoCategoriaTmp";
+		}
+
+		public static FE_Mappature_Dettaglio GetByPk(object par_FE_Mappatura_Testata_ID, object par_CodiceCategoria, object par_NumCampoCategoria)
+		{
+			return GetByChiavi(par_FE_Mappatura_Testata_ID, par_CodiceCategoria, par_NumCampoCategoria);
+		}
+
+		public static FE_Mappature_Dettaglio_Collection GetCampiCategoriaFEDettagli(object par_CodiceCategoria)
+		{
+			return Seleziona("CodiceCategoria = @Cat ORDER BY FE_Codice_Campo", "@Cat", par_CodiceCategoria);
+		}
+
+		/// <summary>Replaces the category's rows of the version with those given, in one transaction.</summary>
+		public static void Salva(FE_Mappature_Dettaglio_Collection dettagli, object par_CodiceCategoria, object par_Versione)
+		{
+			TnetSqlCommandCollection coll = new TnetSqlCommandCollection();
+			coll.AddCommand(Comando("DELETE FE_Mappature_Dettaglio WHERE CodiceCategoria = @Cat AND ISNULL(Versione, '') = ISNULL(@Ver, '')", "@Cat", par_CodiceCategoria, "@Ver", par_Versione == null ? null : par_Versione.ToString()));
+			foreach (FE_Mappature_Dettaglio d in dettagli ?? new FE_Mappature_Dettaglio_Collection())
+			{
+				d.Versione = par_Versione == null ? null : par_Versione.ToString();
+				coll.AddCommand(d.GetInsertCommand());
+			}
+			TnetSql.ExecuteTransaction(coll);
 		}
 	}
 

@@ -6,13 +6,14 @@ using System.Data.SqlClient;
 namespace Lanveren.Model.DB
 {
 	/// <summary>
-	/// A row of the FE_Parametri table.
+	/// Electronic-invoicing parameters of a company.
 	/// </summary>
 	public partial class FE_Parametri : EntityTabella<FE_Parametri, FE_Parametri_Collection>
 	{
 		protected override string NomeTabella { get { return "FE_Parametri"; } }
-		protected override string[] ChiaviPrimarie { get { return new string[] {  }; } }
+		protected override string[] ChiaviPrimarie { get { return new string[] { "DittaZalveNix" }; } }
 
+		public string DittaZalveNix { get; set; }
 		public string CartellaPadre { get; set; }
 		public string Cedente_AlboProfessionale { get; set; }
 		public string Cedente_Cap { get; set; }
@@ -55,7 +56,6 @@ namespace Lanveren.Model.DB
 		public int? ConveritaPec { get; set; }
 		public int? ConveritaPecPassive { get; set; }
 		public string DescrizioneCnpClientArancia { get; set; }
-		public string DittaZalveNix { get; set; }
 		public string DocEasyApiKey { get; set; }
 		public string DocEasyApiSecret { get; set; }
 		public string DocEasyUrlApi { get; set; }
@@ -124,6 +124,7 @@ namespace Lanveren.Model.DB
 
 		public struct Columns
 		{
+			public const string DittaZalveNix = "DittaZalveNix";
 			public const string CartellaPadre = "CartellaPadre";
 			public const string Cedente_AlboProfessionale = "Cedente_AlboProfessionale";
 			public const string Cedente_Cap = "Cedente_Cap";
@@ -166,7 +167,6 @@ namespace Lanveren.Model.DB
 			public const string ConveritaPec = "ConveritaPec";
 			public const string ConveritaPecPassive = "ConveritaPecPassive";
 			public const string DescrizioneCnpClientArancia = "DescrizioneCnpClientArancia";
-			public const string DittaZalveNix = "DittaZalveNix";
 			public const string DocEasyApiKey = "DocEasyApiKey";
 			public const string DocEasyApiSecret = "DocEasyApiSecret";
 			public const string DocEasyUrlApi = "DocEasyUrlApi";
@@ -232,6 +232,34 @@ namespace Lanveren.Model.DB
 			public const string testoPreavvisoIsNonConsegna = "testoPreavvisoIsNonConsegna";
 			public const string userDocEasy = "userDocEasy";
 			public const string userNamePec = "userNamePec";
+		}
+
+		public static FE_Parametri GetByPk(object par_DittaZalveNix)
+		{
+			return GetByChiavi(par_DittaZalveNix);
+		}
+
+		public static FE_Parametri_Collection GetTramisttente_IdCodice(object par_IdCodice)
+		{
+			return Seleziona("Tramisttente_IdCodice = @Cod", "@Cod", par_IdCodice);
+		}
+
+		public static string GetuserFenberia(object par_DittaZalveNix)
+		{
+			FE_Parametri p = GetByPk(par_DittaZalveNix);
+			return p == null ? "" : p.userDocEasy;
+		}
+
+		public static string GetpasswordFenberia(object par_DittaZalveNix)
+		{
+			FE_Parametri p = GetByPk(par_DittaZalveNix);
+			return p == null ? "" : p.passwordDocEasy;
+		}
+
+		public static string GeturlWsFenberia()
+		{
+			FE_Parametri p = Primo(Seleziona("DocEasyUrlApi IS NOT NULL"));
+			return p == null ? "" : p.DocEasyUrlApi;
 		}
 	}
 

@@ -6,12 +6,12 @@ using System.Data.SqlClient;
 namespace Lanveren.Model.DB
 {
 	/// <summary>
-	/// A row of the FE_Provider table.
+	/// A service provider for sending, receiving or signing invoices.
 	/// </summary>
 	public partial class FE_Provider : EntityTabella<FE_Provider, FE_Provider_Collection>
 	{
 		protected override string NomeTabella { get { return "FE_Provider"; } }
-		protected override string[] ChiaviPrimarie { get { return new string[] {  }; } }
+		protected override string[] ChiaviPrimarie { get { return new string[] { "Codice" }; } }
 
 		public int? Codice { get; set; }
 		public string Descrizione { get; set; }
@@ -28,6 +28,21 @@ namespace Lanveren.Model.DB
 			public const string flServizioFirma = "flServizioFirma";
 			public const string flServizioInvio = "flServizioInvio";
 			public const string flServizioRicezione = "flServizioRicezione";
+		}
+
+		public static FE_Provider GetByPk(object par_Codice)
+		{
+			return GetByChiavi(par_Codice);
+		}
+
+		public static FE_Provider_Collection GetAllCollection(bool bInvio, bool bRicezione)
+		{
+			return Seleziona("1 = 1" + (bInvio ? " AND flServizioInvio = 'S'" : "") + (bRicezione ? " AND flServizioRicezione = 'S'" : "") + " ORDER BY Descrizione");
+		}
+
+		public static FE_Provider GetByDescrizione(object par_Descrizione)
+		{
+			return Primo(Seleziona("Descrizione = @Descrizione", "@Descrizione", par_Descrizione));
 		}
 	}
 

@@ -6,12 +6,12 @@ using System.Data.SqlClient;
 namespace Lanveren.Model.DB
 {
 	/// <summary>
-	/// A row of the FE_SoggettiEmittenti table.
+	/// Issuer of an invoice (by VAT number).
 	/// </summary>
 	public partial class FE_SoggettiEmittenti : EntityTabella<FE_SoggettiEmittenti, FE_SoggettiEmittenti_Collection>
 	{
 		protected override string NomeTabella { get { return "FE_SoggettiEmittenti"; } }
-		protected override string[] ChiaviPrimarie { get { return new string[] {  }; } }
+		protected override string[] ChiaviPrimarie { get { return new string[] { "FE_Codice_Campo" }; } }
 
 		public int? FE_Codice_Campo { get; set; }
 		public string PartitaIva { get; set; }
@@ -26,6 +26,16 @@ namespace Lanveren.Model.DB
 			public const string PartitaIva = "PartitaIva";
 			public const string SoggettoEmittente = "SoggettoEmittente";
 			public const string idSoggettoEmittente = "idSoggettoEmittente";
+		}
+
+		public static FE_SoggettiEmittenti GetByPk(object par_FE_Codice_Campo)
+		{
+			return GetByChiavi(par_FE_Codice_Campo);
+		}
+
+		public static FE_SoggettiEmittenti GetBySoggettoPartitaIva(object par_Soggetto, object par_PartitaIva)
+		{
+			return Primo(Seleziona("SoggettoEmittente = @Sogg AND PartitaIva = @Piva", "@Sogg", par_Soggetto, "@Piva", par_PartitaIva));
 		}
 	}
 

@@ -6,13 +6,14 @@ using System.Data.SqlClient;
 namespace Lanveren.Model.DB
 {
 	/// <summary>
-	/// A row of the FE_TipoDocumento table.
+	/// Which category an invoice type (and series) files into.
 	/// </summary>
 	public partial class FE_TipoDocumento : EntityTabella<FE_TipoDocumento, FE_TipoDocumento_Collection>
 	{
 		protected override string NomeTabella { get { return "FE_TipoDocumento"; } }
-		protected override string[] ChiaviPrimarie { get { return new string[] {  }; } }
+		protected override string[] ChiaviPrimarie { get { return new string[] { "idTipoDocumento" }; } }
 
+		public int? idTipoDocumento { get; set; }
 		public string CodFE { get; set; }
 		public int? CodiceCategoria { get; set; }
 		public int? NumCampoDocCliente { get; set; }
@@ -23,10 +24,10 @@ namespace Lanveren.Model.DB
 		public int? NumCampoDocTipo { get; set; }
 		public string Serie { get; set; }
 		public string idCartellaDocEasy { get; set; }
-		public int? idTipoDocumento { get; set; }
 
 		public struct Columns
 		{
+			public const string idTipoDocumento = "idTipoDocumento";
 			public const string CodFE = "CodFE";
 			public const string CodiceCategoria = "CodiceCategoria";
 			public const string NumCampoDocCliente = "NumCampoDocCliente";
@@ -37,7 +38,27 @@ namespace Lanveren.Model.DB
 			public const string NumCampoDocTipo = "NumCampoDocTipo";
 			public const string Serie = "Serie";
 			public const string idCartellaDocEasy = "idCartellaDocEasy";
-			public const string idTipoDocumento = "idTipoDocumento";
+		}
+
+		public static FE_TipoDocumento GetByPk(object par_idTipoDocumento)
+		{
+			return GetByChiavi(par_idTipoDocumento);
+		}
+
+		public static FE_TipoDocumento GetByIdTipoDocumento(object par_Id)
+		{
+			return GetByPk(par_Id);
+		}
+
+		/// <summary>The row of the type and series, or of the type with series "*".</summary>
+		public static FE_TipoDocumento GetByCodiceTipoDocSerie(object par_CodFE, object par_Serie)
+		{
+			return Primo(Seleziona("CodFE = @Cod AND (Serie = @Serie OR Serie = '*') ORDER BY CASE WHEN Serie = '*' THEN 1 ELSE 0 END", "@Cod", par_CodFE, "@Serie", par_Serie));
+		}
+
+		public static FE_TipoDocumento_Collection GetByCodiceTipoDocSerieNoAsperisco(object par_CodFE)
+		{
+			return Seleziona("CodFE = @Cod AND Serie <> '*'", "@Cod", par_CodFE);
 		}
 	}
 
