@@ -64,7 +64,7 @@ namespace Lanveren.Model.DB
 		public static Dictionary<int, string> GetFascicoliAssociabiliAFascicolo(object par_CodiceDitta, int codFascicolo, bool bAmministratore, object par_Login)
 		{
 			Dictionary<int, string> res = new Dictionary<int, string>();
-			DataTable dt = Leggi("SELECT Codice, Descrizione FROM Fascicoli_Testa WHERE CodiceDitta = @Ditta AND Codice <> @Codice" + (bAmministratore ? "" : " AND (UtenteInserimento = @Login OR UtenteInserimento IS NULL)") + " ORDER BY Descrizione",
+			DataTable dt = Leggi("SELECT Codice, Descrizione FROM Fascicoli_Testa WHERE CodiceDitta = @Ditta AND Codice <> @Codice" + (bAmministratore ? "" : " AND (UtenteCreatore = @Login OR UtenteCreatore IS NULL)") + " ORDER BY Descrizione",
 				"@Ditta", par_CodiceDitta, "@Codice", codFascicolo, "@Login", par_Login);
 			foreach (DataRow r in dt.Rows)
 				res[System.Convert.ToInt32(r["Codice"])] = System.Convert.ToString(r["Descrizione"]);

@@ -6,13 +6,14 @@ using System.Data.SqlClient;
 namespace Lanveren.Model.DB
 {
 	/// <summary>
-	/// A row of the Fascicoli_Testa table.
+	/// A folder of documents.
 	/// </summary>
 	public partial class Fascicoli_Testa : EntityTabella<Fascicoli_Testa, Fascicoli_Testa_Collection>
 	{
 		protected override string NomeTabella { get { return "Fascicoli_Testa"; } }
-		protected override string[] ChiaviPrimarie { get { return new string[] {  }; } }
+		protected override string[] ChiaviPrimarie { get { return new string[] { "Codice" }; } }
 
+		public int? Codice { get; set; }
 		public string Alfa1 { get; set; }
 		public string Alfa2 { get; set; }
 		public string Alfa3 { get; set; }
@@ -22,7 +23,6 @@ namespace Lanveren.Model.DB
 		public string Alfa7 { get; set; }
 		public string Automatico { get; set; }
 		public string Blocco { get; set; }
-		public int? Codice { get; set; }
 		public string CodiceDitta { get; set; }
 		public string Completo { get; set; }
 		public DateTime? DataApertura { get; set; }
@@ -71,6 +71,7 @@ namespace Lanveren.Model.DB
 
 		public struct Columns
 		{
+			public const string Codice = "Codice";
 			public const string Alfa1 = "Alfa1";
 			public const string Alfa2 = "Alfa2";
 			public const string Alfa3 = "Alfa3";
@@ -80,7 +81,6 @@ namespace Lanveren.Model.DB
 			public const string Alfa7 = "Alfa7";
 			public const string Automatico = "Automatico";
 			public const string Blocco = "Blocco";
-			public const string Codice = "Codice";
 			public const string CodiceDitta = "CodiceDitta";
 			public const string Completo = "Completo";
 			public const string DataApertura = "DataApertura";
@@ -112,6 +112,89 @@ namespace Lanveren.Model.DB
 			public const string Temporaneo = "Temporaneo";
 			public const string UtenteCreatore = "UtenteCreatore";
 			public const string idWorkFlow = "idWorkFlow";
+		}
+
+		public static Fascicoli_Testa GetByPk(object par_Codice)
+		{
+			return GetByChiavi(par_Codice);
+		}
+
+		public static int GetMaxCodice()
+		{
+			return Massimo("Codice");
+		}
+
+		public static bool SetBloccoFascicolo(int codice, bool bloccato)
+		{
+			return Esegui("UPDATE Fascicoli_Testa SET Blocco = @Blocco WHERE Codice = @Codice", "@Blocco", bloccato ? "S" : "N", "@Codice", codice) > 0;
+		}
+
+		/// <summary>A free description: the one given, or the one given with a number when already used.</summary>
+		public static string ValidaDescrizioNew(string descrizione)
+		{
+			string d = descrizione;
+			for (int i = 1; System.Convert.ToInt32(Scalare("SELECT COUNT(*) FROM Fascicoli_Testa WHERE Descrizione = @D", "@D", d)) > 0; i++)
+				d = descrizione + " (" + i + ")";
+			return d;
+		}
+
+		/// <summary>Write right of the user's groups on the folder (DirittiGruppi, type "F").</summary>
+		public static bool IsPermessoUtenteScrittura(int codice, object par_Login)
+		{
+			return System.Convert.ToInt32(Scalare("SELECT COUNT(*) FROM DirittiGruppi d INNER JOIN Gruppi_AssociazioneUtenti g ON g.CodGruppo = d.CodGruppo WHERE g.Utente = @Login AND d.Tipo = 'F' AND d.Codice = @Codice AND d.Scrittura = 'S'",
+				"@Login", par_Login, "@Codice", codice)) > 0;
+		}
+
+		public static Fascicoli_Testa_Collection RicercaFiltro(List<Lanveren.BusinessObject.Utilities.Utility.ClsFiltroGenerico> filtri, string andOr, string elencoFascicoli, string operatore, object par_Login, bool bScrittura, bool bAmministratore)
+		{
+			return RicercaFiltro(filtri, andOr, elencoFascicoli, operatore, par_Login, bScrittura, bAmministratore, 0);
+		}
+
+		/// <summary>Folders matching the filters (joined by andOr), restricted to the codes of elencoFascicoli
+		/// (comma separated; operatore "NOT IN" excludes them) and, for a user who is no administrator,
+		/// to those the user's groups may read (or write).</summary>
+		public static Fascicoli_Testa_Collection RicercaFiltro(List<Lanveren.BusinessObject.Utilities.Utility.ClsFiltroGenerico> filtri, string andOr, string elencoFascicoli, string operatore, object par_Login, bool bScrittura, bool bAmministratore, int top)
+		{
+			SqlCommand cmd = new SqlCommand();
+			List<string> cond = new List<string>();
+			int n = 0;
+			foreach (Lanveren.BusinessObject.Utilities.Utility.ClsFiltroGenerico f in filtri ?? new List<Lanveren.BusinessObject.Utilities.Utility.ClsFiltroGenerico>())
+			{
+				if (string.IsNullOrEmpty(f.NomeFiltro) || !System.Text.RegularExpressions.Regex.IsMatch(f.NomeFiltro, @"^[A-Za-z0-9_]+$")) continue;
+				string op = (f.Operatore ?? "=").Trim().ToLower();
+				string p = "@F" + n++;
+				if (op == "contiene") { cond.Add("[" + f.NomeFiltro + "] LIKE " + p); cmd.Parameters.AddWithValue(p, "%" + f.Valore + "%"); }
+				else if (op == "between") { cond.Add("[" + f.NomeFiltro + "] BETWEEN " + p + " AND " + p + "b"); cmd.Parameters.AddWithValue(p, f.Valore); cmd.Parameters.AddWithValue(p + "b", f.Valore2); }
+				else if (Lanveren.BusinessObject.Utilities.Utility.ClsFiltroGenerico.checkopertoreFiltro(op)) { cond.Add("[" + f.NomeFiltro + "] " + op + " " + p); cmd.Parameters.AddWithValue(p, f.Valore); }
+			}
+			string where = cond.Count > 0 ? "(" + string.Join(string.Equals(andOr, "OR", StringComparison.OrdinalIgnoreCase) ? " OR " : " AND ", cond) + ")" : "1 = 1";
+			List<string> codici = new List<string>();
+			foreach (string c in (elencoFascicoli ?? "").Split(','))
+			{
+				int v;
+				if (int.TryParse(c.Trim(), out v)) codici.Add(v.ToString());
+			}
+			if (codici.Count > 0)
+				where += " AND Codice " + (string.Equals((operatore ?? "").Trim(), "NOT IN", StringComparison.OrdinalIgnoreCase) ? "NOT IN" : "IN") + " (" + string.Join(",", codici) + ")";
+			if (!bAmministratore)
+			{
+				where += " AND Codice IN (SELECT d.Codice FROM DirittiGruppi d INNER JOIN Gruppi_AssociazioneUtenti g ON g.CodGruppo = d.CodGruppo WHERE g.Utente = @Login AND d.Tipo = 'F' AND " + (bScrittura ? "d.Scrittura = 'S'" : "(d.Lettura = 'S' OR d.Scrittura = 'S')") + ")";
+				cmd.Parameters.AddWithValue("@Login", par_Login ?? DBNull.Value);
+			}
+			cmd.CommandText = "SELECT " + (top > 0 ? "TOP " + top + " " : "") + "* FROM Fascicoli_Testa WHERE " + where + " ORDER BY Codice DESC";
+			return GetByDataReader(cmd);
+		}
+
+		/// <summary>Deletes the folder with its documents list and rights.</summary>
+		public bool DeleteCascate()
+		{
+			TnetSqlCommandCollection coll = new TnetSqlCommandCollection();
+			coll.AddCommand(Comando("DELETE Fascicoli_Corpo WHERE CodFascicolo = @Codice", "@Codice", Codice));
+			coll.AddCommand(Comando("DELETE DirittiGruppi WHERE Tipo = 'F' AND Codice = @Codice", "@Codice", Codice));
+			coll.AddCommand(Comando("DELETE DirittiDitta WHERE Tipo = 'F' AND Codice = @Codice", "@Codice", Codice));
+			coll.AddCommand(GetDeleteCommand());
+			TnetSql.ExecuteTransaction(coll);
+			return true;
 		}
 	}
 }

@@ -64,5 +64,10 @@ namespace Lanveren.Model.DB
 		/// 11: Modifica Integrazione BUS.
 		/// </summary>
 		INTEGRAZIONE_BUS = 11,
+
+		/// <summary>
+		/// 12: Inizio o fine di un'elaborazione (aggiornamento delle integrazioni).
+		/// </summary>
+		LOG_INIZIO = 12,
 	}
 }

@@ -6,20 +6,25 @@ using System.Data.SqlClient;
 namespace Lanveren.Model.DB
 {
 	/// <summary>
-	/// A row of the ProtocolloTipo table.
+	/// A protocol type.
 	/// </summary>
 	public partial class ProtocolloTipo : EntityTabella<ProtocolloTipo, ProtocolloTipo_Collection>
 	{
 		protected override string NomeTabella { get { return "ProtocolloTipo"; } }
-		protected override string[] ChiaviPrimarie { get { return new string[] {  }; } }
+		protected override string[] ChiaviPrimarie { get { return new string[] { "Tipo" }; } }
 
-		public string Descrizione { get; set; }
 		public string Tipo { get; set; }
+		public string Descrizione { get; set; }
 
 		public struct Columns
 		{
-			public const string Descrizione = "Descrizione";
 			public const string Tipo = "Tipo";
+			public const string Descrizione = "Descrizione";
+		}
+
+		public static ProtocolloTipo GetByPk(object par_Tipo)
+		{
+			return GetByChiavi(par_Tipo);
 		}
 	}
 
