@@ -6,19 +6,19 @@ using System.Data.SqlClient;
 namespace Lanveren.Model.DB
 {
 	/// <summary>
-	/// A row of the WF_Attivita table.
+	/// A task of a running workflow (Stato A open, C closed, R rejected).
 	/// </summary>
 	public partial class WF_Attivita : EntityTabella<WF_Attivita, WF_Attivita_Collection>
 	{
 		protected override string NomeTabella { get { return "WF_Attivita"; } }
-		protected override string[] ChiaviPrimarie { get { return new string[] {  }; } }
+		protected override string[] ChiaviPrimarie { get { return new string[] { "IdAttivitaWorkFlow" }; } }
 
+		public int? IdAttivitaWorkFlow { get; set; }
 		public string CodGruppoInCarico { get; set; }
 		public string CodiceDitta { get; set; }
 		public DateTime? DataUtente1 { get; set; }
 		public DateTime? DataUtente2 { get; set; }
 		public string DescrizioneFascicolo { get; set; }
-		public int? IdAttivitaWorkFlow { get; set; }
 		public int? IdAttivitaWorkFlowPadre { get; set; }
 		public string NotePerRespinta { get; set; }
 		public string NoteUtente { get; set; }
@@ -38,12 +38,12 @@ namespace Lanveren.Model.DB
 
 		public struct Columns
 		{
+			public const string IdAttivitaWorkFlow = "IdAttivitaWorkFlow";
 			public const string CodGruppoInCarico = "CodGruppoInCarico";
 			public const string CodiceDitta = "CodiceDitta";
 			public const string DataUtente1 = "DataUtente1";
 			public const string DataUtente2 = "DataUtente2";
 			public const string DescrizioneFascicolo = "DescrizioneFascicolo";
-			public const string IdAttivitaWorkFlow = "IdAttivitaWorkFlow";
 			public const string IdAttivitaWorkFlowPadre = "IdAttivitaWorkFlowPadre";
 			public const string NotePerRespinta = "NotePerRespinta";
 			public const string NoteUtente = "NoteUtente";
@@ -58,6 +58,47 @@ namespace Lanveren.Model.DB
 			public const string wmc_CodicePadre = "wmc_CodicePadre";
 			public const string wmc_codice = "wmc_codice";
 			public const string wmt_Codice = "wmt_Codice";
+		}
+
+		public static WF_Attivita GetByPk(object par_IdAttivitaWorkFlow)
+		{
+			return GetByChiavi(par_IdAttivitaWorkFlow);
+		}
+
+		public static int GetMax()
+		{
+			return Massimo("IdAttivitaWorkFlow");
+		}
+
+		/// <summary>Tasks of the company, newest (or oldest) first: open ones only when bSoloAperte, and
+		/// unless bAllUtenti or a workflow superuser, those of the user's groups or opened by the user.</summary>
+		public static WF_Attivita_Collection GetAllCollection_Ord(object par_CodiceDitta, bool bOrderDesc, int top, bool isSuperUtente, object par_Login, bool bSoloAperte, bool bAllUtenti)
+		{
+			string where = "CodiceDitta = @Ditta" + (bSoloAperte ? " AND Stato = 'A'" : "");
+			if (!bAllUtenti && !isSuperUtente)
+				where += " AND (UtenteApertura = @Login OR CodGruppoInCarico IN (SELECT CodGruppo FROM Gruppi_AssociazioneUtenti WHERE Utente = @Login))";
+			return GetByDataReader(Comando("SELECT " + (top > 0 ? "TOP " + top + " " : "") + "* FROM WF_Attivita WHERE " + where + " ORDER BY IdAttivitaWorkFlow" + (bOrderDesc ? " DESC" : ""),
+				"@Ditta", par_CodiceDitta, "@Login", par_Login));
+		}
+
+		public static WF_Attivita_Collection GetAperteByCodFascicoloCodFlussoCodAttivita(object par_CodiceDitta, object par_CodFascicolo, object par_CodFlusso, object par_CodAttivita)
+		{
+			return Seleziona("CodiceDitta = @Ditta AND codiceFascicolo = @Fasc AND wmt_Codice = @Flusso AND wmc_codice = @Att AND Stato = 'A'", "@Ditta", par_CodiceDitta, "@Fasc", par_CodFascicolo, "@Flusso", par_CodFlusso, "@Att", par_CodAttivita);
+		}
+
+		public static WF_Attivita_Collection GetAperteByCodFascicoloCodFlusso(object par_CodiceDitta, object par_CodFlusso, object par_CodFascicolo)
+		{
+			return Seleziona("CodiceDitta = @Ditta AND codiceFascicolo = @Fasc AND wmt_Codice = @Flusso AND Stato = 'A'", "@Ditta", par_CodiceDitta, "@Fasc", par_CodFascicolo, "@Flusso", par_CodFlusso);
+		}
+
+		public static WF_Attivita_Collection GetBywmc_codice(object par_wmc_codice)
+		{
+			return Seleziona("wmc_codice = @Cod", "@Cod", par_wmc_codice);
+		}
+
+		public static WF_Attivita_Collection GetByCodFascicolo(object par_CodiceDitta, object par_CodFascicolo)
+		{
+			return Seleziona("CodiceDitta = @Ditta AND codiceFascicolo = @Fasc ORDER BY IdAttivitaWorkFlow", "@Ditta", par_CodiceDitta, "@Fasc", par_CodFascicolo);
 		}
 	}
 

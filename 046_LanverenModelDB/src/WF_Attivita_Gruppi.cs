@@ -6,24 +6,34 @@ using System.Data.SqlClient;
 namespace Lanveren.Model.DB
 {
 	/// <summary>
-	/// A row of the WF_Attivita_Gruppi table.
+	/// Permission of a group on a workflow step.
 	/// </summary>
 	public partial class WF_Attivita_Gruppi : EntityTabella<WF_Attivita_Gruppi, WF_Attivita_Gruppi_Collection>
 	{
 		protected override string NomeTabella { get { return "WF_Attivita_Gruppi"; } }
-		protected override string[] ChiaviPrimarie { get { return new string[] {  }; } }
+		protected override string[] ChiaviPrimarie { get { return new string[] { "wmc_codice", "CodGruppo" }; } }
 
-		public string CodGruppo { get; set; }
-		public string GruppoDescrizione { get; set; }
-		public string Permesso { get; set; }
 		public int? wmc_codice { get; set; }
+		public string CodGruppo { get; set; }
+		[NonColonna] public string GruppoDescrizione { get; set; }
+		public string Permesso { get; set; }
 
 		public struct Columns
 		{
+			public const string wmc_codice = "wmc_codice";
 			public const string CodGruppo = "CodGruppo";
 			public const string GruppoDescrizione = "GruppoDescrizione";
 			public const string Permesso = "Permesso";
-			public const string wmc_codice = "wmc_codice";
+		}
+
+		public static WF_Attivita_Gruppi GetByPk(object par_wmc_codice, object par_CodGruppo)
+		{
+			return GetByChiavi(par_wmc_codice, par_CodGruppo);
+		}
+
+		public static WF_Attivita_Gruppi_Collection GetAllCollection_ByAttivita(object par_wmc_codice)
+		{
+			return GetByDataReader(Comando("SELECT w.*, g.DescrizioneEstesa AS GruppoDescrizione FROM WF_Attivita_Gruppi w LEFT OUTER JOIN Gruppi_Anagrafe g ON g.CodGruppo = w.CodGruppo WHERE w.wmc_codice = @Cod", "@Cod", par_wmc_codice));
 		}
 	}
 

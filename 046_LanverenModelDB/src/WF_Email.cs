@@ -6,22 +6,27 @@ using System.Data.SqlClient;
 namespace Lanveren.Model.DB
 {
 	/// <summary>
-	/// A row of the WF_Email table.
+	/// An e-mail text a workflow step sends.
 	/// </summary>
 	public partial class WF_Email : EntityTabella<WF_Email, WF_Email_Collection>
 	{
 		protected override string NomeTabella { get { return "WF_Email"; } }
-		protected override string[] ChiaviPrimarie { get { return new string[] {  }; } }
+		protected override string[] ChiaviPrimarie { get { return new string[] { "wfe_CodiceEmail" }; } }
 
+		public string wfe_CodiceEmail { get; set; }
 		public string Corpo { get; set; }
 		public string Testo { get; set; }
-		public string wfe_CodiceEmail { get; set; }
 
 		public struct Columns
 		{
+			public const string wfe_CodiceEmail = "wfe_CodiceEmail";
 			public const string Corpo = "Corpo";
 			public const string Testo = "Testo";
-			public const string wfe_CodiceEmail = "wfe_CodiceEmail";
+		}
+
+		public static WF_Email GetByPk(object par_wfe_CodiceEmail)
+		{
+			return GetByChiavi(par_wfe_CodiceEmail);
 		}
 	}
 

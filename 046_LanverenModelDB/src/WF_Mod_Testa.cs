@@ -6,14 +6,14 @@ using System.Data.SqlClient;
 namespace Lanveren.Model.DB
 {
 	/// <summary>
-	/// A row of the WF_Mod_Testa table.
+	/// A workflow model.
 	/// </summary>
 	public partial class WF_Mod_Testa : EntityTabella<WF_Mod_Testa, WF_Mod_Testa_Collection>
 	{
 		protected override string NomeTabella { get { return "WF_Mod_Testa"; } }
-		protected override string[] ChiaviPrimarie { get { return new string[] {  }; } }
+		protected override string[] ChiaviPrimarie { get { return new string[] { "wmt_Codice" }; } }
 
-		public int wmt_Codice { get; set; }
+		public int? wmt_Codice { get; set; }
 		public string wmt_Descrizione { get; set; }
 		public string wmt_flgAbiliAttPers { get; set; }
 		public string wmt_flgBloccoDoc { get; set; }
@@ -26,6 +26,21 @@ namespace Lanveren.Model.DB
 			public const string wmt_flgAbiliAttPers = "wmt_flgAbiliAttPers";
 			public const string wmt_flgBloccoDoc = "wmt_flgBloccoDoc";
 			public const string wmt_flgBloccoFascCat = "wmt_flgBloccoFascCat";
+		}
+
+		public static WF_Mod_Testa GetByPk(object par_wmt_Codice)
+		{
+			return GetByChiavi(par_wmt_Codice);
+		}
+
+		public static int GetMax()
+		{
+			return Massimo("wmt_Codice");
+		}
+
+		public static WF_Mod_Testa_Collection GetAllCollection_Ord_Pers(string ColsOrder)
+		{
+			return GetAllCollection_Ord(ColsOrder);
 		}
 	}
 
