@@ -6,14 +6,15 @@ using System.Data.SqlClient;
 namespace Lanveren.Model.DB
 {
 	/// <summary>
-	/// A row of the opportun table.
+	/// Opportunities of the business database.
 	/// </summary>
 	public partial class opportun : EntityTabella<opportun, opportun_Collection>
 	{
 		protected override string NomeTabella { get { return "opportun"; } }
-		protected override string[] ChiaviPrimarie { get { return new string[] {  }; } }
+		protected override string[] ChiaviPrimarie { get { return new string[] { "codditt", "op_codoppo" }; } }
 
 		public string codditt { get; set; }
+		public int? op_codoppo { get; set; }
 		public short? op_agente { get; set; }
 		public short? op_agente2 { get; set; }
 		public int? op_clircodoprov { get; set; }
@@ -25,7 +26,6 @@ namespace Lanveren.Model.DB
 		public short? op_codcptr { get; set; }
 		public int? op_codlead { get; set; }
 		public short? op_codmsos { get; set; }
-		public int? op_codoppo { get; set; }
 		public int? op_codpartn { get; set; }
 		public short? op_codperv { get; set; }
 		public short? op_codtopp { get; set; }
@@ -47,6 +47,7 @@ namespace Lanveren.Model.DB
 		public struct Columns
 		{
 			public const string codditt = "codditt";
+			public const string op_codoppo = "op_codoppo";
 			public const string op_agente = "op_agente";
 			public const string op_agente2 = "op_agente2";
 			public const string op_clircodoprov = "op_clircodoprov";
@@ -58,7 +59,6 @@ namespace Lanveren.Model.DB
 			public const string op_codcptr = "op_codcptr";
 			public const string op_codlead = "op_codlead";
 			public const string op_codmsos = "op_codmsos";
-			public const string op_codoppo = "op_codoppo";
 			public const string op_codpartn = "op_codpartn";
 			public const string op_codperv = "op_codperv";
 			public const string op_codtopp = "op_codtopp";
@@ -76,6 +76,11 @@ namespace Lanveren.Model.DB
 			public const string op_servdtua = "op_servdtua";
 			public const string op_status = "op_status";
 			public const string op_ultagg = "op_ultagg";
+		}
+
+		public static opportun GetByPk(object codditt, object op_codoppo, string idDb)
+		{
+			return Primo(GetByDataTable(LeggiBus(idDb, "SELECT * FROM opportun WHERE codditt = @codditt AND op_codoppo = @cod", "@codditt", codditt, "@cod", op_codoppo)));
 		}
 	}
 

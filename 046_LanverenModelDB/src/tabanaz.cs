@@ -6,12 +6,12 @@ using System.Data.SqlClient;
 namespace Lanveren.Model.DB
 {
 	/// <summary>
-	/// A row of the tabanaz table.
+	/// Companies of the business database.
 	/// </summary>
 	public partial class tabanaz : EntityTabella<tabanaz, tabanaz_Collection>
 	{
 		protected override string NomeTabella { get { return "tabanaz"; } }
-		protected override string[] ChiaviPrimarie { get { return new string[] {  }; } }
+		protected override string[] ChiaviPrimarie { get { return new string[] { "codditt" }; } }
 
 		public string codditt { get; set; }
 		public string tb_aznazion1 { get; set; }
@@ -22,6 +22,16 @@ namespace Lanveren.Model.DB
 			public const string codditt = "codditt";
 			public const string tb_aznazion1 = "tb_aznazion1";
 			public const string tb_azrags1 = "tb_azrags1";
+		}
+
+		public static tabanaz GetByPk(object codditt, string idDb)
+		{
+			return Primo(GetByDataTable(LeggiBus(idDb, "SELECT * FROM tabanaz WHERE codditt = @codditt", "@codditt", codditt)));
+		}
+
+		public static tabanaz_Collection GetAllCollection(string idDb)
+		{
+			return GetByDataTable(LeggiBus(idDb, "SELECT * FROM tabanaz ORDER BY codditt"));
 		}
 	}
 

@@ -6,12 +6,12 @@ using System.Data.SqlClient;
 namespace Lanveren.Model.DB
 {
 	/// <summary>
-	/// A row of the tabcauc table.
+	/// Accounting reasons of the business database.
 	/// </summary>
 	public partial class tabcauc : EntityTabella<tabcauc, tabcauc_Collection>
 	{
 		protected override string NomeTabella { get { return "tabcauc"; } }
-		protected override string[] ChiaviPrimarie { get { return new string[] {  }; } }
+		protected override string[] ChiaviPrimarie { get { return new string[] { "tb_codcauc" }; } }
 
 		public short tb_codcauc { get; set; }
 		public string tb_descauc { get; set; }
@@ -20,6 +20,16 @@ namespace Lanveren.Model.DB
 		{
 			public const string tb_codcauc = "tb_codcauc";
 			public const string tb_descauc = "tb_descauc";
+		}
+
+		public static tabcauc GetByPk(object tb_codcauc, string idDb)
+		{
+			return Primo(GetByDataTable(LeggiBus(idDb, "SELECT * FROM tabcauc WHERE tb_codcauc = @cod", "@cod", tb_codcauc)));
+		}
+
+		public static tabcauc_Collection GetAllCollection(string idDb)
+		{
+			return GetByDataTable(LeggiBus(idDb, "SELECT * FROM tabcauc ORDER BY tb_codcauc"));
 		}
 	}
 

@@ -6,22 +6,22 @@ using System.Data.SqlClient;
 namespace Lanveren.Model.DB
 {
 	/// <summary>
-	/// A row of the tabcena table.
+	/// Cost centres of the business database.
 	/// </summary>
 	public partial class tabcena : EntityTabella<tabcena, tabcena_Collection>
 	{
 		protected override string NomeTabella { get { return "tabcena"; } }
-		protected override string[] ChiaviPrimarie { get { return new string[] {  }; } }
+		protected override string[] ChiaviPrimarie { get { return new string[] { "codditt", "tb_codcena" }; } }
 
 		public string codditt { get; set; }
+		public short? tb_codcena { get; set; }
 		public string tb_artfam { get; set; }
-		public int? tb_codcena { get; set; }
 		public string tb_coddica { get; set; }
 		public string tb_coddicv { get; set; }
-		public int? tb_coddivi { get; set; }
-		public int? tb_codsett { get; set; }
+		public short? tb_coddivi { get; set; }
+		public short? tb_codsett { get; set; }
 		public int? tb_codstab { get; set; }
-		public int? tb_codtcdc { get; set; }
+		public short? tb_codtcdc { get; set; }
 		public int? tb_contoripa { get; set; }
 		public string tb_descena { get; set; }
 		public int? tb_mastroripa { get; set; }
@@ -36,8 +36,8 @@ namespace Lanveren.Model.DB
 		public struct Columns
 		{
 			public const string codditt = "codditt";
-			public const string tb_artfam = "tb_artfam";
 			public const string tb_codcena = "tb_codcena";
+			public const string tb_artfam = "tb_artfam";
 			public const string tb_coddica = "tb_coddica";
 			public const string tb_coddicv = "tb_coddicv";
 			public const string tb_coddivi = "tb_coddivi";
@@ -54,6 +54,11 @@ namespace Lanveren.Model.DB
 			public const string tb_origripa = "tb_origripa";
 			public const string tb_tipcena = "tb_tipcena";
 			public const string tb_tipripa = "tb_tipripa";
+		}
+
+		public static tabcena GetByPk(object codditt, object tb_codcena, string idDb)
+		{
+			return Primo(GetByDataTable(LeggiBus(idDb, "SELECT * FROM tabcena WHERE codditt = @codditt AND tb_codcena = @cod", "@codditt", codditt, "@cod", tb_codcena)));
 		}
 	}
 

@@ -6,19 +6,23 @@ using System.Data.SqlClient;
 namespace Lanveren.Model.DB
 {
 	/// <summary>
-	/// A row of the testoff table.
+	/// Offer headers of the business database.
 	/// </summary>
 	public partial class testoff : EntityTabella<testoff, testoff_Collection>
 	{
 		protected override string NomeTabella { get { return "testoff"; } }
-		protected override string[] ChiaviPrimarie { get { return new string[] {  }; } }
+		protected override string[] ChiaviPrimarie { get { return new string[] { "codditt", "td_tipork", "td_anno", "td_serie", "td_numord", "td_vers" }; } }
 
 		public string codditt { get; set; }
+		public string td_tipork { get; set; }
+		public short? td_anno { get; set; }
+		public string td_serie { get; set; }
+		public int? td_numord { get; set; }
+		public int? td_vers { get; set; }
 		public string td_abband { get; set; }
 		public decimal? td_abbuono { get; set; }
 		public decimal? td_abbuonov { get; set; }
 		public int? td_abi { get; set; }
-		public short? td_anno { get; set; }
 		public string td_annull { get; set; }
 		public string td_banc1 { get; set; }
 		public string td_banc2 { get; set; }
@@ -65,7 +69,6 @@ namespace Lanveren.Model.DB
 		public string td_modresa { get; set; }
 		public string td_modsped { get; set; }
 		public string td_note { get; set; }
-		public int? td_numord { get; set; }
 		public string td_oggetto { get; set; }
 		public string td_opevas { get; set; }
 		public int? td_opinc { get; set; }
@@ -82,7 +85,6 @@ namespace Lanveren.Model.DB
 		public decimal? td_scont2 { get; set; }
 		public decimal? td_scopag { get; set; }
 		public string td_scorpo { get; set; }
-		public string td_serie { get; set; }
 		public decimal? td_speacc { get; set; }
 		public decimal? td_speaccv { get; set; }
 		public decimal? td_speimb { get; set; }
@@ -90,7 +92,6 @@ namespace Lanveren.Model.DB
 		public decimal? td_speinc { get; set; }
 		public decimal? td_speincv { get; set; }
 		public short? td_tipobf { get; set; }
-		public string td_tipork { get; set; }
 		public decimal? td_totdoc { get; set; }
 		public decimal? td_totdocv { get; set; }
 		public decimal? td_totlordo { get; set; }
@@ -102,16 +103,19 @@ namespace Lanveren.Model.DB
 		public DateTime? td_ultagg { get; set; }
 		public short? td_validgg { get; set; }
 		public short? td_valuta { get; set; }
-		public int? td_vers { get; set; }
 
 		public struct Columns
 		{
 			public const string codditt = "codditt";
+			public const string td_tipork = "td_tipork";
+			public const string td_anno = "td_anno";
+			public const string td_serie = "td_serie";
+			public const string td_numord = "td_numord";
+			public const string td_vers = "td_vers";
 			public const string td_abband = "td_abband";
 			public const string td_abbuono = "td_abbuono";
 			public const string td_abbuonov = "td_abbuonov";
 			public const string td_abi = "td_abi";
-			public const string td_anno = "td_anno";
 			public const string td_annull = "td_annull";
 			public const string td_banc1 = "td_banc1";
 			public const string td_banc2 = "td_banc2";
@@ -158,7 +162,6 @@ namespace Lanveren.Model.DB
 			public const string td_modresa = "td_modresa";
 			public const string td_modsped = "td_modsped";
 			public const string td_note = "td_note";
-			public const string td_numord = "td_numord";
 			public const string td_oggetto = "td_oggetto";
 			public const string td_opevas = "td_opevas";
 			public const string td_opinc = "td_opinc";
@@ -175,7 +178,6 @@ namespace Lanveren.Model.DB
 			public const string td_scont2 = "td_scont2";
 			public const string td_scopag = "td_scopag";
 			public const string td_scorpo = "td_scorpo";
-			public const string td_serie = "td_serie";
 			public const string td_speacc = "td_speacc";
 			public const string td_speaccv = "td_speaccv";
 			public const string td_speimb = "td_speimb";
@@ -183,7 +185,6 @@ namespace Lanveren.Model.DB
 			public const string td_speinc = "td_speinc";
 			public const string td_speincv = "td_speincv";
 			public const string td_tipobf = "td_tipobf";
-			public const string td_tipork = "td_tipork";
 			public const string td_totdoc = "td_totdoc";
 			public const string td_totdocv = "td_totdocv";
 			public const string td_totlordo = "td_totlordo";
@@ -195,7 +196,12 @@ namespace Lanveren.Model.DB
 			public const string td_ultagg = "td_ultagg";
 			public const string td_validgg = "td_validgg";
 			public const string td_valuta = "td_valuta";
-			public const string td_vers = "td_vers";
+		}
+
+		public static testoff GetByPk(object codditt, object tipork, object anno, object serie, object numero, object versione, string idDb)
+		{
+			return Primo(GetByDataTable(LeggiBus(idDb, "SELECT * FROM testoff WHERE codditt = @codditt AND td_tipork = @tipork AND td_anno = @anno AND td_serie = @serie AND td_numord = @numero AND td_vers = @vers",
+				"@codditt", codditt, "@tipork", tipork, "@anno", anno, "@serie", serie, "@numero", numero, "@vers", versione)));
 		}
 	}
 
