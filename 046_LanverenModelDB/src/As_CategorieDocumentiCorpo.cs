@@ -108,6 +108,39 @@ namespace Lanveren.Model.DB
 	[Serializable]
 	public class As_CategorieDocumentiCorpo_Collection : EntityTabella_Collection<As_CategorieDocumentiCorpo>
 	{
+		/// <summary>Stores the category's storage document type (AS_Categorie) and the links of its fields
+		/// to the type's metadata (AS_CampiCategorie) as these rows give them; with bRendiObbligatori the
+		/// category fields linked to mandatory metadata become mandatory.</summary>
+		public bool Save(int codiceCategoria, int codTipoDocumento, string codClasseRaggruppamento, bool bRendiObbligatori, ref string Err)
+		{
+			try
+			{
+				TnetSqlCommandCollection coll = new TnetSqlCommandCollection();
+				System.Data.SqlClient.SqlCommand del = new System.Data.SqlClient.SqlCommand("DELETE AS_CampiCategorie WHERE CodCategoria = @Cat; DELETE AS_Categorie WHERE CodCategoria = @Cat");
+				del.Parameters.AddWithValue("@Cat", codiceCategoria);
+				coll.AddCommand(del);
+				coll.AddCommand(new AS_Categorie { CodCategoria = codiceCategoria, CodTipoDocumento = codTipoDocumento, CodClasseRaggruppamento = codClasseRaggruppamento }.GetInsertCommand());
+				foreach (As_CategorieDocumentiCorpo r in this)
+				{
+					if (!r.CodCampoCategoria.HasValue || !r.CodCampoTipoDocumento.HasValue) continue;
+					coll.AddCommand(new AS_CampiCategorie { CodCategoria = codiceCategoria, CodCampoCategoria = r.CodCampoCategoria, CodCampoTipoDocumento = r.CodCampoTipoDocumento }.GetInsertCommand());
+					if (bRendiObbligatori && r.Obbligatorio == "S")
+					{
+						System.Data.SqlClient.SqlCommand obb = new System.Data.SqlClient.SqlCommand("UPDATE StrutturaProspettive SET Obbligatorio = 'S' WHERE CodScheda = @Cat AND NumCampo = @Num");
+						obb.Parameters.AddWithValue("@Cat", codiceCategoria);
+						obb.Parameters.AddWithValue("@Num", r.CodCampoCategoria.Value);
+						coll.AddCommand(obb);
+					}
+				}
+				TnetSql.ExecuteTransaction(coll);
+				return true;
+			}
+			catch (Exception ex)
+			{
+				Err = ex.Message;
+				return false;
+			}
+		}
 	}
 
 	public class As_CategorieDocumentiCorpo_Query : EntityTabella_Query<As_CategorieDocumentiCorpo, As_CategorieDocumentiCorpo_Collection>

@@ -13,11 +13,11 @@ namespace Lanveren.Model.DB
 		protected override string NomeTabella { get { return "DIFF_log"; } }
 		protected override string[] ChiaviPrimarie { get { return new string[] { "Id_Elab", "NRiga" }; } }
 
-		public int? Id_Elab { get; set; }
-		public int? NRiga { get; set; }
+		public int Id_Elab { get; set; }
+		public int NRiga { get; set; }
 		public string AziendaBusiness { get; set; }
-		public int? CodCategoria { get; set; }
-		public DateTime? DataElab { get; set; }
+		public int CodCategoria { get; set; }
+		public DateTime DataElab { get; set; }
 		public string DittaBusiness { get; set; }
 		public string Esito { get; set; }
 		public string Note { get; set; }

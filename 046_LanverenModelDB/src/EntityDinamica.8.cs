@@ -524,7 +524,7 @@ namespace Lanveren.Model.DB
 
                 if ((lstFiltri != null) && (lstFiltri.Count > 0))
                 {
-                    StrutturaProspettive rec2 = StrutturaProspettive.GetByCodice(iCodice);
+                    StrutturaProspettive_Collection rec2 = StrutturaProspettive.GetByCodice(iCodice);
 
                     sFiltri = CostruisciFiltri(lstFiltri, " AND ");
                 }

@@ -105,6 +105,23 @@ namespace Lanveren.Model.DB
 	[Serializable]
 	public class WF_Attivita_Collection : EntityTabella_Collection<WF_Attivita>
 	{
+		/// <summary>Inserts all the tasks in one transaction.</summary>
+		public void InserAll()
+		{
+			TnetSqlCommandCollection coll = new TnetSqlCommandCollection();
+			foreach (WF_Attivita a in this)
+				coll.AddCommand(a.GetInsertCommand());
+			TnetSql.ExecuteTransaction(coll);
+		}
+
+		/// <summary>Inserts the new tasks and updates the others, in one transaction.</summary>
+		public void InsertUpdateAll()
+		{
+			TnetSqlCommandCollection coll = new TnetSqlCommandCollection();
+			foreach (WF_Attivita a in this)
+				coll.AddCommand(WF_Attivita.GetByPk(a.IdAttivitaWorkFlow) == null ? a.GetInsertCommand() : a.GetUpdateCommand());
+			TnetSql.ExecuteTransaction(coll);
+		}
 	}
 
 	public class WF_Attivita_Query : EntityTabella_Query<WF_Attivita, WF_Attivita_Collection>

@@ -40,6 +40,20 @@ namespace Lanveren.Model.DB
 	[Serializable]
 	public class WF_Attivita_Gruppi_Collection : EntityTabella_Collection<WF_Attivita_Gruppi>
 	{
+		/// <summary>Replaces the group permissions of the step with these, in one transaction.</summary>
+		public void SaveCollection(int wmc_codice)
+		{
+			TnetSqlCommandCollection coll = new TnetSqlCommandCollection();
+			System.Data.SqlClient.SqlCommand del = new System.Data.SqlClient.SqlCommand("DELETE WF_Attivita_Gruppi WHERE wmc_codice = @Cod");
+			del.Parameters.AddWithValue("@Cod", wmc_codice);
+			coll.AddCommand(del);
+			foreach (WF_Attivita_Gruppi g in this)
+			{
+				g.wmc_codice = wmc_codice;
+				coll.AddCommand(g.GetInsertCommand());
+			}
+			TnetSql.ExecuteTransaction(coll);
+		}
 	}
 
 	public class WF_Attivita_Gruppi_Query : EntityTabella_Query<WF_Attivita_Gruppi, WF_Attivita_Gruppi_Collection>
