@@ -251,7 +251,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), enumErrorType.Error, "GetRecordParametri");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetRecordParametri");
                 return null;
             }
         }
@@ -321,7 +321,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), enumErrorType.Error, "Update");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "Update");
                 return 0;
             }
 
@@ -344,7 +344,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), enumErrorType.Error, "Insert");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "Insert");
                 return 0;
             }
         }
@@ -384,7 +384,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), enumErrorType.Error, "ValorizzaRecordByDB");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "ValorizzaRecordByDB");
                 return null;
             }
         }
@@ -407,19 +407,19 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 // accepted.
                 if (String.IsNullOrEmpty(PathBaseFileFirmati) && !String.IsNullOrEmpty(currRecord.PathBaseFileFirmati))
                 {
-                    Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException("Non è possibile azzerare la cartella base dei file firmati. ", enumErrorType.Error, "Valida");
+                    Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException("Non è possibile azzerare la cartella base dei file firmati. ", enumErrorType.ERRORE, "Valida");
                     return false;
                 }
 
                 if (String.IsNullOrEmpty(PathBaseLottiFirmati) && !String.IsNullOrEmpty(currRecord.PathBaseLottiFirmati))
                 {
-                    Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException("Non è possibile azzerare la cartella base dei lotti firmati. ", enumErrorType.Error, "Valida");
+                    Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException("Non è possibile azzerare la cartella base dei lotti firmati. ", enumErrorType.ERRORE, "Valida");
                     return false;
                 }
 
                 if (String.IsNullOrEmpty(PathBaseLottiMasterizzati) && !String.IsNullOrEmpty(currRecord.PathBaseLottiMasterizzati))
                 {
-                    Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException("Non è possibile azzerare la cartella base dei lotti masterizzati. ", enumErrorType.Error, "Valida");
+                    Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException("Non è possibile azzerare la cartella base dei lotti masterizzati. ", enumErrorType.ERRORE, "Valida");
                     return false;
                 }
 
@@ -427,7 +427,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 // deposit packages. The signed files and Postel folders are not checked.
                 if (!string.IsNullOrEmpty(PathBaseLottiFirmati) && !ClsGestoreFiles.EsistenzaCartella(PathBaseLottiFirmati, true))
                 {
-                    ClsException.GestException(enumErrore.PercorsoVoceNoNTrovato, enumErrorType.Error, new string[] { PathBaseLottiFirmati, "" });
+                    ClsException.GestException(enumErrore.PercorsoVoceNoNTrovato, enumErrorType.ERRORE, new string[] { PathBaseLottiFirmati, "" });
                     return false;
                 }
 
@@ -435,13 +435,13 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 // checks.
                 if (!string.IsNullOrEmpty(PathBaseLottiMasterizzati) && !ClsGestoreFiles.EsistenzaCartella(PathBaseLottiMasterizzati, false))
                 {
-                    ClsException.GestException(enumErrore.PercorsoVoceNoNTrovato, enumErrorType.Error, new string[] { PathBaseLottiMasterizzati, "" });
+                    ClsException.GestException(enumErrore.PercorsoVoceNoNTrovato, enumErrorType.ERRORE, new string[] { PathBaseLottiMasterizzati, "" });
                     return false;
                 }
 
                 if (!string.IsNullOrEmpty(PathPacchettiVersamento) && !ClsGestoreFiles.EsistenzaCartella(PathPacchettiVersamento, true))
                 {
-                    ClsException.GestException(enumErrore.PercorsoVoceNoNTrovato, enumErrorType.Error, new string[] { PathPacchettiVersamento, "" });
+                    ClsException.GestException(enumErrore.PercorsoVoceNoNTrovato, enumErrorType.ERRORE, new string[] { PathPacchettiVersamento, "" });
                     return false;
                 }
 
@@ -449,7 +449,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException("Si è verificata la seguente eccezione nella validazione dei dati. Err: " + ex.ToString(), enumErrorType.Error, "Valida");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException("Si è verificata la seguente eccezione nella validazione dei dati. Err: " + ex.ToString(), enumErrorType.ERRORE, "Valida");
                 return false;
             }
         }

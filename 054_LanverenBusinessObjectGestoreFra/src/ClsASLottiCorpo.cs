@@ -3,7 +3,6 @@ using System.Collections.Generic;
 using Lanveren.BusinessObject.Utilities.Utility;
 using Lanveren.Model.DB;
 using Lanveren.BusinessObject.Utilities;
-using Lanveren.BusinessObject.UtilityBusiness;
 namespace Lanveren.BusinessObject.GestoreFramework
 {
     /// <summary>
@@ -70,7 +69,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Operational, "IsLottiInCategoria");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "IsLottiInCategoria");
                 return false;
             }
         }
@@ -86,7 +85,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Operational, "IsLottiApertiInCategoria");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "IsLottiApertiInCategoria");
                 return false;
             }
         }
@@ -105,7 +104,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Operational, "GetDB");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetDB");
                 return null;
             }
 
@@ -125,7 +124,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Operational, "ValorizzaRecordByDB");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "ValorizzaRecordByDB");
                 return null;
             }
 
@@ -145,7 +144,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Operational, "GetByPk");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetByPk");
                 return null;
             }
         }
@@ -165,7 +164,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Operational, "Insert");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "Insert");
                 return -1;
             }
         }
@@ -181,7 +180,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Operational, "Update");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "Update");
                 return -1;
             }
         }
@@ -200,7 +199,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Operational, "Delete");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "Delete");
                 return -1;
             }
         }
@@ -218,7 +217,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 // is refused.
                 if (ClsASLottiTestata.IsUtenteAbilitatoLotti(out stringaErrore) == false)
                 {
-                    ClsException.GestException(stringaErrore, enumErrorType.Operational, "Valida");
+                    ClsException.GestException(stringaErrore, enumErrorType.ERRORE, "Valida");
                     return false;
                 }
 
@@ -226,7 +225,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Operational, "Valida");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "Valida");
                 return false;
             }
         }
@@ -250,7 +249,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Operational, "GetByLotto");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetByLotto");
                 return null;
             }
         }
@@ -278,7 +277,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Operational, "GetByCategoriaDocumento");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetByCategoriaDocumento");
                 return null;
             }
         }
@@ -302,7 +301,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Operational, "GetAllCollection");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetAllCollection");
 
                 return null;
             }

@@ -5,7 +5,6 @@ using System.Data;
 using System.Linq;
 using System.Xml;
 using System.Xml.Serialization;
-using Lanveren.BusinessObject.GestoreArchSost;
 using Newtonsoft.Json;
 using Newtonsoft.Json.Linq;
 using System.ComponentModel;
@@ -15,7 +14,6 @@ using Lanveren.BusinessObject.GestoreFramework;
 
 using Lanveren.BusinessObject.Utilities.Utility;
 using Lanveren.BusinessObject.GestoreFiles;
-using Lanveren.BusinessObject.UtilityCrypt;
 using Utility = Lanveren.BusinessObject.Utilities.Utility;
 
 namespace Lanveren.BusinessObject.GestoreFramework
@@ -481,7 +479,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ec)
             {
-                ClsException.GestException(ec.ToString(), enumErrorType.ERROR, "ChekNotificheSDISenzaNomefile");
+                ClsException.GestException(ec.ToString(), enumErrorType.ERRORE, "ChekNotificheSDISenzaNomefile");
                 return false;
             }
         }
@@ -567,7 +565,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception err)
             {
-                ClsException.GestException(err.ToString(), enumErrorType.ERROR, "GetTipiArancia");
+                ClsException.GestException(err.ToString(), enumErrorType.ERRORE, "GetTipiArancia");
                 return new List<string>();
             }
         }
@@ -580,7 +578,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception err)
             {
-                ClsException.GestException(err.ToString(), enumErrorType.ERROR, "GetAnniLotti");
+                ClsException.GestException(err.ToString(), enumErrorType.ERRORE, "GetAnniLotti");
                 return new List<string>();
             }
         }
@@ -593,7 +591,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception err)
             {
-                ClsException.GestException(err.ToString(), enumErrorType.ERROR, "GetTipiWS");
+                ClsException.GestException(err.ToString(), enumErrorType.ERRORE, "GetTipiWS");
                 return new List<string>();
             }
         }
@@ -657,7 +655,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ec)
             {
-                ClsException.GestException(ec.ToString(), enumErrorType.ERROR, "GetAllCollectionByFiltri");
+                ClsException.GestException(ec.ToString(), enumErrorType.ERRORE, "GetAllCollectionByFiltri");
                 return null;
             }
         }
@@ -670,7 +668,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception err)
             {
-                ClsException.GestException(err.ToString(), enumErrorType.ERROR, "GetAnnoImposta");
+                ClsException.GestException(err.ToString(), enumErrorType.ERRORE, "GetAnnoImposta");
                 return new List<int>(); ;
             }
         }
@@ -683,7 +681,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception err)
             {
-                ClsException.GestException(err.ToString(), enumErrorType.ERROR, "GetLottiNonElborati");
+                ClsException.GestException(err.ToString(), enumErrorType.ERRORE, "GetLottiNonElborati");
                 return new DataTable(); ;
             }
         }
@@ -1057,7 +1055,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.ERROR, "SettaLottoFirmato");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "SettaLottoFirmato");
                 return false;
             }
         }
@@ -2806,7 +2804,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.ERROR, "GetDB");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetDB");
                 return null;
             }
         }
@@ -2884,7 +2882,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.ERROR, "ValorizzaRecordByDB");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "ValorizzaRecordByDB");
                 return null;
             }
         }
@@ -2904,7 +2902,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.ERROR, "GetByPk");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetByPk");
                 return null;
             }
         }
@@ -2933,7 +2931,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.ERROR, "Insert");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "Insert");
                 return -1;
             }
         }
@@ -2949,7 +2947,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.ERROR, "Update");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "Update");
                 return -1;
             }
         }
@@ -2967,7 +2965,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.ERROR, "Delete");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "Delete");
                 return -1;
             }
         }
@@ -2988,32 +2986,32 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 string Errore = "";
                 if (!IsUtenteAbilitatoLotti(out Errore))
                 {
-                    ClsException.GestException(enumErrore.E_676, enumErrorType.WARNING);
+                    ClsException.GestException(enumErrore.E_676, enumErrorType.ATTENZIONE);
                     return false;
                 }
                 // campo "cod. descrittivo" : obbligatorio
                 if (string.IsNullOrEmpty(CodDescrittivo))
                 {
-                    ClsException.GestException(enumErrore.E_2318, enumErrorType.WARNING);
+                    ClsException.GestException(enumErrore.E_2318, enumErrorType.ATTENZIONE);
                     return false;
                 }
                 // CodDescrittivo is limited to 100 characters and must be unique. The current
                 // Codice is passed so that the record does not clash with itself on update.
                 if (CodDescrittivo.Length > 100)
                 {
-                    ClsException.GestException(enumErrore.E_1955, enumErrorType.WARNING);
+                    ClsException.GestException(enumErrore.E_1955, enumErrorType.ATTENZIONE);
                     return false;
                 }
                 //Codice descrittivo univoco
                 if (!Lanveren.Model.DB.AS_Lotti_Testata.ChekcodDescrittivoUnivoco(CodDescrittivo, Codice))
                 {
-                    ClsException.GestException(enumErrore.E_2405, enumErrorType.WARNING);
+                    ClsException.GestException(enumErrore.E_2405, enumErrorType.ATTENZIONE);
                     return false;
                 }
                 // campo "AnnoImpostaZalveNix" : obbligatorio
                 if (AnnoImpostaZalveNix == null)
                 {
-                    ClsException.GestException(enumErrore.E_1308, enumErrorType.WARNING);
+                    ClsException.GestException(enumErrore.E_1308, enumErrorType.ATTENZIONE);
                     return false;
                 }
                 if (DataUltimaVerificaIntegrita != null)
@@ -3029,7 +3027,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
 
                 if (!TipoDocumento.HasValue)
                 {
-                    ClsException.GestException(enumErrore.E_2949, enumErrorType.WARNING);
+                    ClsException.GestException(enumErrore.E_2949, enumErrorType.ATTENZIONE);
                     return false;
                 }
 
@@ -3039,7 +3037,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 {
                     if (string.IsNullOrEmpty(ClasseRaggruppamento))
                     {
-                        ClsException.GestException(enumErrore.E_2867, enumErrorType.WARNING);
+                        ClsException.GestException(enumErrore.E_2867, enumErrorType.ATTENZIONE);
                         return false;
                     }
                 }
@@ -3048,7 +3046,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 {
                     if (!Lanveren.Model.DB.AS_Lotti_Testata.CheckLottoApertoValido(Codice, TipoDocumento, ClasseRaggruppamento, CodiceDitta))
                     {
-                        ClsException.GestException(enumErrore.E_2511, enumErrorType.WARNING);
+                        ClsException.GestException(enumErrore.E_2511, enumErrorType.ATTENZIONE);
                         return false;
                     }
                 }
@@ -3056,7 +3054,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 //controllo su note 
                 if (Note.Length > 1000)
                 {
-                    ClsException.GestException(enumErrore.E_2771, enumErrorType.WARNING);
+                    ClsException.GestException(enumErrore.E_2771, enumErrorType.ATTENZIONE);
                     return false;
 
                 }
@@ -3064,7 +3062,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.ERROR, "Valida");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "Valida");
                 return false;
             }
         }
@@ -3080,14 +3078,14 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 string Errore = "";
                 bool ret = Model.DB.AS_Lotti_Testata.SpezzaLotto(codLottoOriginale, DescLotto, NumeroDocInLotto, ref Errore);
                 if (ret == false)
-                    ClsException.GestException(Errore, enumErrorType.ERROR, "SpezzaLotto");
+                    ClsException.GestException(Errore, enumErrorType.ERRORE, "SpezzaLotto");
                 else
-                    ClsException.GestException("Elaborazione terminata.", enumErrorType.INFORMATIVO, "SpezzaLotto");
+                    ClsException.GestException("Elaborazione terminata.", enumErrorType.INFORMAZIONE, "SpezzaLotto");
                 return ret;
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.ERROR, "SpezzaLotto");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "SpezzaLotto");
                 return false;
             }
         }
@@ -3103,19 +3101,19 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 // Il lotto dev essere aperto
                 if (Stato != "A")
                 {
-                    ClsException.GestException(enumErrore.E_2477, enumErrorType.ERROR);
+                    ClsException.GestException(enumErrore.E_2477, enumErrorType.ERRORE);
                     return false;
                 }
                 if (Model.DB.AS_Lotti_Testata.GetStatoLotto(Codice) != "A")
                 {
-                    ClsException.GestException(enumErrore.E_2477, enumErrorType.ERROR);
+                    ClsException.GestException(enumErrore.E_2477, enumErrorType.ERRORE);
                     return false;
                 }
                 // Verifica privilegi dell'utente nella gestione dei lotti
                 string Errore = "";
                 if (!IsUtenteAbilitatoLotti(out Errore))
                 {
-                    ClsException.GestException(enumErrore.E_676, enumErrorType.WARNING);
+                    ClsException.GestException(enumErrore.E_676, enumErrorType.ATTENZIONE);
                     return false;
                 }
 
@@ -3124,7 +3122,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.ERROR, "ValidaCancellazione");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "ValidaCancellazione");
                 return false;
             }
         }
@@ -3148,7 +3146,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.ERROR, "GetByCodiceDitta");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetByCodiceDitta");
                 return null;
             }
         }
@@ -3170,7 +3168,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.ERROR, "GetbyCodDescrittivo");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetbyCodDescrittivo");
                 return null;
             }
         }
@@ -3183,7 +3181,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.ERROR, "GetDataUltimaModifica");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetDataUltimaModifica");
                 // On error this returns 01/01/1900, the same floor used for "no date".
                 return DateTime.Parse("01/01/1900");
             }
@@ -3206,7 +3204,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.ERROR, "EsistenzaByCodiceDittaBusinessStato");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "EsistenzaByCodiceDittaBusinessStato");
                 return false;
             }
         }
@@ -3273,7 +3271,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.ERROR, "GetbyFiltroCodLotti");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetbyFiltroCodLotti");
                 return null;
             }
         }
@@ -3293,7 +3291,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.ERROR, "GetAllCollection");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetAllCollection");
                 return null;
             }
         }
@@ -3311,7 +3309,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.ERROR, "GetByTipoDocumentoClasseRagg");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetByTipoDocumentoClasseRagg");
                 return null;
             }
         }
@@ -3333,7 +3331,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.ERROR, "GetPrecedente");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetPrecedente");
                 return null;
             }
         }
@@ -3351,7 +3349,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.ERROR, "GetSuccessivo");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetSuccessivo");
                 return null;
             }
         }
@@ -3383,7 +3381,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.ERROR, "GetListaLottiPerGenerazZalveNixormatica");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetListaLottiPerGenerazZalveNixormatica");
                 return null;
             }
         }
@@ -3451,7 +3449,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.ERROR, "VerificaCoerenzaNotifiche");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "VerificaCoerenzaNotifiche");
 
             }
 

@@ -2,11 +2,7 @@ using System;
 using Lanveren.Model.DB;
 using Lanveren.BusinessObject.Utilities.Utility;
 using System.Resources;
-using Lanveren.BusinessObject.GestoreBF;
-using Lanveren.BusinessObject.Prenotazione;
-using Lanveren.BusinessObject.GestDocAllegati;
-using Lanveren.BusinessObject.Import_Export;
-using Lanveren.BusinessObject.GestSost;
+using Utility = Lanveren.BusinessObject.Utilities.Utility;
 
 namespace Lanveren.BusinessObject.GestoreFramework
 {
@@ -625,7 +621,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.BusinessObject, "GetDB");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "GetDB");
                 return null;
             }
         }
@@ -714,7 +710,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.BusinessObject, "ValorizzaRecordByDB");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "ValorizzaRecordByDB");
                 return null;
             }
         }
@@ -739,7 +735,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.BusinessObject, "chekUnicitaDescrizione");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "chekUnicitaDescrizione");
                 return false;
             }
         }
@@ -763,7 +759,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.BusinessObject, "GetByPreferitoAssociato");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "GetByPreferitoAssociato");
                 return null;
             }
         }
@@ -779,7 +775,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.BusinessObject, "GetByPk");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "GetByPk");
                 return null;
             }        
         }
@@ -805,7 +801,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.BusinessObject, "GetByDescrizione");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "GetByDescrizione");
                 return false;
             }        
         }
@@ -827,7 +823,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.BusinessObject, "GetByTitContab_CodFiscale");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "GetByTitContab_CodFiscale");
                 return null;
             }        
         }
@@ -847,7 +843,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.BusinessObject, "Insert");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "Insert");
                 return -1;
             }
         }
@@ -867,7 +863,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.BusinessObject, "Update");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "Update");
                 return -1;
             }
         }
@@ -906,7 +902,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.BusinessObject, "Delete");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "Delete");
                 return -1;
             }
         }
@@ -925,24 +921,24 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 {
                     if (string.IsNullOrEmpty(this.Codice))
                     {
-                        Utility.ClsException.GestException("Inserire il codice ditta.", Utility.enumErrorType.Info, "Valida");
+                        Utility.ClsException.GestException("Inserire il codice ditta.", Utility.enumErrorType.INFORMAZIONE, "Valida");
                         return false;
                     }
                     else if (GetByPk(this.Codice.Trim()) != null)
                     {
-                        Utility.ClsException.GestException("La ditta è già esistente.", Utility.enumErrorType.Info, "Valida");
+                        Utility.ClsException.GestException("La ditta è già esistente.", Utility.enumErrorType.INFORMAZIONE, "Valida");
                         return false;
                     }
                 }
 
                 if (string.IsNullOrEmpty(this.Descrizione))
                 {
-                    Utility.ClsException.GestException("La descrizione non è valorizzata.", Utility.enumErrorType.Info, "Valida");
+                    Utility.ClsException.GestException("La descrizione non è valorizzata.", Utility.enumErrorType.INFORMAZIONE, "Valida");
                     return false;
                 }
                 else if (!chekUnicitaDescrizione(this.Codice, this.Descrizione))
                 {
-                    Utility.ClsException.GestException("La descrizione è già stata utilizzata.", Utility.enumErrorType.Info, "Valida");
+                    Utility.ClsException.GestException("La descrizione è già stata utilizzata.", Utility.enumErrorType.INFORMAZIONE, "Valida");
                     return false;
                 }
 
@@ -1094,7 +1090,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.BusinessObject, "Valida");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "Valida");
                 return false;
             }
         }
@@ -1113,7 +1109,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 if (collectionLotti != null)
                     if (collectionLotti.Count > 0)
                     {
-                        Utility.ClsException.GestException("Attenzione non è possibile cancellare l'anagrafica ditta impronta informatica in quanto è associata ad almeno un lotto. Cancellazione non possibile.", Utility.enumErrorType.Info, "ValidaDelete");
+                        Utility.ClsException.GestException("Attenzione non è possibile cancellare l'anagrafica ditta impronta informatica in quanto è associata ad almeno un lotto. Cancellazione non possibile.", Utility.enumErrorType.INFORMAZIONE, "ValidaDelete");
                         return false;
                     }
 
@@ -1122,14 +1118,14 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 var fc = FE_Consolle.GetByCodiceDittaZalveNixormatica(this.Codice);
                 if (fc != null)
                 {
-                    Utility.ClsException.GestException("Attenzione non è possibile cancellare l'anagrafica ditta impronta informatica in quanto è associata ad una fattura elettronica. Cancellazione non possibile.", Utility.enumErrorType.Info, "ValidaDelete");
+                    Utility.ClsException.GestException("Attenzione non è possibile cancellare l'anagrafica ditta impronta informatica in quanto è associata ad una fattura elettronica. Cancellazione non possibile.", Utility.enumErrorType.INFORMAZIONE, "ValidaDelete");
                     return false;
                 }
 
                 var nso_mail_collection = NSO_Mail.GetAllCollectionByDittaZalveNix(this.Codice);
                 if (nso_mail_collection?.Count > 0)
                 {
-                    Utility.ClsException.GestException("Attenzione non è possibile cancellare l'anagrafica ditta impronta informatica perchè esistono una o più caselle di posta configurate per ordini NSO. Cancellazione non possibile.", Utility.enumErrorType.Info, "ValidaDelete");
+                    Utility.ClsException.GestException("Attenzione non è possibile cancellare l'anagrafica ditta impronta informatica perchè esistono una o più caselle di posta configurate per ordini NSO. Cancellazione non possibile.", Utility.enumErrorType.INFORMAZIONE, "ValidaDelete");
                     return false;
                 }
 
@@ -1137,7 +1133,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.BusinessObject, "ValidaDelete");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "ValidaDelete");
             }
             return false;
         }
@@ -1228,7 +1224,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex, Utility.enumErrorType.BusinessObject, "Clone");
+                Utility.ClsException.GestException(ex, Utility.enumErrorType.ERRORE, "Clone");
             }
             return null;
         }
@@ -1263,7 +1259,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.BusinessObject, "Duplica");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "Duplica");
                 return false;
             }
         }
@@ -1288,7 +1284,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.BusinessObject, "GetAsDitteAssociate");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "GetAsDitteAssociate");
                 return null;
             }
         }
@@ -1312,7 +1308,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.BusinessObject, "GetAllCollection");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "GetAllCollection");
                 return null;
             }
         }

@@ -3,7 +3,6 @@ using System.Collections.Generic;
 using Lanveren.BusinessObject.Utilities.Utility;
 using Lanveren.Model.DB;
 using Lanveren.BusinessObject.Utilities;
-using Lanveren.BusinessObject.UtilityBusiness;
 namespace Lanveren.BusinessObject.GestoreFramework
 {
     /// <summary>
@@ -138,7 +137,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Operational, "GetByPk");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetByPk");
                 return null;
             }
         }
@@ -157,7 +156,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Operational, "Insert");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "Insert");
                 return 0;
             }
         }
@@ -175,7 +174,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Operational, "Update");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "Update");
                 return 0;
             }
         }
@@ -190,7 +189,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Operational, "Delete");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "Delete");
                 return 0;
             }
         }
@@ -207,12 +206,12 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 {
                     if (DtInizioValDelegato.HasValue == false)
                     {
-                        ClsException.GestException("La Data Inizio Validità delegato è obbligatoria", enumErrorType.Operational, "Valida");
+                        ClsException.GestException("La Data Inizio Validità delegato è obbligatoria", enumErrorType.ERRORE, "Valida");
                         return false;
                     }
                     if (DtFineValDelegato.HasValue == false)
                     {
-                        ClsException.GestException("La Data Fine Validità delegato è obbligatoria", enumErrorType.Operational, "Valida");
+                        ClsException.GestException("La Data Fine Validità delegato è obbligatoria", enumErrorType.ERRORE, "Valida");
                         return false;
                     }
                 }
@@ -220,7 +219,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex, enumErrorType.Operational, "Valida");
+                ClsException.GestException(ex, enumErrorType.ERRORE, "Valida");
             }
             return false;
         }
@@ -255,7 +254,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Operational, "ValorizzaRecordByDB");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "ValorizzaRecordByDB");
                 return null;
             }
         }
@@ -286,7 +285,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Operational, "GetByIdDelegato");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetByIdDelegato");
                 return null;
             }
         }
@@ -310,7 +309,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Operational, "GetByCodiceDittaAS");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetByCodiceDittaAS");
                 return null;
             }
         }
@@ -338,7 +337,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Operational, "GetAllCollection");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetAllCollection");
                 return null;
             }
         }
@@ -365,7 +364,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Operational, "GetDB");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetDB");
                 return null;
             }
         }

@@ -72,7 +72,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Operational, "GetAllCollection");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetAllCollection");
                 return null;
             }
         }
@@ -131,7 +131,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Operational, "GetListaTipiDocZalveNixPerGenerazZalveNixormatica");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetListaTipiDocZalveNixPerGenerazZalveNixormatica");
                 return null;
             }
         }

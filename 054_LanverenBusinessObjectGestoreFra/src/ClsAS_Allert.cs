@@ -3,12 +3,10 @@ using System.Data.Common;
 using System.Collections.Generic;
 
 
-using FlubTools.Database;
 
 
 using Lanveren.BusinessObject;
 using Lanveren.BusinessObject.Utilities.Utility;
-using JalreVan.libreria;
 
 
 
@@ -210,7 +208,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             {
                 // Lookup errors are logged and turned into null, so null here means either no row
                 // or a failed read.
-                ClsException.GestException(ex.ToString(), enumErrorType.ERROR, "GetByPk");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetByPk");
                 return null;
             }
         }
@@ -233,7 +231,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.ERROR, "GetAllCollection");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetAllCollection");
                 // Returns null on error but an empty collection when there are no rows; callers
                 // can tell the two apart.
                 return null;
@@ -259,7 +257,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 List<string> listaScaduti = new List<string>();
                 if (Lanveren.Model.DB.AS_Allert.BchekLottiConVerificaIntegritaScaduti(ClsFramework.CodiceDitta, ref listaScaduti))
                 {
-                    ClsException.GestException(enumErrore.ErrScadenzaLotti1, enumErrorType.INFORMATION);
+                    ClsException.GestException(enumErrore.ErrScadenzaLotti1, enumErrorType.INFORMAZIONE);
 
                     // inserimento allert
                     ClsAS_Allert objAllert = new ClsAS_Allert();
@@ -288,7 +286,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 {
                     // Unlike the stored message, the text passed to the notification joins the
                     // items with no separator.
-                    ClsException.GestException(enumErrore.ErrScadenzaCertificati3, enumErrorType.INFORMATION,new string[] { string.Join("",listaScaduti2.ToArray()) });
+                    ClsException.GestException(enumErrore.ErrScadenzaCertificati3, enumErrorType.INFORMAZIONE,new string[] { string.Join("",listaScaduti2.ToArray()) });
 
                     // inserimento allert
                     ClsAS_Allert objAllert = new ClsAS_Allert();

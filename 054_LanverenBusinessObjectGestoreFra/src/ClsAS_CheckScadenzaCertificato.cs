@@ -3,12 +3,10 @@ using System.Data.Common;
 using System.Collections.Generic;
 
 
-using FlubTools.Database;
 
 
 using Lanveren.BusinessObject;
 using Lanveren.BusinessObject.Utilities.Utility;
-using JalreVan.libreria;
 
 
 
@@ -158,7 +156,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.ERROR, "GetByPk");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetByPk");
                 return null;
             }
         }
@@ -181,7 +179,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.ERROR, "GetAllCollection");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetAllCollection");
                 // Null signals an error; no rows gives an empty collection.
                 return null;
             }

@@ -4,7 +4,6 @@ using System.Collections.Generic;
 
 using Lanveren.BusinessObject;
 using Lanveren.BusinessObject.Utilities.Utility;
-using JalreVan.libreria;
 
 
 
@@ -252,7 +251,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             catch (Exception ex)
             {
                 // Null covers both a missing row and a logged read error.
-                ClsException.GestException(ex.ToString(), enumErrorType.ERROR, "GetByPk");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetByPk");
                 return null;
             }
         }
@@ -275,7 +274,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.ERROR, "GetAllCollection");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetAllCollection");
                 return null;
             }
         }
@@ -306,7 +305,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.ERROR, "GetAllByPadre");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetAllByPadre");
                 return null;
             }
         }

@@ -253,7 +253,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Exception, "GetByPk");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetByPk");
             }
             return null;
         }
@@ -281,7 +281,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Exception, "GetAllCollection");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetAllCollection");
             }
             return null;
         }
@@ -586,7 +586,7 @@ TRUNCATE TABLE #temp_analisi_documenti");
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Exception, "GetAnalisiCategorieNumDocumenti");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetAnalisiCategorieNumDocumenti");
             }
 
             return null;

@@ -1,10 +1,7 @@
 using System;
 using System.Collections.Generic;
 using System.Data.SqlClient;
-using BusinessObject.Utilities;
-using Lanveren.Model.DB.DAO;
-using BNHHNTSP.Behh;
-using Lanveren.BusinessFile.GestoreFramework;
+using Lanveren.BusinessObject.Utilities;
 using Lanveren.Model.DB;
 using static Lanveren.BusinessObject.Utilities.Utility.ClsStrutture;
 using Lanveren.BusinessObject.Utilities.Utility;
@@ -82,7 +79,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch
             {
-                ClsException.GestException(enumErrore.ACQ_PREFERUTENTI_IMPOSSIBILE_RECUPERARE_PACQUISIZIONE, enumErrorType.WARNING);
+                ClsException.GestException(enumErrore.ACQ_PREFERUTENTI_IMPOSSIBILE_RECUPERARE_PACQUISIZIONE, enumErrorType.ATTENZIONE);
                 return null;
             }
         }
@@ -113,7 +110,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.WARNING, "GetAcquisizione_PreferenzeUtentiByDB");
+                ClsException.GestException(ex.ToString(), enumErrorType.ATTENZIONE, "GetAcquisizione_PreferenzeUtentiByDB");
                 return null;
             }
         }
@@ -135,7 +132,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), enumErrorType.WARNING, "Insert");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), enumErrorType.ATTENZIONE, "Insert");
                 return 0;
             }
         }
@@ -157,7 +154,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), enumErrorType.WARNING, "Update");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), enumErrorType.ATTENZIONE, "Update");
                 return 0;
             }
         }
@@ -178,7 +175,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), enumErrorType.WARNING, "Delete");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), enumErrorType.ATTENZIONE, "Delete");
                 return 0;
             }
         }
@@ -204,7 +201,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.WARNING, "ValorizzaRecordByDB");
+                ClsException.GestException(ex.ToString(), enumErrorType.ATTENZIONE, "ValorizzaRecordByDB");
                 return null;
             }
         }

@@ -1,9 +1,6 @@
 using System;
 using System.Collections.Generic;
-using BusinessObject.Utilities;
-using Lanveren.Model.DB.DAO;
-using BNHHNTSP.Behh;
-using Lanveren.BusinessFile.GestoreFramework;
+using Lanveren.BusinessObject.Utilities;
 using Lanveren.Model.DB;
 using Lanveren.BusinessObject.Utilities.Utility;
 
@@ -84,7 +81,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.WARNING, "GetByPKlogin");
+                ClsException.GestException(ex.ToString(), enumErrorType.ATTENZIONE, "GetByPKlogin");
                 return null;
             }
         }
@@ -102,7 +99,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.WARNING, "GetEsistenzaByDescrizioneLogin");
+                ClsException.GestException(ex.ToString(), enumErrorType.ATTENZIONE, "GetEsistenzaByDescrizioneLogin");
                 return false;
             }
         }
@@ -120,7 +117,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.WARNING, "GetByPKLoginDescrizione");
+                ClsException.GestException(ex.ToString(), enumErrorType.ATTENZIONE, "GetByPKLoginDescrizione");
                 return null;
             }
         }
@@ -146,7 +143,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.WARNING, "GetByPK");
+                ClsException.GestException(ex.ToString(), enumErrorType.ATTENZIONE, "GetByPK");
                 return null;
             }
         }
@@ -184,7 +181,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), enumErrorType.WARNING, "Insert");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), enumErrorType.ATTENZIONE, "Insert");
                 return 0;
             }
         }
@@ -206,7 +203,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), enumErrorType.WARNING, "Update");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), enumErrorType.ATTENZIONE, "Update");
                 return 0;
             }
         }
@@ -227,7 +224,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), enumErrorType.WARNING, "Delete");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), enumErrorType.ATTENZIONE, "Delete");
                 return 0;
             }
         }
@@ -253,7 +250,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.WARNING, "ValorizzaRecordByDB");
+                ClsException.GestException(ex.ToString(), enumErrorType.ATTENZIONE, "ValorizzaRecordByDB");
                 return null;
             }
         }
@@ -281,7 +278,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.WARNING, "GetClsAcquisizione_ProfiliByDB");
+                ClsException.GestException(ex.ToString(), enumErrorType.ATTENZIONE, "GetClsAcquisizione_ProfiliByDB");
                 return null;
             }
         }

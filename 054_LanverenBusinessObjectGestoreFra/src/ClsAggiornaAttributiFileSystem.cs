@@ -422,7 +422,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception exc)
             {
-                ClsException.GestException(exc.ToString(), enumErrorType.Error, "Esecuzione");
+                ClsException.GestException(exc.ToString(), enumErrorType.ERRORE, "Esecuzione");
                 ScriviLog("(" + DateTime.Now.ToString("HH:mm:ss") + ") Esecuzione aggiorna attributi da file system. Errore: " + exc.ToString(), "", out errLog);
                 return false;
             }

@@ -2,12 +2,10 @@ using System;
 using System.Collections.Generic;
 using System.Linq;
 using System.Data;
-using Lanveren.BusinessObject.Utility;
-using Lanveren.BusinessObject.Framework;
+using Lanveren.BusinessObject.Utilities.Utility;
 using Lanveren.Model.DB;
-using Lanveren.BusinessObject.Archiviazione;
 using Lanveren.BusinessObject.Utilities;
-using Lanveren.BusinessObject.Tabella_Base;
+using Utility = Lanveren.BusinessObject.Utilities.Utility;
 
 
 namespace Lanveren.BusinessObject.GestoreFramework

@@ -1,8 +1,8 @@
 using System;
 using System.Collections.Generic;
-using Lanveren.BusinessObject.Utility;
+using Lanveren.BusinessObject.Utilities.Utility;
 using Lanveren.BusinessObject.Utilities;
-using Lanveren.BusinessObject.Framework;
+using Utility = Lanveren.BusinessObject.Utilities.Utility;
 
 namespace Lanveren.BusinessObject.GestoreFramework
 {

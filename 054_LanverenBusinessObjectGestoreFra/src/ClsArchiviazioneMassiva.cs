@@ -23,7 +23,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 #region lettura file impostazioni
                 if (!ClsGestoreFiles.EsistenzaFile(pathXmlImpostazioni, bImpersonator))
                 {
-                    ClsException.GestException("Attenzione file impostazioni non trovato. File:" + pathXmlImpostazioni, enumErrorType.E1, "ArchiviazioneMassivaBatch");
+                    ClsException.GestException("Attenzione file impostazioni non trovato. File:" + pathXmlImpostazioni, enumErrorType.ERRORE, "ArchiviazioneMassivaBatch");
                     return;
                 }
                 ELAB parametriElaborazione = new ELAB();
@@ -36,7 +36,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 }
                 catch (Exception ex)
                 {
-                    ClsException.GestException("Attenzione file impostazioni non ben formattato. " + ex.Message, enumErrorType.E1, "ArchiviazioneMassivaBatch");
+                    ClsException.GestException("Attenzione file impostazioni non ben formattato. " + ex.Message, enumErrorType.ERRORE, "ArchiviazioneMassivaBatch");
                     return;
                 }
                 #endregion
@@ -51,7 +51,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 // succeed before any file is touched.
                 if (!ClsSecurity.ValidaLoginBusinessFile(parametriElaborazione.LOGIN, Password, parametriElaborazione.CODDITTABF, ref valoreRestituito, false, BypassPassword, provenienza, ref RichiediCambioPassword))
                 {
-                    ClsException.GestException("Utente non abilitato. ", enumErrorType.E1, "ArchiviazioneMassivaBatch");
+                    ClsException.GestException("Utente non abilitato. ", enumErrorType.ERRORE, "ArchiviazioneMassivaBatch");
                     ClsException.TipoMessaggio = TipoMessaggioBk;
                     return;
                 }
@@ -59,7 +59,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 {
                     if (!ClsSecurity.ImpostaDatiLogin(parametriElaborazione.LOGIN, Password, parametriElaborazione.CODDITTABF, BypassPassword, provenienza, ref RichiediCambioPassword))
                     {
-                        ClsException.GestException("Accesso a Business File negato. ", enumErrorType.E1, "ArchiviazioneMassivaBatch");
+                        ClsException.GestException("Accesso a Business File negato. ", enumErrorType.ERRORE, "ArchiviazioneMassivaBatch");
                         ClsException.TipoMessaggio = TipoMessaggioBk;
                         return;
                     }
@@ -216,14 +216,14 @@ namespace Lanveren.BusinessObject.GestoreFramework
                                 if (bEscludiDuplicati)
                                 {
                                     bNextFile = true;
-                                    ClsException.GestException(Messaggio + "WARNING# File esistente in categoria. Elaborazione non effettuata. ", enumErrorType.E1, "ArchiviazioneMassiva");
+                                    ClsException.GestException(Messaggio + "WARNING# File esistente in categoria. Elaborazione non effettuata. ", enumErrorType.ERRORE, "ArchiviazioneMassiva");
                                     FileNonInseriti++;
                                 }
                                 else if (bAggiorna & ListaTrovati.Count > 1)
                                 {
                                     bNextFile = true;
                                     ClsException.GestException(Messaggio + "WARNING# File esistente in categoria." +
-                                        "Trovati numero " + ListaTrovati.Count.ToString() + " documenti con lo stesso nome. Elaborazione non effettuata. ", enumErrorType.E1, "ArchiviazioneMassiva");
+                                        "Trovati numero " + ListaTrovati.Count.ToString() + " documenti con lo stesso nome. Elaborazione non effettuata. ", enumErrorType.ERRORE, "ArchiviazioneMassiva");
                                     FileNonInseriti++;
 
                                 }
@@ -302,7 +302,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                                     }
                                     FileInseriti++;
                                     ClsException.TipoMessaggio = ClsStrutture.enumMessaggeType.G;
-                                    ClsException.GestException(Messaggio + "CORRETTAMENTE ARCHIVIATO#", enumErrorType.E1, "ArchiviazioneMassiva");
+                                    ClsException.GestException(Messaggio + "CORRETTAMENTE ARCHIVIATO#", enumErrorType.ERRORE, "ArchiviazioneMassiva");
                                 }
                                 else
                                 {
@@ -316,18 +316,18 @@ namespace Lanveren.BusinessObject.GestoreFramework
                                         ErrAnomaliaMsg += ClsException.lstErrore[ClsException.lstErrore.Count - 1].Descrizione;
                                     }
                                     ClsException.TipoMessaggio = ClsStrutture.enumMessaggeType.G;
-                                    ClsException.GestException(Messaggio + "ERRORE# Inserimento non effettuato." + ErrAnomaliaMsg, enumErrorType.E2, "ArchiviazioneMassiva");
+                                    ClsException.GestException(Messaggio + "ERRORE# Inserimento non effettuato." + ErrAnomaliaMsg, enumErrorType.ERRORE, "ArchiviazioneMassiva");
                                 }
                             }
                             else
                             {
-                                ClsException.GestException(Messaggio + "ERRORE# " + Errore, enumErrorType.E1, "ArchiviazioneMassiva");
+                                ClsException.GestException(Messaggio + "ERRORE# " + Errore, enumErrorType.ERRORE, "ArchiviazioneMassiva");
                                 FileNonInseriti++;
                             }
                         }
                         else
                         {
-                            ClsException.GestException(Messaggio + "ERRORE# " + ErrNomeDaAtrubutiCategoria, enumErrorType.E1, "ArchiviazioneMassiva");
+                            ClsException.GestException(Messaggio + "ERRORE# " + ErrNomeDaAtrubutiCategoria, enumErrorType.ERRORE, "ArchiviazioneMassiva");
                             FileNonInseriti++; ;
                         }
                         // The document is disposed for every file that reached this point,
@@ -342,10 +342,10 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 }
                 // The empty entry separates the per-file lines from the totals. "File elaborati"
                 // counts only files with an allowed extension.
-                ClsException.GestException("", enumErrorType.E1, "ArchiviazioneMassiva");
-                ClsException.GestException("File elaborati:" + FileTrovati.ToString(), enumErrorType.E1, "ArchiviazioneMassiva");
-                ClsException.GestException("File Inseriti:" + FileInseriti.ToString(), enumErrorType.E1, "ArchiviazioneMassiva");
-                ClsException.GestException("File non inseriti:" + FileNonInseriti.ToString(), enumErrorType.E1, "ArchiviazioneMassiva");
+                ClsException.GestException("", enumErrorType.ERRORE, "ArchiviazioneMassiva");
+                ClsException.GestException("File elaborati:" + FileTrovati.ToString(), enumErrorType.ERRORE, "ArchiviazioneMassiva");
+                ClsException.GestException("File Inseriti:" + FileInseriti.ToString(), enumErrorType.ERRORE, "ArchiviazioneMassiva");
+                ClsException.GestException("File non inseriti:" + FileNonInseriti.ToString(), enumErrorType.ERRORE, "ArchiviazioneMassiva");
                 #endregion
                 ClsException.TipoMessaggio = TipoMessaggioBk;
                 FileLog = Rinominafile(FileLog, NomeFileLogTempOrdinato);
@@ -354,7 +354,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException("Attenzione errore nell'elaborazione dei file. " + ex.Message, enumErrorType.E1, "ArchiviazioneMassiva");
+                ClsException.GestException("Attenzione errore nell'elaborazione dei file. " + ex.Message, enumErrorType.ERRORE, "ArchiviazioneMassiva");
                 // On an unexpected error the temporary log is renamed to the general log name, not
                 // to the timestamped .log name.
                 FileLog = Rinominafile(FileLog, NomeFileLog);
@@ -533,12 +533,12 @@ namespace Lanveren.BusinessObject.GestoreFramework
             {
                 if (!ClsGestoreFiles.EsistenzaFile(PathFileMappatura, false))
                 {
-                    ClsException.GestException("CONTROLLI INIZIALI #Esito:ERRORE# Attenzione file mappatura non trovato.", enumErrorType.E1, "VerificheFormali");
+                    ClsException.GestException("CONTROLLI INIZIALI #Esito:ERRORE# Attenzione file mappatura non trovato.", enumErrorType.ERRORE, "VerificheFormali");
                     return false;
                 }
                 if (!ClsGestoreFiles.EsistenzaCartella(pathSorgenti, false))
                 {
-                    ClsException.GestException("CONTROLLI INIZIALI #Esito:ERRORE# Attenzione PAth sorgenti non trovati.", enumErrorType.E1, "VerificheFormali");
+                    ClsException.GestException("CONTROLLI INIZIALI #Esito:ERRORE# Attenzione PAth sorgenti non trovati.", enumErrorType.ERRORE, "VerificheFormali");
                     return false;
                 }
                 #region Path
@@ -546,7 +546,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 // An empty source folder fails the whole run before the mapping is read.
                 if (FilesTrovati.Count() == 0)
                 {
-                    ClsException.GestException("CONTROLLI INIZIALI #Esito:ERRORE# Attenzione non trovati file nel path:" + pathSorgenti, enumErrorType.E1, "VerificheFormali");
+                    ClsException.GestException("CONTROLLI INIZIALI #Esito:ERRORE# Attenzione non trovati file nel path:" + pathSorgenti, enumErrorType.ERRORE, "VerificheFormali");
                     return false;
 
                 }
@@ -572,7 +572,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                         }
                         else
                         {
-                            ClsException.GestException("File:" + System.IO.Path.GetFileName(file) + "#Esito:ERRORE# estensione non ammessa nei tipi di file gestiti", enumErrorType.E1, "VerificheFormali");
+                            ClsException.GestException("File:" + System.IO.Path.GetFileName(file) + "#Esito:ERRORE# estensione non ammessa nei tipi di file gestiti", enumErrorType.ERRORE, "VerificheFormali");
                         }
                     }
                 }
@@ -589,14 +589,14 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 }
                 catch (Exception ex)
                 {
-                    ClsException.GestException("CONTROLLI INIZIALI #Esito:ERRORE# Attenzione file mappatura non ben formattata. " + ex.Message, enumErrorType.E1, "VerificheFormali");
+                    ClsException.GestException("CONTROLLI INIZIALI #Esito:ERRORE# Attenzione file mappatura non ben formattata. " + ex.Message, enumErrorType.ERRORE, "VerificheFormali");
                     return false;
                 }
                 // The mapping file must belong to the same category as the one requested,
                 // otherwise nothing is processed.
                 if (mappaturaObject.CODCAT != idCategoria)
                 {
-                    ClsException.GestException("CONTROLLI INIZIALI #Esito:ERRORE# Attenzione il codice categoria del file delle mappature e la categoria impostata non coincidono.", enumErrorType.E1, "VerificheFormali");
+                    ClsException.GestException("CONTROLLI INIZIALI #Esito:ERRORE# Attenzione il codice categoria del file delle mappature e la categoria impostata non coincidono.", enumErrorType.ERRORE, "VerificheFormali");
                     return false;
                 }
                 ClsCategoria ChkValoriCategoria = new ClsCategoria(null);
@@ -614,7 +614,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                             ClsException.GestException("CONTROLLI INIZIALI #Esito:ERRORE# Attenzione nella categoria :"
                                 + idCategoria.ToString()
                                 + " non esiste il codice campo:"
-                                + itemAttributi.CODCAMPO.ToString(), enumErrorType.E1, "VerificheFormali");
+                                + itemAttributi.CODCAMPO.ToString(), enumErrorType.ERRORE, "VerificheFormali");
                             return false;
                         }
                         else
@@ -633,7 +633,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                                 + itemAttributi.LUNGHEZZA.ToString()
                                 + " Tale impostazione non è corretta."
 
-                                    , enumErrorType.E1, "VerificheFormali");
+                                    , enumErrorType.ERRORE, "VerificheFormali");
                                 return false;
                             }
                         }
@@ -644,7 +644,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException("Errore nei controlli formali. " + ex.Message, enumErrorType.E1, "VerificheFormali");
+                ClsException.GestException("Errore nei controlli formali. " + ex.Message, enumErrorType.ERRORE, "VerificheFormali");
                 return false;
             }
             return true;

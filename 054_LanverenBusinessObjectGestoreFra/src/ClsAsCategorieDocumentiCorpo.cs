@@ -351,7 +351,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
 				};
 			}
 			catch (Exception ex)
-			{ BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.EXCEPTION, "ValorizzaRecordByDB"); return null; }
+			{ BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "ValorizzaRecordByDB"); return null; }
 		}
 
 		/// <summary>
@@ -376,7 +376,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
 				return retColl;
 			}
 			catch (Exception ex)
-			{ BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.EXCEPTION, "GetAllCollection"); return null; }
+			{ BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "GetAllCollection"); return null; }
 		}
 
 		/// <summary>
@@ -439,7 +439,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
 				return item;
 			}
 			catch (Exception ex)
-			{ BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.EXCEPTION, "GetDB"); return null; }
+			{ BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "GetDB"); return null; }
 		}
 
 		/// <summary>
@@ -464,7 +464,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
 				return retColl;
 			}
 			catch (Exception ex)
-			{ BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.EXCEPTION, "GetByCodiceCategoria"); return null; }
+			{ BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "GetByCodiceCategoria"); return null; }
 		}
 
         /// <summary>
@@ -546,7 +546,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 {
                     erroreRet = "Attenzione non sono stati collegati tutti i campi previsti per il tipo documento associato alla categoria";
                     if (bstampaErrore)
-                        BusinessObject.Utilities.Utility.ClsException.GestException(erroreRet, Utility.enumErrorType.ERROR, "Valida");
+                        BusinessObject.Utilities.Utility.ClsException.GestException(erroreRet, Utility.enumErrorType.ERRORE, "Valida");
 
                     return false;
                 }
@@ -557,7 +557,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     erroreRet = "Inserire la classe raggruppamento.";
 
                     if (bstampaErrore)
-                        BusinessObject.Utilities.Utility.ClsException.GestException(erroreRet, Utility.enumErrorType.ERROR, "Valida");
+                        BusinessObject.Utilities.Utility.ClsException.GestException(erroreRet, Utility.enumErrorType.ERRORE, "Valida");
 
                     return false;
                 }
@@ -567,7 +567,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     erroreRet = "Codice tipo Documento obbligatorio.";
                     
                     if (bstampaErrore)
-                        BusinessObject.Utilities.Utility.ClsException.GestException(erroreRet, Utility.enumErrorType.ERROR, "Valida");
+                        BusinessObject.Utilities.Utility.ClsException.GestException(erroreRet, Utility.enumErrorType.ERRORE, "Valida");
 
                     return false;
                 }
@@ -579,7 +579,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     erroreRet = "Codice tipo Documento obbligatorio.";
 
                     if (bstampaErrore)
-                        BusinessObject.Utilities.Utility.ClsException.GestException(erroreRet, Utility.enumErrorType.ERROR, "Valida");
+                        BusinessObject.Utilities.Utility.ClsException.GestException(erroreRet, Utility.enumErrorType.ERRORE, "Valida");
 
                     return false;
                 }
@@ -590,7 +590,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     erroreRet = "Codice Classe Raggruppamento obbligatorio.";
 
                     if (bstampaErrore)
-                        BusinessObject.Utilities.Utility.ClsException.GestException(erroreRet, Utility.enumErrorType.ERROR, "Valida");
+                        BusinessObject.Utilities.Utility.ClsException.GestException(erroreRet, Utility.enumErrorType.ERRORE, "Valida");
 
                     return false;
                 }
@@ -613,7 +613,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 {
                     erroreRet = "Attenzione associazioni non coerenti:" + System.Environment.NewLine + erroreConfronto;
                     if (bstampaErrore)
-                        BusinessObject.Utilities.Utility.ClsException.GestException(erroreRet, Utility.enumErrorType.ERROR, "Valida");
+                        BusinessObject.Utilities.Utility.ClsException.GestException(erroreRet, Utility.enumErrorType.ERRORE, "Valida");
 
                     return false;
                 }
@@ -627,7 +627,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 {
                     erroreRet = "Attenzione associazioni non coerenti:" + System.Environment.NewLine + erroreConfronto;
                     if (bstampaErrore)
-                        BusinessObject.Utilities.Utility.ClsException.GestException(erroreRet, Utility.enumErrorType.ERROR, "Valida");
+                        BusinessObject.Utilities.Utility.ClsException.GestException(erroreRet, Utility.enumErrorType.ERRORE, "Valida");
 
                     return false;
                 }
@@ -638,7 +638,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             {
                 erroreRet = ex.ToString();
                 if (bstampaErrore)
-                    BusinessObject.Utilities.Utility.ClsException.GestException(erroreRet, Utility.enumErrorType.ERROR, "Valida");
+                    BusinessObject.Utilities.Utility.ClsException.GestException(erroreRet, Utility.enumErrorType.ERRORE, "Valida");
 
                 return false;
             }

@@ -250,7 +250,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
 				}
 				catch (Exception Err)
 				{
-					Utility.ClsException.GestException(Err.ToString(), Utility.enumErrorType.WARNING, "GetByPk");
+					Utility.ClsException.GestException(Err.ToString(), Utility.enumErrorType.ATTENZIONE, "GetByPk");
 					return null;
 				}
         }
@@ -279,7 +279,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception Err)
             {
-                Utility.ClsException.GestException(Err.ToString(), Utility.enumErrorType.WARNING, "Insert");
+                Utility.ClsException.GestException(Err.ToString(), Utility.enumErrorType.ATTENZIONE, "Insert");
                 return -1;
             }
         }
@@ -302,7 +302,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception Err)
             {
-                Utility.ClsException.GestException(Err.ToString(), Utility.enumErrorType.WARNING, "Update");
+                Utility.ClsException.GestException(Err.ToString(), Utility.enumErrorType.ATTENZIONE, "Update");
                 return -1;
             }
         }
@@ -319,7 +319,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception Err)
             {
-                Utility.ClsException.GestException(Err.ToString(), Utility.enumErrorType.WARNING, "Delete");
+                Utility.ClsException.GestException(Err.ToString(), Utility.enumErrorType.ATTENZIONE, "Delete");
                 // Failure returns 0 here, unlike the -1 returned by Insert and Update, so callers
                 // need different checks.
                 return 0;
@@ -336,13 +336,13 @@ namespace Lanveren.BusinessObject.GestoreFramework
             {
                 if (string.IsNullOrEmpty(DescrSintetica))
                 {
-                    Utility.ClsException.GestException("Inserire la descrizione.", Utility.enumErrorType.WARNING, "Valida");
+                    Utility.ClsException.GestException("Inserire la descrizione.", Utility.enumErrorType.ATTENZIONE, "Valida");
                     return false;
                 }
 
                 if (string.IsNullOrEmpty(CodFiscale))
                 {
-                    Utility.ClsException.GestException("Inserire il codice fiscale per il delegato.", Utility.enumErrorType.WARNING, "Valida");
+                    Utility.ClsException.GestException("Inserire il codice fiscale per il delegato.", Utility.enumErrorType.ATTENZIONE, "Valida");
                     return false;
                 }
 
@@ -352,25 +352,25 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 {
                     if (string.IsNullOrEmpty(Cognome))
                     {
-                        Utility.ClsException.GestException("Inserire il cognome per il delegato.", Utility.enumErrorType.WARNING, "Valida");
+                        Utility.ClsException.GestException("Inserire il cognome per il delegato.", Utility.enumErrorType.ATTENZIONE, "Valida");
                         return false;
                     }
 
                     if (string.IsNullOrEmpty(Nome))
                     {
-                        Utility.ClsException.GestException("Inserire il nome per il delegato.", Utility.enumErrorType.WARNING, "Valida");
+                        Utility.ClsException.GestException("Inserire il nome per il delegato.", Utility.enumErrorType.ATTENZIONE, "Valida");
                         return false;
                     }
 
                     if (string.IsNullOrEmpty(ComuneStatoNascita))
                     {
-                        Utility.ClsException.GestException("Inserire il comune/stato nascita per il delegato.", Utility.enumErrorType.WARNING, "Valida");
+                        Utility.ClsException.GestException("Inserire il comune/stato nascita per il delegato.", Utility.enumErrorType.ATTENZIONE, "Valida");
                         return false;
                     }
 
                     if (string.IsNullOrEmpty(Provincia))
                     {
-                        Utility.ClsException.GestException("Inserire la provincia per il delegato.", Utility.enumErrorType.WARNING, "Valida");
+                        Utility.ClsException.GestException("Inserire la provincia per il delegato.", Utility.enumErrorType.ATTENZIONE, "Valida");
                         return false;
                     }
 
@@ -378,7 +378,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     // explicitly or set from an unparseable string.
                     if (!DataNascita.HasValue)
                     {
-                        Utility.ClsException.GestException("Inserire la data di nascita per il delegato.", Utility.enumErrorType.WARNING, "Valida");
+                        Utility.ClsException.GestException("Inserire la data di nascita per il delegato.", Utility.enumErrorType.ATTENZIONE, "Valida");
                         return false;
                     }
                 }
@@ -386,7 +386,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 {
                     if (string.IsNullOrEmpty(Denominazione))
                     {
-                        Utility.ClsException.GestException("Inserire la denominazione per il delegato.", Utility.enumErrorType.WARNING, "Valida");
+                        Utility.ClsException.GestException("Inserire la denominazione per il delegato.", Utility.enumErrorType.ATTENZIONE, "Valida");
                         return false;
                     }
                 }
@@ -394,31 +394,31 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 // The fiscal address is required for both kinds of subject.
                 if (string.IsNullOrEmpty(DomFisc_ComuneStato))
                 {
-                    Utility.ClsException.GestException("Inserire il comune/stato domicilio fiscale per il delegato.", Utility.enumErrorType.WARNING, "Valida");
+                    Utility.ClsException.GestException("Inserire il comune/stato domicilio fiscale per il delegato.", Utility.enumErrorType.ATTENZIONE, "Valida");
                     return false;
                 }
 
                 if (string.IsNullOrEmpty(DomFisc_Provincia))
                 {
-                    Utility.ClsException.GestException("Inserire la provincia domicilio fiscale per il delegato.", Utility.enumErrorType.WARNING, "Valida");
+                    Utility.ClsException.GestException("Inserire la provincia domicilio fiscale per il delegato.", Utility.enumErrorType.ATTENZIONE, "Valida");
                     return false;
                 }
 
                 if (string.IsNullOrEmpty(DomFisc_FrazVia))
                 {
-                    Utility.ClsException.GestException("Inserire la frazione/via domicilio fiscale per il delegato.", Utility.enumErrorType.WARNING, "Valida");
+                    Utility.ClsException.GestException("Inserire la frazione/via domicilio fiscale per il delegato.", Utility.enumErrorType.ATTENZIONE, "Valida");
                     return false;
                 }
 
                 if (string.IsNullOrEmpty(DomFisc_NumCivico))
                 {
-                    Utility.ClsException.GestException("Inserire il numero civico domicilio fiscale per il delegato.", Utility.enumErrorType.WARNING, "Valida");
+                    Utility.ClsException.GestException("Inserire il numero civico domicilio fiscale per il delegato.", Utility.enumErrorType.ATTENZIONE, "Valida");
                     return false;
                 }
 
                 if (string.IsNullOrEmpty(DomFisc_Cap))
                 {
-                    Utility.ClsException.GestException("Inserire il cap domicilio fiscale per il delegato.", Utility.enumErrorType.WARNING, "Valida");
+                    Utility.ClsException.GestException("Inserire il cap domicilio fiscale per il delegato.", Utility.enumErrorType.ATTENZIONE, "Valida");
                     return false;
                 }
 
@@ -426,19 +426,19 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 // fiscal code passes and a 17-character one is rejected.
                 if (!string.IsNullOrEmpty(_DescrSintetica) && _DescrSintetica.Length > 100)
                 {
-                    Utility.ClsException.GestException("Campo DescrSintetica: la lunghezza eccede i 100 caratteri consentiti.", Utility.enumErrorType.WARNING, "Valida");
+                    Utility.ClsException.GestException("Campo DescrSintetica: la lunghezza eccede i 100 caratteri consentiti.", Utility.enumErrorType.ATTENZIONE, "Valida");
                     return false;
                 }
 
                 if (!string.IsNullOrEmpty(_CodFiscale) && _CodFiscale.Length > 16)
                 {
-                    Utility.ClsException.GestException("Campo CodFiscale: la lunghezza eccede i 16 caratteri consentiti.", Utility.enumErrorType.WARNING, "Valida");
+                    Utility.ClsException.GestException("Campo CodFiscale: la lunghezza eccede i 16 caratteri consentiti.", Utility.enumErrorType.ATTENZIONE, "Valida");
                     return false;
                 }
 
                 if (!string.IsNullOrEmpty(_TipoSoggetto) && _TipoSoggetto.Length > 1)
                 {
-                    Utility.ClsException.GestException("Campo TipoSoggetto: la lunghezza eccede i 1 caratteri consentiti.", Utility.enumErrorType.WARNING, "Valida");
+                    Utility.ClsException.GestException("Campo TipoSoggetto: la lunghezza eccede i 1 caratteri consentiti.", Utility.enumErrorType.ATTENZIONE, "Valida");
                     return false;
                 }
 
@@ -446,68 +446,68 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 // subject, where they are not required.
                 if (!string.IsNullOrEmpty(_Cognome) && _Cognome.Length > 60)
                 {
-                    Utility.ClsException.GestException("Campo Cognome: la lunghezza eccede i 60 caratteri consentiti.", Utility.enumErrorType.WARNING, "Valida");
+                    Utility.ClsException.GestException("Campo Cognome: la lunghezza eccede i 60 caratteri consentiti.", Utility.enumErrorType.ATTENZIONE, "Valida");
                     return false;
                 }
 
                 if (!string.IsNullOrEmpty(_Nome) && _Nome.Length > 60)
                 {
-                    Utility.ClsException.GestException("Campo Nome: la lunghezza eccede i 60 caratteri consentiti.", Utility.enumErrorType.WARNING, "Valida");
+                    Utility.ClsException.GestException("Campo Nome: la lunghezza eccede i 60 caratteri consentiti.", Utility.enumErrorType.ATTENZIONE, "Valida");
                     return false;
                 }
 
                 if (!string.IsNullOrEmpty(_Sesso) && _Sesso.Length > 1)
                 {
-                    Utility.ClsException.GestException("Campo Sesso: la lunghezza eccede i 1 caratteri consentiti.", Utility.enumErrorType.WARNING, "Valida");
+                    Utility.ClsException.GestException("Campo Sesso: la lunghezza eccede i 1 caratteri consentiti.", Utility.enumErrorType.ATTENZIONE, "Valida");
                     return false;
                 }
 
                 if (!string.IsNullOrEmpty(_ComuneStatoNascita) && _ComuneStatoNascita.Length > 40)
                 {
-                    Utility.ClsException.GestException("Campo Comune  Stato Nascita: la lunghezza eccede i 40 caratteri consentiti.", Utility.enumErrorType.WARNING, "Valida");
+                    Utility.ClsException.GestException("Campo Comune  Stato Nascita: la lunghezza eccede i 40 caratteri consentiti.", Utility.enumErrorType.ATTENZIONE, "Valida");
                     return false;
                 }
 
                 // Both province fields allow at most 2 characters.
                 if (!string.IsNullOrEmpty(_Provincia) && _Provincia.Length > 2)
                 {
-                    Utility.ClsException.GestException("Campo Provincia: la lunghezza eccede i 2 caratteri consentiti.", Utility.enumErrorType.WARNING, "Valida");
+                    Utility.ClsException.GestException("Campo Provincia: la lunghezza eccede i 2 caratteri consentiti.", Utility.enumErrorType.ATTENZIONE, "Valida");
                     return false;
                 }
 
                 if (!string.IsNullOrEmpty(_Denominazione) && _Denominazione.Length > 60)
                 {
-                    Utility.ClsException.GestException("Campo Denominazione: la lunghezza eccede i 60 caratteri consentiti.", Utility.enumErrorType.WARNING, "Valida");
+                    Utility.ClsException.GestException("Campo Denominazione: la lunghezza eccede i 60 caratteri consentiti.", Utility.enumErrorType.ATTENZIONE, "Valida");
                     return false;
                 }
 
                 if (!string.IsNullOrEmpty(_DomFisc_ComuneStato) && _DomFisc_ComuneStato.Length > 40)
                 {
-                    Utility.ClsException.GestException("Campo DomFisc Comune/Stato: la lunghezza eccede i 40 caratteri consentiti.", Utility.enumErrorType.WARNING, "Valida");
+                    Utility.ClsException.GestException("Campo DomFisc Comune/Stato: la lunghezza eccede i 40 caratteri consentiti.", Utility.enumErrorType.ATTENZIONE, "Valida");
                     return false;
                 }
 
                 if (!string.IsNullOrEmpty(_DomFisc_Provincia) && _DomFisc_Provincia.Length > 2)
                 {
-                    Utility.ClsException.GestException("Campo Dom Fisc Provincia: la lunghezza eccede i 2 caratteri consentiti.", Utility.enumErrorType.WARNING, "Valida");
+                    Utility.ClsException.GestException("Campo Dom Fisc Provincia: la lunghezza eccede i 2 caratteri consentiti.", Utility.enumErrorType.ATTENZIONE, "Valida");
                     return false;
                 }
 
                 if (!string.IsNullOrEmpty(_DomFisc_FrazVia) && _DomFisc_FrazVia.Length > 35)
                 {
-                    Utility.ClsException.GestException("Campo DomFisc_FrazVia: la lunghezza eccede i 35 caratteri consentiti.", Utility.enumErrorType.WARNING, "Valida");
+                    Utility.ClsException.GestException("Campo DomFisc_FrazVia: la lunghezza eccede i 35 caratteri consentiti.", Utility.enumErrorType.ATTENZIONE, "Valida");
                     return false;
                 }
 
                 if (!string.IsNullOrEmpty(_DomFisc_NumCivico) && _DomFisc_NumCivico.Length > 6)
                 {
-                    Utility.ClsException.GestException("Campo DomFisc_NumCivico: la lunghezza eccede i 6 caratteri consentiti.", Utility.enumErrorType.WARNING, "Valida");
+                    Utility.ClsException.GestException("Campo DomFisc_NumCivico: la lunghezza eccede i 6 caratteri consentiti.", Utility.enumErrorType.ATTENZIONE, "Valida");
                     return false;
                 }
 
                 if (!string.IsNullOrEmpty(_DomFisc_Cap) && _DomFisc_Cap.Length > 5)
                 {
-                    Utility.ClsException.GestException("Campo DomFisc_Cap: la lunghezza eccede i 5 caratteri consentiti.", Utility.enumErrorType.WARNING, "Valida");
+                    Utility.ClsException.GestException("Campo DomFisc_Cap: la lunghezza eccede i 5 caratteri consentiti.", Utility.enumErrorType.ATTENZIONE, "Valida");
                     return false;
                 }
 
@@ -515,7 +515,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception Err)
             {
-                Utility.ClsException.GestException(Err.ToString(), Utility.enumErrorType.WARNING, "Valida");
+                Utility.ClsException.GestException(Err.ToString(), Utility.enumErrorType.ATTENZIONE, "Valida");
                 return false;
             }
         }
@@ -572,7 +572,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception Err)
             {
-                Utility.ClsException.GestException(Err.ToString(), Utility.enumErrorType.WARNING, "ValorizzaRecordByDB");
+                Utility.ClsException.GestException(Err.ToString(), Utility.enumErrorType.ATTENZIONE, "ValorizzaRecordByDB");
                 return null;
             }
         }
@@ -602,7 +602,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception Err)
             {
-                Utility.ClsException.GestException(Err.ToString(), Utility.enumErrorType.WARNING, "GetAllCollection");
+                Utility.ClsException.GestException(Err.ToString(), Utility.enumErrorType.ATTENZIONE, "GetAllCollection");
                 return null;
             }
         }
@@ -643,7 +643,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception Err)
             {
-                Utility.ClsException.GestException(Err.ToString(), Utility.enumErrorType.WARNING, "GetDB");
+                Utility.ClsException.GestException(Err.ToString(), Utility.enumErrorType.ATTENZIONE, "GetDB");
                 return null;
             }
         }
@@ -671,7 +671,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception Err)
             {
-                Utility.ClsException.GestException(Err.ToString(), Utility.enumErrorType.WARNING, "GetAllValidiByCodDittaImprInf");
+                Utility.ClsException.GestException(Err.ToString(), Utility.enumErrorType.ATTENZIONE, "GetAllValidiByCodDittaImprInf");
                 return null;
             }
         }
@@ -698,7 +698,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception Err)
             {
-                Utility.ClsException.GestException(Err.ToString(), Utility.enumErrorType.WARNING, "GetDelegatiByCodDittaImprInf");
+                Utility.ClsException.GestException(Err.ToString(), Utility.enumErrorType.ATTENZIONE, "GetDelegatiByCodDittaImprInf");
                 return null;
             }
         }

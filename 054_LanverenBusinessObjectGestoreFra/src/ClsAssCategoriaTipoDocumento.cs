@@ -124,7 +124,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             catch (Exception ex)
             {
                 // Any exception is logged and reported as false, never rethrown.
-                ClsException.GestException(ex.ToString(), enumErrorType.Sistema, "EliminaAssociazioniEsistenti");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "EliminaAssociazioniEsistenti");
                 return false;
             }
         }
@@ -142,7 +142,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 // one.
                 if (iCodiceCategoria == 0)
                 {
-                    ClsException.GestException("Codice categoria nullo.", enumErrorType.Gestito, "ValorizzaClasseAssCategoriaTipoDocumentoByCodice");
+                    ClsException.GestException("Codice categoria nullo.", enumErrorType.ERRORE, "ValorizzaClasseAssCategoriaTipoDocumentoByCodice");
                     return false;
                 }
 
@@ -178,7 +178,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Sistema, "ValorizzaClasseAssCategoriaTipoDocumentoByCodice");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "ValorizzaClasseAssCategoriaTipoDocumentoByCodice");
                 return false;
             }
         }

@@ -5,12 +5,10 @@ using System.Xml.Serialization;
 
 using System.Data.SqlClient;
 using Lanveren.Model.DB;
-using Lanveren.Model.Utility;
-using TnetSql;
-using TnetSql.MetaData;
 
 using Lanveren.BusinessObject.Utilities;
 using Lanveren.BusinessObject.Utilities.Utility;
+using Utility = Lanveren.BusinessObject.Utilities.Utility;
 namespace Lanveren.BusinessObject.GestoreFramework 
 {
     /// <summary>
@@ -99,7 +97,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 blnRet = false;
                 Lanveren.BusinessObject.Utilities.Utility.
                     ClsException.GestException(exc.ToString(),
-                Lanveren.BusinessObject.Utilities.Utility.enumErrorType.DB, "SetAssociazioneGruppi");
+                Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, "SetAssociazioneGruppi");
             }
             return blnRet;
         }
@@ -143,7 +141,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 blnRet = false;
                 Lanveren.BusinessObject.Utilities.Utility.
                     ClsException.GestException(exc.ToString(),
-                Lanveren.BusinessObject.Utilities.Utility.enumErrorType.DB, "SetAssociazioneUtenti");
+                Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, "SetAssociazioneUtenti");
             }
             return blnRet;
         }
@@ -216,7 +214,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 lstRet = null;
                 Lanveren.BusinessObject.Utilities.Utility.
                     ClsException.GestException(exc.ToString(),
-                Lanveren.BusinessObject.Utilities.Utility.enumErrorType.DB, "GetAssociazioneGruppi");
+                Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, "GetAssociazioneGruppi");
             }
             lst = lstRet;
             return blnRet;
@@ -275,7 +273,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 lstRet = null;
                 Lanveren.BusinessObject.Utilities.Utility.
                     ClsException.GestException(exc.ToString(),
-                Lanveren.BusinessObject.Utilities.Utility.enumErrorType.DB, "GetAssociazioneUtenti");
+                Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, "GetAssociazioneUtenti");
             }
             lst = lstRet;
             return blnRet;
@@ -318,7 +316,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 lstRet = null;
                 Lanveren.BusinessObject.Utilities.Utility.
                     ClsException.GestException(exc.ToString(),
-                Lanveren.BusinessObject.Utilities.Utility.enumErrorType.DB, "GetAssociazioneGruppiTranneCorrente");
+                Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, "GetAssociazioneGruppiTranneCorrente");
             }
             lst = lstRet;
             return blnRet;
@@ -394,7 +392,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 blnRet = false;
                 Lanveren.BusinessObject.Utilities.Utility.
                     ClsException.GestException(exc.ToString(),
-                Lanveren.BusinessObject.Utilities.Utility.enumErrorType.DB, "EliminaAssociazioneGruppo");
+                Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, "EliminaAssociazioneGruppo");
             }
             return blnRet;
         }

@@ -235,7 +235,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Technical, "FascicolazioneAutomaticaPossibile");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "FascicolazioneAutomaticaPossibile");
                 return false;
             }
         }

@@ -95,7 +95,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Sistema, "GetBarcodeMappatura");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetBarcodeMappatura");
                 return null;
             }
         }
@@ -116,7 +116,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Sistema, "GetValoriTipoBarcode");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetValoriTipoBarcode");
                 return null;
             }
         }
@@ -152,7 +152,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Sistema, "GetBarcodeMappaturaDB");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetBarcodeMappaturaDB");
                 return null;
             }
         }
@@ -178,7 +178,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Sistema, "GetListCorpoDB");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetListCorpoDB");
                 return null;
             }
         }
@@ -209,7 +209,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Sistema, "GetCorpoDB");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetCorpoDB");
                 return null;
             }
         }
@@ -253,7 +253,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Sistema, "GetTestaDB");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetTestaDB");
                 return null;
             }
         }
@@ -297,7 +297,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             {
                 bDeleteMap = false;
                 //Esegue codice al verificarsi di un'eccezione
-                ClsException.GestException(ex.ToString(), enumErrorType.Sistema, "EliminaMappaturaByCategoria");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "EliminaMappaturaByCategoria");
             }
             return bDeleteMap;
         }

@@ -136,7 +136,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
       {
         // Errors are logged here and not rethrown; callers only see false, with the output
         // possibly half replaced.
-        Utilities.Utility.ClsException.GestException(ex.ToString(), Utilities.Utility.enumErrorType.ERRORE_GRAVE, "StringaSostitutivaInBarcode");
+        Utilities.Utility.ClsException.GestException(ex.ToString(), Utilities.Utility.enumErrorType.ERRORE, "StringaSostitutivaInBarcode");
         return false;
       }
     }

@@ -3,7 +3,6 @@ using System;
 using System.Data;
 using System.Collections.Generic;
 using Lanveren.BusinessObject.Utilities.Utility;
-using Lanveren.BusinessFile.GestoreBF.Funzioni;
 using System.IO;
 using Newtonsoft.Json;
 using System.Xml.XPath;
@@ -278,7 +277,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             {
                 if ((aziendaBusiness == null) | (aziendaBusiness == string.Empty))
                 {
-                    ClsException.GestException("Il nome azienda non può essere nullo.", enumErrorType.warning, "ValidaDati");
+                    ClsException.GestException("Il nome azienda non può essere nullo.", enumErrorType.ATTENZIONE, "ValidaDati");
                     return false;
                 }
                 // Login is required only when TipoDatabase is "sqlserver", compared trimmed and
@@ -286,36 +285,36 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 // that into a logged warning and false.
                 if ((login == null) | (login == string.Empty) && this.tipoDatabase.Trim().ToLower() == "sqlserver")
                 {
-                    ClsException.GestException("Il login non può essere nullo.", enumErrorType.warning, "ValidaDati");
+                    ClsException.GestException("Il login non può essere nullo.", enumErrorType.ATTENZIONE, "ValidaDati");
                     return false;
                 }
                 if ((server == null) | (server == string.Empty))
                 {
-                    ClsException.GestException("Il nome server non può essere nullo.", enumErrorType.warning, "ValidaDati");
+                    ClsException.GestException("Il nome server non può essere nullo.", enumErrorType.ATTENZIONE, "ValidaDati");
                     return false;
                 }
                 if ((dB == null) | (dB == string.Empty))
                 {
-                    ClsException.GestException("In nome database  non può essere nullo.", enumErrorType.warning, "ValidaDati");
+                    ClsException.GestException("In nome database  non può essere nullo.", enumErrorType.ATTENZIONE, "ValidaDati");
                     return false;
                 }
 
                 if (string.IsNullOrEmpty(this.Descrizione))
                 {
-                    ClsException.GestException("La descrizione non può essere vuota.", enumErrorType.warning, "ValidaDati");
+                    ClsException.GestException("La descrizione non può essere vuota.", enumErrorType.ATTENZIONE, "ValidaDati");
                     return false;
                 }
 
                 // The limit of 100 characters applies to the untrimmed description.
                 if (this.Descrizione.Length > 100)
                 {
-                    ClsException.GestException("La descrizione del database non può superare i 100 caratteri.", enumErrorType.warning, "ValidaDati");
+                    ClsException.GestException("La descrizione del database non può superare i 100 caratteri.", enumErrorType.ATTENZIONE, "ValidaDati");
                     return false;
                 }
               
                 if (IsTestConnessione && !ValidaConnessione())
                 {
-                    ClsException.GestException(string.Format("Attenzione i dati per la connessione non sono validi."), enumErrorType.warning, "ValidaDati");
+                    ClsException.GestException(string.Format("Attenzione i dati per la connessione non sono validi."), enumErrorType.ATTENZIONE, "ValidaDati");
                     return false;
                 }
 
@@ -328,12 +327,12 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     // Controllo il path.
                     if (!ControlloPath(this.PathRpt, "report", out msg))
                     {
-                        ClsException.GestException(msg, enumErrorType.warning, "ValidaDati");
+                        ClsException.GestException(msg, enumErrorType.ATTENZIONE, "ValidaDati");
                         return false;
                     }
                     if (!ControlloPath(this.PathAgg, "aggiornamenti", out msg))
                     {
-                        ClsException.GestException(msg, enumErrorType.warning, "ValidaDati");
+                        ClsException.GestException(msg, enumErrorType.ATTENZIONE, "ValidaDati");
                         return false;
                     }
                 }
@@ -342,14 +341,14 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 // case and surrounding spaces. For example "Acme " and "ACME" match.
                 if (this.isBusiness && this.aziendaBusiness.Trim().ToLower() != this.DataBase.Trim().ToLower())
                 {
-                    ClsException.GestException("Attenzione nome database business e nome azienda  devono coincidere.", enumErrorType.warning, "ValidaDati");
+                    ClsException.GestException("Attenzione nome database business e nome azienda  devono coincidere.", enumErrorType.ATTENZIONE, "ValidaDati");
                     return false;
                 }
                 return true;
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.warning, "ValidaDati");
+                ClsException.GestException(ex.ToString(), enumErrorType.ATTENZIONE, "ValidaDati");
                 return false;
             }
         }
@@ -420,7 +419,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.warning, "GetAllCollection");
+                ClsException.GestException(ex.ToString(), enumErrorType.ATTENZIONE, "GetAllCollection");
                 return null;
             }
         }
@@ -445,7 +444,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.warning, "GetAllCollection");
+                ClsException.GestException(ex.ToString(), enumErrorType.ATTENZIONE, "GetAllCollection");
                 return null;
             }
         }
@@ -465,7 +464,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.warning, "GetByPK");
+                ClsException.GestException(ex.ToString(), enumErrorType.ATTENZIONE, "GetByPK");
                 return null;
             }
         }
@@ -483,7 +482,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.warning, "Insert");
+                ClsException.GestException(ex.ToString(), enumErrorType.ATTENZIONE, "Insert");
                 return 0;
             }
         }
@@ -521,7 +520,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.warning, "Update");
+                ClsException.GestException(ex.ToString(), enumErrorType.ATTENZIONE, "Update");
                 return 0;
             }
         }
@@ -592,7 +591,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.warning, "Delete");
+                ClsException.GestException(ex.ToString(), enumErrorType.ATTENZIONE, "Delete");
                 return 0;
             }
         }
@@ -657,7 +656,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.warning, "GetBUS_ConnessioniGestitiByDB");
+                ClsException.GestException(ex.ToString(), enumErrorType.ATTENZIONE, "GetBUS_ConnessioniGestitiByDB");
                 return null;
             }
         }
@@ -706,7 +705,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.warning, "ValorizzaRecordBUS_ConnessioniByDB");
+                ClsException.GestException(ex.ToString(), enumErrorType.ATTENZIONE, "ValorizzaRecordBUS_ConnessioniByDB");
                 return null;
             }
         }
@@ -946,7 +945,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                         return true;
                     else
                     {
-                        ClsException.GestException(strErrore, enumErrorType.warning, "AggiornamentoBusinessBarcode");
+                        ClsException.GestException(strErrore, enumErrorType.ATTENZIONE, "AggiornamentoBusinessBarcode");
                         return false;
                     }
                 }
@@ -954,7 +953,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.warning, "AggiornamentoBusinessBarcode");
+                ClsException.GestException(ex.ToString(), enumErrorType.ATTENZIONE, "AggiornamentoBusinessBarcode");
                 return false;
             }
         }
@@ -984,7 +983,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.warning, "AggiornamentoBusiness");
+                ClsException.GestException(ex.ToString(), enumErrorType.ATTENZIONE, "AggiornamentoBusiness");
                 return false;
             }
         }
@@ -1003,13 +1002,13 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 }
                 else
                 {
-                    ClsException.GestException(err, enumErrorType.warning, "CreaCollegamentiDatabaseBusiness");
+                    ClsException.GestException(err, enumErrorType.ATTENZIONE, "CreaCollegamentiDatabaseBusiness");
                     return false;
                 }
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.warning, "CreaCollegamentiDatabaseBusiness");
+                ClsException.GestException(ex.ToString(), enumErrorType.ATTENZIONE, "CreaCollegamentiDatabaseBusiness");
                 return false;
             }
         }

@@ -88,7 +88,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 // and stops at the first failure, so only one error is raised per call.
                 if (aziendaBusiness == null | aziendaBusiness == string.Empty)
                 {
-                    ClsException.GestException("Il nome azienda non può essere nullo.", enumErrorType.CUSTOM, "ValidaDati");
+                    ClsException.GestException("Il nome azienda non può essere nullo.", enumErrorType.ERRORE, "ValidaDati");
                     return false;
                 }
 
@@ -96,14 +96,14 @@ namespace Lanveren.BusinessObject.GestoreFramework
 
                 if (dittaBusiness == null | dittaBusiness == string.Empty)
                 {
-                    ClsException.GestException("La ditta business non può essere nullo.", enumErrorType.CUSTOM, "ValidaDati");
+                    ClsException.GestException("La ditta business non può essere nullo.", enumErrorType.ERRORE, "ValidaDati");
                     return false;
                 }
 
 
                 if (dittaBed == null | dittaBed == string.Empty)
                 {
-                    ClsException.GestException("La ditta non può essere nullo.", enumErrorType.CUSTOM, "ValidaDati");
+                    ClsException.GestException("La ditta non può essere nullo.", enumErrorType.ERRORE, "ValidaDati");
                     return false;
                 }
 
@@ -112,7 +112,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.CUSTOM, "ValidaDati");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "ValidaDati");
                 return false;
             }
         }
@@ -140,7 +140,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.CUSTOM, "GetAllCollection");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetAllCollection");
                 return null;
             }
 
@@ -165,7 +165,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.CUSTOM, "GetAllCollectionSorted");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetAllCollectionSorted");
                 return null;
             }
 
@@ -220,7 +220,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch
             {
-                ClsException.GestException(enumErrore.RE_1331, enumErrorType.SQL);
+                ClsException.GestException(enumErrore.RE_1331, enumErrorType.ERRORE);
                 return null;
             }
         }
@@ -248,7 +248,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.CUSTOM, "GetByDittaBusiness");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetByDittaBusiness");
                 return null;
             }
 
@@ -273,7 +273,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.CUSTOM, "GetByDittaBed");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetByDittaBed");
                 return null;
             }
 
@@ -297,7 +297,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.CUSTOM, "GetByPK");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetByPK");
                 return null;
             }
 
@@ -324,7 +324,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.CUSTOM, "Insert");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "Insert");
                 return 0;
             }
 
@@ -347,7 +347,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.CUSTOM, "Update");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "Update");
                 return 0;
             }
 
@@ -366,7 +366,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.CUSTOM, "Delete");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "Delete");
                 return 0;
             }
 
@@ -400,7 +400,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.CUSTOM, "GetBUS_DitteGestitiByDB");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetBUS_DitteGestitiByDB");
                 return null;
             }
         }
@@ -423,7 +423,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.CUSTOM, "ValorizzaRecordBUS_DitteByDB");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "ValorizzaRecordBUS_DitteByDB");
                 return null;
             }
         }

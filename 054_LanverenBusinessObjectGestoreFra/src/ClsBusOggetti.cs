@@ -1,9 +1,5 @@
 using Newtonsoft.Json;
-using Lanveren.BusinessObject.App_Context;
-using Lanveren.BusinessObject.Common;
-using Lanveren.BusinessObject.Utilities.Context;
 using Lanveren.BusinessObject.Utilities.Utility;
-using Lanveren.BusinessObject.Utilities.Utility.Interface;
 using Lanveren.Model.DB;
 using System;
 using System.Collections.Generic;
@@ -156,7 +152,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), enumErrorType.Generic_Error, "GetAllCollectionFascicolazione");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetAllCollectionFascicolazione");
                 return null;
             }
         }
@@ -178,7 +174,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), enumErrorType.Generic_Error, "GetAllVisibleForCombo");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetAllVisibleForCombo");
                 return null;
             }
         }
@@ -194,7 +190,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), enumErrorType.Generic_Error, "ValidaDati");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "ValidaDati");
 
                 return false;
             }
@@ -218,7 +214,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), enumErrorType.Generic_Error, "GetAllCollection");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetAllCollection");
                 return null;
             }
         }
@@ -240,7 +236,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), enumErrorType.Generic_Error, "GetByPK");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetByPK");
                 return null;
             }
         }
@@ -264,7 +260,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), enumErrorType.Generic_Error, "GetCollectionByPk");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetCollectionByPk");
                 return null;
             }
         }
@@ -301,7 +297,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), enumErrorType.Generic_Error, "GetAllVisible");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetAllVisible");
                 return null;
             }
         }
@@ -337,7 +333,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), enumErrorType.Generic_Error, "GetAllFl_Diff");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetAllFl_Diff");
                 return null;
             }
         }
@@ -370,7 +366,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             catch (Exception ex)
             {
                 string msgErrore = "Si è verificata la seguente eccezione nella routine di verifica gestione archiviazione automatica ammessa:" + ex.ToString();
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(msgErrore, enumErrorType.Generic_Error, "IsGestioneArchiviazioneAutomaticaAmmessa");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(msgErrore, enumErrorType.ERRORE, "IsGestioneArchiviazioneAutomaticaAmmessa");
                 return false;
             }
         }
@@ -398,7 +394,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             catch (Exception ex)
             {
                 string msgErrore = "Si è verificata la seguente eccezione nella routine di verifica gestione archiviazione tramite barcode ammessa:" + ex.ToString();
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(msgErrore, enumErrorType.Generic_Error, "IsGestioneArchiviazioneTramiteBarcodeAmmessa");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(msgErrore, enumErrorType.ERRORE, "IsGestioneArchiviazioneTramiteBarcodeAmmessa");
                 return false;
             }
         }
@@ -429,7 +425,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             catch (Exception ex)
             {
                 string msgErrore = "Si è verificata la seguente eccezione nella routine di verifica gestione fascicolazione automatica ammessa: " + ex.ToString();
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(msgErrore, enumErrorType.Generic_Error, "IsGestioneFascicoloAutomaticoAmmesso");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(msgErrore, enumErrorType.ERRORE, "IsGestioneFascicoloAutomaticoAmmesso");
                 return false;
             }
         }
@@ -448,7 +444,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), enumErrorType.Generic_Error, "Insert");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "Insert");
                 return 0;
             }
         }
@@ -473,7 +469,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), enumErrorType.Generic_Error, "Update");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "Update");
                 return 0;
             }
         }
@@ -488,7 +484,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), enumErrorType.Generic_Error, "Delete");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "Delete");
                 return 0;
             }
         }
@@ -539,7 +535,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), enumErrorType.Generic_Error, "GetBUS_OggettiGestitiByDB");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetBUS_OggettiGestitiByDB");
                 return null;
             }
         }
@@ -582,7 +578,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), enumErrorType.Generic_Error, "ValorizzaRecordBUS_OggettiByDB");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "ValorizzaRecordBUS_OggettiByDB");
                 return null;
             }
         }
@@ -616,7 +612,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), enumErrorType.Generic_Error, "GetCampiOggettoPerAssociazioneMultifileTabBase");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetCampiOggettoPerAssociazioneMultifileTabBase");
                 return null;
             }
         }

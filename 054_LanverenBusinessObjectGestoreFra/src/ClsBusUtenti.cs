@@ -80,7 +80,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.CUSTOM, "GetByUtenteBusiness");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetByUtenteBusiness");
                 return null;
             }
 
@@ -105,7 +105,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.CUSTOM, "GetByUtenteBed");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetByUtenteBed");
                 return null;
             }
 
@@ -132,7 +132,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 // call.
                 if (utenteBed == null | utenteBed == string.Empty)
                 {
-                    ClsException.GestException("Il nome utente non può essere nullo.", enumErrorType.CUSTOM, "ValidaDati");
+                    ClsException.GestException("Il nome utente non può essere nullo.", enumErrorType.ERRORE, "ValidaDati");
                     return false;
                 }
 
@@ -140,7 +140,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
 
                 if (utenteBusiness == null | utenteBusiness == string.Empty)
                 {
-                    ClsException.GestException("il nome utente  business può essere nullo.", enumErrorType.CUSTOM, "ValidaDati");
+                    ClsException.GestException("il nome utente  business può essere nullo.", enumErrorType.ERRORE, "ValidaDati");
                     return false;
                 }
 
@@ -151,7 +151,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.CUSTOM, "ValidaDati");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "ValidaDati");
                 return false;
             }
         }
@@ -180,7 +180,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.CUSTOM, "GetBUS_UtenteGestitiByDB");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetBUS_UtenteGestitiByDB");
                 return null;
             }
         }
@@ -211,7 +211,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.CUSTOM, "GetAllCollection");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetAllCollection");
                 return null;
             }
 
@@ -235,7 +235,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.CUSTOM, "Insert");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "Insert");
                 return 0;
             }
 
@@ -258,7 +258,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.CUSTOM, "Update");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "Update");
                 return 0;
             }
 
@@ -277,7 +277,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.CUSTOM, "Delete");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "Delete");
                 return 0;
             }
 
@@ -305,7 +305,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.CUSTOM, "ValorizzaRecordBUS_UtenteByDB");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "ValorizzaRecordBUS_UtenteByDB");
                 return null;
             }
         }

@@ -60,7 +60,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Grave, "ValidaDati");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "ValidaDati");
                 return false;
             }
         }
@@ -79,7 +79,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Grave, "Insert");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "Insert");
                 return 0;
             }
         }
@@ -110,7 +110,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Grave, "ValorizzaRecordsBus_BF00_LogByDB");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "ValorizzaRecordsBus_BF00_LogByDB");
                 return null;
             }
 

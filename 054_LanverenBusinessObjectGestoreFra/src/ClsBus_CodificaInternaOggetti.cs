@@ -4,6 +4,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
     using System.Collections.Generic;
     using Lanveren.BusinessObject.Utilities.Utility;
     using Lanveren.Model.DB;
+using Utility = Lanveren.BusinessObject.Utilities.Utility;
 
     /// <summary>
     /// Read-only wrapper over internal object codes, one row per object code and object type.
@@ -117,7 +118,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception exc)
             {
-                Utility.ClsException.GestException(exc.ToString(), Utility.enumErrorType.CODE_ERROR, "GetByPk");
+                Utility.ClsException.GestException(exc.ToString(), Utility.enumErrorType.ERRORE, "GetByPk");
                 return null;
             }
         }
@@ -149,7 +150,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception exc)
             {
-                Utility.ClsException.GestException(exc.ToString(), Utility.enumErrorType.CODE_ERROR, "GetByCodOggetto");
+                Utility.ClsException.GestException(exc.ToString(), Utility.enumErrorType.ERRORE, "GetByCodOggetto");
                 return null;
             }
         }
@@ -171,7 +172,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception exc)
             {
-                Utility.ClsException.GestException(exc.ToString(), Utility.enumErrorType.CODE_ERROR, "GetByTipologiaOggetto");
+                Utility.ClsException.GestException(exc.ToString(), Utility.enumErrorType.ERRORE, "GetByTipologiaOggetto");
                 return null;
             }
         }
@@ -226,7 +227,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception exc)
             {
-                Utility.ClsException.GestException(exc.ToString(), Utility.enumErrorType.CODE_ERROR, "GetByDB");
+                Utility.ClsException.GestException(exc.ToString(), Utility.enumErrorType.ERRORE, "GetByDB");
                 return null;
             }
         }
@@ -250,7 +251,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception exc)
             {
-                Utility.ClsException.GestException(exc.ToString(), Utility.enumErrorType.CODE_ERROR, "ValorizzaRecordByDB");
+                Utility.ClsException.GestException(exc.ToString(), Utility.enumErrorType.ERRORE, "ValorizzaRecordByDB");
                 return null;
             }
         }

@@ -74,7 +74,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Technical, "GetCollectionForCategoria");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetCollectionForCategoria");
                 return null;
             }
         }

@@ -71,7 +71,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Error, "GetDB");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetDB");
                 return null;
             }
         }
@@ -99,7 +99,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Error, "ValorizzaRecordByDB");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "ValorizzaRecordByDB");
                 return null;
             }
         }
@@ -132,7 +132,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Error, "Insert");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "Insert");
                 return -1;
             }
         }
@@ -155,7 +155,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Error, "Update");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "Update");
                 return -1;
             }
         }
@@ -171,7 +171,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Error, "Delete");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "Delete");
                 return -1;
             }
         }
@@ -188,12 +188,12 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 // value and addresses are required.
                 if (this.TestoEmail != null && this.TestoEmail.Length > 500)
                 {
-                    ClsException.GestException(@"Il campo Testo e.mail ha superato la lunghezza massima consentita.", enumErrorType.Error, "Valida");
+                    ClsException.GestException(@"Il campo Testo e.mail ha superato la lunghezza massima consentita.", enumErrorType.ERRORE, "Valida");
                     return false;
                 }
                 if (this.TestoOggetto != null && this.TestoOggetto.Length > 250)
                 {
-                    ClsException.GestException(@"Il campo Testo oggetto  ha superato la lunghezza massima consentita.", enumErrorType.Error, "Valida");
+                    ClsException.GestException(@"Il campo Testo oggetto  ha superato la lunghezza massima consentita.", enumErrorType.ERRORE, "Valida");
                     return false;
                 }
                 
@@ -201,24 +201,24 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 {
                     // The message text here repeats the one used for the e-mail body, although
                     // this check concerns ValoreCampo.
-                    ClsException.GestException(@"Il campo Testo e.mail ha superato la lunghezza massima consentita.", enumErrorType.Error, "Valida");
+                    ClsException.GestException(@"Il campo Testo e.mail ha superato la lunghezza massima consentita.", enumErrorType.ERRORE, "Valida");
                     return false;
                 }
                 if (string.IsNullOrEmpty(ValoreCampo))
                 {
-                    ClsException.GestException(@"Il campo valore deve essere valorizzato.", enumErrorType.Error, "Valida");
+                    ClsException.GestException(@"Il campo valore deve essere valorizzato.", enumErrorType.ERRORE, "Valida");
                     return false;
                 }
                 if (string.IsNullOrEmpty(indirizziEmail))
                 {
-                    ClsException.GestException(@"Il campo indirizzi Email deve essere valorizzato.", enumErrorType.Error, "Valida");
+                    ClsException.GestException(@"Il campo indirizzi Email deve essere valorizzato.", enumErrorType.ERRORE, "Valida");
                     return false;
                 }
                 return true;
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Error, "Valida");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "Valida");
                 return false;
             }
         }
@@ -243,7 +243,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Error, "GetAllCollection");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetAllCollection");
                 return null;
             }
         }
@@ -272,7 +272,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Error, "GetByCodiceCategoria");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetByCodiceCategoria");
                 return null;
             }
         }
@@ -295,7 +295,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Error, "GetByCodiceCategoriaNumCampo");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetByCodiceCategoriaNumCampo");
                 return null;
             }
         }

@@ -141,7 +141,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Technical, "GetDB");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetDB");
                 return null;
             }
         }
@@ -175,7 +175,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Technical, "ValorizzaRecordByDB");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "ValorizzaRecordByDB");
                 return null;
             }
         }
@@ -208,7 +208,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Technical, "Insert");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "Insert");
                 return -1;
             }
 
@@ -228,7 +228,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Technical, "Update");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "Update");
                 return -1;
             }
 
@@ -249,7 +249,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Technical, "Delete");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "Delete");
                 return -1;
             }
 
@@ -271,7 +271,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Technical, "GetByPk");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetByPk");
                 return null;
             }
         }
@@ -285,7 +285,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Technical, "GetCampoKeyTabella");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetCampoKeyTabella");
                 return null;
             }
         }
@@ -314,7 +314,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Technical, "GetAll");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetAll");
                 return retVal;
             }
         }
@@ -339,7 +339,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Technical, "GetAllByCodTabella");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetAllByCodTabella");
                 return retVal;
             }
         }
@@ -366,7 +366,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Technical, "GetByCodiceMultifile");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetByCodiceMultifile");
                 return retVal;
             }
         }

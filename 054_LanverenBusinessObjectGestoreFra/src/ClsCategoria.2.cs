@@ -38,7 +38,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.NotDefined, "EsisteTabellaBaseInCorpo");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "EsisteTabellaBaseInCorpo");
                 return false;
             }
         }
@@ -77,7 +77,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.NotDefined, "DistinctGruppiByTabellaBase");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "DistinctGruppiByTabellaBase");
                 return null;
             }
         }
@@ -89,7 +89,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 // The message is reported, but the per-field checks below still run and decide the
                 // result.
                 if (bGridCambiata)
-                    ClsException.GestException("Prima occorre salvare o annullare le modifiche in corso", enumErrorType.NotDefined, "ValidaEliminazioneListaCorpo");
+                    ClsException.GestException("Prima occorre salvare o annullare le modifiche in corso", enumErrorType.ERRORE, "ValidaEliminazioneListaCorpo");
                 var retVal = true;
                 // Every selected field is checked rather than stopping at the first failure, so
                 // each blocking reason is reported.
@@ -103,7 +103,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.NotDefined, "ValidaEliminazioneListaCorpo");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "ValidaEliminazioneListaCorpo");
                 return false;
             }
         }
@@ -118,12 +118,12 @@ namespace Lanveren.BusinessObject.GestoreFramework
             {
                 if (c.CampoDiSistema)
                 {
-                    ClsException.GestException("Non è possibile cancellare il campo in quanto è un campo di sistema.", enumErrorType.NotDefined, "ValidaEliminazioneCorpo");
+                    ClsException.GestException("Non è possibile cancellare il campo in quanto è un campo di sistema.", enumErrorType.ERRORE, "ValidaEliminazioneCorpo");
                     return false;
                 }
                 if (this.IsCampoAssociatoPerArchiviazioneSostitutiva(c))
                 {
-                    ClsException.GestException("Non è possibile cancellare il campo in quanto è associato ad un campo di una tipologia documento per archiviazione sostitutiva", enumErrorType.NotDefined, "ValidaEliminazioneCorpo");
+                    ClsException.GestException("Non è possibile cancellare il campo in quanto è associato ad un campo di una tipologia documento per archiviazione sostitutiva", enumErrorType.ERRORE, "ValidaEliminazioneCorpo");
                     return false;
                 }
 
@@ -134,7 +134,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     var iTrovato = _corpoCategoria.Find(x => x.CodTabella == c.CodTabella && x.CodGruppo == c.CodGruppo && x.ChiavePrimaria != true);
                     if ((iTrovato != null))
                     {
-                        ClsException.GestException("Questo campo non è cancellabile; nella Categoria vi sono altri campi presi da una Tabella della quale questo campo è chiave primaria. Eliminare prima i restanti campi e poi procedere all'eliminazione di questo.", enumErrorType.NotDefined, "ValidaEliminazioneCorpo");
+                        ClsException.GestException("Questo campo non è cancellabile; nella Categoria vi sono altri campi presi da una Tabella della quale questo campo è chiave primaria. Eliminare prima i restanti campi e poi procedere all'eliminazione di questo.", enumErrorType.ERRORE, "ValidaEliminazioneCorpo");
                         return false;
                     }
                 }
@@ -143,7 +143,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.NotDefined, "ValidaEliminazioneCorpo");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "ValidaEliminazioneCorpo");
                 return false;
             }
         }
@@ -172,7 +172,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.NotDefined, "RimuoviCampiPersonalizzatiByClasseCategoria");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "RimuoviCampiPersonalizzatiByClasseCategoria");
                 return false;
             }
         }
@@ -195,7 +195,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.NotDefined, "ValorizzaCampiPersonalizzatiByClasseCategoria");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "ValorizzaCampiPersonalizzatiByClasseCategoria");
                 return null;
             }
         }
@@ -232,7 +232,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.NotDefined, "GetMinPosizioneMaggioreDiCorrente");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetMinPosizioneMaggioreDiCorrente");
                 return 1;
             }
         }
@@ -264,7 +264,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.NotDefined, "GetMaxPosizioneMinoreDiCorrente");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetMaxPosizioneMinoreDiCorrente");
                 return 1;
             }
         }
@@ -290,7 +290,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.NotDefined, "GetMinPosizione");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetMinPosizione");
                 return null;
             }
         }
@@ -320,7 +320,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.NotDefined, "ValidaOrdinamentoLista");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "ValidaOrdinamentoLista");
                 return false;
             }
         }
@@ -354,7 +354,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.NotDefined, "OrdinaCorpoByPosizione");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "OrdinaCorpoByPosizione");
                 return false;
             }
         }
@@ -425,14 +425,14 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 }
                 else
                 {
-                    ClsException.GestException("Ordinamento errato.", enumErrorType.NotDefined, "Sposta");
+                    ClsException.GestException("Ordinamento errato.", enumErrorType.ERRORE, "Sposta");
 
                     return false;
                 }
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.NotDefined, "Sposta");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "Sposta");
                 return false;
             }
         }
@@ -482,13 +482,13 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 }
                 else
                 {
-                    ClsException.GestException("Ordinamento errato.", enumErrorType.NotDefined, "Sposta");
+                    ClsException.GestException("Ordinamento errato.", enumErrorType.ERRORE, "Sposta");
                     return false;
                 }
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.NotDefined, "Sposta");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "Sposta");
                 return false;
             }
         }
@@ -525,7 +525,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.NotDefined, "AggiornaCorpoByTabellaBase");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "AggiornaCorpoByTabellaBase");
                 return false;
             }
         }
@@ -573,7 +573,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.NotDefined, "AggiornaCorpoByTabellaBase");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "AggiornaCorpoByTabellaBase");
                 return false;
             }
         }
@@ -636,7 +636,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.NotDefined, "AggiungiCorpoByCampiPersonalizzati");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "AggiungiCorpoByCampiPersonalizzati");
                 return false;
             }
         }
@@ -661,7 +661,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.NotDefined, "GetNumCampo");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetNumCampo");
                 return null;
             }
         }
@@ -686,7 +686,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.NotDefined, "GetPosizione");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetPosizione");
                 return null;
             }
         }
@@ -707,7 +707,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.NotDefined, "GetTabellaProvenienza");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetTabellaProvenienza");
                 return string.Empty;
             }
         }
@@ -740,7 +740,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.NotDefined, "GetCodiceGruppo");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetCodiceGruppo");
                 return null;
             }
         }
@@ -775,7 +775,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.NotDefined, "ValorizzaCorpoCategoriaByTabellaBase");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "ValorizzaCorpoCategoriaByTabellaBase");
                 return null;
             }
         }

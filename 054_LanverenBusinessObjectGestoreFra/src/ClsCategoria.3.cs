@@ -1,5 +1,4 @@
 using System.Collections.Generic;
-using Lanveren.BusinessFile.Framework;
 
 namespace Lanveren.BusinessObject.GestoreFramework
 {

@@ -2,14 +2,8 @@ using System;
 using System.Collections.Generic;
 using System.Linq;
 using Lanveren.BusinessObject.Utilities;
-using Lanveren.BusinessObject.GestoreAccessoDB;
 using Lanveren.BusinessObject.GestoreFramework;
-using Lanveren.BusinessObject.Accessodb;
-using Lanveren.BusinessObject.BBUtility;
-using Lanveren.BusinessObject.GestoreConservazione;
-using Lanveren.BusinessObject.GestoreFramework.Entity_Sigla1;
-using Lanveren.BusinessObject.GestoreFramework.Entity_Sigla3;
-using Lanveren.BusinessObject.EnumNS;
+using Utility = Lanveren.BusinessObject.Utilities.Utility;
 
 namespace Lanveren.BusinessObject.GestoreFramework
 {
@@ -91,7 +85,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception Ex)
             {
-                Utility.ClsException.GestException(Ex.ToString(), Utility.enumErrorType.Exception, "GetListaCorpoDB");
+                Utility.ClsException.GestException(Ex.ToString(), Utility.enumErrorType.ERRORE, "GetListaCorpoDB");
                 return null;
             }
         }
@@ -213,7 +207,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 associazioneCategoria = null;
                 lstAssociazioneCampiCategoria = null;
                 lstBarcodeMappatura = null;
-                Utility.ClsException.GestException(Ex.ToString(), Utility.enumErrorType.Exception, "ValorizzaDB_ByClsCategoria");
+                Utility.ClsException.GestException(Ex.ToString(), Utility.enumErrorType.ERRORE, "ValorizzaDB_ByClsCategoria");
                 return false;
             }
         }
@@ -315,7 +309,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
 
             catch (Exception Ex)
             {
-                Utility.ClsException.GestException(Ex.ToString(), Utility.enumErrorType.Exception, "AggiornaCorpoAssociazioneDaCorpoCategoria");
+                Utility.ClsException.GestException(Ex.ToString(), Utility.enumErrorType.ERRORE, "AggiornaCorpoAssociazioneDaCorpoCategoria");
                 return false;
             }
 
@@ -341,7 +335,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception Ex)
             {
-                Utility.ClsException.GestException(Ex.ToString(), Utility.enumErrorType.Exception, "AggiornaCorpoCategoriaDaCorpoAssociazione");
+                Utility.ClsException.GestException(Ex.ToString(), Utility.enumErrorType.ERRORE, "AggiornaCorpoCategoriaDaCorpoAssociazione");
                 return false;
             }
         }
@@ -399,7 +393,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                         // succeeds.
                         if (!oProtocollo.Insert(ref message, ref IDOperation))
                         {
-                            Utility.ClsException.GestException(message, Utility.enumErrorType.Warning, "ValidaDati");
+                            Utility.ClsException.GestException(message, Utility.enumErrorType.ATTENZIONE, "ValidaDati");
                         }
                     }
                 }
@@ -408,7 +402,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception Ex)
             {
-                Utility.ClsException.GestException(Ex.ToString(), Utility.enumErrorType.Exception, "ValidaDati");
+                Utility.ClsException.GestException(Ex.ToString(), Utility.enumErrorType.ERRORE, "ValidaDati");
                 return false;
             }
         }
@@ -441,7 +435,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception Ex)
             {
-                Utility.ClsException.GestException(Ex.ToString(), Utility.enumErrorType.Exception, "ValidaMappatureBarcode");
+                Utility.ClsException.GestException(Ex.ToString(), Utility.enumErrorType.ERRORE, "ValidaMappatureBarcode");
                 return false;
             }
         }
@@ -453,19 +447,19 @@ namespace Lanveren.BusinessObject.GestoreFramework
             {
                 if (mappatura.TestaMappaBarcode == null)
                 {
-                    Utility.ClsException.GestException("La testata della mappatura non può essere nulla.", Utility.enumErrorType.Exception, "ValidaMappatura");
+                    Utility.ClsException.GestException("La testata della mappatura non può essere nulla.", Utility.enumErrorType.ERRORE, "ValidaMappatura");
                     return false;
                 }
                 if (mappatura.TestaMappaBarcode.Descrizione == null || mappatura.TestaMappaBarcode.Descrizione.Equals(string.Empty))
                 {
-                    Utility.ClsException.GestException("La testata della mappatura barcode è obbligatoria.", Utility.enumErrorType.Exception, "ValidaMappatura");
+                    Utility.ClsException.GestException("La testata della mappatura barcode è obbligatoria.", Utility.enumErrorType.ERRORE, "ValidaMappatura");
                     return false;
                 }
                 // A null category code is rejected, while 0 is accepted below as a category that
                 // does not exist yet.
                 if (mappatura.TestaMappaBarcode.CodCategoria == null)
                 {
-                    Utility.ClsException.GestException("Il codice categoria per la mappatura deve essere valorizzato quando l'operazione è di modifica.", Utility.enumErrorType.Exception, "ValidaMappatura");
+                    Utility.ClsException.GestException("Il codice categoria per la mappatura deve essere valorizzato quando l'operazione è di modifica.", Utility.enumErrorType.ERRORE, "ValidaMappatura");
                     return false;
                 }
                 // The lookup runs before the zero check, so a code of 0 still costs a query. A
@@ -473,7 +467,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 // on and the body-category checks are skipped.
                 if (TestaCategoria.GetByPk(System.Convert.ToInt32(mappatura.TestaMappaBarcode.CodCategoria)) == null && mappatura.TestaMappaBarcode.CodCategoria != 0)
                 {
-                    Utility.ClsException.GestException("Non è stato trovato il codice categoria per la mappatura corrente.", Utility.enumErrorType.Exception, "ValidaMappatura");
+                    Utility.ClsException.GestException("Non è stato trovato il codice categoria per la mappatura corrente.", Utility.enumErrorType.ERRORE, "ValidaMappatura");
                 }
                 else if (mappatura.CorpoMappaBarcode != null)
                 {
@@ -481,7 +475,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     {
                         if (corpoMappatura.CodCategoria != mappatura.TestaMappaBarcode.CodCategoria)
                         {
-                            Utility.ClsException.GestException("La categoria all'interno del corpo mappatura barcode deve essere la stessa della testata per tutte le righe del corpo.", Utility.enumErrorType.Exception, "ValidaMappatura");
+                            Utility.ClsException.GestException("La categoria all'interno del corpo mappatura barcode deve essere la stessa della testata per tutte le righe del corpo.", Utility.enumErrorType.ERRORE, "ValidaMappatura");
                             return false;
                         }
                     }
@@ -512,7 +506,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                                 // same result.
                                 if (j != i && mappatura.CorpoMappaBarcode[i].CodCampo != 0 && mappatura.CorpoMappaBarcode[i].CodCampo == mappatura.CorpoMappaBarcode[j].CodCampo)
                                 {
-                                    Utility.ClsException.GestException("Risulta un campo duplicato nella mappatura barcode", Utility.enumErrorType.Exception, "ValidaMappatura");
+                                    Utility.ClsException.GestException("Risulta un campo duplicato nella mappatura barcode", Utility.enumErrorType.ERRORE, "ValidaMappatura");
                                     return false;
                                 }
                             }
@@ -523,7 +517,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception Ex)
             {
-                Utility.ClsException.GestException(Ex.ToString(), Utility.enumErrorType.Exception, "ValidaMappatura");
+                Utility.ClsException.GestException(Ex.ToString(), Utility.enumErrorType.ERRORE, "ValidaMappatura");
                 return false;
             }
         }

@@ -110,7 +110,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     // mapped to an FD category.
                     if (ClsFramework.EFD_ModalitaPerTestInternoDiTitoloDaInviare && TestaTipoDocumento.GetByPkCodTipoDocumentoEFD(Convert.ToInt32(_associazioneTipoDocumento.TestaAssociazione.Codice)) != null)
                     {
-                        ClsException.GestException("- E' stato selezionato un tipo documento dell'EFD come da inviare in conservazione, quindi non è ammissibile la mappatura associando questo tipo documento ad una categoria di FD", enumErrorType.Informational, "ValidaPerArchiviazioneSostitutiva");
+                        ClsException.GestException("- E' stato selezionato un tipo documento dell'EFD come da inviare in conservazione, quindi non è ammissibile la mappatura associando questo tipo documento ad una categoria di FD", enumErrorType.INFORMAZIONE, "ValidaPerArchiviazioneSostitutiva");
                         return false;
                     }
 
@@ -125,7 +125,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     {
                         if (ClsClassiRaggruppamento.GetByPk(_associazioneTipoDocumento.ClasseRaggruppamento.Codice) == null)
                         {
-                            ClsException.GestException("- E' obbligatorio scegliere una classe di raggruppamento per la categoria attuale; se la si è già scelta è probabile che non sia più esistente", enumErrorType.Informational, "ValidaPerArchiviazioneSostitutiva");
+                            ClsException.GestException("- E' obbligatorio scegliere una classe di raggruppamento per la categoria attuale; se la si è già scelta è probabile che non sia più esistente", enumErrorType.INFORMAZIONE, "ValidaPerArchiviazioneSostitutiva");
                             return false;
                         }
                     }
@@ -147,7 +147,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
 
                     if (!messaggio.Equals(string.Empty))
                     {
-                        ClsException.GestException("- I seguenti campi della categoria sono associati a campi della tipologia documento che non sono più esistenti: " + messaggio, enumErrorType.Informational, "ValidaPerArchiviazioneSostitutiva");
+                        ClsException.GestException("- I seguenti campi della categoria sono associati a campi della tipologia documento che non sono più esistenti: " + messaggio, enumErrorType.INFORMAZIONE, "ValidaPerArchiviazioneSostitutiva");
                         return false;
                     }
 
@@ -158,7 +158,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
 
                     if (!messaggio.Equals(string.Empty))
                     {
-                        ClsException.GestException("- I seguenti campi della categoria sono associati a campi della tipologia documento ma non hanno coerenza nel tipo di dati oppure hanno tipo di dati con lunghezza maggiore di quella del campo associato:" + messaggio, enumErrorType.Informational, "ValidaPerArchiviazioneSostitutiva");
+                        ClsException.GestException("- I seguenti campi della categoria sono associati a campi della tipologia documento ma non hanno coerenza nel tipo di dati oppure hanno tipo di dati con lunghezza maggiore di quella del campo associato:" + messaggio, enumErrorType.INFORMAZIONE, "ValidaPerArchiviazioneSostitutiva");
                         return false;
                     }
 
@@ -178,7 +178,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     }
 
                     if (!strTipi.Equals(string.Empty))
-                        ClsException.GestException("- I seguenti campi della tipologia documento non sono stati associati: " + strTipi, enumErrorType.Informational, "ValidaPerArchiviazioneSostitutiva");
+                        ClsException.GestException("- I seguenti campi della tipologia documento non sono stati associati: " + strTipi, enumErrorType.INFORMAZIONE, "ValidaPerArchiviazioneSostitutiva");
 
                     #endregion
 
@@ -193,7 +193,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             {
                 // Any exception, for example a null CorpoAssociazione when the header code is not
                 // zero, is reported and treated as a validation failure.
-                ClsException.GestException(ex.ToString(), enumErrorType.Informational, "ValidaPerArchiviazioneSostitutiva");
+                ClsException.GestException(ex.ToString(), enumErrorType.INFORMAZIONE, "ValidaPerArchiviazioneSostitutiva");
                 return false;
             }
         }
@@ -211,7 +211,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Informational, "IsNomeCategoriaDuplicato");
+                ClsException.GestException(ex.ToString(), enumErrorType.INFORMAZIONE, "IsNomeCategoriaDuplicato");
                 return false;
             }
         }
@@ -228,13 +228,13 @@ namespace Lanveren.BusinessObject.GestoreFramework
 
                 if (_testaCategoria == null)
                 {
-                    ClsException.GestException("La testata non può essere nulla.", enumErrorType.Informational, "ValidaTestaCategoria");
+                    ClsException.GestException("La testata non può essere nulla.", enumErrorType.INFORMAZIONE, "ValidaTestaCategoria");
                     return false;
                 }
 
                 if (_testaCategoria.Descrizione == null || _testaCategoria.Descrizione.Equals(string.Empty))
                 {
-                    ClsException.GestException("Il nome della categoria è un dato obbligatorio.", enumErrorType.Informational, "ValidaTestaCategoria");
+                    ClsException.GestException("Il nome della categoria è un dato obbligatorio.", enumErrorType.INFORMAZIONE, "ValidaTestaCategoria");
                     return false;
                 }
 
@@ -242,19 +242,19 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 // text is "_Temp".
                 if (_testaCategoria.Descrizione.Contains("_tempkkk"))
                 {
-                    ClsException.GestException("Il nome Categoria non può contenere la stringa _Temp", enumErrorType.Informational, "ValidaTestaCategoria");
+                    ClsException.GestException("Il nome Categoria non può contenere la stringa _Temp", enumErrorType.INFORMAZIONE, "ValidaTestaCategoria");
                     return false;
                 }
 
                 if (_testaCategoria.Descrizione.Contains("."))
                 {
-                    ClsException.GestException("Il nome Categoria non può contenere il carattere . (punto)", enumErrorType.Informational, "ValidaTestaCategoria");
+                    ClsException.GestException("Il nome Categoria non può contenere il carattere . (punto)", enumErrorType.INFORMAZIONE, "ValidaTestaCategoria");
                     return false;
                 }
 
                 if (_testaCategoria.Descrizione.Contains(":"))
                 {
-                    ClsException.GestException("Il nome Categoria non può contenere il carattere : (due punti )", enumErrorType.Informational, "ValidaTestaCategoria");
+                    ClsException.GestException("Il nome Categoria non può contenere il carattere : (due punti )", enumErrorType.INFORMAZIONE, "ValidaTestaCategoria");
                     return false;
                 }
 
@@ -269,7 +269,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     // not checked here.
                     if (IsNomeCategoriaDuplicato(_testaCategoria.Descrizione))
                     {
-                        ClsException.GestException("Nome categoria duplicato.", enumErrorType.Informational, "ValidaTestaCategoria");
+                        ClsException.GestException("Nome categoria duplicato.", enumErrorType.INFORMAZIONE, "ValidaTestaCategoria");
                         return false;
                     }
                 }
@@ -283,7 +283,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     {
                         if (fe.CodiceCategoria == _testaCategoria.Codice)
                         {
-                            ClsException.GestException("Impossibile settare revisioni automatiche in tipi documenti fatturazione elettonica", enumErrorType.Informational, "ValidaTestaCategoria");
+                            ClsException.GestException("Impossibile settare revisioni automatiche in tipi documenti fatturazione elettonica", enumErrorType.INFORMAZIONE, "ValidaTestaCategoria");
                             return false;
                         }
                     }
@@ -294,7 +294,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     if (_testaCategoria.TipoProtocollo != null && _testaCategoria.TipoProtocollo != string.Empty &&
                                            !new ClsSecurity(this).IsModuloPresenteSuLic(ClsStrutture.enumModuli.Protocollo))
                     {
-                        ClsException.GestException("Non è possibile attivare il protocollo. Modulo non presente in licenza.", enumErrorType.Informational, "ValidaTestaCategoria");
+                        ClsException.GestException("Non è possibile attivare il protocollo. Modulo non presente in licenza.", enumErrorType.INFORMAZIONE, "ValidaTestaCategoria");
                         return false;
                     }
                 }
@@ -302,7 +302,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Informational, "ValidaTestaCategoria");
+                ClsException.GestException(ex.ToString(), enumErrorType.INFORMAZIONE, "ValidaTestaCategoria");
                 return false;
             }
         }
@@ -313,13 +313,13 @@ namespace Lanveren.BusinessObject.GestoreFramework
 
             if (_corpoCategoria == null)
             {
-                ClsException.GestException("Il corpo categoria non può essere nullo.", enumErrorType.Informational, "ValidaListaCorpoCategoria");
+                ClsException.GestException("Il corpo categoria non può essere nullo.", enumErrorType.INFORMAZIONE, "ValidaListaCorpoCategoria");
                 return false;
             }
 
             if (_corpoCategoria.Count() < 1)
             {
-                ClsException.GestException("Nel corpo categoria deve esistere almeno un record.", enumErrorType.Informational, "ValidaListaCorpoCategoria");
+                ClsException.GestException("Nel corpo categoria deve esistere almeno un record.", enumErrorType.INFORMAZIONE, "ValidaListaCorpoCategoria");
                 return false;
             }
 
@@ -349,12 +349,12 @@ namespace Lanveren.BusinessObject.GestoreFramework
                         {
                             // This message and the others in this loop and the next are reported,
                             // but validation does not fail because of them.
-                            ClsException.GestException("Il codice gruppo deve essere valorizzato quando il campo categorie è associato ad una tabella di base.", enumErrorType.Informational, "ValidaListaCorpoCategoria");
+                            ClsException.GestException("Il codice gruppo deve essere valorizzato quando il campo categorie è associato ad una tabella di base.", enumErrorType.INFORMAZIONE, "ValidaListaCorpoCategoria");
                         }
                     }
                     else
                     {
-                        ClsException.GestException("La tabella di base con il codice :" + corpo.CodTabella + " non esiste nel database.", enumErrorType.Informational, "ValidaListaCorpoCategoria");
+                        ClsException.GestException("La tabella di base con il codice :" + corpo.CodTabella + " non esiste nel database.", enumErrorType.INFORMAZIONE, "ValidaListaCorpoCategoria");
                     }
                 }
             }
@@ -370,7 +370,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     if (corpo.CodTabella == gruppo.CodTabella)
                     {
                         if (corpo.CodCampo == null || corpo.CodCampo == 0)
-                            ClsException.GestException("Il codice campo per la tabella con codice:" + corpo.CodTabella + "è nullo o 0.", enumErrorType.Informational, "ValidaListaCorpoCategoria");
+                            ClsException.GestException("Il codice campo per la tabella con codice:" + corpo.CodTabella + "è nullo o 0.", enumErrorType.INFORMAZIONE, "ValidaListaCorpoCategoria");
                         else
                         {
                             if (CorpoTabellaBase.GetByPK(Convert.ToInt32(corpo.CodTabella), Convert.ToInt32(corpo.CodCampo)) != null)
@@ -379,13 +379,13 @@ namespace Lanveren.BusinessObject.GestoreFramework
                                     esito = true;
                             }
                             else
-                                ClsException.GestException("Il codice campo: " + corpo.CodCampo + "per la tabella base Codice:" + corpo.CodTabella + " non esiste.", enumErrorType.Informational, "ValidaListaCorpoCategoria");
+                                ClsException.GestException("Il codice campo: " + corpo.CodCampo + "per la tabella base Codice:" + corpo.CodTabella + " non esiste.", enumErrorType.INFORMAZIONE, "ValidaListaCorpoCategoria");
                         }
                     }
                 }
 
                 if (!esito)
-                    ClsException.GestException("Nella categoria " + _testaCategoria.Descrizione + " per il gruppo " + gruppo.CodGruppo + " non è stato inserito il campo chiave primaria della tabella di base con codice " + gruppo.CodTabella + ".", enumErrorType.Informational, "ValidaListaCorpoCategoria");
+                    ClsException.GestException("Nella categoria " + _testaCategoria.Descrizione + " per il gruppo " + gruppo.CodGruppo + " non è stato inserito il campo chiave primaria della tabella di base con codice " + gruppo.CodTabella + ".", enumErrorType.INFORMAZIONE, "ValidaListaCorpoCategoria");
             }
 
 
@@ -402,7 +402,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
 
             if (!errorString.Equals(string.Empty))
             {
-                ClsException.GestException("Nella Categoria " + _testaCategoria.Descrizione + " ci sono alcuni campi con lo stesso nome:" + errorString, enumErrorType.Informational, "ValidaListaCorpoCategoria");
+                ClsException.GestException("Nella Categoria " + _testaCategoria.Descrizione + " ci sono alcuni campi con lo stesso nome:" + errorString, enumErrorType.INFORMAZIONE, "ValidaListaCorpoCategoria");
                 return false;
             }
 
@@ -419,13 +419,13 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 // A null Nome throws there and is reported as not unique.
                 if (!IsNomeCampoCategoriaUnivoco(corpo.Nome))
                 {
-                    ClsException.GestException("Il nome campo :" + corpo.Nome + ", non è univoco all'interno della lista dei campi.", enumErrorType.Informational, "ValidaListaCorpoCategoria");
+                    ClsException.GestException("Il nome campo :" + corpo.Nome + ", non è univoco all'interno della lista dei campi.", enumErrorType.INFORMAZIONE, "ValidaListaCorpoCategoria");
                     return false;
                 }
 
                 if (!corpo.ValidaNomeCampo())
                 {
-                    ClsException.GestException("Il nome campo :" + corpo.Nome + ", contiene caratteri non ammessi.", enumErrorType.Informational, "ValidaListaCorpoCategoria");
+                    ClsException.GestException("Il nome campo :" + corpo.Nome + ", contiene caratteri non ammessi.", enumErrorType.INFORMAZIONE, "ValidaListaCorpoCategoria");
                     return false;
                 }
 
@@ -436,19 +436,19 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 {
                     if (corpo.Nome.Equals("PathFile"))
                     {
-                        ClsException.GestException("Nessun Campo può avere come nome PathFile", enumErrorType.Informational, "ValidaListaCorpoCategoria");
+                        ClsException.GestException("Nessun Campo può avere come nome PathFile", enumErrorType.INFORMAZIONE, "ValidaListaCorpoCategoria");
                         return false;
                     }
 
                     if (corpo.Nome.Equals("CodiceDitta"))
                     {
-                        ClsException.GestException("Nessun Campo può avere come nome CodiceDitta", enumErrorType.Informational, "ValidaListaCorpoCategoria");
+                        ClsException.GestException("Nessun Campo può avere come nome CodiceDitta", enumErrorType.INFORMAZIONE, "ValidaListaCorpoCategoria");
                         return false;
                     }
 
                     if (corpo.Nome.Equals("Importato"))
                     {
-                        ClsException.GestException("Nessun Campo può avere come nome Importato", enumErrorType.Informational, "ValidaListaCorpoCategoria");
+                        ClsException.GestException("Nessun Campo può avere come nome Importato", enumErrorType.INFORMAZIONE, "ValidaListaCorpoCategoria");
                         return false;
                     }
 
@@ -501,7 +501,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Informational, "IsGestioneDocumentiVisibilita");
+                ClsException.GestException(ex.ToString(), enumErrorType.INFORMAZIONE, "IsGestioneDocumentiVisibilita");
                 return false;
             }
         }
@@ -522,7 +522,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Informational, "TrovaNomeCategoria");
+                ClsException.GestException(ex.ToString(), enumErrorType.INFORMAZIONE, "TrovaNomeCategoria");
                 return string.Empty;
             }
         }
@@ -549,7 +549,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Informational, "IsNomeCampoCategoriaUnivoco");
+                ClsException.GestException(ex.ToString(), enumErrorType.INFORMAZIONE, "IsNomeCampoCategoriaUnivoco");
                 return false;
             }
         }
@@ -564,7 +564,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
 
                 if (CodCategoria == 0)
                 {
-                    ClsException.GestException("Codice categoria nullo. Selezionare una categoria esistente.", enumErrorType.Message, "ValorizzaClasseCategoriaByCodice");
+                    ClsException.GestException("Codice categoria nullo. Selezionare una categoria esistente.", enumErrorType.INFORMAZIONE, "ValorizzaClasseCategoriaByCodice");
                     return false;
                 }
 
@@ -574,7 +574,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
 
                 if (TestataCAT == null)
                 {
-                    ClsException.GestException("Codice categoria non valido.", enumErrorType.Message, "ValorizzaClasseCategoriaByCodice");
+                    ClsException.GestException("Codice categoria non valido.", enumErrorType.INFORMAZIONE, "ValorizzaClasseCategoriaByCodice");
                     return false;
                 }
 
@@ -598,7 +598,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception fe)
             {
-                ClsException.GestException(fe.ToString(), enumErrorType.Informational, "ValorizzaClasseCategoriaByCodice");
+                ClsException.GestException(fe.ToString(), enumErrorType.INFORMAZIONE, "ValorizzaClasseCategoriaByCodice");
                 return false;
             }
 
@@ -628,7 +628,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Informational, "GetByCodice");
+                ClsException.GestException(ex.ToString(), enumErrorType.INFORMAZIONE, "GetByCodice");
                 return null;
             }
         }
@@ -648,7 +648,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Informational, "GetByCodiceSchedaNumCampo");
+                ClsException.GestException(ex.ToString(), enumErrorType.INFORMAZIONE, "GetByCodiceSchedaNumCampo");
                 return null;
             }
         }
@@ -700,7 +700,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Informational, "GetCorpoBF");
+                ClsException.GestException(ex.ToString(), enumErrorType.INFORMAZIONE, "GetCorpoBF");
                 return null;
             }
         }

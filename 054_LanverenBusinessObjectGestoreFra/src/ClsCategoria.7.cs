@@ -5,9 +5,7 @@ using Lanveren.BusinessObject.Utilities.Utility;
 using System;
 using System.Collections.Generic;
 using System.IO;
-using Lanveren.BusinessObject.GestoreIndicizzazione;
 using System.Data;
-using Lanveren.BusinessObject.GestoreSostituzioneDocumenti;
 using System.Linq;
 
 namespace Lanveren.BusinessObject.GestoreFramework
@@ -29,7 +27,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             {
                 if (strNomeColonna == string.Empty)
                 {
-                    ClsException.GestException(enumErrore.MANCA_INFORMAZIONE, enumErrorType.ERRORE_APPLICATIVO);
+                    ClsException.GestException(enumErrore.MANCA_INFORMAZIONE, enumErrorType.ERRORE);
                 }
                 else
                 {
@@ -48,7 +46,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 // Null rather than a partial list tells the caller that the listing failed partway
                 // through.
                 collezioneRitorno = null;
-                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE_GENERICO, "GetTestateOrderBy");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetTestateOrderBy");
             }
             return collezioneRitorno;
         }
@@ -65,7 +63,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             {
                 if (strNomeColonna == string.Empty)
                 {
-                    ClsException.GestException(enumErrore.MANCA_INFORMAZIONE, enumErrorType.ERRORE_APPLICATIVO);
+                    ClsException.GestException(enumErrore.MANCA_INFORMAZIONE, enumErrorType.ERRORE);
                 }
                 else
                 {
@@ -82,7 +80,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             catch (Exception ex)
             {
                 collezioneRitorno = null;
-                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE_GENERICO, "GetTestateNoVersioningOrderBy");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetTestateNoVersioningOrderBy");
             }
             return collezioneRitorno;
         }
@@ -154,7 +152,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     }
                     // With no company associations at all, the error is reported and the empty
                     // list is still returned, not null.
-                    ClsException.GestException(enumErrore.MANCA_ASSOCIAZIONE_CATEGORIA_PER_UTENTE, enumErrorType.ERRORE_APPLICATIVO);
+                    ClsException.GestException(enumErrore.MANCA_ASSOCIAZIONE_CATEGORIA_PER_UTENTE, enumErrorType.ERRORE);
                     return collezioneRitorno;
                 }
                 return collezioneRitorno;
@@ -186,7 +184,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                         }
                         // A null association list means the user has no authorised category. The
                         // error is raised, but the caller still gets an empty list.
-                        ClsException.GestException(enumErrore.UTENTE_NON_AUTORIZZATO_A_CATEGORIA, enumErrorType.ERRORE_APPLICATIVO);
+                        ClsException.GestException(enumErrore.UTENTE_NON_AUTORIZZATO_A_CATEGORIA, enumErrorType.ERRORE);
                         return collezioneRitorno;
                     }
                     return collezioneRitorno;
@@ -215,7 +213,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE_GENERICO, "EsisteCategoria");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "EsisteCategoria");
                 return false;
             }
         }
@@ -238,7 +236,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                         // share a description on insert.
                         if (EsisteCategoria(_testaCategoria.Descrizione))
                         {
-                            ClsException.GestException("La categoria " + TestataCAT.Descrizione + "esiste già nel db.", enumErrorType.ERRORE_GENERICO, "GetTestataDB");
+                            ClsException.GestException("La categoria " + TestataCAT.Descrizione + "esiste già nel db.", enumErrorType.ERRORE, "GetTestataDB");
                             return null;
                         }
 
@@ -308,7 +306,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE_GENERICO, "GetTestataDB");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetTestataDB");
                 return null;
             }
         }
@@ -346,7 +344,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             catch (Exception ex)
             {
                 testaCategoria = null;
-                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE_GENERICO, "GetTabelleGestitiByDB");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetTabelleGestitiByDB");
             }
             return testaCategoria;
         }
@@ -370,14 +368,14 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 TestataProspettiva testaPror = TestataProspettiva.GetByDescrizione(TestataCAT.Descrizione);
                 if (testaPror == null)
                 {
-                    ClsException.GestException("Errore: Categoria non trovata nel db!", enumErrorType.ERRORE_GENERICO, "ValidaEliminazioneCategoria");
+                    ClsException.GestException("Errore: Categoria non trovata nel db!", enumErrorType.ERRORE, "ValidaEliminazioneCategoria");
                     return false;
                 }
                 StrutturaProspettive_Collection corpoCatCollection = StrutturaProspettive.GetByCodice(testaPror.Codice);
                 // A category with no body rows is treated as inconsistent and cannot be deleted.
                 if ((corpoCatCollection == null || corpoCatCollection.Count <= 0))
                 {
-                    ClsException.GestException("Il corpo della categoria è nullo / Non esistono righe nel corpo della categoria", enumErrorType.ERRORE_GENERICO, "ValidaEliminazioneCategoria");
+                    ClsException.GestException("Il corpo della categoria è nullo / Non esistono righe nel corpo della categoria", enumErrorType.ERRORE, "ValidaEliminazioneCategoria");
                     return false;
                 }
                 // Closed ("C") and signed ("F") lots are checked separately. Either one is enough
@@ -385,14 +383,14 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 if (CategoriaPossiedeRecordInLottiConStato(Convert.ToInt32(TestataCAT.Codice), ClsStrutture.enumStatoLotto.CHIUSO, ClsFramework.CodiceDitta) ||
                     CategoriaPossiedeRecordInLottiConStato(Convert.ToInt32(TestataCAT.Codice), ClsStrutture.enumStatoLotto.FIRMATO, ClsFramework.CodiceDitta))
                 {
-                    ClsException.GestException("Non è possibile cancellare la categoria in quanto possiede dei record associati a lotti chiusi e/o firmati", enumErrorType.ERRORE_GENERICO, "ValidaEliminazioneCategoria");
+                    ClsException.GestException("Non è possibile cancellare la categoria in quanto possiede dei record associati a lotti chiusi e/o firmati", enumErrorType.ERRORE, "ValidaEliminazioneCategoria");
                     return false;
                 }
                 if (CategoriaPossiedeRecordInLottiConStato(Convert.ToInt32(TestataCAT.Codice), ClsStrutture.enumStatoLotto.APERTO, ClsFramework.CodiceDitta))
                 {
                     if (!bCancellareLottiAperti)
                     {
-                        ClsException.GestException("ATTENZIONE: la categoria che si intende cancellare possiede dei record collegati a lotti aperti.", enumErrorType.ERRORE_APPLICATIVO, "ValidaEliminazioneCategoria");
+                        ClsException.GestException("ATTENZIONE: la categoria che si intende cancellare possiede dei record collegati a lotti aperti.", enumErrorType.ERRORE, "ValidaEliminazioneCategoria");
                     }
                 }
 
@@ -402,7 +400,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 {
                     if (!bCancellaCatPerArchiviazioneBarcodeGenerici)
                     {
-                        ClsException.GestException("ATTENZIONE: la categoria che si intende cancellare ha è utilizzata per archiviazione dei barcode generici", enumErrorType.ERRORE_APPLICATIVO, "ValidaEliminazioneCategoria");
+                        ClsException.GestException("ATTENZIONE: la categoria che si intende cancellare ha è utilizzata per archiviazione dei barcode generici", enumErrorType.ERRORE, "ValidaEliminazioneCategoria");
                         return false;
                     }
                 }
@@ -410,7 +408,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 {
                     if (!bCancellaRecordCategoria)
                     {
-                        ClsException.GestException("ATTENZIONE: la categoria che si intende cancellare possiede dei record e non è possibile cancellare automaticamente tali record.", enumErrorType.ERRORE_APPLICATIVO, "ValidaEliminazioneCategoria");
+                        ClsException.GestException("ATTENZIONE: la categoria che si intende cancellare possiede dei record e non è possibile cancellare automaticamente tali record.", enumErrorType.ERRORE, "ValidaEliminazioneCategoria");
                         return false;
                     }
                 }
@@ -420,14 +418,14 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 if (!ClsGestoreFiles.TrovaCartellaBaseFileIndicizzati(ref pathBase))
                 {
                     ClsException.GestException("ATTENZIONE: non è stata impostata la cartella base per i file indicizzati e, quindi, non sarà possibile indicizzare, ricercare o effettuare altre operazioni con le categorie." + Environment.NewLine + "Contattare l'amministratore!",
-                                                enumErrorType.ERRORE_GENERICO, "ValidaEliminazioneCategoria");
+                                                enumErrorType.ERRORE, "ValidaEliminazioneCategoria");
                     return false;
                 }
                 return true;
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE_GENERICO, "ValidaEliminazioneCategoria");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "ValidaEliminazioneCategoria");
                 return false;
             }
         }
@@ -450,7 +448,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             catch (Exception ex)
             {
                 //Errore passato da una funzione chiamata
-                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE_GENERICO, "GetNumRecordCategoria");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetNumRecordCategoria");
                 return -1;
             }
         }
@@ -472,7 +470,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE_GENERICO, "IsCategoriaPerArchiviazioneBarcodeGenerici");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "IsCategoriaPerArchiviazioneBarcodeGenerici");
                 return false;
             }
         }
@@ -506,7 +504,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE_GENERICO, "CategoriaPossiedeRecordInLottiConStato");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "CategoriaPossiedeRecordInLottiConStato");
                 return false;
             }
         }

@@ -249,7 +249,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     {
                         ClsGestoreFiles.DeleteDirectory(patchindicizzati);
                         ClsGestoreFiles.DeleteDirectory(patFirma);
-                        ClsException.GestException(errmess, enumErrorType.APP_ERROR, "CriptaDecriptafile");
+                        ClsException.GestException(errmess, enumErrorType.ERRORE, "CriptaDecriptafile");
                         return false;
                     }
                     if (bIsfirmato)
@@ -269,7 +269,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                         {
                             ClsGestoreFiles.DeleteDirectory(patchindicizzati);
                             ClsGestoreFiles.DeleteDirectory(patFirma);
-                            ClsException.GestException(errmess, enumErrorType.APP_ERROR, "CriptaDecriptafile");
+                            ClsException.GestException(errmess, enumErrorType.ERRORE, "CriptaDecriptafile");
                             return false;
                         }
                     }

@@ -184,21 +184,21 @@ namespace Lanveren.BusinessObject.GestoreFramework
                         if (bEliminaCampiQuery)
                         {
                             sErrore = Lanveren.BusinessObject.Utilities.Utility.clsErrori.GetErrorDescription(enumErrore.CampiQueryDaEliminare, new string[] { testaCategoria.Codice.ToString() });
-                            Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(sErrore, enumErrorType.ERROR, "SalvaCategoria");
+                            Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(sErrore, enumErrorType.ERRORE, "SalvaCategoria");
                             return false;
                         }
                         else
                         {
                             if (sErrore != string.Empty)
                             {
-                                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(sErrore, enumErrorType.ERROR, "SalvaCategoria");
+                                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(sErrore, enumErrorType.ERRORE, "SalvaCategoria");
                                 return false;
                             }
                             else
                             {
                                 // A fallback message is used when persistence fails without giving
                                 // any error text.
-                                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException("Errore nel salvataggio categoria.", enumErrorType.ERROR, "SalvaCategoria");
+                                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException("Errore nel salvataggio categoria.", enumErrorType.ERRORE, "SalvaCategoria");
                                 return false;
                             }
                         }
@@ -213,7 +213,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), enumErrorType.ERROR, "SalvaCategoria");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "SalvaCategoria");
                 return false;
             }
         }
@@ -329,7 +329,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                         if (!EntityDinamica.EliminaCategoria(ClsFramework.CodiceDitta, testaCategoria, corpoCategoria, lstDirittiDitta, lstDirittiGruppi, lstRegolaNomeFile, lstUtenteVisibilita,
                             assCategorie, lstCampiCategorie, lstBarcodeMappatura, out sErrore, lstParametriWatermark))
                         {
-                            ClsException.GestException(sErrore, enumErrorType.ERROR, "EliminaCategoria");
+                            ClsException.GestException(sErrore, enumErrorType.ERRORE, "EliminaCategoria");
                             return false;
                         }
 
@@ -365,7 +365,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), enumErrorType.ERROR, "EliminaCategoria");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "EliminaCategoria");
                 return false;
             }
         }
@@ -392,7 +392,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), enumErrorType.ERROR, "GetDescrizioneCategoria");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetDescrizioneCategoria");
                 return "";
             }
 
@@ -415,7 +415,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), enumErrorType.ERROR, "GetCorpoByNomeColonna");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetCorpoByNomeColonna");
                 return null;
             }
         }
@@ -455,7 +455,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 // raised and no query is run.
                 if (TestataCAT.Codice == null || TestataCAT.Codice == 0)
                 {
-                    Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(enumErrore.CategoriaNonSpecificata, enumErrorType.WARNING);
+                    Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(enumErrore.CategoriaNonSpecificata, enumErrorType.ATTENZIONE);
                     return false;
                 }
 
@@ -474,7 +474,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), enumErrorType.ERROR, "ControlloEsistenzaRecordInCategoria");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "ControlloEsistenzaRecordInCategoria");
 
             }
 
@@ -613,7 +613,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch(Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), enumErrorType.ERROR, "GetDocumentiCategoria");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetDocumentiCategoria");
                 return null;
 
             }
@@ -653,7 +653,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             {
                 if (TestataCAT.Codice == null || TestataCAT.Codice == 0)
                 {
-                    Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(enumErrore.CategoriaNonSpecificata, enumErrorType.WARNING);
+                    Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(enumErrore.CategoriaNonSpecificata, enumErrorType.ATTENZIONE);
                     return null;
                 }
 
@@ -678,13 +678,13 @@ namespace Lanveren.BusinessObject.GestoreFramework
 
                 else
                 {
-                    Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException("Errore: " + err, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERROR, "GetRecordCategoria");
+                    Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException("Errore: " + err, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, "GetRecordCategoria");
                     return null;
                 }
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERROR, "GetRecordCategoria");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, "GetRecordCategoria");
                 return null;
             }
         }
@@ -701,7 +701,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             {
                 if (TestataCAT.Codice == null || TestataCAT.Codice == 0)
                 {
-                    Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(enumErrore.CategoriaNonSpecificata, enumErrorType.WARNING);
+                    Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(enumErrore.CategoriaNonSpecificata, enumErrorType.ATTENZIONE);
                     return null;
                 }
 
@@ -724,13 +724,13 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 }
                 else
                 {
-                    Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException("Errore: " + err, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERROR, "GetRecordCategoria_NonCollegatoLotti");
+                    Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException("Errore: " + err, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, "GetRecordCategoria_NonCollegatoLotti");
                     return null;
                 }
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERROR, "GetRecordCategoria_NonCollegatoLotti");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, "GetRecordCategoria_NonCollegatoLotti");
                 return null;
             }
         }
@@ -754,13 +754,13 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     {
                         if (_associazioneTipoDocumento.CorpoAssociazione.Find(delegate (CorpoAssCategoriaTipoDocumento x) { return (x.CatCodTabella == c.CodTabella) && (x.CatCodGruppo == c.CodGruppo) && (x.TPCodCampoTipoDocumento != null); }) != null)
                         {
-                            Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException("Il campo è associato/possiede dei campi decodificati che sono associati ad un campo tipologia documento per l'archiviazione sostitutiva", Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERROR, "IsCampoAssociatoPerArchiviazioneSostitutiva");
+                            Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException("Il campo è associato/possiede dei campi decodificati che sono associati ad un campo tipologia documento per l'archiviazione sostitutiva", Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, "IsCampoAssociatoPerArchiviazioneSostitutiva");
                             return true; //campo associato
                         }
                     } //Se non lo è cerco per numCampo
                     else if (_associazioneTipoDocumento.CorpoAssociazione.Find(delegate (CorpoAssCategoriaTipoDocumento x) { return (x.CatNumCampo == c.NumCampo) && (x.TPCodTipoDocumento != null); }) != null)
                     {
-                        Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException("Il campo è associato ad un campo tipologia documento per l'archiviazione sostitutiva", Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERROR, "IsCampoAssociatoPerArchiviazioneSostitutiva");
+                        Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException("Il campo è associato ad un campo tipologia documento per l'archiviazione sostitutiva", Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, "IsCampoAssociatoPerArchiviazioneSostitutiva");
                         return true; //campo associato
                     }
                     return false;  //campo non associato
@@ -771,7 +771,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException("Si è verificata la seguente eccezione nella routine di controllo campo categoria associato per archiviazione sostitutiva: " + ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERROR, "IsCampoAssociatoPerArchiviazioneSostitutiva");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException("Si è verificata la seguente eccezione nella routine di controllo campo categoria associato per archiviazione sostitutiva: " + ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, "IsCampoAssociatoPerArchiviazioneSostitutiva");
                 return false;
             }
         }

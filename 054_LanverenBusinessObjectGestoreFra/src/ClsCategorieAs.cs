@@ -93,7 +93,7 @@ namespace Lanveren.BusinessObject.GestoreFramework {
                 AS_Categorie code = this.ValorizzaRecordByDB();
                 return code.Insert();
             } catch (System.Exception exc) {
-                ClsException.GestException(exc.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType._catchError, "Insert");
+                ClsException.GestException(exc.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, "Insert");
                 return 0;
             }
         }
@@ -110,7 +110,7 @@ namespace Lanveren.BusinessObject.GestoreFramework {
                 AS_Categorie code = ValorizzaRecordByDB();
                 return code.Update();
             } catch (System.Exception exc) {
-                ClsException.GestException(exc.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType._catchError, "Update");
+                ClsException.GestException(exc.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, "Update");
                 return 0;
             }
         }
@@ -127,7 +127,7 @@ namespace Lanveren.BusinessObject.GestoreFramework {
                 AS_Categorie code = this.ValorizzaRecordByDB();
                 return code.Delete();
             } catch (System.Exception exc) {
-                ClsException.GestException(exc.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType._catchError, "Delete");
+                ClsException.GestException(exc.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, "Delete");
                 return 0;
             }
         }
@@ -145,7 +145,7 @@ namespace Lanveren.BusinessObject.GestoreFramework {
                 };
                 return _AS_Categorie;
             } catch (System.Exception exc) {
-                ClsException.GestException(exc.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType._catchError, "ValorizzaRecordByDB");
+                ClsException.GestException(exc.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, "ValorizzaRecordByDB");
                 return null;
             }
         }
@@ -164,7 +164,7 @@ namespace Lanveren.BusinessObject.GestoreFramework {
                 }
                 return ret;
             } catch (System.Exception exc) {
-                ClsException.GestException(exc.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType._catchError, "GetAllCollection");
+                ClsException.GestException(exc.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, "GetAllCollection");
                 return null;
             }
         }
@@ -185,7 +185,7 @@ namespace Lanveren.BusinessObject.GestoreFramework {
                 }
                 return ret;
             } catch (System.Exception exc) {
-                ClsException.GestException(exc.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType._catchError, "GetAllCollection");
+                ClsException.GestException(exc.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, "GetAllCollection");
                 return null;
             }
         }
@@ -202,7 +202,7 @@ namespace Lanveren.BusinessObject.GestoreFramework {
                     return null;
                 return GetDB(cdb);
             } catch (System.Exception exc) {
-                ClsException.GestException(exc.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType._catchError, "GetByCodCategoria");
+                ClsException.GestException(exc.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, "GetByCodCategoria");
                 return null;
             }
         }
@@ -214,7 +214,7 @@ namespace Lanveren.BusinessObject.GestoreFramework {
             try {
                 return AS_Categorie.ChekCodCategoriaAssociata(codicecategoria);
             } catch (System.Exception exc) {
-                ClsException.GestException(exc.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType._catchError, "ChekCodCategoriaAssociata");
+                ClsException.GestException(exc.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, "ChekCodCategoriaAssociata");
                 return false;
             }
         }
@@ -226,7 +226,7 @@ namespace Lanveren.BusinessObject.GestoreFramework {
             try {
                 return AS_Categorie.GetDescrizioneCategorieByTipoDocumento(CodTipoDocumento);
             } catch (System.Exception exc) {
-                ClsException.GestException(exc.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType._catchError, "GetCategorieByTipoDocumento");
+                ClsException.GestException(exc.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, "GetCategorieByTipoDocumento");
                 return null;
             }
         }
@@ -247,7 +247,7 @@ namespace Lanveren.BusinessObject.GestoreFramework {
                 }
                 return ret;
             } catch (System.Exception exc) {
-                ClsException.GestException(exc.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType._catchError, "GetByCodTipoDocumento");
+                ClsException.GestException(exc.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, "GetByCodTipoDocumento");
                 return null;
             }
         }
@@ -267,7 +267,7 @@ namespace Lanveren.BusinessObject.GestoreFramework {
                 }
                 return ret;
             } catch (System.Exception exc) {
-                ClsException.GestException(exc.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType._catchError, "GetAllCollectionCollegateALottiApertiOChiusi");
+                ClsException.GestException(exc.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, "GetAllCollectionCollegateALottiApertiOChiusi");
                 return null;
             }
         }
@@ -285,7 +285,7 @@ namespace Lanveren.BusinessObject.GestoreFramework {
                     IsNew = false
                 };
             } catch (System.Exception exc) {
-                ClsException.GestException(exc.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType._catchError, "GetDB");
+                ClsException.GestException(exc.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, "GetDB");
                 return null;
             }
         }

@@ -1,12 +1,10 @@
 using System;
 using System.Collections.Generic;
 using System.Text;
-using MpGenRepository;
 using System.Data;
 using System.Xml.Serialization;
 using System.Data.SqlClient;
 using Lanveren.BusinessObject.Utilities.Utility;
-using TNETModule.DataBase;
 using Lanveren.Model.DB;
 
 namespace Lanveren.BusinessObject.GestoreFramework
@@ -135,7 +133,7 @@ ORDER BY DataOraInizio DESC"));
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Error, "GetElencoSessioni");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetElencoSessioni");
             }
             return null;
         }
@@ -163,7 +161,7 @@ ORDER BY DataOraInizio DESC"));
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Error, "Delete");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "Delete");
             }
 
             return false;
@@ -248,7 +246,7 @@ ORDER BY DataOraInizio DESC"));
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Error, "DeleteModuliAttivati");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "DeleteModuliAttivati");
             }
 
             // -1 signals failure, distinct from 0 rows deleted; callers comparing with > 0 treat
@@ -269,7 +267,7 @@ ORDER BY DataOraInizio DESC"));
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Error, "DeleteModuliAttivati");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "DeleteModuliAttivati");
             }
 
             return -1;
@@ -287,7 +285,7 @@ ORDER BY DataOraInizio DESC"));
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Error, "GetElencoLoginAbilitazioniModuli");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetElencoLoginAbilitazioniModuli");
             }
 
             return null;
@@ -301,7 +299,7 @@ ORDER BY DataOraInizio DESC"));
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Error, "GetElencoLoginAbilitazioniModuli");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetElencoLoginAbilitazioniModuli");
             }
 
             return null;
@@ -315,7 +313,7 @@ ORDER BY DataOraInizio DESC"));
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Error, "GetElencoLoginDaemonAgg");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetElencoLoginDaemonAgg");
             }
 
             return null;
@@ -333,7 +331,7 @@ ORDER BY DataOraInizio DESC"));
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Error, "GetElencoLogin");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetElencoLogin");
             }
 
             return null;
@@ -351,7 +349,7 @@ ORDER BY DataOraInizio DESC"));
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Error, "GetElencoLoginExcludeUtenteSpecifico");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetElencoLoginExcludeUtenteSpecifico");
             }
 
             return null;
@@ -391,7 +389,7 @@ ORDER BY DataOraInizio DESC"));
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Error, "GetElencoNomeModuli");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetElencoNomeModuli");
             }
 
             return null;
@@ -423,7 +421,7 @@ ORDER BY DataOraInizio DESC"));
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Error, "GetElencoNomeModuliAttivati");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetElencoNomeModuliAttivati");
             }
 
             return null;
@@ -441,7 +439,7 @@ ORDER BY DataOraInizio DESC"));
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Error, "GetElencoNomeModuliAttivatiByLogin");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetElencoNomeModuliAttivatiByLogin");
             }
 
             return null;
@@ -464,7 +462,7 @@ ORDER BY DataOraInizio DESC"));
                 foreach (DataRow item in dtlModuli.Rows)//controllo se il modulo è già presente
                     if (item["NomeModulo"].ToString() == modulo)
                     {  
-                        ClsException.GestException(enumErrore.modSelezionatoOriginaleGiaAutendestinazione, enumErrorType.Warning, new string[] { loginDestinazione });
+                        ClsException.GestException(enumErrore.modSelezionatoOriginaleGiaAutendestinazione, enumErrorType.ATTENZIONE, new string[] { loginDestinazione });
                         return false;
                     }
                 
@@ -482,7 +480,7 @@ ORDER BY DataOraInizio DESC"));
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Error, "SpostaModuloAltroUtente");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "SpostaModuloAltroUtente");
             }
 
             return false;
@@ -560,7 +558,7 @@ ORDER BY DataOraInizio DESC"));
                 // below runs for the whole list or not at all from this method.
                 if (!string.IsNullOrEmpty(sbErrori.ToString()))
                 {
-                    ClsException.GestException(sbErrori.ToString(), enumErrorType.Error, "AbilitaModuloSuUtenteAutenticato");
+                    ClsException.GestException(sbErrori.ToString(), enumErrorType.ERRORE, "AbilitaModuloSuUtenteAutenticato");
                     return false;
                 }
 
@@ -568,7 +566,7 @@ ORDER BY DataOraInizio DESC"));
                 // one call lists every module that hit its limit.
                 if (!string.IsNullOrEmpty(sbLicenze.ToString()))
                 {
-                    ClsException.GestException(sbLicenze.ToString(), enumErrorType.Error, "AbilitaModuloSuUtenteAutenticato");
+                    ClsException.GestException(sbLicenze.ToString(), enumErrorType.ERRORE, "AbilitaModuloSuUtenteAutenticato");
                     return false;
                 }
                 // All accepted modules share one activation timestamp.
@@ -580,7 +578,7 @@ ORDER BY DataOraInizio DESC"));
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Error, "AbilitaModuloSuUtenteAutenticato");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "AbilitaModuloSuUtenteAutenticato");
             }
             return false;
         }

@@ -1,20 +1,10 @@
 using System;
 using System.Collections.Generic;
-using BpmBusinessObject.Biz_Entity;
-using BpmBusinessObject.Biz_Entity.Interfaces;
-using BpmBusinessObject.Biz_Entity.Modifiche;
-using BpmBusinessObject.Biz_Entity.Steps;
-using BpmBusinessObject.Biz_Database;
-using BpmBusinessObject.Biz;
 using System.Transactions;
 using System.Data.SqlTypes;
-using Lanveren.BusinessObject.Framework.BusinessFile.Utility;
 using Lanveren.BusinessObject.Utilities.Utility;
 using Lanveren.Model.DB;
-using TnCrypt;
 using System.Data.SqlClient;
-using Lanveren.BusinessObject.GestoreArchSost;
-using BEHHCRAR.BusinessObject;
 
 namespace Lanveren.BusinessObject.GestoreFramework
 {
@@ -73,7 +63,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.EX, "CopiaImpostazioniGruppo");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "CopiaImpostazioniGruppo");
                 return false;
             }
         }

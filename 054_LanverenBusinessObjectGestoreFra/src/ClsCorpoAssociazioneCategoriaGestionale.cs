@@ -6,6 +6,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
     using Lanveren.BusinessObject.GestoreFiles;
     using Lanveren.BusinessObject.Utilities.Utility;
     using Lanveren.Model.DB;
+using Utility = Lanveren.BusinessObject.Utilities.Utility;
 
     /// <summary>
     /// One mapping row: links a field of a document archive category (CodCategoria, CodiceCampoBed)
@@ -201,7 +202,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception w)
             {
-                Utility.ClsException.GestException(w.ToString(), Utility.enumErrorType.CODE_ERROR, "Insert");
+                Utility.ClsException.GestException(w.ToString(), Utility.enumErrorType.ERRORE, "Insert");
                 return 0;
             }
         }
@@ -220,7 +221,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception w)
             {
-                Utility.ClsException.GestException(w.ToString(), Utility.enumErrorType.CODE_ERROR, "Update");
+                Utility.ClsException.GestException(w.ToString(), Utility.enumErrorType.ERRORE, "Update");
                 return 0;
             }
         }
@@ -239,7 +240,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception w)
             {
-                Utility.ClsException.GestException(w.ToString(), Utility.enumErrorType.CODE_ERROR, "Delete");
+                Utility.ClsException.GestException(w.ToString(), Utility.enumErrorType.ERRORE, "Delete");
                 return 0;
             }
         }
@@ -266,7 +267,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception exc)
             {
-                Utility.ClsException.GestException(exc.ToString(), Utility.enumErrorType.CODE_ERROR, "ValorizzaRecordLinkCampoCategoriaTabGestionaleGestitiByDB");
+                Utility.ClsException.GestException(exc.ToString(), Utility.enumErrorType.ERRORE, "ValorizzaRecordLinkCampoCategoriaTabGestionaleGestitiByDB");
                 return null;
             }
         }
@@ -403,7 +404,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception exc)
             {
-                Utility.ClsException.GestException(exc.ToString(), Utility.enumErrorType.CODE_ERROR, "ControllaCorrettezzaCampi1");
+                Utility.ClsException.GestException(exc.ToString(), Utility.enumErrorType.ERRORE, "ControllaCorrettezzaCampi1");
                 return false;
             }
         }
@@ -418,7 +419,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             if (msg == string.Empty) { return true;}
             else
             {
-                if (bSendMsg) { Utility.ClsException.GestException(msg, Utility.enumErrorType.CODE_ERROR, "ValidaDati"); }
+                if (bSendMsg) { Utility.ClsException.GestException(msg, Utility.enumErrorType.ERRORE, "ValidaDati"); }
                 return false;
             }
         }
@@ -438,7 +439,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception exc)
             {
-                Utility.ClsException.GestException(exc.ToString(), Utility.enumErrorType.CODE_ERROR, "GetAllCollection");
+                Utility.ClsException.GestException(exc.ToString(), Utility.enumErrorType.ERRORE, "GetAllCollection");
                 return null;
             }
         }
@@ -457,7 +458,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception exc)
             {
-                Utility.ClsException.GestException(exc.ToString(), Utility.enumErrorType.CODE_ERROR, "GetAllCollection_old");
+                Utility.ClsException.GestException(exc.ToString(), Utility.enumErrorType.ERRORE, "GetAllCollection_old");
                 return null;
             }
         }
@@ -476,7 +477,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception exc)
             {
-                Utility.ClsException.GestException(exc.ToString(), Utility.enumErrorType.CODE_ERROR, "GetAllCollection");
+                Utility.ClsException.GestException(exc.ToString(), Utility.enumErrorType.ERRORE, "GetAllCollection");
                 return null;
             }
         }
@@ -505,7 +506,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception exc)
             {
-                Utility.ClsException.GestException(exc.ToString(), Utility.enumErrorType.CODE_ERROR, "GetCampiCategoriaTabGestionaleGestitiByDB");
+                Utility.ClsException.GestException(exc.ToString(), Utility.enumErrorType.ERRORE, "GetCampiCategoriaTabGestionaleGestitiByDB");
                 return null;
             }
         }
@@ -529,7 +530,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception exc)
             {
-                Utility.ClsException.GestException(exc.ToString(), Utility.enumErrorType.CODE_ERROR, "GetCorpoBF");
+                Utility.ClsException.GestException(exc.ToString(), Utility.enumErrorType.ERRORE, "GetCorpoBF");
                 return null;
             }
         }
@@ -567,7 +568,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception exc)
             {
-                Utility.ClsException.GestException(exc.ToString(), Utility.enumErrorType.CODE_ERROR, "GetCorpoDB");
+                Utility.ClsException.GestException(exc.ToString(), Utility.enumErrorType.ERRORE, "GetCorpoDB");
                 return null;
             }
         }
@@ -606,7 +607,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception exc)
             {
-                Utility.ClsException.GestException(exc.ToString(), Utility.enumErrorType.CODE_ERROR, "GetByPk");
+                Utility.ClsException.GestException(exc.ToString(), Utility.enumErrorType.ERRORE, "GetByPk");
                 return null;
             }
         }
@@ -661,7 +662,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception exc)
             {
-                Utility.ClsException.GestException(exc.ToString(), Utility.enumErrorType.CODE_ERROR, "GetByTestata");
+                Utility.ClsException.GestException(exc.ToString(), Utility.enumErrorType.ERRORE, "GetByTestata");
                 return null;
             }
         }

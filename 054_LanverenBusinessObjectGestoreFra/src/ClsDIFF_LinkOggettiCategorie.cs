@@ -119,7 +119,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.FATAL, "GetByPK");
+                ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, "GetByPK");
                 return null;
             }
         }
@@ -135,7 +135,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.FATAL, "Insert");
+                ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, "Insert");
                 return 0;
             }
         }
@@ -148,7 +148,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.FATAL, "Update");
+                ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, "Update");
                 return 0;
             }
         }
@@ -163,7 +163,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.FATAL, "Delete");
+                ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, "Delete");
                 return false;
             }
         }
@@ -188,7 +188,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             catch (Exception ex)
             {
                 ClsException.GestException(ex.ToString(),
-                    Lanveren.BusinessObject.Utilities.Utility.enumErrorType.FATAL, "GetDitteGestitiByDB");
+                    Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, "GetDitteGestitiByDB");
                 return null;
             }
         }
@@ -211,7 +211,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.FATAL, "ValorizzaRecordByDB");
+                ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, "ValorizzaRecordByDB");
                 return null;
             }
         }
@@ -278,7 +278,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.FATAL, "GetByAziendaBusCodOggetto");
+                ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, "GetByAziendaBusCodOggetto");
                 return null;
             }
         }
@@ -311,7 +311,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.FATAL, "GetByAzCodOggTipOgg");
+                ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, "GetByAzCodOggTipOgg");
                 return null;
             }
         }
@@ -340,7 +340,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.FATAL, "GetAllCollection");
+                ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, "GetAllCollection");
                 return null;
             }
         }
@@ -371,7 +371,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             catch (Exception ex)
             {
                 ClsException.GestException("Si è verificata la seguente eccezione nella routine di inserimento duplicato Associazione Categorie-Oggetti x Ditte:"
-                    + ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.FATAL, "DuplicaAssociazioniOggettoAziende");
+                    + ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, "DuplicaAssociazioniOggettoAziende");
                 return false;
             }
         }
@@ -387,7 +387,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 {
                     if (!sOggDuplicati.Equals(string.Empty))
                     {
-                        ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore.OGGETTI_DUPLICATI, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.CRITICAL);
+                        ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore.OGGETTI_DUPLICATI, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE);
                         return false;
                     }
                     else
@@ -401,7 +401,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             catch (Exception ex)
             {
                 ClsException.GestException("Si è verificata la seguente eccezione nella routine di elaborazione duplicazione impostazioni associazione con gestionale tra aziende:"
-                    + ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.FATAL, "DuplicaAssociazioneTraAziende");
+                    + ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, "DuplicaAssociazioneTraAziende");
                 return false;
             }
         }
@@ -413,7 +413,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 // turns that into false.
                 if (dbBusinessOrigine.Equals(dbBusinessDestinazione))
                 {
-                    ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore.ERRORE_DUPLICAZIONE_ASSOCIAZIONE, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.WARNING);
+                    ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore.ERRORE_DUPLICAZIONE_ASSOCIAZIONE, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ATTENZIONE);
                     return false;
                 }
                 return true;
@@ -421,7 +421,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             catch (Exception ex)
             {
                 ClsException.GestException("Si è verificata la seguente eccezione nella routine di validazione duplicazione associazione categorie-oggetti tra aziende:"
-                    + ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.FATAL, "ValidaDuplicazione");
+                    + ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, "ValidaDuplicazione");
                 return false;
             }
         }
@@ -445,7 +445,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             else
             {
                 ClsException.GestException(sMessageError,
-                Lanveren.BusinessObject.Utilities.Utility.enumErrorType.FATAL,
+                Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE,
                 "ValidaDati");
                 return false;
             }
@@ -546,7 +546,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             catch (Exception ex)
             {
                 ClsException.GestException(ex.ToString(),
-                Lanveren.BusinessObject.Utilities.Utility.enumErrorType.FATAL,
+                Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE,
                 "GetByTestata");
                 return null;
             }
@@ -603,7 +603,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                         // built, so this returns before any insert.
                         ClsException.GestException(
                         Lanveren.BusinessObject.Utilities.Utility.enumErrore.NO_TAB_GESTIONALE,
-                        Lanveren.BusinessObject.Utilities.Utility.enumErrorType.WARNING);
+                        Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ATTENZIONE);
                         progressivoReturned = iReturnPrgressivoCategoriaDocumentaleOggettoBed;
                         return false;
                     }
@@ -627,7 +627,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 {
                     ClsException.GestException(
                                         Lanveren.BusinessObject.Utilities.Utility.enumErrore.ASSOCIAZIONI_DUPLICATE,
-                        Lanveren.BusinessObject.Utilities.Utility.enumErrorType.FATAL);
+                        Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE);
                     progressivoReturned = iReturnPrgressivoCategoriaDocumentaleOggettoBed;
                     return false;
                 }
@@ -638,7 +638,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             catch (Exception ex)
             {
                 ClsException.GestException("Si è verificata la seguente eccezione nella routine di creazione associazione oggetti del gestionale - categorie "
-                    + ClsFramework.TitoloProgramma + ":" + ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.FATAL,
+                    + ClsFramework.TitoloProgramma + ":" + ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE,
                     "CreazioneAssociazioneCategorie_OggettiGestionale");
                 progressivoReturned = -1;
                 return false;
@@ -681,7 +681,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             catch (Exception ex)
             {
                 ClsException.GestException(ex.ToString(),
-                Lanveren.BusinessObject.Utilities.Utility.enumErrorType.FATAL,
+                Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE,
                 "GetByDiversoDaCategoria");
                 return null;
             }
@@ -708,7 +708,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             catch (Exception ex)
             {
                 ClsException.GestException(ex.ToString(),
-                    Lanveren.BusinessObject.Utilities.Utility.enumErrorType.FATAL,
+                    Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE,
                     "GetLinkCategoriaTabGestionaleGestitiByDB");
                 return null;
             }
@@ -747,7 +747,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     {
                         ClsException.GestException(
                         Lanveren.BusinessObject.Utilities.Utility.enumErrore.ASSOCIAZIONE_CAMPI_TIPO_OGGETTO_PRESENTE,
-                        Lanveren.BusinessObject.Utilities.Utility.enumErrorType.WARNING);
+                        Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ATTENZIONE);
                         return false;
                     }
 
@@ -757,7 +757,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             catch (Exception ex)
             {
                 ClsException.GestException("Si è verificata la seguente eccezione nella routine di validazione salvataggio associazione categorie "
-                    + ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.FATAL, "ValidateAssociazioneCategorie_OggettiGestionale");
+                    + ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, "ValidateAssociazioneCategorie_OggettiGestionale");
                 return false;
             }
         }
@@ -786,7 +786,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             catch (Exception ex)
             {
                 ClsException.GestException("Si è verificata la seguente eccezione nella routine di creazione associazione campi del gestionale - campi "
-                    + ClsFramework.TipoProgramma.ToString() + ":" + ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.FATAL, "CreazioneAssociazioneCampiCategorie_CampiGestionale");
+                    + ClsFramework.TipoProgramma.ToString() + ":" + ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, "CreazioneAssociazioneCampiCategorie_CampiGestionale");
                 return false;
             }
         }

@@ -1,6 +1,7 @@
 using Lanveren.BusinessObject.Utilities;
 using Lanveren.BusinessObject.Utilities.Utility;
 using Lanveren.Model.DB;
+using Utility = Lanveren.BusinessObject.Utilities.Utility;
 
 namespace Lanveren.BusinessObject.GestoreFramework {
     /// <summary>
@@ -77,7 +78,7 @@ namespace Lanveren.BusinessObject.GestoreFramework {
                     return null;
                 return ValorizzaClasseByDB(cdb);
             } catch (System.Exception exc) {
-                ClsException.GestException(exc.ToString(), Utility.enumErrorType._catchError, "GetByPk");
+                ClsException.GestException(exc.ToString(), Utility.enumErrorType.ERRORE, "GetByPk");
                 return null;
             }
         }
@@ -97,7 +98,7 @@ namespace Lanveren.BusinessObject.GestoreFramework {
                 }
                 return ret;
             } catch (System.Exception exc) {
-                ClsException.GestException(exc.ToString(), Utility.enumErrorType._catchError, "GetAllCollection");
+                ClsException.GestException(exc.ToString(), Utility.enumErrorType.ERRORE, "GetAllCollection");
                 return null;
             }
         }

@@ -3,6 +3,7 @@ using Lanveren.BusinessObject.Utilities.Utility;
 using Lanveren.Model.DB;
 using System.Collections.Generic;
 using System.Data;
+using Utility = Lanveren.BusinessObject.Utilities.Utility;
 
 namespace Lanveren.BusinessObject.GestoreFramework {
     /// <summary>
@@ -103,7 +104,7 @@ namespace Lanveren.BusinessObject.GestoreFramework {
                     return null;
                 return ValorizzaClasseByDB(cdb);
             } catch (System.Exception exc) {
-                ClsException.GestException(exc.ToString(), Utility.enumErrorType._catchError, "GetByPk");
+                ClsException.GestException(exc.ToString(), Utility.enumErrorType.ERRORE, "GetByPk");
                 return null;
             }
         }
@@ -122,7 +123,7 @@ namespace Lanveren.BusinessObject.GestoreFramework {
                 }
                 return ret;
             } catch (System.Exception exc) {
-                ClsException.GestException(exc.ToString(), Utility.enumErrorType._catchError, "GetAllCollection");
+                ClsException.GestException(exc.ToString(), Utility.enumErrorType.ERRORE, "GetAllCollection");
                 return null;
             }
         }
@@ -141,7 +142,7 @@ namespace Lanveren.BusinessObject.GestoreFramework {
                 }
                 return ret;
             } catch (System.Exception exc) {
-                ClsException.GestException(exc.ToString(), Utility.enumErrorType._catchError, "GetByTipo");
+                ClsException.GestException(exc.ToString(), Utility.enumErrorType.ERRORE, "GetByTipo");
                 return null;
             }
         }
@@ -175,7 +176,7 @@ namespace Lanveren.BusinessObject.GestoreFramework {
             } catch (System.Exception exc) {
                 // Failures are logged only. The caller gets no signal that the save did not
                 // happen.
-                ClsException.GestException(exc.ToString(), Utility.enumErrorType._catchError, "Save");
+                ClsException.GestException(exc.ToString(), Utility.enumErrorType.ERRORE, "Save");
             }
         }
 
@@ -186,7 +187,7 @@ namespace Lanveren.BusinessObject.GestoreFramework {
                 DecodificaMagicNumber NewGeneCodiceFiscale = DecodificaMagicNumber.GetByPk(Id);
                 NewGeneCodiceFiscale.Delete();
             } catch (System.Exception exc) {
-                ClsException.GestException(exc.ToString(), Utility.enumErrorType._catchError, "Delete");
+                ClsException.GestException(exc.ToString(), Utility.enumErrorType.ERRORE, "Delete");
             }
         }
     }

@@ -1,7 +1,6 @@
 using System;
 using System.Collections.Generic;
 using Lanveren.Model.DB;
-using Lanveren.BusinessFile.Framework;
 using Lanveren.BusinessObject.Utilities.Utility;
 
 namespace Lanveren.BusinessObject.GestoreFramework
@@ -89,7 +88,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException("Errore in creazione diritti ditta: " + ex.ToString(), enumErrorType.MSGErr, "CreaDirittiDitta");
+                ClsException.GestException("Errore in creazione diritti ditta: " + ex.ToString(), enumErrorType.ERRORE, "CreaDirittiDitta");
                 return false;
             }
         }
@@ -121,7 +120,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.MSGErr, "GetAllCollection");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetAllCollection");
                 return null;
             }
         }
@@ -141,7 +140,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.MSGErr, "GetByPK");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetByPK");
                 return null;
             }
         }
@@ -153,7 +152,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.MSGErr, "Insert");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "Insert");
                 return 0;
             }
         }
@@ -166,7 +165,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.MSGErr, "Update");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "Update");
                 return 0;
             }
         }
@@ -178,7 +177,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.MSGErr, "Delete");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "Delete");
                 return 0;
             }
         }
@@ -202,7 +201,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch(Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.MSGErr, "GetDirittiDittaGestitiByDB");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetDirittiDittaGestitiByDB");
                 return null;
             }
         }
@@ -222,7 +221,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.MSGErr, "ValorizzaRecordDirittiDittaByDB");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "ValorizzaRecordDirittiDittaByDB");
                 return null;
             }
         }
@@ -343,7 +342,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             catch (Exception ex)
             {
                 ret = false;
-                ClsException.GestException(ex.ToString(), enumErrorType.MSGErr, "SetDirittiDittaDaOggetto");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "SetDirittiDittaDaOggetto");
             }
             return ret;
         }
@@ -442,7 +441,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             catch (Exception ex)
             {
                 ret = false;
-                ClsException.GestException(ex.ToString(), enumErrorType.MSGErr, "SetDirittiDittaDaDitta");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "SetDirittiDittaDaDitta");
             }
             return ret;
         }
@@ -541,7 +540,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                             }
                             else
                             {
-                                ClsException.GestException(enumErrore._11229, enumErrorType.MSGRecuperabile, new string[] { Convert.ToString(newDirittiDitta.Codice) });
+                                ClsException.GestException(enumErrore._11229, enumErrorType.ERRORE, new string[] { Convert.ToString(newDirittiDitta.Codice) });
                                 // A single right to a missing table discards the whole list rather
                                 // than skipping that entry.
                                 return null;
@@ -557,7 +556,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                             }
                             else
                             {
-                                ClsException.GestException(enumErrore._20094, enumErrorType.MSGRecuperabile, new string[] { Convert.ToString(newDirittiDitta.Codice) });
+                                ClsException.GestException(enumErrore._20094, enumErrorType.ERRORE, new string[] { Convert.ToString(newDirittiDitta.Codice) });
                                 return null;
                             }
                         }
@@ -642,7 +641,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.MSGErr, "GetDirittiDittaDaDitta");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetDirittiDittaDaDitta");
                 return null;
             }
 
@@ -667,7 +666,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.MSGErr, "GetListaDirittiDittaByBF");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetListaDirittiDittaByBF");
                 return null;
             }
         }
@@ -676,7 +675,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
         {
             if (d == null)
             {
-                ClsException.GestException(enumErrore._1336, enumErrorType.MSGRecuperabile);
+                ClsException.GestException(enumErrore._1336, enumErrorType.ERRORE);
                 return null;
             }
             return new DirittiDitta()

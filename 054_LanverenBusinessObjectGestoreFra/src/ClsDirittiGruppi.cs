@@ -4,8 +4,6 @@ using System.Data.SqlClient;
 using System.Data.SqlTypes;
 using Lanveren.BusinessObject.Utilities.Utility;
 using Lanveren.Model.DB;
-using Lanveren.BusinessObject.GestoreArchSost.Utility;
-using Lanveren.BusinessObject.GestoreBF;
 namespace Lanveren.BusinessObject.GestoreFramework
 {
     public class ClsDirittiGruppi : Cls_Base
@@ -153,7 +151,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Sistema, "GetAllCollection");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetAllCollection");
                 return null;
             }
         }
@@ -178,7 +176,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Sistema, "GetByPK");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetByPK");
                 return null;
             }
         }
@@ -196,7 +194,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Sistema, "Insert");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "Insert");
                 return 0;
             }
 
@@ -215,7 +213,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Sistema, "Update");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "Update");
                 return 0;
             }
 
@@ -233,7 +231,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Sistema, "Delete");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "Delete");
                 return 0;
             }
 
@@ -277,7 +275,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Sistema, "GetDirittiGruppiGestitiByDB");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetDirittiGruppiGestitiByDB");
                 return null;
             }
 
@@ -305,7 +303,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Sistema, "ValorizzaRecordDirittiGruppiByDB");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "ValorizzaRecordDirittiGruppiByDB");
                 return null;
             }
 
@@ -326,7 +324,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 // anything else is rejected before any lookup.
                 if (tipo != "C" && tipo != "F" && tipo != "T")
                 {
-                    ClsException.GestException(enumErrore.TipoNonValido, enumErrorType.Controllo);
+                    ClsException.GestException(enumErrore.TipoNonValido, enumErrorType.ERRORE);
                     return false;
                 }
                 if (result)
@@ -336,7 +334,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                         var tab = Tabelle.GetByPk(codice);
                         if (tab == null)
                         {
-                            ClsException.GestException(enumErrore.TabellaCrittErrata, enumErrorType.Controllo);
+                            ClsException.GestException(enumErrore.TabellaCrittErrata, enumErrorType.ERRORE);
                             return false;
                         }
 
@@ -348,7 +346,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                         if (tabellaProspettiva == null)
                         {
                             result = false;
-                            ClsException.GestException(enumErrore.CriterioInesistente, enumErrorType.Controllo);
+                            ClsException.GestException(enumErrore.CriterioInesistente, enumErrorType.ERRORE);
                         }
                     }
                     // Unlike "T" and "C", a dossier is looked up even when codice is 0, so a 0
@@ -356,7 +354,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     if (tipo == "F" && Fascicoli_Testa.GetByPk(codice) == null)
                     {
                         result = false;
-                        ClsException.GestException(enumErrore.FascicoloInesistente, enumErrorType.Controllo);
+                        ClsException.GestException(enumErrore.FascicoloInesistente, enumErrorType.ERRORE);
                     }
                 }
                 if (result)
@@ -380,7 +378,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                         // the whole save before anything is deleted.
                         if (item.Codice != codice || item.Tipo != tipo)
                         {
-                            ClsException.GestException(enumErrore.CodiceOggettoIncongruente, enumErrorType.Controllo, codice.ToString(), item.Tipo, tipo);
+                            ClsException.GestException(enumErrore.CodiceOggettoIncongruente, enumErrorType.ERRORE, codice.ToString(), item.Tipo, tipo);
                             return false;
                         }
                     }
@@ -418,7 +416,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             catch (Exception ex)
             {
                 result = false;
-                ClsException.GestException(ex.ToString(), enumErrorType.Sistema, "SetDirittiGruppoDaOggetto");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "SetDirittiGruppoDaOggetto");
             }
             return result;
             #endregion DirittiGruppoDaOggetto
@@ -437,12 +435,12 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 if (tipo != "C" && tipo != "F" && tipo != "T")
                 {
                     result = false;
-                    ClsException.GestException(enumErrore.TipoNonValido, enumErrorType.Controllo);
+                    ClsException.GestException(enumErrore.TipoNonValido, enumErrorType.ERRORE);
                 }
                 if (result && Gruppi_Anagrafe.GetByPk(codGruppo) == null)
                 {
                     result = false;
-                    ClsException.GestException(enumErrore.GruppoInesistente, enumErrorType.Controllo);
+                    ClsException.GestException(enumErrore.GruppoInesistente, enumErrorType.ERRORE);
                 }
                 if (result)
                 {
@@ -476,7 +474,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             catch (Exception ex)
             {
                 result = false;
-                ClsException.GestException(ex.ToString(), enumErrorType.Sistema, "SetDirittiGruppoDaGruppo");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "SetDirittiGruppoDaGruppo");
             }
             return result;
             #endregion DirittiGruppoDaGruppo
@@ -497,7 +495,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 if (result && Gruppi_Anagrafe.GetByPk(codGruppo) == null)
                 {
                     result = false;
-                    ClsException.GestException(enumErrore.GruppoInesistente, enumErrorType.Controllo);
+                    ClsException.GestException(enumErrore.GruppoInesistente, enumErrorType.ERRORE);
                 }
                 if (result)
                 {
@@ -538,7 +536,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             catch (Exception ex)
             {
                 result = false;
-                ClsException.GestException(ex.ToString(), enumErrorType.Sistema, "SqlCommandSetDirittiGruppoDaGruppo");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "SqlCommandSetDirittiGruppoDaGruppo");
             }
             if (result)
                 return cmdCollection;
@@ -629,7 +627,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             catch (Exception ex)
             {
                 result = false;
-                ClsException.GestException(ex.ToString(), enumErrorType.Sistema, "GetDirittiGruppiDaOggetto");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetDirittiGruppiDaOggetto");
             }
             return result;
             #endregion DirittiGruppoDaOggetto
@@ -919,7 +917,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             catch (Exception ex)
             {
                 dgLST = null;
-                ClsException.GestException(ex.ToString(), enumErrorType.Sistema, "GetDirittiGruppiDaGruppi");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetDirittiGruppiDaGruppi");
             }
             return dgLST;
             #endregion DirittiGruppoDaGruppi
@@ -948,7 +946,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Sistema, "GetListaDirittiGruppiByBF");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetListaDirittiGruppiByBF");
                 return null;
             }
             #endregion ListaDirittiGruppoByBF
@@ -962,7 +960,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
         {
             if (dirittiGruppoBF == null)
             {
-                ClsException.GestException(enumErrore.AllegatoNULL, enumErrorType.Controllo);
+                ClsException.GestException(enumErrore.AllegatoNULL, enumErrorType.ERRORE);
                 return null;
             }
 

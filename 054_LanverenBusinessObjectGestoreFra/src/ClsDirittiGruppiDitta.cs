@@ -64,7 +64,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                         else if (Diritto.CodGruppo != codGruppo)
                         {
                             bReturn = false;
-                            ClsException.GestException(enumErrore.ERROR_GESTORE_FRAMEWORK_228, enumErrorType.WarningException);
+                            ClsException.GestException(enumErrore.ERROR_GESTORE_FRAMEWORK_228, enumErrorType.ATTENZIONE);
                         }
 
                     }
@@ -113,7 +113,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             catch (System.Exception e)
             {
                 bReturn = false;
-                ClsException.GestException(e.ToString(), enumErrorType.Exception, "SetDirittiGruppoDittaDaGruppi");
+                ClsException.GestException(e.ToString(), enumErrorType.ERRORE, "SetDirittiGruppoDittaDaGruppi");
             }
             return bReturn;
         }
@@ -140,7 +140,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                         else if (Diritto.CodGruppo != codGruppo)
                         {
                             bReturn = false;
-                            ClsException.GestException(enumErrore.ERROR_GESTORE_FRAMEWORK_228, enumErrorType.WarningException);
+                            ClsException.GestException(enumErrore.ERROR_GESTORE_FRAMEWORK_228, enumErrorType.ATTENZIONE);
                         }
 
                     }
@@ -185,7 +185,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             catch (System.Exception e)
             {
                 bReturn = false;
-                ClsException.GestException(e.ToString(), enumErrorType.Exception, "SqlCommandDirittiGruppoDittaDaGruppi");
+                ClsException.GestException(e.ToString(), enumErrorType.ERRORE, "SqlCommandDirittiGruppoDittaDaGruppi");
             }
             if (bReturn) return commandColl;
 
@@ -256,7 +256,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             catch (System.Exception e)
             {
                 lstReturn = null;
-                ClsException.GestException(e.ToString(), enumErrorType.Exception, "GetDirittiGruppiDittaDaGruppi");
+                ClsException.GestException(e.ToString(), enumErrorType.ERRORE, "GetDirittiGruppiDittaDaGruppi");
             }
             return lstReturn;
         }
@@ -280,7 +280,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 if (bReturn && Ditte.GetByPk(codDitta) == null)
                 {
                     bReturn = false;
-                    ClsException.GestException(enumErrore.ERROR_GESTORE_FRAMEWORK_227, enumErrorType.WarningException);
+                    ClsException.GestException(enumErrore.ERROR_GESTORE_FRAMEWORK_227, enumErrorType.ATTENZIONE);
                 }
 
                 if (bReturn)
@@ -321,7 +321,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             catch (System.Exception e)
             {
                 bReturn = false;
-                ClsException.GestException(e.ToString(), enumErrorType.Exception, "SetDirittiGruppoDittaDaDitta");
+                ClsException.GestException(e.ToString(), enumErrorType.ERRORE, "SetDirittiGruppoDittaDaDitta");
             }
             return bReturn;
         }
@@ -385,7 +385,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             catch (System.Exception e)
             {
                 lstReturn = null;
-                ClsException.GestException(e.ToString(), enumErrorType.Exception, "GetDirittiGruppiDittaDaDitta");
+                ClsException.GestException(e.ToString(), enumErrorType.ERRORE, "GetDirittiGruppiDittaDaDitta");
             }
             return lstReturn;
         }

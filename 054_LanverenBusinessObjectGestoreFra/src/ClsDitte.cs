@@ -91,7 +91,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch( Exception ex )
             {
-                ClsException.GestException(ex.ToString(),enumErrorType.Ex,"GetCollectionForUtenteCorrente");
+                ClsException.GestException(ex.ToString(),enumErrorType.ERRORE,"GetCollectionForUtenteCorrente");
                 return null;
             }
         }
@@ -115,7 +115,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Ex, "GetListaDittePerUtente");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetListaDittePerUtente");
                 return null;
             }
         }
@@ -139,7 +139,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Ex, "GetAssociabiliForDbBusinessCollection");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetAssociabiliForDbBusinessCollection");
                 return null;
             }
         }
@@ -159,7 +159,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Ex, "GetAssociabiliForDbBusinessCollection");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetAssociabiliForDbBusinessCollection");
                 return null;
             }
         }
@@ -179,7 +179,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Ex, "GetAllCollection");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetAllCollection");
                 return null;
             }
         }
@@ -201,7 +201,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Ex, "GetByPK");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetByPK");
                 return null;
             }
         }
@@ -293,7 +293,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Ex, "Insert");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "Insert");
                 return 0;
             }
         }
@@ -306,7 +306,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Ex, "Update");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "Update");
                 return 0;
             }
         }
@@ -319,14 +319,14 @@ namespace Lanveren.BusinessObject.GestoreFramework
             // Only codice is normalised with Trim and ToUpper, so " default " is also refused.
             if (this.codice.Trim().ToUpper() == "DEFAULT")
             {
-                ClsException.GestException("Non è possibile cancellare la  ditta DEFAULT", enumErrorType.Ex, "ValidaDelete");
+                ClsException.GestException("Non è possibile cancellare la  ditta DEFAULT", enumErrorType.ERRORE, "ValidaDelete");
                 return false;
 
             }
             if (this.codice.Trim().ToUpper() == ClsFramework.CodiceDitta.Trim().ToUpper())
             {
 
-                ClsException.GestException("Non è possibile cancellare la Ditta che si sta attualmente usando!", enumErrorType.Ex, "ValidaDelete");
+                ClsException.GestException("Non è possibile cancellare la Ditta che si sta attualmente usando!", enumErrorType.ERRORE, "ValidaDelete");
                 return false;
             }
 
@@ -334,13 +334,13 @@ namespace Lanveren.BusinessObject.GestoreFramework
             // own message.
             if(ClsASLottiTestata.EsistenzaByCodiceDittaBusinessStato(this.codice, "F"))
             {
-                ClsException.GestException("La ditta possiede dei lotti firmati. Cancellazione non possibile.", enumErrorType.Ex, "ValidaDelete");
+                ClsException.GestException("La ditta possiede dei lotti firmati. Cancellazione non possibile.", enumErrorType.ERRORE, "ValidaDelete");
 
                 return false;
             }
             if (ClsASLottiTestata.EsistenzaByCodiceDittaBusinessStato(this.codice, "C"))
             {
-                ClsException.GestException("La ditta possiede dei lotti chiusi. Cancellazione non possibile.", enumErrorType.Ex, "ValidaDelete");
+                ClsException.GestException("La ditta possiede dei lotti chiusi. Cancellazione non possibile.", enumErrorType.ERRORE, "ValidaDelete");
 
                 return false;
             }
@@ -398,7 +398,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
 
                         if (!canDelete)
                         {
-                            ClsException.GestException("Attenzione la ditta è stata eliminata, ma non tutti i fi le sono stati cancellati" + System.Environment.NewLine + messaggio, enumErrorType.Ex, "Delete");
+                            ClsException.GestException("Attenzione la ditta è stata eliminata, ma non tutti i fi le sono stati cancellati" + System.Environment.NewLine + messaggio, enumErrorType.ERRORE, "Delete");
                         }
                     }
 
@@ -412,7 +412,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Ex, "Delete");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "Delete");
                 return false;
             }
         }
@@ -429,7 +429,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Ex, "GetDitteGestitiByDB");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetDitteGestitiByDB");
                 return null;
             }
         }
@@ -446,7 +446,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Ex, "ValorizzaRecordDittaByDB");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "ValorizzaRecordDittaByDB");
                 return null;
             }
         }
@@ -498,7 +498,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             catch (Exception ex)
             {
                 result = false;
-                ClsException.GestException(ex.ToString(), enumErrorType.Ex, "SetDitte");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "SetDitte");
             }
             return result;
         }
@@ -536,7 +536,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             catch (Exception ex)
             {
                 result = false;
-                ClsException.GestException(ex.ToString(), enumErrorType.Ex, "SetDitta");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "SetDitta");
             }
             return result;
         }
@@ -563,7 +563,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             {
                 reValue = false;
                 ditte = null;
-                ClsException.GestException(ex.ToString(), enumErrorType.Ex, "GetDitta");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetDitta");
             }
             // This assignment runs after the catch too, so ditte is never null, even on error.
             ditte = e;
@@ -595,7 +595,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             {
                 reValue = false;
                 lista = null;
-                ClsException.GestException(ex.ToString(), enumErrorType.Ex, "GetDitte");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetDitte");
             }
             // On an exception lst is null and the result is false; an empty table gives an empty
             // list and true.
@@ -631,7 +631,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             {
                 reValue = false;
                 lista = null;
-                ClsException.GestException(ex.ToString(), enumErrorType.Ex, "GetDitteTranneCorrente");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetDitteTranneCorrente");
             }
             lst = lista;
             return reValue;
@@ -666,7 +666,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Ex, "IsEsistente");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "IsEsistente");
             }
             return reValue;
         }
@@ -683,7 +683,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             catch (Exception ex)
             {
                 result = false;
-                ClsException.GestException(ex.ToString(), enumErrorType.Ex, "Elimina");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "Elimina");
             }
             return result;
         }

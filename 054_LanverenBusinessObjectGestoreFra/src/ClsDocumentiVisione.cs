@@ -1,9 +1,7 @@
 using System;
 using System.Collections.Generic;
 using System.Data;
-using ntsDB;
 using System.Windows.Forms;
-using BusinessFile.Framework;
 using System.Collections.ObjectModel;
 using Lanveren.Model.DB;
 
@@ -256,7 +254,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                Utilities.Utility.ClsException.GestException(ex.ToString(), Utilities.Utility.enumErrorType.CriticalError);
+                Utilities.Utility.ClsException.GestException(ex.ToString(), Utilities.Utility.enumErrorType.ERRORE);
                 return null;
             }
         }
@@ -271,7 +269,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                Utilities.Utility.ClsException.GestException(ex.ToString(), Utilities.Utility.enumErrorType.CriticalError);
+                Utilities.Utility.ClsException.GestException(ex.ToString(), Utilities.Utility.enumErrorType.ERRORE);
                 return null;
             }
         }
@@ -286,7 +284,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                Utilities.Utility.ClsException.GestException(ex.ToString(), Utilities.Utility.enumErrorType.CriticalError);
+                Utilities.Utility.ClsException.GestException(ex.ToString(), Utilities.Utility.enumErrorType.ERRORE);
                 return null;
             }
         }
@@ -310,7 +308,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                Utilities.Utility.ClsException.GestException(ex.ToString(), Utilities.Utility.enumErrorType.CriticalError);
+                Utilities.Utility.ClsException.GestException(ex.ToString(), Utilities.Utility.enumErrorType.ERRORE);
                 return null;
             }
         }
@@ -323,7 +321,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                Utilities.Utility.ClsException.GestException(ex.ToString(), Utilities.Utility.enumErrorType.CriticalError);
+                Utilities.Utility.ClsException.GestException(ex.ToString(), Utilities.Utility.enumErrorType.ERRORE);
                 return 0;
             }
         }
@@ -354,7 +352,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                Utilities.Utility.ClsException.GestException(ex.ToString(), Utilities.Utility.enumErrorType.CriticalError);
+                Utilities.Utility.ClsException.GestException(ex.ToString(), Utilities.Utility.enumErrorType.ERRORE);
                 return false;
             }
         }
@@ -377,7 +375,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                Utilities.Utility.ClsException.GestException(ex.ToString(), Utilities.Utility.enumErrorType.CriticalError);
+                Utilities.Utility.ClsException.GestException(ex.ToString(), Utilities.Utility.enumErrorType.ERRORE);
                 return null;
             }
         }

@@ -7,7 +7,6 @@ using System.Xml;
 
 using Lanveren.BusinessObject.Utilities.Utility;
 using Lanveren.Model.DB;
-using Lanveren.BusinessObject.Interfacce;
 
 namespace Lanveren.BusinessObject.GestoreFramework
 {
@@ -45,7 +44,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.ERROR, "AggiornaAttributiFENotifichePassive");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "AggiornaAttributiFENotifichePassive");
                 return false;
             }
         }
@@ -313,7 +312,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.ERROR, "ValorizzaAttributiFEdaFile");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "ValorizzaAttributiFEdaFile");
                 return false;
             }
         }

@@ -440,13 +440,13 @@ namespace Lanveren.BusinessObject.GestoreFramework
 
                         if (tCat.Codice != tCatProsp.Codice)
                         {
-                            ClsException.GestException(enumErrore.PROSPETTIVA_NON_AMMESSA, enumErrorType.MESSAGE);
+                            ClsException.GestException(enumErrore.PROSPETTIVA_NON_AMMESSA, enumErrorType.INFORMAZIONE);
                             return false;
                         }
                     }
                     else
                     {
-                        ClsException.GestException(enumErrore.PROSPETTIVA_INESISTENTE, enumErrorType.MESSAGE);
+                        ClsException.GestException(enumErrore.PROSPETTIVA_INESISTENTE, enumErrorType.INFORMAZIONE);
                         return false;
                     }
                 }
@@ -455,7 +455,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.SYSTEM, "ControlloEsistenzaCategoria");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "ControlloEsistenzaCategoria");
                 return false;
             }
         }
@@ -526,7 +526,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     if (!oCategoria.ControlloEsistenzaRecordInCategoria(false, 1, Filtri, " AND ", null, string.Empty))
                     {
                         if (bVieMsg)
-                            ClsException.GestException(enumErrore.CATEGORIA_SENZA_RECORDS, enumErrorType.MESSAGE, new string[] { oCategoria.TestataCAT.Descrizione });
+                            ClsException.GestException(enumErrore.CATEGORIA_SENZA_RECORDS, enumErrorType.INFORMAZIONE, new string[] { oCategoria.TestataCAT.Descrizione });
 
                         return false;
                     }
@@ -535,7 +535,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.SYSTEM, "ControlloEsistenzaRecordInCategoria");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "ControlloEsistenzaRecordInCategoria");
                 return false;
             }
         }
@@ -615,7 +615,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 // On any failure both the result and the ref flag fall back to the least
                 // privilege, Nessuno and false; the document's permissoDoc may already be partly
                 // updated.
-                ClsException.GestException(ex.ToString(), enumErrorType.SYSTEM, "GetPermessoDocumento");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetPermessoDocumento");
                 return ClsStrutture.enumPermessi.Nessuno;
             }
         }
@@ -651,7 +651,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.SYSTEM, "GetPermessoDocumento");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetPermessoDocumento");
                 return ClsStrutture.enumPermessi.Nessuno;
             }
         }

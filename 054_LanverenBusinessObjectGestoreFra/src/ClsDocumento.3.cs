@@ -3,20 +3,9 @@ using System.Collections.Generic;
 using System.Data;
 using System.Linq;
 using Lanveren.BusinessObject.GestoreFramework;
-using Lanveren.Accessodati.GestoreUtenti;
-using Lanveren.Accessodati.GestoreFramework;
 using Lanveren.BusinessObject.Utilities.Utility;
 using Lanveren.BusinessObject.GestoreFiles;
-using Lanveren.Accessodati.GestoreFiles;
-using Lanveren.BusinessObject.GestoreUtenti;
-using Lanveren.BusinessObject.GestoreArchSost;
-using Lanveren.BusinessObject.Scanner;
-using Lanveren.BusinessObject.GestoreStorage;
 using Lanveren.Model.DB;
-using Lanveren.Classi.Lanveren.BusinessFile.GestoreBF;
-using LanveRen.BusinessFile.GestoreBF.RGP;
-using Lanveren.UtilityCrypt;
-using LanveRen.BusinessFile.GestoreBF.MailSender;
 using System.Net.Mail;
 using System.Net.Mime;
 using Lanveren.BusinessObject.Utilities;
@@ -72,13 +61,13 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     {
                         if (bMessaggi)
                         {
-                            ClsException.GestException(enumErrore.E1757, enumErrorType.Bloccante, nomeCategoria);
+                            ClsException.GestException(enumErrore.E1757, enumErrorType.ERRORE, nomeCategoria);
                         }
                         return null;
                     }
                     else if (dt_Categoria.Rows.Count > 1)
                     {
-                        ClsException.GestException(enumErrore.E2022, enumErrorType.Bloccante);
+                        ClsException.GestException(enumErrore.E2022, enumErrorType.ERRORE);
                         return null;
                     }
                 }
@@ -148,7 +137,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 {
                     if (bMessaggi)
                     {
-                        ClsException.GestException(enumErrore.E396, enumErrorType.Bloccante, "FirmaDigitale");
+                        ClsException.GestException(enumErrore.E396, enumErrorType.ERRORE, "FirmaDigitale");
                     }
                     return null;
                 }
@@ -169,7 +158,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 {
                     if (bMessaggi)
                     {
-                        ClsException.GestException(enumErrore.E396, enumErrorType.Bloccante, "UtenteFileEstratto");
+                        ClsException.GestException(enumErrore.E396, enumErrorType.ERRORE, "UtenteFileEstratto");
                     }
                     return null;
                 }
@@ -185,7 +174,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 {
                     if (bMessaggi)
                     {
-                        ClsException.GestException(enumErrore.E396, enumErrorType.Bloccante, "PathFileEstratto");
+                        ClsException.GestException(enumErrore.E396, enumErrorType.ERRORE, "PathFileEstratto");
                     }
                     return null;
                 }
@@ -204,7 +193,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 {
                     if (bMessaggi)
                     {
-                        ClsException.GestException(enumErrore.E396, enumErrorType.Bloccante, "DataFileEstratto");
+                        ClsException.GestException(enumErrore.E396, enumErrorType.ERRORE, "DataFileEstratto");
                     }
                     return null;
                 }
@@ -239,7 +228,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                         docTMP.permessoDoc = ClsStrutture.enumPermessi.Vietato;
                         if (bMessaggi)
                         {
-                            ClsException.GestException(enumErrore.E2989, enumErrorType.Bloccante);
+                            ClsException.GestException(enumErrore.E2989, enumErrorType.ERRORE);
                         }
                         return docTMP;
                     }
@@ -364,7 +353,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.System, "GetDocumentoById");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetDocumentoById");
                 return null;
             }
         }
@@ -418,7 +407,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             catch (Exception ex)
             {
                 strErrore = ex.ToString();
-                ClsException.GestException(ex.ToString(), enumErrorType.System, "GetNomeFileconRegola");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetNomeFileconRegola");
                 return false;
             }
         }
@@ -473,7 +462,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 {
                     if (bVisualizzaMsg)
                     {
-                        ClsException.GestException(enumErrore.E2609, enumErrorType.Bloccante);
+                        ClsException.GestException(enumErrore.E2609, enumErrorType.ERRORE);
                     }
                     return false;
                 }
@@ -481,7 +470,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 {
                     if (bVisualizzaMsg)
                     {
-                        ClsException.GestException(enumErrore.E1421, enumErrorType.Bloccante);
+                        ClsException.GestException(enumErrore.E1421, enumErrorType.ERRORE);
                     }
                     return false;
                 }
@@ -493,7 +482,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     {
                         if (bVisualizzaMsg)
                         {
-                            ClsException.GestException(enumErrore.E2208, enumErrorType.Bloccante, corpoMappatura.Note);
+                            ClsException.GestException(enumErrore.E2208, enumErrorType.ERRORE, corpoMappatura.Note);
                         }
                         return false;
                     }
@@ -501,7 +490,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     {
                         if (bVisualizzaMsg)
                         {
-                            ClsException.GestException(enumErrore.E2208, enumErrorType.Bloccante, corpoMappatura.Note);
+                            ClsException.GestException(enumErrore.E2208, enumErrorType.ERRORE, corpoMappatura.Note);
                         }
                         return false;
                     }
@@ -517,7 +506,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                             {
                                 if (bVisualizzaMsg)
                                 {
-                                    ClsException.GestException(enumErrore.E726, enumErrorType.Bloccante, corpoMappatura.Valore);
+                                    ClsException.GestException(enumErrore.E726, enumErrorType.ERRORE, corpoMappatura.Valore);
                                 }
                                 return false;
                             }
@@ -526,7 +515,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                         {
                             if (bVisualizzaMsg)
                             {
-                                ClsException.GestException(enumErrore.E2481, enumErrorType.System, Convert.ToString(corpoMappatura.Lunghezza), Convert.ToString(corpoMappatura.Inizio));
+                                ClsException.GestException(enumErrore.E2481, enumErrorType.ERRORE, Convert.ToString(corpoMappatura.Lunghezza), Convert.ToString(corpoMappatura.Inizio));
                             }
                             return false;
                         }
@@ -543,7 +532,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                         {
                             if (bVisualizzaMsg)
                             {
-                                ClsException.GestException(enumErrore.E1340, enumErrorType.System, corpoCat.Descrizione, corpoCat.Lunghezza.ToString(), corpoMappatura.Lunghezza.ToString());
+                                ClsException.GestException(enumErrore.E1340, enumErrorType.ERRORE, corpoCat.Descrizione, corpoCat.Lunghezza.ToString(), corpoMappatura.Lunghezza.ToString());
                             }
                             return false;
                         }
@@ -554,7 +543,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                             {
                                 if (bVisualizzaMsg)
                                 {
-                                    ClsException.GestException(enumErrore.E907, enumErrorType.Bloccante, valoreGDE);
+                                    ClsException.GestException(enumErrore.E907, enumErrorType.ERRORE, valoreGDE);
                                 }
                                 return false;
                             }
@@ -563,7 +552,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                         {
                             if (bVisualizzaMsg)
                             {
-                                ClsException.GestException(enumErrore.E1111, enumErrorType.System, strBarcode, Convert.ToString(corpoMappatura.Lunghezza), Convert.ToString(corpoMappatura.Inizio));
+                                ClsException.GestException(enumErrore.E1111, enumErrorType.ERRORE, strBarcode, Convert.ToString(corpoMappatura.Lunghezza), Convert.ToString(corpoMappatura.Inizio));
                             }
                             return false;
                         }
@@ -573,7 +562,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.System, "VerificaMappaturaBarcode");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "VerificaMappaturaBarcode");
                 return false;
             }
         }
@@ -603,7 +592,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.System, "EstraiDatiDaBarcode");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "EstraiDatiDaBarcode");
                 return false;
             }
         }
@@ -632,7 +621,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.System, "GetValoreByTipo");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetValoreByTipo");
                 return null;
             }
         }

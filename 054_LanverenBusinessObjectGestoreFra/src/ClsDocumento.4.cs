@@ -109,7 +109,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             {
                 // Any exception is logged as critical and returned as false. Results already added
                 // to dtRetRicerca by earlier categories are not removed.
-                ClsException.GestException(ex.ToString(), enumErrorType.Critical, "GetDocumentiRicercaLike");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetDocumentiRicercaLike");
                 return false;
             }
         }
@@ -185,13 +185,13 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 {
                     // A category that exists but cannot be loaded is logged as a generic critical
                     // error and gives null.
-                    ClsException.GestException(enumErrore.ERROR_GenericError,enumErrorType.Critical);
+                    ClsException.GestException(enumErrore.ERROR_GenericError,enumErrorType.ERRORE);
                     return null;
                 }
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Critical, "GetListaDocumenti");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetListaDocumenti");
                 return null;
             }
         }
@@ -332,13 +332,13 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 }
                 else
                 {
-                    ClsException.GestException(enumErrore.ERROR_GenericError, enumErrorType.Critical);
+                    ClsException.GestException(enumErrore.ERROR_GenericError, enumErrorType.ERRORE);
                     return null;
                 }
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Critical, "GetListaRevisioniDocumento");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetListaRevisioniDocumento");
                 return null;
             }
         }
@@ -441,7 +441,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Critical, "GetDataTable");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetDataTable");
                 return null;
             }
         }
@@ -805,7 +805,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
 
             if (ClsArchiviazSostitutiva.IsFileCollegatoALottiNonAperti(Convert.ToInt32(this.IdCategoria), Convert.ToInt32(this.idDocumento)))
             {
-                ClsException.GestException(enumErrore.ERROR_FILE_LOTTOCHIUSO, enumErrorType.Info);
+                ClsException.GestException(enumErrore.ERROR_FILE_LOTTOCHIUSO, enumErrorType.INFORMAZIONE);
                 return false;
             }
 
@@ -815,7 +815,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 // signature removed through DeleteFirmatoByFE.
                 if (isFE && !FromFE)
                 {
-                    ClsException.GestException(enumErrore.ERROR_CannotDeleteFromHere, enumErrorType.Critical);
+                    ClsException.GestException(enumErrore.ERROR_CannotDeleteFromHere, enumErrorType.ERRORE);
                     return false;
                 }
 
@@ -830,7 +830,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 {
                     if (!ClsGestoreFiles.DeleteFile(strOutput, true))
                     {
-                        ClsException.GestException(enumErrore.ERROR_DeleteFile, enumErrorType.Critical);
+                        ClsException.GestException(enumErrore.ERROR_DeleteFile, enumErrorType.ERRORE);
                         return false;
                     }
                 }
@@ -896,7 +896,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 if (!ClsGestoreFiles.GetNewPathRelativo(Convert.ToInt32(idCategoria), PathfileFirmato,
                     true, ClsArchiviazSostitutiva.ArchiviazioneSostitutivaFirmaDigitaleConsentita(), ref pathrelativo, ref nompathrelativefile))
                 {
-                    ClsException.GestException(enumErrore.ERROR_NoPermesso, enumErrorType.Critical);
+                    ClsException.GestException(enumErrore.ERROR_NoPermesso, enumErrorType.ERRORE);
                     return false;
                 }
 
@@ -943,7 +943,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 // the method before the database shows the document as signed.
                 if (!ClsGestoreFiles.SalvaFileByPathAssoluto(fs, pathDestinazioneFileFirmati, true, IsDocumentoCriptato))
                 {
-                    ClsException.GestException(enumErrore.ERROR_SaveFile, enumErrorType.Critical);
+                    ClsException.GestException(enumErrore.ERROR_SaveFile, enumErrorType.ERRORE);
                     return false;
                 }
 

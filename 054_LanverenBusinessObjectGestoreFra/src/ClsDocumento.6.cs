@@ -52,14 +52,14 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 if (ClsArchiviazSostitutiva.IsRecordAssociatoASindiciPacchetti(ClsFramework.CodiceDitta, Convert.ToInt32(IdCategoria), Convert.ToInt32(IdDocumento)))
                 {
                     strMsg = Utility.clsErrori.GetErrorDescription(Utility.enumErrore.CategoriaAssociataASindici);
-                    Utility.ClsException.GestException(Utility.enumErrore.CategoriaAssociataASindici, Utility.enumErrorType.Custom);
+                    Utility.ClsException.GestException(Utility.enumErrore.CategoriaAssociataASindici, Utility.enumErrorType.ERRORE);
                     return false;
                 }
 
                 if (ClsArchiviazSostitutiva.IsRecordAssociatoASricevutePacchetti(ClsFramework.CodiceDitta, Convert.ToInt32(IdCategoria), Convert.ToInt32(IdDocumento)))
                 {
                     strMsg = Utility.clsErrori.GetErrorDescription(Utility.enumErrore.RecordAssociatoAdRicevutaNonModificabile);
-                    Utility.ClsException.GestException(Utility.enumErrore.RecordAssociatoAdRicevutaNonModificabile, Utility.enumErrorType.Custom);
+                    Utility.ClsException.GestException(Utility.enumErrore.RecordAssociatoAdRicevutaNonModificabile, Utility.enumErrorType.ERRORE);
                     return false;
                 }
 
@@ -70,7 +70,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                          && !this.IsFE_Stato_Modificabile)
                 {
                     strMsg = Utility.clsErrori.GetErrorDescription(Utility.enumErrore.FEArchiviazioneMancanzaCTRLs);
-                    Utility.ClsException.GestException(Utility.enumErrore.FEArchiviazioneMancanzaCTRLs, Utility.enumErrorType.Custom);
+                    Utility.ClsException.GestException(Utility.enumErrore.FEArchiviazioneMancanzaCTRLs, Utility.enumErrorType.ERRORE);
                     return false;
                 }
 
@@ -79,7 +79,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 if (this.isStoricizzato)
                 {
                     strMsg = Utility.clsErrori.GetErrorDescription(Utility.enumErrore.DocumentoNonModificabile);
-                    Utility.ClsException.GestException(Utility.enumErrore.DocumentoNonModificabile, Utility.enumErrorType.Custom);
+                    Utility.ClsException.GestException(Utility.enumErrore.DocumentoNonModificabile, Utility.enumErrorType.ERRORE);
                     return false;
                 }
 
@@ -149,7 +149,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
 									Utility.clsErrori.GetErrorDescription(Utility.enumErrore.UtenteSenzaPermessiDiScritturaSuCategoria,
 										new string[] { ClsFramework.Login, ClsCategoria.TrovaNomeCategoria((int)idCategoria) });
 
-								Utility.ClsException.GestException(Utility.enumErrore.UtenteSenzaPermessiDiScritturaSuCategoria, Utility.enumErrorType.Custom,
+								Utility.ClsException.GestException(Utility.enumErrore.UtenteSenzaPermessiDiScritturaSuCategoria, Utility.enumErrorType.ERRORE,
 									new string[] { ClsFramework.Login, ClsCategoria.TrovaNomeCategoria((int)idCategoria) });
 
 								return false;
@@ -167,7 +167,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     if (ClsArchiviazSostitutiva.IsFileCollegatoALottiNonAperti(Convert.ToInt32(idCategoria), Convert.ToInt32(idDocumento)))
                     {
                         strMsg = Utility.clsErrori.GetErrorDescription(Utility.enumErrore.LottoSospesoOGiaSpedito);
-                        Utility.ClsException.GestException(Utility.enumErrore.LottoSospesoOGiaSpedito, Utility.enumErrorType.Debug);
+                        Utility.ClsException.GestException(Utility.enumErrore.LottoSospesoOGiaSpedito, Utility.enumErrorType.INFORMAZIONE);
                         return false;
                     }
 
@@ -184,7 +184,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                                 if (ValoriCorpo.Find(c => c.CorpoCat.Nome.Equals(ClsConfigSystemVariables.CorpoCategoria_UltimaRev)).Valore == "N")
                                 {
                                     strMsg = Lanveren.BusinessObject.Utilities.Utility.clsErrori.GetErrorDescription(Lanveren.BusinessObject.Utilities.Utility.enumErrore.ModificheSuRevisioni);
-                                    Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore.ModificheSuRevisioni, Utility.enumErrorType.Custom);
+                                    Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore.ModificheSuRevisioni, Utility.enumErrorType.ERRORE);
                                     return false;
                                 }
                             }
@@ -240,7 +240,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
 						!Model.DB.EntityDinamica.CheckCampoUnivocoDuplicato((int)idCategoria, (int)idDocumento, ClsFramework.CodiceDitta, valoriCorpoDocumento.CorpoCat.Nome, valoriCorpoDocumento.CorpoCat.Tipo, valoriCorpoDocumento.Valore))
 					{
 						strMsg = Utility.clsErrori.GetErrorDescription(Utility.enumErrore.ValoreCampoUnivocoDuplicato);
-						Utility.ClsException.GestException(Utility.enumErrore.ValoreCampoUnivocoDuplicato, Utility.enumErrorType.Custom);
+						Utility.ClsException.GestException(Utility.enumErrore.ValoreCampoUnivocoDuplicato, Utility.enumErrorType.ERRORE);
 						return false;
 					}
 
@@ -301,7 +301,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
 				if (NomeFileArchivio.Valore.Equals(String.Empty))
 				{
 					strMsg = Utility.clsErrori.GetErrorDescription(Utility.enumErrore.InserimentoFileNomeAssente);
-					Utility.ClsException.GestException(Utility.enumErrore.InserimentoFileNomeAssente, Utility.enumErrorType.Custom);
+					Utility.ClsException.GestException(Utility.enumErrore.InserimentoFileNomeAssente, Utility.enumErrorType.ERRORE);
 					return false;
 				}
 
@@ -334,7 +334,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     this.IsFirmato, ClsArchiviazSostitutiva.ArchiviazioneSostitutivaFirmaDigitaleConsentita(), ref PathFileArchivioAssoluto, ref newPathRel))
                 {
                     strMsg = Utility.clsErrori.GetErrorDescription(Utility.enumErrore.PathFileSostitutivaNuovoNonValido);
-                    Utility.ClsException.GestException(Utility.enumErrore.PathFileSostitutivaNuovoNonValido, Utility.enumErrorType.Custom);
+                    Utility.ClsException.GestException(Utility.enumErrore.PathFileSostitutivaNuovoNonValido, Utility.enumErrorType.ERRORE);
                     return false;
                 }
 
@@ -364,7 +364,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
 
 							strMsg =
 								Utility.clsErrori.GetErrorDescription(Utility.enumErrore.InserimentoCampiPermessi);
-							Utility.ClsException.GestException(Utility.enumErrore.InserimentoCampiPermessi, Utility.enumErrorType.Custom,
+							Utility.ClsException.GestException(Utility.enumErrore.InserimentoCampiPermessi, Utility.enumErrorType.ERRORE,
 							  new string[] { ClsCategoria.TrovaNomeCategoria((int)idCategoria), campiAnomali });
 
 
@@ -458,7 +458,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
 												if (!ClsGestoreFiles.SalvaFileByPathRelativo(sarch, IsCategoriaCriptata, ref PathFileArchivioAssoluto, false, creaThumb, ref isCriptato, ref numeroPagine))
 												{
 													strMsg = "Errore in fase di salvataggio dello stream del file archivio. ";
-													ClsException.GestException(strMsg, Utility.enumErrorType.Custom, "SalvaDocumento");
+													ClsException.GestException(strMsg, Utility.enumErrorType.ERRORE, "SalvaDocumento");
 													return false;
 												}
 
@@ -475,7 +475,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
 												if (!CompressioneFile(fileOriginale, estensioneArch, out PathComprimere, out isCompresso))
 												{
 													strMsg = "Compressione non riuscita";
-													ClsException.GestException(strMsg, Utility.enumErrorType.Custom, "SalvaDocumento");
+													ClsException.GestException(strMsg, Utility.enumErrorType.ERRORE, "SalvaDocumento");
 												}
 												if (isCompresso)
 													ClsGestoreFiles.DeleteFile(PathComprimere);
@@ -527,7 +527,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
 					if (!Model.DB.Progressivi.TrovaProgressivo(Utility.ClsStrutture.enumTipologiaProgressivo.IDCampo, IdCategoria, ref progressivoIdCampo, ref messaggioErrore))
 					{
 						strMsg = messaggioErrore;
-						Utility.ClsException.GestException(messaggioErrore, Utility.enumErrorType.Custom, "SalvaDocumento");
+						Utility.ClsException.GestException(messaggioErrore, Utility.enumErrorType.ERRORE, "SalvaDocumento");
 						return false;
 					}
 					IdDocumento = progressivoIdCampo;
@@ -574,7 +574,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
 						if (!new ClsSecurity(this).IsModuloPresenteSuLic(Utility.ClsStrutture.enumModuli.Protocollo))
 						{
 							strMsg = "La categoria prevede l'uso del protocollo, ma non è possibile attivare il protocollo. Modulo non presente in licenza.";
-							Utility.ClsException.GestException(strMsg, Utility.enumErrorType.Custom, "SalvaDocumento");
+							Utility.ClsException.GestException(strMsg, Utility.enumErrorType.ERRORE, "SalvaDocumento");
 						}
 						else
 						{
@@ -595,7 +595,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
 								if (!ClsProtocollo.ChekEsistenzaInsertNew(TipoProtocollo, SerieProtocollo, DateTime.Now.Year, ref progressivoIdProtocollo))
 								{
 									strMsg = "Non è stato possibile inizializzare il protocollo.";
-									Utility.ClsException.GestException(strMsg, Utility.enumErrorType.Custom, "SalvaDocumento");
+									Utility.ClsException.GestException(strMsg, Utility.enumErrorType.ERRORE, "SalvaDocumento");
 									return false;
 								}
 							}
@@ -610,7 +610,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
 					if (!Model.DB.EntityDinamica.InsertTabDinamicaCategorie((int)progressivoIdCampo, Convert.ToInt32(IdCategoria), listValoriCorpoCategoria, progressivoIdProtocollo, false, ref messaggioErroritoriFISICO))
 					{
 						strMsg = messaggioErroritoriFISICO;
-						Utility.ClsException.GestException(messaggioErroritoriFISICO, Utility.enumErrorType.Custom, "SalvaDocumento");
+						Utility.ClsException.GestException(messaggioErroritoriFISICO, Utility.enumErrorType.ERRORE, "SalvaDocumento");
 						return false;
 					}
 
@@ -865,7 +865,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
 						if (!BusSalvataggio.salva((int)IdDocumento, (int)IdCategoria, out strErrOut))
 						{
 							strMsg = strErrOut;
-							Utility.ClsException.GestException(strErrOut, Utility.enumErrorType.Custom, "SalvaDocumento");
+							Utility.ClsException.GestException(strErrOut, Utility.enumErrorType.ERRORE, "SalvaDocumento");
 							return false;
 						}
 					}
@@ -875,7 +875,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
 				if (!this.Fascicolo.Aggiorna((int)IdCategoria, (int)IdDocumento))
 				{
 					strMsg = Utility.clsErrori.GetErrorDescription(Utility.enumErrore.AssociazaFascicoloCorrentePostSalvataggio);
-					Utility.ClsException.GestException(Utility.enumErrore.AssociazaFascicoloCorrentePostSalvataggio, Utility.enumErrorType.Custom);
+					Utility.ClsException.GestException(Utility.enumErrore.AssociazaFascicoloCorrentePostSalvataggio, Utility.enumErrorType.ERRORE);
 					return false;
 				}
 
@@ -925,7 +925,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
 				if (objUtentiDocumentiVisione != null)
 					if (!objUtentiDocumentiVisione.Salva((int)IdDocumento.Value, ref strMsg))
 					{
-						Utility.ClsException.GestException(strMsg, Utility.enumErrorType.Custom, "SalvaDocumento");
+						Utility.ClsException.GestException(strMsg, Utility.enumErrorType.ERRORE, "SalvaDocumento");
 						return false;
 					}
 
@@ -935,7 +935,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             catch (Exception ex)
 			{
 				strMsg = ex.Message;
-				Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.Custom, "SalvaDocumento");
+				Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "SalvaDocumento");
                 bRet = false;
             }
 

@@ -1,5 +1,3 @@
-using Lanveren.BusinessObject.DigitalSign;
-using Lanveren.BusinessObject.GestoreArchSost;
 using Lanveren.BusinessObject.GestoreFiles;
 using Lanveren.BusinessObject.Utilities;
 using Lanveren.BusinessObject.Utilities.Utility;
@@ -8,6 +6,7 @@ using System.Collections.Generic;
 using System.IO;
 using System.Linq;
 using static Lanveren.BusinessObject.Utilities.Utility.ClsStrutture;
+using Utility = Lanveren.BusinessObject.Utilities.Utility;
 
 namespace Lanveren.BusinessObject.GestoreFramework
 {
@@ -29,7 +28,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 {
                     // KeyAttributoRegistratore is filled by the delete call and is included in the
                     // error text.
-                    ClsException.GestException(Utility.clsErrori.GetErrorDescription(enumErrore._996, KeyAttributoRegistratore), enumErrorType.NT_ERR, "CancellaRecord");
+                    ClsException.GestException(Utility.clsErrori.GetErrorDescription(enumErrore._996, KeyAttributoRegistratore), enumErrorType.ERRORE, "CancellaRecord");
                     return false;
                 }
 
@@ -53,7 +52,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     // false even though the record is already deleted.
                     if (String.IsNullOrEmpty(objUtenteCorrente.CartellaScollegati))
                     {
-                        ClsException.GestException(enumErrore._2779, enumErrorType.NT_ERR);
+                        ClsException.GestException(enumErrore._2779, enumErrorType.ERRORE);
                         return false;
                     }
                     pathFileScollegato = ClsGestoreFiles.GetPathFileScollegati(idcat, objUtenteCorrente.CartellaScollegati, @pathFileCollegato);
@@ -90,7 +89,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException("Si è verificata la seguente eccezione nella routine di cancellazione record da Categoria:" + ex.ToString(), enumErrorType.NT_ERR, "CancellaRecord");
+                ClsException.GestException("Si è verificata la seguente eccezione nella routine di cancellazione record da Categoria:" + ex.ToString(), enumErrorType.ERRORE, "CancellaRecord");
                 return false;
             }
         }
@@ -170,7 +169,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException("Si è verificata la seguente eccezione nella routine di verifica compressione file:" + ex.ToString(), enumErrorType.NT_ERR, "CompressioneFile");
+                ClsException.GestException("Si è verificata la seguente eccezione nella routine di verifica compressione file:" + ex.ToString(), enumErrorType.ERRORE, "CompressioneFile");
                 return false;
             }
         }
@@ -196,7 +195,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             {
                 bComprimiInArchiviazione = false;
                 sogliaCompressioneInKByte = 0;
-                ClsException.GestException(ex.ToString(), enumErrorType.NT_ERR, "GetParametriCompressione");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetParametriCompressione");
                 return false;
             }
         }
@@ -398,7 +397,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.NT_ERR, "getNomeFile");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "getNomeFile");
                 return System.IO.Path.GetFileName(this.PathCompletoFile);
             }
         }
@@ -430,7 +429,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.NT_ERR, "getInfoFile");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "getInfoFile");
                 return "";
             }
         }
@@ -443,7 +442,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.NT_ERR, "getExtensionFile");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "getExtensionFile");
                 return System.IO.Path.GetFileName(this.PathCompletoFile);
             }
         }

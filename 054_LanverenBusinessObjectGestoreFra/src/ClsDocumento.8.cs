@@ -7,10 +7,8 @@ using System.Collections.Generic;
 using System.Data.SqlTypes;
 using System.Linq;
 using System.Text;
-using Lanveren.BusinessObject.GestoreArchSost;
 using System.Security.Cryptography.X509Certificates;
 using Newtonsoft.Json;
-using Lanveren.BusinessObject.UtilityCrypt;
 
 
 namespace Lanveren.BusinessObject.GestoreFramework
@@ -264,7 +262,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.UTENTE, "ControllaDocumentoOfficeBloccato");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "ControllaDocumentoOfficeBloccato");
             }
             return false;
         }
@@ -333,7 +331,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                         }
                         catch (Exception ex)
                         {
-                            ClsException.GestException(ex, enumErrorType.UTENTE, "DownloadFileWatermark");
+                            ClsException.GestException(ex, enumErrorType.ERRORE, "DownloadFileWatermark");
                         }
                         finally
                         {
@@ -354,7 +352,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception es)
             {
-                ClsException.GestException(es, enumErrorType.UTENTE, "DownloadFileWatermark");
+                ClsException.GestException(es, enumErrorType.ERRORE, "DownloadFileWatermark");
             }
             return false;
         }

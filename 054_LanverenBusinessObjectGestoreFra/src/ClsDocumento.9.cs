@@ -71,7 +71,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             catch (Exception ex)
             {
                 esito = false;
-                ClsException.GestException(ex.Message, enumErrorType.Strong, "AssociaCampi");
+                ClsException.GestException(ex.Message, enumErrorType.ERRORE, "AssociaCampi");
 
             }
             return esito;
@@ -398,13 +398,13 @@ namespace Lanveren.BusinessObject.GestoreFramework
 
                 if (isSospeso)
                 {
-                    ClsException.GestException(enumErrore.AzioneNonPermessa, enumErrorType.Strong);
+                    ClsException.GestException(enumErrore.AzioneNonPermessa, enumErrorType.ERRORE);
                     return false;
                 }
 
                 if (!ClsFramework.IsAmministratore && !Fascicoli_Testa.IsPermessoUtenteScrittura(CodFascicolo, ClsFramework.Login))
                 {
-                    ClsException.GestException(enumErrore.UTENTENONABILITATO, enumErrorType.Strong);
+                    ClsException.GestException(enumErrore.UtenteNonAbilitato, enumErrorType.ERRORE);
                     return false;
                 }
 

@@ -8,35 +8,15 @@ using System.Linq.Expressions;
 using System.IO.Compression;
 using Lanveren.BusinessObject.GestoreFramework;
 using Lanveren.BusinessObject.GestoreFiles;
-using Lanveren.BusinessObject.Archivi;
 using Lanveren.BusinessObject.Utilities.Utility;
-using BEHHCRAR;
-using Lanveren.BusinessObject.Ridenominazione;
-using Lanveren.BusinessObject.Security;
-using Lanveren.BusinessObject.Conservazione;
-using Lanveren.BusinessObject.Mail;
-using Lanveren.BusinessObject.GestoreSostituzioni;
-using Lanveren.BusinessObject.Gestore_Stampe_Word.Core.Models;
-using BNDP.Utilities;
-using BNDP.Utilities.CommonUtils;
 using System.Transactions;
-using Lanveren.BusinessObject.StampaMassiva;
 using X = BNDP.Utilities.ClsReflector;
 using ZalvoLia;
-using BNDP.Grafica;
-using NTSNotificheWF;
-using WatermarkApiWrapper;
 
-using Lanveren.BusinessObject.CoreProcessi;
 using Lanveren.Model.DB;
-using Lanveren.BusinessObject.FirmaDigitaleMassiva;
-using System.Data.Entity.Spatial;
 using System.Xml.XPath;
 using System.Security.Cryptography.X509Certificates;
-using Lanveren.BusinessFile.Workflow;
-using Lanveren.BusinessObject.SolidoValue;
 using System.Xml.Serialization;
-using Lanveren.BusinessObject.FEPrive;
 using System.Xml.Linq;
 using System.Collections.Concurrent;
 using System.Security.Cryptography;
@@ -160,7 +140,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception)
             {
-                ClsException.GestException(enumErrore.errAperturaOggettoServizio, enumErrorType.err);
+                ClsException.GestException(enumErrore.errAperturaOggettoServizio, enumErrorType.ERRORE);
             }
 
             return listaDocumenti;
@@ -213,7 +193,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception)
             {
-                ClsException.GestException(enumErrore.errAperturaOggettoServizio, enumErrorType.err);
+                ClsException.GestException(enumErrore.errAperturaOggettoServizio, enumErrorType.ERRORE);
             }
 
             return listaDocumenti;
@@ -708,7 +688,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                         if (dValidFrom > DateTime.Now)
                         {
                             //Certificato non ancora valido
-                            ClsException.GestException(enumErrore.errCertValidFrom, enumErrorType.err);
+                            ClsException.GestException(enumErrore.errCertValidFrom, enumErrorType.ERRORE);
                             return false;
                         }
 
@@ -722,7 +702,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                         if (dValidTo < DateTime.Now)
                         {
                             //Certificato scaduto
-                            ClsException.GestException(enumErrore.errDataCertificatoScaduta, enumErrorType.err);
+                            ClsException.GestException(enumErrore.errDataCertificatoScaduta, enumErrorType.ERRORE);
                             return false;
                         }
 
@@ -749,7 +729,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch
             {
-                ClsException.GestException(enumErrore.errFirmaFileErrata, enumErrorType.err);
+                ClsException.GestException(enumErrore.errFirmaFileErrata, enumErrorType.ERRORE);
                 return false;
             }
         }
@@ -810,7 +790,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 }
                 else
                 {
-                    ClsException.GestException("File precedentemente firmato", enumErrorType.err, "FirmaFile");
+                    ClsException.GestException("File precedentemente firmato", enumErrorType.ERRORE, "FirmaFile");
                     bFirmaEffettuata = false;
                     // Clearing fileEsteso skips the copy-back block. Note that with impersonation
                     // the source was already moved into the App folder and is not restored on this
@@ -856,7 +836,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch
             {
-                ClsException.GestException(enumErrore.errFirmaFileErrata, enumErrorType.err);
+                ClsException.GestException(enumErrore.errFirmaFileErrata, enumErrorType.ERRORE);
             }
 
         }
@@ -893,7 +873,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 {
                     if (objDoc.IsLockFileEstratto)
                     {
-                        ClsException.GestException(String.Format("Il documento '{0}' non può essere firmato perché estratto da utente '{1}'", objDoc.getNomeFile(), objDoc.UtenteFileEstratto), enumErrorType.err, "FirmaElencoFile");
+                        ClsException.GestException(String.Format("Il documento '{0}' non può essere firmato perché estratto da utente '{1}'", objDoc.getNomeFile(), objDoc.UtenteFileEstratto), enumErrorType.ERRORE, "FirmaElencoFile");
                         iDocNonFirmati += 1;
                     }
                     else if (objDoc.PermessoDoc == ClsStrutture.enumPermessi.Execute)
@@ -1022,7 +1002,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 if (!bContinuainpresenzaErrori)
                 {
 
-                    ClsException.GestException(string.Join(Environment.NewLine, errori.Select(x => x.Descrizione.ToString()).ToArray()), enumErrorType.err, "FirmaElencoFile");
+                    ClsException.GestException(string.Join(Environment.NewLine, errori.Select(x => x.Descrizione.ToString()).ToArray()), enumErrorType.ERRORE, "FirmaElencoFile");
                 }
                 else
                 {

@@ -2,25 +2,15 @@ using System;
 using System.Data.SqlClient;
 using System.IO;
 using System.Linq.Expressions;
-using Lanveren.BusinessFile.GestoreFolderManger;
 using Lanveren.BusinessObject.Utilities.Utility;
-using Lanveren.DataAccess;
-using BEHHNTSTipoDoc;
-using Lanveren.BusinessObject.Utilities.Utility.DataBaseDBType;
 using static Lanveren.BusinessObject.Utilities.Utility.DataBaseDBType.DataBaseDBtype;
 using Lanveren.Model.DB;
 using Newtonsoft.Json;
 using static Lanveren.BusinessObject.Utilities.Utility.ClsStrutture;
-using Lanveren.BusinessFile.Utility;
-using Lanveren.BusinessFile.GestoreFramework.Documenti;
-using Lanveren.BusinessFile.GestoreFolderManager;
 using System.Collections.Generic;
-using Lanveren.BusinessObject.GestoreST;
 using static Lanveren.BusinessFile.GestoriFileGenerici.ClsCaricaLibrerie;
 using static Lanveren.BusinessFile.GestoreST.ClsRPN;
-using BusinessObject.Utilities;
-using Lanveren.Framework.Data;
-using BNHHNTSP;
+using Lanveren.BusinessObject.Utilities;
 
 namespace Lanveren.BusinessObject.GestoreFramework
 {
@@ -70,7 +60,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.WARNING, "GetDocumentoById");
+                ClsException.GestException(ex.ToString(), enumErrorType.ATTENZIONE, "GetDocumentoById");
                 return null;
             }
         }
@@ -171,7 +161,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.WARNING, "SalvaDocumento");
+                ClsException.GestException(ex.ToString(), enumErrorType.ATTENZIONE, "SalvaDocumento");
                 return false;
             }
         }
@@ -191,7 +181,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException("Si è verificata la seguente eccezione nella creazione del sql command di inserimento del bus_salvataggiodoc:" + ex.ToString(), enumErrorType.WARNING, "InsertAssociaChiaviOggettoSDK");
+                ClsException.GestException("Si è verificata la seguente eccezione nella creazione del sql command di inserimento del bus_salvataggiodoc:" + ex.ToString(), enumErrorType.ATTENZIONE, "InsertAssociaChiaviOggettoSDK");
                 return null;
             }
         }
@@ -268,7 +258,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException("Si è verificata la seguente eccezione nella routine di associazione record oggetto a record categoria:" + ex.ToString(), enumErrorType.WARNING, "AssociaChiaviOggettoSDK");
+                ClsException.GestException("Si è verificata la seguente eccezione nella routine di associazione record oggetto a record categoria:" + ex.ToString(), enumErrorType.ATTENZIONE, "AssociaChiaviOggettoSDK");
                 return false;
             }
         }
@@ -288,14 +278,14 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 }
                 if (arraySalvataggio.Count < 1)
                 {//l'array di salvataggio deve avere almeno un elemento per renderne possibile l'estrazione
-                    ClsException.GestException("La dimensione dell'array dei campi di salvataggio e dell'array dei corrispondenti valori deve essere maggiore di zero!", enumErrorType.WARNING, "ControlliPreliminariFunzioniSDK");
+                    ClsException.GestException("La dimensione dell'array dei campi di salvataggio e dell'array dei corrispondenti valori deve essere maggiore di zero!", enumErrorType.ATTENZIONE, "ControlliPreliminariFunzioniSDK");
                     return false;
                 }
                 return true;
             }
             catch (Exception ex)
             {
-                ClsException.GestException("Si è verificata la seguente eccezione nella routine di Controlli Preliminari SDK: " + ex.ToString(), enumErrorType.WARNING, "ControlliPreliminariFunzioniSDK");
+                ClsException.GestException("Si è verificata la seguente eccezione nella routine di Controlli Preliminari SDK: " + ex.ToString(), enumErrorType.ATTENZIONE, "ControlliPreliminariFunzioniSDK");
                 return false;
             }
         }
@@ -327,7 +317,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException("Si è verificata la seguente eccezione nella routine di lancio funzione composizione stringa sql per gestionale da valori chiave gestionale:" + ex.ToString(), enumErrorType.WARNING, "ComponiStringheDaChiaviBus");
+                ClsException.GestException("Si è verificata la seguente eccezione nella routine di lancio funzione composizione stringa sql per gestionale da valori chiave gestionale:" + ex.ToString(), enumErrorType.ATTENZIONE, "ComponiStringheDaChiaviBus");
                 return false;
             }
         }
@@ -373,7 +363,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
 
                 if (QueryCustom.GetControllaEsistenzaBusSalvataggioDoc(nomiCampiChiaveBus) == null)
                 {
-                    ClsException.GestException("Non sono stati trovati in business Bus_SavataggioDoc i campi: " + nomiCampiChiaveBus, enumErrorType.WARNING, "EseguiComponiStringheDaChiaviBus");
+                    ClsException.GestException("Non sono stati trovati in business Bus_SavataggioDoc i campi: " + nomiCampiChiaveBus, enumErrorType.ATTENZIONE, "EseguiComponiStringheDaChiaviBus");
                     nomiCampiChiaveBus = string.Empty;
                     return false;
                 }
@@ -469,7 +459,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException("Si è verificata la seguente eccezione nella routine di composizione stringa sql da valori chiave gestionale: " + ex.ToString(), enumErrorType.WARNING, "EseguiComponiStringheDaChiaviBus");
+                ClsException.GestException("Si è verificata la seguente eccezione nella routine di composizione stringa sql da valori chiave gestionale: " + ex.ToString(), enumErrorType.ATTENZIONE, "EseguiComponiStringheDaChiaviBus");
                 nomiCampiChiaveBus = string.Empty;
                 return false;
             }
@@ -499,7 +489,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 }
                 if (!bPrincipale)
                 {
-                    ClsException.GestException("Non è stato specificato un elemento pricipale nell'array dei campi gestionale di relazione con " + Lanveren.BusinessObject.ClsFramework.TitoloProgramma, enumErrorType.WARNING, "TrovaElementoPrincipale");
+                    ClsException.GestException("Non è stato specificato un elemento pricipale nell'array dei campi gestionale di relazione con " + Lanveren.BusinessObject.ClsFramework.TitoloProgramma, enumErrorType.ATTENZIONE, "TrovaElementoPrincipale");
                     elementoPrincipale = null;
                     return false;
                 }
@@ -508,7 +498,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException("Si è verificata la seguente eccezione nella routine di ricerca elemento principale:" + ex.ToString(), enumErrorType.WARNING, "TrovaElementoPrincipale");
+                ClsException.GestException("Si è verificata la seguente eccezione nella routine di ricerca elemento principale:" + ex.ToString(), enumErrorType.ATTENZIONE, "TrovaElementoPrincipale");
                 elementoPrincipale = null;
                 return false;
             }

@@ -1,18 +1,6 @@
-using NtsDataBase.CustomCommand.Rules;
-using NtsReportGenerator.Command;
-using Lanveren.BusinessFile.Accessodb;
-using Lanveren.BusinessFile.Accessodb.DAO;
-using Lanveren.BusinessFile.GestoreArchSost;
-using Lanveren.BusinessFile.GestoreFiles;
-using Lanveren.BusinessFile.Utility;
 using Lanveren.BusinessObject.GestoreFiles;
-using Lanveren.BusinessObject.GestoreFramework.Const;
-using Lanveren.BusinessObject.GestoreFramework.Reporting;
 using Lanveren.BusinessObject.Utilities.Utility;
 using Lanveren.Model.DB;
-using Lanveren.Model.DB.DAO;
-using Lanveren.Model.Precos.DAO;
-using Lanveren.UtilityCommons;
 using System;
 using System.Collections.Generic;
 using System.Data;
@@ -283,7 +271,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
 
 				if (!ClsGestoreFiles.SalvaFileByPathRelativo(StreamFile, IsCategoriaCriptata, ref pathRelativoDaArchiviare, false, creaThumb, out IsCriptato, out attachicomepages))
 				{
-					ClsException.GestException(enumErrore.EccezioneSaveFile, enumErrorType.Exception);
+					ClsException.GestException(enumErrore.EccezioneSaveFile, enumErrorType.ERRORE);
 					return false;
 				}
 
@@ -302,7 +290,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
 			}
 			catch (Exception ex)
 			{
-				ClsException.GestException(enumErrore.EccezioneSaveFile, enumErrorType.Exception);
+				ClsException.GestException(enumErrore.EccezioneSaveFile, enumErrorType.ERRORE);
 				return false;
 			}
 
@@ -540,7 +528,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
 				// Passive PEC e-invoices can never be deleted here, whatever the caller passes.
 				if (((isFE) && (!FromFE)) || isPecFE_Passiva)
 				{
-					ClsException.GestException(enumErrore.CancellaDocStopFE, enumErrorType.Exception);
+					ClsException.GestException(enumErrore.CancellaDocStopFE, enumErrorType.ERRORE);
 					return false;
 				}
 
@@ -591,7 +579,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
 								{
 									if (!GetDocumentoById(Convert.ToInt32(idCategoria), listaDocumentiByPadre[i], false).CancellaDocumento(false))
 									{
-										ClsException.GestException(enumErrore.Doc_Hascopies, enumErrorType.Warning);
+										ClsException.GestException(enumErrore.Doc_Hascopies, enumErrorType.ATTENZIONE);
 										ClsException.TipoMessaggio = tipog;
 										return false;
 									}
@@ -617,7 +605,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
 			catch (Exception ex)
 			{
 				ClsException.TipoMessaggio = tipog;
-				ClsException.GestException(ex.ToString(), enumErrorType.Exception, "CancellaDocumento");
+				ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "CancellaDocumento");
 				return false;
 			}
 		}
@@ -686,7 +674,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
 
 				if (MessaggioErrore != string.Empty && bstampaMessaggio)
 				{
-					ClsException.GestException(MessaggioErrore, enumErrorType.Warning, "ControlliBloccantiCancellazione");
+					ClsException.GestException(MessaggioErrore, enumErrorType.ATTENZIONE, "ControlliBloccantiCancellazione");
 				}
 				return AbilitaCancellazioneRecord;
 			}

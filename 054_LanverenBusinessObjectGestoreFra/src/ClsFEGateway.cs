@@ -1,14 +1,12 @@
 using Newtonsoft.Json;
 using Newtonsoft.Json.Linq;
 using ZalvoLia;
-using lanveRen.BusinessObject.Utilities.Utility;
 using Lanveren.BusinessObject.Utilities.Utility;
 using Lanveren.Model.DB;
 using System;
 using System.Collections.Generic;
 using System.Data;
 using System.Data.SqlClient;
-using TnetSqlClient;
 
 namespace Lanveren.BusinessObject.GestoreFramework
 {

@@ -3,16 +3,13 @@ using System.Collections.Generic;
 using System.Data;
 using System.IO;
 using System.Linq;
-using Lanveren.BusinessFile.Accessodb;
-using Lanveren.BusinessFile.GestoreFiles;
-using Lanveren.BusinessObject.GestoreArchSost;
 using Lanveren.BusinessObject.GestoreFiles;
 using Lanveren.BusinessObject.Utilities.Utility;
-using Lanveren.Framework;
 using Lanveren.Model.DB;
 using FattElPec = Lanveren.BusinessObject.GestoreFramework.FattElettr_1_1;
 using FattElPec2 = Lanveren.BusinessObject.GestoreFramework.FattElettr_1_2_1;
 using FattElPecSms = Lanveren.BusinessObject.GestoreFramework.FattElettr_Semplificata_1_0_1;
+using Utility = Lanveren.BusinessObject.Utilities.Utility;
 
 namespace Lanveren.BusinessObject.GestoreFramework
 {

@@ -409,7 +409,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.FatalError, "GetByPk");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetByPk");
                 return null;
             }
         }
@@ -439,7 +439,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.FatalError, "GetByIdRecord");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetByIdRecord");
                 return null;
             }
         }
@@ -467,7 +467,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.FatalError, "GetByodiceCategoriaChiaveRecordCategoria");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetByodiceCategoriaChiaveRecordCategoria");
                 return null;
             }
         }
@@ -498,7 +498,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.FatalError, "GetnotifichePAByIdRecordTipoU_IdNotifica");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetnotifichePAByIdRecordTipoU_IdNotifica");
                 return null;
             }
         }
@@ -514,7 +514,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.FatalError, "GetNotificheByTipoSdi");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetNotificheByTipoSdi");
                 return null;
             }
         }
@@ -544,7 +544,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.FatalError, "GetNotificheSDI_ByIdRecordTipoU_IdNotifica");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetNotificheSDI_ByIdRecordTipoU_IdNotifica");
                 return null;
             }
         }
@@ -594,7 +594,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.FatalError, "GetNotificheSdiByIdRecord");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetNotificheSdiByIdRecord");
                 return null;
             }
         }

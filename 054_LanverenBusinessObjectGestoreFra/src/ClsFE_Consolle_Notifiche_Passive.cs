@@ -326,7 +326,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Errore, "GetByPk");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetByPk");
                 return null;
             }
         }
@@ -355,7 +355,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Errore, "GetByPkNomeFatturaId_Sdi");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetByPkNomeFatturaId_Sdi");
                 return null;
             }
         }
@@ -383,7 +383,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Errore, "GetByPkDocumento");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetByPkDocumento");
                 return null;
             }
         }
@@ -408,7 +408,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Errore, "GetByU_IdNotifica");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetByU_IdNotifica");
                 return null;
             }
         }

@@ -105,7 +105,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             {
                 // Any failure is reported through the shared handler and gives null, so callers
                 // must tell null (error) apart from an empty list (no rows).
-                ClsException.GestException(ex.ToString(), enumErrorType.FatalError, "GetAllCollection");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetAllCollection");
                 return null;
             }
         }

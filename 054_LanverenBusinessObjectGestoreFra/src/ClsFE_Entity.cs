@@ -136,7 +136,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 if (CodCategoria == 0)
                 {
                     if (bVisualizzaMsg == true)
-                        ClsException.GestException("Categoria obbligatoria", enumErrorType.FatalError, "Valida");
+                        ClsException.GestException("Categoria obbligatoria", enumErrorType.ERRORE, "Valida");
 
                     error = "Categoria obbligatoria";
                     return false;
@@ -145,7 +145,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 if (string.IsNullOrEmpty(Serie))
                 {
                     if (bVisualizzaMsg == true)
-                        ClsException.GestException("Serie obbligatoria (valore di default: *)", enumErrorType.FatalError, "Valida");
+                        ClsException.GestException("Serie obbligatoria (valore di default: *)", enumErrorType.ERRORE, "Valida");
 
                     error = "Serie obbligatoria";
                     return false;
@@ -157,7 +157,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.FatalError, "Valida");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "Valida");
                 return false;
             }
         }
@@ -180,7 +180,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.FatalError, "Update");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "Update");
                 return false;
             }
         }
@@ -230,7 +230,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.FatalError, "Delete");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "Delete");
                 return false;
             }
         }
@@ -248,7 +248,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.FatalError, "Insert");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "Insert");
                 return false;
             }
         }
@@ -353,7 +353,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.FatalError, "GetAllCollection");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetAllCollection");
                 return null;
             }
         }
@@ -371,7 +371,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.FatalError, "ChekEsistenza");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "ChekEsistenza");
                 return false;
             }
         }

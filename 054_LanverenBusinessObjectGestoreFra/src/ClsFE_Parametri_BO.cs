@@ -70,7 +70,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
              }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Error, "Insert");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "Insert");
                 return false;
             }
         }
@@ -106,7 +106,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Error, "chekUnicitaTramisttente_IdCodice");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "chekUnicitaTramisttente_IdCodice");
                 return false;
             }
         }
@@ -150,7 +150,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     if (!chekUnicitaTramisttente_IdCodice(DittaZalveNix, Tramisttente_IdCodice))
                     {
                         bloccaInserimento = true;
-                        ClsException.GestException("In Fe trasmittente codice fiscale azienda è già associata. ", enumErrorType.Message, "Valida");
+                        ClsException.GestException("In Fe trasmittente codice fiscale azienda è già associata. ", enumErrorType.INFORMAZIONE, "Valida");
                         Valido = false;
                     }
                  }
@@ -333,7 +333,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Error, "Valida");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "Valida");
                 return false;
             }
         }
@@ -354,7 +354,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Error, "Update");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "Update");
                 return false;
             }
         }
@@ -369,7 +369,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Error, "Delete");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "Delete");
                 return false;
             }
         }
@@ -1449,7 +1449,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Error, "GetByPk");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetByPk");
                 return null;
             }
         }
@@ -1479,7 +1479,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Error, "GetAllCollection");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetAllCollection");
                 return null;
             }
 

@@ -139,7 +139,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
 
             catch (Exception Err)
             {
-                Utility.ClsException.GestException(Err.ToString(), Utility.enumErrorType.WebException, "GetDB");
+                Utility.ClsException.GestException(Err.ToString(), Utility.enumErrorType.ERRORE, "GetDB");
                 return null;
             }
         }
@@ -172,7 +172,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
 
             catch (Exception Err)
             {
-                Utility.ClsException.GestException(Err.ToString(), Utility.enumErrorType.WebException, "ValorizzaRecordByDB");
+                Utility.ClsException.GestException(Err.ToString(), Utility.enumErrorType.ERRORE, "ValorizzaRecordByDB");
                 return null;
             }
         }
@@ -214,7 +214,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
 
             catch (Exception Err)
             {
-                Utility.ClsException.GestException(Err.ToString(), Utility.enumErrorType.WebException, "Insert");
+                Utility.ClsException.GestException(Err.ToString(), Utility.enumErrorType.ERRORE, "Insert");
                 return -1;
             }
         }
@@ -266,7 +266,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
 
             catch (Exception Err)
             {
-                Utility.ClsException.GestException(Err.ToString(), Utility.enumErrorType.WebException, "Update");
+                Utility.ClsException.GestException(Err.ToString(), Utility.enumErrorType.ERRORE, "Update");
                 return -1;
             }
         }
@@ -287,7 +287,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
 
             catch (Exception Err)
             {
-                Utility.ClsException.GestException(Err.ToString(), Utility.enumErrorType.WebException, "Delete");
+                Utility.ClsException.GestException(Err.ToString(), Utility.enumErrorType.ERRORE, "Delete");
                 return -1;
             }
         }
@@ -361,7 +361,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception Err)
             {
-                Utility.ClsException.GestException(Err.ToString(), Utility.enumErrorType.WebException, "GetByPk");
+                Utility.ClsException.GestException(Err.ToString(), Utility.enumErrorType.ERRORE, "GetByPk");
                 return null;
             }
         }
@@ -390,7 +390,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception Err)
             {
-                Utility.ClsException.GestException(Err.ToString(), Utility.enumErrorType.WebException, "GetAllCollection");
+                Utility.ClsException.GestException(Err.ToString(), Utility.enumErrorType.ERRORE, "GetAllCollection");
                 return null;
             }
         }

@@ -136,7 +136,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
 
             catch (Exception Err)
             {
-                Utility.ClsException.GestException(Err.ToString(), Utility.enumErrorType.WebException, "GetDB");
+                Utility.ClsException.GestException(Err.ToString(), Utility.enumErrorType.ERRORE, "GetDB");
                 return null;
             }
         }
@@ -168,7 +168,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
 
             catch (Exception Err)
             {
-                Utility.ClsException.GestException(Err.ToString(), Utility.enumErrorType.WebException, "ValorizzaRecordByDB");
+                Utility.ClsException.GestException(Err.ToString(), Utility.enumErrorType.ERRORE, "ValorizzaRecordByDB");
                 return null;
             }
         }
@@ -206,7 +206,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
 
             catch (Exception Err)
             {
-                Utility.ClsException.GestException(Err.ToString(), Utility.enumErrorType.WebException, "Insert");
+                Utility.ClsException.GestException(Err.ToString(), Utility.enumErrorType.ERRORE, "Insert");
                 return -1;
             }
         }
@@ -254,7 +254,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
 
             catch (Exception Err)
             {
-                Utility.ClsException.GestException(Err.ToString(), Utility.enumErrorType.WebException, "Update");
+                Utility.ClsException.GestException(Err.ToString(), Utility.enumErrorType.ERRORE, "Update");
                 return -1;
             }
         }
@@ -275,7 +275,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
 
             catch (Exception Err)
             {
-                Utility.ClsException.GestException(Err.ToString(), Utility.enumErrorType.WebException, "Delete");
+                Utility.ClsException.GestException(Err.ToString(), Utility.enumErrorType.ERRORE, "Delete");
                 return -1;
             }
         }
@@ -307,7 +307,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception Err)
             {
-                Utility.ClsException.GestException(Err.ToString(), Utility.enumErrorType.WebException, "GetAllCollection");
+                Utility.ClsException.GestException(Err.ToString(), Utility.enumErrorType.ERRORE, "GetAllCollection");
                 return null;
             }
         }
@@ -337,7 +337,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception Err)
             {
-                Utility.ClsException.GestException(Err.ToString(), Utility.enumErrorType.WebException,
+                Utility.ClsException.GestException(Err.ToString(), Utility.enumErrorType.ERRORE,
                     "GetAllCollectionByProvider");
                 return null;
             }
@@ -360,7 +360,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception Err)
             {
-                Utility.ClsException.GestException(Err.ToString(), Utility.enumErrorType.WebException, "GetByPk");
+                Utility.ClsException.GestException(Err.ToString(), Utility.enumErrorType.ERRORE, "GetByPk");
                 return null;
             }
         }

@@ -115,7 +115,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
 
             catch (Exception Err)
             {
-                Utility.ClsException.GestException(Err.ToString(), Utility.enumErrorType.WebException, "GetDB");
+                Utility.ClsException.GestException(Err.ToString(), Utility.enumErrorType.ERRORE, "GetDB");
                 return null;
             }
         }
@@ -142,7 +142,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
 
             catch (Exception Err)
             {
-                Utility.ClsException.GestException(Err.ToString(), Utility.enumErrorType.WebException, "ValorizzaRecordByDB");
+                Utility.ClsException.GestException(Err.ToString(), Utility.enumErrorType.ERRORE, "ValorizzaRecordByDB");
                 return null;
             }
         }
@@ -244,7 +244,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
 
             catch (Exception Err)
             {
-                Utility.ClsException.GestException(Err.ToString(), Utility.enumErrorType.WebException, "Update");
+                Utility.ClsException.GestException(Err.ToString(), Utility.enumErrorType.ERRORE, "Update");
                 return -1;
             }
         }
@@ -265,7 +265,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
 
             catch (Exception Err)
             {
-                Utility.ClsException.GestException(Err.ToString(), Utility.enumErrorType.WebException, "Delete");
+                Utility.ClsException.GestException(Err.ToString(), Utility.enumErrorType.ERRORE, "Delete");
                 return -1;
             }
         }
@@ -292,7 +292,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception Err)
             {
-                Utility.ClsException.GestException(Err.ToString(), Utility.enumErrorType.WebException, "GetAllCollection");
+                Utility.ClsException.GestException(Err.ToString(), Utility.enumErrorType.ERRORE, "GetAllCollection");
                 return null;
             }
         }
@@ -322,7 +322,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception Err)
             {
-                Utility.ClsException.GestException(Err.ToString(), Utility.enumErrorType.WebException, "GetByDittaZalveNix");
+                Utility.ClsException.GestException(Err.ToString(), Utility.enumErrorType.ERRORE, "GetByDittaZalveNix");
                 return null;
             }
         }
@@ -344,7 +344,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception Err)
             {
-                Utility.ClsException.GestException(Err.ToString(), Utility.enumErrorType.WebException, "GetByPk");
+                Utility.ClsException.GestException(Err.ToString(), Utility.enumErrorType.ERRORE, "GetByPk");
                 return null;
             }
         }

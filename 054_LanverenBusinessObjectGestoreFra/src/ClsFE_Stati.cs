@@ -1,10 +1,9 @@
 using System;
 using System.Data;
-using Lanveren.BusinessObject.DataAccess;
 using Lanveren.BusinessObject.Utilities;
 using Lanveren.BusinessObject.Utilities.Utility;
 using Lanveren.Model.DB;
-using Lanveren.Model.DB.DataReadMapping;
+using Utility = Lanveren.BusinessObject.Utilities.Utility;
 
 namespace Lanveren.BusinessObject.GestoreFramework
 {
@@ -125,7 +124,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.GEST, "IsFECancellabileDocEasy");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "IsFECancellabileDocEasy");
                 return false;
             }
         }
@@ -157,7 +156,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.GEST, "GetByPk");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetByPk");
                 return null;
             }
         }
@@ -183,7 +182,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.GEST, "GetAllCollection");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetAllCollection");
                 return null;
             }
         }
@@ -208,7 +207,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.GEST, "GetAllCollectionPa");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetAllCollectionPa");
                 return null;
             }
         }
@@ -233,7 +232,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.GEST, "GetCollectionIsStatoRigenerabile");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetCollectionIsStatoRigenerabile");
                 return null;
             }
         }
@@ -258,7 +257,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.GEST, "GetAllCollectionSDI");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetAllCollectionSDI");
                 return null;
             }
         }

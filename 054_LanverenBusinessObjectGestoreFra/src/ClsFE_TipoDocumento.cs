@@ -1,13 +1,10 @@
 using System;
-using Lanveren.BusinessObject.DataAccess;
-using Lanveren.BusinessObject.DataAccess.Dao;
-using Lanveren.Model.DB.DataReadMapping;
+using Lanveren.Model.DB;
 
 using Lanveren.BusinessObject.Utilities;
 using Lanveren.BusinessObject.Utilities.Utility;
 using System.Data.Common;
 using System.Xml;
-using BusinessObject.Fatture.Elettroniche.Ricezione;
 
 namespace Lanveren.BusinessObject.GestoreFramework
 {
@@ -241,7 +238,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.GEST, "GetByIdTipoDocumento");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetByIdTipoDocumento");
                 return null;
             }
         }
@@ -262,7 +259,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.GEST, "GetByTipoDocumentoSerie");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetByTipoDocumentoSerie");
                 return null;
             }
         }
@@ -284,7 +281,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.GEST, "IsPresenteSerieNoAsterisco");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "IsPresenteSerieNoAsterisco");
                 return false;
             }
         }
@@ -465,7 +462,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.GEST, "Update");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "Update");
                 return false;
             }
         }

@@ -62,7 +62,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             {
                 // Failures are only logged, so the caller gets no sign that the save did not
                 // happen.
-                ClsException.GestException(ex.ToString(), enumErrorType.DATABASE, "Save");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "Save");
             }
         }
         /// <summary>
@@ -90,7 +90,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.DATABASE, "GetFwMessaggi_By_Livello1_Livello2_Livello3");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetFwMessaggi_By_Livello1_Livello2_Livello3");
                 return null;
             }
 
@@ -141,7 +141,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.DATABASE, "GetMessaggiByDB");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetMessaggiByDB");
             }
             return null;
         }

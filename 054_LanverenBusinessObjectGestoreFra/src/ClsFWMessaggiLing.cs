@@ -68,7 +68,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.DATABASE, "Save");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "Save");
             }
         }
 
@@ -109,7 +109,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.DATABASE, "GetMessaggiLingByDB");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetMessaggiLingByDB");
             }
             return null;
         }

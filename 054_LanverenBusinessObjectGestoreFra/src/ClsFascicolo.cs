@@ -5,8 +5,6 @@ using Lanveren.BusinessObject.Utilities.Utility;
 using System.Data;
 using Lanveren.Model.DB;
 using Lanveren.BusinessObject.GestoreFiles;
-using Lanveren.BusinessObject.GestoreArchiviazione;
-using ValdaTix.UtilityCrypt;
 
 
 namespace Lanveren.BusinessObject.GestoreFramework
@@ -102,7 +100,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception e)
             {
-                ClsException.GestException(e.ToString(), enumErrorType.Errore, "GetDocumentiByFascicolo");
+                ClsException.GestException(e.ToString(), enumErrorType.ERRORE, "GetDocumentiByFascicolo");
                 return null;
             }
 
@@ -173,7 +171,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception e)
             {
-                ClsException.GestException(e.ToString(), enumErrorType.Errore, "GetDocumentiPerFascicolo");
+                ClsException.GestException(e.ToString(), enumErrorType.ERRORE, "GetDocumentiPerFascicolo");
                 return null;
             }
 
@@ -194,7 +192,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception e)
             {
-                ClsException.GestException(e.ToString(), enumErrorType.Errore, "ValorizzaClsFascicoloByCodice");
+                ClsException.GestException(e.ToString(), enumErrorType.ERRORE, "ValorizzaClsFascicoloByCodice");
                 return false;
             }
         }
@@ -243,7 +241,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             catch (Exception e)
             {
                 msg = e.ToString();
-                ClsException.GestException(e.ToString(), enumErrorType.Errore, "GetCodiceFascicoloByCodCommessa");
+                ClsException.GestException(e.ToString(), enumErrorType.ERRORE, "GetCodiceFascicoloByCodCommessa");
             }
             msgErrore = msg;
             return codFascicolo;
@@ -272,7 +270,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             catch(Exception e)
             {
                 msg = e.ToString();
-                ClsException.GestException(e.ToString(), enumErrorType.Errore, "GetCodiceFascicoloByCodOppo");
+                ClsException.GestException(e.ToString(), enumErrorType.ERRORE, "GetCodiceFascicoloByCodOppo");
             }
             msgErrore = msg;
             return codFascicolo;
@@ -301,7 +299,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             catch (Exception e)
             {
                 msg = e.ToString();
-                ClsException.GestException(e.ToString(), enumErrorType.Errore, "GetCodiceFascicoloByCodOfferta");
+                ClsException.GestException(e.ToString(), enumErrorType.ERRORE, "GetCodiceFascicoloByCodOfferta");
             }
             msgErrore = msg;
             return codFascicolo ;
@@ -323,7 +321,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             catch(Exception e)
             {
                 msg = e.ToString();
-                ClsException.GestException(e.ToString(), enumErrorType.Errore, "SetBloccoFascicolo");
+                ClsException.GestException(e.ToString(), enumErrorType.ERRORE, "SetBloccoFascicolo");
             }
             msgErrore = msg;
             return res;
@@ -363,7 +361,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             catch (Exception e)
             {
                 msg = e.ToString();
-                ClsException.GestException(e.ToString(), enumErrorType.Errore, "DuplicaFascicolo");
+                ClsException.GestException(e.ToString(), enumErrorType.ERRORE, "DuplicaFascicolo");
             }
             msgErrore = msg;
             return res;
@@ -516,7 +514,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                                 {
                                     // The failure is only logged, and the loop goes on with the
                                     // next document. The message ends up in strErrore.
-                                    ClsException.GestException("Documento non copiato. IdCampo: " + docSorgente.IdDocumento.Value.ToString(), enumErrorType.Errore, "ImportFascicolo");
+                                    ClsException.GestException("Documento non copiato. IdCampo: " + docSorgente.IdDocumento.Value.ToString(), enumErrorType.ERRORE, "ImportFascicolo");
                                 }
                                 else
                                 {
@@ -662,7 +660,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Errore, "ControllaDirittiUtente");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "ControllaDirittiUtente");
                 return false;
             }
         }
@@ -706,7 +704,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             catch (Exception e)
             {
 
-                ClsException.GestException(e.ToString(), enumErrorType.Errore, "GetFascicoloByCls");
+                ClsException.GestException(e.ToString(), enumErrorType.ERRORE, "GetFascicoloByCls");
                 return null;
             }
         }
@@ -719,7 +717,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception e)
             {
-                ClsException.GestException(e.ToString(), enumErrorType.Errore, "GetMaxCodice");
+                ClsException.GestException(e.ToString(), enumErrorType.ERRORE, "GetMaxCodice");
                 return 0;
             }
         }
@@ -735,7 +733,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch(Exception e)
             {
-                ClsException.GestException(e.ToString(), enumErrorType.Errore, "Insert");
+                ClsException.GestException(e.ToString(), enumErrorType.ERRORE, "Insert");
                 return 0;
             }
         }
@@ -748,7 +746,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception e)
             {
-                ClsException.GestException(e.ToString(), enumErrorType.Errore, "Update");
+                ClsException.GestException(e.ToString(), enumErrorType.ERRORE, "Update");
                 return 0;
             }
         }

@@ -176,7 +176,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             {
                 // Errors go to GestException and null is returned, so a read failure looks the
                 // same to the caller as a record that was not found.
-                ClsException.GestException(ex.ToString(), enumErrorType.DATABASE, "GetByPk");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetByPk");
                 return null;
             }
         }
@@ -205,7 +205,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.DATABASE, "GetAllCollection");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetAllCollection");
                 return null;
             }
         }
@@ -229,7 +229,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.DATABASE, "GetByExt");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetByExt");
                 return null;
             }
         }

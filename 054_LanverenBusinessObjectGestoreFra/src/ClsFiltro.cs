@@ -3,8 +3,6 @@ using System.Collections.Generic;
 using System.Data;
 using System.Linq;
 using Lanveren.Model.DB;
-using Lanveren.BusinessObject.Framework;
-using Lanveren.BusinessObject.Utilities.Convert;
 using Lanveren.BusinessObject.Utilities.Utility;
 
 namespace Lanveren.BusinessObject.GestoreFramework
@@ -482,7 +480,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch
             {
-                ClsException.GestException("Connessione al db " + idDb + " non possibile", enumErrorType.ER, "GetAllTables");
+                ClsException.GestException("Connessione al db " + idDb + " non possibile", enumErrorType.ERRORE, "GetAllTables");
                 return null;
             }
         }
@@ -529,7 +527,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch
             {
-                ClsException.GestException("Connessione al database: " + idDb + "  non possibile", enumErrorType.ER, "GetAllCololumns");
+                ClsException.GestException("Connessione al database: " + idDb + "  non possibile", enumErrorType.ERRORE, "GetAllCololumns");
                 return null;
             }
         }
@@ -569,7 +567,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.ER, "GetFiltroGestitiByDB");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetFiltroGestitiByDB");
                 return null;
             }
         }
@@ -594,7 +592,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.ER, "ValorizzaRecordGestitiByDB");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "ValorizzaRecordGestitiByDB");
                 return null;
             }
         }

@@ -2,7 +2,6 @@ using System;
 using System.Collections.Generic;
 
 using Lanveren.Model.DB;
-using Lanveren.Model.Business;
 using Lanveren.BusinessObject.Utilities.Utility;
 
 
@@ -124,7 +123,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             {
                 ClsException.GestException(
                     exc.ToString(),
-                    enumErrorType.ErroreEsecuzione,
+                    enumErrorType.ERRORE,
                     NomeMetodo);
                 return null;
             }
@@ -150,7 +149,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             {
                 ClsException.GestException(
                     exc.ToString(),
-                    enumErrorType.ErroreEsecuzione,
+                    enumErrorType.ERRORE,
                     NomeMetodo);
                 return null;
             }
@@ -174,7 +173,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             {
                 ClsException.GestException(
                     exc.ToString(),
-                    enumErrorType.ErroreEsecuzione,
+                    enumErrorType.ERRORE,
                     NomeMetodo);
                 return 0;
             }
@@ -196,7 +195,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             {
                 ClsException.GestException(
                     exc.ToString(),
-                    enumErrorType.ErroreEsecuzione,
+                    enumErrorType.ERRORE,
                     NomeMetodo);
                 return 0;
             }
@@ -220,7 +219,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             {
                 ClsException.GestException(
                     exc.ToString(),
-                    enumErrorType.ErroreEsecuzione,
+                    enumErrorType.ERRORE,
                     NomeMetodo);
                 return 0;
             }
@@ -249,7 +248,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             {
                 ClsException.GestException(
                     exc.ToString(),
-                    enumErrorType.ErroreEsecuzione,
+                    enumErrorType.ERRORE,
                     NomeMetodo);
                 return null;
             }
@@ -278,7 +277,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             {
                 ClsException.GestException(
                     exc.ToString(),
-                    enumErrorType.ErroreEsecuzione,
+                    enumErrorType.ERRORE,
                     NomeMetodo);
                 return null;
             }

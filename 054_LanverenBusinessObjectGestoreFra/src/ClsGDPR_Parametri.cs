@@ -268,7 +268,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception eccezione)
             {
-                Utility.ClsException.GestException(eccezione.ToString(), Utility.enumErrorType.ERR, "GetAllCollection");
+                Utility.ClsException.GestException(eccezione.ToString(), Utility.enumErrorType.ERRORE, "GetAllCollection");
                 return null;
             }
         }
@@ -296,7 +296,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception eccezione)
             {
-                Utility.ClsException.GestException(eccezione.ToString(), Utility.enumErrorType.ERR, "Get");
+                Utility.ClsException.GestException(eccezione.ToString(), Utility.enumErrorType.ERRORE, "Get");
                 return null;
             }
         }

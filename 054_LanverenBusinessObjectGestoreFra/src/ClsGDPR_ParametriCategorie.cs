@@ -249,7 +249,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception eccezione)
             {
-                Utility.ClsException.GestException(eccezione.ToString(), Utility.enumErrorType.ERR, "GetAllCollection");
+                Utility.ClsException.GestException(eccezione.ToString(), Utility.enumErrorType.ERRORE, "GetAllCollection");
                 return null;
             }
         }
@@ -282,7 +282,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception eccezione)
             {
-                Utility.ClsException.GestException(eccezione.ToString(), Utility.enumErrorType.ERR, "GetAllByCodiceGruppo");
+                Utility.ClsException.GestException(eccezione.ToString(), Utility.enumErrorType.ERRORE, "GetAllByCodiceGruppo");
                 return null;
             }
         }

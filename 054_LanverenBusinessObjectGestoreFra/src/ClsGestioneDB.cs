@@ -5,6 +5,7 @@ using Lanveren.Model.DB;
 using System;
 using System.Collections.Generic;
 using System.Data.SqlClient;
+using Utility = Lanveren.BusinessObject.Utilities.Utility;
 
 namespace Lanveren.BusinessObject.GestoreFramework
 {
@@ -67,7 +68,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     {
                         // A missing root is reported but does not stop the method; the other
                         // folders are still checked and true can still be returned.
-                        ClsException.GestException("La cartella " + cartellaRoot + " è inesistente", enumErrorType.Generico, "SalvaImpostazioniIniziali");
+                        ClsException.GestException("La cartella " + cartellaRoot + " è inesistente", enumErrorType.ERRORE, "SalvaImpostazioniIniziali");
                     }
                 }
 
@@ -76,7 +77,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
 					// Controllo che la cartella  esista 
 					if (!ClsGestoreFiles.EsistenzaCartella(cartellaBaseFileIndicizzati))
 					{
-						ClsException.GestException(enumErrore.ERR_1368, enumErrorType.Fatal , cartellaBaseFileIndicizzati);
+						ClsException.GestException(enumErrore.ERR_1368, enumErrorType.ERRORE , cartellaBaseFileIndicizzati);
 						return false;
 					}
 				}
@@ -86,14 +87,14 @@ namespace Lanveren.BusinessObject.GestoreFramework
 					// Controllo che la cartella  esista 
 					if (!ClsGestoreFiles.EsistenzaCartella(cartellaAggiornamenti))
 					{
-						ClsException.GestException(enumErrore.ERR_1567, enumErrorType.Fatal, cartellaAggiornamenti);
+						ClsException.GestException(enumErrore.ERR_1567, enumErrorType.ERRORE, cartellaAggiornamenti);
 						return false;
 					}
 
 					//Controllo che la cartella sia vuota
 					if (!ClsGestoreFiles.IsCartellaVuota(cartellaAggiornamenti))
 					{						
-						ClsException.GestException(enumErrore.ERR_2124, enumErrorType.Fatal, cartellaAggiornamenti);
+						ClsException.GestException(enumErrore.ERR_2124, enumErrorType.ERRORE, cartellaAggiornamenti);
 						return false;
 					}
                     // Creo il file di numero aggiornamento
@@ -107,7 +108,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Generico, "SalvaImpostazioniIniziali");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "SalvaImpostazioniIniziali");
                 return false;
             }
         }
@@ -124,7 +125,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
 					// Controllo che la cartella esista
 					if (!ClsGestoreFiles.EsistenzaCartella(cartellaSorgenti))
 					{						
-						ClsException.GestException(enumErrore.ERR_1940, enumErrorType.Fatal , cartellaSorgenti);
+						ClsException.GestException(enumErrore.ERR_1940, enumErrorType.ERRORE , cartellaSorgenti);
 						return false;
 					}
 				}
@@ -133,7 +134,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
 					// Controllo che la cartella esista
 					if (!ClsGestoreFiles.EsistenzaCartella(cartellaScollegati))
 					{
-						ClsException.GestException(enumErrore.ERR_698, enumErrorType.Fatal , cartellaScollegati);
+						ClsException.GestException(enumErrore.ERR_698, enumErrorType.ERRORE , cartellaScollegati);
 						return false;
 					}
 				}
@@ -143,7 +144,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
 					// Controllo che la cartella esista
 					if (!ClsGestoreFiles.EsistenzaCartella(cartellaReindicizzati))
 					{						
-						ClsException.GestException(enumErrore.ERR_2627, enumErrorType.Fatal , cartellaReindicizzati);
+						ClsException.GestException(enumErrore.ERR_2627, enumErrorType.ERRORE , cartellaReindicizzati);
 						return false;
 					}
 				}
@@ -153,7 +154,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
 					// Controllo che la cartella esista
 					if (!ClsGestoreFiles.EsistenzaCartella(cartellaModificati))
 					{						
-						ClsException.GestException(enumErrore.ERR_671, enumErrorType.Fatal , cartellaModificati);
+						ClsException.GestException(enumErrore.ERR_671, enumErrorType.ERRORE , cartellaModificati);
 						return false;
 					}
 				}
@@ -162,7 +163,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
 					// Controllo che la cartella  esista 
 					if (!ClsGestoreFiles.EsistenzaCartella(cartellaBaseFileIndicizzati))
 					{
-						ClsException.GestException(enumErrore.ERR_1368 , enumErrorType.Fatal, cartellaBaseFileIndicizzati);
+						ClsException.GestException(enumErrore.ERR_1368 , enumErrorType.ERRORE, cartellaBaseFileIndicizzati);
 						return false;
 					}
 				}
@@ -172,14 +173,14 @@ namespace Lanveren.BusinessObject.GestoreFramework
 					// Controllo che la cartella  esista 
 					if (!ClsGestoreFiles.EsistenzaCartella(cartellaAggiornamenti))
 					{						
-						ClsException.GestException(enumErrore.ERR_1567, enumErrorType.Fatal, cartellaAggiornamenti);
+						ClsException.GestException(enumErrore.ERR_1567, enumErrorType.ERRORE, cartellaAggiornamenti);
 						return false;
 					}
 
 					//Controllo che la cartella sia vuota
 					if (!ClsGestoreFiles.IsCartellaVuota(cartellaAggiornamenti))
 					{						
-						ClsException.GestException(enumErrore.ERR_2124, enumErrorType.Fatal, cartellaAggiornamenti);
+						ClsException.GestException(enumErrore.ERR_2124, enumErrorType.ERRORE, cartellaAggiornamenti);
 						return false;
 					}
 				}
@@ -189,7 +190,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
 				Utenti ut = Utenti.GetByPk("Admin");
                 if (ut == null)
                 {
-					ClsException.GestException(enumErrore.BF_NOAUTO, enumErrorType.Fatal);
+					ClsException.GestException(enumErrore.BF_NOAUTO, enumErrorType.ERRORE);
                     return false;
                 }
 
@@ -218,7 +219,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Generico, "SalvaImpostazioniIniziali");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "SalvaImpostazioniIniziali");
                 return false;
             }
         }
@@ -230,7 +231,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 Utenti ut = Utenti.GetByPk("Admin");
                 if (ut == null)
                 {
-                    ClsException.GestException(enumErrore.BF_NOAUTO, enumErrorType.Fatal);
+                    ClsException.GestException(enumErrore.BF_NOAUTO, enumErrorType.ERRORE);
                     return false;
                 }
 
@@ -262,7 +263,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Generico, "SalvaImpostazioniInizialiCartelleDb");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "SalvaImpostazioniInizialiCartelleDb");
             }
             // Any exception reaches here and the method returns false.
             return false;
@@ -275,17 +276,17 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 //controllo input
                 if (nomeServer.Trim() == "")
                 {
-                    ClsException.GestException("Nome del Server obbligatorio.", enumErrorType.Generico, "AggiornaCategorie");
+                    ClsException.GestException("Nome del Server obbligatorio.", enumErrorType.ERRORE, "AggiornaCategorie");
                     return false;
                 }
                 if (utente.Trim() == "" && tipoDb == "SQLSERVER")
                 {
-                    ClsException.GestException("Nome utente obbligatorio.", enumErrorType.Generico, "AggiornaCategorie");
+                    ClsException.GestException("Nome utente obbligatorio.", enumErrorType.ERRORE, "AggiornaCategorie");
                     return false;
                 }
                 if (nomeDb.Trim() == "")
                 {
-                    ClsException.GestException("Nome database obbligatorio.", enumErrorType.Generico, "AggiornaCategorie");
+                    ClsException.GestException("Nome database obbligatorio.", enumErrorType.ERRORE, "AggiornaCategorie");
                     return false;
                 }
 
@@ -293,7 +294,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 BUS_Connessioni.TestConnessione(false, false, nomeServer, nomeDb, utente, pwd, tipoDb, out bool isOk);
                 if (!isOk)
                 {
-                    ClsException.GestException("Connessione al database non valida, controllare i parametri.", enumErrorType.Generico, "AggiornaCategorie");
+                    ClsException.GestException("Connessione al database non valida, controllare i parametri.", enumErrorType.ERRORE, "AggiornaCategorie");
                     return false;
                 }
 
@@ -315,7 +316,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 {
                     ClsException.GestException("Il database non è aggiornato alla versione 9.1.0" + System.Environment.NewLine +
                         " Aggiornare il database prima di aggiornare le categorie.",
-                     enumErrorType.GenericoConLog, "AggiornaCategorie");
+                     enumErrorType.ERRORE, "AggiornaCategorie");
                     return false;
                 }
 
@@ -328,7 +329,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Generico, "AggiornaCategorie");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "AggiornaCategorie");
                 return false;
             }
         }
@@ -340,17 +341,17 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 //controllo input
                 if (nomeServer.Trim() == "")
                 {
-                    ClsException.GestException("Nome del Server obbligatorio.", enumErrorType.Generico, "AggiornaTabelleBase");
+                    ClsException.GestException("Nome del Server obbligatorio.", enumErrorType.ERRORE, "AggiornaTabelleBase");
                     return false;
                 }
                 if (utente.Trim() == "" && tipoDb == "SQLSERVER")
                 {
-                    ClsException.GestException("Nome utente obbligatorio.", enumErrorType.Generico, "AggiornaTabelleBase");
+                    ClsException.GestException("Nome utente obbligatorio.", enumErrorType.ERRORE, "AggiornaTabelleBase");
                     return false;
                 }
                 if (nomeDb.Trim() == "")
                 {
-                    ClsException.GestException("Nome database obbligatorio.", enumErrorType.Generico, "AggiornaTabelleBase");
+                    ClsException.GestException("Nome database obbligatorio.", enumErrorType.ERRORE, "AggiornaTabelleBase");
                     return false;
                 }
 
@@ -358,7 +359,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 BUS_Connessioni.TestConnessione(false, false, nomeServer, nomeDb, utente, pwd, tipoDb, out bool isOk);
                 if (!isOk)
                 {
-                    ClsException.GestException("Connessione al database non valida, controllare i parametri.", enumErrorType.Generico, "AggiornaTabelleBase");
+                    ClsException.GestException("Connessione al database non valida, controllare i parametri.", enumErrorType.ERRORE, "AggiornaTabelleBase");
                     return false;
                 }
 
@@ -378,7 +379,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 {
                     ClsException.GestException("Il database non è aggiornato alla versione 9.1.0" + System.Environment.NewLine +
                         " Aggiornare il database prima di aggiornare le categorie.",
-                     enumErrorType.GenericoConLog, "AggiornaTabelleBase");
+                     enumErrorType.ERRORE, "AggiornaTabelleBase");
                     return false;
                 }
 
@@ -391,7 +392,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Generico, "AggiornaTabelleBase");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "AggiornaTabelleBase");
                 return false;
             }
         }
@@ -402,17 +403,17 @@ namespace Lanveren.BusinessObject.GestoreFramework
             {
                 if (nomeServer.Trim() == "")
                 {
-                    ClsException.GestException("Nome del Server obbligatorio.", enumErrorType.Generico, "ConversioneCharToNvarCharSuDatabase");
+                    ClsException.GestException("Nome del Server obbligatorio.", enumErrorType.ERRORE, "ConversioneCharToNvarCharSuDatabase");
                     return false;
                 }
                 if (utente.Trim() == "" && tipoDb == "SQLSERVER")
                 {
-                    ClsException.GestException("Nome utente obbligatorio.", enumErrorType.Generico, "ConversioneCharToNvarCharSuDatabase");
+                    ClsException.GestException("Nome utente obbligatorio.", enumErrorType.ERRORE, "ConversioneCharToNvarCharSuDatabase");
                     return false;
                 }
                 if (nomeDb.Trim() == "")
                 {
-                    ClsException.GestException("Nome database obbligatorio.", enumErrorType.Generico, "ConversioneCharToNvarCharSuDatabase");
+                    ClsException.GestException("Nome database obbligatorio.", enumErrorType.ERRORE, "ConversioneCharToNvarCharSuDatabase");
                     return false;
                 }
 
@@ -420,7 +421,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
 
                 if (!isOk)
                 {
-                    ClsException.GestException("Connessione al database non valida, controllare i parametri.", enumErrorType.Generico, "ConversioneCharToNvarCharSuDatabase");
+                    ClsException.GestException("Connessione al database non valida, controllare i parametri.", enumErrorType.ERRORE, "ConversioneCharToNvarCharSuDatabase");
                     return false;
                 }
 
@@ -439,11 +440,11 @@ namespace Lanveren.BusinessObject.GestoreFramework
 
                 if (res)
                 {
-                    ClsException.GestException("Conversione effettuata." + System.Environment.NewLine + listaConvertiti, enumErrorType.GenericoConLog, "ConversioneCharToNvarCharSuDatabase");
+                    ClsException.GestException("Conversione effettuata." + System.Environment.NewLine + listaConvertiti, enumErrorType.ERRORE, "ConversioneCharToNvarCharSuDatabase");
                 }
                 else
                 {
-                    ClsException.GestException("Conversione non  effettuata." + System.Environment.NewLine + listaConvertiti, enumErrorType.GenericoConLog, "ConversioneCharToNvarCharSuDatabase");
+                    ClsException.GestException("Conversione non  effettuata." + System.Environment.NewLine + listaConvertiti, enumErrorType.ERRORE, "ConversioneCharToNvarCharSuDatabase");
                 }
 
                 // Returns false on every path; the result of the conversion is only reported in
@@ -453,7 +454,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Generico, "ConversioneCharToNvarCharSuDatabase");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "ConversioneCharToNvarCharSuDatabase");
                 return false;
             }
         }
@@ -495,17 +496,17 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     //controllo input
                     if (nomeServer.Trim() == "")
                     {
-                        ClsException.GestException("Nome del Server obbligatorio.", enumErrorType.Generico, "AggiornaDatabase");
+                        ClsException.GestException("Nome del Server obbligatorio.", enumErrorType.ERRORE, "AggiornaDatabase");
                         return false;
                     }
                     if (utente.Trim() == "" && tipoDb == "SQLSERVER")
                     {
-                        ClsException.GestException("Nome utente obbligatorio.", enumErrorType.Generico, "AggiornaDatabase");
+                        ClsException.GestException("Nome utente obbligatorio.", enumErrorType.ERRORE, "AggiornaDatabase");
                         return false;
                     }
                     if (nomeDb.Trim() == "")
                     {
-                        ClsException.GestException("Nome database obbligatorio.", enumErrorType.Generico, "AggiornaDatabase");
+                        ClsException.GestException("Nome database obbligatorio.", enumErrorType.ERRORE, "AggiornaDatabase");
                         return false;
                     }
 
@@ -514,7 +515,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
 
                     if (!isOk)
                     {
-                        ClsException.GestException("Connessione al database non valida, controllare i parametri.", enumErrorType.Generico, "AggiornaDatabase");
+                        ClsException.GestException("Connessione al database non valida, controllare i parametri.", enumErrorType.ERRORE, "AggiornaDatabase");
                         return false;
                     }
 
@@ -583,17 +584,17 @@ namespace Lanveren.BusinessObject.GestoreFramework
                         string listaConvertiti = "";
                         ClsException.GestException("Attenzione saranno convertiti i tipi dei campi del database da varchar in nvarchar. " +
                                                     System.Environment.NewLine +
-                                                    "L'operazione potrà richiedere alcuni minuti. ", enumErrorType.GenericoConLog, "AggiornaDatabase");
+                                                    "L'operazione potrà richiedere alcuni minuti. ", enumErrorType.ERRORE, "AggiornaDatabase");
 
                         bool res = ClsSecurityDB.EseguiConversioneCharToNvarCharSuDatabase(nomeDb, ref listaConvertiti);
 
                         if (res)
                         {
-                            ClsException.GestException("Conversione effettuata." + System.Environment.NewLine + listaConvertiti, enumErrorType.GenericoConLog, "AggiornaDatabase");
+                            ClsException.GestException("Conversione effettuata." + System.Environment.NewLine + listaConvertiti, enumErrorType.ERRORE, "AggiornaDatabase");
                         }
                         else
                         {
-                            ClsException.GestException("Conversione non  effettuata." + System.Environment.NewLine + listaConvertiti, enumErrorType.GenericoConLog, "AggiornaDatabase");
+                            ClsException.GestException("Conversione non  effettuata." + System.Environment.NewLine + listaConvertiti, enumErrorType.ERRORE, "AggiornaDatabase");
                         }
                     }
 
@@ -605,7 +606,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     // set, the update returns false even though the scripts have already run.
                     if (!ClsSecurity.ImpostaDatiLogin("Admin", "", "DEFAULT", false, false, provenienza, ref RichiediCambioPassword))
                     {
-                        ClsException.GestException("Aggiornamento categorie non possibile in automatico.", enumErrorType.GenericoConLog, "AggiornaDatabase");
+                        ClsException.GestException("Aggiornamento categorie non possibile in automatico.", enumErrorType.ERRORE, "AggiornaDatabase");
                         return false;
                     }
 
@@ -626,7 +627,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Generico, "AggiornaDatabase");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "AggiornaDatabase");
                 return false;
             }
         }
@@ -639,17 +640,17 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 //controllo input
                 if (nomeServer.Trim() == "")
                 {
-                    ClsException.GestException("Nome del Server obbligatorio.", enumErrorType.Generico, "AggiornaDatabaseOld");
+                    ClsException.GestException("Nome del Server obbligatorio.", enumErrorType.ERRORE, "AggiornaDatabaseOld");
                     return false;
                 }
                 if (utente.Trim() == "" && tipoDb == "SQLSERVER")
                 {
-                    ClsException.GestException("Nome utente obbligatorio.", enumErrorType.Generico, "AggiornaDatabaseOld");
+                    ClsException.GestException("Nome utente obbligatorio.", enumErrorType.ERRORE, "AggiornaDatabaseOld");
                     return false;
                 }
                 if (nomeDb.Trim() == "")
                 {
-                    ClsException.GestException("Nome database obbligatorio.", enumErrorType.Generico, "AggiornaDatabaseOld");
+                    ClsException.GestException("Nome database obbligatorio.", enumErrorType.ERRORE, "AggiornaDatabaseOld");
                     return false;
                 }
 
@@ -658,7 +659,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
 
                 if (!isOk)
                 {
-                    ClsException.GestException("Connessione al database non valida, controllare i parametri.", enumErrorType.Generico, "AggiornaDatabaseOld");
+                    ClsException.GestException("Connessione al database non valida, controllare i parametri.", enumErrorType.ERRORE, "AggiornaDatabaseOld");
                     return false;
                 }
 
@@ -702,7 +703,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
 
                     if (!ClsSecurity.ImpostaDatiLogin("Admin", "", "DEFAULT", false, false, provenienza, ref RichiediCambioPassword))
                     {
-                        ClsException.GestException("Aggiornamento categorie non possibile in automatico.", enumErrorType.GenericoConLog, "AggiornaDatabaseOld");
+                        ClsException.GestException("Aggiornamento categorie non possibile in automatico.", enumErrorType.ERRORE, "AggiornaDatabaseOld");
                         return false;
                     }
                     AggiornaCategorieApriChiude("AggiornaDatabase", ref strListaAggiornate, ref strListaErrate);
@@ -714,7 +715,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Generico, "AggiornaDatabaseOld");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "AggiornaDatabaseOld");
                 return false;
             }
         }
@@ -754,7 +755,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     "------------------------------------------" + System.Environment.NewLine +
                     strlistaAggiornate + System.Environment.NewLine
                     + "------------------------------------------" + System.Environment.NewLine +
-                    strlistaErrate, enumErrorType.GenericoConLog, "AggiornaCategorieApriChiude");
+                    strlistaErrate, enumErrorType.ERRORE, "AggiornaCategorieApriChiude");
             }
         }
 
@@ -795,7 +796,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                    "------------------------------------------" + System.Environment.NewLine +
                    strlistaAggiornate + System.Environment.NewLine
                    + "------------------------------------------" + System.Environment.NewLine +
-                   strlistaErrate, enumErrorType.GenericoConLog, "AggiornaTabelleApriChiude");
+                   strlistaErrate, enumErrorType.ERRORE, "AggiornaTabelleApriChiude");
             }
         }
 
@@ -895,12 +896,12 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 // as a failure.
                 if (output == string.Empty)
                 {
-                    ClsException.GestException("La simulazione aggiornamento non ha rilevato errori.", enumErrorType.GenericoConLog, "LanciaScriptAggiornamento");
+                    ClsException.GestException("La simulazione aggiornamento non ha rilevato errori.", enumErrorType.ERRORE, "LanciaScriptAggiornamento");
                     bOk = true;
                 }
                 else
                 {
-                    ClsException.GestException("La simulazione aggiornamento ha restituito il seguente errore: " + output, enumErrorType.Generico, "LanciaScriptAggiornamento");
+                    ClsException.GestException("La simulazione aggiornamento ha restituito il seguente errore: " + output, enumErrorType.ERRORE, "LanciaScriptAggiornamento");
                     bOk = false;
                 }
             }
@@ -908,12 +909,12 @@ namespace Lanveren.BusinessObject.GestoreFramework
             {
                 if (output == string.Empty)
                 {
-                    ClsException.GestException("Conversione database correttamente effettuata!", enumErrorType.GenericoConLog, "LanciaScriptAggiornamento");
+                    ClsException.GestException("Conversione database correttamente effettuata!", enumErrorType.ERRORE, "LanciaScriptAggiornamento");
                     bOk = true;
                 }
                 else
                 {
-                    ClsException.GestException("Conversione database annullata, errore: " + output, enumErrorType.Generico, "LanciaScriptAggiornamento");
+                    ClsException.GestException("Conversione database annullata, errore: " + output, enumErrorType.ERRORE, "LanciaScriptAggiornamento");
                     bOk = false;
                 }
             }
@@ -943,12 +944,12 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 // same version, so an update always moves the version strictly upward.
                 if (versioneDatabase > ClsFramework.Versione_Double())
                 {
-                    ClsException.GestException("Il database è di una versione superiore rispetto alla versione d'aggiornamento!", enumErrorType.GenericoConLog, "ControlliIniziali");
+                    ClsException.GestException("Il database è di una versione superiore rispetto alla versione d'aggiornamento!", enumErrorType.ERRORE, "ControlliIniziali");
                     return false;
                 }
                 else if (versioneDatabase == ClsFramework.Versione_Double())
                 {
-                    ClsException.GestException("Il database è già aggiornato alla versione 9.1.0", enumErrorType.GenericoConLog, "ControlliIniziali");
+                    ClsException.GestException("Il database è già aggiornato alla versione 9.1.0", enumErrorType.ERRORE, "ControlliIniziali");
                     return false;
                 }
                 else
@@ -983,7 +984,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Generico, "ControlliIniziali");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "ControlliIniziali");
                 return false;
             }
         }
@@ -1009,7 +1010,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 {
                     ClsException.GestException("E' stata rilevata la mancanza dei " +
                                                              "seguenti file(s) d'aggiornamento: " + listaFileNonTrovati +
-                                                             " Aggiornamento non effettuabile!", enumErrorType.Generico, "EsistenzaFilesAggiornamento");
+                                                             " Aggiornamento non effettuabile!", enumErrorType.ERRORE, "EsistenzaFilesAggiornamento");
                     return false;
                 }
 
@@ -1017,7 +1018,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Generico, "EsistenzaFilesAggiornamento");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "EsistenzaFilesAggiornamento");
                 return false;
             }
         }
@@ -1056,14 +1057,14 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 // above the application version, no range exists and no update runs.
                 if (posizionePartenza == -1 || posizioneFine == -1)
                 {
-                    ClsException.GestException("Non sono stati trovati aggiornamenti per il database corrente!", enumErrorType.GenericoConLog, "TrovaPosizioneFilePartenzaEFine");
+                    ClsException.GestException("Non sono stati trovati aggiornamenti per il database corrente!", enumErrorType.ERRORE, "TrovaPosizioneFilePartenzaEFine");
                     return false;
                 }
                 return true;
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Generico, "TrovaPosizioneFilePartenzaEFine");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "TrovaPosizioneFilePartenzaEFine");
                 return false;
             }
         }
@@ -1087,19 +1088,19 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 //controllo i dati d'ingresso
                 if (nomeServer.Trim() == "")
                 {
-                    ClsException.GestException("Nome del Server obbligatorio", enumErrorType.GenericoConLog, "CreaNuovoDatabase");
+                    ClsException.GestException("Nome del Server obbligatorio", enumErrorType.ERRORE, "CreaNuovoDatabase");
                     return false;
                 }
                 // Unlike the other methods, the user name is required for every database type
                 // except SQLSERVER_INTSEC.
                 if (utente.Trim() == "" && tipoDb != "SQLSERVER_INTSEC")
                 {
-                    ClsException.GestException("Nome utente obbligatorio", enumErrorType.GenericoConLog, "CreaNuovoDatabase");
+                    ClsException.GestException("Nome utente obbligatorio", enumErrorType.ERRORE, "CreaNuovoDatabase");
                     return false;
                 }
                 if (nomeDb.Trim() == "")
                 {
-                    ClsException.GestException("Nome database obbligatorio", enumErrorType.GenericoConLog, "CreaNuovoDatabase");
+                    ClsException.GestException("Nome database obbligatorio", enumErrorType.ERRORE, "CreaNuovoDatabase");
                     return false;
                 }
 
@@ -1109,7 +1110,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
 
                 if (!ClsGestoreFiles.EsistenzaFile(pathfile))
                 {
-                    ClsException.GestException("Il file degli script " + pathfile + " non è stato trovato",Utility.enumErrorType.GenericoConLog, "CreaNuovoDatabase");
+                    ClsException.GestException("Il file degli script " + pathfile + " non è stato trovato",Utility.enumErrorType.ERRORE, "CreaNuovoDatabase");
                     return false;
                 }
 
@@ -1117,34 +1118,34 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 BUS_Connessioni.TestConnessione(false, false, nomeServer, nomeDb, utente, pwd, tipoDb, out bool isConnect);
                 if (isConnect)
                 {
-                    ClsException.GestException("Un database con il nome " + nomeDb + " risulta già presente nel server selezionato", enumErrorType.Generico, "CreaNuovoDatabase");
+                    ClsException.GestException("Un database con il nome " + nomeDb + " risulta già presente nel server selezionato", enumErrorType.ERRORE, "CreaNuovoDatabase");
                     return false;
                 }
 
                 //creo il nuovo database
                 if (!ClsSecurityDB.CreaNuovoDatabase(nomeServer, nomeDb, utente, pwd, tipoDb, bMemorizzafileIni, out var errore))
                 {
-                        ClsException.GestException(errore, enumErrorType.Generico, "CreaNuovoDatabase");
+                        ClsException.GestException(errore, enumErrorType.ERRORE, "CreaNuovoDatabase");
                     return false;
                 }
 
                 //eseguo il file degli script per la costruzione delle tabelle
                 if (!ClsSecurityDB.EseguiScriptSuDatabase(nomeServer, nomeDb, utente, pwd, tipoDb, pathfile, bMemorizzafileIni, out errore))
                 {
-                   ClsException.GestException(errore, enumErrorType.Generico, "CreaNuovoDatabase");
+                   ClsException.GestException(errore, enumErrorType.ERRORE, "CreaNuovoDatabase");
                     return false;
                 }
 
                 if (bVisualizzaMessaggio)
                 {
-                    ClsException.GestException("Il database è stato creato correttamente", enumErrorType.GenericoConLog, "CreaNuovoDatabase");
+                    ClsException.GestException("Il database è stato creato correttamente", enumErrorType.ERRORE, "CreaNuovoDatabase");
                 }
                 return true;
             }
 
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Generico, "CreaNuovoDatabase");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "CreaNuovoDatabase");
                 return false;
             }
         }
@@ -1157,7 +1158,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Generico, "SetDbBackUp");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "SetDbBackUp");
             }
 
         }
@@ -1170,7 +1171,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Generico, "ResetDbBackUp");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "ResetDbBackUp");
             }
 
         }

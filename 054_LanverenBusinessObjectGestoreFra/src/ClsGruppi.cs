@@ -64,7 +64,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             // Only null and the empty string are rejected; a code made of spaces passes.
             if (_codGruppo == null || _codGruppo.Equals(String.Empty))
             {
-                ClsException.GestException("Il codice gruppo non può essere nullo", enumErrorType.Error, "ValidaGruppo");
+                ClsException.GestException("Il codice gruppo non può essere nullo", enumErrorType.ERRORE, "ValidaGruppo");
                 return false;
             }
 
@@ -76,7 +76,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             {
                 if (gruppo != null)
                 {
-                    ClsException.GestException("Il gruppo è già esistente", enumErrorType.Error, "ValidaGruppo");
+                    ClsException.GestException("Il gruppo è già esistente", enumErrorType.ERRORE, "ValidaGruppo");
                     return false;
                 }
             }
@@ -84,7 +84,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             {
                 if (gruppo == null)
                 {
-                    ClsException.GestException("Il gruppo selezionato non può essere modificato", enumErrorType.Error, "ValidaGruppo");
+                    ClsException.GestException("Il gruppo selezionato non può essere modificato", enumErrorType.ERRORE, "ValidaGruppo");
                     return false;
                 }
             }
@@ -95,7 +95,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
 
             if (_descrizioneEstesa == null || _descrizioneEstesa.Equals(String.Empty))
             {
-                ClsException.GestException("La descrizione estesa è un dato obbligatorio", enumErrorType.Error, "ValidaGruppo");
+                ClsException.GestException("La descrizione estesa è un dato obbligatorio", enumErrorType.ERRORE, "ValidaGruppo");
                 return false;
             }
 
@@ -159,7 +159,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
 			catch (Exception ex)
 			{
 				result = false;
-				ClsException.GestException(ex.ToString(), enumErrorType.Error, "SetGruppi");
+				ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "SetGruppi");
 			}
 			
 			return result;
@@ -195,7 +195,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
 			}
 			catch (Exception ex)
 			{
-				ClsException.GestException(ex.ToString(), enumErrorType.Error, "GetAllGruppi");
+				ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetAllGruppi");
 				return lst;
 			}
 		}
@@ -233,7 +233,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
 			{
                 result = false;
                 lst2 = null;
-				ClsException.GestException(ex.ToString(), enumErrorType.Error, "GetGruppi");
+				ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetGruppi");
 			}
             lst = lst2;
             return result;
@@ -273,7 +273,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
 			{
                 result = false;
                 lst2 = null;
-				ClsException.GestException(ex.ToString(), enumErrorType.Error, "GetGruppiNonAmministratori");
+				ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetGruppiNonAmministratori");
 			}
             lst = lst2;
             return result;
@@ -312,7 +312,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
 			{
                 result = false;
                 lst2 = null;
-				ClsException.GestException(ex.ToString(), enumErrorType.Error, "GetGruppiTranneCorrente");
+				ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetGruppiTranneCorrente");
 			}
             lst = lst2;
             return result;
@@ -340,7 +340,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
 			catch (Exception ex)
 			{
 				
-				ClsException.GestException(ex.ToString(), enumErrorType.Error, "IsGruppoEsistente");
+				ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "IsGruppoEsistente");
 			}
 			return result;
 		}
@@ -358,7 +358,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Error, "GetByPk");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetByPk");
                 return null;
             }
         }
@@ -381,7 +381,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Error, "ValorizzaGruppoByDB");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "ValorizzaGruppoByDB");
                 return null;
             }
 		}
@@ -416,7 +416,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Error, "IsGruppoEsistente");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "IsGruppoEsistente");
             }
             return result;
         }
@@ -433,7 +433,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             catch (Exception ex)
             {
                 result = false;
-                ClsException.GestException(ex.ToString(), enumErrorType.Error, "EliminaGruppo");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "EliminaGruppo");
             }
             return result;
         }
@@ -450,7 +450,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             catch (Exception ex)
             {
                 result = false;
-                ClsException.GestException(ex.ToString(), enumErrorType.Error, "IsGruppoWorkflow");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "IsGruppoWorkflow");
             }
             return result;
         }

@@ -4,7 +4,6 @@ using System.Linq;
 using System.Data;
 using Lanveren.BusinessObject.Utilities.Utility;
 using Lanveren.Model.DB;
-using SytaVan;
 
 namespace Lanveren.BusinessObject.GestoreFramework
 {
@@ -1237,7 +1236,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 // Exceptions are logged, and the text is returned in msgErrore, with esito false
                 // unless an earlier save had succeeded.
                 msg = e.ToString();
-                ClsException.GestException(e.ToString(), enumErrorType.ERR_INTERNAL, "SetRevisioneCRM_Offerta");
+                ClsException.GestException(e.ToString(), enumErrorType.ERRORE, "SetRevisioneCRM_Offerta");
             }
             msgErrore = msg;
 

@@ -1,4 +1,3 @@
-using Lanveren.BusinessObject.Framework;
 using Lanveren.BusinessObject.Utilities.Utility;
 
 namespace Lanveren.BusinessObject.GestoreFramework

@@ -57,7 +57,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.DATABASE, "GetLinguaByDB");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetLinguaByDB");
             }
             return null;
         }

@@ -2,7 +2,6 @@ using System;
 using System.Collections.Generic;
 using System.Linq;
 using Lanveren.Model.DB;
-using Lanveren.Model.Business;
 using Lanveren.BusinessObject.Utilities.Utility;
 
 namespace Lanveren.BusinessObject.GestoreFramework
@@ -121,7 +120,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             {
                 ClsException.GestException(
                     exc.ToString(),
-                    enumErrorType.ErroreEsecuzione,
+                    enumErrorType.ERRORE,
                     NomeMetodo);
                 return null;
             }
@@ -150,7 +149,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             {
                 ClsException.GestException(
                     exc.ToString(),
-                    enumErrorType.ErroreEsecuzione,
+                    enumErrorType.ERRORE,
                     NomeMetodo);
                 return null;
             }
@@ -173,7 +172,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             {
                 ClsException.GestException(
                     exc.ToString(),
-                    enumErrorType.ErroreEsecuzione,
+                    enumErrorType.ERRORE,
                     NomeMetodo);
                 return 0;
             }
@@ -196,7 +195,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             {
                 ClsException.GestException(
                     exc.ToString(),
-                    enumErrorType.ErroreEsecuzione,
+                    enumErrorType.ERRORE,
                     NomeMetodo);
                 return 0;
             }
@@ -219,7 +218,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             {
                 ClsException.GestException(
                     exc.ToString(),
-                    enumErrorType.ErroreEsecuzione,
+                    enumErrorType.ERRORE,
                     NomeMetodo);
                 return 0;
             }
@@ -252,7 +251,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             {
                 ClsException.GestException(
                     exc.ToString(),
-                    enumErrorType.ErroreEsecuzione,
+                    enumErrorType.ERRORE,
                     NomeMetodo);
                 return null;
             }
@@ -287,7 +286,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             {
                 ClsException.GestException(
                     exc.ToString(),
-                    enumErrorType.ErroreEsecuzione,
+                    enumErrorType.ERRORE,
                     NomeMetodo);
                 return null;
             }
@@ -309,7 +308,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             {
                 ClsException.GestException(
                     exc.ToString(),
-                    enumErrorType.ErroreEsecuzione,
+                    enumErrorType.ERRORE,
                     NomeMetodo);
                 return 0;
             }
@@ -338,7 +337,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             {
                 ClsException.GestException(
                     exc.ToString(),
-                    enumErrorType.ErroreEsecuzione,
+                    enumErrorType.ERRORE,
                     NomeMetodo);
                 return false;
             }

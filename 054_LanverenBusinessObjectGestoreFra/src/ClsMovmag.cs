@@ -1,11 +1,8 @@
 using System;
 using System.Collections.Generic;
-using Lanveren.BusinessObject.BusinessRules;
 using Lanveren.BusinessObject.Utilities.Utility;
 using System.Data;
 using System.Data.OleDb;
-using Lanveren.BusinessObject.Exception;
-using Lanveren.BusinessObject.Interface;
 
 namespace Lanveren.BusinessObject.GestoreFramework
 {

@@ -135,7 +135,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Error, "chekInvioEmail");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "chekInvioEmail");
                 return HainvioEmail;
             }
         }
@@ -163,12 +163,12 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 // before the client is built.
                 if (string.IsNullOrEmpty(Parametri.SmtpHost))
                 {
-                    ClsException.GestException(enumErrore.EmailInvioHostMancante, enumErrorType.Error);
+                    ClsException.GestException(enumErrore.EmailInvioHostMancante, enumErrorType.ERRORE);
                     return false;
                 }
                 if (string.IsNullOrEmpty(Parametri.SmtpEmailFrom))
                 {
-                    ClsException.GestException(enumErrore.EmailInvioMittenteMancante, enumErrorType.Error);
+                    ClsException.GestException(enumErrore.EmailInvioMittenteMancante, enumErrorType.ERRORE);
                     return false;
                 }
 
@@ -224,7 +224,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     }
                     if (!string.IsNullOrEmpty(errors))
                     {
-                        ClsException.GestException(enumErrore.EmailInvioFallito, enumErrorType.Error, errors);
+                        ClsException.GestException(enumErrore.EmailInvioFallito, enumErrorType.ERRORE, errors);
                         invioEmail = false;
                     }
                     else
@@ -238,7 +238,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex, enumErrorType.Error, "InvioEmail");
+                ClsException.GestException(ex, enumErrorType.ERRORE, "InvioEmail");
                 return false;
             }
         }

@@ -49,7 +49,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception Ex)
             {
-                ClsException.GestException(Ex.ToString(), enumErrorType.ErroreBd, "GetAllCollection");
+                ClsException.GestException(Ex.ToString(), enumErrorType.ERRORE, "GetAllCollection");
                 return null;
             }
         }
@@ -70,7 +70,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception Ex)
             {
-                ClsException.GestException(Ex.ToString(), enumErrorType.ErroreBd, "GetAllCollection");
+                ClsException.GestException(Ex.ToString(), enumErrorType.ERRORE, "GetAllCollection");
                 return null;
             }
         }
@@ -91,7 +91,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception Ex)
             {
-                ClsException.GestException(Ex.ToString(), enumErrorType.ErroreBd, "GetByPK");
+                ClsException.GestException(Ex.ToString(), enumErrorType.ERRORE, "GetByPK");
                 return null;
             }
         }
@@ -112,7 +112,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception Ex)
             {
-                ClsException.GestException(Ex.ToString(), enumErrorType.ErroreBd, "Insert");
+                ClsException.GestException(Ex.ToString(), enumErrorType.ERRORE, "Insert");
                 return 0;
             }
         }
@@ -129,7 +129,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception Ex)
             {
-                ClsException.GestException(Ex.ToString(), enumErrorType.ErroreBd, "Update");
+                ClsException.GestException(Ex.ToString(), enumErrorType.ERRORE, "Update");
                 return 0;
             }
         }
@@ -146,7 +146,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception Ex)
             {
-                ClsException.GestException(Ex.ToString(), enumErrorType.ErroreBd, "Delete");
+                ClsException.GestException(Ex.ToString(), enumErrorType.ERRORE, "Delete");
                 return 0;
             }
         }
@@ -170,7 +170,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception Ex)
             {
-                ClsException.GestException(Ex.ToString(), enumErrorType.ErroreBd, "GetOperatGestitiByDB");
+                ClsException.GestException(Ex.ToString(), enumErrorType.ERRORE, "GetOperatGestitiByDB");
                 return null;
             }
         }
@@ -189,7 +189,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception Ex)
             {
-                ClsException.GestException(Ex.ToString(), enumErrorType.ErroreBd, "ValorizzaRecordOperatByDB");
+                ClsException.GestException(Ex.ToString(), enumErrorType.ERRORE, "ValorizzaRecordOperatByDB");
                 return null;
             }
         }
@@ -244,7 +244,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                                     }
                                     else
                                     {
-                                        ClsException.GestException(encErr.ToString(), enumErrorType.ErroreBd, "ImportUtenti");
+                                        ClsException.GestException(encErr.ToString(), enumErrorType.ERRORE, "ImportUtenti");
                                         return false;
                                     }
 
@@ -278,7 +278,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.ErroreBd, "ImportUtenti");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "ImportUtenti");
                 return false;
             }
         }

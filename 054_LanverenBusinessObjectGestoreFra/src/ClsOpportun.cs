@@ -1,8 +1,6 @@
 using System;
 using System.Collections.Generic;
-using Lanveren.BusinessObject.BusinessRules;
 using Lanveren.BusinessObject.Utilities.Utility;
-using Lanveren.BusinessObject.Exception;
 using TnetConvert = global::TnetConvert;
 
 namespace Lanveren.BusinessObject.GestoreFramework
@@ -267,7 +265,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (System.Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.UNEXPECTEDERROR, "GetByPk");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, "GetByPk");
                 return null;
             }
         }
@@ -294,7 +292,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (System.Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.UNEXPECTEDERROR, "GetAllCollection");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, "GetAllCollection");
                 return null;
             }
         }

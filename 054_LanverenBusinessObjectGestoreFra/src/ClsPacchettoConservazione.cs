@@ -17,8 +17,6 @@ using System.Xml;
 using System.Xml.Serialization;
 using System.Xml.Linq;
 using System.Xml.Schema;
-using BEHHCRAR;
-using BNHHNTSP;
 using System.Linq;
 using System.Security;
 using System.Runtime.InteropServices;
@@ -767,7 +765,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 if (!Lanveren.BusinessObject.GestoreFiles.ClsGestoreFiles.EsistenzaFile(pathFileDaRitrovare, true))
                 {
                     if (BViewMessaggio)
-                        ClsException.GestException(enumErrore.errFile_Inesistente, enumErrorType.Messagefox);
+                        ClsException.GestException(enumErrore.errFile_Inesistente, enumErrorType.ERRORE);
                     err = clsErrori.GetErrorDescription(enumErrore.errFile_Inesistente, pathFileDaRitrovare) + Environment.NewLine;
                     return false;
                 }
@@ -778,7 +776,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 if (!ClsHelperFirmati.EstraiFileOriginarioDaFileFirmatoCw(pathFileDaRitrovare, out PathFilexmlDaFirmare, eVERIFICA, true, true))
                 {
                     if (BViewMessaggio)
-                        ClsException.GestException(enumErrore.errfileBF_FileFirmato_Illeggibile, enumErrorType.Messagefox);
+                        ClsException.GestException(enumErrore.errfileBF_FileFirmato_Illeggibile, enumErrorType.ERRORE);
                     err = clsErrori.GetErrorDescription(enumErrore.errfileBF_FileFirmato_Illeggibile, pathFileDaRitrovare) + Environment.NewLine;
                     return false;
                 }

@@ -14,8 +14,6 @@ using System.Xml.Linq;
 using System.Security.Cryptography;
 using System.Text;
 using Lanveren.Model;
-using Lanveren.BusinessFile.Utility.String;
-using Lanveren.BusinessObject.GestoreFrameworkRegole;
 using Utility = Lanveren.BusinessObject.Utilities.Utility;
 
 namespace Lanveren.BusinessObject.GestoreFramework

@@ -94,7 +94,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Err, "GetRecordParametri");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetRecordParametri");
                 return null;
             }
         }
@@ -119,7 +119,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Err, "GetPercentualeTolleranzaPaginaBianca");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetPercentualeTolleranzaPaginaBianca");
                 return 0;
             }
         }
@@ -136,7 +136,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Err, "Update");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "Update");
                 return 0;
             }
         }
@@ -166,7 +166,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Err, "ValorizzaRecordByDB");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "ValorizzaRecordByDB");
                 return null;
             }
         }
@@ -195,7 +195,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Err, "ValidaDati");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "ValidaDati");
                 focus = "errore";
                 return false;
             }
@@ -211,7 +211,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             {
                 if (!ClsFunzioni.IsNumeric(progressivo.ToString()))
                 {
-                    ClsException.GestException("Immettere un valore numerico nel campo progressivo.", enumErrorType.Err, "ValidaProgressivoBarcodeGenerico");
+                    ClsException.GestException("Immettere un valore numerico nel campo progressivo.", enumErrorType.ERRORE, "ValidaProgressivoBarcodeGenerico");
                     return false;
                 }
                 else
@@ -219,7 +219,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException("Si è verificata la seguente eccezione nella routine di validazione campo progressivo:" + ex.ToString(), enumErrorType.Err, "ValidaProgressivoBarcodeGenerico");
+                ClsException.GestException("Si è verificata la seguente eccezione nella routine di validazione campo progressivo:" + ex.ToString(), enumErrorType.ERRORE, "ValidaProgressivoBarcodeGenerico");
                 return false;
             }
         }
@@ -234,7 +234,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             {
                 if (!ClsFunzioni.IsNumeric(categoria.ToString()))
                 {
-                    ClsException.GestException("Immettere un valore numerico nel campo categoria.", enumErrorType.Err, "ValidaCategoria");
+                    ClsException.GestException("Immettere un valore numerico nel campo categoria.", enumErrorType.ERRORE, "ValidaCategoria");
                     return false;
                 }
                 else
@@ -242,7 +242,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException("Si è verificata la seguente eccezione nella routine di validazione campo categoria:" + ex.ToString(), enumErrorType.Err, "ValidaCategoria");
+                ClsException.GestException("Si è verificata la seguente eccezione nella routine di validazione campo categoria:" + ex.ToString(), enumErrorType.ERRORE, "ValidaCategoria");
                 return false;
             }
         }
@@ -257,7 +257,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             {
                 if (!ClsFunzioni.IsNumeric(percentualeTolleranza.ToString()))
                 {
-                    ClsException.GestException("Immettere un valore numerico nel campo percentuale tolleranza", enumErrorType.Err, "ValidazionePercentualeTolleranza");
+                    ClsException.GestException("Immettere un valore numerico nel campo percentuale tolleranza", enumErrorType.ERRORE, "ValidazionePercentualeTolleranza");
                     return false;
                 }
 
@@ -266,14 +266,14 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 // becomes 0 and passes.
                 if (Convert.ToInt32(percentualeTolleranza) < 0 || Convert.ToInt32(percentualeTolleranza) > 100)
                 {
-                    ClsException.GestException("Immettere un valore compreso tra 0 e 100 nel campo percentuale tolleranza", enumErrorType.Err, "ValidazionePercentualeTolleranza");
+                    ClsException.GestException("Immettere un valore compreso tra 0 e 100 nel campo percentuale tolleranza", enumErrorType.ERRORE, "ValidazionePercentualeTolleranza");
                 }
 
                 return true;
             }
             catch (Exception ex)
             {
-                ClsException.GestException("Si è verificata la seguente eccezione nella routine di validazione soglia compressione file:" + ex.ToString(), enumErrorType.Err, "ValidazionePercentualeTolleranza");
+                ClsException.GestException("Si è verificata la seguente eccezione nella routine di validazione soglia compressione file:" + ex.ToString(), enumErrorType.ERRORE, "ValidazionePercentualeTolleranza");
                 return false;
             }
         }

@@ -5,7 +5,6 @@ using Lanveren.BusinessObject.Utilities.Utility;
 using Lanveren.BusinessObject.GestoreFramework;
 using Lanveren.Model.DB;
 using MD = Lanveren.Model.DB;
-using Lanveren.BusinessObject.GestoreArchSost;
 
 namespace Lanveren.BusinessObject.GestoreFramework
 {
@@ -171,7 +170,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     // and false is returned.
                     if (MD.TestataProspettiva.GetByPk(codCategoria) == null)
                     {
-                        ClsException.GestException("Categoria non trovata", enumErrorType.DATABASE, "SetParametriWatermark");
+                        ClsException.GestException("Categoria non trovata", enumErrorType.ERRORE, "SetParametriWatermark");
                         bRes = false;
                     }
                 }
@@ -221,7 +220,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             catch (Exception ex)
             {
                 bRes = false;
-                ClsException.GestException(ex.ToString(), enumErrorType.DATABASE, "SetParametriWatermark");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "SetParametriWatermark");
             }
             return bRes;
         }
@@ -352,7 +351,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.DATABASE, "GetParametriWatermarkByCateg");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetParametriWatermarkByCateg");
                 return null;
             }            
         }
@@ -394,7 +393,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             catch (Exception ex)
             {
 
-                ClsException.GestException(ex.ToString(), enumErrorType.DATABASE, "GetListaRegoleParametriWatermark");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetListaRegoleParametriWatermark");
                 return null;
             } 
         }

@@ -2,6 +2,7 @@ using Lanveren.Model.DB;
 using System;
 using System.Collections.Generic;
 using System.Data;
+using Utility = Lanveren.BusinessObject.Utilities.Utility;
 
 namespace Lanveren.BusinessObject.GestoreFramework
 {

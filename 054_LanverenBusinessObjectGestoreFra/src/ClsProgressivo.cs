@@ -2,10 +2,7 @@ using System;
 using System.Security.Cryptography;
 using System.Security.Principal;
 using System.DirectoryServices;
-using ntsDB;
-using ntsDB.Manage;
 using System.Windows.Forms;
-using BusinessFile.Framework;
 using Lanveren.Model;
 namespace Lanveren.BusinessObject.GestoreFramework
 {

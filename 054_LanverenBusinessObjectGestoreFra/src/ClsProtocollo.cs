@@ -317,7 +317,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.SystemException,"GetByTipoSerie");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE,"GetByTipoSerie");
                 return null;
             }
         }
@@ -336,7 +336,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.SystemException,"GetByPk");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE,"GetByPk");
                 return null;
             }
         }
@@ -358,7 +358,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.SystemException,"GetByTipo");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE,"GetByTipo");
                 return null;
             }
 		}
@@ -380,7 +380,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.SystemException,"GetAllCollectionByDitta");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE,"GetAllCollectionByDitta");
                 return null;
             }
         }
@@ -401,7 +401,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.SystemException,"GetAllCollection");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE,"GetAllCollection");
                 return null;
             }
         }
@@ -447,7 +447,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 // was.
                 if (!objProt.Insert(ref strErr, ref idProgressivo))
                 {
-                    Utility.ClsException.GestException(strErr, enumErrorType.BusinessException, "ChekEsistenzaInsertNew");
+                    Utility.ClsException.GestException(strErr, enumErrorType.ERRORE, "ChekEsistenzaInsertNew");
                     return false;
                 }
             }

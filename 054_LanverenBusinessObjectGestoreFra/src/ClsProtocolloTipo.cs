@@ -107,7 +107,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.SystemException,"GetByPk");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE,"GetByPk");
                 return null;
             }
 		}
@@ -130,7 +130,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.SystemException,"GetAllCollection");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE,"GetAllCollection");
                 return null;
             }
 		}
@@ -155,7 +155,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.SystemException,"GetAllDatatable");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE,"GetAllDatatable");
                 return null;
             }
         }

@@ -106,7 +106,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Ex, "RecuperaRecent");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "RecuperaRecent");
                 return null;
             }
         }
@@ -130,7 +130,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Ex, "RecuperaRecentLogin");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "RecuperaRecentLogin");
                 return null;
             }
         }
@@ -179,7 +179,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Ex, "AggiornaRecent");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "AggiornaRecent");
             }
 
             return false;
@@ -226,7 +226,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Ex, "AggiornaRecentValore");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "AggiornaRecentValore");
             }
 
             return false;
@@ -260,7 +260,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Ex, "GetByPK");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetByPK");
                 return null;
             }
         }
@@ -277,7 +277,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Ex, "GetByPKLogin");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetByPKLogin");
                 return null;
             }
         }
@@ -290,7 +290,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Ex, "Insert");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "Insert");
                 return 0;
             }
         }
@@ -303,7 +303,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Ex, "Update");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "Update");
                 return 0;
             }
         }
@@ -316,7 +316,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Ex, "Delete");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "Delete");
                 return 0;
             }
         }
@@ -334,7 +334,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Ex, "GetRecentGestitiByDB");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetRecentGestitiByDB");
                 return null;
             }
         }
@@ -352,7 +352,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Ex, "ValorizzaRecordRecentByDB");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "ValorizzaRecordRecentByDB");
             }
             return null;
         }
@@ -393,7 +393,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Ex, "SetRecent");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "SetRecent");
             }
             return false;
         }
@@ -449,7 +449,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Ex, "GetRecent");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetRecent");
             }
             return false;
         }
@@ -493,7 +493,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Ex, "SetRecentValore");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "SetRecentValore");
             }
 
             return false;
@@ -513,7 +513,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Ex, "GetRecentValore");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetRecentValore");
             }
             return null;
         }

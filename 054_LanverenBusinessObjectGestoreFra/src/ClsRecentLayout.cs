@@ -70,7 +70,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
 
             catch (Exception Err)
             {
-                Utility.ClsException.GestException(Err.ToString(), Utility.enumErrorType.WebException, "GetDB");
+                Utility.ClsException.GestException(Err.ToString(), Utility.enumErrorType.ERRORE, "GetDB");
                 return null;
             }
         }
@@ -93,7 +93,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
 
             catch (Exception Err)
             {
-                Utility.ClsException.GestException(Err.ToString(), Utility.enumErrorType.WebException, "ValorizzaRecordByDB");
+                Utility.ClsException.GestException(Err.ToString(), Utility.enumErrorType.ERRORE, "ValorizzaRecordByDB");
                 return null;
             }
         }
@@ -128,7 +128,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
 
             catch (Exception Err)
             {
-                Utility.ClsException.GestException(Err.ToString(), Utility.enumErrorType.WebException, "Insert");
+                Utility.ClsException.GestException(Err.ToString(), Utility.enumErrorType.ERRORE, "Insert");
                 return -1;
             }
         }
@@ -172,7 +172,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
 
             catch (Exception Err)
             {
-                Utility.ClsException.GestException(Err.ToString(), Utility.enumErrorType.WebException, "Update");
+                Utility.ClsException.GestException(Err.ToString(), Utility.enumErrorType.ERRORE, "Update");
                 return -1;
             }
         }
@@ -193,7 +193,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
 
             catch (Exception Err)
             {
-                Utility.ClsException.GestException(Err.ToString(), Utility.enumErrorType.WebException, "Delete");
+                Utility.ClsException.GestException(Err.ToString(), Utility.enumErrorType.ERRORE, "Delete");
                 return -1;
             }
         }
@@ -295,7 +295,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception Err)
             {
-                Utility.ClsException.GestException(Err.ToString(), Utility.enumErrorType.WebException, "GetByPk");
+                Utility.ClsException.GestException(Err.ToString(), Utility.enumErrorType.ERRORE, "GetByPk");
                 return null;
             }
         }
@@ -316,7 +316,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception Err)
             {
-                Utility.ClsException.GestException(Err.ToString(), Utility.enumErrorType.WebException, "GetByPk");
+                Utility.ClsException.GestException(Err.ToString(), Utility.enumErrorType.ERRORE, "GetByPk");
                 return null;
             }
         }

@@ -1,8 +1,5 @@
 using System;
 using System.Collections.Generic;
-using BpmBusinessObject.Biz;
-using BpmBusinessObject.Biz_Database;
-using BpmBusinessObject.Biz_Entity;
 using Lanveren.BusinessObject.Utilities.Utility;
 using Lanveren.Model.DB;
 using System.Data.SqlClient;
@@ -95,7 +92,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     if (TestataProspettiva.GetByPk(codCategoria) == null)
                     {
                         ritorno = false;
-                        ClsException.GestException("Record in testata prospettiva non trovato.", enumErrorType.EX,
+                        ClsException.GestException("Record in testata prospettiva non trovato.", enumErrorType.ERRORE,
                             "SetRegolaNomeFile");
                     }
                 }
@@ -131,7 +128,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             catch (Exception ex)
             {
                 ritorno = false;
-                ClsException.GestException(ex.ToString(), enumErrorType.EX, "SetRegolaNomeFile");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "SetRegolaNomeFile");
             }
             return ritorno;
         }
@@ -274,7 +271,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.EX, "GetRegolaFile");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetRegolaFile");
                 return null;
             }
         }
@@ -342,7 +339,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.EX, "GetListaRegoleNomeFile");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetListaRegoleNomeFile");
                 return null;
             }
         }

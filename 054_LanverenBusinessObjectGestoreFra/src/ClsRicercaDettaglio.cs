@@ -73,7 +73,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.GenericException, "GetDB");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "GetDB");
                 return null;
             }
         }
@@ -101,7 +101,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.GenericException, "ValorizzaRecordByDB");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "ValorizzaRecordByDB");
                 return null;
             }
         }
@@ -123,7 +123,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.GenericException, "Insert");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "Insert");
                 return -1;
             }
         }
@@ -138,7 +138,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.GenericException, "Update");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "Update");
                 return -1;
             }
         }
@@ -156,7 +156,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.GenericException, "Delete");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "Delete");
                 return -1;
             }
         }
@@ -176,7 +176,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     {
                         if (string.IsNullOrEmpty(this.ElencoCategorie))
                         {
-                            Utility.ClsException.GestException("Attenzione si è scelto un filtro di tipo categoria ma non si sono valorizzate le categorie.", Utility.enumErrorType.GenericException, "Valida");
+                            Utility.ClsException.GestException("Attenzione si è scelto un filtro di tipo categoria ma non si sono valorizzate le categorie.", Utility.enumErrorType.ERRORE, "Valida");
                             return false;
                         }
                         else
@@ -185,7 +185,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                             // IsNullOrEmpty lets through.
                             if (this.ElencoCategorie.Trim() == string.Empty)
                             {
-                                Utility.ClsException.GestException("Attenzione si è scelto un filtro di tipo categoria ma non si sono valorizzate le categorie.", Utility.enumErrorType.GenericException, "Valida");
+                                Utility.ClsException.GestException("Attenzione si è scelto un filtro di tipo categoria ma non si sono valorizzate le categorie.", Utility.enumErrorType.ERRORE, "Valida");
                                 return false;
                             }
                         }
@@ -195,7 +195,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 {
                     if (string.IsNullOrEmpty(this.NomeMetadato))
                     {
-                        Utility.ClsException.GestException("Attenzione si è scelto un filtro di tipo metadato  ma non si è selezionato il metadato.", Utility.enumErrorType.GenericException, "Valida");
+                        Utility.ClsException.GestException("Attenzione si è scelto un filtro di tipo metadato  ma non si è selezionato il metadato.", Utility.enumErrorType.ERRORE, "Valida");
                         return false;
                     }
                     else
@@ -211,7 +211,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 {
                     if (string.IsNullOrEmpty(this.NomeCampoSistema))
                     {
-                        Utility.ClsException.GestException("Attenzione si è scelto un filtro di tipo campo sistema  ma non si è selezionato il campo di sistema.", Utility.enumErrorType.GenericException, "Valida");
+                        Utility.ClsException.GestException("Attenzione si è scelto un filtro di tipo campo sistema  ma non si è selezionato il campo di sistema.", Utility.enumErrorType.ERRORE, "Valida");
                         return false;
                     }
                     else
@@ -226,7 +226,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.GenericException, "Valida");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "Valida");
                 return false;
             }
         }
@@ -250,7 +250,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                         ClsMetadato oMetadato = ClsMetadato.GetByPK(this.NomeMetadato);
                         if (oMetadato == null)
                         {
-                            Utility.ClsException.GestException("Attenzione si è scelto un filtro di tipo metadato  ma il metadato non è esistene.", Utility.enumErrorType.GenericException, "VerificaFiltroValori");
+                            Utility.ClsException.GestException("Attenzione si è scelto un filtro di tipo metadato  ma il metadato non è esistene.", Utility.enumErrorType.ERRORE, "VerificaFiltroValori");
                             return false;
                         }
                         TipoDato = oMetadato.Tipo;
@@ -266,14 +266,14 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     // system field filters too.
                     if (string.IsNullOrEmpty(this.Operatore) || string.IsNullOrEmpty(this.Operatore.Trim()))
                     {
-                        Utility.ClsException.GestException("Attenzione si è scelto un filtro di tipo metadato  ma non si è selezionato l'operatore del filtro.", Utility.enumErrorType.GenericException, "VerificaFiltroValori");
+                        Utility.ClsException.GestException("Attenzione si è scelto un filtro di tipo metadato  ma non si è selezionato l'operatore del filtro.", Utility.enumErrorType.ERRORE, "VerificaFiltroValori");
                         return false;
                     }
                     // ValoreRicerca1 is not trimmed, so a value of only spaces passes here and is
                     // then checked only against the data type.
                     if (string.IsNullOrEmpty(this.ValoreRicerca1))
                     {
-                        Utility.ClsException.GestException("Attenzione si è scelto un filtro di tipo metadato  ma non si è valorizzato il valore del filtro.", Utility.enumErrorType.GenericException, "VerificaFiltroValori");
+                        Utility.ClsException.GestException("Attenzione si è scelto un filtro di tipo metadato  ma non si è valorizzato il valore del filtro.", Utility.enumErrorType.ERRORE, "VerificaFiltroValori");
                         return false;
                     }
                     else
@@ -291,7 +291,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     {
                         if (string.IsNullOrEmpty(this.ValoreRicerca2))
                         {
-                            Utility.ClsException.GestException("Attenzione si è scelto un filtro di tipo metadato  ma non si è valorizzato il secondo valore  del filtro.", Utility.enumErrorType.GenericException, "VerificaFiltroValori");
+                            Utility.ClsException.GestException("Attenzione si è scelto un filtro di tipo metadato  ma non si è valorizzato il secondo valore  del filtro.", Utility.enumErrorType.ERRORE, "VerificaFiltroValori");
                             return false;
                         }
                         if (CoerenzaValoriTipo(TipoDato, this.ValoreRicerca2) == false)
@@ -304,7 +304,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.GenericException, "VerificaFiltroValori");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "VerificaFiltroValori");
                 return false;
             }
         }
@@ -328,7 +328,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                             // read as day first or month first depending on the server settings.
                             if (DateTime.TryParse(valore, out tmp) == false)
                             {
-                                Utility.ClsException.GestException("Attenzione si è scelto un filtro di tipo data ma non si è valorizzato il  valore  del filtro in modo non corretto.", Utility.enumErrorType.GenericException, "CoerenzaValoriTipo");
+                                Utility.ClsException.GestException("Attenzione si è scelto un filtro di tipo data ma non si è valorizzato il  valore  del filtro in modo non corretto.", Utility.enumErrorType.ERRORE, "CoerenzaValoriTipo");
                                 return false;
                             }
                         }
@@ -339,7 +339,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                             // though they are written as integers.
                             if (int.TryParse(valore, out tmp) == false)
                             {
-                                Utility.ClsException.GestException("Attenzione si è scelto un filtro di tipo intero ma non si è valorizzato il  valore  del filtro in modo non corretto.", Utility.enumErrorType.GenericException, "CoerenzaValoriTipo");
+                                Utility.ClsException.GestException("Attenzione si è scelto un filtro di tipo intero ma non si è valorizzato il  valore  del filtro in modo non corretto.", Utility.enumErrorType.ERRORE, "CoerenzaValoriTipo");
                                 return false;
                             }
 
@@ -352,7 +352,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                             // group separator.
                             if (decimal.TryParse(valore, out tmp) == false)
                             {
-                                Utility.ClsException.GestException("Attenzione si è scelto un filtro di tipo decimal ma non si è valorizzato il  valore  del filtro in modo non corretto.", Utility.enumErrorType.GenericException, "CoerenzaValoriTipo");
+                                Utility.ClsException.GestException("Attenzione si è scelto un filtro di tipo decimal ma non si è valorizzato il  valore  del filtro in modo non corretto.", Utility.enumErrorType.ERRORE, "CoerenzaValoriTipo");
                                 return false;
                             }
 
@@ -363,7 +363,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.GenericException, "CoerenzaValoriTipo");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "CoerenzaValoriTipo");
                 return false;
             }
         }
@@ -388,7 +388,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.GenericException, "GetByTestata");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "GetByTestata");
                 return null;
             }
         }

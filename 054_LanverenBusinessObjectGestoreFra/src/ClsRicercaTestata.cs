@@ -69,7 +69,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception Err)
             {
-                ClsException.GestException(Err.ToString(), enumErrorType.UNEXPECTED, "GetDB");
+                ClsException.GestException(Err.ToString(), enumErrorType.ERRORE, "GetDB");
                 return null;
             }
         }
@@ -96,7 +96,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception Err)
             {
-                ClsException.GestException(Err.ToString(), enumErrorType.UNEXPECTED, "ValorizzaRecordByDB");
+                ClsException.GestException(Err.ToString(), enumErrorType.ERRORE, "ValorizzaRecordByDB");
                 return null;
             }
         }
@@ -133,7 +133,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception Err)
             {
-                ClsException.GestException(Err.ToString(), enumErrorType.UNEXPECTED, "Insert");
+                ClsException.GestException(Err.ToString(), enumErrorType.ERRORE, "Insert");
                 return -1;
             }
         }
@@ -157,7 +157,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception Err)
             {
-                ClsException.GestException(Err.ToString(), enumErrorType.UNEXPECTED, "Update");
+                ClsException.GestException(Err.ToString(), enumErrorType.ERRORE, "Update");
                 return -1;
             }
         }
@@ -212,7 +212,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception Err)
             {
-                ClsException.GestException(Err.ToString(), enumErrorType.UNEXPECTED, "AggiornaCollezioneFiltri");
+                ClsException.GestException(Err.ToString(), enumErrorType.ERRORE, "AggiornaCollezioneFiltri");
                 return false;
             }
             
@@ -238,7 +238,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception Err)
             {
-                ClsException.GestException(Err.ToString(), enumErrorType.UNEXPECTED, "Delete");
+                ClsException.GestException(Err.ToString(), enumErrorType.ERRORE, "Delete");
                 return -1;
             }
         }
@@ -265,7 +265,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     // Controllo sulla descrizione
                     if (string.IsNullOrEmpty(Descrizione))
                     {
-                        ClsException.GestException("Il campo descrizione ricerca deve essere valorizzato.", enumErrorType.UNEXPECTED, "Valida");
+                        ClsException.GestException("Il campo descrizione ricerca deve essere valorizzato.", enumErrorType.ERRORE, "Valida");
                         return false;
                     }
                 }
@@ -279,7 +279,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     // may only match itself: any row with a different id rejects the save.
                     if (!IdTestataRicerca.HasValue)
                     {
-                        ClsException.GestException("Attenzione esiste già una ricerca con la stessa descrizione.", enumErrorType.UNEXPECTED, "Valida");
+                        ClsException.GestException("Attenzione esiste già una ricerca con la stessa descrizione.", enumErrorType.ERRORE, "Valida");
                         return false;
                     }
 
@@ -287,7 +287,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     {
                         if (!(rTestata.IdTestataRicerca == IdTestataRicerca))
                         {
-                            ClsException.GestException("Attenzione esiste già una ricerca con la stessa descrizione.", enumErrorType.UNEXPECTED, "Valida");
+                            ClsException.GestException("Attenzione esiste già una ricerca con la stessa descrizione.", enumErrorType.ERRORE, "Valida");
                             return false;
                         }
                     }
@@ -296,13 +296,13 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 // Controllo sulla collezione dei filtri
                 if (this.collFiltri == null)
                 {
-                    ClsException.GestException("Attenzione non sono stati inseriti filtri per la ricerca.", enumErrorType.UNEXPECTED, "Valida");
+                    ClsException.GestException("Attenzione non sono stati inseriti filtri per la ricerca.", enumErrorType.ERRORE, "Valida");
                     return false;
                 }
 
                 if (this.collFiltri.Count == 0)
                 {
-                    ClsException.GestException("Attenzione non sono stati inseriti filtri per la ricerca.", enumErrorType.UNEXPECTED, "Valida");
+                    ClsException.GestException("Attenzione non sono stati inseriti filtri per la ricerca.", enumErrorType.ERRORE, "Valida");
                     return false;
                 }
 
@@ -337,7 +337,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
 
                 if (contCategoria > 1)
                 {
-                    ClsException.GestException("Attenzione ci sono più filtri di tipo categoria per la ricerca.", enumErrorType.UNEXPECTED, "Valida");
+                    ClsException.GestException("Attenzione ci sono più filtri di tipo categoria per la ricerca.", enumErrorType.ERRORE, "Valida");
                     return false;
                 }
 
@@ -348,7 +348,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception Err)
             {
-                ClsException.GestException(Err.ToString(), enumErrorType.UNEXPECTED, "Valida");
+                ClsException.GestException(Err.ToString(), enumErrorType.ERRORE, "Valida");
                 return false;
             }
 
@@ -382,7 +382,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception Err)
             {
-                ClsException.GestException(Err.ToString(), enumErrorType.UNEXPECTED, "GetAllCollection");
+                ClsException.GestException(Err.ToString(), enumErrorType.ERRORE, "GetAllCollection");
                 return null;
             }
         }
@@ -406,7 +406,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception Err)
             {
-                ClsException.GestException(Err.ToString(), enumErrorType.UNEXPECTED, "GetByPk");
+                ClsException.GestException(Err.ToString(), enumErrorType.ERRORE, "GetByPk");
                 return null;
             } 
         }
@@ -578,7 +578,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception Err)
             {
-                ClsException.GestException(Err.ToString(), enumErrorType.UNEXPECTED, "EseguiRicercaEstesaWcf");
+                ClsException.GestException(Err.ToString(), enumErrorType.ERRORE, "EseguiRicercaEstesaWcf");
                 return new List<ClsRicercaRisultati>();
             }
         }
@@ -692,7 +692,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception Err)
             {
-                ClsException.GestException(Err.ToString(), enumErrorType.UNEXPECTED, "Ricerca");
+                ClsException.GestException(Err.ToString(), enumErrorType.ERRORE, "Ricerca");
                 return new List<ClsRicercaRisultati>();
             }
 
@@ -821,7 +821,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception Err)
             {
-                ClsException.GestException(Err.ToString(), enumErrorType.UNEXPECTED, "getFiltroCategoria");
+                ClsException.GestException(Err.ToString(), enumErrorType.ERRORE, "getFiltroCategoria");
                 // On error the bare fixed filters are returned, without the expiry filter or any
                 // metadata filter already added.
                 return filtriFissoDb;
@@ -927,7 +927,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception Err)
             {
-                ClsException.GestException(Err.ToString(), enumErrorType.UNEXPECTED, "CreateFiltroFisso");
+                ClsException.GestException(Err.ToString(), enumErrorType.ERRORE, "CreateFiltroFisso");
                 // On error the output becomes 0 while the list may already hold filters numbered
                 // from 1.
                 idProgressivo = 0;
@@ -980,7 +980,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception Err)
             {
-                ClsException.GestException(Err.ToString(), enumErrorType.UNEXPECTED, "GetListaCategorie");
+                ClsException.GestException(Err.ToString(), enumErrorType.ERRORE, "GetListaCategorie");
                 return lista;
             }
         }

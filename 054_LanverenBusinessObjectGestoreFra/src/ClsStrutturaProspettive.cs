@@ -1,7 +1,6 @@
 using System;
 using System.Collections.Generic;
 using Lanveren.Model.DB;
-using BusinessFile.Framework;
 using Lanveren.BusinessObject.Utilities.Utility;
 
 namespace Lanveren.BusinessObject.GestoreFramework
@@ -62,7 +61,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                Utilities.Utility.ClsException.GestException(ex.ToString(), Utilities.Utility.enumErrorType.CriticalError);
+                Utilities.Utility.ClsException.GestException(ex.ToString(), Utilities.Utility.enumErrorType.ERRORE);
                 return null;
             }
         }
@@ -88,7 +87,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                Utilities.Utility.ClsException.GestException(ex.ToString(), Utilities.Utility.enumErrorType.CriticalError);
+                Utilities.Utility.ClsException.GestException(ex.ToString(), Utilities.Utility.enumErrorType.ERRORE);
                 return null;
             }
         }
@@ -123,7 +122,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                Utilities.Utility.ClsException.GestException(ex.ToString(), Utilities.Utility.enumErrorType.CriticalError);
+                Utilities.Utility.ClsException.GestException(ex.ToString(), Utilities.Utility.enumErrorType.ERRORE);
                 return null;
             }
         }

@@ -129,7 +129,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                             }
                             else
                             {
-                                GestException("Non ci sono record da elaborare", enumErrorType.INFO);
+                                GestException("Non ci sono record da elaborare", enumErrorType.INFORMAZIONE);
                             }
                         }
                     }
@@ -192,7 +192,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                             }
                             else
                             {
-                                GestException("Non ci sono record da elaborare", enumErrorType.INFO);
+                                GestException("Non ci sono record da elaborare", enumErrorType.INFORMAZIONE);
                             }
                         }
                     }
@@ -832,7 +832,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                             errorDocumentale = errorDocumentale + "Errore nel recupero del documento da Business File. CodiceCategoria: " + codiceCategoria + " ChiaveRecordCategoria: " + chiaveRecordCategoria + " Err:" + dettaglioErrore.Descrizione;
                         }
                         ScriviLog(errorUnivoco);
-                        GestException(errorDocumentale, enumErrorType.ERRORE_GRAVE);
+                        GestException(errorDocumentale, enumErrorType.ERRORE);
                     }
                 }
                 // Collected errors are logged and reported but do not make the method fail; only

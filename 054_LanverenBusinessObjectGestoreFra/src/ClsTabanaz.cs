@@ -83,7 +83,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Errore, "GetByPK");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetByPK");
                 return null;
             }
         }
@@ -112,7 +112,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch
             {
-                ClsException.GestException("Non è stato possibile effettuare la connessione al db: " + idDb, enumErrorType.Errore, "GetAllCollection");
+                ClsException.GestException("Non è stato possibile effettuare la connessione al db: " + idDb, enumErrorType.ERRORE, "GetAllCollection");
                 return null;
             }
         }
@@ -137,7 +137,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Errore, "GettabanazGestitiByDB");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GettabanazGestitiByDB");
                 return null;
             }
         }
@@ -161,7 +161,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Errore, "ValorizzaRecordTabanazByDB");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "ValorizzaRecordTabanazByDB");
                 return null;
             }
         }

@@ -2,8 +2,6 @@ using Lanveren.BusinessObject.Utilities.Utility;
 using Lanveren.Model.DB;
 using System;
 using System.Collections.Generic;
-using Utility;
-using Utility.Framework;
 
 namespace Lanveren.BusinessObject.GestoreFramework
 {
@@ -95,7 +93,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Errore, "GetByPK");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetByPK");
                 return null;
             }
         }
@@ -120,7 +118,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Errore, "GetAllCollection");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetAllCollection");
                 return null;
             }
         }
@@ -142,7 +140,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Errore, "GetTabcaucGestitiByDB");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetTabcaucGestitiByDB");
                 return null;
             }
         }
@@ -163,7 +161,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Errore, "ValorizzaRecordTabcaucByDB");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "ValorizzaRecordTabcaucByDB");
                 return null;
             }
         }
@@ -206,7 +204,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Errore, "GetListTabCauc");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetListTabCauc");
                 return null;
             }
         }
@@ -237,7 +235,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Errore, "GetByDB");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetByDB");
                 return null;
             }
         }

@@ -101,7 +101,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception Ex)
             {
-                ClsException.GestException(Ex.ToString(), enumErrorType.Application_Exception, "GetTestateTabellaBaseOrderBy");
+                ClsException.GestException(Ex.ToString(), enumErrorType.ERRORE, "GetTestateTabellaBaseOrderBy");
                 return null;
             }
         }
@@ -129,12 +129,12 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 // result is reported as NoRecord.
                 if (listaTestate == null)
                 {
-                    ClsException.GestException(enumErrore.NoRecord, enumErrorType.Information, new string[] { });
+                    ClsException.GestException(enumErrore.NoRecord, enumErrorType.INFORMAZIONE, new string[] { });
                     return listaTestate;
                 }
                 if (listaTestate.Count == 0)
                 {
-                    ClsException.GestException(enumErrore.NoRecord, enumErrorType.Information, new string[] { });
+                    ClsException.GestException(enumErrore.NoRecord, enumErrorType.INFORMAZIONE, new string[] { });
                     return listaTestate;
                 }
                 List<int> listaBaseTabelleVisibili = null;
@@ -147,12 +147,12 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     listaBaseTabelleVisibili = Tabelle.GetTabelleBaseAssociateADitta(ClsFramework.CodiceDitta, bscrittura);
                     if (listaBaseTabelleVisibili == null)
                     {
-                        ClsException.GestException(enumErrore.TabellaBaseNonVisibile, enumErrorType.Information, new string[] { });
+                        ClsException.GestException(enumErrore.TabellaBaseNonVisibile, enumErrorType.INFORMAZIONE, new string[] { });
                         return new TestaTabellaBase_Collection();
                     }
                     if (listaBaseTabelleVisibili.Count == 0)
                     {
-                        ClsException.GestException(enumErrore.TabellaBaseNonVisibile, enumErrorType.Information, new string[] { });
+                        ClsException.GestException(enumErrore.TabellaBaseNonVisibile, enumErrorType.INFORMAZIONE, new string[] { });
                         return new TestaTabellaBase_Collection();
                     }
                 }
@@ -161,12 +161,12 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     listaBaseTabelleVisibili = Tabelle.GetTabelleBaseAssociateAUtente(ClsFramework.Login, ClsFramework.CodiceDitta, bscrittura);
                     if (listaBaseTabelleVisibili == null)
                     {
-                        ClsException.GestException(enumErrore.ChiaveVuota, enumErrorType.Information, new string[] { });
+                        ClsException.GestException(enumErrore.ChiaveVuota, enumErrorType.INFORMAZIONE, new string[] { });
                         return new TestaTabellaBase_Collection();
                     }
                     if (listaBaseTabelleVisibili.Count == 0)
                     {
-                        ClsException.GestException(enumErrore.ChiaveVuota, enumErrorType.Information, new string[] { });
+                        ClsException.GestException(enumErrore.ChiaveVuota, enumErrorType.INFORMAZIONE, new string[] { });
                         return new TestaTabellaBase_Collection();
                     }
                 }
@@ -187,13 +187,13 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 }
                 else
                 {
-                    ClsException.GestException(enumErrore.NessunaTabellaBaseVisibileAssociataAlGruppo, enumErrorType.Information, new string[] { });
+                    ClsException.GestException(enumErrore.NessunaTabellaBaseVisibileAssociataAlGruppo, enumErrorType.INFORMAZIONE, new string[] { });
                     return listaTestate;
                 }
             }
             catch (Exception Ex)
             {
-                ClsException.GestException(Ex.ToString(), enumErrorType.Application_Exception, "GetTestateTabellaBaseVisibilityOrderBy");
+                ClsException.GestException(Ex.ToString(), enumErrorType.ERRORE, "GetTestateTabellaBaseVisibilityOrderBy");
                 return null;
             }
         }
@@ -234,7 +234,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception Ex)
             {
-                ClsException.GestException(Ex.ToString(), enumErrorType.Application_Exception, "GetFiltroCodiceDittaImportato");
+                ClsException.GestException(Ex.ToString(), enumErrorType.ERRORE, "GetFiltroCodiceDittaImportato");
                 return null;
             }
         }
@@ -249,7 +249,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Application_Exception, "GetNumCampiTabellaVisibili_Not_Autoincrement");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetNumCampiTabellaVisibili_Not_Autoincrement");
                 return -1;
             }
         }
@@ -278,7 +278,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception Ex)
             {
-                ClsException.GestException(Ex.ToString(), enumErrorType.Application_Exception, "ValorizzaFiltriByRecord");
+                ClsException.GestException(Ex.ToString(), enumErrorType.ERRORE, "ValorizzaFiltriByRecord");
                 return null;
             }
 
@@ -308,7 +308,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 if (iCodiceTabella == null || iCodiceTabella == 0)
                 {
 
-                    ClsException.GestException("Codice tabella nullo. Selezionare una tabella di base esistente.", enumErrorType.Information, "ValorizzaClasseTabellaByCodice");
+                    ClsException.GestException("Codice tabella nullo. Selezionare una tabella di base esistente.", enumErrorType.INFORMAZIONE, "ValorizzaClasseTabellaByCodice");
                     return false;
                 }
 
@@ -325,7 +325,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception Ex)
             {
-                ClsException.GestException(Ex.ToString(), enumErrorType.Application_Exception, "ValorizzaClasseTabellaByCodice");
+                ClsException.GestException(Ex.ToString(), enumErrorType.ERRORE, "ValorizzaClasseTabellaByCodice");
                 return false;
             }
         }
@@ -398,13 +398,13 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 else
                 {
 
-                    ClsException.GestException("Ordinamento errato.", enumErrorType.Application_Exception, "Sposta");
+                    ClsException.GestException("Ordinamento errato.", enumErrorType.ERRORE, "Sposta");
                     return false;
                 }
             }
             catch (Exception Ex)
             {
-                ClsException.GestException(Ex.ToString(), enumErrorType.Application_Exception, "Sposta");
+                ClsException.GestException(Ex.ToString(), enumErrorType.ERRORE, "Sposta");
                 return false;
             }
 
@@ -465,7 +465,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 else
                 {
 
-                    ClsException.GestException("Ordinamento errato.", enumErrorType.Application_Exception, "Sposta");
+                    ClsException.GestException("Ordinamento errato.", enumErrorType.ERRORE, "Sposta");
                     return false;
                 }
                 // This is reached when the destination is 0, meaning there are no rows to move.
@@ -474,7 +474,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception Ex)
             {
-                ClsException.GestException(Ex.ToString(), enumErrorType.Application_Exception, "Sposta");
+                ClsException.GestException(Ex.ToString(), enumErrorType.ERRORE, "Sposta");
                 return false;
             }
 
@@ -635,7 +635,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             catch (Exception Ex)
             {
 
-                ClsException.GestException(Ex.ToString(), enumErrorType.Application_Exception, "OrdinaCorpoByPosizione");
+                ClsException.GestException(Ex.ToString(), enumErrorType.ERRORE, "OrdinaCorpoByPosizione");
                 return false;
             }
         }
@@ -664,7 +664,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             catch (Exception Ex)
             {
 
-                ClsException.GestException(Ex.ToString(), enumErrorType.Application_Exception, "GetMinPosizione");
+                ClsException.GestException(Ex.ToString(), enumErrorType.ERRORE, "GetMinPosizione");
                 return null;
             }
 
@@ -698,7 +698,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception Ex)
             {
-                ClsException.GestException(Ex.ToString(), enumErrorType.Application_Exception, "GetMinPosizioneMaggioreDiCorrente");
+                ClsException.GestException(Ex.ToString(), enumErrorType.ERRORE, "GetMinPosizioneMaggioreDiCorrente");
                 return 1;
             }
 
@@ -730,7 +730,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception Ex)
             {
-                ClsException.GestException(Ex.ToString(), enumErrorType.Application_Exception, "GetMaxPosizioneMinoreDiCorrente");
+                ClsException.GestException(Ex.ToString(), enumErrorType.ERRORE, "GetMaxPosizioneMinoreDiCorrente");
                 return 1;
             }
 
@@ -763,7 +763,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             catch (Exception Ex)
             {
 
-                ClsException.GestException(Ex.ToString(), enumErrorType.Application_Exception, "IsNomeCampoTabellaUnivoco");
+                ClsException.GestException(Ex.ToString(), enumErrorType.ERRORE, "IsNomeCampoTabellaUnivoco");
                 return false;
             }
 
@@ -794,7 +794,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             catch (Exception Ex)
             {
 
-                ClsException.GestException(Ex.ToString(), enumErrorType.Application_Exception, "IsChiavePrimariaUnivoca");
+                ClsException.GestException(Ex.ToString(), enumErrorType.ERRORE, "IsChiavePrimariaUnivoca");
                 return false;
             }
         }
@@ -816,7 +816,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             catch (Exception Ex)
             {
 
-                ClsException.GestException(Ex.ToString(), enumErrorType.Application_Exception, "IsNomeTabellaBaseDuplicato");
+                ClsException.GestException(Ex.ToString(), enumErrorType.ERRORE, "IsNomeTabellaBaseDuplicato");
                 return false;
             }
         }
@@ -963,7 +963,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 lstCampiTabella = null;
                 lstDirittiDitta = null;
                 lstDirittiGruppi = null;
-                ClsException.GestException(Ex.ToString(), enumErrorType.Application_Exception, "ValorizzaDB_ByClsTabellaBase");
+                ClsException.GestException(Ex.ToString(), enumErrorType.ERRORE, "ValorizzaDB_ByClsTabellaBase");
                 return false;
             }
         }
@@ -979,7 +979,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     // header.
                     if (EsisteTabellaBase(_testaTabellaBase.Descrizione))
                     {
-                        ClsException.GestException("La tabella " + TestataTB.Descrizione + "esiste già nel db.", enumErrorType.Application_Exception, "GetTestataDB");
+                        ClsException.GestException("La tabella " + TestataTB.Descrizione + "esiste già nel db.", enumErrorType.ERRORE, "GetTestataDB");
                         return null;
                     }
                     return new Model.DB.Tabelle
@@ -1016,7 +1016,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception Ex)
             {
-                ClsException.GestException(Ex.ToString(), enumErrorType.Application_Exception, "GetTestataDB");
+                ClsException.GestException(Ex.ToString(), enumErrorType.ERRORE, "GetTestataDB");
                 return null;
             }
 
@@ -1040,7 +1040,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception Ex)
             {
-                ClsException.GestException(Ex.ToString(), enumErrorType.Application_Exception, "EsisteTabellaBase");
+                ClsException.GestException(Ex.ToString(), enumErrorType.ERRORE, "EsisteTabellaBase");
                 return false;
             }
         }
@@ -1053,7 +1053,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception Ex)
             {
-                ClsException.GestException(Ex.ToString(), enumErrorType.Application_Exception, "IsTabellaEsistente");
+                ClsException.GestException(Ex.ToString(), enumErrorType.ERRORE, "IsTabellaEsistente");
                 return false;
             }
         }
@@ -1082,7 +1082,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception Ex)
             {
-                ClsException.GestException(Ex.ToString(), enumErrorType.Application_Exception, "GetListaCampiTabellaByTabellaBase");
+                ClsException.GestException(Ex.ToString(), enumErrorType.ERRORE, "GetListaCampiTabellaByTabellaBase");
                 return null;
             }
         }
@@ -1156,11 +1156,11 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 {
                     if (!sErrore.Equals(string.Empty))
                     {
-                        ClsException.GestException(sErrore, enumErrorType.Application_Exception, "CreaTabellaBase");
+                        ClsException.GestException(sErrore, enumErrorType.ERRORE, "CreaTabellaBase");
                     }
                     else
                     {
-                        ClsException.GestException("Errore in creazione tabella base.", enumErrorType.Application_Exception, "CreaTabellaBase");
+                        ClsException.GestException("Errore in creazione tabella base.", enumErrorType.ERRORE, "CreaTabellaBase");
                     }
                 }
             }
@@ -1187,7 +1187,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     // numeroRecordInteressati is then 0 and false is returned.
                     if (CorpoCategoria.GetCountByCodiceTabellaBase(TestataTB.Codice) > 0)
                     {
-                        ClsException.GestException("Impossibile cancellare la Tabella. Essa ha dei campi che sono referenziati in alcune Categorie", enumErrorType.Warning, "ValidaEliminazione");
+                        ClsException.GestException("Impossibile cancellare la Tabella. Essa ha dei campi che sono referenziati in alcune Categorie", enumErrorType.ATTENZIONE, "ValidaEliminazione");
                         numeroRecordInteressati = 0;
                         return false;
                     }
@@ -1217,7 +1217,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception Ex)
             {
-                ClsException.GestException(Ex.ToString(), enumErrorType.Application_Exception, "ValidaEliminazione");
+                ClsException.GestException(Ex.ToString(), enumErrorType.ERRORE, "ValidaEliminazione");
                 numeroRecordInteressati = 0;
                 return false;
             }
@@ -1248,7 +1248,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     {
                         if (!sErrore.Equals(string.Empty))
                         {
-                            ClsException.GestException(sErrore, enumErrorType.Application_Exception, "EliminaTabellaBase");
+                            ClsException.GestException(sErrore, enumErrorType.ERRORE, "EliminaTabellaBase");
                         }
                         esito = false;
                     }
@@ -1258,7 +1258,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception Ex)
             {
-                ClsException.GestException(Ex.ToString(), enumErrorType.Application_Exception, "EliminaTabellaBase");
+                ClsException.GestException(Ex.ToString(), enumErrorType.ERRORE, "EliminaTabellaBase");
                 return false;
             }
         }
@@ -1287,11 +1287,11 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 {
                     if (!sErrore.Equals(string.Empty))
                     {
-                        ClsException.GestException(sErrore, enumErrorType.Application_Exception, "ModificaTabellaBase");
+                        ClsException.GestException(sErrore, enumErrorType.ERRORE, "ModificaTabellaBase");
                     }
                     else
                     {
-                        ClsException.GestException("Errore in creazione tabella base.", enumErrorType.Application_Exception, "ModificaTabellaBase");
+                        ClsException.GestException("Errore in creazione tabella base.", enumErrorType.ERRORE, "ModificaTabellaBase");
                     }
                     // A failed modify returns false here after the message is logged.
                     return false;
@@ -1317,7 +1317,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception Ex)
             {
-                ClsException.GestException(Ex.ToString(), enumErrorType.Application_Exception, "InsertTabDinamicaTabellaBase");
+                ClsException.GestException(Ex.ToString(), enumErrorType.ERRORE, "InsertTabDinamicaTabellaBase");
                 return -1;
             }
         }
@@ -1360,7 +1360,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception Ex)
             {
-                ClsException.GestException(Ex.ToString(), enumErrorType.Application_Exception, "UpdateTabDinamicaTabellaBase");
+                ClsException.GestException(Ex.ToString(), enumErrorType.ERRORE, "UpdateTabDinamicaTabellaBase");
                 return -1;
             }
         }
@@ -1375,7 +1375,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception Ex)
             {
-                ClsException.GestException(Ex.ToString(), enumErrorType.Application_Exception, "DeleteTabDinamicaTabelleBase");
+                ClsException.GestException(Ex.ToString(), enumErrorType.ERRORE, "DeleteTabDinamicaTabelleBase");
                 return -1;
             }
         }
@@ -1389,7 +1389,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 // returned.
                 if (TestataTB.Codice == null || TestataTB.Codice == 0)
                 {
-                    ClsException.GestException(enumErrore._EmptyValue, enumErrorType.Information, new string[] { });
+                    ClsException.GestException(enumErrore._EmptyValue, enumErrorType.INFORMAZIONE, new string[] { });
                     return null;
                 }
                 DataTable dTable = new DataTable();
@@ -1414,13 +1414,13 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 }
                 else
                 {
-                    ClsException.GestException("Errore: " + strErrore, enumErrorType.Application_Exception, "GetTabellaBaseAssociazione");
+                    ClsException.GestException("Errore: " + strErrore, enumErrorType.ERRORE, "GetTabellaBaseAssociazione");
                     return null;
                 }
             }
             catch (Exception Ex)
             {
-                ClsException.GestException(Ex.ToString(), enumErrorType.Application_Exception, "GetTabellaBaseAssociazione");
+                ClsException.GestException(Ex.ToString(), enumErrorType.ERRORE, "GetTabellaBaseAssociazione");
                 return null;
             }
 
@@ -1439,7 +1439,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             {
                 if (TestataTB.Codice == null || TestataTB.Codice == 0)
                 {
-                    ClsException.GestException("Codice Tabella nullo. Selezionare una tabella di base.", enumErrorType.Application_Exception, "GetTabellaBase");
+                    ClsException.GestException("Codice Tabella nullo. Selezionare una tabella di base.", enumErrorType.ERRORE, "GetTabellaBase");
                     return null;
                 }
                 DataTable dTable = new DataTable();
@@ -1458,14 +1458,14 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 }
                 else
                 {
-                    ClsException.GestException("Errore: " + strErrore, enumErrorType.Application_Exception, "GetTabellaBase");
+                    ClsException.GestException("Errore: " + strErrore, enumErrorType.ERRORE, "GetTabellaBase");
                     return null;
                 }
             }
             catch (Exception Ex)
             {
 
-                ClsException.GestException(Ex.ToString(), enumErrorType.Application_Exception, "GetTabellaBase");
+                ClsException.GestException(Ex.ToString(), enumErrorType.ERRORE, "GetTabellaBase");
                 return null;
             }
         }
@@ -1476,7 +1476,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             {
                 if (TestataTB.Codice == null || TestataTB.Codice == 0)
                 {
-                    ClsException.GestException(enumErrore._EmptyValue, enumErrorType.Information, new string[] { });
+                    ClsException.GestException(enumErrore._EmptyValue, enumErrorType.INFORMAZIONE, new string[] { });
                     return null;
                 }
                 DataTable dTable = new DataTable();
@@ -1488,14 +1488,14 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 }
                 else
                 {
-                    ClsException.GestException(strErrore, enumErrorType.Application_Exception, "GetTabellaBase");
+                    ClsException.GestException(strErrore, enumErrorType.ERRORE, "GetTabellaBase");
                     return null;
                 }
             }
             catch (Exception Ex)
             {
 
-                ClsException.GestException(Ex.ToString(), enumErrorType.Application_Exception, "GetTabellaBase");
+                ClsException.GestException(Ex.ToString(), enumErrorType.ERRORE, "GetTabellaBase");
                 return null;
             }
         }
@@ -1506,7 +1506,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             {
                 if (TestataTB.Codice == null || TestataTB.Codice == 0)
                 {
-                    ClsException.GestException(enumErrore._EmptyValue, enumErrorType.Information, new string[] { });
+                    ClsException.GestException(enumErrore._EmptyValue, enumErrorType.INFORMAZIONE, new string[] { });
                     return null;
                 }
                 DataTable dTable = new DataTable();
@@ -1519,14 +1519,14 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 }
                 else
                 {
-                    ClsException.GestException("Errore: " + strErrore, enumErrorType.Application_Exception, "GetTabellaBase");
+                    ClsException.GestException("Errore: " + strErrore, enumErrorType.ERRORE, "GetTabellaBase");
                     return null;
                 }
             }
             catch (Exception Ex)
             {
 
-                ClsException.GestException(Ex.ToString(), enumErrorType.Application_Exception, "GetTabellaBase");
+                ClsException.GestException(Ex.ToString(), enumErrorType.ERRORE, "GetTabellaBase");
                 return null;
             }
         }
@@ -1542,13 +1542,13 @@ namespace Lanveren.BusinessObject.GestoreFramework
             if (_corpoTabellaBase == null)
             {
 
-                ClsException.GestException("Il corpo tabella base non può essere nullo.", enumErrorType.Application_Exception, "ValidaListaCorpoTabellaBase");
+                ClsException.GestException("Il corpo tabella base non può essere nullo.", enumErrorType.ERRORE, "ValidaListaCorpoTabellaBase");
                 return false;
             }
             // An empty field list is rejected before any per-field check runs.
             if (_corpoTabellaBase.Count() < 1)
             {
-                ClsException.GestException("Nel corpo tabella base deve esistere almeno un record.", enumErrorType.Application_Exception, "ValidaListaCorpoTabellaBase");
+                ClsException.GestException("Nel corpo tabella base deve esistere almeno un record.", enumErrorType.ERRORE, "ValidaListaCorpoTabellaBase");
                 return false;
             }
 
@@ -1564,12 +1564,12 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 if (!IsNomeCampoTabellaUnivoco(record.Nome))
                 {
 
-                    ClsException.GestException("Il nome campo :" + record.Nome + ", non è univoco all'interno della lista dei campi.", enumErrorType.Application_Exception, "ValidaListaCorpoTabellaBase");
+                    ClsException.GestException("Il nome campo :" + record.Nome + ", non è univoco all'interno della lista dei campi.", enumErrorType.ERRORE, "ValidaListaCorpoTabellaBase");
                     return false;
                 }
                  if (!record.ValidaNomeCampo())
                 {
-                    ClsException.GestException("Il nome campo :" + record.Nome + ", contiene caratteri non ammessi.", enumErrorType.Application_Exception, "ValidaListaCorpoTabellaBase");
+                    ClsException.GestException("Il nome campo :" + record.Nome + ", contiene caratteri non ammessi.", enumErrorType.ERRORE, "ValidaListaCorpoTabellaBase");
                     return false;
                 }
                 // The reserved names are blocked only on insert, with a case-insensitive match. On
@@ -1579,13 +1579,13 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     if (record.Nome.ToLower().Equals("CodiceDitta".ToLower()))
                     {
 
-                        ClsException.GestException("Nessun Campo può avere come nome CodiceDitta", enumErrorType.Application_Exception, "ValidaListaCorpoTabellaBase");
+                        ClsException.GestException("Nessun Campo può avere come nome CodiceDitta", enumErrorType.ERRORE, "ValidaListaCorpoTabellaBase");
                         return false;
                     }
                     if (record.Nome.ToLower().Equals("Importato".ToLower()))
                     {
 
-                        ClsException.GestException("Nessun Campo può avere come nome Importato", enumErrorType.Application_Exception, "ValidaListaCorpoTabellaBase");
+                        ClsException.GestException("Nessun Campo può avere come nome Importato", enumErrorType.ERRORE, "ValidaListaCorpoTabellaBase");
                         return false;
                     }
                 }
@@ -1595,7 +1595,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 {
                     if (!IsChiavePrimariaUnivoca())
                     {
-                        ClsException.GestException("La chiave primaria deve essere univoca.", enumErrorType.Application_Exception, "ValidaListaCorpoTabellaBase");
+                        ClsException.GestException("La chiave primaria deve essere univoca.", enumErrorType.ERRORE, "ValidaListaCorpoTabellaBase");
                         return false;
                     }
                 }
@@ -1617,13 +1617,13 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     if (!record.Tipo.Equals("N"))
                     {
 
-                        ClsException.GestException("Un campo autoincrement deve essere di tipo intero.", enumErrorType.Application_Exception, "ValidaListaCorpoTabellaBase");
+                        ClsException.GestException("Un campo autoincrement deve essere di tipo intero.", enumErrorType.ERRORE, "ValidaListaCorpoTabellaBase");
                         return false;
                     }
                     if (record.ChiavePrimaria.Equals("N"))
                     {
 
-                        ClsException.GestException("Un campo Autoincrementante deve essere chiave priamria.", enumErrorType.Application_Exception, "ValidaListaCorpoTabellaBase");
+                        ClsException.GestException("Un campo Autoincrementante deve essere chiave priamria.", enumErrorType.ERRORE, "ValidaListaCorpoTabellaBase");
                         return false;
                     }
                 }
@@ -1631,7 +1631,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             // At least one field must be marked as a primary key.
             if (contatoreChiavi == 0)
             {
-                ClsException.GestException("Selezionare una chiave primaria.", enumErrorType.Application_Exception, "ValidaListaCorpoTabellaBase");
+                ClsException.GestException("Selezionare una chiave primaria.", enumErrorType.ERRORE, "ValidaListaCorpoTabellaBase");
                 return false;
             }
 
@@ -1642,7 +1642,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 {
                     if (EsiteCampoSistema("codiceditta"))
                     {
-                        ClsException.GestException("Selezionare una chiave primaria.", enumErrorType.Application_Exception, "ValidaListaCorpoTabellaBase");
+                        ClsException.GestException("Selezionare una chiave primaria.", enumErrorType.ERRORE, "ValidaListaCorpoTabellaBase");
                         return false;
                     }
                 }
@@ -1652,12 +1652,12 @@ namespace Lanveren.BusinessObject.GestoreFramework
             if (contatoreChiavi > 2)
             {
                 //ti ho aggiunto 1 per il campo di sistema
-                ClsException.GestException("Può esistere una sola chiave primaria.", enumErrorType.Application_Exception, "ValidaListaCorpoTabellaBase");
+                ClsException.GestException("Può esistere una sola chiave primaria.", enumErrorType.ERRORE, "ValidaListaCorpoTabellaBase");
                 return false;
             }
             if (contatoreAutoinc > 1)
             {
-                ClsException.GestException("Può essere definito un solo campo Autoincrement associato alla chiave primaria e di tipo Numerico.", enumErrorType.Application_Exception, "ValidaListaCorpoTabellaBase");
+                ClsException.GestException("Può essere definito un solo campo Autoincrement associato alla chiave primaria e di tipo Numerico.", enumErrorType.ERRORE, "ValidaListaCorpoTabellaBase");
                 return false;
             }
             return true;
@@ -1684,7 +1684,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception Ex)
             {
-                ClsException.GestException(Ex.ToString(), enumErrorType.Application_Exception, "ValidaOrdinamentoLista");
+                ClsException.GestException(Ex.ToString(), enumErrorType.ERRORE, "ValidaOrdinamentoLista");
                 return false;
             }
         }
@@ -1708,7 +1708,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             catch (Exception Ex)
             {
 
-                ClsException.GestException(Ex.ToString(), enumErrorType.Application_Exception, "ValidaDati");
+                ClsException.GestException(Ex.ToString(), enumErrorType.ERRORE, "ValidaDati");
                 return false;
             }
         }
@@ -1718,7 +1718,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             if (_testaTabellaBase == null)
             {
 
-                ClsException.GestException("La testata non può essere nulla.", enumErrorType.Application_Exception, "ValidaTestaTabellaBase");
+                ClsException.GestException("La testata non può essere nulla.", enumErrorType.ERRORE, "ValidaTestaTabellaBase");
                 return false;
             }
             // The description is the table name and is mandatory. A string of spaces passes this
@@ -1726,25 +1726,25 @@ namespace Lanveren.BusinessObject.GestoreFramework
             if (_testaTabellaBase.Descrizione == null || _testaTabellaBase.Descrizione.Equals(string.Empty))
             {
 
-                ClsException.GestException("Il nome della tabella è un dato obbligatorio.", enumErrorType.Application_Exception, "ValidaTestaTabellaBase");
+                ClsException.GestException("Il nome della tabella è un dato obbligatorio.", enumErrorType.ERRORE, "ValidaTestaTabellaBase");
                 return false;
             }
             if (_testaTabellaBase.CaricamentoAutomaticoDatiInCategorie == null || _testaTabellaBase.CaricamentoAutomaticoDatiInCategorie.Equals(string.Empty))
             {
 
-                ClsException.GestException("Il CaricamentoAutomaticoDatiInCategorie è un dato obbligatorio.", enumErrorType.Application_Exception, "ValidaTestaTabellaBase");
+                ClsException.GestException("Il CaricamentoAutomaticoDatiInCategorie è un dato obbligatorio.", enumErrorType.ERRORE, "ValidaTestaTabellaBase");
                 return false;
             }
             if (_testaTabellaBase.Schedulazione == null || _testaTabellaBase.Schedulazione.Equals(string.Empty))
             {
 
-                ClsException.GestException("Il Schedulazione è un dato obbligatorio.", enumErrorType.Application_Exception, "ValidaTestaTabellaBase");
+                ClsException.GestException("Il Schedulazione è un dato obbligatorio.", enumErrorType.ERRORE, "ValidaTestaTabellaBase");
                 return false;
             }
             if (_testaTabellaBase.Generale == null || _testaTabellaBase.Generale.Equals(string.Empty))
             {
 
-                ClsException.GestException("Il Generale è un dato obbligatorio.", enumErrorType.Application_Exception, "ValidaTestaTabellaBase");
+                ClsException.GestException("Il Generale è un dato obbligatorio.", enumErrorType.ERRORE, "ValidaTestaTabellaBase");
                 return false;
             }
 
@@ -1754,7 +1754,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             if (!_testaTabellaBase.CaricamentoAutomaticoDatiInCategorie.Equals("S") && !_testaTabellaBase.CaricamentoAutomaticoDatiInCategorie.Equals("N"))
             {
 
-                ClsException.GestException("Il campo Caricamento Automatico in categorie ammette i valori S/N", enumErrorType.Application_Exception, "ValidaTestaTabellaBase");
+                ClsException.GestException("Il campo Caricamento Automatico in categorie ammette i valori S/N", enumErrorType.ERRORE, "ValidaTestaTabellaBase");
                 return false;
             }
 
@@ -1762,13 +1762,13 @@ namespace Lanveren.BusinessObject.GestoreFramework
             if (!_testaTabellaBase.Generale.Equals("S") && !_testaTabellaBase.Generale.Equals("N"))
             {
 
-                ClsException.GestException("Il campo Generale ammette i valori S/N", enumErrorType.Application_Exception, "ValidaTestaTabellaBase");
+                ClsException.GestException("Il campo Generale ammette i valori S/N", enumErrorType.ERRORE, "ValidaTestaTabellaBase");
                 return false;
             }
             if (!_testaTabellaBase.Schedulazione.Equals("S") && !_testaTabellaBase.Schedulazione.Equals("N"))
             {
 
-                ClsException.GestException("Il campo Schedulazione ammette i valori S/N", enumErrorType.Application_Exception, "ValidaTestaTabellaBase");
+                ClsException.GestException("Il campo Schedulazione ammette i valori S/N", enumErrorType.ERRORE, "ValidaTestaTabellaBase");
                 return false;
             }
             if (operazione == ClsStrutture.enumOperazione.Inserimento)
@@ -1777,7 +1777,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 // existing name.
                 if (IsNomeTabellaBaseDuplicato(_testaTabellaBase.Descrizione))
                 {
-                    ClsException.GestException("Nome tabella base duplicato.", enumErrorType.Application_Exception, "ValidaTestaTabellaBase");
+                    ClsException.GestException("Nome tabella base duplicato.", enumErrorType.ERRORE, "ValidaTestaTabellaBase");
                     return false;
                 }
             }
@@ -1785,13 +1785,13 @@ namespace Lanveren.BusinessObject.GestoreFramework
             if (_testaTabellaBase.Descrizione.Contains("."))
             {
 
-                ClsException.GestException("Il nome Tabella non può contenere il carattere . (punto)", enumErrorType.Application_Exception, "ValidaTestaTabellaBase");
+                ClsException.GestException("Il nome Tabella non può contenere il carattere . (punto)", enumErrorType.ERRORE, "ValidaTestaTabellaBase");
                 return false;
             }
             if (_testaTabellaBase.Descrizione.Contains(":"))
             {
 
-                ClsException.GestException("Il nome Tabella non può contenere il carattere : (due punti )", enumErrorType.Application_Exception, "ValidaTestaTabellaBase");
+                ClsException.GestException("Il nome Tabella non può contenere il carattere : (due punti )", enumErrorType.ERRORE, "ValidaTestaTabellaBase");
                 return false;
             }
             return true;
@@ -1824,7 +1824,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                         // them and reject any non-empty value.
                         if (colonnaCorrente.ValorePerAlimenta.ToString().Length > GetLunghezza(colonnaCorrente, codiceTabellaBase))
                         {
-                            ClsException.GestException(colonnaCorrente.Nome + "- La lunghezza massima consentita è errata.", enumErrorType.Application_Exception, "ValidaInserimentoRigaTabellaBase");
+                            ClsException.GestException(colonnaCorrente.Nome + "- La lunghezza massima consentita è errata.", enumErrorType.ERRORE, "ValidaInserimentoRigaTabellaBase");
                             return false;
                         }
 
@@ -1840,7 +1840,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception Ex)
             {
-                ClsException.GestException(Ex.ToString(), enumErrorType.Application_Exception, "ValidaInserimentoRigaTabellaBase");
+                ClsException.GestException(Ex.ToString(), enumErrorType.ERRORE, "ValidaInserimentoRigaTabellaBase");
                 return false;
             }
         }
@@ -1861,7 +1861,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     {
                         if (colonnaCorrente.ValorePerAlimenta.ToString().Length > GetLunghezza(colonnaCorrente, codiceTabellaBase))
                         {
-                            ClsException.GestException(colonnaCorrente.Nome + "- La lunghezza massima consentita è errata.", enumErrorType.Application_Exception, "ValidaModificaRigaTabellaBase");
+                            ClsException.GestException(colonnaCorrente.Nome + "- La lunghezza massima consentita è errata.", enumErrorType.ERRORE, "ValidaModificaRigaTabellaBase");
                             return false;
                         }
                     }
@@ -1883,7 +1883,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception Ex)
             {
-                ClsException.GestException(Ex.ToString(), enumErrorType.Application_Exception, "ValidaModificaRigaTabellaBase");
+                ClsException.GestException(Ex.ToString(), enumErrorType.ERRORE, "ValidaModificaRigaTabellaBase");
                 return false;
             }
         }
@@ -1906,7 +1906,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             catch (Exception Ex)
             {
 
-                ClsException.GestException(Ex.ToString(), enumErrorType.Application_Exception, "ValidaAutoIncrement");
+                ClsException.GestException(Ex.ToString(), enumErrorType.ERRORE, "ValidaAutoIncrement");
                 return false;
             }
         }
@@ -1930,7 +1930,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             catch (Exception ex)
             {
 
-                ClsException.GestException(ex.ToString(), enumErrorType.Application_Exception, "GetLunghezza");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetLunghezza");
                 return -1;
             }
         }
@@ -1970,7 +1970,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                                 else
                                     if (operazione.Equals("I"))
                                     {
-                                        ClsException.GestException(colonnaCorrente.Nome + " - Il dato inserito deve essere univoco.", enumErrorType.Application_Exception, "ValidaUnivoco");
+                                        ClsException.GestException(colonnaCorrente.Nome + " - Il dato inserito deve essere univoco.", enumErrorType.ERRORE, "ValidaUnivoco");
                                         return false;
                                     }
                             }
@@ -1982,7 +1982,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             catch (Exception Ex)
             {
 
-                ClsException.GestException(Ex.ToString(), enumErrorType.Application_Exception, "ValidaUnivoco");
+                ClsException.GestException(Ex.ToString(), enumErrorType.ERRORE, "ValidaUnivoco");
                 return false;
             }
 
@@ -1999,7 +1999,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     if (colonnaCorrente.ValorePerAlimenta == null || colonnaCorrente.ValorePerAlimenta.ToString().Equals(string.Empty))
                     {
 
-                        ClsException.GestException(colonnaCorrente.Nome + " - E' obbligatorio inserire un valore.", enumErrorType.Application_Exception, "ValidaObbligatorio");
+                        ClsException.GestException(colonnaCorrente.Nome + " - E' obbligatorio inserire un valore.", enumErrorType.ERRORE, "ValidaObbligatorio");
                         return false;
                     }
                 }
@@ -2019,7 +2019,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     {
                         if (!Utility.Tipo.ValidaDefaultTipo(colonnaCorrente.Tipo, colonnaCorrente.ValorePerAlimenta.ToString()))
                         {
-                            ClsException.GestException(colonnaCorrente.Nome + " - Tipo non valido. - " + Utility.Tipo.GetTipoGenericByLettera(colonnaCorrente.Tipo).Descrizione, enumErrorType.Application_Exception, "ValidaTipo");
+                            ClsException.GestException(colonnaCorrente.Nome + " - Tipo non valido. - " + Utility.Tipo.GetTipoGenericByLettera(colonnaCorrente.Tipo).Descrizione, enumErrorType.ERRORE, "ValidaTipo");
                             return false;
                         }
                         return true;
@@ -2030,7 +2030,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             catch (Exception Ex)
             {
 
-                ClsException.GestException(Ex.ToString(), enumErrorType.Application_Exception, "ValidaTipo");
+                ClsException.GestException(Ex.ToString(), enumErrorType.ERRORE, "ValidaTipo");
                 return false;
             }
         }
@@ -2043,7 +2043,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 if (strValore.Length > iLunghezza.Value)
                 {
 
-                    ClsException.GestException(enumErrore.ValoreDiLunghezzaErrata, enumErrorType.Application_Exception, new string[] { });
+                    ClsException.GestException(enumErrore.ValoreDiLunghezzaErrata, enumErrorType.ERRORE, new string[] { });
                     return false;
                 }
                 return true;
@@ -2051,7 +2051,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             catch (Exception Ex)
             {
 
-                ClsException.GestException(Ex.ToString(), enumErrorType.Application_Exception, "IsLunghezzaCorretta");
+                ClsException.GestException(Ex.ToString(), enumErrorType.ERRORE, "IsLunghezzaCorretta");
                 return false;
             }
         }
@@ -2121,7 +2121,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             catch (Exception Ex)
             {
 
-                ClsException.GestException(Ex.ToString(), enumErrorType.Application_Exception, "GetByCodTabellaCodCampo");
+                ClsException.GestException(Ex.ToString(), enumErrorType.ERRORE, "GetByCodTabellaCodCampo");
                 return null;
             }
 
@@ -2135,7 +2135,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             catch (Exception Ex)
             {
 
-                ClsException.GestException(Ex.ToString(), enumErrorType.Application_Exception, "GetByCodTabellaNomeCampo");
+                ClsException.GestException(Ex.ToString(), enumErrorType.ERRORE, "GetByCodTabellaNomeCampo");
                 return null;
             }
 
@@ -2180,7 +2180,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             catch (Exception Ex)
             {
 
-                ClsException.GestException(Ex.ToString(), enumErrorType.Application_Exception, "GetCampiTabelleGestitiByDB");
+                ClsException.GestException(Ex.ToString(), enumErrorType.ERRORE, "GetCampiTabelleGestitiByDB");
                 return null;
             }
 
@@ -2206,7 +2206,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             catch (Exception Ex)
             {
 
-                ClsException.GestException(Ex.ToString(), enumErrorType.Application_Exception, "GetCollectionMetadato");
+                ClsException.GestException(Ex.ToString(), enumErrorType.ERRORE, "GetCollectionMetadato");
                 return null;
             }
         }
@@ -2229,7 +2229,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             catch (Exception Ex)
             {
 
-                ClsException.GestException(Ex.ToString(), enumErrorType.Application_Exception, "GetCollection_NotAutoinc");
+                ClsException.GestException(Ex.ToString(), enumErrorType.ERRORE, "GetCollection_NotAutoinc");
                 return null;
             }
         }
@@ -2253,7 +2253,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             catch (Exception Ex)
             {
 
-                ClsException.GestException(Ex.ToString(), enumErrorType.Application_Exception, "GetCampo_Autoinc");
+                ClsException.GestException(Ex.ToString(), enumErrorType.ERRORE, "GetCampo_Autoinc");
                 return null;
             }
         }
@@ -2285,7 +2285,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             catch (Exception Ex)
             {
 
-                ClsException.GestException(Ex.ToString(), enumErrorType.Application_Exception, "GetAllNoSistemaByCodice");
+                ClsException.GestException(Ex.ToString(), enumErrorType.ERRORE, "GetAllNoSistemaByCodice");
                 return null;
             }
         }
@@ -2317,7 +2317,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             catch (Exception Ex)
             {
 
-                ClsException.GestException(Ex.ToString(), enumErrorType.Application_Exception, "GetVisibiliByCodice_NotAutoinc");
+                ClsException.GestException(Ex.ToString(), enumErrorType.ERRORE, "GetVisibiliByCodice_NotAutoinc");
                 return null;
             }
         }
@@ -2344,7 +2344,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             catch (Exception Ex)
             {
 
-                ClsException.GestException(Ex.ToString(), enumErrorType.Application_Exception, "GetVisibiliByCodice");
+                ClsException.GestException(Ex.ToString(), enumErrorType.ERRORE, "GetVisibiliByCodice");
                 return null;
             }
         }
@@ -2372,7 +2372,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             catch (Exception Ex)
             {
 
-                ClsException.GestException(Ex.ToString(), enumErrorType.Application_Exception, "GetNotVisibiliByCodice");
+                ClsException.GestException(Ex.ToString(), enumErrorType.ERRORE, "GetNotVisibiliByCodice");
                 return null;
             }
         }
@@ -2402,7 +2402,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             catch (Exception Ex)
             {
 
-                ClsException.GestException(Ex.ToString(), enumErrorType.Application_Exception, "GetListaCampiTabellaByCodice");
+                ClsException.GestException(Ex.ToString(), enumErrorType.ERRORE, "GetListaCampiTabellaByCodice");
                 return null;
             }
         }
@@ -2432,7 +2432,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             catch (Exception Ex)
             {
 
-                ClsException.GestException(Ex.ToString(), enumErrorType.Application_Exception, "GetListaCampiVisibiliTabellaByCodice");
+                ClsException.GestException(Ex.ToString(), enumErrorType.ERRORE, "GetListaCampiVisibiliTabellaByCodice");
                 return null;
             }
         }

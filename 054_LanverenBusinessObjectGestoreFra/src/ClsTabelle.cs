@@ -91,7 +91,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Err, "GetTabelleGestitiByDB");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetTabelleGestitiByDB");
                 return null; //return value
             }
         }
@@ -117,7 +117,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Err, "ValorizzaRecordTabelleGestitiByDB");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "ValorizzaRecordTabelleGestitiByDB");
                 return null; //return value
             }
         }
@@ -138,7 +138,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Err, "GetByPK");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetByPK");
                 return null; //return value
             }
         }
@@ -159,7 +159,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Err, "GetByPKStatic");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetByPKStatic");
                 return null; //return value
             }
         }
@@ -185,7 +185,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Err, "GetAllCollection");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetAllCollection");
                 return null; //return value
             }
         }
@@ -227,7 +227,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Err, "GetTabelleByCodici");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetTabelleByCodici");
                 return null; //return value
             }
         }
@@ -249,7 +249,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Err, "Insert");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "Insert");
                 return 0; //return value
             }
         }
@@ -265,7 +265,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Err, "Update");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "Update");
                 return 0; //return value
             }
         }
@@ -281,7 +281,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Err, "Delete");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "Delete");
                 return 0; //return value
             }
         }

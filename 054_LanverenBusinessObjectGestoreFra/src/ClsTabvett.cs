@@ -1,6 +1,7 @@
 using Lanveren.BusinessObject.Utilities.Utility;
 using System;
 using System.Collections.Generic;
+using Utility = Lanveren.BusinessObject.Utilities.Utility;
 
 namespace Lanveren.BusinessObject.GestoreFramework
 {
@@ -171,7 +172,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Errore, "GetDB");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetDB");
                 return null;
             }
         }
@@ -194,7 +195,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Errore, "ValorizzaRecordByDB");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "ValorizzaRecordByDB");
                 return null;
             }
         }

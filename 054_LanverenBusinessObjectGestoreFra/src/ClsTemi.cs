@@ -1,8 +1,6 @@
 using System;
 using System.Collections.Generic;
 
-using BusinessFile.Framework;
-using Lanveren.BusinessObject.GestoreUtenti;
 using Lanveren.BusinessObject.Utilities.Utility;
 using Lanveren.Model;
 using Lanveren.Model.DB;
@@ -74,7 +72,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                Utilities.Utility.ClsException.GestException(ex.ToString(), Utilities.Utility.enumErrorType.CriticalError);
+                Utilities.Utility.ClsException.GestException(ex.ToString(), Utilities.Utility.enumErrorType.ERRORE);
             }
 
             return null;
@@ -106,7 +104,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                Utilities.Utility.ClsException.GestException(ex.ToString(), Utilities.Utility.enumErrorType.CriticalError);
+                Utilities.Utility.ClsException.GestException(ex.ToString(), Utilities.Utility.enumErrorType.ERRORE);
             }
 
             return null;
@@ -132,7 +130,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                Utilities.Utility.ClsException.GestException(ex.ToString(), Utilities.Utility.enumErrorType.CriticalError);
+                Utilities.Utility.ClsException.GestException(ex.ToString(), Utilities.Utility.enumErrorType.ERRORE);
             }
 
             return null;
@@ -159,7 +157,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                Utilities.Utility.ClsException.GestException(ex.ToString(), Utilities.Utility.enumErrorType.CriticalError);
+                Utilities.Utility.ClsException.GestException(ex.ToString(), Utilities.Utility.enumErrorType.ERRORE);
             }
 
             return false;

@@ -1640,7 +1640,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             {
                 // Errors are logged and swallowed, so null here means either "not found" or "query
                 // failed"; callers cannot tell these apart from the return value.
-                ClsException.GestException(ex.ToString(), enumErrorType.Nts, "GetByPk");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetByPk");
                 return null;
             }
         }
@@ -1679,7 +1679,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             {
                 // On failure the caller gets null, not an empty collection. An empty collection
                 // means the query ran and returned no rows.
-                ClsException.GestException(ex.ToString(), enumErrorType.Nts, "GetAllCollection");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetAllCollection");
                 return null;
             }
         }

@@ -3,7 +3,6 @@ using System.Collections.Generic;
 using Lanveren.BusinessObject.Utilities.Utility;
 using Lanveren.BusinessObject.GestoreFiles;
 using Lanveren.Model.DB;
-using Lanveren.BusinessObject.Utilities.Utility.Converter;
 using Lanveren.BusinessObject.GestoreFramework;
 
 
@@ -278,7 +277,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.NOT_SPECIFIED_CLASS, "TrovaDescrizioneTipologiaOggetto");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "TrovaDescrizioneTipologiaOggetto");
                 return String.Empty;
             }
         }
@@ -310,7 +309,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.NOT_SPECIFIED_CLASS, "GetAllCollection");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetAllCollection");
                 return null;
             }
         }
@@ -353,7 +352,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.NOT_SPECIFIED_CLASS, "GetAllCollection");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetAllCollection");
                 return null;
             }
         }
@@ -392,7 +391,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.NOT_SPECIFIED_CLASS, "GetAllCollectionByAzienda");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetAllCollectionByAzienda");
                 return null;
             }
         }
@@ -434,7 +433,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.NOT_SPECIFIED_CLASS, "GetAllCollection");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetAllCollection");
                 return null;
             }
         }
@@ -466,7 +465,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.NOT_SPECIFIED_CLASS, "GetAllCollection");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetAllCollection");
                 return null;
             }
         }
@@ -484,7 +483,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.NOT_SPECIFIED_CLASS, "GetTipoOggetto");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetTipoOggetto");
                 return null;
             }
         }
@@ -506,7 +505,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.NOT_SPECIFIED_CLASS, "GetTipoOggettoBF");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetTipoOggettoBF");
                 return null;
             }
         }
@@ -524,7 +523,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.NOT_SPECIFIED_CLASS, "GetByPK");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetByPK");
                 return null;
             }
         }
@@ -557,7 +556,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.NOT_SPECIFIED_CLASS, "GetBy");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetBy");
                 return null;
             }
         }
@@ -583,7 +582,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.NOT_SPECIFIED_CLASS, "GetBy");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetBy");
                 return null;
             }
         }
@@ -608,7 +607,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.NOT_SPECIFIED_CLASS, "GetByTipo");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetByTipo");
                 return null;
             }
         }
@@ -632,7 +631,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.NOT_SPECIFIED_CLASS, "GetByProgressivo");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetByProgressivo");
                 return null;
             }
         }
@@ -658,7 +657,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.NOT_SPECIFIED_CLASS, "GetByDiversoDaCategoria");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetByDiversoDaCategoria");
                 return null;
             }
         }
@@ -684,7 +683,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.NOT_SPECIFIED_CLASS, "GetByAziendaCodOggetto");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetByAziendaCodOggetto");
                 return null;
             }
         }
@@ -860,7 +859,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 if (itemOggetto == null)
                 {
                     msg = "Nel database degli oggetti di Business File non è stato trovato l'oggetto " ;
-                    ClsException.GestException(msg, enumErrorType.NOT_SPECIFIED_CLASS, "ValidazioneCampiTabellaAssociazioneOggettiCategorie");
+                    ClsException.GestException(msg, enumErrorType.ERRORE, "ValidazioneCampiTabellaAssociazioneOggettiCategorie");
                     listaCampiOggetto = string.Empty;
                     err = msg;
                     return false;
@@ -876,7 +875,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     if (!VerificaEsistenzaCampoChiaveInDbBF(campoOggetto))
                     {
                         msg = "Il campo " + campoOggetto + " è un campo associato all'oggetto con codice " + codOggetto + " ma non è presente nella tabella delle associazioni (BUS_SalvataggioDoc)";
-                        ClsException.GestException(msg, enumErrorType.NOT_SPECIFIED_CLASS, "ValidazioneCampiTabellaAssociazioneOggettiCategorie");
+                        ClsException.GestException(msg, enumErrorType.ERRORE, "ValidazioneCampiTabellaAssociazioneOggettiCategorie");
                         err = msg;
                         return false;
                     }
@@ -899,7 +898,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                         if (!filtroGestionale.chekSelect(AziendaBusiness, tabellaBus, campoOggetto))
                         {
                             msg = "La tabella del gestionale " + tabellaBus + " non possiede il campo obbligatorio " + campoOggetto;
-                            ClsException.GestException(msg, enumErrorType.NOT_SPECIFIED_CLASS, "ValidazioneCampiTabellaAssociazioneOggettiCategorie");
+                            ClsException.GestException(msg, enumErrorType.ERRORE, "ValidazioneCampiTabellaAssociazioneOggettiCategorie");
                             err = msg;
                             return false;
                         }
@@ -923,7 +922,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                                 // This name is computed but not used in the message.
                                 String nomeCategoria = ClsCategoria.TrovaNomeCategoria(CodCategoria);
                                 msg = " Il confronto tra  il campo " + colonnaDinamica.codice + " (" + colonnaDinamica.descrizione + ") della tabella Bus_SalvataggioDoc di Business File  e il campo  " + colonnaBED.codice + " (" + colonnaBED.descrizione + ") della tabella " + tabellaBus + " del gestionale : " + msg;
-                                ClsException.GestException("Il campo " + campoOggetto + " della tabella del gestionale " + tabellaBus + " non è coerente con il campo relativo nella tabella di associazione documenti di Business File; motivazione:" + msg, enumErrorType.NOT_SPECIFIED_CLASS, "ValidazioneCampiTabellaAssociazioneOggettiCategorie");
+                                ClsException.GestException("Il campo " + campoOggetto + " della tabella del gestionale " + tabellaBus + " non è coerente con il campo relativo nella tabella di associazione documenti di Business File; motivazione:" + msg, enumErrorType.ERRORE, "ValidazioneCampiTabellaAssociazioneOggettiCategorie");
                                 err = msg;
                                 return false;
                             }
@@ -937,7 +936,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             catch (Exception ex)
             {
                 msg = "Si è verificata la seguente eccezione nella routine di validazione campi tabella associazione oggetti categorie:" + ex.ToString();
-                ClsException.GestException(msg, enumErrorType.NOT_SPECIFIED_CLASS, "ValidazioneCampiTabellaAssociazioneOggettiCategorie");
+                ClsException.GestException(msg, enumErrorType.ERRORE, "ValidazioneCampiTabellaAssociazioneOggettiCategorie");
                 listaCampiOggetto = string.Empty;
                 err = msg;
                 return false;
@@ -960,7 +959,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.NOT_SPECIFIED_CLASS, "VerificaEsistenzaCampoChiaveInDbBF");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "VerificaEsistenzaCampoChiaveInDbBF");
                 return false;
             }
         }
@@ -980,7 +979,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 ClsGestoreFiles.CustomLog("Validazione associazione  formalmente corretta.",false);
                 return true;
             }
-            ClsException.GestException(messaggio, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.NOT_SPECIFIED_CLASS, "ValidaDati");
+            ClsException.GestException(messaggio, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, "ValidaDati");
             return false;
         }
 
@@ -1000,7 +999,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.NOT_SPECIFIED_CLASS, "Insert");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "Insert");
                 return 0;
             }
         }
@@ -1014,24 +1013,24 @@ namespace Lanveren.BusinessObject.GestoreFramework
             // check.
             if (((!(String.IsNullOrEmpty(AziendaBusiness))) && AziendaBusiness.Length > 100))
             {
-                ClsException.GestException("Campo AziendaBusiness: la lunghezza eccede i 100 caratteri consentiti", enumErrorType.NOT_SPECIFIED_CLASS, "Valida"); return false;
+                ClsException.GestException("Campo AziendaBusiness: la lunghezza eccede i 100 caratteri consentiti", enumErrorType.ERRORE, "Valida"); return false;
             }
             if (((!(String.IsNullOrEmpty(CodOggetto))) && CodOggetto.Length > 16))
             {
-                ClsException.GestException("Campo CodOggetto: la lunghezza eccede i 16 caratteri consentiti", enumErrorType.NOT_SPECIFIED_CLASS, "Valida"); return false;
+                ClsException.GestException("Campo CodOggetto: la lunghezza eccede i 16 caratteri consentiti", enumErrorType.ERRORE, "Valida"); return false;
             }
 
             if (((!(String.IsNullOrEmpty(Serie))) && Serie.Length > 3))
             {
-                ClsException.GestException("Campo Serie: la lunghezza eccede i 3 caratteri consentiti", enumErrorType.NOT_SPECIFIED_CLASS, "Valida"); return false;
+                ClsException.GestException("Campo Serie: la lunghezza eccede i 3 caratteri consentiti", enumErrorType.ERRORE, "Valida"); return false;
             }
             if (((!(String.IsNullOrEmpty(TabellaGestionale))) && TabellaGestionale.Length > 50))
             {
-                ClsException.GestException("Campo TabellaGestionale: la lunghezza eccede i 50 caratteri consentiti", enumErrorType.NOT_SPECIFIED_CLASS, "Valida"); return false;
+                ClsException.GestException("Campo TabellaGestionale: la lunghezza eccede i 50 caratteri consentiti", enumErrorType.ERRORE, "Valida"); return false;
             }
             if (((!(String.IsNullOrEmpty(Registro))) && Registro.Length > 10))
             {
-                ClsException.GestException("Campo Registro: la lunghezza eccede i 10 caratteri consentiti", enumErrorType.NOT_SPECIFIED_CLASS, "Valida"); return false;
+                ClsException.GestException("Campo Registro: la lunghezza eccede i 10 caratteri consentiti", enumErrorType.ERRORE, "Valida"); return false;
             }
             return true;
         }
@@ -1078,7 +1077,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.NOT_SPECIFIED_CLASS, "Update");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "Update");
                 return 0;
             }
         }
@@ -1097,7 +1096,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.NOT_SPECIFIED_CLASS, "UpdateSerie");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "UpdateSerie");
                 return 0;
             }
         }
@@ -1112,7 +1111,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.NOT_SPECIFIED_CLASS, "UpdateRegistro");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "UpdateRegistro");
                 return 0;
             }
         }
@@ -1126,7 +1125,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.NOT_SPECIFIED_CLASS, "GetOggettiByCodCategoria");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetOggettiByCodCategoria");
                 return new List<string>();
             }
         }
@@ -1141,7 +1140,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.NOT_SPECIFIED_CLASS, "UpdateCategoria");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "UpdateCategoria");
                 return 0;
             }
         }
@@ -1174,7 +1173,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.NOT_SPECIFIED_CLASS, "Delete");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "Delete");
                 return 0;
             }
         }
@@ -1243,7 +1242,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.NOT_SPECIFIED_CLASS, "GetLinkCategoriaTabGestionaleGestitiByDB");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetLinkCategoriaTabGestionaleGestitiByDB");
                 return null;
             }
         }
@@ -1295,7 +1294,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.NOT_SPECIFIED_CLASS, "ValorizzaRecordLinkCategoriaTabGestionaleGestitiByDB");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "ValorizzaRecordLinkCategoriaTabGestionaleGestitiByDB");
                 return null;
             }
         }
@@ -1329,7 +1328,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException("Si è verificata la seguente eccezione nella routine di inserimento duplicato Associazione Categorie-Oggetti x Ditte:" + ex.ToString(), enumErrorType.NOT_SPECIFIED_CLASS, "DuplicaAssociazioniOggettoAziende");
+                ClsException.GestException("Si è verificata la seguente eccezione nella routine di inserimento duplicato Associazione Categorie-Oggetti x Ditte:" + ex.ToString(), enumErrorType.ERRORE, "DuplicaAssociazioniOggettoAziende");
                 return false;
             }
         }
@@ -1357,7 +1356,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     }
                     else
                     {
-                        ClsException.GestException(enumErrore.ERR_CATEGORIE_FICHECOLLEGATE_ALLE_OPERAZIONI_NON_INSERITE, enumErrorType.NOT_SPECIFIED_CLASS);
+                        ClsException.GestException(enumErrore.ERR_CATEGORIE_FICHECOLLEGATE_ALLE_OPERAZIONI_NON_INSERITE, enumErrorType.ERRORE);
                         return false;
                     }
 
@@ -1369,7 +1368,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException("Si è verificata la seguente eccezione nella routine di elaborazione duplicazione impostazioni associazione con gestionale tra aziende:" + ex.ToString(), enumErrorType.NOT_SPECIFIED_CLASS, "DuplicaAssociazioneTraAziende");
+                ClsException.GestException("Si è verificata la seguente eccezione nella routine di elaborazione duplicazione impostazioni associazione con gestionale tra aziende:" + ex.ToString(), enumErrorType.ERRORE, "DuplicaAssociazioneTraAziende");
                 return false;
             }
         }
@@ -1387,14 +1386,14 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 // logged, and the method returns false.
                 if (dbBusinessOrigine.Equals(dbBusinessDestinazione))
                 {
-                    ClsException.GestException(enumErrore.NON_E_POSSIBILE_DUPLICARE_STESSA_DITTA, enumErrorType.ERROR);
+                    ClsException.GestException(enumErrore.NON_E_POSSIBILE_DUPLICARE_STESSA_DITTA, enumErrorType.ERRORE);
                     return false;
                 }
                 return true;
             }
             catch (Exception ex)
             {
-                ClsException.GestException("Si è verificata la seguente eccezione nella routine di validazione duplicazione associazione categorie-oggetti tra aziende:" + ex.ToString(), enumErrorType.NOT_SPECIFIED_CLASS, "ValidaDuplicazione");
+                ClsException.GestException("Si è verificata la seguente eccezione nella routine di validazione duplicazione associazione categorie-oggetti tra aziende:" + ex.ToString(), enumErrorType.ERRORE, "ValidaDuplicazione");
                 return false;
             }
         }
@@ -1479,7 +1478,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException("Si è verificata la seguente eccezione nella routine di creazione associazione campi del gestionale - campi " + ClsFramework.TipoProgramma + ":" + ex.ToString(), enumErrorType.NOT_SPECIFIED_CLASS, "CreazioneAssociazioneCampiCategorie_CampiGestionale");
+                ClsException.GestException("Si è verificata la seguente eccezione nella routine di creazione associazione campi del gestionale - campi " + ClsFramework.TipoProgramma + ":" + ex.ToString(), enumErrorType.ERRORE, "CreazioneAssociazioneCampiCategorie_CampiGestionale");
                 return false;
             }
         }
@@ -1505,7 +1504,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     if (collAssCatGest != null && collAssCatGest.Count > 0)
                     {
 
-                        ClsException.GestException(enumErrore.ERR_ASSOCIAZIONE_IN_UPDATE, enumErrorType.ERROR);
+                        ClsException.GestException(enumErrore.ERR_ASSOCIAZIONE_IN_UPDATE, enumErrorType.ERRORE);
                         return false;
                     }
                 }
@@ -1515,7 +1514,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException("Si è verificata la seguente eccezione nella routine di validazione salvataggio associazione categorie " + ex.ToString(), enumErrorType.NOT_SPECIFIED_CLASS, "ValidateAssociazioneCategorie_OggettiGestionaleTipo");
+                ClsException.GestException("Si è verificata la seguente eccezione nella routine di validazione salvataggio associazione categorie " + ex.ToString(), enumErrorType.ERRORE, "ValidateAssociazioneCategorie_OggettiGestionaleTipo");
                 return false;
             }
         }
@@ -1541,7 +1540,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 }
                 else
                 {
-                    ClsException.GestException(enumErrore.ERR_VALORE_TROVATO_NULLO, enumErrorType.NOT_SPECIFIED_CLASS);
+                    ClsException.GestException(enumErrore.ERR_VALORE_TROVATO_NULLO, enumErrorType.ERRORE);
                     progressivoRestituito = progressivoReturned;
                     return false;
                 }
@@ -1550,7 +1549,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException("Si è verificata la seguente eccezione nella routine di ricerca progressivo oggetto:" + ex.ToString(), enumErrorType.NOT_SPECIFIED_CLASS, "TrovaNextProgressivo");
+                ClsException.GestException("Si è verificata la seguente eccezione nella routine di ricerca progressivo oggetto:" + ex.ToString(), enumErrorType.ERRORE, "TrovaNextProgressivo");
                 progressivoRestituito = progressivoReturned;
                 return false;
             }
@@ -1574,7 +1573,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     }
                     else
                     {
-                        ClsException.GestException(enumErrore.ERR_TROVATA_TABELLA_GESTIONALE_NULLA, enumErrorType.ERROR);
+                        ClsException.GestException(enumErrore.ERR_TROVATA_TABELLA_GESTIONALE_NULLA, enumErrorType.ERRORE);
                         progressivoReturned = progressivo;
                         return false;
                     }
@@ -1585,7 +1584,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 // from GetMax is treated as "not found" and stops the creation.
                 if (TrovaNextProgressivo(codAzienda, codOggetto, out progressivo) == false)
                 {
-                    ClsException.GestException(enumErrore.ERR_TROVATO_NEXTPROG_NULLO, enumErrorType.NOT_SPECIFIED_CLASS);
+                    ClsException.GestException(enumErrore.ERR_TROVATO_NEXTPROG_NULLO, enumErrorType.ERRORE);
                     progressivoReturned = progressivo;
                     return false;
                 }
@@ -1699,7 +1698,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 }
                 catch
                 {
-                    ClsException.GestException(enumErrore.ERR_ASSOCIANAZIONE_PRESENTE_X_QUESTA_CATEGORIA, enumErrorType.NOT_SPECIFIED_CLASS);
+                    ClsException.GestException(enumErrore.ERR_ASSOCIANAZIONE_PRESENTE_X_QUESTA_CATEGORIA, enumErrorType.ERRORE);
                     progressivoReturned = progressivo;
                     return false;
                 }
@@ -1723,7 +1722,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException("Si è verificata la seguente eccezione nella routine di creazione associazione oggetti del gestionale - categorie " + ClsFramework.TitoloProgramma + ":" + ex.ToString(), enumErrorType.NOT_SPECIFIED_CLASS, "CreazioneAssociazioneCategorie_OggettiGestionale");
+                ClsException.GestException("Si è verificata la seguente eccezione nella routine di creazione associazione oggetti del gestionale - categorie " + ClsFramework.TitoloProgramma + ":" + ex.ToString(), enumErrorType.ERRORE, "CreazioneAssociazioneCategorie_OggettiGestionale");
                 progressivoReturned = -1;
                 return false;
             }
@@ -1753,7 +1752,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException("Si è verificata la seguente eccezione nella routine di Gestione Univocita Archiviazione Tramite Barcode:" + ex.ToString(), enumErrorType.NOT_SPECIFIED_CLASS, "GestioneUnivocitaArchiviazioneTramiteBarcode");
+                ClsException.GestException("Si è verificata la seguente eccezione nella routine di Gestione Univocita Archiviazione Tramite Barcode:" + ex.ToString(), enumErrorType.ERRORE, "GestioneUnivocitaArchiviazioneTramiteBarcode");
                 return false;
             }
         }
@@ -1784,7 +1783,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException("Si è verificata la seguente eccezione nella routine di gestione univocità archiviazione automatica in update del record:" + ex.ToString(), enumErrorType.NOT_SPECIFIED_CLASS, "GestioneUnivocitaArchiviazioneAutomatica");
+                ClsException.GestException("Si è verificata la seguente eccezione nella routine di gestione univocità archiviazione automatica in update del record:" + ex.ToString(), enumErrorType.ERRORE, "GestioneUnivocitaArchiviazioneAutomatica");
                 return false;
             }
         }
@@ -1829,7 +1828,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException("Si è verificata la seguente eccezione nella routine di gestione flag fascicolo automatico:" + ex.ToString(), enumErrorType.NOT_SPECIFIED_CLASS, "GestioneFlagFascicoloAutomatico");
+                ClsException.GestException("Si è verificata la seguente eccezione nella routine di gestione flag fascicolo automatico:" + ex.ToString(), enumErrorType.ERRORE, "GestioneFlagFascicoloAutomatico");
                 valoreFlagFascicolo_Riga = false;
                 bImpostabile = false;
                 return false;
@@ -1855,7 +1854,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 {
                     if (bVisMsgTabNonTrovata)
                     {
-                        ClsException.GestException(enumErrore.ERR_ASSOCIAZIONE_DOCUMENTO_NON_PRESENTE, enumErrorType.ERROR, azienda, codCategoria.ToString(), serie, registro);
+                        ClsException.GestException(enumErrore.ERR_ASSOCIAZIONE_DOCUMENTO_NON_PRESENTE, enumErrorType.ERRORE, azienda, codCategoria.ToString(), serie, registro);
                     }
 
                     return false;
@@ -1869,7 +1868,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 {
                     if (bVisMsgTabNonTrovata)
                     {
-                        ClsException.GestException(enumErrore.ERR_GESTIONALE_NON_COERENTE_ASSOCIAZIONE_CON_OGGETTO_CATEGORIA_SERIE_REGISTRO_FIF, enumErrorType.ERROR, oggetto, azienda, codCategoria.ToString(), serie, registro);
+                        ClsException.GestException(enumErrore.ERR_GESTIONALE_NON_COERENTE_ASSOCIAZIONE_CON_OGGETTO_CATEGORIA_SERIE_REGISTRO_FIF, enumErrorType.ERRORE, oggetto, azienda, codCategoria.ToString(), serie, registro);
                     }
                     tabellaGestionale = string.Empty;
                     return false;
@@ -1881,7 +1880,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException("Si è verificata la seguente eccezione nella routine di ricerca tabella gestionale per recupero dati:" + ex.ToString(), enumErrorType.NOT_SPECIFIED_CLASS, "GetTabellaGestionalePerRecuperoDatiTipo");
+                ClsException.GestException("Si è verificata la seguente eccezione nella routine di ricerca tabella gestionale per recupero dati:" + ex.ToString(), enumErrorType.ERRORE, "GetTabellaGestionalePerRecuperoDatiTipo");
                 return false;
             }
         }
@@ -1915,12 +1914,12 @@ namespace Lanveren.BusinessObject.GestoreFramework
                         return false;
                     }
                 }
-                ClsException.GestException(enumErrore.ERR_LETTURA_LINK_OGGETTI_CATEGORIE_NELLA_ROUTINE_DI_VALIDAZIONE_ARCH_AUTO, enumErrorType.ERROR);
+                ClsException.GestException(enumErrore.ERR_LETTURA_LINK_OGGETTI_CATEGORIE_NELLA_ROUTINE_DI_VALIDAZIONE_ARCH_AUTO, enumErrorType.ERRORE);
                 return false;
             }
             catch (Exception ex)
             {
-                ClsException.GestException("Si è verificata la seguente eccezione nella routine di verifica gestione archiviazione automatica ammessa: " + ex.ToString(), enumErrorType.NOT_SPECIFIED_CLASS, "IsGestioneArchiviazioneAutomaticaAmmessa");
+                ClsException.GestException("Si è verificata la seguente eccezione nella routine di verifica gestione archiviazione automatica ammessa: " + ex.ToString(), enumErrorType.ERRORE, "IsGestioneArchiviazioneAutomaticaAmmessa");
                 return false;
             }
         }
@@ -1941,12 +1940,12 @@ namespace Lanveren.BusinessObject.GestoreFramework
                         return false;
                     }
                 }
-                ClsException.GestException(enumErrore.ERR_LETTURA_LINK_OGGETTI_CATEGORIE_NELLA_ROUTINE_DI_VALIDAZIONE_ARCH_AUTO, enumErrorType.ERROR);
+                ClsException.GestException(enumErrore.ERR_LETTURA_LINK_OGGETTI_CATEGORIE_NELLA_ROUTINE_DI_VALIDAZIONE_ARCH_AUTO, enumErrorType.ERRORE);
                 return false;
             }
             catch (Exception ex)
             {
-                ClsException.GestException("Si è verificata la seguente eccezione nella routine di verifica gestione archiviazione tramite barcode ammessa: " + ex.ToString(), enumErrorType.NOT_SPECIFIED_CLASS, "IsGestioneArchiviazioneTramiteBarcodeAmmessa");
+                ClsException.GestException("Si è verificata la seguente eccezione nella routine di verifica gestione archiviazione tramite barcode ammessa: " + ex.ToString(), enumErrorType.ERRORE, "IsGestioneArchiviazioneTramiteBarcodeAmmessa");
                 return false;
             }
 
@@ -1970,12 +1969,12 @@ namespace Lanveren.BusinessObject.GestoreFramework
                         return false;
                     }
                 }
-                ClsException.GestException(enumErrore.ERR_LETTURA_LINK_OGGETTI_CATEGORIE_NELLA_ROUTINE_DI_VALIDAZIONE_ARCH_AUTO, enumErrorType.ERROR);
+                ClsException.GestException(enumErrore.ERR_LETTURA_LINK_OGGETTI_CATEGORIE_NELLA_ROUTINE_DI_VALIDAZIONE_ARCH_AUTO, enumErrorType.ERRORE);
                 return false;
             }
             catch (Exception ex)
             {
-                ClsException.GestException("Si è verificata la seguente eccezione nella routine di verifica gestione fascicolo automatico ammessa: " + ex.ToString(), enumErrorType.NOT_SPECIFIED_CLASS, "IsGestioneFascicoloAutomaticoAmmesso");
+                ClsException.GestException("Si è verificata la seguente eccezione nella routine di verifica gestione fascicolo automatico ammessa: " + ex.ToString(), enumErrorType.ERRORE, "IsGestioneFascicoloAutomaticoAmmesso");
 
                 return false;
             }

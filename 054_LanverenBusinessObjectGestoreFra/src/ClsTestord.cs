@@ -1,9 +1,9 @@
 using System;
 using System.Collections.Generic;
 using System.Data;
-using Lanveren.BusinessObject.Utility;
+using Lanveren.BusinessObject.Utilities.Utility;
 using Lanveren.BusinessObject.Utilities;
-using Lanveren.BusinessObject.Framework;
+using Utility = Lanveren.BusinessObject.Utilities.Utility;
 namespace Lanveren.BusinessObject.GestoreFramework
 {
    /// <summary>

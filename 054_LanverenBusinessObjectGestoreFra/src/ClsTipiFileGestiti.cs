@@ -1,7 +1,6 @@
 using System;
 using System.Collections.Generic;
 using Lanveren.Model.DB;
-using Lanveren.Model.Business;
 using Lanveren.BusinessObject.Utilities.Utility;
 
 namespace Lanveren.BusinessObject.GestoreFramework
@@ -101,7 +100,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             {
                 ClsException.GestException(
                     exc.ToString(),
-                    enumErrorType.ErroreEsecuzione,
+                    enumErrorType.ERRORE,
                     NomeMetodo);
                 return null;
             }
@@ -127,7 +126,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             {
                 ClsException.GestException(
                     exc.ToString(),
-                    enumErrorType.ErroreEsecuzione,
+                    enumErrorType.ERRORE,
                     NomeMetodo);
                 return null;
             }
@@ -151,7 +150,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             {
                 ClsException.GestException(
                     exc.ToString(),
-                    enumErrorType.ErroreEsecuzione,
+                    enumErrorType.ERRORE,
                     NomeMetodo);
                 return false;
             }
@@ -216,7 +215,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 ret = false;
                 ClsException.GestException(
                     exc.ToString(),
-                    enumErrorType.ErroreEsecuzione,
+                    enumErrorType.ERRORE,
                     NomeMetodo);
             }
             return ret;
@@ -266,7 +265,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 ret = false;
                 ClsException.GestException(
                     exc.ToString(),
-                    enumErrorType.ErroreEsecuzione,
+                    enumErrorType.ERRORE,
                     NomeMetodo);
             }
             return ret;
@@ -308,7 +307,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 ret = false;
                 ClsException.GestException(
                     exc.ToString(),
-                    enumErrorType.ErroreEsecuzione,
+                    enumErrorType.ERRORE,
                     NomeMetodo);
             }
             return ret;
@@ -340,7 +339,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             {
                 ClsException.GestException(
                     exc.ToString(),
-                    enumErrorType.ErroreEsecuzione,
+                    enumErrorType.ERRORE,
                     NomeMetodo);
             }
             return isEsistente;
@@ -380,7 +379,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             {
                 ClsException.GestException(
                     exc.ToString(),
-                    enumErrorType.ErroreEsecuzione,
+                    enumErrorType.ERRORE,
                     NomeMetodo);
             }
             return isEsistente;
@@ -406,7 +405,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     if (Gruppi_Anagrafe.GetByPk(codGruppo) == null)
                     {
                         ret = false;
-                        ClsException.GestException("Gruppo: " + codGruppo + " non trovato in Gruppi_Anagrafe.", enumErrorType.ErroreEsecuzione, NomeMetodo);
+                        ClsException.GestException("Gruppo: " + codGruppo + " non trovato in Gruppi_Anagrafe.", enumErrorType.ERRORE, NomeMetodo);
                     }
                 }
 
@@ -446,7 +445,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 ret = false;
                 ClsException.GestException(
                     exc.ToString(),
-                    enumErrorType.ErroreEsecuzione,
+                    enumErrorType.ERRORE,
                     NomeMetodo);
             }
             if (ret)

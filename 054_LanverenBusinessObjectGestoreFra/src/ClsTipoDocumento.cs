@@ -5,8 +5,6 @@ using System.Linq;
 using Lanveren.BusinessObject.Utilities.Utility;
 using Lanveren.Model.DB;
 using Lanveren.BusinessObject.Utilities;
-using Lanveren.BusinessObject.GestoreArchSost;
-using ExtensionMethods;
 
 
 namespace Lanveren.BusinessObject.GestoreFramework
@@ -75,7 +73,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 this.TestaTipoDocumento = new TestaTipoDocumento(senderPerGestore);
                 if (iCodice == null || iCodice == 0)
                 {
-                    ClsException.GestException("Codice TipoDocumento nullo. ", enumErrorType.ERR, "ValorizzaClasseTipoDocumentoByCodice");
+                    ClsException.GestException("Codice TipoDocumento nullo. ", enumErrorType.ERRORE, "ValorizzaClasseTipoDocumentoByCodice");
                     return false;
                 }
                 this.TestaTipoDocumento = TestaTipoDocumento.GetByPk(iCodice);
@@ -87,7 +85,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.EXC, "ValorizzaClasseTipoDocumentoByCodice");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "ValorizzaClasseTipoDocumentoByCodice");
                 return false;
             }
         }
@@ -122,7 +120,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             {
                 testaTipoDocumento = null;
                 lstCorpoTipoDocumento = null;
-                ClsException.GestException(ex.ToString(), enumErrorType.EXC, "ValorizzaDB_ByClsTipoDocumento");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "ValorizzaDB_ByClsTipoDocumento");
                 return false;
             }
         }
@@ -145,7 +143,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                         {
                             // Returning null here makes the caller get a null header while
                             // ValorizzaDB_ByClsTipoDocumento still reports success.
-                            ClsException.GestException("La tabella " + this._testaTipoDocumento.Descrizione + "esiste già nel db.", enumErrorType.EXC, "GetTestataDB");
+                            ClsException.GestException("La tabella " + this._testaTipoDocumento.Descrizione + "esiste già nel db.", enumErrorType.ERRORE, "GetTestataDB");
                             return null;
                         }
 
@@ -203,7 +201,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.EXC, "GetTestataDB");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetTestataDB");
                 return null;
             }
         }
@@ -228,7 +226,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.EXC, "EsisteTipoDocumento");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "EsisteTipoDocumento");
                 return false;
             }
 
@@ -253,7 +251,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.EXC, "GetListaCorpoByTipoDocumento");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetListaCorpoByTipoDocumento");
                 return null;
             }
         }
@@ -279,7 +277,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.EXC, "GetByCodice");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetByCodice");
                 return null;
             }
         }
@@ -322,7 +320,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.EXC, "GetCorpoTipoDocumentoByDB");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetCorpoTipoDocumentoByDB");
                 return null;
             }
         }
@@ -373,14 +371,14 @@ namespace Lanveren.BusinessObject.GestoreFramework
             string msg = string.Empty;
             if (_corpoTipoDocumento == null)
             {
-                ClsException.GestException("Il corpo tabella base non può essere nullo.", enumErrorType.EXC, "ValidaListaCorpoTipoDocumento");
+                ClsException.GestException("Il corpo tabella base non può essere nullo.", enumErrorType.ERRORE, "ValidaListaCorpoTipoDocumento");
                 return false;
             }
             // A document type needs at least one body row, so an empty list fails as well as a
             // null one.
             if (_corpoTipoDocumento.Count() < 1)
             {
-                ClsException.GestException("Nel corpo tabella base deve esistere almeno un record.", enumErrorType.EXC, "ValidaListaCorpoTipoDocumento");
+                ClsException.GestException("Nel corpo tabella base deve esistere almeno un record.", enumErrorType.ERRORE, "ValidaListaCorpoTipoDocumento");
                 return false;
             }
             foreach (CorpoTipoDocumento item in _corpoTipoDocumento)
@@ -414,7 +412,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.EXC, "ValidaDati");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "ValidaDati");
                 return false;
             }
         }
@@ -423,7 +421,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
         {
             if (_testaTipoDocumento == null)
             {
-                ClsException.GestException("La testata non può essere nulla.", enumErrorType.EXC, "ValidaTestaTipoDocumento");
+                ClsException.GestException("La testata non può essere nulla.", enumErrorType.ERRORE, "ValidaTestaTipoDocumento");
                 return false;
             }
 
@@ -431,7 +429,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             // this check.
             if (_testaTipoDocumento.Descrizione == null || _testaTipoDocumento.Descrizione.Equals(string.Empty))
             {
-                ClsException.GestException("Il nome della tabella è un dato obbligatorio.", enumErrorType.EXC, "ValidaTestaTipoDocumento");
+                ClsException.GestException("Il nome della tabella è un dato obbligatorio.", enumErrorType.ERRORE, "ValidaTestaTipoDocumento");
                 return false;
             }
 
@@ -464,7 +462,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 if (colonnaCorrente.ValorePerAlimenta != null && colonnaCorrente.Tipo != "V" &&
                     colonnaCorrente.ValorePerAlimenta.ToString().Length > GetLunghezza(colonnaCorrente, codiceTabellaBase))
                 {
-                    ClsException.GestException("La lunghezza massima consentita è errata.", enumErrorType.EXC, "ValidaInserimentoRigaTabellaBase");
+                    ClsException.GestException("La lunghezza massima consentita è errata.", enumErrorType.ERRORE, "ValidaInserimentoRigaTabellaBase");
 
                     return false;
                 }
@@ -478,7 +476,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.EXC, "ValidaInserimentoRigaTabellaBase");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "ValidaInserimentoRigaTabellaBase");
                 return false;
             }
 
@@ -506,7 +504,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     if (colonnaCorrente.ValorePerAlimenta != null &&
                         colonnaCorrente.ValorePerAlimenta.ToString().Length > GetLunghezza(colonnaCorrente, codiceTabellaBase))
                     {
-                        ClsException.GestException("La lunghezza massima consentita è errata.", enumErrorType.EXC, "ValidaModificaRigaTabellaBase");
+                        ClsException.GestException("La lunghezza massima consentita è errata.", enumErrorType.ERRORE, "ValidaModificaRigaTabellaBase");
 
                     }
                 }
@@ -523,7 +521,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.EXC, "ValidaModificaRigaTabellaBase");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "ValidaModificaRigaTabellaBase");
                 return false;
             }
         }
@@ -550,7 +548,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.EXC, "ValidaAutoIncrement");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "ValidaAutoIncrement");
                 return false;
             }
         }
@@ -578,7 +576,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.EXC, "GetLunghezza");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetLunghezza");
                 // -1 is the failure marker that ValidaModificaRigaTabellaBase checks for, so a
                 // real maximum length must stay non-negative.
                 return -1;
@@ -593,7 +591,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             {
                 if (colonnaCorrente.ValorePerAlimenta == null || colonnaCorrente.ValorePerAlimenta.ToString().Equals(string.Empty))
                 {
-                    ClsException.GestException(colonnaCorrente.Nome + " - E' obbligatorio inserire un valore.", enumErrorType.EXC, "ValidaObbligatorio");
+                    ClsException.GestException(colonnaCorrente.Nome + " - E' obbligatorio inserire un valore.", enumErrorType.ERRORE, "ValidaObbligatorio");
 
                     return false;
                 }
@@ -611,7 +609,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 {
                     if (Tipo.ValidaDefaultTipo(colonnaCorrente.Tipo, colonnaCorrente.ValorePerAlimenta.ToString()) == false)
                     {
-                        ClsException.GestException(colonnaCorrente.Nome + " - Tipo non valido. - " + Tipo.GetTipoGenericByLettera(colonnaCorrente.Tipo).Descrizione, enumErrorType.EXC, "ValidaTipo");
+                        ClsException.GestException(colonnaCorrente.Nome + " - Tipo non valido. - " + Tipo.GetTipoGenericByLettera(colonnaCorrente.Tipo).Descrizione, enumErrorType.ERRORE, "ValidaTipo");
 
                         return false;
 
@@ -621,7 +619,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 {
                     // The column name goes in the message so the user can tell which field needs
                     // its default value.
-                    ClsException.GestException(colonnaCorrente.Nome + " - DEFAULT: '" + Tipo.GetValDefaultByTipo(colonnaCorrente.Tipo) + "'", enumErrorType.EXC, "ValidaTipo");
+                    ClsException.GestException(colonnaCorrente.Nome + " - DEFAULT: '" + Tipo.GetValDefaultByTipo(colonnaCorrente.Tipo) + "'", enumErrorType.ERRORE, "ValidaTipo");
 
                     return false;
                 }
@@ -629,7 +627,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.EXC, "ValidaTipo");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "ValidaTipo");
 
                 return false;
             }
@@ -644,14 +642,14 @@ namespace Lanveren.BusinessObject.GestoreFramework
             {
                 if (strValore.Length > iLunghezza.Value)
                 {
-                    ClsException.GestException(enumErrore.ERR_844, enumErrorType.EXC);
+                    ClsException.GestException(enumErrore.ERR_844, enumErrorType.ERRORE);
                     return false;
                 }
                 return true;
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.EXC, "IsLunghezzaCorretta");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "IsLunghezzaCorretta");
                 return false;
             }
         }

@@ -2,6 +2,7 @@ using System;
 using System.Collections.Generic;
 using System.Data;
 using Lanveren.BusinessObject.Utilities.Utility;
+using Utility = Lanveren.BusinessObject.Utilities.Utility;
 
 namespace Lanveren.BusinessObject.GestoreFramework
 {
@@ -211,7 +212,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), Utility.enumErrorType.ErroreDiProgramma, "GetPermessoUtenteCategoria");
+                ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "GetPermessoUtenteCategoria");
                 // Any error is reported and gives Nessuno, so a failing lookup never grants
                 // access.
                 return Utilities.Utility.ClsStrutture.enumPermessi.Nessuno;
@@ -344,7 +345,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), Utility.enumErrorType.ErroreDiProgramma, "ValidaDati");
+                ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "ValidaDati");
                 return false;
             }
         }
@@ -368,7 +369,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 {
                     ClsException.GestException
                         ("Codice Ditta è obbligatorio.",
-                        Utility.enumErrorType.ErroreDiProgramma, "ValidaDati");
+                        Utility.enumErrorType.ERRORE, "ValidaDati");
                     retValue = false;
                     return retValue;
                 }
@@ -377,7 +378,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 {
                     ClsException.GestException
                         ("Il CodCampo è obbligatorio.",
-                        Utility.enumErrorType.ErroreDiProgramma, "ValidaDati");
+                        Utility.enumErrorType.ERRORE, "ValidaDati");
                     retValue = false;
                     return retValue;
                 }
@@ -388,7 +389,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 {
                     ClsException.GestException
                         ("Il CodCategoria è obbligatorio.",
-                        Utility.enumErrorType.ErroreDiProgramma, "ValidaDati");
+                        Utility.enumErrorType.ERRORE, "ValidaDati");
                     retValue = false;
                     return retValue;
                 }
@@ -398,7 +399,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 {
                     ClsException.GestException
                         ("Il CodUtente è obbligatorio.",
-                        Utility.enumErrorType.ErroreDiProgramma, "ValidaDati");
+                        Utility.enumErrorType.ERRORE, "ValidaDati");
                     retValue = false;
                     return retValue;
                 }
@@ -407,7 +408,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 {
                     ClsException.GestException
                         ("Il ValoreAttributo è obbligatorio.",
-                        Utility.enumErrorType.ErroreDiProgramma, "ValidaDati");
+                        Utility.enumErrorType.ERRORE, "ValidaDati");
                     retValue = false;
                     return retValue;
                 }
@@ -418,7 +419,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 {
                     ClsException.GestException
                         ("Il Codice Ditta non corrisponde alla ditta corrente.",
-                        Utility.enumErrorType.ErroreDiProgramma, "ValidaDati");
+                        Utility.enumErrorType.ERRORE, "ValidaDati");
                     retValue = false;
                     return retValue;
                 }
@@ -430,7 +431,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 {
                     ClsException.GestException
                         ("Il campo Progessivo deve essere un valore intero",
-                        Utility.enumErrorType.ErroreDiProgramma, "ValidaDati");
+                        Utility.enumErrorType.ERRORE, "ValidaDati");
                     retValue = false;
                     return retValue;
                 }
@@ -444,7 +445,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     {
                         ClsException.GestException
                             ("L'utente selezionato non esiste nel " ,
-                            Utility.enumErrorType.ErroreDiProgramma, "ValidaDati");
+                            Utility.enumErrorType.ERRORE, "ValidaDati");
                         retValue = false;
                         return retValue;
                     }
@@ -463,7 +464,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                         {
                             ClsException.GestException
                                 ("La categoria selezionata non esiste nel ",
-                                Utility.enumErrorType.ErroreDiProgramma, "ValidaDati");
+                                Utility.enumErrorType.ERRORE, "ValidaDati");
                             retValue = false;
                             return retValue;
                         }
@@ -481,7 +482,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                         {
                             ClsException.GestException
                                 ("Il campo selezionato non esiste nel ",
-                                Utility.enumErrorType.ErroreDiProgramma, "ValidaDati");
+                                Utility.enumErrorType.ERRORE, "ValidaDati");
                             retValue = false;
                             return retValue;
                         }
@@ -495,7 +496,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                         ClsException.GestException
                             ("Valore non adeguato al tipo di campo  "+
                                 "Tipo:" + t.Descrizione,
-                                Utility.enumErrorType.ErroreDiProgramma, "ValidaDati");
+                                Utility.enumErrorType.ERRORE, "ValidaDati");
                         retValue = false;
                         return retValue;
                     }
@@ -511,7 +512,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                             ("Valore non adeguato al tipo di campo. " +
                                 "Campo: " + c.Descrizione +
                                 " Tipo:" + t.Descrizione,
-                                Utility.enumErrorType.ErroreDiProgramma, "ValidaDati");
+                                Utility.enumErrorType.ERRORE, "ValidaDati");
                         retValue = false;
                         return retValue;
                     }
@@ -523,7 +524,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             {
                 ClsException.GestException
                     (ex.ToString(),
-                    Utility.enumErrorType.ErroreDiProgramma, "ValidaDati");
+                    Utility.enumErrorType.ERRORE, "ValidaDati");
                 return false;
 
             }
@@ -562,7 +563,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             catch (Exception ex)
             {
                 ClsException.GestException(ex.ToString(),
-                    Utility.enumErrorType.ErroreDiProgramma, "GetVisibilitaCategoria");
+                    Utility.enumErrorType.ERRORE, "GetVisibilitaCategoria");
                 return null;
             }
         }
@@ -596,7 +597,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             catch (Exception ex)
             {
                 ClsException.GestException(ex.ToString(),
-                    Utility.enumErrorType.ErroreDiProgramma, "GetUtenteVisibilita");
+                    Utility.enumErrorType.ERRORE, "GetUtenteVisibilita");
                 return null;
             }
         }
@@ -762,7 +763,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             if (u == null)
             {
                 ClsException.GestException(Utility.enumErrore.ERRVAL_118,
-                    Utility.enumErrorType.ErroreDiValidazione);
+                    Utility.enumErrorType.ERRORE);
                 return null;
             }
             // False flags become "N" here.

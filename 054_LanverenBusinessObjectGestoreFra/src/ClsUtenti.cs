@@ -2,10 +2,8 @@ using System;
 using System.Collections.Generic;
 using System.Security.Cryptography;
 using System.Text;
-using TnetConfigGest;
 using Lanveren.BusinessObject.Utilities;
 using Lanveren.BusinessObject.Utilities.Utility;
-using TSqlEasy.SqlServer;
 
 namespace Lanveren.BusinessObject.GestoreFramework
 {
@@ -499,7 +497,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                             else
                             {
                                 bRet = false;
-                                ClsException.GestException(Key, enumErrorType.W_ERROR, "SetUtenti");
+                                ClsException.GestException(Key, enumErrorType.ERRORE, "SetUtenti");
                                 // Returning here discards the whole command collection, so
                                 // nothing, not even the deletes, reaches the database.
                                 return bRet;
@@ -552,7 +550,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                             else
                             {
                                 bRet = false;
-                                ClsException.GestException(Key, enumErrorType.W_ERROR, "SetUtenti");
+                                ClsException.GestException(Key, enumErrorType.ERRORE, "SetUtenti");
                                 return false;
                             }
                         }
@@ -569,7 +567,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 // database is left untouched.
                 if (NumUtentiAbilitati > NumUtentiAbilitatiMax)
                 {
-                    ClsException.GestException(enumErrore.W_GEN_TooManyUserEnable, enumErrorType.W_NOTIF);
+                    ClsException.GestException(enumErrore.W_GEN_TooManyUserEnable, enumErrorType.ATTENZIONE);
                     bRet = false;
                 }
                 else
@@ -578,7 +576,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             catch (Exception ex)
             {
                 bRet = false;
-                ClsException.GestException(ex.ToString(), enumErrorType.W_ERROR, "SetUtenti");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "SetUtenti");
                 return bRet;
 
             }
@@ -646,7 +644,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     }
                     else
                     {
-                        ClsException.GestException(Key, enumErrorType.W_ERROR, "SetUtente");
+                        ClsException.GestException(Key, enumErrorType.ERRORE, "SetUtente");
 
                         return false;
                     }
@@ -677,7 +675,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             catch (Exception ex)
             {
                 bRet = false;
-                ClsException.GestException(ex.ToString(), enumErrorType.W_ERROR, "SetUtente");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "SetUtente");
                 return false;
             }
 
@@ -756,7 +754,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.W_ERROR, "AssociaCartellePerBarcodeAUtente");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "AssociaCartellePerBarcodeAUtente");
                 return false;
             }
         }
@@ -814,7 +812,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             {
                 bRet = false;
                 utente = null;
-                ClsException.GestException(ex.ToString(), enumErrorType.W_ERROR, "GetUtente");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetUtente");
             }
 
             // This assignment overrides the null set in the catch block, so utente is always this
@@ -871,7 +869,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.W_ERROR, "GetUtenteCorrente");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetUtenteCorrente");
             }
         }
 
@@ -939,7 +937,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.W_ERROR, "ExistUserNoEmail");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "ExistUserNoEmail");
                 return false;
             }
         }
@@ -965,7 +963,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.W_ERROR, "GetUtentiByGruppo");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetUtentiByGruppo");
                 // Errors return null instead of an empty list, so callers must check for null.
                 return null;
             }
@@ -1062,7 +1060,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             {
                 bRet = false;
                 lstUtenti = null;
-                ClsException.GestException(ex.ToString(), enumErrorType.W_ERROR, "GetUtentiNoAdministrators");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetUtentiNoAdministrators");
             }
 
             // The match ignores case, so "Admin" and "ADMIN" are both left out. This runs after
@@ -1099,7 +1097,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.W_ERROR, "GetUtentePossibileRimuovereGruppoAdmin");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetUtentePossibileRimuovereGruppoAdmin");
             }
 
             return true;
@@ -1162,7 +1160,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             {
                 bRet = false;
                 lstUtenti = null;
-                ClsException.GestException(ex.ToString(), enumErrorType.W_ERROR, "GetUtenti");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetUtenti");
             }
 
             lst = lstUtenti;
@@ -1222,7 +1220,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             catch (Exception ex)
             {
                 lst = null;
-                ClsException.GestException(ex.ToString(), enumErrorType.W_ERROR, "GetUtenti");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetUtenti");
             }
 
             return lst;
@@ -1285,7 +1283,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             {
                 bRet = false;
                 lstUtenti = null;
-                ClsException.GestException(ex.ToString(), enumErrorType.W_ERROR, "GetUtentiTranneCorrente");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetUtentiTranneCorrente");
             }
 
             lst = lstUtenti;
@@ -1324,7 +1322,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.W_ERROR, "IsUtenteEsistente");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "IsUtenteEsistente");
             }
 
             return bRet;
@@ -1359,7 +1357,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.W_ERROR, "IsUtenteEsistente");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "IsUtenteEsistente");
             }
 
             errAccount = ErrorLogin;
@@ -1391,7 +1389,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.W_ERROR, "IsUtenteEsistente");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "IsUtenteEsistente");
             }
 
             return bRet;
@@ -1426,7 +1424,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.W_ERROR, "IsUtenteWindowOutlookEsistente");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "IsUtenteWindowOutlookEsistente");
             }
 
             return bRet;
@@ -1459,7 +1457,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.W_ERROR, "EliminaUtente");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "EliminaUtente");
             }
             return false;
 
@@ -1490,7 +1488,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex, enumErrorType.W_ERROR, "IsUtenteAbilitatoWatermark");
+                ClsException.GestException(ex, enumErrorType.ERRORE, "IsUtenteAbilitatoWatermark");
             }
 
             return false;

@@ -1,8 +1,6 @@
 using Lanveren.Model.DB;
 using Lanveren.BusinessObject.Utilities;
 using Lanveren.BusinessObject.Utilities.Utility;
-using NTSNETBNHH;
-using NTSNETBNHH.ConvMessaggi;
 using System;
 using System.Collections.Generic;
 using System.ComponentModel;

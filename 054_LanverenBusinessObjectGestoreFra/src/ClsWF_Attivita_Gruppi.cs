@@ -1,9 +1,6 @@
 using System;
 using System.Collections.Generic;
-using Lanveren.BusinessFile.Framework;
 
-using Lanveren.BusinessFile.Framework;
-using Lanveren.BusinessFile.Utility;
 using Lanveren.BusinessObject.GestoreFramework;
 using Lanveren.BusinessObject.Utilities.Utility;
 using Utility = Lanveren.BusinessObject.Utilities.Utility;
@@ -109,7 +106,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.IMF_ERROR, "GetDB");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "GetDB");
                 return null;
             }
 
@@ -132,7 +129,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.IMF_ERROR, "ValorizzaRecordByDB");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "ValorizzaRecordByDB");
                 return null;
             }
         }
@@ -167,7 +164,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), Utility.enumErrorType.IMF_ERROR, "Insert");
+                ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "Insert");
                 return -1;
             }
         }
@@ -207,7 +204,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), Utility.enumErrorType.IMF_ERROR, "Update");
+                ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "Update");
                 return -1;
             }
         }
@@ -224,7 +221,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), Utility.enumErrorType.IMF_ERROR, "Delete");
+                ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "Delete");
                 return -1;
             }
         }
@@ -250,7 +247,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             catch (Exception ex)
             {
 
-                ClsException.GestException(ex.ToString(), Utility.enumErrorType.IMF_ERROR, "GetByPk");
+                ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "GetByPk");
                 return null;
 
             }
@@ -286,7 +283,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             catch (Exception ex)
             {
 
-                ClsException.GestException(ex.ToString(), Utility.enumErrorType.IMF_ERROR, "GetByAttivita");
+                ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "GetByAttivita");
                 return null;
             }
 

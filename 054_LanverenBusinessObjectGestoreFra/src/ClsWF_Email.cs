@@ -1,9 +1,6 @@
 using System;
 using System.Collections.Generic;
-using Lanveren.BusinessFile.Framework;
 
-using Lanveren.BusinessFile.Framework;
-using Lanveren.BusinessFile.Utility;
 using Lanveren.BusinessObject.GestoreFramework;
 using Lanveren.BusinessObject.Utilities.Utility;
 using Utility = Lanveren.BusinessObject.Utilities.Utility;
@@ -81,7 +78,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.IMF_ERROR, "GetDB");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "GetDB");
                 return null;
             }
 
@@ -102,7 +99,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.IMF_ERROR, "ValorizzaRecordByDB");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "ValorizzaRecordByDB");
                 return null;
             }
         }
@@ -136,7 +133,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), Utility.enumErrorType.IMF_ERROR, "Insert");
+                ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "Insert");
                 return -1;
             }
         }
@@ -153,7 +150,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), Utility.enumErrorType.IMF_ERROR, "Update");
+                ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "Update");
                 return -1;
             }
         }
@@ -174,7 +171,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), Utility.enumErrorType.IMF_ERROR, "Delete");
+                ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "Delete");
                 return -1;
             }
         }
@@ -198,7 +195,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), Utility.enumErrorType.IMF_ERROR, "GetByPk");
+                ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "GetByPk");
                 return null;
             }
         }
@@ -227,7 +224,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), Utility.enumErrorType.IMF_ERROR, "GetAll");
+                ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "GetAll");
                 return coll;
             }
         }

@@ -419,7 +419,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.Critical, "GetByPk_cod");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, "GetByPk_cod");
                 return null;
             }
         }
@@ -445,7 +445,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.Critical, "GetByPk");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, "GetByPk");
                 return null;
             }
         }
@@ -470,7 +470,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.Critical, "GetByPk");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, "GetByPk");
                 return null;
             }
         }
@@ -507,7 +507,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.Critical, "GetDB");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, "GetDB");
                 return null;
             }
         }
@@ -568,7 +568,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.Critical, "GetDB");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, "GetDB");
                 return null;
             }
         }
@@ -603,7 +603,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.Critical, "GetGruppiByWF");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, "GetGruppiByWF");
                 return new List<string>();
             }
         }
@@ -633,7 +633,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.Critical, "Insert");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, "Insert");
                 return -1;
             }
         }
@@ -652,7 +652,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.Critical, "Update");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, "Update");
                 return -1;
             }
         }
@@ -674,7 +674,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.Critical, "Delete");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, "Delete");
                 return -1;
             }
         }
@@ -711,7 +711,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.Critical, "ValorizzaRecordByDB");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, "ValorizzaRecordByDB");
                 return null;
             }
         }
@@ -731,7 +731,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             ClsWF_Attivita_Collection listaAtt = ClsWF_Attivita.GetBywmc_codice(_codice);
             if (listaAtt!=null && listaAtt.Count>0)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException("Attenzione l'attività è stata utilizzata all'interno dei workFlow. " + Environment.NewLine + "Non è cancellabile." + Environment.NewLine + "E' possibile disabilitare tale attività.", Lanveren.BusinessObject.Utilities.Utility.enumErrorType.Information, "testPreDelete");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException("Attenzione l'attività è stata utilizzata all'interno dei workFlow. " + Environment.NewLine + "Non è cancellabile." + Environment.NewLine + "E' possibile disabilitare tale attività.", Lanveren.BusinessObject.Utilities.Utility.enumErrorType.INFORMAZIONE, "testPreDelete");
                 return false;
             }
 
@@ -748,12 +748,12 @@ namespace Lanveren.BusinessObject.GestoreFramework
         {
             if (_nome.Length == 0)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException("Nome attività obbligatorio!", Lanveren.BusinessObject.Utilities.Utility.enumErrorType.Information, "testPreSalva");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException("Nome attività obbligatorio!", Lanveren.BusinessObject.Utilities.Utility.enumErrorType.INFORMAZIONE, "testPreSalva");
                 return false;
             }
             if (wmc_CodiceEmail == null || wmc_CodiceEmail.Length == 0)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException("Tipo e-mail non specificato!", Lanveren.BusinessObject.Utilities.Utility.enumErrorType.Information, "testPreSalva");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException("Tipo e-mail non specificato!", Lanveren.BusinessObject.Utilities.Utility.enumErrorType.INFORMAZIONE, "testPreSalva");
                 return false;
             }
 
@@ -769,7 +769,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                         List<clsWF_MCorpo_Categorie> listaCat = oCorpo_Cat.FindAll(x => x.codiceTp == cC.codiceTp);
                         if (listaCat != null && listaCat.Count > 1)
                         {
-                            Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException("Attenzione categoria duplicata nell'elenco delle categorie associate al task!", Lanveren.BusinessObject.Utilities.Utility.enumErrorType.Information, "testPreSalva");
+                            Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException("Attenzione categoria duplicata nell'elenco delle categorie associate al task!", Lanveren.BusinessObject.Utilities.Utility.enumErrorType.INFORMAZIONE, "testPreSalva");
                             return false;
                         }
                     }
@@ -779,12 +779,12 @@ namespace Lanveren.BusinessObject.GestoreFramework
             // the case for a new step because Insert assigns the key after validation.
             if (_codice == _padreId && _codice != 0)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException("Impossibile assegnare come padre l'elemento selezionato!", Lanveren.BusinessObject.Utilities.Utility.enumErrorType.Information, "testPreSalva");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException("Impossibile assegnare come padre l'elemento selezionato!", Lanveren.BusinessObject.Utilities.Utility.enumErrorType.INFORMAZIONE, "testPreSalva");
                 return false;
             }
             if (_codGruppo.Trim().Length==0)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException("Nessun gruppo utenti impostato!", Lanveren.BusinessObject.Utilities.Utility.enumErrorType.Information, "testPreSalva");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException("Nessun gruppo utenti impostato!", Lanveren.BusinessObject.Utilities.Utility.enumErrorType.INFORMAZIONE, "testPreSalva");
                 return false;
             }
             // An empty name is stored as null; a null name stays null through ?. and is left
@@ -827,7 +827,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.Critical, "GetAll");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, "GetAll");
                 return objCollection;
             }
         }
@@ -853,7 +853,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.Critical, "GetAll");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, "GetAll");
                 return objCollection;
             }
         }
@@ -875,7 +875,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.Critical, "GetAllByCodiceEmail");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, "GetAllByCodiceEmail");
                 return objCollection;
             }
         }
@@ -898,7 +898,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.Critical, "GetAll_Attivita_LibereAttive");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, "GetAll_Attivita_LibereAttive");
                 return objCollection;
             }
         }
@@ -923,7 +923,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.Critical, "GetPrimaAttivitaByPk");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, "GetPrimaAttivitaByPk");
                 return null;
             }
         }
@@ -949,7 +949,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.Critical, "GetAttivitaSuccessive");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, "GetAttivitaSuccessive");
                 return objCollection;
             }
         }

@@ -1,8 +1,5 @@
 using System;
 using System.Collections.Generic;
-using BpmBusinessObject.Biz;
-using BpmBusinessObject.Biz_Database;
-using BpmBusinessObject.Biz_Entity;
 using Lanveren.BusinessObject.Utilities.Utility;
 using Lanveren.Model.DB;
 using System.Data.SqlClient;
@@ -86,7 +83,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.EX, "GetPredefinitoByCodiceDittaBF");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetPredefinitoByCodiceDittaBF");
                 return null;
             }
         }
@@ -109,7 +106,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     {
                         if (i != j && lst[i].codiceAnagrafeDittaImprInf == lst[j].codiceAnagrafeDittaImprInf)
                         {
-                            ClsException.GestException("Codice ditta duplicato.", enumErrorType.EX, "SetAssociazione");
+                            ClsException.GestException("Codice ditta duplicato.", enumErrorType.ERRORE, "SetAssociazione");
                             return false;
                         }
                     }
@@ -143,7 +140,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     if (item.codiceAnagrafeDittaImprInf == null)
                     {
                         ritorno = false;
-                        ClsException.GestException("Codice ditta obbligatorio", enumErrorType.EX, "SetAssociazione");
+                        ClsException.GestException("Codice ditta obbligatorio", enumErrorType.ERRORE, "SetAssociazione");
                         return false;
                     }
                     temp.CodiceAnagrafeDittaImprInf = item.CodiceAnagrafeDittaImprInf;
@@ -161,7 +158,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             catch (Exception ex)
             {
                 ritorno = false;
-                ClsException.GestException(ex.ToString(), enumErrorType.EX, "SetAssociazione");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "SetAssociazione");
             }
             return ritorno;
         }
@@ -199,7 +196,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             {
                 ritorno = false;
                 risultato = null;
-                ClsException.GestException(ex.ToString(), enumErrorType.EX, "GetAssociazione");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetAssociazione");
             }
             lst = risultato;
             return ritorno;
@@ -238,7 +235,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             {
                 ritorno = false;
                 risultato = null;
-                ClsException.GestException(ex.ToString(), enumErrorType.EX, "GetAssociazioneTranneCorrente");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetAssociazioneTranneCorrente");
             }
             lst = risultato;
             return ritorno;
@@ -263,7 +260,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.EX, "IsAssociazioneEsistente");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "IsAssociazioneEsistente");
             }
             return risultato;
         }
@@ -282,7 +279,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             catch (Exception ex)
             {
                 ritorno = false;
-                ClsException.GestException(ex.ToString(), enumErrorType.EX, "EliminaAssociazione");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "EliminaAssociazione");
             }
             return ritorno;
         }
@@ -315,7 +312,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.EX, "GetDitteImprontaConDescrizione");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetDitteImprontaConDescrizione");
                 return null;
             }
         }

@@ -3,7 +3,6 @@ using System.Collections.Generic;
 using System.IO;
 using System.IO.Packaging;
 using System.Linq;
-using LanveRen.BusinessFile.Utility.UtilityBCS;
 using Lanveren.BusinessObject.GestoreFiles;
 using Lanveren.BusinessObject.Utilities;
 using Lanveren.BusinessObject.Utilities.Utility;
@@ -657,7 +656,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             {
                 // Exceptions are reported through GestException and turned into false, leaving
                 // strMsgErrore empty.
-                ClsException.GestException("Si è verificata la seguente eccezione nella routine di avvio processo per creazione file zip. Err: " + exc.Message, enumErrorType.Informazioni, "ControlliPreliminariZip");
+                ClsException.GestException("Si è verificata la seguente eccezione nella routine di avvio processo per creazione file zip. Err: " + exc.Message, enumErrorType.INFORMAZIONE, "ControlliPreliminariZip");
                 return false;
             }
         }

@@ -8,10 +8,9 @@ using System.Collections.Generic;
 using ZalvoLia;
 using Lanveren.BusinessObject.Utilities.Utility;
 using Lanveren.BusinessObject.GestoreFramework;
-using Lanveren.BusinessFile.Gestore.Utilities;
 using static Lanveren.BusinessObject.Utilities.Utility.ClsStrutture;
 using Lanveren.BusinessObject.GestoreFiles;
-using BusinessFile.Gestore.Utility;
+using Utility = Lanveren.BusinessObject.Utilities.Utility;
 
 namespace Lanveren.BusinessObject.GestoreFramework
 {

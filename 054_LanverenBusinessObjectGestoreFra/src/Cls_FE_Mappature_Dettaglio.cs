@@ -2,7 +2,6 @@ using Lanveren.Model.DB;
 using System;
 using Lanveren.BusinessObject.Utilities.Utility;
 using System.Collections.Generic;
-using BusinessFile.Framework;
 
 namespace Lanveren.BusinessObject.GestoreFramework
 {
@@ -199,7 +198,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                Utilities.Utility.ClsException.GestException(ex.ToString(), enumErrorType.CriticalError);
+                Utilities.Utility.ClsException.GestException(ex.ToString(), enumErrorType.ERRORE);
                 return null;
             }
         }
@@ -226,7 +225,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                Utilities.Utility.ClsException.GestException(ex.ToString(), enumErrorType.CriticalError);
+                Utilities.Utility.ClsException.GestException(ex.ToString(), enumErrorType.ERRORE);
                 return null;
             }
         }
@@ -253,7 +252,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                Utilities.Utility.ClsException.GestException(ex.ToString(), enumErrorType.CriticalError);
+                Utilities.Utility.ClsException.GestException(ex.ToString(), enumErrorType.ERRORE);
                 return null;
             }
         }

@@ -1,7 +1,6 @@
 using System;
 using System.Collections.Generic;
 using Lanveren.BusinessObject.Utilities.Utility;
-using TnetSqlClient;
 using Lanveren.Model.DB;
 
 namespace Lanveren.BusinessObject.GestoreFramework
@@ -215,7 +214,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 if (string.IsNullOrEmpty(SoggettoEmittente))
                 {
                     if (bVisualizzaMsg)
-                        ClsException.GestException("Soggetto obbligatorio", enumErrorType.SottoSistema, "Valida");
+                        ClsException.GestException("Soggetto obbligatorio", enumErrorType.ERRORE, "Valida");
                     error = "Soggetto obbligatorio";
                     return false;
                 }
@@ -226,7 +225,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 if (SoggettoEmittente == TipoSoggettoEmittente.CP.ToString() && !string.IsNullOrEmpty(PartitaIva))
                 {
                     if (bVisualizzaMsg)
-                        ClsException.GestException("La Partita iva non deve essere valorizzata", enumErrorType.SottoSistema, "Valida");
+                        ClsException.GestException("La Partita iva non deve essere valorizzata", enumErrorType.ERRORE, "Valida");
                     error = "La Partita iva non deve essere valorizzata";
                     return false;
                 }
@@ -234,7 +233,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 if (SoggettoEmittente == TipoSoggettoEmittente.TS.ToString() && string.IsNullOrEmpty(PartitaIva))
                 {
                     if (bVisualizzaMsg)
-                        ClsException.GestException("Partita iva obbligatoria", enumErrorType.SottoSistema, "Valida");
+                        ClsException.GestException("Partita iva obbligatoria", enumErrorType.ERRORE, "Valida");
                     error = "Partita iva obbligatoria";
                     return false;
                 }
@@ -245,7 +244,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             {
                 // On an exception error stays empty and the message is always shown, whatever
                 // bVisualizzaMsg says.
-                ClsException.GestException(ex.ToString(), enumErrorType.SottoSistema, "Valida");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "Valida");
                 return false;
             }
         }
@@ -270,7 +269,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.SottoSistema, "GetByPk");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetByPk");
                 return null;
             }
         }        
@@ -300,7 +299,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.SottoSistema, "GetAllCollection");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetAllCollection");
                 // Returns an empty collection when there are no records, but null on error.
                 return null;
             }
@@ -322,7 +321,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.SottoSistema, "GetAllCollectionBySoggetto");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetAllCollectionBySoggetto");
                 return null;
             }
         }

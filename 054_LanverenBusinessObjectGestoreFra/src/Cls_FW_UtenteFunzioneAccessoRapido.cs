@@ -257,7 +257,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Error, "GetFunzioniAcccessoRapidoByUtente");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetFunzioniAcccessoRapidoByUtente");
                 return null;
             }
 
@@ -286,7 +286,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Error, "GetFunzioniAcccessoRapidoByDefault");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetFunzioniAcccessoRapidoByDefault");
                 return null;
             }
 
@@ -310,7 +310,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Error, "GetAllCollection");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetAllCollection");
                 return null;
             }
         }
@@ -334,7 +334,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Error, "GetByPk");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetByPk");
                 return null;
             }
         }

@@ -76,7 +76,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Warning, "Arancia_InvioDocumenti_call");
+                ClsException.GestException(ex.ToString(), enumErrorType.ATTENZIONE, "Arancia_InvioDocumenti_call");
                 return false;
             }
         }
@@ -137,7 +137,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Warning, "Arancia_InvioDocumentiZip");
+                ClsException.GestException(ex.ToString(), enumErrorType.ATTENZIONE, "Arancia_InvioDocumentiZip");
                 return false;
             }
         }
@@ -186,7 +186,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Warning, "Arancia_InvioDocumenti");
+                ClsException.GestException(ex.ToString(), enumErrorType.ATTENZIONE, "Arancia_InvioDocumenti");
                 return false;
             }
         }
@@ -203,7 +203,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 string dllPath = System.IO.Path.Combine(ClsFramework.PATH_APPLICAZIONE, C_PATH_INTEGRAZIONE_ARANCIA_DLL);
                 if (!System.IO.File.Exists(dllPath))
                 {
-                    ClsException.GestException("Metodo 'arancia_GetRdV' non trovato in " + dllPath, enumErrorType.Warning, "Arancia_GetStatoPdV");
+                    ClsException.GestException("Metodo 'arancia_GetRdV' non trovato in " + dllPath, enumErrorType.ATTENZIONE, "Arancia_GetStatoPdV");
                     return null;
                 }
                 Assembly dll = Assembly.LoadFrom(dllPath);
@@ -211,7 +211,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 MethodInfo method = toLoad.GetMethod("Arancia_GetStatoPdV");
                 if (method == null)
                 {
-                    ClsException.GestException("Metodo 'Arancia_GetStatoPdV' non trovato in " + dllPath, enumErrorType.Warning, "Arancia_GetStatoPdV");
+                    ClsException.GestException("Metodo 'Arancia_GetStatoPdV' non trovato in " + dllPath, enumErrorType.ATTENZIONE, "Arancia_GetStatoPdV");
                     return null;
                 }
                 // The status is looked up by the name of the deposit report, not by a numeric id
@@ -225,7 +225,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Warning, "Arancia_GetStatoPdV");
+                ClsException.GestException(ex.ToString(), enumErrorType.ATTENZIONE, "Arancia_GetStatoPdV");
                 return null;
             }
         }
@@ -243,7 +243,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 string dllPath = System.IO.Path.Combine(ClsFramework.PATH_APPLICAZIONE, C_PATH_INTEGRAZIONE_ARANCIA_DLL);
                 if (!System.IO.File.Exists(dllPath))
                 {
-                    ClsException.GestException("Metodo 'arancia_GetRdV' non trovato in " + dllPath, enumErrorType.Warning, "Arancia_GetRdV");
+                    ClsException.GestException("Metodo 'arancia_GetRdV' non trovato in " + dllPath, enumErrorType.ATTENZIONE, "Arancia_GetRdV");
                     return null;
                 }
                 Assembly dll = Assembly.LoadFrom(dllPath);
@@ -251,7 +251,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 MethodInfo method = toLoad.GetMethod("Arancia_GetRdV");
                 if (method == null)
                 {
-                    ClsException.GestException("Metodo 'Arancia_GetRdV' non trovato in " + dllPath, enumErrorType.Warning, "Arancia_GetRdV");
+                    ClsException.GestException("Metodo 'Arancia_GetRdV' non trovato in " + dllPath, enumErrorType.ATTENZIONE, "Arancia_GetRdV");
                     return null;
                 }
                 // CodDescrittivo is passed through unchanged as the third argument of the
@@ -263,7 +263,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Warning, "Arancia_GetRdV");
+                ClsException.GestException(ex.ToString(), enumErrorType.ATTENZIONE, "Arancia_GetRdV");
             }
             return null;
         }
@@ -280,7 +280,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 string dllPath = System.IO.Path.Combine(ClsFramework.PATH_APPLICAZIONE, C_PATH_INTEGRAZIONE_ARANCIA_DLL);
                 if (!System.IO.File.Exists(dllPath))
                 {
-                    ClsException.GestException("Metodo 'arancia_GetRdV' non trovato in " + dllPath, enumErrorType.Warning, "GetContentFileFromBase64");
+                    ClsException.GestException("Metodo 'arancia_GetRdV' non trovato in " + dllPath, enumErrorType.ATTENZIONE, "GetContentFileFromBase64");
                     return "";
                 }
                 Assembly dll = Assembly.LoadFrom(dllPath);
@@ -288,7 +288,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 MethodInfo method = toLoad.GetMethod("GetContentFileFromBase64");
                 if (method == null)
                 {
-                    ClsException.GestException("Metodo 'Arancia_GetStatoPdV' non trovato in " + dllPath, enumErrorType.Warning, "GetContentFileFromBase64");
+                    ClsException.GestException("Metodo 'Arancia_GetStatoPdV' non trovato in " + dllPath, enumErrorType.ATTENZIONE, "GetContentFileFromBase64");
                     return "";
                 }
                 object[] param = new object[1] { fileRapportoVersamento };
@@ -297,7 +297,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Warning, "GetContentFileFromBase64");
+                ClsException.GestException(ex.ToString(), enumErrorType.ATTENZIONE, "GetContentFileFromBase64");
                 return null;
             }
         }
@@ -313,7 +313,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 string dllPath = System.IO.Path.Combine(ClsFramework.PATH_APPLICAZIONE, C_PATH_INTEGRAZIONE_ARANCIA_DLL);
                 if (!System.IO.File.Exists(dllPath))
                 {
-                    ClsException.GestException("Metodo 'arancia_GetRdV' non trovato in " + dllPath, enumErrorType.Warning, "GetContentRdvHasErrore");
+                    ClsException.GestException("Metodo 'arancia_GetRdV' non trovato in " + dllPath, enumErrorType.ATTENZIONE, "GetContentRdvHasErrore");
                     return false;
                 }
                 Assembly dll = Assembly.LoadFrom(dllPath);
@@ -321,7 +321,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 MethodInfo method = toLoad.GetMethod("GetContentRdvHasErrore");
                 if (method == null)
                 {
-                    ClsException.GestException("Metodo 'Arancia_GetStatoPdV' non trovato in " + dllPath, enumErrorType.Warning, "GetContentRdvHasErrore");
+                    ClsException.GestException("Metodo 'Arancia_GetStatoPdV' non trovato in " + dllPath, enumErrorType.ATTENZIONE, "GetContentRdvHasErrore");
                     return false;
                 }
                 object[] param = new object[1] { RdVArancia };
@@ -330,7 +330,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Warning, "GetContentRdvHasErrore");
+                ClsException.GestException(ex.ToString(), enumErrorType.ATTENZIONE, "GetContentRdvHasErrore");
                 return false;
             }
         }
@@ -448,7 +448,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Warning, "Fenberia_InvioDocumenti");
+                ClsException.GestException(ex.ToString(), enumErrorType.ATTENZIONE, "Fenberia_InvioDocumenti");
                 return false;
             }
         }
@@ -486,7 +486,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Warning, "Fenberia_InvioDocumenti");
+                ClsException.GestException(ex.ToString(), enumErrorType.ATTENZIONE, "Fenberia_InvioDocumenti");
                 return false;
             }
         }
@@ -498,7 +498,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 string dllPath = System.IO.Path.Combine(ClsFramework.PATH_APPLICAZIONE, C_PATH_INTEGRAZIONE_FENBERIA_DLL);
                 if (!System.IO.File.Exists(dllPath))
                 {
-                    ClsException.GestException("Metodo 'Fenberia_GetStatoPdV' non trovato in " + dllPath, enumErrorType.Warning, "Fenberia_GetStatoPdV");
+                    ClsException.GestException("Metodo 'Fenberia_GetStatoPdV' non trovato in " + dllPath, enumErrorType.ATTENZIONE, "Fenberia_GetStatoPdV");
                     return null;
                 }
                 Assembly dll = Assembly.LoadFrom(dllPath);
@@ -506,7 +506,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 MethodInfo method = toLoad.GetMethod("Fenberia_GetStatoPdV");
                 if (method == null)
                 {
-                    ClsException.GestException("Metodo 'Fenberia_GetStatoPdV' non trovato in " + dllPath, enumErrorType.Warning, "Fenberia_GetStatoPdV");
+                    ClsException.GestException("Metodo 'Fenberia_GetStatoPdV' non trovato in " + dllPath, enumErrorType.ATTENZIONE, "Fenberia_GetStatoPdV");
                     return null;
                 }
                 // The third slot starts as an empty string and is the wrapper's out parameter for
@@ -524,7 +524,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Warning, "Fenberia_GetStatoPdV");
+                ClsException.GestException(ex.ToString(), enumErrorType.ATTENZIONE, "Fenberia_GetStatoPdV");
                 return null;
             }
         }
@@ -554,7 +554,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Warning, "GetJsonObject");
+                ClsException.GestException(ex.ToString(), enumErrorType.ATTENZIONE, "GetJsonObject");
             }
             return false;
         }
@@ -567,7 +567,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 string dllPath = System.IO.Path.Combine(ClsFramework.PATH_APPLICAZIONE, C_PATH_INTEGRAZIONE_FENBERIA_DLL);
                 if (!System.IO.File.Exists(dllPath))
                 {
-                    ClsException.GestException("Metodo 'Fenberia_GetStatoPdV' non trovato in " + dllPath, enumErrorType.Warning, "Fenberia_GetRdV");
+                    ClsException.GestException("Metodo 'Fenberia_GetStatoPdV' non trovato in " + dllPath, enumErrorType.ATTENZIONE, "Fenberia_GetRdV");
                     return null;
                 }
                 Assembly dll = Assembly.LoadFrom(dllPath);
@@ -575,7 +575,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 MethodInfo method = toLoad.GetMethod("Fenberia_GetRdV");
                 if (method == null)
                 {
-                    ClsException.GestException("Metodo 'Fenberia_GetStatoPdV' non trovato in " + dllPath, enumErrorType.Warning, "Fenberia_GetRdV");
+                    ClsException.GestException("Metodo 'Fenberia_GetStatoPdV' non trovato in " + dllPath, enumErrorType.ATTENZIONE, "Fenberia_GetRdV");
                     return null;
                 }
                 object[] param = new object[3] { ID_Lavorazione, codiceDittaImpInformatica, "" };
@@ -590,12 +590,12 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 // A missing object, result or RdV is only logged. The possibly incomplete object
                 // is still returned, so callers must check Risultato and RdV themselves.
                 if (objRootObject == null || objRootObject.Risultato == null || objRootObject.Risultato.RdV == null)
-                    ClsException.GestException("Attenzione errore nel reperimento della ricevuta. " + stato.ToString(), enumErrorType.Warning, "Fenberia_GetRdV");
+                    ClsException.GestException("Attenzione errore nel reperimento della ricevuta. " + stato.ToString(), enumErrorType.ATTENZIONE, "Fenberia_GetRdV");
                 return objRootObject;
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Warning, "Fenberia_GetRdV");
+                ClsException.GestException(ex.ToString(), enumErrorType.ATTENZIONE, "Fenberia_GetRdV");
                 return null;
             }
         }

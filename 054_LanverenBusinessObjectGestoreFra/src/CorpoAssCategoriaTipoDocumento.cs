@@ -469,7 +469,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Sistema, "GetByPk");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetByPk");
                 return null;
             }
         }
@@ -497,7 +497,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Sistema, "AggiungiCorpoByCorpoCategoria");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "AggiungiCorpoByCorpoCategoria");
                 return false;
             }
         }

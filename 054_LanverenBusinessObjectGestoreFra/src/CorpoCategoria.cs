@@ -3,6 +3,7 @@ using System.Linq;
 using Lanveren.BusinessObject.Utilities;
 using Lanveren.Model.DB;
 using System.Collections.Generic;
+using Utility = Lanveren.BusinessObject.Utilities.Utility;
 
 namespace Lanveren.BusinessObject.GestoreFramework
 {
@@ -450,7 +451,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 // Lunghezza is null the comparison is false and no length limit is applied.
                 if (valore.Length > Lunghezza && !Tipo.Equals(Utility.Tipo.GetVirgolaMobile()) && !Tipo.Equals(Utility.Tipo.GetData()))
                 {
-                    Utility.ClsException.GestException("Il campo " + this.Descrizione + " non può avere un numero di caratteri\\cifre superiore a " + Lunghezza.ToString(), Utility.enumErrorType.TYPE_WARNING, "ValidaValore");
+                    Utility.ClsException.GestException("Il campo " + this.Descrizione + " non può avere un numero di caratteri\\cifre superiore a " + Lunghezza.ToString(), Utility.enumErrorType.ERRORE, "ValidaValore");
                     return false;
                 }
 
@@ -460,7 +461,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 // false.
                 if ((this.Obbligatorio && (!this.CampoDiSistema)) && ControlliObbligatorieta && valore == string.Empty)
                 {
-                    Utility.ClsException.GestException("Il campo " + this.Descrizione + " deve essere valorizzato. ", Utility.enumErrorType.TYPE_WARNING, "ValidaValore");
+                    Utility.ClsException.GestException("Il campo " + this.Descrizione + " deve essere valorizzato. ", Utility.enumErrorType.ERRORE, "ValidaValore");
                     return false;
                 }
 
@@ -492,7 +493,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                             msgErrore = "Non è stato possibile estrarre dall'XML il numero documento, impostare correttamente le apposite regole dal menu: Struttura Archivio > Mappatura XML";
                         }
 
-                        Utility.ClsException.GestException(msgErrore, Utility.enumErrorType.TYPE_WARNING, "ValidaValore");
+                        Utility.ClsException.GestException(msgErrore, Utility.enumErrorType.ERRORE, "ValidaValore");
                         return false;
                     }
                 }
@@ -511,7 +512,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     }
                     catch
                     {
-                        Utility.ClsException.GestException("Il campo " + this.descrizione + " necessita di valori numerici", Utility.enumErrorType.TYPE_WARNING, "ValidaValore");
+                        Utility.ClsException.GestException("Il campo " + this.descrizione + " necessita di valori numerici", Utility.enumErrorType.ERRORE, "ValidaValore");
                         return false;
                     }
                 }
@@ -542,7 +543,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     }
                     catch
                     {
-                        Utility.ClsException.GestException("Formato data non valido", Utility.enumErrorType.TYPE_WARNING, "ValidaValore");
+                        Utility.ClsException.GestException("Formato data non valido", Utility.enumErrorType.ERRORE, "ValidaValore");
                         return false;
                     }
                 }
@@ -556,7 +557,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     {
                         if (nTemp == 0)
                         {
-                            Utility.ClsException.GestException("Il campo " + this.Descrizione + " deve essere valorizzato diverso da zero. ", Utility.enumErrorType.TYPE_WARNING, "ValidaValore");
+                            Utility.ClsException.GestException("Il campo " + this.Descrizione + " deve essere valorizzato diverso da zero. ", Utility.enumErrorType.ERRORE, "ValidaValore");
                             return false;
                         }
                     }
@@ -566,7 +567,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.TYPE_WARNING, "ValidaValore");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "ValidaValore");
                 return false;
             }
         }
@@ -594,7 +595,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.TYPE_WARNING, "GetByCodice");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "GetByCodice");
                 return null;
             }
         }
@@ -620,7 +621,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.TYPE_WARNING, "GetByCodice");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "GetByCodice");
                 return null;
             }
         }
@@ -688,7 +689,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.TYPE_WARNING, "GetByCodiceAllAssociabili");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "GetByCodiceAllAssociabili");
                 return null;
             }
         }
@@ -728,7 +729,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.TYPE_WARNING, "GetCorpoBF");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "GetCorpoBF");
                 return null;
             }
         }
@@ -768,7 +769,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.TYPE_WARNING, "GetCorpoDB");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "GetCorpoDB");
                 return null;
             }
         }
@@ -806,28 +807,28 @@ namespace Lanveren.BusinessObject.GestoreFramework
             if (this.Nome == null || this.Nome == string.Empty)
             {
                 nomeColonna = "Nome";
-                Utility.ClsException.GestException("Nome è obbligatorio.", Utility.enumErrorType.TYPE_WARNING, "ValidaRigaCorpoCategoria");
+                Utility.ClsException.GestException("Nome è obbligatorio.", Utility.enumErrorType.ERRORE, "ValidaRigaCorpoCategoria");
                 return false;
             }
 
             if (Lunghezza == null)
             {
                 nomeColonna = "Lunghezza";
-                Utility.ClsException.GestException("La lunghezza non può essere nulla.", Utility.enumErrorType.TYPE_WARNING, "ValidaRigaCorpoCategoria");
+                Utility.ClsException.GestException("La lunghezza non può essere nulla.", Utility.enumErrorType.ERRORE, "ValidaRigaCorpoCategoria");
                 return false;
             }
 
             if (Posizione == null)
             {
                 nomeColonna = "Posizione";
-                Utility.ClsException.GestException("Il campo Posizione non può essere nullo.", Utility.enumErrorType.TYPE_WARNING, "ValidaRigaCorpoCategoria");
+                Utility.ClsException.GestException("Il campo Posizione non può essere nullo.", Utility.enumErrorType.ERRORE, "ValidaRigaCorpoCategoria");
                 return false;
             }
 
             if (Tipo == null || Tipo == string.Empty)
             {
                 nomeColonna = "Tipo";
-                Utility.ClsException.GestException("Il campo Tipo non può essere nullo.", Utility.enumErrorType.TYPE_WARNING, "ValidaRigaCorpoCategoria");
+                Utility.ClsException.GestException("Il campo Tipo non può essere nullo.", Utility.enumErrorType.ERRORE, "ValidaRigaCorpoCategoria");
                 return false;
             }
 
@@ -838,7 +839,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             catch
             {
                 nomeColonna = "Lunghezza";
-                Utility.ClsException.GestException("Il campo Lunghezza deve essere un valore intero", Utility.enumErrorType.TYPE_WARNING, "ValidaRigaCorpoCategoria");
+                Utility.ClsException.GestException("Il campo Lunghezza deve essere un valore intero", Utility.enumErrorType.ERRORE, "ValidaRigaCorpoCategoria");
                 return false;
             }
 
@@ -849,19 +850,19 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 if (met == null)
                 {
                     nomeColonna = "Metadato";
-                    Utility.ClsException.GestException("Il valore del Metadato non esiste nella tabella.", Utility.enumErrorType.TYPE_WARNING, "ValidaRigaCorpoCategoria");
+                    Utility.ClsException.GestException("Il valore del Metadato non esiste nella tabella.", Utility.enumErrorType.ERRORE, "ValidaRigaCorpoCategoria");
                     return false;
                 }
                 if (!this.Tipo.Equals(met.Tipo))
                 {
                     nomeColonna = "Tipo";
-                    Utility.ClsException.GestException("Il Tipo del metadato non corrisponde al Tipo della riga.", Utility.enumErrorType.TYPE_WARNING, "ValidaRigaCorpoCategoria");
+                    Utility.ClsException.GestException("Il Tipo del metadato non corrisponde al Tipo della riga.", Utility.enumErrorType.ERRORE, "ValidaRigaCorpoCategoria");
                     return false;
                 }
                 if (this.Lunghezza != met.Lunghezza)
                 {
                     nomeColonna = "Lunghezza";
-                    Utility.ClsException.GestException("La lunghezza del metadato non corrisponde alla Lunghezza della riga.", Utility.enumErrorType.TYPE_WARNING, "ValidaRigaCorpoCategoria");
+                    Utility.ClsException.GestException("La lunghezza del metadato non corrisponde alla Lunghezza della riga.", Utility.enumErrorType.ERRORE, "ValidaRigaCorpoCategoria");
                     return false;
                 }
             }
@@ -873,7 +874,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             catch
             {
                 nomeColonna = "Posizione";
-                Utility.ClsException.GestException("Il campo Posizione deve essere un valore intero", Utility.enumErrorType.TYPE_WARNING, "ValidaRigaCorpoCategoria");
+                Utility.ClsException.GestException("Il campo Posizione deve essere un valore intero", Utility.enumErrorType.ERRORE, "ValidaRigaCorpoCategoria");
                 return false;
             }
 
@@ -881,7 +882,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             if (!Utility.Tipo.IsTipoValido(this.Tipo))
             {
                 nomeColonna = "Tipo";
-                Utility.ClsException.GestException("Il campo Tipo ammette i valori: " + Lanveren.BusinessObject.Utilities.Utility.Tipo.ValoriAmmessi(), Utility.enumErrorType.TYPE_WARNING, "ValidaRigaCorpoCategoria");
+                Utility.ClsException.GestException("Il campo Tipo ammette i valori: " + Lanveren.BusinessObject.Utilities.Utility.Tipo.ValoriAmmessi(), Utility.enumErrorType.ERRORE, "ValidaRigaCorpoCategoria");
                 return false;
             }
 
@@ -912,19 +913,19 @@ namespace Lanveren.BusinessObject.GestoreFramework
             // Tipo numerico la lunghezza deve essere 9
             if (this.Tipo == "N" && this.Lunghezza != 9)
             {
-                Utility.ClsException.GestException("Campo: " + this.nome + " - La lunghezza per il tipo numerico deve essere 9.", Utility.enumErrorType.TYPE_WARNING, "ValidaLunghezza");
+                Utility.ClsException.GestException("Campo: " + this.nome + " - La lunghezza per il tipo numerico deve essere 9.", Utility.enumErrorType.ERRORE, "ValidaLunghezza");
                 return false;
             }
             // Tipo data la lunghezza deve essere 10
             if (this.Tipo == "D" && this.Lunghezza != 10)
             {
-                Utility.ClsException.GestException("Campo: " + this.nome + " - La lunghezza per il tipo data deve essere 10.", Utility.enumErrorType.TYPE_WARNING, "ValidaLunghezza");
+                Utility.ClsException.GestException("Campo: " + this.nome + " - La lunghezza per il tipo data deve essere 10.", Utility.enumErrorType.ERRORE, "ValidaLunghezza");
                 return false;
             }
             // Tipo decimale la lunghezza deve essere 0 (sempre 0 per virgola mobile (DOUBLE))
             if (this.Tipo == "V" && this.Lunghezza != 0)
             {
-                Utility.ClsException.GestException("Campo: " + this.nome + " - La lunghezza per il tipo decimale deve essere 0.", Utility.enumErrorType.TYPE_WARNING, "ValidaLunghezza");
+                Utility.ClsException.GestException("Campo: " + this.nome + " - La lunghezza per il tipo decimale deve essere 0.", Utility.enumErrorType.ERRORE, "ValidaLunghezza");
                 return false;
             }
             // Tipo alfanumerico la lunghezza deve essere min 1 e max 256 se è chiave primaria di tipo alfanumerico
@@ -937,13 +938,13 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 {
                     if (this.Lunghezza < 1 || this.Lunghezza > 256)
                     {
-                        Utility.ClsException.GestException("Campo: " + this.nome + " - La lunghezza per il tipo alfanumerico chiave primaria deve essere min 1 e max 256.", Utility.enumErrorType.TYPE_ERROR, "ValidaLunghezza");
+                        Utility.ClsException.GestException("Campo: " + this.nome + " - La lunghezza per il tipo alfanumerico chiave primaria deve essere min 1 e max 256.", Utility.enumErrorType.ERRORE, "ValidaLunghezza");
                         return false;
                     }
                 }
                 if (this.Lunghezza < 1 || this.Lunghezza > 4000)
                 {
-                    Utility.ClsException.GestException("Campo: " + this.nome + " - La lunghezza per il tipo alfanumerico deve essere compresa tra 1 e 4000.", Utility.enumErrorType.TYPE_ERROR, "ValidaLunghezza");
+                    Utility.ClsException.GestException("Campo: " + this.nome + " - La lunghezza per il tipo alfanumerico deve essere compresa tra 1 e 4000.", Utility.enumErrorType.ERRORE, "ValidaLunghezza");
                     return false;
                 }
             }
@@ -966,7 +967,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 }
                 catch
                 {
-                    Utility.ClsException.GestException("Valore di default non corretto per un tipo numerico.", Utility.enumErrorType.TYPE_WARNING, "ValidaValoreDefault");
+                    Utility.ClsException.GestException("Valore di default non corretto per un tipo numerico.", Utility.enumErrorType.ERRORE, "ValidaValoreDefault");
                     return false;
                 }
             }
@@ -979,7 +980,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 }
                 catch
                 {
-                    Utility.ClsException.GestException("Valore di default non corretto per un tipo decimale.", Utility.enumErrorType.TYPE_WARNING, "ValidaValoreDefault");
+                    Utility.ClsException.GestException("Valore di default non corretto per un tipo decimale.", Utility.enumErrorType.ERRORE, "ValidaValoreDefault");
                     return false;
                 }
             }
@@ -997,7 +998,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 }
                 catch
                 {
-                    Utility.ClsException.GestException("Valore di default non corretto per un tipo data.", Utility.enumErrorType.TYPE_WARNING, "ValidaValoreDefault");
+                    Utility.ClsException.GestException("Valore di default non corretto per un tipo data.", Utility.enumErrorType.ERRORE, "ValidaValoreDefault");
                     return false;
                 }
             }
@@ -1027,7 +1028,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.TYPE_WARNING, "GetCountByCodiceTabellaBase");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "GetCountByCodiceTabellaBase");
                 return 0;
             }
         }
@@ -1072,7 +1073,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.TYPE_WARNING, "GetByPk");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "GetByPk");
                 return null;
             }
         }

@@ -110,7 +110,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 if (TestaCategoria.GetByPk(iCodiceCategoria) == null)
                 {
                     ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore.ErroreCategoria,
-                        Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ErroreBusiness);
+                        Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE);
                     return null;
                 }
 
@@ -118,7 +118,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 if (TestaMappaturaBarcode.GetByPk(CodiceTestataMappatura) == null)
                 {
                     ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore.ErroreMapBarcode,
-                        Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ErroreBusiness);
+                        Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE);
                     return null;
                 }
 
@@ -143,7 +143,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.GenericException, "GetByCategoriaTestata");
+                ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, "GetByCategoriaTestata");
                 return null;
             }
         }
@@ -174,7 +174,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             catch (Exception ex)
             {
                 ClsException.GestException(ex.ToString(),
-                    Lanveren.BusinessObject.Utilities.Utility.enumErrorType.GenericException, "GetCorpoMappaturaBF");
+                    Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, "GetCorpoMappaturaBF");
                 return null;
             }
         }
@@ -197,7 +197,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 if (CodCategoria == null)
                 {
                     ClsException.GestException("Il campo Categoria è obbligatorio",
-                        Lanveren.BusinessObject.Utilities.Utility.enumErrorType.GenericException, "Valida");
+                        Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, "Valida");
                     return false;
                 }
 
@@ -206,14 +206,14 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 if (_TipoDato == null || _TipoDato.Equals(string.Empty))
                 {
                     ClsException.GestException("Il campo Tipo dato è obbligatorio",
-                        Lanveren.BusinessObject.Utilities.Utility.enumErrorType.GenericException, "Valida");
+                        Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, "Valida");
                     return false;
                 }
 
                 if (!_TipoDato.Equals("A") && !_TipoDato.Equals("C"))
                 {
                     ClsException.GestException("Il campo Tipo dato può assumere i valori A = Attributo, C = Costante",
-                        Lanveren.BusinessObject.Utilities.Utility.enumErrorType.GenericException, "Valida");
+                        Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, "Valida");
                     return false;
                 }
 
@@ -223,7 +223,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     if (_CodCampo == null || _CodCampo == 0)
                     {
                         ClsException.GestException("Il campo Categoria è obbligatorio",
-                        Lanveren.BusinessObject.Utilities.Utility.enumErrorType.GenericException, "Valida");
+                        Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, "Valida");
                         return false;
                     }
 
@@ -238,7 +238,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                         if (lstValida != null && lstValida.Count > 1)
                         {
                             ClsException.GestException("Esiste già l'associazione con il codice campo selezionato per la categoria corrente",
-                                Lanveren.BusinessObject.Utilities.Utility.enumErrorType.GenericException, "Valida");
+                                Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, "Valida");
                             return false;
                         }
                     }
@@ -248,14 +248,14 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     if (_Inizio == null || _Inizio < 0)
                     {
                         ClsException.GestException("Quando il tipo dati è un Attributo, il campo Inizio è obbligatorio e non può assumere valori negativi",
-                            Lanveren.BusinessObject.Utilities.Utility.enumErrorType.GenericException, "Valida");
+                            Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, "Valida");
                         return false;
                     }
 
                     if (_Lunghezza == null || _Lunghezza < 0)
                     {
                         ClsException.GestException("Quando il tipo dati è un Attributo, il campo Lunghezza è obbligatorio e non può assumere valori negativi.",
-                            Lanveren.BusinessObject.Utilities.Utility.enumErrorType.GenericException, "Valida");
+                            Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, "Valida");
                         return false;
                     }
 
@@ -264,7 +264,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     if (Valore != null && !Valore.Equals(string.Empty))
                     {
                         ClsException.GestException("Il campo valore non può essere valorizzato quando il tipo è 'Attributo' .",
-                            Lanveren.BusinessObject.Utilities.Utility.enumErrorType.GenericException, "Valida");
+                            Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, "Valida");
                         return false;
                     }
                 }
@@ -276,7 +276,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     if (Valore == null || Valore.Equals(string.Empty))
                     {
                         ClsException.GestException("Quando il tipo dati è una Costante, il campo Valore è obbligatorio.",
-                            Lanveren.BusinessObject.Utilities.Utility.enumErrorType.GenericException, "Valida");
+                            Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, "Valida");
                         return false;
                     }
 
@@ -284,7 +284,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     if (_CodCampo != null && _CodCampo != 0)
                     {
                         ClsException.GestException("Quando il tipo dato è una costante il codice campo deve essere 0.",
-                            Lanveren.BusinessObject.Utilities.Utility.enumErrorType.GenericException, "Valida");
+                            Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, "Valida");
                         return false;
                     }
                 }
@@ -293,7 +293,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception Ex)
             {
-                ClsException.GestException(Ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.GenericException, "Valida");
+                ClsException.GestException(Ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, "Valida");
                 return false;
             }
         }

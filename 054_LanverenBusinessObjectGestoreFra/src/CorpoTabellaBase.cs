@@ -2,6 +2,7 @@ using Lanveren.BusinessObject.Utilities.Utility;
 using Lanveren.Model.DB;
 using System;
 using System.Linq;
+using Utility = Lanveren.BusinessObject.Utilities.Utility;
 
 namespace Lanveren.BusinessObject.GestoreFramework
 {
@@ -174,7 +175,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             catch (Exception ex)
             {
                 //Err
-                ClsException.GestException(ex.ToString(), Utility.enumErrorType.CriticalError, "GetByCodiceNumCampo");
+                ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "GetByCodiceNumCampo");
                 return null;
             }
 
@@ -197,7 +198,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             catch (Exception ex)
             {
                 //Err
-                ClsException.GestException(ex.ToString(), Utility.enumErrorType.CriticalError, "GetNomeCampoByCodiceTabellaCodiceCampo");
+                ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "GetNomeCampoByCodiceTabellaCodiceCampo");
                 return null;
             }
 
@@ -216,7 +217,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             catch (Exception ex)
             {
                 //Err
-                ClsException.GestException(ex.ToString(), Utility.enumErrorType.CriticalError, "GetByCodiceTabellaCodiceCampo");
+                ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "GetByCodiceTabellaCodiceCampo");
                 return null;
             }
 
@@ -231,7 +232,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             catch (Exception ex)
             {
                 //Err
-                ClsException.GestException(ex.ToString(), Utility.enumErrorType.CriticalError, "GetByCodiceNomeCampo");
+                ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "GetByCodiceNomeCampo");
                 return null;
             }
 
@@ -269,7 +270,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), Utility.enumErrorType.CriticalError, "GetCampiTabellaBF");
+                ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "GetCampiTabellaBF");
                 return null;
             }
         }
@@ -283,7 +284,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             catch (Exception ex)
             {
                 //Err
-                ClsException.GestException(ex.ToString(), Utility.enumErrorType.CriticalError, "GetByPK");
+                ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "GetByPK");
                 return null;
             }
         }
@@ -353,7 +354,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             if (this.Autoincrementante == null || this.Autoincrementante == String.Empty)
             {
                 nomeColonna = "Autoincrementante";
-                ClsException.GestException("Campo Autoincrementante è obbligatorio.", Utility.enumErrorType.CriticalError, "ValidaRigaCorpoTabellaBase");
+                ClsException.GestException("Campo Autoincrementante è obbligatorio.", Utility.enumErrorType.ERRORE, "ValidaRigaCorpoTabellaBase");
                 return false;
             }
 
@@ -361,7 +362,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             if (this.Nome == null || this.Nome == String.Empty)
             {
                 nomeColonna = "Nome";
-                ClsException.GestException("Nome è obbligatorio.", Utility.enumErrorType.CriticalError, "ValidaRigaCorpoTabellaBase");
+                ClsException.GestException("Nome è obbligatorio.", Utility.enumErrorType.ERRORE, "ValidaRigaCorpoTabellaBase");
                 return false;
             }
 
@@ -369,7 +370,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             if (this.ChiavePrimaria == null || this.ChiavePrimaria == String.Empty)
             {
                 nomeColonna = "ChiavePrimaria";
-                ClsException.GestException("ChiavePrimaria è obbligatorio.", Utility.enumErrorType.CriticalError, "ValidaRigaCorpoTabellaBase");
+                ClsException.GestException("ChiavePrimaria è obbligatorio.", Utility.enumErrorType.ERRORE, "ValidaRigaCorpoTabellaBase");
                 return false;
             }
 
@@ -377,7 +378,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             if (this.Lunghezza == null)
             {
                 nomeColonna = "Lunghezza";
-                ClsException.GestException("La lunghezza non può essere nulla.", Utility.enumErrorType.CriticalError, "ValidaRigaCorpoTabellaBase");
+                ClsException.GestException("La lunghezza non può essere nulla.", Utility.enumErrorType.ERRORE, "ValidaRigaCorpoTabellaBase");
                 return false;
             }
 
@@ -392,7 +393,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             if (this.Posizione == null)
             {
                 nomeColonna = "Posizione";
-                ClsException.GestException("Il campo Posizione non può essere nullo.", Utility.enumErrorType.CriticalError, "ValidaRigaCorpoTabellaBase");
+                ClsException.GestException("Il campo Posizione non può essere nullo.", Utility.enumErrorType.ERRORE, "ValidaRigaCorpoTabellaBase");
                 return false;
             }
 
@@ -400,7 +401,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             if (this.Tipo == null || this.Tipo == String.Empty)
             {
                 nomeColonna = "Tipo";
-                ClsException.GestException("Il campo Tipo non può essere nullo.", Utility.enumErrorType.CriticalError, "ValidaRigaCorpoTabellaBase");
+                ClsException.GestException("Il campo Tipo non può essere nullo.", Utility.enumErrorType.ERRORE, "ValidaRigaCorpoTabellaBase");
                 return false;
             }
 
@@ -408,7 +409,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             if (this.Univoco == null || this.Univoco == String.Empty)
             {
                 nomeColonna = "Univoco";
-                ClsException.GestException("Il campo Univoco non può essere nullo.", Utility.enumErrorType.CriticalError, "ValidaRigaCorpoTabellaBase");
+                ClsException.GestException("Il campo Univoco non può essere nullo.", Utility.enumErrorType.ERRORE, "ValidaRigaCorpoTabellaBase");
                 return false;
             }
 
@@ -416,7 +417,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             if (this.Visibile == null || this.Visibile == String.Empty)
             {
                 nomeColonna = "Visibile";
-                ClsException.GestException("Il campo Visibile non può essere nullo.", Utility.enumErrorType.CriticalError, "ValidaRigaCorpoTabellaBase");
+                ClsException.GestException("Il campo Visibile non può essere nullo.", Utility.enumErrorType.ERRORE, "ValidaRigaCorpoTabellaBase");
                 return false;
             }
 
@@ -424,7 +425,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             if (!this.Autoincrementante.Equals("S") && !this.Autoincrementante.Equals("N"))
             {
                 nomeColonna = "Autoincrementante";
-                ClsException.GestException("Il campo Autoincrementante ammette i valori S/N", Utility.enumErrorType.CriticalError, "ValidaRigaCorpoTabellaBase");
+                ClsException.GestException("Il campo Autoincrementante ammette i valori S/N", Utility.enumErrorType.ERRORE, "ValidaRigaCorpoTabellaBase");
                 return false;
             }
 
@@ -432,7 +433,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             if (!this.ChiavePrimaria.Equals("S") && !this.ChiavePrimaria.Equals("N"))
             {
                 nomeColonna = "ChiavePrimaria";
-                ClsException.GestException("Il campo ChiavePrimaria ammette i valori S/N", Utility.enumErrorType.CriticalError, "ValidaRigaCorpoTabellaBase");
+                ClsException.GestException("Il campo ChiavePrimaria ammette i valori S/N", Utility.enumErrorType.ERRORE, "ValidaRigaCorpoTabellaBase");
                 return false;
             }
 
@@ -446,7 +447,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             catch
             {
                 nomeColonna = "Lunghezza";
-                ClsException.GestException("Il campo Lunghezza deve essere un valore intero", Utility.enumErrorType.CriticalError, "ValidaRigaCorpoTabellaBase");
+                ClsException.GestException("Il campo Lunghezza deve essere un valore intero", Utility.enumErrorType.ERRORE, "ValidaRigaCorpoTabellaBase");
                 return false;
             }
 
@@ -457,7 +458,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 if (metadatoDB == null)
                 {
                     nomeColonna = "Metadato";
-                    ClsException.GestException("Il valore del Metadato non esiste nella tabella.", Utility.enumErrorType.CriticalError, "ValidaRigaCorpoTabellaBase");
+                    ClsException.GestException("Il valore del Metadato non esiste nella tabella.", Utility.enumErrorType.ERRORE, "ValidaRigaCorpoTabellaBase");
                     return false;
                 }
 
@@ -466,14 +467,14 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 if (!this.Tipo.Equals(metadatoDB.Tipo))
                 {
                     nomeColonna = "Tipo";
-                    ClsException.GestException("Il Tipo del metadato non corrisponde al Tipo della riga.", Utility.enumErrorType.CriticalError, "ValidaRigaCorpoTabellaBase");
+                    ClsException.GestException("Il Tipo del metadato non corrisponde al Tipo della riga.", Utility.enumErrorType.ERRORE, "ValidaRigaCorpoTabellaBase");
                     return false;
                 }
 
                 if (Convert.ToInt32(this.Lunghezza) != metadatoDB.Lunghezza)
                 {
                     nomeColonna = "Lunghezza";
-                    ClsException.GestException("La lunghezza del metadato non corrisponde alla Lunghezza della riga.", Utility.enumErrorType.CriticalError, "ValidaRigaCorpoTabellaBase");
+                    ClsException.GestException("La lunghezza del metadato non corrisponde alla Lunghezza della riga.", Utility.enumErrorType.ERRORE, "ValidaRigaCorpoTabellaBase");
                     return false;
                 }
             }
@@ -482,7 +483,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             if (!this.Obbligatorio.Equals("S") && !this.Obbligatorio.Equals("N"))
             {
                 nomeColonna = "Obbligatorio";
-                ClsException.GestException("Il campo Obbligatorio ammette i valori S/N", Utility.enumErrorType.CriticalError, "ValidaRigaCorpoTabellaBase");
+                ClsException.GestException("Il campo Obbligatorio ammette i valori S/N", Utility.enumErrorType.ERRORE, "ValidaRigaCorpoTabellaBase");
                 return false;
             }
 
@@ -494,7 +495,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             catch
             {
                 nomeColonna = "Posizione";
-                ClsException.GestException("Il campo Posizione deve essere un valore intero", Utility.enumErrorType.CriticalError, "ValidaRigaCorpoTabellaBase");
+                ClsException.GestException("Il campo Posizione deve essere un valore intero", Utility.enumErrorType.ERRORE, "ValidaRigaCorpoTabellaBase");
                 return false;
             }
 
@@ -503,7 +504,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             if (!Lanveren.BusinessObject.Utilities.Utility.Tipo.IsTipoValido(this.Tipo))
             {
                 nomeColonna = "Tipo";
-                ClsException.GestException("Il campo Tipo ammette i valori: " + Lanveren.BusinessObject.Utilities.Utility.Tipo.ValoriAmmessi(), Utility.enumErrorType.CriticalError, "ValidaRigaCorpoTabellaBase");
+                ClsException.GestException("Il campo Tipo ammette i valori: " + Lanveren.BusinessObject.Utilities.Utility.Tipo.ValoriAmmessi(), Utility.enumErrorType.ERRORE, "ValidaRigaCorpoTabellaBase");
                 return false;
             }
 
@@ -511,7 +512,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             if (!this.Univoco.Equals("S") && !this.Univoco.Equals("N"))
             {
                 nomeColonna = "Univoco";
-                ClsException.GestException("Il campo Univoco ammette i valori S/N", Utility.enumErrorType.CriticalError, "ValidaRigaCorpoTabellaBase");
+                ClsException.GestException("Il campo Univoco ammette i valori S/N", Utility.enumErrorType.ERRORE, "ValidaRigaCorpoTabellaBase");
                 return false;
             }
 
@@ -519,7 +520,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             if (!this.Visibile.Equals("S") && !this.Visibile.Equals("N"))
             {
                 nomeColonna = "Visibile";
-                ClsException.GestException("Il campo Visibile ammette i valori S/N", Utility.enumErrorType.CriticalError, "ValidaRigaCorpoTabellaBase");
+                ClsException.GestException("Il campo Visibile ammette i valori S/N", Utility.enumErrorType.ERRORE, "ValidaRigaCorpoTabellaBase");
                 return false;
             }
 
@@ -529,7 +530,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 if (!this.ChiavePrimaria.Equals("S") || !this.Tipo.Equals("N"))
                 {
                     nomeColonna = "Visibile";
-                    ClsException.GestException("un campo può essere autoincrementante solo se è chiave primaria ed è intero.", Utility.enumErrorType.CriticalError, "ValidaRigaCorpoTabellaBase");
+                    ClsException.GestException("un campo può essere autoincrementante solo se è chiave primaria ed è intero.", Utility.enumErrorType.ERRORE, "ValidaRigaCorpoTabellaBase");
                     return false;
                 }
             }
@@ -560,7 +561,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             {
                 if (this.Lunghezza != 9)
                 {
-                    ClsException.GestException("Campo: " + this.nome + " - La lunghezza per il tipo numerico deve essere 9.", Lanveren.BusinessObject.Utilities.Utility.enumErrorType.CriticalError, "ValidaLunghezza");
+                    ClsException.GestException("Campo: " + this.nome + " - La lunghezza per il tipo numerico deve essere 9.", Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, "ValidaLunghezza");
                     return false;
                 }
             }
@@ -569,7 +570,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             {
                 if (this.Lunghezza != 10)
                 {
-                    ClsException.GestException("Campo: " + this.nome + " - La lunghezza per il tipo data deve essere 10.", Lanveren.BusinessObject.Utilities.Utility.enumErrorType.CriticalError, "ValidaLunghezza");
+                    ClsException.GestException("Campo: " + this.nome + " - La lunghezza per il tipo data deve essere 10.", Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, "ValidaLunghezza");
                     return false;
                 }
             }
@@ -578,7 +579,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             {
                 if (this.Lunghezza != 0)
                 {
-                    ClsException.GestException("Campo: " + this.nome + " - La lunghezza per il tipo decimale deve essere 0.", Lanveren.BusinessObject.Utilities.Utility.enumErrorType.CriticalError, "ValidaLunghezza");
+                    ClsException.GestException("Campo: " + this.nome + " - La lunghezza per il tipo decimale deve essere 0.", Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, "ValidaLunghezza");
                     return false;
                 }
             }
@@ -591,13 +592,13 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     // caller has already rejected null.
                     if (this.Lunghezza < 1 || this.Lunghezza > 256)
                     {
-                        ClsException.GestException("Campo: " + this.nome + " - La lunghezza per il tipo alfanumerico chiave primaria deve essere min 1 e max 256.", Lanveren.BusinessObject.Utilities.Utility.enumErrorType.Warning, "ValidaLunghezza");
+                        ClsException.GestException("Campo: " + this.nome + " - La lunghezza per il tipo alfanumerico chiave primaria deve essere min 1 e max 256.", Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ATTENZIONE, "ValidaLunghezza");
                         return false;
                     }
                 }
                 if (this.Lunghezza < 1 || this.Lunghezza > 4000)
                 {
-                    ClsException.GestException("Campo: " + this.nome + " - La lunghezza per il tipo alfanumerico deve essere compresa tra 1 e 4000.", Lanveren.BusinessObject.Utilities.Utility.enumErrorType.Warning, "ValidaLunghezza");
+                    ClsException.GestException("Campo: " + this.nome + " - La lunghezza per il tipo alfanumerico deve essere compresa tra 1 e 4000.", Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ATTENZIONE, "ValidaLunghezza");
                     return false;
                 }
             }
@@ -621,7 +622,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 }
                 catch
                 {
-                    ClsException.GestException("Valore di default non corretto per un tipo numerico.", Utility.enumErrorType.CriticalError, "ValidaValoreDefault");
+                    ClsException.GestException("Valore di default non corretto per un tipo numerico.", Utility.enumErrorType.ERRORE, "ValidaValoreDefault");
                     return false;
                 }
             }
@@ -634,7 +635,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 }
                 catch
                 {
-                    ClsException.GestException("Valore di default non corretto per un tipo decimale.", Utility.enumErrorType.CriticalError, "ValidaValoreDefault");
+                    ClsException.GestException("Valore di default non corretto per un tipo decimale.", Utility.enumErrorType.ERRORE, "ValidaValoreDefault");
                     return false;
                 }
             }
@@ -651,7 +652,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 }
                 catch
                 {
-                    ClsException.GestException("Valore di default non corretto per un tipo data.", Utility.enumErrorType.CriticalError, "ValidaValoreDefault");
+                    ClsException.GestException("Valore di default non corretto per un tipo data.", Utility.enumErrorType.ERRORE, "ValidaValoreDefault");
                     return false;
                 }
             }
@@ -663,13 +664,13 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     // For type A only null is rejected; an empty string is accepted as a default.
                     if (this.ValDefault == null)
                     {
-                        ClsException.GestException("Valore di default obbligatorio per tipo alfanumerico.", Utility.enumErrorType.CriticalError, "ValidaValoreDefault");
+                        ClsException.GestException("Valore di default obbligatorio per tipo alfanumerico.", Utility.enumErrorType.ERRORE, "ValidaValoreDefault");
                         return false;
                     }
                 }
                 catch
                 {
-                    ClsException.GestException("Valore di default non corretto per un tipo data.", Utility.enumErrorType.CriticalError, "ValidaValoreDefault");
+                    ClsException.GestException("Valore di default non corretto per un tipo data.", Utility.enumErrorType.ERRORE, "ValidaValoreDefault");
                     return false;
                 }
             }

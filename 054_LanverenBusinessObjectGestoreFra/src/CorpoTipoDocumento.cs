@@ -305,7 +305,7 @@ namespace Lanveren.BusinessObject.GestoreFramework {
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.errore, "GetByCodTipoDocumentoAttributoConservazione");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetByCodTipoDocumentoAttributoConservazione");
                 return null;
             }
         }
@@ -337,7 +337,7 @@ namespace Lanveren.BusinessObject.GestoreFramework {
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.errore, "GetMaxCod");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetMaxCod");
                 return -1;
             }
         }
@@ -417,7 +417,7 @@ namespace Lanveren.BusinessObject.GestoreFramework {
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.errore, "GetByCodTipoDocumento");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetByCodTipoDocumento");
                 return null;
             }
         }
@@ -434,7 +434,7 @@ namespace Lanveren.BusinessObject.GestoreFramework {
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.errore, "ChekTipoDocumentoAndMetadatii");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "ChekTipoDocumentoAndMetadatii");
                 return false;
             }
         }
@@ -459,7 +459,7 @@ namespace Lanveren.BusinessObject.GestoreFramework {
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.errore, "GetByCodTipoDocumentoAndSoggetti");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetByCodTipoDocumentoAndSoggetti");
                 return null;
             }
         }
@@ -505,7 +505,7 @@ namespace Lanveren.BusinessObject.GestoreFramework {
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.errore, "GetCampiTabellaBF");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetCampiTabellaBF");
                 return null;
             }
         }
@@ -522,7 +522,7 @@ namespace Lanveren.BusinessObject.GestoreFramework {
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.errore, "GetByPk");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetByPk");
                 return null;
             }
         }
@@ -537,7 +537,7 @@ namespace Lanveren.BusinessObject.GestoreFramework {
             // A null or empty Descrizione fails validation.
             if (string.IsNullOrEmpty(this.Descrizione))
             {
-                ClsException.GestException("Inserire un valore nella colonna 'Descrizione'", enumErrorType.errore, "ValidaRigaCorpoTipoDocumento");
+                ClsException.GestException("Inserire un valore nella colonna 'Descrizione'", enumErrorType.ERRORE, "ValidaRigaCorpoTipoDocumento");
                 return false;
             }
             // The 255-character limit applies only to break fields of the alphanumeric type. Other
@@ -545,7 +545,7 @@ namespace Lanveren.BusinessObject.GestoreFramework {
             // lifted comparison is false.
             if (this.CampoRottura && this.Tipo == Utilities.Utility.Tipo.GetAlfanumerico() && this.Lunghezza > 255)
             {
-                ClsException.GestException("Un campo di rottura alfanumerico può avere una lunghezza massima di 255 caratteri.", enumErrorType.errore, "ValidaRigaCorpoTipoDocumento");
+                ClsException.GestException("Un campo di rottura alfanumerico può avere una lunghezza massima di 255 caratteri.", enumErrorType.ERRORE, "ValidaRigaCorpoTipoDocumento");
                 return false;
             }
             // Type matching with the informatic-document metadata runs only when one is set.
@@ -561,7 +561,7 @@ namespace Lanveren.BusinessObject.GestoreFramework {
                         {
                             Utilities.Utility.Tipo tipoCorpo = Utilities.Utility.Tipo.GetTipoGenericByLettera(this.Tipo);
                             Utilities.Utility.Tipo tipoDocumentoInformatico = Utilities.Utility.Tipo.GetTipoGenericByLettera(MetadatoDoc.Tipo);
-                            ClsException.GestException("Il valore della colonna 'Metadato Documento Informatico' è di tipo " + tipoDocumentoInformatico.Descrizione + " e differisce dal tipo " + tipoCorpo.Descrizione + " del campo " + this.Descrizione, enumErrorType.errore, "ValidaRigaCorpoTipoDocumento");
+                            ClsException.GestException("Il valore della colonna 'Metadato Documento Informatico' è di tipo " + tipoDocumentoInformatico.Descrizione + " e differisce dal tipo " + tipoCorpo.Descrizione + " del campo " + this.Descrizione, enumErrorType.ERRORE, "ValidaRigaCorpoTipoDocumento");
                             return false;
                         }
                         else
@@ -572,7 +572,7 @@ namespace Lanveren.BusinessObject.GestoreFramework {
                             {
                                 Utilities.Utility.Tipo tipoCorpo = Utilities.Utility.Tipo.GetTipoGenericByLettera(this.Tipo);
                                 Utilities.Utility.Tipo tipoDocumentoInformatico = Utilities.Utility.Tipo.GetTipoGenericByLettera(MetadatoDoc.Tipo);
-                                ClsException.GestException("Il valore della colonna 'Metadato Documento Informatico' è di tipo " + tipoDocumentoInformatico.Descrizione + " e differisce dal tipo " + tipoCorpo.Descrizione + " del campo " + this.Descrizione, enumErrorType.errore, "ValidaRigaCorpoTipoDocumento");
+                                ClsException.GestException("Il valore della colonna 'Metadato Documento Informatico' è di tipo " + tipoDocumentoInformatico.Descrizione + " e differisce dal tipo " + tipoCorpo.Descrizione + " del campo " + this.Descrizione, enumErrorType.ERRORE, "ValidaRigaCorpoTipoDocumento");
                                 return false;
                             }
                         }
@@ -601,7 +601,7 @@ namespace Lanveren.BusinessObject.GestoreFramework {
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.errore, "Insert");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "Insert");
                 return 0;
             }
         }
@@ -618,7 +618,7 @@ namespace Lanveren.BusinessObject.GestoreFramework {
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.errore, "Update");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "Update");
                 return 0;
             }
         }
@@ -654,7 +654,7 @@ namespace Lanveren.BusinessObject.GestoreFramework {
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.errore, "Delete");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "Delete");
                 return -1;
             }
         }
@@ -698,7 +698,7 @@ namespace Lanveren.BusinessObject.GestoreFramework {
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.errore, "ValorizzaRecordByDB");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "ValorizzaRecordByDB");
                 return null;
             }
         }
@@ -871,7 +871,7 @@ namespace Lanveren.BusinessObject.GestoreFramework {
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.errore, "GetByDescrizione");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetByDescrizione");
                 return false;
             }
         }
@@ -896,7 +896,7 @@ namespace Lanveren.BusinessObject.GestoreFramework {
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.errore, "GetByPk");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetByPk");
                 return null;
             }
         }
@@ -913,7 +913,7 @@ namespace Lanveren.BusinessObject.GestoreFramework {
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.errore, "Insert");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "Insert");
                 return 0;
             }
         }
@@ -927,7 +927,7 @@ namespace Lanveren.BusinessObject.GestoreFramework {
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.errore, "Update");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "Update");
                 return 0;
             }
         }
@@ -941,7 +941,7 @@ namespace Lanveren.BusinessObject.GestoreFramework {
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.errore, "Delete");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "Delete");
                 return 0;
             }
         }
@@ -963,7 +963,7 @@ namespace Lanveren.BusinessObject.GestoreFramework {
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.errore, "ValorizzaRecordFormatoFoglioByDB");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "ValorizzaRecordFormatoFoglioByDB");
                 return null;
             }
         }
@@ -986,7 +986,7 @@ namespace Lanveren.BusinessObject.GestoreFramework {
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.errore, "GetAllCollection");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetAllCollection");
                 return null;
             }
         }
@@ -1007,7 +1007,7 @@ namespace Lanveren.BusinessObject.GestoreFramework {
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.errore, "GetDB");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetDB");
                 return null;
             }
         }

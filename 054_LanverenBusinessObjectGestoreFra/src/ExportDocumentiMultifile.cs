@@ -1,7 +1,4 @@
 using Lanveren.BusinessObject.Utilities.Utility;
-using Lanveren.BusinessObject.Framework;
-using Lanveren.BusinessObject.Attributi;
-using Lanveren.BusinessObject.TabelleBase;
 using Lanveren.BusinessObject.GestoreFiles;
 using System;
 using System.Collections.Generic;
@@ -22,7 +19,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 string log = "";
                 if (!Export(impostazioni, out log))
                 {
-                    ClsException.GestException("Elaborazione terminata in errore." + Environment.NewLine + log, enumErrorType.Grave, "ExporDocumentiBatch");
+                    ClsException.GestException("Elaborazione terminata in errore." + Environment.NewLine + log, enumErrorType.ERRORE, "ExporDocumentiBatch");
                 }
                 else
                 {
@@ -30,11 +27,11 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     impostazioni.data = DateTime.Now.ToShortDateString();
                     if (!ClsUtilityXml.SerializeToFile(pathFile, impostazioni, typeof(ExporDocumenti), ref log))
                     {
-                        ClsException.GestException("Elaborazione terminata in errore, file correttamente copiati data file xml non aggiornata.", enumErrorType.Grave, "ExporDocumentiBatch");
+                        ClsException.GestException("Elaborazione terminata in errore, file correttamente copiati data file xml non aggiornata.", enumErrorType.ERRORE, "ExporDocumentiBatch");
                     }
                     else
                     {
-                        ClsException.GestException("Elaborazione terminata.", enumErrorType.Grave, "ExporDocumentiBatch");
+                        ClsException.GestException("Elaborazione terminata.", enumErrorType.ERRORE, "ExporDocumentiBatch");
                     }
 
                 }
@@ -43,7 +40,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException("Elaborazione terminata in errore. Err: " + ex.ToString(), enumErrorType.Grave, "ExporDocumentiBatch");
+                ClsException.GestException("Elaborazione terminata in errore. Err: " + ex.ToString(), enumErrorType.ERRORE, "ExporDocumentiBatch");
                 return false;
             }
         }

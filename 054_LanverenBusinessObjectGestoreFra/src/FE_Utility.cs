@@ -37,7 +37,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             {
                 MsgError = clsErrori.GetErrorDescription(enumErrore.E_2484, objsec.GetNomeModuloFromId(ClsStrutture.enumModuli.E_DocEASY));
                 if (bViewMessage)
-                    ClsException.GestException(MsgError, enumErrorType.Low);
+                    ClsException.GestException(MsgError, enumErrorType.ERRORE);
                 return false;
             }
 
@@ -48,7 +48,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             {
                 MsgError = clsErrori.GetErrorDescription(enumErrore.E_1971);
                 if (bViewMessage)
-                    ClsException.GestException(MsgError, enumErrorType.Low);
+                    ClsException.GestException(MsgError, enumErrorType.ERRORE);
                 return false;
             }
             if (!CheckSelezioneOmogenea(collConsolle, bchekStato, ref codiceDitt))
@@ -69,7 +69,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             {
                 MsgError = clsErrori.GetErrorDescription(enumErrore.E_2484, objsec.GetNomeModuloFromId(ClsStrutture.enumModuli.E_DocEASY));
                 if (bViewMessage)
-                    ClsException.GestException(MsgError, enumErrorType.Low);
+                    ClsException.GestException(MsgError, enumErrorType.ERRORE);
                 return false;
             }
 
@@ -78,7 +78,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             {
                 MsgError = clsErrori.GetErrorDescription(enumErrore.E_1645);
                 if (bViewMessage)
-                    ClsException.GestException(MsgError, enumErrorType.Low);
+                    ClsException.GestException(MsgError, enumErrorType.ERRORE);
                 return false;
             }
             if (!CheckSelezioneOmogenea(collConsolle, bchekStato, ref codiceDitt))

@@ -1,7 +1,5 @@
 using System.Data.SqlClient;
-using BusinessObject.Utilities;
-using Lanveren.Model.DB.DAO;
-using BNHHNTSP.Behh;
+using Lanveren.BusinessObject.Utilities;
 using Lanveren.Model.DB;
 using Lanveren.BusinessObject.Utilities.Utility;
 using Lanveren;

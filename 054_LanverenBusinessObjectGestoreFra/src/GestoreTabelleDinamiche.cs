@@ -1,8 +1,5 @@
 using System.Data.SqlClient;
-using BusinessObject.Utilities;
-using Lanveren.Model.DB.DAO;
-using BNHHNTSP.Behh;
-using Lanveren.BusinessFile.GestoreFramework;
+using Lanveren.BusinessObject.Utilities;
 using Lanveren.Model.DB;
 using Lanveren.BusinessObject.Utilities.Utility;
 

@@ -53,7 +53,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             {
                 if (ClsGestoreFiles.EsistenzaFile(pathFileFirmato_Assoluto, bImpersonator) == false)
                 {
-                    ClsException.GestException("Il file da archiviare non è più presente! Fare il refresh della cartella d'origine", enumErrorType.Alert, "EstraiFileOriginarioDaFileFirmatoCw");
+                    ClsException.GestException("Il file da archiviare non è più presente! Fare il refresh della cartella d'origine", enumErrorType.ATTENZIONE, "EstraiFileOriginarioDaFileFirmatoCw");
                     return false;
                 }
 
@@ -71,7 +71,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     // with Chilkat, which needs no module check.
                     if (new ClsSecurity(null).IsUtenteAbilitatoModulo(ClsStrutture.enumModuli.BF_FIRMA_DIGITALE, false) == false)
                     {
-                        ClsException.GestException("Non si dispone del modulo firma digitale/archiviazione sostitutiva" + System.Environment.NewLine + "Causa: il computer non è abilitato per la firma digitale", enumErrorType.Alert, "EstraiFileOriginarioDaFileFirmatoCw");
+                        ClsException.GestException("Non si dispone del modulo firma digitale/archiviazione sostitutiva" + System.Environment.NewLine + "Causa: il computer non è abilitato per la firma digitale", enumErrorType.ATTENZIONE, "EstraiFileOriginarioDaFileFirmatoCw");
                         return false;
                     }
 
@@ -82,12 +82,12 @@ namespace Lanveren.BusinessObject.GestoreFramework
                         // succeed before extraction.
                         if (!lFirmaDigitaleOggetto.InizializzaOggettoFirmaDigitale())
                         {
-                            ClsException.GestException("L'oggetto di firma digitale non è stato correttamente inizializzato", enumErrorType.Alert, "EstraiFileOriginarioDaFileFirmatoCw");
+                            ClsException.GestException("L'oggetto di firma digitale non è stato correttamente inizializzato", enumErrorType.ATTENZIONE, "EstraiFileOriginarioDaFileFirmatoCw");
                             return false;
                         }
                         if (!lFirmaDigitaleOggetto.IstanziaOggettoFirmaDigitale())
                         {
-                            ClsException.GestException("L'oggetto di firma digitale non è stato correttamente istanziato", enumErrorType.Alert, "EstraiFileOriginarioDaFileFirmatoCw");
+                            ClsException.GestException("L'oggetto di firma digitale non è stato correttamente istanziato", enumErrorType.ATTENZIONE, "EstraiFileOriginarioDaFileFirmatoCw");
                             return false;
                         }
 
@@ -99,7 +99,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                         }
                         else
                         {
-                            ClsException.GestException("Il file è marcato e non è possibile estrarre il contenuto.", enumErrorType.Alert, "EstraiFileOriginarioDaFileFirmatoCw");
+                            ClsException.GestException("Il file è marcato e non è possibile estrarre il contenuto.", enumErrorType.ATTENZIONE, "EstraiFileOriginarioDaFileFirmatoCw");
                             return false;
                         }
                     }
@@ -136,7 +136,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
 
                     if (crypt.VerifyP7M(pathAzienda, pathFileDaArchiviare_Assoluto) == false)
                     {
-                        ClsException.GestException(crypt.LastErrorText, enumErrorType.Alert, "EstraiFileOriginarioDaFileFirmatoCw");
+                        ClsException.GestException(crypt.LastErrorText, enumErrorType.ATTENZIONE, "EstraiFileOriginarioDaFileFirmatoCw");
                         return false;
                     }
 
@@ -148,13 +148,13 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     // a true result does not prove the output was written.
                     if (!ClsGestoreFiles.EsistenzaFile(pathFileDaArchiviare_Assoluto, false))
                     {
-                        ClsException.GestException("Estrazione del file originario dal file firmato non riuscita", enumErrorType.Alert, "EstraiFileOriginarioDaFileFirmatoCw");
+                        ClsException.GestException("Estrazione del file originario dal file firmato non riuscita", enumErrorType.ATTENZIONE, "EstraiFileOriginarioDaFileFirmatoCw");
                         return false;
                     }
                 }
                 else
                 {
-                    ClsException.GestException("Il file passato non risulta essere un file firmato digitalmente", enumErrorType.Alert, "EstraiFileOriginarioDaFileFirmatoCw");
+                    ClsException.GestException("Il file passato non risulta essere un file firmato digitalmente", enumErrorType.ATTENZIONE, "EstraiFileOriginarioDaFileFirmatoCw");
                     return false;
                 }
 
@@ -162,7 +162,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Alert, "EstraiFileOriginarioDaFileFirmatoCw");
+                ClsException.GestException(ex.ToString(), enumErrorType.ATTENZIONE, "EstraiFileOriginarioDaFileFirmatoCw");
                 return false;
             }
         }

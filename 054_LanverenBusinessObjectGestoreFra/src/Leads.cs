@@ -2,9 +2,7 @@ using System;
 using System.Collections.Generic;
 using System.Data;
 using Lanveren.Model.DB;
-using Lanveren.BusinessObject.Utilities.Convert;
 using Lanveren.BusinessObject.Utilities.Utility;
-using Lanveren.BusinessObject.Framework;
 
 namespace Lanveren.BusinessObject.GestoreFramework
 {

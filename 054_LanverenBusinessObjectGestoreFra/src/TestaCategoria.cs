@@ -305,7 +305,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
 			catch (Exception ex)
 			{
 				// On failure t keeps whatever value it had on entry.
-				ClsException.GestException(ex.ToString(), enumErrorType.CATCH_ERR, "GetByDescrizione");
+				ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetByDescrizione");
 				return false;
 			}
 		}
@@ -355,7 +355,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
 			}
 			catch (Exception ex)
 			{
-				ClsException.GestException(ex.ToString(), enumErrorType.CATCH_ERR, "GetCategorieTestataInLista");
+				ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetCategorieTestataInLista");
 				return null;
 			}
 		}
@@ -387,7 +387,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
 			}
 			catch (Exception ex)
 			{
-				ClsException.GestException(ex.ToString(), enumErrorType.CATCH_ERR, "GetTestataDB_ByClass");
+				ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetTestataDB_ByClass");
 				return null;
 			}
 		}
@@ -432,7 +432,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
 			}
 			catch (Exception ex)
 			{
-				ClsException.GestException(ex.ToString(), enumErrorType.CATCH_ERR, "GetTestataDB");
+				ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetTestataDB");
 				return null;
 			}
 		}
@@ -454,7 +454,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
 			}
 			catch (Exception ex)
 			{
-				ClsException.GestException(ex.ToString(), enumErrorType.CATCH_ERR, "GetByPk");
+				ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetByPk");
 				return null;
 			}
 		}
@@ -479,7 +479,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
 			}
 			catch (Exception ex)
 			{
-				ClsException.GestException(ex.ToString(), enumErrorType.CATCH_ERR, "GetAllCollection");
+				ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetAllCollection");
 				return null;
 			}
 		}

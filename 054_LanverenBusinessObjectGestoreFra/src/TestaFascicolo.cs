@@ -343,7 +343,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Developer, "GetFascicoliAssociabiliAFascicolo");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetFascicoliAssociabiliAFascicolo");
                 return false;
             }
         }
@@ -527,7 +527,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Developer, "GetTestataByDB");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetTestataByDB");
             }
             return null;
         }
@@ -618,7 +618,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Developer, "GetTestataByBF");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetTestataByBF");
                 return null;
             }
         }
@@ -634,7 +634,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Developer, "GetByPk");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetByPk");
                 return null;
             }
         }
@@ -701,7 +701,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Developer, "GetCollectionFilter");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetCollectionFilter");
             }
             return null;
         }
@@ -727,7 +727,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Developer, "GetCollectionFilter");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetCollectionFilter");
                 return null;
             }
         }
@@ -749,7 +749,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Developer, "GetAllCollection");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetAllCollection");
                 return null;
             }
         }
@@ -860,7 +860,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                         // call set.
                         if (!ClsWF_Attivita_Funzionalita.GeneraPrimaAttivita(idWorkFlow.Value, testata.Codice.Value, out idAttivitaWf, out nomeStoreWmc, out error))
                         {
-                            ClsException.GestException(error, enumErrorType.Developer, "Insert");
+                            ClsException.GestException(error, enumErrorType.ERRORE, "Insert");
                         }
                     }
                 }
@@ -868,7 +868,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Developer, "Insert");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "Insert");
             }
             return 0;
         }
@@ -957,14 +957,14 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     }
                     else
                     {
-                        ClsException.GestException("Utente non abilitato alla modifica", enumErrorType.Developer, "Update");
+                        ClsException.GestException("Utente non abilitato alla modifica", enumErrorType.ERRORE, "Update");
                         return 0;
                     }
                 }
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Developer, "Update");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "Update");
                 return 0;
             }
         }
@@ -989,7 +989,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Developer, "Delete");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "Delete");
                 return 0;
             }
         }

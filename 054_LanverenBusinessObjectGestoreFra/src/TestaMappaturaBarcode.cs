@@ -89,7 +89,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             catch (Exception ex)
             {
                 //Esegue codice al verificarsi di un'eccezione
-                ClsException.GestException(ex.ToString(), enumErrorType.Sistema, "GetByCategoria");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetByCategoria");
                 return null;
             }
 
@@ -122,7 +122,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             catch(Exception ex)
             {
                 //Esegue codice al verificarsi di un'eccezione
-                ClsException.GestException(ex.ToString(), enumErrorType.Sistema, "GetTestataMappaturaBF");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetTestataMappaturaBF");
                 return null;
             }
         }
@@ -147,7 +147,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             catch(Exception ex)
             {
                 //Esegue codice al verificarsi di un'eccezione
-                ClsException.GestException(ex.ToString(), enumErrorType.Sistema, "GetTestataMappaturaBF");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetTestataMappaturaBF");
                 return null;
             }
 
@@ -172,7 +172,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             catch(Exception ex)
             {
                 //Esegue codice al verificarsi di un'eccezione
-                ClsException.GestException(ex.ToString(), enumErrorType.Sistema, "GetByPk");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetByPk");
                 return null;
             }
         }

@@ -1,5 +1,6 @@
 using Lanveren.BusinessObject.Utilities.Utility;
 using System;
+using Utility = Lanveren.BusinessObject.Utilities.Utility;
 
 namespace Lanveren.BusinessObject.GestoreFramework
 {
@@ -115,7 +116,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 if (tabella == null)
                 {
                     // Errore!! La tabella non esiste.
-                    ClsException.GestException(Utility.enumErrore.TABELLA_NON_ESISTENTE, Utility.enumErrorType.Warning);
+                    ClsException.GestException(Utility.enumErrore.TABELLA_NON_ESISTENTE, Utility.enumErrorType.ATTENZIONE);
                     return null;
                 }
 
@@ -123,7 +124,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), Utility.enumErrorType.CriticalError, "GetByNome");
+                ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "GetByNome");
                 return null;
             }
         }
@@ -144,7 +145,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), Utility.enumErrorType.CriticalError, "GetByPk");
+                ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "GetByPk");
                 return null;
             }
         }
@@ -170,7 +171,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), Utility.enumErrorType.CriticalError, "GetTestataDB");
+                ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "GetTestataDB");
                 return null;
             }
         }

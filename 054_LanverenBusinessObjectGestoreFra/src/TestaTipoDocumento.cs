@@ -212,7 +212,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             catch (Exception ex)
             {
                 err = ex.ToString();
-                Utilities.Utility.ClsException.GestException(ex.ToString(), Utilities.Utility.enumErrorType.GestioneEccezione, "chekSoggetti");
+                Utilities.Utility.ClsException.GestException(ex.ToString(), Utilities.Utility.enumErrorType.ERRORE, "chekSoggetti");
                 return false;
             }
         }
@@ -272,7 +272,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             catch (Exception ex)
             {
                 err = ex.ToString();
-                Utilities.Utility.ClsException.GestException(ex.ToString(), Utilities.Utility.enumErrorType.GestioneEccezione, "chekCampiObbligatori");
+                Utilities.Utility.ClsException.GestException(ex.ToString(), Utilities.Utility.enumErrorType.ERRORE, "chekCampiObbligatori");
                 return false;
             }
         }
@@ -297,7 +297,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                Utilities.Utility.ClsException.GestException(ex.ToString(), Utilities.Utility.enumErrorType.GestioneEccezione, "GetByDescrizione");
+                Utilities.Utility.ClsException.GestException(ex.ToString(), Utilities.Utility.enumErrorType.ERRORE, "GetByDescrizione");
                 return false;
             }
         }
@@ -334,7 +334,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                Utilities.Utility.ClsException.GestException(ex.ToString(), Utilities.Utility.enumErrorType.GestioneEccezione, "GetByPk");
+                Utilities.Utility.ClsException.GestException(ex.ToString(), Utilities.Utility.enumErrorType.ERRORE, "GetByPk");
                 return null;
             }
         }
@@ -371,7 +371,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                Utilities.Utility.ClsException.GestException(ex.ToString(), Utilities.Utility.enumErrorType.GestioneEccezione, "GetTestataDB");
+                Utilities.Utility.ClsException.GestException(ex.ToString(), Utilities.Utility.enumErrorType.ERRORE, "GetTestataDB");
                 return null;
             }
         }
@@ -397,7 +397,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                Utilities.Utility.ClsException.GestException(ex.ToString(), Utilities.Utility.enumErrorType.GestioneEccezione, "GetAllCollection");
+                Utilities.Utility.ClsException.GestException(ex.ToString(), Utilities.Utility.enumErrorType.ERRORE, "GetAllCollection");
                 return null;
             }
         }
@@ -419,7 +419,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                Utilities.Utility.ClsException.GestException(ex.ToString(), Utilities.Utility.enumErrorType.GestioneEccezione, "Insert");
+                Utilities.Utility.ClsException.GestException(ex.ToString(), Utilities.Utility.enumErrorType.ERRORE, "Insert");
                 return 0;
             }
         }
@@ -436,7 +436,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                Utilities.Utility.ClsException.GestException(ex.ToString(), Utilities.Utility.enumErrorType.GestioneEccezione, "Update");
+                Utilities.Utility.ClsException.GestException(ex.ToString(), Utilities.Utility.enumErrorType.ERRORE, "Update");
                 return 0;
             }
         }
@@ -466,7 +466,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                Utilities.Utility.ClsException.GestException(ex.ToString(), Utilities.Utility.enumErrorType.GestioneEccezione, "ValorizzaRecordByClasse");
+                Utilities.Utility.ClsException.GestException(ex.ToString(), Utilities.Utility.enumErrorType.ERRORE, "ValorizzaRecordByClasse");
                 return null;
             }
         }
@@ -483,7 +483,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                Utilities.Utility.ClsException.GestException(ex.ToString(), Utilities.Utility.enumErrorType.GestioneEccezione, "Delete");
+                Utilities.Utility.ClsException.GestException(ex.ToString(), Utilities.Utility.enumErrorType.ERRORE, "Delete");
                 return -1;
             }
         }
@@ -502,26 +502,26 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 if (this.Codice == null)
                 {
                     Utilities.Utility.ClsException.GestException("Codice obbligatorio.",
-                        Utilities.Utility.enumErrorType.GestioneEccezione, "Valida");
+                        Utilities.Utility.enumErrorType.ERRORE, "Valida");
                     return false;
                 }
                 else if (this.Codice == 0)
                 {
                     Utilities.Utility.ClsException.GestException("Codice obbligatorio maggiore di 0.",
-                        Utilities.Utility.enumErrorType.GestioneEccezione, "Valida");
+                        Utilities.Utility.enumErrorType.ERRORE, "Valida");
                     return false;
                 }
 
                 if (string.IsNullOrEmpty(this.Descrizione))
                 {
                     Utilities.Utility.ClsException.GestException("Tipo documento: " + this.Codice + " - Descrizione obbligatoria.",
-                        Utilities.Utility.enumErrorType.GestioneEccezione, "Valida");
+                        Utilities.Utility.enumErrorType.ERRORE, "Valida");
                     return false;
                 }
                 else if (this.Descrizione.Length > 50)
                 {
                     Utilities.Utility.ClsException.GestException("Tipo documento: " + this.Codice + " - La lunghezza eccede i 50 caratteri consentiti.",
-                        Utilities.Utility.enumErrorType.GestioneEccezione, "Valida");
+                        Utilities.Utility.enumErrorType.ERRORE, "Valida");
                     return false;
                 }
 
@@ -530,20 +530,20 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 if (this.TipoProceduraPostel == null)
                 {
                     Utilities.Utility.ClsException.GestException("TipoProceduraPostel obbligatoria.",
-                        Utilities.Utility.enumErrorType.GestioneEccezione, "Valida");
+                        Utilities.Utility.enumErrorType.ERRORE, "Valida");
                     return false;
                 }
                 else if (this.TipoProceduraPostel.Length > 2)
                 {
                     Utilities.Utility.ClsException.GestException("TipoProceduraPostel: la lunghezza eccede i 2 caratteri consentiti.",
-                        Utilities.Utility.enumErrorType.GestioneEccezione, "Valida");
+                        Utilities.Utility.enumErrorType.ERRORE, "Valida");
                     return false;
                 }
 
                 if (this.TipoDocZalveNix == null)
                 {
                     Utilities.Utility.ClsException.GestException("Tipo Documento obbligatorio.",
-                        Utilities.Utility.enumErrorType.GestioneEccezione, "Valida");
+                        Utilities.Utility.enumErrorType.ERRORE, "Valida");
                     return false;
                 }
 
@@ -551,21 +551,21 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 if (string.IsNullOrEmpty(this.TipologiaDocumentale) && !this.flgDocEasy)
                 {
                     Utilities.Utility.ClsException.GestException(string.Format("La colonna 'Tipologia documentale' è obbligatoria per il tipo documento: {0}", this.Codice),
-                        Utilities.Utility.enumErrorType.GestioneEccezione, "Valida");
+                        Utilities.Utility.enumErrorType.ERRORE, "Valida");
                     return false;
                 }
 
                 if (string.IsNullOrEmpty(this.TipologiaFlusso) && !this.flgDocEasy)
                 {
                     Utilities.Utility.ClsException.GestException(string.Format("La colonna 'Tipologia flusso' è obbligatoria per il tipo documento: {0}", this.Codice),
-                        Utilities.Utility.enumErrorType.GestioneEccezione, "Valida");
+                        Utilities.Utility.enumErrorType.ERRORE, "Valida");
                     return false;
                 }
 
                 if (string.IsNullOrEmpty(this.RuoloDitta) && !this.flgDocEasy)
                 {
                     Utilities.Utility.ClsException.GestException(string.Format("La colonna 'Ruolo ditta' è obbligatoria per il tipo documento: {0}", this.Codice),
-                        Utilities.Utility.enumErrorType.GestioneEccezione, "Valida");
+                        Utilities.Utility.enumErrorType.ERRORE, "Valida");
                     return false;
                 }
 
@@ -581,7 +581,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                         {
                             Utilities.Utility.ClsException.GestException(
                                 "Il tipo documento " + this.Codice + " non ha campi impostati.",
-                                Utilities.Utility.enumErrorType.GestioneEccezione, "Valida");
+                                Utilities.Utility.enumErrorType.ERRORE, "Valida");
                             return false;
                         }
                     }
@@ -617,7 +617,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                         {
                             Utilities.Utility.ClsException.GestException(
                                 "Attenzione il tipo documento " + this.Codice + " ammette controllo progressivi, ma non sono stati impostati correttamente i campi che fungeranno da controllo progressivi.",
-                                Utilities.Utility.enumErrorType.GestioneEccezione, "Valida");
+                                Utilities.Utility.enumErrorType.ERRORE, "Valida");
                             return false;
                         }
                     }
@@ -642,7 +642,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     {
                         Utilities.Utility.ClsException.GestException(
                             "Attenzione la tipologia documento " + this.Codice + " non ha impostato nessun campo per il controllo data inizio validità documenti.",
-                            Utilities.Utility.enumErrorType.GestioneEccezione, "Valida");
+                            Utilities.Utility.enumErrorType.ERRORE, "Valida");
                         return false;
                     }
 
@@ -665,7 +665,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     {
                         Utilities.Utility.ClsException.GestException(
                             "Attenzione la tipologia documento " + this.Codice + " non ha impostato nessun campo per il controllo data fine validità documenti.",
-                            Utilities.Utility.enumErrorType.GestioneEccezione, "Valida");
+                            Utilities.Utility.enumErrorType.ERRORE, "Valida");
                         return false;
                     }
                 }
@@ -675,7 +675,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             catch (Exception ex)
             {
                 Utilities.Utility.ClsException.GestException(ex.ToString(),
-                    Utilities.Utility.enumErrorType.GestioneEccezione, "Valida");
+                    Utilities.Utility.enumErrorType.ERRORE, "Valida");
                 RitornoServizio = false;
             }
             return RitornoServizio;

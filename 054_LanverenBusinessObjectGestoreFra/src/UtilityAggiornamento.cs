@@ -7,9 +7,6 @@ using Lanveren.Model.DB;
 using System.IO;
 using Lanveren.BusinessObject.GestoreFiles;
 using Lanveren.BusinessObject.Utilities;
-using BusinessFrameworkManagerTribunale;
-using Lanveren.BusinessObject.Accessodb;
-using BusinessFrameworkManagerTribunale.Configurations;
 using Lanveren.BusinessObject.Utilities.Utility;
 
 namespace Lanveren.BusinessObject.GestoreFramework

@@ -185,7 +185,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             {
                 if (string.IsNullOrEmpty(destinatari))
                 {
-                    ClsException.GestException(enumErrore.E_256, enumErrorType.Low);
+                    ClsException.GestException(enumErrore.E_256, enumErrorType.ERRORE);
                     return false;
                 }
 
@@ -193,14 +193,14 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 if (string.IsNullOrEmpty(par.SmtpHost))
                 {
                     //raise error
-                    ClsException.GestException(enumErrore.E_2625, enumErrorType.Low);
+                    ClsException.GestException(enumErrore.E_2625, enumErrorType.ERRORE);
                     return false;
 
                 }
                 if (string.IsNullOrEmpty(par.SmtpEmailFrom))
                 {
                     //raise error
-                    ClsException.GestException(enumErrore.E_137, enumErrorType.Low);
+                    ClsException.GestException(enumErrore.E_137, enumErrorType.ERRORE);
                     return false;
                 }
 
@@ -234,7 +234,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                             {
                                 if (!UtilityBF.IsValidEmailAddress(item.Trim()))
                                 {
-                                    ClsException.GestException(enumErrore.E_927, enumErrorType.Low, item.Trim());
+                                    ClsException.GestException(enumErrore.E_927, enumErrorType.ERRORE, item.Trim());
                                     return false;
                                 }
                                 mail.To.Add(item.Trim());
@@ -257,7 +257,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                         }
                         catch (Exception expt)
                         {
-                            ClsException.GestException(enumErrore.E_2162, enumErrorType.Low, expt.ToString());
+                            ClsException.GestException(enumErrore.E_2162, enumErrorType.ERRORE, expt.ToString());
                             return false;
                         }
                     }
@@ -266,7 +266,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex, enumErrorType.Low);
+                ClsException.GestException(ex, enumErrorType.ERRORE);
             }
             return false;
         }

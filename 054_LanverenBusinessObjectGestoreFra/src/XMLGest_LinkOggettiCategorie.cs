@@ -71,7 +71,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Errore, "GetFromDB");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetFromDB");
                 return null;
             }
         }
@@ -94,7 +94,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(),enumErrorType.Errore, "ValorizzaRecordByDB");
+                ClsException.GestException(ex.ToString(),enumErrorType.ERRORE, "ValorizzaRecordByDB");
                 return null;
             }
         }
@@ -121,7 +121,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Errore, "GetCorpo");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetCorpo");
                 return null;
             }
         }
@@ -143,7 +143,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Errore, "GetCorpo");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetCorpo");
                 return null;
             }
         }
@@ -229,7 +229,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Errore, "GetDB");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetDB");
                 return null;
             }
         }
@@ -253,7 +253,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(),enumErrorType.Errore, "ValorizzaRecordByDB");
+                ClsException.GestException(ex.ToString(),enumErrorType.ERRORE, "ValorizzaRecordByDB");
                 return null;
             }
         }
@@ -329,7 +329,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Errore, "GetCategorieArchiviazione");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetCategorieArchiviazione");
                 return null;
             }
         }
@@ -405,7 +405,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Errore, "GetFromDB");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetFromDB");
                 return null;
             }
         }
@@ -426,7 +426,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Errore, "ValorizzaRecordByDB");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "ValorizzaRecordByDB");
                 return null;
             }
         }
@@ -450,7 +450,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Errore, "GetCorpo");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetCorpo");
                 return null;
             }
         }

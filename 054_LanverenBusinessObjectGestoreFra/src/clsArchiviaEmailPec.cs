@@ -4,7 +4,6 @@ using System.Collections.Generic;
 using System.Globalization;
 using System.IO;
 using System.Net.Mail;
-using BusinessObject.Utility.Config;
 using ChilkatWrapper;
 using Lanveren.BusinessObject.GestoreFiles;
 using Lanveren.BusinessObject.GestoreFramework;

@@ -2,7 +2,7 @@ using System;
 using System.Collections.Generic;
 using Lanveren.Model.DB;
 using Lanveren.BusinessObject.Utilities.Utility;
-using BhsBusinessFileObject;
+using Utility = Lanveren.BusinessObject.Utilities.Utility;
 
 namespace Lanveren.BusinessObject.GestoreFramework
 {
@@ -86,7 +86,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             {
                 // On any failure the caller gets null, not an empty collection, so callers must
                 // check for null.
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.SQL, "GetByAziendaBusCodOggetto");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "GetByAziendaBusCodOggetto");
                 return null;
             }
         }
@@ -104,7 +104,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.SQL, "GetCorpoDB");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "GetCorpoDB");
                 return null;
             }
         }
@@ -132,7 +132,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.SQL, "ValorizzaRecordLinkCampoCategoriaTabGestionaleGestitiByDB");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "ValorizzaRecordLinkCampoCategoriaTabGestionaleGestitiByDB");
                 return null;
             }
         }
@@ -150,7 +150,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.SQL, "Delete");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "Delete");
                 return 0;
             }
         }
@@ -166,7 +166,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.SQL, "Insert");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "Insert");
                 return 0;
             }
         }
@@ -182,7 +182,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.SQL, "Update");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "Update");
                 return 0;
             }
 
@@ -203,7 +203,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             else
             {
-                Utility.ClsException.GestException(s,Utility.enumErrorType.SQL,"ValidaDati" );
+                Utility.ClsException.GestException(s,Utility.enumErrorType.ERRORE,"ValidaDati" );
                 return false;
             }
         }

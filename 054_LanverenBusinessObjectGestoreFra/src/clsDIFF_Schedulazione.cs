@@ -3,6 +3,7 @@ using System;
 using System.Collections.Generic;
 using System.ComponentModel;
 using System.Linq;
+using Utility = Lanveren.BusinessObject.Utilities.Utility;
 
 namespace Lanveren.BusinessObject.GestoreFramework
 {
@@ -213,7 +214,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.SQL, "setDIFF_Schedulazione_Save");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "setDIFF_Schedulazione_Save");
                 return false;
             }
         }
@@ -223,17 +224,17 @@ namespace Lanveren.BusinessObject.GestoreFramework
             // OggettoBusiness is checked only for null, so an empty string passes.
             if (obj.DittaBF == String.Empty)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore.DIFF_scheUsrPwNullo, Utility.enumErrorType.ModificaDatiNonPossibile);
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore.DIFF_scheUsrPwNullo, Utility.enumErrorType.ERRORE);
                 return false; 
             }
             if (obj.Login == String.Empty)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore.DIFF_scheloginNoEsisteBF, Utility.enumErrorType.ModificaDatiNonPossibile);
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore.DIFF_scheloginNoEsisteBF, Utility.enumErrorType.ERRORE);
                 return false;
             }
             if (obj.OggettoBusiness == null)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore.DIFF_scheOggBusNonPossibile, Utility.enumErrorType.ModificaDatiNonPossibile);
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore.DIFF_scheOggBusNonPossibile, Utility.enumErrorType.ERRORE);
                 return false;
             }
             return true;
@@ -275,7 +276,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.SQL, "setDIFF_Schedulazione_New");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "setDIFF_Schedulazione_New");
                 return null;
             }
         }
@@ -328,7 +329,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.SQL, "GetDIFF_Schedulazione");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "GetDIFF_Schedulazione");
                 return null;
             }
         }
@@ -377,7 +378,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             {
                 // On error the cached list is also set to null and null is returned.
                 m_coll = null;
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.SQL, "GetDIFF_Schedulazione");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "GetDIFF_Schedulazione");
                 return m_coll;
             }
         }
@@ -396,7 +397,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             catch (Exception ex)
             {
                 ret = false;
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.SQL, "EliminaDIFF_Schedulazione");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "EliminaDIFF_Schedulazione");
                 return ret;
             }
         }

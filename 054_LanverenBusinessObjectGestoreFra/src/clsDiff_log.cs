@@ -160,7 +160,7 @@ namespace Lanveren.BusinessObject.GestoreFramework {
                 }
                 return ret;
             } catch (System.Exception exc) {
-                ClsException.GestException(exc.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType._catchError, "GetByPk");
+                ClsException.GestException(exc.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, "GetByPk");
                 return null;
             }
         }
@@ -188,7 +188,7 @@ namespace Lanveren.BusinessObject.GestoreFramework {
                 }
                 return ret;
             } catch (System.Exception exc) {
-                ClsException.GestException(exc.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType._catchError, "GetByPkEsito");
+                ClsException.GestException(exc.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, "GetByPkEsito");
                 return null;
             }
         }
@@ -213,7 +213,7 @@ namespace Lanveren.BusinessObject.GestoreFramework {
                 }
                 return ret;
             } catch (System.Exception exc) {
-                ClsException.GestException(exc.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType._catchError, "GetByDataElabDistinct");
+                ClsException.GestException(exc.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, "GetByDataElabDistinct");
                 return null;
             }
         }

@@ -1,8 +1,6 @@
 using System.Collections.Generic;
 using System.Data;
 using Lanveren.Model.DB;
-using Lanveren.BusinessObject.Framework;
-using Lanveren.BusinessObject.Utilities.Convert;
 using Lanveren.BusinessObject.Utilities.Utility;
 
 namespace Lanveren.BusinessObject.GestoreFramework

@@ -1,9 +1,9 @@
 using System;
 using System.Collections.Generic;
 using System.Linq;
-using Lanveren.BusinessObject.Framework;
 using Lanveren.Model.DB;
 using Lanveren.BusinessObject.Utilities;
+using Utility = Lanveren.BusinessObject.Utilities.Utility;
 
 namespace Lanveren.BusinessObject.GestoreFramework
 {

@@ -201,7 +201,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             {
                 // Any failure during the load is logged and turned into null, the same result as
                 // an empty table, so callers cannot tell the two apart.
-                ClsException.GestException(ex.ToString(), enumErrorType.Critical, "GetRecordParametri");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetRecordParametri");
                 return null;
             }
         }
@@ -555,7 +555,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Critical, "Update");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "Update");
                 return 0;
             }
         }
@@ -665,7 +665,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Critical, "ValorizzaRecordByDB");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "ValorizzaRecordByDB");
                 return null;
             }
         }
@@ -1341,7 +1341,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     if (!ClsGestoreFiles.EsistenzaCartella(_PathBaseFileIndicizzati, true))
                     {
                         focus = "PathBaseFileIndicizzati";
-                        ClsException.GestException("La cartella " + _PathBaseFileIndicizzati + " non esiste ", enumErrorType.Critical, "ValidaDati");
+                        ClsException.GestException("La cartella " + _PathBaseFileIndicizzati + " non esiste ", enumErrorType.ERRORE, "ValidaDati");
                     }
                 }
 
@@ -1352,7 +1352,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     if (!ClsGestoreFiles.EsistenzaCartella(_CartellaAggiornamenti, false))
                     {
                         focus = "CartellaAggiornamenti";
-                        ClsException.GestException("La cartella " + _CartellaAggiornamenti + " non esiste ", enumErrorType.Critical, "ValidaDati");
+                        ClsException.GestException("La cartella " + _CartellaAggiornamenti + " non esiste ", enumErrorType.ERRORE, "ValidaDati");
                         return false;
                     }
                 }
@@ -1361,7 +1361,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     if (AggiornamentiAutomatici)
                     {
                         focus = "CartellaAggiornamenti";
-                        ClsException.GestException("Per abilitare l'aggiornamento automatico è necessario valorizzare la cartella Cartella che distribuisce gli aggiornamenti.", enumErrorType.Critical, "ValidaDati");
+                        ClsException.GestException("Per abilitare l'aggiornamento automatico è necessario valorizzare la cartella Cartella che distribuisce gli aggiornamenti.", enumErrorType.ERRORE, "ValidaDati");
                         return false;
                     }
                 }
@@ -1392,7 +1392,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
 
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Critical, "ValidaDati");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "ValidaDati");
                 focus = "errore";
                 return false;
             }
@@ -1407,13 +1407,13 @@ namespace Lanveren.BusinessObject.GestoreFramework
             {
                 if (!ClsFunzioni.IsNumeric(topGriglia))
                 {
-                    ClsException.GestException("Immettere un valore numerico nel campo max record visibili sulla griglia", enumErrorType.Critical, "ValidaTopGriglia");
+                    ClsException.GestException("Immettere un valore numerico nel campo max record visibili sulla griglia", enumErrorType.ERRORE, "ValidaTopGriglia");
                     return false;
                 }
 
                 else if (Convert.ToInt32(topGriglia) < 0)
                 {
-                    ClsException.GestException("Immettere un valore maggiore o uguale a zero nel campo max record visibili sulla griglia", enumErrorType.Critical, "ValidaTopGriglia");
+                    ClsException.GestException("Immettere un valore maggiore o uguale a zero nel campo max record visibili sulla griglia", enumErrorType.ERRORE, "ValidaTopGriglia");
                 }
 
                 return true;
@@ -1421,7 +1421,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
 
             catch (Exception ex)
             {
-                ClsException.GestException("Si è verificata la seguente eccezione nella routine di validazione max record visibili sulla griglia:" + ex.ToString(), enumErrorType.Critical, "ValidaTopGriglia");
+                ClsException.GestException("Si è verificata la seguente eccezione nella routine di validazione max record visibili sulla griglia:" + ex.ToString(), enumErrorType.ERRORE, "ValidaTopGriglia");
                 return false;
             }
         }
@@ -1435,13 +1435,13 @@ namespace Lanveren.BusinessObject.GestoreFramework
             {
                 if (!ClsFunzioni.IsNumeric(numeroImmesso))
                 {
-                    ClsException.GestException("Immettere un valore numerico nel campo soglia compressione file", enumErrorType.Critical, "ValidazioneSogliaCompressione");
+                    ClsException.GestException("Immettere un valore numerico nel campo soglia compressione file", enumErrorType.ERRORE, "ValidazioneSogliaCompressione");
                     return false;
                 }
 
                 else if (Convert.ToInt32(numeroImmesso) < 0)
                 {
-                    ClsException.GestException("Immettere un valore maggiore o uguale a zero nel campo soglia compressione file", enumErrorType.Critical, "ValidazioneSogliaCompressione");
+                    ClsException.GestException("Immettere un valore maggiore o uguale a zero nel campo soglia compressione file", enumErrorType.ERRORE, "ValidazioneSogliaCompressione");
                 }
 
                 return true;
@@ -1449,7 +1449,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
 
             catch (Exception ex)
             {
-                ClsException.GestException("Si è verificata la seguente eccezione nella routine di validazione soglia compressione file:" + ex.ToString(), enumErrorType.Critical, "ValidazioneSogliaCompressione");
+                ClsException.GestException("Si è verificata la seguente eccezione nella routine di validazione soglia compressione file:" + ex.ToString(), enumErrorType.ERRORE, "ValidazioneSogliaCompressione");
                 return false;
             }
         }
@@ -1464,13 +1464,13 @@ namespace Lanveren.BusinessObject.GestoreFramework
             {
                 if (!ClsFunzioni.IsNumeric(numeroImmesso))
                 {
-                    ClsException.GestException("Immettere un valore numerico nel campo massimo numero di file in cartelle", enumErrorType.Critical, "ValidaMaxFileIndicizzatiSuCartella");
+                    ClsException.GestException("Immettere un valore numerico nel campo massimo numero di file in cartelle", enumErrorType.ERRORE, "ValidaMaxFileIndicizzatiSuCartella");
                     return false;
                 }
 
                 else if (Convert.ToInt32(numeroImmesso) <= 0)
                 {
-                    ClsException.GestException("Immettere un valore maggiore di zero nel campo massimo numero di file in cartelle", enumErrorType.Critical, "ValidaMaxFileIndicizzatiSuCartella");
+                    ClsException.GestException("Immettere un valore maggiore di zero nel campo massimo numero di file in cartelle", enumErrorType.ERRORE, "ValidaMaxFileIndicizzatiSuCartella");
                     return false;
                 }
                 return true;
@@ -1478,7 +1478,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
 
             catch (Exception ex)
             {
-                ClsException.GestException("Si è verificata la seguente eccezione nella routine di validazione massimo numero di file in cartella:" + ex.ToString(), enumErrorType.Critical, "ValidaMaxFileIndicizzatiSuCartella");
+                ClsException.GestException("Si è verificata la seguente eccezione nella routine di validazione massimo numero di file in cartella:" + ex.ToString(), enumErrorType.ERRORE, "ValidaMaxFileIndicizzatiSuCartella");
                 return false;
             }
         }
@@ -1493,7 +1493,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             {
                 if (_PathBaseFileIndicizzati.Equals(string.Empty) && !oldPathFileIndicizzati.Equals(string.Empty))
                 {
-                    ClsException.GestException("Non è possibile azzerare la cartella base dei file indicizzati", enumErrorType.Critical, "ValidaCartellaBaseFileIndicizzati");
+                    ClsException.GestException("Non è possibile azzerare la cartella base dei file indicizzati", enumErrorType.ERRORE, "ValidaCartellaBaseFileIndicizzati");
                     _PathBaseFileIndicizzati = oldPathFileIndicizzati;
                 }
 
@@ -1502,7 +1502,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
 
             catch (Exception ex)
             {
-                ClsException.GestException("Si è verificata la seguente eccezione nel controllo valore della cartella base dei file indicizzati:" + ex.ToString(), enumErrorType.Critical, "ValidaCartellaBaseFileIndicizzati");
+                ClsException.GestException("Si è verificata la seguente eccezione nel controllo valore della cartella base dei file indicizzati:" + ex.ToString(), enumErrorType.ERRORE, "ValidaCartellaBaseFileIndicizzati");
                 return false;
             }
         }

@@ -4,7 +4,6 @@ using System;
 using System.Collections.Generic;
 using Lanveren.Model;
 using Lanveren.Model.DB;
-using Lanveren.Model.BLL;
 using Lanveren.BusinessObject.Utilities.Utility;
 using Lanveren.BusinessObject.GestoreFramework;
 
@@ -252,7 +251,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             catch (Exception ex)
             {
                 // Errors are logged and turned into null, so callers must check the result.
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), enumErrorType.Errore, "GetDB");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetDB");
                 return null;
             }
         }
@@ -294,7 +293,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), enumErrorType.Errore, "ValorizzaRecordByDB");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "ValorizzaRecordByDB");
                 return null;
             }
         }
@@ -353,7 +352,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), enumErrorType.Errore, "Insert");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "Insert");
             }
             return -1;
         }
@@ -394,7 +393,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), enumErrorType.Errore, "Update");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "Update");
                 return -1;
             }
         }
@@ -419,7 +418,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), enumErrorType.Errore, "Delete");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "Delete");
                 return -1;
             }
         }
@@ -442,7 +441,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), enumErrorType.Errore, "GetByPk");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetByPk");
                 return null;
             }
         }
@@ -478,7 +477,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), enumErrorType.Errore, "GetAll");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetAll");
                 return null;
             }
         }
@@ -509,7 +508,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), enumErrorType.Errore, "GetAperteByCodFascicoloCodFlussoCodAttivita");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetAperteByCodFascicoloCodFlussoCodAttivita");
                 return null;
             }
         }
@@ -540,7 +539,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), enumErrorType.Errore, "GetAperteByCodFascicoloCodFlusso");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetAperteByCodFascicoloCodFlusso");
                 return null;
             }
         }
@@ -569,7 +568,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), enumErrorType.Errore, "GetBywmc_codice");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetBywmc_codice");
                 return null;
             }
         }
@@ -598,7 +597,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), enumErrorType.Errore, "GetByCodFascicolo");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetByCodFascicolo");
                 return null;
             }
         }

@@ -109,7 +109,7 @@ public void Init(){
                 oCorpoCopy = (clsWF_MCorpo)this.ocol_Corpo[nElement].Clone();
             }
             catch(Exception ex) {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException("EditRiga: " + ex.ToString(),Lanveren.BusinessObject.Utilities.Utility.enumErrorType.Critical,"EditRiga");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException("EditRiga: " + ex.ToString(),Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE,"EditRiga");
             }
         }
         /// <summary>
@@ -155,7 +155,7 @@ public void Init(){
                     }
                 }
             } catch (Exception ex) {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException("ReplaceRiga: " + ex.ToString(),Lanveren.BusinessObject.Utilities.Utility.enumErrorType.Critical,"RipristinaRiga");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException("ReplaceRiga: " + ex.ToString(),Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE,"RipristinaRiga");
             }
         }
         /// <summary>
@@ -171,25 +171,25 @@ public void Init(){
             // zero, and every row category must be positive and also present in the header.
             if (this.ocol_Testa[0].flgBloccoFascCat == false) {//Verifico che non ci siano vincoli di categoria
                 if (ocol_T_Cat.Count == 0) {
-                    Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore._231,Lanveren.BusinessObject.Utilities.Utility.enumErrorType.Warning);
+                    Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore._231,Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ATTENZIONE);
                     return false;
                 }
                 if (this.ocol_T_Cat.Count == 1 && this.ocol_T_Cat[0].CodiceTp == 0) {
-                    Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore._2035,Lanveren.BusinessObject.Utilities.Utility.enumErrorType.Warning);
+                    Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore._2035,Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ATTENZIONE);
                     return false;
                 }
                 //Verifica categorie Attività
                 if (oNewCorpo.oCorpo_Cat != null) {
                     foreach (clsWF_MCorpo_Categorie oCCateg in oNewCorpo.oCorpo_Cat) {
                         if (oCCateg.codiceTp <= 0) {
-                            Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore._2996,Lanveren.BusinessObject.Utilities.Utility.enumErrorType.Warning);
+                            Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore._2996,Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ATTENZIONE);
                             return false;
                         }
                         if (this.ocol_T_Cat.Exists((Predicate<clsWF_MTesta_Categorie>)(x => x.CodiceTp == oCCateg.codiceTp)) == false) {
                             // The description is read but is not passed to the message; the row's
                             // descrAtt is.
                             string sCategorie = TestataProspettiva.GetByPk(oCCateg.codiceTp).Descrizione;
-                            Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore._2327,Lanveren.BusinessObject.Utilities.Utility.enumErrorType.Warning,new string[1]{ oNewCorpo.descrAtt});
+                            Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore._2327,Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ATTENZIONE,new string[1]{ oNewCorpo.descrAtt});
                             return false;
                         }
                     }
@@ -205,13 +205,13 @@ public void Init(){
                     }
                 }
                 if (!bExists) {
-                    Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore._1462,Lanveren.BusinessObject.Utilities.Utility.enumErrorType.Critical);
+                    Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore._1462,Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE);
                     return false;
                 }
             }
             //Check dl padreId non uguale al codice attività
             if (ocol_Corpo.Count > 0 && oNewCorpo.padreId == oNewCorpo.codice && oNewCorpo.codice != -1) {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore._1058,Lanveren.BusinessObject.Utilities.Utility.enumErrorType.Critical);
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore._1058,Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE);
                 return false;
             }
             //Verifico che non ci sia già un attività di tipo chiusura
@@ -219,7 +219,7 @@ public void Init(){
                 foreach (clsWF_MCorpo ocol in ocol_Corpo) {
                     if (ocol.flgChiusura) {
                         if (oNewCorpo.codice != ocol.codice && !oNewCorpo.deleted && !ocol.deleted) {
-                            Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore._552,Lanveren.BusinessObject.Utilities.Utility.enumErrorType.Warning);
+                            Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore._552,Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ATTENZIONE);
                             return false;
                         }
                     }
@@ -234,7 +234,7 @@ public void Init(){
                 }
             }
             if (bPadre == false) {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore._829,Lanveren.BusinessObject.Utilities.Utility.enumErrorType.Warning);
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore._829,Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ATTENZIONE);
                 return false;
             }
             // Passing the checks clears the created flag on the row.
@@ -257,19 +257,19 @@ public void Init(){
             }
             //Verifico che ci sia almeno una attività
             if (ocol_Corpo.Count == 0) {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore._1224,Lanveren.BusinessObject.Utilities.Utility.enumErrorType.Warning);
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore._1224,Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ATTENZIONE);
                 return  false;
             }
             if (!oC.flgBloccoFascCat) {//Verifico che non ci sia nessuna categoria associata
                 if (this.ocol_T_Cat == null || this.ocol_T_Cat.Count == 0) {
-                    Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore._845,Lanveren.BusinessObject.Utilities.Utility.enumErrorType.Warning);
+                    Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore._845,Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ATTENZIONE);
                     return false;
                 }
             }
             if (!oC.flgBloccoFascCat) {//Verifico se le categorie sono tutte valorizzate
                 foreach (clsWF_MTesta_Categorie oCCateg in this.ocol_T_Cat) {
                     if (oCCateg.CodiceTp == 0) {
-                        Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore._231,Lanveren.BusinessObject.Utilities.Utility.enumErrorType.Warning);
+                        Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore._231,Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ATTENZIONE);
                         return false;
                     }
                 }
@@ -280,7 +280,7 @@ public void Init(){
                     // The same category may appear only once in the header.
                     List<clsWF_MTesta_Categorie> ocol_T = ocol_T_Cat.FindAll(x => x.CodiceTp == oItem.CodiceTp);
                     if (ocol_T != null && ocol_T.Count > 1) {
-                        Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore._2943,Lanveren.BusinessObject.Utilities.Utility.enumErrorType.Warning);
+                        Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore._2943,Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ATTENZIONE);
                         return false;
                     }
                 }
@@ -293,7 +293,7 @@ public void Init(){
                 oCPadre = ocol_Corpo.Find(x => x.padreId == oCC.codice && x.deleted == false);
                 if (oCPadre != null) {
                     if (oCC.flgChiusura) {
-                        Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore._1222,Lanveren.BusinessObject.Utilities.Utility.enumErrorType.Warning);
+                        Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore._1222,Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ATTENZIONE);
                         return false;
                     }
                 }
@@ -306,7 +306,7 @@ public void Init(){
                 }
             }
             if (bTipoAtt == false) {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore._2819, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.Warning);
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore._2819, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ATTENZIONE);
                 return false;
             }
             //Verifico che non ci siano più di una attività collegata alla testata (padreId==0)
@@ -319,7 +319,7 @@ public void Init(){
             // Exactly one non-deleted row may hang from the header; zero or two or more are
             // rejected.
             if (nPadri != 1) {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore._829,Lanveren.BusinessObject.Utilities.Utility.enumErrorType.Warning);
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore._829,Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ATTENZIONE);
                 return false;
             }
             return true;
@@ -332,7 +332,7 @@ public void Init(){
         public bool Salva(bool bDelete) {
             //VErifico che ci siano le categorie per la testata
             if (ocol_T_Cat != null && ocol_T_Cat.Count==0) {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore._231,Lanveren.BusinessObject.Utilities.Utility.enumErrorType.Warning);
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore._231,Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ATTENZIONE);
                 return false;
             }
             try {
@@ -449,7 +449,7 @@ public void Init(){
                 _isChangeAttivita = false;
                 return true;
             } catch (Exception ex) {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(),Lanveren.BusinessObject.Utilities.Utility.enumErrorType.Critical,"Salva");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(),Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE,"Salva");
                 return false;
             }
         }
@@ -499,7 +499,7 @@ public void Init(){
                 _isChangeAttivita       = false;
                 return true;
             } catch (Exception ex) {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(),Lanveren.BusinessObject.Utilities.Utility.enumErrorType.Critical,"Apri");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(),Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE,"Apri");
                 return false;
             }
         }
@@ -546,7 +546,7 @@ public void Init(){
                 this._isChange= false;
                 return true;
             } catch (Exception ex) {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(),Lanveren.BusinessObject.Utilities.Utility.enumErrorType.Critical,"ApriTask");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(),Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE,"ApriTask");
                 return false;
             }
         }
@@ -615,7 +615,7 @@ public void Init(){
                 _isChangeAttivita   = false;
                 return true;
             } catch (Exception ex) {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(),Lanveren.BusinessObject.Utilities.Utility.enumErrorType.Critical,"SalvaTask");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(),Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE,"SalvaTask");
                 return false;
             }
             
@@ -659,7 +659,7 @@ public void Init(){
                 _isChangeAttivita = false;
                 _isNew = false;
             } catch (Exception ex) {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException("ReplaceRiga: " + ex.ToString(),Lanveren.BusinessObject.Utilities.Utility.enumErrorType.Critical,"RipristinaTask");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException("ReplaceRiga: " + ex.ToString(),Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE,"RipristinaTask");
             }
         }
         #endregion
@@ -693,7 +693,7 @@ public void Init(){
             try {
                 return Lanveren.Model.DB.WF_Mod_Corpo.EseguiSpTask(codiceAtt, nomeSp);
             } catch (Exception ex) {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(),Lanveren.BusinessObject.Utilities.Utility.enumErrorType.Critical,"EseguiSpTask");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(),Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE,"EseguiSpTask");
             }
             return false;
         }
@@ -779,7 +779,7 @@ public void Init(){
                 }
                 return ocol_T;
             } catch ( Exception ex ) {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(),Lanveren.BusinessObject.Utilities.Utility.enumErrorType.Critical,"GetAllWF_MTesta");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(),Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE,"GetAllWF_MTesta");
                 return null;
             }
         }
@@ -797,7 +797,7 @@ public void Init(){
                 }
                 return ocol_T;
             } catch ( Exception ex ) {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(),Lanveren.BusinessObject.Utilities.Utility.enumErrorType.Critical,"GetAllWF_MCorpo");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(),Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE,"GetAllWF_MCorpo");
                 return null;
             }
         }
@@ -819,7 +819,7 @@ public void Init(){
                 }
                 return ocol_T;
             } catch ( Exception ex ) {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.Critical,"GetAllWF_Task");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE,"GetAllWF_Task");
                 return null;
             }
         }
@@ -837,7 +837,7 @@ public void Init(){
                 }
                 return ocol_T;
             } catch ( Exception ex ) {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.Critical,"GetAllWF_MTesta_Categorie");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE,"GetAllWF_MTesta_Categorie");
                 return null;
             }
         }
@@ -857,7 +857,7 @@ public void Init(){
                 }
                 return oCateg;
             } catch ( Exception ex ) {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(),Lanveren.BusinessObject.Utilities.Utility.enumErrorType.Critical,"GetAllCategorie");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(),Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE,"GetAllCategorie");
                 return null;
             }
         }
@@ -877,7 +877,7 @@ public void Init(){
                 }
                 return oGruppi;
             } catch ( Exception ex ) {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(),Lanveren.BusinessObject.Utilities.Utility.enumErrorType.Critical,"GetAllGruppi");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(),Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE,"GetAllGruppi");
                 return null;
             }
         }
@@ -896,7 +896,7 @@ public void Init(){
                 }
                 return oEmail;
             } catch ( Exception ex ) {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(),Lanveren.BusinessObject.Utilities.Utility.enumErrorType.Critical,"GetAllWfEmail");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(),Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE,"GetAllWfEmail");
                 return null;
             }
         }
@@ -916,7 +916,7 @@ public void Init(){
                }
                 return oSp;
             } catch ( Exception ex ) {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(),Lanveren.BusinessObject.Utilities.Utility.enumErrorType.Critical ,"GetAllWfStoreProcedure");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(),Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE ,"GetAllWfStoreProcedure");
             }
             return null;
         }

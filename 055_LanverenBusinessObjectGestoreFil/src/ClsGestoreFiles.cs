@@ -129,7 +129,7 @@ namespace Lanveren.BusinessObject.GestoreFiles
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex, Utility.enumErrorType.Error, "GeneraThumbnail");
+                Utility.ClsException.GestException(ex, Utility.enumErrorType.ERRORE, "GeneraThumbnail");
                 return bReturn;
             }
         }
@@ -170,7 +170,7 @@ namespace Lanveren.BusinessObject.GestoreFiles
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.Error, "GeneraThumbnail");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "GeneraThumbnail");
             }
         }
         /// <summary>
@@ -218,7 +218,7 @@ namespace Lanveren.BusinessObject.GestoreFiles
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.Error, "GeneraAnteprimaDocumento");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "GeneraAnteprimaDocumento");
                 return bReturn;
             }
 
@@ -283,7 +283,7 @@ namespace Lanveren.BusinessObject.GestoreFiles
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.Error, "EliminaThumbnail");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "EliminaThumbnail");
                 return bReturn;
             }
         }
@@ -338,7 +338,7 @@ namespace Lanveren.BusinessObject.GestoreFiles
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.Error, "SpostaThumbnail");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "SpostaThumbnail");
                 return bReturn;
             }
         }
@@ -386,7 +386,7 @@ namespace Lanveren.BusinessObject.GestoreFiles
                 }
                 catch (Exception ex)
                 {
-                    Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.Error, "ImageToByteArray");
+                    Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "ImageToByteArray");
                     return null;
                 }
             }
@@ -432,7 +432,7 @@ namespace Lanveren.BusinessObject.GestoreFiles
                 }
                 catch (Exception ex)
                 {
-                    Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.Error, "ConvertTiffToPdf");
+                    Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "ConvertTiffToPdf");
                     byteImage = null;
                 }
             }
@@ -475,7 +475,7 @@ namespace Lanveren.BusinessObject.GestoreFiles
                 }
                 catch (Exception ex)
                 {
-                    Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.Error, "ConvertTiffToPdfByNumPage");
+                    Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "ConvertTiffToPdfByNumPage");
                     byteImage = null;
                 }
             }
@@ -642,7 +642,7 @@ namespace Lanveren.BusinessObject.GestoreFiles
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.Error, "ElaboraAnteprimaDocumento");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "ElaboraAnteprimaDocumento");
             }
 
             return false;
@@ -707,7 +707,7 @@ namespace Lanveren.BusinessObject.GestoreFiles
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.Error, "LeggiThumbnail");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "LeggiThumbnail");
             }
         }
 
@@ -784,7 +784,7 @@ namespace Lanveren.BusinessObject.GestoreFiles
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.Error, "CaricaThumbnail");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "CaricaThumbnail");
                 return null;
             }
         }
@@ -837,7 +837,7 @@ namespace Lanveren.BusinessObject.GestoreFiles
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.Error, "GeneraThumbDocNonVisualizzabile");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "GeneraThumbDocNonVisualizzabile");
             }
             finally
             {
@@ -898,7 +898,7 @@ namespace Lanveren.BusinessObject.GestoreFiles
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex, Utility.enumErrorType.Error, "ElaboraAnteprimaWatermark");
+                Utility.ClsException.GestException(ex, Utility.enumErrorType.ERRORE, "ElaboraAnteprimaWatermark");
             }
 
             return false;
@@ -956,7 +956,7 @@ namespace Lanveren.BusinessObject.GestoreFiles
                 }
             }
             catch (Exception ex)
-            { Utility.ClsException.GestException(ex, Utility.enumErrorType.Error, "ElaboraWatermark"); }
+            { Utility.ClsException.GestException(ex, Utility.enumErrorType.ERRORE, "ElaboraWatermark"); }
         }
         /// <summary>
         /// Draws the text centred and rotated by -45 degrees across the image, scaled so the
@@ -1008,7 +1008,7 @@ namespace Lanveren.BusinessObject.GestoreFiles
                 imageOut = image;
             }
             catch (Exception ex)
-            { Utility.ClsException.GestException(ex, Utility.enumErrorType.Error, "ElaboraWatermarkImage"); }
+            { Utility.ClsException.GestException(ex, Utility.enumErrorType.ERRORE, "ElaboraWatermarkImage"); }
         }
         /// <summary>
         /// Applies the same centred -45 degree watermark to the foreground of every page, sized
@@ -1064,7 +1064,7 @@ namespace Lanveren.BusinessObject.GestoreFiles
                 }
             }
             catch (Exception ex)
-            { Utility.ClsException.GestException(ex, Utility.enumErrorType.Error, "ElaboraWatermarkPdf"); }
+            { Utility.ClsException.GestException(ex, Utility.enumErrorType.ERRORE, "ElaboraWatermarkPdf"); }
         }
 
         /// <summary>
@@ -1092,7 +1092,7 @@ namespace Lanveren.BusinessObject.GestoreFiles
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex, Utility.enumErrorType.Error, "ElaboraAnteprimaWatermark");
+                Utility.ClsException.GestException(ex, Utility.enumErrorType.ERRORE, "ElaboraAnteprimaWatermark");
             }
 
             return false;
@@ -1145,7 +1145,7 @@ namespace Lanveren.BusinessObject.GestoreFiles
                 }
             }
             catch (Exception ex)
-            { Utility.ClsException.GestException(ex, Utility.enumErrorType.Error, "ElaboraWatermarkAdvanced"); }
+            { Utility.ClsException.GestException(ex, Utility.enumErrorType.ERRORE, "ElaboraWatermarkAdvanced"); }
         }
         /// <summary>
         /// Draws every valid parameter entry at its own (posx, posy) at a fixed size of 12; the
@@ -1202,7 +1202,7 @@ namespace Lanveren.BusinessObject.GestoreFiles
                 imageOut = image;
             }
             catch (Exception ex)
-            { Utility.ClsException.GestException(ex, Utility.enumErrorType.Error, "ElaboraWatermarkImageAdvanced"); }
+            { Utility.ClsException.GestException(ex, Utility.enumErrorType.ERRORE, "ElaboraWatermarkImageAdvanced"); }
         }
         /// <summary>
         /// Page numbers are 1-based and count the inserted first page; an entry is drawn where its
@@ -1284,7 +1284,7 @@ namespace Lanveren.BusinessObject.GestoreFiles
                 }
             }
             catch (Exception ex)
-            { Utility.ClsException.GestException(ex, Utility.enumErrorType.Error, "ElaboraWatermarkPdfAdvanced"); }
+            { Utility.ClsException.GestException(ex, Utility.enumErrorType.ERRORE, "ElaboraWatermarkPdfAdvanced"); }
         }
         /// <summary>
         /// Permette di filtrare il tipo di file corrispondente ai formati possibili per il watermark
@@ -1322,7 +1322,7 @@ namespace Lanveren.BusinessObject.GestoreFiles
                 }
             }
             catch (Exception ex)
-            { Utility.ClsException.GestException(ex, Utility.enumErrorType.Error, "FiltraFormatiWatermak"); }
+            { Utility.ClsException.GestException(ex, Utility.enumErrorType.ERRORE, "FiltraFormatiWatermak"); }
 
             return false;
         }
@@ -1356,7 +1356,7 @@ namespace Lanveren.BusinessObject.GestoreFiles
                 return true;
             }
             catch (Exception ex)
-            { Utility.ClsException.GestException(ex, Utility.enumErrorType.Error, "GetValuesAdvancedParam"); }
+            { Utility.ClsException.GestException(ex, Utility.enumErrorType.ERRORE, "GetValuesAdvancedParam"); }
 
             return false;
         }
@@ -1843,7 +1843,7 @@ namespace Lanveren.BusinessObject.GestoreFiles
 
                     if (!errore.Equals(string.Empty))
                     {
-                        Utility.ClsException.GestException(errore, Utility.enumErrorType.Error, "GetPathRelativo");
+                        Utility.ClsException.GestException(errore, Utility.enumErrorType.ERRORE, "GetPathRelativo");
                         return string.Empty;
                     }
 
@@ -1859,7 +1859,7 @@ namespace Lanveren.BusinessObject.GestoreFiles
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.Error, "GetPathRelativo");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "GetPathRelativo");
                 return string.Empty;
             }
         }
@@ -1906,7 +1906,7 @@ namespace Lanveren.BusinessObject.GestoreFiles
                 }
                 else
                 {
-                    Utility.ClsException.GestException(Utility.enumErrore.PathBaseFileIndicizzatiMancante, Utility.enumErrorType.Error);
+                    Utility.ClsException.GestException(Utility.enumErrore.PathBaseFileIndicizzatiMancante, Utility.enumErrorType.ERRORE);
                     return null;
                 }
 
@@ -1914,7 +1914,7 @@ namespace Lanveren.BusinessObject.GestoreFiles
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.Error, "GetPathAssoluto");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "GetPathAssoluto");
                 return null;
             }
         }
@@ -1962,7 +1962,7 @@ namespace Lanveren.BusinessObject.GestoreFiles
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.Error, "GetStreamByPathRelativo");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "GetStreamByPathRelativo");
                 return null;
             }
         }
@@ -1982,7 +1982,7 @@ namespace Lanveren.BusinessObject.GestoreFiles
                 if (!EsistenzaFile(pathassoluto, bImpersonator))
                 {
                     if(bViewMsg)
-                        Utility.ClsException.GestException(Utility.enumErrore.FilePresenteMaVuoto, Utility.enumErrorType.Error);
+                        Utility.ClsException.GestException(Utility.enumErrore.FilePresenteMaVuoto, Utility.enumErrorType.ERRORE);
                    
                     return null;
                 }
@@ -2000,7 +2000,7 @@ namespace Lanveren.BusinessObject.GestoreFiles
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.Error, "GetStreamDaPathAbs");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "GetStreamDaPathAbs");
                 return null;
             }
         }
@@ -2053,7 +2053,7 @@ namespace Lanveren.BusinessObject.GestoreFiles
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.Error, "EsistenzaFile");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "EsistenzaFile");
                 bEsiste = false;
             }
 
@@ -2137,7 +2137,7 @@ namespace Lanveren.BusinessObject.GestoreFiles
 
                         if (!ClsEncryptionSecurity.EncryptFile(streamFile, ref criptedStream, ref bArchiviatofileCriptato, ref strErrore))
                         {
-                            Utility.ClsException.GestException(strErrore, Utility.enumErrorType.Error, "SalvaFileByPathRelativo");
+                            Utility.ClsException.GestException(strErrore, Utility.enumErrorType.ERRORE, "SalvaFileByPathRelativo");
                             return false;
                         }
 
@@ -2194,7 +2194,7 @@ namespace Lanveren.BusinessObject.GestoreFiles
 
                     catch (Exception ex)
                     {
-                        Utility.ClsException.GestException("Non è stato possibile generare le anteprime. Err:" + ex.ToString(), Utility.enumErrorType.Error, "SalvaFileByPathRelativo");
+                        Utility.ClsException.GestException("Non è stato possibile generare le anteprime. Err:" + ex.ToString(), Utility.enumErrorType.ERRORE, "SalvaFileByPathRelativo");
                     }
                 }
 
@@ -2202,7 +2202,7 @@ namespace Lanveren.BusinessObject.GestoreFiles
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.Error, "SalvaFileByPathRelativo");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "SalvaFileByPathRelativo");
             }
 
             return false;
@@ -2305,7 +2305,7 @@ namespace Lanveren.BusinessObject.GestoreFiles
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.Error, "IsCartellaVuota");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "IsCartellaVuota");
                 return false;
             }
         }
@@ -2342,14 +2342,14 @@ namespace Lanveren.BusinessObject.GestoreFiles
                 // copy and then fails inside CopiaFile.
                 if (pathFileDeassociati.Equals(string.Empty))
                 {
-                    Utility.ClsException.GestException(Utility.enumErrore.NomeFileDeassociatiNonTrov, Utility.enumErrorType.Error);
+                    Utility.ClsException.GestException(Utility.enumErrore.NomeFileDeassociatiNonTrov, Utility.enumErrorType.ERRORE);
                     bCartellaScollegatiInesistente = true;
                 }
 
                 //Verifica esistenza directory.
                 if (!EsistenzaCartella(pathFileDeassociati, false))
                 {
-                    Utility.ClsException.GestException(Utility.enumErrore.PathCartellaFileScoleganonTrovata, Utility.enumErrorType.Error);
+                    Utility.ClsException.GestException(Utility.enumErrore.PathCartellaFileScoleganonTrovata, Utility.enumErrorType.ERRORE);
                     bCartellaScollegatiInesistente = true;
                 }
 
@@ -2377,7 +2377,7 @@ namespace Lanveren.BusinessObject.GestoreFiles
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.Error, "ScollegaFile");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "ScollegaFile");
                 return false;
             }
             return true;
@@ -2421,7 +2421,7 @@ namespace Lanveren.BusinessObject.GestoreFiles
             }
             catch (System.Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.Error, "CancellaFile");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "CancellaFile");
                 return false;
             }
         }
@@ -2514,7 +2514,7 @@ namespace Lanveren.BusinessObject.GestoreFiles
             }
             catch (System.Exception ex)
             {
-                Utility.ClsException.GestException("Si è verificata la seguente eccezione nella routine di ricerca path assoluto file firmato:" + ex.ToString(), Utility.enumErrorType.Error, "TrovaPathAssolutoFileFirmato");
+                Utility.ClsException.GestException("Si è verificata la seguente eccezione nella routine di ricerca path assoluto file firmato:" + ex.ToString(), Utility.enumErrorType.ERRORE, "TrovaPathAssolutoFileFirmato");
                 return false;
             }
         }
@@ -2547,7 +2547,7 @@ namespace Lanveren.BusinessObject.GestoreFiles
             }
             catch (System.Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.Error, "TrovaPathDestinazioneCategoria_Firmati");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "TrovaPathDestinazioneCategoria_Firmati");
                 return false;
             }
         }
@@ -2619,7 +2619,7 @@ namespace Lanveren.BusinessObject.GestoreFiles
         {
             if (string.IsNullOrEmpty(pathUtenteModificati))
             {
-                Utility.ClsException.GestException("Il path Base File Modificati non esiste per l'utente corrente.", Utility.enumErrorType.Error, "GetPathFileModificati");
+                Utility.ClsException.GestException("Il path Base File Modificati non esiste per l'utente corrente.", Utility.enumErrorType.ERRORE, "GetPathFileModificati");
                 return "";
             }
 
@@ -2706,7 +2706,7 @@ namespace Lanveren.BusinessObject.GestoreFiles
                 // relative path and the folder checks run against it.
                 if (pathBaseFile != null && pathBaseFile.Equals(string.Empty))
                 {
-                    Utility.ClsException.GestException(Utility.enumErrore.PathBaseFileIndicizzatiMancante, Utility.enumErrorType.Error);
+                    Utility.ClsException.GestException(Utility.enumErrore.PathBaseFileIndicizzatiMancante, Utility.enumErrorType.ERRORE);
                     //errore path
                     return false;
                 }
@@ -2722,7 +2722,7 @@ namespace Lanveren.BusinessObject.GestoreFiles
 
                     if (pathBaseFileFirmati != null && pathBaseFileFirmati.Equals(string.Empty))
                     {
-                        Utility.ClsException.GestException(Utility.enumErrore.PathBaseFileFirmatiMancante, Utility.enumErrorType.Error);
+                        Utility.ClsException.GestException(Utility.enumErrore.PathBaseFileFirmatiMancante, Utility.enumErrorType.ERRORE);
                         //errore path
                         return false;
                     }
@@ -2948,7 +2948,7 @@ namespace Lanveren.BusinessObject.GestoreFiles
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.Error, "GetNewPathRelativo");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "GetNewPathRelativo");
                 return false;
             }
         }
@@ -3218,7 +3218,7 @@ namespace Lanveren.BusinessObject.GestoreFiles
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.Error, "EsistenzaCartella");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "EsistenzaCartella");
                 return false;
             }
             return bOK;
@@ -3281,7 +3281,7 @@ namespace Lanveren.BusinessObject.GestoreFiles
                 // The base must already exist; only one level is created here.
                 if (!EsistenzaCartella(percorsoBase, bImpersonator))
                 {
-                    Utility.ClsException.GestException(Utility.enumErrore.PathBaseNonTrovato, Utility.enumErrorType.Error, new string[] { percorsoBase });
+                    Utility.ClsException.GestException(Utility.enumErrore.PathBaseNonTrovato, Utility.enumErrorType.ERRORE, new string[] { percorsoBase });
                     return false;
                 }
 
@@ -3309,13 +3309,13 @@ namespace Lanveren.BusinessObject.GestoreFiles
 
                 if (!EsistenzaCartella(pathCompleto, bImpersonator))
                 {
-                    Utility.ClsException.GestException(Utility.enumErrore.CreazioneCartellaFallita, Utility.enumErrorType.Error, new string[] { pathCompleto });
+                    Utility.ClsException.GestException(Utility.enumErrore.CreazioneCartellaFallita, Utility.enumErrorType.ERRORE, new string[] { pathCompleto });
                     return false;
                 }
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException("Si è verificata la seguente eccezione nella routine di creazione della cartella " + cartellaDaCreare + " nel percorso " + percorsoBase + ":" + ex.ToString(), Utility.enumErrorType.Error, "CreaCartellaSeInesistente");
+                Utility.ClsException.GestException("Si è verificata la seguente eccezione nella routine di creazione della cartella " + cartellaDaCreare + " nel percorso " + percorsoBase + ":" + ex.ToString(), Utility.enumErrorType.ERRORE, "CreaCartellaSeInesistente");
                 return false;
             }
 
@@ -3340,7 +3340,7 @@ namespace Lanveren.BusinessObject.GestoreFiles
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.Error, "TrovaPathDestinazionecategoria_Indicizzazione");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "TrovaPathDestinazionecategoria_Indicizzazione");
                 return null;
             }
         }
@@ -3363,7 +3363,7 @@ namespace Lanveren.BusinessObject.GestoreFiles
                 maxFileSuCartInd = Model.DB.Parametri.GetMaxFileIndicizzatiSuCartella();
                 if (!maxFileSuCartInd.HasValue || (maxFileSuCartInd.HasValue && maxFileSuCartInd == 0))
                 {
-                    Utility.ClsException.GestException(Utility.enumErrore.ModificareMaxFileIndic, Utility.enumErrorType.Error);
+                    Utility.ClsException.GestException(Utility.enumErrore.ModificareMaxFileIndic, Utility.enumErrorType.ERRORE);
                     return false;
                 }
 
@@ -3371,7 +3371,7 @@ namespace Lanveren.BusinessObject.GestoreFiles
 
                 if (t == null)
                 {
-                    Utility.ClsException.GestException(Utility.enumErrore.CatNonTrovata, Utility.enumErrorType.Error, new string[] { ClsFramework.TipoProgramma.ToString() });
+                    Utility.ClsException.GestException(Utility.enumErrore.CatNonTrovata, Utility.enumErrorType.ERRORE, new string[] { ClsFramework.TipoProgramma.ToString() });
                     return false;
                 }
 
@@ -3410,7 +3410,7 @@ namespace Lanveren.BusinessObject.GestoreFiles
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException("Si è verificata la seguente eccezione nella routine di ricerca sottocartella categoria:" + Environment.NewLine + ex.ToString(), Utility.enumErrorType.Error, "TrovaSottocartellaCategoria");
+                Utility.ClsException.GestException("Si è verificata la seguente eccezione nella routine di ricerca sottocartella categoria:" + Environment.NewLine + ex.ToString(), Utility.enumErrorType.ERRORE, "TrovaSottocartellaCategoria");
                 return false;
             }
         }
@@ -3430,7 +3430,7 @@ namespace Lanveren.BusinessObject.GestoreFiles
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException("Si è verificata la seguente eccezione nella routine di creazione cartella destinazione file:" + ex.ToString(), Utility.enumErrorType.Error, "CreaCartella");
+                Utility.ClsException.GestException("Si è verificata la seguente eccezione nella routine di creazione cartella destinazione file:" + ex.ToString(), Utility.enumErrorType.ERRORE, "CreaCartella");
                 return false;
             }
         }
@@ -3452,7 +3452,7 @@ namespace Lanveren.BusinessObject.GestoreFiles
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException("Si è verificata la seguente eccezione nella routine di creazione cartella destinazione file:" + ex.ToString(), Utility.enumErrorType.Error, "CreaCartellaDestinazione");
+                Utility.ClsException.GestException("Si è verificata la seguente eccezione nella routine di creazione cartella destinazione file:" + ex.ToString(), Utility.enumErrorType.ERRORE, "CreaCartellaDestinazione");
                 return false;
             }
         }
@@ -3475,7 +3475,7 @@ namespace Lanveren.BusinessObject.GestoreFiles
                 // and err is logged; the folder is taken only when it returns false.
                 if (Model.DB.EntityDinamica.GetCartellaScollegatiByUtenteCorrente(ClsFramework.Login, ref cartella, ref err))
                 {
-                    Utility.ClsException.GestException(err, Utility.enumErrorType.Error, "TrovaCartellaFileDeassociati");
+                    Utility.ClsException.GestException(err, Utility.enumErrorType.ERRORE, "TrovaCartellaFileDeassociati");
                 }
                 else
                 {
@@ -3486,11 +3486,11 @@ namespace Lanveren.BusinessObject.GestoreFiles
                 {
                     if (tipoScollegamento == Utility.ClsStrutture.enumTipoScollegamento.Cancellazione)
                     {
-                        Utility.ClsException.GestException(Utility.enumErrore.PathFileScollegatiNonSpecificato, Utility.enumErrorType.Error);
+                        Utility.ClsException.GestException(Utility.enumErrore.PathFileScollegatiNonSpecificato, Utility.enumErrorType.ERRORE);
                     }
                     else if (tipoScollegamento == Utility.ClsStrutture.enumTipoScollegamento.Deassociazione)
                     {
-                        Utility.ClsException.GestException(Utility.enumErrore.PathFileDeassociatiNonSpecificato, Utility.enumErrorType.Error);
+                        Utility.ClsException.GestException(Utility.enumErrore.PathFileDeassociatiNonSpecificato, Utility.enumErrorType.ERRORE);
                     }
                     return false;
                 }
@@ -3499,11 +3499,11 @@ namespace Lanveren.BusinessObject.GestoreFiles
                 {
                     if (tipoScollegamento == Utility.ClsStrutture.enumTipoScollegamento.Cancellazione)
                     {
-                        Utility.ClsException.GestException(Utility.enumErrore.PathCartellaFileScollegatonEsiste, Utility.enumErrorType.Error);
+                        Utility.ClsException.GestException(Utility.enumErrore.PathCartellaFileScollegatonEsiste, Utility.enumErrorType.ERRORE);
                     }
                     else if (tipoScollegamento == Utility.ClsStrutture.enumTipoScollegamento.Deassociazione)
                     {
-                        Utility.ClsException.GestException(Utility.enumErrore.PathCartellaFileDeassociatinEsiste, Utility.enumErrorType.Error);
+                        Utility.ClsException.GestException(Utility.enumErrore.PathCartellaFileDeassociatinEsiste, Utility.enumErrorType.ERRORE);
                     }
                     return false;
                 }
@@ -3512,7 +3512,7 @@ namespace Lanveren.BusinessObject.GestoreFiles
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.Error, "TrovaCartellaFileDeassociati");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "TrovaCartellaFileDeassociati");
                 return false;
             }
         }
@@ -3528,7 +3528,7 @@ namespace Lanveren.BusinessObject.GestoreFiles
 
                 if (coll.Count == 0)
                 {
-                    Utility.ClsException.GestException(Utility.enumErrore.PathBaseFileIndicizzatiNonImpostato, Utility.enumErrorType.Error);
+                    Utility.ClsException.GestException(Utility.enumErrore.PathBaseFileIndicizzatiNonImpostato, Utility.enumErrorType.ERRORE);
                     return false;
                 }
 
@@ -3536,21 +3536,21 @@ namespace Lanveren.BusinessObject.GestoreFiles
 
                 if (path.Equals(string.Empty))
                 {
-                    Utility.ClsException.GestException(Utility.enumErrore.PathBaseFileIndicizzatiNonImpostato, Utility.enumErrorType.Error);
+                    Utility.ClsException.GestException(Utility.enumErrore.PathBaseFileIndicizzatiNonImpostato, Utility.enumErrorType.ERRORE);
                     return false;
                 }
 
                 // A missing base folder is logged but the method still returns true with the path.
                 if (!EsistenzaCartella(path, true))
                 {
-                    Utility.ClsException.GestException(Utility.enumErrore.PathBaseFileIndicizzatiNonTrovata, Utility.enumErrorType.Error);
+                    Utility.ClsException.GestException(Utility.enumErrore.PathBaseFileIndicizzatiNonTrovata, Utility.enumErrorType.ERRORE);
                 }
 
                 return true;
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.Error, "TrovaCartellaBaseFileIndicizzati");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "TrovaCartellaBaseFileIndicizzati");
                 return false;
             }
             
@@ -3569,7 +3569,7 @@ namespace Lanveren.BusinessObject.GestoreFiles
                 {
                     if (bVisMsg)
                     {
-                        Utility.ClsException.GestException(Utility.enumErrore.PathCartellaLogInesistente, Utility.enumErrorType.Error);
+                        Utility.ClsException.GestException(Utility.enumErrore.PathCartellaLogInesistente, Utility.enumErrorType.ERRORE);
                     }
                 }
 
@@ -3609,7 +3609,7 @@ namespace Lanveren.BusinessObject.GestoreFiles
             {
                 if (bVisMsg)
                 {
-                    Utility.ClsException.GestException("Si è verificata la seguente eccezione nella routine di apertura file di log:" + ex.ToString(), Utility.enumErrorType.Error, "Log_ApriFileDiLog");
+                    Utility.ClsException.GestException("Si è verificata la seguente eccezione nella routine di apertura file di log:" + ex.ToString(), Utility.enumErrorType.ERRORE, "Log_ApriFileDiLog");
                 }
             }
 
@@ -3654,14 +3654,14 @@ namespace Lanveren.BusinessObject.GestoreFiles
                 {
                     if (stampaMessaggio)
                     {
-                        Utility.ClsException.GestException(Utility.enumErrore.ErroreFlussoEstensioneDocumento, Utility.enumErrorType.Info);
+                        Utility.ClsException.GestException(Utility.enumErrore.ErroreFlussoEstensioneDocumento, Utility.enumErrorType.INFORMAZIONE);
                     }
                     return false;
                 }
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.Error, "TrovaEstensione");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "TrovaEstensione");
                 estensione = string.Empty;
 
                 return false;
@@ -3781,7 +3781,7 @@ namespace Lanveren.BusinessObject.GestoreFiles
             catch (Exception ex)
             {
                 // Messaggio di avvertimento
-                Utility.ClsException.GestException("Si è verificata la seguente eccezione nella routine di eliminazione file:" + Environment.NewLine + ex.ToString(), Utility.enumErrorType.Error, "FileInfoDirectoryFullName");
+                Utility.ClsException.GestException("Si è verificata la seguente eccezione nella routine di eliminazione file:" + Environment.NewLine + ex.ToString(), Utility.enumErrorType.ERRORE, "FileInfoDirectoryFullName");
                 result = "";
             }
 
@@ -3822,7 +3822,7 @@ namespace Lanveren.BusinessObject.GestoreFiles
             catch (Exception ex)
             {
                 // Messaggio di avvertimento
-                Utility.ClsException.GestException("Si è verificata la seguente eccezione nella routine di eliminazione file:" + Environment.NewLine + ex.ToString(), Utility.enumErrorType.Error, "FileInfoExtension");
+                Utility.ClsException.GestException("Si è verificata la seguente eccezione nella routine di eliminazione file:" + Environment.NewLine + ex.ToString(), Utility.enumErrorType.ERRORE, "FileInfoExtension");
                 result = "";
             }
 
@@ -3860,7 +3860,7 @@ namespace Lanveren.BusinessObject.GestoreFiles
             catch (Exception ex)
             {
                 // Messaggio di avvertimento
-                Utility.ClsException.GestException("Si è verificata la seguente eccezione nella routine di eliminazione file:" + Environment.NewLine + ex.ToString(), Utility.enumErrorType.Error, "PathGetDirectoryName");
+                Utility.ClsException.GestException("Si è verificata la seguente eccezione nella routine di eliminazione file:" + Environment.NewLine + ex.ToString(), Utility.enumErrorType.ERRORE, "PathGetDirectoryName");
                 result = "";
             }
 
@@ -3898,7 +3898,7 @@ namespace Lanveren.BusinessObject.GestoreFiles
             catch (Exception ex)
             {
                 // Messaggio di avvertimento
-                Utility.ClsException.GestException("Si è verificata la seguente eccezione nella routine di eliminazione file:" + Environment.NewLine + ex.ToString(), Utility.enumErrorType.Error, "GetExtensionFile");
+                Utility.ClsException.GestException("Si è verificata la seguente eccezione nella routine di eliminazione file:" + Environment.NewLine + ex.ToString(), Utility.enumErrorType.ERRORE, "GetExtensionFile");
                 result = "";
             }
 
@@ -3935,7 +3935,7 @@ namespace Lanveren.BusinessObject.GestoreFiles
             catch (Exception ex)
             {
                 // Messaggio di avvertimento
-                Utility.ClsException.GestException("Si è verificata la seguente eccezione nella routine di eliminazione file:" + Environment.NewLine + ex.ToString(), Utility.enumErrorType.Error, "GetFilesDirectories");
+                Utility.ClsException.GestException("Si è verificata la seguente eccezione nella routine di eliminazione file:" + Environment.NewLine + ex.ToString(), Utility.enumErrorType.ERRORE, "GetFilesDirectories");
             }
 
             return result;
@@ -3971,7 +3971,7 @@ namespace Lanveren.BusinessObject.GestoreFiles
             catch (Exception ex)
             {
                 // Messaggio di avvertimento
-                Utility.ClsException.GestException("Si è verificata la seguente eccezione nella routine di eliminazione file:" + Environment.NewLine + ex.ToString(), Utility.enumErrorType.Error, "GetFilesDirectories");
+                Utility.ClsException.GestException("Si è verificata la seguente eccezione nella routine di eliminazione file:" + Environment.NewLine + ex.ToString(), Utility.enumErrorType.ERRORE, "GetFilesDirectories");
             }
 
             return result;
@@ -4003,7 +4003,7 @@ namespace Lanveren.BusinessObject.GestoreFiles
             catch (Exception ex)
             {
                 // Messaggio di avvertimento
-                Utility.ClsException.GestException("Si è verificata la seguente eccezione nella routine di eliminazione file:" + Environment.NewLine + ex.ToString(), Utility.enumErrorType.Error, "GetSubDirectories");
+                Utility.ClsException.GestException("Si è verificata la seguente eccezione nella routine di eliminazione file:" + Environment.NewLine + ex.ToString(), Utility.enumErrorType.ERRORE, "GetSubDirectories");
             }
 
             return result;
@@ -4088,7 +4088,7 @@ namespace Lanveren.BusinessObject.GestoreFiles
             catch (Exception ex)
             {
                 // Messaggio di avvertimento
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.Error, "DeleteDirectory");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "DeleteDirectory");
             }
         }
         public static void CancellaAttributiFile(string percorsoCartella)
@@ -4152,7 +4152,7 @@ namespace Lanveren.BusinessObject.GestoreFiles
             }
             catch (System.Exception ex)
             {
-                Utility.ClsException.GestException("Si è verificata la seguente eccezione nella routine di eliminazione file:" + Environment.NewLine + ex.ToString(), Utility.enumErrorType.Error, "DeleteFile");
+                Utility.ClsException.GestException("Si è verificata la seguente eccezione nella routine di eliminazione file:" + Environment.NewLine + ex.ToString(), Utility.enumErrorType.ERRORE, "DeleteFile");
                 return false;
             }
         }
@@ -4173,7 +4173,7 @@ namespace Lanveren.BusinessObject.GestoreFiles
             }
             catch (System.Exception ex)
             {
-                Utility.ClsException.GestException("Si è verificata la seguente eccezione nella routine di ricerca nome file in path:" + Environment.NewLine + ex.ToString(), Utility.enumErrorType.Error, "TrovaNomeFileInPath");
+                Utility.ClsException.GestException("Si è verificata la seguente eccezione nella routine di ricerca nome file in path:" + Environment.NewLine + ex.ToString(), Utility.enumErrorType.ERRORE, "TrovaNomeFileInPath");
                 nomeFile = string.Empty;
                 return false;
             }
@@ -4192,7 +4192,7 @@ namespace Lanveren.BusinessObject.GestoreFiles
             catch (System.Exception ex)
             {
                 // Messaggio di avvertimento
-                Utility.ClsException.GestException("Si è verificata la seguente eccezione nella routine di eliminazione file:" + Environment.NewLine + ex.ToString(), Utility.enumErrorType.Error, "DeleteDirectory");
+                Utility.ClsException.GestException("Si è verificata la seguente eccezione nella routine di eliminazione file:" + Environment.NewLine + ex.ToString(), Utility.enumErrorType.ERRORE, "DeleteDirectory");
             }
         }
 
@@ -4561,7 +4561,7 @@ namespace Lanveren.BusinessObject.GestoreFiles
             }
             catch
             {
-                Utility.ClsException.GestException("Si è verificata la seguente eccezione nella routine di copia file:" + Environment.NewLine + " File non trovato o non raggiungibile" + Environment.NewLine + " File da copiare: '" + fileDaCopiare + "' File destinazione: '" + pathFileDestinazione + "'", Utility.enumErrorType.Error, "CopiaFileNoDecript");
+                Utility.ClsException.GestException("Si è verificata la seguente eccezione nella routine di copia file:" + Environment.NewLine + " File non trovato o non raggiungibile" + Environment.NewLine + " File da copiare: '" + fileDaCopiare + "' File destinazione: '" + pathFileDestinazione + "'", Utility.enumErrorType.ERRORE, "CopiaFileNoDecript");
                 return false;
             }
         }
@@ -4654,7 +4654,7 @@ namespace Lanveren.BusinessObject.GestoreFiles
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException("Si è verificata la seguente eccezione nella routine di copia file:" + Environment.NewLine + ex.ToString(), Utility.enumErrorType.Error, "CopiaFile");
+                Utility.ClsException.GestException("Si è verificata la seguente eccezione nella routine di copia file:" + Environment.NewLine + ex.ToString(), Utility.enumErrorType.ERRORE, "CopiaFile");
                 return false;
             }
         }
@@ -4674,7 +4674,7 @@ namespace Lanveren.BusinessObject.GestoreFiles
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException("Si è verificata la seguente eccezione nella routine di copia file:" + Environment.NewLine + ex.ToString(), Utility.enumErrorType.Error, "CopiaFileASNewName");
+                Utility.ClsException.GestException("Si è verificata la seguente eccezione nella routine di copia file:" + Environment.NewLine + ex.ToString(), Utility.enumErrorType.ERRORE, "CopiaFileASNewName");
                 return false;
             }
         }
@@ -4743,7 +4743,7 @@ namespace Lanveren.BusinessObject.GestoreFiles
 
                 if (!DecriptaFile(pathFileDestinazione, _tipoImpersonator, ref strErrore))
                 {
-                    Utility.ClsException.GestException("Si è verificata la seguente eccezione nella routine di copia file:" + Environment.NewLine + " File non trovato o non raggiungibileFile da copiare: '" + fileDaCopiare + "' File destinazione: '" + pathFileDestinazione + "'  Errore: "+strErrore, Utility.enumErrorType.Error, "CopiaFile");
+                    Utility.ClsException.GestException("Si è verificata la seguente eccezione nella routine di copia file:" + Environment.NewLine + " File non trovato o non raggiungibileFile da copiare: '" + fileDaCopiare + "' File destinazione: '" + pathFileDestinazione + "'  Errore: "+strErrore, Utility.enumErrorType.ERRORE, "CopiaFile");
                     return false;
                 }
 
@@ -4751,7 +4751,7 @@ namespace Lanveren.BusinessObject.GestoreFiles
             }
             catch
             {
-                Utility.ClsException.GestException("Si è verificata la seguente eccezione nella routine di copia file:" + Environment.NewLine + " File non trovato o non raggiungibileFile da copiare: '" + fileDaCopiare + "' File destinazione: '" + pathFileDestinazione + "'", Utility.enumErrorType.Error, "CopiaFile");
+                Utility.ClsException.GestException("Si è verificata la seguente eccezione nella routine di copia file:" + Environment.NewLine + " File non trovato o non raggiungibileFile da copiare: '" + fileDaCopiare + "' File destinazione: '" + pathFileDestinazione + "'", Utility.enumErrorType.ERRORE, "CopiaFile");
                 return false;
             }
         }
@@ -4940,7 +4940,7 @@ namespace Lanveren.BusinessObject.GestoreFiles
                     // read afterwards.
                     if (!ClsEncryptionSecurity.EncryptFile(stream, ref criptedStream, ref gdrPmoduloAttivo, ref strErrore))
                     {
-                        Utility.ClsException.GestException(strErrore, Utility.enumErrorType.Error, "SalvaFileByPathAssoluto");
+                        Utility.ClsException.GestException(strErrore, Utility.enumErrorType.ERRORE, "SalvaFileByPathAssoluto");
                         return false;
                     }
 
@@ -4967,7 +4967,7 @@ namespace Lanveren.BusinessObject.GestoreFiles
                         }
                         else
                         {
-                            Utility.ClsException.GestException("Utente senza diritti di accesso", Utility.enumErrorType.Error, "SalvaFileByPathAssoluto");
+                            Utility.ClsException.GestException("Utente senza diritti di accesso", Utility.enumErrorType.ERRORE, "SalvaFileByPathAssoluto");
                             return false;
                         }
                     }
@@ -4977,7 +4977,7 @@ namespace Lanveren.BusinessObject.GestoreFiles
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex, Utility.enumErrorType.Error, "SalvaFileByPathAssoluto");
+                Utility.ClsException.GestException(ex, Utility.enumErrorType.ERRORE, "SalvaFileByPathAssoluto");
             }
 
             return false;
@@ -5049,7 +5049,7 @@ namespace Lanveren.BusinessObject.GestoreFiles
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.Error, "GetMD5Checksum");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "GetMD5Checksum");
             }
             return false;
         }
@@ -5103,7 +5103,7 @@ namespace Lanveren.BusinessObject.GestoreFiles
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.Error, "EliminaPrimaPagina");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "EliminaPrimaPagina");
                 return false;
             }
         }

@@ -6,8 +6,6 @@ using System.Linq;
 using Microsoft.Win32;
 using Lanveren.BusinessObject.Utilities.Utility;
 using Lanveren.Model.DB;
-using Lanveren.Model.DB.SQLServer;
-using Lanveren.UtilityCrypt;
 
 namespace Lanveren.BusinessObject.GestoreFramework;
 

@@ -1,6 +1,5 @@
 using System.Data.OleDb;
 using System.Windows.Forms;
-using Lanveren.BusinessFile.Utility;
 using Lanveren.BusinessObject.Utilities.Utility;
 using System.Web.Services;
 using System.Net.Security;

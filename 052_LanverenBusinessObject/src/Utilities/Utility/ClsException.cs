@@ -5,7 +5,6 @@ using System.Management;
 using System.Runtime.CompilerServices;
 using Microsoft.Win32;
 using System.Text;
-using Lanveren.BusinessObject.FrameworkUI;
 using Lanveren.BusinessObject.GestoreFramework;
 using Lanveren.BusinessObject.Utilities.Utility;
 

@@ -6,8 +6,6 @@ using System.Linq.Expressions;
 using System.Net;
 using System.IO;
 
-using Lanveren.ClsLibBusinessObject.Enumerators;
-using Lanveren.ClsLibBusinessObject.SupportClasses;
 using System.Management.Instrumentation;
 
 

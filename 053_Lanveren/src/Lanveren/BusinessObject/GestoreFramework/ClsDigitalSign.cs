@@ -4,24 +4,14 @@ using System.IO;
 using System.Runtime.Remoting;
 using System.Web;
 using System.Xml;
-using Accessodb;
-using Lanveren.BusinessObject.Gestionefilesystem;
-using Lanveren.BusinessObject.Gestioneregistro;
-using Lanveren.BusinessObject.Gestionesicurezza;
-using Lanveren.BusinessObject.Utility;
-using Lanveren.BusinessObject.Utility.Helper;
 using System;
 using System.Runtime.InteropServices;
-using Lanveren.BusinessObjectDMS.Utility.Utility;
 using Lanveren.BusinessObject.Utilities.Utility;
-using Lanveren.BusinessFile.Gestionesicurezza;
-using Lanveren.BusinessFile.Gestionefilesystem;
-using CCyLib;
 using System.Security.Cryptography.X509Certificates;
-using Lanveren.BusinessFile.GestoreFiles;
 using Lanveren.BusinessObject.GestoreFiles;
 using System.Security.Cryptography.Xml;
 using System.Security.Cryptography;
+using Utility = Lanveren.BusinessObject.Utilities.Utility;
 
 #endregion
 
@@ -109,7 +99,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     return false;
                 if (ClsGestoreFiles.EsistenzaFile(pathFileFirmato_Assoluto, bImpersonator) == false)
                 {
-                    ClsException.GestException("Il file da archiviare non è più presente! Fare il refresh della cartella d'origine", enumErrorType.Escape, "EstraiFileOriginarioDaFileFirmato_old");
+                    ClsException.GestException("Il file da archiviare non è più presente! Fare il refresh della cartella d'origine", enumErrorType.ERRORE, "EstraiFileOriginarioDaFileFirmato_old");
                     return false;
                 }
                 if (ClsGestoreFiles.TrovaEstensione(pathFileFirmato_Assoluto, ref estensione) == false)
@@ -157,20 +147,20 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     LiberaHandleP7x(handleP7x, false, false, 0, "");
                     if (ClsGestoreFiles.EsistenzaFile(pathFileDaArchiviare_Assoluto, false) == false)
                     {
-                        ClsException.GestException("Estrazione del file originario dal file firmato non riuscita", enumErrorType.Escape, "EstraiFileOriginarioDaFileFirmato_old");
+                        ClsException.GestException("Estrazione del file originario dal file firmato non riuscita", enumErrorType.ERRORE, "EstraiFileOriginarioDaFileFirmato_old");
                         return false;
                     }
                 }
                 else
                 {
-                    ClsException.GestException("Il file passato non risulta essere un file firmato digitalmente", enumErrorType.Escape, "EstraiFileOriginarioDaFileFirmato_old");
+                    ClsException.GestException("Il file passato non risulta essere un file firmato digitalmente", enumErrorType.ERRORE, "EstraiFileOriginarioDaFileFirmato_old");
                     return false;
                 }
                 return true;
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Escape, "EstraiFileOriginarioDaFileFirmato_old");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "EstraiFileOriginarioDaFileFirmato_old");
                 return false;
             }
         }
@@ -224,7 +214,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             LiberaHandleP7k(handleP7k, false, false, 0, "");
             if (ClsGestoreFiles.EsistenzaFile(pathFileDaArchiviare_Assoluto_Temp, false) == false)
             {
-                ClsException.GestException("Estrazione del file originario dal file firmato non riuscita", enumErrorType.Escape, "EstraiFileOriginarioDaFileMarcato");
+                ClsException.GestException("Estrazione del file originario dal file firmato non riuscita", enumErrorType.ERRORE, "EstraiFileOriginarioDaFileMarcato");
                 return false;
             }
             return true;
@@ -405,7 +395,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Escape, "GetDataScadenzaCerificato");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetDataScadenzaCerificato");
                 return false;
             }
         }
@@ -710,7 +700,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Escape, "GetCodFiscale_Nome_CognomeByFirma");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetCodFiscale_Nome_CognomeByFirma");
                 return false;
             }
         }
@@ -911,7 +901,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Escape, "LiberaHandleP7x");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "LiberaHandleP7x");
                 return false;
             }
         }
@@ -946,7 +936,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Escape, "LiberaHandleP7k");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "LiberaHandleP7k");
                 return false;
             }
         }
@@ -964,18 +954,18 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     ClsSecurity security = new ClsSecurity(this.senderPerGestore);
                     if (!bBypassControlliModulo && !security.IsUtenteAbilitatoModulo(ClsStrutture.enumModuli.ModuloFirmaDigitale, false))
                     {
-                        ClsException.GestException("Non si dispone del modulo firma digitale/archiviazione sostitutiva" + Environment.NewLine + "Causa: il computer non è abilitato per la firma digitale", enumErrorType.Escape, "IsProcedureConOggettoFirmaPossibili");
+                        ClsException.GestException("Non si dispone del modulo firma digitale/archiviazione sostitutiva" + Environment.NewLine + "Causa: il computer non è abilitato per la firma digitale", enumErrorType.ERRORE, "IsProcedureConOggettoFirmaPossibili");
                         return false;
                     }
 
                     if (InizializzaOggettoFirmaDigitale() == false)
                     {
-                        ClsException.GestException("L'oggetto di firma digitale non è stato correttamente inizializzato", enumErrorType.Escape, "IsProcedureConOggettoFirmaPossibili");
+                        ClsException.GestException("L'oggetto di firma digitale non è stato correttamente inizializzato", enumErrorType.ERRORE, "IsProcedureConOggettoFirmaPossibili");
                         return false;
                     }
                     if (IstanziaOggettoFirmaDigitale() == false)
                     {
-                        ClsException.GestException("L'oggetto di firma digitale non è stato correttamente istanziato", enumErrorType.Escape, "IsProcedureConOggettoFirmaPossibili");
+                        ClsException.GestException("L'oggetto di firma digitale non è stato correttamente istanziato", enumErrorType.ERRORE, "IsProcedureConOggettoFirmaPossibili");
                         return false;
                     }
                 }
@@ -983,7 +973,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException("Si è verificata la seguente eccezione nella routine di controllo procedura firma digitale eseguibile:" + ex.ToString(), enumErrorType.Escape, "IsProcedureConOggettoFirmaPossibili");
+                ClsException.GestException("Si è verificata la seguente eccezione nella routine di controllo procedura firma digitale eseguibile:" + ex.ToString(), enumErrorType.ERRORE, "IsProcedureConOggettoFirmaPossibili");
                 return false;
             }
         }
@@ -1016,7 +1006,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException("Si è verificata la seguente eccezione nella routine di login per firma digitale:" + Environment.NewLine + ex.ToString(), enumErrorType.Escape, "Login");
+                ClsException.GestException("Si è verificata la seguente eccezione nella routine di login per firma digitale:" + Environment.NewLine + ex.ToString(), enumErrorType.ERRORE, "Login");
                 return false;
             }
         }
@@ -1036,7 +1026,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException("Si è verificata la seguente eccezione nella routine controllo per firma digitale:" + Environment.NewLine + ex.ToString(), enumErrorType.Escape, "IsLogon");
+                ClsException.GestException("Si è verificata la seguente eccezione nella routine controllo per firma digitale:" + Environment.NewLine + ex.ToString(), enumErrorType.ERRORE, "IsLogon");
                 return false;
             }
         }
@@ -1057,7 +1047,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException("Si è verificata la seguente eccezione nella routine di logoff per firma digitale:" + Environment.NewLine + ex.ToString(), enumErrorType.Escape, "Logoff");
+                ClsException.GestException("Si è verificata la seguente eccezione nella routine di logoff per firma digitale:" + Environment.NewLine + ex.ToString(), enumErrorType.ERRORE, "Logoff");
                 return false;
             }
         }
@@ -1091,7 +1081,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException("Si è verificata la seguente eccezione nella routine di lettura proprietario oggetto per firma digitale:" + Environment.NewLine + ex.ToString(), enumErrorType.Escape, "GetProprietario");
+                ClsException.GestException("Si è verificata la seguente eccezione nella routine di lettura proprietario oggetto per firma digitale:" + Environment.NewLine + ex.ToString(), enumErrorType.ERRORE, "GetProprietario");
                 return "";
             }
         }
@@ -1115,7 +1105,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException("Si è verificata la seguente eccezione nella routine di lettura del codice fiscale per firma digitale:" + Environment.NewLine + ex.ToString(), enumErrorType.Escape, "GetCodiceFiscale");
+                ClsException.GestException("Si è verificata la seguente eccezione nella routine di lettura del codice fiscale per firma digitale:" + Environment.NewLine + ex.ToString(), enumErrorType.ERRORE, "GetCodiceFiscale");
                 return "";
             }
         }
@@ -1136,7 +1126,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException("Si è verificata la seguente eccezione nella routine di lettura dell' organizzazione per firma digitale:" + Environment.NewLine + ex.ToString(), enumErrorType.Escape, "GetOrganizzazione");
+                ClsException.GestException("Si è verificata la seguente eccezione nella routine di lettura dell' organizzazione per firma digitale:" + Environment.NewLine + ex.ToString(), enumErrorType.ERRORE, "GetOrganizzazione");
                 return "";
             }
         }
@@ -1157,7 +1147,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException("Si è verificata la seguente eccezione nella routine di lettura della nazionalità per firma digitale:" + Environment.NewLine + ex.ToString(), enumErrorType.Escape, "GetNazionalita");
+                ClsException.GestException("Si è verificata la seguente eccezione nella routine di lettura della nazionalità per firma digitale:" + Environment.NewLine + ex.ToString(), enumErrorType.ERRORE, "GetNazionalita");
                 return "";
 
 
@@ -1173,12 +1163,12 @@ namespace Lanveren.BusinessObject.GestoreFramework
             {
                 if (objDigitalSign == null)
                 {
-                    ClsException.GestException("Si è verificata la seguente eccezione nella routine di  firma digitale: Oggetto Digital sign non creato.", enumErrorType.Escape, "FirmaFileFirmato");
+                    ClsException.GestException("Si è verificata la seguente eccezione nella routine di  firma digitale: Oggetto Digital sign non creato.", enumErrorType.ERRORE, "FirmaFileFirmato");
                     return false;
                 }
                 if (ClsGestoreFiles.EsistenzaFile(pathFileFirmato_Assoluto, true) == false)
                 {
-                    ClsException.GestException("Il file firmato a cui doveva essere aggiunta una firma non è stato trovato.", enumErrorType.Escape, "FirmaFileFirmato");
+                    ClsException.GestException("Il file firmato a cui doveva essere aggiunta una firma non è stato trovato.", enumErrorType.ERRORE, "FirmaFileFirmato");
                     return false;
                 }
                 int handleP7k;
@@ -1189,7 +1179,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 if (VerificaPresenzaErroriDigitalSign(true, "", false, 1L)) return false;
                 if ((typeP7k == CCypher.enumP7kType.P7kEnveloped || typeP7k == CCypher.enumP7kType.P7kSignedAndEnveloped))
                 {
-                    ClsException.GestException("Il file firmato a cui doveva essere aggiunta una firma risulta essere criptato; pertanto non è stato possibile aggiungere ad esso una nuova firma.", enumErrorType.Escape, "FirmaFileFirmato");
+                    ClsException.GestException("Il file firmato a cui doveva essere aggiunta una firma risulta essere criptato; pertanto non è stato possibile aggiungere ad esso una nuova firma.", enumErrorType.ERRORE, "FirmaFileFirmato");
                     return false;
                 }
                 object p7kBufContent;
@@ -1219,7 +1209,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     {
                         if (idCertificatoFirma == id_par)
                         {
-                            ClsException.GestException("Al file da firmare doveva essere aggiunta una firma già esistente, firma non aggiunta.", enumErrorType.Escape, "FirmaFileFirmato");
+                            ClsException.GestException("Al file da firmare doveva essere aggiunta una firma già esistente, firma non aggiunta.", enumErrorType.ERRORE, "FirmaFileFirmato");
                             return false;
                         }
                     }
@@ -1259,7 +1249,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException("Si è verificata la seguente eccezione nella routine di  firma digitale:" + Environment.NewLine + ex.ToString(), enumErrorType.Escape, "FirmaFileFirmato");
+                ClsException.GestException("Si è verificata la seguente eccezione nella routine di  firma digitale:" + Environment.NewLine + ex.ToString(), enumErrorType.ERRORE, "FirmaFileFirmato");
                 return false;
 
             }
@@ -1445,7 +1435,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException("Si è verificata la seguente eccezione nella routine di  firma digitale:" + Environment.NewLine + ex.ToString(), enumErrorType.Escape, "FirmaFileNonFirmato");
+                ClsException.GestException("Si è verificata la seguente eccezione nella routine di  firma digitale:" + Environment.NewLine + ex.ToString(), enumErrorType.ERRORE, "FirmaFileNonFirmato");
                 return false;
             }
         }
@@ -1537,7 +1527,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException("Si è verificata la seguente eccezione nella routine di controllo certificato per firma digitale:" + Environment.NewLine + ex.ToString(), enumErrorType.Escape, "ApplicaMarcaTemporaleDaBuffer");
+                ClsException.GestException("Si è verificata la seguente eccezione nella routine di controllo certificato per firma digitale:" + Environment.NewLine + ex.ToString(), enumErrorType.ERRORE, "ApplicaMarcaTemporaleDaBuffer");
                 return false;
             }
         }
@@ -1559,7 +1549,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException("Si è verificata la seguente eccezione nella routine di controllo certificato per firma digitale:" + Environment.NewLine + ex.ToString(), enumErrorType.Escape, "LiberaHandleCertificato");
+                ClsException.GestException("Si è verificata la seguente eccezione nella routine di controllo certificato per firma digitale:" + Environment.NewLine + ex.ToString(), enumErrorType.ERRORE, "LiberaHandleCertificato");
                 return false;
             }
         }
@@ -1580,7 +1570,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     bool bOperazioneEseguita = !VerificaPresenzaErroriDigitalSign(true, "", false, 1L);
                     if (cs != CCypher.enumCRLStatus.CRL_OK)
                     {
-                        ClsException.GestException("Il certificato è stato sospeso/revocato; motivazione: " + motivazione + "Data sospensione/revoca:" + sospensionedate.ToString(), enumErrorType.Escape, "x509CRLStatus");
+                        ClsException.GestException("Il certificato è stato sospeso/revocato; motivazione: " + motivazione + "Data sospensione/revoca:" + sospensionedate.ToString(), enumErrorType.ERRORE, "x509CRLStatus");
                     }
                     return bOperazioneEseguita;
                 }
@@ -1588,7 +1578,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException("Si è verificata la seguente eccezione nella routine di controllo certificato per firma digitale:" + Environment.NewLine + ex.ToString(), enumErrorType.Escape, "x509CRLStatus");
+                ClsException.GestException("Si è verificata la seguente eccezione nella routine di controllo certificato per firma digitale:" + Environment.NewLine + ex.ToString(), enumErrorType.ERRORE, "x509CRLStatus");
                 return false;
             }
         }
@@ -1615,7 +1605,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException("Si è verificata la seguente eccezione nella routine di controllo certificato per firma digitale:" + Environment.NewLine + ex.ToString(), enumErrorType.Escape, "x509GetInfo");
+                ClsException.GestException("Si è verificata la seguente eccezione nella routine di controllo certificato per firma digitale:" + Environment.NewLine + ex.ToString(), enumErrorType.ERRORE, "x509GetInfo");
                 return false;
             }
         }
@@ -1637,7 +1627,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException("Si è verificata la seguente eccezione nella routine di controllo certificato per firma digitale:" + Environment.NewLine + ex.ToString(), enumErrorType.Escape, "x509LoadFromDatabase");
+                ClsException.GestException("Si è verificata la seguente eccezione nella routine di controllo certificato per firma digitale:" + Environment.NewLine + ex.ToString(), enumErrorType.ERRORE, "x509LoadFromDatabase");
                 return false;
             }
         }
@@ -1660,7 +1650,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException("Si è verificata la seguente eccezione nella routine di controllo certificato per firma digitale:" + Environment.NewLine + ex.ToString(), enumErrorType.Escape, "GetSmartCardCertificate");
+                ClsException.GestException("Si è verificata la seguente eccezione nella routine di controllo certificato per firma digitale:" + Environment.NewLine + ex.ToString(), enumErrorType.ERRORE, "GetSmartCardCertificate");
                 return false;
             }
         }
@@ -1707,7 +1697,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 }
                 catch (Exception ex)
                 {
-                    ClsException.GestException("Si è verificata la seguente eccezione nella routine di istanziamento oggetto per firma digitale:" + Environment.NewLine + ex.ToString(), enumErrorType.Escape, "InizializzaOggettoFirmaDigitale");
+                    ClsException.GestException("Si è verificata la seguente eccezione nella routine di istanziamento oggetto per firma digitale:" + Environment.NewLine + ex.ToString(), enumErrorType.ERRORE, "InizializzaOggettoFirmaDigitale");
                     return false;
                 }
             }
@@ -1741,7 +1731,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                         if (bViewMessaggio)
                         {
                             ClsException.GestException(msgutente
-                                + " Il software per la firma digitale è mancante o non correttamente installato", enumErrorType.Escape, "IstanziaOggettoFirmaDigitale");
+                                + " Il software per la firma digitale è mancante o non correttamente installato", enumErrorType.ERRORE, "IstanziaOggettoFirmaDigitale");
                         }
                         error = msgutente
                                 + " Il software per la firma digitale è mancante o non correttamente installato";
@@ -1754,7 +1744,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                         if (bViewMessaggio)
                         {
                             ClsException.GestException(msgutente
-                                + " Il componente di firma digitale non è stato registrato", enumErrorType.Escape, "IstanziaOggettoFirmaDigitale");
+                                + " Il componente di firma digitale non è stato registrato", enumErrorType.ERRORE, "IstanziaOggettoFirmaDigitale");
                         }
                         error = msgutente
                                 + " Il componente di firma digitale non è stato registrato";
@@ -1795,7 +1785,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     if (ClsGestoreFiles.EsistenzaFile(pathdsdbdb, false) == false)
                     {
                         if (bViewMessaggio)
-                            ClsException.GestException("Non è stato trovato il file " + pathdsdbdb + " inizializzazione componente di firma digitale non possibile", enumErrorType.Escape, "IstanziaOggettoFirmaDigitale");
+                            ClsException.GestException("Non è stato trovato il file " + pathdsdbdb + " inizializzazione componente di firma digitale non possibile", enumErrorType.ERRORE, "IstanziaOggettoFirmaDigitale");
                         else
                             error = "Non è stato trovato il file " + pathdsdbdb + " inizializzazione componente di firma digitale non possibile";
                     }
@@ -1847,7 +1837,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                         if (bMostraErrore)
                         {
                             if (!bScriviSuLog)
-                                ClsException.GestException(msgUtenteSuFunzioneGeneratriceErrore + Environment.NewLine + "Errore causato da verifica in oggetto per firma digitale, descrizione errore:" + Environment.NewLine + errmsg, enumErrorType.Escape, "VerificaPresenzaErroriDigitalSign");
+                                ClsException.GestException(msgUtenteSuFunzioneGeneratriceErrore + Environment.NewLine + "Errore causato da verifica in oggetto per firma digitale, descrizione errore:" + Environment.NewLine + errmsg, enumErrorType.ERRORE, "VerificaPresenzaErroriDigitalSign");
                             else
                                 ClsFramework.Log_ScriviFileDiLog(ideLog, "- " + msgUtenteSuFunzioneGeneratriceErrore + " Errore causato da verifica in oggetto per firma digitale, descrizione errore: " + errmsg, false);
                         }
@@ -1865,7 +1855,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Escape, "VerificaPresenzaErroriDigitalSign");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "VerificaPresenzaErroriDigitalSign");
                 return false;
 
             }
@@ -1895,13 +1885,13 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     if (bScriviSuLog == false)
                     {
                         if (!bScriviSuLog)
-                            ClsException.GestException(msgUtenteSuFunzioneGeneratriceErrore + Environment.NewLine + "Errore causato da oggetto per firma digitale, descrizione errore:" + Environment.NewLine + errmsg, enumErrorType.Escape, "GestioneErroriDigitalSign");
+                            ClsException.GestException(msgUtenteSuFunzioneGeneratriceErrore + Environment.NewLine + "Errore causato da oggetto per firma digitale, descrizione errore:" + Environment.NewLine + errmsg, enumErrorType.ERRORE, "GestioneErroriDigitalSign");
                     }
                     else
                     {
                         if (ClsFramework.Log_ScriviFileDiLog(ideLog, "- " + msgUtenteSuFunzioneGeneratriceErrore + ": Errore causato da oggetto per firma digitale, descrizione errore: " + errmsg, false) == false)
                         {
-                            ClsException.GestException(msgUtenteSuFunzioneGeneratriceErrore + ": Errore causato da oggetto per firma digitale, descrizione errore: " + errmsg, enumErrorType.Escape, "GestioneErroriDigitalSign");
+                            ClsException.GestException(msgUtenteSuFunzioneGeneratriceErrore + ": Errore causato da oggetto per firma digitale, descrizione errore: " + errmsg, enumErrorType.ERRORE, "GestioneErroriDigitalSign");
                         }
                     }
                 }
@@ -1909,13 +1899,13 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 {
                     if (bScriviSuLog == false)
                     {
-                        ClsException.GestException(msgUtenteSuFunzioneGeneratriceErrore + Environment.NewLine + descrizioneErrore, enumErrorType.Escape, "GestioneErroriDigitalSign");
+                        ClsException.GestException(msgUtenteSuFunzioneGeneratriceErrore + Environment.NewLine + descrizioneErrore, enumErrorType.ERRORE, "GestioneErroriDigitalSign");
                     }
                     else
                     {
                         if (ClsFramework.Log_ScriviFileDiLog(ideLog, "- " + msgUtenteSuFunzioneGeneratriceErrore + " " + descrizioneErrore, false) == false)
                         {
-                            ClsException.GestException(msgUtenteSuFunzioneGeneratriceErrore + Environment.NewLine + descrizioneErrore, enumErrorType.Escape, "GestioneErroriDigitalSign");
+                            ClsException.GestException(msgUtenteSuFunzioneGeneratriceErrore + Environment.NewLine + descrizioneErrore, enumErrorType.ERRORE, "GestioneErroriDigitalSign");
                         }
                     }
                 }
@@ -1926,7 +1916,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             catch (Exception ex)
             {
                 if (!bScriviSuLog)
-                    ClsException.GestException(ex.ToString(), enumErrorType.Escape, "GestioneErroriDigitalSign");
+                    ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GestioneErroriDigitalSign");
             }
             return false;
         }
