@@ -231,7 +231,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             {
                 switch (operazione)
                 {
-                    case ClsStrutture.enumOperazione.INSERIMENTO:
+                    case ClsStrutture.enumOperazione.Inserimento:
                         // Duplicates are detected by description only, so two categories cannot
                         // share a description on insert.
                         if (EsisteCategoria(_testaCategoria.Descrizione))
@@ -276,7 +276,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                         return TestataProspettiva.GetByPk(_testaCategoria.Codice);
 
 
-                    case ClsStrutture.enumOperazione.MODIFICA:
+                    case ClsStrutture.enumOperazione.Modifica:
                         // Modification loads the existing record and overwrites every field.
                         // Unlike insert, font and colour are copied without conditions. The
                         // description is not checked for duplicates here.
@@ -380,13 +380,13 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 }
                 // Closed ("C") and signed ("F") lots are checked separately. Either one is enough
                 // to refuse deletion, with no override flag.
-                if (CategoriaPossiedeRecordInLottiConStato(Convert.ToInt32(TestataCAT.Codice), ClsStrutture.enumStatoLotto.CHIUSO, ClsFramework.CodiceDitta) ||
-                    CategoriaPossiedeRecordInLottiConStato(Convert.ToInt32(TestataCAT.Codice), ClsStrutture.enumStatoLotto.FIRMATO, ClsFramework.CodiceDitta))
+                if (CategoriaPossiedeRecordInLottiConStato(Convert.ToInt32(TestataCAT.Codice), ClsStrutture.enumStatoLotto.Chiuso, ClsFramework.CodiceDitta) ||
+                    CategoriaPossiedeRecordInLottiConStato(Convert.ToInt32(TestataCAT.Codice), ClsStrutture.enumStatoLotto.Firmato, ClsFramework.CodiceDitta))
                 {
                     ClsException.GestException("Non è possibile cancellare la categoria in quanto possiede dei record associati a lotti chiusi e/o firmati", enumErrorType.ERRORE, "ValidaEliminazioneCategoria");
                     return false;
                 }
-                if (CategoriaPossiedeRecordInLottiConStato(Convert.ToInt32(TestataCAT.Codice), ClsStrutture.enumStatoLotto.APERTO, ClsFramework.CodiceDitta))
+                if (CategoriaPossiedeRecordInLottiConStato(Convert.ToInt32(TestataCAT.Codice), ClsStrutture.enumStatoLotto.Aperto, ClsFramework.CodiceDitta))
                 {
                     if (!bCancellareLottiAperti)
                     {
@@ -485,15 +485,15 @@ namespace Lanveren.BusinessObject.GestoreFramework
             try
             {
                 string stato = string.Empty;
-                if (enumStatoLotto == ClsStrutture.enumStatoLotto.APERTO)
+                if (enumStatoLotto == ClsStrutture.enumStatoLotto.Aperto)
                 {
                     stato = "A";
                 }
-                if (enumStatoLotto == ClsStrutture.enumStatoLotto.CHIUSO)
+                if (enumStatoLotto == ClsStrutture.enumStatoLotto.Chiuso)
                 {
                     stato = "C";
                 }
-                if (enumStatoLotto == ClsStrutture.enumStatoLotto.FIRMATO)
+                if (enumStatoLotto == ClsStrutture.enumStatoLotto.Firmato)
                 {
                     stato = "F";
                 }

@@ -589,7 +589,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
 
                             // A document-level read never lowers a category-level write; the
                             // category value is kept.
-                            if ((documento.permessoDoc == ClsStrutture.enumPermessi.Lettura) && (enumPermesso == ClsStrutture.enumPermessi.Scrittura))
+                            if ((documento.permessoDoc == ClsStrutture.enumPermessi.LETTURA) && (enumPermesso == ClsStrutture.enumPermessi.SCRITTURA))
                             {
                                 documento.permessoDoc = enumPermesso;
                                 bPermessoEsteso = false;
@@ -597,8 +597,8 @@ namespace Lanveren.BusinessObject.GestoreFramework
 
                             // Se il livello di permesso relativo ad un documento specifico e' "lettura",
                             // verificare la presenza del permesso che consente al bottone (COPIA) di diventare visibile
-                            if ((documento.permessoDoc == ClsStrutture.enumPermessi.Lettura) && (ClsSecurity.PermessoCopiaFile(ClsFramework.Login, ClsFramework.CodiceDitta, codCategoria)))
-                                documento.permessoDoc = ClsStrutture.enumPermessi.Scrittura;
+                            if ((documento.permessoDoc == ClsStrutture.enumPermessi.LETTURA) && (ClsSecurity.PermessoCopiaFile(ClsFramework.Login, ClsFramework.CodiceDitta, codCategoria)))
+                                documento.permessoDoc = ClsStrutture.enumPermessi.SCRITTURA;
 
                             // When per-document rights were evaluated, the result stored on the
                             // document is returned, which can differ from the category permission.

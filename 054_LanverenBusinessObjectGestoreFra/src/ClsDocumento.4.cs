@@ -74,7 +74,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                         // below. Any other result from GetPermessoDocumento sets bHasPermesso to
                         // true without looking at groups.
                         if (GetPermessoDocumento(item.Codice.Value, null, ref bTotalControl)
-                            == enumPermessi.Lettura)
+                            == enumPermessi.LETTURA)
                         {
                             //Controllo se l'utente che sta ricercando i documenti faccia parte di un gruppo abilitato a visulizzare i documenti della categoria:
                             List<Gruppi_AssociazioneUtenti> lstGruppazUtenti = Gruppi_AssociazioneUtenti.GetBy_Utente(ClsFramework.Login);
@@ -155,7 +155,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
 
                         //Prima di tutto controllo i permessi categoria per l'utente:
                         if (GetPermessoDocumento(codCategoria, null, ref bTotalControl)
-                            == enumPermessi.Lettura)
+                            == enumPermessi.LETTURA)
                         {
                             //Controllo se l'utente che sta ricercando i documenti faccia parte di un gruppo abilitato a visulizzare i documenti della categoria:
                             List<Gruppi_AssociazioneUtenti> lstGruppazUtenti = Gruppi_AssociazioneUtenti.GetBy_Utente(ClsFramework.Login);
@@ -226,7 +226,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 bool bTotalControl = false;
 
                 if (GetPermessoDocumento(codCategoria, null, ref bTotalControl)
-                    == enumPermessi.Lettura)
+                    == enumPermessi.LETTURA)
                 {
                     //Controllo se l'utente che sta ricercando i documenti faccia parte di un gruppo abilitato a visulizzare i documenti della categoria:
                     List<Gruppi_AssociazioneUtenti> lstGruppazUtenti = Gruppi_AssociazioneUtenti.GetBy_Utente(ClsFramework.Login);
@@ -291,7 +291,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     enumPermessi pcategoria = GetPermessoDocumento(codCategoria, null, ref bTotalControl);
                     bool abilitato = false;
 
-                        if (pcategoria == enumPermessi.Lettura)
+                        if (pcategoria == enumPermessi.LETTURA)
                         {
                             //Controllo se l'utente che sta ricercando i documenti faccia parte di un gruppo abilitato a visulizzare i documenti della categoria:
                             List<Gruppi_AssociazioneUtenti> lstGruppazUtenti = Gruppi_AssociazioneUtenti.GetBy_Utente(ClsFramework.Login);
@@ -377,7 +377,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 // Access is checked the same company-wide way as in GetListaRevisioniDocumento,
                 // before any column or query work is done.
                 if (GetPermessoDocumento(codCategoria, null, ref bTotalControl)
-                    == enumPermessi.Lettura)
+                    == enumPermessi.LETTURA)
                 {
                     //Controllo se l'utente che sta ricercando i documenti faccia parte di un gruppo abilitato a visulizzare i documenti della categoria:
                     List<Gruppi_AssociazioneUtenti> lstGruppazUtenti = Gruppi_AssociazioneUtenti.GetBy_Utente(ClsFramework.Login);
@@ -428,7 +428,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                         enumPermessi PermessoUtente = ClsSecurity.GetPermesso(ClsFramework.Login, ClsFramework.CodiceDitta, enumTipoDiOggetto.Categoria, codCategoria);
                         bool TotalControl = true;
 
-                        if (PermessoUtente == enumPermessi.Lettura)
+                        if (PermessoUtente == enumPermessi.LETTURA)
                             TotalControl = false;
 
                         // codCategoria is passed twice, and the filters are always joined with "

@@ -992,11 +992,11 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             ClsException.VisualizzaMessaggio = true;
             List<ClsErrore> errori = ClsException.GetListaMessaggiErrore();
-            ClsException.TipoMessaggio = ClsStrutture.enumMessaggeType.messageBox;
-            ClsException.TipoMessaggioAttuale = ClsStrutture.enumMessaggeType.messageBox;
+            ClsException.TipoMessaggio = ClsStrutture.enumMessaggeType.MessageBox;
+            ClsException.TipoMessaggioAttuale = ClsStrutture.enumMessaggeType.MessageBox;
             if (errori != null && errori.Count > 0)
             {
-                ClsException.TipoMessaggio = ClsStrutture.enumMessaggeType.messageBox;
+                ClsException.TipoMessaggio = ClsStrutture.enumMessaggeType.MessageBox;
                 // When errors must stop the batch, they are raised together as one message.
                 // Otherwise they are returned in Errore, one per line, and the caller decides.
                 if (!bContinuainpresenzaErrori)

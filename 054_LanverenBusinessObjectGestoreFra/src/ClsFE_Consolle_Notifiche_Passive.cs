@@ -260,13 +260,13 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 // document. With the "Mai" policy, or a batch policy whose batch setting is "Mai",
                 // the document is kept.
                 bool deleteDocumento = true;
-                if (ClsParametri.GetRecordParametri().CancellaRevisioni == ClsStrutture.enumTipoCancellazione.Mai)
+                if (ClsParametri.GetRecordParametri().CancellaRevisioni == ClsStrutture.enumTipoCancellazione.MAI)
                 {
                     deleteDocumento = false;
                 }
                 if (ClsParametri.GetRecordParametri().CancellaRevisioni == ClsStrutture.enumTipoCancellazione.Batch)
                 {
-                    if (ClsParametri.GetRecordParametri().CancellaRevisioniBatch == ClsStrutture.enumTipoCancellazione.Mai)
+                    if (ClsParametri.GetRecordParametri().CancellaRevisioniBatch == ClsStrutture.enumTipoCancellazione.MAI)
                     {
                         deleteDocumento = false;
                     }

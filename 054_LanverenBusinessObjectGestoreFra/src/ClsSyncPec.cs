@@ -1153,7 +1153,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
         private void GestException(string messaggio, enumErrorType enumTipoErrore)
         {
             // Switches the global message mode to a message box and leaves it set.
-            ClsException.TipoMessaggio = ClsStrutture.enumMessaggeType.MESSAGEBOX;
+            ClsException.TipoMessaggio = ClsStrutture.enumMessaggeType.MessageBox;
             ClsException.VisualizzaMessaggio = true;
             ClsException.GestException(messaggio, enumTipoErrore, "GestException");
         }

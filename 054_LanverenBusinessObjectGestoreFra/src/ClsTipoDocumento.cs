@@ -135,7 +135,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             {
                 switch (operazione)
                 {
-                    case ClsStrutture.enumOperazione.INSERIMENTO:
+                    case ClsStrutture.enumOperazione.Inserimento:
                         // A duplicate description is refused on insert and the method returns
                         // null; an empty or blank description never counts as a duplicate, since
                         // EsisteTipoDocumento returns false for it.
@@ -169,12 +169,12 @@ namespace Lanveren.BusinessObject.GestoreFramework
                             };
                         return testaTD;
 
-                    case ClsStrutture.enumOperazione.ELIMINAZIONE:
+                    case ClsStrutture.enumOperazione.Eliminazione:
                         // On delete the stored record is returned as it is; none of the edited
                         // values are copied onto it.
                         return AS_TipiDocumento_Testata.GetByPk(_testaTipoDocumento.Codice);
 
-                    case ClsStrutture.enumOperazione.MODIFICA:
+                    case ClsStrutture.enumOperazione.Modifica:
                         // On update the stored record is loaded by key and overwritten field by
                         // field, so any column left out of this list keeps its value from the
                         // database.

@@ -184,13 +184,13 @@ namespace Lanveren.BusinessObject.GestoreFramework
 
                 // A framework administrator gets Amministratore without any database lookup.
                 if (ClsFramework.IsAmministratore)
-                    return Utilities.Utility.ClsStrutture.enumPermessi.Amministratore;
+                    return Utilities.Utility.ClsStrutture.enumPermessi.AMMINISTRATORE;
 
                 // Categories associated with the login with the flag set to true give full
                 // administration of the category.
                 List<int> listCateg = Lanveren.Model.DB.TestataProspettiva.GetCategorieAssociateAUtente(ClsFramework.Login, ClsFramework.CodiceDitta, idCategoria, true);
                 if (listCateg != null && listCateg.Count > 0)
-                    permessoReturn = Utilities.Utility.ClsStrutture.enumPermessi.Amministratore;
+                    permessoReturn = Utilities.Utility.ClsStrutture.enumPermessi.AMMINISTRATORE;
                 else
                 {
                     // Same lookup with the flag set to false; a match only gives Base permission.

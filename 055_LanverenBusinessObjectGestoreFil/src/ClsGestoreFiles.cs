@@ -1834,7 +1834,7 @@ namespace Lanveren.BusinessObject.GestoreFiles
                     bool bRadiocheckVisibili = true;
                     // The read-only permission is passed to the query as a flag that hides
                     // radio/check fields; the meaning of that flag is decided inside GetCategoria.
-                    if (enumMovo == Utility.ClsStrutture.enumPermessi.Lettura)
+                    if (enumMovo == Utility.ClsStrutture.enumPermessi.LETTURA)
                     {
                         bRadiocheckVisibili = false;
                     }

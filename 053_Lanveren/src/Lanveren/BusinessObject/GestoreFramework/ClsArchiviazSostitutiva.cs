@@ -67,7 +67,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     string stato = string.Empty;
                     // Any state other than APERTO blocks editing, including NR, so an unrecognised
                     // state is treated as closed.
-                    if (Lanveren.Model.DB.QueryCustom.GetStatoLotto(codLotto, ref stato) != ClsStrutture.enumStatoLotto.APERTO)
+                    if (Lanveren.Model.DB.QueryCustom.GetStatoLotto(codLotto, ref stato) != ClsStrutture.enumStatoLotto.Aperto)
                     {
                         ClsException.GestException("Il file appartiene a un lotto chiuso o firmato; pertanto il record non può essere modificato", enumErrorType.ERRORE, "IsFileCollegatoALottiNonAperti");
                         return true;
