@@ -3404,7 +3404,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             try
             {
                 bool nonfirmati = false, checkScadenza = false;
-                if (!Lanveren.Model.DB.AS_Lotti_Testata.CheckFileNonFirmatiLotti(codLotto, ref Errore, ref nonfirmati, ref checkScadenza))
+                if (!Lanveren.Model.DB.AS_Lotti_Testata.CheckFileNonFirmatiLotti(codLotto, ref Errore, out nonfirmati, out checkScadenza))
                 {
                     if (nonfirmati)
                         Errore = clsErrori.GetErrorDescription(enumErrore.E_182, new string[1] { codLotto.ToString() });

@@ -157,7 +157,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
         /// new rows will no longer match the old ones. Any failure, including a null Descrizione,
         /// is absorbed and reported only as false.
         /// </summary>
-        public static bool Insert(TipoOperazioneConservazione TipoElaborazione, RisultatoOperazione Risultato, string Parametri, string Descrizione, string DittaZalveNixormatica)
+        public static bool Insert(TipoOperazioneConservazione TipoElaborazione, RisultatoOperazione Risultato, string Parametri, string Descrizione, string DittaZalveNixormatica = "")
         {
             try
             {

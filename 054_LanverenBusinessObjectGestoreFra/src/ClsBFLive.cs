@@ -24,7 +24,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 String AccountSAMName = null;
                 // When no SAM account name is found the user is treated as not enabled, yet the
                 // method still returns true.
-                ClsActiveDirectory.GetCurrentUser( out WindowsUserName, out AccountSAMName );
+                ClsActiveDirectory.GetCurrentUser( ref WindowsUserName, ref AccountSAMName );
                 if(AccountSAMName != null )
                 {
                     List<ClsUtenti> list;

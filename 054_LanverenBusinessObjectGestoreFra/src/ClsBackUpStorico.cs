@@ -625,13 +625,13 @@ namespace Lanveren.BusinessObject.GestoreFramework
 
                 // The base tables and categories in the target are emptied first, so running twice
                 // against the same database does not duplicate rows.
-                if (!BackUpStorico.DeleteAllTabelleBase(ref err))
+                if (!BackUpStorico.DeleteAllTabelleBase(out err))
                 {
                     log = log + "Errore in fase di eliminazione valori iniziali,. Err:" + err + Environment.NewLine;
                     dB.ResetDbBackUp();
                     return false;
                 }
-                if (!BackUpStorico.DeleteAllCategorie(ref err))
+                if (!BackUpStorico.DeleteAllCategorie(out err))
                 {
                     log = log + "Errore in fase di eliminazione valori iniziali. Err:" + err + Environment.NewLine;
                     dB.ResetDbBackUp();
@@ -655,7 +655,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     return false;
                 }
                 elenco.RemoveAll(x=>x.Trim()=="");
-                if (!BackUpStorico.InsertIntoTabelle(elenco,ref err))
+                if (!BackUpStorico.InsertIntoTabelle(elenco,out err))
                 {
                     log = log + "Errore in fase di insert dei valori di configurazione. Err:" + err + Environment.NewLine;
                     dB.ResetDbBackUp();
@@ -665,7 +665,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 // TabelleDiBaseStoricizza is passed through, so the flag decides inside
                 // CreaTabelleBase how much of the base data is copied. The call itself always
                 // runs.
-                if (!BackUpStorico.CreaTabelleBase(TabelleDiBaseStoricizza, ClsFramework.CodiceDitta, ref err))
+                if (!BackUpStorico.CreaTabelleBase(TabelleDiBaseStoricizza, ClsFramework.CodiceDitta, out err))
                 {
                     log = log + "Errore in fase di creazione tabelle di base Err:" + err + Environment.NewLine;
                     dB.ResetDbBackUp();
@@ -673,7 +673,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 }
                 else
                     log = log + "Creazione tabelle di base effettuata." + err + Environment.NewLine;
-                if (!BackUpStorico.CreaCategorie(ref err))
+                if (!BackUpStorico.CreaCategorie(out err))
                 {
                     log = log + "Errore in fase di creazione delle categorie. Err:" + err + Environment.NewLine;
                     dB.ResetDbBackUp();
@@ -682,7 +682,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 else
                     log = log + "Creazione delle categorie effetuata." + err + Environment.NewLine;
 
-                if (!BackUpStorico.BackUpVerificaTabelleFisse(ref err))
+                if (!BackUpStorico.BackUpVerificaTabelleFisse(out err))
                 {
                     log = log + "Errore. Err:" + err + Environment.NewLine;
                     dB.ResetDbBackUp();
@@ -710,7 +710,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     // DataInizio and DataFine must both have values whenever dossiers, batches or
                     // categories are archived, because .Value on a null throws
                     // InvalidOperationException and the run ends in the catch.
-                    if (!BackUpStorico.BackFascicoli(ClsFramework.CodiceDitta, DataInizio.Value, DataFine.Value, FascicoliStoricizzaManuali, FascicoliStoricizzaAutomatici, FascicoliFiltroDataApertura, FascicoloCancellaNonVuoto, ref err))
+                    if (!BackUpStorico.BackFascicoli(ClsFramework.CodiceDitta, DataInizio.Value, DataFine.Value, FascicoliStoricizzaManuali, FascicoliStoricizzaAutomatici, FascicoliFiltroDataApertura, FascicoloCancellaNonVuoto, out err))
                     {
                         log = log + "Errore in fase di storicizzazione dei fascicoli. Err:" + err + Environment.NewLine;
                         dB.ResetDbBackUp();
@@ -726,7 +726,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
 
                 if (LottiStoricizza)
                 {
-                    if (!BackUpStorico.BackUpLotti(ClsFramework.CodiceDitta, CartellaBackupIndicizzati, DataInizio.Value, DataFine.Value, LottiCancellaDaDb, CategoriaCancellaRecord, CodiceBackUp, ref elencoDocumenti, ref elencoDocumentiCategoriaCancella, ref err, ref log))
+                    if (!BackUpStorico.BackUpLotti(ClsFramework.CodiceDitta, CartellaBackupIndicizzati, DataInizio.Value, DataFine.Value, LottiCancellaDaDb, CategoriaCancellaRecord, CodiceBackUp, ref elencoDocumenti, ref elencoDocumentiCategoriaCancella, out err, ref log))
                     {
                         log = log + "Errore in fase di creazione delle categorie. Err:" + err + Environment.NewLine;
                         dB.ResetDbBackUp();
@@ -744,7 +744,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 {
                     if (!String.IsNullOrEmpty(nuovoCodiceCateoria))
                     {
-                        if (!BackUpStorico.BackUpCategorie(Convert.ToInt32(nuovoCodiceCateoria), ClsFramework.CodiceDitta, DataInizio.Value, DataFine.Value, CategorieFiltroDataCreazione, ref elencoDocumenti, CartellaBackupIndicizzati, CategoriaCancellaRecord, CodiceBackUp, ref elencoDocumentiCategoriaCancella, ref err, ref log))
+                        if (!BackUpStorico.BackUpCategorie(Convert.ToInt32(nuovoCodiceCateoria), ClsFramework.CodiceDitta, DataInizio.Value, DataFine.Value, CategorieFiltroDataCreazione, ref elencoDocumenti, CartellaBackupIndicizzati, CategoriaCancellaRecord, CodiceBackUp, ref elencoDocumentiCategoriaCancella, out err, ref log))
                         {
                             log = log + "Errore in fase di storicizzazione delle categorie. Err:" + err + Environment.NewLine;
                             dB.ResetDbBackUp();
@@ -765,7 +765,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
 
                     List<String> elencoDocumentiInLista = elencoDocumenti.Where(x => x.idCategoria == IdCategorie).Select(x=>x.idDocumento.ToString()).ToList();
                     String elencoDocumentiInSTring = String.Join(", ", elencoDocumentiInLista.ToArray());
-                    if (!BackUpStorico.BackUpNotifiche(IdCategorie,ClsFramework.CodiceDitta,elencoDocumentiInSTring, CartellaBackupIndicizzati, CategoriaCancellaRecord, CodiceBackUp , ref elencoDocumentiCategoriaCancella, ref err, ref log))
+                    if (!BackUpStorico.BackUpNotifiche(IdCategorie,ClsFramework.CodiceDitta,elencoDocumentiInSTring, CartellaBackupIndicizzati, CategoriaCancellaRecord, CodiceBackUp , ref elencoDocumentiCategoriaCancella, out err, ref log))
                     {
                         log = log + "Errore in fase di storicizzazione delle notifiche . Err:" + err + Environment.NewLine;
                         dB.ResetDbBackUp();
@@ -791,7 +791,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     {
                         String descrizioneCategoria = cat.Descrizione;
                                 String errDoc = "";
-                        if (!EntityDinamica.EseguiCancellazioneDocumento(ClsSecurity.IsUtenteAmministratore(ClsFramework.Login), ClsFramework.Login, ClsFramework.CodiceDitta, descrizioneCategoria, Convert.ToInt32(doc.idCategoria), Convert.ToInt32(doc.idDocumento), 0, ref errDoc))
+                        if (!EntityDinamica.EseguiCancellazioneDocumento(ClsSecurity.IsUtenteAmministratore(ClsFramework.Login), ClsFramework.Login, ClsFramework.CodiceDitta, descrizioneCategoria, Convert.ToInt32(doc.idCategoria), Convert.ToInt32(doc.idDocumento), 0, out errDoc))
                                     log = log + " Errore nella cancellazione del documento con id: '" + doc.idDocumento.ToString() + "' della categoria: '" + descrizioneCategoria + "'. Err:" + errDoc + Environment.NewLine;    
                         }
                 }
@@ -926,7 +926,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 {
                     if (Int32.TryParse(nuovoCodiceCateoria.ToString(), out vInt))
                     {
-                        if (BackUpStorico.RestoreCategorie(vInt, ClsFramework.CodiceDitta, ref errLocal, ref log))
+                        if (BackUpStorico.RestoreCategorie(vInt, ClsFramework.CodiceDitta, out errLocal, ref log))
                             log = log + "Restore categoria: " + vInt.ToString() + " effettuato." + Environment.NewLine;
                         else
                             log = log + "Restore categoria: " + vInt.ToString() + " non effettuato correttamente." + "Errore : '" + errLocal + "'" + Environment.NewLine;
@@ -935,12 +935,12 @@ namespace Lanveren.BusinessObject.GestoreFramework
 
             // Batches and dossiers are restored after the categories, whatever the category
             // results were.
-            if (BackUpStorico.restoreLotti(ClsFramework.CodiceDitta, ref errLocal))
+            if (BackUpStorico.restoreLotti(ClsFramework.CodiceDitta, out errLocal))
                     log = log + "Restore lotti effettuato." + Environment.NewLine;
                 else
                     log = log + "Restore lotti non effettuato correttamente. " + "Errore : '" + errLocal + "'" + Environment.NewLine;
 
-                if (BackUpStorico.restoreFascicoli(ClsFramework.CodiceDitta, ref errLocal))
+                if (BackUpStorico.restoreFascicoli(ClsFramework.CodiceDitta, out errLocal))
                         log = log + "Restore Fascicoli effettuato." + Environment.NewLine;
                 else
                         log = log + "Restore Fascicoli non effettuato correttamente. " + "Errore : '" + errLocal + "'" + Environment.NewLine;

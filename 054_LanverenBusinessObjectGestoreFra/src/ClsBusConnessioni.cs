@@ -752,7 +752,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             {
                 // Reads the highest update index from the AggBusiness folder; a negative value
                 // means failure, and -1 is also returned when an exception occurs here.
-                return Lanveren.Model.DB.BUS_Connessioni.GetIndexFileAggiornamentoBusiness(ClsFramework.PATH_APPLICAZIONE + "AggBusiness", ref strErrore);
+                return Lanveren.Model.DB.BUS_Connessioni.GetIndexFileAggiornamentoBusiness(ClsFramework.PATH_APPLICAZIONE + "AggBusiness", out strErrore);
             }
             catch (Exception ex)
             {
@@ -870,7 +870,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
         {
             try
             {
-                bool ret = Lanveren.Model.DB.QueryCustom.BusGetValoreGGMaxGiorniFAEP(idDb, out valoreRegistro, out err);
+                bool ret = Lanveren.Model.DB.QueryCustom.BusGetValoreGGMaxGiorniFAEP(idDb, ref valoreRegistro, ref err);
                 return ret;
             }
             catch (Exception ex)
@@ -904,7 +904,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     continue;
                 }
                 string strErr = "";
-                if (!Lanveren.Model.DB.QueryCustom.BusIsIntegrato(conn.aziendaBusiness,out strErr))
+                if (!Lanveren.Model.DB.QueryCustom.BusIsIntegrato(conn.aziendaBusiness,ref strErr))
                 {
                     strErrore = strErrore + strErr + Environment.NewLine;
                     return false;
@@ -939,9 +939,9 @@ namespace Lanveren.BusinessObject.GestoreFramework
             try
             {
                 string aggPath = Path.Combine(ClsFramework.PATH_APPLICAZIONE, "AggBarcode");
-                if (Lanveren.Model.DB.BUS_Connessioni.AggiornamentoBusiness(idDbBusiness, bSimulazione, aggPath, "Business_Barcode_Personal.xml", ref strErrore))
+                if (Lanveren.Model.DB.BUS_Connessioni.AggiornamentoBusiness(idDbBusiness, bSimulazione, aggPath, "Business_Barcode_Personal.xml", out strErrore))
                 {
-                    if (Lanveren.Model.DB.BUS_Connessioni.AggiornaBusinessFilePerBusiness(idDbBusiness, aggPath, "BF_Barcode_Personal.xml", ref strErrore))
+                    if (Lanveren.Model.DB.BUS_Connessioni.AggiornaBusinessFilePerBusiness(idDbBusiness, aggPath, "BF_Barcode_Personal.xml", out strErrore))
                         return true;
                     else
                     {
@@ -975,7 +975,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 {
                     aggPath += "AggBusiness";
                 }
-                if(Lanveren.Model.DB.BUS_Connessioni.AggiornamentoBusiness(idDbBusiness, bSimulazione, aggPath,ref strErrore))
+                if(Lanveren.Model.DB.BUS_Connessioni.AggiornamentoBusiness(idDbBusiness, bSimulazione, aggPath,out strErrore))
                 {
                     return true;
                 }
@@ -1040,7 +1040,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             {
                 // The message from the data layer is overwritten right after with an empty string,
                 // so on a normal return strMsgError is always empty.
-                bool risp = Lanveren.Model.DB.BUS_Connessioni.CKIN_GetBusTabCheck(this.isArcProc, this.isBusiness, this.server, this.dB, this.login, this.password, this.tipoDatabase, BusTabCheckName, out bConnessioneValida, out dttBusTabCheck, out strMsgError);
+                bool risp = Lanveren.Model.DB.BUS_Connessioni.CKIN_GetBusTabCheck(this.isArcProc, this.isBusiness, this.server, this.dB, this.login, this.password, this.tipoDatabase, BusTabCheckName, out bConnessioneValida, out dttBusTabCheck, ref strMsgError);
                 strMsgError = strMsgErrore;
                 return risp;
             } catch (Exception ex)

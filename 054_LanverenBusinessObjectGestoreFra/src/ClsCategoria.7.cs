@@ -415,7 +415,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 // The base folder is required because deleting a category works on its indexed
                 // files there. A missing setting stops validation even when every other check
                 // passed.
-                if (!ClsGestoreFiles.TrovaCartellaBaseFileIndicizzati(ref pathBase))
+                if (!ClsGestoreFiles.TrovaCartellaBaseFileIndicizzati(out pathBase))
                 {
                     ClsException.GestException("ATTENZIONE: non è stata impostata la cartella base per i file indicizzati e, quindi, non sarà possibile indicizzare, ricercare o effettuare altre operazioni con le categorie." + Environment.NewLine + "Contattare l'amministratore!",
                                                 enumErrorType.ERRORE, "ValidaEliminazioneCategoria");
@@ -541,7 +541,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 // false selects the rows whose files are not yet encrypted. When the query fails
                 // but the flag says the error came from opening, errore keeps the message it
                 // already set. Otherwise it is replaced with the generic query error.
-                if (!EntityDinamica.GetByCripto(false, codcategoria, ref table, ref errore, ref bErroreInApertura))
+                if (!EntityDinamica.GetByCripto(false, codcategoria, ref table, ref errore, out bErroreInApertura))
                 {
                     if (!bErroreInApertura)
                         errore = clsErrori.GetErrorDescription(enumErrore.QUERY_INSERITA_SU_DB_ERRATA);
@@ -603,7 +603,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 DataTable table = new DataTable();
                 bool bErroreInApertura = false;
                 // true selects the rows recorded as encrypted.
-                if (!EntityDinamica.GetByCripto(true, codcategoria, ref table, ref errore, ref bErroreInApertura))
+                if (!EntityDinamica.GetByCripto(true, codcategoria, ref table, ref errore, out bErroreInApertura))
                 {
                     if (!bErroreInApertura)
                         errore = clsErrori.GetErrorDescription(enumErrore.QUERY_INSERITA_SU_DB_ERRATA);
@@ -659,7 +659,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     }
                 }
                 //Metodo che tira giù tutti i file non criptati per verificare che siano fisicamente esistenti
-                if (!EntityDinamica.GetByCripto(false, codcategoria, ref table, ref errore, ref bErroreInApertura))
+                if (!EntityDinamica.GetByCripto(false, codcategoria, ref table, ref errore, out bErroreInApertura))
                 {
                     if (!bErroreInApertura)
                         errore = clsErrori.GetErrorDescription(enumErrore.QUERY_INSERITA_SU_DB_ERRATA);

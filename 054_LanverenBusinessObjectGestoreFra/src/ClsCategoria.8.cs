@@ -39,7 +39,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 // The first argument asks for the records whose files are encrypted. When the
                 // lookup fails only because there are no rows, bnoRecord is set and errore is left
                 // as it is. The result is still false, so an empty category reports failure.
-                if (!EntityDinamica.GetByCripto(true, codcategoria, ref dInfoFile, ref errore, ref bnoRecord))
+                if (!EntityDinamica.GetByCripto(true, codcategoria, ref dInfoFile, ref errore, out bnoRecord))
                 {
                     if (!bnoRecord)
                     {
@@ -317,7 +317,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 // If the record cannot be updated, the files just written next to the originals
                 // are deleted. The originals stay, so the record and the files on disk still
                 // match.
-                if (!EntityDinamica.SetFileCriptatoDecriptato(bCripta, codDitta, codcategoria, idRecord, newpath, ref errore, ref bExistFile))
+                if (!EntityDinamica.SetFileCriptatoDecriptato(bCripta, codDitta, codcategoria, idRecord, newpath, ref errore, out bExistFile))
                 {
                     if (bExistFile)
                     {

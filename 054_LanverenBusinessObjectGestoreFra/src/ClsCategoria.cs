@@ -25,7 +25,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
         /// The sender is handed to the header and document-type association so that their events
         /// reach the same handler as this class.
         /// </summary>
-        public ClsCategoria(object senderPerGestore) 
+        public ClsCategoria(object senderPerGestore = null) 
             : base(senderPerGestore)
         {
             _testaCategoria = new TestaCategoria(senderPerGestore);         // CreaEoggetto con il sender x gestione eventi
@@ -431,7 +431,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             {
                 DataTable dt = new DataTable();
 
-                return EntityDinamica.GetCategoriaByCodiceLotto(codCategoria, codLotto, ref err);
+                return EntityDinamica.GetCategoriaByCodiceLotto(codCategoria, codLotto, out err);
             }
             catch (Exception exc)
             {
@@ -470,7 +470,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 if (permesso == enumPermessi.AMMINISTRATORE)
                     bControllaVisibilita = false;
 
-                bReturn = EntityDinamica.ControlloEsistenzaRecordInCategoria(bIsPaginato, iTop, Convert.ToInt32(this.TestataCAT.Codice), lstFiltro, ordinamento, campiVisibili, filtroAndOr, bControllaVisibilita, ClsFramework.Login, Convert.ToInt32(this.TestataCAT.Codice), ref err);
+                bReturn = EntityDinamica.ControlloEsistenzaRecordInCategoria(bIsPaginato, iTop, Convert.ToInt32(this.TestataCAT.Codice), lstFiltro, ordinamento, campiVisibili, filtroAndOr, bControllaVisibilita, ClsFramework.Login, Convert.ToInt32(this.TestataCAT.Codice), out err);
             }
             catch (Exception ex)
             {
@@ -668,7 +668,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 if (permesso == enumPermessi.AMMINISTRATORE)
                     bControllaVisibilita = false;
 
-                dt = EntityDinamica.GetCategoria(bIsPaginato, iTop, Convert.ToInt32(this.TestataCAT.Codice), lstFiltro, ordinamento, campiVisibili, filtroAndOr, bControllaVisibilita, ClsFramework.Login, Convert.ToInt32(this.TestataCAT.Codice),bCount, ref err);
+                dt = EntityDinamica.GetCategoria(bIsPaginato, iTop, Convert.ToInt32(this.TestataCAT.Codice), lstFiltro, ordinamento, campiVisibili, filtroAndOr, bControllaVisibilita, ClsFramework.Login, Convert.ToInt32(this.TestataCAT.Codice),bCount, out err);
 
 
                 if (err.Equals(String.Empty))
@@ -716,7 +716,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 if (permesso == enumPermessi.AMMINISTRATORE)
                     bControllaVisibilita = false;
 
-                dt = EntityDinamica.GetCategoria(bIsPaginato, iTop, Convert.ToInt32(this.TestataCAT.Codice), lstFiltro, ordinamento, campiVisibili, filtroAndOr, bControllaVisibilita, ClsFramework.Login, Convert.ToInt32(this.TestataCAT.Codice), ref err);
+                dt = EntityDinamica.GetCategoria(bIsPaginato, iTop, Convert.ToInt32(this.TestataCAT.Codice), lstFiltro, ordinamento, campiVisibili, filtroAndOr, bControllaVisibilita, ClsFramework.Login, Convert.ToInt32(this.TestataCAT.Codice), out err);
 
                 if (err.Equals(String.Empty))
                 {

@@ -383,7 +383,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 string sOggDuplicati = string.Empty;
                 // sOggDuplicati is filled by the data layer. Even when the call reports success, a
                 // non-empty value is treated as failure and raises OGGETTI_DUPLICATI.
-                if (DIFF_Link_CampiOggetto_CampiCategoria.DuplicaAssociazioneTraAziende(dbBusinessOrigine, dbBusinessDestinazione, ref sOggDuplicati))
+                if (DIFF_Link_CampiOggetto_CampiCategoria.DuplicaAssociazioneTraAziende(dbBusinessOrigine, dbBusinessDestinazione, out sOggDuplicati))
                 {
                     if (!sOggDuplicati.Equals(string.Empty))
                     {

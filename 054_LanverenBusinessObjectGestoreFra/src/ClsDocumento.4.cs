@@ -434,7 +434,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                         // codCategoria is passed twice, and the filters are always joined with "
                         // AND ".
                         return EntityDinamica.GetCategoria(bRetAllRecord, false, codCategoria,
-                            listaFiltri, string.Empty, colonneMostrare, " AND ", TotalControl, ClsFramework.Login, codCategoria, ref msgErrore);
+                            listaFiltri, string.Empty, colonneMostrare, " AND ", TotalControl, ClsFramework.Login, codCategoria, out msgErrore);
                     } 
                 }
                 return null;
@@ -894,7 +894,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 // The new relative path is checked first. If it is refused, the error is reported
                 // as a missing permission and nothing is written.
                 if (!ClsGestoreFiles.GetNewPathRelativo(Convert.ToInt32(idCategoria), PathfileFirmato,
-                    true, ClsArchiviazSostitutiva.ArchiviazioneSostitutivaFirmaDigitaleConsentita(), ref pathrelativo, ref nompathrelativefile))
+                    true, ClsArchiviazSostitutiva.ArchiviazioneSostitutivaFirmaDigitaleConsentita(), out pathrelativo, out nompathrelativefile))
                 {
                     ClsException.GestException(enumErrore.ERROR_NoPermesso, enumErrorType.ERRORE);
                     return false;

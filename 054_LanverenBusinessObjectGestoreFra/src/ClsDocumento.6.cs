@@ -331,7 +331,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 // Builds both the absolute archive path and the relative path. The signed flag and
                 // signed-archiving setting affect the result.
                 if (!ClsGestoreFiles.GetNewPathRelativo((int)idCategoria, nomeFileArchivio,
-                    this.IsFirmato, ClsArchiviazSostitutiva.ArchiviazioneSostitutivaFirmaDigitaleConsentita(), ref PathFileArchivioAssoluto, ref newPathRel))
+                    this.IsFirmato, ClsArchiviazSostitutiva.ArchiviazioneSostitutivaFirmaDigitaleConsentita(), out PathFileArchivioAssoluto, out newPathRel))
                 {
                     strMsg = Utility.clsErrori.GetErrorDescription(Utility.enumErrore.PathFileSostitutivaNuovoNonValido);
                     Utility.ClsException.GestException(Utility.enumErrore.PathFileSostitutivaNuovoNonValido, Utility.enumErrorType.ERRORE);
@@ -524,7 +524,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
 					var messaggioErrore = String.Empty;
 					// The new IdCampo is reserved from the category's counter before the insert.
 					// It becomes IdDocumento, so everything after uses the new key.
-					if (!Model.DB.Progressivi.TrovaProgressivo(Utility.ClsStrutture.enumTipologiaProgressivo.IDCampo, IdCategoria, ref progressivoIdCampo, ref messaggioErrore))
+					if (!Model.DB.Progressivi.TrovaProgressivo(Utility.ClsStrutture.enumTipologiaProgressivo.IDCampo, IdCategoria, out progressivoIdCampo, out messaggioErrore))
 					{
 						strMsg = messaggioErrore;
 						Utility.ClsException.GestException(messaggioErrore, Utility.enumErrorType.ERRORE, "SalvaDocumento");
@@ -752,7 +752,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                                     revisioneN++;
                                     string nomeFileN = ValoriCorpo.Find(c => c.CorpoCat.Nome.Equals(ClsConfigSystemVariables.CorpoCategoria_PathFile)).Valore;
                                     string finalPathFileNew = "";
-                                    if (ClsGestoreFiles.TrovaCartellaBaseFileIndicizzati(ref finalPathFileNew))
+                                    if (ClsGestoreFiles.TrovaCartellaBaseFileIndicizzati(out finalPathFileNew))
                                     {
                                         finalPathFileNew = finalPathFileNew + @"\" + nomeFileN;
                                     }

@@ -23,7 +23,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             {
                 //Eseguo la cancellazione 
                 string KeyAttributoRegistratore = string.Empty;
-                Boolean bCancellazioneCorretta = Model.DB.EntityDinamica.EseguiCancellazioneDocumento(ClsSecurity.IsUtenteAmministratore(ClsFramework.Login), ClsFramework.Login, ClsFramework.CodiceDitta, nomeCategoria, Convert.ToInt32(IdCategoria), Convert.ToInt32(IdDocumento), codLottoAssociato, ref KeyAttributoRegistratore);
+                Boolean bCancellazioneCorretta = Model.DB.EntityDinamica.EseguiCancellazioneDocumento(ClsSecurity.IsUtenteAmministratore(ClsFramework.Login), ClsFramework.Login, ClsFramework.CodiceDitta, nomeCategoria, Convert.ToInt32(IdCategoria), Convert.ToInt32(IdDocumento), codLottoAssociato, out KeyAttributoRegistratore);
                 if (bCancellazioneCorretta == false)
                 {
                     // KeyAttributoRegistratore is filled by the delete call and is included in the
@@ -44,7 +44,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 objUtenteCorrente.GetUtenteCorrente();
                 // If the indexed-files base folder cannot be found, the file move is skipped but
                 // the method still returns true.
-                var resultblocchi = ClsGestoreFiles.TrovaCartellaBaseFileIndicizzati(ref pathFileCollegato);
+                var resultblocchi = ClsGestoreFiles.TrovaCartellaBaseFileIndicizzati(out pathFileCollegato);
                 if (resultblocchi)
                 {
                     pathFileCollegato = pathFileCollegato + "\\" + pathFileAssociato_Relativo;
@@ -59,7 +59,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     ClsGestoreFiles.DeleteCopiaFileNochekCripato(pathFileCollegato, pathFileScollegato, TipoImpersonator.NS_Impersonator);
                 }
                 //cancello eventuali firme del documento
-                if (this.IsFirmato && ClsGestoreFiles.TrovaCartellaBaseFileIndicizzati(ref pathFileCollegato))
+                if (this.IsFirmato && ClsGestoreFiles.TrovaCartellaBaseFileIndicizzati(out pathFileCollegato))
                 {
                     string pathFileTSD = string.Empty;
                     pathFileCollegato = pathFileCollegato + "\\" + pathFileAssociato_Relativo.Replace("Cartella Indicizzati", "Cartella Firmati");

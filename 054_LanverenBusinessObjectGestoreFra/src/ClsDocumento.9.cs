@@ -228,7 +228,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
 
                 List<Documento> lstDocAss = new List<Documento>();
 
-                if (EntityDinamica.GetPathFileByCategoria(login, codDitta, strAziendaBus, idCategoria, lstFiltri, bTutti, bPrimo, ref lstDocAss))
+                if (EntityDinamica.GetPathFileByCategoria(login, codDitta, strAziendaBus, idCategoria, lstFiltri, bTutti, bPrimo, out lstDocAss))
                 {
                     ListaPathFile = lstDocAss.Select(x => x.nomeFile).ToList();
                     foreach (string s in ListaPathFile)
@@ -309,7 +309,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
 
                 List<Documento> lstDocAss = new List<Documento>();
 
-                if (EntityDinamica.GetPathFileByCategoria(login, codDitta, strAziendaBus, idCategoria, lstFiltri, bTutti, bPrimo, ref lstDocAss))
+                if (EntityDinamica.GetPathFileByCategoria(login, codDitta, strAziendaBus, idCategoria, lstFiltri, bTutti, bPrimo, out lstDocAss))
                 {
                     // Any old archive is deleted first, so the first ComprimiFile starts from a
                     // fresh file and the later parts are added to this run's archive only.

@@ -73,7 +73,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
         private ClsDocumentiVisione_Collection _objUtentiDocumentiVisione;
         List<string> _watermarkParametriAvanzati = new List<string>();
 
-        public ClsDocumento(object senderPerGestore) : base(senderPerGestore)
+        public ClsDocumento(object senderPerGestore = null) : base(senderPerGestore)
         {
             this.senderPerGestore = senderPerGestore;
         }

@@ -220,7 +220,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
 
                     enumTipologiaProgressivo tipologiaProgressivo = enumTipologiaProgressivo.BUS_SALVATAGGIODOC;
                     int? param = null;
-                    if (!Progressivi.TrovaProgressivo(tipologiaProgressivo, param, ref valoreIDentity, ref idStringa))
+                    if (!Progressivi.TrovaProgressivo(tipologiaProgressivo, param, out valoreIDentity, out idStringa))
                     {
                         return false;
                     }

@@ -269,7 +269,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
 
 				}
 
-				if (!ClsGestoreFiles.SalvaFileByPathRelativo(StreamFile, IsCategoriaCriptata, ref pathRelativoDaArchiviare, false, creaThumb, out IsCriptato, out attachicomepages))
+				if (!ClsGestoreFiles.SalvaFileByPathRelativo(StreamFile, IsCategoriaCriptata, ref pathRelativoDaArchiviare, false, creaThumb, ref IsCriptato, ref attachicomepages))
 				{
 					ClsException.GestException(enumErrore.EccezioneSaveFile, enumErrorType.ERRORE);
 					return false;

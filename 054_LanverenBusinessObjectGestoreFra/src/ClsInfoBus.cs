@@ -320,7 +320,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             {
                 BusSalvato.codditt = ClsFramework.DittaBusiness;
             }
-            return BusSalvato.Salva(ref errore);
+            return BusSalvato.Salva(out errore);
         }
 
         public bool delete(int idDocumento, int idcategoria, out string errore)
@@ -362,7 +362,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 List<int> lPks = new List<int>();
                 // A false from the query propagates as false, and codiceFascicolo then remains an
                 // empty list. An empty list with true means no dossier is linked.
-                if (BusSalvato.CheckFascicoloAutomaticoAssociato(sValoriWhere, dictValoriPrincipalePk, bDeletePrimaNota, ref lPks) == false)
+                if (BusSalvato.CheckFascicoloAutomaticoAssociato(sValoriWhere, dictValoriPrincipalePk, bDeletePrimaNota, out lPks) == false)
                 {
                     return false;
                 }
@@ -395,7 +395,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             {
                 DB_InfoBus BusSalvato = MergeGestoreToDB(this);
                 List<int> lPks = new List<int>();
-                if (BusSalvato.CheckFascicoloAutomaticoAssociato(sValoriWhere, dictValoriPrincipalePk, false, ref lPks) == false)
+                if (BusSalvato.CheckFascicoloAutomaticoAssociato(sValoriWhere, dictValoriPrincipalePk, false, out lPks) == false)
                 {
                     return false;
                 }
@@ -442,7 +442,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
 
                     DB_InfoBus BusSalvato = MergeGestoreToDB(this);
                     BusSalvato.CodFascicolo = codiceFascicolo;
-                    return BusSalvato.AddKeyBusToFascicolo(ref sError);
+                    return BusSalvato.AddKeyBusToFascicolo(out sError);
                 }
             }
             catch (Exception Ex)
@@ -472,7 +472,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
 
                     DB_InfoBus BusSalvato = MergeGestoreToDB(this);
                     BusSalvato.CodFascicolo = codiceFascicolo;
-                    return BusSalvato.SalvaFascicolo(bDelete, ref sError);
+                    return BusSalvato.SalvaFascicolo(bDelete, out sError);
                 }
             }
             catch (Exception Ex)

@@ -557,7 +557,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     // If no flag is set, sErrore keeps whatever AggiornaDaGestionale wrote into it
                     // by reference.
                     if (!tabella.AggiornaDaGestionale(codAzienda, ClsFramework.CodiceDitta, ValoreFiltroChiave, lstFiltro, bTestEsistenza,
-                        ref sErrore, ref IsFileLetto, ref IsArrivoFileVuoto, ref IsTabellaApi, ref IsTabellaOperCrono, ref IsTabellaLegCfgImpCampi, ref sDettaglioErrore1, ref sDettaglioErrore2))
+                        out sErrore, out IsFileLetto, out IsArrivoFileVuoto, out IsTabellaApi, out IsTabellaOperCrono, out IsTabellaLegCfgImpCampi, out sDettaglioErrore1, out sDettaglioErrore2))
                     {
                         // Each flag overwrites sErrore, so when several are set the last one wins.
                         // The order is file read, empty file, API table, progressive table, then
@@ -1152,7 +1152,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 string sErrore = string.Empty;
                 // Error reporting uses the message from the data layer when there is one,
                 // otherwise a generic one.
-                if (!EntityDinamica.CreaNuovaTabellaBase(tabella, lstCampiTabella, lstDirittiGruppi, lstDirittiDitta, ref sErrore))
+                if (!EntityDinamica.CreaNuovaTabellaBase(tabella, lstCampiTabella, lstDirittiGruppi, lstDirittiDitta, out sErrore))
                 {
                     if (!sErrore.Equals(string.Empty))
                     {
@@ -1244,7 +1244,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     string sErrore = string.Empty;
                     // With bForzaEliminazione true, the data layer also removes linked categories
                     // and their index entries.
-                    if (!EntityDinamica.EliminaTabellaBase(bForzaEliminazione, tabella, lstCampiTabella, lstDirittiDitta, lstDirittiGruppi, ref sErrore))
+                    if (!EntityDinamica.EliminaTabellaBase(bForzaEliminazione, tabella, lstCampiTabella, lstDirittiDitta, lstDirittiGruppi, out sErrore))
                     {
                         if (!sErrore.Equals(string.Empty))
                         {
@@ -1283,7 +1283,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             if (ValorizzaDB_ByClsTabellaBase(ClsStrutture.enumOperazione.Modifica, out tabella, out lstCampiTabella, out lstDirittiGruppi, out lstDirittiDitta))
             {
                 string sErrore = string.Empty;
-                if (!EntityDinamica.ModificaTabellaBase(tabella, lstCampiTabella, lstDirittiGruppi, lstDirittiDitta, ref sErrore))
+                if (!EntityDinamica.ModificaTabellaBase(tabella, lstCampiTabella, lstDirittiGruppi, lstDirittiDitta, out sErrore))
                 {
                     if (!sErrore.Equals(string.Empty))
                     {
@@ -1405,7 +1405,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                         parTipoAssociazioneMultipla = true;
                     }
                 }
-                dTable = EntityDinamica.GetTabellaBaseMultifileAssociazione(iTop, Convert.ToInt32(TestataTB.Codice), lstFiltro, strFiltroAndOr, ClsFramework.CodiceDitta, idCategoria, idDocumento, CampoSelectDistinct, KeyDinanamica, statoDocumento, bCount, parTipoAssociazioneMultipla, ref strErrore);
+                dTable = EntityDinamica.GetTabellaBaseMultifileAssociazione(iTop, Convert.ToInt32(TestataTB.Codice), lstFiltro, strFiltroAndOr, ClsFramework.CodiceDitta, idCategoria, idDocumento, CampoSelectDistinct, KeyDinanamica, statoDocumento, bCount, parTipoAssociazioneMultipla, out strErrore);
                 // A non-empty error string from the data layer overrides the returned table, and
                 // null is returned.
                 if (strErrore.Equals(string.Empty))
@@ -1446,11 +1446,11 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 string strErrore = string.Empty;
                 if (itop.HasValue)
                 {
-                    dTable = EntityDinamica.GetTabellaBase(bIsPaginato, Convert.ToInt32(TestataTB.Codice), lstFiltro, strFiltroAndOr, ClsFramework.CodiceDitta, itop.Value, ref strErrore);
+                    dTable = EntityDinamica.GetTabellaBase(bIsPaginato, Convert.ToInt32(TestataTB.Codice), lstFiltro, strFiltroAndOr, ClsFramework.CodiceDitta, itop.Value, out strErrore);
                 }
                 else
                 {
-                    dTable = EntityDinamica.GetTabellaBase(bIsPaginato, Convert.ToInt32(TestataTB.Codice), lstFiltro, strFiltroAndOr, ClsFramework.CodiceDitta, ref strErrore);
+                    dTable = EntityDinamica.GetTabellaBase(bIsPaginato, Convert.ToInt32(TestataTB.Codice), lstFiltro, strFiltroAndOr, ClsFramework.CodiceDitta, out strErrore);
                 }
                 if (strErrore.Equals(string.Empty))
                 {
@@ -1481,7 +1481,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 }
                 DataTable dTable = new DataTable();
                 string strErrore = string.Empty;
-                dTable = EntityDinamica.GetTabellaBase(bIsPaginato, Convert.ToInt32(TestataTB.Codice), lstFiltro, strFiltroAndOr, campiOrdinamento, ref strErrore);
+                dTable = EntityDinamica.GetTabellaBase(bIsPaginato, Convert.ToInt32(TestataTB.Codice), lstFiltro, strFiltroAndOr, campiOrdinamento, out strErrore);
                 if (strErrore.Equals(string.Empty))
                 {
                     return dTable;
@@ -1512,7 +1512,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 DataTable dTable = new DataTable();
                 string strErrore = string.Empty;
                 // This overload always joins filters with AND.
-                dTable = EntityDinamica.GetTabellaBase(bIsPaginato, iTop, Convert.ToInt32(TestataTB.Codice), lstFiltro, " AND ", campiOrdinamento, ref strErrore);
+                dTable = EntityDinamica.GetTabellaBase(bIsPaginato, iTop, Convert.ToInt32(TestataTB.Codice), lstFiltro, " AND ", campiOrdinamento, out strErrore);
                 if (strErrore.Equals(string.Empty))
                 {
                     return dTable;

@@ -239,7 +239,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 // listaGruppi is filled by reference with the groups of the current login. It is
                 // read only when the call returns true. Otherwise the empty collection created
                 // above is kept.
-                if (Gruppi_AssociazioneUtenti.GetGruppiAppartenenzaUtente(ClsFramework.Login, ref listaGruppi))
+                if (Gruppi_AssociazioneUtenti.GetGruppiAppartenenzaUtente(ClsFramework.Login, out listaGruppi))
                 {
                     gruppiTifoDocDB_Collection = TipiFileGestiti.GetByGruppi(listaGruppi);
                 }

@@ -185,7 +185,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                                         lstFiltri.Add(filtro);
 
                                         DataTable dtres = EntityDinamica.GetCategoria(true, item.CodiceCategoria.Value, lstFiltri, string.Empty, string.Empty, " AND ", true,
-                                                            ClsFramework.Login, item.CodiceCategoria.Value, ref error);
+                                                            ClsFramework.Login, item.CodiceCategoria.Value, out error);
                                         // Only the first returned row decides. A null or blank "ID
                                         // oggetto doceasy" means not sent.
                                         if (dtres != null && dtres.Rows.Count > 0 && dtres.Rows[0]["ID oggetto doceasy"] != DBNull.Value && dtres.Rows[0]["ID oggetto doceasy"].ToString().Trim() != "")
@@ -206,7 +206,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                                     lstFiltri.Add(filtro);
 
                                     DataTable dtres =  EntityDinamica.GetCategoria(true, item.CodiceCategoria.Value, lstFiltri, string.Empty, string.Empty, " AND ", true,
-                                                        ClsFramework.Login, item.CodiceCategoria.Value, ref error);
+                                                        ClsFramework.Login, item.CodiceCategoria.Value, out error);
 
                                     if (dtres != null && dtres.Rows.Count > 0)
                                     {

@@ -247,7 +247,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
 			}
 		}
 
-		public TestaCategoria(object sender)
+		public TestaCategoria(object sender = null)
 			: base(sender)
 		{
 			// Defaults: code 0, current folder 1, file progressive 0. The static senderStatico is

@@ -206,7 +206,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                         {
 
                             bool _AccessoCambioPassword = false;
-                            if (!ClsSecurity.ValidaLoginBusinessFile("admin", "", oLotto.CodiceDitta, ref _AccessoCambioPassword, false, false, false, provenienza, ref RichiediCambioPassword))
+                            if (!ClsSecurity.ValidaLoginBusinessFile("admin", "", oLotto.CodiceDitta, out _AccessoCambioPassword, false, false, false, provenienza, ref RichiediCambioPassword))
                             {
                                 Errore = clsErrori.GetErrorDescription(enumErrore.LoginBusErrsuAzienda, new string[] { oLotto.CodiceDitta });
                                 return false;

@@ -1366,7 +1366,7 @@ namespace Lanveren.BusinessObject.GestoreFiles
         /// Scrive il messaggio passato nel file di log
         /// </summary>
         /// <returns></returns>
-        public static bool CustomLog(string Msg, bool bReset)
+        public static bool CustomLog(string Msg, bool bReset = false)
         {
             string strLogFilePath2 = string.Empty;
 
@@ -1596,7 +1596,7 @@ namespace Lanveren.BusinessObject.GestoreFiles
             }
         }
 
-        public static void FileWriteAllText(string path, string contents, bool bImpersonator)
+        public static void FileWriteAllText(string path, string contents, bool bImpersonator = false)
         {
             if (!bImpersonator || !ClsFramework.SicurezzaAbilitata)
             {
@@ -1761,7 +1761,7 @@ namespace Lanveren.BusinessObject.GestoreFiles
             return attributes & ~attributesToRemove;
         }
 
-        public static void SetAttributesNormal(string pathFile, bool bImpersonator)
+        public static void SetAttributesNormal(string pathFile, bool bImpersonator = false)
         {
             try
             {
@@ -1839,7 +1839,7 @@ namespace Lanveren.BusinessObject.GestoreFiles
                         bRadiocheckVisibili = false;
                     }
 
-                    DataTable dtDocs = Model.DB.EntityDinamica.GetCategoria(true, codCategoria, lFiltriGen, string.Empty, string.Empty, " AND ", bRadiocheckVisibili, ClsFramework.Login, codCategoria, ref errore);
+                    DataTable dtDocs = Model.DB.EntityDinamica.GetCategoria(true, codCategoria, lFiltriGen, string.Empty, string.Empty, " AND ", bRadiocheckVisibili, ClsFramework.Login, codCategoria, out errore);
 
                     if (!errore.Equals(string.Empty))
                     {
@@ -1870,7 +1870,7 @@ namespace Lanveren.BusinessObject.GestoreFiles
         /// base is configured. Example: "D:\Arch\" + "Cartella Indicizzati\x.pdf" gives
         /// "D:\Arch\Cartella Indicizzati\x.pdf".
         /// </summary>
-        public static string GetPathAssoluto(string pathrelativo, bool bFirmato)
+        public static string GetPathAssoluto(string pathrelativo, bool bFirmato = false)
         {
             try
             {
@@ -2030,7 +2030,7 @@ namespace Lanveren.BusinessObject.GestoreFiles
         /// <param name="path"></param>
         /// <param name="bImpersonator"></param>
         /// <returns>True/False</returns>
-        public static bool EsistenzaFile(string path, bool bImpersonator)
+        public static bool EsistenzaFile(string path, bool bImpersonator = false)
         {
             bool bEsiste;
             try
@@ -2390,7 +2390,7 @@ namespace Lanveren.BusinessObject.GestoreFiles
         /// <param name="file"></param>
         /// <param name="bImpersonator"></param> :true in caso di impersonificazione (utilizzato con le chiavi GestDoc) solo per la lettura del file
         /// <returns></returns>
-        public static bool CancellaFile(string file, bool bImpersonator)
+        public static bool CancellaFile(string file, bool bImpersonator = false)
         {
             try
             {
@@ -2558,7 +2558,7 @@ namespace Lanveren.BusinessObject.GestoreFiles
         /// <param name="codCategoria"></param>
         /// <param name="pathUtenteScollegati"></param>
         /// <returns></returns>
-        public static string GetPathFileScollegati(int codCategoria, string pathUtenteScollegati, string PathFileOriginale, bool bImpersonete)
+        public static string GetPathFileScollegati(int codCategoria, string pathUtenteScollegati, string PathFileOriginale, bool bImpersonete = false)
         {
             
 
@@ -2581,7 +2581,7 @@ namespace Lanveren.BusinessObject.GestoreFiles
             return pathfilescollegati;
         }
 
-        public static string GetPathFromFile(string PathFile, bool bImpersonator)
+        public static string GetPathFromFile(string PathFile, bool bImpersonator = false)
         {
             string PathFolder = "";
 
@@ -2977,7 +2977,7 @@ namespace Lanveren.BusinessObject.GestoreFiles
             return iNumeroFile;
         }
 
-        public static string GetNomeDirectory(string path, bool bImpersonator)
+        public static string GetNomeDirectory(string path, bool bImpersonator = false)
         {
             string NomeDirectory = "";
             if (!bImpersonator || !ClsFramework.SicurezzaAbilitata)
@@ -3196,7 +3196,7 @@ namespace Lanveren.BusinessObject.GestoreFiles
             return false;
         }
 
-        public static bool EsistenzaCartella(string path, bool bImpersonator)
+        public static bool EsistenzaCartella(string path, bool bImpersonator = false)
         {
             bool bOK = false;
             try
@@ -3272,7 +3272,7 @@ namespace Lanveren.BusinessObject.GestoreFiles
         /// <summary>
         /// Crea la cartella indicata nel percorso base se non esiste.
         /// </summary>
-        public static bool CreaCartellaSeInesistente(string percorsoBase, string cartellaDaCreare, bool bImpersonator)
+        public static bool CreaCartellaSeInesistente(string percorsoBase, string cartellaDaCreare, bool bImpersonator = false)
         {
             try
             {
@@ -3473,7 +3473,7 @@ namespace Lanveren.BusinessObject.GestoreFiles
 
                 // A true result from GetCartellaScollegatiByUtenteCorrente is treated as an error
                 // and err is logged; the folder is taken only when it returns false.
-                if (Model.DB.EntityDinamica.GetCartellaScollegatiByUtenteCorrente(ClsFramework.Login, ref cartella, ref err))
+                if (Model.DB.EntityDinamica.GetCartellaScollegatiByUtenteCorrente(ClsFramework.Login, out cartella, out err))
                 {
                     Utility.ClsException.GestException(err, Utility.enumErrorType.ERRORE, "TrovaCartellaFileDeassociati");
                 }
@@ -3905,7 +3905,7 @@ namespace Lanveren.BusinessObject.GestoreFiles
             return result;
         }
 
-        public static string[] GetFilesDirectories(string path, bool bImpersonator)
+        public static string[] GetFilesDirectories(string path, bool bImpersonator = false)
         {
             string[] result = null;
             try
@@ -3977,7 +3977,7 @@ namespace Lanveren.BusinessObject.GestoreFiles
             return result;
         }
 
-        public static string[] GetSubDirectories(string path, bool bImpersonator)
+        public static string[] GetSubDirectories(string path, bool bImpersonator = false)
         {
             string[] result = null;
             try
@@ -4123,7 +4123,7 @@ namespace Lanveren.BusinessObject.GestoreFiles
         /// <param name="file"></param>
         /// <param name="bImpersonator"></param> :true in caso di impersonificazione (utilizzato con le chiavi GestDoc) solo per la lettura del file
         /// <returns></returns>
-        public static bool DeleteFile(string file, bool bImpersonator)
+        public static bool DeleteFile(string file, bool bImpersonator = false)
         {
             try
             {
@@ -4373,12 +4373,12 @@ namespace Lanveren.BusinessObject.GestoreFiles
             return bReturn;
         }
 
-        public byte[] LoadStreamFromfile(string pathFile, bool bImpersonator)
+        public byte[] LoadStreamFromfile(string pathFile, bool bImpersonator = false)
         {
             return LoadStreamFromfile(pathFile, bImpersonator, 0);
         }
 
-        public static bool CopiaFileDeleteDest(string fileDaCopiare, string pathFileDestinazione, TipoImpersonator _tipoImpersonator)
+        public static bool CopiaFileDeleteDest(string fileDaCopiare, string pathFileDestinazione, TipoImpersonator _tipoImpersonator = TipoImpersonator.Nessuno)
         {
 
             try
@@ -4710,7 +4710,7 @@ namespace Lanveren.BusinessObject.GestoreFiles
         /// <param name="fileDaCopiare"></param>
         /// <param name="pathFileDestinazione"></param>
         /// <returns></returns>
-        public static bool CopiaFile(string fileDaCopiare, string pathFileDestinazione, TipoImpersonator _tipoImpersonator)
+        public static bool CopiaFile(string fileDaCopiare, string pathFileDestinazione, TipoImpersonator _tipoImpersonator = TipoImpersonator.Nessuno)
         {
             return CopiaFile(fileDaCopiare, pathFileDestinazione, _tipoImpersonator, true);
         }
@@ -4925,7 +4925,7 @@ namespace Lanveren.BusinessObject.GestoreFiles
         /// <param name="stream"></param>
         /// <param name="pathassoluto"></param>
         /// <returns></returns>
-        public static bool SalvaFileByPathAssoluto(Stream stream, string pathassoluto, bool bImpersonator, bool bCripta)
+        public static bool SalvaFileByPathAssoluto(Stream stream, string pathassoluto, bool bImpersonator, bool bCripta = false)
         {
             try
             {

@@ -69,7 +69,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
 
         public static bool AttivaNotificaEmailLogin { get; set; } = true;
 
-        public ClsSecurity(object senderPerGestore) : base(senderPerGestore)
+        public ClsSecurity(object senderPerGestore = null) : base(senderPerGestore)
         {
             CC_Failed = false;
         }
@@ -2309,7 +2309,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             {
                 using (ClsUtility utility = new ClsUtility())
                 {
-                    if (!utility.EseguiScriptSQL(ref err))
+                    if (!utility.EseguiScriptSQL(out err))
                     {
                         return false;
                     }
@@ -2330,7 +2330,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             {
                 using (ClsUtility utility = new ClsUtility())
                 {
-                    if (utility.VerificaDtUltimoPostInfo(ref err))
+                    if (utility.VerificaDtUltimoPostInfo(out err))
                     {
                         string licenza, vBfMaster, vBfReale;
                         if (!LeggiParametriBuildLicenza(out licenza, out vBfMaster, out vBfReale, out err))
@@ -2356,7 +2356,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                         }
                         finally
                         {
-                            utility.AggiornaDtUltimoPostInfo(ref err);
+                            utility.AggiornaDtUltimoPostInfo(out err);
                         }
                     }
                     if (err?.Length > 0)
@@ -2426,7 +2426,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             return false;
         }
 
-        public bool IsUtenteAbilitatoModulo(ClsStrutture.enumModuli idModulo, bool bImpegnaModuli)
+        public bool IsUtenteAbilitatoModulo(ClsStrutture.enumModuli idModulo, bool bImpegnaModuli = false)
         {
             string utenteBusiness = null;
             return IsUtenteAbilitatoModulo(idModulo, utenteBusiness, bImpegnaModuli);
@@ -2900,7 +2900,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             strErrMsg = "";
             try
             {
-                TnetSql.CKIN_GetDbBfInfo(ref SqlIstanceName, ref SqlDbName);
+                TnetSql.CKIN_GetDbBfInfo(out SqlIstanceName, out SqlDbName);
                 return true;
             }
             catch (Exception ex)

@@ -61,13 +61,13 @@ namespace Lanveren.BusinessObject.GestoreFramework
             {
                 int codLotto = 0;
                 string msg = string.Empty;
-                if (Lanveren.Model.DB.QueryCustom.IsRecordAssociatoALotto(idCategoria, idDocumento, ref codLotto, ref msg))
+                if (Lanveren.Model.DB.QueryCustom.IsRecordAssociatoALotto(idCategoria, idDocumento, out codLotto, out msg))
                 {
                     //se l'ho trovato faccio la verifica 
                     string stato = string.Empty;
                     // Any state other than APERTO blocks editing, including NR, so an unrecognised
                     // state is treated as closed.
-                    if (Lanveren.Model.DB.QueryCustom.GetStatoLotto(codLotto, ref stato) != ClsStrutture.enumStatoLotto.Aperto)
+                    if (Lanveren.Model.DB.QueryCustom.GetStatoLotto(codLotto, out stato) != ClsStrutture.enumStatoLotto.Aperto)
                     {
                         ClsException.GestException("Il file appartiene a un lotto chiuso o firmato; pertanto il record non può essere modificato", enumErrorType.ERRORE, "IsFileCollegatoALottiNonAperti");
                         return true;
@@ -126,7 +126,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             string msg=string.Empty;
             try
             {
-                return Lanveren.Model.DB.QueryCustom.IsRecordAssociatoALotto(codCategoria, codRecord, ref codLotto, ref msg);
+                return Lanveren.Model.DB.QueryCustom.IsRecordAssociatoALotto(codCategoria, codRecord, out codLotto, out msg);
                 
             }
             catch (Exception ex)
@@ -144,7 +144,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             string strMsg=string.Empty;
             try
             {
-                return Lanveren.Model.DB.QueryCustom.IsRecordAssociatoALotto(CodDitta, codCategoria, codRecord, ref codLotto );
+                return Lanveren.Model.DB.QueryCustom.IsRecordAssociatoALotto(CodDitta, codCategoria, out codRecord, out codLotto );
 
             }
             catch (Exception ex)
@@ -200,7 +200,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             string msg=string.Empty;
             try
             {
-                ClsStrutture.enumStatoLotto _enumStatoLotto = Lanveren.Model.DB.QueryCustom.GetStatoLotto(CodLotto, ref stato );
+                ClsStrutture.enumStatoLotto _enumStatoLotto = Lanveren.Model.DB.QueryCustom.GetStatoLotto(CodLotto, out stato );
                 if (_enumStatoLotto == ClsStrutture.enumStatoLotto.NR)
                 {
                     // The stato text from the query is appended to the error message.

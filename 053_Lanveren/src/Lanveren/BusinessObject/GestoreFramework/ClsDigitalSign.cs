@@ -102,7 +102,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     ClsException.GestException("Il file da archiviare non è più presente! Fare il refresh della cartella d'origine", enumErrorType.ERRORE, "EstraiFileOriginarioDaFileFirmato_old");
                     return false;
                 }
-                if (ClsGestoreFiles.TrovaEstensione(pathFileFirmato_Assoluto, ref estensione) == false)
+                if (ClsGestoreFiles.TrovaEstensione(pathFileFirmato_Assoluto, out estensione) == false)
                     return false;
                 if (estensione.Equals(".tsd") == true)
                 {
@@ -135,7 +135,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                         if (VerificaPresenzaErroriDigitalSign(true, operazione, false, 0L) == true)
                             return false;
                     }
-                    if (ClsGestoreFiles.TrovaEstensione(pathtemp, ref estensioneFileOriginario) == false)
+                    if (ClsGestoreFiles.TrovaEstensione(pathtemp, out estensioneFileOriginario) == false)
                         return false;
                     pathFileDaArchiviare_Assoluto = ClsGestoreFiles.QualifyPath(ClsFramework.PathApplicazione)
                         + ClsGestoreFiles.QualifyPath("App")
@@ -204,7 +204,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 if (VerificaPresenzaErroriDigitalSign(true, msgErroreDellaFunzione, false, 0L) == true) return false;
             }
             string estensioneFileOriginario = "";
-            if (ClsGestoreFiles.TrovaEstensione(pathFileDaArchiviare_Assoluto_Temp, ref estensioneFileOriginario) == false)
+            if (ClsGestoreFiles.TrovaEstensione(pathFileDaArchiviare_Assoluto_Temp, out estensioneFileOriginario) == false)
                 return false;
             pathFileDaArchiviare_Assoluto_Temp = ClsGestoreFiles.QualifyPath(ClsFramework.PathApplicazione)
                 + ClsGestoreFiles.QualifyPath("App")
@@ -1234,7 +1234,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     if (ApplicaMarcaTemporaleDaBuffer(pathFileDaFirmare_Assoluto, _p7kBufSigned) == false)
                         return false;
                     string DirFileDeassociati = "";
-                    if (ClsGestoreFiles.TrovaCartellaFileDeassociati(ref DirFileDeassociati, ClsStrutture.enumTipoScollegamento.svuotaCartellaScollegamentoPrimaScollegamento) == true)
+                    if (ClsGestoreFiles.TrovaCartellaFileDeassociati(out DirFileDeassociati, ClsStrutture.enumTipoScollegamento.svuotaCartellaScollegamentoPrimaScollegamento) == true)
                         ClsGestoreFiles.ScollegaFile(pathFileFirmato_Assoluto, DirFileDeassociati, true, false);
                 }
                 else
