@@ -743,7 +743,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                         // The existing signed folder is renamed to BACK_<name> rather than
                         // deleted. It is removed only after the new signature succeeds. On any
                         // later failure it stays in place.
-                        ClsGestoreFiles.MoveFile(destPathDataLotto, destPathDataLottoBackUp, TipoImpersonator.ImpersonateAdmin);
+                        ClsGestoreFiles.MoveFile(destPathDataLotto, destPathDataLottoBackUp, TipoImpersonator.Tutto);
                     }
                     catch (Exception ex)
                     {
@@ -1027,7 +1027,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 }
                 // The stylesheet is copied from the application's XML folder next to the index so
                 // the index can be viewed in a browser. A failed copy does not fail the method.
-                GestoreFiles.ClsGestoreFiles.CopiaFile(ClsFramework.PATH_APPLICAZIONE + @"XML\" + "FileIndice2.xslt", pathLottoFirmato + @"\" + "FileIndice2.xslt", TipoImpersonator.ImpersonateUser);
+                GestoreFiles.ClsGestoreFiles.CopiaFile(ClsFramework.PATH_APPLICAZIONE + @"XML\" + "FileIndice2.xslt", pathLottoFirmato + @"\" + "FileIndice2.xslt", TipoImpersonator.Tutto);
                 
 
 

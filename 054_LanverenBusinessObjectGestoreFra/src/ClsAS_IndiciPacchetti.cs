@@ -427,7 +427,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 if (path != "")
                 {
                     //copio il file nel path temporaneo
-                    ClsGestoreFiles.CopiaFile(pathFile, path, TipoImpersonator.Main);
+                    ClsGestoreFiles.CopiaFile(pathFile, path, TipoImpersonator.Nessuno);
                 }
                 else
                 {

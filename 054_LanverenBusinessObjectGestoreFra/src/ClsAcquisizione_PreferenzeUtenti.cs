@@ -5,7 +5,6 @@ using Lanveren.BusinessObject.Utilities;
 using Lanveren.Model.DB;
 using static Lanveren.BusinessObject.Utilities.Utility.ClsStrutture;
 using Lanveren.BusinessObject.Utilities.Utility;
-using static Lanveren.BusinessObject.Utilities.Utility.DataBaseDBType.DataBaseDBtype;
 
 namespace Lanveren.BusinessObject.GestoreFramework
 {

@@ -168,7 +168,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     return false;
                 }
                 //copia il file in una locazione dove riuscire a decriparlo
-                if (!ClsGestoreFiles.CopiaFileNoDecript(pathOriginale, pathindicizzato, TipoImpersonator.APPFOLDER))
+                if (!ClsGestoreFiles.CopiaFileNoDecript(pathOriginale, pathindicizzato, TipoImpersonator.Tutto))
                 {
                     errore = errore + Lanveren.BusinessObject.Utilities.Utility.clsErrori.GetErrorDescription(enumErrore.ERR_COPY_FILE, new string[2] { pathOriginale, pathindicizzato }) + Environment.NewLine;
                     return false;
@@ -186,7 +186,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                         return false;
                     }
 
-                    if (!ClsGestoreFiles.CopiaFileNoDecript(patholdFirmato, patholdFirmatocopia, TipoImpersonator.APPFOLDER))
+                    if (!ClsGestoreFiles.CopiaFileNoDecript(patholdFirmato, patholdFirmatocopia, TipoImpersonator.Tutto))
                     {
                         ClsGestoreFiles.DeleteDirectory(patchindicizzati);
                         ClsGestoreFiles.DeleteDirectory(patFirma);
@@ -278,7 +278,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                         // The new file is written into the original's folder under its new name,
                         // so for a moment both the old file and the new one exist there.
                         string pathdadel = Path.Combine(Path.GetDirectoryName(pathOriginale), Path.GetFileName(patcryptodel));
-                    if (!ClsGestoreFiles.CopiaFileNoDecript(patcryptodel, pathdadel,  TipoImpersonator.NETWORK1))
+                    if (!ClsGestoreFiles.CopiaFileNoDecript(patcryptodel, pathdadel,  TipoImpersonator.Tutto1))
                     {
                         ClsGestoreFiles.DeleteDirectory(patchindicizzati);
                         ClsGestoreFiles.DeleteDirectory(patFirma);
@@ -291,7 +291,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 {
                     patfirmadel = Path.Combine(Path.GetDirectoryName(patholdFirmato), Path.GetFileName(patrFirmCrypt));
 
-                    if (!ClsGestoreFiles.CopiaFileNoDecript(patrFirmCrypt, patfirmadel, TipoImpersonator.NETWORK1))
+                    if (!ClsGestoreFiles.CopiaFileNoDecript(patrFirmCrypt, patfirmadel, TipoImpersonator.Tutto1))
                     {
                         ClsGestoreFiles.DeleteDirectory(patchindicizzati);
                         ClsGestoreFiles.DeleteDirectory(patFirma);

@@ -56,7 +56,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                         return false;
                     }
                     pathFileScollegato = ClsGestoreFiles.GetPathFileScollegati(idcat, objUtenteCorrente.CartellaScollegati, @pathFileCollegato);
-                    ClsGestoreFiles.DeleteCopiaFileNochekCripato(pathFileCollegato, pathFileScollegato, TipoImpersonator.NS_Impersonator);
+                    ClsGestoreFiles.DeleteCopiaFileNochekCripato(pathFileCollegato, pathFileScollegato, TipoImpersonator.Tutto);
                 }
                 //cancello eventuali firme del documento
                 if (this.IsFirmato && ClsGestoreFiles.TrovaCartellaBaseFileIndicizzati(out pathFileCollegato))
@@ -67,19 +67,19 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     {
                         String pathFirmati = pathFileCollegato + ".p7m";
                         string pathFileScollegatoTSD = ClsGestoreFiles.GetPathFileScollegati(idcat, objUtenteCorrente.CartellaScollegati, pathFileCollegato + ".p7m");
-                        ClsGestoreFiles.DeleteCopiaFileNochekCripato(pathFirmati, pathFileScollegatoTSD, TipoImpersonator.NS_Impersonator);
+                        ClsGestoreFiles.DeleteCopiaFileNochekCripato(pathFirmati, pathFileScollegatoTSD, TipoImpersonator.Tutto);
                     }
                     if (ClsGestoreFiles.EsistenzaFile(pathFileCollegato + ".tsd", true))
                     {
                         String pathFirmatiTSD = pathFileCollegato + ".tsd";
                         string pathFileScollegatoP7M = ClsGestoreFiles.GetPathFileScollegati(idcat, objUtenteCorrente.CartellaScollegati, pathFileCollegato + ".tsd");
-                        ClsGestoreFiles.DeleteCopiaFileNochekCripato(pathFirmatiTSD, pathFileScollegatoP7M, TipoImpersonator.NS_Impersonator);
+                        ClsGestoreFiles.DeleteCopiaFileNochekCripato(pathFirmatiTSD, pathFileScollegatoP7M, TipoImpersonator.Tutto);
                     }
                     // The unsigned file in the signed folder is moved to pathFileScollegato, the
                     // same destination as the indexed file above.
                     if (ClsGestoreFiles.EsistenzaFile(pathFileCollegato, true))
                     {
-                        ClsGestoreFiles.DeleteCopiaFile(pathFileCollegato, pathFileScollegato, TipoImpersonator.NS_Impersonator);
+                        ClsGestoreFiles.DeleteCopiaFile(pathFileCollegato, pathFileScollegato, TipoImpersonator.Tutto);
                     }
                 }
 
@@ -680,7 +680,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 }
 
                 if (bCopiaFile)
-                    bRet = ClsGestoreFiles.CopiaFile(pathFile, pathNewFile, TipoImpersonator.NS_Impersonator);
+                    bRet = ClsGestoreFiles.CopiaFile(pathFile, pathNewFile, TipoImpersonator.Tutto);
                 else
                 {
                     bRet = true;
@@ -721,7 +721,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                             nomeFileFirmato = NomeF;
                         }
                         nomeFile = NomeF;
-                        bRet = ClsGestoreFiles.CopiaFile(pathfileTRUACONOR, pathLottoFirmato + "\\VersFirmataFiles\\" + nomeFileFirmato, TipoImpersonator.NS_Impersonator);
+                        bRet = ClsGestoreFiles.CopiaFile(pathfileTRUACONOR, pathLottoFirmato + "\\VersFirmataFiles\\" + nomeFileFirmato, TipoImpersonator.Tutto);
                         if (!bCopiaFile)
                             nomeFile = "";
                     }

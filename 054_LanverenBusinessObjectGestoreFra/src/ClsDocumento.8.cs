@@ -61,15 +61,15 @@ namespace Lanveren.BusinessObject.GestoreFramework
             //io copia il file dall'area di conservazione a quella di servizio
             //se il documento proviene dalla conservazione (area dei documenti aggiuntivi) faccio l'impersonate dell'utente Conservatore sul percorso di provenienza
 
-            TipoImpersonator tProvenienza = TipoImpersonator.UtenteApplicativo;
+            TipoImpersonator tProvenienza = TipoImpersonator.Tutto;
             // The source access identity is the authenticated user when impersonating, the current
             // environment for a document with IdDocumento 0, and the application user otherwise.
             if (bImpersonator)
-                tProvenienza = TipoImpersonator.UtenteAutenticato;
+                tProvenienza = TipoImpersonator.Tutto;
 
             if (!bImpersonator)
                 if (IdDocumento == 0)
-                    tProvenienza = TipoImpersonator.AmbienteCorrente;
+                    tProvenienza = TipoImpersonator.Nessuno;
 
             if (ClsGestoreFiles.CopiaFile(PathCompletoFile, PathDestinazione, tProvenienza))
             {
@@ -138,9 +138,9 @@ namespace Lanveren.BusinessObject.GestoreFramework
             if (ClsGestoreFiles.EsistenzaFile(PathDestinazione, bImpersonatorDestinazione))
                 ClsGestoreFiles.DeleteFile(PathDestinazione, bImpersonatorDestinazione);
 
-            TipoImpersonator tProvenienza = TipoImpersonator.UtenteApplicativo;
+            TipoImpersonator tProvenienza = TipoImpersonator.Tutto;
             if (bImpersonatorDestinazione)
-                tProvenienza = TipoImpersonator.UtenteAutenticato;
+                tProvenienza = TipoImpersonator.Tutto;
 
             if (ClsGestoreFiles.CopiaFile(pathCompletoFileFirmato, PathDestinazione, tProvenienza))
             {

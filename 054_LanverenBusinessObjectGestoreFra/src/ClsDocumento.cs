@@ -768,7 +768,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     {
                         ClsGestoreFiles.DeleteFile(fileEsteso, false);
                     }
-                    ClsGestoreFiles.CopiaFile(pathFileDaFirmare, fileEsteso, TipoImpersonator.Sorgente);
+                    ClsGestoreFiles.CopiaFile(pathFileDaFirmare, fileEsteso, TipoImpersonator.Origine);
 
                     if (ClsGestoreFiles.EsistenzaFile(pathFileDaFirmare, true))
                     {

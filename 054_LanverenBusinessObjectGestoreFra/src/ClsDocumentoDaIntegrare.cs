@@ -3,13 +3,10 @@ using System.Data.SqlClient;
 using System.IO;
 using System.Linq.Expressions;
 using Lanveren.BusinessObject.Utilities.Utility;
-using static Lanveren.BusinessObject.Utilities.Utility.DataBaseDBType.DataBaseDBtype;
 using Lanveren.Model.DB;
 using Newtonsoft.Json;
 using static Lanveren.BusinessObject.Utilities.Utility.ClsStrutture;
 using System.Collections.Generic;
-using static Lanveren.BusinessFile.GestoriFileGenerici.ClsCaricaLibrerie;
-using static Lanveren.BusinessFile.GestoreST.ClsRPN;
 using Lanveren.BusinessObject.Utilities;
 
 namespace Lanveren.BusinessObject.GestoreFramework
@@ -489,7 +486,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 }
                 if (!bPrincipale)
                 {
-                    ClsException.GestException("Non è stato specificato un elemento pricipale nell'array dei campi gestionale di relazione con " + Lanveren.BusinessObject.ClsFramework.TitoloProgramma, enumErrorType.ATTENZIONE, "TrovaElementoPrincipale");
+                    ClsException.GestException("Non è stato specificato un elemento pricipale nell'array dei campi gestionale di relazione con " + ClsFramework.TitoloProgramma, enumErrorType.ATTENZIONE, "TrovaElementoPrincipale");
                     elementoPrincipale = null;
                     return false;
                 }

@@ -530,7 +530,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                                         List<string> oggetti = new List<string>();
                                         if (!string.IsNullOrEmpty(dittabus.AziendaBusiness))
                                         {
-                                            oggetti = GestoreArchiviazione.ClsTestaAssociazioneCategoriaGestionale.GetOggettiByCodCategoria(docDest.IdCategoria.Value, dittabus.AziendaBusiness);
+                                            oggetti = ClsTestaAssociazioneCategoriaGestionale.GetOggettiByCodCategoria(docDest.IdCategoria.Value, dittabus.AziendaBusiness);
                                             // Mapping is applied only when the category is tied to
                                             // exactly one business object for this company. Zero
                                             // or several objects leave the business data as it was
@@ -541,7 +541,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                                                 docDest.BusSalvataggio.DittaBUS = dittabus.DittaBusiness;
                                                 docDest.BusSalvataggio.CodiceOggetto = oggetti[0];
 
-                                                GestoreArchiviazione.ClsTestaAssociazioneCategoriaGestionale risultato = GestoreArchiviazione.ClsTestaAssociazioneCategoriaGestionale.GetTipoOggetto(docDest.BusSalvataggio.AziendaBus, docDest.BusSalvataggio.CodiceOggetto, docDest.IdCategoria.Value);
+                                                ClsTestaAssociazioneCategoriaGestionale risultato = ClsTestaAssociazioneCategoriaGestionale.GetTipoOggetto(docDest.BusSalvataggio.AziendaBus, docDest.BusSalvataggio.CodiceOggetto, docDest.IdCategoria.Value);
                                                 if (risultato != null)
                                                 {
                                                     docDest.BusSalvataggio.TipoOggetto = risultato.TipologiaOggetto;

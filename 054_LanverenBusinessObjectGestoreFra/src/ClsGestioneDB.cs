@@ -43,25 +43,25 @@ namespace Lanveren.BusinessObject.GestoreFramework
                         if (!ClsGestoreFiles.EsistenzaCartella(cartellaRoot + "\\" + CARTELLA_SORGENTI))
                         {
                             bool res = false;
-                            ClsGestoreFiles.CreaCartellaSeInesistente(cartellaRoot, CARTELLA_SORGENTI, ref res);                            
+                            ClsGestoreFiles.CreaCartellaSeInesistente(cartellaRoot, CARTELLA_SORGENTI, res);                            
                         }
 
                         if (!ClsGestoreFiles.EsistenzaCartella(cartellaRoot + "\\" + CARTELLA_SCOLLEGATI))
                         {
                             bool res = false;
-                            ClsGestoreFiles.CreaCartellaSeInesistente(cartellaRoot, CARTELLA_SCOLLEGATI, ref res);
+                            ClsGestoreFiles.CreaCartellaSeInesistente(cartellaRoot, CARTELLA_SCOLLEGATI, res);
                         }
 
                         if (!ClsGestoreFiles.EsistenzaCartella(cartellaRoot + "\\" + CARTELLA_REINDICIZZATI))
                         {
                             bool res = false;
-                            ClsGestoreFiles.CreaCartellaSeInesistente(cartellaRoot, CARTELLA_REINDICIZZATI, ref res);
+                            ClsGestoreFiles.CreaCartellaSeInesistente(cartellaRoot, CARTELLA_REINDICIZZATI, res);
                         }
 
                         if (!ClsGestoreFiles.EsistenzaCartella(cartellaRoot + "\\" + CARTELLA_MODIFICATI))
                         {
                             bool res = false;
-                            ClsGestoreFiles.CreaCartellaSeInesistente(cartellaRoot, CARTELLA_MODIFICATI, ref res);
+                            ClsGestoreFiles.CreaCartellaSeInesistente(cartellaRoot, CARTELLA_MODIFICATI, res);
                         }                        
                     }
                     else

@@ -1,7 +1,6 @@
 using System;
 using System.Collections.Generic;
 using Lanveren.BusinessObject.Utilities.Utility;
-using TnetConvert = global::TnetConvert;
 
 namespace Lanveren.BusinessObject.GestoreFramework
 {

@@ -1246,7 +1246,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
         /// "PINDEX01234567890_42_L1_2023.XML", with ".P7M" added when signed. The whole name is
         /// upper-cased.
         /// </summary>
-        protected static string GetNomefilePIndex(ClsASZalveNixAnagrafiDitte objDittaImpInf, ClsASLottiTestata objLotto, bool bFirmato)
+        protected static string GetNomefilePIndex(ClsASZalveNixAnagrafiDitte objDittaImpInf, ClsASLottiTestata objLotto, bool bFirmato = false)
         {
             string ret = "";
             ret = "PIndex";

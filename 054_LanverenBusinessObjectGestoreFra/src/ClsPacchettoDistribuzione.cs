@@ -300,7 +300,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                         DestFilePath = Path.Combine(PathLocalImprontaFiglio, string.Format("{0:000000000}", objLotto.Codice) + "_" + OPdDPdA.FileIPdA.PathFile);
                         OPdDPdA.FileIPdA.PathFile = string.Format("{0:000000000}", objLotto.Codice) + "_" + OPdDPdA.FileIPdA.PathFile;
                     }
-                    ClsGestoreFiles.CopiaFile(SourceIpdaPath, DestFilePath, TipoImpersonator.UtenteServizio);
+                    ClsGestoreFiles.CopiaFile(SourceIpdaPath, DestFilePath, TipoImpersonator.Tutto);
                     OPdDPdA.FileIPdA.PathFile = Path.Combine(PathLocalImpronte, Path.GetFileName(OPdDPdA.FileIPdA.PathFile));
                     OPdDPdA.FileIPdA.PathFile = "file://" + NormalizePath(OPdDPdA.FileIPdA.PathFile);
                     string hashIPdA = "";
@@ -353,7 +353,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
 
 
                             string DestFilePathIndOriginale = Path.Combine(PathLocalImprontaFiglio, sNomeFileIndiceFirmatoOriginale);
-                            ClsGestoreFiles.CopiaFile(FileIndiceFirmatoPath, DestFilePathIndOriginale,TipoImpersonator.UtenteServizio);
+                            ClsGestoreFiles.CopiaFile(FileIndiceFirmatoPath, DestFilePathIndOriginale,TipoImpersonator.Tutto);
 
 
                             if (Errore != string.Empty)
@@ -401,7 +401,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                             // An XSD already present in the target folder is not copied again.
                             if (!ClsGestoreFiles.EsistenzaFile(PathXsdFatturaPA, false))
                             {
-                                ClsGestoreFiles.CopiaFile(FileNameXsd, PathXsdFatturaPA, TipoImpersonator.UtenteServizio);
+                                ClsGestoreFiles.CopiaFile(FileNameXsd, PathXsdFatturaPA, TipoImpersonator.Tutto);
                             }
 
                             PdDPdAXsdFiles objPdDPdAXsdFiles = new PdDPdAXsdFiles();
@@ -459,7 +459,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                         {
                             filePathsource = Path.Combine(Path.Combine(PathLottoFiglio, "VersFirmataFiles"),docConservaz.nomeFile);
                         }
-                        ClsGestoreFiles.CopiaFile(filePathsource, Path.GetFullPath(DestFileDocPath), TipoImpersonator.UtenteServizio);
+                        ClsGestoreFiles.CopiaFile(filePathsource, Path.GetFullPath(DestFileDocPath), TipoImpersonator.Tutto);
 
                         // The hash is taken from the copy in the temporary folder. For
                         // pre-conservation batches a failure here does not stop the package.

@@ -10,6 +10,7 @@ using System.Linq;
 using System.Security.Cryptography;
 using System.Xml;
 using System.Xml.Schema;
+using Utility = Lanveren.BusinessObject.Utilities.Utility;
 
 namespace Lanveren.BusinessObject.GestoreFramework
 {
@@ -1090,13 +1091,13 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 Errore = Errore + errorInterno + Environment.NewLine;
             }
             // effettua la copia dal path di origine al path di destinazione
-            TipoImpersonator LocalOrNetDrive = TipoImpersonator.ImpersonatePrimoRequest;
+            TipoImpersonator LocalOrNetDrive = TipoImpersonator.Tutto;
             bool bForBack = true;
             // Notifications are written locally by this process, so they are copied with the
             // default identity and hashed without the bForBack flag.
             if (bNotifica == true)
             {
-                LocalOrNetDrive = TipoImpersonator.ImpersonateDefault;
+                LocalOrNetDrive = TipoImpersonator.Tutto;
                 bForBack = false;
             }
             if (!ClsGestoreFiles.CopiaFile(pathRalative, pathOutFile, LocalOrNetDrive))
@@ -1741,7 +1742,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 string schemaBase = Path.Combine(ClsFramework.PathApplicazione, Path.Combine("Xsd", NOME_FILE_SCHEMA_BASE_2022));
                 string schemaFile = Path.Combine(sPathPacchettoVersamento, NOME_FILE_SCHEMA_BASE_2022);
                 // lo sposto nel path di versamento
-                ClsGestoreFiles.CopiaFile(schemaBase, schemaFile, TipoImpersonator.ImpersonateDefault);
+                ClsGestoreFiles.CopiaFile(schemaBase, schemaFile, TipoImpersonator.Tutto);
 
                 SaveElaborazioneStato(0, 0, "Valorizzazione indice di ricerca");
                 // A null tag list is passed because the 2022 metadata is built by
@@ -2398,11 +2399,11 @@ namespace Lanveren.BusinessObject.GestoreFramework
 
             }
             // effettua la copia dal path di origine al path di destinazione
-            TipoImpersonator LocalOrNetDrive = TipoImpersonator.ImpersonatePrimoRequest;
+            TipoImpersonator LocalOrNetDrive = TipoImpersonator.Tutto;
             bool bForBack = true;
             if (bNotifica == true)
             {
-                LocalOrNetDrive = TipoImpersonator.ImpersonateDefault;
+                LocalOrNetDrive = TipoImpersonator.Tutto;
                 bForBack = false;
             }
             if (!ClsGestoreFiles.CopiaFile(pathRalative, pathOutFile, LocalOrNetDrive))

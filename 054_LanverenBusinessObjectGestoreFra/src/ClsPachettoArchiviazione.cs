@@ -109,7 +109,7 @@ public class ClsPachettoArchiviazione : ClsPacchettoConservazione
                 // The index is copied next to the application before extraction, so the plain-text
                 // file and the copy can be deleted afterwards without touching the package.
                 string pathXsdInCopia = Path.Combine(sPathPagamento, Path.GetFileName(sPathVersamentoIndice));
-                ClsGestoreFiles.CopiaFile(sPathVersamentoIndice, pathXsdInCopia, TipoImpersonator.Programma);
+                ClsGestoreFiles.CopiaFile(sPathVersamentoIndice, pathXsdInCopia, TipoImpersonator.Tutto);
 
                 string ImprontaFileIndice = null;
                 string Identifier = "";
@@ -271,7 +271,7 @@ public class ClsPachettoArchiviazione : ClsPacchettoConservazione
                         {
                             ClsGestoreFiles.DeleteFile(sPathFileCopiatoTemp, false);
                         }
-                        ClsGestoreFiles.CopiaFile(sPathFileVersato, sPathFileCopiatoTemp, TipoImpersonator.Programma);
+                        ClsGestoreFiles.CopiaFile(sPathFileVersato, sPathFileCopiatoTemp, TipoImpersonator.Tutto);
                         ClsDocumento objDoc = new ClsDocumento(null);
                         object app = objDoc.TrovaImprontaFile(sPathFileCopiatoTemp, out Errore, false);
                         // TrovaImprontaFile reports failure through Errore; a non-empty value
@@ -418,7 +418,7 @@ public class ClsPachettoArchiviazione : ClsPacchettoConservazione
                 return false;
             }
             ClsPacchettoConservazione.SaveElaborazioneStato(0, 0, "Crea Cartella Pacchetto ");
-            if (!ClsPacchettoConservazione.CreaCartellaPacchetto(CodLotto, ClsPachettoArchiviazione.TipoPacchetto.PacchettoArchiviazione, ref PathPacchetto, ref Errore))
+            if (!ClsPacchettoConservazione.CreaCartellaPacchetto(CodLotto, TipoPacchetto.PacchettoArchiviazione, ref PathPacchetto, ref Errore))
             {
                 return false;
             }
@@ -753,7 +753,7 @@ public class ClsPachettoArchiviazione : ClsPacchettoConservazione
                     // package under a name prefixed with the package id.
                     string pfirma = Path.Combine(ClsFramework.PathApplicazione, Path.Combine("Xsd" , NOME_FILE_SCHEMA_BASE));
                     string pPath = Path.Combine(sPathArchiviazione, nomeFile);
-                    ClsGestoreFiles.CopiaFile(pfirma, pPath, TipoImpersonator.Firma);
+                    ClsGestoreFiles.CopiaFile(pfirma, pPath, TipoImpersonator.Tutto);
 
                     sincro.File objFileBase = null;
                     string sPathCartellaFirmato = ClsASFDParametri.getCartellaBaseLottiFirmati(out error);
@@ -771,7 +771,7 @@ public class ClsPachettoArchiviazione : ClsPacchettoConservazione
                     // "000000042_FileImpronte.xml.p7m.tsd".
                     string pFile = sPercFile + "\\" + "FileImpronte.xml.p7m.tsd";
                     string pArch = Path.Combine(sPathArchiviazione, string.Format("{0:000000000}", lotto.Codice) + "_" + Path.GetFileName(pFile));
-                    ClsGestoreFiles.CopiaFile(pFile, pArch, TipoImpersonator.FirmaDocumentale);
+                    ClsGestoreFiles.CopiaFile(pFile, pArch, TipoImpersonator.Tutto);
                     if (!GetInfoFile(pArch, lotto.Codice.Value, tipoDocumento, RespConserv_CodFiscale, RespConserv_Cognome, nomeFile, false, ref error, ref bRet, ref objFileBase))
                     {
                         return false;
@@ -886,7 +886,7 @@ public class ClsPachettoArchiviazione : ClsPacchettoConservazione
                     // works when the case differs.
                     if (strFile.Trim().ToLower() != sPathVersamentoIndice.Trim().ToLower())
                     {
-                        ClsGestoreFiles.CopiaFile(strFile, sPathArchiviazione, out sPathFileTemp, TipoImpersonator.FirmaDocumentale);
+                        ClsGestoreFiles.CopiaFile(strFile, sPathArchiviazione, out sPathFileTemp, TipoImpersonator.Tutto);
                     }
                 }
                 string[] dirs = ClsGestoreFiles.GetSubDirectories(sPathVersamento);
@@ -902,7 +902,7 @@ public class ClsPachettoArchiviazione : ClsPacchettoConservazione
                         Minimo = Minimo + 1;
                         ClsPacchettoConservazione.SaveElaborazioneStato(Massimo, Minimo, " Copia File  ");
                         string sPathFileTemp = "";
-                        ClsGestoreFiles.CopiaFile(file, sPath, out sPathFileTemp, TipoImpersonator.FirmaDocumentale);
+                        ClsGestoreFiles.CopiaFile(file, sPath, out sPathFileTemp, TipoImpersonator.Tutto);
                     }
                 }
 

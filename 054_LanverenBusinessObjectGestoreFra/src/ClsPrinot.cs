@@ -34,10 +34,10 @@ namespace Lanveren.BusinessObject.GestoreFramework
         {
             // Every lookup below runs against the business company database, so an empty value
             // stops before any query is made.
-            var aziendaBusiness = Utility.Framework.ClsFramework.AziendaBusiness;
+            var aziendaBusiness = ClsFramework.AziendaBusiness;
             if (aziendaBusiness == string.Empty)
             {
-                msgErrore = "Nessun azienda business associata alla ditta: " + Utility.Framework.ClsFramework.CodiceDitta;
+                msgErrore = "Nessun azienda business associata alla ditta: " + ClsFramework.CodiceDitta;
                 return false;
             }
             // Only a null table counts as not found here; an empty table is still returned as
@@ -56,10 +56,10 @@ namespace Lanveren.BusinessObject.GestoreFramework
         /// </summary>
         public bool PrimaNota_GetClientiFornitori(string codditt, DateTime dataReg, int numReg, ref DataTable dtClientiFornitori, ref string msgErrore)
         {
-            var aziendaBusiness = Utility.Framework.ClsFramework.AziendaBusiness;
+            var aziendaBusiness = ClsFramework.AziendaBusiness;
             if (aziendaBusiness == string.Empty)
             {
-                msgErrore = "Nessun azienda business associata alla ditta: " + Utility.Framework.ClsFramework.CodiceDitta;
+                msgErrore = "Nessun azienda business associata alla ditta: " + ClsFramework.CodiceDitta;
                 return false;
             }
             dtClientiFornitori = prinot.GetClientiFornitori(codditt, dataReg, numReg, aziendaBusiness);
@@ -76,10 +76,10 @@ namespace Lanveren.BusinessObject.GestoreFramework
         /// </summary>
         public bool TipologiaOggettoPrimaNota(string codditt, DateTime dataReg, int numReg, ref string tipoOggetto, ref string msgErrore)
         {
-            var aziendaBusiness = Utility.Framework.ClsFramework.AziendaBusiness;
+            var aziendaBusiness = ClsFramework.AziendaBusiness;
             if (aziendaBusiness == string.Empty)
             {
-                msgErrore = "Nessun azienda business associata alla ditta: " + Utility.Framework.ClsFramework.CodiceDitta;
+                msgErrore = "Nessun azienda business associata alla ditta: " + ClsFramework.CodiceDitta;
                 return false;
             }
             prinot primaRiga = prinot.PrinotGetPrimaRiga(codditt, dataReg, numReg, aziendaBusiness);
@@ -98,10 +98,10 @@ namespace Lanveren.BusinessObject.GestoreFramework
         /// </summary>
         public bool PrimaNota_GetStructTableLinkDiff(string codditt, DateTime dataReg, int numReg, ref DataTable dtStructTable, ref string msgErrore)
         {
-            var aziendaBusiness = Utility.Framework.ClsFramework.AziendaBusiness;
+            var aziendaBusiness = ClsFramework.AziendaBusiness;
             if (aziendaBusiness == string.Empty)
             {
-                msgErrore = "Nessun azienda business associata alla ditta: " + Utility.Framework.ClsFramework.CodiceDitta;
+                msgErrore = "Nessun azienda business associata alla ditta: " + ClsFramework.CodiceDitta;
                 return false;
             }
             dtStructTable = prinot.GetStructTablePrimaNotaLinkDiff(codditt, dataReg, numReg, aziendaBusiness);
@@ -118,10 +118,10 @@ namespace Lanveren.BusinessObject.GestoreFramework
         /// </summary>
         public bool PrimaNota_GetStructTable(string codditt, DateTime dataReg, int numReg, ref DataTable dtStructTable, ref string msgErrore)
         {
-            var aziendaBusiness = Utility.Framework.ClsFramework.AziendaBusiness;
+            var aziendaBusiness = ClsFramework.AziendaBusiness;
             if (aziendaBusiness == string.Empty)
             {
-                msgErrore = "Nessun azienda business associata alla ditta: " + Utility.Framework.ClsFramework.CodiceDitta;
+                msgErrore = "Nessun azienda business associata alla ditta: " + ClsFramework.CodiceDitta;
                 return false;
             }
             dtStructTable = prinot.GetStructTablePrimaNota(codditt, dataReg, numReg, aziendaBusiness);
@@ -144,10 +144,10 @@ namespace Lanveren.BusinessObject.GestoreFramework
             // failure.
             ltLeads = new List<int>();
 
-            var aziendaBusiness = Utility.Framework.ClsFramework.AziendaBusiness;
+            var aziendaBusiness = ClsFramework.AziendaBusiness;
             if (aziendaBusiness == string.Empty)
             {
-                msgErrore = "Nessun azienda business associata alla ditta: " + Utility.Framework.ClsFramework.CodiceDitta;
+                msgErrore = "Nessun azienda business associata alla ditta: " + ClsFramework.CodiceDitta;
                 return false;
             }
 

@@ -213,10 +213,10 @@ namespace Lanveren.BusinessObject.GestoreFramework
         {
             msgErrore = string.Empty;
             conto = -1;
-            var aziendaBusiness = Utility.Framework.ClsFramework.AziendaBusiness;
+            var aziendaBusiness = ClsFramework.AziendaBusiness;
             if (aziendaBusiness == string.Empty)
             {
-                msgErrore = "Nessun azienda business associata alla ditta: " + Utility.Framework.ClsFramework.CodiceDitta;
+                msgErrore = "Nessun azienda business associata alla ditta: " + ClsFramework.CodiceDitta;
                 return false;
             }
             // codVettore is passed as an int even though the carrier code is held as Int16

@@ -20,7 +20,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
         /// </summary>
         public static bool ChilkatTest(string pathfile)
         {
-            ChilkatWrapper.ZipWrapper Zip = new ChilkatWrapper.ZipWrapper(Lanveren.BusinessObject.Utilities.UtilityBF.PathChilkat());
+            ChilkatWrapper.ZipWrapper Zip = new ChilkatWrapper.ZipWrapper(UtilityBF.PathChilkat());
             if (!Zip.UnlockComponent())
             {
                 _ = Zip.LastErrorText;
@@ -55,7 +55,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
 
             //Chilkat inclusion
-            ChilkatWrapper.ZipWrapper Zip = new ChilkatWrapper.ZipWrapper(Lanveren.BusinessObject.Utilities.UtilityBF.PathChilkat());
+            ChilkatWrapper.ZipWrapper Zip = new ChilkatWrapper.ZipWrapper(UtilityBF.PathChilkat());
 
             if (!Zip.UnlockComponent())
             {
@@ -106,7 +106,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
 
             //Chilkat inclusion
-            ChilkatWrapper.ZipWrapper Zip = new ChilkatWrapper.ZipWrapper(Lanveren.BusinessObject.Utilities.UtilityBF.PathChilkat());
+            ChilkatWrapper.ZipWrapper Zip = new ChilkatWrapper.ZipWrapper(UtilityBF.PathChilkat());
 
             if (!Zip.UnlockComponent())
             {
@@ -157,7 +157,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             try
             {
                 //Chilkat inclusion
-                ChilkatWrapper.ZipWrapper Zip = new ChilkatWrapper.ZipWrapper(Lanveren.BusinessObject.Utilities.UtilityBF.PathChilkat());
+                ChilkatWrapper.ZipWrapper Zip = new ChilkatWrapper.ZipWrapper(UtilityBF.PathChilkat());
 
                 // Unlike the other methods, an unlock failure here only sets b to false and the
                 // archive is still built; the same holds for an empty folder or a failed append.
@@ -391,7 +391,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 //Anche se nn lo voglio salvare.. uso questo file temporaneo e poi lo copio..
 
                 //Chilkat inclusion
-                ChilkatWrapper.ZipWrapper Zip = new ChilkatWrapper.ZipWrapper(Lanveren.BusinessObject.Utilities.UtilityBF.PathChilkat());
+                ChilkatWrapper.ZipWrapper Zip = new ChilkatWrapper.ZipWrapper(UtilityBF.PathChilkat());
 
                 if (!Zip.UnlockComponent())
                 {
@@ -484,7 +484,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             try
             {
                 //Chilkat inclusion
-                ChilkatWrapper.ZipWrapper Zip = new ChilkatWrapper.ZipWrapper(Lanveren.BusinessObject.Utilities.UtilityBF.PathChilkat());
+                ChilkatWrapper.ZipWrapper Zip = new ChilkatWrapper.ZipWrapper(UtilityBF.PathChilkat());
 
                 if (!Zip.UnlockComponent())
                 {
@@ -689,7 +689,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 PathDestinazione = System.IO.Path.GetFullPath(PathDestinazione);
 
                 //Chilkat inclusion
-                ChilkatWrapper.ZipWrapper Zip = new ChilkatWrapper.ZipWrapper(Lanveren.BusinessObject.Utilities.UtilityBF.PathChilkat());
+                ChilkatWrapper.ZipWrapper Zip = new ChilkatWrapper.ZipWrapper(UtilityBF.PathChilkat());
                 if (!Zip.UnlockComponent())
                 {
                     strErrore = Zip.LastErrorText;

@@ -118,7 +118,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     if (ClsGestoreFiles.EsistenzaFile(pathAzienda, false))
                         ClsGestoreFiles.DeleteFile(pathAzienda, false);
 
-                    ClsGestoreFiles.CopiaFile(pathFileFirmato_Assoluto, pathAzienda, TipoImpersonator.Network);
+                    ClsGestoreFiles.CopiaFile(pathFileFirmato_Assoluto, pathAzienda, TipoImpersonator.Tutto);
 
                     if (ClsGestoreFiles.TrovaEstensione(pathFileDaArchiviare_AssolutoT, out estensioneFileOriginario) == false)
                     {

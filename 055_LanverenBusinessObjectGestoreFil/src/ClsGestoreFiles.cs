@@ -2362,7 +2362,7 @@ namespace Lanveren.BusinessObject.GestoreFiles
 
                 // The copy is done with source impersonation and without decryption, so an
                 // encrypted file keeps its ciphertext in the detached folder.
-                if (!CopiaFile(pathassoluto, pathFileDeassociati + "\\" + nomefindice, TipoImpersonator.Sorgente, false))
+                if (!CopiaFile(pathassoluto, pathFileDeassociati + "\\" + nomefindice, TipoImpersonator.Origine, false))
                 {
                     return false;
                 }
@@ -3694,8 +3694,8 @@ namespace Lanveren.BusinessObject.GestoreFiles
             // The names are crossed: bImpDest is true for source impersonation and bImpOrig for
             // destination. Existence is checked with the destination flag; deletions use the
             // source flag.
-            bool bImpDest = (_tipoImpersonator == TipoImpersonator.Sorgente || _tipoImpersonator == TipoImpersonator.SorgenteDestinazione);
-            bool bImpOrig = (_tipoImpersonator == TipoImpersonator.Destinazione || _tipoImpersonator == TipoImpersonator.SorgenteDestinazione);
+            bool bImpDest = (_tipoImpersonator == TipoImpersonator.Origine || _tipoImpersonator == TipoImpersonator.Tutto);
+            bool bImpOrig = (_tipoImpersonator == TipoImpersonator.Destinazione || _tipoImpersonator == TipoImpersonator.Tutto);
 
             bool bFileOld = false;
 
@@ -3941,7 +3941,7 @@ namespace Lanveren.BusinessObject.GestoreFiles
             return result;
         }
 
-        public static string[] GetFilesDirectories(string path, string searchPattern, System.IO.SearchOption searchOption, bool bImpersonator)
+        public static string[] GetFilesDirectories(string path, string searchPattern, System.IO.SearchOption searchOption, bool bImpersonator = false)
         {
             string[] result = null;
             try
@@ -4366,7 +4366,7 @@ namespace Lanveren.BusinessObject.GestoreFiles
 
             if (bReturn)
             {
-                bool bImpUtil = _tipoImpersonator == TipoImpersonator.Sorgente || _tipoImpersonator == TipoImpersonator.SorgenteDestinazione;
+                bool bImpUtil = _tipoImpersonator == TipoImpersonator.Origine || _tipoImpersonator == TipoImpersonator.Tutto;
                 DeleteFile(fileOrigine, bImpUtil);
             }
 
@@ -4383,7 +4383,7 @@ namespace Lanveren.BusinessObject.GestoreFiles
 
             try
             {
-                bool bImpersonator = _tipoImpersonator == TipoImpersonator.Destinazione || _tipoImpersonator == TipoImpersonator.SorgenteDestinazione;
+                bool bImpersonator = _tipoImpersonator == TipoImpersonator.Destinazione || _tipoImpersonator == TipoImpersonator.Tutto;
 
                 if (EsistenzaFile(pathFileDestinazione, bImpersonator))
                 {
@@ -4445,7 +4445,7 @@ namespace Lanveren.BusinessObject.GestoreFiles
             {
                 bool bImpersonator = false;
 
-                if (_tipoImpersonator == TipoImpersonator.Destinazione || _tipoImpersonator == TipoImpersonator.SorgenteDestinazione)
+                if (_tipoImpersonator == TipoImpersonator.Destinazione || _tipoImpersonator == TipoImpersonator.Tutto)
                 {
                     if (ClsFramework.SicurezzaAbilitata)
                     {
@@ -4500,7 +4500,7 @@ namespace Lanveren.BusinessObject.GestoreFiles
                 bool bImpersonator = false;
                 byte[] leggi = null;
 
-                if (_tipoImpersonator == TipoImpersonator.Sorgente || _tipoImpersonator == TipoImpersonator.SorgenteDestinazione)
+                if (_tipoImpersonator == TipoImpersonator.Origine || _tipoImpersonator == TipoImpersonator.Tutto)
                 {
                     bImpersonator = true;
                 }
@@ -4512,13 +4512,13 @@ namespace Lanveren.BusinessObject.GestoreFiles
 
                 SetAttributesNormal(fileDaCopiare, bImpersonator);
 
-                if (_tipoImpersonator == TipoImpersonator.None || !ClsFramework.SicurezzaAbilitata)
+                if (_tipoImpersonator == TipoImpersonator.Nessuno || !ClsFramework.SicurezzaAbilitata)
                 {
                     System.IO.File.Copy(fileDaCopiare, pathFileDestinazione, true);
                 }
                 else
                 {
-                    if (_tipoImpersonator == TipoImpersonator.SorgenteDestinazione)
+                    if (_tipoImpersonator == TipoImpersonator.Tutto)
                     {
                         //verifica esistenza Impersonator
                         using(Impersonator imp = new Impersonator())
@@ -4530,7 +4530,7 @@ namespace Lanveren.BusinessObject.GestoreFiles
                         }
                         
                     }
-                    else if (_tipoImpersonator == TipoImpersonator.Sorgente)
+                    else if (_tipoImpersonator == TipoImpersonator.Origine)
                     {
                         leggi = FileReadAllBytesNoDecript(fileDaCopiare, true);
                         if (leggi != null)

@@ -210,7 +210,7 @@ namespace Lanveren.BusinessObject.Utilities.Utility
 
             GestException(sbError.ToString(), tipoErrore, bAllineaTestoSinistra, bEditing, callerMethod);
         }
-        public static void GestException(string errore, enumErrorType tipoErrore, [CallerMemberName] string callerMethod = "")
+        public static void GestException(string errore, enumErrorType tipoErrore = enumErrorType.ERRORE, [CallerMemberName] string callerMethod = "")
         {
             bool bAllineaTestoSinistra = false;
             bool bEditing = false;

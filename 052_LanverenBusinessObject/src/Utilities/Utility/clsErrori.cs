@@ -40,6 +40,11 @@ namespace Lanveren.BusinessObject.Utilities.Utility
             }
         }
 
+        public static string GetErrorDescription(int codice, params object[] args)
+        {
+            return GetErrorDescription((enumErrore)codice, args);
+        }
+
         /// <summary>
         /// Svuota i testi letti, che vengono riletti alla prossima richiesta.
         /// </summary>

@@ -1406,7 +1406,7 @@ namespace Lanveren.BusinessObject.Utilities.Utility
         ErrScadenzaLotti1 = 3954,
         errSelezioneRiga = 3955,
         ERRVAL_118 = 3956,
-        errXML_JARXML_Esistono_pi = 3957,
+        errXML_JARXML_Esistono_più_file_con_ID_uguale = 3957,
         errXML_JARXML_Non_Esiste_file_con_ID_richiesto = 3958,
         ESPORTAZIONE_DATI_CSV = 3959,
         ESPORTAZIONE_DATI_EXCEL = 3960,

@@ -76,7 +76,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             string pathfileapp = ClsFramework.PATH_APPLICAZIONE + "\\App\\" + ClsGestoreFiles.GetNomeFilesFromPath(pathfile);
             if (ClsGestoreFiles.EsistenzaFile(pathfileapp, false))
                 ClsGestoreFiles.DeleteFile(pathfileapp, false);
-            ClsGestoreFiles.CopiaFile(pathfile, pathfileapp, TipoImpersonator.UtenzaServizio);
+            ClsGestoreFiles.CopiaFile(pathfile, pathfileapp, TipoImpersonator.Tutto);
             objDigitalSign.CalculateSHA256(pathfileapp, out impronta);
             ClsGestoreFiles.DeleteFile(pathfileapp, false);
 
@@ -121,7 +121,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     string pathfileapp = ClsFramework.PATH_APPLICAZIONE + "\\App\\" + ClsGestoreFiles.GetNomeFilesFromPath(pathFileFirmato_Assoluto);
                     if (ClsGestoreFiles.EsistenzaFile(pathfileapp, false))
                         ClsGestoreFiles.DeleteFile(pathfileapp, false);
-                    ClsGestoreFiles.CopiaFile(pathFileFirmato_Assoluto, pathfileapp, TipoImpersonator.UtenzaServizio);
+                    ClsGestoreFiles.CopiaFile(pathFileFirmato_Assoluto, pathfileapp, TipoImpersonator.Tutto);
                     objDigitalSign.P7kLoadFromFile(pathfileapp, Convert.ToInt32(true), out handleP7k);
                     ClsGestoreFiles.DeleteFile(pathfileapp, false);
                     if (VerificaPresenzaErroriDigitalSign(true, operazione, false, 0L) == true)
@@ -185,7 +185,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 string pathfileapp = ClsFramework.PATH_APPLICAZIONE + "\\App\\" + ClsGestoreFiles.GetNomeFilesFromPath(pathFileFirmato_Assoluto);
                 if (ClsGestoreFiles.EsistenzaFile(pathfileapp, false))
                     ClsGestoreFiles.DeleteFile(pathfileapp, false);
-                ClsGestoreFiles.CopiaFile(pathFileFirmato_Assoluto, pathfileapp, TipoImpersonator.UtenzaServizio);
+                ClsGestoreFiles.CopiaFile(pathFileFirmato_Assoluto, pathfileapp, TipoImpersonator.Tutto);
                 objDigitalSign.P7xLoadFromFile(pathfileapp, out handleP7x);
                 ClsGestoreFiles.DeleteFile(pathfileapp, false);
             }
@@ -255,7 +255,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                         var pathFileDaFirmare_Assolutoapp = ClsFramework.PATH_APPLICAZIONE + "\\App\\docAppoggio.xml";
                         if (ClsGestoreFiles.EsistenzaFile(pathFileDaFirmare_Assolutoapp, false))
                             ClsGestoreFiles.DeleteFile(pathFileDaFirmare_Assolutoapp, false);
-                        ClsGestoreFiles.CopiaFile(pathFileFirmato_Assoluto, pathFileDaFirmare_Assolutoapp, TipoImpersonator.UtenzaServizio);
+                        ClsGestoreFiles.CopiaFile(pathFileFirmato_Assoluto, pathFileDaFirmare_Assolutoapp, TipoImpersonator.Tutto);
                         if (!ChekFileFirmatoXML(pathFileDaFirmare_Assolutoapp, false, ref Errore))
                             return false;
                         doc.Load(pathFileDaFirmare_Assolutoapp);
@@ -343,7 +343,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                         var pathFileDaFirmare_Assolutoapp = ClsFramework.PATH_APPLICAZIONE + "\\App\\" + ClsGestoreFiles.GetNomeFilesFromPath(pathFileFirmato_Assoluto);
                         if (ClsGestoreFiles.EsistenzaFile(pathFileDaFirmare_Assolutoapp, false))
                             ClsGestoreFiles.DeleteFile(pathFileDaFirmare_Assolutoapp, false);
-                        ClsGestoreFiles.CopiaFile(pathFileFirmato_Assoluto, pathFileDaFirmare_Assolutoapp, TipoImpersonator.UtenzaServizio);
+                        ClsGestoreFiles.CopiaFile(pathFileFirmato_Assoluto, pathFileDaFirmare_Assolutoapp, TipoImpersonator.Tutto);
                         if (Path.GetExtension(pathFileFirmato_Assoluto).ToUpper() == ".p7m".ToUpper())
                         {
 
@@ -454,7 +454,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                         var pathFileDaFirmare_Assolutoapp = ClsFramework.PATH_APPLICAZIONE + "\\App\\" + ClsGestoreFiles.GetNomeFilesFromPath(pathFileFirmato_Assoluto);
                         if (ClsGestoreFiles.EsistenzaFile(pathFileDaFirmare_Assolutoapp, false))
                             ClsGestoreFiles.DeleteFile(pathFileDaFirmare_Assolutoapp, false);
-                        ClsGestoreFiles.CopiaFile(pathFileFirmato_Assoluto, pathFileDaFirmare_Assolutoapp, TipoImpersonator.UtenzaServizio);
+                        ClsGestoreFiles.CopiaFile(pathFileFirmato_Assoluto, pathFileDaFirmare_Assolutoapp, TipoImpersonator.Tutto);
                         if (Path.GetExtension(pathFileFirmato_Assoluto).ToUpper() == ".p7m".ToUpper())
                         {
 
@@ -526,7 +526,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                         pathFileDaFirmare_Assoluto_currapp = ClsFramework.PATH_APPLICAZIONE + "\\App\\docAppoggio.xml";
                         if (ClsGestoreFiles.EsistenzaFile(pathFileDaFirmare_Assoluto_currapp, false))
                             ClsGestoreFiles.DeleteFile(pathFileDaFirmare_Assoluto_currapp, false);
-                        ClsGestoreFiles.CopiaFile(pathFileFirmato_Assoluto, pathFileDaFirmare_Assoluto_currapp, TipoImpersonator.UtenzaServizio);
+                        ClsGestoreFiles.CopiaFile(pathFileFirmato_Assoluto, pathFileDaFirmare_Assoluto_currapp, TipoImpersonator.Tutto);
                         if (!ChekFileFirmatoXML(pathFileDaFirmare_Assoluto_currapp, false, ref Errore))
                             return false;
                         doc.Load(pathFileDaFirmare_Assoluto_currapp);
@@ -630,7 +630,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                         var pathFileDaFirmare_Assolutoapp = ClsFramework.PATH_APPLICAZIONE + "\\App\\" + ClsGestoreFiles.GetNomeFilesFromPath(pathFileFirmato_Assoluto);
                         if (ClsGestoreFiles.EsistenzaFile(pathFileDaFirmare_Assolutoapp, false))
                             ClsGestoreFiles.DeleteFile(pathFileDaFirmare_Assolutoapp, false);
-                        ClsGestoreFiles.CopiaFile(pathFileFirmato_Assoluto, pathFileDaFirmare_Assolutoapp, TipoImpersonator.UtenzaServizio);
+                        ClsGestoreFiles.CopiaFile(pathFileFirmato_Assoluto, pathFileDaFirmare_Assolutoapp, TipoImpersonator.Tutto);
                         if (Path.GetExtension(pathFileFirmato_Assoluto).ToUpper() == ".p7m".ToUpper())
                         {
 
@@ -736,7 +736,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                         var pathFileDaFirmare_Assolutoapp = ClsFramework.PATH_APPLICAZIONE + "\\App\\docAppoggio.xml";
                         if (ClsGestoreFiles.EsistenzaFile(pathFileDaFirmare_Assolutoapp, false))
                             ClsGestoreFiles.DeleteFile(pathFileDaFirmare_Assolutoapp, false);
-                        ClsGestoreFiles.CopiaFile(pathFileFirmato_Assoluto, pathFileDaFirmare_Assolutoapp, TipoImpersonator.UtenzaServizio);
+                        ClsGestoreFiles.CopiaFile(pathFileFirmato_Assoluto, pathFileDaFirmare_Assolutoapp, TipoImpersonator.Tutto);
                         doc.Load(pathFileDaFirmare_Assolutoapp);
                         // create a signedxml object              
                         SignedXml signedXml = new SignedXml(doc);
@@ -812,7 +812,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                         var pathFileDaFirmare_Assolutoapp = ClsFramework.PATH_APPLICAZIONE + "\\App\\docAppoggio.xml";
                         if (ClsGestoreFiles.EsistenzaFile(pathFileDaFirmare_Assolutoapp, false))
                             ClsGestoreFiles.DeleteFile(pathFileDaFirmare_Assolutoapp, false);
-                        ClsGestoreFiles.CopiaFile(pathFileFirmato_Assoluto, pathFileDaFirmare_Assolutoapp, TipoImpersonator.UtenzaServizio);
+                        ClsGestoreFiles.CopiaFile(pathFileFirmato_Assoluto, pathFileDaFirmare_Assolutoapp, TipoImpersonator.Tutto);
                         if (!ChekFileFirmatoXML(pathFileDaFirmare_Assolutoapp, false, ref Errore))
                             return false;
                         doc.Load(pathFileDaFirmare_Assolutoapp);
@@ -1306,7 +1306,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     pathFileFirmato_Assoluto = ClsFramework.PATH_APPLICAZIONE + "\\App\\" + ClsGestoreFiles.GetNomeFilesFromPath(pathFileFirmato_Assoluto_par);
                     if (ClsGestoreFiles.EsistenzaFile(pathFileDaFirmare_Assoluto, false))
                         ClsGestoreFiles.DeleteFile(pathFileDaFirmare_Assoluto, false);
-                    ClsGestoreFiles.CopiaFile(pathFileDaFirmare_Assoluto_par, pathFileDaFirmare_Assoluto, TipoImpersonator.UtenzaServizio);
+                    ClsGestoreFiles.CopiaFile(pathFileDaFirmare_Assoluto_par, pathFileDaFirmare_Assoluto, TipoImpersonator.Tutto);
                     bCopiatoInApp = true;
                 }
                 if (objDigitalSign != null)
@@ -1413,7 +1413,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     if (bCopiatoInApp)
                         if (ClsGestoreFiles.EsistenzaFile(pathFileFirmato_Assoluto, false))
                         {
-                            ClsGestoreFiles.CopiaFile(pathFileFirmato_Assoluto, pathFileFirmato_Assoluto_par, TipoImpersonator.Corrente);
+                            ClsGestoreFiles.CopiaFile(pathFileFirmato_Assoluto, pathFileFirmato_Assoluto_par, TipoImpersonator.Nessuno);
                             ClsGestoreFiles.DeleteFile(pathFileFirmato_Assoluto, false);
                         }
                     if (bApplicaMarcaTemporale)
@@ -1424,7 +1424,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                             if (bCopiatoInApp)
                                 if (ClsGestoreFiles.EsistenzaFile(pathFileFirmato_Assoluto, false))
                                 {
-                                    ClsGestoreFiles.CopiaFile(pathFileFirmato_Assoluto, pathFileFirmato_Assoluto_par, TipoImpersonator.Corrente);
+                                    ClsGestoreFiles.CopiaFile(pathFileFirmato_Assoluto, pathFileFirmato_Assoluto_par, TipoImpersonator.Nessuno);
                                     ClsGestoreFiles.DeleteFile(pathFileFirmato_Assoluto, false);
                                 }
                         }
