@@ -278,7 +278,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                         // The new file is written into the original's folder under its new name,
                         // so for a moment both the old file and the new one exist there.
                         string pathdadel = Path.Combine(Path.GetDirectoryName(pathOriginale), Path.GetFileName(patcryptodel));
-                    if (!ClsGestoreFiles.CopiaFileNoDecript(patcryptodel, pathdadel,  TipoImpersonator.Tutto1))
+                    if (!ClsGestoreFiles.CopiaFileNoDecript(patcryptodel, pathdadel,  TipoImpersonator.Tutto))
                     {
                         ClsGestoreFiles.DeleteDirectory(patchindicizzati);
                         ClsGestoreFiles.DeleteDirectory(patFirma);
@@ -291,7 +291,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 {
                     patfirmadel = Path.Combine(Path.GetDirectoryName(patholdFirmato), Path.GetFileName(patrFirmCrypt));
 
-                    if (!ClsGestoreFiles.CopiaFileNoDecript(patrFirmCrypt, patfirmadel, TipoImpersonator.Tutto1))
+                    if (!ClsGestoreFiles.CopiaFileNoDecript(patrFirmCrypt, patfirmadel, TipoImpersonator.Tutto))
                     {
                         ClsGestoreFiles.DeleteDirectory(patchindicizzati);
                         ClsGestoreFiles.DeleteDirectory(patFirma);

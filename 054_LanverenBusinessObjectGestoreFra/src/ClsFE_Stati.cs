@@ -13,6 +13,18 @@ namespace Lanveren.BusinessObject.GestoreFramework
     /// </summary>
     public class ClsFE_Stati : Cls_Base
     {
+        /// <summary>
+        /// Codici degli stati della fattura elettronica (colonna Codice di FE_Stati).
+        /// </summary>
+        public enum e_StatiFE
+        {
+            INV,
+            FIR,
+            ARC,
+            SCA,
+            AMC,
+        }
+
         private string _codice;
         private string _descr;
         private int? _order;

@@ -876,7 +876,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                                 {
                                     email.SaveAttachedFile(currEmail, CARTELLA_LAVORO);
                                     GestorePEC objGestorePec = new GestorePEC();
-                                    GestorePEC.TipoNotifica tipoNotifica = GestorePEC.TipoNotifica.Nessuno;
+                                    GestorePEC.TipoNotifica tipoNotifica = GestorePEC.TipoNotifica.NESSUNO;
                                     DatiNotifiche notificheRicevute = new DatiNotifiche();
                                     object notifica = null;
                                     string pathFile = Path.Combine(CARTELLA_LAVORO, zalveNixormatica.NomeXMLAllegatoCertificazione);
@@ -886,7 +886,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                                     // throws, and the method returns false through the catch.
                                     string dominioPEC = zalveNixormatica.IndirizzoPecSdi.Substring(indiceDelSimbolo, zalveNixormatica.IndirizzoPecSdi.Length - indiceDelSimbolo);
                                     if (!objGestorePec.AnalizzaMail(false, pathFile, dominioPEC, zalveNixormatica.CodiceTrasmittente + "_" + zalveNixormatica.NomeXMLAllegatoCertificazione, "", email, zip, CARTELLA_LAVORO, CARTELLA_LAVORO_NOTIFICHE,
-                                        zalveNixormatica.TestoPreavvisoNonConsegna, isCodiceUffPa, ref tipoNotifica, ref notifica, ref err))
+                                        zalveNixormatica.TestoPreavvisoNonConsegna, isCodiceUffPa, ref tipoNotifica, out notifica, ref err))
                                     {
                                         ScriviLog("--> KO. Errore nel recupero dei dati dalla e-mail scaricata con notifica uIdNotifica: " + u_IdNotifica + " da server Imap. Err: " + err);
                                         // An attachment that cannot be analysed is logged and
@@ -894,8 +894,8 @@ namespace Lanveren.BusinessObject.GestoreFramework
                                         continue;
                                     }
 
-                                    if (tipoNotifica == GestorePEC.TipoNotifica.Pec) { notificheRicevute.notifichePec.Add((DatiNotificaPec)notifica); }
-                                    if (tipoNotifica == GestorePEC.TipoNotifica.SdI) { notificheRicevute.notificheSdi.Add((DatiNotificheSdi)notifica); }
+                                    if (tipoNotifica == GestorePEC.TipoNotifica.PEC) { notificheRicevute.notifichePec.Add((DatiNotificaPec)notifica); }
+                                    if (tipoNotifica == GestorePEC.TipoNotifica.SDI) { notificheRicevute.notificheSdi.Add((DatiNotificheSdi)notifica); }
 
                                     // Only the first SdI notification is passed on. When the
                                     // attachment yielded a PEC-type notification the SdI list is

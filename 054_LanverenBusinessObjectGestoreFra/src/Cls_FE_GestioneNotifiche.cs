@@ -704,7 +704,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
         {
             switch (nSDI.tipo)
             {
-                case DatiNotificheSdi.TipoNotifica.NotificaScarto:
+                case DatiNotificheSdi.TipoNotifica.SCARTO_SDI:
                     if (fe_consolle.StatoSDI == "INV")
                     {
                         fe_consolle.IdSdi = nSDI.idSdi;
@@ -713,7 +713,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                         bAggConsolle = true;
                     }
                     break;
-                case DatiNotificheSdi.TipoNotifica.NotificaDecorrenzaTerimiini: //CON
+                case DatiNotificheSdi.TipoNotifica.CONSEGNA_PA: //CON
                     // A delivery receipt may follow a failed-delivery receipt, so MAN is accepted
                     // as a starting state too.
                     if (fe_consolle.StatoSDI == "INV" || fe_consolle.StatoSDI == "MAN")
@@ -725,7 +725,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                         bAggConsolle = true;
                     }
                     break;
-                case DatiNotificheSdi.TipoNotifica.NotificaMancataConsegna: // MAN
+                case DatiNotificheSdi.TipoNotifica.MANCATA_CONSEGNA_PA: // MAN
                     if (fe_consolle.StatoSDI == "INV")
                     {
                         fe_consolle.IdSdi = nSDI.idSdi;
@@ -734,7 +734,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                         bAggConsolle = true;
                     }
                     break;
-                case DatiNotificheSdi.TipoNotifica.NotificaEsitoCommittente: // Aggiorno stato committente (se è stata consegnata o meno)
+                case DatiNotificheSdi.TipoNotifica.ESITO_PA_ACCETTATA: // Aggiorno stato committente (se è stata consegnata o meno)
                     // Receipts may arrive out of order; a buyer outcome can come before or after
                     // the delivery receipt, so INV, CON and MAN are all accepted.
                     if (fe_consolle.StatoSDI == "CON" || fe_consolle.StatoSDI == "INV" || fe_consolle.StatoSDI == "MAN") //aggiungo il test sullo stato sdi per tenere conto dei giri strani  (sulle notifiche esito committente  che è una mia integrazione sulle notifiche adottate dal sito, devo tenere con to dei vari casin in ricezione e invio della notifica (perchè la notifioca di decorrenza potrebbe arrivare dopo faccio e cambiare lo stato.)
@@ -747,7 +747,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                         bAggConsolle = true;
                     }
                     break;
-                case DatiNotificheSdi.TipoNotifica.NotificaEsitoCommittenterifiutata: // Aggiorno stato committente (NON è stata accettata)
+                case DatiNotificheSdi.TipoNotifica.ESITO_PA_RIFIUTATA: // Aggiorno stato committente (NON è stata accettata)
                     if (fe_consolle.StatoSDI == "CON" || fe_consolle.StatoSDI == "INV" || fe_consolle.StatoSDI == "MAN")
                     {
                         fe_consolle.IdSdi = nSDI.idSdi;
@@ -756,7 +756,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                         bAggConsolle = true;
                     }
                     break;
-                case DatiNotificheSdi.TipoNotifica.NotificaEsitoCommittenteDecorrenzaTermini: // Aggiorno stato decorrenza termini
+                case DatiNotificheSdi.TipoNotifica.DECORRENZA_TERMINI: // Aggiorno stato decorrenza termini
                     if (fe_consolle.StatoSDI == "CON" || fe_consolle.StatoSDI == "INV" || fe_consolle.StatoSDI == "MAN")
                     {
                         fe_consolle.IdSdi = nSDI.idSdi;
@@ -765,7 +765,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                         bAggConsolle = true;
                     }
                     break;
-                case DatiNotificheSdi.TipoNotifica.NotificaAttestazione: // Aggiorno stato accettazione con riserva
+                case DatiNotificheSdi.TipoNotifica.IMPOSSIBILITA_RECAPITO_PA: // Aggiorno stato accettazione con riserva
                     if (fe_consolle.StatoSDI == "INV" || fe_consolle.StatoSDI == "MAN")
                     {
                         fe_consolle.IdSdi = nSDI.idSdi;

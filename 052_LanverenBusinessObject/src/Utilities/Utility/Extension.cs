@@ -27,5 +27,21 @@ namespace Lanveren.BusinessObject.Utilities.Utility
             return sDescrizione;
         }
 
+        /// <summary>
+        /// Data nel formato di TnetConvert.ToDataString (vuota se null).
+        /// </summary>
+        public static string ToDataString(this System.DateTime? data)
+        {
+            return TnetConvert.ToDataString(data);
+        }
+
+        /// <summary>
+        /// Testo convertito in data con TnetConvert.ToDatetimeOrNull (null se non è una data).
+        /// </summary>
+        public static System.DateTime? ToDatetimeOrNull(this string data)
+        {
+            return TnetConvert.ToDatetimeOrNull(data);
+        }
+
     }
 }

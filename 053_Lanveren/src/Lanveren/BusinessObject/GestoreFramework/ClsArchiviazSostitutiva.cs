@@ -144,7 +144,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             string strMsg=string.Empty;
             try
             {
-                return Lanveren.Model.DB.QueryCustom.IsRecordAssociatoALotto(CodDitta, codCategoria, out codRecord, out codLotto );
+                return Lanveren.Model.DB.QueryCustom.IsRecordAssociatoALotto(CodDitta, codCategoria, codRecord, out codLotto );
 
             }
             catch (Exception ex)

@@ -1568,7 +1568,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     CCypher.enumCRLStatus cs;
                     objDigitalSign.x509CRLStatus(certHandle, out cs, out motivazione, out sospensionedate);
                     bool bOperazioneEseguita = !VerificaPresenzaErroriDigitalSign(true, "", false, 1L);
-                    if (cs != CCypher.enumCRLStatus.CRL_OK)
+                    if (cs != CCypher.enumCRLStatus.CRLStatus_OK)
                     {
                         ClsException.GestException("Il certificato è stato sospeso/revocato; motivazione: " + motivazione + "Data sospensione/revoca:" + sospensionedate.ToString(), enumErrorType.ERRORE, "x509CRLStatus");
                     }
@@ -1832,7 +1832,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 {
                     objDigitalSign.GetLastError(out errore, out errCode, out errmsg);
 
-                    if (!errmsg.Equals(string.Empty) || errore != CCypher.enumErrorClass.CCE_OK)
+                    if (!errmsg.Equals(string.Empty) || errore != CCypher.enumErrorClass.ERR_NoError)
                     {
                         if (bMostraErrore)
                         {
@@ -1875,7 +1875,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 if (bOggettoFirmaDigitaleIstanziato & bOggettoFirmaDigitaleInizializzato)
                 {
                     objDigitalSign.GetLastError(out errore, out errCode, out errmsg);
-                    if (!errmsg.Equals(string.Empty) && errore != CCypher.enumErrorClass.CCE_OK)
+                    if (!errmsg.Equals(string.Empty) && errore != CCypher.enumErrorClass.ERR_NoError)
                     {
                         bErroreOggettoDigitalSign = true;
                     }
