@@ -157,7 +157,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
         /// new rows will no longer match the old ones. Any failure, including a null Descrizione,
         /// is absorbed and reported only as false.
         /// </summary>
-        public static bool Insert(TipoOperazioneConservazione TipoElaborazione, RisultatoOperazione Risultato, string Parametri, string Descrizione, string DittaZalveNixormatica)
+        public static bool Insert(TipoOperazioneConservazione TipoElaborazione, RisultatoOperazione Risultato, string Parametri, string Descrizione, string DittaZalveNixormatica = "")
         {
             try
             {
@@ -253,7 +253,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Exception, "GetByPk");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetByPk");
             }
             return null;
         }
@@ -281,7 +281,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Exception, "GetAllCollection");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetAllCollection");
             }
             return null;
         }
@@ -586,7 +586,7 @@ TRUNCATE TABLE #temp_analisi_documenti");
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Exception, "GetAnalisiCategorieNumDocumenti");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetAnalisiCategorieNumDocumenti");
             }
 
             return null;

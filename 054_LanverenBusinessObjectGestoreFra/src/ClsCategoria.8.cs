@@ -39,7 +39,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 // The first argument asks for the records whose files are encrypted. When the
                 // lookup fails only because there are no rows, bnoRecord is set and errore is left
                 // as it is. The result is still false, so an empty category reports failure.
-                if (!EntityDinamica.GetByCripto(true, codcategoria, ref dInfoFile, ref errore, ref bnoRecord))
+                if (!EntityDinamica.GetByCripto(true, codcategoria, ref dInfoFile, ref errore, out bnoRecord))
                 {
                     if (!bnoRecord)
                     {
@@ -168,7 +168,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     return false;
                 }
                 //copia il file in una locazione dove riuscire a decriparlo
-                if (!ClsGestoreFiles.CopiaFileNoDecript(pathOriginale, pathindicizzato, TipoImpersonator.APPFOLDER))
+                if (!ClsGestoreFiles.CopiaFileNoDecript(pathOriginale, pathindicizzato, TipoImpersonator.Tutto))
                 {
                     errore = errore + Lanveren.BusinessObject.Utilities.Utility.clsErrori.GetErrorDescription(enumErrore.ERR_COPY_FILE, new string[2] { pathOriginale, pathindicizzato }) + Environment.NewLine;
                     return false;
@@ -186,7 +186,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                         return false;
                     }
 
-                    if (!ClsGestoreFiles.CopiaFileNoDecript(patholdFirmato, patholdFirmatocopia, TipoImpersonator.APPFOLDER))
+                    if (!ClsGestoreFiles.CopiaFileNoDecript(patholdFirmato, patholdFirmatocopia, TipoImpersonator.Tutto))
                     {
                         ClsGestoreFiles.DeleteDirectory(patchindicizzati);
                         ClsGestoreFiles.DeleteDirectory(patFirma);
@@ -249,7 +249,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     {
                         ClsGestoreFiles.DeleteDirectory(patchindicizzati);
                         ClsGestoreFiles.DeleteDirectory(patFirma);
-                        ClsException.GestException(errmess, enumErrorType.APP_ERROR, "CriptaDecriptafile");
+                        ClsException.GestException(errmess, enumErrorType.ERRORE, "CriptaDecriptafile");
                         return false;
                     }
                     if (bIsfirmato)
@@ -269,7 +269,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                         {
                             ClsGestoreFiles.DeleteDirectory(patchindicizzati);
                             ClsGestoreFiles.DeleteDirectory(patFirma);
-                            ClsException.GestException(errmess, enumErrorType.APP_ERROR, "CriptaDecriptafile");
+                            ClsException.GestException(errmess, enumErrorType.ERRORE, "CriptaDecriptafile");
                             return false;
                         }
                     }
@@ -278,7 +278,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                         // The new file is written into the original's folder under its new name,
                         // so for a moment both the old file and the new one exist there.
                         string pathdadel = Path.Combine(Path.GetDirectoryName(pathOriginale), Path.GetFileName(patcryptodel));
-                    if (!ClsGestoreFiles.CopiaFileNoDecript(patcryptodel, pathdadel,  TipoImpersonator.NETWORK1))
+                    if (!ClsGestoreFiles.CopiaFileNoDecript(patcryptodel, pathdadel,  TipoImpersonator.Tutto))
                     {
                         ClsGestoreFiles.DeleteDirectory(patchindicizzati);
                         ClsGestoreFiles.DeleteDirectory(patFirma);
@@ -291,7 +291,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 {
                     patfirmadel = Path.Combine(Path.GetDirectoryName(patholdFirmato), Path.GetFileName(patrFirmCrypt));
 
-                    if (!ClsGestoreFiles.CopiaFileNoDecript(patrFirmCrypt, patfirmadel, TipoImpersonator.NETWORK1))
+                    if (!ClsGestoreFiles.CopiaFileNoDecript(patrFirmCrypt, patfirmadel, TipoImpersonator.Tutto))
                     {
                         ClsGestoreFiles.DeleteDirectory(patchindicizzati);
                         ClsGestoreFiles.DeleteDirectory(patFirma);
@@ -317,7 +317,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 // If the record cannot be updated, the files just written next to the originals
                 // are deleted. The originals stay, so the record and the files on disk still
                 // match.
-                if (!EntityDinamica.SetFileCriptatoDecriptato(bCripta, codDitta, codcategoria, idRecord, newpath, ref errore, ref bExistFile))
+                if (!EntityDinamica.SetFileCriptatoDecriptato(bCripta, codDitta, codcategoria, idRecord, newpath, ref errore, out bExistFile))
                 {
                     if (bExistFile)
                     {

@@ -74,7 +74,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                         // below. Any other result from GetPermessoDocumento sets bHasPermesso to
                         // true without looking at groups.
                         if (GetPermessoDocumento(item.Codice.Value, null, ref bTotalControl)
-                            == enumPermessi.Lettura)
+                            == enumPermessi.LETTURA)
                         {
                             //Controllo se l'utente che sta ricercando i documenti faccia parte di un gruppo abilitato a visulizzare i documenti della categoria:
                             List<Gruppi_AssociazioneUtenti> lstGruppazUtenti = Gruppi_AssociazioneUtenti.GetBy_Utente(ClsFramework.Login);
@@ -109,7 +109,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             {
                 // Any exception is logged as critical and returned as false. Results already added
                 // to dtRetRicerca by earlier categories are not removed.
-                ClsException.GestException(ex.ToString(), enumErrorType.Critical, "GetDocumentiRicercaLike");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetDocumentiRicercaLike");
                 return false;
             }
         }
@@ -155,7 +155,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
 
                         //Prima di tutto controllo i permessi categoria per l'utente:
                         if (GetPermessoDocumento(codCategoria, null, ref bTotalControl)
-                            == enumPermessi.Lettura)
+                            == enumPermessi.LETTURA)
                         {
                             //Controllo se l'utente che sta ricercando i documenti faccia parte di un gruppo abilitato a visulizzare i documenti della categoria:
                             List<Gruppi_AssociazioneUtenti> lstGruppazUtenti = Gruppi_AssociazioneUtenti.GetBy_Utente(ClsFramework.Login);
@@ -185,13 +185,13 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 {
                     // A category that exists but cannot be loaded is logged as a generic critical
                     // error and gives null.
-                    ClsException.GestException(enumErrore.ERROR_GenericError,enumErrorType.Critical);
+                    ClsException.GestException(enumErrore.ERROR_GenericError,enumErrorType.ERRORE);
                     return null;
                 }
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Critical, "GetListaDocumenti");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetListaDocumenti");
                 return null;
             }
         }
@@ -226,7 +226,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 bool bTotalControl = false;
 
                 if (GetPermessoDocumento(codCategoria, null, ref bTotalControl)
-                    == enumPermessi.Lettura)
+                    == enumPermessi.LETTURA)
                 {
                     //Controllo se l'utente che sta ricercando i documenti faccia parte di un gruppo abilitato a visulizzare i documenti della categoria:
                     List<Gruppi_AssociazioneUtenti> lstGruppazUtenti = Gruppi_AssociazioneUtenti.GetBy_Utente(ClsFramework.Login);
@@ -291,7 +291,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     enumPermessi pcategoria = GetPermessoDocumento(codCategoria, null, ref bTotalControl);
                     bool abilitato = false;
 
-                        if (pcategoria == enumPermessi.Lettura)
+                        if (pcategoria == enumPermessi.LETTURA)
                         {
                             //Controllo se l'utente che sta ricercando i documenti faccia parte di un gruppo abilitato a visulizzare i documenti della categoria:
                             List<Gruppi_AssociazioneUtenti> lstGruppazUtenti = Gruppi_AssociazioneUtenti.GetBy_Utente(ClsFramework.Login);
@@ -332,13 +332,13 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 }
                 else
                 {
-                    ClsException.GestException(enumErrore.ERROR_GenericError, enumErrorType.Critical);
+                    ClsException.GestException(enumErrore.ERROR_GenericError, enumErrorType.ERRORE);
                     return null;
                 }
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Critical, "GetListaRevisioniDocumento");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetListaRevisioniDocumento");
                 return null;
             }
         }
@@ -377,7 +377,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 // Access is checked the same company-wide way as in GetListaRevisioniDocumento,
                 // before any column or query work is done.
                 if (GetPermessoDocumento(codCategoria, null, ref bTotalControl)
-                    == enumPermessi.Lettura)
+                    == enumPermessi.LETTURA)
                 {
                     //Controllo se l'utente che sta ricercando i documenti faccia parte di un gruppo abilitato a visulizzare i documenti della categoria:
                     List<Gruppi_AssociazioneUtenti> lstGruppazUtenti = Gruppi_AssociazioneUtenti.GetBy_Utente(ClsFramework.Login);
@@ -428,20 +428,20 @@ namespace Lanveren.BusinessObject.GestoreFramework
                         enumPermessi PermessoUtente = ClsSecurity.GetPermesso(ClsFramework.Login, ClsFramework.CodiceDitta, enumTipoDiOggetto.Categoria, codCategoria);
                         bool TotalControl = true;
 
-                        if (PermessoUtente == enumPermessi.Lettura)
+                        if (PermessoUtente == enumPermessi.LETTURA)
                             TotalControl = false;
 
                         // codCategoria is passed twice, and the filters are always joined with "
                         // AND ".
                         return EntityDinamica.GetCategoria(bRetAllRecord, false, codCategoria,
-                            listaFiltri, string.Empty, colonneMostrare, " AND ", TotalControl, ClsFramework.Login, codCategoria, ref msgErrore);
+                            listaFiltri, string.Empty, colonneMostrare, " AND ", TotalControl, ClsFramework.Login, codCategoria, out msgErrore);
                     } 
                 }
                 return null;
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Critical, "GetDataTable");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetDataTable");
                 return null;
             }
         }
@@ -805,7 +805,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
 
             if (ClsArchiviazSostitutiva.IsFileCollegatoALottiNonAperti(Convert.ToInt32(this.IdCategoria), Convert.ToInt32(this.idDocumento)))
             {
-                ClsException.GestException(enumErrore.ERROR_FILE_LOTTOCHIUSO, enumErrorType.Info);
+                ClsException.GestException(enumErrore.ERROR_FILE_LOTTOCHIUSO, enumErrorType.INFORMAZIONE);
                 return false;
             }
 
@@ -815,7 +815,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 // signature removed through DeleteFirmatoByFE.
                 if (isFE && !FromFE)
                 {
-                    ClsException.GestException(enumErrore.ERROR_CannotDeleteFromHere, enumErrorType.Critical);
+                    ClsException.GestException(enumErrore.ERROR_CannotDeleteFromHere, enumErrorType.ERRORE);
                     return false;
                 }
 
@@ -830,7 +830,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 {
                     if (!ClsGestoreFiles.DeleteFile(strOutput, true))
                     {
-                        ClsException.GestException(enumErrore.ERROR_DeleteFile, enumErrorType.Critical);
+                        ClsException.GestException(enumErrore.ERROR_DeleteFile, enumErrorType.ERRORE);
                         return false;
                     }
                 }
@@ -894,9 +894,9 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 // The new relative path is checked first. If it is refused, the error is reported
                 // as a missing permission and nothing is written.
                 if (!ClsGestoreFiles.GetNewPathRelativo(Convert.ToInt32(idCategoria), PathfileFirmato,
-                    true, ClsArchiviazSostitutiva.ArchiviazioneSostitutivaFirmaDigitaleConsentita(), ref pathrelativo, ref nompathrelativefile))
+                    true, ClsArchiviazSostitutiva.ArchiviazioneSostitutivaFirmaDigitaleConsentita(), out pathrelativo, out nompathrelativefile))
                 {
-                    ClsException.GestException(enumErrore.ERROR_NoPermesso, enumErrorType.Critical);
+                    ClsException.GestException(enumErrore.ERROR_NoPermesso, enumErrorType.ERRORE);
                     return false;
                 }
 
@@ -943,7 +943,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 // the method before the database shows the document as signed.
                 if (!ClsGestoreFiles.SalvaFileByPathAssoluto(fs, pathDestinazioneFileFirmati, true, IsDocumentoCriptato))
                 {
-                    ClsException.GestException(enumErrore.ERROR_SaveFile, enumErrorType.Critical);
+                    ClsException.GestException(enumErrore.ERROR_SaveFile, enumErrorType.ERRORE);
                     return false;
                 }
 

@@ -8,35 +8,15 @@ using System.Linq.Expressions;
 using System.IO.Compression;
 using Lanveren.BusinessObject.GestoreFramework;
 using Lanveren.BusinessObject.GestoreFiles;
-using Lanveren.BusinessObject.Archivi;
 using Lanveren.BusinessObject.Utilities.Utility;
-using BEHHCRAR;
-using Lanveren.BusinessObject.Ridenominazione;
-using Lanveren.BusinessObject.Security;
-using Lanveren.BusinessObject.Conservazione;
-using Lanveren.BusinessObject.Mail;
-using Lanveren.BusinessObject.GestoreSostituzioni;
-using Lanveren.BusinessObject.Gestore_Stampe_Word.Core.Models;
-using BNDP.Utilities;
-using BNDP.Utilities.CommonUtils;
 using System.Transactions;
-using Lanveren.BusinessObject.StampaMassiva;
 using X = BNDP.Utilities.ClsReflector;
 using ZalvoLia;
-using BNDP.Grafica;
-using NTSNotificheWF;
-using WatermarkApiWrapper;
 
-using Lanveren.BusinessObject.CoreProcessi;
 using Lanveren.Model.DB;
-using Lanveren.BusinessObject.FirmaDigitaleMassiva;
-using System.Data.Entity.Spatial;
 using System.Xml.XPath;
 using System.Security.Cryptography.X509Certificates;
-using Lanveren.BusinessFile.Workflow;
-using Lanveren.BusinessObject.SolidoValue;
 using System.Xml.Serialization;
-using Lanveren.BusinessObject.FEPrive;
 using System.Xml.Linq;
 using System.Collections.Concurrent;
 using System.Security.Cryptography;
@@ -93,7 +73,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
         private ClsDocumentiVisione_Collection _objUtentiDocumentiVisione;
         List<string> _watermarkParametriAvanzati = new List<string>();
 
-        public ClsDocumento(object senderPerGestore) : base(senderPerGestore)
+        public ClsDocumento(object senderPerGestore = null) : base(senderPerGestore)
         {
             this.senderPerGestore = senderPerGestore;
         }
@@ -160,7 +140,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception)
             {
-                ClsException.GestException(enumErrore.errAperturaOggettoServizio, enumErrorType.err);
+                ClsException.GestException(enumErrore.errAperturaOggettoServizio, enumErrorType.ERRORE);
             }
 
             return listaDocumenti;
@@ -213,7 +193,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception)
             {
-                ClsException.GestException(enumErrore.errAperturaOggettoServizio, enumErrorType.err);
+                ClsException.GestException(enumErrore.errAperturaOggettoServizio, enumErrorType.ERRORE);
             }
 
             return listaDocumenti;
@@ -708,7 +688,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                         if (dValidFrom > DateTime.Now)
                         {
                             //Certificato non ancora valido
-                            ClsException.GestException(enumErrore.errCertValidFrom, enumErrorType.err);
+                            ClsException.GestException(enumErrore.errCertValidFrom, enumErrorType.ERRORE);
                             return false;
                         }
 
@@ -722,7 +702,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                         if (dValidTo < DateTime.Now)
                         {
                             //Certificato scaduto
-                            ClsException.GestException(enumErrore.errDataCertificatoScaduta, enumErrorType.err);
+                            ClsException.GestException(enumErrore.errDataCertificatoScaduta, enumErrorType.ERRORE);
                             return false;
                         }
 
@@ -749,7 +729,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch
             {
-                ClsException.GestException(enumErrore.errFirmaFileErrata, enumErrorType.err);
+                ClsException.GestException(enumErrore.errFirmaFileErrata, enumErrorType.ERRORE);
                 return false;
             }
         }
@@ -788,7 +768,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     {
                         ClsGestoreFiles.DeleteFile(fileEsteso, false);
                     }
-                    ClsGestoreFiles.CopiaFile(pathFileDaFirmare, fileEsteso, TipoImpersonator.Sorgente);
+                    ClsGestoreFiles.CopiaFile(pathFileDaFirmare, fileEsteso, TipoImpersonator.Origine);
 
                     if (ClsGestoreFiles.EsistenzaFile(pathFileDaFirmare, true))
                     {
@@ -810,7 +790,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 }
                 else
                 {
-                    ClsException.GestException("File precedentemente firmato", enumErrorType.err, "FirmaFile");
+                    ClsException.GestException("File precedentemente firmato", enumErrorType.ERRORE, "FirmaFile");
                     bFirmaEffettuata = false;
                     // Clearing fileEsteso skips the copy-back block. Note that with impersonation
                     // the source was already moved into the App folder and is not restored on this
@@ -856,7 +836,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch
             {
-                ClsException.GestException(enumErrore.errFirmaFileErrata, enumErrorType.err);
+                ClsException.GestException(enumErrore.errFirmaFileErrata, enumErrorType.ERRORE);
             }
 
         }
@@ -893,7 +873,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 {
                     if (objDoc.IsLockFileEstratto)
                     {
-                        ClsException.GestException(String.Format("Il documento '{0}' non può essere firmato perché estratto da utente '{1}'", objDoc.getNomeFile(), objDoc.UtenteFileEstratto), enumErrorType.err, "FirmaElencoFile");
+                        ClsException.GestException(String.Format("Il documento '{0}' non può essere firmato perché estratto da utente '{1}'", objDoc.getNomeFile(), objDoc.UtenteFileEstratto), enumErrorType.ERRORE, "FirmaElencoFile");
                         iDocNonFirmati += 1;
                     }
                     else if (objDoc.PermessoDoc == ClsStrutture.enumPermessi.Execute)
@@ -1012,17 +992,17 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             ClsException.VisualizzaMessaggio = true;
             List<ClsErrore> errori = ClsException.GetListaMessaggiErrore();
-            ClsException.TipoMessaggio = ClsStrutture.enumMessaggeType.messageBox;
-            ClsException.TipoMessaggioAttuale = ClsStrutture.enumMessaggeType.messageBox;
+            ClsException.TipoMessaggio = ClsStrutture.enumMessaggeType.MessageBox;
+            ClsException.TipoMessaggioAttuale = ClsStrutture.enumMessaggeType.MessageBox;
             if (errori != null && errori.Count > 0)
             {
-                ClsException.TipoMessaggio = ClsStrutture.enumMessaggeType.messageBox;
+                ClsException.TipoMessaggio = ClsStrutture.enumMessaggeType.MessageBox;
                 // When errors must stop the batch, they are raised together as one message.
                 // Otherwise they are returned in Errore, one per line, and the caller decides.
                 if (!bContinuainpresenzaErrori)
                 {
 
-                    ClsException.GestException(string.Join(Environment.NewLine, errori.Select(x => x.Descrizione.ToString()).ToArray()), enumErrorType.err, "FirmaElencoFile");
+                    ClsException.GestException(string.Join(Environment.NewLine, errori.Select(x => x.Descrizione.ToString()).ToArray()), enumErrorType.ERRORE, "FirmaElencoFile");
                 }
                 else
                 {

@@ -1,10 +1,9 @@
 using System;
 using System.Data;
-using Lanveren.BusinessObject.DataAccess;
 using Lanveren.BusinessObject.Utilities;
 using Lanveren.BusinessObject.Utilities.Utility;
 using Lanveren.Model.DB;
-using Lanveren.Model.DB.DataReadMapping;
+using Utility = Lanveren.BusinessObject.Utilities.Utility;
 
 namespace Lanveren.BusinessObject.GestoreFramework
 {
@@ -14,6 +13,18 @@ namespace Lanveren.BusinessObject.GestoreFramework
     /// </summary>
     public class ClsFE_Stati : Cls_Base
     {
+        /// <summary>
+        /// Codici degli stati della fattura elettronica (colonna Codice di FE_Stati).
+        /// </summary>
+        public enum e_StatiFE
+        {
+            INV,
+            FIR,
+            ARC,
+            SCA,
+            AMC,
+        }
+
         private string _codice;
         private string _descr;
         private int? _order;
@@ -125,7 +136,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.GEST, "IsFECancellabileDocEasy");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "IsFECancellabileDocEasy");
                 return false;
             }
         }
@@ -157,7 +168,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.GEST, "GetByPk");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetByPk");
                 return null;
             }
         }
@@ -183,7 +194,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.GEST, "GetAllCollection");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetAllCollection");
                 return null;
             }
         }
@@ -208,7 +219,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.GEST, "GetAllCollectionPa");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetAllCollectionPa");
                 return null;
             }
         }
@@ -233,7 +244,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.GEST, "GetCollectionIsStatoRigenerabile");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetCollectionIsStatoRigenerabile");
                 return null;
             }
         }
@@ -258,7 +269,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.GEST, "GetAllCollectionSDI");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetAllCollectionSDI");
                 return null;
             }
         }

@@ -1,6 +1,7 @@
 using Lanveren.BusinessObject.Utilities.Utility;
 using System;
 using System.Collections.Generic;
+using Utility = Lanveren.BusinessObject.Utilities.Utility;
 
 namespace Lanveren.BusinessObject.GestoreFramework
 {
@@ -171,7 +172,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Errore, "GetDB");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetDB");
                 return null;
             }
         }
@@ -194,7 +195,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Errore, "ValorizzaRecordByDB");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "ValorizzaRecordByDB");
                 return null;
             }
         }
@@ -212,10 +213,10 @@ namespace Lanveren.BusinessObject.GestoreFramework
         {
             msgErrore = string.Empty;
             conto = -1;
-            var aziendaBusiness = Utility.Framework.ClsFramework.AziendaBusiness;
+            var aziendaBusiness = ClsFramework.AziendaBusiness;
             if (aziendaBusiness == string.Empty)
             {
-                msgErrore = "Nessun azienda business associata alla ditta: " + Utility.Framework.ClsFramework.CodiceDitta;
+                msgErrore = "Nessun azienda business associata alla ditta: " + ClsFramework.CodiceDitta;
                 return false;
             }
             // codVettore is passed as an int even though the carrier code is held as Int16

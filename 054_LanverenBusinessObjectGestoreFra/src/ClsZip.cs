@@ -3,7 +3,6 @@ using System.Collections.Generic;
 using System.IO;
 using System.IO.Packaging;
 using System.Linq;
-using LanveRen.BusinessFile.Utility.UtilityBCS;
 using Lanveren.BusinessObject.GestoreFiles;
 using Lanveren.BusinessObject.Utilities;
 using Lanveren.BusinessObject.Utilities.Utility;
@@ -21,7 +20,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
         /// </summary>
         public static bool ChilkatTest(string pathfile)
         {
-            ChilkatWrapper.ZipWrapper Zip = new ChilkatWrapper.ZipWrapper(Lanveren.BusinessObject.Utilities.UtilityBF.PathChilkat());
+            ChilkatWrapper.ZipWrapper Zip = new ChilkatWrapper.ZipWrapper(UtilityBF.PathChilkat());
             if (!Zip.UnlockComponent())
             {
                 _ = Zip.LastErrorText;
@@ -56,7 +55,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
 
             //Chilkat inclusion
-            ChilkatWrapper.ZipWrapper Zip = new ChilkatWrapper.ZipWrapper(Lanveren.BusinessObject.Utilities.UtilityBF.PathChilkat());
+            ChilkatWrapper.ZipWrapper Zip = new ChilkatWrapper.ZipWrapper(UtilityBF.PathChilkat());
 
             if (!Zip.UnlockComponent())
             {
@@ -107,7 +106,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
 
             //Chilkat inclusion
-            ChilkatWrapper.ZipWrapper Zip = new ChilkatWrapper.ZipWrapper(Lanveren.BusinessObject.Utilities.UtilityBF.PathChilkat());
+            ChilkatWrapper.ZipWrapper Zip = new ChilkatWrapper.ZipWrapper(UtilityBF.PathChilkat());
 
             if (!Zip.UnlockComponent())
             {
@@ -158,7 +157,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             try
             {
                 //Chilkat inclusion
-                ChilkatWrapper.ZipWrapper Zip = new ChilkatWrapper.ZipWrapper(Lanveren.BusinessObject.Utilities.UtilityBF.PathChilkat());
+                ChilkatWrapper.ZipWrapper Zip = new ChilkatWrapper.ZipWrapper(UtilityBF.PathChilkat());
 
                 // Unlike the other methods, an unlock failure here only sets b to false and the
                 // archive is still built; the same holds for an empty folder or a failed append.
@@ -392,7 +391,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 //Anche se nn lo voglio salvare.. uso questo file temporaneo e poi lo copio..
 
                 //Chilkat inclusion
-                ChilkatWrapper.ZipWrapper Zip = new ChilkatWrapper.ZipWrapper(Lanveren.BusinessObject.Utilities.UtilityBF.PathChilkat());
+                ChilkatWrapper.ZipWrapper Zip = new ChilkatWrapper.ZipWrapper(UtilityBF.PathChilkat());
 
                 if (!Zip.UnlockComponent())
                 {
@@ -485,7 +484,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             try
             {
                 //Chilkat inclusion
-                ChilkatWrapper.ZipWrapper Zip = new ChilkatWrapper.ZipWrapper(Lanveren.BusinessObject.Utilities.UtilityBF.PathChilkat());
+                ChilkatWrapper.ZipWrapper Zip = new ChilkatWrapper.ZipWrapper(UtilityBF.PathChilkat());
 
                 if (!Zip.UnlockComponent())
                 {
@@ -657,7 +656,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             {
                 // Exceptions are reported through GestException and turned into false, leaving
                 // strMsgErrore empty.
-                ClsException.GestException("Si è verificata la seguente eccezione nella routine di avvio processo per creazione file zip. Err: " + exc.Message, enumErrorType.Informazioni, "ControlliPreliminariZip");
+                ClsException.GestException("Si è verificata la seguente eccezione nella routine di avvio processo per creazione file zip. Err: " + exc.Message, enumErrorType.INFORMAZIONE, "ControlliPreliminariZip");
                 return false;
             }
         }
@@ -690,7 +689,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 PathDestinazione = System.IO.Path.GetFullPath(PathDestinazione);
 
                 //Chilkat inclusion
-                ChilkatWrapper.ZipWrapper Zip = new ChilkatWrapper.ZipWrapper(Lanveren.BusinessObject.Utilities.UtilityBF.PathChilkat());
+                ChilkatWrapper.ZipWrapper Zip = new ChilkatWrapper.ZipWrapper(UtilityBF.PathChilkat());
                 if (!Zip.UnlockComponent())
                 {
                     strErrore = Zip.LastErrorText;

@@ -7,9 +7,6 @@ using Lanveren.Model.DB;
 using System.IO;
 using Lanveren.BusinessObject.GestoreFiles;
 using Lanveren.BusinessObject.Utilities;
-using BusinessFrameworkManagerTribunale;
-using Lanveren.BusinessObject.Accessodb;
-using BusinessFrameworkManagerTribunale.Configurations;
 using Lanveren.BusinessObject.Utilities.Utility;
 
 namespace Lanveren.BusinessObject.GestoreFramework
@@ -209,7 +206,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                         {
 
                             bool _AccessoCambioPassword = false;
-                            if (!ClsSecurity.ValidaLoginBusinessFile("admin", "", oLotto.CodiceDitta, ref _AccessoCambioPassword, false, false, false, provenienza, ref RichiediCambioPassword))
+                            if (!ClsSecurity.ValidaLoginBusinessFile("admin", "", oLotto.CodiceDitta, out _AccessoCambioPassword, false, false, false, provenienza, ref RichiediCambioPassword))
                             {
                                 Errore = clsErrori.GetErrorDescription(enumErrore.LoginBusErrsuAzienda, new string[] { oLotto.CodiceDitta });
                                 return false;

@@ -5,7 +5,6 @@ using System.Management;
 using System.Runtime.CompilerServices;
 using Microsoft.Win32;
 using System.Text;
-using Lanveren.BusinessObject.FrameworkUI;
 using Lanveren.BusinessObject.GestoreFramework;
 using Lanveren.BusinessObject.Utilities.Utility;
 
@@ -211,7 +210,7 @@ namespace Lanveren.BusinessObject.Utilities.Utility
 
             GestException(sbError.ToString(), tipoErrore, bAllineaTestoSinistra, bEditing, callerMethod);
         }
-        public static void GestException(string errore, enumErrorType tipoErrore, [CallerMemberName] string callerMethod = "")
+        public static void GestException(string errore, enumErrorType tipoErrore = enumErrorType.ERRORE, [CallerMemberName] string callerMethod = "")
         {
             bool bAllineaTestoSinistra = false;
             bool bEditing = false;
