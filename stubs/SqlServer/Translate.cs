@@ -14,9 +14,10 @@ namespace SqlServerStandIn
         readonly Dictionary<int, List<TSqlFragment>> starts = new Dictionary<int, List<TSqlFragment>>();
         readonly HashSet<TSqlFragment> active = new HashSet<TSqlFragment>();
         public readonly HashSet<string> Vars = new HashSet<string>();
+        readonly List<NamedTableReference> tables;
         public Translator(Engine e, TSqlFragment root)
         {
-            eng = e; toks = root.ScriptTokenStream;
+            eng = e; toks = root.ScriptTokenStream; tables = Tables(root).ToList();
             root.Accept(new Collector(this));
         }
         class Collector : TSqlFragmentVisitor
@@ -33,7 +34,7 @@ namespace SqlServerStandIn
             || n is BinaryExpression b && b.BinaryExpressionType == BinaryExpressionType.Add || n is GlobalVariableExpression || n is NamedTableReference
             || n is QuerySpecification || n is SelectScalarExpression || n is InsertSpecification || n is DeleteSpecification || n is AssignmentSetClause
             || n is ColumnReferenceExpression c && c.MultiPartIdentifier != null && c.MultiPartIdentifier.Count > 2 || n is ParameterlessCall
-            || n is IIfCall || n is BooleanComparisonExpression || n is SelectSetVariable || n is LeftFunctionCall || n is RightFunctionCall || n is TopRowFilter || n is TableHint || n is UpdateSpecification;
+            || n is IIfCall || n is VariableTableReference || n is QualifiedJoin qj && qj.SecondTableReference is QualifiedJoin || n is BooleanComparisonExpression || n is QueryDerivedTable q && q.Columns.Count > 0 || n is BooleanTernaryExpression || n is SelectSetVariable || n is LeftFunctionCall || n is RightFunctionCall || n is TopRowFilter || n is TableHint || n is UpdateSpecification;
 
         public string Emit(TSqlFragment f)
         {
@@ -145,11 +146,26 @@ namespace SqlServerStandIn
                 case TopRowFilter _: return "";
                 case BooleanComparisonExpression bc:
                     {
+                        // dates are kept as 'yyyy-MM-dd HH:mm:ss.fff' text: a value compared with a date column is brought to that form
+                        if (IsDate(bc.FirstExpression) && !(bc.SecondExpression is ColumnReferenceExpression)) return Range(bc.FirstTokenIndex, bc.LastTokenIndex, new Dictionary<TSqlFragment, string> { [bc.SecondExpression] = AsDate(bc.SecondExpression) });
+                        if (IsDate(bc.SecondExpression) && !(bc.FirstExpression is ColumnReferenceExpression)) return Range(bc.FirstTokenIndex, bc.LastTokenIndex, new Dictionary<TSqlFragment, string> { [bc.FirstExpression] = AsDate(bc.FirstExpression) });
                         // text compares ignore case, as with SQL Server's default collation
                         bool num(ScalarExpression x) => x is IntegerLiteral || x is NumericLiteral || x is NullLiteral;
                         if (num(bc.FirstExpression) || num(bc.SecondExpression) || bc.FirstExpression is ColumnReferenceExpression && bc.SecondExpression is ColumnReferenceExpression) return null;
                         return Range(bc.FirstTokenIndex, bc.LastTokenIndex, new Dictionary<TSqlFragment, string> { [bc.SecondExpression] = "(" + Emit(bc.SecondExpression) + ") COLLATE NOCASE" });
                     }
+                case QualifiedJoin qj2: // A JOIN B JOIN C ON .. ON ..: SQLite needs the inner join in parentheses
+                    return Range(qj2.FirstTokenIndex, qj2.LastTokenIndex, new Dictionary<TSqlFragment, string> { [qj2.SecondTableReference] = "(" + Emit(qj2.SecondTableReference) + ")" });
+                case VariableTableReference vt: return "temp." + Q(vt.Variable.Name.ToLowerInvariant()) + (vt.Alias != null ? " AS " + Q(vt.Alias.Value) : "");
+                case QueryDerivedTable qd:
+                    {
+                        // (query) AS u(a, b): SQLite names no columns there, so the query is wrapped and its columns renamed
+                        string inner = Emit(qd.QueryExpression); var names = eng.Describe(inner, Vars);
+                        return "(SELECT " + string.Join(", ", names.Select((n, i) => Q(n.Item1) + (i < qd.Columns.Count ? " AS " + Q(qd.Columns[i].Value) : ""))) + " FROM (" + inner + ")) AS " + Q(qd.Alias.Value);
+                    }
+                case BooleanTernaryExpression te:
+                    if (!IsDate(te.FirstExpression)) return null;
+                    return Range(te.FirstTokenIndex, te.LastTokenIndex, new Dictionary<TSqlFragment, string> { [te.SecondExpression] = AsDate(te.SecondExpression), [te.ThirdExpression] = AsDate(te.ThirdExpression) });
                 case SelectSetVariable sv: return Emit(sv.Expression);
                 case TableHint _: return "";
                 case SelectScalarExpression se:
@@ -157,26 +173,49 @@ namespace SqlServerStandIn
                 case QuerySpecification qs: return Query(qs);
                 case InsertSpecification ins:
                     if (ins.OutputClause != null || ins.OutputIntoClause != null) throw new SqlError(40000, "OUTPUT clause is not supported by the stand-in.");
-                    return "INSERT INTO " + Emit(ins.Target) + (ins.Columns.Count > 0 ? " (" + string.Join(", ", ins.Columns.Select(c => Q(c.MultiPartIdentifier.Identifiers.Last().Value))) + ") " : " ") + Emit(ins.InsertSource);
+                    {
+                        string src = null;
+                        if (ins.InsertSource is ValuesInsertSource vs && ins.Target is NamedTableReference tt && !vs.IsDefaultValues)
+                        {
+                            var cols = eng.TableColumns(tt.SchemaObject.BaseIdentifier.Value);
+                            var names = ins.Columns.Count > 0 ? ins.Columns.Select(c => c.MultiPartIdentifier.Identifiers.Last().Value).ToList() : cols.Select(c => c.Item1).ToList();
+                            var repl = new Dictionary<TSqlFragment, string>();
+                            foreach (var row in vs.RowValues)
+                                for (int i = 0; i < row.ColumnValues.Count && i < names.Count; i++)
+                                {
+                                    var decl = cols.FirstOrDefault(c => c.Item1.Equals(names[i], StringComparison.OrdinalIgnoreCase)).Item2;
+                                    if (decl != null && SqlType.Parse(decl).IsDate) repl[row.ColumnValues[i]] = AsDate(row.ColumnValues[i]);
+                                }
+                            if (repl.Count > 0) src = Range(vs.FirstTokenIndex, vs.LastTokenIndex, repl);
+                        }
+                        return "INSERT INTO " + Emit(ins.Target) + (ins.Columns.Count > 0 ? " (" + string.Join(", ", ins.Columns.Select(c => Q(c.MultiPartIdentifier.Identifiers.Last().Value))) + ") " : " ") + (src ?? Emit(ins.InsertSource));
+                    }
                 case DeleteSpecification del:
-                    if (del.FromClause != null) return "DELETE FROM " + Emit(del.Target) + " WHERE rowid IN (SELECT " + TargetAlias(del.Target, del.FromClause) + ".rowid " + Emit(del.FromClause) + " " + Emit(del.WhereClause) + ")";
+                    if (del.FromClause != null)
+                    {
+                        string alias = TargetAlias(del.Target, del.FromClause), real = RealTable(del.Target, del.FromClause);
+                        return "DELETE FROM " + real + " WHERE rowid IN (SELECT " + alias + ".rowid " + Emit(del.FromClause) + " " + Emit(del.WhereClause) + ")";
+                    }
                     return "DELETE FROM " + Emit(del.Target) + " " + Emit(del.WhereClause);
                 case UpdateSpecification up:
                     if (up.FromClause != null)
                     {
-                        // UPDATE x SET ... FROM t x JOIN ...: rewritten with correlated subqueries on the target's rowid
+                        // UPDATE x SET ... FROM t x JOIN ...: each new value is a subquery on the target row's rowid
                         string alias = TargetAlias(up.Target, up.FromClause), real = RealTable(up.Target, up.FromClause);
-                        string from = Emit(up.FromClause) + " " + Emit(up.WhereClause);
-                        var sets = up.SetClauses.OfType<AssignmentSetClause>().Select(sc => Q(sc.Column.MultiPartIdentifier.Identifiers.Last().Value) + " = (SELECT " + Emit(sc.NewValue) + " " + from + " AND " + alias + ".rowid = " + real + ".rowid)");
-                        return "UPDATE " + real + " SET " + string.Join(", ", sets) + " WHERE rowid IN (SELECT " + alias + ".rowid " + from + ")";
+                        string from = Emit(up.FromClause) + " " + (up.WhereClause != null ? Emit(up.WhereClause) + " AND " : " WHERE ");
+                        var sets = up.SetClauses.OfType<AssignmentSetClause>().Select(sc => Q(sc.Column.MultiPartIdentifier.Identifiers.Last().Value) + " = (SELECT " + Emit(sc.NewValue) + " " + from + alias + ".rowid = __u.rowid)");
+                        return "UPDATE " + real + " AS __u SET " + string.Join(", ", sets) + " WHERE __u.rowid IN (SELECT " + alias + ".rowid " + Emit(up.FromClause) + " " + Emit(up.WhereClause) + ")";
                     }
                     return null;
                 case AssignmentSetClause sc:
                     if (sc.Variable != null) throw new SqlError(40000, "SET @variable = column in UPDATE is not supported by the stand-in.");
-                    return Q(sc.Column.MultiPartIdentifier.Identifiers.Last().Value) + " = " + Emit(sc.NewValue);
+                    return Q(sc.Column.MultiPartIdentifier.Identifiers.Last().Value) + " = " + (IsDate(sc.Column) ? AsDate(sc.NewValue) : Emit(sc.NewValue));
             }
             return null;
         }
+        bool IsDate(ScalarExpression e) => e is ColumnReferenceExpression c && c.ColumnType == ColumnType.Regular && eng.ColumnType(c, tables)?.IsDate == true;
+        string AsDate(ScalarExpression e) => e is NullLiteral ? "NULL" : "tsql_cast('datetime', " + Emit(e) + ", NULL)";
+
         /// <summary>SELECT @v = @v + x (or @v += x) adds up x over the rows.</summary>
         public static bool IsAcc(SelectSetVariable sv)
         {
@@ -255,6 +294,10 @@ namespace SqlServerStandIn
                 case "COL_LENGTH": return "tsql_collength(" + Args(p) + ")";
                 case "COLUMNPROPERTY": return "tsql_columnproperty(" + Args(p) + ")";
                 case "OBJECTPROPERTY": return "NULL";
+                case "OBJECT_SCHEMA_NAME": return "(CASE WHEN " + Emit(p[0]) + " IS NULL THEN NULL ELSE 'dbo' END)";
+                case "SCHEMA_NAME": return "'dbo'";
+                case "SCHEMA_ID": return "1";
+                case "TYPE_NAME": return "(SELECT name FROM systypes WHERE xtype = " + Emit(p[0]) + ")";
                 case "SUSER_SNAME": case "SUSER_NAME": case "USER_NAME": case "CURRENT_USER": case "SYSTEM_USER": case "ORIGINAL_LOGIN": return Lit(eng.User);
                 case "HOST_NAME": return "'localhost'";
                 case "APP_NAME": return "''";
@@ -303,7 +346,7 @@ namespace SqlServerStandIn
                 while (end > qs.FirstTokenIndex && (toks[end].TokenType == TSqlTokenType.WhiteSpace || toks[end].TokenType == TSqlTokenType.For || toks[end].Text.Equals("XML", StringComparison.OrdinalIgnoreCase))) end--;
             }
             string body = Range(qs.FirstTokenIndex, end, repl);
-            if (qs.TopRowFilter != null) body += " LIMIT " + Emit(qs.TopRowFilter.Expression);
+            if (qs.TopRowFilter != null && !qs.TopRowFilter.Percent) body += " LIMIT " + Emit(qs.TopRowFilter.Expression);
             if (qs.OffsetClause != null) body += (qs.TopRowFilter == null ? " LIMIT " + (qs.OffsetClause.FetchExpression != null ? Emit(qs.OffsetClause.FetchExpression) : "-1") : "") + " OFFSET " + Emit(qs.OffsetClause.OffsetExpression);
             if (qs.ForClause is XmlForClause xml) return ForXml(qs, xml, body);
             if (qs.ForClause != null && !(qs.ForClause is BrowseForClause) && !(qs.ForClause is ReadOnlyForClause)) throw new SqlError(40000, "This FOR clause is not supported by the stand-in.");
