@@ -99,5 +99,13 @@ namespace Lanveren.Model.DB
             return retCollection;
 
         }
+
+        /// <summary>
+        /// The range filter of the console (TipoFiltro.Between), called by its name.
+        /// </summary>
+        public void Between(string campo, object valueDa, object valueA)
+        {
+            AddWhereBetween(campo, valueDa, valueA);
+        }
     }
 }

@@ -20,6 +20,14 @@ namespace Lanveren.Model.DB
 			this.ColumnCollectionSqldbtype = columnCollectionSqldbtype;
 		}
 
+		public struct Columns
+		{
+			public const string CodLotto = "CodLotto";
+			public const string CodCategoria = "CodCategoria";
+			public const string CodCampo = "CodCampo";
+			public const string RespintoDaPostel = "RespintoDaPostel";
+		}
+
 		public AS_Lotti_Corpo_Collection GetCollection()
 		{
 			return AS_Lotti_Corpo.GetByDataReader(this.GetSqlCommand());

@@ -30,6 +30,24 @@ namespace Lanveren.Model.DB
 			this.ColumnCollectionSqldbtype = columnCollectionSqldbtype;
 		}
 
+		public struct Columns
+		{
+			public const string AziendaBusiness = "AziendaBusiness";
+			public const string Descrizione = "Descrizione";
+			public const string Server = "Server";
+			public const string Login = "Login";
+			public const string Password = "Password";
+			public const string DB = "DB";
+			public const string TipoArcProc = "TipoArcProc";
+			public const string DbBusiness = "DbBusiness";
+			public const string TipoDatabase = "TipoDatabase";
+			public const string Converita = "Converita";
+			public const string PathRpt = "PathRpt";
+			public const string PathAgg = "PathAgg";
+			public const string PosMenuFeBus = "PosMenuFeBus";
+			public const string IsSBC = "IsSBC";
+		}
+
 		public BUS_Connessioni_Collection GetCollection()
 		{
 			return BUS_Connessioni.GetByDataReader(this.GetSqlCommand());

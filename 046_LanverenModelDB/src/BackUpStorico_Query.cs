@@ -46,6 +46,40 @@ namespace Lanveren.Model.DB
 			this.ColumnCollectionSqldbtype = columnCollectionSqldbtype;
 		}
 
+		public struct Columns
+		{
+			public const string IdBAckUp = "IdBAckUp";
+			public const string CodiceBackUp = "CodiceBackUp";
+			public const string DataEsecuzione = "DataEsecuzione";
+			public const string DataEsecuzione_Str = "DataEsecuzione_Str";
+			public const string Server = "Server";
+			public const string Login = "Login";
+			public const string Password = "Password";
+			public const string DB = "DB";
+			public const string TipoAutenticazione = "TipoAutenticazione";
+			public const string CartellaBackupIndicizzati = "CartellaBackupIndicizzati";
+			public const string DataInizio = "DataInizio";
+			public const string DataInizio_Str = "DataInizio_Str";
+			public const string DataFine = "DataFine";
+			public const string DataFine_Str = "DataFine_Str";
+			public const string CategorieFiltroDataCreazione = "CategorieFiltroDataCreazione";
+			public const string CategorieFiltroDataModifica = "CategorieFiltroDataModifica";
+			public const string CategoriaCancellaRecord = "CategoriaCancellaRecord";
+			public const string ElencoCodiciCategorie = "ElencoCodiciCategorie";
+			public const string FascicoliStoricizzaManuali = "FascicoliStoricizzaManuali";
+			public const string FascicoliStoricizzaAutomatici = "FascicoliStoricizzaAutomatici";
+			public const string FascicoliFiltroDataApertura = "FascicoliFiltroDataApertura";
+			public const string FascicoliFiltroDataChiusura = "FascicoliFiltroDataChiusura";
+			public const string FascicoloCancellaNonVuoto = "FascicoloCancellaNonVuoto";
+			public const string FascicoliStoricizza = "FascicoliStoricizza";
+			public const string LottiStoricizza = "LottiStoricizza";
+			public const string LottiCancellaDaDb = "LottiCancellaDaDb";
+			public const string TabelleDiBaseStoricizza = "TabelleDiBaseStoricizza";
+			public const string LogElaborazione = "LogElaborazione";
+			public const string DBCorrente = "DBCorrente";
+			public const string StringaConnessioneBackUp = "StringaConnessioneBackUp";
+		}
+
 		public BackUpStorico_Collection GetCollection()
 		{
 			return BackUpStorico.GetByDataReader(this.GetSqlCommand());

@@ -24,6 +24,18 @@ namespace Lanveren.Model.DB
 			this.ColumnCollectionSqldbtype = columnCollectionSqldbtype;
 		}
 
+		public struct Columns
+		{
+			public const string AziendaBusiness = "AziendaBusiness";
+			public const string CodOggetto = "CodOggetto";
+			public const string TipologiaOggetto = "TipologiaOggetto";
+			public const string CodCategoria = "CodCategoria";
+			public const string NomeCampoBus = "NomeCampoBus";
+			public const string CodiceCampoBed = "CodiceCampoBed";
+			public const string Serie = "Serie";
+			public const string Registro = "Registro";
+		}
+
 		public DIFF_Link_CampiOggetto_CampiCategoria_Collection GetCollection()
 		{
 			return DIFF_Link_CampiOggetto_CampiCategoria.GetByDataReader(this.GetSqlCommand());

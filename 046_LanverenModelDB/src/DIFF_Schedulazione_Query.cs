@@ -32,6 +32,26 @@ namespace Lanveren.Model.DB
 			this.ColumnCollectionSqldbtype = columnCollectionSqldbtype;
 		}
 
+		public struct Columns
+		{
+			public const string Id = "Id";
+			public const string Login = "Login";
+			public const string Password = "Password";
+			public const string DataIni = "DataIni";
+			public const string DataIni_Str = "DataIni_Str";
+			public const string DataFine = "DataFine";
+			public const string DataFine_Str = "DataFine_Str";
+			public const string DittaBF = "DittaBF";
+			public const string OggettoBusiness = "OggettoBusiness";
+			public const string ElencoTipiDoc = "ElencoTipiDoc";
+			public const string codIni = "codIni";
+			public const string codFine = "codFine";
+			public const string assMultipla = "assMultipla";
+			public const string Bus_To_BF = "Bus_To_BF";
+			public const string BF_To_Bus = "BF_To_Bus";
+			public const string GiorniBefore = "GiorniBefore";
+		}
+
 		public DIFF_Schedulazione_Collection GetCollection()
 		{
 			return DIFF_Schedulazione.GetByDataReader(this.GetSqlCommand());

@@ -137,12 +137,12 @@ namespace Lanveren.Model.DB
 						Barcode_MappaturaTesta_Collection BMT = Barcode_MappaturaTesta.GetByCategoria((Int32)recordTestataProspettiva.Codice);
 						if (BMT != null)
 						{
-							foreach (ZENLETECEntity.Barcode_MappaturaTesta BMT_Item in BMT)
+							foreach (Barcode_MappaturaTesta BMT_Item in BMT)
 							{
 								Barcode_MappaturaCorpo_Collection BMC_Collection = Barcode_MappaturaCorpo.GetByCategoriaTestata(BMT_Item.Codice, BMT_Item.CodCategoria);
 								if (BMC_Collection != null)
 								{
-									foreach (ZENLETECEntity.Barcode_MappaturaCorpo BMC_Item in BMC_Collection)
+									foreach (Barcode_MappaturaCorpo BMC_Item in BMC_Collection)
 									{
 										cmdColl.AddCommand(BMC_Item.GetDeleteCommand());
 									}

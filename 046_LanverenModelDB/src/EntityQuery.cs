@@ -238,7 +238,7 @@ public class EntityQuery
     }
 
 
-    public void AddWhereIn(string campo, object[] values)
+    public void AddWhereIn(string campo, params object[] values)
     {
         if (values.Length == 0)
             return;

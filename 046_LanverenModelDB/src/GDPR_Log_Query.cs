@@ -31,6 +31,25 @@ namespace Lanveren.Model.DB
 			this.ColumnCollectionSqldbtype = columnCollectionSqldbtype;
 		}
 
+		public struct Columns
+		{
+			public const string id = "id";
+			public const string Login = "Login";
+			public const string Evento = "Evento";
+			public const string Note = "Note";
+			public const string CodiceDitta = "CodiceDitta";
+			public const string categoria = "categoria";
+			public const string idCampo = "idCampo";
+			public const string NomeFileCancellato = "NomeFileCancellato";
+			public const string Origine = "Origine";
+			public const string Data = "Data";
+			public const string Data_Str = "Data_Str";
+			public const string NomePC = "NomePC";
+			public const string NomeProgramma = "NomeProgramma";
+			public const string IdMacchina = "IdMacchina";
+			public const string DescrizioneCategoria = "DescrizioneCategoria";
+		}
+
 		public GDPR_Log_Collection GetCollection()
 		{
 			return GDPR_Log.GetByDataReader(this.GetSqlCommand());

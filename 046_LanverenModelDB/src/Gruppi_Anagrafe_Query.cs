@@ -20,6 +20,14 @@ namespace Lanveren.Model.DB
 			this.ColumnCollectionSqldbtype = columnCollectionSqldbtype;
 		}
 
+		public struct Columns
+		{
+			public const string CodGruppo = "CodGruppo";
+			public const string DescrizioneEstesa = "DescrizioneEstesa";
+			public const string flagAmministratore = "flagAmministratore";
+			public const string AbilitaWatermark = "AbilitaWatermark";
+		}
+
 		public Gruppi_Anagrafe_Collection GetCollection()
 		{
 			return Gruppi_Anagrafe.GetByDataReader(this.GetSqlCommand());

@@ -18,6 +18,12 @@ namespace Lanveren.Model.DB
 			this.ColumnCollectionSqldbtype = columnCollectionSqldbtype;
 		}
 
+		public struct Columns
+		{
+			public const string CodGruppo = "CodGruppo";
+			public const string Utente = "Utente";
+		}
+
 		public Gruppi_AssociazioneUtenti_Collection GetCollection()
 		{
 			return Gruppi_AssociazioneUtenti.GetByDataReader(this.GetSqlCommand());

@@ -83,6 +83,77 @@ namespace Lanveren.Model.DB
 			this.ColumnCollectionSqldbtype = columnCollectionSqldbtype;
 		}
 
+		public struct Columns
+		{
+			public const string id = "id";
+			public const string Versione = "Versione";
+			public const string instid = "instid";
+			public const string IdRicercaEstesa = "IdRicercaEstesa";
+			public const string CartellaAppoggioBackupDb = "CartellaAppoggioBackupDb";
+			public const string DestinazioneBackup = "DestinazioneBackup";
+			public const string MessaggioAvvenutaIndicizzazione = "MessaggioAvvenutaIndicizzazione";
+			public const string PathBaseFileIndicizzati = "PathBaseFileIndicizzati";
+			public const string MessaggioIndicizzazioneNonRiuscita = "MessaggioIndicizzazioneNonRiuscita";
+			public const string Fascicoli_VisibilitaDefault = "Fascicoli_VisibilitaDefault";
+			public const string MaxFileIndicizzatiSuCartella = "MaxFileIndicizzatiSuCartella";
+			public const string ComprimiFileInArchiviazione = "ComprimiFileInArchiviazione";
+			public const string SogliaCompressione = "SogliaCompressione";
+			public const string MessaggioCompressioneNonRiuscita = "MessaggioCompressioneNonRiuscita";
+			public const string FiltroAutomaticoInRicercaInCategoria = "FiltroAutomaticoInRicercaInCategoria";
+			public const string RicercaAutomaticamenteFascicoli = "RicercaAutomaticamenteFascicoli";
+			public const string ValidazioneUtentiBusiness = "ValidazioneUtentiBusiness";
+			public const string CartellaAggiornamenti = "CartellaAggiornamenti";
+			public const string AggiornamentiAutomatici = "AggiornamentiAutomatici";
+			public const string TopGriglia = "TopGriglia";
+			public const string SmtpHost = "SmtpHost";
+			public const string SmtpPassword = "SmtpPassword";
+			public const string SmtpUserName = "SmtpUserName";
+			public const string SmtpPorta = "SmtpPorta";
+			public const string CancellaRevisioni = "CancellaRevisioni";
+			public const string CancellaRevisioniBatch = "CancellaRevisioniBatch";
+			public const string BloccaModificheRevisioni = "BloccaModificheRevisioni";
+			public const string SmtpEmailFrom = "SmtpEmailFrom";
+			public const string CodGruppoRicerca = "CodGruppoRicerca";
+			public const string VisualizzaTutteCategorieInRicerca = "VisualizzaTutteCategorieInRicerca";
+			public const string ChiudiFormRicerca = "ChiudiFormRicerca";
+			public const string ControllaValidazioneXml = "ControllaValidazioneXml";
+			public const string AbilitaModicheStatoFE = "AbilitaModicheStatoFE";
+			public const string NumeroGiorniRecuperoEmail = "NumeroGiorniRecuperoEmail";
+			public const string idCategoriaNotifiche = "idCategoriaNotifiche";
+			public const string idCategorieAllegati = "idCategorieAllegati";
+			public const string CodGruppoSuperWF = "CodGruppoSuperWF";
+			public const string AbilitaActiveDirectory = "AbilitaActiveDirectory";
+			public const string urlWsDocEasy = "urlWsDocEasy";
+			public const string AggiornaStatoDocEasyAutomatico = "AggiornaStatoDocEasyAutomatico";
+			public const string MantieniNomeFileOriginaleInRevisione = "MantieniNomeFileOriginaleInRevisione";
+			public const string SicurezzaUtente = "SicurezzaUtente";
+			public const string SicurezzaPassword = "SicurezzaPassword";
+			public const string SicurezzaDominio = "SicurezzaDominio";
+			public const string SicurezzaAbilitata = "SicurezzaAbilitata";
+			public const string AbilitaCreazioneAnteprime = "AbilitaCreazioneAnteprime";
+			public const string CodGruppoProtocollo = "CodGruppoProtocollo";
+			public const string ProduttoSoftware = "ProduttoSoftware";
+			public const string NomeSoftware = "NomeSoftware";
+			public const string AbilitaCheckInOut = "AbilitaCheckInOut";
+			public const string AbilitaCheckInOutFileGrafici = "AbilitaCheckInOutFileGrafici";
+			public const string AbilitaCheckInOutMantieniTipoFile = "AbilitaCheckInOutMantieniTipoFile";
+			public const string CodiceChk = "CodiceChk";
+			public const string ConveritaSicurezza = "ConveritaSicurezza";
+			public const string ConveritaSMTP = "ConveritaSMTP";
+			public const string idCategoriaManuale = "idCategoriaManuale";
+			public const string idCategoriaFePassive = "idCategoriaFePassive";
+			public const string urlWsDocEasyApi = "urlWsDocEasyApi";
+			public const string NumeroGiorniRecuperoEmailFePassive = "NumeroGiorniRecuperoEmailFePassive";
+			public const string VersioneComp = "VersioneComp";
+			public const string idCategoriaNotifichePassive = "idCategoriaNotifichePassive";
+			public const string VersioneCompDb = "VersioneCompDb";
+			public const string urlWsArancia = "urlWsArancia";
+			public const string AggiornaStatoAranciaAutomatico = "AggiornaStatoAranciaAutomatico";
+			public const string DtUltimoPostInfo = "DtUltimoPostInfo";
+			public const string DtUltimoPostInfo_Str = "DtUltimoPostInfo_Str";
+			public const string idCategorieAllegatiAutofatture = "idCategorieAllegatiAutofatture";
+		}
+
 		public Parametri_Collection GetCollection()
 		{
 			return Parametri.GetByDataReader(this.GetSqlCommand());

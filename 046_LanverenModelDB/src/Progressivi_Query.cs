@@ -19,6 +19,13 @@ namespace Lanveren.Model.DB
 			this.ColumnCollectionSqldbtype = columnCollectionSqldbtype;
 		}
 
+		public struct Columns
+		{
+			public const string Tipologia = "Tipologia";
+			public const string Codice = "Codice";
+			public const string Progressivo = "Progressivo";
+		}
+
 		public Progressivi_Collection GetCollection()
 		{
 			return Progressivi.GetByDataReader(this.GetSqlCommand());

@@ -23,6 +23,17 @@ namespace Lanveren.Model.DB
 			this.ColumnCollectionSqldbtype = columnCollectionSqldbtype;
 		}
 
+		public struct Columns
+		{
+			public const string Codice = "Codice";
+			public const string Descrizione = "Descrizione";
+			public const string CaricamentoAutomaticoDatiInCategorie = "CaricamentoAutomaticoDatiInCategorie";
+			public const string Generale = "Generale";
+			public const string Schedulazione = "Schedulazione";
+			public const string CodiceOggettoBus = "CodiceOggettoBus";
+			public const string IdentificativoAssociazioneMultipla = "IdentificativoAssociazioneMultipla";
+		}
+
 		public Tabelle_Collection GetCollection()
 		{
 			return Tabelle.GetByDataReader(this.GetSqlCommand());

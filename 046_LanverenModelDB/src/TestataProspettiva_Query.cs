@@ -32,6 +32,26 @@ namespace Lanveren.Model.DB
 			this.ColumnCollectionSqldbtype = columnCollectionSqldbtype;
 		}
 
+		public struct Columns
+		{
+			public const string Codice = "Codice";
+			public const string Descrizione = "Descrizione";
+			public const string CartellaCorrente = "CartellaCorrente";
+			public const string ProgressivoFile = "ProgressivoFile";
+			public const string Versioning = "Versioning";
+			public const string TipoProtocollo = "TipoProtocollo";
+			public const string SerieProtocollo = "SerieProtocollo";
+			public const string AmmettiCambioProtocollo = "AmmettiCambioProtocollo";
+			public const string NumeroMesiValiditaDocumenti = "NumeroMesiValiditaDocumenti";
+			public const string DocumentiCriptati = "DocumentiCriptati";
+			public const string NotificheUtenti = "NotificheUtenti";
+			public const string AbilitaWatermark = "AbilitaWatermark";
+			public const string TestoWatermark = "TestoWatermark";
+			public const string FontWatermark = "FontWatermark";
+			public const string ArgbFontWatermark = "ArgbFontWatermark";
+			public const string FlWatermarkPaginaEmptyPdf = "FlWatermarkPaginaEmptyPdf";
+		}
+
 		public TestataProspettiva_Collection GetCollection()
 		{
 			return TestataProspettiva.GetByDataReader(this.GetSqlCommand());

@@ -19,6 +19,13 @@ namespace Lanveren.Model.DB
 			this.ColumnCollectionSqldbtype = columnCollectionSqldbtype;
 		}
 
+		public struct Columns
+		{
+			public const string CodGruppo = "CodGruppo";
+			public const string Estensione = "Estensione";
+			public const string Descrizione = "Descrizione";
+		}
+
 		public TipiFileGestiti_Collection GetCollection()
 		{
 			return TipiFileGestiti.GetByDataReader(this.GetSqlCommand());

@@ -41,6 +41,35 @@ namespace Lanveren.Model.DB
 			this.ColumnCollectionSqldbtype = columnCollectionSqldbtype;
 		}
 
+		public struct Columns
+		{
+			public const string Login = "Login";
+			public const string Password = "Password";
+			public const string CartellaSorgente = "CartellaSorgente";
+			public const string CartellaScollegati = "CartellaScollegati";
+			public const string CartellaReindicizzati = "CartellaReindicizzati";
+			public const string CartellaModificati = "CartellaModificati";
+			public const string AttivoWeb = "AttivoWeb";
+			public const string Barcode_CartellaBase = "Barcode_CartellaBase";
+			public const string Barcode_CartellaInputSpezzamento = "Barcode_CartellaInputSpezzamento";
+			public const string Barcode_CartellaInputArchDiretta = "Barcode_CartellaInputArchDiretta";
+			public const string CartellaEstratti = "CartellaEstratti";
+			public const string WindowsUser = "WindowsUser";
+			public const string idDittaOutlookAddin = "idDittaOutlookAddin";
+			public const string note = "note";
+			public const string email = "email";
+			public const string Converita = "Converita";
+			public const string DataModificaPassword = "DataModificaPassword";
+			public const string DataModificaPassword_Str = "DataModificaPassword_Str";
+			public const string DataUltimoLogin = "DataUltimoLogin";
+			public const string DataUltimoLogin_Str = "DataUltimoLogin_Str";
+			public const string Disattivo = "Disattivo";
+			public const string ObbligoCambioPwd = "ObbligoCambioPwd";
+			public const string idTema = "idTema";
+			public const string isWinUserToOutlook = "isWinUserToOutlook";
+			public const string isWinUserToBFlive = "isWinUserToBFlive";
+		}
+
 		public Utenti_Collection GetCollection()
 		{
 			return Utenti.GetByDataReader(this.GetSqlCommand());

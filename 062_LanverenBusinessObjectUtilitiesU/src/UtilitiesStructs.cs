@@ -105,6 +105,18 @@ namespace Lanveren.BusinessObject.Utilities.Utility
         AddWhereMaggioreUguale = 0x6, 
         AddWhereMinoreUguale = 0x7, 
         AddWhereMinore = 0x8, 
-        NessunFiltro = 0x9
+        NessunFiltro = 0x9,
+        // Names the filters of the other screens use: Between for a range of two values (its
+        // query method is Between), the rest for the date operators of the logs.
+        Between = 0xA,
+        nessuno = 0xB,
+        uguale = 0xC,
+        compreso = 0xD,
+        tra = 0xE,
+        maggiore = 0xF,
+        maggioreuguale = 0x10,
+        minoreuguale = 0x11,
+        minore = 0x12,
+        Range = 0x13
     }
 }

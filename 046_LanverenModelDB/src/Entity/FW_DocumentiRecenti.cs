@@ -246,11 +246,11 @@ namespace Lanveren.Model.DB.Entity
 		}
 		public static System.Data.DataTable GetAllDatatable()
 		{
-			return Lanveren.Model.TnetSql.ExecuteReader("SELECT * FROM FW_DocumentiRecenti");
+			return TnetSql.ExecuteReader("SELECT * FROM FW_DocumentiRecenti");
 		}
 		public static System.Data.DataTable GetAllDatatable_Ord(string ColsOrder)
 		{
-			return Lanveren.Model.TnetSql.ExecuteReader("SELECT * FROM FW_DocumentiRecenti ORDER BY " + VerificaOrdinamento(ColsOrder) + " " );
+			return TnetSql.ExecuteReader("SELECT * FROM FW_DocumentiRecenti ORDER BY " + VerificaOrdinamento(ColsOrder) + " " );
 		}
 
 		/// <summary>

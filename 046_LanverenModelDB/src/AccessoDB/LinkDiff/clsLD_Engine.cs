@@ -3,6 +3,7 @@ using System.Data;
 using System.Collections.Generic;
 using Lanveren.Model.DB;
 using Lanveren.BusinessObject.Utilities;
+using Utility = Lanveren.BusinessObject.Utilities.Utility;
 
 namespace AccessoDB.LinkDiff
 {
