@@ -1,0 +1,60 @@
+using System;
+using System.Data;
+using System.Data.SqlClient;
+using Lanveren.BusinessObject.Utilities.Utility;
+
+namespace Lanveren.BusinessObject.GestoreFramework
+{
+    /// <summary>
+    /// Campo che l'importazione legge dall'XML della fattura elettronica (tabella FE_Campi_Import):
+    /// il percorso XPath, il tipo, la lunghezza e come estrarne una parte (separatore e indice, o
+    /// "I"/"F" per prendere i caratteri iniziali/finali), e i campi alternativi (ID separati da virgola).
+    /// </summary>
+    public class Cls_FE_Campi_Import : Cls_Base
+    {
+        public int ID { get; set; }
+        public string Descizione { get; set; }
+        public string XPathNavigator { get; set; }
+        public string TipoCampo { get; set; }
+        public int LunghezzaCampo { get; set; }
+        public string Separatore { get; set; }
+        public int IndiceSeparatore { get; set; }
+        public string ID_Alternativo { get; set; } = string.Empty;
+
+        /// <summary>
+        /// Il campo con l'ID dato, o null se non c'è.
+        /// </summary>
+        public static Cls_FE_Campi_Import GetByPk(int? id)
+        {
+            if (id == null)
+                return null;
+            SqlCommand cmd = new SqlCommand("SELECT * FROM FE_Campi_Import WHERE ID = @ID");
+            cmd.Parameters.AddWithValue("@ID", id.Value);
+            DataTable dt = TnetSql.ExecuteReader(cmd);
+            if (dt == null || dt.Rows.Count == 0)
+                return null;
+            DataRow r = dt.Rows[0];
+            return new Cls_FE_Campi_Import
+            {
+                ID = Convert.ToInt32(r["ID"]),
+                Descizione = Testo(r, "Descizione"),
+                XPathNavigator = Testo(r, "XPathNavigator"),
+                TipoCampo = Testo(r, "TipoCampo"),
+                LunghezzaCampo = Numero(r, "LunghezzaCampo"),
+                Separatore = Testo(r, "Separatore"),
+                IndiceSeparatore = Numero(r, "IndiceSeparatore"),
+                ID_Alternativo = Testo(r, "ID_Alternativo") ?? string.Empty,
+            };
+        }
+
+        private static string Testo(DataRow r, string colonna)
+        {
+            return r.Table.Columns.Contains(colonna) && r[colonna] != DBNull.Value ? r[colonna].ToString().Trim() : null;
+        }
+
+        private static int Numero(DataRow r, string colonna)
+        {
+            return r.Table.Columns.Contains(colonna) && r[colonna] != DBNull.Value ? Convert.ToInt32(r[colonna]) : 0;
+        }
+    }
+}
