@@ -306,7 +306,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 }
 
 
-                if (ClsSecurity.ValidaLoginBusinessFile(ConfigurazioneInterfaccia.UTENTE, "", ConfigurazioneInterfaccia.CODICEDITTA, ref Caricato, false, false, provenienza, ref PasswordDecrypted) == false)
+                if (ClsSecurity.ValidaLoginBusinessFile(ConfigurazioneInterfaccia.UTENTE, "", ConfigurazioneInterfaccia.CODICEDITTA, out Caricato, false, false, provenienza, ref PasswordDecrypted) == false)
                 {
                     ScriviErroreConfigurazione("Utente non abilitato. ");
                     return false;

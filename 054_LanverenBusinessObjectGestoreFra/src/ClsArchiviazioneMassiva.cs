@@ -49,7 +49,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 #region verifica credenziali utente
                 // The login is validated first and only then the session data are set. Both must
                 // succeed before any file is touched.
-                if (!ClsSecurity.ValidaLoginBusinessFile(parametriElaborazione.LOGIN, Password, parametriElaborazione.CODDITTABF, ref valoreRestituito, false, BypassPassword, provenienza, ref RichiediCambioPassword))
+                if (!ClsSecurity.ValidaLoginBusinessFile(parametriElaborazione.LOGIN, Password, parametriElaborazione.CODDITTABF, out valoreRestituito, false, BypassPassword, provenienza, ref RichiediCambioPassword))
                 {
                     ClsException.GestException("Utente non abilitato. ", enumErrorType.ERRORE, "ArchiviazioneMassivaBatch");
                     ClsException.TipoMessaggio = TipoMessaggioBk;
