@@ -382,7 +382,7 @@ namespace Lanveren.Model.DB
         /// <param name="bFiltraPermessi"></param>
         /// <param name="sPermesso"></param>
         /// <returns></returns>
-        public static string EstraiWhereVisibilitaEstesa(string login, int idCategoria, string CodiceDitta, bool bFiltraPermessi, ClsStrutture.enumPermessi sPermesso)
+        public static string EstraiWhereVisibilitaEstesa(string login, int idCategoria, string CodiceDitta, bool bFiltraPermessi = false, ClsStrutture.enumPermessi sPermesso = ClsStrutture.enumPermessi.Nessuno)
         {
             //estare le visibilità in base all'utente
             string sWhereUtenteByGruppo = EstraiWhereVisibilitaUtenteByGruppo(login, idCategoria, bFiltraPermessi, sPermesso);

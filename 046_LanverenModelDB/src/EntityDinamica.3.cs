@@ -419,7 +419,7 @@ namespace Lanveren.Model.DB
         /// <param name="lstStrutturaProspettiva"></param>
         /// <param name="bCancellaSeEsiste"></param>
         /// <returns></returns>
-        public static SqlCommand CreaScriptNuovaCategoria(string NomeTabella, List<StrutturaProspettive> lstStrutturaProspettiva, bool bCancellaSeEsiste)
+        public static SqlCommand CreaScriptNuovaCategoria(string NomeTabella, List<StrutturaProspettive> lstStrutturaProspettiva, bool bCancellaSeEsiste = false)
         {
             string sql = string.Empty;
 
