@@ -55,12 +55,12 @@ namespace Lanveren.Model.DB
 			return GetByPk(par_CodCategoria) != null;
 		}
 
-		public static string GetDescrizioneCategorieByTipoDocumento(object par_CodTipoDocumento)
+		public static List<string> GetDescrizioneCategorieByTipoDocumento(object par_CodTipoDocumento)
 		{
 			List<string> d = new List<string>();
 			foreach (DataRow r in Leggi("SELECT t.Descrizione FROM AS_Categorie a INNER JOIN TestataProspettiva t ON t.Codice = a.CodCategoria WHERE a.CodTipoDocumento = @Tipo ORDER BY t.Descrizione", "@Tipo", par_CodTipoDocumento).Rows)
 				d.Add(System.Convert.ToString(r[0]));
-			return string.Join(", ", d);
+			return d;
 		}
 
 		/// <summary>Categories of the document type that have documents in a lot.</summary>

@@ -208,6 +208,23 @@ namespace Lanveren.Model.DB
 				"@Nuovo", valoreNuovo, "@Azienda", AziendaBusiness, "@CodOggetto", CodOggetto, "@Progr", ProgressivoTipo, "@Vecchio", valoreVecchio);
 		}
 
+		/// <summary>Writes this link over the row of the original one (key columns may change).</summary>
+		public int Update(BUS_LinkOggettiCategorie originale)
+		{
+			SqlCommand cmd = GetUpdateCommand();
+			string set = cmd.CommandText.Substring(0, cmd.CommandText.IndexOf(" WHERE "));
+			foreach (string k in new string[] { "AziendaBusiness", "CodOggetto", "ProgressivoTipo", "CodCategoria", "Serie", "Registro" })
+				if (!set.Contains("[" + k + "] = @" + k)) set += ", [" + k + "] = @" + k;
+			cmd.Parameters.AddWithValue("@oAzienda", (object)originale.AziendaBusiness ?? DBNull.Value);
+			cmd.Parameters.AddWithValue("@oCodOggetto", (object)originale.CodOggetto ?? DBNull.Value);
+			cmd.Parameters.AddWithValue("@oProgr", (object)originale.ProgressivoTipo ?? DBNull.Value);
+			cmd.Parameters.AddWithValue("@oCat", (object)originale.CodCategoria ?? DBNull.Value);
+			cmd.Parameters.AddWithValue("@oSerie", (object)originale.Serie ?? DBNull.Value);
+			cmd.Parameters.AddWithValue("@oRegistro", (object)originale.Registro ?? DBNull.Value);
+			cmd.CommandText = set + " WHERE AziendaBusiness = @oAzienda AND CodOggetto = @oCodOggetto AND ProgressivoTipo = @oProgr AND CodCategoria = @oCat AND Serie = @oSerie AND Registro = @oRegistro";
+			return TnetSql.ExecuteNonQuery(cmd);
+		}
+
 		public int UpdateCategoria(object categoriaOld)
 		{
 			return UpdateColonna("CodCategoria", CodCategoria, categoriaOld);

@@ -458,7 +458,7 @@ namespace Lanveren.Model.DB
                 return false;
             }
         }
-        public static List<int> GetListaIdDoc(bool bVisibile, string login, string codDitta, int idCategoria, List<ClsFiltroGenerico> lstFiltri)
+        public static List<int> GetListaIdDoc(bool bVisibile, string login, string codDitta, int idCategoria, List<ClsFiltroGenerico> lstFiltri = null)
         {
             return GetListaIdDoc(bVisibile, login, codDitta, idCategoria, lstFiltri, string.Empty);
         }

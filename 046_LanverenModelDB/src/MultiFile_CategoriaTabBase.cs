@@ -34,9 +34,9 @@ namespace Lanveren.Model.DB
 			return Leggi("SELECT m.*, t.Descrizione FROM MultiFile_CategoriaTabBase m INNER JOIN Tabelle t ON t.Codice = m.CodiceTabBase WHERE m.CodiceCategoria = @Cat ORDER BY m.ordine", "@Cat", par_CodiceCategoria);
 		}
 
-		public static List<int> GetTabelleAssociateByCodCategoria(object par_CodiceCategoria)
+		public static List<object> GetTabelleAssociateByCodCategoria(object par_CodiceCategoria)
 		{
-			List<int> res = new List<int>();
+			List<object> res = new List<object>();
 			foreach (MultiFile_CategoriaTabBase m in Seleziona("CodiceCategoria = @Cat ORDER BY ordine", "@Cat", par_CodiceCategoria))
 				res.Add(m.CodiceTabBase ?? 0);
 			return res;

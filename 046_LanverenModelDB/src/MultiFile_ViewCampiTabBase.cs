@@ -29,11 +29,11 @@ namespace Lanveren.Model.DB
 			return GetByChiavi(par_CodiceCategoria, par_CodiceTabBase, par_CodCampo);
 		}
 
-		public static List<int> GetElencoCampiVisibili(object par_CodiceCategoria, object par_CodiceTabBase)
+		public static List<string> GetElencoCampiVisibili(object par_CodiceCategoria, object par_CodiceTabBase)
 		{
-			List<int> res = new List<int>();
+			List<string> res = new List<string>();
 			foreach (MultiFile_ViewCampiTabBase m in Seleziona("CodiceCategoria = @Cat AND CodiceTabBase = @Tab", "@Cat", par_CodiceCategoria, "@Tab", par_CodiceTabBase))
-				res.Add(m.CodCampo ?? 0);
+				res.Add(System.Convert.ToString(m.CodCampo));
 			return res;
 		}
 

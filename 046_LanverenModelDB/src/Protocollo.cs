@@ -59,6 +59,39 @@ namespace Lanveren.Model.DB
 			return Primo(Seleziona("Tipo = @Tipo AND Serie = @Serie AND CodiceDitta = @Ditta AND Anno = @Anno", "@Tipo", par_Tipo, "@Serie", par_Serie, "@Ditta", par_CodiceDitta, "@Anno", par_Anno));
 		}
 
+		/// <summary>Writes the register and logs the change for the company and user; false (with the
+		/// reason in errore) when the write fails.</summary>
+		private int Scrivi(System.Data.SqlClient.SqlCommand cmd, LOG_TIPO_OPERAZIONE tipo, string codDitta, string login, ref string errore)
+		{
+			try
+			{
+				int n = TnetSql.ExecuteNonQuery(cmd);
+				string errLog = "";
+				LOG_ATTIVITA_BUSINESSFILE.LogAttivita(codDitta, login, tipo, "Protocollo " + Tipo + "/" + Serie + "/" + Anno, TnetSql.GetSqlQuery(cmd), "Protocollo", ref errLog);
+				return n;
+			}
+			catch (Exception ex)
+			{
+				errore = ex.Message;
+				return 0;
+			}
+		}
+
+		public int Insert(string codDitta, string login, ref string errore)
+		{
+			return Scrivi(GetInsertCommand(), LOG_TIPO_OPERAZIONE.INSERIMENTO, codDitta, login, ref errore);
+		}
+
+		public int Update(string codDitta, string login, ref string errore)
+		{
+			return Scrivi(GetUpdateCommand(), LOG_TIPO_OPERAZIONE.MODIFICA, codDitta, login, ref errore);
+		}
+
+		public int Delete(string codDitta, string login, ref string errore)
+		{
+			return Scrivi(GetDeleteCommand(), LOG_TIPO_OPERAZIONE.CANCELLAZIONE, codDitta, login, ref errore);
+		}
+
 		public static Protocollo GetByTipoSerie(object par_Tipo, object par_Serie, object par_CodiceDitta, object par_Anno)
 		{
 			return GetByTipoSerieDittaAnno(par_Tipo, par_Serie, par_CodiceDitta, par_Anno);

@@ -30,6 +30,11 @@ namespace Lanveren.Model.DB
 			return Seleziona("wmg_codiceWmc = @Wmc", "@Wmc", par_wmg_codiceWmc);
 		}
 
+		public static WF_Mod_Corpo_Categorie GetByPk(object par_wmg_codiceTp, object par_wmg_codiceWmc)
+		{
+			return GetByChiavi(par_wmg_codiceTp, par_wmg_codiceWmc);
+		}
+
 		public static SqlCommand GetDeleteCommandByTesta(object par_wmg_codiceWmc)
 		{
 			return Comando("DELETE WF_Mod_Corpo_Categorie WHERE wmg_codiceWmc = @Wmc", "@Wmc", par_wmg_codiceWmc);

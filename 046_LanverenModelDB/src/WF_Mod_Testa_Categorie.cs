@@ -30,6 +30,11 @@ namespace Lanveren.Model.DB
 			return Seleziona("wmp_CodiceWmt = @Wmt", "@Wmt", par_wmp_CodiceWmt);
 		}
 
+		public static WF_Mod_Testa_Categorie GetByPk(object par_wmp_CodiceTp, object par_wmp_CodiceWmt)
+		{
+			return GetByChiavi(par_wmp_CodiceTp, par_wmp_CodiceWmt);
+		}
+
 		public static SqlCommand GetDeleteCommandByTesta(object par_wmp_CodiceWmt)
 		{
 			return Comando("DELETE WF_Mod_Testa_Categorie WHERE wmp_CodiceWmt = @Wmt", "@Wmt", par_wmp_CodiceWmt);

@@ -50,18 +50,18 @@ namespace Lanveren.Model.DB
 		public static DataTable GetDistinctArticoli(object codditt, object tipork, object anno, object serie, object numero, object versione, string idDb) { return Righe("movoff", "mo", "DISTINCT mo_codart", codditt, tipork, anno, serie, numero, versione, idDb); }
 		public static DataTable GetOfferta(object codditt, object tipork, object anno, object serie, object numero, object versione, string idDb) { return Righe("testoff", "td", "*", codditt, tipork, anno, serie, numero, versione, idDb); }
 
-		/// <summary>Customer (account) of the offer, 0 when none.</summary>
-		public static int GetClienteByOfferta(object codditt, object tipork, object anno, object serie, object numero, object versione, string idDb)
+		/// <summary>Customer (account) of the offer, "" when none.</summary>
+		public static string GetClienteByOfferta(object codditt, object tipork, object anno, object serie, object numero, object versione, string idDb)
 		{
 			DataTable dt = Righe("testoff", "td", "td_conto", codditt, tipork, anno, serie, numero, versione, idDb);
-			return dt.Rows.Count == 0 || dt.Rows[0][0] == DBNull.Value ? 0 : System.Convert.ToInt32(dt.Rows[0][0]);
+			return dt.Rows.Count == 0 || dt.Rows[0][0] == DBNull.Value ? "" : System.Convert.ToString(dt.Rows[0][0]);
 		}
 
-		/// <summary>Lead of the offer, 0 when none.</summary>
-		public static int GetLeadByOfferta(object codditt, object tipork, object anno, object serie, object numero, object versione, string idDb)
+		/// <summary>Lead of the offer, "" when none.</summary>
+		public static string GetLeadByOfferta(object codditt, object tipork, object anno, object serie, object numero, object versione, string idDb)
 		{
 			DataTable dt = Righe("testoff", "td", "td_codlead", codditt, tipork, anno, serie, numero, versione, idDb);
-			return dt.Rows.Count == 0 || dt.Rows[0][0] == DBNull.Value ? 0 : System.Convert.ToInt32(dt.Rows[0][0]);
+			return dt.Rows.Count == 0 || dt.Rows[0][0] == DBNull.Value ? "" : System.Convert.ToString(dt.Rows[0][0]);
 		}
 	}
 

@@ -78,6 +78,11 @@ namespace Lanveren.Model.DB
 			public const string op_ultagg = "op_ultagg";
 		}
 
+		public static opportun GetByPk(object codditt, object op_codoppo)
+		{
+			return GetByChiavi(codditt, op_codoppo);
+		}
+
 		public static opportun GetByPk(object codditt, object op_codoppo, string idDb)
 		{
 			return Primo(GetByDataTable(LeggiBus(idDb, "SELECT * FROM opportun WHERE codditt = @codditt AND op_codoppo = @cod", "@codditt", codditt, "@cod", op_codoppo)));

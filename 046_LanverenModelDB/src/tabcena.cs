@@ -25,10 +25,10 @@ namespace Lanveren.Model.DB
 		public int? tb_contoripa { get; set; }
 		public string tb_descena { get; set; }
 		public int? tb_mastroripa { get; set; }
-		public decimal tb_naltro { get; set; }
-		public decimal tb_nmq { get; set; }
+		public decimal? tb_naltro { get; set; }
+		public decimal? tb_nmq { get; set; }
 		public string tb_nomresp { get; set; }
-		public decimal tb_nteste { get; set; }
+		public decimal? tb_nteste { get; set; }
 		public string tb_origripa { get; set; }
 		public string tb_tipcena { get; set; }
 		public string tb_tipripa { get; set; }

@@ -198,6 +198,11 @@ namespace Lanveren.Model.DB
 			public const string td_valuta = "td_valuta";
 		}
 
+		public static testoff GetByPk(object codditt, object tipork, object anno, object serie, object numero, object versione)
+		{
+			return GetByChiavi(codditt, tipork, anno, serie, numero, versione);
+		}
+
 		public static testoff GetByPk(object codditt, object tipork, object anno, object serie, object numero, object versione, string idDb)
 		{
 			return Primo(GetByDataTable(LeggiBus(idDb, "SELECT * FROM testoff WHERE codditt = @codditt AND td_tipork = @tipork AND td_anno = @anno AND td_serie = @serie AND td_numord = @numero AND td_vers = @vers",
