@@ -19,10 +19,12 @@ namespace Lanveren.Model.DB
 		public int? CodOppo { get; set; }
 		public string ar_codart { get; set; }
 		public int? codditt { get; set; }
+		public int? mo_vers { get; set; }
 		public short? td_anno { get; set; }
 		public int? td_numord { get; set; }
 		public string td_serie { get; set; }
 		public string td_tipork { get; set; }
+		public short? tm_anno { get; set; }
 
 		public struct Columns
 		{
@@ -32,10 +34,12 @@ namespace Lanveren.Model.DB
 			public const string CodOppo = "CodOppo";
 			public const string ar_codart = "ar_codart";
 			public const string codditt = "codditt";
+			public const string mo_vers = "mo_vers";
 			public const string td_anno = "td_anno";
 			public const string td_numord = "td_numord";
 			public const string td_serie = "td_serie";
 			public const string td_tipork = "td_tipork";
+			public const string tm_anno = "tm_anno";
 		}
 
 		public static BUS_FascicoliAutomatici GetByPk(object par_CodFascicolo)

@@ -19,6 +19,10 @@ namespace Lanveren.Model.DB
 		public int? CodCategoria { get; set; }
 		public string Serie { get; set; }
 		public string Registro { get; set; }
+		public string ArchiviazioneAutomatica { get; set; }
+		public string ArchiviazioneConBarcode { get; set; }
+		public string FascicoloAutomatico { get; set; }
+		public int? ProgressivoTipo { get; set; }
 		public string TabellaGestionale { get; set; }
 
 		public struct Columns
@@ -29,6 +33,10 @@ namespace Lanveren.Model.DB
 			public const string CodCategoria = "CodCategoria";
 			public const string Serie = "Serie";
 			public const string Registro = "Registro";
+			public const string ArchiviazioneAutomatica = "ArchiviazioneAutomatica";
+			public const string ArchiviazioneConBarcode = "ArchiviazioneConBarcode";
+			public const string FascicoloAutomatico = "FascicoloAutomatico";
+			public const string ProgressivoTipo = "ProgressivoTipo";
 			public const string TabellaGestionale = "TabellaGestionale";
 		}
 

@@ -15,14 +15,18 @@ namespace Lanveren.Model.DB
 
 		public string codditt { get; set; }
 		public string ar_codart { get; set; }
+		public string ar_codappr { get; set; }
 		public string ar_descr { get; set; }
+		public string ar_hhdoccompleta { get; set; }
 		public string ar_hhschesic { get; set; }
 
 		public struct Columns
 		{
 			public const string codditt = "codditt";
 			public const string ar_codart = "ar_codart";
+			public const string ar_codappr = "ar_codappr";
 			public const string ar_descr = "ar_descr";
+			public const string ar_hhdoccompleta = "ar_hhdoccompleta";
 			public const string ar_hhschesic = "ar_hhschesic";
 		}
 

@@ -19,6 +19,7 @@ namespace Lanveren.Model.DB
 		public int? le_conto { get; set; }
 		public string le_descr1 { get; set; }
 		public string le_email { get; set; }
+		public string le_pariva { get; set; }
 
 		public struct Columns
 		{
@@ -28,6 +29,7 @@ namespace Lanveren.Model.DB
 			public const string le_conto = "le_conto";
 			public const string le_descr1 = "le_descr1";
 			public const string le_email = "le_email";
+			public const string le_pariva = "le_pariva";
 		}
 
 		public static leads GetByPk(object par_codditt, object par_le_codlead)

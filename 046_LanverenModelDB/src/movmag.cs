@@ -23,6 +23,8 @@ namespace Lanveren.Model.DB
 		public int? mm_codcena { get; set; }
 		public int? mm_commeca { get; set; }
 		public int? mm_lotto { get; set; }
+		public short? mm_magaz { get; set; }
+		public string mm_stasino { get; set; }
 
 		public struct Columns
 		{
@@ -36,6 +38,8 @@ namespace Lanveren.Model.DB
 			public const string mm_codcena = "mm_codcena";
 			public const string mm_commeca = "mm_commeca";
 			public const string mm_lotto = "mm_lotto";
+			public const string mm_magaz = "mm_magaz";
+			public const string mm_stasino = "mm_stasino";
 		}
 
 		public static movmag GetByPk(object par_codditt, object par_mm_tipork, object par_mm_anno, object par_mm_serie, object par_mm_numdoc, object par_mm_riga)

@@ -21,6 +21,7 @@ namespace Lanveren.Model.DB
 		public int? mo_vers { get; set; }
 		public int? mo_riga { get; set; }
 		public string mo_codart { get; set; }
+		public string mo_stasino { get; set; }
 
 		public struct Columns
 		{
@@ -32,6 +33,7 @@ namespace Lanveren.Model.DB
 			public const string mo_vers = "mo_vers";
 			public const string mo_riga = "mo_riga";
 			public const string mo_codart = "mo_codart";
+			public const string mo_stasino = "mo_stasino";
 		}
 
 		public static movoff GetByPk(object par_codditt, object par_mo_tipork, object par_mo_anno, object par_mo_serie, object par_mo_numord, object par_mo_vers, object par_mo_riga)

@@ -21,7 +21,15 @@ namespace Lanveren.Model.DB
 		public int? mo_riga { get; set; }
 		public string mo_codart { get; set; }
 		public int? mo_codcena { get; set; }
+		public string mo_codcfam { get; set; }
+		public short? mo_codiva { get; set; }
 		public int? mo_commeca { get; set; }
+		public int? mo_commeca2 { get; set; }
+		public DateTime? mo_datcons { get; set; }
+		public int? mo_fase { get; set; }
+		public short? mo_magaz { get; set; }
+		public short? mo_magaz2 { get; set; }
+		public string mo_matricola { get; set; }
 
 		public struct Columns
 		{
@@ -33,7 +41,15 @@ namespace Lanveren.Model.DB
 			public const string mo_riga = "mo_riga";
 			public const string mo_codart = "mo_codart";
 			public const string mo_codcena = "mo_codcena";
+			public const string mo_codcfam = "mo_codcfam";
+			public const string mo_codiva = "mo_codiva";
 			public const string mo_commeca = "mo_commeca";
+			public const string mo_commeca2 = "mo_commeca2";
+			public const string mo_datcons = "mo_datcons";
+			public const string mo_fase = "mo_fase";
+			public const string mo_magaz = "mo_magaz";
+			public const string mo_magaz2 = "mo_magaz2";
+			public const string mo_matricola = "mo_matricola";
 		}
 
 		public static movord GetByPk(object par_codditt, object par_mo_tipork, object par_mo_anno, object par_mo_serie, object par_mo_numord, object par_mo_riga)

@@ -20,6 +20,9 @@ namespace Lanveren.Model.DB
 		public string pn_causale { get; set; }
 		public int? pn_coddest { get; set; }
 		public int? pn_conto { get; set; }
+		public int? pn_contocf { get; set; }
+		public DateTime? pn_datdoc { get; set; }
+		public decimal? pn_importo { get; set; }
 		public string pn_regiva { get; set; }
 		public string pn_serie { get; set; }
 		public int NN_pn_conto { get { return pn_conto ?? default(int); } }
@@ -33,6 +36,9 @@ namespace Lanveren.Model.DB
 			public const string pn_causale = "pn_causale";
 			public const string pn_coddest = "pn_coddest";
 			public const string pn_conto = "pn_conto";
+			public const string pn_contocf = "pn_contocf";
+			public const string pn_datdoc = "pn_datdoc";
+			public const string pn_importo = "pn_importo";
 			public const string pn_regiva = "pn_regiva";
 			public const string pn_serie = "pn_serie";
 		}

@@ -15,12 +15,14 @@ namespace Lanveren.Model.DB
 
 		public string codditt { get; set; }
 		public string tb_aznazion1 { get; set; }
+		public string tb_azpiva { get; set; }
 		public string tb_azrags1 { get; set; }
 
 		public struct Columns
 		{
 			public const string codditt = "codditt";
 			public const string tb_aznazion1 = "tb_aznazion1";
+			public const string tb_azpiva = "tb_azpiva";
 			public const string tb_azrags1 = "tb_azrags1";
 		}
 

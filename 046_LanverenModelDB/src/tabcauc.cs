@@ -15,11 +15,17 @@ namespace Lanveren.Model.DB
 
 		public short tb_codcauc { get; set; }
 		public string tb_descauc { get; set; }
+		public short? tb_numregi { get; set; }
+		public string tb_segnoiva { get; set; }
+		public string tb_tipreg { get; set; }
 
 		public struct Columns
 		{
 			public const string tb_codcauc = "tb_codcauc";
 			public const string tb_descauc = "tb_descauc";
+			public const string tb_numregi = "tb_numregi";
+			public const string tb_segnoiva = "tb_segnoiva";
+			public const string tb_tipreg = "tb_tipreg";
 		}
 
 		public static tabcauc GetByPk(object tb_codcauc, string idDb)

@@ -19,7 +19,10 @@ namespace Lanveren.Model.DB
 		public string tm_serie { get; set; }
 		public int? tm_numdoc { get; set; }
 		public int? tm_coddest { get; set; }
+		public short? tm_codpaga { get; set; }
 		public int? tm_conto { get; set; }
+		public string tm_scorpo { get; set; }
+		public short? tm_valuta { get; set; }
 
 		public struct Columns
 		{
@@ -29,7 +32,10 @@ namespace Lanveren.Model.DB
 			public const string tm_serie = "tm_serie";
 			public const string tm_numdoc = "tm_numdoc";
 			public const string tm_coddest = "tm_coddest";
+			public const string tm_codpaga = "tm_codpaga";
 			public const string tm_conto = "tm_conto";
+			public const string tm_scorpo = "tm_scorpo";
+			public const string tm_valuta = "tm_valuta";
 		}
 
 		public static testmag GetByPk(object codditt, object tipork, object anno, object serie, object numero, string idDb)

@@ -18,6 +18,7 @@ namespace Lanveren.Model.DB
 		public short? td_anno { get; set; }
 		public string td_serie { get; set; }
 		public int? td_numord { get; set; }
+		public short? td_codagen { get; set; }
 		public int? td_coddest { get; set; }
 		public int? td_commeca { get; set; }
 		public int? td_conto { get; set; }
@@ -29,6 +30,7 @@ namespace Lanveren.Model.DB
 			public const string td_anno = "td_anno";
 			public const string td_serie = "td_serie";
 			public const string td_numord = "td_numord";
+			public const string td_codagen = "td_codagen";
 			public const string td_coddest = "td_coddest";
 			public const string td_commeca = "td_commeca";
 			public const string td_conto = "td_conto";
