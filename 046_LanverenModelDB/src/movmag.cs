@@ -24,6 +24,11 @@ namespace Lanveren.Model.DB
 		public int? mm_commeca { get; set; }
 		public int? mm_lotto { get; set; }
 		public short? mm_magaz { get; set; }
+		public short? mm_oranno { get; set; }
+		public int? mm_ornum { get; set; }
+		public int? mm_orriga { get; set; }
+		public string mm_orserie { get; set; }
+		public string mm_ortipo { get; set; }
 		public string mm_stasino { get; set; }
 
 		public struct Columns
@@ -39,6 +44,11 @@ namespace Lanveren.Model.DB
 			public const string mm_commeca = "mm_commeca";
 			public const string mm_lotto = "mm_lotto";
 			public const string mm_magaz = "mm_magaz";
+			public const string mm_oranno = "mm_oranno";
+			public const string mm_ornum = "mm_ornum";
+			public const string mm_orriga = "mm_orriga";
+			public const string mm_orserie = "mm_orserie";
+			public const string mm_ortipo = "mm_ortipo";
 			public const string mm_stasino = "mm_stasino";
 		}
 

@@ -17,12 +17,14 @@ namespace Lanveren.Model.DB
 		public DateTime? pn_datreg { get; set; }
 		public int? pn_numreg { get; set; }
 		public int? pn_riga { get; set; }
+		public string pn_alfpro { get; set; }
 		public string pn_causale { get; set; }
 		public int? pn_coddest { get; set; }
 		public int? pn_conto { get; set; }
 		public int? pn_contocf { get; set; }
 		public DateTime? pn_datdoc { get; set; }
 		public decimal? pn_importo { get; set; }
+		public int? pn_numpro { get; set; }
 		public string pn_regiva { get; set; }
 		public string pn_serie { get; set; }
 		public int NN_pn_conto { get { return pn_conto ?? default(int); } }
@@ -33,12 +35,14 @@ namespace Lanveren.Model.DB
 			public const string pn_datreg = "pn_datreg";
 			public const string pn_numreg = "pn_numreg";
 			public const string pn_riga = "pn_riga";
+			public const string pn_alfpro = "pn_alfpro";
 			public const string pn_causale = "pn_causale";
 			public const string pn_coddest = "pn_coddest";
 			public const string pn_conto = "pn_conto";
 			public const string pn_contocf = "pn_contocf";
 			public const string pn_datdoc = "pn_datdoc";
 			public const string pn_importo = "pn_importo";
+			public const string pn_numpro = "pn_numpro";
 			public const string pn_regiva = "pn_regiva";
 			public const string pn_serie = "pn_serie";
 		}

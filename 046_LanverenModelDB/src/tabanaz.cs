@@ -17,6 +17,8 @@ namespace Lanveren.Model.DB
 		public string tb_aznazion1 { get; set; }
 		public string tb_azpiva { get; set; }
 		public string tb_azrags1 { get; set; }
+		public short? tb_escomp { get; set; }
+		public short? tb_escompp { get; set; }
 
 		public struct Columns
 		{
@@ -24,6 +26,8 @@ namespace Lanveren.Model.DB
 			public const string tb_aznazion1 = "tb_aznazion1";
 			public const string tb_azpiva = "tb_azpiva";
 			public const string tb_azrags1 = "tb_azrags1";
+			public const string tb_escomp = "tb_escomp";
+			public const string tb_escompp = "tb_escompp";
 		}
 
 		public static tabanaz GetByPk(object codditt, string idDb)
