@@ -99,7 +99,29 @@ namespace Lanveren.BusinessObject.Utilities.Utility
             STAMPA_IMPOSTA_MARGINI_VISUALIZZATORE=82,
             DOCUMENTI_VIEW_REV_DA_BUS = 83,
             BARCODE_COLLEGA_DOC_MAG_RIGHE_E_ORDINI = 84,
-            BUS_FILTRA_OGGETTO_CATEGORIA = 85
+            BUS_FILTRA_OGGETTO_CATEGORIA = 85,
+
+            // Names some screens use for settings listed above.
+            P_ABILITATA_CONS_DOC_ARANCIA = PERSONALIZZAZIONI_ARANCIA,
+            P_USO_FENBERIA = PERSONALIZZAZIONI_FENBERIA,
+            IntegrazioneHHveloce = PERSONALIZZAZIONI_GARDENIA,
+            PathLocalUser = PATH_APPOGGIO_UTENTE,
+            FatturaPA_PermettiCancellazioneDocEasyDaRifiutate = FE_ABILITA_CANCELLAZIONE_FE_RIFIUTATE_DOCEASY,
+            RegistraLogExportCategorie = LOG_EXPORT_MASSIVO,
+
+            // Settings read by the business classes that the list above lacks.
+            AnniPrecedentiChiusuraLotti = 86,
+            ARCH_MASS_AZZERA_FILE_LOG = 87,
+            ARCH_MASS_PATH_FILE_LOG = 88,
+            Stato_Fatture_Elettroniche = 89,
+            FE_RinominaFileAggiungendoProgressivoAInvio = 90,
+            VisualizzaCampoKeyEoriNulla = 91,
+            ModalitaGestioneProcessoAttivo = 92,
+            BCI_CartellaBase = 93,
+            BCI_CartellaInputSpz = 94,
+            MilliSecondiDiAttesaInvioFattElettr = 95,
+            LimiteDocumentiRecentiDashboard = 96,
+            pzProgramm_Documenti_GestisciIndirizziEmail = 97
 
         }
     }
