@@ -10,7 +10,6 @@ using Lanveren.BusinessObject.GestoreFramework;
 using Lanveren.BusinessObject.GestoreFiles;
 using Lanveren.BusinessObject.Utilities.Utility;
 using System.Transactions;
-using X = BNDP.Utilities.ClsReflector;
 using ZalvoLia;
 
 using Lanveren.Model.DB;

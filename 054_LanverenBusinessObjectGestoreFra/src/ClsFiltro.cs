@@ -253,7 +253,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             List<string> lst_artEstesi = new List<string>();
                       
 
-            return filtro.GetCategorieWithCountDoc(Lanveren.BusinessObject.Framework.ClsFramework.DittaBusiness, par_ar_CodArt);
+            return filtro.GetCategorieWithCountDoc(ClsFramework.DittaBusiness, par_ar_CodArt);
 
         }
 

@@ -85,11 +85,11 @@ namespace Lanveren.BusinessObject.GestoreFramework
         /// <summary>
         /// Valorizza un ClsMail_Parametri_s.
         /// </summary>
-        private Model.Mail_Parametri ValorizzaRecord()
+        private Model.DB.Mail_Parametri ValorizzaRecord()
         {
             // Builds a fresh DB record from this object's current values. The object itself is not
             // changed, so its password stays plain.
-            Model.Mail_Parametri objDb = new Model.Mail_Parametri();
+            Model.DB.Mail_Parametri objDb = new Model.DB.Mail_Parametri();
             
             objDb.IdMailParametri = this.IdMailParametri;
             objDb.userName = this.userName;
@@ -103,7 +103,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             if (ClsEncryptionSecurity.EncryptDataDouble(objDb.password, ref passwordCriptata, ref messaggioDiRiepilogo))
             {
                 objDb.password = passwordCriptata;
-                objDb.Converita = (int)Model.Mail_Parametri.enum_Converita.Doppia;
+                objDb.Converita = (int)Model.DB.Mail_Parametri.enum_Converita.Doppia;
 
             }
             objDb.indirizzoMittente = this.indirizzoMittente;
@@ -131,7 +131,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
         /// <summary>
         /// Valorizza un ClsMail_Parametri partendo da un oggetto restituito da DB.
         /// </summary>
-        private static ClsMail_Parametri ValorizzaClasseByDB(Model.Mail_Parametri objDb)
+        private static ClsMail_Parametri ValorizzaClasseByDB(Model.DB.Mail_Parametri objDb)
         {
             // Nullable columns are read with defaults: password "" and ProtocolloSmtp 0.
             // CodCategoriaNotifiche is 0 and DataUltimoAggiornamento is 1900-01-01 when null.
@@ -184,7 +184,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             objClasse.Converita = objDb.Converita;
             // Decryption happens here so callers only ever see the plain password. The same value
             // is encrypted again on the next save.
-            if (objClasse.Converita == (int)Model.Mail_Parametri.enum_Converita.Doppia)
+            if (objClasse.Converita == (int)Model.DB.Mail_Parametri.enum_Converita.Doppia)
             {
                 string valoreLettoDecriptato = "";
                 string messaggioDiDettaglio = "";
@@ -267,7 +267,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 var objDb = this.ValorizzaRecord();
                 // The new key comes from GetMaxCodice and not from IdMailParametri. Any id set on
                 // the object is ignored on insert.
-                objDb.IdMailParametri = (Model.Mail_Parametri.GetMaxCodice());
+                objDb.IdMailParametri = (Model.DB.Mail_Parametri.GetMaxCodice());
                 // A new row always starts from the SQL Server minimum date (1753-01-01), whatever
                 // value the object holds.
                 objDb.DataUltimoAggiornamento = System.Data.SqlTypes.SqlDateTime.MinValue.Value;
@@ -302,7 +302,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 }
                 // Marks the row as Doppia without checking whether encryption succeeded in
                 // ValorizzaRecord.
-                objDb.Converita = (int)Model.Mail_Parametri.enum_Converita.Doppia;
+                objDb.Converita = (int)Model.DB.Mail_Parametri.enum_Converita.Doppia;
                 // Returns the value from the model's Update call, or -1 if any exception is
                 // raised.
                 return objDb.Update();
@@ -352,7 +352,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             {
                 // A record that exists but cannot be mapped also ends up as null, because the
                 // exception is logged and swallowed.
-                var objDb = Model.Mail_Parametri.GetByPk(id);
+                var objDb = Model.DB.Mail_Parametri.GetByPk(id);
 
                 if (objDb != null) return ClsMail_Parametri.ValorizzaClasseByDB(objDb);
 
@@ -376,7 +376,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             {
                 // Returns an empty collection when the model returns null. It returns null only
                 // when an exception occurs.
-                var objDb = Model.Mail_Parametri.GetAllCollection();
+                var objDb = Model.DB.Mail_Parametri.GetAllCollection();
                 ClsMail_Parametri_Collection objColl = new ClsMail_Parametri_Collection();
 
                 if (objDb != null)
@@ -403,7 +403,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             {
                 // Filters by the current company taken from ClsFramework.CodiceDitta, not by this
                 // object's CodiceDitta.
-                var objDb = Model.Mail_Parametri.GetAllCollectionByDitta(ClsFramework.CodiceDitta);
+                var objDb = Model.DB.Mail_Parametri.GetAllCollectionByDitta(ClsFramework.CodiceDitta);
                 ClsMail_Parametri_Collection objColl = new ClsMail_Parametri_Collection();
 
                 if (objDb != null)

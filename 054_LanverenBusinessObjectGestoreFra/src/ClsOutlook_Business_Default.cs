@@ -57,11 +57,11 @@ namespace Lanveren.BusinessObject.GestoreFramework
         /// <summary>
         /// Valorizza un ClsOutlook_Business_Default.
         /// </summary>
-        private Model.Outlook_Business_Default ValorizzaRecord()
+        private Model.DB.Outlook_Business_Default ValorizzaRecord()
         {
             // Descrizione and Selezionato are not copied. They are only read from the DB and are
             // never written back.
-            Model.Outlook_Business_Default objDb = new Model.Outlook_Business_Default();
+            Model.DB.Outlook_Business_Default objDb = new Model.DB.Outlook_Business_Default();
 
             objDb.Codicecategoria = this.Codicecategoria;
             objDb.TipoEmail = this.TipoEmail;
@@ -74,7 +74,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
         /// <summary>
         /// Valorizza un ClsOutlook_Business_Default partendo da un oggetto restituito da DB.
         /// </summary>
-        private static ClsOutlook_Business_Default ValorizzaClasseByDB(Model.Outlook_Business_Default objDb)
+        private static ClsOutlook_Business_Default ValorizzaClasseByDB(Model.DB.Outlook_Business_Default objDb)
         {
             ClsOutlook_Business_Default objClasse = new ClsOutlook_Business_Default();
 
@@ -109,7 +109,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             try
             {
                 // All three parts of the composite key are needed.
-                var objDb = Model.Outlook_Business_Default.GetByPk(codice, Tipo, busOggetti);
+                var objDb = Model.DB.Outlook_Business_Default.GetByPk(codice, Tipo, busOggetti);
 
                 if (objDb != null) return ClsOutlook_Business_Default.ValorizzaClasseByDB(objDb);
 
@@ -131,7 +131,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
         {
             try
             {
-                var objDb = Model.Outlook_Business_Default.GetAllCollection();
+                var objDb = Model.DB.Outlook_Business_Default.GetAllCollection();
                 ClsOutlook_Business_Default_Collection objColl = new ClsOutlook_Business_Default_Collection();
 
                 if (objDb != null)
@@ -157,7 +157,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             {
                 // Returns an empty collection when there are no matches and null on exception, so
                 // callers should check for both.
-                var objDb = Model.Outlook_Business_Default.GetDefaultBusinessForCategoriaTipo(Codicecategoria, TipoEmail);
+                var objDb = Model.DB.Outlook_Business_Default.GetDefaultBusinessForCategoriaTipo(Codicecategoria, TipoEmail);
                 ClsOutlook_Business_Default_Collection objColl = new ClsOutlook_Business_Default_Collection();
                 if (objDb != null)
                     foreach (var objDbRecord in objDb)
@@ -180,7 +180,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
         {
             try
             {
-                var objDb = Model.Outlook_Business_Default.GetDefaultBusinessForOggettoTipo(CodiceOggetto, TipoEmail);
+                var objDb = Model.DB.Outlook_Business_Default.GetDefaultBusinessForOggettoTipo(CodiceOggetto, TipoEmail);
                 ClsOutlook_Business_Default_Collection objColl = new ClsOutlook_Business_Default_Collection();
                 if (objDb != null)
                     foreach (var objDbRecord in objDb)
@@ -206,7 +206,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             try
             {
                 errore = "";
-                Model.Outlook_Business_Default_Collection collOutlookBusines = new Model.Outlook_Business_Default_Collection();
+                Model.DB.Outlook_Business_Default_Collection collOutlookBusines = new Model.DB.Outlook_Business_Default_Collection();
                 if (colloutlookBusiness != null)
                 {
                     foreach (ClsOutlook_Business_Default objBusiness in colloutlookBusiness)
@@ -226,7 +226,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
 
                 // Called even when the list is empty or null. With no selected rows, the model
                 // gets an empty collection for this pair.
-                Model.Outlook_Business_Default.Salva(collOutlookBusines, Codicecategoria, TipoEmail);
+                Model.DB.Outlook_Business_Default.Salva(collOutlookBusines, Codicecategoria, TipoEmail);
 
                 return true;
             }

@@ -57,11 +57,11 @@ namespace Lanveren.BusinessObject.GestoreFramework
         /// <summary>
         /// Valorizza un ClsOutlook_Mappatura_Dettaglio.
         /// </summary>
-        private Model.Outlook_Mappatura_Dettaglio ValorizzaRecord()
+        private Model.DB.Outlook_Mappatura_Dettaglio ValorizzaRecord()
         {
             // nomeCampoCategoria and numCampoCategoria are not written. NumCampo carries the field
             // number instead.
-            Model.Outlook_Mappatura_Dettaglio objDb = new Model.Outlook_Mappatura_Dettaglio();
+            Model.DB.Outlook_Mappatura_Dettaglio objDb = new Model.DB.Outlook_Mappatura_Dettaglio();
 
             objDb.Codicecategoria = this.Codicecategoria;
             objDb.TipoEmail = this.TipoEmail;
@@ -75,7 +75,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
         /// <summary>
         /// Valorizza un ClsOutlook_Mappatura_Dettaglio partendo da un oggetto restituito da DB.
         /// </summary>
-        private static ClsOutlook_Mappatura_Dettaglio ValorizzaClasseByDB(Model.Outlook_Mappatura_Dettaglio objDb)
+        private static ClsOutlook_Mappatura_Dettaglio ValorizzaClasseByDB(Model.DB.Outlook_Mappatura_Dettaglio objDb)
         {
             ClsOutlook_Mappatura_Dettaglio objClasse = new ClsOutlook_Mappatura_Dettaglio();
             if (objDb.Codicecategoria != null)
@@ -114,7 +114,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             try
             {
                 errore = "";
-                Model.Outlook_Mappatura_Dettaglio_Collection ModellistaDettaglio = new Model.Outlook_Mappatura_Dettaglio_Collection();
+                Model.DB.Outlook_Mappatura_Dettaglio_Collection ModellistaDettaglio = new Model.DB.Outlook_Mappatura_Dettaglio_Collection();
 
                 if (listaDettaglio != null)
                 {
@@ -153,7 +153,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 string bParDefault = "N";
                 if (bDefault)
                 {
-                    Model.Outlook_Mappatura_Testata_Collection ModelmappaturaTestataCollection1 = Model.Outlook_Mappatura_Testata.GetDefaultByTipo(Tipo);
+                    Model.DB.Outlook_Mappatura_Testata_Collection ModelmappaturaTestataCollection1 = Model.DB.Outlook_Mappatura_Testata.GetDefaultByTipo(Tipo);
                     // Allowed only when the type has no default (null result) or exactly one
                     // default that is this category. For example, one default with a different
                     // code, or two defaults, fails.
@@ -165,7 +165,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                         bParDefault = "S";
                 }
                 // Gets "S" only when bDefault is true and passes the check above, otherwise "N".
-                Model.Outlook_Mappatura_Dettaglio.Salva(ModellistaDettaglio, codice, Tipo, bParDefault);
+                Model.DB.Outlook_Mappatura_Dettaglio.Salva(ModellistaDettaglio, codice, Tipo, bParDefault);
 
                 return true;
             }
@@ -185,7 +185,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
         {
             try
             {
-                var objDb = Model.Outlook_Mappatura_Dettaglio.GetByPk(codice, Tipo, numCampo);
+                var objDb = Model.DB.Outlook_Mappatura_Dettaglio.GetByPk(codice, Tipo, numCampo);
 
                 if (objDb != null) return ClsOutlook_Mappatura_Dettaglio.ValorizzaClasseByDB(objDb);
 
@@ -207,7 +207,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
         {
             try
             {
-                var objDb = Model.Outlook_Mappatura_Dettaglio.GetAllCollection();
+                var objDb = Model.DB.Outlook_Mappatura_Dettaglio.GetAllCollection();
                 ClsOutlook_Mappatura_Dettaglio_Collection objColl = new ClsOutlook_Mappatura_Dettaglio_Collection();
 
                 if (objDb != null)
@@ -231,7 +231,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
         {
             try
             {
-                var objDb = Model.Outlook_Mappatura_Dettaglio.GetCampiCategoriaOutlookDettagli(par_Codicecategoria, par_TipoEmail);
+                var objDb = Model.DB.Outlook_Mappatura_Dettaglio.GetCampiCategoriaOutlookDettagli(par_Codicecategoria, par_TipoEmail);
                 ClsOutlook_Mappatura_Dettaglio_Collection objColl = new ClsOutlook_Mappatura_Dettaglio_Collection();
 
                 if (objDb != null)

@@ -52,6 +52,11 @@ namespace Lanveren.BusinessObject.Utilities.Utility
         public enumTipoProvenienza Provenienza { get; set; }
         public bool AggiornamentoListaCampiDaMappatua { get; set; }
 
+        /// <summary>
+        /// true se i dati arrivano da un file XML d'integrazione.
+        /// </summary>
+        public bool FromXml { get; set; }
+
         public List<ClsInfoSalvataggio> ListaInfoSalvataggio { get; set; }
 
         /// <summary>
