@@ -638,7 +638,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
         /// <summary>
         /// Shorthand for the full overload without a count (bCount false).
         /// </summary>
-        public DataTable GetRecordCategoria(bool bIsPaginato, int iTop, List<ClsFiltroGenerico> lstFiltro, string filtroAndOr, string[] ordinamento, string campiVisibili)
+        public DataTable GetRecordCategoria(bool bIsPaginato, int iTop, List<ClsFiltroGenerico> lstFiltro, string filtroAndOr = " AND ", string[] ordinamento = null, string campiVisibili = "")
         {
             return GetRecordCategoria(bIsPaginato, iTop, lstFiltro, filtroAndOr, ordinamento, campiVisibili, false);
         }

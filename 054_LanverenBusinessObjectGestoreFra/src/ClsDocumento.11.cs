@@ -1,7 +1,6 @@
 using System;
 using MD = Lanveren.Model.DB;
 using System.Data.SqlClient;
-using HF = Lanveren.BusinessObject.Utilities.Utility.ClsHelperFunctions;
 using Lanveren.BusinessObject.GestoreFramework;
 
 namespace Lanveren.BusinessObject.GestoreFramework

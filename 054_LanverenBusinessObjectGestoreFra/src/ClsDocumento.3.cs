@@ -657,7 +657,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
 
         public static List<int> GetAllListaDocumentiByCodDitta(int codCategoria, string CodiceDitta)
         {
-            return EntityDinamica.GetListaIdDoc(true, "", CodiceDitta, codCategoria);
+            return EntityDinamica.GetListaIdDoc(true, "", CodiceDitta, codCategoria, null);
         }
 
         public static List<int> GetListSort(List<int> lstIdDocNotSort, int idCategoria, int idNumCapOrdinamento)

@@ -731,7 +731,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
         /// </summary>
         /// <param name="pathCompletoFile">Il percorso del file</param>
         /// <returns>True se il file è firmato, false se NON è firmato</returns>
-        public bool IsXmlFileFirmato(string pathCompletoFile, bool bImpersonator)
+        public bool IsXmlFileFirmato(string pathCompletoFile, bool bImpersonator = false)
         {
             string estens = "";
             string strAlreadyFirmato = "";

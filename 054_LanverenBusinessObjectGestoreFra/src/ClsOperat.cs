@@ -237,7 +237,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                                     var encPwd = "";
 
                                     var encErr = "";
-                                    if (BusinessFrameworkManagerTribunale.ClsEncryptionSecurity.EncryptDataOne(rowUtente["OpNome"].ToString(), ref encPwd, ref encErr))
+                                    if (ClsEncryptionSecurity.EncryptDataOne(rowUtente["OpNome"].ToString(), ref encPwd, ref encErr))
                                     {
                                         utenteTarget.Password = encPwd;
                                         utenteTarget.Converita = 2;

@@ -1426,7 +1426,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
 
         }
 
-        public DataTable GetTabellaBase(bool bIsPaginato, List<Utility.ClsFiltroGenerico> lstFiltro, string strFiltroAndOr)
+        public DataTable GetTabellaBase(bool bIsPaginato, List<Utility.ClsFiltroGenerico> lstFiltro, string strFiltroAndOr = " AND ")
         {
             // The nullable top value is cast explicitly so the int? overload is chosen over the
             // string[] overload. Null means no row limit.

@@ -39,21 +39,21 @@ namespace Lanveren.BusinessObject.GestoreFramework
         /// <summary>
         /// I fascicoli a cui è collegato il documento.
         /// </summary>
-        public static CorpoFascicoli_Collection GetByDocumento(int codCategoria, int idDocumento)
+        public static CorpoFascicoli_Collection GetByDocumento(int? codCategoria, int? idDocumento)
         {
             SqlCommand cmd = new SqlCommand(SELECT + "WHERE CodProspettiva = @CodProspettiva AND ChiaveProspettiva = @ChiaveProspettiva ORDER BY CodFascicolo");
-            cmd.Parameters.AddWithValue("@CodProspettiva", codCategoria);
-            cmd.Parameters.AddWithValue("@ChiaveProspettiva", idDocumento);
+            cmd.Parameters.AddWithValue("@CodProspettiva", (object)codCategoria ?? DBNull.Value);
+            cmd.Parameters.AddWithValue("@ChiaveProspettiva", (object)idDocumento ?? DBNull.Value);
             return Leggi(cmd);
         }
 
         /// <summary>
         /// I documenti del fascicolo per la ditta.
         /// </summary>
-        public static CorpoFascicoli_Collection GetByCodice(int codFascicolo, string codiceDitta)
+        public static CorpoFascicoli_Collection GetByCodice(int? codFascicolo, string codiceDitta)
         {
             SqlCommand cmd = new SqlCommand(SELECT + "WHERE CodFascicolo = @CodFascicolo AND CodiceDitta = @CodiceDitta ORDER BY CodProspettiva, ChiaveProspettiva");
-            cmd.Parameters.AddWithValue("@CodFascicolo", codFascicolo);
+            cmd.Parameters.AddWithValue("@CodFascicolo", (object)codFascicolo ?? DBNull.Value);
             cmd.Parameters.AddWithValue("@CodiceDitta", (object)codiceDitta ?? DBNull.Value);
             return Leggi(cmd);
         }
@@ -61,12 +61,12 @@ namespace Lanveren.BusinessObject.GestoreFramework
         /// <summary>
         /// Il collegamento del documento al fascicolo, o null se non c'è.
         /// </summary>
-        public static CorpoFascicolo GetByPkFascicolo(int codFascicolo, int codCategoria, int idDocumento)
+        public static CorpoFascicolo GetByPkFascicolo(int codFascicolo, int? codCategoria, int? idDocumento)
         {
             SqlCommand cmd = new SqlCommand(SELECT + "WHERE CodFascicolo = @CodFascicolo AND CodProspettiva = @CodProspettiva AND ChiaveProspettiva = @ChiaveProspettiva");
             cmd.Parameters.AddWithValue("@CodFascicolo", codFascicolo);
-            cmd.Parameters.AddWithValue("@CodProspettiva", codCategoria);
-            cmd.Parameters.AddWithValue("@ChiaveProspettiva", idDocumento);
+            cmd.Parameters.AddWithValue("@CodProspettiva", (object)codCategoria ?? DBNull.Value);
+            cmd.Parameters.AddWithValue("@ChiaveProspettiva", (object)idDocumento ?? DBNull.Value);
             CorpoFascicoli_Collection c = Leggi(cmd);
             return c.Count > 0 ? c[0] : null;
         }

@@ -400,7 +400,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
         /// <returns></returns>
         public static List<string> GetLeadsByIndirizzoEmail(List<string> lstEmail)
         {
-            string CodAzienda = Framework.ClsFramework.AziendaBusiness;
+            string CodAzienda = ClsFramework.AziendaBusiness;
             List<string> leads = new List<string>();
             if (CodAzienda != string.Empty)
             {
@@ -423,7 +423,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             {
                 DataTable dtLeads = new DataTable();
 
-                string CodAzienda = Framework.ClsFramework.AziendaBusiness;
+                string CodAzienda = ClsFramework.AziendaBusiness;
                 if (CodAzienda == string.Empty)
                 {
                     msgErrore = "Nessun azienda business associata alla ditta: " + ClsFramework.CodiceDitta;
@@ -455,10 +455,10 @@ namespace Lanveren.BusinessObject.GestoreFramework
             {
                 DataTable dtLeads = new DataTable();
 
-                string CodAzienda = Framework.ClsFramework.AziendaBusiness;
+                string CodAzienda = ClsFramework.AziendaBusiness;
                 if (CodAzienda == string.Empty)
                 {
-                    msgErrore = "Nessun azienda business associata alla ditta: " + Framework.ClsFramework.CodiceDitta;
+                    msgErrore = "Nessun azienda business associata alla ditta: " + ClsFramework.CodiceDitta;
                     return false;
                 }
                 if (!leads.GetClienteAssociatoALead(par_codditt, codiceLead, CodAzienda, ref codCliForn))
@@ -485,7 +485,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             {
                 dtLeads = new DataTable();
 
-                string CodAzienda = Framework.ClsFramework.AziendaBusiness;
+                string CodAzienda = ClsFramework.AziendaBusiness;
                 if (CodAzienda == string.Empty)
                 {
                     msgErrore = "Nessun azienda business associata alla ditta: " + ClsFramework.CodiceDitta;

@@ -318,6 +318,14 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
         }
 
+        /// <summary>
+        /// Il tipo documento EFD con il codice dato (null se non esiste).
+        /// </summary>
+        public static TestaTipoDocumento GetByPkCodTipoDocumentoEFD(int codice)
+        {
+            return GetByPk(codice);
+        }
+
         public static TestaTipoDocumento GetByPk(Object par_Codice)
         {
             try

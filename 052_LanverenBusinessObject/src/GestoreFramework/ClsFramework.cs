@@ -93,6 +93,11 @@ public class ClsFramework : Cls_Base
 
     public static short CodiceLingua = 1;
 
+    /// <summary>
+    /// Modalità di test interno: i tipi documento EFD non si possono mappare su categorie FD.
+    /// </summary>
+    public static bool EFD_ModalitaPerTestInternoDiTitoloDaInviare = false;
+
     internal static string gtitoloProgramma;
 
     internal static string mSGBOXTITLE;

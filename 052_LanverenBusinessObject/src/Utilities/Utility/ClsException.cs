@@ -276,7 +276,7 @@ namespace Lanveren.BusinessObject.Utilities.Utility
         }
 
 
-        public static void GestException(enumErrore enumErrore, enumErrorType tipoErrore, params string[] args)
+        public static void GestException(enumErrore enumErrore, enumErrorType tipoErrore = enumErrorType.ERRORE, params string[] args)
         {
             // Costruisce la descrizione degli errori
             string description = clsErrori.GetErrorDescription(enumErrore, args);
