@@ -146,7 +146,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     return null;
 
                 // iRecord is read here but is not passed to GetListaIdDoc below.
-                int iRecord = Parametri.GetTopGriglia();
+                int iRecord = Convert.ToInt32(Parametri.GetTopGriglia());
                 ClsCategoria cat = new ClsCategoria(senderStatico);
                 if(cat.ValorizzaClasseCategoriaByCodice(codCategoria))
                 {
