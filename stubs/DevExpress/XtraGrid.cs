@@ -271,7 +271,7 @@ namespace DevExpress.XtraGrid.Views.Base
         public event EventHandler DoubleClick;
         public event EventHandler Click;
 
-        internal DataGridView Dgv { get { return GridControl?.Grid; } }
+        protected internal DataGridView Dgv { get { return GridControl?.Grid; } }
 
         public override GridControl GridControl
         {
@@ -567,6 +567,10 @@ namespace DevExpress.XtraGrid.Views.Grid
         public AppearanceObject SelectedRow { get; } = new AppearanceObject();
         public AppearanceObject GroupPanel { get; } = new AppearanceObject();
         public AppearanceObject Empty { get; } = new AppearanceObject();
+        public AppearanceObject FixedLine { get; } = new AppearanceObject();
+        public AppearanceObject Preview { get; } = new AppearanceObject();
+        public AppearanceObject FooterPanel { get; } = new AppearanceObject();
+        public AppearanceObject GroupRow { get; } = new AppearanceObject();
     }
 
     public class RowCellStyleEventArgs : EventArgs

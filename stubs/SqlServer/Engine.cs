@@ -27,7 +27,7 @@ namespace SqlServerStandIn
         public SqliteConnection Conn;
         public ISink Out;
         public Dictionary<string, Var> Frame = new Dictionary<string, Var>();
-        public object Identity; public long RowCount; public int TranCount; public bool NoCount;
+        public object Identity; public long RowCount; public int TranCount; public bool NoCount, FmtOnly;
         int errNum; string errMsg;
         static readonly Dictionary<string, TSqlFragment> parsed = new Dictionary<string, TSqlFragment>();
 
@@ -91,13 +91,13 @@ namespace SqlServerStandIn
 
         SqlError Map(SqliteException e)
         {
-            string m = e.Message; int k = m.IndexOf("SQLite Error"); 
-            string msg = e.SqliteErrorCode == 19 || m.Contains("constraint failed") ? m : m;
+            string m = e.Message;
+            if (m.Contains("Conversion failed")) return new SqlError(245, Tail(m));
             if (m.Contains("UNIQUE constraint failed")) return new SqlError(2627, "Violation of PRIMARY KEY constraint. Cannot insert duplicate key in object. (" + Tail(m) + ")", 14);
             if (m.Contains("NOT NULL constraint failed")) return new SqlError(515, "Cannot insert the value NULL into column '" + Tail(m).Split('.').Last() + "'; column does not allow nulls. INSERT fails.");
             if (m.Contains("no such table")) return new SqlError(208, "Invalid object name '" + Tail(m).Replace("main.", "") + "'.");
             if (m.Contains("no such column")) return new SqlError(207, "Invalid column name '" + Tail(m) + "'.");
-            if (m.Contains("already exists")) return new SqlError(2714, "There is already an object named '" + Tail(m) + "' in the database.");
+            if (m.Contains("already exists")) return new SqlError(2714, "There is already an object named '" + System.Text.RegularExpressions.Regex.Match(m, "\"([^\"]+)\"").Groups[1].Value + "' in the database.");
             if (m.Contains("locked") || m.Contains("busy")) return new SqlError(1205, "Transaction was deadlocked on lock resources (" + Tail(m) + ").", 13);
             return new SqlError(50000, "SQLite: " + Tail(m));
         }
@@ -228,7 +228,10 @@ namespace SqlServerStandIn
                     }
                     Done(null); return;
                 case UseStatement us: Use(us.DatabaseName.Value); Out.Info("\u0001db:" + Database); return;
-                case PredicateSetStatement pss: if ((pss.Options & SetOptions.NoCount) != 0) NoCount = pss.IsOn; return;
+                case PredicateSetStatement pss:
+                    if ((pss.Options & SetOptions.NoCount) != 0) NoCount = pss.IsOn;
+                    if ((pss.Options & SetOptions.FmtOnly) != 0) FmtOnly = pss.IsOn;
+                    return;
                 case SetIdentityInsertStatement _: case SetTransactionIsolationLevelStatement _: case SetRowCountStatement _: case SetCommandStatement _:
                 case SetStatisticsStatement _: case SetOnOffStatement _: case AlterDatabaseStatement _: case CheckpointStatement _: case DbccStatement _:
                 case GrantStatement _: case DenyStatement _: case RevokeStatement _: case CreateUserStatement _: case CreateLoginStatement _: case AlterLoginStatement _: case CreateSchemaStatement _:
@@ -260,7 +263,7 @@ namespace SqlServerStandIn
             foreach (var c in def.ColumnDefinitions)
             {
                 string cn = c.ColumnIdentifier.Value;
-                if (c.ComputedColumnExpression != null) continue;
+                if (c.ComputedColumnExpression != null) { parts.Add(Translator.Q(cn) + " AS (" + tr.Emit(c.ComputedColumnExpression) + ")"); continue; }
                 var sb = new StringBuilder(Translator.Q(cn) + " ");
                 var t = SqlType.Parse(TypeText(c.DataType));
                 if (c.IdentityOptions != null) { identity = cn; sb.Append("INTEGER PRIMARY KEY AUTOINCREMENT"); }
@@ -401,12 +404,15 @@ namespace SqlServerStandIn
                     var h = hints != null && hints.Count == r.FieldCount ? hints[i] : (null, null);
                     string name = h.Item1 ?? r.GetName(i);
                     SqlType t = h.Item2;
+                    bool fromDecl = t == null;
                     if (t == null) t = Decl(DeclType(r, i), false);
-                    if (t != null && t.IsDecimal && t.Name != "money" && t.Name != "smallmoney" && !(DeclType(r, i) ?? "").Contains("(")) t = BaseDecimal(r, i, ref schema) ?? DecimalOf(rows, i);
+                    if (fromDecl && t != null && t.IsDecimal && t.Name != "money" && t.Name != "smallmoney" && !(DeclType(r, i) ?? "").Contains("(")) t = BaseType(r, i, ref schema) ?? DecimalOf(rows, i);
+                    else if (fromDecl && t != null && FmtOnly && (SqlType.IsText(t.Name) || SqlType.IsBinary(t.Name)) && !(DeclType(r, i) ?? "").Contains("(")) t = BaseType(r, i, ref schema) ?? t;
                     if (t == null) t = FromValues(rows, i);
                     cols.Add(new Column(name, t));
                 }
                 foreach (var row in rows) for (int i = 0; i < cols.Count; i++) row[i] = Values.Convert(row[i], cols[i].Type);
+                if (FmtOnly) rows.Clear();
                 RowCount = rows.Count;
                 Out.Rows(cols, rows);
             } while (r.NextResult());
@@ -420,8 +426,8 @@ namespace SqlServerStandIn
             return SqlType.Parse(decl);
         }
 
-        /// <summary>decimal(p,s) of the table column behind a result column (the reader's type name leaves out p and s).</summary>
-        SqlType BaseDecimal(SqliteDataReader r, int i, ref DataTable schema)
+        /// <summary>Full declared type (decimal(p,s), nvarchar(n)) of the table column behind a result column: the reader's type name leaves out the numbers.</summary>
+        SqlType BaseType(SqliteDataReader r, int i, ref DataTable schema)
         {
             try
             {
@@ -475,12 +481,40 @@ namespace SqlServerStandIn
             switch (e)
             {
                 case ParenthesisExpression p: return Hint(p.Expression, tables);
+                case UnaryExpression u: return Hint(u.Expression, tables);
+                case IntegerLiteral il: return new SqlType(long.TryParse(il.Value, out long lv) && (lv > int.MaxValue || lv < int.MinValue) ? "bigint" : "int");
+                case NumericLiteral nl: { int k = nl.Value.IndexOf('.'); int sc = k < 0 ? 0 : nl.Value.Length - k - 1; return new SqlType("decimal", 0, Math.Max(nl.Value.Replace(".", "").Length, sc + 1), sc); }
+                case RealLiteral _: return new SqlType("float");
+                case StringLiteral sl: return new SqlType(sl.IsNational ? "nvarchar" : "varchar", Math.Max(1, sl.Value.Length));
+                case BinaryExpression be:
+                    {
+                        // the type T-SQL gives arithmetic: text for +, then float, decimal, bigint, int
+                        SqlType a = Hint(be.FirstExpression, tables), b = Hint(be.SecondExpression, tables);
+                        if (a == null || b == null) return null;
+                        if (SqlType.IsText(a.Name) || SqlType.IsText(b.Name)) return be.BinaryExpressionType == BinaryExpressionType.Add && SqlType.IsText(a.Name) && SqlType.IsText(b.Name) ? new SqlType("nvarchar", -1) : null;
+                        if (a.IsFloat || b.IsFloat) return new SqlType("float");
+                        if (a.IsDecimal || b.IsDecimal)
+                        {
+                            int sa = a.IsDecimal ? a.Scale : 0, sb = b.IsDecimal ? b.Scale : 0;
+                            int sc = be.BinaryExpressionType == BinaryExpressionType.Multiply ? sa + sb : be.BinaryExpressionType == BinaryExpressionType.Divide ? Math.Max(6, sa + sb) : Math.Max(sa, sb);
+                            return new SqlType("decimal", 0, 38, Math.Min(sc, 12));
+                        }
+                        if (a.IsInt && b.IsInt) return new SqlType(a.Name == "bigint" || b.Name == "bigint" ? "bigint" : "int");
+                        if (a.IsDate && b.IsInt || a.IsInt && b.IsDate) return new SqlType("datetime");
+                        return null;
+                    }
                 case CastCall c: return SqlType.Parse(TypeText(c.DataType));
                 case ConvertCall c: return SqlType.Parse(TypeText(c.DataType));
                 case TryCastCall c: return SqlType.Parse(TypeText(c.DataType));
                 case TryConvertCall c: return SqlType.Parse(TypeText(c.DataType));
                 case VariableReference v: return VarType(v.Name);
-                case GlobalVariableExpression g: return g.Name.Equals("@@IDENTITY", StringComparison.OrdinalIgnoreCase) ? new SqlType("numeric", 0, 38, 0) : new SqlType("int");
+                case GlobalVariableExpression g:
+                    switch (g.Name.ToUpperInvariant())
+                    {
+                        case "@@IDENTITY": return new SqlType("numeric", 0, 38, 0);
+                        case "@@ROWCOUNT": case "@@TRANCOUNT": case "@@ERROR": case "@@SPID": case "@@FETCH_STATUS": case "@@LANGID": case "@@DATEFIRST": return new SqlType("int");
+                        default: return new SqlType("nvarchar", 128);
+                    }
                 case ParameterlessCall _: return new SqlType("datetime");
                 case CoalesceExpression co: return co.Expressions.Select(x => Hint(x, tables)).FirstOrDefault(x => x != null);
                 case SearchedCaseExpression sc: return sc.WhenClauses.Select(w => Hint(w.ThenExpression, tables)).FirstOrDefault(x => x != null) ?? Hint(sc.ElseExpression, tables);
@@ -510,7 +544,15 @@ namespace SqlServerStandIn
             return null;
         }
 
-        SqlType ColumnType(ColumnReferenceExpression cr, List<NamedTableReference> tables)
+        /// <summary>Names and declared types of a table's columns.</summary>
+        public List<(string, string)> TableColumns(string table)
+        {
+            var l = new List<(string, string)>();
+            using (var c = Conn.CreateCommand()) { c.CommandText = "SELECT name, type FROM pragma_table_info(@t)"; c.Parameters.AddWithValue("@t", table.TrimEnd(' ')); using (var r = c.ExecuteReader()) while (r.Read()) l.Add((r.GetString(0), r.GetString(1))); }
+            return l;
+        }
+
+        public SqlType ColumnType(ColumnReferenceExpression cr, List<NamedTableReference> tables)
         {
             var ids = cr.MultiPartIdentifier?.Identifiers; if (ids == null || ids.Count == 0) return null;
             string col = ids.Last().Value, qual = ids.Count > 1 ? ids[ids.Count - 2].Value : null;
@@ -530,6 +572,7 @@ namespace SqlServerStandIn
 
         void Dml(TSqlStatement st)
         {
+            if (FmtOnly) return; // SET FMTONLY ON (CommandBehavior.SchemaOnly): metadata only
             var tr = new Translator(this, st);
             string sql = tr.Emit(st);
             int n; using (var c = Command(sql, tr.Vars)) n = c.ExecuteNonQuery();

@@ -127,8 +127,8 @@ namespace SqlServerStandIn
             try { eng.ExecBatch(sql); }
             catch (SqlError e) { o.Error(e); err = true; }
             catch (ReturnEx) { }
-            catch (Exception e) when (e is Microsoft.Data.Sqlite.SqliteException || e is InvalidOperationException || e is FormatException || e is InvalidCastException || e is OverflowException || e is ArgumentException)
-            { o.Error(new SqlError(50000, e.Message)); err = true; }
+            catch (Exception e) when (!(e is IOException))
+            { if (opt.Log) Console.WriteLine("  failed: " + e); o.Error(new SqlError(50000, e.Message)); err = true; }
             o.Done(0xFD, err ? 2 : 0, 0);
             o.Send(s, packetSize);
         }
@@ -153,8 +153,9 @@ namespace SqlServerStandIn
                 bool err = false; object ret = 0; inProc = true;
                 try { ret = eng.CallProc(name, args.Select(x => x.a).ToList()); }
                 catch (SqlError e) { o.Error(e); err = true; }
-                catch (Exception e) when (e is Microsoft.Data.Sqlite.SqliteException || e is InvalidOperationException || e is FormatException || e is InvalidCastException || e is OverflowException || e is ArgumentException)
-                { o.Error(new SqlError(50000, e.Message)); err = true; }
+                catch (ReturnEx) { }
+                catch (Exception e) when (!(e is IOException))
+                { if (opt.Log) Console.WriteLine("  failed: " + e); o.Error(new SqlError(50000, e.Message)); err = true; }
                 inProc = false;
                 if (!err)
                 {
@@ -202,6 +203,13 @@ namespace SqlServerStandIn
         // ---------------------------------------------------------------- ISink
         public void Rows(List<Column> cols, List<object[]> rows)
         {
+            for (int i = 0; i < cols.Count; i++)
+            {
+                // SQLite keeps longer text than a column declares: announce the longest value
+                var t = cols[i].Type; if (!(SqlType.IsText(t.Name) || SqlType.IsBinary(t.Name)) || t.Length < 0) continue;
+                int longest = rows.Select(x => x[i] is string str ? str.Length : x[i] is byte[] b ? b.Length : 0).DefaultIfEmpty(0).Max();
+                if (longest > t.Length) cols[i] = new Column(cols[i].Name, new SqlType(t.Name, longest, t.Precision, t.Scale));
+            }
             var max = cols.Select((c, i) => TdsOut.NeedsMax(c.Type, rows.Select(x => x[i]))).ToArray();
             o.U8(0x81); o.U16(cols.Count);
             for (int i = 0; i < cols.Count; i++) { o.I32(0); o.U16(0x0001 | 0x0008); o.TypeInfo(cols[i].Type, max[i]); o.BVar(cols[i].Name); }

@@ -17,7 +17,7 @@ namespace Telerik.WinControls.UI
 {
   public class RadGridView : RadControl
   {
-    internal readonly DataGridView Grid = new DataGridView { Dock = DockStyle.Fill, AutoGenerateColumns = false, BackgroundColor = SystemColors.Window, BorderStyle = BorderStyle.None, SelectionMode = DataGridViewSelectionMode.FullRowSelect, AllowUserToDeleteRows = false, RowHeadersWidth = 24 };
+    internal readonly DataGridView Grid = new NativeGrid { Dock = DockStyle.Fill, AutoGenerateColumns = false, BackgroundColor = SystemColors.Window, BorderStyle = BorderStyle.None, SelectionMode = DataGridViewSelectionMode.FullRowSelect, AllowUserToDeleteRows = false, RowHeadersWidth = 24 };
     readonly MasterGridViewTemplate template; readonly GridViewInfo view;
     readonly GridViewElement element; readonly BaseGridEditor editor = new BaseGridEditor();
     int lastRow = -1; GridRowElement rowStyle; int rowStyleIndex = -1;
@@ -55,14 +55,14 @@ namespace Telerik.WinControls.UI
         }
       };
       Grid.CellValidated += (s, e) => { if (e.RowIndex >= 0 && e.ColumnIndex >= 0 && e.RowIndex < Grid.Rows.Count) CellValidated?.Invoke(this, new CellValidatedEventArgs(Wrap(Grid.Rows[e.RowIndex]), Column(e.ColumnIndex), Grid.Rows[e.RowIndex].Cells[e.ColumnIndex].Value)); };
-      Grid.RowValidating += (s, e) =>
+      ((NativeGrid)Grid).RowChanging = (oldIndex, newIndex) =>
       {
-        if (e.RowIndex < 0 || e.RowIndex >= Grid.Rows.Count) return;
-        GridViewRowInfo r = Wrap(Grid.Rows[e.RowIndex]);
-        if (RowValidating != null) { RowValidatingEventArgs a = new RowValidatingEventArgs(r); RowValidating(this, a); if (a.Cancel) { e.Cancel = true; return; } }
-        if (CurrentRowChanging != null && !Grid.Rows[e.RowIndex].IsNewRow) { CurrentRowChangingEventArgs a = new CurrentRowChangingEventArgs(r, null); CurrentRowChanging(this, a); e.Cancel = a.Cancel; }
+        GridViewRowInfo r = Wrap(Grid.Rows[oldIndex]), n = newIndex >= 0 && newIndex < Grid.Rows.Count ? Wrap(Grid.Rows[newIndex]) : null;
+        if (CurrentRowChanging != null) { CurrentRowChangingEventArgs a = new CurrentRowChangingEventArgs(r, n); CurrentRowChanging(this, a); if (a.Cancel) return false; }
+        if (RowValidating != null) { RowValidatingEventArgs a = new RowValidatingEventArgs(r); RowValidating(this, a); if (a.Cancel) return false; }
+        return true;
       };
-      Grid.RowValidated += (s, e) => { if (e.RowIndex >= 0 && e.RowIndex < Grid.Rows.Count) RowValidated?.Invoke(this, new RowValidatedEventArgs(Wrap(Grid.Rows[e.RowIndex]))); };
+      ((NativeGrid)Grid).RowChanged = oldIndex => { if (oldIndex < Grid.Rows.Count) RowValidated?.Invoke(this, new RowValidatedEventArgs(Wrap(Grid.Rows[oldIndex]))); };
       Grid.CurrentCellChanged += (s, e) =>
       {
         CurrentCellChanged?.Invoke(this, new CurrentCellChangedEventArgs(CurrentCell, CurrentCell));
@@ -226,6 +226,7 @@ namespace Telerik.WinControls.UI
         List<GridViewRowInfo> l = new List<GridViewRowInfo>();
         if (Grid.SelectionMode == DataGridViewSelectionMode.FullRowSelect) { foreach (DataGridViewRow r in Grid.SelectedRows) if (!r.IsNewRow) l.Add(Wrap(r)); l.Sort((a, b) => a.Index.CompareTo(b.Index)); }
         else { foreach (DataGridViewCell c in Grid.SelectedCells) { GridViewRowInfo r = Wrap(Grid.Rows[c.RowIndex]); if (!l.Contains(r) && !(r is GridViewNewRowInfo)) l.Add(r); } }
+        if (l.Count == 0 && Grid.CurrentRow != null && !Grid.CurrentRow.IsNewRow) l.Add(Wrap(Grid.CurrentRow));
         return new GridViewSelectedRowsCollection(l);
       }
     }
@@ -235,6 +236,8 @@ namespace Telerik.WinControls.UI
     public bool BeginEdit() { return Grid.BeginEdit(true); }
     public bool EndEdit() { return Grid.EndEdit(); }
     public bool CancelEdit() { return Grid.CancelEdit(); }
+    public void CloseEditor() { Grid.EndEdit(); }
+    public int RowCount { get { return Rows.Count; } }
     public void ClearSelection() { Grid.ClearSelection(); }
     public void SelectAll() { Grid.SelectAll(); }
     public void BestFitColumns() { template.BestFitColumns(); }
@@ -320,7 +323,7 @@ namespace Telerik.WinControls.UI
     public event EventHandler SelectionChanged;
     public event GridViewCellEventHandler CellClick;
     public event GridViewCellEventHandler CellDoubleClick;
-    public event GridViewCellEventHandler CommandCellClick;
+    public event CommandCellClickEventHandler CommandCellClick;
     public event GridViewCellCancelEventHandler CellBeginEdit;
     public event GridViewCellEventHandler CellEndEdit;
     public event GridViewCellEventHandler CellEditorInitialized;
@@ -386,6 +389,24 @@ namespace Telerik.WinControls.UI
       }
     }
     static void AddMenu(RadDropDownMenu menu, string text, Action action) { RadMenuItem i = new RadMenuItem(text); i.Click += (s, e) => action(); menu.Items.Add(i); }
+  }
+  /// <summary>DataGridView that asks before the current row changes (row validation of the grid, raised here on every runtime).</summary>
+  internal sealed class NativeGrid : DataGridView
+  {
+    internal Func<int, int, bool> RowChanging; internal Action<int> RowChanged; bool busy;
+    protected override bool SetCurrentCellAddressCore(int columnIndex, int rowIndex, bool setAnchorCellAddress, bool validateCurrentCell, bool throughMouseClick)
+    {
+      int old = CurrentCellAddress.Y;
+      bool leaving = !busy && old >= 0 && old < Rows.Count && old != rowIndex && RowChanging != null;
+      if (leaving)
+      {
+        busy = true;
+        try { if (!RowChanging(old, rowIndex)) return false; } finally { busy = false; }
+      }
+      bool done = base.SetCurrentCellAddressCore(columnIndex, rowIndex, setAnchorCellAddress, validateCurrentCell, throughMouseClick);
+      if (leaving && done) RowChanged?.Invoke(old);
+      return done;
+    }
   }
   public enum RadGridViewEnterKeyMode { None, EnterMovesToNextCell, EnterMovesToNextRow, EnterMovesToLastAddedRow }
 
@@ -459,6 +480,8 @@ namespace Telerik.WinControls.UI
     }
   }
   public class GridDataRowElement : GridRowElement { public GridDataRowElement(GridViewRowInfo row) : base(row) { } }
+  public class GridNewRowElement : GridRowElement { public GridNewRowElement(GridViewRowInfo row) : base(row) { } }
+  public delegate void CommandCellClickEventHandler(object sender, GridViewCellEventArgs e);
 
   // --- event arguments
   public delegate void CellFormattingEventHandler(object sender, CellFormattingEventArgs e);
@@ -644,6 +667,7 @@ namespace Telerik.WinControls.Data
     public FilterOperator Operator { get; set; }
     public object Value { get; set; }
     public bool IsFilterEditor { get; set; }
+    public string Expression { get { return ToRowFilter(n => n); } }
     public virtual string ToRowFilter(Func<string, string> field)
     {
       string f = "[" + field(PropertyName) + "]";
@@ -723,6 +747,7 @@ namespace Telerik.WinControls.Data
   public class GroupDescriptor
   {
     public GroupDescriptor() { }
+    public GroupDescriptor(SortDescriptor[] names) { foreach (SortDescriptor d in names) GroupNames.Add(d); }
     public GroupDescriptor(string propertyName) { GroupNames.Add(new SortDescriptor(propertyName, ListSortDirection.Ascending)); }
     public SortDescriptorCollection GroupNames { get; } = new SortDescriptorCollection();
   }
