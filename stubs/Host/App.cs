@@ -48,7 +48,10 @@ namespace SytaVan
         CLA__ACTKEY actKey;
         public CLA__ACTKEY ActKey { get { return actKey ?? (actKey = new CLA__ACTKEY(this)); } }
 
-        public SqlConnection PrcConnect(DBTIPO tipo = DBTIPO.DBAZI)
+        // The host's process connection string.
+        public string PrcConnect { get { return ConnectionString; } }
+
+        public SqlConnection OpenConnection(DBTIPO tipo = DBTIPO.DBAZI)
         {
             var c = new SqlConnection(ConnectionFor(tipo));
             c.Open();
@@ -108,9 +111,9 @@ namespace SytaVan
         public List<Form> OpenChildren { get; } = new List<Form>();
 
         // ---- database helpers ----
-        internal DataTable Query(string sql, params object[] args)
+        public DataTable Query(string sql, params object[] args)
         {
-            using (var c = App.PrcConnect())
+            using (var c = App.OpenConnection())
             using (var cmd = new SqlCommand(sql, c))
             {
                 for (int i = 0; i < args.Length; i++) cmd.Parameters.AddWithValue("@p" + i, args[i] ?? DBNull.Value);
@@ -122,7 +125,7 @@ namespace SytaVan
 
         internal int Exec(string sql, params object[] args)
         {
-            using (var c = App.PrcConnect())
+            using (var c = App.OpenConnection())
             using (var cmd = new SqlCommand(sql, c))
             {
                 for (int i = 0; i < args.Length; i++) cmd.Parameters.AddWithValue("@p" + i, args[i] ?? DBNull.Value);
@@ -181,7 +184,7 @@ namespace SytaVan
         // ---- code validation against the host's tables ----
         public bool ValCodiceDb(string codice, string ditta, string tabella, string tipo, ref string descr, ref object dtt, string p1 = "", string p2 = "", string p3 = "")
         {
-            return CLD__BASE.ValCodice(App, codice, ditta, tabella, tipo, ref descr, ref dtt);
+            return CLD__BASE.ValCodice(App, codice, ditta, tabella, tipo, ref descr, ref dtt, p1);
         }
 
         public int TrovaNdec(string format) { int i = (format ?? "").IndexOf('.'); return i < 0 ? 0 : format.Length - i - 1; }
@@ -204,7 +207,6 @@ namespace SytaVan
             if (frm == null) return null;
             if (!string.IsNullOrEmpty(title)) frm.Text = title;
             if (frm is FRM__CHIL ch) ch.strComando = strComando ?? "";
-            if (App.Batch && frm is FRM__CHIL b) { b.RunBatch(); return frm; }
             if (bModal) frm.ShowDialog(MdiParent);
             else
             {

@@ -30,6 +30,7 @@ namespace SytaVan
 
     public class NTSButton : SimpleButton
     {
+        public string ImageText { get; set; } = "";
         public bool ReadOnly { get; set; }
         public ContextMenuStrip NTSContextMenu { get; set; }
         public void NTSSetParam(CLE__MENU menu, string descr) { AccessibleDescription = descr; }
@@ -38,7 +39,7 @@ namespace SytaVan
 
     // Text box base: the description and rules set by NTSSetParam*, the old value, and the
     // ValidatedAndChanged event raised when the field is left with a changed value.
-    public class NTSTextBoxBase : ButtonEdit, INTSBindable, INTSZoomable
+    public class NTSTextBox : ButtonEdit, INTSBindable, INTSZoomable
     {
         public string NTSDbField { get; set; } = "";
         public virtual string BindingProperty { get { return "Text"; } }
@@ -53,7 +54,7 @@ namespace SytaVan
         public event EventHandler ValidatedAndChanged;
         public event EventHandler NTSZoomClick;
 
-        public NTSTextBoxBase()
+        public NTSTextBox()
         {
             ButtonClick += (s, e) => NTSZoom();
         }
@@ -67,6 +68,8 @@ namespace SytaVan
         public string NTSText { get { return Text; } set { Text = value; } }
 
         public virtual void NTSZoom() { NTSZoomClick?.Invoke(this, EventArgs.Empty); }
+        // Only zoom fields show the editor button.
+        protected override bool ShowButton { get { return NTSForzaVisZoom || NTSZoomTable > 0 || NTSZoomName.Length > 0 || NTSZoomClick != null; } }
         public void NTSSetParamZoom(string zoomName) { NTSZoomName = zoomName ?? ""; }
         public void NTSSetRichiesto() { NTSRichiesto = true; NTSAllowEmpty = false; }
         public void NTSSetToolTip() { }
@@ -102,21 +105,20 @@ namespace SytaVan
         }
     }
 
-    public class NTSTextBoxStr : NTSTextBoxBase
+    public class NTSTextBoxStr : NTSTextBox
     {
         public int nMaxLen { get { return Properties.MaxLength; } set { Properties.MaxLength = value; } }
         public void SOLNONEXSetParam(CLE__MENU menu, string descr, int maxLen = 0, bool allowEmpty = true) { NTSSetParam(menu, descr, maxLen, allowEmpty); }
-        public void NTSSetParam(CLE__MENU menu, string descr, int maxLen, bool allowEmpty = true)
+        public void NTSSetParam(CLE__MENU menu, string descr, int maxLen = 0, bool allowEmpty = true)
         {
             NTSMenu = menu; NTSDescr = descr ?? ""; Properties.MaxLength = maxLen; NTSAllowEmpty = allowEmpty;
         }
-        public void NTSSetParam(CLE__MENU menu, string descr) { NTSSetParam(menu, descr, 0, true); }
         public void NTSSetParamSTR(CLE__MENU menu, string descr, int maxLen, bool allowEmpty = true, bool bFiller = false) { NTSSetParam(menu, descr, maxLen, allowEmpty); }
         public void NTSSetParamSTRTabe(CLE__MENU menu, string descr, int zoomTable, bool allowEmpty = true) { NTSSetParam(menu, descr, 0, allowEmpty); NTSZoomTable = zoomTable; }
         public void NTSSetParamTabe(CLE__MENU menu, string descr, int zoomTable, bool allowEmpty = true) { NTSSetParamSTRTabe(menu, descr, zoomTable, allowEmpty); }
     }
 
-    public class NTSTextBoxNum : NTSTextBoxBase
+    public class NTSTextBoxNum : NTSTextBox
     {
         public string NTSFormat { get; private set; } = "0";
         public int NTSDecimals { get; private set; }
@@ -153,7 +155,7 @@ namespace SytaVan
         }
     }
 
-    public class NTSTextBoxData : NTSTextBoxBase
+    public class NTSTextBoxData : NTSTextBox
     {
         public void NTSSetParam(CLE__MENU menu, string descr, bool allowEmpty = true) { NTSMenu = menu; NTSDescr = descr ?? ""; NTSAllowEmpty = allowEmpty; }
         public void NTSSetParamDATA(CLE__MENU menu, string descr, bool allowEmpty = true) { NTSSetParam(menu, descr, allowEmpty); }
@@ -207,16 +209,19 @@ namespace SytaVan
 
     public class NTSCheckBox : CheckEdit, INTSBindable
     {
+        string picChecked = "", picUnchecked = "";
         public enum NTSBorderStyle { Default, None, Simple, Flat, HotFlat, Style3D, BAS, Bold, Bordered, Bugna, FixedSingle, GrigioScuro, GrigioScuro3D, Incassato, Incasso, LineExt, NESSUNO, NTSStd, No_Border, RIDOTTO, RoundBox, StileCella, StileNone, StileRect, Sunken, Tag, Triangle, inset, light_out }
-        public NTSCheckBox NTSText { get { return this; } }
+        // The host's check box keeps its data binding on an inner text part.
+        readonly NTSTextBox textPart = new NTSTextBox();
+        public NTSTextBox NTSText { get { return textPart; } }
         public string SOLNONEXDbField { get { return NTSDbField; } set { NTSDbField = value; } }
-        public string NTSDbField { get; set; } = "";
+        public string NTSDbField { get { return textPart.NTSDbField; } set { textPart.NTSDbField = value; } }
         public string BindingProperty { get { return "EditValue"; } }
         public NTSLabel.NTSBorderStyle NTSBordeStyle { get; set; }
         public string NTSCheckValue { get { return Convert.ToString(Properties.ValueChecked); } set { Properties.ValueChecked = value; } }
         public string NTSUnCheckValue { get { return Convert.ToString(Properties.ValueUnchecked); } set { Properties.ValueUnchecked = value; } }
-        public Image NTSPictureChecked { get; set; }
-        public Image NTSPictureUnchecked { get; set; }
+        public string NTSPictureChecked { get { return picChecked; } set { picChecked = value ?? ""; Properties.PictureChecked = Glyphs.Load(picChecked); } }
+        public string NTSPictureUnchecked { get { return picUnchecked; } set { picUnchecked = value ?? ""; Properties.PictureUnchecked = Glyphs.Load(picUnchecked); } }
         public void NTSSetParam(CLE__MENU menu, string descr, string checkValue, string uncheckValue)
         {
             AccessibleDescription = descr; NTSCheckValue = checkValue; NTSUnCheckValue = uncheckValue;
@@ -342,13 +347,25 @@ namespace SytaVan
         public Size FloatSize { get; set; }
         public void NTSSetToolTip() { }
     }
+    static class Glyphs
+    {
+        // The image file of a bar item (host paths use backslashes).
+        internal static Image Load(string path)
+        {
+            if (string.IsNullOrEmpty(path)) return null;
+            var p = System.IO.File.Exists(path) ? path : path.Replace('\\', System.IO.Path.DirectorySeparatorChar);
+            return System.IO.File.Exists(p) ? Image.FromFile(p) : null;
+        }
+    }
     public class NTSBarButtonItem : DevExpress.XtraBars.BarButtonItem
     {
-        public string GlyphPath { get; set; }
+        string glyphPath;
+        public string GlyphPath { get { return glyphPath; } set { glyphPath = value; var i = Glyphs.Load(value); if (i != null) Glyph = i; } }
     }
     public class NTSBarMenuItem : DevExpress.XtraBars.BarButtonItem
     {
-        public string GlyphPath { get; set; }
+        string glyphPath;
+        public string GlyphPath { get { return glyphPath; } set { glyphPath = value; var i = Glyphs.Load(value); if (i != null) Glyph = i; } }
         bool isCheck;
         public bool NTSIsCheckBox { get { return isCheck; } set { isCheck = value; ButtonStyle = value ? DevExpress.XtraBars.BarButtonStyle.Check : DevExpress.XtraBars.BarButtonStyle.Default; } }
         public bool Checked { get { return Down; } set { Down = value; } }
@@ -356,7 +373,8 @@ namespace SytaVan
     }
     public class NTSBarSubItem : DevExpress.XtraBars.BarSubItem
     {
-        public string GlyphPath { get; set; }
+        string glyphPath;
+        public string GlyphPath { get { return glyphPath; } set { glyphPath = value; var i = Glyphs.Load(value); if (i != null) Glyph = i; } }
     }
 
     // ---- grid ----
@@ -435,8 +453,8 @@ namespace SytaVan
         public bool NTSAllowUpdate { get; set; } = true;
         public bool NTSForceShowGroupPanel { get; set; }
         public object NTSMenuContext { get; set; }
-        public Image NTSPictureChecked { get; set; }
-        public Image NTSPictureUnchecked { get; set; }
+        public string NTSPictureChecked { get; set; } = "";
+        public string NTSPictureUnchecked { get; set; } = "";
         public string NTSDescr { get; private set; } = "";
         public CLE__MENU NTSMenu { get; private set; }
 

@@ -110,7 +110,10 @@ namespace Telerik.WinControls
     protected virtual void OnEnabledChanged(RadPropertyChangedEventArgs e) { }
     protected virtual Type ThemeEffectiveType { get { return GetType(); } }
     protected internal virtual void OnLoaded() { }
-    internal void Load() { OnLoaded(); foreach (RadElement c in Children) c.Load(); }
+    bool loaded;
+    public bool IsElementLoaded { get { return loaded; } }
+    /// <summary>Runs OnLoaded once, when the control that shows the element is created (or the element joins a created one).</summary>
+    internal virtual void Load() { if (!loaded) { loaded = true; OnLoaded(); } foreach (RadElement c in Children) c.Load(); }
     protected virtual SizeF MeasureOverride(SizeF availableSize) { return availableSize; }
     protected virtual SizeF ArrangeOverride(SizeF finalSize) { return finalSize; }
     public void Arrange(RectangleF finalRect) { Bounds = Rectangle.Round(finalRect); ArrangeOverride(finalRect.Size); }
@@ -186,7 +189,8 @@ namespace Telerik.WinControls
     }
     public override string ToolTipText { get { return base.ToolTipText; } set { base.ToolTipText = value; if (native != null) native.ToolTipText = value; } }
     public Keys Shortcut { get; set; }
-    public RadShortcutCollection Shortcuts { get; } = new RadShortcutCollection();
+    RadShortcutCollection shortcuts;
+    public RadShortcutCollection Shortcuts { get { if (shortcuts == null) shortcuts = new RadShortcutCollection { Changed = UpdateNative }; return shortcuts; } }
     public bool CanFocus { get; set; }
     public bool IsFocused { get { return false; } }
     public void Focus() { if (native != null && native.Owner != null) native.Select(); }
@@ -243,7 +247,12 @@ namespace Telerik.WinControls
     public Keys Modifiers { get; private set; }
     public Keys[] KeyMappings { get; private set; }
   }
-  public class RadShortcutCollection : Collection<RadShortcut> { }
+  public class RadShortcutCollection : Collection<RadShortcut>
+  {
+    internal Action Changed;
+    protected override void InsertItem(int index, RadShortcut item) { base.InsertItem(index, item); Changed?.Invoke(); }
+    protected override void RemoveItem(int index) { base.RemoveItem(index); Changed?.Invoke(); }
+  }
 
   /// <summary>Items of an owner (menu, strip, item); the owner puts their native items in its WinForms collection.</summary>
   public class RadItemOwnerCollection : Collection<RadItem>
@@ -332,6 +341,8 @@ namespace Telerik.WinControls
       }
     }
   }
+  /// <summary>Tool tip: System.Windows.Forms.ToolTip.</summary>
+  public class RadToolTip : ToolTip { }
   public enum RadMessageIcon { None, Info, Question, Exclamation, Error }
 }
 
@@ -373,3 +384,4 @@ namespace Telerik.WinControls.RadForm { internal static class NamespaceMarker { 
 namespace Telerik.WinControls.GridView { internal static class NamespaceMarker { } }
 namespace Telerik.WinControls.UI.Gallery { internal static class NamespaceMarker { } }
 namespace Telerik.Charting { internal static class NamespaceMarker { } }
+namespace TelerikData { internal static class NamespaceMarker { } }
