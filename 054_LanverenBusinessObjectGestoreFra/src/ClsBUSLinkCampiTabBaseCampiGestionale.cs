@@ -97,7 +97,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 // table names in front. An example is "Il campo X della tabella T del gestionale è
                 // diverso da N della tabella D per la " followed by that reason.
                 if (!BusinessObject.Utilities.Utility.ClsUtilityCompareCampi.ConfrontaCampi(camponBusiness.Tipo, 
-                    camponBusiness.Lunghezza, campo.descrizione, lunghezzaCampoGestionale, ref descrErrore))
+                    camponBusiness.Lunghezza, campo.descrizione, lunghezzaCampoGestionale, out descrErrore))
                 {
                     Lanveren.Model.DB.Tabelle tabellaBusiness = Lanveren.Model.DB.Tabelle.GetByPk(camponBusiness.CodTabella);
 

@@ -164,7 +164,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 AS_Categorie assCategorie = new AS_Categorie();
                 List<AS_CampiCategorie> lstCampiCategorie = new List<AS_CampiCategorie>();
 
-                List<ClsBarcodeMappatura> lstBarcodeMappatura = new List<ClsBarcodeMappatura>();
+                List<Model.DB.ClsBarcodeMappatura> lstBarcodeMappatura = new List<Model.DB.ClsBarcodeMappatura>();
 
                 if (ValorizzaDB_ByClsCategoria(operazione, out testaCategoria, out corpoCategoria, out lstDirittiGruppi, out lstDirittiDitta, out lstRegolaNomeFile, out lstUtenteVisibilita,
                     out assCategorie,
@@ -318,7 +318,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     List<UtenteVisibilita> lstUtenteVisibilita = new List<UtenteVisibilita>();
                     AS_Categorie assCategorie = new AS_Categorie();
                     List<AS_CampiCategorie> lstCampiCategorie = new List<AS_CampiCategorie>();
-                    List<ClsBarcodeMappatura> lstBarcodeMappatura = new List<ClsBarcodeMappatura>();
+                    List<Model.DB.ClsBarcodeMappatura> lstBarcodeMappatura = new List<Model.DB.ClsBarcodeMappatura>();
 
                     if (ValorizzaDB_ByClsCategoria(ClsStrutture.enumOperazione.CAT_ELIMINA, out testaCategoria, out corpoCategoria, out lstDirittiGruppi, out lstDirittiDitta,
                         out lstRegolaNomeFile, out lstUtenteVisibilita,

@@ -341,7 +341,7 @@ using Utility = Lanveren.BusinessObject.Utilities.Utility;
                     int lungh = 0;
                     int.TryParse(campogest.tipo, out lungh);
 
-                    if (!Utility.ClsUtilityCompareCampi.ConfrontaCampi(campobf.Tipo, campobf.Lunghezza, campogest.descrizione, lungh, ref amsg))
+                    if (!Utility.ClsUtilityCompareCampi.ConfrontaCampi(campobf.Tipo, campobf.Lunghezza, campogest.descrizione, lungh, out amsg))
                     {
                         // The archive table name is only a label for the message; when it cannot
                         // be found the message is built without it.

@@ -80,7 +80,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 // The SQL is built as a string, so each value goes through ValoreSql for quoting;
                 // a null level becomes "= NULL", which in SQL matches no row.
                 string sql = string.Format("select * from FW_Messaggi where Livello1 = {0} and Livello2 = {1} and Livello3 = {2}", ValoreSql(livello1), ValoreSql(livello2), ValoreSql(livello3));
-                Lanveren.Model.DB.FW_Messaggi_Collection item = Lanveren.Model.DB.FW_Messaggi.GetBySerialization(sql);
+                List<Lanveren.Model.DB.FW_Messaggi> item = Lanveren.Model.DB.FW_Messaggi.GetBySerialization(sql);
                 foreach (Lanveren.Model.DB.FW_Messaggi messaggio in item)
                 {
                     lmessaggi.Add(GetMessaggiByDB(messaggio));

@@ -550,6 +550,15 @@ namespace Lanveren.BusinessObject.Utilities.Utility
         }
 
         /// <summary>
+        /// Valori del flag Versioning della testata categoria (gestione delle revisioni).
+        /// </summary>
+        public enum Versioning
+        {
+            S,
+            N,
+        }
+
+        /// <summary>
         /// Coppia gruppo/tabella di base: due coppie con gli stessi codici sono uguali.
         /// </summary>
         public class clsGruppoTabella
