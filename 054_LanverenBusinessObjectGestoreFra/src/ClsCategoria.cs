@@ -164,7 +164,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 AS_Categorie assCategorie = new AS_Categorie();
                 List<AS_CampiCategorie> lstCampiCategorie = new List<AS_CampiCategorie>();
 
-                List<ClsBarcodeMappatura> lstBarcodeMappatura = new List<ClsBarcodeMappatura>();
+                List<Model.DB.ClsBarcodeMappatura> lstBarcodeMappatura = new List<Model.DB.ClsBarcodeMappatura>();
 
                 if (ValorizzaDB_ByClsCategoria(operazione, out testaCategoria, out corpoCategoria, out lstDirittiGruppi, out lstDirittiDitta, out lstRegolaNomeFile, out lstUtenteVisibilita,
                     out assCategorie,
@@ -318,7 +318,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     List<UtenteVisibilita> lstUtenteVisibilita = new List<UtenteVisibilita>();
                     AS_Categorie assCategorie = new AS_Categorie();
                     List<AS_CampiCategorie> lstCampiCategorie = new List<AS_CampiCategorie>();
-                    List<ClsBarcodeMappatura> lstBarcodeMappatura = new List<ClsBarcodeMappatura>();
+                    List<Model.DB.ClsBarcodeMappatura> lstBarcodeMappatura = new List<Model.DB.ClsBarcodeMappatura>();
 
                     if (ValorizzaDB_ByClsCategoria(ClsStrutture.enumOperazione.CAT_ELIMINA, out testaCategoria, out corpoCategoria, out lstDirittiGruppi, out lstDirittiDitta,
                         out lstRegolaNomeFile, out lstUtenteVisibilita,
@@ -638,7 +638,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
         /// <summary>
         /// Shorthand for the full overload without a count (bCount false).
         /// </summary>
-        public DataTable GetRecordCategoria(bool bIsPaginato, int iTop, List<ClsFiltroGenerico> lstFiltro, string filtroAndOr, string[] ordinamento, string campiVisibili)
+        public DataTable GetRecordCategoria(bool bIsPaginato, int iTop, List<ClsFiltroGenerico> lstFiltro, string filtroAndOr = " AND ", string[] ordinamento = null, string campiVisibili = "")
         {
             return GetRecordCategoria(bIsPaginato, iTop, lstFiltro, filtroAndOr, ordinamento, campiVisibili, false);
         }

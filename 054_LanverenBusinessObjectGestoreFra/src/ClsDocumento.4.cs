@@ -146,7 +146,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     return null;
 
                 // iRecord is read here but is not passed to GetListaIdDoc below.
-                int iRecord = Parametri.GetTopGriglia();
+                int iRecord = Convert.ToInt32(Parametri.GetTopGriglia());
                 ClsCategoria cat = new ClsCategoria(senderStatico);
                 if(cat.ValorizzaClasseCategoriaByCodice(codCategoria))
                 {
@@ -731,7 +731,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
         /// </summary>
         /// <param name="pathCompletoFile">Il percorso del file</param>
         /// <returns>True se il file è firmato, false se NON è firmato</returns>
-        public bool IsXmlFileFirmato(string pathCompletoFile, bool bImpersonator)
+        public bool IsXmlFileFirmato(string pathCompletoFile, bool bImpersonator = false)
         {
             string estens = "";
             string strAlreadyFirmato = "";

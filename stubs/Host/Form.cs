@@ -11,7 +11,7 @@ namespace SytaVan
 {
     // The host's zoom (search) windows: ZoomStrIn shows the rows of the zoom's table (code and
     // description, filtered as typed) and leaves the chosen code in strIn (unchanged on cancel).
-    public static class NTSZOOM
+    public class NTSZOOM
     {
         public static string strIn = "";
         public static string GetNomeProgForGest(string zoom) { return zoom; }
@@ -61,19 +61,31 @@ namespace SytaVan
         public string DittaCorrente = "";
         public string strComando = "";
         public string GctlTipoDoc = "";
+        public string HelpContext = "";
         public DataTable dttSmartArt = new DataTable();
         public bool bBatch { get { return oApp != null && oApp.Batch; } }
 
         public bool NTSActiveFirstOccured;
+        public NTSZOOM NTSZOOM { get; } = new NTSZOOM();
+        public Control NTSLastControlFocussed { get; set; }
+
+        public DialogResult NTSChiediCancella(string strMsg = "")
+        {
+            if (oApp == null || oApp.Batch) return DialogResult.Yes;
+            return MessageBox.Show(string.IsNullOrEmpty(strMsg) ? "Confermi la cancellazione?" : strMsg, Text, MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2);
+        }
         public event EventHandler ActivatedFirst;
         public INT__SCRIPT NTSScript { get { return oScript; } set { oScript = value; } }
 
         public FRM__CHIL() { KeyPreview = true; }
 
-        protected override void OnActivated(EventArgs e)
+        // ActivatedFirst: the first activation, or the first showing when no activation comes
+        // (a display without a window manager).
+        protected override void OnActivated(EventArgs e) { base.OnActivated(e); RaiseActivatedFirst(e); }
+        protected override void OnShown(EventArgs e) { base.OnShown(e); BeginInvoke((Action)(() => RaiseActivatedFirst(EventArgs.Empty))); }
+        void RaiseActivatedFirst(EventArgs e)
         {
-            base.OnActivated(e);
-            if (NTSActiveFirstOccured) return;
+            if (NTSActiveFirstOccured || IsDisposed) return;
             NTSActiveFirstOccured = true;
             ActivatedFirst?.Invoke(this, e);
         }
@@ -221,16 +233,6 @@ namespace SytaVan
         // Report selection formulas: the host's report engine is not available, the formula stays as written.
         public string CrpeResolveFormula(object sender, string formula, string selection = "") { return string.IsNullOrEmpty(selection) ? formula : selection; }
 
-        // Batch mode: the launcher has set oApp.Batch and oApp.AvvioProgrammaParametri; the form's
-        // Load handler reads the parameters and does its work; the form is then closed.
-        public virtual void RunBatch()
-        {
-            CreateControl();
-            OnLoad(EventArgs.Empty);
-            OnShown(EventArgs.Empty);
-            Close();
-            Dispose();
-        }
     }
 
     public interface INTSBindable

@@ -1,6 +1,5 @@
 // Stand-in for Telerik UI for WinForms: RadPageView (over TabControl), RadSplitContainer / SplitPanel (panels
-// laid out side by side with draggable gaps), RadTreeView (over TreeView), RadListView (over ListView),
-// RadPanorama tiles (buttons in a FlowLayoutPanel), RadLayoutControl items and RadWizard pages.
+// laid out side by side with draggable gaps), RadTreeView (over TreeView).
 using System;
 using System.Collections;
 using System.Collections.Generic;
@@ -127,10 +126,10 @@ namespace Telerik.WinControls.UI
   {
     readonly RadSplitContainer owner;
     internal SplitPanelCollection(RadSplitContainer owner) { this.owner = owner; }
-    List<SplitPanel> List { get { return owner.Controls.OfType<SplitPanel>().Reverse().ToList(); } }
+    List<SplitPanel> List { get { return owner.Controls.OfType<SplitPanel>().ToList(); } }
     public int Count { get { return List.Count; } }
     public SplitPanel this[int index] { get { return List[index]; } }
-    public void Add(SplitPanel panel) { owner.Controls.Add(panel); panel.SendToBack(); }
+    public void Add(SplitPanel panel) { owner.Controls.Add(panel); }
     public void AddRange(params SplitPanel[] panels) { foreach (SplitPanel p in panels) Add(p); }
     public void Remove(SplitPanel panel) { owner.Controls.Remove(panel); }
     public void Clear() { foreach (SplitPanel p in List) owner.Controls.Remove(p); }
@@ -324,183 +323,6 @@ namespace Telerik.WinControls.UI
     static IEnumerable<RadTreeNode> All(RadTreeNodeCollection c) { foreach (RadTreeNode n in c) { yield return n; foreach (RadTreeNode m in All(n.Nodes)) yield return m; } }
     protected override void OnAfterCheck(TreeViewEventArgs e) { base.OnAfterCheck(e); NodeCheckedChanged?.Invoke(this, new TreeNodeCheckedEventArgs(e.Node as RadTreeNode)); }
     protected override void OnAfterSelect(TreeViewEventArgs e) { base.OnAfterSelect(e); SelectedNodeChanged?.Invoke(this, new RadTreeViewEventArgs(e.Node as RadTreeNode)); }
-    // common
-    readonly RadHost host; public RootRadElement RootElement { get { return host.Root; } } public RadElement GetChildAt(int i) { return host.Root.GetChildAt(i); }
-    public virtual string ThemeClassName { get { return GetType().FullName; } set { } } public string ThemeName { get; set; }
-    public void BeginInit() { } public void EndInit() { }
-  }
-
-  // ---------------- list view
-  public enum ListViewType { ListView, IconsView, DetailsView }
-  public class ListViewDetailColumn
-  {
-    internal readonly ColumnHeader Native = new ColumnHeader();
-    public ListViewDetailColumn(string name) : this(name, name) { }
-    public ListViewDetailColumn(string name, string headerText) { Name = name; HeaderText = headerText; Native.Tag = this; }
-    public string Name { get { return Native.Name; } set { Native.Name = value; } }
-    public string HeaderText { get { return Native.Text; } set { Native.Text = value; } }
-    public string FieldName { get; set; }
-    public float Width { get { return Native.Width; } set { Native.Width = (int)value; } }
-    public bool Visible { get; set; } = true;
-  }
-  public class ListViewColumnCollection : Collection<ListViewDetailColumn>
-  {
-    readonly ListView owner;
-    internal ListViewColumnCollection(ListView owner) { this.owner = owner; }
-    public ListViewDetailColumn this[string name] { get { return this.FirstOrDefault(c => c.Name == name); } }
-    public int IndexOf(string name) { return IndexOf(this[name]); }
-    public void Move(int oldIndex, int newIndex) { if (oldIndex < 0) return; ListViewDetailColumn c = this[oldIndex]; Items.RemoveAt(oldIndex); Items.Insert(newIndex, c); c.Native.DisplayIndex = Math.Min(newIndex, owner.Columns.Count - 1); }
-    public ListViewDetailColumn Add(string name) { ListViewDetailColumn c = new ListViewDetailColumn(name); Add(c); return c; }
-    public ListViewDetailColumn Add(string name, string header) { ListViewDetailColumn c = new ListViewDetailColumn(name, header); Add(c); return c; }
-    public void AddRange(params ListViewDetailColumn[] cols) { foreach (ListViewDetailColumn c in cols) Add(c); }
-    protected override void InsertItem(int index, ListViewDetailColumn item) { base.InsertItem(index, item); owner.Columns.Insert(index, item.Native); }
-    protected override void RemoveItem(int index) { owner.Columns.Remove(this[index].Native); base.RemoveItem(index); }
-    protected override void ClearItems() { base.ClearItems(); owner.Columns.Clear(); }
-  }
-  /// <summary>A list item: a ListViewItem whose sub-items are the values of the columns.</summary>
-  public class ListViewDataItem : ListViewItem
-  {
-    public ListViewDataItem() { }
-    public ListViewDataItem(string text) : base(text) { }
-    public ListViewDataItem(string text, string[] values) : base(text) { foreach (string v in values) SubItems.Add(v); }
-    public object Value { get; set; }
-    public object DataBoundItem { get; internal set; }
-    public Image Image { get; set; }
-    public bool Enabled { get; set; } = true;
-    public bool Visible { get; set; } = true;
-    public ToggleState CheckState { get { return Checked ? ToggleState.On : ToggleState.Off; } set { Checked = value == ToggleState.On; } }
-    public new RadListView ListView { get { return base.ListView as RadListView; } }
-    public object this[string column]
-    {
-      get { int i = ColumnIndex(column); return i >= 0 && i < SubItems.Count ? SubItems[i].Text : null; }
-      set { int i = ColumnIndex(column); if (i < 0) return; while (SubItems.Count <= i) SubItems.Add(""); SubItems[i].Text = Convert.ToString(value); }
-    }
-    public object this[int column] { get { return column < SubItems.Count ? SubItems[column].Text : null; } set { while (SubItems.Count <= column) SubItems.Add(""); SubItems[column].Text = Convert.ToString(value); } }
-    int ColumnIndex(string column) { RadListView l = ListView; return l == null ? -1 : l.Columns.IndexOf(l.Columns[column]); }
-  }
-  public class ListViewDataItemCollection : IEnumerable<ListViewDataItem>
-  {
-    readonly ListView owner;
-    internal ListViewDataItemCollection(ListView owner) { this.owner = owner; }
-    public int Count { get { return owner.Items.Count; } }
-    public ListViewDataItem this[int index] { get { return (ListViewDataItem)owner.Items[index]; } }
-    public void Add(ListViewDataItem item) { owner.Items.Add(item); }
-    public ListViewDataItem Add(string text) { ListViewDataItem i = new ListViewDataItem(text); owner.Items.Add(i); return i; }
-    public ListViewDataItem Add(string text, string[] values) { ListViewDataItem i = new ListViewDataItem(text, values); owner.Items.Add(i); return i; }
-    public void AddRange(params ListViewDataItem[] items) { owner.Items.AddRange(items); }
-    public void Remove(ListViewDataItem item) { owner.Items.Remove(item); }
-    public void RemoveAt(int index) { owner.Items.RemoveAt(index); }
-    public void Clear() { owner.Items.Clear(); }
-    public int IndexOf(ListViewDataItem item) { return owner.Items.IndexOf(item); }
-    public IEnumerator<ListViewDataItem> GetEnumerator() { return owner.Items.OfType<ListViewDataItem>().ToList().GetEnumerator(); }
-    IEnumerator IEnumerable.GetEnumerator() { return GetEnumerator(); }
-  }
-  public delegate void ListViewItemEventHandler(object sender, ListViewItemEventArgs e);
-  public class ListViewItemEventArgs : EventArgs
-  {
-    public ListViewItemEventArgs(ListViewDataItem item) { Item = item; }
-    public ListViewDataItem Item { get; private set; }
-  }
-  public class BaseListViewVisualItem : LightVisualElement
-  {
-    public BaseListViewVisualItem(ListViewDataItem item) { Data = item; }
-    public ListViewDataItem Data { get; private set; }
-  }
-  public class ListViewVisualItemEventArgs : EventArgs
-  {
-    public ListViewVisualItemEventArgs(BaseListViewVisualItem item) { VisualItem = item; }
-    public BaseListViewVisualItem VisualItem { get; private set; }
-  }
-  public class ListViewVisualItemCreatingEventArgs : EventArgs
-  {
-    public ListViewVisualItemCreatingEventArgs(BaseListViewVisualItem item) { VisualItem = item; }
-    public BaseListViewVisualItem VisualItem { get; set; }
-  }
-  public class ListViewCellFormattingEventArgs : EventArgs
-  {
-    public ListViewCellFormattingEventArgs(LightVisualElement cell) { CellElement = cell; }
-    public LightVisualElement CellElement { get; private set; }
-  }
-  public class RadListViewElement : LightVisualElement { internal RadListView Owner; public int ItemSpacing { get; set; } public Size ItemSize { get; set; } public int SelectedIndex { get { return Owner.SelectedIndex; } set { Owner.SelectedIndex = value; } } }
-  public enum ScrollState { AutoHide, AlwaysShow, AlwaysHide }
-  /// <summary>List view over ListView; binding fills the items from the data source.</summary>
-  public class RadListView : ListView, ISupportInitialize
-  {
-    readonly RadListViewElement element = new RadListViewElement();
-    object dataSource; ListViewType viewType;
-    public event ListViewItemEventHandler ItemMouseDoubleClick;
-    public event ListViewItemEventHandler ItemMouseClick;
-    public event EventHandler<ListViewVisualItemEventArgs> VisualItemFormatting;
-    public event EventHandler<ListViewVisualItemCreatingEventArgs> VisualItemCreating;
-    public event EventHandler<ListViewCellFormattingEventArgs> CellFormatting;
-    public event EventHandler SelectedItemChanged;
-    public RadListView()
-    {
-      Columns = new ListViewColumnCollection(this); Items = new ListViewDataItemCollection(this);
-      element.Owner = this; host = new RadHost(() => element); View = View.List; FullRowSelect = true; HideSelection = false;
-    }
-    public RadListViewElement ListViewElement { get { return element; } }
-    public new ListViewColumnCollection Columns { get; private set; }
-    public new ListViewDataItemCollection Items { get; private set; }
-    public ListViewType ViewType
-    {
-      get { return viewType; }
-      set { viewType = value; View = value == ListViewType.DetailsView ? View.Details : value == ListViewType.IconsView ? View.LargeIcon : View.List; }
-    }
-    public bool ShowColumnHeaders { get { return HeaderStyle != ColumnHeaderStyle.None; } set { HeaderStyle = value ? ColumnHeaderStyle.Clickable : ColumnHeaderStyle.None; } }
-    public bool AllowEdit { get { return LabelEdit; } set { LabelEdit = value; } }
-    public bool AllowRemove { get; set; }
-    public bool ShowCheckBoxes { get { return CheckBoxes; } set { CheckBoxes = value; } }
-    public bool EnableSorting { get; set; }
-    public bool EnableFiltering { get; set; }
-    public bool ShowGridLines { get { return GridLines; } set { GridLines = value; } }
-    public Size ItemSize { get; set; }
-    public int ItemSpacing { get; set; }
-    public string DisplayMember { get; set; }
-    public string ValueMember { get; set; }
-    public string DataMember { get; set; }
-    public string CheckedMember { get; set; }
-    public ScrollState HorizontalScrollState { get; set; }
-    public Telerik.WinControls.Data.SortDescriptorCollection SortDescriptors { get; } = new Telerik.WinControls.Data.SortDescriptorCollection();
-    public Telerik.WinControls.Data.GroupDescriptorCollection GroupDescriptors { get; } = new Telerik.WinControls.Data.GroupDescriptorCollection();
-    public bool EnableGrouping { get; set; }
-    public bool EnableColumnSort { get; set; }
-    public bool AllowArbitraryItemHeight { get; set; }
-    public bool AllowColumnResize { get; set; } = true;
-    public Size GroupItemSize { get; set; }
-    public int GroupIndent { get; set; }
-    public ListViewDataItem CurrentItem { get { return FocusedItem as ListViewDataItem ?? SelectedItem; } set { if (value != null) { value.Focused = true; value.Selected = true; } } }
-    public event ListViewItemEventHandler ItemCheckedChanged;
-    public void CheckAllItems() { foreach (ListViewItem i in base.Items) i.Checked = true; }
-    public void UncheckAllItems() { foreach (ListViewItem i in base.Items) i.Checked = false; }
-    protected override void OnItemChecked(ItemCheckedEventArgs e) { base.OnItemChecked(e); if (e.Item is ListViewDataItem d) { if (d.DataBoundItem != null && !string.IsNullOrEmpty(CheckedMember)) TypeDescriptor.GetProperties(d.DataBoundItem).Find(CheckedMember, true)?.SetValue(d.DataBoundItem, d.Checked); ItemCheckedChanged?.Invoke(this, new ListViewItemEventArgs(d)); } }
-    public object DataSource { get { return dataSource; } set { dataSource = value; Rebind(); } }
-    public ListViewDataItem SelectedItem
-    {
-      get { return base.SelectedItems.Count > 0 ? (ListViewDataItem)base.SelectedItems[0] : null; }
-      set { foreach (ListViewItem i in base.Items) i.Selected = i == value; }
-    }
-    public new IList<ListViewDataItem> SelectedItems { get { return base.SelectedItems.OfType<ListViewDataItem>().ToList(); } }
-    public int SelectedIndex { get { return SelectedItem == null ? -1 : SelectedItem.Index; } set { SelectedItem = value >= 0 && value < Items.Count ? Items[value] : null; } }
-    public void Rebind()
-    {
-      base.Items.Clear();
-      if (dataSource == null) return;
-      CurrencyManager cm = (CurrencyManager)BindingContext[dataSource];
-      PropertyDescriptorCollection props = cm.GetItemProperties();
-      foreach (object o in cm.List)
-      {
-        PropertyDescriptor d = string.IsNullOrEmpty(DisplayMember) ? null : props.Find(DisplayMember, true), v = string.IsNullOrEmpty(ValueMember) ? null : props.Find(ValueMember, true);
-        ListViewDataItem item = new ListViewDataItem(Convert.ToString(d != null ? d.GetValue(o) : o)) { DataBoundItem = o, Value = v != null ? v.GetValue(o) : o };
-        for (int c = 1; c < Columns.Count; c++) { PropertyDescriptor p = props.Find(Columns[c].FieldName ?? Columns[c].Name, true); item.SubItems.Add(p == null ? "" : Convert.ToString(p.GetValue(o))); }
-        if (!string.IsNullOrEmpty(CheckedMember)) { PropertyDescriptor ck = props.Find(CheckedMember, true); if (ck != null && ck.GetValue(o) is bool b) item.Checked = b; }
-        base.Items.Add(item);
-        VisualItemFormatting?.Invoke(this, new ListViewVisualItemEventArgs(new BaseListViewVisualItem(item)));
-      }
-    }
-    protected override void OnMouseDoubleClick(MouseEventArgs e) { base.OnMouseDoubleClick(e); ListViewItem i = GetItemAt(e.X, e.Y); if (i is ListViewDataItem d) ItemMouseDoubleClick?.Invoke(this, new ListViewItemEventArgs(d)); }
-    protected override void OnMouseClick(MouseEventArgs e) { base.OnMouseClick(e); ListViewItem i = GetItemAt(e.X, e.Y); if (i is ListViewDataItem d) ItemMouseClick?.Invoke(this, new ListViewItemEventArgs(d)); }
-    protected override void OnSelectedIndexChanged(EventArgs e) { base.OnSelectedIndexChanged(e); SelectedItemChanged?.Invoke(this, e); }
     // common
     readonly RadHost host; public RootRadElement RootElement { get { return host.Root; } } public RadElement GetChildAt(int i) { return host.Root.GetChildAt(i); }
     public virtual string ThemeClassName { get { return GetType().FullName; } set { } } public string ThemeName { get; set; }

@@ -51,6 +51,16 @@ namespace Telerik.WinControls.UI
     public bool ShowEmbeddedLabel { get; set; }
     public bool ShowItemToolTips { get; set; }
     public event ToolTipTextNeededEventHandler ToolTipTextNeeded;
+    ToolTip tip;
+    protected override void OnMouseHover(EventArgs e)
+    {
+      base.OnMouseHover(e);
+      if (!ShowItemToolTips || ToolTipTextNeeded == null) return;
+      ToolTipTextNeededEventArgs a = new ToolTipTextNeededEventArgs(Text);
+      ToolTipTextNeeded(this, a);
+      if (tip == null) tip = new ToolTip();
+      tip.SetToolTip(this, a.ToolTipText);
+    }
     public event ScrollEventHandler Scroll;
     public bool AutoScroll { get; set; }
     protected override void OnTextChanged(EventArgs e)
@@ -298,7 +308,7 @@ namespace Telerik.WinControls.UI
     public RadMaskedEditBoxElement TextBoxElement { get; } = new RadMaskedEditBoxElement();
   }
 
-  /// <summary>Date picker with a nullable value: null shows unchecked (empty).</summary>
+  /// <summary>Date picker with a nullable value: a null (or out-of-range, e.g. DateTime.MinValue) value shows empty.</summary>
   public class RadDateTimePicker : DateTimePicker, ISupportInitialize
   {
     readonly RadDateTimePickerElement element = new RadDateTimePickerElement();
@@ -306,13 +316,34 @@ namespace Telerik.WinControls.UI
     public RadDateTimePicker() { host = new RadHost(() => element); }
     public RadDateTimePickerElement DateTimePickerElement { get { return element; } }
     public string NullText { get; set; }
+    public Size CalendarSize { get; set; }
     public CultureInfo Culture { get; set; } = CultureInfo.CurrentCulture;
-    public DateTime? NullableValue
+    bool isNull, settingNull; DateTimePickerFormat format = DateTimePickerFormat.Long; string customFormat;
+    public DateTime NullDate { get; set; } = DateTime.MinValue;
+    public new DateTime Value
     {
-      get { return ShowCheckBox && !Checked ? (DateTime?)null : Value; }
-      set { if (value == null) { ShowCheckBox = true; Checked = false; } else { Value = value.Value; if (ShowCheckBox) Checked = true; } }
+      get { return isNull ? NullDate : base.Value; }
+      set
+      {
+        bool toNull = value == NullDate || value < MinDate || value > MaxDate;
+        if (toNull ? isNull : !isNull && value == base.Value) return;
+        if (ValueChanging != null) { ValueChangingEventArgs a = new ValueChangingEventArgs(toNull ? (object)null : value, NullableValue); ValueChanging(this, a); if (a.Cancel) return; }
+        if (toNull) SetNull(); else { ClearNull(); base.Value = value; }
+      }
     }
+    public DateTime? NullableValue { get { return isNull ? (DateTime?)null : base.Value; } set { if (value == null) Value = NullDate; else Value = value.Value; } }
     public void SetToNullValue() { NullableValue = null; }
+    public new DateTimePickerFormat Format { get { return format; } set { format = value; if (!isNull) base.Format = value; } }
+    public new string CustomFormat { get { return customFormat; } set { customFormat = value; if (!isNull) base.CustomFormat = value; } }
+    public override string Text { get { return isNull ? "" : base.Text; } set { if (string.IsNullOrWhiteSpace(value)) SetNull(); else { DateTime d; if (DateTime.TryParse(value, Culture, DateTimeStyles.None, out d) || DateTime.TryParse(value, CultureInfo.CurrentCulture, DateTimeStyles.None, out d)) Value = d; } } }
+    void SetNull()
+    {
+      if (isNull) return;
+      isNull = true; settingNull = true;
+      try { base.Format = DateTimePickerFormat.Custom; base.CustomFormat = " "; OnValueChanged(EventArgs.Empty); } finally { settingNull = false; }
+    }
+    void ClearNull() { if (!isNull) return; isNull = false; base.Format = format; base.CustomFormat = customFormat; }
+    protected override void OnValueChanged(EventArgs e) { if (isNull && !settingNull) ClearNull(); base.OnValueChanged(e); }
     // common
     readonly RadHost host; public RootRadElement RootElement { get { return host.Root; } } public RadElement GetChildAt(int i) { return host.Root.GetChildAt(i); }
     public virtual string ThemeClassName { get { return GetType().FullName; } set { } } public string ThemeName { get; set; }

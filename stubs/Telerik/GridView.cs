@@ -17,9 +17,9 @@ namespace Telerik.WinControls.UI
 {
   public class RadGridView : RadControl
   {
-    internal readonly DataGridView Grid = new NativeGrid { Dock = DockStyle.Fill, AutoGenerateColumns = false, BackgroundColor = SystemColors.Window, BorderStyle = BorderStyle.None, SelectionMode = DataGridViewSelectionMode.FullRowSelect, AllowUserToDeleteRows = false, RowHeadersWidth = 24 };
+    internal readonly DataGridView Grid = new NativeGrid { Dock = DockStyle.Fill, AutoGenerateColumns = false, BackgroundColor = SystemColors.Window, BorderStyle = BorderStyle.None, SelectionMode = DataGridViewSelectionMode.FullRowSelect, MultiSelect = false, RowHeadersWidth = 24 };
     readonly MasterGridViewTemplate template; readonly GridViewInfo view;
-    readonly GridViewElement element; readonly BaseGridEditor editor = new BaseGridEditor();
+    readonly GridViewElement element;
     int lastRow = -1; GridRowElement rowStyle; int rowStyleIndex = -1;
 
     public RadGridView()
@@ -29,6 +29,9 @@ namespace Telerik.WinControls.UI
       element = new GridViewElement(this);
       GridNavigator = new GridNavigator(this);
       EditorManager = new GridViewEditManager(this);
+      // A binding context of its own: the grid keeps its own position in a source that other controls also show
+      // (Mono's DataGridView fails to bind to a source whose shared position is past its first row).
+      Grid.BindingContext = new BindingContext();
       Controls.Add(Grid);
       UpdateAccess();
       Grid.DataError += (s, e) => { e.ThrowException = false; };
@@ -38,9 +41,13 @@ namespace Telerik.WinControls.UI
       Grid.CurrentCellDirtyStateChanged += (s, e) =>
       {
         if (!Grid.IsCurrentCellDirty) return;
-        ValueChanged?.Invoke(ActiveEditor, EventArgs.Empty);
-        editor.RaiseValueChanged();
-        if (Grid.CurrentCell is DataGridViewCheckBoxCell) Grid.CommitEdit(DataGridViewDataErrorContexts.Commit);
+        if (ValueChanging != null)
+        {
+          ValueChangingEventArgs a = new ValueChangingEventArgs(Grid.CurrentCell.EditedFormattedValue, Grid.CurrentCell.Value);
+          ValueChanging(this, a);
+          if (a.Cancel) { Grid.CancelEdit(); Grid.RefreshEdit(); return; }
+        }
+        if (Grid.CurrentCell is DataGridViewCheckBoxCell) { ValueChanged?.Invoke(ActiveEditor, EventArgs.Empty); Grid.CommitEdit(DataGridViewDataErrorContexts.Commit); }
       };
       Grid.CellValidating += (s, e) =>
       {
@@ -73,11 +80,12 @@ namespace Telerik.WinControls.UI
         CurrentRowChanged?.Invoke(this, new CurrentRowChangedEventArgs(old, CurrentRow));
       };
       Grid.SelectionChanged += (s, e) => { SelectionChanged?.Invoke(this, e); };
-      Grid.CellClick += (s, e) => CellClick?.Invoke(this, CellArgs(e.RowIndex, e.ColumnIndex));
-      Grid.CellDoubleClick += (s, e) => CellDoubleClick?.Invoke(this, CellArgs(e.RowIndex, e.ColumnIndex));
+      // The sender of a cell click is the cell element, as in the original.
+      Grid.CellClick += (s, e) => { if (CellClick != null) { GridViewCellEventArgs a = CellArgs(e.RowIndex, e.ColumnIndex); CellClick(CellElementOf(a), a); } };
+      Grid.CellDoubleClick += (s, e) => { if (CellDoubleClick != null) { GridViewCellEventArgs a = CellArgs(e.RowIndex, e.ColumnIndex); CellDoubleClick(CellElementOf(a), a); } };
       Grid.CellContentClick += (s, e) => { if (e.RowIndex >= 0 && e.ColumnIndex >= 0 && Grid.Columns[e.ColumnIndex] is DataGridViewButtonColumn) CommandCellClick?.Invoke(this, CellArgs(e.RowIndex, e.ColumnIndex)); };
       Grid.CellBeginEdit += (s, e) => { if (CellBeginEdit != null) { GridViewCellCancelEventArgs a = new GridViewCellCancelEventArgs(Wrap(Grid.Rows[e.RowIndex]), Column(e.ColumnIndex), ActiveEditor); CellBeginEdit(this, a); e.Cancel = a.Cancel; } };
-      Grid.CellEndEdit += (s, e) => { CellEndEdit?.Invoke(this, CellArgs(e.RowIndex, e.ColumnIndex)); editor.EditorControl = null; };
+      Grid.CellEndEdit += (s, e) => { CellEndEdit?.Invoke(this, CellArgs(e.RowIndex, e.ColumnIndex)); if (activeEditor != null) activeEditor.EditorControl = null; };
       Grid.EditingControlShowing += (s, e) =>
       {
         DataGridViewColumn col = Grid.CurrentCell.OwningColumn;
@@ -85,7 +93,8 @@ namespace Telerik.WinControls.UI
         ed.Grid = Grid; ed.EditorControl = e.Control; activeEditor = ed;
         if (e.Control is ComboBox cb) { cb.SelectedIndexChanged -= EditorChanged; cb.SelectedIndexChanged += EditorChanged; }
         else { e.Control.TextChanged -= EditorChanged; e.Control.TextChanged += EditorChanged; }
-        CellEditorInitialized?.Invoke(this, CellArgs(Grid.CurrentCell.RowIndex, Grid.CurrentCell.ColumnIndex));
+        // The edit manager is the sender, as the handlers of the suite expect.
+        CellEditorInitialized?.Invoke(EditorManager, CellArgs(Grid.CurrentCell.RowIndex, Grid.CurrentCell.ColumnIndex));
       };
       Grid.UserAddedRow += (s, e) =>
       {
@@ -99,9 +108,11 @@ namespace Telerik.WinControls.UI
       Grid.UserDeletedRow += (s, e) => UserDeletedRow?.Invoke(this, new GridViewRowEventArgs(new GridViewDataRowInfo(view, e.Row)));
       Grid.RowsAdded += (s, e) => RowsChanged?.Invoke(this, new GridViewCollectionChangedEventArgs(NotifyCollectionChangedAction.Add));
       Grid.RowsRemoved += (s, e) => RowsChanged?.Invoke(this, new GridViewCollectionChangedEventArgs(NotifyCollectionChangedAction.Remove));
+      Grid.DefaultValuesNeeded += (s, e) => DefaultValuesNeeded?.Invoke(this, new GridViewRowEventArgs(Wrap(e.Row)));
       Grid.DataBindingComplete += (s, e) => DataBindingComplete?.Invoke(this, new GridViewBindingCompleteEventArgs(e.ListChangedType));
       Grid.CellMouseClick += OnNativeCellMouseClick;
-      Grid.CellToolTipTextNeeded += (s, e) => { if (ToolTipTextNeeded != null) { ToolTipTextNeededEventArgs a = new ToolTipTextNeededEventArgs(e.ToolTipText); ToolTipTextNeeded(this, a); e.ToolTipText = a.ToolTipText; } };
+      // The sender of a tool tip request is the cell element under the mouse, as in the original.
+      Grid.CellToolTipTextNeeded += (s, e) => { if (ToolTipTextNeeded != null && e.RowIndex >= 0 && e.ColumnIndex >= 0) { ToolTipTextNeededEventArgs a = new ToolTipTextNeededEventArgs(e.ToolTipText); ToolTipTextNeeded(CellElementOf(CellArgs(e.RowIndex, e.ColumnIndex)), a); e.ToolTipText = a.ToolTipText; } };
       Grid.KeyDown += (s, e) => OnKeyDown(e);
       Grid.KeyUp += (s, e) => OnKeyUp(e);
       Grid.KeyPress += (s, e) => OnKeyPress(e);
@@ -113,7 +124,7 @@ namespace Telerik.WinControls.UI
       Grid.Click += (s, e) => OnClick(e);
       Grid.Paint += (s, e) => { if (Grid.Rows.Count == 0 && !string.IsNullOrEmpty(element.TableElement.Text)) TextRenderer.DrawText(e.Graphics, element.TableElement.Text, Font, Grid.ClientRectangle, ForeColor); };
     }
-    void EditorChanged(object sender, EventArgs e) { editor.RaiseValueChanged(); activeEditor?.RaiseValueChanged(); }
+    void EditorChanged(object sender, EventArgs e) { activeEditor?.RaiseValueChanged(); ValueChanged?.Invoke(ActiveEditor, EventArgs.Empty); }
     void BeginInvokeSafe(Action a) { if (IsHandleCreated) BeginInvoke(a); else a(); }
     BaseGridEditor activeEditor;
 
@@ -138,6 +149,13 @@ namespace Telerik.WinControls.UI
       return w;
     }
     GridViewDataColumn Column(int index) { return index >= 0 && index < Grid.Columns.Count ? GridViewDataColumn.Of(Grid.Columns[index]) : null; }
+    static GridCellElement CellElementOf(GridViewCellEventArgs a)
+    {
+      GridCellElement c = a.Row is GridViewTableHeaderRowInfo ? new GridHeaderCellElement(a.Row, a.Column) : a.Column == null ? new GridRowHeaderCellElement(a.Row, null)
+        : a.Column.Native is DataGridViewCheckBoxColumn ? new GridCheckBoxCellElement(a.Row, a.Column) : (GridCellElement)new GridDataCellElement(a.Row, a.Column);
+      c.SetValue(a.Value);
+      return c;
+    }
     GridViewCellEventArgs CellArgs(int row, int column)
     {
       GridViewRowInfo r = row >= 0 && row < Grid.Rows.Count ? Wrap(Grid.Rows[row]) : new GridViewTableHeaderRowInfo(view);
@@ -153,9 +171,11 @@ namespace Telerik.WinControls.UI
     internal void Bind()
     {
       object ds = template.DataSource;
+      // Columns this grid generated for the previous source go; columns set up by the code stay.
+      foreach (GridViewDataColumn c in Columns.Where(c => c.Generated).ToList()) Columns.Remove(c);
       if (ds != null && template.AutoGenerateColumns)
       {
-        foreach (PropertyDescriptor p in ListBindingHelper.GetListItemProperties(ds, template.DataMember, null))
+        foreach (PropertyDescriptor p in ItemProperties(ListBindingHelper.GetList(ds, template.DataMember ?? "")))
         {
           bool present = false;
           foreach (DataGridViewColumn c in Grid.Columns) if (string.Equals(c.DataPropertyName, p.Name, StringComparison.OrdinalIgnoreCase)) present = true;
@@ -163,7 +183,7 @@ namespace Telerik.WinControls.UI
           Type t = Nullable.GetUnderlyingType(p.PropertyType) ?? p.PropertyType;
           GridViewDataColumn col = t == typeof(bool) ? new GridViewCheckBoxColumn(p.Name) : t == typeof(DateTime) ? new GridViewDateTimeColumn(p.Name) { Format = DateTimePickerFormat.Short }
             : typeof(Image).IsAssignableFrom(t) || t == typeof(byte[]) ? new GridViewImageColumn(p.Name) : t == typeof(decimal) || t == typeof(double) || t == typeof(float) ? (GridViewDataColumn)new GridViewDecimalColumn(p.Name) : new GridViewTextBoxColumn(p.Name);
-          col.HeaderText = p.DisplayName; col.DataType = p.PropertyType;
+          col.HeaderText = p.DisplayName; col.DataType = p.PropertyType; col.Generated = true; col.IsAutoGenerated = true;
           Columns.Add(col);
         }
       }
@@ -172,6 +192,15 @@ namespace Telerik.WinControls.UI
       Grid.DataMember = template.DataMember ?? "";
       Grid.DataSource = ds;
       ApplySort(); ApplyFilter();
+    }
+    /// <summary>Fields of the items of a list (Mono's ListBindingHelper.GetListItemProperties is not implemented).</summary>
+    static PropertyDescriptorCollection ItemProperties(object list)
+    {
+      if (list is ITypedList t) return t.GetItemProperties(null);
+      Type item = list?.GetType().GetInterfaces().Where(i => i.IsGenericType && i.GetGenericTypeDefinition() == typeof(IList<>)).Select(i => i.GetGenericArguments()[0]).FirstOrDefault();
+      if (item != null && item != typeof(object)) return TypeDescriptor.GetProperties(item);
+      if (list is IList l && l.Count > 0) return TypeDescriptor.GetProperties(l[0]);
+      return PropertyDescriptorCollection.Empty;
     }
     internal void UpdateAccess() { Grid.AllowUserToAddRows = template.AllowAddNewRow && !Grid.ReadOnly; }
 
@@ -188,6 +217,7 @@ namespace Telerik.WinControls.UI
     string FieldOf(string name) { GridViewDataColumn c = Columns[name]; return c != null && !string.IsNullOrEmpty(c.FieldName) ? c.FieldName : name; }
     internal void ApplyFilter()
     {
+      FilterChanged?.Invoke(this, new GridViewCollectionChangedEventArgs(NotifyCollectionChangedAction.Reset));
       DataView dv = View;
       if (dv != null) { dv.RowFilter = template.FilterDescriptors.ToRowFilter(FieldOf); return; }
       foreach (DataGridViewRow r in Grid.Rows)
@@ -232,7 +262,17 @@ namespace Telerik.WinControls.UI
     }
     public GridViewSelectedCellsCollection SelectedCells { get { List<GridViewCellInfo> l = new List<GridViewCellInfo>(); foreach (DataGridViewCell c in Grid.SelectedCells) l.Add(Wrap(Grid.Rows[c.RowIndex]).Cells[c.ColumnIndex]); return new GridViewSelectedCellsCollection(l); } }
     public bool IsInEditMode { get { return Grid.IsCurrentCellInEditMode; } }
-    public IInputEditor ActiveEditor { get { return Grid.IsCurrentCellInEditMode ? activeEditor : null; } }
+    RadCheckBoxEditor checkEditor;
+    bool toggling;
+    public IInputEditor ActiveEditor
+    {
+      get
+      {
+        // A check box cell edits in place (no editing control): its editor is made here.
+        if (toggling || Grid.CurrentCell is DataGridViewCheckBoxCell && Grid.IsCurrentCellInEditMode) return checkEditor ?? (checkEditor = new RadCheckBoxEditor { Grid = Grid });
+        return Grid.IsCurrentCellInEditMode ? activeEditor : null;
+      }
+    }
     public bool BeginEdit() { return Grid.BeginEdit(true); }
     public bool EndEdit() { return Grid.EndEdit(); }
     public bool CancelEdit() { return Grid.CancelEdit(); }
@@ -250,6 +290,7 @@ namespace Telerik.WinControls.UI
     public void LoadLayout(System.IO.Stream stream) { GridLayout.Load(this, stream); }
     public void SaveLayout(System.IO.Stream stream) { GridLayout.Save(this, stream); }
     public new void Focus() { Grid.Focus(); }
+    protected override void OnGotFocus(EventArgs e) { base.OnGotFocus(e); Grid.Focus(); }
     public override bool Focused { get { return Grid.Focused || base.Focused; } }
 
     // --- settings forwarded to the master template
@@ -304,6 +345,12 @@ namespace Telerik.WinControls.UI
     public GridExpandAnimationType GroupExpandAnimationType { get; set; }
     public RadGridViewNewRowEnterKeyMode NewRowEnterKeyMode { get; set; }
     public RadGridViewEnterKeyMode EnterKeyMode { get; set; }
+    public RadSortOrder ColumnChooserSortOrder { get; set; }
+    public bool ShowGroupedColumns { get { return template.ShowGroupedColumns; } set { template.ShowGroupedColumns = value; } }
+    public bool EnableCustomFiltering { get { return template.EnableCustomFiltering; } set { template.EnableCustomFiltering = value; } }
+    public bool AutoGenerateHierarchy { get; set; }
+    public bool AllowShowFocusCues { get; set; }
+    public IDisposable DeferRefresh() { return template.DeferRefresh(); }
     public bool ShowItemToolTips { get { return Grid.ShowCellToolTips; } set { Grid.ShowCellToolTips = value; } }
 
     // --- events
@@ -332,11 +379,20 @@ namespace Telerik.WinControls.UI
     public event GridViewRowCancelEventHandler UserDeletingRow;
     public event GridViewRowEventHandler UserDeletedRow;
     public event GridViewCollectionChangedEventHandler RowsChanged;
+    public event GridViewCollectionChangedEventHandler FilterChanged;
+    public event GridViewRowEventHandler DefaultValuesNeeded;
     public event GridViewBindingCompleteEventHandler DataBindingComplete;
     public event ContextMenuOpeningEventHandler ContextMenuOpening;
     public event ToolTipTextNeededEventHandler ToolTipTextNeeded;
 
-    internal void RaiseCellValueChanged(GridViewRowInfo row, GridViewDataColumn column) { CellValueChanged?.Invoke(this, new GridViewCellEventArgs(row, column, ActiveEditor)); }
+    /// <summary>Who changed the value, as the original reports it: the GridViewCellInfo for a value set in code,
+    /// the check box cell element for a click, the data cell element for an edit.</summary>
+    internal object ValueSender;
+    internal void RaiseCellValueChanged(GridViewRowInfo row, GridViewDataColumn column)
+    {
+      object sender = ValueSender ?? (column?.Native is DataGridViewCheckBoxColumn ? new GridCheckBoxCellElement(row, column) : (object)new GridDataCellElement(row, column));
+      CellValueChanged?.Invoke(sender, new GridViewCellEventArgs(row, column, ActiveEditor));
+    }
 
     void OnNativeCellFormatting(object sender, DataGridViewCellFormattingEventArgs e)
     {
@@ -354,6 +410,7 @@ namespace Telerik.WinControls.UI
 
     void OnNativeCellMouseClick(object sender, DataGridViewCellMouseEventArgs e)
     {
+      if (e.Button == MouseButtons.Left) { ToggleCheckBox(e.RowIndex, e.ColumnIndex); return; }
       if (e.Button != MouseButtons.Right) return;
       if (e.RowIndex >= 0 && e.ColumnIndex >= 0 && Grid.CurrentCell?.RowIndex != e.RowIndex) try { Grid.CurrentCell = Grid.Rows[e.RowIndex].Cells[e.ColumnIndex]; } catch (InvalidOperationException) { }
       RadGridLocalizationProvider loc = LocalizationProvider<RadGridLocalizationProvider>.CurrentProvider;
@@ -387,6 +444,29 @@ namespace Telerik.WinControls.UI
         Rectangle cell = Grid.GetCellDisplayRectangle(e.ColumnIndex, e.RowIndex, false);
         a.ContextMenu.Show(Grid, new Point(cell.X + e.X, cell.Y + e.Y));
       }
+    }
+    /// <summary>A click on a check box cell sets the opposite value at once (ValueChanging can refuse it) and raises
+    /// ValueChanged / CellValueChanged, as the original grid does (Mono's DataGridView commits only on leaving the cell).</summary>
+    void ToggleCheckBox(int row, int column)
+    {
+      if (row < 0 || column < 0 || row >= Grid.Rows.Count || Grid.ReadOnly || Grid.Rows[row].IsNewRow) return;
+      GridViewCheckBoxColumn col = Column(column) as GridViewCheckBoxColumn;
+      if (col == null || col.ReadOnly) return;
+      GridViewRowInfo r = Wrap(Grid.Rows[row]);
+      object old = r.Cells[col.Name].Value;
+      bool now = !(old is bool b && b);
+      toggling = true;
+      try
+      {
+        // The click edits the cell: CellBeginEdit can refuse it, CellEndEdit follows the change.
+        if (CellBeginEdit != null) { GridViewCellCancelEventArgs begin = new GridViewCellCancelEventArgs(r, col, ActiveEditor); CellBeginEdit(this, begin); if (begin.Cancel) return; }
+        if (ValueChanging != null) { ValueChangingEventArgs a = new ValueChangingEventArgs(now, old); ValueChanging(this, a); if (a.Cancel) return; }
+        ValueSender = new GridCheckBoxCellElement(r, col);
+        try { r.Cells[col.Name].Value = now; } finally { ValueSender = null; }
+        ValueChanged?.Invoke(ActiveEditor, EventArgs.Empty);
+        CellEndEdit?.Invoke(this, new GridViewCellEventArgs(r, col, ActiveEditor));
+      }
+      finally { toggling = false; }
     }
     static void AddMenu(RadDropDownMenu menu, string text, Action action) { RadMenuItem i = new RadMenuItem(text); i.Click += (s, e) => action(); menu.Items.Add(i); }
   }
