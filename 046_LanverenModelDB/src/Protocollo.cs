@@ -61,33 +61,33 @@ namespace Lanveren.Model.DB
 
 		/// <summary>Writes the register and logs the change for the company and user; false (with the
 		/// reason in errore) when the write fails.</summary>
-		private int Scrivi(System.Data.SqlClient.SqlCommand cmd, LOG_TIPO_OPERAZIONE tipo, string codDitta, string login, ref string errore)
+		private bool Scrivi(System.Data.SqlClient.SqlCommand cmd, LOG_TIPO_OPERAZIONE tipo, string codDitta, string login, ref string errore)
 		{
 			try
 			{
-				int n = TnetSql.ExecuteNonQuery(cmd);
+				TnetSql.ExecuteNonQuery(cmd);
 				string errLog = "";
 				LOG_ATTIVITA_BUSINESSFILE.LogAttivita(codDitta, login, tipo, "Protocollo " + Tipo + "/" + Serie + "/" + Anno, TnetSql.GetSqlQuery(cmd), "Protocollo", ref errLog);
-				return n;
+				return true;
 			}
 			catch (Exception ex)
 			{
 				errore = ex.Message;
-				return 0;
+				return false;
 			}
 		}
 
-		public int Insert(string codDitta, string login, ref string errore)
+		public bool Insert(string codDitta, string login, ref string errore)
 		{
 			return Scrivi(GetInsertCommand(), LOG_TIPO_OPERAZIONE.INSERIMENTO, codDitta, login, ref errore);
 		}
 
-		public int Update(string codDitta, string login, ref string errore)
+		public bool Update(string codDitta, string login, ref string errore)
 		{
 			return Scrivi(GetUpdateCommand(), LOG_TIPO_OPERAZIONE.MODIFICA, codDitta, login, ref errore);
 		}
 
-		public int Delete(string codDitta, string login, ref string errore)
+		public bool Delete(string codDitta, string login, ref string errore)
 		{
 			return Scrivi(GetDeleteCommand(), LOG_TIPO_OPERAZIONE.CANCELLAZIONE, codDitta, login, ref errore);
 		}
