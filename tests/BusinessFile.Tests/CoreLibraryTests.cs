@@ -1,0 +1,127 @@
+using System.Collections.Generic;
+using System.Data;
+using System.Data.SqlClient;
+using System.IO;
+using Lanveren.BusinessObject.Utilities.Utility;
+using Lanveren.Model.DB;
+using Xunit;
+
+namespace BusinessFile.Tests
+{
+	// Logic of the core library (046 data layer, 062 helpers) that needs no database.
+	public class CoreLibraryTests
+	{
+		[Fact]
+		public void ClsCrypt_RoundTrip()
+		{
+			string cifrata = ClsCrypt.GetPasswordEncrypt("utente", "Segreta_2026@");
+			Assert.NotEqual("Segreta_2026@", cifrata);
+			Assert.Equal("Segreta_2026@", ClsCrypt.GetPasswordDecrypt("utente", cifrata));
+
+			string c, d;
+			Assert.True(ClsCrypt.Crypta("abc123", out c, false));
+			Assert.True(ClsCrypt.Decrypt(c, out d, false));
+			Assert.Equal("abc123", d);
+		}
+
+		[Fact]
+		public void ClsFiltroGenerico_OperatorsAndTypes()
+		{
+			Assert.True(ClsFiltroGenerico.checkopertoreFiltro(" Contiene "));
+			Assert.True(ClsFiltroGenerico.checkopertoreFiltro("between"));
+			Assert.False(ClsFiltroGenerico.checkopertoreFiltro("; drop"));
+			Assert.Equal(SqlDbType.DateTime, ClsFiltroGenerico.GetSqlDbType("DateTime"));
+			Assert.Equal(SqlDbType.Variant, ClsFiltroGenerico.GetSqlDbType("xml"));
+
+			Assert.Equal("LIKE", ClsOperatoreFiltro.GetOperatoreSql("contiene"));
+			Assert.Equal(">=", ClsOperatoreFiltro.GetOperatoreSql("da"));
+			Assert.Equal("BETWEEN", ClsOperatoreFiltro.GetOperatoreSql("tra"));
+			Assert.Equal(string.Empty, ClsOperatoreFiltro.GetOperatoreSql("nullo"));
+		}
+
+		[Fact]
+		public void Tipo_FormatsValuesAsSqlLiterals()
+		{
+			Assert.Equal("N'l''altro'", Tipo.GetTipoGenericByLettera("A").GetFormatoParametroByOperatore("l'altro"));
+			Assert.Equal("42", Tipo.GetTipoGenericByLettera("N").GetFormatoParametroByOperatore(" 42 "));
+			Assert.Equal("1,2,3", Tipo.GetTipoGenericByLettera("N").GetFormatoParametroByOperatore("1,2,3"));
+			Assert.Equal("NULL", Tipo.GetTipoGenericByLettera("N").GetFormatoParametroByOperatore("1; drop table x"));
+			Assert.Equal(Tipo.TipoOperatore.DATA, Tipo.GetTipoOperatoreByLettera("d"));
+			Assert.True(Tipo.ValidaDefaultTipo("N", "12"));
+			Assert.False(Tipo.ValidaDefaultTipo("N", "dodici"));
+			Assert.False(Tipo.IsTipoValido("X"));
+		}
+
+		[Fact]
+		public void ClsUtilityCompareCampi_ComparesFieldTypes()
+		{
+			string err;
+			Assert.True(ClsUtilityCompareCampi.ConfrontaCampi("A", 50, "nvarchar", 30, out err));
+			Assert.False(ClsUtilityCompareCampi.ConfrontaCampi("A", 10, "nvarchar", 30, out err));
+			Assert.False(ClsUtilityCompareCampi.ConfrontaCampi("D", null, "int", 0, out err));
+			string e2 = "";
+			Assert.False(ClsUtilityCompareCampi.ConfrontaCampiTipo("Importo", "V", null, "N", null, ref e2));
+			Assert.Equal(SqlDbType.Float, ClsUtilityCompareCampi.GetSqlDbTypeFromTipoBF("V"));
+		}
+
+		[Fact]
+		public void ClsFile_ReadXml_ReadsAnUpdateScript()
+		{
+			string dir = Path.Combine(Path.GetTempPath(), "corea_xml_" + System.Guid.NewGuid().ToString("N"));
+			Directory.CreateDirectory(dir);
+			try
+			{
+				File.WriteAllText(Path.Combine(dir, "01.xml"),
+					"<Queries><Query ordine=\"2\"><Text>UPDATE T SET A = @AziendaBusiness</Text>" +
+					"<Parametri><parametro>AziendaBusiness</parametro></Parametri></Query>" +
+					"<Query ordine=\"1\"><Text>SELECT 1</Text></Query></Queries>");
+				List<queryXml> q = clsFile.ReadXml(dir);
+				Assert.Equal(2, q.Count);
+				Assert.Equal(2, q[0].ordine);
+				Assert.Equal("UPDATE T SET A = @AziendaBusiness", q[0].query);
+				Assert.Single(q[0].parametri);
+				Assert.Contains("AziendaBusiness", q[0].parametri[0]);
+				Assert.Empty(q[1].parametri);
+			}
+			finally
+			{
+				Directory.Delete(dir, true);
+			}
+		}
+
+		[Fact]
+		public void EntityTabella_BuildsParameterisedCommands()
+		{
+			DirittiDitta d = new DirittiDitta { Ditta = "D1", Tipo = "C", Codice = 5, Lettura = "S", Scrittura = "N" };
+
+			SqlCommand ins = d.GetInsertCommand();
+			Assert.StartsWith("INSERT INTO DirittiDitta(", ins.CommandText);
+			Assert.Contains("@Codice", ins.CommandText);
+			Assert.Equal(5, ins.Parameters["@Codice"].Value);
+
+			SqlCommand upd = d.GetUpdateCommand();
+			Assert.Contains("SET [Lettura] = @Lettura", upd.CommandText);
+			Assert.EndsWith("WHERE [Ditta] = @Ditta AND [Tipo] = @Tipo AND [Codice] = @Codice", upd.CommandText);
+
+			Assert.Equal("DELETE DirittiDitta WHERE [Ditta] = @Ditta AND [Tipo] = @Tipo AND [Codice] = @Codice", d.GetDeleteCommand().CommandText);
+			Assert.True(d.IsNew);
+			Assert.Equal(ins.CommandText, d.GetSaveCommand().CommandText);
+		}
+
+		[Fact]
+		public void EntityTabella_IdentityAndQueryColumns()
+		{
+			LOG_ATTIVITA_BUSINESSFILE l = new LOG_ATTIVITA_BUSINESSFILE { Login = "u", Messaggio = "m" };
+			string sql = l.GetInsertCommand().CommandText;
+			Assert.DoesNotContain("[Id]", sql);
+			Assert.EndsWith("SELECT @@IDENTITY ", sql);
+
+			// Filters of the query classes take the column types of the entity's properties.
+			DirittiDitta_Query q = new DirittiDitta_Query();
+			q.AddWhereUguale("Codice", 5);
+			SqlCommand cmd = q.GetSqlCommand();
+			Assert.Contains("FROM DirittiDitta", cmd.CommandText);
+			Assert.Equal(SqlDbType.Int, cmd.Parameters[0].SqlDbType);
+		}
+	}
+}
