@@ -291,6 +291,13 @@ namespace SytaVan
     // Host programs whose data the plug-ins read when they are integrated into them.
     public class CLEORGSOR : CLE__BASN { public bool bNew; public bool RunQueryBeforePrint(params object[] args) { return true; } }
     public class CLERAGRDA : CLE__BASN { }
+    public class CLECGSCAD : CLE__BASN { }
+
+    // Host class utilities: the editing mode of an entity.
+    public class CLU__CLIE
+    {
+        public enum Enum_ModoClasse { Browse, Edit, Add, EditAddGrid }
+    }
     public class CLERAGSRO : CLE__BASN { public DataSet dsTestrdoShared; }
     public class CLECSGCHI : CLE__BASN { }
     public class CLECSGSCO : CLE__BASN { }
@@ -448,6 +455,19 @@ namespace SytaVan
         public DataSet dsVmai = new DataSet();
         public Panel pnAllegati = new Panel { Dock = DockStyle.Bottom, Height = 60 };
         public NTSXXVMAI() { Controls.Add(pnAllegati); }
+    }
+
+    // Key of a host document (company, type, year, series, number).
+    public class NTSDoc
+    {
+        public NTSDoc(string ditta, string tipork, int anno, string serie, int numdoc) { strDitta = ditta; strTipork = tipork; nAnno = anno; strSerie = serie; lNumdoc = numdoc; }
+        public string strDitta, strTipork, strSerie;
+        public int nAnno, lNumdoc;
+    }
+
+    public class CLE__BCON : CLE__BASN
+    {
+        public enum TIPO_ACQUISIZIONE { nessuna }
     }
 
     public class NTSFolderBrowserDialog : System.ComponentModel.Component
