@@ -306,7 +306,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 }
 
 
-                if (ClsSecurity.ValidaLoginBusinessFile(ConfigurazioneInterfaccia.UTENTE, "", ConfigurazioneInterfaccia.CODICEDITTA, ref Caricato, false, false, provenienza, ref PasswordDecrypted) == false)
+                if (ClsSecurity.ValidaLoginBusinessFile(ConfigurazioneInterfaccia.UTENTE, "", ConfigurazioneInterfaccia.CODICEDITTA, out Caricato, false, false, provenienza, ref PasswordDecrypted) == false)
                 {
                     ScriviErroreConfigurazione("Utente non abilitato. ");
                     return false;
@@ -422,7 +422,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception exc)
             {
-                ClsException.GestException(exc.ToString(), enumErrorType.Error, "Esecuzione");
+                ClsException.GestException(exc.ToString(), enumErrorType.ERRORE, "Esecuzione");
                 ScriviLog("(" + DateTime.Now.ToString("HH:mm:ss") + ") Esecuzione aggiorna attributi da file system. Errore: " + exc.ToString(), "", out errLog);
                 return false;
             }

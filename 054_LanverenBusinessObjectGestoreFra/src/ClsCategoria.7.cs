@@ -5,9 +5,7 @@ using Lanveren.BusinessObject.Utilities.Utility;
 using System;
 using System.Collections.Generic;
 using System.IO;
-using Lanveren.BusinessObject.GestoreIndicizzazione;
 using System.Data;
-using Lanveren.BusinessObject.GestoreSostituzioneDocumenti;
 using System.Linq;
 
 namespace Lanveren.BusinessObject.GestoreFramework
@@ -29,7 +27,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             {
                 if (strNomeColonna == string.Empty)
                 {
-                    ClsException.GestException(enumErrore.MANCA_INFORMAZIONE, enumErrorType.ERRORE_APPLICATIVO);
+                    ClsException.GestException(enumErrore.MANCA_INFORMAZIONE, enumErrorType.ERRORE);
                 }
                 else
                 {
@@ -48,7 +46,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 // Null rather than a partial list tells the caller that the listing failed partway
                 // through.
                 collezioneRitorno = null;
-                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE_GENERICO, "GetTestateOrderBy");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetTestateOrderBy");
             }
             return collezioneRitorno;
         }
@@ -65,7 +63,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             {
                 if (strNomeColonna == string.Empty)
                 {
-                    ClsException.GestException(enumErrore.MANCA_INFORMAZIONE, enumErrorType.ERRORE_APPLICATIVO);
+                    ClsException.GestException(enumErrore.MANCA_INFORMAZIONE, enumErrorType.ERRORE);
                 }
                 else
                 {
@@ -82,7 +80,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             catch (Exception ex)
             {
                 collezioneRitorno = null;
-                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE_GENERICO, "GetTestateNoVersioningOrderBy");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetTestateNoVersioningOrderBy");
             }
             return collezioneRitorno;
         }
@@ -154,7 +152,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     }
                     // With no company associations at all, the error is reported and the empty
                     // list is still returned, not null.
-                    ClsException.GestException(enumErrore.MANCA_ASSOCIAZIONE_CATEGORIA_PER_UTENTE, enumErrorType.ERRORE_APPLICATIVO);
+                    ClsException.GestException(enumErrore.MANCA_ASSOCIAZIONE_CATEGORIA_PER_UTENTE, enumErrorType.ERRORE);
                     return collezioneRitorno;
                 }
                 return collezioneRitorno;
@@ -186,7 +184,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                         }
                         // A null association list means the user has no authorised category. The
                         // error is raised, but the caller still gets an empty list.
-                        ClsException.GestException(enumErrore.UTENTE_NON_AUTORIZZATO_A_CATEGORIA, enumErrorType.ERRORE_APPLICATIVO);
+                        ClsException.GestException(enumErrore.UTENTE_NON_AUTORIZZATO_A_CATEGORIA, enumErrorType.ERRORE);
                         return collezioneRitorno;
                     }
                     return collezioneRitorno;
@@ -215,7 +213,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE_GENERICO, "EsisteCategoria");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "EsisteCategoria");
                 return false;
             }
         }
@@ -233,12 +231,12 @@ namespace Lanveren.BusinessObject.GestoreFramework
             {
                 switch (operazione)
                 {
-                    case ClsStrutture.enumOperazione.INSERIMENTO:
+                    case ClsStrutture.enumOperazione.Inserimento:
                         // Duplicates are detected by description only, so two categories cannot
                         // share a description on insert.
                         if (EsisteCategoria(_testaCategoria.Descrizione))
                         {
-                            ClsException.GestException("La categoria " + TestataCAT.Descrizione + "esiste già nel db.", enumErrorType.ERRORE_GENERICO, "GetTestataDB");
+                            ClsException.GestException("La categoria " + TestataCAT.Descrizione + "esiste già nel db.", enumErrorType.ERRORE, "GetTestataDB");
                             return null;
                         }
 
@@ -278,7 +276,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                         return TestataProspettiva.GetByPk(_testaCategoria.Codice);
 
 
-                    case ClsStrutture.enumOperazione.MODIFICA:
+                    case ClsStrutture.enumOperazione.Modifica:
                         // Modification loads the existing record and overwrites every field.
                         // Unlike insert, font and colour are copied without conditions. The
                         // description is not checked for duplicates here.
@@ -308,7 +306,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE_GENERICO, "GetTestataDB");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetTestataDB");
                 return null;
             }
         }
@@ -346,7 +344,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             catch (Exception ex)
             {
                 testaCategoria = null;
-                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE_GENERICO, "GetTabelleGestitiByDB");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetTabelleGestitiByDB");
             }
             return testaCategoria;
         }
@@ -370,29 +368,29 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 TestataProspettiva testaPror = TestataProspettiva.GetByDescrizione(TestataCAT.Descrizione);
                 if (testaPror == null)
                 {
-                    ClsException.GestException("Errore: Categoria non trovata nel db!", enumErrorType.ERRORE_GENERICO, "ValidaEliminazioneCategoria");
+                    ClsException.GestException("Errore: Categoria non trovata nel db!", enumErrorType.ERRORE, "ValidaEliminazioneCategoria");
                     return false;
                 }
                 StrutturaProspettive_Collection corpoCatCollection = StrutturaProspettive.GetByCodice(testaPror.Codice);
                 // A category with no body rows is treated as inconsistent and cannot be deleted.
                 if ((corpoCatCollection == null || corpoCatCollection.Count <= 0))
                 {
-                    ClsException.GestException("Il corpo della categoria è nullo / Non esistono righe nel corpo della categoria", enumErrorType.ERRORE_GENERICO, "ValidaEliminazioneCategoria");
+                    ClsException.GestException("Il corpo della categoria è nullo / Non esistono righe nel corpo della categoria", enumErrorType.ERRORE, "ValidaEliminazioneCategoria");
                     return false;
                 }
                 // Closed ("C") and signed ("F") lots are checked separately. Either one is enough
                 // to refuse deletion, with no override flag.
-                if (CategoriaPossiedeRecordInLottiConStato(Convert.ToInt32(TestataCAT.Codice), ClsStrutture.enumStatoLotto.CHIUSO, ClsFramework.CodiceDitta) ||
-                    CategoriaPossiedeRecordInLottiConStato(Convert.ToInt32(TestataCAT.Codice), ClsStrutture.enumStatoLotto.FIRMATO, ClsFramework.CodiceDitta))
+                if (CategoriaPossiedeRecordInLottiConStato(Convert.ToInt32(TestataCAT.Codice), ClsStrutture.enumStatoLotto.Chiuso, ClsFramework.CodiceDitta) ||
+                    CategoriaPossiedeRecordInLottiConStato(Convert.ToInt32(TestataCAT.Codice), ClsStrutture.enumStatoLotto.Firmato, ClsFramework.CodiceDitta))
                 {
-                    ClsException.GestException("Non è possibile cancellare la categoria in quanto possiede dei record associati a lotti chiusi e/o firmati", enumErrorType.ERRORE_GENERICO, "ValidaEliminazioneCategoria");
+                    ClsException.GestException("Non è possibile cancellare la categoria in quanto possiede dei record associati a lotti chiusi e/o firmati", enumErrorType.ERRORE, "ValidaEliminazioneCategoria");
                     return false;
                 }
-                if (CategoriaPossiedeRecordInLottiConStato(Convert.ToInt32(TestataCAT.Codice), ClsStrutture.enumStatoLotto.APERTO, ClsFramework.CodiceDitta))
+                if (CategoriaPossiedeRecordInLottiConStato(Convert.ToInt32(TestataCAT.Codice), ClsStrutture.enumStatoLotto.Aperto, ClsFramework.CodiceDitta))
                 {
                     if (!bCancellareLottiAperti)
                     {
-                        ClsException.GestException("ATTENZIONE: la categoria che si intende cancellare possiede dei record collegati a lotti aperti.", enumErrorType.ERRORE_APPLICATIVO, "ValidaEliminazioneCategoria");
+                        ClsException.GestException("ATTENZIONE: la categoria che si intende cancellare possiede dei record collegati a lotti aperti.", enumErrorType.ERRORE, "ValidaEliminazioneCategoria");
                     }
                 }
 
@@ -402,7 +400,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 {
                     if (!bCancellaCatPerArchiviazioneBarcodeGenerici)
                     {
-                        ClsException.GestException("ATTENZIONE: la categoria che si intende cancellare ha è utilizzata per archiviazione dei barcode generici", enumErrorType.ERRORE_APPLICATIVO, "ValidaEliminazioneCategoria");
+                        ClsException.GestException("ATTENZIONE: la categoria che si intende cancellare ha è utilizzata per archiviazione dei barcode generici", enumErrorType.ERRORE, "ValidaEliminazioneCategoria");
                         return false;
                     }
                 }
@@ -410,24 +408,24 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 {
                     if (!bCancellaRecordCategoria)
                     {
-                        ClsException.GestException("ATTENZIONE: la categoria che si intende cancellare possiede dei record e non è possibile cancellare automaticamente tali record.", enumErrorType.ERRORE_APPLICATIVO, "ValidaEliminazioneCategoria");
+                        ClsException.GestException("ATTENZIONE: la categoria che si intende cancellare possiede dei record e non è possibile cancellare automaticamente tali record.", enumErrorType.ERRORE, "ValidaEliminazioneCategoria");
                         return false;
                     }
                 }
                 // The base folder is required because deleting a category works on its indexed
                 // files there. A missing setting stops validation even when every other check
                 // passed.
-                if (!ClsGestoreFiles.TrovaCartellaBaseFileIndicizzati(ref pathBase))
+                if (!ClsGestoreFiles.TrovaCartellaBaseFileIndicizzati(out pathBase))
                 {
                     ClsException.GestException("ATTENZIONE: non è stata impostata la cartella base per i file indicizzati e, quindi, non sarà possibile indicizzare, ricercare o effettuare altre operazioni con le categorie." + Environment.NewLine + "Contattare l'amministratore!",
-                                                enumErrorType.ERRORE_GENERICO, "ValidaEliminazioneCategoria");
+                                                enumErrorType.ERRORE, "ValidaEliminazioneCategoria");
                     return false;
                 }
                 return true;
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE_GENERICO, "ValidaEliminazioneCategoria");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "ValidaEliminazioneCategoria");
                 return false;
             }
         }
@@ -450,7 +448,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             catch (Exception ex)
             {
                 //Errore passato da una funzione chiamata
-                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE_GENERICO, "GetNumRecordCategoria");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetNumRecordCategoria");
                 return -1;
             }
         }
@@ -472,7 +470,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE_GENERICO, "IsCategoriaPerArchiviazioneBarcodeGenerici");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "IsCategoriaPerArchiviazioneBarcodeGenerici");
                 return false;
             }
         }
@@ -487,15 +485,15 @@ namespace Lanveren.BusinessObject.GestoreFramework
             try
             {
                 string stato = string.Empty;
-                if (enumStatoLotto == ClsStrutture.enumStatoLotto.APERTO)
+                if (enumStatoLotto == ClsStrutture.enumStatoLotto.Aperto)
                 {
                     stato = "A";
                 }
-                if (enumStatoLotto == ClsStrutture.enumStatoLotto.CHIUSO)
+                if (enumStatoLotto == ClsStrutture.enumStatoLotto.Chiuso)
                 {
                     stato = "C";
                 }
-                if (enumStatoLotto == ClsStrutture.enumStatoLotto.FIRMATO)
+                if (enumStatoLotto == ClsStrutture.enumStatoLotto.Firmato)
                 {
                     stato = "F";
                 }
@@ -506,7 +504,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE_GENERICO, "CategoriaPossiedeRecordInLottiConStato");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "CategoriaPossiedeRecordInLottiConStato");
                 return false;
             }
         }
@@ -543,7 +541,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 // false selects the rows whose files are not yet encrypted. When the query fails
                 // but the flag says the error came from opening, errore keeps the message it
                 // already set. Otherwise it is replaced with the generic query error.
-                if (!EntityDinamica.GetByCripto(false, codcategoria, ref table, ref errore, ref bErroreInApertura))
+                if (!EntityDinamica.GetByCripto(false, codcategoria, ref table, ref errore, out bErroreInApertura))
                 {
                     if (!bErroreInApertura)
                         errore = clsErrori.GetErrorDescription(enumErrore.QUERY_INSERITA_SU_DB_ERRATA);
@@ -605,7 +603,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 DataTable table = new DataTable();
                 bool bErroreInApertura = false;
                 // true selects the rows recorded as encrypted.
-                if (!EntityDinamica.GetByCripto(true, codcategoria, ref table, ref errore, ref bErroreInApertura))
+                if (!EntityDinamica.GetByCripto(true, codcategoria, ref table, ref errore, out bErroreInApertura))
                 {
                     if (!bErroreInApertura)
                         errore = clsErrori.GetErrorDescription(enumErrore.QUERY_INSERITA_SU_DB_ERRATA);
@@ -661,7 +659,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     }
                 }
                 //Metodo che tira giù tutti i file non criptati per verificare che siano fisicamente esistenti
-                if (!EntityDinamica.GetByCripto(false, codcategoria, ref table, ref errore, ref bErroreInApertura))
+                if (!EntityDinamica.GetByCripto(false, codcategoria, ref table, ref errore, out bErroreInApertura))
                 {
                     if (!bErroreInApertura)
                         errore = clsErrori.GetErrorDescription(enumErrore.QUERY_INSERITA_SU_DB_ERRATA);

@@ -25,7 +25,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
         /// The sender is handed to the header and document-type association so that their events
         /// reach the same handler as this class.
         /// </summary>
-        public ClsCategoria(object senderPerGestore) 
+        public ClsCategoria(object senderPerGestore = null) 
             : base(senderPerGestore)
         {
             _testaCategoria = new TestaCategoria(senderPerGestore);         // CreaEoggetto con il sender x gestione eventi
@@ -164,7 +164,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 AS_Categorie assCategorie = new AS_Categorie();
                 List<AS_CampiCategorie> lstCampiCategorie = new List<AS_CampiCategorie>();
 
-                List<ClsBarcodeMappatura> lstBarcodeMappatura = new List<ClsBarcodeMappatura>();
+                List<Model.DB.ClsBarcodeMappatura> lstBarcodeMappatura = new List<Model.DB.ClsBarcodeMappatura>();
 
                 if (ValorizzaDB_ByClsCategoria(operazione, out testaCategoria, out corpoCategoria, out lstDirittiGruppi, out lstDirittiDitta, out lstRegolaNomeFile, out lstUtenteVisibilita,
                     out assCategorie,
@@ -184,21 +184,21 @@ namespace Lanveren.BusinessObject.GestoreFramework
                         if (bEliminaCampiQuery)
                         {
                             sErrore = Lanveren.BusinessObject.Utilities.Utility.clsErrori.GetErrorDescription(enumErrore.CampiQueryDaEliminare, new string[] { testaCategoria.Codice.ToString() });
-                            Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(sErrore, enumErrorType.ERROR, "SalvaCategoria");
+                            Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(sErrore, enumErrorType.ERRORE, "SalvaCategoria");
                             return false;
                         }
                         else
                         {
                             if (sErrore != string.Empty)
                             {
-                                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(sErrore, enumErrorType.ERROR, "SalvaCategoria");
+                                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(sErrore, enumErrorType.ERRORE, "SalvaCategoria");
                                 return false;
                             }
                             else
                             {
                                 // A fallback message is used when persistence fails without giving
                                 // any error text.
-                                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException("Errore nel salvataggio categoria.", enumErrorType.ERROR, "SalvaCategoria");
+                                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException("Errore nel salvataggio categoria.", enumErrorType.ERRORE, "SalvaCategoria");
                                 return false;
                             }
                         }
@@ -213,7 +213,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), enumErrorType.ERROR, "SalvaCategoria");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "SalvaCategoria");
                 return false;
             }
         }
@@ -318,7 +318,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     List<UtenteVisibilita> lstUtenteVisibilita = new List<UtenteVisibilita>();
                     AS_Categorie assCategorie = new AS_Categorie();
                     List<AS_CampiCategorie> lstCampiCategorie = new List<AS_CampiCategorie>();
-                    List<ClsBarcodeMappatura> lstBarcodeMappatura = new List<ClsBarcodeMappatura>();
+                    List<Model.DB.ClsBarcodeMappatura> lstBarcodeMappatura = new List<Model.DB.ClsBarcodeMappatura>();
 
                     if (ValorizzaDB_ByClsCategoria(ClsStrutture.enumOperazione.CAT_ELIMINA, out testaCategoria, out corpoCategoria, out lstDirittiGruppi, out lstDirittiDitta,
                         out lstRegolaNomeFile, out lstUtenteVisibilita,
@@ -329,7 +329,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                         if (!EntityDinamica.EliminaCategoria(ClsFramework.CodiceDitta, testaCategoria, corpoCategoria, lstDirittiDitta, lstDirittiGruppi, lstRegolaNomeFile, lstUtenteVisibilita,
                             assCategorie, lstCampiCategorie, lstBarcodeMappatura, out sErrore, lstParametriWatermark))
                         {
-                            ClsException.GestException(sErrore, enumErrorType.ERROR, "EliminaCategoria");
+                            ClsException.GestException(sErrore, enumErrorType.ERRORE, "EliminaCategoria");
                             return false;
                         }
 
@@ -365,7 +365,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), enumErrorType.ERROR, "EliminaCategoria");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "EliminaCategoria");
                 return false;
             }
         }
@@ -392,7 +392,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), enumErrorType.ERROR, "GetDescrizioneCategoria");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetDescrizioneCategoria");
                 return "";
             }
 
@@ -415,7 +415,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), enumErrorType.ERROR, "GetCorpoByNomeColonna");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetCorpoByNomeColonna");
                 return null;
             }
         }
@@ -431,7 +431,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             {
                 DataTable dt = new DataTable();
 
-                return EntityDinamica.GetCategoriaByCodiceLotto(codCategoria, codLotto, ref err);
+                return EntityDinamica.GetCategoriaByCodiceLotto(codCategoria, codLotto, out err);
             }
             catch (Exception exc)
             {
@@ -455,7 +455,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 // raised and no query is run.
                 if (TestataCAT.Codice == null || TestataCAT.Codice == 0)
                 {
-                    Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(enumErrore.CategoriaNonSpecificata, enumErrorType.WARNING);
+                    Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(enumErrore.CategoriaNonSpecificata, enumErrorType.ATTENZIONE);
                     return false;
                 }
 
@@ -470,11 +470,11 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 if (permesso == enumPermessi.AMMINISTRATORE)
                     bControllaVisibilita = false;
 
-                bReturn = EntityDinamica.ControlloEsistenzaRecordInCategoria(bIsPaginato, iTop, Convert.ToInt32(this.TestataCAT.Codice), lstFiltro, ordinamento, campiVisibili, filtroAndOr, bControllaVisibilita, ClsFramework.Login, Convert.ToInt32(this.TestataCAT.Codice), ref err);
+                bReturn = EntityDinamica.ControlloEsistenzaRecordInCategoria(bIsPaginato, iTop, Convert.ToInt32(this.TestataCAT.Codice), lstFiltro, ordinamento, campiVisibili, filtroAndOr, bControllaVisibilita, ClsFramework.Login, Convert.ToInt32(this.TestataCAT.Codice), out err);
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), enumErrorType.ERROR, "ControlloEsistenzaRecordInCategoria");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "ControlloEsistenzaRecordInCategoria");
 
             }
 
@@ -613,7 +613,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch(Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), enumErrorType.ERROR, "GetDocumentiCategoria");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetDocumentiCategoria");
                 return null;
 
             }
@@ -638,7 +638,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
         /// <summary>
         /// Shorthand for the full overload without a count (bCount false).
         /// </summary>
-        public DataTable GetRecordCategoria(bool bIsPaginato, int iTop, List<ClsFiltroGenerico> lstFiltro, string filtroAndOr, string[] ordinamento, string campiVisibili)
+        public DataTable GetRecordCategoria(bool bIsPaginato, int iTop, List<ClsFiltroGenerico> lstFiltro, string filtroAndOr = " AND ", string[] ordinamento = null, string campiVisibili = "")
         {
             return GetRecordCategoria(bIsPaginato, iTop, lstFiltro, filtroAndOr, ordinamento, campiVisibili, false);
         }
@@ -653,7 +653,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             {
                 if (TestataCAT.Codice == null || TestataCAT.Codice == 0)
                 {
-                    Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(enumErrore.CategoriaNonSpecificata, enumErrorType.WARNING);
+                    Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(enumErrore.CategoriaNonSpecificata, enumErrorType.ATTENZIONE);
                     return null;
                 }
 
@@ -668,7 +668,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 if (permesso == enumPermessi.AMMINISTRATORE)
                     bControllaVisibilita = false;
 
-                dt = EntityDinamica.GetCategoria(bIsPaginato, iTop, Convert.ToInt32(this.TestataCAT.Codice), lstFiltro, ordinamento, campiVisibili, filtroAndOr, bControllaVisibilita, ClsFramework.Login, Convert.ToInt32(this.TestataCAT.Codice),bCount, ref err);
+                dt = EntityDinamica.GetCategoria(bIsPaginato, iTop, Convert.ToInt32(this.TestataCAT.Codice), lstFiltro, ordinamento, campiVisibili, filtroAndOr, bControllaVisibilita, ClsFramework.Login, Convert.ToInt32(this.TestataCAT.Codice),bCount, out err);
 
 
                 if (err.Equals(String.Empty))
@@ -678,13 +678,13 @@ namespace Lanveren.BusinessObject.GestoreFramework
 
                 else
                 {
-                    Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException("Errore: " + err, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERROR, "GetRecordCategoria");
+                    Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException("Errore: " + err, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, "GetRecordCategoria");
                     return null;
                 }
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERROR, "GetRecordCategoria");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, "GetRecordCategoria");
                 return null;
             }
         }
@@ -701,7 +701,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             {
                 if (TestataCAT.Codice == null || TestataCAT.Codice == 0)
                 {
-                    Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(enumErrore.CategoriaNonSpecificata, enumErrorType.WARNING);
+                    Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(enumErrore.CategoriaNonSpecificata, enumErrorType.ATTENZIONE);
                     return null;
                 }
 
@@ -716,7 +716,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 if (permesso == enumPermessi.AMMINISTRATORE)
                     bControllaVisibilita = false;
 
-                dt = EntityDinamica.GetCategoria(bIsPaginato, iTop, Convert.ToInt32(this.TestataCAT.Codice), lstFiltro, ordinamento, campiVisibili, filtroAndOr, bControllaVisibilita, ClsFramework.Login, Convert.ToInt32(this.TestataCAT.Codice), ref err);
+                dt = EntityDinamica.GetCategoria(bIsPaginato, iTop, Convert.ToInt32(this.TestataCAT.Codice), lstFiltro, ordinamento, campiVisibili, filtroAndOr, bControllaVisibilita, ClsFramework.Login, Convert.ToInt32(this.TestataCAT.Codice), out err);
 
                 if (err.Equals(String.Empty))
                 {
@@ -724,13 +724,13 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 }
                 else
                 {
-                    Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException("Errore: " + err, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERROR, "GetRecordCategoria_NonCollegatoLotti");
+                    Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException("Errore: " + err, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, "GetRecordCategoria_NonCollegatoLotti");
                     return null;
                 }
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERROR, "GetRecordCategoria_NonCollegatoLotti");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, "GetRecordCategoria_NonCollegatoLotti");
                 return null;
             }
         }
@@ -754,13 +754,13 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     {
                         if (_associazioneTipoDocumento.CorpoAssociazione.Find(delegate (CorpoAssCategoriaTipoDocumento x) { return (x.CatCodTabella == c.CodTabella) && (x.CatCodGruppo == c.CodGruppo) && (x.TPCodCampoTipoDocumento != null); }) != null)
                         {
-                            Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException("Il campo è associato/possiede dei campi decodificati che sono associati ad un campo tipologia documento per l'archiviazione sostitutiva", Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERROR, "IsCampoAssociatoPerArchiviazioneSostitutiva");
+                            Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException("Il campo è associato/possiede dei campi decodificati che sono associati ad un campo tipologia documento per l'archiviazione sostitutiva", Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, "IsCampoAssociatoPerArchiviazioneSostitutiva");
                             return true; //campo associato
                         }
                     } //Se non lo è cerco per numCampo
                     else if (_associazioneTipoDocumento.CorpoAssociazione.Find(delegate (CorpoAssCategoriaTipoDocumento x) { return (x.CatNumCampo == c.NumCampo) && (x.TPCodTipoDocumento != null); }) != null)
                     {
-                        Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException("Il campo è associato ad un campo tipologia documento per l'archiviazione sostitutiva", Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERROR, "IsCampoAssociatoPerArchiviazioneSostitutiva");
+                        Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException("Il campo è associato ad un campo tipologia documento per l'archiviazione sostitutiva", Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, "IsCampoAssociatoPerArchiviazioneSostitutiva");
                         return true; //campo associato
                     }
                     return false;  //campo non associato
@@ -771,7 +771,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException("Si è verificata la seguente eccezione nella routine di controllo campo categoria associato per archiviazione sostitutiva: " + ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERROR, "IsCampoAssociatoPerArchiviazioneSostitutiva");
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException("Si è verificata la seguente eccezione nella routine di controllo campo categoria associato per archiviazione sostitutiva: " + ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE, "IsCampoAssociatoPerArchiviazioneSostitutiva");
                 return false;
             }
         }

@@ -440,13 +440,13 @@ namespace Lanveren.BusinessObject.GestoreFramework
 
                         if (tCat.Codice != tCatProsp.Codice)
                         {
-                            ClsException.GestException(enumErrore.PROSPETTIVA_NON_AMMESSA, enumErrorType.MESSAGE);
+                            ClsException.GestException(enumErrore.PROSPETTIVA_NON_AMMESSA, enumErrorType.INFORMAZIONE);
                             return false;
                         }
                     }
                     else
                     {
-                        ClsException.GestException(enumErrore.PROSPETTIVA_INESISTENTE, enumErrorType.MESSAGE);
+                        ClsException.GestException(enumErrore.PROSPETTIVA_INESISTENTE, enumErrorType.INFORMAZIONE);
                         return false;
                     }
                 }
@@ -455,7 +455,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.SYSTEM, "ControlloEsistenzaCategoria");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "ControlloEsistenzaCategoria");
                 return false;
             }
         }
@@ -526,7 +526,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     if (!oCategoria.ControlloEsistenzaRecordInCategoria(false, 1, Filtri, " AND ", null, string.Empty))
                     {
                         if (bVieMsg)
-                            ClsException.GestException(enumErrore.CATEGORIA_SENZA_RECORDS, enumErrorType.MESSAGE, new string[] { oCategoria.TestataCAT.Descrizione });
+                            ClsException.GestException(enumErrore.CATEGORIA_SENZA_RECORDS, enumErrorType.INFORMAZIONE, new string[] { oCategoria.TestataCAT.Descrizione });
 
                         return false;
                     }
@@ -535,7 +535,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.SYSTEM, "ControlloEsistenzaRecordInCategoria");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "ControlloEsistenzaRecordInCategoria");
                 return false;
             }
         }
@@ -589,7 +589,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
 
                             // A document-level read never lowers a category-level write; the
                             // category value is kept.
-                            if ((documento.permessoDoc == ClsStrutture.enumPermessi.Lettura) && (enumPermesso == ClsStrutture.enumPermessi.Scrittura))
+                            if ((documento.permessoDoc == ClsStrutture.enumPermessi.LETTURA) && (enumPermesso == ClsStrutture.enumPermessi.SCRITTURA))
                             {
                                 documento.permessoDoc = enumPermesso;
                                 bPermessoEsteso = false;
@@ -597,8 +597,8 @@ namespace Lanveren.BusinessObject.GestoreFramework
 
                             // Se il livello di permesso relativo ad un documento specifico e' "lettura",
                             // verificare la presenza del permesso che consente al bottone (COPIA) di diventare visibile
-                            if ((documento.permessoDoc == ClsStrutture.enumPermessi.Lettura) && (ClsSecurity.PermessoCopiaFile(ClsFramework.Login, ClsFramework.CodiceDitta, codCategoria)))
-                                documento.permessoDoc = ClsStrutture.enumPermessi.Scrittura;
+                            if ((documento.permessoDoc == ClsStrutture.enumPermessi.LETTURA) && (ClsSecurity.PermessoCopiaFile(ClsFramework.Login, ClsFramework.CodiceDitta, codCategoria)))
+                                documento.permessoDoc = ClsStrutture.enumPermessi.SCRITTURA;
 
                             // When per-document rights were evaluated, the result stored on the
                             // document is returned, which can differ from the category permission.
@@ -615,7 +615,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 // On any failure both the result and the ref flag fall back to the least
                 // privilege, Nessuno and false; the document's permissoDoc may already be partly
                 // updated.
-                ClsException.GestException(ex.ToString(), enumErrorType.SYSTEM, "GetPermessoDocumento");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetPermessoDocumento");
                 return ClsStrutture.enumPermessi.Nessuno;
             }
         }
@@ -651,7 +651,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.SYSTEM, "GetPermessoDocumento");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetPermessoDocumento");
                 return ClsStrutture.enumPermessi.Nessuno;
             }
         }

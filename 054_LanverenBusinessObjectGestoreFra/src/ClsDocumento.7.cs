@@ -1,5 +1,3 @@
-using Lanveren.BusinessObject.DigitalSign;
-using Lanveren.BusinessObject.GestoreArchSost;
 using Lanveren.BusinessObject.GestoreFiles;
 using Lanveren.BusinessObject.Utilities;
 using Lanveren.BusinessObject.Utilities.Utility;
@@ -8,6 +6,7 @@ using System.Collections.Generic;
 using System.IO;
 using System.Linq;
 using static Lanveren.BusinessObject.Utilities.Utility.ClsStrutture;
+using Utility = Lanveren.BusinessObject.Utilities.Utility;
 
 namespace Lanveren.BusinessObject.GestoreFramework
 {
@@ -24,12 +23,12 @@ namespace Lanveren.BusinessObject.GestoreFramework
             {
                 //Eseguo la cancellazione 
                 string KeyAttributoRegistratore = string.Empty;
-                Boolean bCancellazioneCorretta = Model.DB.EntityDinamica.EseguiCancellazioneDocumento(ClsSecurity.IsUtenteAmministratore(ClsFramework.Login), ClsFramework.Login, ClsFramework.CodiceDitta, nomeCategoria, Convert.ToInt32(IdCategoria), Convert.ToInt32(IdDocumento), codLottoAssociato, ref KeyAttributoRegistratore);
+                Boolean bCancellazioneCorretta = Model.DB.EntityDinamica.EseguiCancellazioneDocumento(ClsSecurity.IsUtenteAmministratore(ClsFramework.Login), ClsFramework.Login, ClsFramework.CodiceDitta, nomeCategoria, Convert.ToInt32(IdCategoria), Convert.ToInt32(IdDocumento), codLottoAssociato, out KeyAttributoRegistratore);
                 if (bCancellazioneCorretta == false)
                 {
                     // KeyAttributoRegistratore is filled by the delete call and is included in the
                     // error text.
-                    ClsException.GestException(Utility.clsErrori.GetErrorDescription(enumErrore._996, KeyAttributoRegistratore), enumErrorType.NT_ERR, "CancellaRecord");
+                    ClsException.GestException(Utility.clsErrori.GetErrorDescription(enumErrore._996, KeyAttributoRegistratore), enumErrorType.ERRORE, "CancellaRecord");
                     return false;
                 }
 
@@ -45,7 +44,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 objUtenteCorrente.GetUtenteCorrente();
                 // If the indexed-files base folder cannot be found, the file move is skipped but
                 // the method still returns true.
-                var resultblocchi = ClsGestoreFiles.TrovaCartellaBaseFileIndicizzati(ref pathFileCollegato);
+                var resultblocchi = ClsGestoreFiles.TrovaCartellaBaseFileIndicizzati(out pathFileCollegato);
                 if (resultblocchi)
                 {
                     pathFileCollegato = pathFileCollegato + "\\" + pathFileAssociato_Relativo;
@@ -53,14 +52,14 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     // false even though the record is already deleted.
                     if (String.IsNullOrEmpty(objUtenteCorrente.CartellaScollegati))
                     {
-                        ClsException.GestException(enumErrore._2779, enumErrorType.NT_ERR);
+                        ClsException.GestException(enumErrore._2779, enumErrorType.ERRORE);
                         return false;
                     }
                     pathFileScollegato = ClsGestoreFiles.GetPathFileScollegati(idcat, objUtenteCorrente.CartellaScollegati, @pathFileCollegato);
-                    ClsGestoreFiles.DeleteCopiaFileNochekCripato(pathFileCollegato, pathFileScollegato, TipoImpersonator.NS_Impersonator);
+                    ClsGestoreFiles.DeleteCopiaFileNochekCripato(pathFileCollegato, pathFileScollegato, TipoImpersonator.Tutto);
                 }
                 //cancello eventuali firme del documento
-                if (this.IsFirmato && ClsGestoreFiles.TrovaCartellaBaseFileIndicizzati(ref pathFileCollegato))
+                if (this.IsFirmato && ClsGestoreFiles.TrovaCartellaBaseFileIndicizzati(out pathFileCollegato))
                 {
                     string pathFileTSD = string.Empty;
                     pathFileCollegato = pathFileCollegato + "\\" + pathFileAssociato_Relativo.Replace("Cartella Indicizzati", "Cartella Firmati");
@@ -68,19 +67,19 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     {
                         String pathFirmati = pathFileCollegato + ".p7m";
                         string pathFileScollegatoTSD = ClsGestoreFiles.GetPathFileScollegati(idcat, objUtenteCorrente.CartellaScollegati, pathFileCollegato + ".p7m");
-                        ClsGestoreFiles.DeleteCopiaFileNochekCripato(pathFirmati, pathFileScollegatoTSD, TipoImpersonator.NS_Impersonator);
+                        ClsGestoreFiles.DeleteCopiaFileNochekCripato(pathFirmati, pathFileScollegatoTSD, TipoImpersonator.Tutto);
                     }
                     if (ClsGestoreFiles.EsistenzaFile(pathFileCollegato + ".tsd", true))
                     {
                         String pathFirmatiTSD = pathFileCollegato + ".tsd";
                         string pathFileScollegatoP7M = ClsGestoreFiles.GetPathFileScollegati(idcat, objUtenteCorrente.CartellaScollegati, pathFileCollegato + ".tsd");
-                        ClsGestoreFiles.DeleteCopiaFileNochekCripato(pathFirmatiTSD, pathFileScollegatoP7M, TipoImpersonator.NS_Impersonator);
+                        ClsGestoreFiles.DeleteCopiaFileNochekCripato(pathFirmatiTSD, pathFileScollegatoP7M, TipoImpersonator.Tutto);
                     }
                     // The unsigned file in the signed folder is moved to pathFileScollegato, the
                     // same destination as the indexed file above.
                     if (ClsGestoreFiles.EsistenzaFile(pathFileCollegato, true))
                     {
-                        ClsGestoreFiles.DeleteCopiaFile(pathFileCollegato, pathFileScollegato, TipoImpersonator.NS_Impersonator);
+                        ClsGestoreFiles.DeleteCopiaFile(pathFileCollegato, pathFileScollegato, TipoImpersonator.Tutto);
                     }
                 }
 
@@ -90,7 +89,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException("Si è verificata la seguente eccezione nella routine di cancellazione record da Categoria:" + ex.ToString(), enumErrorType.NT_ERR, "CancellaRecord");
+                ClsException.GestException("Si è verificata la seguente eccezione nella routine di cancellazione record da Categoria:" + ex.ToString(), enumErrorType.ERRORE, "CancellaRecord");
                 return false;
             }
         }
@@ -170,7 +169,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException("Si è verificata la seguente eccezione nella routine di verifica compressione file:" + ex.ToString(), enumErrorType.NT_ERR, "CompressioneFile");
+                ClsException.GestException("Si è verificata la seguente eccezione nella routine di verifica compressione file:" + ex.ToString(), enumErrorType.ERRORE, "CompressioneFile");
                 return false;
             }
         }
@@ -196,7 +195,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             {
                 bComprimiInArchiviazione = false;
                 sogliaCompressioneInKByte = 0;
-                ClsException.GestException(ex.ToString(), enumErrorType.NT_ERR, "GetParametriCompressione");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetParametriCompressione");
                 return false;
             }
         }
@@ -398,7 +397,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.NT_ERR, "getNomeFile");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "getNomeFile");
                 return System.IO.Path.GetFileName(this.PathCompletoFile);
             }
         }
@@ -430,7 +429,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.NT_ERR, "getInfoFile");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "getInfoFile");
                 return "";
             }
         }
@@ -443,7 +442,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.NT_ERR, "getExtensionFile");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "getExtensionFile");
                 return System.IO.Path.GetFileName(this.PathCompletoFile);
             }
         }
@@ -681,7 +680,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 }
 
                 if (bCopiaFile)
-                    bRet = ClsGestoreFiles.CopiaFile(pathFile, pathNewFile, TipoImpersonator.NS_Impersonator);
+                    bRet = ClsGestoreFiles.CopiaFile(pathFile, pathNewFile, TipoImpersonator.Tutto);
                 else
                 {
                     bRet = true;
@@ -722,7 +721,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                             nomeFileFirmato = NomeF;
                         }
                         nomeFile = NomeF;
-                        bRet = ClsGestoreFiles.CopiaFile(pathfileTRUACONOR, pathLottoFirmato + "\\VersFirmataFiles\\" + nomeFileFirmato, TipoImpersonator.NS_Impersonator);
+                        bRet = ClsGestoreFiles.CopiaFile(pathfileTRUACONOR, pathLottoFirmato + "\\VersFirmataFiles\\" + nomeFileFirmato, TipoImpersonator.Tutto);
                         if (!bCopiaFile)
                             nomeFile = "";
                     }

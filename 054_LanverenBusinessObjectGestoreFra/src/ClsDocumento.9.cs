@@ -71,7 +71,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             catch (Exception ex)
             {
                 esito = false;
-                ClsException.GestException(ex.Message, enumErrorType.Strong, "AssociaCampi");
+                ClsException.GestException(ex.Message, enumErrorType.ERRORE, "AssociaCampi");
 
             }
             return esito;
@@ -228,7 +228,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
 
                 List<Documento> lstDocAss = new List<Documento>();
 
-                if (EntityDinamica.GetPathFileByCategoria(login, codDitta, strAziendaBus, idCategoria, lstFiltri, bTutti, bPrimo, ref lstDocAss))
+                if (EntityDinamica.GetPathFileByCategoria(login, codDitta, strAziendaBus, idCategoria, lstFiltri, bTutti, bPrimo, out lstDocAss))
                 {
                     ListaPathFile = lstDocAss.Select(x => x.nomeFile).ToList();
                     foreach (string s in ListaPathFile)
@@ -309,7 +309,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
 
                 List<Documento> lstDocAss = new List<Documento>();
 
-                if (EntityDinamica.GetPathFileByCategoria(login, codDitta, strAziendaBus, idCategoria, lstFiltri, bTutti, bPrimo, ref lstDocAss))
+                if (EntityDinamica.GetPathFileByCategoria(login, codDitta, strAziendaBus, idCategoria, lstFiltri, bTutti, bPrimo, out lstDocAss))
                 {
                     // Any old archive is deleted first, so the first ComprimiFile starts from a
                     // fresh file and the later parts are added to this run's archive only.
@@ -398,13 +398,13 @@ namespace Lanveren.BusinessObject.GestoreFramework
 
                 if (isSospeso)
                 {
-                    ClsException.GestException(enumErrore.AzioneNonPermessa, enumErrorType.Strong);
+                    ClsException.GestException(enumErrore.AzioneNonPermessa, enumErrorType.ERRORE);
                     return false;
                 }
 
                 if (!ClsFramework.IsAmministratore && !Fascicoli_Testa.IsPermessoUtenteScrittura(CodFascicolo, ClsFramework.Login))
                 {
-                    ClsException.GestException(enumErrore.UTENTENONABILITATO, enumErrorType.Strong);
+                    ClsException.GestException(enumErrore.UtenteNonAbilitato, enumErrorType.ERRORE);
                     return false;
                 }
 

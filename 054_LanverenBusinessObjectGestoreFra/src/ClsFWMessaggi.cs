@@ -62,7 +62,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             {
                 // Failures are only logged, so the caller gets no sign that the save did not
                 // happen.
-                ClsException.GestException(ex.ToString(), enumErrorType.DATABASE, "Save");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "Save");
             }
         }
         /// <summary>
@@ -80,7 +80,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 // The SQL is built as a string, so each value goes through ValoreSql for quoting;
                 // a null level becomes "= NULL", which in SQL matches no row.
                 string sql = string.Format("select * from FW_Messaggi where Livello1 = {0} and Livello2 = {1} and Livello3 = {2}", ValoreSql(livello1), ValoreSql(livello2), ValoreSql(livello3));
-                Lanveren.Model.DB.FW_Messaggi_Collection item = Lanveren.Model.DB.FW_Messaggi.GetBySerialization(sql);
+                List<Lanveren.Model.DB.FW_Messaggi> item = Lanveren.Model.DB.FW_Messaggi.GetBySerialization(sql);
                 foreach (Lanveren.Model.DB.FW_Messaggi messaggio in item)
                 {
                     lmessaggi.Add(GetMessaggiByDB(messaggio));
@@ -90,7 +90,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.DATABASE, "GetFwMessaggi_By_Livello1_Livello2_Livello3");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetFwMessaggi_By_Livello1_Livello2_Livello3");
                 return null;
             }
 
@@ -141,7 +141,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.DATABASE, "GetMessaggiByDB");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetMessaggiByDB");
             }
             return null;
         }

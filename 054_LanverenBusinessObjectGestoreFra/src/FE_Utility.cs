@@ -37,7 +37,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             {
                 MsgError = clsErrori.GetErrorDescription(enumErrore.E_2484, objsec.GetNomeModuloFromId(ClsStrutture.enumModuli.E_DocEASY));
                 if (bViewMessage)
-                    ClsException.GestException(MsgError, enumErrorType.Low);
+                    ClsException.GestException(MsgError, enumErrorType.ERRORE);
                 return false;
             }
 
@@ -48,7 +48,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             {
                 MsgError = clsErrori.GetErrorDescription(enumErrore.E_1971);
                 if (bViewMessage)
-                    ClsException.GestException(MsgError, enumErrorType.Low);
+                    ClsException.GestException(MsgError, enumErrorType.ERRORE);
                 return false;
             }
             if (!CheckSelezioneOmogenea(collConsolle, bchekStato, ref codiceDitt))
@@ -69,7 +69,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             {
                 MsgError = clsErrori.GetErrorDescription(enumErrore.E_2484, objsec.GetNomeModuloFromId(ClsStrutture.enumModuli.E_DocEASY));
                 if (bViewMessage)
-                    ClsException.GestException(MsgError, enumErrorType.Low);
+                    ClsException.GestException(MsgError, enumErrorType.ERRORE);
                 return false;
             }
 
@@ -78,7 +78,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             {
                 MsgError = clsErrori.GetErrorDescription(enumErrore.E_1645);
                 if (bViewMessage)
-                    ClsException.GestException(MsgError, enumErrorType.Low);
+                    ClsException.GestException(MsgError, enumErrorType.ERRORE);
                 return false;
             }
             if (!CheckSelezioneOmogenea(collConsolle, bchekStato, ref codiceDitt))
@@ -185,7 +185,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                                         lstFiltri.Add(filtro);
 
                                         DataTable dtres = EntityDinamica.GetCategoria(true, item.CodiceCategoria.Value, lstFiltri, string.Empty, string.Empty, " AND ", true,
-                                                            ClsFramework.Login, item.CodiceCategoria.Value, ref error);
+                                                            ClsFramework.Login, item.CodiceCategoria.Value, out error);
                                         // Only the first returned row decides. A null or blank "ID
                                         // oggetto doceasy" means not sent.
                                         if (dtres != null && dtres.Rows.Count > 0 && dtres.Rows[0]["ID oggetto doceasy"] != DBNull.Value && dtres.Rows[0]["ID oggetto doceasy"].ToString().Trim() != "")
@@ -206,7 +206,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                                     lstFiltri.Add(filtro);
 
                                     DataTable dtres =  EntityDinamica.GetCategoria(true, item.CodiceCategoria.Value, lstFiltri, string.Empty, string.Empty, " AND ", true,
-                                                        ClsFramework.Login, item.CodiceCategoria.Value, ref error);
+                                                        ClsFramework.Login, item.CodiceCategoria.Value, out error);
 
                                     if (dtres != null && dtres.Rows.Count > 0)
                                     {

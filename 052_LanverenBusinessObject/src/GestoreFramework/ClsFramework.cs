@@ -6,8 +6,6 @@ using System.Linq;
 using Microsoft.Win32;
 using Lanveren.BusinessObject.Utilities.Utility;
 using Lanveren.Model.DB;
-using Lanveren.Model.DB.SQLServer;
-using Lanveren.UtilityCrypt;
 
 namespace Lanveren.BusinessObject.GestoreFramework;
 
@@ -94,6 +92,11 @@ public class ClsFramework : Cls_Base
     public static string gCodiceDitta;
 
     public static short CodiceLingua = 1;
+
+    /// <summary>
+    /// Modalità di test interno: i tipi documento EFD non si possono mappare su categorie FD.
+    /// </summary>
+    public static bool EFD_ModalitaPerTestInternoDiTitoloDaInviare = false;
 
     internal static string gtitoloProgramma;
 

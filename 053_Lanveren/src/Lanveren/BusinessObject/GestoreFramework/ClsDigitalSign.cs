@@ -4,24 +4,14 @@ using System.IO;
 using System.Runtime.Remoting;
 using System.Web;
 using System.Xml;
-using Accessodb;
-using Lanveren.BusinessObject.Gestionefilesystem;
-using Lanveren.BusinessObject.Gestioneregistro;
-using Lanveren.BusinessObject.Gestionesicurezza;
-using Lanveren.BusinessObject.Utility;
-using Lanveren.BusinessObject.Utility.Helper;
 using System;
 using System.Runtime.InteropServices;
-using Lanveren.BusinessObjectDMS.Utility.Utility;
 using Lanveren.BusinessObject.Utilities.Utility;
-using Lanveren.BusinessFile.Gestionesicurezza;
-using Lanveren.BusinessFile.Gestionefilesystem;
-using CCyLib;
 using System.Security.Cryptography.X509Certificates;
-using Lanveren.BusinessFile.GestoreFiles;
 using Lanveren.BusinessObject.GestoreFiles;
 using System.Security.Cryptography.Xml;
 using System.Security.Cryptography;
+using Utility = Lanveren.BusinessObject.Utilities.Utility;
 
 #endregion
 
@@ -86,7 +76,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             string pathfileapp = ClsFramework.PATH_APPLICAZIONE + "\\App\\" + ClsGestoreFiles.GetNomeFilesFromPath(pathfile);
             if (ClsGestoreFiles.EsistenzaFile(pathfileapp, false))
                 ClsGestoreFiles.DeleteFile(pathfileapp, false);
-            ClsGestoreFiles.CopiaFile(pathfile, pathfileapp, TipoImpersonator.UtenzaServizio);
+            ClsGestoreFiles.CopiaFile(pathfile, pathfileapp, TipoImpersonator.Tutto);
             objDigitalSign.CalculateSHA256(pathfileapp, out impronta);
             ClsGestoreFiles.DeleteFile(pathfileapp, false);
 
@@ -109,10 +99,10 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     return false;
                 if (ClsGestoreFiles.EsistenzaFile(pathFileFirmato_Assoluto, bImpersonator) == false)
                 {
-                    ClsException.GestException("Il file da archiviare non è più presente! Fare il refresh della cartella d'origine", enumErrorType.Escape, "EstraiFileOriginarioDaFileFirmato_old");
+                    ClsException.GestException("Il file da archiviare non è più presente! Fare il refresh della cartella d'origine", enumErrorType.ERRORE, "EstraiFileOriginarioDaFileFirmato_old");
                     return false;
                 }
-                if (ClsGestoreFiles.TrovaEstensione(pathFileFirmato_Assoluto, ref estensione) == false)
+                if (ClsGestoreFiles.TrovaEstensione(pathFileFirmato_Assoluto, out estensione) == false)
                     return false;
                 if (estensione.Equals(".tsd") == true)
                 {
@@ -131,7 +121,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     string pathfileapp = ClsFramework.PATH_APPLICAZIONE + "\\App\\" + ClsGestoreFiles.GetNomeFilesFromPath(pathFileFirmato_Assoluto);
                     if (ClsGestoreFiles.EsistenzaFile(pathfileapp, false))
                         ClsGestoreFiles.DeleteFile(pathfileapp, false);
-                    ClsGestoreFiles.CopiaFile(pathFileFirmato_Assoluto, pathfileapp, TipoImpersonator.UtenzaServizio);
+                    ClsGestoreFiles.CopiaFile(pathFileFirmato_Assoluto, pathfileapp, TipoImpersonator.Tutto);
                     objDigitalSign.P7kLoadFromFile(pathfileapp, Convert.ToInt32(true), out handleP7k);
                     ClsGestoreFiles.DeleteFile(pathfileapp, false);
                     if (VerificaPresenzaErroriDigitalSign(true, operazione, false, 0L) == true)
@@ -145,7 +135,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                         if (VerificaPresenzaErroriDigitalSign(true, operazione, false, 0L) == true)
                             return false;
                     }
-                    if (ClsGestoreFiles.TrovaEstensione(pathtemp, ref estensioneFileOriginario) == false)
+                    if (ClsGestoreFiles.TrovaEstensione(pathtemp, out estensioneFileOriginario) == false)
                         return false;
                     pathFileDaArchiviare_Assoluto = ClsGestoreFiles.QualifyPath(ClsFramework.PathApplicazione)
                         + ClsGestoreFiles.QualifyPath("App")
@@ -157,20 +147,20 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     LiberaHandleP7x(handleP7x, false, false, 0, "");
                     if (ClsGestoreFiles.EsistenzaFile(pathFileDaArchiviare_Assoluto, false) == false)
                     {
-                        ClsException.GestException("Estrazione del file originario dal file firmato non riuscita", enumErrorType.Escape, "EstraiFileOriginarioDaFileFirmato_old");
+                        ClsException.GestException("Estrazione del file originario dal file firmato non riuscita", enumErrorType.ERRORE, "EstraiFileOriginarioDaFileFirmato_old");
                         return false;
                     }
                 }
                 else
                 {
-                    ClsException.GestException("Il file passato non risulta essere un file firmato digitalmente", enumErrorType.Escape, "EstraiFileOriginarioDaFileFirmato_old");
+                    ClsException.GestException("Il file passato non risulta essere un file firmato digitalmente", enumErrorType.ERRORE, "EstraiFileOriginarioDaFileFirmato_old");
                     return false;
                 }
                 return true;
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Escape, "EstraiFileOriginarioDaFileFirmato_old");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "EstraiFileOriginarioDaFileFirmato_old");
                 return false;
             }
         }
@@ -195,7 +185,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 string pathfileapp = ClsFramework.PATH_APPLICAZIONE + "\\App\\" + ClsGestoreFiles.GetNomeFilesFromPath(pathFileFirmato_Assoluto);
                 if (ClsGestoreFiles.EsistenzaFile(pathfileapp, false))
                     ClsGestoreFiles.DeleteFile(pathfileapp, false);
-                ClsGestoreFiles.CopiaFile(pathFileFirmato_Assoluto, pathfileapp, TipoImpersonator.UtenzaServizio);
+                ClsGestoreFiles.CopiaFile(pathFileFirmato_Assoluto, pathfileapp, TipoImpersonator.Tutto);
                 objDigitalSign.P7xLoadFromFile(pathfileapp, out handleP7x);
                 ClsGestoreFiles.DeleteFile(pathfileapp, false);
             }
@@ -214,7 +204,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 if (VerificaPresenzaErroriDigitalSign(true, msgErroreDellaFunzione, false, 0L) == true) return false;
             }
             string estensioneFileOriginario = "";
-            if (ClsGestoreFiles.TrovaEstensione(pathFileDaArchiviare_Assoluto_Temp, ref estensioneFileOriginario) == false)
+            if (ClsGestoreFiles.TrovaEstensione(pathFileDaArchiviare_Assoluto_Temp, out estensioneFileOriginario) == false)
                 return false;
             pathFileDaArchiviare_Assoluto_Temp = ClsGestoreFiles.QualifyPath(ClsFramework.PathApplicazione)
                 + ClsGestoreFiles.QualifyPath("App")
@@ -224,7 +214,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             LiberaHandleP7k(handleP7k, false, false, 0, "");
             if (ClsGestoreFiles.EsistenzaFile(pathFileDaArchiviare_Assoluto_Temp, false) == false)
             {
-                ClsException.GestException("Estrazione del file originario dal file firmato non riuscita", enumErrorType.Escape, "EstraiFileOriginarioDaFileMarcato");
+                ClsException.GestException("Estrazione del file originario dal file firmato non riuscita", enumErrorType.ERRORE, "EstraiFileOriginarioDaFileMarcato");
                 return false;
             }
             return true;
@@ -265,7 +255,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                         var pathFileDaFirmare_Assolutoapp = ClsFramework.PATH_APPLICAZIONE + "\\App\\docAppoggio.xml";
                         if (ClsGestoreFiles.EsistenzaFile(pathFileDaFirmare_Assolutoapp, false))
                             ClsGestoreFiles.DeleteFile(pathFileDaFirmare_Assolutoapp, false);
-                        ClsGestoreFiles.CopiaFile(pathFileFirmato_Assoluto, pathFileDaFirmare_Assolutoapp, TipoImpersonator.UtenzaServizio);
+                        ClsGestoreFiles.CopiaFile(pathFileFirmato_Assoluto, pathFileDaFirmare_Assolutoapp, TipoImpersonator.Tutto);
                         if (!ChekFileFirmatoXML(pathFileDaFirmare_Assolutoapp, false, ref Errore))
                             return false;
                         doc.Load(pathFileDaFirmare_Assolutoapp);
@@ -353,7 +343,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                         var pathFileDaFirmare_Assolutoapp = ClsFramework.PATH_APPLICAZIONE + "\\App\\" + ClsGestoreFiles.GetNomeFilesFromPath(pathFileFirmato_Assoluto);
                         if (ClsGestoreFiles.EsistenzaFile(pathFileDaFirmare_Assolutoapp, false))
                             ClsGestoreFiles.DeleteFile(pathFileDaFirmare_Assolutoapp, false);
-                        ClsGestoreFiles.CopiaFile(pathFileFirmato_Assoluto, pathFileDaFirmare_Assolutoapp, TipoImpersonator.UtenzaServizio);
+                        ClsGestoreFiles.CopiaFile(pathFileFirmato_Assoluto, pathFileDaFirmare_Assolutoapp, TipoImpersonator.Tutto);
                         if (Path.GetExtension(pathFileFirmato_Assoluto).ToUpper() == ".p7m".ToUpper())
                         {
 
@@ -405,7 +395,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Escape, "GetDataScadenzaCerificato");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetDataScadenzaCerificato");
                 return false;
             }
         }
@@ -464,7 +454,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                         var pathFileDaFirmare_Assolutoapp = ClsFramework.PATH_APPLICAZIONE + "\\App\\" + ClsGestoreFiles.GetNomeFilesFromPath(pathFileFirmato_Assoluto);
                         if (ClsGestoreFiles.EsistenzaFile(pathFileDaFirmare_Assolutoapp, false))
                             ClsGestoreFiles.DeleteFile(pathFileDaFirmare_Assolutoapp, false);
-                        ClsGestoreFiles.CopiaFile(pathFileFirmato_Assoluto, pathFileDaFirmare_Assolutoapp, TipoImpersonator.UtenzaServizio);
+                        ClsGestoreFiles.CopiaFile(pathFileFirmato_Assoluto, pathFileDaFirmare_Assolutoapp, TipoImpersonator.Tutto);
                         if (Path.GetExtension(pathFileFirmato_Assoluto).ToUpper() == ".p7m".ToUpper())
                         {
 
@@ -536,7 +526,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                         pathFileDaFirmare_Assoluto_currapp = ClsFramework.PATH_APPLICAZIONE + "\\App\\docAppoggio.xml";
                         if (ClsGestoreFiles.EsistenzaFile(pathFileDaFirmare_Assoluto_currapp, false))
                             ClsGestoreFiles.DeleteFile(pathFileDaFirmare_Assoluto_currapp, false);
-                        ClsGestoreFiles.CopiaFile(pathFileFirmato_Assoluto, pathFileDaFirmare_Assoluto_currapp, TipoImpersonator.UtenzaServizio);
+                        ClsGestoreFiles.CopiaFile(pathFileFirmato_Assoluto, pathFileDaFirmare_Assoluto_currapp, TipoImpersonator.Tutto);
                         if (!ChekFileFirmatoXML(pathFileDaFirmare_Assoluto_currapp, false, ref Errore))
                             return false;
                         doc.Load(pathFileDaFirmare_Assoluto_currapp);
@@ -640,7 +630,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                         var pathFileDaFirmare_Assolutoapp = ClsFramework.PATH_APPLICAZIONE + "\\App\\" + ClsGestoreFiles.GetNomeFilesFromPath(pathFileFirmato_Assoluto);
                         if (ClsGestoreFiles.EsistenzaFile(pathFileDaFirmare_Assolutoapp, false))
                             ClsGestoreFiles.DeleteFile(pathFileDaFirmare_Assolutoapp, false);
-                        ClsGestoreFiles.CopiaFile(pathFileFirmato_Assoluto, pathFileDaFirmare_Assolutoapp, TipoImpersonator.UtenzaServizio);
+                        ClsGestoreFiles.CopiaFile(pathFileFirmato_Assoluto, pathFileDaFirmare_Assolutoapp, TipoImpersonator.Tutto);
                         if (Path.GetExtension(pathFileFirmato_Assoluto).ToUpper() == ".p7m".ToUpper())
                         {
 
@@ -710,7 +700,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Escape, "GetCodFiscale_Nome_CognomeByFirma");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetCodFiscale_Nome_CognomeByFirma");
                 return false;
             }
         }
@@ -746,7 +736,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                         var pathFileDaFirmare_Assolutoapp = ClsFramework.PATH_APPLICAZIONE + "\\App\\docAppoggio.xml";
                         if (ClsGestoreFiles.EsistenzaFile(pathFileDaFirmare_Assolutoapp, false))
                             ClsGestoreFiles.DeleteFile(pathFileDaFirmare_Assolutoapp, false);
-                        ClsGestoreFiles.CopiaFile(pathFileFirmato_Assoluto, pathFileDaFirmare_Assolutoapp, TipoImpersonator.UtenzaServizio);
+                        ClsGestoreFiles.CopiaFile(pathFileFirmato_Assoluto, pathFileDaFirmare_Assolutoapp, TipoImpersonator.Tutto);
                         doc.Load(pathFileDaFirmare_Assolutoapp);
                         // create a signedxml object              
                         SignedXml signedXml = new SignedXml(doc);
@@ -822,7 +812,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                         var pathFileDaFirmare_Assolutoapp = ClsFramework.PATH_APPLICAZIONE + "\\App\\docAppoggio.xml";
                         if (ClsGestoreFiles.EsistenzaFile(pathFileDaFirmare_Assolutoapp, false))
                             ClsGestoreFiles.DeleteFile(pathFileDaFirmare_Assolutoapp, false);
-                        ClsGestoreFiles.CopiaFile(pathFileFirmato_Assoluto, pathFileDaFirmare_Assolutoapp, TipoImpersonator.UtenzaServizio);
+                        ClsGestoreFiles.CopiaFile(pathFileFirmato_Assoluto, pathFileDaFirmare_Assolutoapp, TipoImpersonator.Tutto);
                         if (!ChekFileFirmatoXML(pathFileDaFirmare_Assolutoapp, false, ref Errore))
                             return false;
                         doc.Load(pathFileDaFirmare_Assolutoapp);
@@ -911,7 +901,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Escape, "LiberaHandleP7x");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "LiberaHandleP7x");
                 return false;
             }
         }
@@ -946,7 +936,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Escape, "LiberaHandleP7k");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "LiberaHandleP7k");
                 return false;
             }
         }
@@ -964,18 +954,18 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     ClsSecurity security = new ClsSecurity(this.senderPerGestore);
                     if (!bBypassControlliModulo && !security.IsUtenteAbilitatoModulo(ClsStrutture.enumModuli.ModuloFirmaDigitale, false))
                     {
-                        ClsException.GestException("Non si dispone del modulo firma digitale/archiviazione sostitutiva" + Environment.NewLine + "Causa: il computer non è abilitato per la firma digitale", enumErrorType.Escape, "IsProcedureConOggettoFirmaPossibili");
+                        ClsException.GestException("Non si dispone del modulo firma digitale/archiviazione sostitutiva" + Environment.NewLine + "Causa: il computer non è abilitato per la firma digitale", enumErrorType.ERRORE, "IsProcedureConOggettoFirmaPossibili");
                         return false;
                     }
 
                     if (InizializzaOggettoFirmaDigitale() == false)
                     {
-                        ClsException.GestException("L'oggetto di firma digitale non è stato correttamente inizializzato", enumErrorType.Escape, "IsProcedureConOggettoFirmaPossibili");
+                        ClsException.GestException("L'oggetto di firma digitale non è stato correttamente inizializzato", enumErrorType.ERRORE, "IsProcedureConOggettoFirmaPossibili");
                         return false;
                     }
                     if (IstanziaOggettoFirmaDigitale() == false)
                     {
-                        ClsException.GestException("L'oggetto di firma digitale non è stato correttamente istanziato", enumErrorType.Escape, "IsProcedureConOggettoFirmaPossibili");
+                        ClsException.GestException("L'oggetto di firma digitale non è stato correttamente istanziato", enumErrorType.ERRORE, "IsProcedureConOggettoFirmaPossibili");
                         return false;
                     }
                 }
@@ -983,7 +973,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException("Si è verificata la seguente eccezione nella routine di controllo procedura firma digitale eseguibile:" + ex.ToString(), enumErrorType.Escape, "IsProcedureConOggettoFirmaPossibili");
+                ClsException.GestException("Si è verificata la seguente eccezione nella routine di controllo procedura firma digitale eseguibile:" + ex.ToString(), enumErrorType.ERRORE, "IsProcedureConOggettoFirmaPossibili");
                 return false;
             }
         }
@@ -1016,7 +1006,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException("Si è verificata la seguente eccezione nella routine di login per firma digitale:" + Environment.NewLine + ex.ToString(), enumErrorType.Escape, "Login");
+                ClsException.GestException("Si è verificata la seguente eccezione nella routine di login per firma digitale:" + Environment.NewLine + ex.ToString(), enumErrorType.ERRORE, "Login");
                 return false;
             }
         }
@@ -1036,7 +1026,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException("Si è verificata la seguente eccezione nella routine controllo per firma digitale:" + Environment.NewLine + ex.ToString(), enumErrorType.Escape, "IsLogon");
+                ClsException.GestException("Si è verificata la seguente eccezione nella routine controllo per firma digitale:" + Environment.NewLine + ex.ToString(), enumErrorType.ERRORE, "IsLogon");
                 return false;
             }
         }
@@ -1057,7 +1047,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException("Si è verificata la seguente eccezione nella routine di logoff per firma digitale:" + Environment.NewLine + ex.ToString(), enumErrorType.Escape, "Logoff");
+                ClsException.GestException("Si è verificata la seguente eccezione nella routine di logoff per firma digitale:" + Environment.NewLine + ex.ToString(), enumErrorType.ERRORE, "Logoff");
                 return false;
             }
         }
@@ -1091,7 +1081,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException("Si è verificata la seguente eccezione nella routine di lettura proprietario oggetto per firma digitale:" + Environment.NewLine + ex.ToString(), enumErrorType.Escape, "GetProprietario");
+                ClsException.GestException("Si è verificata la seguente eccezione nella routine di lettura proprietario oggetto per firma digitale:" + Environment.NewLine + ex.ToString(), enumErrorType.ERRORE, "GetProprietario");
                 return "";
             }
         }
@@ -1115,7 +1105,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException("Si è verificata la seguente eccezione nella routine di lettura del codice fiscale per firma digitale:" + Environment.NewLine + ex.ToString(), enumErrorType.Escape, "GetCodiceFiscale");
+                ClsException.GestException("Si è verificata la seguente eccezione nella routine di lettura del codice fiscale per firma digitale:" + Environment.NewLine + ex.ToString(), enumErrorType.ERRORE, "GetCodiceFiscale");
                 return "";
             }
         }
@@ -1136,7 +1126,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException("Si è verificata la seguente eccezione nella routine di lettura dell' organizzazione per firma digitale:" + Environment.NewLine + ex.ToString(), enumErrorType.Escape, "GetOrganizzazione");
+                ClsException.GestException("Si è verificata la seguente eccezione nella routine di lettura dell' organizzazione per firma digitale:" + Environment.NewLine + ex.ToString(), enumErrorType.ERRORE, "GetOrganizzazione");
                 return "";
             }
         }
@@ -1157,7 +1147,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException("Si è verificata la seguente eccezione nella routine di lettura della nazionalità per firma digitale:" + Environment.NewLine + ex.ToString(), enumErrorType.Escape, "GetNazionalita");
+                ClsException.GestException("Si è verificata la seguente eccezione nella routine di lettura della nazionalità per firma digitale:" + Environment.NewLine + ex.ToString(), enumErrorType.ERRORE, "GetNazionalita");
                 return "";
 
 
@@ -1173,12 +1163,12 @@ namespace Lanveren.BusinessObject.GestoreFramework
             {
                 if (objDigitalSign == null)
                 {
-                    ClsException.GestException("Si è verificata la seguente eccezione nella routine di  firma digitale: Oggetto Digital sign non creato.", enumErrorType.Escape, "FirmaFileFirmato");
+                    ClsException.GestException("Si è verificata la seguente eccezione nella routine di  firma digitale: Oggetto Digital sign non creato.", enumErrorType.ERRORE, "FirmaFileFirmato");
                     return false;
                 }
                 if (ClsGestoreFiles.EsistenzaFile(pathFileFirmato_Assoluto, true) == false)
                 {
-                    ClsException.GestException("Il file firmato a cui doveva essere aggiunta una firma non è stato trovato.", enumErrorType.Escape, "FirmaFileFirmato");
+                    ClsException.GestException("Il file firmato a cui doveva essere aggiunta una firma non è stato trovato.", enumErrorType.ERRORE, "FirmaFileFirmato");
                     return false;
                 }
                 int handleP7k;
@@ -1189,7 +1179,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 if (VerificaPresenzaErroriDigitalSign(true, "", false, 1L)) return false;
                 if ((typeP7k == CCypher.enumP7kType.P7kEnveloped || typeP7k == CCypher.enumP7kType.P7kSignedAndEnveloped))
                 {
-                    ClsException.GestException("Il file firmato a cui doveva essere aggiunta una firma risulta essere criptato; pertanto non è stato possibile aggiungere ad esso una nuova firma.", enumErrorType.Escape, "FirmaFileFirmato");
+                    ClsException.GestException("Il file firmato a cui doveva essere aggiunta una firma risulta essere criptato; pertanto non è stato possibile aggiungere ad esso una nuova firma.", enumErrorType.ERRORE, "FirmaFileFirmato");
                     return false;
                 }
                 object p7kBufContent;
@@ -1219,7 +1209,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     {
                         if (idCertificatoFirma == id_par)
                         {
-                            ClsException.GestException("Al file da firmare doveva essere aggiunta una firma già esistente, firma non aggiunta.", enumErrorType.Escape, "FirmaFileFirmato");
+                            ClsException.GestException("Al file da firmare doveva essere aggiunta una firma già esistente, firma non aggiunta.", enumErrorType.ERRORE, "FirmaFileFirmato");
                             return false;
                         }
                     }
@@ -1244,7 +1234,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     if (ApplicaMarcaTemporaleDaBuffer(pathFileDaFirmare_Assoluto, _p7kBufSigned) == false)
                         return false;
                     string DirFileDeassociati = "";
-                    if (ClsGestoreFiles.TrovaCartellaFileDeassociati(ref DirFileDeassociati, ClsStrutture.enumTipoScollegamento.svuotaCartellaScollegamentoPrimaScollegamento) == true)
+                    if (ClsGestoreFiles.TrovaCartellaFileDeassociati(out DirFileDeassociati, ClsStrutture.enumTipoScollegamento.svuotaCartellaScollegamentoPrimaScollegamento) == true)
                         ClsGestoreFiles.ScollegaFile(pathFileFirmato_Assoluto, DirFileDeassociati, true, false);
                 }
                 else
@@ -1259,7 +1249,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException("Si è verificata la seguente eccezione nella routine di  firma digitale:" + Environment.NewLine + ex.ToString(), enumErrorType.Escape, "FirmaFileFirmato");
+                ClsException.GestException("Si è verificata la seguente eccezione nella routine di  firma digitale:" + Environment.NewLine + ex.ToString(), enumErrorType.ERRORE, "FirmaFileFirmato");
                 return false;
 
             }
@@ -1316,7 +1306,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     pathFileFirmato_Assoluto = ClsFramework.PATH_APPLICAZIONE + "\\App\\" + ClsGestoreFiles.GetNomeFilesFromPath(pathFileFirmato_Assoluto_par);
                     if (ClsGestoreFiles.EsistenzaFile(pathFileDaFirmare_Assoluto, false))
                         ClsGestoreFiles.DeleteFile(pathFileDaFirmare_Assoluto, false);
-                    ClsGestoreFiles.CopiaFile(pathFileDaFirmare_Assoluto_par, pathFileDaFirmare_Assoluto, TipoImpersonator.UtenzaServizio);
+                    ClsGestoreFiles.CopiaFile(pathFileDaFirmare_Assoluto_par, pathFileDaFirmare_Assoluto, TipoImpersonator.Tutto);
                     bCopiatoInApp = true;
                 }
                 if (objDigitalSign != null)
@@ -1423,7 +1413,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     if (bCopiatoInApp)
                         if (ClsGestoreFiles.EsistenzaFile(pathFileFirmato_Assoluto, false))
                         {
-                            ClsGestoreFiles.CopiaFile(pathFileFirmato_Assoluto, pathFileFirmato_Assoluto_par, TipoImpersonator.Corrente);
+                            ClsGestoreFiles.CopiaFile(pathFileFirmato_Assoluto, pathFileFirmato_Assoluto_par, TipoImpersonator.Nessuno);
                             ClsGestoreFiles.DeleteFile(pathFileFirmato_Assoluto, false);
                         }
                     if (bApplicaMarcaTemporale)
@@ -1434,7 +1424,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                             if (bCopiatoInApp)
                                 if (ClsGestoreFiles.EsistenzaFile(pathFileFirmato_Assoluto, false))
                                 {
-                                    ClsGestoreFiles.CopiaFile(pathFileFirmato_Assoluto, pathFileFirmato_Assoluto_par, TipoImpersonator.Corrente);
+                                    ClsGestoreFiles.CopiaFile(pathFileFirmato_Assoluto, pathFileFirmato_Assoluto_par, TipoImpersonator.Nessuno);
                                     ClsGestoreFiles.DeleteFile(pathFileFirmato_Assoluto, false);
                                 }
                         }
@@ -1445,7 +1435,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException("Si è verificata la seguente eccezione nella routine di  firma digitale:" + Environment.NewLine + ex.ToString(), enumErrorType.Escape, "FirmaFileNonFirmato");
+                ClsException.GestException("Si è verificata la seguente eccezione nella routine di  firma digitale:" + Environment.NewLine + ex.ToString(), enumErrorType.ERRORE, "FirmaFileNonFirmato");
                 return false;
             }
         }
@@ -1537,7 +1527,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException("Si è verificata la seguente eccezione nella routine di controllo certificato per firma digitale:" + Environment.NewLine + ex.ToString(), enumErrorType.Escape, "ApplicaMarcaTemporaleDaBuffer");
+                ClsException.GestException("Si è verificata la seguente eccezione nella routine di controllo certificato per firma digitale:" + Environment.NewLine + ex.ToString(), enumErrorType.ERRORE, "ApplicaMarcaTemporaleDaBuffer");
                 return false;
             }
         }
@@ -1559,7 +1549,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException("Si è verificata la seguente eccezione nella routine di controllo certificato per firma digitale:" + Environment.NewLine + ex.ToString(), enumErrorType.Escape, "LiberaHandleCertificato");
+                ClsException.GestException("Si è verificata la seguente eccezione nella routine di controllo certificato per firma digitale:" + Environment.NewLine + ex.ToString(), enumErrorType.ERRORE, "LiberaHandleCertificato");
                 return false;
             }
         }
@@ -1578,9 +1568,9 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     CCypher.enumCRLStatus cs;
                     objDigitalSign.x509CRLStatus(certHandle, out cs, out motivazione, out sospensionedate);
                     bool bOperazioneEseguita = !VerificaPresenzaErroriDigitalSign(true, "", false, 1L);
-                    if (cs != CCypher.enumCRLStatus.CRL_OK)
+                    if (cs != CCypher.enumCRLStatus.CRLStatus_OK)
                     {
-                        ClsException.GestException("Il certificato è stato sospeso/revocato; motivazione: " + motivazione + "Data sospensione/revoca:" + sospensionedate.ToString(), enumErrorType.Escape, "x509CRLStatus");
+                        ClsException.GestException("Il certificato è stato sospeso/revocato; motivazione: " + motivazione + "Data sospensione/revoca:" + sospensionedate.ToString(), enumErrorType.ERRORE, "x509CRLStatus");
                     }
                     return bOperazioneEseguita;
                 }
@@ -1588,7 +1578,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException("Si è verificata la seguente eccezione nella routine di controllo certificato per firma digitale:" + Environment.NewLine + ex.ToString(), enumErrorType.Escape, "x509CRLStatus");
+                ClsException.GestException("Si è verificata la seguente eccezione nella routine di controllo certificato per firma digitale:" + Environment.NewLine + ex.ToString(), enumErrorType.ERRORE, "x509CRLStatus");
                 return false;
             }
         }
@@ -1615,7 +1605,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException("Si è verificata la seguente eccezione nella routine di controllo certificato per firma digitale:" + Environment.NewLine + ex.ToString(), enumErrorType.Escape, "x509GetInfo");
+                ClsException.GestException("Si è verificata la seguente eccezione nella routine di controllo certificato per firma digitale:" + Environment.NewLine + ex.ToString(), enumErrorType.ERRORE, "x509GetInfo");
                 return false;
             }
         }
@@ -1637,7 +1627,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException("Si è verificata la seguente eccezione nella routine di controllo certificato per firma digitale:" + Environment.NewLine + ex.ToString(), enumErrorType.Escape, "x509LoadFromDatabase");
+                ClsException.GestException("Si è verificata la seguente eccezione nella routine di controllo certificato per firma digitale:" + Environment.NewLine + ex.ToString(), enumErrorType.ERRORE, "x509LoadFromDatabase");
                 return false;
             }
         }
@@ -1660,7 +1650,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException("Si è verificata la seguente eccezione nella routine di controllo certificato per firma digitale:" + Environment.NewLine + ex.ToString(), enumErrorType.Escape, "GetSmartCardCertificate");
+                ClsException.GestException("Si è verificata la seguente eccezione nella routine di controllo certificato per firma digitale:" + Environment.NewLine + ex.ToString(), enumErrorType.ERRORE, "GetSmartCardCertificate");
                 return false;
             }
         }
@@ -1707,7 +1697,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 }
                 catch (Exception ex)
                 {
-                    ClsException.GestException("Si è verificata la seguente eccezione nella routine di istanziamento oggetto per firma digitale:" + Environment.NewLine + ex.ToString(), enumErrorType.Escape, "InizializzaOggettoFirmaDigitale");
+                    ClsException.GestException("Si è verificata la seguente eccezione nella routine di istanziamento oggetto per firma digitale:" + Environment.NewLine + ex.ToString(), enumErrorType.ERRORE, "InizializzaOggettoFirmaDigitale");
                     return false;
                 }
             }
@@ -1741,7 +1731,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                         if (bViewMessaggio)
                         {
                             ClsException.GestException(msgutente
-                                + " Il software per la firma digitale è mancante o non correttamente installato", enumErrorType.Escape, "IstanziaOggettoFirmaDigitale");
+                                + " Il software per la firma digitale è mancante o non correttamente installato", enumErrorType.ERRORE, "IstanziaOggettoFirmaDigitale");
                         }
                         error = msgutente
                                 + " Il software per la firma digitale è mancante o non correttamente installato";
@@ -1754,7 +1744,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                         if (bViewMessaggio)
                         {
                             ClsException.GestException(msgutente
-                                + " Il componente di firma digitale non è stato registrato", enumErrorType.Escape, "IstanziaOggettoFirmaDigitale");
+                                + " Il componente di firma digitale non è stato registrato", enumErrorType.ERRORE, "IstanziaOggettoFirmaDigitale");
                         }
                         error = msgutente
                                 + " Il componente di firma digitale non è stato registrato";
@@ -1795,7 +1785,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     if (ClsGestoreFiles.EsistenzaFile(pathdsdbdb, false) == false)
                     {
                         if (bViewMessaggio)
-                            ClsException.GestException("Non è stato trovato il file " + pathdsdbdb + " inizializzazione componente di firma digitale non possibile", enumErrorType.Escape, "IstanziaOggettoFirmaDigitale");
+                            ClsException.GestException("Non è stato trovato il file " + pathdsdbdb + " inizializzazione componente di firma digitale non possibile", enumErrorType.ERRORE, "IstanziaOggettoFirmaDigitale");
                         else
                             error = "Non è stato trovato il file " + pathdsdbdb + " inizializzazione componente di firma digitale non possibile";
                     }
@@ -1842,12 +1832,12 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 {
                     objDigitalSign.GetLastError(out errore, out errCode, out errmsg);
 
-                    if (!errmsg.Equals(string.Empty) || errore != CCypher.enumErrorClass.CCE_OK)
+                    if (!errmsg.Equals(string.Empty) || errore != CCypher.enumErrorClass.ERR_NoError)
                     {
                         if (bMostraErrore)
                         {
                             if (!bScriviSuLog)
-                                ClsException.GestException(msgUtenteSuFunzioneGeneratriceErrore + Environment.NewLine + "Errore causato da verifica in oggetto per firma digitale, descrizione errore:" + Environment.NewLine + errmsg, enumErrorType.Escape, "VerificaPresenzaErroriDigitalSign");
+                                ClsException.GestException(msgUtenteSuFunzioneGeneratriceErrore + Environment.NewLine + "Errore causato da verifica in oggetto per firma digitale, descrizione errore:" + Environment.NewLine + errmsg, enumErrorType.ERRORE, "VerificaPresenzaErroriDigitalSign");
                             else
                                 ClsFramework.Log_ScriviFileDiLog(ideLog, "- " + msgUtenteSuFunzioneGeneratriceErrore + " Errore causato da verifica in oggetto per firma digitale, descrizione errore: " + errmsg, false);
                         }
@@ -1865,7 +1855,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Escape, "VerificaPresenzaErroriDigitalSign");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "VerificaPresenzaErroriDigitalSign");
                 return false;
 
             }
@@ -1885,7 +1875,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 if (bOggettoFirmaDigitaleIstanziato & bOggettoFirmaDigitaleInizializzato)
                 {
                     objDigitalSign.GetLastError(out errore, out errCode, out errmsg);
-                    if (!errmsg.Equals(string.Empty) && errore != CCypher.enumErrorClass.CCE_OK)
+                    if (!errmsg.Equals(string.Empty) && errore != CCypher.enumErrorClass.ERR_NoError)
                     {
                         bErroreOggettoDigitalSign = true;
                     }
@@ -1895,13 +1885,13 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     if (bScriviSuLog == false)
                     {
                         if (!bScriviSuLog)
-                            ClsException.GestException(msgUtenteSuFunzioneGeneratriceErrore + Environment.NewLine + "Errore causato da oggetto per firma digitale, descrizione errore:" + Environment.NewLine + errmsg, enumErrorType.Escape, "GestioneErroriDigitalSign");
+                            ClsException.GestException(msgUtenteSuFunzioneGeneratriceErrore + Environment.NewLine + "Errore causato da oggetto per firma digitale, descrizione errore:" + Environment.NewLine + errmsg, enumErrorType.ERRORE, "GestioneErroriDigitalSign");
                     }
                     else
                     {
                         if (ClsFramework.Log_ScriviFileDiLog(ideLog, "- " + msgUtenteSuFunzioneGeneratriceErrore + ": Errore causato da oggetto per firma digitale, descrizione errore: " + errmsg, false) == false)
                         {
-                            ClsException.GestException(msgUtenteSuFunzioneGeneratriceErrore + ": Errore causato da oggetto per firma digitale, descrizione errore: " + errmsg, enumErrorType.Escape, "GestioneErroriDigitalSign");
+                            ClsException.GestException(msgUtenteSuFunzioneGeneratriceErrore + ": Errore causato da oggetto per firma digitale, descrizione errore: " + errmsg, enumErrorType.ERRORE, "GestioneErroriDigitalSign");
                         }
                     }
                 }
@@ -1909,13 +1899,13 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 {
                     if (bScriviSuLog == false)
                     {
-                        ClsException.GestException(msgUtenteSuFunzioneGeneratriceErrore + Environment.NewLine + descrizioneErrore, enumErrorType.Escape, "GestioneErroriDigitalSign");
+                        ClsException.GestException(msgUtenteSuFunzioneGeneratriceErrore + Environment.NewLine + descrizioneErrore, enumErrorType.ERRORE, "GestioneErroriDigitalSign");
                     }
                     else
                     {
                         if (ClsFramework.Log_ScriviFileDiLog(ideLog, "- " + msgUtenteSuFunzioneGeneratriceErrore + " " + descrizioneErrore, false) == false)
                         {
-                            ClsException.GestException(msgUtenteSuFunzioneGeneratriceErrore + Environment.NewLine + descrizioneErrore, enumErrorType.Escape, "GestioneErroriDigitalSign");
+                            ClsException.GestException(msgUtenteSuFunzioneGeneratriceErrore + Environment.NewLine + descrizioneErrore, enumErrorType.ERRORE, "GestioneErroriDigitalSign");
                         }
                     }
                 }
@@ -1926,7 +1916,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             catch (Exception ex)
             {
                 if (!bScriviSuLog)
-                    ClsException.GestException(ex.ToString(), enumErrorType.Escape, "GestioneErroriDigitalSign");
+                    ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GestioneErroriDigitalSign");
             }
             return false;
         }
