@@ -67,9 +67,31 @@ namespace SytaVan
         public void SOLNONEXSetToolTip() { }
         public string NTSText { get { return Text; } set { Text = value; } }
 
-        public virtual void NTSZoom() { NTSZoomClick?.Invoke(this, EventArgs.Empty); }
+        // The host's zoom tables by number (as the plug-ins pass them to NTSSetParam*Tabe).
+        static readonly System.Collections.Generic.Dictionary<int, string> ZoomTables = new System.Collections.Generic.Dictionary<int, string>
+        {
+            { 1, "ZOOMARTICO" }, { 3, "ZOOMANAGRA" }, { 4, "ZOOMANAGRA" }, { 5, "ZOOMANAGRAF" }, { 6, "ZOOMANAGRA" }, { 10, "ZOOMCOMMESS" },
+            { 12, "ZOOMANAGRA" }, { 57, "ZOOMTABAPPR" }, { 86, "ZOOMTABCAUC" }, { 97, "ZOOMTABCENA" }, { 99, "ZOOMTABCFAM" }, { 110, "ZOOMTABCIVA" },
+            { 170, "ZOOMTABESCO" }, { 200, "ZOOMTABMAGA" }, { 215, "ZOOMTABPAGA" }, { 283, "ZOOMTABTPBF" },
+        };
+
+        // F5 or the editor button: the plug-in's own handler, else the zoom window of the field's table.
+        public virtual void NTSZoom()
+        {
+            if (NTSZoomClick != null) { NTSZoomClick(this, EventArgs.Empty); return; }
+            string zoom = NTSZoomName;
+            if (zoom.Length == 0 && !ZoomTables.TryGetValue(NTSZoomTable, out zoom)) return;
+            var f = FindForm() as FRM__CHIL;
+            var p = new CLE__CLDP();
+            NTSZOOM.strIn = Text;
+            if (NTSZOOM.ZoomStrIn(zoom, f?.DittaCorrente ?? CLE__APP.Current?.Ditta ?? "", ref p) && NTSZOOM.strIn != Text)
+            {
+                Text = NTSZOOM.strIn;
+                Validate();
+            }
+        }
         // Only zoom fields show the editor button.
-        protected override bool ShowButton { get { return NTSForzaVisZoom || NTSZoomTable > 0 || NTSZoomName.Length > 0 || NTSZoomClick != null; } }
+        protected override bool ShowButton { get { return NTSForzaVisZoom || ZoomTables.ContainsKey(NTSZoomTable) || NTSZoomName.Length > 0 || NTSZoomClick != null; } }
         public void NTSSetParamZoom(string zoomName) { NTSZoomName = zoomName ?? ""; }
         public void NTSSetRichiesto() { NTSRichiesto = true; NTSAllowEmpty = false; }
         public void NTSSetToolTip() { }

@@ -212,6 +212,7 @@ namespace SytaVan
             { "ANAGEN", new[] { "an_conto", "an_descr1", "1" } },
             { "ANAGCA", new[] { "ac_conto", "ac_descr1", "1" } },
             { "ARTICO", new[] { "ar_codart", "ar_descr", "1" } },
+            { "TABMAST", new[] { "tb_codmast", "tb_desmast", "1" } },
             { "COMMESS", new[] { "co_comme", "co_descr1", "1" } },
             { "DESTDIV", new[] { "dd_coddest", "dd_nomdest", "1" } },
             { "OPERAT", new[] { "opnome", "opdescr", "0" } },
