@@ -11,6 +11,7 @@ using System.Linq;
 using System.Net;
 using System.Text;
 using Lanveren.BusinessObject.Utilities;
+using Utility = Lanveren.BusinessObject.Utilities.Utility;
 
 namespace SelmeNix
 {
@@ -2046,8 +2047,8 @@ namespace SelmeNix
                     return false;
                 if (versXML == ClsVersione.VersioneFatturaElettronica.FeFormatoAttivoV1 )
                 {
-                    Utility.FattElettr_1_1.FatturaElettronicaType tipoDocFe = null;
-                    tipoDocFe = (Utility.FattElettr_1_1.FatturaElettronicaType)Lanveren.BusinessObject.Utilities.Utility.ClsUtilityXml.DeSerializeFromFile(fileName, typeof(Utility.FattElettr_1_1.FatturaElettronicaType));
+                    FattElettr_1_1.FatturaElettronicaType tipoDocFe = null;
+                    tipoDocFe = (FattElettr_1_1.FatturaElettronicaType)Lanveren.BusinessObject.Utilities.Utility.ClsUtilityXml.DeSerializeFromFile(fileName, typeof(FattElettr_1_1.FatturaElettronicaType));
                     ClsXml clsXml = new ClsXml();
                     if (!clsXml.ValidazioneXml(fileName, clsXml.XsdFatturaElettronica_v1_1, ref err))
                     { 
@@ -2071,9 +2072,9 @@ namespace SelmeNix
                 else if (versXML == ClsVersione.VersioneFatturaElettronica.FeFormatoAttivoV2 )
                 {
                     //Per allineare alle 2 versioni
-                    Utility.FattElettr_1_2_1.FatturaElettronicaType tipoDocFe = null;
+                    FattElettr_1_2_1.FatturaElettronicaType tipoDocFe = null;
 
-                    tipoDocFe = (Utility.FattElettr_1_2_1.FatturaElettronicaType)Lanveren.BusinessObject.Utilities.Utility.ClsUtilityXml.DeSerializeFromFile(fileName, typeof(Utility.FattElettr_1_2_1.FatturaElettronicaType));
+                    tipoDocFe = (FattElettr_1_2_1.FatturaElettronicaType)Lanveren.BusinessObject.Utilities.Utility.ClsUtilityXml.DeSerializeFromFile(fileName, typeof(FattElettr_1_2_1.FatturaElettronicaType));
                     ClsXml clsXml = new ClsXml();
                     if (!clsXml.ValidazioneXml(fileName, clsXml.XsdFatturaElettronica_v1_2_1, ref err))
                     {
@@ -2093,9 +2094,9 @@ namespace SelmeNix
                 }
                 else if (versXML == ClsVersione.VersioneFatturaElettronica.FeFsm10 )
                 {
-                    Utility.FattElettr_Semplificata_1_0_1.FatturaElettronicaType tipoDocFe = null;
+                    FattElettr_Semplificata_1_0_1.FatturaElettronicaType tipoDocFe = null;
 
-                    tipoDocFe = (Utility.FattElettr_Semplificata_1_0_1.FatturaElettronicaType)Lanveren.BusinessObject.Utilities.Utility.ClsUtilityXml.DeSerializeFromFile(fileName, typeof(Utility.FattElettr_Semplificata_1_0_1.FatturaElettronicaType));
+                    tipoDocFe = (FattElettr_Semplificata_1_0_1.FatturaElettronicaType)Lanveren.BusinessObject.Utilities.Utility.ClsUtilityXml.DeSerializeFromFile(fileName, typeof(FattElettr_Semplificata_1_0_1.FatturaElettronicaType));
                     ClsXml clsXml = new ClsXml();
                     if (!clsXml.ValidazioneXml(fileName, clsXml.XsdFatturaElettronica_FSM10, ref err))
                     {

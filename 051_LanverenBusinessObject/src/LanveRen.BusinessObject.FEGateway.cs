@@ -13,6 +13,7 @@ using Lanveren.BusinessObject.Utilities;
 using FattElettr_1_2_1;
 using FattElettr_Semplificata_1_0_1;
 using Lanveren.Sdk.IntegrazioneSdk;
+using NTSConvPdf;
 using ZalvoLia;
 using Newtonsoft.Json;
 using Utility = Lanveren.BusinessObject.Utilities.Utility;

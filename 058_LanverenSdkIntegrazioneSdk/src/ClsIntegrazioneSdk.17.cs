@@ -527,7 +527,7 @@ namespace Lanveren.Sdk.IntegrazioneSdk
                 }
 
                 string str = System.IO.Path.Combine(PathTmp, desNomeFile);
-                ClsGestoreFiles.SalvaFileByPathAssoluto(sFile, str);
+                ClsGestoreFiles.SalvaFileByPathAssoluto(sFile, str, false);
 
                 docNuovo.LoadStreamFromfile(str);
                 docNuovo.PathCompletoFile = str;
@@ -588,7 +588,7 @@ namespace Lanveren.Sdk.IntegrazioneSdk
 
                 pathTmp = System.IO.Path.Combine(pathTmp, System.IO.Path.GetFileName(nomeFile));
 
-                ClsGestoreFiles.SalvaFileByPathAssoluto(sfile, pathTmp);
+                ClsGestoreFiles.SalvaFileByPathAssoluto(sfile, pathTmp, false);
 
                 return doc.AggiornaFileDocumento(pathTmp, false, false, ref msgErrore);
                 

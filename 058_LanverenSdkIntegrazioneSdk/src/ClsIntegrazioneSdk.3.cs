@@ -801,7 +801,7 @@ namespace Lanveren.Sdk.IntegrazioneSdk
                         if (datiGeneraliIn.DatiGeneraliDocumento.DatiCassaPrevidenziale[nCount].RitenutaSpecified)
                         {
                             body.DatiGenerali.DatiGeneraliDocumento.DatiCassaPrevidenziale[nCount].RitenutaSpecified = true;
-                            body.DatiGenerali.DatiGeneraliDocumento.DatiCassaPrevidenziale[nCount].Ritenuta = datiGeneraliIn.DatiGeneraliDocumento.DatiCassaPrevidenziale[nCount].Ritenuta;
+                            body.DatiGenerali.DatiGeneraliDocumento.DatiCassaPrevidenziale[nCount].Ritenuta = (FattElettr_1_2_1.RitenutaType)datiGeneraliIn.DatiGeneraliDocumento.DatiCassaPrevidenziale[nCount].Ritenuta;
                         }
                         if (datiGeneraliIn.DatiGeneraliDocumento.DatiCassaPrevidenziale[nCount].Natura != null)
                         {
@@ -833,7 +833,7 @@ namespace Lanveren.Sdk.IntegrazioneSdk
                     for (int nCount = 0; nCount < datiGeneraliIn.DatiGeneraliDocumento.ScontoMaggiorazione.Length; nCount++)
                     {
                         body.DatiGenerali.DatiGeneraliDocumento.ScontoMaggiorazione[nCount] = new FattElettr_1_2_1.ScontoMaggiorazioneType();
-                        body.DatiGenerali.DatiGeneraliDocumento.ScontoMaggiorazione[nCount].Tipo = datiGeneraliIn.DatiGeneraliDocumento.ScontoMaggiorazione[nCount].Tipo;
+                        body.DatiGenerali.DatiGeneraliDocumento.ScontoMaggiorazione[nCount].Tipo = (FattElettr_1_2_1.TipoScontoMaggiorazioneType)datiGeneraliIn.DatiGeneraliDocumento.ScontoMaggiorazione[nCount].Tipo;
                         if (datiGeneraliIn.DatiGeneraliDocumento.ScontoMaggiorazione[nCount].PercentualeSpecified)
                         {
                             body.DatiGenerali.DatiGeneraliDocumento.ScontoMaggiorazione[nCount].PercentualeSpecified = true;
@@ -868,7 +868,7 @@ namespace Lanveren.Sdk.IntegrazioneSdk
                 if (datiGeneraliIn.DatiGeneraliDocumento.Art73Specified)
                 {
                     body.DatiGenerali.DatiGeneraliDocumento.Art73Specified = true;
-                    body.DatiGenerali.DatiGeneraliDocumento.Art73 = datiGeneraliIn.DatiGeneraliDocumento.Art73;
+                    body.DatiGenerali.DatiGeneraliDocumento.Art73 = (FattElettr_1_2_1.Art73Type)datiGeneraliIn.DatiGeneraliDocumento.Art73;
                 }
 
                 // ∑ DatiOrdineAcquisto
@@ -1064,7 +1064,7 @@ namespace Lanveren.Sdk.IntegrazioneSdk
                     if (dateBeni.DettaglioLinee[nCount].TipoCessionePrestazioneSpecified)
                     {
                         body.DatiBeniServizi.DettaglioLinee[nCount].TipoCessionePrestazioneSpecified = true;
-                        body.DatiBeniServizi.DettaglioLinee[nCount].TipoCessionePrestazione = dateBeni.DettaglioLinee[nCount].TipoCessionePrestazione;
+                        body.DatiBeniServizi.DettaglioLinee[nCount].TipoCessionePrestazione = (FattElettr_1_2_1.TipoCessionePrestazioneType)dateBeni.DettaglioLinee[nCount].TipoCessionePrestazione;
                     }
 
                     //CodiceArticolo
@@ -1107,7 +1107,7 @@ namespace Lanveren.Sdk.IntegrazioneSdk
                         for (int nCount2 = 0; nCount2 < dateBeni.DettaglioLinee[nCount].ScontoMaggiorazione.Length; nCount2++)
                         {
                             body.DatiBeniServizi.DettaglioLinee[nCount].ScontoMaggiorazione[nCount2] = new FattElettr_1_2_1.ScontoMaggiorazioneType();
-                            body.DatiBeniServizi.DettaglioLinee[nCount].ScontoMaggiorazione[nCount2].Tipo = dateBeni.DettaglioLinee[nCount].ScontoMaggiorazione[nCount2].Tipo;
+                            body.DatiBeniServizi.DettaglioLinee[nCount].ScontoMaggiorazione[nCount2].Tipo = (FattElettr_1_2_1.TipoScontoMaggiorazioneType)dateBeni.DettaglioLinee[nCount].ScontoMaggiorazione[nCount2].Tipo;
                             if (dateBeni.DettaglioLinee[nCount].ScontoMaggiorazione[nCount2].PercentualeSpecified)
                             {
                                 body.DatiBeniServizi.DettaglioLinee[nCount].ScontoMaggiorazione[nCount2].PercentualeSpecified = true;
@@ -1128,7 +1128,7 @@ namespace Lanveren.Sdk.IntegrazioneSdk
                     if (dateBeni.DettaglioLinee[nCount].RitenutaSpecified)
                     {
                         body.DatiBeniServizi.DettaglioLinee[nCount].RitenutaSpecified = true;
-                        body.DatiBeniServizi.DettaglioLinee[nCount].Ritenuta = dateBeni.DettaglioLinee[nCount].Ritenuta;
+                        body.DatiBeniServizi.DettaglioLinee[nCount].Ritenuta = (FattElettr_1_2_1.RitenutaType)dateBeni.DettaglioLinee[nCount].Ritenuta;
                     }
                     // A line Natura that does not convert adds a line-specific error, distinct
                     // from the summary and welfare fund ones.
@@ -1209,7 +1209,7 @@ namespace Lanveren.Sdk.IntegrazioneSdk
                     if (dateBeni.DatiRiepilogo[nCount].EsigibilitaIVASpecified)
                     {
                         body.DatiBeniServizi.DatiRiepilogo[nCount].EsigibilitaIVASpecified = true;
-                        body.DatiBeniServizi.DatiRiepilogo[nCount].EsigibilitaIVA = dateBeni.DatiRiepilogo[nCount].EsigibilitaIVA;
+                        body.DatiBeniServizi.DatiRiepilogo[nCount].EsigibilitaIVA = (FattElettr_1_2_1.EsigibilitaIVAType)dateBeni.DatiRiepilogo[nCount].EsigibilitaIVA;
                     }
                     // RiferimentoNormativo is copied raw, without SetToBasicLatin.
                     body.DatiBeniServizi.DatiRiepilogo[nCount].RiferimentoNormativo = dateBeni.DatiRiepilogo[nCount].RiferimentoNormativo;

@@ -6,6 +6,7 @@ using Lanveren.BusinessObject.Utilities.Utility;
 using Lanveren.BusinessObject.Utilities;
 using System;
 using System.Xml.Serialization;
+using Utility = Lanveren.BusinessObject.Utilities.Utility;
 
 namespace Lanveren.Sdk.IntegrazioneSdk
 {
@@ -385,7 +386,7 @@ namespace Lanveren.Sdk.IntegrazioneSdk
                 for (Int32 indDati = 0; indDati < CessionarioCommittenteIn.DatiAnagrafici.Anagrafica.Items.Length; indDati++)
                 {
                     // Dati identificativi
-                    objFatturaElettronicaHeaderOut.CessionarioCommittente.AltriDatiIdentificativi.ItemsElementName[indDati] = CessionarioCommittenteIn.DatiAnagrafici.Anagrafica.ItemsElementName[indDati];
+                    objFatturaElettronicaHeaderOut.CessionarioCommittente.AltriDatiIdentificativi.ItemsElementName[indDati] = (FattElettr_Semplificata_1_0_1.ItemsChoiceType5)CessionarioCommittenteIn.DatiAnagrafici.Anagrafica.ItemsElementName[indDati];
                     objFatturaElettronicaHeaderOut.CessionarioCommittente.AltriDatiIdentificativi.Items[indDati] = CessionarioCommittenteIn.DatiAnagrafici.Anagrafica.Items[indDati];
                 }
                 // Sede
@@ -423,7 +424,7 @@ namespace Lanveren.Sdk.IntegrazioneSdk
                     for (Int32 indRappresentante = 0; indRappresentante < CessionarioCommittenteIn.RappresentanteFiscale.Items.Length; indRappresentante++)
                     {
                         // Dati identificativi
-                        objFatturaElettronicaHeaderOut.CessionarioCommittente.AltriDatiIdentificativi.RappresentanteFiscale.ItemsElementName[indRappresentante] = CessionarioCommittenteIn.RappresentanteFiscale.ItemsElementName[indRappresentante];
+                        objFatturaElettronicaHeaderOut.CessionarioCommittente.AltriDatiIdentificativi.RappresentanteFiscale.ItemsElementName[indRappresentante] = (FattElettr_Semplificata_1_0_1.ItemsChoiceType4)CessionarioCommittenteIn.RappresentanteFiscale.ItemsElementName[indRappresentante];
                         objFatturaElettronicaHeaderOut.CessionarioCommittente.AltriDatiIdentificativi.RappresentanteFiscale.Items[indRappresentante] = CessionarioCommittenteIn.RappresentanteFiscale.Items[indRappresentante];
                     }
                 }

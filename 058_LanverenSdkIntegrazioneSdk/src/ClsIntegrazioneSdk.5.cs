@@ -11,6 +11,7 @@ using PelvoVia;
 using Lanveren.BusinessObject.GestoreFramework;
 using Lanveren.BusinessObject.Utilities.Utility;
 using TelerikWinFormGriglie;
+using ClsXml = PelvoVia.ClsXml;
 
 // ISTRUZIONI INTERFACCIA XML
 // Per la generazione della fattura fare riferimento ai campi nell'interfaccia esterna da valorizzare per l'ogg. Modulo di fatturazione Elettronica, ultima versione

@@ -11,6 +11,7 @@ using Lanveren.BusinessObject.GestoreFramework;
 using Lanveren.BusinessObject.GestoreFiles;
 using Lanveren.BusinessObject.Utilities.Utility;
 using System.IO;
+using Utility = Lanveren.BusinessObject.Utilities.Utility;
 namespace Lanveren.Sdk.IntegrazioneSdk
 {
     public partial class ClsIntegrazioneSdk : IDisposable

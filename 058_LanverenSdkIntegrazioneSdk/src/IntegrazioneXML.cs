@@ -9,6 +9,7 @@ using Lanveren.BusinessObject.Utilities.Utility;
 using static Lanveren.BusinessObject.Utilities.Utility.ClsStrutture;
 using Lanveren.BusinessObject.GestoreFiles;
 using System.Windows.Forms;
+using ClsXml = PelvoVia.ClsXml;
 
 namespace Lanveren.Sdk.IntegrazioneSdk
 {

@@ -147,7 +147,7 @@ namespace WelreNia
                                         _lClsFE_Consolle.IdProvider = _idProvider;
                                         string _serr = "";
                                         _lClsFE_Consolle.Update(ref _serr);
-                                        ClsFE_ProviderLogAccessi.InsertLog(_idProvider, C_ATTIVITA_INVIO_FE, "FE INVIATA CORRETTAMENTE : " + FileToSend, "");
+                                        ClsFE_ProviderLogAccessi.InsertLog(_idProvider, C_ATTIVITA_INVIO_FE, "FE INVIATA CORRETTAMENTE : " + FileToSend, "", "");
                                     }
                                     numeroFattureInviate = numeroFattureInviate + 1;
                                 }
@@ -161,7 +161,7 @@ namespace WelreNia
                                         _lClsFE_Consolle.Note = "Inviato da Noninviato a provider" + response.StatusCode.ToString();
                                         string _serr = "";
                                         _lClsFE_Consolle.Update(ref _serr);
-                                        ClsFE_ProviderLogAccessi.InsertLog(_idProvider, C_ATTIVITA_INVIO_FE, "FE NON INVIATA : " + FileToSend + response.Content.ToString(), "");
+                                        ClsFE_ProviderLogAccessi.InsertLog(_idProvider, C_ATTIVITA_INVIO_FE, "FE NON INVIATA : " + FileToSend + response.Content.ToString(), "", "");
                                     }
                                 }
                             }
@@ -261,7 +261,7 @@ namespace WelreNia
             string folder = System.IO.Path.Combine(ClsFramework.PATH_APPLICAZIONE, "App");
             if (!ClsGestoreFiles.EsistenzaCartella(folder))
             {
-                ClsGestoreFiles.CreaCartelle(folder);
+                ClsGestoreFiles.CreaCartelle(folder, false);
             }
             string folderProvider = System.IO.Path.Combine(folder, "Archiva");
             if (!ClsGestoreFiles.EsistenzaCartella(folderProvider))

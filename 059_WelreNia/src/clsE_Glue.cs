@@ -371,7 +371,7 @@ namespace WelreNia
                 string folder = Path.Combine(ClsFramework.PATH_APPLICAZIONE, "App");
                 if (!ClsGestoreFiles.EsistenzaCartella(folder))
                 {
-                    ClsGestoreFiles.CreaCartelle(folder);
+                    ClsGestoreFiles.CreaCartelle(folder, false);
                 }
 
                 string folderProvider = Path.Combine(folder, C_EGLUE_APP_CARTELLA_FE_PASSIVE);
@@ -437,7 +437,7 @@ namespace WelreNia
                         // The order matters: back up locally, then delete on the server. The
                         // remote ZIP is removed only after analysis and backup both succeed, so a
                         // failed package stays on the server and is downloaded again next run.
-                        if (ClsGestoreFiles.CopiaFileASNewName(fZip.FullName, folderBackUp, NomeFileZipTimeStamp))
+                        if (ClsGestoreFiles.CopiaFileASNewName(fZip.FullName, folderBackUp, NomeFileZipTimeStamp, TipoImpersonator.Nessuno, false))
                         {
                             msgF = clsErrori.GetErrorDescription(enumErrore.C_E2931, new string[] { fZip.FullName, folderBackUp });
 
@@ -612,7 +612,7 @@ namespace WelreNia
                                 }
                                 OriginalFileName = GETOriginalFileNameCaseSen(OriginalFileName);
 
-                                if (ClsGestoreFiles.CopiaFileASNewName(downloadFiles.FullName, PathDestinazione, OriginalFileName))
+                                if (ClsGestoreFiles.CopiaFileASNewName(downloadFiles.FullName, PathDestinazione, OriginalFileName, TipoImpersonator.Nessuno, false))
                                 {
                                     msgF = clsErrori.GetErrorDescription(enumErrore.C_E0186, new string[] { downloadFiles.FullName, fileZip.Name, OriginalFileName });
 

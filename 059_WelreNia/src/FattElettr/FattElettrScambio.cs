@@ -1,4 +1,4 @@
-// The invoice exchange model the plug-ins fill and GenerazioneFatturaElettronica (058) turns into FatturaPA 1.2.1 or the simplified invoice: the FatturaPA 1.2 structure.
+// The invoice exchange model the plug-ins fill and GenerazioneFatturaElettronica (058) turns into FatturaPA 1.2.1 or the simplified invoice: the FatturaPA 1.2 structure, codes as text.
 using System;
 using System.Xml.Serialization;
 
@@ -10,13 +10,13 @@ namespace FattElettrScambio
     public partial class FatturaElettronicaType
     {
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public FatturaElettronicaHeaderType FatturaElettronicaHeader { get; set; }
+        public FatturaElettronicaHeaderType FatturaElettronicaHeader;
         [XmlElement("FatturaElettronicaBody", Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public FatturaElettronicaBodyType[] FatturaElettronicaBody { get; set; }
+        public FatturaElettronicaBodyType[] FatturaElettronicaBody;
         [XmlAttribute]
-        public FormatoTrasmissioneType versione { get; set; }
+        public FormatoTrasmissioneType versione;
         [XmlAttribute]
-        public string SistemaEmittente { get; set; }
+        public string SistemaEmittente;
     }
 
     [Serializable]
@@ -24,19 +24,27 @@ namespace FattElettrScambio
     public partial class FatturaElettronicaHeaderType
     {
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public DatiTrasmissioneType DatiTrasmissione { get; set; }
+        public DatiTrasmissioneType DatiTrasmissione;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public CedentePrestatoreType CedentePrestatore { get; set; }
+        public CedentePrestatoreType CedentePrestatore;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public RappresentanteFiscaleType RappresentanteFiscale { get; set; }
+        public RappresentanteFiscaleType RappresentanteFiscale;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public CessionarioCommittenteType CessionarioCommittente { get; set; }
+        public CessionarioCommittenteType CessionarioCommittente;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public TerzoIntermediarioSoggettoEmittenteType TerzoIntermediarioOSoggettoEmittente { get; set; }
+        public TerzoIntermediarioSoggettoEmittenteType TerzoIntermediarioOSoggettoEmittente;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public SoggettoEmittenteType SoggettoEmittente { get; set; }
+        public SoggettoEmittenteType SoggettoEmittente;
         [XmlIgnore]
-        public bool SoggettoEmittenteSpecified { get; set; }
+        public bool SoggettoEmittenteSpecified;
+        [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
+        public bool ClientePrivato;
+        [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
+        public string CodiceDestinatario;
+        [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
+        public string PECClientePrivato;
+        [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
+        public string RiferimentoAmministrazione;
     }
 
     [Serializable]
@@ -44,17 +52,17 @@ namespace FattElettrScambio
     public partial class DatiTrasmissioneType
     {
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public IdFiscaleType IdTrasmittente { get; set; }
+        public IdFiscaleType IdTrasmittente;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public string ProgressivoInvio { get; set; }
+        public string ProgressivoInvio;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public FormatoTrasmissioneType FormatoTrasmissione { get; set; }
+        public FormatoTrasmissioneType FormatoTrasmissione;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public string CodiceDestinatario { get; set; }
+        public string CodiceDestinatario;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public ContattiTrasmittenteType ContattiTrasmittente { get; set; }
+        public ContattiTrasmittenteType ContattiTrasmittente;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public string PECDestinatario { get; set; }
+        public string PECDestinatario;
     }
 
     [Serializable]
@@ -62,9 +70,9 @@ namespace FattElettrScambio
     public partial class IdFiscaleType
     {
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public string IdPaese { get; set; }
+        public string IdPaese;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public string IdCodice { get; set; }
+        public string IdCodice;
     }
 
     [Serializable]
@@ -72,9 +80,9 @@ namespace FattElettrScambio
     public partial class ContattiTrasmittenteType
     {
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public string Telefono { get; set; }
+        public string Telefono;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public string Email { get; set; }
+        public string Email;
     }
 
     [Serializable]
@@ -82,17 +90,17 @@ namespace FattElettrScambio
     public partial class CedentePrestatoreType
     {
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public DatiAnagraficiCedenteType DatiAnagrafici { get; set; }
+        public DatiAnagraficiCedenteType DatiAnagrafici;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public IndirizzoType Sede { get; set; }
+        public IndirizzoType Sede;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public IndirizzoType StabileOrganizzazione { get; set; }
+        public IndirizzoType StabileOrganizzazione;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public IscrizioneREAType IscrizioneREA { get; set; }
+        public IscrizioneREAType IscrizioneREA;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public ContattiType Contatti { get; set; }
+        public ContattiType Contatti;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public string RiferimentoAmministrazione { get; set; }
+        public string RiferimentoAmministrazione;
     }
 
     [Serializable]
@@ -100,23 +108,23 @@ namespace FattElettrScambio
     public partial class DatiAnagraficiCedenteType
     {
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public IdFiscaleType IdFiscaleIVA { get; set; }
+        public IdFiscaleType IdFiscaleIVA;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public string CodiceFiscale { get; set; }
+        public string CodiceFiscale;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public AnagraficaType Anagrafica { get; set; }
+        public AnagraficaType Anagrafica;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public string AlboProfessionale { get; set; }
+        public string AlboProfessionale;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public string ProvinciaAlbo { get; set; }
+        public string ProvinciaAlbo;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public string NumeroIscrizioneAlbo { get; set; }
+        public string NumeroIscrizioneAlbo;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified, DataType = "date")]
-        public DateTime DataIscrizioneAlbo { get; set; }
+        public DateTime DataIscrizioneAlbo;
         [XmlIgnore]
-        public bool DataIscrizioneAlboSpecified { get; set; }
+        public bool DataIscrizioneAlboSpecified;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public RegimeFiscaleType RegimeFiscale { get; set; }
+        public RegimeFiscaleType RegimeFiscale;
     }
 
     [Serializable]
@@ -127,14 +135,14 @@ namespace FattElettrScambio
         [XmlElement("Nome", typeof(string), Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
         [XmlElement("Cognome", typeof(string), Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
         [XmlChoiceIdentifier("ItemsElementName")]
-        public string[] Items { get; set; }
+        public string[] Items;
         [XmlElement("ItemsElementName")]
         [XmlIgnore]
-        public ItemsChoiceType[] ItemsElementName { get; set; }
+        public ItemsChoiceType[] ItemsElementName;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public string Titolo { get; set; }
+        public string Titolo;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public string CodEORI { get; set; }
+        public string CodEORI;
     }
 
     [Serializable]
@@ -142,17 +150,17 @@ namespace FattElettrScambio
     public partial class IndirizzoType
     {
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public string Indirizzo { get; set; }
+        public string Indirizzo;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public string NumeroCivico { get; set; }
+        public string NumeroCivico;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public string CAP { get; set; }
+        public string CAP;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public string Comune { get; set; }
+        public string Comune;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public string Provincia { get; set; }
+        public string Provincia;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public string Nazione { get; set; }
+        public string Nazione;
     }
 
     [Serializable]
@@ -160,19 +168,19 @@ namespace FattElettrScambio
     public partial class IscrizioneREAType
     {
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public string Ufficio { get; set; }
+        public string Ufficio;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public string NumeroREA { get; set; }
+        public string NumeroREA;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public decimal CapitaleSociale { get; set; }
+        public decimal CapitaleSociale;
         [XmlIgnore]
-        public bool CapitaleSocialeSpecified { get; set; }
+        public bool CapitaleSocialeSpecified;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public SocioUnicoType SocioUnico { get; set; }
+        public SocioUnicoType SocioUnico;
         [XmlIgnore]
-        public bool SocioUnicoSpecified { get; set; }
+        public bool SocioUnicoSpecified;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public StatoLiquidazioneType StatoLiquidazione { get; set; }
+        public StatoLiquidazioneType StatoLiquidazione;
     }
 
     [Serializable]
@@ -180,11 +188,11 @@ namespace FattElettrScambio
     public partial class ContattiType
     {
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public string Telefono { get; set; }
+        public string Telefono;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public string Fax { get; set; }
+        public string Fax;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public string Email { get; set; }
+        public string Email;
     }
 
     [Serializable]
@@ -192,7 +200,7 @@ namespace FattElettrScambio
     public partial class RappresentanteFiscaleType
     {
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public DatiAnagraficiRappresentanteType DatiAnagrafici { get; set; }
+        public DatiAnagraficiRappresentanteType DatiAnagrafici;
     }
 
     [Serializable]
@@ -200,11 +208,11 @@ namespace FattElettrScambio
     public partial class DatiAnagraficiRappresentanteType
     {
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public IdFiscaleType IdFiscaleIVA { get; set; }
+        public IdFiscaleType IdFiscaleIVA;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public string CodiceFiscale { get; set; }
+        public string CodiceFiscale;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public AnagraficaType Anagrafica { get; set; }
+        public AnagraficaType Anagrafica;
     }
 
     [Serializable]
@@ -212,13 +220,13 @@ namespace FattElettrScambio
     public partial class CessionarioCommittenteType
     {
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public DatiAnagraficiCessionarioType DatiAnagrafici { get; set; }
+        public DatiAnagraficiCessionarioType DatiAnagrafici;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public IndirizzoType Sede { get; set; }
+        public IndirizzoType Sede;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public IndirizzoType StabileOrganizzazione { get; set; }
+        public IndirizzoType StabileOrganizzazione;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public RappresentanteFiscaleCessionarioType RappresentanteFiscale { get; set; }
+        public RappresentanteFiscaleCessionarioType RappresentanteFiscale;
     }
 
     [Serializable]
@@ -226,11 +234,11 @@ namespace FattElettrScambio
     public partial class DatiAnagraficiCessionarioType
     {
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public IdFiscaleType IdFiscaleIVA { get; set; }
+        public IdFiscaleType IdFiscaleIVA;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public string CodiceFiscale { get; set; }
+        public string CodiceFiscale;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public AnagraficaType Anagrafica { get; set; }
+        public AnagraficaType Anagrafica;
     }
 
     [Serializable]
@@ -238,15 +246,15 @@ namespace FattElettrScambio
     public partial class RappresentanteFiscaleCessionarioType
     {
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public IdFiscaleType IdFiscaleIVA { get; set; }
+        public IdFiscaleType IdFiscaleIVA;
         [XmlElement("Denominazione", typeof(string), Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
         [XmlElement("Nome", typeof(string), Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
         [XmlElement("Cognome", typeof(string), Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
         [XmlChoiceIdentifier("ItemsElementName")]
-        public string[] Items { get; set; }
+        public string[] Items;
         [XmlElement("ItemsElementName")]
         [XmlIgnore]
-        public ItemsChoiceType1[] ItemsElementName { get; set; }
+        public ItemsChoiceType1[] ItemsElementName;
     }
 
     [Serializable]
@@ -254,7 +262,7 @@ namespace FattElettrScambio
     public partial class TerzoIntermediarioSoggettoEmittenteType
     {
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public DatiAnagraficiTerzoIntermediarioType DatiAnagrafici { get; set; }
+        public DatiAnagraficiTerzoIntermediarioType DatiAnagrafici;
     }
 
     [Serializable]
@@ -262,11 +270,11 @@ namespace FattElettrScambio
     public partial class DatiAnagraficiTerzoIntermediarioType
     {
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public IdFiscaleType IdFiscaleIVA { get; set; }
+        public IdFiscaleType IdFiscaleIVA;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public string CodiceFiscale { get; set; }
+        public string CodiceFiscale;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public AnagraficaType Anagrafica { get; set; }
+        public AnagraficaType Anagrafica;
     }
 
     [Serializable]
@@ -274,15 +282,15 @@ namespace FattElettrScambio
     public partial class FatturaElettronicaBodyType
     {
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public DatiGeneraliType DatiGenerali { get; set; }
+        public DatiGeneraliType DatiGenerali;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public DatiBeniServiziType DatiBeniServizi { get; set; }
+        public DatiBeniServiziType DatiBeniServizi;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public DatiVeicoliType DatiVeicoli { get; set; }
+        public DatiVeicoliType DatiVeicoli;
         [XmlElement("DatiPagamento", Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public DatiPagamentoType[] DatiPagamento { get; set; }
+        public DatiPagamentoType[] DatiPagamento;
         [XmlElement("Allegati", Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public AllegatiType[] Allegati { get; set; }
+        public AllegatiType[] Allegati;
     }
 
     [Serializable]
@@ -290,25 +298,25 @@ namespace FattElettrScambio
     public partial class DatiGeneraliType
     {
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public DatiGeneraliDocumentoType DatiGeneraliDocumento { get; set; }
+        public DatiGeneraliDocumentoType DatiGeneraliDocumento;
         [XmlElement("DatiOrdineAcquisto", Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public DatiDocumentiCorrelatiType[] DatiOrdineAcquisto { get; set; }
+        public DatiDocumentiCorrelatiType[] DatiOrdineAcquisto;
         [XmlElement("DatiContratto", Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public DatiDocumentiCorrelatiType[] DatiContratto { get; set; }
+        public DatiDocumentiCorrelatiType[] DatiContratto;
         [XmlElement("DatiConvenzione", Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public DatiDocumentiCorrelatiType[] DatiConvenzione { get; set; }
+        public DatiDocumentiCorrelatiType[] DatiConvenzione;
         [XmlElement("DatiRicezione", Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public DatiDocumentiCorrelatiType[] DatiRicezione { get; set; }
+        public DatiDocumentiCorrelatiType[] DatiRicezione;
         [XmlElement("DatiFattureCollegate", Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public DatiDocumentiCorrelatiType[] DatiFattureCollegate { get; set; }
+        public DatiDocumentiCorrelatiType[] DatiFattureCollegate;
         [XmlElement("DatiSAL", Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public DatiSALType[] DatiSAL { get; set; }
+        public DatiSALType[] DatiSAL;
         [XmlElement("DatiDDT", Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public DatiDDTType[] DatiDDT { get; set; }
+        public DatiDDTType[] DatiDDT;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public DatiTrasportoType DatiTrasporto { get; set; }
+        public DatiTrasportoType DatiTrasporto;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public FatturaPrincipaleType FatturaPrincipale { get; set; }
+        public FatturaPrincipaleType FatturaPrincipale;
     }
 
     [Serializable]
@@ -316,35 +324,35 @@ namespace FattElettrScambio
     public partial class DatiGeneraliDocumentoType
     {
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public TipoDocumentoType TipoDocumento { get; set; }
+        public string TipoDocumento;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public string Divisa { get; set; }
+        public string Divisa;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified, DataType = "date")]
-        public DateTime Data { get; set; }
+        public DateTime Data;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public string Numero { get; set; }
-        [XmlElement("DatiRitenuta", Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public DatiRitenutaType[] DatiRitenuta { get; set; }
+        public string Numero;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public DatiBolloType DatiBollo { get; set; }
+        public DatiRitenutaType DatiRitenuta;
+        [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
+        public DatiBolloType DatiBollo;
         [XmlElement("DatiCassaPrevidenziale", Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public DatiCassaPrevidenzialeType[] DatiCassaPrevidenziale { get; set; }
+        public DatiCassaPrevidenzialeType[] DatiCassaPrevidenziale;
         [XmlElement("ScontoMaggiorazione", Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public ScontoMaggiorazioneType[] ScontoMaggiorazione { get; set; }
+        public ScontoMaggiorazioneType[] ScontoMaggiorazione;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public decimal ImportoTotaleDocumento { get; set; }
+        public decimal ImportoTotaleDocumento;
         [XmlIgnore]
-        public bool ImportoTotaleDocumentoSpecified { get; set; }
+        public bool ImportoTotaleDocumentoSpecified;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public decimal Arrotondamento { get; set; }
+        public decimal Arrotondamento;
         [XmlIgnore]
-        public bool ArrotondamentoSpecified { get; set; }
+        public bool ArrotondamentoSpecified;
         [XmlElement("Causale", Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public string[] Causale { get; set; }
+        public string[] Causale;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public Art73Type Art73 { get; set; }
+        public Art73Type Art73;
         [XmlIgnore]
-        public bool Art73Specified { get; set; }
+        public bool Art73Specified;
     }
 
     [Serializable]
@@ -352,13 +360,13 @@ namespace FattElettrScambio
     public partial class DatiRitenutaType
     {
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public TipoRitenutaType TipoRitenuta { get; set; }
+        public string TipoRitenuta;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public decimal ImportoRitenuta { get; set; }
+        public decimal ImportoRitenuta;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public decimal AliquotaRitenuta { get; set; }
+        public decimal AliquotaRitenuta;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public CausalePagamentoType CausalePagamento { get; set; }
+        public string CausalePagamento;
     }
 
     [Serializable]
@@ -366,11 +374,11 @@ namespace FattElettrScambio
     public partial class DatiBolloType
     {
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public BolloVirtualeType BolloVirtuale { get; set; }
+        public BolloVirtualeType BolloVirtuale;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public decimal ImportoBollo { get; set; }
+        public decimal ImportoBollo;
         [XmlIgnore]
-        public bool ImportoBolloSpecified { get; set; }
+        public bool ImportoBolloSpecified;
     }
 
     [Serializable]
@@ -378,27 +386,25 @@ namespace FattElettrScambio
     public partial class DatiCassaPrevidenzialeType
     {
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public TipoCassaType TipoCassa { get; set; }
+        public string TipoCassa;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public decimal AlCassa { get; set; }
+        public decimal AlCassa;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public decimal ImportoContributoCassa { get; set; }
+        public decimal ImportoContributoCassa;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public decimal ImponibileCassa { get; set; }
+        public decimal ImponibileCassa;
         [XmlIgnore]
-        public bool ImponibileCassaSpecified { get; set; }
+        public bool ImponibileCassaSpecified;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public decimal AliquotaIVA { get; set; }
+        public decimal AliquotaIVA;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public RitenutaType Ritenuta { get; set; }
+        public RitenutaType Ritenuta;
         [XmlIgnore]
-        public bool RitenutaSpecified { get; set; }
+        public bool RitenutaSpecified;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public NaturaType Natura { get; set; }
-        [XmlIgnore]
-        public bool NaturaSpecified { get; set; }
+        public string Natura;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public string RiferimentoAmministrazione { get; set; }
+        public string RiferimentoAmministrazione;
     }
 
     [Serializable]
@@ -406,15 +412,15 @@ namespace FattElettrScambio
     public partial class ScontoMaggiorazioneType
     {
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public TipoScontoMaggiorazioneType Tipo { get; set; }
+        public TipoScontoMaggiorazioneType Tipo;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public decimal Percentuale { get; set; }
+        public decimal Percentuale;
         [XmlIgnore]
-        public bool PercentualeSpecified { get; set; }
+        public bool PercentualeSpecified;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public decimal Importo { get; set; }
+        public decimal Importo;
         [XmlIgnore]
-        public bool ImportoSpecified { get; set; }
+        public bool ImportoSpecified;
     }
 
     [Serializable]
@@ -422,21 +428,23 @@ namespace FattElettrScambio
     public partial class DatiDocumentiCorrelatiType
     {
         [XmlElement("RiferimentoNumeroLinea", Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public string[] RiferimentoNumeroLinea { get; set; }
+        public string[] RiferimentoNumeroLinea;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public string IdDocumento { get; set; }
+        public string IdDocumento;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified, DataType = "date")]
-        public DateTime Data { get; set; }
+        public DateTime Data;
         [XmlIgnore]
-        public bool DataSpecified { get; set; }
+        public bool DataSpecified;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public string NumItem { get; set; }
+        public string NumItem;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public string CodiceCommessaConvenzione { get; set; }
+        public string CodiceCommessaConvenzione;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public string CodiceCUP { get; set; }
+        public string CodiceCUP;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public string CodiceCIG { get; set; }
+        public string CodiceCIG;
+        [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
+        public string ElementiRettificati;
     }
 
     [Serializable]
@@ -444,7 +452,7 @@ namespace FattElettrScambio
     public partial class DatiSALType
     {
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public string RiferimentoFase { get; set; }
+        public string RiferimentoFase;
     }
 
     [Serializable]
@@ -452,11 +460,11 @@ namespace FattElettrScambio
     public partial class DatiDDTType
     {
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public string NumeroDDT { get; set; }
+        public string NumeroDDT;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified, DataType = "date")]
-        public DateTime DataDDT { get; set; }
+        public DateTime DataDDT;
         [XmlElement("RiferimentoNumeroLinea", Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public string[] RiferimentoNumeroLinea { get; set; }
+        public string[] RiferimentoNumeroLinea;
     }
 
     [Serializable]
@@ -464,41 +472,41 @@ namespace FattElettrScambio
     public partial class DatiTrasportoType
     {
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public DatiAnagraficiVettoreType DatiAnagraficiVettore { get; set; }
+        public DatiAnagraficiVettoreType DatiAnagraficiVettore;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public string MezzoTrasporto { get; set; }
+        public string MezzoTrasporto;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public string CausaleTrasporto { get; set; }
+        public string CausaleTrasporto;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public string NumeroColli { get; set; }
+        public string NumeroColli;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public string Descrizione { get; set; }
+        public string Descrizione;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public string UnitaMisuraPeso { get; set; }
+        public string UnitaMisuraPeso;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public decimal PesoLordo { get; set; }
+        public decimal PesoLordo;
         [XmlIgnore]
-        public bool PesoLordoSpecified { get; set; }
+        public bool PesoLordoSpecified;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public decimal PesoNetto { get; set; }
+        public decimal PesoNetto;
         [XmlIgnore]
-        public bool PesoNettoSpecified { get; set; }
+        public bool PesoNettoSpecified;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public DateTime DataOraRitiro { get; set; }
+        public DateTime DataOraRitiro;
         [XmlIgnore]
-        public bool DataOraRitiroSpecified { get; set; }
+        public bool DataOraRitiroSpecified;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified, DataType = "date")]
-        public DateTime DataInizioTrasporto { get; set; }
+        public DateTime DataInizioTrasporto;
         [XmlIgnore]
-        public bool DataInizioTrasportoSpecified { get; set; }
+        public bool DataInizioTrasportoSpecified;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public string TipoResa { get; set; }
+        public string TipoResa;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public IndirizzoType IndirizzoResa { get; set; }
+        public IndirizzoType IndirizzoResa;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public DateTime DataOraConsegna { get; set; }
+        public DateTime DataOraConsegna;
         [XmlIgnore]
-        public bool DataOraConsegnaSpecified { get; set; }
+        public bool DataOraConsegnaSpecified;
     }
 
     [Serializable]
@@ -506,13 +514,13 @@ namespace FattElettrScambio
     public partial class DatiAnagraficiVettoreType
     {
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public IdFiscaleType IdFiscaleIVA { get; set; }
+        public IdFiscaleType IdFiscaleIVA;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public string CodiceFiscale { get; set; }
+        public string CodiceFiscale;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public AnagraficaType Anagrafica { get; set; }
+        public AnagraficaType Anagrafica;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public string NumeroLicenzaGuida { get; set; }
+        public string NumeroLicenzaGuida;
     }
 
     [Serializable]
@@ -520,9 +528,9 @@ namespace FattElettrScambio
     public partial class FatturaPrincipaleType
     {
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public string NumeroFatturaPrincipale { get; set; }
+        public string NumeroFatturaPrincipale;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified, DataType = "date")]
-        public DateTime DataFatturaPrincipale { get; set; }
+        public DateTime DataFatturaPrincipale;
     }
 
     [Serializable]
@@ -530,9 +538,9 @@ namespace FattElettrScambio
     public partial class DatiBeniServiziType
     {
         [XmlElement("DettaglioLinee", Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public DettaglioLineeType[] DettaglioLinee { get; set; }
+        public DettaglioLineeType[] DettaglioLinee;
         [XmlElement("DatiRiepilogo", Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public DatiRiepilogoType[] DatiRiepilogo { get; set; }
+        public DatiRiepilogoType[] DatiRiepilogo;
     }
 
     [Serializable]
@@ -540,49 +548,51 @@ namespace FattElettrScambio
     public partial class DettaglioLineeType
     {
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public string NumeroLinea { get; set; }
+        public string NumeroLinea;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public TipoCessionePrestazioneType TipoCessionePrestazione { get; set; }
+        public TipoCessionePrestazioneType TipoCessionePrestazione;
         [XmlIgnore]
-        public bool TipoCessionePrestazioneSpecified { get; set; }
+        public bool TipoCessionePrestazioneSpecified;
         [XmlElement("CodiceArticolo", Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public CodiceArticoloType[] CodiceArticolo { get; set; }
+        public CodiceArticoloType[] CodiceArticolo;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public string Descrizione { get; set; }
+        public string Descrizione;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public decimal Quantita { get; set; }
+        public decimal Quantita;
         [XmlIgnore]
-        public bool QuantitaSpecified { get; set; }
+        public bool QuantitaSpecified;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public string UnitaMisura { get; set; }
+        public string UnitaMisura;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified, DataType = "date")]
-        public DateTime DataInizioPeriodo { get; set; }
+        public DateTime DataInizioPeriodo;
         [XmlIgnore]
-        public bool DataInizioPeriodoSpecified { get; set; }
+        public bool DataInizioPeriodoSpecified;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified, DataType = "date")]
-        public DateTime DataFinePeriodo { get; set; }
+        public DateTime DataFinePeriodo;
         [XmlIgnore]
-        public bool DataFinePeriodoSpecified { get; set; }
+        public bool DataFinePeriodoSpecified;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public decimal PrezzoUnitario { get; set; }
+        public decimal PrezzoUnitario;
         [XmlElement("ScontoMaggiorazione", Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public ScontoMaggiorazioneType[] ScontoMaggiorazione { get; set; }
+        public ScontoMaggiorazioneType[] ScontoMaggiorazione;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public decimal PrezzoTotale { get; set; }
+        public decimal PrezzoTotale;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public decimal AliquotaIVA { get; set; }
+        public decimal AliquotaIVA;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public RitenutaType Ritenuta { get; set; }
+        public decimal Imposta;
         [XmlIgnore]
-        public bool RitenutaSpecified { get; set; }
+        public bool ImpostaSpecified;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public NaturaType Natura { get; set; }
+        public RitenutaType Ritenuta;
         [XmlIgnore]
-        public bool NaturaSpecified { get; set; }
+        public bool RitenutaSpecified;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public string RiferimentoAmministrazione { get; set; }
+        public string Natura;
+        [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
+        public string RiferimentoAmministrazione;
         [XmlElement("AltriDatiGestionali", Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public AltriDatiGestionaliType[] AltriDatiGestionali { get; set; }
+        public AltriDatiGestionaliType[] AltriDatiGestionali;
     }
 
     [Serializable]
@@ -590,9 +600,9 @@ namespace FattElettrScambio
     public partial class CodiceArticoloType
     {
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public string CodiceTipo { get; set; }
+        public string CodiceTipo;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public string CodiceValore { get; set; }
+        public string CodiceValore;
     }
 
     [Serializable]
@@ -600,17 +610,17 @@ namespace FattElettrScambio
     public partial class AltriDatiGestionaliType
     {
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public string TipoDato { get; set; }
+        public string TipoDato;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public string RiferimentoTesto { get; set; }
+        public string RiferimentoTesto;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public decimal RiferimentoNumero { get; set; }
+        public decimal RiferimentoNumero;
         [XmlIgnore]
-        public bool RiferimentoNumeroSpecified { get; set; }
+        public bool RiferimentoNumeroSpecified;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified, DataType = "date")]
-        public DateTime RiferimentoData { get; set; }
+        public DateTime RiferimentoData;
         [XmlIgnore]
-        public bool RiferimentoDataSpecified { get; set; }
+        public bool RiferimentoDataSpecified;
     }
 
     [Serializable]
@@ -618,29 +628,27 @@ namespace FattElettrScambio
     public partial class DatiRiepilogoType
     {
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public decimal AliquotaIVA { get; set; }
+        public decimal AliquotaIVA;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public NaturaType Natura { get; set; }
+        public string Natura;
+        [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
+        public decimal SpeseAccessorie;
         [XmlIgnore]
-        public bool NaturaSpecified { get; set; }
+        public bool SpeseAccessorieSpecified;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public decimal SpeseAccessorie { get; set; }
+        public decimal Arrotondamento;
         [XmlIgnore]
-        public bool SpeseAccessorieSpecified { get; set; }
+        public bool ArrotondamentoSpecified;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public decimal Arrotondamento { get; set; }
+        public decimal ImponibileImporto;
+        [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
+        public decimal Imposta;
+        [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
+        public EsigibilitaIVAType EsigibilitaIVA;
         [XmlIgnore]
-        public bool ArrotondamentoSpecified { get; set; }
+        public bool EsigibilitaIVASpecified;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public decimal ImponibileImporto { get; set; }
-        [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public decimal Imposta { get; set; }
-        [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public EsigibilitaIVAType EsigibilitaIVA { get; set; }
-        [XmlIgnore]
-        public bool EsigibilitaIVASpecified { get; set; }
-        [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public string RiferimentoNormativo { get; set; }
+        public string RiferimentoNormativo;
     }
 
     [Serializable]
@@ -648,9 +656,9 @@ namespace FattElettrScambio
     public partial class DatiVeicoliType
     {
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified, DataType = "date")]
-        public DateTime Data { get; set; }
+        public DateTime Data;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public string TotalePercorso { get; set; }
+        public string TotalePercorso;
     }
 
     [Serializable]
@@ -658,9 +666,9 @@ namespace FattElettrScambio
     public partial class DatiPagamentoType
     {
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public CondizioniPagamentoType CondizioniPagamento { get; set; }
+        public string CondizioniPagamento;
         [XmlElement("DettaglioPagamento", Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public DettaglioPagamentoType[] DettaglioPagamento { get; set; }
+        public DettaglioPagamentoType[] DettaglioPagamento;
     }
 
     [Serializable]
@@ -668,59 +676,59 @@ namespace FattElettrScambio
     public partial class DettaglioPagamentoType
     {
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public string Beneficiario { get; set; }
+        public string Beneficiario;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public ModalitaPagamentoType ModalitaPagamento { get; set; }
+        public string ModalitaPagamento;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified, DataType = "date")]
-        public DateTime DataRiferimentoTerminiPagamento { get; set; }
+        public DateTime DataRiferimentoTerminiPagamento;
         [XmlIgnore]
-        public bool DataRiferimentoTerminiPagamentoSpecified { get; set; }
+        public bool DataRiferimentoTerminiPagamentoSpecified;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public string GiorniTerminiPagamento { get; set; }
+        public string GiorniTerminiPagamento;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified, DataType = "date")]
-        public DateTime DataScadenzaPagamento { get; set; }
+        public DateTime DataScadenzaPagamento;
         [XmlIgnore]
-        public bool DataScadenzaPagamentoSpecified { get; set; }
+        public bool DataScadenzaPagamentoSpecified;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public decimal ImportoPagamento { get; set; }
+        public decimal ImportoPagamento;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public string CodUfficioPostale { get; set; }
+        public string CodUfficioPostale;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public string CognomeQuietanzante { get; set; }
+        public string CognomeQuietanzante;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public string NomeQuietanzante { get; set; }
+        public string NomeQuietanzante;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public string CFQuietanzante { get; set; }
+        public string CFQuietanzante;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public string TitoloQuietanzante { get; set; }
+        public string TitoloQuietanzante;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public string IstitutoFinanziario { get; set; }
+        public string IstitutoFinanziario;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public string IBAN { get; set; }
+        public string IBAN;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public string ABI { get; set; }
+        public string ABI;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public string CAB { get; set; }
+        public string CAB;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public string BIC { get; set; }
+        public string BIC;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public decimal ScontoPagamentoAnticipato { get; set; }
+        public decimal ScontoPagamentoAnticipato;
         [XmlIgnore]
-        public bool ScontoPagamentoAnticipatoSpecified { get; set; }
+        public bool ScontoPagamentoAnticipatoSpecified;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified, DataType = "date")]
-        public DateTime DataLimitePagamentoAnticipato { get; set; }
+        public DateTime DataLimitePagamentoAnticipato;
         [XmlIgnore]
-        public bool DataLimitePagamentoAnticipatoSpecified { get; set; }
+        public bool DataLimitePagamentoAnticipatoSpecified;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public decimal PenalitaPagamentiRitardati { get; set; }
+        public decimal PenalitaPagamentiRitardati;
         [XmlIgnore]
-        public bool PenalitaPagamentiRitardatiSpecified { get; set; }
+        public bool PenalitaPagamentiRitardatiSpecified;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified, DataType = "date")]
-        public DateTime DataDecorrenzaPenale { get; set; }
+        public DateTime DataDecorrenzaPenale;
         [XmlIgnore]
-        public bool DataDecorrenzaPenaleSpecified { get; set; }
+        public bool DataDecorrenzaPenaleSpecified;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public string CodicePagamento { get; set; }
+        public string CodicePagamento;
     }
 
     [Serializable]
@@ -728,15 +736,15 @@ namespace FattElettrScambio
     public partial class AllegatiType
     {
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public string NomeAttachment { get; set; }
+        public string NomeAttachment;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public string AlgoritmoCompressione { get; set; }
+        public string AlgoritmoCompressione;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public string FormatoAttachment { get; set; }
+        public string FormatoAttachment;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public string DescrizioneAttachment { get; set; }
+        public string DescrizioneAttachment;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified, DataType = "base64Binary")]
-        public byte[] Attachment { get; set; }
+        public byte[] Attachment;
     }
 
     [Serializable]

@@ -10,9 +10,9 @@ namespace FattElettr_1_1
     public partial class FatturaElettronicaType
     {
         [XmlElement("FatturaElettronicaBody", Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public FatturaElettronicaBodyType[] FatturaElettronicaBody { get; set; }
+        public FatturaElettronicaBodyType[] FatturaElettronicaBody;
         [XmlAttribute]
-        public string versione { get; set; }
+        public string versione;
     }
 
     [Serializable]
@@ -20,9 +20,9 @@ namespace FattElettr_1_1
     public partial class FatturaElettronicaBodyType
     {
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public DatiGeneraliType DatiGenerali { get; set; }
+        public DatiGeneraliType DatiGenerali;
         [XmlElement("Allegati", Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public AllegatiType[] Allegati { get; set; }
+        public AllegatiType[] Allegati;
     }
 
     [Serializable]
@@ -30,7 +30,7 @@ namespace FattElettr_1_1
     public partial class DatiGeneraliType
     {
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public DatiGeneraliDocumentoType DatiGeneraliDocumento { get; set; }
+        public DatiGeneraliDocumentoType DatiGeneraliDocumento;
     }
 
     [Serializable]
@@ -38,13 +38,13 @@ namespace FattElettr_1_1
     public partial class DatiGeneraliDocumentoType
     {
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public TipoDocumentoType TipoDocumento { get; set; }
+        public TipoDocumentoType TipoDocumento;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public string Divisa { get; set; }
+        public string Divisa;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified, DataType = "date")]
-        public DateTime Data { get; set; }
+        public DateTime Data;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public string Numero { get; set; }
+        public string Numero;
     }
 
     [Serializable]
@@ -52,15 +52,15 @@ namespace FattElettr_1_1
     public partial class AllegatiType
     {
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public string NomeAttachment { get; set; }
+        public string NomeAttachment;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public string AlgoritmoCompressione { get; set; }
+        public string AlgoritmoCompressione;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public string FormatoAttachment { get; set; }
+        public string FormatoAttachment;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public string DescrizioneAttachment { get; set; }
+        public string DescrizioneAttachment;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified, DataType = "base64Binary")]
-        public byte[] Attachment { get; set; }
+        public byte[] Attachment;
     }
 
     [Serializable]

@@ -10,13 +10,13 @@ namespace FattElettr_Semplificata_1_0_1
     public partial class FatturaElettronicaType
     {
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public FatturaElettronicaHeaderType FatturaElettronicaHeader { get; set; }
+        public FatturaElettronicaHeaderType FatturaElettronicaHeader;
         [XmlElement("FatturaElettronicaBody", Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public FatturaElettronicaBodyType[] FatturaElettronicaBody { get; set; }
+        public FatturaElettronicaBodyType[] FatturaElettronicaBody;
         [XmlAttribute]
-        public FormatoTrasmissioneType versione { get; set; }
+        public FormatoTrasmissioneType versione;
         [XmlAttribute]
-        public string SistemaEmittente { get; set; }
+        public string SistemaEmittente;
     }
 
     [Serializable]
@@ -24,15 +24,15 @@ namespace FattElettr_Semplificata_1_0_1
     public partial class FatturaElettronicaHeaderType
     {
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public DatiTrasmissioneType DatiTrasmissione { get; set; }
+        public DatiTrasmissioneType DatiTrasmissione;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public CedentePrestatoreType CedentePrestatore { get; set; }
+        public CedentePrestatoreType CedentePrestatore;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public CessionarioCommittenteType CessionarioCommittente { get; set; }
+        public CessionarioCommittenteType CessionarioCommittente;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public SoggettoEmittenteType SoggettoEmittente { get; set; }
+        public SoggettoEmittenteType SoggettoEmittente;
         [XmlIgnore]
-        public bool SoggettoEmittenteSpecified { get; set; }
+        public bool SoggettoEmittenteSpecified;
     }
 
     [Serializable]
@@ -40,15 +40,15 @@ namespace FattElettr_Semplificata_1_0_1
     public partial class DatiTrasmissioneType
     {
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public IdFiscaleType IdTrasmittente { get; set; }
+        public IdFiscaleType IdTrasmittente;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public string ProgressivoInvio { get; set; }
+        public string ProgressivoInvio;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public FormatoTrasmissioneType FormatoTrasmissione { get; set; }
+        public FormatoTrasmissioneType FormatoTrasmissione;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public string CodiceDestinatario { get; set; }
+        public string CodiceDestinatario;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public string PECDestinatario { get; set; }
+        public string PECDestinatario;
     }
 
     [Serializable]
@@ -56,9 +56,9 @@ namespace FattElettr_Semplificata_1_0_1
     public partial class IdFiscaleType
     {
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public string IdPaese { get; set; }
+        public string IdPaese;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public string IdCodice { get; set; }
+        public string IdCodice;
     }
 
     [Serializable]
@@ -66,27 +66,27 @@ namespace FattElettr_Semplificata_1_0_1
     public partial class CedentePrestatoreType
     {
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public IdFiscaleType IdFiscaleIVA { get; set; }
+        public IdFiscaleType IdFiscaleIVA;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public string CodiceFiscale { get; set; }
+        public string CodiceFiscale;
         [XmlElement("Denominazione", typeof(string), Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
         [XmlElement("Nome", typeof(string), Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
         [XmlElement("Cognome", typeof(string), Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
         [XmlChoiceIdentifier("ItemsElementName")]
-        public string[] Items { get; set; }
+        public string[] Items;
         [XmlElement("ItemsElementName")]
         [XmlIgnore]
-        public ItemsChoiceType3[] ItemsElementName { get; set; }
+        public ItemsChoiceType3[] ItemsElementName;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public IndirizzoType Sede { get; set; }
+        public IndirizzoType Sede;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public IndirizzoType StabileOrganizzazione { get; set; }
+        public IndirizzoType StabileOrganizzazione;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public RappresentanteFiscaleType RappresentanteFiscale { get; set; }
+        public RappresentanteFiscaleType RappresentanteFiscale;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public IscrizioneREAType IscrizioneREA { get; set; }
+        public IscrizioneREAType IscrizioneREA;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public RegimeFiscaleType RegimeFiscale { get; set; }
+        public RegimeFiscaleType RegimeFiscale;
     }
 
     [Serializable]
@@ -94,17 +94,17 @@ namespace FattElettr_Semplificata_1_0_1
     public partial class IndirizzoType
     {
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public string Indirizzo { get; set; }
+        public string Indirizzo;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public string NumeroCivico { get; set; }
+        public string NumeroCivico;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public string CAP { get; set; }
+        public string CAP;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public string Comune { get; set; }
+        public string Comune;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public string Provincia { get; set; }
+        public string Provincia;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public string Nazione { get; set; }
+        public string Nazione;
     }
 
     [Serializable]
@@ -112,15 +112,15 @@ namespace FattElettr_Semplificata_1_0_1
     public partial class RappresentanteFiscaleType
     {
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public IdFiscaleType IdFiscaleIVA { get; set; }
+        public IdFiscaleType IdFiscaleIVA;
         [XmlElement("Denominazione", typeof(string), Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
         [XmlElement("Nome", typeof(string), Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
         [XmlElement("Cognome", typeof(string), Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
         [XmlChoiceIdentifier("ItemsElementName")]
-        public string[] Items { get; set; }
+        public string[] Items;
         [XmlElement("ItemsElementName")]
         [XmlIgnore]
-        public ItemsChoiceType4[] ItemsElementName { get; set; }
+        public ItemsChoiceType4[] ItemsElementName;
     }
 
     [Serializable]
@@ -128,19 +128,19 @@ namespace FattElettr_Semplificata_1_0_1
     public partial class IscrizioneREAType
     {
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public string Ufficio { get; set; }
+        public string Ufficio;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public string NumeroREA { get; set; }
+        public string NumeroREA;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public decimal CapitaleSociale { get; set; }
+        public decimal CapitaleSociale;
         [XmlIgnore]
-        public bool CapitaleSocialeSpecified { get; set; }
+        public bool CapitaleSocialeSpecified;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public SocioUnicoType SocioUnico { get; set; }
+        public SocioUnicoType SocioUnico;
         [XmlIgnore]
-        public bool SocioUnicoSpecified { get; set; }
+        public bool SocioUnicoSpecified;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public StatoLiquidazioneType StatoLiquidazione { get; set; }
+        public StatoLiquidazioneType StatoLiquidazione;
     }
 
     [Serializable]
@@ -148,9 +148,9 @@ namespace FattElettr_Semplificata_1_0_1
     public partial class CessionarioCommittenteType
     {
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public IdentificativiFiscaliType IdentificativiFiscali { get; set; }
+        public IdentificativiFiscaliType IdentificativiFiscali;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public AltriDatiIdentificativiType AltriDatiIdentificativi { get; set; }
+        public AltriDatiIdentificativiType AltriDatiIdentificativi;
     }
 
     [Serializable]
@@ -158,9 +158,9 @@ namespace FattElettr_Semplificata_1_0_1
     public partial class IdentificativiFiscaliType
     {
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public IdFiscaleType IdFiscaleIVA { get; set; }
+        public IdFiscaleType IdFiscaleIVA;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public string CodiceFiscale { get; set; }
+        public string CodiceFiscale;
     }
 
     [Serializable]
@@ -171,16 +171,16 @@ namespace FattElettr_Semplificata_1_0_1
         [XmlElement("Nome", typeof(string), Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
         [XmlElement("Cognome", typeof(string), Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
         [XmlChoiceIdentifier("ItemsElementName")]
-        public string[] Items { get; set; }
+        public string[] Items;
         [XmlElement("ItemsElementName")]
         [XmlIgnore]
-        public ItemsChoiceType5[] ItemsElementName { get; set; }
+        public ItemsChoiceType5[] ItemsElementName;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public IndirizzoType Sede { get; set; }
+        public IndirizzoType Sede;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public IndirizzoType StabileOrganizzazione { get; set; }
+        public IndirizzoType StabileOrganizzazione;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public RappresentanteFiscaleType RappresentanteFiscale { get; set; }
+        public RappresentanteFiscaleType RappresentanteFiscale;
     }
 
     [Serializable]
@@ -188,11 +188,11 @@ namespace FattElettr_Semplificata_1_0_1
     public partial class FatturaElettronicaBodyType
     {
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public DatiGeneraliType DatiGenerali { get; set; }
+        public DatiGeneraliType DatiGenerali;
         [XmlElement("DatiBeniServizi", Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public DatiBeniServiziType[] DatiBeniServizi { get; set; }
+        public DatiBeniServiziType[] DatiBeniServizi;
         [XmlElement("Allegati", Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public AllegatiType[] Allegati { get; set; }
+        public AllegatiType[] Allegati;
     }
 
     [Serializable]
@@ -200,9 +200,9 @@ namespace FattElettr_Semplificata_1_0_1
     public partial class DatiGeneraliType
     {
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public DatiGeneraliDocumentoType DatiGeneraliDocumento { get; set; }
+        public DatiGeneraliDocumentoType DatiGeneraliDocumento;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public DatiFatturaRettificataType DatiFatturaRettificata { get; set; }
+        public DatiFatturaRettificataType DatiFatturaRettificata;
     }
 
     [Serializable]
@@ -210,17 +210,17 @@ namespace FattElettr_Semplificata_1_0_1
     public partial class DatiGeneraliDocumentoType
     {
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public TipoDocumentoType TipoDocumento { get; set; }
+        public TipoDocumentoType TipoDocumento;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public string Divisa { get; set; }
+        public string Divisa;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified, DataType = "date")]
-        public DateTime Data { get; set; }
+        public DateTime Data;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public string Numero { get; set; }
+        public string Numero;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public BolloVirtualeType BolloVirtuale { get; set; }
+        public BolloVirtualeType BolloVirtuale;
         [XmlIgnore]
-        public bool BolloVirtualeSpecified { get; set; }
+        public bool BolloVirtualeSpecified;
     }
 
     [Serializable]
@@ -228,11 +228,11 @@ namespace FattElettr_Semplificata_1_0_1
     public partial class DatiFatturaRettificataType
     {
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public string NumeroFR { get; set; }
+        public string NumeroFR;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified, DataType = "date")]
-        public DateTime DataFR { get; set; }
+        public DateTime DataFR;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public string ElementiRettificati { get; set; }
+        public string ElementiRettificati;
     }
 
     [Serializable]
@@ -240,17 +240,17 @@ namespace FattElettr_Semplificata_1_0_1
     public partial class DatiBeniServiziType
     {
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public string Descrizione { get; set; }
+        public string Descrizione;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public decimal Importo { get; set; }
+        public decimal Importo;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public DatiIVAType DatiIVA { get; set; }
+        public DatiIVAType DatiIVA;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public NaturaType Natura { get; set; }
+        public NaturaType Natura;
         [XmlIgnore]
-        public bool NaturaSpecified { get; set; }
+        public bool NaturaSpecified;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public string RiferimentoNormativo { get; set; }
+        public string RiferimentoNormativo;
     }
 
     [Serializable]
@@ -258,13 +258,13 @@ namespace FattElettr_Semplificata_1_0_1
     public partial class DatiIVAType
     {
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public decimal Imposta { get; set; }
+        public decimal Imposta;
         [XmlIgnore]
-        public bool ImpostaSpecified { get; set; }
+        public bool ImpostaSpecified;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public decimal Aliquota { get; set; }
+        public decimal Aliquota;
         [XmlIgnore]
-        public bool AliquotaSpecified { get; set; }
+        public bool AliquotaSpecified;
     }
 
     [Serializable]
@@ -272,15 +272,15 @@ namespace FattElettr_Semplificata_1_0_1
     public partial class AllegatiType
     {
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public string NomeAttachment { get; set; }
+        public string NomeAttachment;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public string AlgoritmoCompressione { get; set; }
+        public string AlgoritmoCompressione;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public string FormatoAttachment { get; set; }
+        public string FormatoAttachment;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
-        public string DescrizioneAttachment { get; set; }
+        public string DescrizioneAttachment;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified, DataType = "base64Binary")]
-        public byte[] Attachment { get; set; }
+        public byte[] Attachment;
     }
 
     [Serializable]
@@ -342,6 +342,7 @@ namespace FattElettr_Semplificata_1_0_1
     [XmlType(Namespace = "http://ivaservizi.agenziaentrate.gov.it/docs/xsd/fatture/v1.0")]
     public enum TipoDocumentoType
     {
+        TD01,
         TD07,
         TD08,
         TD09,

@@ -62,3 +62,15 @@ namespace WelreNia.Json
         public string Documento { get; set; }
     }
 }
+
+namespace WelreNia.Archiva
+{
+    /// <summary>
+    /// Metadata file of a received invoice on the ARCHIVA b2b service (api/b2b/filemetadato): the name
+    /// of the invoice file as it was received.
+    /// </summary>
+    public class ArchivaMetadata
+    {
+        public string NOME_FILE_INPUT { get; set; }
+    }
+}

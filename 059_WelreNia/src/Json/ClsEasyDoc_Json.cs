@@ -82,6 +82,10 @@ namespace WelreNia.Json
         /// Stato del documento
         /// </summary>
         public string StatoDocumento { get; set; }
+        /// <summary>
+        /// Ultimo messaggio di stato del documento
+        /// </summary>
+        public string UltimoMessaggio { get; set; }
     }
 
     /// <summary>
@@ -158,6 +162,10 @@ namespace WelreNia.Json
         /// dati del documento codificato in base64
         /// </summary>
         public string DatiDocumento { get; set; }
+        /// <summary>
+        /// Il documento va direttamente in archivio (non inviato allo SdI)
+        /// </summary>
+        public bool IsArchiviato { get; set; }
     }
 
 

@@ -56,6 +56,33 @@ namespace Vintasoft.Twain
         }
     }
 
+    public enum DebugLevel { Error, Warning, Info, All }
+
+    /// <summary>Logging of the TWAIN calls to a text file.</summary>
+    public static class TwainEnvironment
+    {
+        private static string _logFile;
+
+        public static bool IsDebuggingEnabled { get { return _logFile != null; } }
+        public static DebugLevel DebugLevel { get; set; }
+
+        public static void EnableDebugging(string logFilePath)
+        {
+            _logFile = logFilePath;
+        }
+
+        public static void DisableDebugging()
+        {
+            _logFile = null;
+        }
+
+        internal static void Log(string message)
+        {
+            if (_logFile != null)
+                File.AppendAllText(_logFile, DateTime.Now.ToString("s") + " " + message + Environment.NewLine);
+        }
+    }
+
     public class Resolution
     {
         public Resolution(float horizontal, float vertical)
@@ -355,6 +382,7 @@ namespace Vintasoft.Twain
             if (State == DeviceState.Closed)
                 throw new TwainException("Device is not open.");
             State = DeviceState.Enabled;
+            TwainEnvironment.Log("Acquire " + Info.ProductName);
             try
             {
                 string[] files = Files();

@@ -1043,12 +1043,12 @@ namespace Lanveren.BusinessObject
                         // The type and series read from the barcode may be stored under substitute
                         // codes. They are decoded before any lookup, and are left unchanged when
                         // no substitution is defined.
-                        if (!TranscodificheBarcode_Decodifica(ClsBarcodeTranscodifiche.enumTipologieTranscodifiche.TIPORK, ref tipoOggetto))
+                        if (!TranscodificheBarcode_Decodifica(ClsBarcodeTranscodifiche.enumTipologieTranscodifiche.TRANSCODIFICA_TIPORK, ref tipoOggetto))
                         {
                             return false;
                         }
 
-                        if (!TranscodificheBarcode_Decodifica(ClsBarcodeTranscodifiche.enumTipologieTranscodifiche.SERIE, ref serie))
+                        if (!TranscodificheBarcode_Decodifica(ClsBarcodeTranscodifiche.enumTipologieTranscodifiche.TRANSCODIFICA_SERIE, ref serie))
                         {
                             return false;
                         }
@@ -1150,12 +1150,12 @@ namespace Lanveren.BusinessObject
                         DataTable arArticoli2 = new DataTable();
                         DataTable arCentri2 = new DataTable();
 
-                        if (!TranscodificheBarcode_Decodifica(ClsBarcodeTranscodifiche.enumTipologieTranscodifiche.TIPORK, ref tipoOggetto))
+                        if (!TranscodificheBarcode_Decodifica(ClsBarcodeTranscodifiche.enumTipologieTranscodifiche.TRANSCODIFICA_TIPORK, ref tipoOggetto))
                         {
                             return false;
                         }
 
-                        if (!TranscodificheBarcode_Decodifica(ClsBarcodeTranscodifiche.enumTipologieTranscodifiche.SERIE, ref serie))
+                        if (!TranscodificheBarcode_Decodifica(ClsBarcodeTranscodifiche.enumTipologieTranscodifiche.TRANSCODIFICA_SERIE, ref serie))
                         {
                             return false;
                         }
@@ -1242,12 +1242,12 @@ namespace Lanveren.BusinessObject
                         DataTable dtEquip = new DataTable();
                         DataTable dtMatricole = new DataTable();
 
-                        if (!TranscodificheBarcode_Decodifica(ClsBarcodeTranscodifiche.enumTipologieTranscodifiche.TIPORK, ref tipoOggetto))
+                        if (!TranscodificheBarcode_Decodifica(ClsBarcodeTranscodifiche.enumTipologieTranscodifiche.TRANSCODIFICA_TIPORK, ref tipoOggetto))
                         {
                             return false;
                         }
 
-                        if (!TranscodificheBarcode_Decodifica(ClsBarcodeTranscodifiche.enumTipologieTranscodifiche.SERIE, ref serie))
+                        if (!TranscodificheBarcode_Decodifica(ClsBarcodeTranscodifiche.enumTipologieTranscodifiche.TRANSCODIFICA_SERIE, ref serie))
                         {
                             return false;
                         }
@@ -1444,12 +1444,12 @@ namespace Lanveren.BusinessObject
                             off_ver = Convert.ToInt32(barcode.Substring(19, 2));
                         }
 
-                        if (!TranscodificheBarcode_Decodifica(ClsBarcodeTranscodifiche.enumTipologieTranscodifiche.TIPORK, ref tipoOggetto))
+                        if (!TranscodificheBarcode_Decodifica(ClsBarcodeTranscodifiche.enumTipologieTranscodifiche.TRANSCODIFICA_TIPORK, ref tipoOggetto))
                         {
                             return false;
                         }
 
-                        if (!TranscodificheBarcode_Decodifica(ClsBarcodeTranscodifiche.enumTipologieTranscodifiche.SERIE, ref serie))
+                        if (!TranscodificheBarcode_Decodifica(ClsBarcodeTranscodifiche.enumTipologieTranscodifiche.TRANSCODIFICA_SERIE, ref serie))
                         {
                             return false;
                         }
@@ -1611,12 +1611,12 @@ namespace Lanveren.BusinessObject
                         numMatricola = barcode.Substring(6, 18).Trim();
                         ordine = barcode.Substring(24, 16).Trim();
 
-                        if (!TranscodificheBarcode_Decodifica(ClsBarcodeTranscodifiche.enumTipologieTranscodifiche.TIPORK, ref tipoOggetto))
+                        if (!TranscodificheBarcode_Decodifica(ClsBarcodeTranscodifiche.enumTipologieTranscodifiche.TRANSCODIFICA_TIPORK, ref tipoOggetto))
                         {
                             return false;
                         }
 
-                        if (!TranscodificheBarcode_Decodifica(ClsBarcodeTranscodifiche.enumTipologieTranscodifiche.SERIE, ref serie))
+                        if (!TranscodificheBarcode_Decodifica(ClsBarcodeTranscodifiche.enumTipologieTranscodifiche.TRANSCODIFICA_SERIE, ref serie))
                         {
                             return false;
                         }
@@ -1656,12 +1656,12 @@ namespace Lanveren.BusinessObject
                         int.TryParse(annoColl, out annoint);
                         int.TryParse(numColl, out numint);
 
-                        if (!TranscodificheBarcode_Decodifica(ClsBarcodeTranscodifiche.enumTipologieTranscodifiche.TIPORK, ref tipoOggetto))
+                        if (!TranscodificheBarcode_Decodifica(ClsBarcodeTranscodifiche.enumTipologieTranscodifiche.TRANSCODIFICA_TIPORK, ref tipoOggetto))
                         {
                             return false;
                         }
 
-                        if (!TranscodificheBarcode_Decodifica(ClsBarcodeTranscodifiche.enumTipologieTranscodifiche.SERIE, ref serie))
+                        if (!TranscodificheBarcode_Decodifica(ClsBarcodeTranscodifiche.enumTipologieTranscodifiche.TRANSCODIFICA_SERIE, ref serie))
                         {
                             return false;
                         }
@@ -1712,12 +1712,12 @@ namespace Lanveren.BusinessObject
                         int codCommAnag = 0;
                         int codCentAnag = 0;
 
-                        if (!TranscodificheBarcode_Decodifica(ClsBarcodeTranscodifiche.enumTipologieTranscodifiche.TIPORK, ref tipoOggetto))
+                        if (!TranscodificheBarcode_Decodifica(ClsBarcodeTranscodifiche.enumTipologieTranscodifiche.TRANSCODIFICA_TIPORK, ref tipoOggetto))
                         {
                             return false;
                         }
 
-                        if (!TranscodificheBarcode_Decodifica(ClsBarcodeTranscodifiche.enumTipologieTranscodifiche.SERIE, ref serie))
+                        if (!TranscodificheBarcode_Decodifica(ClsBarcodeTranscodifiche.enumTipologieTranscodifiche.TRANSCODIFICA_SERIE, ref serie))
                         {
                             return false;
                         }
@@ -1831,12 +1831,12 @@ namespace Lanveren.BusinessObject
                         int codiceAnaClieFor6 = 0;
                         int codiceAnaDest4 = 0;
 
-                        if (!TranscodificheBarcode_Decodifica(ClsBarcodeTranscodifiche.enumTipologieTranscodifiche.TIPORK, ref tipoOggetto))
+                        if (!TranscodificheBarcode_Decodifica(ClsBarcodeTranscodifiche.enumTipologieTranscodifiche.TRANSCODIFICA_TIPORK, ref tipoOggetto))
                         {
                             return false;
                         }
 
-                        if (!TranscodificheBarcode_Decodifica(ClsBarcodeTranscodifiche.enumTipologieTranscodifiche.SERIE, ref serie))
+                        if (!TranscodificheBarcode_Decodifica(ClsBarcodeTranscodifiche.enumTipologieTranscodifiche.TRANSCODIFICA_SERIE, ref serie))
                         {
                             return false;
                         }
