@@ -44,6 +44,11 @@ namespace SytaVan
                 Action pick = () => { if (grid.CurrentRow != null) { chosen = Convert.ToString(grid.CurrentRow.Cells[0].Value); f.DialogResult = DialogResult.OK; } };
                 grid.CellDoubleClick += (s, e) => pick();
                 grid.KeyDown += (s, e) => { if (e.KeyCode == Keys.Enter) { e.Handled = true; pick(); } };
+                filter.KeyDown += (s, e) =>
+                {
+                    if (e.KeyCode == Keys.Enter) { e.Handled = true; e.SuppressKeyPress = true; pick(); }
+                    else if (e.KeyCode == Keys.Down) { e.Handled = true; grid.Focus(); }
+                };
                 f.KeyPreview = true;
                 f.KeyDown += (s, e) => { if (e.KeyCode == Keys.Escape) f.DialogResult = DialogResult.Cancel; };
                 if (f.ShowDialog() == DialogResult.OK && chosen != null) { strIn = chosen; return true; }
@@ -82,7 +87,11 @@ namespace SytaVan
         // ActivatedFirst: the first activation, or the first showing when no activation comes
         // (a display without a window manager).
         protected override void OnActivated(EventArgs e) { base.OnActivated(e); RaiseActivatedFirst(e); }
-        protected override void OnShown(EventArgs e) { base.OnShown(e); BeginInvoke((Action)(() => RaiseActivatedFirst(EventArgs.Empty))); }
+        protected override void OnShown(EventArgs e)
+        {
+            base.OnShown(e);
+            if (IsHandleCreated && !IsDisposed) BeginInvoke((Action)(() => RaiseActivatedFirst(EventArgs.Empty)));
+        }
         void RaiseActivatedFirst(EventArgs e)
         {
             if (NTSActiveFirstOccured || IsDisposed) return;
