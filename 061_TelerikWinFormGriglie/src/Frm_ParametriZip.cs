@@ -217,8 +217,7 @@ namespace TelerikWinFormGriglie
                         try
                         {
                             //invio mail---------------------------------------------------------------------------------------
-                            Microsoft.Office.Interop.Outlook.Application oApp = (Microsoft.Office.Interop.Outlook.Application)System.Activator.CreateInstance(
-                                System.Runtime.InteropServices.Marshal.GetTypeFromCLSID(new System.Guid("0006F03A-0000-0000-C000-000000000046")));
+                            Microsoft.Office.Interop.Outlook.Application oApp = new Microsoft.Office.Interop.Outlook.Application();
                             Microsoft.Office.Interop.Outlook._MailItem oMail = (Microsoft.Office.Interop.Outlook._MailItem)oApp.CreateItem(Microsoft.Office.Interop.Outlook.OlItemType.olMailItem);
                             oMail.Attachments.Add(NomeFileZip, Microsoft.Office.Interop.Outlook.OlAttachmentType.olByValue, System.Reflection.Missing.Value, System.Reflection.Missing.Value);
                             // Display(false) opens the message without blocking. Nothing is sent

@@ -456,7 +456,7 @@ public class frm_exportFile : VELTADEX_RadForm
                 if (!string.IsNullOrEmpty(text2))
                     ClsGestoreFiles.DeleteFile(text2, showMsg: false);
 
-                Outlook.Application application = (Outlook.Application)Activator.CreateInstance(Type.GetTypeFromCLSID(new Guid("0006F03A-0000-0000-C000-000000000046")));
+                Outlook.Application application = new Outlook.Application();
                 Outlook._MailItem obj = (Outlook._MailItem)application.CreateItem(Outlook.OlItemType.olMailItem);
                 obj.Attachments.Add(path, Outlook.OlAttachmentType.olByValue, Type.Missing, Type.Missing);
                 // Display(false) opens the draft without blocking; the user sends it. Any failure
