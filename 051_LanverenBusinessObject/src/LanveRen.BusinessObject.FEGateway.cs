@@ -2485,7 +2485,7 @@ namespace Lanveren.BusinessObject
         protected void CopiaFile(string sourceFileToCopy, string destDirectoryToCopy)
         {   //Compone il path completo per la copia
             destDirectoryToCopy = Path.Combine(destDirectoryToCopy, Path.GetFileName(sourceFileToCopy));
-            ClsGestoreFiles.CopiaFile(sourceFileToCopy, destDirectoryToCopy, TipoImpersonator.nessuns);
+            ClsGestoreFiles.CopiaFile(sourceFileToCopy, destDirectoryToCopy, TipoImpersonator.Nessuno);
         }
 
         protected void SpostaFile(string sourceFileToMove, string destDirectoryToCopy, ref string err)
@@ -3698,7 +3698,7 @@ namespace Lanveren.BusinessObject
                 {   
                     foreach (DatiNotificheSdi d in notifiche.notificheSdi)
                     {   
-                        if (d.tipo == DatiNotificheSdi.TipoNotifica.FATTURA)
+                        if (d.tipo == DatiNotificheSdi.TipoNotifica.METADATI_FATTURA)
                         {   
                             notificheFatture.Add(d);
                         }
@@ -4169,7 +4169,7 @@ namespace Lanveren.BusinessObject
             {   
                 // SCARTO counts only on INV. With another state the notice is stored but the
                 // console record is not changed.
-                case DatiNotificheSdi.TipoNotifica.SCARTO:
+                case DatiNotificheSdi.TipoNotifica.SCARTO_SDI:
                     //Aggiorna solo se stato SDI è INV
                     if (fe_consolle.StatoSDI == "INV")
                     {   
@@ -4181,7 +4181,7 @@ namespace Lanveren.BusinessObject
                     break;
                 // MANCATA_CONSEGNA from INV or MAN sets the state code CON and stores dataConsegna
                 // as the PA take-charge date.
-                case DatiNotificheSdi.TipoNotifica.MANCATA_CONSEGNA:
+                case DatiNotificheSdi.TipoNotifica.MANCATA_CONSEGNA_PA:
                     //Aggiorna solo se stato SDI è INV o MAN
                     if (fe_consolle.StatoSDI == "INV" || fe_consolle.StatoSDI == "MAN")
                     {   
@@ -4193,7 +4193,7 @@ namespace Lanveren.BusinessObject
                     }
                     break;
                 // CONSEGNA from INV sets the state code MAN.
-                case DatiNotificheSdi.TipoNotifica.CONSEGNA:
+                case DatiNotificheSdi.TipoNotifica.CONSEGNA_PA:
                     //Aggiorna solo se stato SDI è INV
                     if (fe_consolle.StatoSDI == "INV")
                     {   
@@ -4205,7 +4205,7 @@ namespace Lanveren.BusinessObject
                     break;
                 // The PA outcomes change StatoPA and StatoCodice, not StatoSDI, and only from CON,
                 // INV or MAN.
-                case DatiNotificheSdi.TipoNotifica.ESITO_ACCETTATA:
+                case DatiNotificheSdi.TipoNotifica.ESITO_PA_ACCETTATA:
                     //Aggiorna solo se stato SDI è CON, INV o MAN
                     if (fe_consolle.StatoSDI == "CON" || fe_consolle.StatoSDI == "INV" || fe_consolle.StatoSDI == "MAN")
                     {   
@@ -4215,7 +4215,7 @@ namespace Lanveren.BusinessObject
                         bAggConsolle = true;
                     }
                     break;
-                case DatiNotificheSdi.TipoNotifica.ESITO_RIFIUTATA:
+                case DatiNotificheSdi.TipoNotifica.ESITO_PA_RIFIUTATA:
                     //Aggiorna solo se stato SDI è CON, INV o MAN
                     if (fe_consolle.StatoSDI == "CON" || fe_consolle.StatoSDI == "INV" || fe_consolle.StatoSDI == "MAN")
                     {   
@@ -4236,7 +4236,7 @@ namespace Lanveren.BusinessObject
                     }
                     break;
                 // ATTESTAZIONE_TRASMISSIONE_FATTURA from INV or MAN sets AMC.
-                case DatiNotificheSdi.TipoNotifica.ATTESTAZIONE_TRASMISSIONE_FATTURA:
+                case DatiNotificheSdi.TipoNotifica.IMPOSSIBILITA_RECAPITO_PA:
                     //Aggiorna solo se stato SDI è INV o MAN
                     if (fe_consolle.StatoSDI == "INV" || fe_consolle.StatoSDI == "MAN")
                     {   

@@ -89,7 +89,7 @@ namespace Lanveren.Sdk.IntegrazioneSdk
                 // The existing-document check runs only for these two options. With any other
                 // option a new document is always created, even if the barcode is already filed in
                 // the category.
-                if (opzioniArchSeEsistente == sdkOpzioniArchSeFilePresente.RISULTATO_DIPENDENTE_PRESENTI_O_NO || opzioniArchSeEsistente == sdkOpzioniArchSeFilePresente.SOSTITUISCI_SE_PRESENTE)
+                if (opzioniArchSeEsistente == sdkOpzioniArchSeFilePresente.NON_ARCHIVIARE || opzioniArchSeEsistente == sdkOpzioniArchSeFilePresente.SOSTITUISCI_SE_PRESENTE)
                 {
                     // The lookup is done by category and full barcode string. The field values
                     // extracted above play no part in it.
@@ -98,7 +98,7 @@ namespace Lanveren.Sdk.IntegrazioneSdk
                     {
                         // With this option any earlier document carrying the same barcode makes
                         // the call fail. Nothing is written.
-                        if (opzioniArchSeEsistente == sdkOpzioniArchSeFilePresente.RISULTATO_DIPENDENTE_PRESENTI_O_NO)
+                        if (opzioniArchSeEsistente == sdkOpzioniArchSeFilePresente.NON_ARCHIVIARE)
                         {
                             MsgError += "La categoria (" + codCagoria.ToString() + ") ove doveva essere archiviato il file possiede già dei file archiviati tramite lo stesso barcode: '" + barcode + "'";
                             return false;

@@ -313,7 +313,7 @@ namespace WelreNia
                 {
                     // This overload of InsertLog is given the grouping stamp in a different
                     // argument position than the calls above.
-                    ClsFE_ProviderLogAccessi.InsertLog(chkProvider, TipoOperazioni.RICHIESTA_FE_PASSIVE.ToString(), msg + _err, sDateRaggruppamentoLog);
+                    ClsFE_ProviderLogAccessi.InsertLog(chkProvider, TipoOperazioni.RICHIESTA_FE_PASSIVE.ToString(), msg + _err, sDateRaggruppamentoLog, "");
 
                     return false;
                 }
@@ -323,7 +323,7 @@ namespace WelreNia
                 string sSftpEGlue = "";
                 if (!clsHelperProvider.GetValoreParametro(owProviderParametri, chkProvider, C_EGLUE, codiceDittaImprInf, C_EGLUE_SFTP, ref sSftpEGlue, ref _err))
                 {
-                    ClsFE_ProviderLogAccessi.InsertLog(chkProvider, TipoOperazioni.RICHIESTA_FE_PASSIVE.ToString(), msg + _err, sDateRaggruppamentoLog);
+                    ClsFE_ProviderLogAccessi.InsertLog(chkProvider, TipoOperazioni.RICHIESTA_FE_PASSIVE.ToString(), msg + _err, sDateRaggruppamentoLog, "");
                     return false;
                 }
 
@@ -331,7 +331,7 @@ namespace WelreNia
                 string sUserEGlue = "";
                 if (!clsHelperProvider.GetValoreParametro(owProviderParametri, chkProvider, C_EGLUE, codiceDittaImprInf, C_EGLUE_SFTP_USER, ref sUserEGlue, ref _err))
                 {
-                    ClsFE_ProviderLogAccessi.InsertLog(chkProvider, TipoOperazioni.RICHIESTA_FE_PASSIVE.ToString(), msg + _err, sDateRaggruppamentoLog);
+                    ClsFE_ProviderLogAccessi.InsertLog(chkProvider, TipoOperazioni.RICHIESTA_FE_PASSIVE.ToString(), msg + _err, sDateRaggruppamentoLog, "");
                     return false;
                 }
 
@@ -339,7 +339,7 @@ namespace WelreNia
                 string sPasswordEglue = "";
                 if (!clsHelperProvider.GetValoreParametro(owProviderParametri, chkProvider, C_EGLUE, codiceDittaImprInf, C_EGLUE_SFTP_PASSWORD, ref sPasswordEglue, ref _err))
                 {
-                    ClsFE_ProviderLogAccessi.InsertLog(chkProvider, TipoOperazioni.RICHIESTA_FE_PASSIVE.ToString(), msg + _err, sDateRaggruppamentoLog);
+                    ClsFE_ProviderLogAccessi.InsertLog(chkProvider, TipoOperazioni.RICHIESTA_FE_PASSIVE.ToString(), msg + _err, sDateRaggruppamentoLog, "");
                     return false;
                 }
 
@@ -347,13 +347,13 @@ namespace WelreNia
                 string sPort = "";
                 if (!clsHelperProvider.GetValoreParametro(owProviderParametri, chkProvider, C_EGLUE, codiceDittaImprInf, C_EGLUE_SFTP_PORTA, ref sPort, ref _err))
                 {
-                    ClsFE_ProviderLogAccessi.InsertLog(chkProvider, TipoOperazioni.RICHIESTA_FE_PASSIVE.ToString(), msg + _err, sDateRaggruppamentoLog);
+                    ClsFE_ProviderLogAccessi.InsertLog(chkProvider, TipoOperazioni.RICHIESTA_FE_PASSIVE.ToString(), msg + _err, sDateRaggruppamentoLog, "");
                     return false;
                 }
                 int iPortSftpGLUE = 0;
                 if (!int.TryParse(sPort, out iPortSftpGLUE))
                 {
-                    ClsFE_ProviderLogAccessi.InsertLog(chkProvider, TipoOperazioni.RICHIESTA_FE_PASSIVE.ToString(), msg + _err, sDateRaggruppamentoLog);
+                    ClsFE_ProviderLogAccessi.InsertLog(chkProvider, TipoOperazioni.RICHIESTA_FE_PASSIVE.ToString(), msg + _err, sDateRaggruppamentoLog, "");
                     return false;
                 }
 
@@ -362,7 +362,7 @@ namespace WelreNia
                 string RemoteDirClienteGLUE = "";
                 if (!clsHelperProvider.GetValoreParametro(owProviderParametri, chkProvider, C_EGLUE, codiceDittaImprInf, C_EGLUE_CARTELLA_FE_PASSIVE_OUT, ref RemoteDirClienteGLUE, ref _err))
                 {
-                    ClsFE_ProviderLogAccessi.InsertLog(chkProvider, TipoOperazioni.RICHIESTA_FE_PASSIVE.ToString(), msg + _err, sDateRaggruppamentoLog);
+                    ClsFE_ProviderLogAccessi.InsertLog(chkProvider, TipoOperazioni.RICHIESTA_FE_PASSIVE.ToString(), msg + _err, sDateRaggruppamentoLog, "");
                     return false;
                 }
 

@@ -1974,7 +1974,7 @@ namespace Lanveren.BusinessObject
                 #endregion
 
 
-                if (!objSdk.SDKGetCategorieAssociate(objSalvataggio, false, out bAnticipoClienteArchiviazione, ref codiceCategoriaAssociato, out msgEccezioni))
+                if (!objSdk.SDKGetCategorieAssociate(objSalvataggio, false, bAnticipoClienteArchiviazione, out codiceCategoriaAssociato, out msgEccezioni))
                 {
                     msgErrore = "Non è stata trovata una categoria per l'archiviazione tramite barcode per l'oggetto='" + codiceOggettoCategoria + "' - tipo oggetto='" + tipoOggetto + "' - serie='" + serie + "' - registro='" + registro + "' " + msgEccezioni;
                     return false;
@@ -2049,7 +2049,7 @@ namespace Lanveren.BusinessObject
                         // would not know which one to replace. A signed file, or a file linked to
                         // a lot or a list, blocks any overwrite. Only when all of these pass does
                         // a single existing file lead to replacement instead of a new document.
-                        if (nSostituisciIlFileSePresente == opzioniArchSeFilePresente.NON_ARCHIVIARE_SE_PRESENTE)
+                        if (nSostituisciIlFileSePresente == opzioniArchSeFilePresente.NON_ARCHIVIARE)
                         {
                             if (numFilesArchiviati > 0)
                             {
@@ -2185,7 +2185,7 @@ namespace Lanveren.BusinessObject
                 int codDoc = 0;
 
                 if (!objSdk.SDK_ArchiviaDocumentoInCategoriaDaBarcode(objSdk.UtenteBusiness, objSdk.AziendaBusiness, objSdk.DittaBusiness,
-                     barcode.CodCategoria, barcode.CodMappatura, barcode.Barcode, file, false, true, nSostituisciIlFileSePresente, out codDoc, out msgErrore))
+                     barcode.CodCategoria, barcode.CodMappatura, barcode.Barcode, file, false, true, (sdkOpzioniArchSeFilePresente)nSostituisciIlFileSePresente, out codDoc, out msgErrore))
                 {
 
                     msgErrore = "Il sistema non è riuscito ad archiviare il file " + msgErrore;
