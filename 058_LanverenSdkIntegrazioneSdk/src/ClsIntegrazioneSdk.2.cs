@@ -236,7 +236,7 @@ namespace Lanveren.Sdk.IntegrazioneSdk
                     // The hh format is a 12-hour clock with no AM/PM marker and the stamp has
                     // one-second resolution. For example, 03:05:09 and 15:05:09 on the same day
                     // both give In_DDMMYY_030509.xml, so an earlier file can be overwritten.
-                    nomeFile = (tipoXml == enumTipoXml.INPUT ? "In_" : "Out_") + DateTime.Now.ToString("ddMMyy_hhmmss") + ".xml";
+                    nomeFile = (tipoXml == enumTipoXml.INGRESSO ? "In_" : "Out_") + DateTime.Now.ToString("ddMMyy_hhmmss") + ".xml";
                 }
 
 

@@ -103,6 +103,7 @@ namespace Lanveren.BusinessObject.ScannerTwain
             GetCountryAndLanguage(out country, out language);
             
             _deviceManager = new DeviceManager(this);
+            _images.Cleared += new EventHandler(_device_AcquiredImages_Cleared);
 
             UpdateUI();
         }

@@ -253,6 +253,15 @@ namespace Vintasoft.Twain
 
     public class AcquiredImageCollection : List<AcquiredImage>
     {
+        /// <summary>Raised after the collection has been emptied.</summary>
+        public event EventHandler Cleared;
+
+        public new void Clear()
+        {
+            base.Clear();
+            Cleared?.Invoke(this, EventArgs.Empty);
+        }
+
         public void ClearAndDisposeItems()
         {
             foreach (AcquiredImage image in this)
