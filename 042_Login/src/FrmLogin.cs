@@ -577,7 +577,7 @@ namespace Login
 
 
             // aggiorna database se serve
-            if (ClsSecurity.AggiornaDatabaseFix(ref strErrore) == false)
+            if (ClsSecurity.AggiornaDatabaseFix(out strErrore) == false)
             {
                 // The error is shown as a message box. The form stays open but without its combos
                 // or remembered data.
@@ -609,7 +609,7 @@ namespace Login
             using (ClsSecurity sec = new ClsSecurity(null))
             {
                 // Restores the last user, company and language, if a recent file exists.
-                if (sec.FileRecent(ref user, ref palestra, ref codLingua) == true)
+                if (sec.FileRecent(out user, out palestra, out codLingua) == true)
                 {
                     this.txtUtente.Text = user;
                     this.cmbCodiceDitta.SelectedValue = palestra;

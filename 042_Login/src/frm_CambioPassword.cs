@@ -87,7 +87,7 @@ namespace Login
 					// The old password is verified through the login validation for
 					// ClsFramework.Login and the company code; the two ref flags are not read
 					// afterwards.
-					if (!ClsSecurity.ValidaLoginBusinessFile(ClsFramework.Login, this.txtPasswordOld.Text, ClsFramework.CodiceDitta, ref flag, true, true, ClsStrutture.enumTipoProvenienzaLog.Login, ref flag2))
+					if (!ClsSecurity.ValidaLoginBusinessFile(ClsFramework.Login, this.txtPasswordOld.Text, ClsFramework.CodiceDitta, out flag, true, true, ClsStrutture.enumTipoProvenienzaLog.Login, ref flag2))
 					{
 						ClsException.GestException(enumErrore.Err_Utente_PWD_Scaduta, enumErrorType.Info, new string[0]);
 					}

@@ -579,6 +579,17 @@ namespace Lanveren.BusinessObject.Utilities.Utility
         }
 
         /// <summary>
+        /// Dati dell'accesso riuscito (utente, ditta), come la login li rende ai chiamanti.
+        /// </summary>
+        public struct DatiIniziali
+        {
+            public string Login;
+            public string CodiceDitta;
+            public string NomeDitta;
+            public bool bAmministratore;
+        }
+
+        /// <summary>
         /// Restituisce il testo dell'attributo Description del valore, o il suo nome se non ne ha.
         /// </summary>
         public static string GetDescriptionFromEnumValue(Enum value)
