@@ -809,6 +809,7 @@ namespace TelerikWinFormGriglie
             this.splitPanel3.PerformLayout();
             this.radMenu.EndInit();
             this.EndInit();
+            this.grd.CellValidating += this.grd_CellValidating;
             this.ResumeLayout(false);
             this.PerformLayout();
             

@@ -1110,6 +1110,7 @@ namespace TelerikWinFormGriglie
             ((System.ComponentModel.ISupportInitialize)(this.bCorpoCateg)).EndInit();
             ((System.ComponentModel.ISupportInitialize)(this.BindingModelli)).EndInit();
             ((System.ComponentModel.ISupportInitialize)(this)).EndInit();
+            this.gridCorpoCatego.RowValidating += this.gridCorpoCatego_RowValidating;
             this.ResumeLayout(false);
             this.PerformLayout();
 

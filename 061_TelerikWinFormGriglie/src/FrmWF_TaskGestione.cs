@@ -1382,6 +1382,7 @@ namespace TelerikWinFormGriglie
             ((System.ComponentModel.ISupportInitialize)this).EndInit();
             ResumeLayout(false);
             PerformLayout();
+            this.gridCorpoCatego.RowValidated += this.gridCorpoCatego_RowValidated;
         }
     }
 }

@@ -233,6 +233,8 @@ namespace TelerikWinFormGriglie
             ((System.ComponentModel.ISupportInitialize)(this.grd)).EndInit();
             ((System.ComponentModel.ISupportInitialize)(this.radMenuMetadato)).EndInit();
             ((System.ComponentModel.ISupportInitialize)(this)).EndInit();
+            this.Load += this.Frm_AssociaCampiArchSost_Load;
+            this.FormClosed += this.Frm_AssociaCampiArchSost_FormClosed;
             this.ResumeLayout(false);
             this.PerformLayout();
 

@@ -2002,6 +2002,7 @@ namespace TelerikWinFormGriglie
         private VELTADEX_RadMenuItem btnEliminaRiga;
         private VELTADEX_RadMenuItem btnRipristinaRiga;
         private VELTADEX_RadMenuItem btnStrumenti;
+        private VELTADEX_RadMenuItem btnAssociaCampiArchiviazioneSostitutiva;
         private VELTADEX_RadMenuItem btnDirittiGruppo;
         private VELTADEX_RadMenuItem btnChiudi;
         private Telerik.WinControls.UI.RadMenuItem btnDirittiDitta;
@@ -2629,6 +2630,11 @@ namespace TelerikWinFormGriglie
             ((System.ComponentModel.ISupportInitialize)(this.grdCategoria)).EndInit();
             ((System.ComponentModel.ISupportInitialize)(this.radMenu1)).EndInit();
             ((System.ComponentModel.ISupportInitialize)(this)).EndInit();
+            this.btnAssociaCampiArchiviazioneSostitutiva = new VELTADEX_RadMenuItem();
+            this.btnAssociaCampiArchiviazioneSostitutiva.Name = "btnAssociaCampiArchiviazioneSostitutiva";
+            this.btnAssociaCampiArchiviazioneSostitutiva.Text = "Campi archiviazione sostitutiva";
+            this.btnStrumenti.Items.Add(this.btnAssociaCampiArchiviazioneSostitutiva);
+            this.btnAssociaCampiArchiviazioneSostitutiva.Click += this.btnAssociaCampiArchiviazioneSostitutiva_Click;
             this.ResumeLayout(false);
             this.PerformLayout();
 

@@ -593,6 +593,9 @@ namespace TelerikWinFormGriglie
             ((System.ComponentModel.ISupportInitialize)(this.radLabel2)).EndInit();
             ((System.ComponentModel.ISupportInitialize)(this.radMenu2)).EndInit();
             ((System.ComponentModel.ISupportInitialize)(this)).EndInit();
+            this.radMenuSalvaRiga.Click += this.radMenuSalvaRiga_Click;
+            this.grdDatabaseArcProc.RowValidating += this.grdDatabaseArcProc_RowValidating;
+            this.grdDatabaseBusiness.RowValidating += this.grdDatabaseBusiness_RowValidating;
             this.ResumeLayout(false);
 
         }

@@ -225,6 +225,7 @@ namespace TelerikWinFormGriglie
             ((System.ComponentModel.ISupportInitialize)(this.grd)).EndInit();
             ((System.ComponentModel.ISupportInitialize)(this.radMenuMetadato)).EndInit();
             ((System.ComponentModel.ISupportInitialize)(this)).EndInit();
+            this.rdmSelezionaScrittura.Click += this.rdmSelezionaScrittura_Click;
             this.ResumeLayout(false);
             this.PerformLayout();
 

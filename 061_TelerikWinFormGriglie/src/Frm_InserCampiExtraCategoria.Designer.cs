@@ -371,6 +371,7 @@ namespace TelerikWinFormGriglie
             ((System.ComponentModel.ISupportInitialize)(this.grd)).EndInit();
             ((System.ComponentModel.ISupportInitialize)(this.radMenu1)).EndInit();
             ((System.ComponentModel.ISupportInitialize)(this)).EndInit();
+            this.grd.CellClick += this.grd_CellClick;
             this.ResumeLayout(false);
             this.PerformLayout();
 

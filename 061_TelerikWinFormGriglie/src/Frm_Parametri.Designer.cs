@@ -1942,6 +1942,16 @@ namespace TelerikWinFormGriglie
             ((System.ComponentModel.ISupportInitialize)(this.chkMsgIndicizzazioneKo)).EndInit();
             ((System.ComponentModel.ISupportInitialize)(this.chkNuovoFascicoloVisibileTuttiUtenti)).EndInit();
             ((System.ComponentModel.ISupportInitialize)(this)).EndInit();
+            this.chkCancellazioneBatch.ToggleStateChanged += this.chkCancellazioneBatch_ToggleStateChanged;
+            this.chkBloccaModificheStorico.ToggleStateChanged += this.chbAbilitaModificheStorico_ToggleStateChanged;
+            this.chkNuovoFascicoloVisibileTuttiUtenti.ToggleStateChanged += this.chkNuovoFascicoloVisibileTuttiUtenti_ToggleStateChanged;
+            this.chkMsgIndicizzazioneKo.ToggleStateChanged += this.chkMsgIndicizzazioneKo_ToggleStateChanged;
+            this.chkMsgIndicizzazioneOK.ToggleStateChanged += this.chkMsgIndicizzazioneOK_ToggleStateChanged;
+            this.chkMsgCompressioneFileKo.ToggleStateChanged += this.chkMsgCompressioneFileKo_ToggleStateChanged;
+            this.chkFiltroAutomaticoFormRicercaFiltriCateg.ToggleStateChanged += this.chkFiltroAutomaticoFormRicercaFiltriCateg_ToggleStateChanged;
+            this.chkRicercaAutomaticaFormSceltaFascicoli.ToggleStateChanged += this.chkRicercaAutomaticaFormSceltaFascicoli_ToggleStateChanged;
+            this.chkValidaUtentiGestionale.ToggleStateChanged += this.chkValidaUtentiGestionale_ToggleStateChanged;
+            this.chkAggiornamentiAutomatici.ToggleStateChanged += this.chkAggiornamentiAutomatici_ToggleStateChanged;
             this.ResumeLayout(false);
             this.PerformLayout();
         }

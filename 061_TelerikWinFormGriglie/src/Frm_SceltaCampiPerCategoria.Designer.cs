@@ -217,6 +217,8 @@ namespace TelerikWinFormGriglie
             ((System.ComponentModel.ISupportInitialize)(this.cmbTabellaBase)).EndInit();
             ((System.ComponentModel.ISupportInitialize)(this.radMenuMetadato)).EndInit();
             ((System.ComponentModel.ISupportInitialize)(this)).EndInit();
+            this.Load += this.Frm_SceltaCampiPerCategoria_Load;
+            this.FormClosed += this.Frm_SceltaCampiPerCategoria_FormClosed;
             this.ResumeLayout(false);
             this.PerformLayout();
 

@@ -226,6 +226,16 @@ namespace TelerikWinFormGriglie
             ((System.ComponentModel.ISupportInitialize)(this.btnSfoglia)).EndInit();
             ((System.ComponentModel.ISupportInitialize)(this.radMenu1)).EndInit();
             ((System.ComponentModel.ISupportInitialize)(this)).EndInit();
+            this.btnCreaModello = new Lanveren.BusinessObject.Utilities.VELTADEX_RadMenuItem();
+            this.btnCreaModello.Name = "btnCreaModello";
+            this.btnCreaModello.Text = "Crea modello Excel";
+            this.btnImportaDatiExcel = new Lanveren.BusinessObject.Utilities.VELTADEX_RadMenuItem();
+            this.btnImportaDatiExcel.Name = "btnImportaDatiExcel";
+            this.btnImportaDatiExcel.Text = "Importa dati Excel";
+            this.radMenu1.Items.Insert(0, this.btnImportaDatiExcel);
+            this.radMenu1.Items.Insert(0, this.btnCreaModello);
+            this.btnCreaModello.Click += this.commandBarLabel1_Click;
+            this.btnImportaDatiExcel.Click += this.commandBarLabel2_Click;
             this.ResumeLayout(false);
             this.PerformLayout();
 
@@ -249,5 +259,7 @@ namespace TelerikWinFormGriglie
         private Telerik.WinControls.UI.RadPanel pnlImportaDatiExcel;
         private Telerik.WinControls.UI.RadMenu radMenu1;
         private Lanveren.BusinessObject.Utilities.VELTADEX_RadMenuItem btnChiudi;
+        private Lanveren.BusinessObject.Utilities.VELTADEX_RadMenuItem btnCreaModello;
+        private Lanveren.BusinessObject.Utilities.VELTADEX_RadMenuItem btnImportaDatiExcel;
     }
 }

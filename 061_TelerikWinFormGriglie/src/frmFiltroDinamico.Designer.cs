@@ -541,6 +541,7 @@ namespace TelerikWinFormGriglie
             ((System.ComponentModel.ISupportInitialize)(this.btnCerca)).EndInit();
             ((System.ComponentModel.ISupportInitialize)(this.radLabel1)).EndInit();
             ((System.ComponentModel.ISupportInitialize)(this)).EndInit();
+            this.grd.Click += this.grd_Click;
             this.ResumeLayout(false);
             this.PerformLayout();
 

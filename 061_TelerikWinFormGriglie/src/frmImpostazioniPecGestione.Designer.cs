@@ -425,6 +425,7 @@ namespace TelerikWinFormGriglie
       ((System.ComponentModel.ISupportInitialize)(this.radPanel1)).EndInit();
       this.radPanel1.ResumeLayout(false);
       ((System.ComponentModel.ISupportInitialize)(this)).EndInit();
+      this.FormClosed += this.frmImpostazioniPecGestione_FormClosed;
       this.ResumeLayout(false);
       this.PerformLayout();
     }

@@ -245,6 +245,9 @@ namespace TelerikWinFormGriglie
             ((System.ComponentModel.ISupportInitialize)(this.grdProtocollo)).EndInit();
             ((System.ComponentModel.ISupportInitialize)(this.clsProtocolloCollectionBindingSource)).EndInit();
             ((System.ComponentModel.ISupportInitialize)(this)).EndInit();
+            this.grdProtocollo.CellBeginEdit += this.grdProtocollo_CellBeginEdit;
+            this.grdProtocollo.CellEndEdit += this.grdProtocollo_CellEndEdit;
+            this.grdProtocollo.RowValidated += this.grdProtocollo_RowValidated;
             this.ResumeLayout(false);
             this.PerformLayout();
 

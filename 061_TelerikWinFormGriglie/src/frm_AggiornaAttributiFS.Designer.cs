@@ -183,6 +183,7 @@ namespace TelerikWinFormGriglie
             this.radPanel1.ResumeLayout(false);
             ((System.ComponentModel.ISupportInitialize)(this.radMenu)).EndInit();
             ((System.ComponentModel.ISupportInitialize)(this)).EndInit();
+            this.Load += this.FormAggiornaAttributiFS_Load;
             this.ResumeLayout(false);
             this.PerformLayout();
         }

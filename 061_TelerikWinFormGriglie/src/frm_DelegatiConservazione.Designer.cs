@@ -330,6 +330,7 @@ namespace TelerikWinFormGriglie
             ((System.ComponentModel.ISupportInitialize)(this.grdDelegati)).EndInit();
             ((System.ComponentModel.ISupportInitialize)(this.radMenu)).EndInit();
             ((System.ComponentModel.ISupportInitialize)(this)).EndInit();
+            this.FormClosed += this.frm_DelegatiConservazione_FormClosed;
             this.ResumeLayout(false);
             this.PerformLayout();
 

@@ -129,6 +129,7 @@ namespace TelerikWinFormGriglie
             ((System.ComponentModel.ISupportInitialize)(this.radMenu)).EndInit();
             ((System.ComponentModel.ISupportInitialize)(this.txtNote)).EndInit();
             ((System.ComponentModel.ISupportInitialize)(this)).EndInit();
+            this.FormClosed += this.frm_FE_Consolle_EditNote_FormClosed;
             this.ResumeLayout(false);
             this.PerformLayout();
         }

@@ -228,6 +228,7 @@ namespace TelerikWinFormGriglie
 			((System.ComponentModel.ISupportInitialize)(this.grd)).EndInit();
 			((System.ComponentModel.ISupportInitialize)(this.radMenu)).EndInit();
 			((System.ComponentModel.ISupportInitialize)(this)).EndInit();
+			this.btnSalvaRiga.Click += this.btnSalvaRiga_Click;
 			this.ResumeLayout(false);
 			this.PerformLayout();
 		}

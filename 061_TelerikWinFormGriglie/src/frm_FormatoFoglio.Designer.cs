@@ -198,6 +198,9 @@ namespace TelerikWinFormGriglie
             ((System.ComponentModel.ISupportInitialize)(this.grdFormatoFogli)).EndInit();
             ((System.ComponentModel.ISupportInitialize)(this.radMenuMetadato)).EndInit();
             ((System.ComponentModel.ISupportInitialize)(this)).EndInit();
+            this.Load += this.frm_FormatoFoglio_Load;
+            this.FormClosed += this.frm_FormatoFoglio_FormClosed;
+            this.radMenuItem1.Click += this.btnSalvaEsci_Click;
             this.ResumeLayout(false);
             this.PerformLayout();
 

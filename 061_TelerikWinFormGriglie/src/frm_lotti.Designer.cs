@@ -1822,6 +1822,13 @@ namespace TelerikWinFormGriglie
             ((System.ComponentModel.ISupportInitialize)(this.btnCerca)).EndInit();
             ((System.ComponentModel.ISupportInitialize)(this.radMenu)).EndInit();
             ((System.ComponentModel.ISupportInitialize)(this)).EndInit();
+            this.radMenuItem1.Click += this.btnPdD_Click;
+            this.radMenuItem2.Click += this.btnIPdD_Click;
+            this.btnCheck = new Lanveren.BusinessObject.Utilities.VELTADEX_RadMenuItem();
+            this.btnCheck.Name = "btnCheck";
+            this.btnCheck.Text = "Verifica chiusura lotto";
+            this.btnStrumenti.Items.Add(this.btnCheck);
+            this.btnCheck.Click += this.btnCheck_Click;
             this.ResumeLayout(false);
             this.PerformLayout();
 

@@ -100,6 +100,7 @@ public partial class frm_lotti : Lanveren.BusinessObject.Utilities.VELTADEX_RadF
         private RadPanel radPanel1;
         private RadPanel pnlFiltri;
         private Lanveren.BusinessObject.Utilities.VELTADEX_RadMenuItem btnStrumenti;
+        private Lanveren.BusinessObject.Utilities.VELTADEX_RadMenuItem btnCheck;
         private RadMenuSeparatorItem radMenuSeparatorItem2;
         private RadMenuSeparatorItem radMenuSeparatorItem3;
         private RadMenuSeparatorItem radMenuSeparatorItem4;
