@@ -140,12 +140,22 @@ namespace SytaVan
         bool skipEnterOnce;
         protected override bool ProcessDialogKey(Keys keyData)
         {
-            if (keyData == Keys.Enter && enterAsTab && !(ActiveControl is Button) && !(ActiveControl is DataGridView) && !(ActiveControl is TextBoxBase tb && tb.Multiline))
+            if (keyData == Keys.Enter && enterAsTab && EnterMovesOn())
             {
                 if (skipEnterOnce) { skipEnterOnce = false; return base.ProcessDialogKey(keyData); }
                 return SelectNextControl(ActiveControl, true, true, true, true);
             }
             return base.ProcessDialogKey(keyData);
+        }
+
+        // Enter acts as Tab on plain fields: not on buttons, grids or multi-line text.
+        bool EnterMovesOn()
+        {
+            Control c = ActiveControl;
+            while (c is ContainerControl cc && cc.ActiveControl != null) c = cc.ActiveControl;
+            for (var p = c; p != null && p != this; p = p.Parent)
+                if (p is Button || p is DataGridView || p is DevExpress.XtraGrid.GridControl || p is ListBox || (p is TextBoxBase tb && tb.Multiline)) return false;
+            return c != null;
         }
 
         public Control NTSFindControlByName(Control root, string name)
