@@ -2,8 +2,9 @@ Imports Lanveren.BusinessObject.Utilities.Utility
 
 Partial Public Class CLEHHCRAR
 
-    Public Const SUFFISSO_EMAIL_INVIO_BOZZA As String = "@archive.example"
-    Public Const SUFFISSO_EMAIL_INVIO_DEFINITIVO As String = "0@archive-send.example"
+    ' Declared in CLEHHCRAR.7.vb beside ConsoleEmail_CreazioneChiaviSalvataggio, their only user:
+    'Public Const SUFFISSO_EMAIL_INVIO_BOZZA As String = "@archive.example"
+    'Public Const SUFFISSO_EMAIL_INVIO_DEFINITIVO As String = "0@archive-send.example"
 
 #Region "Creazione Chiavi Salvataggio"
 
