@@ -3,6 +3,7 @@ using System.Linq;
 using System.Windows.Forms;
 using Lanveren.BusinessObject.GestoreFramework;
 using Lanveren.BusinessObject.Utilities;
+using Telerik.WinControls;
 using Telerik.WinControls.UI;
 using Lanveren.BusinessObject.Utilities.Utility;
 

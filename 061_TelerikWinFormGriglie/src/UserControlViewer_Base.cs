@@ -202,6 +202,12 @@ namespace TelerikWinFormGriglie
             }
         }
 
+        /// <summary>The zoom buttons follow the viewer's current size mode.</summary>
+        internal void InizializzaFattoreZoomToolbarVintaSoft()
+        {
+            InizializzaFattoreZoomToolbarVintaSoft(imageViewer1.SizeMode);
+        }
+
         internal void InizializzaFattoreZoomToolbarVintaSoft(Vintasoft.Imaging.UI.ImageSizeMode sizeMode)
         {
             switch (sizeMode)

@@ -253,12 +253,12 @@ namespace TelerikWinFormGriglie
                         string errXml;
                         if (GetFileXmlImportSerializzabile(DocumentoAperto, ref _fileXmlImportSerializzabile, out isScaricatoLocalApp, out errXml))
                         {
-                            TelerikWinFormGriglie.Utility.ClsVersione.VersioneFatturaElettronica versione;
+                            Utility.ClsVersione.VersioneFatturaElettronica versione;
                             // An unrecognised version is logged, but the document is still saved
                             // below without its attributes being refreshed.
-                            if (TelerikWinFormGriglie.Utility.ClsVersione.GetVersioneXmlFatturaElettr(_fileXmlImportSerializzabile, out versione))
+                            if (Utility.ClsVersione.GetVersioneXmlFatturaElettr(_fileXmlImportSerializzabile, out versione))
                             {
-                                if (versione == TelerikWinFormGriglie.Utility.ClsVersione.VersioneFatturaElettronica.v1_1)
+                                if (versione == Utility.ClsVersione.VersioneFatturaElettronica.v1_1)
                                 {
                                     FattElettr_1_1.FatturaElettronicaType FEx = FattElettr_1_1.FatturaElettronicaType.FileXml_To_FatturaElettronicaToXml(_fileXmlImportSerializzabile);
 
@@ -286,7 +286,7 @@ namespace TelerikWinFormGriglie
                                     if (FEx.Signature != null && FEx.Signature.SignatureValue != null) { string value = FEx.Signature.SignatureValue.Value.ToString(); }
 
                                 }
-                                else if (versione == TelerikWinFormGriglie.Utility.ClsVersione.VersioneFatturaElettronica.v1_2_1)
+                                else if (versione == Utility.ClsVersione.VersioneFatturaElettronica.v1_2_1)
                                 {
                                     FattElettr_1_2_1.FatturaElettronicaType FEx = FattElettr_1_2_1.FatturaElettronicaType.FileXml_To_FatturaElettronicaToXml(_fileXmlImportSerializzabile);
 
@@ -307,7 +307,7 @@ namespace TelerikWinFormGriglie
                                     if (FEx != null && FEx.Signature != null && FEx.Signature.SignatureValue != null) { string value = FEx.Signature.SignatureValue.Value.ToString(); }
 
                                 }
-                                else if (versione == TelerikWinFormGriglie.Utility.ClsVersione.VersioneFatturaElettronica.FSM10_1_0_1)
+                                else if (versione == Utility.ClsVersione.VersioneFatturaElettronica.FSM10_1_0_1)
                                 {
                                     FattElettr_Semplificata_1_0_1.FatturaElettronicaType FEx = FattElettr_Semplificata_1_0_1.FatturaElettronicaType.FileXml_To_FatturaElettronicaToXml(_fileXmlImportSerializzabile);
 
@@ -329,8 +329,8 @@ namespace TelerikWinFormGriglie
 
                                 }
 
-                                DateTime localData_Documento;
-                                string localNumero_Documento;
+                                DateTime localData_Documento = DateTime.MinValue;
+                                string localNumero_Documento = null;
                                 string localMese_Competenza = null;
                                 string localAnno_Competenza = null;
                                 string localCodiceFiscale_Fornitore = null;

@@ -4,6 +4,7 @@ using System.Windows.Forms;
 using Lanveren.BusinessObject.Utilities;
 using Lanveren.BusinessObject.Utilities.Utility;
 using Lanveren.BusinessObject.GestoreFramework;
+using Telerik.WinControls;
 using Telerik.WinControls.UI;
 
 namespace TelerikWinFormGriglie

@@ -510,7 +510,7 @@ namespace TelerikWinFormGriglie
                 // insertion in the new category instead of loading existing documents.
                 if ((bSdk && docSDK != null) || (bInModifica && docCorrente != null && docCorrente.IdDocumento == 0) || (docFatturaElettronicaXml != null && docFatturaElettronicaXml.IdDocumento == 0) || (AttivaVisualizzazioneInserimento && docCorrente != null && docCorrente.IdDocumento == 0))
                 {
-                    Inserimento(false);
+                    Inserimento(false, -1);
 
                 }
                 else

@@ -278,7 +278,7 @@ namespace TelerikWinFormGriglie
 
                     // An empty result unloads the current document; the "no file found" message is
                     // not shown in SDK mode.
-                    this.ScaricaDocumento(true);
+                    this.ScaricaDocumento(true, 0);
                 }
             }
         }

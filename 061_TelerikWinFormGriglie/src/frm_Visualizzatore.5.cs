@@ -133,7 +133,7 @@ namespace TelerikWinFormGriglie {
                     if (AggiornaDatiRicerca)
                     {
                         bool vislastDoc = false;
-                        ImpostaRicerca(indexFileCorrente, lstFiltriDocCorrente, vislastDoc);
+                        ImpostaRicerca(indexFileCorrente, lstFiltriDocCorrente, vislastDoc, false);
                     }
                 }
             }
@@ -583,7 +583,7 @@ namespace TelerikWinFormGriglie {
             if (docCorrente != null && docCorrente.IdDocumento != 0)
             {
                 txtRicerca.Text = string.Empty;
-                CaricaDocumento((int)docCorrente.IdCategoria, (int)docCorrente.IdDocumento);
+                CaricaDocumento((int)docCorrente.IdCategoria, (int)docCorrente.IdDocumento, -1);
             }
             else
             {

@@ -365,7 +365,7 @@ public class frm_exportFile : VELTADEX_RadForm
             {
                 edCartellaDestinazione.Value = ClsFunzioni.ImpostaCartella(text);
             }
-            else if (ClsGestoreFiles.EsistenzaCartella(text, showMsg: false))
+            else if (ClsGestoreFiles.EsistenzaCartella(text))
             {
                 edCartellaDestinazione.Value = ClsFunzioni.ImpostaCartella(text);
             }
@@ -392,7 +392,7 @@ public class frm_exportFile : VELTADEX_RadForm
         {
             ClsException.GestException(enumErrore.ERROR_DEFAULT, enumErrorType.ATTENZIONE);
         }
-        else if (ClsGestoreFiles.EsistenzaCartella(value, showMsg: false))
+        else if (ClsGestoreFiles.EsistenzaCartella(value))
         {
             if (SalvaFileAs(value))
             {
@@ -415,18 +415,18 @@ public class frm_exportFile : VELTADEX_RadForm
         // .pdf source gives App\fattura.pdf, zipped as App\fattura.zip.
         path = Path.Combine(ClsFramework.PathApplicazione, "App");
         string text = Path.Combine(path, txtNomeAllegato.Text);
-        ClsGestoreFiles.TrovaEstensione(ClsGestoreFiles.GetNomeFilesFromPath(text), out var extension, controllaAmmessiVisualizzazione: false);
+        ClsGestoreFiles.TrovaEstensione(ClsGestoreFiles.GetNomeFilesFromPath(text), out var extension);
         if (!ClsTipiFileGestiti.isEstensioneFileAcc(extension))
             extension = string.Empty;
 
         if (string.IsNullOrEmpty(extension))
         {
-            ClsGestoreFiles.TrovaEstensione(ClsGestoreFiles.GetNomeFilesFromPath(docCorrente.PathCompletoFile), out extension, controllaAmmessiVisualizzazione: false);
+            ClsGestoreFiles.TrovaEstensione(ClsGestoreFiles.GetNomeFilesFromPath(docCorrente.PathCompletoFile), out extension);
             text += extension;
         }
 
         docCorrente.LoadStreamFromfile(docCorrente.PathCompletoFile, true);
-        if (!ClsGestoreFiles.SalvaFileByPathAssoluto(docCorrente.StreamFile, text, showMsg: false, insertLogMove: false))
+        if (!ClsGestoreFiles.SalvaFileByPathAssoluto(docCorrente.StreamFile, text, false))
         {
             ClsException.GestException(enumErrore.ERROR_CREAZIONE_FILE, enumErrorType.ERRORE, text);
             return;
@@ -439,7 +439,7 @@ public class frm_exportFile : VELTADEX_RadForm
             // Here extension still holds the main file's extension, so the signed copy becomes
             // e.g. App\fattura.pdf.p7m.
             text2 = Path.Combine(Path.Combine(ClsFramework.PathApplicazione, "App"), txtNomeAllegato.Text) + extension;
-            ClsGestoreFiles.TrovaEstensione(ClsGestoreFiles.GetNomeFilesFromPath(docCorrente.PathCompletoFileFirmato), out extension, controllaAmmessiVisualizzazione: false);
+            ClsGestoreFiles.TrovaEstensione(ClsGestoreFiles.GetNomeFilesFromPath(docCorrente.PathCompletoFileFirmato), out extension);
             text2 += extension;
             // If the copy fails, text2 is emptied so the zip holds only the main file.
             if (!ClsGestoreFiles.CopiaFileDeleteDest(docCorrente.PathCompletoFileFirmato, text2, TipoImpersonator.ImpClient))
@@ -452,9 +452,9 @@ public class frm_exportFile : VELTADEX_RadForm
             try
             {
                 // The loose copies are removed once zipped; only the zip stays, as the attachment.
-                ClsGestoreFiles.DeleteFile(text, showMsg: false);
+                ClsGestoreFiles.DeleteFile(text);
                 if (!string.IsNullOrEmpty(text2))
-                    ClsGestoreFiles.DeleteFile(text2, showMsg: false);
+                    ClsGestoreFiles.DeleteFile(text2);
 
                 Outlook.Application application = new Outlook.Application();
                 Outlook._MailItem obj = (Outlook._MailItem)application.CreateItem(Outlook.OlItemType.olMailItem);
@@ -491,7 +491,7 @@ public class frm_exportFile : VELTADEX_RadForm
             if (!string.IsNullOrEmpty(text))
             {
                 fileName = Path.Combine(PathBase, text);
-                docCorrente.DowloadFileFirmato(docCorrente.PathCompletoFileFirmato, fileName, showMsgErrore: false);
+                docCorrente.DowloadFileFirmato(docCorrente.PathCompletoFileFirmato, fileName, false);
             }
         }
 
@@ -522,7 +522,7 @@ public class frm_exportFile : VELTADEX_RadForm
         {
             // No overwrite prompt when the target is the signed copy just written above, since
             // that file was created by this same export.
-            if (ClsGestoreFiles.EsistenzaFile(text3, showMsg: false) && fileName != text3 && ClsMessaggioCustom.showOptionSiNo(enumErrore.ERROR_ESISTE_GIA_FILE) == DialogResultBF.No)
+            if (ClsGestoreFiles.EsistenzaFile(text3) && fileName != text3 && ClsMessaggioCustom.showOptionSiNo(enumErrore.ERROR_ESISTE_GIA_FILE) == DialogResultBF.No)
                 return false;
 
             // The document's download path is read before the call and written back after it, so
@@ -534,7 +534,7 @@ public class frm_exportFile : VELTADEX_RadForm
             return result;
         }
 
-        if (ClsGestoreFiles.EsistenzaFile(text3, showMsg: true) && ClsMessaggioCustom.showOptionSiNo(enumErrore.ERROR_ESISTE_GIA_FILE) == DialogResultBF.No)
+        if (ClsGestoreFiles.EsistenzaFile(text3) && ClsMessaggioCustom.showOptionSiNo(enumErrore.ERROR_ESISTE_GIA_FILE) == DialogResultBF.No)
             return false;
 
         _sourceFilename = docCorrente.PathCompletoFile;
