@@ -362,7 +362,7 @@ namespace Lanveren.Sdk.IntegrazioneSdk
                 if (ricerca.Valida(true))
                 {
                     // Esegue la ricerca sql su categoria
-                    lsRisultati = ricerca.EseguiRicerca(true);
+                    lsRisultati = ricerca.EseguiRicerca(true, null);
                 }
                 else
                 {

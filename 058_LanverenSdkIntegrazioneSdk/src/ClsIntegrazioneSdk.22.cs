@@ -42,7 +42,7 @@ namespace Lanveren.Sdk.IntegrazioneSdk
                     // The category's key definitions are read through a document of that category.
                     // If it comes back null, no filter is built and every document in the category
                     // is returned.
-                    using (ClsDocumento doc = ClsDocumento.GetDocumentoById(idCategoria, 0, ClsFramework.CodiceDitta))
+                    using (ClsDocumento doc = ClsDocumento.GetDocumentoById(idCategoria, 0, ClsFramework.CodiceDitta, false, false))
                     {
                         if (doc != null)
                         {

@@ -56,7 +56,7 @@ namespace Lanveren.Sdk.IntegrazioneSdk
             if (iIdCategoria > 0)
             {
                 // An empty category cannot hold the message, so the document search is skipped.
-                if (!ClsDocumento.ControlloEsistenzaRecordInCategoria(iIdCategoria))
+                if (!ClsDocumento.ControlloEsistenzaRecordInCategoria(iIdCategoria, false))
                 {
                     return false;
                 }
@@ -238,7 +238,7 @@ namespace Lanveren.Sdk.IntegrazioneSdk
                     pathfull = Path.Combine(PathCompleto, pathfull);
                     // Id 0 with the final flag asks for a new empty document in the chosen
                     // category, tied to the message.
-                    ClsDocumento objDoc = ClsDocumento.GetDocumentoById(iCodiceCategoriaArchiviazione, 0, ClsFramework.CodiceDitta, true, objOutlook);
+                    ClsDocumento objDoc = ClsDocumento.GetDocumentoById(iCodiceCategoriaArchiviazione, 0, ClsFramework.CodiceDitta, true, objOutlook, false);
 
                     objDoc.LoadStreamFromfile(pathfull, false);
                     objDoc.PathCompletoFile = pathfull;
@@ -450,7 +450,7 @@ namespace Lanveren.Sdk.IntegrazioneSdk
                 {
                     string pathfull = files[index];
                     pathfull = Path.Combine(PathCompleto, pathfull);
-                    ClsDocumento objDocVuoto = ClsDocumento.GetDocumentoById(iCodiceCategoria, 0, ClsFramework.CodiceDitta, true, objOutlook);
+                    ClsDocumento objDocVuoto = ClsDocumento.GetDocumentoById(iCodiceCategoria, 0, ClsFramework.CodiceDitta, true, objOutlook, false);
 
                     // Every file shares the same business save data produced by the indexing
                     // above.

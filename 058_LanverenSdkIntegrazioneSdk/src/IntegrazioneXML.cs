@@ -67,7 +67,7 @@ namespace Lanveren.Sdk.IntegrazioneSdk
             {
                 // A null user means not found. A lookup exception is swallowed and also returns
                 // false, so the two cases look the same to the caller.
-                ClsUtenti clsUtente = ClsBusUtenti.GetByUtenteBed(loginUtente);
+                ClsBusUtenti clsUtente = ClsBusUtenti.GetByUtenteBed(loginUtente);
                 if (clsUtente == null)
                 {
                     if (bVisMsgUtenteNonEsistente)
