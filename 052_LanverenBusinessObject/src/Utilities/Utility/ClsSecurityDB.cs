@@ -128,6 +128,9 @@ namespace Lanveren.BusinessObject.Utilities.Utility
                         cmd.ExecuteNonQuery();
                     }
                 }
+                // The caller's test of the not yet existing database left its pool in the blocking
+                // period after the failed login: a new pool lets the script open the new database.
+                SqlConnection.ClearAllPools();
                 if (bMemorizzafileIni && !ScriviFileParametri(tipoDb, nomeServer, nomeDb, utente, pwd))
                 {
                     errore = "Impossibile scrivere il file " + PathFileParametri;
