@@ -166,7 +166,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception err)
             {
-                ClsException.GestException(err, "frm_SelezionaValoreCampo_FormClosed");
+                ClsException.GestException(err, enumErrorType.ERRORE, "frm_SelezionaValoreCampo_FormClosed");
             }
         }
 

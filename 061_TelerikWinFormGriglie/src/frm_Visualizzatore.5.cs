@@ -487,7 +487,7 @@ namespace TelerikWinFormGriglie {
                     }
                 }
             }
-            ucVisualizzatore.LoadFile(docCorrente);
+            ucVisualizzatore.LoadFile(docCorrente, false);
         }
 
         private bool CaricaDocumentiDaPath(string path)

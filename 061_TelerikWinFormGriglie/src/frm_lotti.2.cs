@@ -249,7 +249,7 @@ namespace TelerikWinFormGriglie
                         if (ClsMessaggioCustom.showOptionSiNo(enumErrore.ErrChiusuraPerDocEasy,lottoTestata.CodDescrittivo, aDocumenti.Count.ToString()) == Utility.DialogResultBF.Yes)
                         {
                             //Solleciti credenziali per le operazioni di firma digitale
-                            frm_DigitaSignLogin frmLogin = new frm_DigitaSignLogin(aDocumenti);
+                            frm_DigitaSignLogin frmLogin = new frm_DigitaSignLogin(aDocumenti, false);
                             // The close is retried below whatever the user did in the login
                             // dialog; its outcome is not read here.
                             frmLogin.ShowDialog();
