@@ -102,7 +102,7 @@ namespace SelmeNix
 				// The parameter counts only when it is read successfully and, once trimmed, equals
 				// "S" ignoring case. Any other value, or a failed read, leaves API-key login
 				// enabled.
-				if ((!ClsElencoParametriValori.GetValore(ClsParametriPersonalizzazioni.Paramtri.DOCEASY_DisabilitaLoginApiKey, ClsFramework.CodiceDitta, ClsFramework.Login, out str2)
+				if ((!ClsElencoParametriValori.GetValore(ClsParametriPersonalizzazioni.Paramtri.DISABILITA_ACCESSO_DOCEASY_APIKEY, ClsFramework.CodiceDitta, ClsFramework.Login, out str2)
 					? false
 					: str2 != null && str2.Trim().Length > 0
 						&& str2.Trim().ToUpper() == "S"))
@@ -111,7 +111,7 @@ namespace SelmeNix
 				}
 				// Only an explicit "N" (trimmed, ignoring case) turns off the check of invoices
 				// against Business data. Missing or other values keep it on.
-				if ((!ClsElencoParametriValori.GetValore(ClsParametriPersonalizzazioni.Paramtri.DOCEASY_ControlloFattureBusiness, ClsFramework.CodiceDitta, ClsFramework.Login, out str2)
+				if ((!ClsElencoParametriValori.GetValore(ClsParametriPersonalizzazioni.Paramtri.FE_CONTROLLO_DOCEASY_BUSINESS_IMP_MANUALI, ClsFramework.CodiceDitta, ClsFramework.Login, out str2)
 					? false
 					: str2 != null && str2.Trim().Length > 0
 						&& str2.Trim().ToUpper() == "N"))

@@ -1559,7 +1559,7 @@ namespace PelvoVia
                 string valoreRE = "";
                 // The tracing parameter is compared case-insensitively to "S". When it is on,
                 // successful steps are logged too; errors are always logged.
-                ClsElencoParametriValori.GetValore(ClsParametriPersonalizzazioni.Paramtri.TracciaAssociazioneLotti, ClsFramework.CodiceDitta, ClsFramework.Login, ref valoreRE);
+                ClsElencoParametriValori.GetValore(ClsParametriPersonalizzazioni.Paramtri.LOGCOMPLETOARCHIVIAZIONELOTTI, ClsFramework.CodiceDitta, ClsFramework.Login, ref valoreRE);
                 bool strTraccia = false;
                 if (!String.IsNullOrEmpty(valoreRE))
                 {

@@ -165,7 +165,7 @@ namespace Lanveren.Sdk.IntegrazioneSdk
 
             string sValore = "";
             if (ClsElencoParametriValori.GetValore((ClsParametriPersonalizzazioni.Paramtri)
-                                                       ClsParametriPersonalizzazioni.Paramtri.Barcode_SolaScritturaUnicoFileLOG,
+                                                       ClsParametriPersonalizzazioni.Paramtri.LOG_BARCODE_UNICO,
                                                        ditta,
                                                        utente,
                                                        out sValore))
@@ -220,7 +220,7 @@ namespace Lanveren.Sdk.IntegrazioneSdk
             // In that case the profile fallback below still applies, because it tests
             // IsNullOrEmpty and not the flag.
             if (ClsElencoParametriValori.GetValore((ClsParametriPersonalizzazioni.Paramtri)
-                                                    ClsParametriPersonalizzazioni.Paramtri.Barcode_CartellaInputSpezzamento,
+                                                    ClsParametriPersonalizzazioni.Paramtri.BCI_CartellaInputSpz,
                                                         ditta,
                                                         utente,
                                                         out sValore))
@@ -237,7 +237,7 @@ namespace Lanveren.Sdk.IntegrazioneSdk
             // Cartella base
             sValore = "";
             if (ClsElencoParametriValori.GetValore((ClsParametriPersonalizzazioni.Paramtri)
-                                                    ClsParametriPersonalizzazioni.Paramtri.Barcode_CartellaBase_di_NTS,
+                                                    ClsParametriPersonalizzazioni.Paramtri.BCI_CartellaBase,
                                                     ditta,
                                                     utente,
                                                     out sValore))
@@ -306,7 +306,7 @@ namespace Lanveren.Sdk.IntegrazioneSdk
             destinatari = "";
             string sValore = "";
             if (ClsElencoParametriValori.GetValore((ClsParametriPersonalizzazioni.Paramtri)
-                                                    ClsParametriPersonalizzazioni.Paramtri.Barcode_DestEmailMancatoInsert,
+                                                    ClsParametriPersonalizzazioni.Paramtri.DESTINATARI_EMAIL_PROB_ARCH_BARCODE,
                                                     ditta,
                                                     utente,
                                                     out sValore))

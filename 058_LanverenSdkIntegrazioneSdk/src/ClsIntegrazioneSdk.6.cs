@@ -163,13 +163,13 @@ namespace Lanveren.Sdk.IntegrazioneSdk
         public static string TipiDocPerConsoleFattElettrSemplificata()
         {
             string valMittenteNTS = string.Empty;
-            ClsElencoParametriValori.GetValore(ClsParametriPersonalizzazioni.Paramtri.TipDocPerConsoleFattElettrSemplfc, ClsFramework.CodiceDitta, ClsFramework.Login, out valMittenteNTS);
+            ClsElencoParametriValori.GetValore(ClsParametriPersonalizzazioni.Paramtri.TIPIDOC_CONSOLE_FATT_ELETTR_SEMPL, ClsFramework.CodiceDitta, ClsFramework.Login, out valMittenteNTS);
             return valMittenteNTS;
         }
         public static string RangeDateModMassStatiFattElettrDoceasy()
         {
             string valMittenteNTS = string.Empty;
-            ClsElencoParametriValori.GetValore(ClsParametriPersonalizzazioni.Paramtri.RangeDateModMassStatiFattElettrDoceasy, ClsFramework.CodiceDitta, ClsFramework.Login, out valMittenteNTS);
+            ClsElencoParametriValori.GetValore(ClsParametriPersonalizzazioni.Paramtri.FE_RANGE_DATE_MOD_MASS_STATI_FE_DOCEASY, ClsFramework.CodiceDitta, ClsFramework.Login, out valMittenteNTS);
             return valMittenteNTS;
         }
         /// <summary>
@@ -681,7 +681,7 @@ namespace Lanveren.Sdk.IntegrazioneSdk
             string rinomina = string.Empty;
             // Renaming is enabled only when the customisation value is "S", compared without case
             // and surrounding spaces; a missing parameter means no renaming.
-            if (ClsElencoParametriValori.GetValore(ClsParametriPersonalizzazioni.Paramtri.RinominaFattElettrAllaRegistraz, ClsFramework.CodiceDitta, ClsFramework.Login, out rinomina)
+            if (ClsElencoParametriValori.GetValore(ClsParametriPersonalizzazioni.Paramtri.FE_RINOMINA_NOMEFILE_XML_IMPORT, ClsFramework.CodiceDitta, ClsFramework.Login, out rinomina)
                     && rinomina.Trim().ToLower() == "S".ToLower())
             {
                 return true;

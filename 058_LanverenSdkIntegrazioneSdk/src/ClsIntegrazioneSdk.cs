@@ -955,7 +955,7 @@ namespace Lanveren.Sdk.IntegrazioneSdk
 						if (bdomlog)
 						{
 							string cartellaCopia = "";
-							if (ClsElencoParametriValori.GetValore(ClsParametriPersonalizzazioni.Paramtri.CartellaCopiaFatturaElettronica, ClsFramework.CodiceDitta, ClsFramework.Login, out cartellaCopia) && System.IO.Directory.Exists(cartellaCopia))
+							if (ClsElencoParametriValori.GetValore(ClsParametriPersonalizzazioni.Paramtri.FE_PATH_COPIA_FILE_XML, ClsFramework.CodiceDitta, ClsFramework.Login, out cartellaCopia) && System.IO.Directory.Exists(cartellaCopia))
 							{
 								string pathCopia = System.IO.Path.Combine(cartellaCopia, System.IO.Path.GetFileName(pathFileXmlFinale));
 								if (System.IO.File.Exists(pathCopia)) System.IO.File.Delete(pathCopia);

@@ -52,8 +52,8 @@ namespace WelreNia
                 // by every invoice in the loop.
                 string paramServer = "";
                 // Server
-                GestoreFramework.ClsElencoParametriValori.GetValore(ClsParametriPersonalizzazioni.Paramtri.SFTP_FE_CLI_Server,
-                                                                                                 GestoreFramework.ClsFramework.CodiceDitta, GestoreFramework.ClsFramework.Login, ref paramServer);
+                GestoreFramework.ClsElencoParametriValori.GetValore(ClsParametriPersonalizzazioni.Paramtri.FE_SFTP_SERVER,
+                                                                                                 GestoreFramework.ClsFramework.CodiceDitta, GestoreFramework.ClsFramework.Login, out paramServer);
                 if (String.IsNullOrEmpty(paramServer))
                 {
                     err += clsErrori.GetErrorDescription(enumErrore.SFTP_FE_CLI_Server_NON_TROVATO);
@@ -61,8 +61,8 @@ namespace WelreNia
                 }
                 string paramUser = "";
                 // Server user
-                GestoreFramework.ClsElencoParametriValori.GetValore(ClsParametriPersonalizzazioni.Paramtri.SFTP_FE_CLI_Server_User,
-                                                                                                 GestoreFramework.ClsFramework.CodiceDitta, GestoreFramework.ClsFramework.Login, ref paramUser);
+                GestoreFramework.ClsElencoParametriValori.GetValore(ClsParametriPersonalizzazioni.Paramtri.FE_SFTP_USER,
+                                                                                                 GestoreFramework.ClsFramework.CodiceDitta, GestoreFramework.ClsFramework.Login, out paramUser);
                 if (String.IsNullOrEmpty(paramUser))
                 {
                     err += clsErrori.GetErrorDescription(enumErrore.SFTP_FE_USER_NON_TROVATO);
@@ -70,8 +70,8 @@ namespace WelreNia
                 }
                 //Password
                 string paramPwd = "";
-                GestoreFramework.ClsElencoParametriValori.GetValore(ClsParametriPersonalizzazioni.Paramtri.SFTP_FE_CLI_Server_Password,
-                                                                                                  GestoreFramework.ClsFramework.CodiceDitta, GestoreFramework.ClsFramework.Login, ref paramPwd);
+                GestoreFramework.ClsElencoParametriValori.GetValore(ClsParametriPersonalizzazioni.Paramtri.FE_SFTP_PASSWORD,
+                                                                                                  GestoreFramework.ClsFramework.CodiceDitta, GestoreFramework.ClsFramework.Login, out paramPwd);
                 if (String.IsNullOrEmpty(paramPwd))
                 {
                     err += clsErrori.GetErrorDescription(enumErrore.SFTP_FE_PWD_NON_TROVATO);
@@ -80,8 +80,8 @@ namespace WelreNia
 
                 //porta da attaccare
                 string paramPorta = "";
-                GestoreFramework.ClsElencoParametriValori.GetValore(ClsParametriPersonalizzazioni.Paramtri.SFTP_FE_CLI_Server_Porta,
-                                                                                                  GestoreFramework.ClsFramework.CodiceDitta, GestoreFramework.ClsFramework.Login, ref paramPorta);
+                GestoreFramework.ClsElencoParametriValori.GetValore(ClsParametriPersonalizzazioni.Paramtri.FE_SFTP_PORTA,
+                                                                                                  GestoreFramework.ClsFramework.CodiceDitta, GestoreFramework.ClsFramework.Login, out paramPorta);
                 if (String.IsNullOrEmpty(paramPorta))
                 {
                     err += clsErrori.GetErrorDescription(enumErrore.SFTP_FE_PORTA_NON_TROVATO);
@@ -99,8 +99,8 @@ namespace WelreNia
 
                 //directory da attaccare
                 string paramRemote = "";
-                GestoreFramework.ClsElencoParametriValori.GetValore(ClsParametriPersonalizzazioni.Paramtri.SFTP_FE_CLI_Server_RemoteDir,
-                                                                                                  GestoreFramework.ClsFramework.CodiceDitta, GestoreFramework.ClsFramework.Login, ref paramRemote);
+                GestoreFramework.ClsElencoParametriValori.GetValore(ClsParametriPersonalizzazioni.Paramtri.FE_SFTP_REMOTE_DIR,
+                                                                                                  GestoreFramework.ClsFramework.CodiceDitta, GestoreFramework.ClsFramework.Login, out paramRemote);
                 if (String.IsNullOrEmpty(paramRemote))
                 {
                     err += clsErrori.GetErrorDescription(enumErrore.SFTP_FE_REMOTE_DIR_NON_TROVATO);
