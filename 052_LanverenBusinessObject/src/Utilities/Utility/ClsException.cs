@@ -230,7 +230,7 @@ namespace Lanveren.BusinessObject.Utilities.Utility
                 }
                 else
                 {
-                    AddErrore(callerMethod, errore); // Memorizza il messaggio in modo da poter essere riletto qualora ci sia il controllo sulla variabile di visualizzazione
+                    AddErrore(errore, callerMethod); // Memorizza il messaggio in modo da poter essere riletto qualora ci sia il controllo sulla variabile di visualizzazione
                 }
                 return null;
             }
@@ -238,7 +238,7 @@ namespace Lanveren.BusinessObject.Utilities.Utility
             // esiste fix per la visualizzazione
             if (gTipoMessaggio == ClsStrutture.enumMessaggeType.DB)
             {
-                AddErrore(callerMethod, errore);
+                AddErrore(errore, callerMethod);
             }
             else if (gTipoMessaggio == ClsStrutture.enumMessaggeType.FILE)
             {

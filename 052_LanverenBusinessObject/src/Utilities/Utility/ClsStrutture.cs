@@ -109,9 +109,10 @@ namespace Lanveren.BusinessObject.Utilities.Utility
         {
             SOLOWARNING = 0,
             Standard = 1,
-            MessageBox = 2,
+            // Shown in a window, as WINDOWS (the login and the main window set these before a message).
+            MessageBox = WINDOWS,
             MB_Windows = 3,
-            ControlloValore = 4,
+            ControlloValore = DB, // the silent runs (AggiornaDatabase /s) read the messages back from the list, as DB keeps them
             Gui = 5,
             Testuale = 6,
             Batch = 7,
@@ -121,7 +122,7 @@ namespace Lanveren.BusinessObject.Utilities.Utility
             Log = 11,
             Notifica = 12,
             FILE = 13,
-            Visibile = 14,
+            Visibile = WINDOWS,
             EsceptionEvent = 15,
             FinestraErrori = 16,
             NoInterface = 17,
