@@ -121,7 +121,11 @@ namespace Lanveren.BusinessObject.Utilities.Utility
             BCI_CartellaInputSpz = 94,
             MilliSecondiDiAttesaInvioFattElettr = 95,
             LimiteDocumentiRecentiDashboard = 96,
-            pzProgramm_Documenti_GestisciIndirizziEmail = 97
+            pzProgramm_Documenti_GestisciIndirizziEmail = 97,
+
+            // Settings read by the main window (022) that the list above lacks.
+            TEMPO_REFRESH_RIQUADRO_DOCUMENTI = 98,
+            FE_MOSTRA_FUNZIONALITA_POSTEITALANE = 99
 
         }
     }
