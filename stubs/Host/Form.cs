@@ -178,7 +178,7 @@ namespace SytaVan
         // Asks whether to save pending changes; returns the answer (Yes when there is nothing to save).
         public DialogResult NTSChiediSalva(object sender = null, bool bChanged = true, bool bCancel = true, string strMsg = "")
         {
-            if (!bChanged) return DialogResult.No;
+            if (!bChanged) return DialogResult.Yes;
             if (oApp == null || oApp.Batch) return DialogResult.Yes;
             return MessageBox.Show(string.IsNullOrEmpty(strMsg) ? "Salvare le modifiche?" : strMsg, Text, bCancel ? MessageBoxButtons.YesNoCancel : MessageBoxButtons.YesNo, MessageBoxIcon.Question);
         }
