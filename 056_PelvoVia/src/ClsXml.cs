@@ -706,7 +706,7 @@ namespace PelvoVia
 
                     // The object/object-type pair must have automatic archiving configured, or
                     // nothing is attempted.
-                    if (Lanveren.Model.DB.XMLGest_LinkOggettiCategorie_Testa.GetBy_CodOggetto_CodTipoDocumento_ArchiviazioneAutomatica(busSalvataggioSDK.CodiceOggetto, busSalvataggioSDK.TipoOggetto) == null)
+                    if (Lanveren.Model.DB.XMLGest_LinkOggettiCategorie_Testa.GetCategorieArchiviazione(busSalvataggioSDK.CodiceOggetto, busSalvataggioSDK.TipoOggetto).Count == 0)
                     {
                         strMsgErrore = "Per la combinazione oggetto - tipologa oggetto (" + busSalvataggioSDK.CodiceOggetto + " - " + busSalvataggioSDK.TipoOggetto + ") in esame non è stata impostata nessuna categoria per eseguire l'archiviazione automatica";
                         return false;
@@ -998,7 +998,7 @@ namespace PelvoVia
 
 
 
-                if (Lanveren.Model.DB.XMLGest_LinkOggettiCategorie_Testa.GetBy_CodOggetto_CodTipoDocumento_ArchiviazioneAutomatica(busSalvataggioSDK.CodiceOggetto, busSalvataggioSDK.TipoOggetto) == null)
+                if (Lanveren.Model.DB.XMLGest_LinkOggettiCategorie_Testa.GetCategorieArchiviazione(busSalvataggioSDK.CodiceOggetto, busSalvataggioSDK.TipoOggetto).Count == 0)
                 {
                     strMsgErrore = "Per la combinazione oggetto - tipologa oggetto (" + busSalvataggioSDK.CodiceOggetto + " - " + busSalvataggioSDK.TipoOggetto + ") in esame non è stata impostata nessuna categoria per eseguire l'archiviazione automatica";
                     return false;
@@ -1135,7 +1135,7 @@ namespace PelvoVia
 
 
 
-                if (Lanveren.Model.DB.XMLGest_LinkOggettiCategorie_Testa.GetBy_CodOggetto_CodTipoDocumento_ArchiviazioneAutomatica(busSalvataggioSDK.CodiceOggetto, busSalvataggioSDK.TipoOggetto) == null)
+                if (Lanveren.Model.DB.XMLGest_LinkOggettiCategorie_Testa.GetCategorieArchiviazione(busSalvataggioSDK.CodiceOggetto, busSalvataggioSDK.TipoOggetto).Count == 0)
                 {
                     strMsgErrore = "Per la combinazione oggetto - tipologa oggetto (" + busSalvataggioSDK.CodiceOggetto + " - " + busSalvataggioSDK.TipoOggetto + ") in esame non è stata impostata nessuna categoria per eseguire l'archiviazione automatica";
                     return false;
@@ -1559,7 +1559,7 @@ namespace PelvoVia
                 string valoreRE = "";
                 // The tracing parameter is compared case-insensitively to "S". When it is on,
                 // successful steps are logged too; errors are always logged.
-                ClsElencoParametriValori.GetValore(ClsParametriPersonalizzazioni.Paramtri.LOGCOMPLETOARCHIVIAZIONELOTTI, ClsFramework.CodiceDitta, ClsFramework.Login, ref valoreRE);
+                ClsElencoParametriValori.GetValore(ClsParametriPersonalizzazioni.Paramtri.LOGCOMPLETOARCHIVIAZIONELOTTI, ClsFramework.CodiceDitta, ClsFramework.Login, out valoreRE);
                 bool strTraccia = false;
                 if (!String.IsNullOrEmpty(valoreRE))
                 {
