@@ -129,7 +129,7 @@ namespace AggiornaDataBaseBF
             {
                 if (valoriTrovati)
                 {
-                    ClsFramework.TrovaVersioneDatabase(ref ver);
+                    ClsFramework.TrovaVersioneDatabase(out ver);
                 } 
             }
             catch { }
@@ -404,13 +404,13 @@ namespace AggiornaDataBaseBF
 
             bool isAppServer = false;
             // ver1 and ver2 come back as the versions before and after the upgrade.
-            if (!gestDB.AggiornaDatabase(simulazione, this.txtServer.Text, this.txtDATABASE.Text, txtUTENTE.Text, this.txtPASSWORD.Text, this.cmbTipoDB.SelectedValue.ToString(),ref ver1 , ref ver2, ClsStrutture.enumTipoProvenienzaLog.DA_DESKTOP_A_DB, ref isAppServer))
+            if (!gestDB.AggiornaDatabase(simulazione, this.txtServer.Text, this.txtDATABASE.Text, txtUTENTE.Text, this.txtPASSWORD.Text, this.cmbTipoDB.SelectedValue.ToString(),out ver1 , out ver2, ClsStrutture.enumTipoProvenienzaLog.DA_DESKTOP_A_DB, ref isAppServer))
             {
                 // After a failed real run in a custom install, the application still exits when
                 // the database is already at or above the application version.
                 if (InstallazionePersonalizzata && simulazione == false)
                 {
-                    ClsFramework.TrovaVersioneDatabase(ref verBase);
+                    ClsFramework.TrovaVersioneDatabase(out verBase);
                     if (verBase > ClsFramework.Versione_Double() || verBase == ClsFramework.Versione_Double())
                     {
                         Application.Exit();

@@ -35,7 +35,7 @@ namespace AggiornaDataBaseBF
                 ClsException.AzzeraListaMessaggiErrore();
                 using (var gestione = new ClsGestioneDB())
                 {
-                    if (!gestione.AggiornaDatabase(aggiorna, cryptaPassword, "", "", "", "", "", ref Prog_Finale, ref Prog_Corrente,enumTipoProvenienzaLog.Install, ref ins_id_log))
+                    if (!gestione.AggiornaDatabase(aggiorna, cryptaPassword, "", "", "", "", "", out Prog_Finale, out Prog_Corrente,enumTipoProvenienzaLog.Install, ref ins_id_log))
                         form.exitCode = -1;
 
                     var listaErrori = ClsException.GetListaMessaggiErrore();
@@ -51,7 +51,7 @@ namespace AggiornaDataBaseBF
                         if (strErrorMessage != null)
                         {
                             Double dDB = 0;
-                            ClsFramework.TrovaVersioneDatabase(ref dDB);
+                            ClsFramework.TrovaVersioneDatabase(out dDB);
 
                             if (form.exitCode == -1)
                             {
