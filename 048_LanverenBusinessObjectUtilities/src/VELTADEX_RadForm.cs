@@ -187,8 +187,9 @@ namespace Lanveren.BusinessObject.Utilities
       // Full blocking collection after every close, to release what the form held; it runs on the
       // UI thread, so closing waits for it.
       GC.Collect();
-      GC.WaitForFullGCApproach();
-      GC.WaitForFullGCComplete();
+      // Without RegisterForFullGCNotification these two return NotApplicable at once; Mono has
+      // them unimplemented (NotImplementedException), which is the same no-op.
+      try { GC.WaitForFullGCApproach(); GC.WaitForFullGCComplete(); } catch (NotImplementedException) { }
       GC.WaitForPendingFinalizers();
       GC.Collect();
     }
