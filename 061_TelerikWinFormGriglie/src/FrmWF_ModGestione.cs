@@ -368,16 +368,16 @@ namespace TelerikWinFormGriglie
         }
         private void loadCombo()
         {
-            cbTipoMail.DisplayMember = clsWF_Email.eCampi.wfe_CodiceEmail.ToString();// "wfe_CodiceEmail";
-            cbTipoMail.ValueMember = clsWF_Email.eCampi.wfe_CodiceEmail.ToString(); //"wfe_CodiceEmail";
+            cbTipoMail.DisplayMember = "wfe_CodiceEmail";// "wfe_CodiceEmail";
+            cbTipoMail.ValueMember = "wfe_CodiceEmail"; //"wfe_CodiceEmail";
             cbTipoMail.DataSource = m_WF_MManage.GetAllWfEmail();
 
-            cbGruppoUtenti.DisplayMember = clsGruppo.eCampi.DescrizioneEstesa.ToString();
-            cbGruppoUtenti.ValueMember = clsGruppo.eCampi.CodGruppo.ToString(); 
+            cbGruppoUtenti.DisplayMember = "DescrizioneEstesa";
+            cbGruppoUtenti.ValueMember = "CodGruppo"; 
             cbGruppoUtenti.DataSource = m_WF_MManage.GetAllGruppi();
 
-            cbStoreProcedure.DisplayMember = NTSPlam.clsWf_store_procedure.eCampi.name.ToString();
-            cbStoreProcedure.ValueMember = NTSPlam.clsWf_store_procedure.eCampi.name.ToString();
+            cbStoreProcedure.DisplayMember = "name";
+            cbStoreProcedure.ValueMember = "name";
             cbStoreProcedure.DataSource = m_WF_MManage.GetAllWfStoreProcedure();
 
         }
@@ -396,10 +396,10 @@ namespace TelerikWinFormGriglie
             GridViewDataColumn colDataSource = null;
 
             colDataSource = new GridViewComboBoxColumn();
-            colDataSource.FieldName = clsWF_MTesta_Categorie.eCampi.CodiceTp.ToString(); //"CodiceTp";
+            colDataSource.FieldName = "CodiceTp"; //"CodiceTp";
             GridViewComboBoxColumn col = (GridViewComboBoxColumn)colDataSource;
-            col.DisplayMember = clsWF_Categorie.eCampi.Descrizione.ToString(); //"Descrizione";
-            col.ValueMember = clsWF_Categorie.eCampi.Codice.ToString(); //"Codice";
+            col.DisplayMember = "Descrizione"; //"Descrizione";
+            col.ValueMember = "Codice"; //"Codice";
             colDataSource.HeaderText = "Categoria";
             col.DataSource = m_WF_MManage.GetAllCategorie();
             colDataSource.Width = 220;
@@ -407,7 +407,7 @@ namespace TelerikWinFormGriglie
 
             colDataSource = new GridViewCheckBoxColumn();
             colDataSource.Width = 50;
-            colDataSource.FieldName = clsWF_MTesta_Categorie.eCampi.flgObblig.ToString();
+            colDataSource.FieldName = "flgObblig";
             colDataSource.HeaderText = "Obblig.";
             this.gridTestaCatego.Columns.Add(colDataSource);
 
@@ -425,10 +425,10 @@ namespace TelerikWinFormGriglie
             GridViewDataColumn colDataSource = null;
 
             colDataSource = new GridViewComboBoxColumn();
-            colDataSource.FieldName = clsWF_Corpo_Categorie.eCampi.CodiceTp.ToString();
+            colDataSource.FieldName = "CodiceTp";
             GridViewComboBoxColumn col = (GridViewComboBoxColumn)colDataSource;
-            col.DisplayMember = clsWF_Categorie.eCampi.Descrizione.ToString();
-            col.ValueMember = clsWF_Categorie.eCampi.Codice.ToString();
+            col.DisplayMember = "Descrizione";
+            col.ValueMember = "Codice";
             colDataSource.HeaderText = "Categoria";
             col.DataSource = m_WF_MManage.GetAllCategorie();
             colDataSource.Width = 220;
@@ -436,7 +436,7 @@ namespace TelerikWinFormGriglie
 
             colDataSource = new GridViewCheckBoxColumn();
             colDataSource.Width = 50;
-            colDataSource.FieldName = clsWF_Corpo_Categorie.eCampi.flgObblig.ToString();
+            colDataSource.FieldName = "flgObblig";
             colDataSource.HeaderText = "Obblig.";
             this.gridCorpoCatego.Columns.Add(colDataSource);
 

@@ -689,7 +689,7 @@ namespace TelerikWinFormGriglie
                     ClsException.GestException(enumErrore.SELEZIONA_DOCUMENTO_NELLA_LISTA, enumErrorType.ATTENZIONE);
                     return;
                 }
-                if (this.docCorrente.PermessoDoc == enumPermessi.NESSUNO)
+                if (this.docCorrente.PermessoDoc == ClsStrutture.enumPermessi.Nessuno)
                 {
                     ClsException.GestException(enumErrore.CATEGORIA_UTENTE_NON_ABILITATA, enumErrorType.ATTENZIONE);
                     return;
