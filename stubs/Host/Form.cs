@@ -240,6 +240,8 @@ namespace SytaVan
                 if (c is INTSBindable b && !string.IsNullOrEmpty(b.NTSDbField))
                 {
                     string col = b.NTSDbField.Contains(".") ? b.NTSDbField.Substring(b.NTSDbField.LastIndexOf('.') + 1) : b.NTSDbField;
+                    // Fields of another table (e.g. a search box's "tabella.lista") are not bound to this source.
+                    if (bs.GetItemProperties(null).Find(col, true) == null) { NTSFormAddDataBinding(bs, c); continue; }
                     c.DataBindings.Clear();
                     c.DataBindings.Add(b.BindingProperty, bs, col, true, DataSourceUpdateMode.OnValidation);
                 }
