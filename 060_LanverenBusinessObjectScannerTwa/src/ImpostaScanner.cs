@@ -1227,7 +1227,7 @@ namespace Lanveren.BusinessObject.ScannerTwain
             }
             val = "";
 
-            ClsElencoParametriValori.GetValore(ClsParametriPersonalizzazioni.Paramtri.SCANNER_MESSAGGIO_CONFERMA_ARCHIVIAZIONE, ClsFramework.CodiceDitta, ClsFramework.Login, ref val);
+            ClsElencoParametriValori.GetValore(ClsParametriPersonalizzazioni.Paramtri.SCANNER_MESSAGGIO_CONFERMA_ARCHIVIAZIONE, ClsFramework.CodiceDitta, ClsFramework.Login, out val);
             bool mostraMessaggio = true;
             // Only "N", in any case, suppresses the confirmation; an empty value or any other text
             // shows it.
@@ -1263,7 +1263,7 @@ namespace Lanveren.BusinessObject.ScannerTwain
             string val = "";
             if (_images.Count > 0)
             { 
-                ClsElencoParametriValori.GetValore(ClsParametriPersonalizzazioni.Paramtri.SALVATAGGIO_AUTOMATICO_DOPO_SCANNERIZZAZIONE, ClsFramework.CodiceDitta, ClsFramework.Login, ref val);
+                ClsElencoParametriValori.GetValore(ClsParametriPersonalizzazioni.Paramtri.SALVATAGGIO_AUTOMATICO_DOPO_SCANNERIZZAZIONE, ClsFramework.CodiceDitta, ClsFramework.Login, out val);
                 if (!string.IsNullOrEmpty(val) && val.ToString().ToUpper() == "S")
                 {
                     Salva();
