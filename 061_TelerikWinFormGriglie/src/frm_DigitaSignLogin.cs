@@ -397,7 +397,7 @@ namespace TelerikWinFormGriglie
 							} // Chiude blocco "if ClsGestoreFile.EsistenzaFile"
 
 							if (sPathFileTemp != string.Empty)
-								objDoc.AggiornaFirmato(sPathFileTemp);
+								objDoc.AggiornaFirmato(sPathFileTemp, false);
 
 							if (sPathFileTemp != string.Empty)
 								ClsGestoreFiles.CancellaFile(sPathFileTemp, false);

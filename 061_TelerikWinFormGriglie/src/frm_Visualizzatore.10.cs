@@ -215,7 +215,7 @@ namespace TelerikWinFormGriglie
             if (estensioneF.Equals(".p7m") || estensioneF.Equals(".tsd"))
             {
                 ClsSecurity cs = new ClsSecurity(this);
-                if (Lanveren.BusinessObject.GestoreFramework.ClsHelperFirmati.EstraiFileOriginarioDaFileFirmatoCw(fileXmlImportSerializzabile, ref fileXmlImportSerializzabile, estensioneF))
+                if (Lanveren.BusinessObject.GestoreFramework.ClsHelperFirmati.EstraiFileOriginarioDaFileFirmatoCw(fileXmlImportSerializzabile, out fileXmlImportSerializzabile, estensioneF, false, false))
                 {
                     if (string.IsNullOrEmpty(fileXmlImportSerializzabile))
                     {

@@ -360,7 +360,7 @@ namespace TelerikWinFormGriglie
                         {
                             // This applies only to documents that already exist. New documents are
                             // skipped.
-                            docCorrente.IsFileFirmato(pathFile);
+                            docCorrente.IsFileFirmato(pathFile, false);
                         }
 
                         // In duplicate mode, picking a file other than the source's downloaded

@@ -217,7 +217,7 @@ namespace TelerikWinFormGriglie
                     
 
                 //Apro la pagina di spezzamento lotto
-                frm_SpezzaLotto objRicerca = new frm_SpezzaLotto((Int64)objLotto.Codice, objLotto.CodDescrittivo);
+                frm_SpezzaLotto objRicerca = new frm_SpezzaLotto((int)objLotto.Codice, objLotto.CodDescrittivo);
                 // The split dialog is modal. A form shown with ShowDialog is not disposed when it
                 // closes, so it is disposed here.
                 objRicerca.ShowDialog();
@@ -336,7 +336,7 @@ namespace TelerikWinFormGriglie
                 }
 
                 //Recupero lista degli eventuali file allegati
-                Dictionary<int, List<int>> dctAllegati = ClsAS_RicevutePacchetti.GetAllDocByCodicelotto((Int64)objLotto.Codice);
+                Dictionary<int, List<int>> dctAllegati = ClsAS_RicevutePacchetti.GetAllDocByCodicelotto((int)objLotto.Codice);
                 if (dctAllegati.Count > 0)
                 {
                     // The viewer opens modal and is disposed afterwards, because ShowDialog does

@@ -147,7 +147,7 @@ namespace TelerikWinFormGriglie
                         else
                         {
                             String strErrore = "";
-                            if (ClsGestoreFiles.CopiaDirectory(strPathSource, strPathDestination, true, ref strErrore))
+                            if (ClsGestoreFiles.CopiaDirectory(strPathSource, strPathDestination, true, ref strErrore, false))
                             {
                                 MsgRep = MsgRep + clsErrori.GetErrorDescription(enumErrore.ASLottoCopiatoOk, new String[] { clsLotto.CodDescrittivo });
                             }
