@@ -8,6 +8,7 @@ using System.Windows.Forms;
 using Lanveren.BusinessObject.GestoreFramework;
 using Lanveren.BusinessObject.Utilities;
 using Lanveren.BusinessObject.Utilities.Utility;
+using Utility = Lanveren.BusinessObject.Utilities.Utility;
 
 namespace BeltaNia
 {

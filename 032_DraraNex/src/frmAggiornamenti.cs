@@ -331,7 +331,7 @@ namespace DraraNex
         private string GetPathApplicazione()
         {
             string sPathApp = Assembly.GetExecutingAssembly().Location;
-            string[] PathSplit = sPathApp.Split('\\');
+            string[] PathSplit = sPathApp.Split(Path.DirectorySeparatorChar);
             string sNomeExe = PathSplit[PathSplit.Count() - 1];
             sPathApp = sPathApp.Substring(0, sPathApp.Length - sNomeExe.Length);
             return sPathApp;
@@ -789,9 +789,9 @@ namespace DraraNex
             string NewPathDest = "";
 
             // Dir principale
-            string[] arrpathAggSoruceMain = pathAggiornamento.FullName.Split('\\');
+            string[] arrpathAggSoruceMain = pathAggiornamento.FullName.Split(Path.DirectorySeparatorChar);
             // Dir corrente
-            string[] arrpathAggSoruceCurrent = pathDaCuiCopiare.FullName.Split('\\');
+            string[] arrpathAggSoruceCurrent = pathDaCuiCopiare.FullName.Split(Path.DirectorySeparatorChar);
 
             string pathAggDest = "";
 

@@ -1,7 +1,6 @@
 using System;
 using System.Windows.Forms;
 using Lanveren.BusinessObject.GestoreFramework;
-using Lanveren.BusinessObject.Utilities.Config;
 using Lanveren.BusinessObject.Utilities.Utility;
 
 
@@ -65,7 +64,7 @@ namespace QuateRa
 
         private static bool IstanziaFormLogin()
         {
-            Application.Run(new QuateRa.Login.FrmLogin(true));
+            Application.Run(new global::Login.FrmLogin(true));
             if (ClsFramework.Login.Trim() == "")
             {
                 return false;

@@ -5,6 +5,7 @@ using System.Collections.Generic;
 using System.Windows.Forms;
 using Lanveren.BusinessObject.Utilities;
 using Lanveren.BusinessObject.Utilities.Utility;
+using Utility = Lanveren.BusinessObject.Utilities.Utility;
 using Lanveren.BusinessObject.GestoreFramework;
 using System.IO;
 
@@ -83,7 +84,7 @@ namespace QuateRa
             {
                 List<ClsGruppi> al = new List<ClsGruppi>();
 
-                if (new ClsGruppi().GetGruppi(ref al))
+                if (new ClsGruppi().GetGruppi(out al))
                 {
                     cmbGruppoImportUtenti.DisplayMember = "CodGruppo";
                     cmbGruppoImportUtenti.ValueMember = "CodGruppo";
