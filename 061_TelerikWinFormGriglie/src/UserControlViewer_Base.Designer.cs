@@ -645,6 +645,7 @@ namespace TelerikWinFormGriglie
             ((System.ComponentModel.ISupportInitialize)(this.lblMsg)).EndInit();
             ((System.ComponentModel.ISupportInitialize)(this.statusStrip1)).EndInit();
             ((System.ComponentModel.ISupportInitialize)(this.toolbarCm)).EndInit();
+            this.imageInfoLabel.Click += this.btnInfoFile_Click;
             this.ResumeLayout(false);
             this.PerformLayout();
         }
