@@ -31,6 +31,12 @@ namespace Lanveren.Model.DB
 			return GetByChiavi(par_CodOggetto, par_CodTipoDocumento, par_CodCategoria);
 		}
 
+		/// <summary>A link of the object's XML type with automatic filing, or null.</summary>
+		public static XMLGest_LinkOggettiCategorie_Testa GetBy_CodOggetto_CodTipoDocumento_ArchiviazioneAutomatica(object par_CodOggetto, object par_CodTipoDocumento)
+		{
+			return Primo(Seleziona("CodOggetto = @Ogg AND CodTipoDocumento = @Tipo AND ArchiviazioneAutomatica = 'S'", "@Ogg", par_CodOggetto, "@Tipo", par_CodTipoDocumento));
+		}
+
 		/// <summary>Category code -> description of the categories the object's XML type files into automatically.</summary>
 		public static Dictionary<int, string> GetCategorieArchiviazione(object par_CodOggetto, object par_CodTipoDocumento)
 		{

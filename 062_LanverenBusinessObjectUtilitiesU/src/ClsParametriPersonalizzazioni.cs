@@ -108,6 +108,11 @@ namespace Lanveren.BusinessObject.Utilities.Utility
             PathLocalUser = PATH_APPOGGIO_UTENTE,
             FatturaPA_PermettiCancellazioneDocEasyDaRifiutate = FE_ABILITA_CANCELLAZIONE_FE_RIFIUTATE_DOCEASY,
             RegistraLogExportCategorie = LOG_EXPORT_MASSIVO,
+            SFTP_FE_CLI_Server = FE_SFTP_SERVER,
+            SFTP_FE_CLI_Server_User = FE_SFTP_USER,
+            SFTP_FE_CLI_Server_Password = FE_SFTP_PASSWORD,
+            SFTP_FE_CLI_Server_Porta = FE_SFTP_PORTA,
+            SFTP_FE_CLI_Server_RemoteDir = FE_SFTP_REMOTE_DIR,
 
             // Settings read by the business classes that the list above lacks.
             AnniPrecedentiChiusuraLotti = 86,
@@ -121,7 +126,8 @@ namespace Lanveren.BusinessObject.Utilities.Utility
             BCI_CartellaInputSpz = 94,
             MilliSecondiDiAttesaInvioFattElettr = 95,
             LimiteDocumentiRecentiDashboard = 96,
-            pzProgramm_Documenti_GestisciIndirizziEmail = 97
+            pzProgramm_Documenti_GestisciIndirizziEmail = 97,
+            TracciaAssociazioneLotti = 98
 
         }
     }
