@@ -67,6 +67,30 @@ namespace Lanveren.Model.DB
 			return GetByDiversoDaCategoria(par_AziendaBusiness, par_CodOggetto, par_TipologiaOggetto, par_Serie, par_Registro, par_CodCategoria);
 		}
 
+		/// <summary>Business tables the object's links of the type read from.</summary>
+		public static List<string> GetTabelleGestionale(object par_AziendaBusiness, object par_CodOggetto, object par_TipologiaOggetto)
+		{
+			List<string> res = new List<string>();
+			foreach (DIFF_LinkOggettiCategorie l in GetByAzCodOggTipOgg(par_AziendaBusiness, par_CodOggetto, par_TipologiaOggetto))
+				if (!string.IsNullOrEmpty(l.TabellaGestionale) && !res.Contains(l.TabellaGestionale)) res.Add(l.TabellaGestionale);
+			return res;
+		}
+
+		/// <summary>Links of the object for any of the types given.</summary>
+		public static DIFF_LinkOggettiCategorie_Collection GetByAziendaOggettoTipodocumento(object par_AziendaBusiness, object par_CodOggetto, List<string> tipiOggetto)
+		{
+			DIFF_LinkOggettiCategorie_Collection res = new DIFF_LinkOggettiCategorie_Collection();
+			foreach (string tipo in tipiOggetto ?? new List<string>())
+				res.AddRange(GetByAzCodOggTipOgg(par_AziendaBusiness, par_CodOggetto, tipo));
+			return res;
+		}
+
+		public static DIFF_LinkOggettiCategorie_Collection GetByAziendaCodOggettoTipoOggettoCategoria(object par_AziendaBusiness, object par_CodOggetto, object par_TipologiaOggetto, object par_CodCategoria)
+		{
+			return Seleziona("AziendaBusiness = @Azienda AND CodOggetto = @CodOggetto AND TipologiaOggetto = @Tipologia AND CodCategoria = @Cat",
+				"@Azienda", par_AziendaBusiness, "@CodOggetto", par_CodOggetto, "@Tipologia", par_TipologiaOggetto, "@Cat", par_CodCategoria);
+		}
+
 		public bool DeletePers()
 		{
 			return Delete() > 0;

@@ -48,6 +48,12 @@ namespace Lanveren.Model.DB
 			return Seleziona("Id_Elab = @Id AND AziendaBusiness = @Azienda AND Esito = @Esito ORDER BY NRiga", "@Id", par_Id_Elab, "@Azienda", par_AziendaBusiness, "@Esito", par_Esito);
 		}
 
+		/// <summary>Id of the next deferred-filing run.</summary>
+		public static int GetProgressivoDIFF_log()
+		{
+			return Massimo("Id_Elab") + 1;
+		}
+
 		/// <summary>One row per run of the business database (its first row), newest first.</summary>
 		public static DIFF_log_Collection GetByDataElabDistinct(object par_AziendaBusiness)
 		{
