@@ -127,8 +127,27 @@ namespace Lanveren.BusinessObject.Utilities.Utility
             MilliSecondiDiAttesaInvioFattElettr = 95,
             LimiteDocumentiRecentiDashboard = 96,
             pzProgramm_Documenti_GestisciIndirizziEmail = 97,
-            TracciaAssociazioneLotti = 98
+            TracciaAssociazioneLotti = 98,
+            SDK_BFILE_TRAFFICO_DATI = 99,
+            IdNaturaOrdine = 100,
+            IdNaturaOfferta = 101
 
+        }
+
+        /// <summary>
+        /// The setting's value for the current company and user read as a number (0 when it is
+        /// missing or not a number).
+        /// </summary>
+        public static double RecuperaValoreNumerico(Paramtri parametro)
+        {
+            string valore;
+            if (!Lanveren.BusinessObject.GestoreFramework.ClsElencoParametriValori.GetValore(parametro, Lanveren.BusinessObject.GestoreFramework.ClsFramework.CodiceDitta, Lanveren.BusinessObject.GestoreFramework.ClsFramework.Login, out valore))
+                return 0;
+            double numero;
+            if (double.TryParse(valore, System.Globalization.NumberStyles.Float, System.Globalization.CultureInfo.CurrentCulture, out numero)
+                || double.TryParse(valore, System.Globalization.NumberStyles.Float, System.Globalization.CultureInfo.InvariantCulture, out numero))
+                return numero;
+            return 0;
         }
     }
 }

@@ -50,6 +50,62 @@ namespace Lanveren.BusinessObject.Utilities.Utility
 			set { _descrizione = value; }
 		}
 
+		/// <summary>System fields of the documents a search can filter on (name, label).</summary>
+		public static readonly System.Collections.Generic.Dictionary<string, string> CampiSistema = new System.Collections.Generic.Dictionary<string, string>
+		{
+			{ "IdCampo", "Id documento" },
+			{ "PathFile", "Nome file" },
+			{ "NomeFileOriginale", "Nome file originale" },
+			{ "DataCreazione", "Data creazione" },
+			{ "DataUltimaModifica", "Data ultima modifica" },
+			{ "Ultima Revisione", "Ultima revisione" },
+		};
+
+		/// <summary>Filter operators of a text field (operator, label).</summary>
+		public static readonly System.Collections.Generic.Dictionary<string, string> operatoreFiltroAlfanumerico = new System.Collections.Generic.Dictionary<string, string>
+		{
+			{ "=", "uguale" }, { "<>", "diverso" }, { "contiene", "contiene" }, { "non contiene", "non contiene" },
+			{ "inizia per", "inizia per" }, { "finisce per", "finisce per" }, { "nullo", "nullo" }, { "non nullo", "non nullo" },
+		};
+
+		/// <summary>Filter operators of a date field (operator, label).</summary>
+		public static readonly System.Collections.Generic.Dictionary<string, string> operatoreFiltroData = new System.Collections.Generic.Dictionary<string, string>
+		{
+			{ "=", "uguale" }, { "<>", "diverso" }, { ">", "maggiore" }, { ">=", "maggiore o uguale" }, { "<", "minore" },
+			{ "<=", "minore o uguale" }, { "da", "da ... a" }, { "nullo", "nullo" }, { "non nullo", "non nullo" },
+		};
+
+		/// <summary>Filter operators of a number field (operator, label).</summary>
+		public static readonly System.Collections.Generic.Dictionary<string, string> operatoreFiltroNumerico = new System.Collections.Generic.Dictionary<string, string>
+		{
+			{ "=", "uguale" }, { "<>", "diverso" }, { ">", "maggiore" }, { ">=", "maggiore o uguale" }, { "<", "minore" },
+			{ "<=", "minore o uguale" }, { "da", "da ... a" }, { "in", "in" }, { "nullo", "nullo" }, { "non nullo", "non nullo" },
+		};
+
+		/// <summary>The types a field of a category or base table can take.</summary>
+		public static System.Collections.Generic.List<Tipo> GetTipoGeneric()
+		{
+			return new System.Collections.Generic.List<Tipo> { GetTipoGenericByLettera("A"), GetTipoGenericByLettera("N"), GetTipoGenericByLettera("V"), GetTipoGenericByLettera("D") };
+		}
+
+		/// <summary>The types a metadata of a storage document type can take (text, number, date).</summary>
+		public static System.Collections.Generic.List<Tipo> GetTipoGenericForAS()
+		{
+			return new System.Collections.Generic.List<Tipo> { GetTipoGenericByLettera("A"), GetTipoGenericByLettera("N"), GetTipoGenericByLettera("D") };
+		}
+
+		/// <summary>Length a new field of the type gets.</summary>
+		public static short GetLunghezzaDefaultByTipo(Tipo tipo)
+		{
+			switch (GetTipoOperatoreByLettera(tipo == null ? null : tipo.Lettera))
+			{
+				case TipoOperatore.NUMERO: return 4;
+				case TipoOperatore.DECIMALE: return 8;
+				case TipoOperatore.DATA: return 8;
+				default: return GetDefaultLunghezza();
+			}
+		}
+
 		public static string GetAlfanumerico() { return "A"; }
 		public static string GetIntero() { return "N"; }
 		public static string GetVirgolaMobile() { return "V"; }
