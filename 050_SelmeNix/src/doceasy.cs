@@ -11,6 +11,7 @@ using System.Linq;
 using System.Net;
 using System.Text;
 using Lanveren.BusinessObject.Utilities;
+using Utility = Lanveren.BusinessObject.Utilities.Utility;
 
 namespace SelmeNix
 {
@@ -676,7 +677,7 @@ namespace SelmeNix
                         {
                             if (DocEasy_DocReq.DowloadFileFirmatoAs(nomeFileOriginale, ref fileOriginaleDocumentoFirmatoReq))
                             {
-                                ClsGestoreFiles.TrovaEstensione( fileOriginaleDocumentoFirmatoReq, ref estensioneDocumentoFirmatoReq);
+                                ClsGestoreFiles.TrovaEstensione( fileOriginaleDocumentoFirmatoReq, out estensioneDocumentoFirmatoReq);
                                 // The signature extension is cut at its first occurrence in the
                                 // name. For example, with extension ".p7m", "IT01_X.xml.p7m"
                                 // becomes "IT01_X.xml". If the extension does not occur in the
@@ -2042,12 +2043,12 @@ namespace SelmeNix
 
                 // Only the three versions below are handled. Any other version passes with an
                 // empty document type and is resolved through the wildcard series.
-                if (!ClsVersione.GetVersioneXmlFatturaElettr(fileName, ref versXML))
+                if (!ClsVersione.GetVersioneXmlFatturaElettr(fileName, out versXML))
                     return false;
                 if (versXML == ClsVersione.VersioneFatturaElettronica.FeFormatoAttivoV1 )
                 {
-                    Utility.FattElettr_1_1.FatturaElettronicaType tipoDocFe = null;
-                    tipoDocFe = (Utility.FattElettr_1_1.FatturaElettronicaType)Lanveren.BusinessObject.Utilities.Utility.ClsUtilityXml.DeSerializeFromFile(fileName, typeof(Utility.FattElettr_1_1.FatturaElettronicaType));
+                    FattElettr_1_1.FatturaElettronicaType tipoDocFe = null;
+                    tipoDocFe = (FattElettr_1_1.FatturaElettronicaType)Lanveren.BusinessObject.Utilities.Utility.ClsUtilityXml.DeSerializeFromFile(fileName, typeof(FattElettr_1_1.FatturaElettronicaType));
                     ClsXml clsXml = new ClsXml();
                     if (!clsXml.ValidazioneXml(fileName, clsXml.XsdFatturaElettronica_v1_1, ref err))
                     { 
@@ -2071,9 +2072,9 @@ namespace SelmeNix
                 else if (versXML == ClsVersione.VersioneFatturaElettronica.FeFormatoAttivoV2 )
                 {
                     //Per allineare alle 2 versioni
-                    Utility.FattElettr_1_2_1.FatturaElettronicaType tipoDocFe = null;
+                    FattElettr_1_2_1.FatturaElettronicaType tipoDocFe = null;
 
-                    tipoDocFe = (Utility.FattElettr_1_2_1.FatturaElettronicaType)Lanveren.BusinessObject.Utilities.Utility.ClsUtilityXml.DeSerializeFromFile(fileName, typeof(Utility.FattElettr_1_2_1.FatturaElettronicaType));
+                    tipoDocFe = (FattElettr_1_2_1.FatturaElettronicaType)Lanveren.BusinessObject.Utilities.Utility.ClsUtilityXml.DeSerializeFromFile(fileName, typeof(FattElettr_1_2_1.FatturaElettronicaType));
                     ClsXml clsXml = new ClsXml();
                     if (!clsXml.ValidazioneXml(fileName, clsXml.XsdFatturaElettronica_v1_2_1, ref err))
                     {
@@ -2093,9 +2094,9 @@ namespace SelmeNix
                 }
                 else if (versXML == ClsVersione.VersioneFatturaElettronica.FeFsm10 )
                 {
-                    Utility.FattElettr_Semplificata_1_0_1.FatturaElettronicaType tipoDocFe = null;
+                    FattElettr_Semplificata_1_0_1.FatturaElettronicaType tipoDocFe = null;
 
-                    tipoDocFe = (Utility.FattElettr_Semplificata_1_0_1.FatturaElettronicaType)Lanveren.BusinessObject.Utilities.Utility.ClsUtilityXml.DeSerializeFromFile(fileName, typeof(Utility.FattElettr_Semplificata_1_0_1.FatturaElettronicaType));
+                    tipoDocFe = (FattElettr_Semplificata_1_0_1.FatturaElettronicaType)Lanveren.BusinessObject.Utilities.Utility.ClsUtilityXml.DeSerializeFromFile(fileName, typeof(FattElettr_Semplificata_1_0_1.FatturaElettronicaType));
                     ClsXml clsXml = new ClsXml();
                     if (!clsXml.ValidazioneXml(fileName, clsXml.XsdFatturaElettronica_FSM10, ref err))
                     {
@@ -2118,7 +2119,7 @@ namespace SelmeNix
                 // no code.
                 if (ClsFE_TipoDocumento.IsPresenteSerieNoAsterisco(strTipoDocGest))
                 {
-                    if (!ClsFE_TipoDocumento.EstraiSerie(fileName, true, ref strSerie, ref err))
+                    if (!ClsFE_TipoDocumento.EstraiSerie(fileName, true, out strSerie, out err))
                     {
                         err = "Errore durante l'estrazione della serie dal file " + fileName + Environment.NewLine + err;
                         return false;

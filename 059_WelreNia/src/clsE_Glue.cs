@@ -153,7 +153,7 @@ namespace WelreNia
                     // dovrà anche catalogarlo in consolle in modo che all'utente non faccia vedere tutti i campi xkè mentre li scodo questi possono eseere in uso
                     string sNomeFileOriginaleFileSigned = QueryCustom.GetNomeFileFEAttiveProvider(ClsFramework.CodiceDitta, f.IdRecord);
                     string sEstensioneFleToCopyRemote = "";
-                    ClsGestoreFiles.TrovaEstensione(sNomeFileOriginaleFileSigned, ref sEstensioneFleToCopyRemote);
+                    ClsGestoreFiles.TrovaEstensione(sNomeFileOriginaleFileSigned, out sEstensioneFleToCopyRemote);
 
                     if (owDocumento.DowloadFileAs(sNomeFileOriginaleFileSigned, ref sPathFileDaInviare))
                     {
@@ -313,7 +313,7 @@ namespace WelreNia
                 {
                     // This overload of InsertLog is given the grouping stamp in a different
                     // argument position than the calls above.
-                    ClsFE_ProviderLogAccessi.InsertLog(chkProvider, TipoOperazioni.RICHIESTA_FE_PASSIVE.ToString(), msg + _err, sDateRaggruppamentoLog);
+                    ClsFE_ProviderLogAccessi.InsertLog(chkProvider, TipoOperazioni.RICHIESTA_FE_PASSIVE.ToString(), msg + _err, sDateRaggruppamentoLog, "");
 
                     return false;
                 }
@@ -323,7 +323,7 @@ namespace WelreNia
                 string sSftpEGlue = "";
                 if (!clsHelperProvider.GetValoreParametro(owProviderParametri, chkProvider, C_EGLUE, codiceDittaImprInf, C_EGLUE_SFTP, ref sSftpEGlue, ref _err))
                 {
-                    ClsFE_ProviderLogAccessi.InsertLog(chkProvider, TipoOperazioni.RICHIESTA_FE_PASSIVE.ToString(), msg + _err, sDateRaggruppamentoLog);
+                    ClsFE_ProviderLogAccessi.InsertLog(chkProvider, TipoOperazioni.RICHIESTA_FE_PASSIVE.ToString(), msg + _err, sDateRaggruppamentoLog, "");
                     return false;
                 }
 
@@ -331,7 +331,7 @@ namespace WelreNia
                 string sUserEGlue = "";
                 if (!clsHelperProvider.GetValoreParametro(owProviderParametri, chkProvider, C_EGLUE, codiceDittaImprInf, C_EGLUE_SFTP_USER, ref sUserEGlue, ref _err))
                 {
-                    ClsFE_ProviderLogAccessi.InsertLog(chkProvider, TipoOperazioni.RICHIESTA_FE_PASSIVE.ToString(), msg + _err, sDateRaggruppamentoLog);
+                    ClsFE_ProviderLogAccessi.InsertLog(chkProvider, TipoOperazioni.RICHIESTA_FE_PASSIVE.ToString(), msg + _err, sDateRaggruppamentoLog, "");
                     return false;
                 }
 
@@ -339,7 +339,7 @@ namespace WelreNia
                 string sPasswordEglue = "";
                 if (!clsHelperProvider.GetValoreParametro(owProviderParametri, chkProvider, C_EGLUE, codiceDittaImprInf, C_EGLUE_SFTP_PASSWORD, ref sPasswordEglue, ref _err))
                 {
-                    ClsFE_ProviderLogAccessi.InsertLog(chkProvider, TipoOperazioni.RICHIESTA_FE_PASSIVE.ToString(), msg + _err, sDateRaggruppamentoLog);
+                    ClsFE_ProviderLogAccessi.InsertLog(chkProvider, TipoOperazioni.RICHIESTA_FE_PASSIVE.ToString(), msg + _err, sDateRaggruppamentoLog, "");
                     return false;
                 }
 
@@ -347,13 +347,13 @@ namespace WelreNia
                 string sPort = "";
                 if (!clsHelperProvider.GetValoreParametro(owProviderParametri, chkProvider, C_EGLUE, codiceDittaImprInf, C_EGLUE_SFTP_PORTA, ref sPort, ref _err))
                 {
-                    ClsFE_ProviderLogAccessi.InsertLog(chkProvider, TipoOperazioni.RICHIESTA_FE_PASSIVE.ToString(), msg + _err, sDateRaggruppamentoLog);
+                    ClsFE_ProviderLogAccessi.InsertLog(chkProvider, TipoOperazioni.RICHIESTA_FE_PASSIVE.ToString(), msg + _err, sDateRaggruppamentoLog, "");
                     return false;
                 }
                 int iPortSftpGLUE = 0;
                 if (!int.TryParse(sPort, out iPortSftpGLUE))
                 {
-                    ClsFE_ProviderLogAccessi.InsertLog(chkProvider, TipoOperazioni.RICHIESTA_FE_PASSIVE.ToString(), msg + _err, sDateRaggruppamentoLog);
+                    ClsFE_ProviderLogAccessi.InsertLog(chkProvider, TipoOperazioni.RICHIESTA_FE_PASSIVE.ToString(), msg + _err, sDateRaggruppamentoLog, "");
                     return false;
                 }
 
@@ -362,7 +362,7 @@ namespace WelreNia
                 string RemoteDirClienteGLUE = "";
                 if (!clsHelperProvider.GetValoreParametro(owProviderParametri, chkProvider, C_EGLUE, codiceDittaImprInf, C_EGLUE_CARTELLA_FE_PASSIVE_OUT, ref RemoteDirClienteGLUE, ref _err))
                 {
-                    ClsFE_ProviderLogAccessi.InsertLog(chkProvider, TipoOperazioni.RICHIESTA_FE_PASSIVE.ToString(), msg + _err, sDateRaggruppamentoLog);
+                    ClsFE_ProviderLogAccessi.InsertLog(chkProvider, TipoOperazioni.RICHIESTA_FE_PASSIVE.ToString(), msg + _err, sDateRaggruppamentoLog, "");
                     return false;
                 }
 
@@ -371,7 +371,7 @@ namespace WelreNia
                 string folder = Path.Combine(ClsFramework.PATH_APPLICAZIONE, "App");
                 if (!ClsGestoreFiles.EsistenzaCartella(folder))
                 {
-                    ClsGestoreFiles.CreaCartelle(folder);
+                    ClsGestoreFiles.CreaCartelle(folder, false);
                 }
 
                 string folderProvider = Path.Combine(folder, C_EGLUE_APP_CARTELLA_FE_PASSIVE);
@@ -437,7 +437,7 @@ namespace WelreNia
                         // The order matters: back up locally, then delete on the server. The
                         // remote ZIP is removed only after analysis and backup both succeed, so a
                         // failed package stays on the server and is downloaded again next run.
-                        if (ClsGestoreFiles.CopiaFileASNewName(fZip.FullName, folderBackUp, NomeFileZipTimeStamp))
+                        if (ClsGestoreFiles.CopiaFileASNewName(fZip.FullName, folderBackUp, NomeFileZipTimeStamp, TipoImpersonator.Nessuno, false))
                         {
                             msgF = clsErrori.GetErrorDescription(enumErrore.C_E2931, new string[] { fZip.FullName, folderBackUp });
 
@@ -612,7 +612,7 @@ namespace WelreNia
                                 }
                                 OriginalFileName = GETOriginalFileNameCaseSen(OriginalFileName);
 
-                                if (ClsGestoreFiles.CopiaFileASNewName(downloadFiles.FullName, PathDestinazione, OriginalFileName))
+                                if (ClsGestoreFiles.CopiaFileASNewName(downloadFiles.FullName, PathDestinazione, OriginalFileName, TipoImpersonator.Nessuno, false))
                                 {
                                     msgF = clsErrori.GetErrorDescription(enumErrore.C_E0186, new string[] { downloadFiles.FullName, fileZip.Name, OriginalFileName });
 
