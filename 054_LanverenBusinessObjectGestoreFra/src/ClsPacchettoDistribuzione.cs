@@ -253,7 +253,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                         //Controllo se è un impronta Lotto; Lista ZIP Documenti Legali o Sostitutivi o Sostituiti
                         string PathFileIpdaTemp = "";
                         // A pre-conservation batch is identified by its own code.
-                        OPdDPdA.CodicePdA = objLotto.Codice;
+                        OPdDPdA.CodicePdA = objLotto.Codice.ToString();
 
 
                         string strPathLottoFirmatoConservazioneComune = ClsASFDParametri.getCartellaBaseLottiFirmati(out PathFileIpdaTemp);

@@ -16,6 +16,9 @@ namespace Lanveren.BusinessObject.GestoreFramework
 {
     public class ClsPacchettoVersamento : ClsPacchettoConservazione
     {
+        // Namespace dello schema dei metadati: null lo prende dal targetNamespace dello schema stesso.
+        private const string XMLSCHEMA = null;
+
         /// <summary>
         /// Removes both working folders; a path that is empty or does not exist is skipped, so this
         /// can run at any stage.
