@@ -5,6 +5,7 @@ using System.Xml.Serialization;
 // ClsPacchettoConservazione, ClsPacchettoDistribuzione): indice UNI SInCRO (IdC 2010, PIndex 2022), metadati
 // del documento informatico, rapporto di versamento, rapporto di verifica d'integrità, pacchetto di
 // distribuzione. Solo gli elementi che il programma scrive o legge; gli enumerati sono in XMLGest_Types.cs.
+// Nei tracciati SInCRO i nomi in minuscolo sono attributi e Value è il testo dell'elemento.
 
 [Serializable]
 public partial class AllegatiType
@@ -445,7 +446,9 @@ namespace sincro
     [XmlType(Namespace = "http://www.uni.com/U3011/sincro/")]
     public partial class Agent
     {
+        [XmlAttribute]
         public sincro.AgentType type { get; set; }
+        [XmlAttribute]
         public sincro.AgentRole role { get; set; }
         public sincro.AgentName AgentName { get; set; }
         public sincro.Agent_ID[] Agent_ID { get; set; }
@@ -464,7 +467,9 @@ namespace sincro
     [XmlType(Namespace = "http://www.uni.com/U3011/sincro/")]
     public partial class Agent_ID
     {
+        [XmlAttribute]
         public sincro.Agent_IDScheme scheme { get; set; }
+        [XmlText]
         public string Value { get; set; }
     }
 
@@ -481,6 +486,7 @@ namespace sincro
     [XmlType(Namespace = "http://www.uni.com/U3011/sincro/")]
     public partial class File
     {
+        [XmlAttribute]
         public string format { get; set; }
         public sincro.Identifier ID { get; set; }
         public string Path { get; set; }
@@ -499,7 +505,9 @@ namespace sincro
     [XmlType(Namespace = "http://www.uni.com/U3011/sincro/")]
     public partial class Hash
     {
+        [XmlText]
         public string Value { get; set; }
+        [XmlAttribute]
         public string function { get; set; }
     }
 
@@ -518,7 +526,9 @@ namespace sincro
     [XmlType(Namespace = "http://www.uni.com/U3011/sincro/")]
     public partial class Identifier
     {
+        [XmlText]
         public string Value { get; set; }
+        [XmlAttribute]
         public string scheme { get; set; }
     }
 
@@ -526,6 +536,7 @@ namespace sincro
     [XmlType(Namespace = "http://www.uni.com/U3011/sincro/")]
     public partial class LawAndRegulations
     {
+        [XmlText]
         public string Value { get; set; }
     }
 
@@ -587,6 +598,7 @@ namespace sincro2022
     {
         public sincro2022.AgentID[] AgentID { get; set; }
         public sincro2022.AgentName AgentName { get; set; }
+        [XmlAttribute]
         public sincro2022.AgentAgentType agentType { get; set; }
         public sincro2022.RelevantDocument[] RelevantDocument { get; set; }
     }
@@ -595,7 +607,9 @@ namespace sincro2022
     [XmlType(Namespace = "http://www.uni.com/U3011/sincro-v2/")]
     public partial class AgentID
     {
+        [XmlText]
         public string Value { get; set; }
+        [XmlAttribute]
         public string nameRegistrationAuthority { get; set; }
     }
 
@@ -623,6 +637,7 @@ namespace sincro2022
     {
         public string Path { get; set; }
         public sincro2022.MoreInfo MoreInfo { get; set; }
+        [XmlAttribute]
         public string format { get; set; }
         public sincro2022.ID ID { get; set; }
         public sincro2022.Hash Hash { get; set; }
@@ -640,7 +655,9 @@ namespace sincro2022
     [XmlType(Namespace = "http://www.uni.com/U3011/sincro-v2/")]
     public partial class Hash
     {
+        [XmlText]
         public string Value { get; set; }
+        [XmlAttribute]
         public string hashFunction { get; set; }
     }
 
@@ -648,7 +665,9 @@ namespace sincro2022
     [XmlType(Namespace = "http://www.uni.com/U3011/sincro-v2/")]
     public partial class ID
     {
+        [XmlAttribute]
         public string scheme { get; set; }
+        [XmlText]
         public string Value { get; set; }
     }
 
@@ -657,6 +676,7 @@ namespace sincro2022
     public partial class MoreInfo
     {
         public DocumentoInformaticoType Item { get; set; }
+        [XmlAttribute]
         public string xmlSchema { get; set; }
     }
 
@@ -683,7 +703,9 @@ namespace sincro2022
     [XmlType(Namespace = "http://www.uni.com/U3011/sincro-v2/")]
     public partial class PIndexID
     {
+        [XmlAttribute]
         public string scheme { get; set; }
+        [XmlText]
         public string Value { get; set; }
     }
 
@@ -722,8 +744,10 @@ namespace sincro2022
     {
         public sincro2022.AgentID[] AgentID { get; set; }
         public sincro2022.AgentName AgentName { get; set; }
+        [XmlAttribute]
         public sincro2022.AgentAgentType agentType { get; set; }
         public sincro2022.RelevantDocument[] RelevantDocument { get; set; }
+        [XmlAttribute]
         public string signerRole { get; set; }
     }
 
@@ -733,8 +757,10 @@ namespace sincro2022
     {
         public sincro2022.AgentID[] AgentID { get; set; }
         public sincro2022.AgentName AgentName { get; set; }
+        [XmlAttribute]
         public sincro2022.AgentAgentType agentType { get; set; }
         public sincro2022.RelevantDocument[] RelevantDocument { get; set; }
+        [XmlAttribute]
         public sincro2022.ProcessHolderHolderRole holderRole { get; set; }
     }
 
@@ -742,8 +768,11 @@ namespace sincro2022
     [XmlType(Namespace = "http://www.uni.com/U3011/sincro-v2/")]
     public partial class RelevantDocument
     {
+        [XmlText]
         public string Value { get; set; }
+        [XmlAttribute]
         public string docHash { get; set; }
+        [XmlAttribute]
         public string hashFunction { get; set; }
     }
 
@@ -759,7 +788,9 @@ namespace sincro2022
     [XmlType(Namespace = "http://www.uni.com/U3011/sincro-v2/")]
     public partial class TimeInfo
     {
+        [XmlText]
         public DateTime Value { get; set; }
+        [XmlAttribute]
         public bool attachedTimeStamp { get; set; }
     }
 
