@@ -57,6 +57,11 @@ namespace Lanveren.BusinessObject.Utilities.Utility
         /// </summary>
         public bool FromXml { get; set; }
 
+        /// <summary>
+        /// Nome della libreria del gestionale che ha chiesto il salvataggio (vuoto se nessuna).
+        /// </summary>
+        public string DLL_Business { get; set; } = string.Empty;
+
         public List<ClsInfoSalvataggio> ListaInfoSalvataggio { get; set; }
 
         /// <summary>
