@@ -19,6 +19,10 @@ namespace Lanveren.Model.DB
 		public int? CodCategoria { get; set; }
 		public string Serie { get; set; }
 		public string Registro { get; set; }
+		public string ArchiviazioneAutomatica { get; set; }
+		public string ArchiviazioneConBarcode { get; set; }
+		public string FascicoloAutomatico { get; set; }
+		public int? ProgressivoTipo { get; set; }
 		public string TabellaGestionale { get; set; }
 
 		public struct Columns
@@ -29,6 +33,10 @@ namespace Lanveren.Model.DB
 			public const string CodCategoria = "CodCategoria";
 			public const string Serie = "Serie";
 			public const string Registro = "Registro";
+			public const string ArchiviazioneAutomatica = "ArchiviazioneAutomatica";
+			public const string ArchiviazioneConBarcode = "ArchiviazioneConBarcode";
+			public const string FascicoloAutomatico = "FascicoloAutomatico";
+			public const string ProgressivoTipo = "ProgressivoTipo";
 			public const string TabellaGestionale = "TabellaGestionale";
 		}
 
@@ -57,6 +65,30 @@ namespace Lanveren.Model.DB
 		public static DIFF_LinkOggettiCategorie_Collection GetBy(object par_AziendaBusiness, object par_CodOggetto, object par_TipologiaOggetto, object par_CodCategoria, object par_Serie, object par_Registro)
 		{
 			return GetByDiversoDaCategoria(par_AziendaBusiness, par_CodOggetto, par_TipologiaOggetto, par_Serie, par_Registro, par_CodCategoria);
+		}
+
+		/// <summary>Business tables the object's links of the type read from.</summary>
+		public static List<string> GetTabelleGestionale(object par_AziendaBusiness, object par_CodOggetto, object par_TipologiaOggetto)
+		{
+			List<string> res = new List<string>();
+			foreach (DIFF_LinkOggettiCategorie l in GetByAzCodOggTipOgg(par_AziendaBusiness, par_CodOggetto, par_TipologiaOggetto))
+				if (!string.IsNullOrEmpty(l.TabellaGestionale) && !res.Contains(l.TabellaGestionale)) res.Add(l.TabellaGestionale);
+			return res;
+		}
+
+		/// <summary>Links of the object for any of the types given.</summary>
+		public static DIFF_LinkOggettiCategorie_Collection GetByAziendaOggettoTipodocumento(object par_AziendaBusiness, object par_CodOggetto, List<string> tipiOggetto)
+		{
+			DIFF_LinkOggettiCategorie_Collection res = new DIFF_LinkOggettiCategorie_Collection();
+			foreach (string tipo in tipiOggetto ?? new List<string>())
+				res.AddRange(GetByAzCodOggTipOgg(par_AziendaBusiness, par_CodOggetto, tipo));
+			return res;
+		}
+
+		public static DIFF_LinkOggettiCategorie_Collection GetByAziendaCodOggettoTipoOggettoCategoria(object par_AziendaBusiness, object par_CodOggetto, object par_TipologiaOggetto, object par_CodCategoria)
+		{
+			return Seleziona("AziendaBusiness = @Azienda AND CodOggetto = @CodOggetto AND TipologiaOggetto = @Tipologia AND CodCategoria = @Cat",
+				"@Azienda", par_AziendaBusiness, "@CodOggetto", par_CodOggetto, "@Tipologia", par_TipologiaOggetto, "@Cat", par_CodCategoria);
 		}
 
 		public bool DeletePers()

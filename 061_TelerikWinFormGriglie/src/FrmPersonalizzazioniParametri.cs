@@ -1,7 +1,6 @@
 namespace TelerikWinFormGriglie
 {
     using Lanveren.BusinessObject.GestoreFramework;
-    using Lanveren.BusinessObject.ScriptUtility;
     using Lanveren.BusinessObject.Utilities;
     using Lanveren.BusinessObject.Utilities.Utility;
     using System;
@@ -55,7 +54,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.errore, MethodBase.GetCurrentMethod().Name);
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -72,7 +71,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.errore, MethodBase.GetCurrentMethod().Name);
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, MethodBase.GetCurrentMethod().Name);
             }
             finally
             {
@@ -89,7 +88,7 @@ namespace TelerikWinFormGriglie
 
             // Carica elenco Utenti
             List<ClsUtenti> elencoUtenti = new List<ClsUtenti>();
-            ClsUtenti.GetUtenti(ref elencoUtenti);
+            ClsUtenti.GetUtenti(out elencoUtenti);
             // "*" and the blank login are added as selectable filter values, and the blank one is
             // selected at first.
             ClsUtenti nuovoUtentiAll0 = new ClsUtenti();
@@ -106,7 +105,7 @@ namespace TelerikWinFormGriglie
             // Carica elenco ditte
             List<ClsDitte> elencoDitte = new List<ClsDitte>();
             ClsDitte ditte = new ClsDitte();
-            ditte.GetDitte(ref elencoDitte);
+            ditte.GetDitte(out elencoDitte);
             ClsDitte nuovaDitta0 = new ClsDitte();
             nuovaDitta0.Codice = "*";
             nuovaDitta0.Descrizione = "*";
@@ -168,7 +167,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.errore, MethodBase.GetCurrentMethod().Name);
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -182,7 +181,7 @@ namespace TelerikWinFormGriglie
             catch (Exception ex)
             {
                 // A size that cannot be saved is reported only as a warning.
-                ClsException.GestException(ex.ToString(), enumErrorType.warning, MethodBase.GetCurrentMethod().Name);
+                ClsException.GestException(ex.ToString(), enumErrorType.ATTENZIONE, MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -247,19 +246,19 @@ namespace TelerikWinFormGriglie
                     // The changes stay marked as pending, so the next filter change asks again
                     // whether to save.
                     this.bEffettuateModifiche = true;
-                    ClsException.GestException(appoggio, enumErrorType.avviso, MethodBase.GetCurrentMethod().Name);
+                    ClsException.GestException(appoggio, enumErrorType.ATTENZIONE, MethodBase.GetCurrentMethod().Name);
                     return false;
                 }
                 else
                 {
                     this.bEffettuateModifiche = false;
-                    ClsException.GestException("Salvataggio effettuato.", enumErrorType.avviso, MethodBase.GetCurrentMethod().Name);
+                    ClsException.GestException("Salvataggio effettuato.", enumErrorType.ATTENZIONE, MethodBase.GetCurrentMethod().Name);
                     return true;
                 }
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.errore, MethodBase.GetCurrentMethod().Name);
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, MethodBase.GetCurrentMethod().Name);
                 return false;
             }
         }
@@ -279,7 +278,7 @@ namespace TelerikWinFormGriglie
                         strErrore = this.GetMsg("2AE38A6B-89B0-4385-8E35-E1E12039F623");
                         return false;
                     }
-                    if (oggettoCorrente.Valida(ref strErrore))
+                    if (oggettoCorrente.Valida(out strErrore))
                     {
                         if (oggettoCorrente.IsNew)
                         {
@@ -324,7 +323,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.errore, MethodBase.GetCurrentMethod().Name);
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -337,7 +336,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.errore, MethodBase.GetCurrentMethod().Name);
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -359,13 +358,13 @@ namespace TelerikWinFormGriglie
                 string strErrore = string.Empty;
                 if (!this.EliminaRiga(this.grd.MasterView.CurrentRow, out strErrore))
                 {
-                    ClsException.GestException("Cancellazione non effettuata - " + strErrore, enumErrorType.errore, MethodBase.GetCurrentMethod().Name);
+                    ClsException.GestException("Cancellazione non effettuata - " + strErrore, enumErrorType.ERRORE, MethodBase.GetCurrentMethod().Name);
                     return;
                 }
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.errore, MethodBase.GetCurrentMethod().Name);
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -375,7 +374,7 @@ namespace TelerikWinFormGriglie
             // The parameter column gets no id 0 entry. These lists are rebuilt on every reload.
             GridViewComboBoxColumn cbUser = this.grd.Columns["ddlUtente"] as GridViewComboBoxColumn;
             List<ClsUtenti> elencoUtenti = new List<ClsUtenti>();
-            ClsUtenti.GetUtenti(ref elencoUtenti);
+            ClsUtenti.GetUtenti(out elencoUtenti);
             ClsUtenti nuovoUtenti = new ClsUtenti();
             nuovoUtenti.Login = "*";
             elencoUtenti.Add(nuovoUtenti);
@@ -384,7 +383,7 @@ namespace TelerikWinFormGriglie
             GridViewComboBoxColumn cbDitte = this.grd.Columns["ddlDitta"] as GridViewComboBoxColumn;
             List<ClsDitte> elencoDitte = new List<ClsDitte>();
             ClsDitte ditte = new ClsDitte();
-            ditte.GetDitte(ref elencoDitte);
+            ditte.GetDitte(out elencoDitte);
             ClsDitte nuovaDitta0 = new ClsDitte();
             nuovaDitta0.Codice = "*";
             nuovaDitta0.Descrizione = "*";
@@ -497,7 +496,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.errore, MethodBase.GetCurrentMethod().Name);
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, MethodBase.GetCurrentMethod().Name);
             }
             finally
             {

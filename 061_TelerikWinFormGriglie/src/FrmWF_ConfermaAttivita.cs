@@ -97,7 +97,7 @@ namespace TelerikWinFormGriglie
             catch (Exception ex)
             {
                 ClsException.GestException(ex.ToString(),
-                                                         enumErrorType.Warning,
+                                                         enumErrorType.ATTENZIONE,
                                                          "InitializeDesignComponent");
             }
             finally
@@ -167,7 +167,7 @@ namespace TelerikWinFormGriglie
             catch (Exception ex)
             {
                 ClsException.GestException(ex.ToString(),
-                                                         enumErrorType.Warning,
+                                                         enumErrorType.ATTENZIONE,
                                                          "FrmWF_ConfermaAttivita_Load");
             }
 
@@ -254,7 +254,7 @@ namespace TelerikWinFormGriglie
             catch (Exception ex)
             {
                 ClsException.GestException(ex.ToString(),
-                                                         enumErrorType.Critical,
+                                                         enumErrorType.ERRORE,
                                                          "FrmWF_ConfermaAttivita_FormClosed");
             }
         }
@@ -267,7 +267,7 @@ namespace TelerikWinFormGriglie
             bool Amministratore = false;
             bool Supervisore = false;
             bool UserISystem = false;
-            bool bValido = ClsSecurity.ValidaLogin(ClsFramework.Login, txtPassword.Text, ref bIsAdmin, true, ClsStrutture.enumTipoProvenienzaLog.MAIN,
+            bool bValido = ClsSecurity.ValidaLogin(ClsFramework.Login, txtPassword.Text, out bIsAdmin, true, ClsStrutture.enumTipoProvenienzaLog.MAIN,
                                                     ref Amministratore, ref Supervisore, ref UserISystem);
             // A wrong password does nothing: the form stays open and no result changes.
             if (bValido)
@@ -276,7 +276,7 @@ namespace TelerikWinFormGriglie
                 // untrimmed.
                 if (this.bNoteObbligatorie && string.IsNullOrEmpty(this.txtNote.Text.Trim()))
                 {
-                    ClsException.GestException(Guids.FrmWF_ConfermaAttivita_NoteObbligatorie, enumErrorType.Critical);
+                    ClsException.GestException(Guids.FrmWF_ConfermaAttivita_NoteObbligatorie, enumErrorType.ERRORE);
                     return;
                 }
 

@@ -72,7 +72,7 @@ namespace TelerikWinFormGriglie
             catch (Exception ex)
             {
                 // Errors are only reported, so the form is still created.
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.FAST, ".ctor");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, ".ctor");
             }
         }
 
@@ -91,7 +91,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.FAST, "InitializeDesignComponent");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "InitializeDesignComponent");
             }
             finally
             {
@@ -143,7 +143,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.FAST, "Frm_AssociaCampiArchSost_FormClosed");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "Frm_AssociaCampiArchSost_FormClosed");
             }
         }
 
@@ -166,7 +166,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.FAST, "Frm_AssociaCampiArchSost_Load");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "Frm_AssociaCampiArchSost_Load");
             }
         }
         #endregion
@@ -199,7 +199,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.FAST, "LoadTipoDocumento");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "LoadTipoDocumento");
                 result = false;
             }
             return result;
@@ -228,7 +228,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.FAST, "LoadClasseRaggruppamento");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "LoadClasseRaggruppamento");
                 result = false;
             }
             return result;
@@ -250,7 +250,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.FAST, "btnSalvaEsci_Click");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "btnSalvaEsci_Click");
             }
         }
 
@@ -262,7 +262,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.FAST, "btnSalvaRiga_Click");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "btnSalvaRiga_Click");
             }
         }
 
@@ -297,7 +297,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.FAST, "ReloadGrid");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "ReloadGrid");
             }
         }
 
@@ -368,7 +368,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.FAST, "ValorizzaDataSource");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "ValorizzaDataSource");
             }
         }
 
@@ -482,7 +482,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.FAST, "ImpostazioniGriglia");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "ImpostazioniGriglia");
             }
         }
 
@@ -498,7 +498,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.FAST, "Salva");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "Salva");
                 result = false;
             }
             return result;
@@ -522,7 +522,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.FAST, "EliminaRiga");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "EliminaRiga");
             }
         }
 

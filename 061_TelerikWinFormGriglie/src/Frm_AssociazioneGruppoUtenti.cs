@@ -9,7 +9,7 @@ using Telerik.WinControls.UI;
 using Lanveren.BusinessObject.Utilities;
 using Lanveren.BusinessObject.GestoreFramework;
 using Lanveren.BusinessObject.Utilities.Utility;
-using Lanveren.BusinessObject.Utilities.Utility.ClsStrutture;
+using static Lanveren.BusinessObject.Utilities.Utility.ClsStrutture;
 
 
 namespace TelerikWinFormGriglie
@@ -73,7 +73,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception e)
             {
-                ClsException.GestException(e.ToString(), enumErrorType.ERROR, ".ctor");
+                ClsException.GestException(e.ToString(), enumErrorType.ERRORE, ".ctor");
             }
 
         }
@@ -106,14 +106,14 @@ namespace TelerikWinFormGriglie
                 {
                     // lstAssociazione is passed by ref, so the list bound here is whatever the
                     // call leaves in it. The grid is bound only when the call returns true.
-                    if (ClsAssociazioneGruppiUtenti.GetAssociazioneGruppi(codGruppo, ref lstAssociazione))
+                    if (ClsAssociazioneGruppiUtenti.GetAssociazioneGruppi(codGruppo, out lstAssociazione))
                     {
                         ReloadGrid(grd, lstAssociazione);
                     }
                 }
                 if (provenienza == enumProvenienzaFormAssociazioneGruppi.Utenti)
                 {
-                    if (ClsAssociazioneGruppiUtenti.GetAssociazioneUtenti(utente, ref lstAssociazione))
+                    if (ClsAssociazioneGruppiUtenti.GetAssociazioneUtenti(utente, out lstAssociazione))
                     {
                         ReloadGrid(grd, lstAssociazione);
                     }
@@ -133,7 +133,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception exc)
             {
-                ClsException.GestException(exc.ToString(), enumErrorType.ERROR, "Frm_AssociazioneGruppoUtenti_Load");
+                ClsException.GestException(exc.ToString(), enumErrorType.ERRORE, "Frm_AssociazioneGruppoUtenti_Load");
             }
 
         }
@@ -165,7 +165,7 @@ namespace TelerikWinFormGriglie
             }
             catch(Exception exc)
             {
-                ClsException.GestException(exc.ToString(), enumErrorType.ERROR, "Frm_AssociazioneGruppoUtenti_FormClosed");
+                ClsException.GestException(exc.ToString(), enumErrorType.ERRORE, "Frm_AssociazioneGruppoUtenti_FormClosed");
             }
            
         }
@@ -184,7 +184,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception exc)
             {
-                ClsException.GestException(exc.ToString(), enumErrorType.ERROR, "btnSalva_Click");
+                ClsException.GestException(exc.ToString(), enumErrorType.ERRORE, "btnSalva_Click");
             }
 
             finally
@@ -207,7 +207,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception exc)
             {
-                ClsException.GestException(exc.ToString(), enumErrorType.ERROR, "btnNuovaRiga_Click");
+                ClsException.GestException(exc.ToString(), enumErrorType.ERRORE, "btnNuovaRiga_Click");
             }
 
             finally
@@ -227,7 +227,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception exc)
             {
-                ClsException.GestException(exc.ToString(), enumErrorType.ERROR, "btnRipristina_Click");
+                ClsException.GestException(exc.ToString(), enumErrorType.ERRORE, "btnRipristina_Click");
             }
 
             finally
@@ -247,7 +247,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception exc)
             {
-                ClsException.GestException(exc.ToString(), enumErrorType.ERROR, "btnEliminaRiga_Click");
+                ClsException.GestException(exc.ToString(), enumErrorType.ERRORE, "btnEliminaRiga_Click");
             }
 
             finally
@@ -281,7 +281,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception e)
             {
-                ClsException.GestException(e.ToString(), enumErrorType.ERROR, "AnnullaModifiche");
+                ClsException.GestException(e.ToString(), enumErrorType.ERRORE, "AnnullaModifiche");
             }
         }
         #endregion
@@ -306,7 +306,7 @@ namespace TelerikWinFormGriglie
 
                     // Loaded after the column defaults above, so a saved personal layout overrides
                     // them.
-                    ClsUtilityLayoutGrid.LoadLayoutPersonalizzato(this.grd, this.Name, "gruppi", ref ID_Key_Griglia_Layout);
+                    ClsUtilityLayoutGrid.LoadLayoutPersonalizzato(this.grd, this.Name, "gruppi", out ID_Key_Griglia_Layout);
                 }
                 if (provenienza == enumProvenienzaFormAssociazioneGruppi.Utenti)
                 {
@@ -319,12 +319,12 @@ namespace TelerikWinFormGriglie
                     grd.Columns["IsAssociato"].HeaderText = "Associato";
                     grd.Columns["NoteUtente"].IsVisible = false;
 
-                    ClsUtilityLayoutGrid.LoadLayoutPersonalizzato(this.grd, this.Name, "utenti", ref ID_Key_Griglia_Layout);
+                    ClsUtilityLayoutGrid.LoadLayoutPersonalizzato(this.grd, this.Name, "utenti", out ID_Key_Griglia_Layout);
                 }
             }
             catch (Exception e)
             {
-                ClsException.GestException(e.ToString(), enumErrorType.ERROR, "ImpostazioniGriglia");
+                ClsException.GestException(e.ToString(), enumErrorType.ERRORE, "ImpostazioniGriglia");
             }
         }
         #endregion
@@ -345,7 +345,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception e)
             {
-                ClsException.GestException(e.ToString(), enumErrorType.ERROR, "ReloadGrid");
+                ClsException.GestException(e.ToString(), enumErrorType.ERRORE, "ReloadGrid");
             }
         }
         #endregion        
@@ -380,7 +380,7 @@ namespace TelerikWinFormGriglie
                                 utente.ToLower() == ClsFramework.Login.ToLower())
                             {
                                 // Non puoi toglierti l'amministrazione da te stesso...
-                                ClsException.GestException(enumErrore.E053, enumErrorType.INFO);
+                                ClsException.GestException(enumErrore.E053, enumErrorType.INFORMAZIONE);
                                 // Returns before SetAssociazioneUtenti, so none of the changes in
                                 // the list are saved, not just the admin row.
                                 return false;
@@ -401,7 +401,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception e)
             {
-                ClsException.GestException(e.ToString(), enumErrorType.ERROR, "Salva");
+                ClsException.GestException(e.ToString(), enumErrorType.ERRORE, "Salva");
             }
 
             return false;
@@ -424,7 +424,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception e)
             {
-                ClsException.GestException(e.ToString(), enumErrorType.ERROR, "EliminaRiga");
+                ClsException.GestException(e.ToString(), enumErrorType.ERRORE, "EliminaRiga");
             }
         }
 

@@ -9,10 +9,6 @@ using TelerikData;
 using Lanveren.BusinessObject.Utilities.Utility;
 using Lanveren.BusinessObject.Utilities;
 using Lanveren.BusinessObject.GestoreFramework;
-using Lanveren.BusinessObject.Gestori;
-using Lanveren.BusinessObject.BehaviorTelerik;
-using Lanveren.BusinessObject.WF.Utility;
-using Lanveren.BusinessObject.WF;
 using Telerik.WinControls.UI.Data;
 
 namespace TelerikWinFormGriglie
@@ -109,7 +105,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.Exception, MethodBase.GetCurrentMethod().Name);
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, MethodBase.GetCurrentMethod().Name);
                 return null;
             }
         }
@@ -152,7 +148,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.Exception, MethodBase.GetCurrentMethod().Name);
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, MethodBase.GetCurrentMethod().Name);
                 lstCampiVisibili = null;
                 lstCampiNotVisibili = null;
                 return false;
@@ -187,7 +183,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.Exception, MethodBase.GetCurrentMethod().Name);
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, MethodBase.GetCurrentMethod().Name);
                 return null;
             }
         }
@@ -210,7 +206,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.Exception, MethodBase.GetCurrentMethod().Name);
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, MethodBase.GetCurrentMethod().Name);
             }
 
         }
@@ -230,7 +226,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.Exception, MethodBase.GetCurrentMethod().Name);
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, MethodBase.GetCurrentMethod().Name);
                 return;
             }
             finally
@@ -252,7 +248,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.Exception, MethodBase.GetCurrentMethod().Name);
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, MethodBase.GetCurrentMethod().Name);
             }
         }
         /// <summary>
@@ -311,7 +307,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.Exception, MethodBase.GetCurrentMethod().Name);
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, MethodBase.GetCurrentMethod().Name);
             }
         }
         /// <summary>
@@ -362,7 +358,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.Exception, MethodBase.GetCurrentMethod().Name);
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -417,7 +413,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.Exception, MethodBase.GetCurrentMethod().Name);
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -439,7 +435,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.Exception, MethodBase.GetCurrentMethod().Name);
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -469,7 +465,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.Exception, MethodBase.GetCurrentMethod().Name);
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -517,14 +513,14 @@ namespace TelerikWinFormGriglie
                 // nothing ticked, or only the key ticked, the window closes.
                 if (!bFlag && bFlagAlmenoUnCampoSelezioato)
                 {
-                    ClsException.GestException(enumErrore.SceltaCampiNoChiavePrimaria, enumErrorType.MessageC);
+                    ClsException.GestException(enumErrore.SceltaCampiNoChiavePrimaria, enumErrorType.INFORMAZIONE);
                     return;
                 }
             }
             catch (Exception err)
             {
                 // After an error the window still closes, without the key check.
-                Utility.ClsException.GestException("Errore in inserimento nuova riga" + err.ToString(), Utility.enumErrorType.Exception, MethodBase.GetCurrentMethod().Name);
+                Utility.ClsException.GestException("Errore in inserimento nuova riga" + err.ToString(), Utility.enumErrorType.ERRORE, MethodBase.GetCurrentMethod().Name);
             }
             this.Close();
         }
@@ -555,7 +551,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.Exception, MethodBase.GetCurrentMethod().Name);
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -570,7 +566,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.Exception, MethodBase.GetCurrentMethod().Name);
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -583,7 +579,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.Exception, MethodBase.GetCurrentMethod().Name);
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, MethodBase.GetCurrentMethod().Name);
             }
         }
         /// <summary>
@@ -602,7 +598,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.Exception, MethodBase.GetCurrentMethod().Name);
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, MethodBase.GetCurrentMethod().Name);
             }
         }
 

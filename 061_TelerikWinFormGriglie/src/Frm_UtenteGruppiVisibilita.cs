@@ -30,7 +30,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception e)
             {
-                ClsException.GestException(e.ToString(), enumErrorType.Informative, ".ctor");
+                ClsException.GestException(e.ToString(), enumErrorType.INFORMAZIONE, ".ctor");
             }
         }
         /// <summary>
@@ -50,7 +50,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception e)
             {
-                ClsException.GestException(e.ToString(), enumErrorType.Informative, "InitializeDesignComponent");
+                ClsException.GestException(e.ToString(), enumErrorType.INFORMAZIONE, "InitializeDesignComponent");
             }
             finally
             {
@@ -70,7 +70,7 @@ namespace TelerikWinFormGriglie
 
                 // Both fields refer to the same list object.
                 collUtenteVisibilitaOriginale = collUtenteVisibilita;
-                ClsUtenti.GetUtenti(ref lstUtenti);
+                ClsUtenti.GetUtenti(out lstUtenti);
                 // An empty user at index 0 gives the combo a blank choice. "*" is appended as a
                 // choice for every user.
                 lstUtenti.Insert(0, new ClsUtenti());
@@ -102,7 +102,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Informative, "Frm_UtenteGruppiVisibilita_Load");
+                ClsException.GestException(ex.ToString(), enumErrorType.INFORMAZIONE, "Frm_UtenteGruppiVisibilita_Load");
             }
         }
 
@@ -118,7 +118,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Informative, "LoadGriglia");
+                ClsException.GestException(ex.ToString(), enumErrorType.INFORMAZIONE, "LoadGriglia");
             }
         }
 
@@ -131,7 +131,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Warning, "Frm_UtenteGruppiVisibilita_FormClosed");
+                ClsException.GestException(ex.ToString(), enumErrorType.ATTENZIONE, "Frm_UtenteGruppiVisibilita_FormClosed");
             }
         }
 
@@ -197,6 +197,14 @@ namespace TelerikWinFormGriglie
             catch
             {
             }
+        }
+
+        private void grd_CellEditorInitialized(object sender, Telerik.WinControls.UI.GridViewCellEventArgs e)
+        {
+            // The lists of users, groups, fields and operators take only the values they hold.
+            Telerik.WinControls.UI.GridViewComboBoxColumn col = e.Column as Telerik.WinControls.UI.GridViewComboBoxColumn;
+            if (col != null)
+                col.DropDownStyle = Telerik.WinControls.RadDropDownStyle.DropDownList;
         }
 
         private void grd_CellEndEdit(object sender, Telerik.WinControls.UI.GridViewCellEventArgs e)
@@ -283,7 +291,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Informative, "grd_CellEndEdit");
+                ClsException.GestException(ex.ToString(), enumErrorType.INFORMAZIONE, "grd_CellEndEdit");
             }
         }
 
@@ -297,22 +305,22 @@ namespace TelerikWinFormGriglie
             ClsWinFormGriglie.MoveCursorToNextRow(grd);
             // Saving succeeds only when the call returns true and leaves errorValid empty. The
             // form closes only in that case; otherwise it stays open with the rows as edited.
-            if (ClsUtenteVisibilita.SalvaUtentiVisibilitaCategoria(IdCategoriaCorrente, collUtenteVisibilita, ref errorValid))
+            if (ClsUtenteVisibilita.SalvaUtentiVisibilitaCategoria(IdCategoriaCorrente, collUtenteVisibilita, out errorValid))
             {
 
                 if (String.IsNullOrEmpty(errorValid))
                 {
-                    ClsException.GestException(enumErrore.DATO_SALVATO, enumErrorType.Informative);
+                    ClsException.GestException(enumErrore.DATO_SALVATO, enumErrorType.INFORMAZIONE);
                     Close();
                 }
                 else
                 {
-                    ClsException.GestException(enumErrore.SALVATAGGIO_FALLITO, enumErrorType.Informative);
+                    ClsException.GestException(enumErrore.SALVATAGGIO_FALLITO, enumErrorType.INFORMAZIONE);
                 }
             }
             else
             {
-                ClsException.GestException(enumErrore.SALVATAGGIO_FALLITO, enumErrorType.Informative);
+                ClsException.GestException(enumErrore.SALVATAGGIO_FALLITO, enumErrorType.INFORMAZIONE);
             }
         }
         internal List<ClsUtenteVisibilita> GetVisibilita()
@@ -339,7 +347,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Informative, "btnEliminaRiga_Click_1");
+                ClsException.GestException(ex.ToString(), enumErrorType.INFORMAZIONE, "btnEliminaRiga_Click_1");
             }
         }
 

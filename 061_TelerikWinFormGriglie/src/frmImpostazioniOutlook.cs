@@ -52,7 +52,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Critical, "InitializeDesignComponent");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "InitializeDesignComponent");
             }
             finally
             {
@@ -75,7 +75,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Critical, "LoadComboCategoria");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "LoadComboCategoria");
                 return false;
             }
         }
@@ -112,7 +112,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Message, "frmImpostazioniOutlook_Load");
+                ClsException.GestException(ex.ToString(), enumErrorType.INFORMAZIONE, "frmImpostazioniOutlook_Load");
             }
         }
 
@@ -126,7 +126,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.Message, "frmImpostazioniOutlook_FormClosed");
+                ClsException.GestException(ex.ToString(), enumErrorType.INFORMAZIONE, "frmImpostazioniOutlook_FormClosed");
             }
         }
 
@@ -152,9 +152,9 @@ namespace TelerikWinFormGriglie
                     string stMessaggio = "";
                     // On failure the message is reported and the grid keeps its current rows
                     // without reloading.
-                    if (objOut.Insert(ref stMessaggio) == false)
+                    if (objOut.Insert(out stMessaggio) == false)
                     {
-                        ClsException.GestException(stMessaggio, enumErrorType.Message, "cmdAggiungi_Click");
+                        ClsException.GestException(stMessaggio, enumErrorType.INFORMAZIONE, "cmdAggiungi_Click");
                         return;
                     }
 
@@ -175,9 +175,9 @@ namespace TelerikWinFormGriglie
             ClsOutlook_Mappatura_Testata objOut = (ClsOutlook_Mappatura_Testata)this.grGrid.CurrentRow.DataBoundItem;
 
             string stMessaggio = "";
-            if (objOut.Delete(ref stMessaggio) == false)
+            if (objOut.Delete(out stMessaggio) == false)
             {
-                ClsException.GestException(stMessaggio, enumErrorType.Message, "btnDelete_Click");
+                ClsException.GestException(stMessaggio, enumErrorType.INFORMAZIONE, "btnDelete_Click");
                 return;
             }
 

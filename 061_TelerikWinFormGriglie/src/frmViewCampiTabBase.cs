@@ -41,7 +41,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.CONTROLLED_EXCEPTION, ".ctor");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, ".ctor");
             }
         }
         public void InitializeDesignComponent()
@@ -53,7 +53,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.CONTROLLED_EXCEPTION, "InitializeDesignComponent");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "InitializeDesignComponent");
             }
             finally
             {
@@ -79,7 +79,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.CONTROLLED_EXCEPTION, "LoadGrid");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "LoadGrid");
                 return;
             }
         }
@@ -106,7 +106,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.CONTROLLED_EXCEPTION, "frmViewCampiTabBase_Load");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "frmViewCampiTabBase_Load");
                 return;
             }
         }
@@ -130,7 +130,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.ERROR_EXCEPTION, "frmViewCampiTabBase_FormClosed");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "frmViewCampiTabBase_FormClosed");
                 return;
             }
         }
@@ -176,7 +176,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), enumErrorType.CONTROLLED_EXCEPTION, "Salva");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "Salva");
                 return false;
             }
         }

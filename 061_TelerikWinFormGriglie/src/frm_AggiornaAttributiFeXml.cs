@@ -38,7 +38,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception Err)
             {
-                ClsException.GestException(Err, enumErrorType.ErrorOnly, ".ctor");
+                ClsException.GestException(Err, enumErrorType.ERRORE, ".ctor");
             }
         }
         private void frm_AggiornaAttributiFeXml_Load(object sender, EventArgs e)
@@ -49,7 +49,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception Err)
             {
-                ClsException.GestException(Err, enumErrorType.ErrorOnly, nameof(frm_AggiornaAttributiFeXml_Load));
+                ClsException.GestException(Err, enumErrorType.ERRORE, nameof(frm_AggiornaAttributiFeXml_Load));
             }
         }
 
@@ -120,7 +120,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception Err)
             {
-                ClsException.GestException(Err, enumErrorType.ErrorOnly, nameof(InitializeDesignComponent));
+                ClsException.GestException(Err, enumErrorType.ERRORE, nameof(InitializeDesignComponent));
             }
             finally
             {
@@ -267,7 +267,7 @@ namespace TelerikWinFormGriglie
                                     // The validator's message in err3 is wrapped into the logged
                                     // error, and the other two branches follow the same pattern.
                                     if (Lanveren.BusinessObject.GestoreFramework.ClsParametri.getControllaValidazioneXml() &&
-                                        !xml.ValidazioneXml(_fileXmlImportSerializzabile, xml.XsdFatturaElettronica_v1_1, out err3))
+                                        !xml.ValidazioneXml(_fileXmlImportSerializzabile, xml.XsdFatturaElettronica_v1_1, ref err3))
                                     {
                                         err += Lanveren.BusinessObject.Utilities.Utility.clsErrori.GetErrorDescription(enumErrore.FileFEVersione3NotValid, new string[] { err3 });
                                     }
@@ -292,7 +292,7 @@ namespace TelerikWinFormGriglie
 
                                     Lanveren.BusinessObject.GestoreFramework.ClsXml xml = new Lanveren.BusinessObject.GestoreFramework.ClsXml();
                                     if (Lanveren.BusinessObject.GestoreFramework.ClsParametri.getControllaValidazioneXml() &&
-                                        !xml.ValidazioneXml(_fileXmlImportSerializzabile, xml.XsdFatturaElettronica_v1_2_1, out err3))
+                                        !xml.ValidazioneXml(_fileXmlImportSerializzabile, xml.XsdFatturaElettronica_v1_2_1, ref err3))
                                     {
                                         err += Lanveren.BusinessObject.Utilities.Utility.clsErrori.GetErrorDescription(enumErrore.FileFEVersione3NotValid, new string[] { err3 });
                                     }
@@ -313,7 +313,7 @@ namespace TelerikWinFormGriglie
 
                                     Lanveren.BusinessObject.GestoreFramework.ClsXml xml = new Lanveren.BusinessObject.GestoreFramework.ClsXml();
                                     if (Lanveren.BusinessObject.GestoreFramework.ClsParametri.getControllaValidazioneXml() &&
-                                        !xml.ValidazioneXml(_fileXmlImportSerializzabile, xml.XsdFatturaElettronica_FSM10, out err3))
+                                        !xml.ValidazioneXml(_fileXmlImportSerializzabile, xml.XsdFatturaElettronica_FSM10, ref err3))
                                     {
                                         err += Lanveren.BusinessObject.Utilities.Utility.clsErrori.GetErrorDescription(enumErrore.FileFEVersione3NotValid, new string[] { err3 });
                                     }
@@ -339,9 +339,9 @@ namespace TelerikWinFormGriglie
                                 // This refreshes the attributes on DocumentoAperto from the XML
                                 // file; SalvaDocumento below persists them.
                                 DocumentoAperto.ValorizzaAttributiFEdaFile("", _fileXmlImportSerializzabile, false,
-                                    out localData_Documento, out localNumero_Documento, out localMese_Competenza,
-                                    out localAnno_Competenza, out localCodiceFiscale_Fornitore, out localPartitaIva_Fornitore,
-                                    out errXml);
+                                    ref localData_Documento, ref localNumero_Documento, ref localMese_Competenza,
+                                    ref localAnno_Competenza, ref localCodiceFiscale_Fornitore, ref localPartitaIva_Fornitore,
+                                    ref errXml);
                             }
                             else
                             { err += Lanveren.BusinessObject.Utilities.Utility.clsErrori.GetErrorDescription(enumErrore.FileXmlVersioneFENonGestita); }
@@ -388,7 +388,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception Err)
             {
-                ClsException.GestException(Err, enumErrorType.ErrorOnly, nameof(Elabora));
+                ClsException.GestException(Err, enumErrorType.ERRORE, nameof(Elabora));
             }
             finally
             {
@@ -519,7 +519,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception Err)
             {
-                ClsException.GestException(Err, enumErrorType.ErrorOnly, nameof(BackgroundWorker1_DoWork));
+                ClsException.GestException(Err, enumErrorType.ERRORE, nameof(BackgroundWorker1_DoWork));
             }
             e.Result = retvalue;
         }
@@ -553,7 +553,7 @@ namespace TelerikWinFormGriglie
                 // There was an error during the operation.
                 LblStatusStripBar.Text = GetMsg("D4F62311-258F-4C4A-9010-A7051ACDFA35");
 
-                ClsException.GestException(e.Error.Message, enumErrorType.ErrorOnly, nameof(WorkerCompleted));
+                ClsException.GestException(e.Error.Message, enumErrorType.ERRORE, nameof(WorkerCompleted));
 
             }
             else
@@ -601,7 +601,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception Err)
             {
-                ClsException.GestException(Err, enumErrorType.ErrorOnly, nameof(tlbElabora_Click));
+                ClsException.GestException(Err, enumErrorType.ERRORE, nameof(tlbElabora_Click));
             }
             finally
             {
@@ -618,7 +618,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception Err)
             {
-                ClsException.GestException(Err, enumErrorType.ErrorOnly, nameof(tlbChiudi_Click));
+                ClsException.GestException(Err, enumErrorType.ERRORE, nameof(tlbChiudi_Click));
             }
             finally
             {

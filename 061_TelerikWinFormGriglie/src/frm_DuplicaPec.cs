@@ -30,7 +30,7 @@ namespace TelerikWinFormGriglie
             catch (Exception Err)
             {
                 Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Err.ToString(),
-                    Utility.enumErrorType.Bloccante, ".ctor");
+                    Utility.enumErrorType.ERRORE, ".ctor");
             }
         }
 
@@ -52,7 +52,7 @@ namespace TelerikWinFormGriglie
             catch (Exception Err)
             {
                 Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Err.ToString(),
-                    Utility.enumErrorType.Bloccante, "InitializeDesignComponent");
+                    Utility.enumErrorType.ERRORE, "InitializeDesignComponent");
             }
             finally
             {
@@ -117,7 +117,7 @@ namespace TelerikWinFormGriglie
 
                     // Each target is copied on its own, and a failed copy does not stop the
                     // remaining ones.
-                    bool OK = Lanveren.BusinessObject.GestoreFramework.ClsASZalveNixAnagrafiDitte.DuplicaDatiPec(CodiceOrigine, CodiceDestinazione,ref Result_Err);
+                    bool OK = Lanveren.BusinessObject.GestoreFramework.ClsASZalveNixAnagrafiDitte.DuplicaDatiPec(CodiceOrigine, CodiceDestinazione,out Result_Err);
                     if (!OK)
                     {
                         string Messaggio = " Duplicazione Origine: '" + CodiceOrigine + "' in Destinazione: '" + CodiceDestinazione + "' Err:" + Result_Err;
@@ -134,14 +134,14 @@ namespace TelerikWinFormGriglie
             if (Almeno_duno_in_errore)
             {
                 Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore.dont_duplicate_Pec,
-                    Lanveren.BusinessObject.Utilities.Utility.enumErrorType.Bloccante);
+                    Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE);
 
 
             }
             else
             {
                 Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore.Duplicazione_riuscita,
-                    Lanveren.BusinessObject.Utilities.Utility.enumErrorType.Info);
+                    Lanveren.BusinessObject.Utilities.Utility.enumErrorType.INFORMAZIONE);
 
 
               

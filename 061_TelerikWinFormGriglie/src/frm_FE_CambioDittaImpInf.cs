@@ -27,7 +27,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), Utility.enumErrorType.CRITICAL_ERROR, MethodBase.GetCurrentMethod().Name);
+                ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, MethodBase.GetCurrentMethod().Name);
             }
         }
 
@@ -41,7 +41,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), Utility.enumErrorType.CRITICAL_ERROR, MethodBase.GetCurrentMethod().Name);
+                ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, MethodBase.GetCurrentMethod().Name);
             }
             finally
             {
@@ -90,7 +90,7 @@ namespace TelerikWinFormGriglie
                     //verifica lo stato del lotto
                     var PoterAggiornare = true;
                     var CodLotto = 0;
-                    if (doc2.IsInLotto(ref CodLotto))
+                    if (doc2.IsInLotto(out CodLotto))
                     {
                         if(ClsArchiviazSostitutiva.GetStatoLotto(CodLotto) != Utility.ClsStrutture.enumStatoLotto.APERTO) 
                         {
@@ -114,18 +114,18 @@ namespace TelerikWinFormGriglie
 
             if(!string.IsNullOrEmpty(CodErr))
             {
-                ClsException.GestException(Utility.enumErrore.EXE_PROCEDURE_ERR_FE, Utility.enumErrorType.CRITICAL_ERROR);
+                ClsException.GestException(Utility.enumErrore.EXE_PROCEDURE_ERR_FE, Utility.enumErrorType.ERRORE);
                 return;
             }
 
-            ClsException.GestException(Utility.enumErrore.SUCCESSO_OPERAZIONE_C, Utility.enumErrorType.MESSAGE);
+            ClsException.GestException(Utility.enumErrore.SUCCESSO_OPERAZIONE_C, Utility.enumErrorType.INFORMAZIONE);
             this.Close();
         }
 
         private void frm_FE_CambioDittaImpInf_Load(object sender, EventArgs e)
         {
             List<ClsZalveNixDitteBFDitteImpronta> l = new List<ClsZalveNixDitteBFDitteImpronta>();
-            new ClsZalveNixDitteBFDitteImpronta().GetAssociazione(ClsFramework.CodiceDitta, ref l);
+            new ClsZalveNixDitteBFDitteImpronta().GetAssociazione(ClsFramework.CodiceDitta, out l);
             ddlDitta.ValueMember = "CodiceAnagrafeDittaImprInf";
             ddlDitta.DisplayMember = "CodiceAnagrafeDittaImprInf";
             ddlDitta.DataSource = l;

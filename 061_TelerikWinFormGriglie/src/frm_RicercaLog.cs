@@ -28,7 +28,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception e)
             {
-                Utility.ClsException.GestException(e.ToString(), Utility.enumErrorType.Errore, ".ctor");
+                Utility.ClsException.GestException(e.ToString(), Utility.enumErrorType.ERRORE, ".ctor");
             }
         }
 
@@ -82,7 +82,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception e)
             {
-                Utility.ClsException.GestException(e.ToString(), Utility.enumErrorType.Errore, "InitializeDesignComponent");
+                Utility.ClsException.GestException(e.ToString(), Utility.enumErrorType.ERRORE, "InitializeDesignComponent");
             }
             finally
             {
@@ -115,7 +115,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.Errore, "frm_RicercaLog_Load");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "frm_RicercaLog_Load");
             }
 
         }
@@ -135,7 +135,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.Errore, "frm_RicercaLog_FormClosed");
+                Utility.ClsException.GestException(ex.ToString(), Utility.enumErrorType.ERRORE, "frm_RicercaLog_FormClosed");
             }
         }
 
@@ -181,7 +181,7 @@ namespace TelerikWinFormGriglie
             this.cmbCategorie.SelectedValue = -1;  // Def selezione * //
 
             List<ClsUtenti> lstUtenti = new List<ClsUtenti>();
-            ClsUtenti.GetUtenti(ref lstUtenti);
+            ClsUtenti.GetUtenti(out lstUtenti);
 
             // The wildcard user is appended at the end, so it is selected by value "*", not by
             // index.
@@ -197,7 +197,7 @@ namespace TelerikWinFormGriglie
 
             List<ClsDitte> ditte = new List<ClsDitte>();
             ClsDitte ditta = new ClsDitte();
-            ditta.GetDitte(ref ditte);
+            ditta.GetDitte(out ditte);
 
 
             // The wildcard company is appended last, with "*" as both code and description, and
@@ -368,11 +368,11 @@ namespace TelerikWinFormGriglie
 
                     if (result)
                     {
-                        Utility.ClsException.GestException(Utility.enumErrore.Export_OK, Utility.enumErrorType.Messaggio);
+                        Utility.ClsException.GestException(Utility.enumErrore.Export_OK, Utility.enumErrorType.INFORMAZIONE);
                     }
                     else
                     {
-                        Utility.ClsException.GestException(msgErrore, Utility.enumErrorType.Errore, "btnEsporta_Click");
+                        Utility.ClsException.GestException(msgErrore, Utility.enumErrorType.ERRORE, "btnEsporta_Click");
                     }
 
                     this.btnEsporta.Enabled = true;

@@ -21,8 +21,8 @@ namespace SytaVan
 
         // The ERP database connection (set by the launcher from its settings).
         public string ConnectionString { get; set; } = "";
-        public CLA__DBAS Db { get; set; } = new CLA__DBAS();
-        public CLA__DBAS DbAp { get; set; } = new CLA__DBAS();
+        public CLA__DBAS Db { get; set; } = new CLS.CLDserver.CLA__DBAS();
+        public CLA__DBAS DbAp { get; set; } = new CLS.CLDserver.CLA__DBAS();
         public CLA__USER User { get; set; } = new CLA__USER();
         public CLE__MENU oMenu { get; set; }
         public string Ditta { get; set; } = "";
@@ -66,8 +66,7 @@ namespace SytaVan
         }
 
         // Translation hook: texts are shown as written.
-        public string Tr(object sender, long id, string text) { return text; }
-        public string Tr(object sender, double id, string text) { return text; }
+        public string Tr(ref object sender, long id, string text) { return text; }
 
         // Whether the activity log is written (off unless the launcher's settings say so).
         public bool ScriviActlogD { get; set; }

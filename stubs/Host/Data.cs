@@ -130,10 +130,12 @@ namespace SytaVan
             return t;
         }
 
-        public virtual DataSet OpenRecordset(string strSQL, [System.Runtime.InteropServices.Optional, System.Runtime.InteropServices.DefaultParameterValue(CLE__APP.DBTIPO.DBAZI)] CLE__APP.DBTIPO tipo, string tableName)
+        // (sql, , table): the rows as table tableName of a new DataSet. tableName is typed Object so that
+        // the (sql, type, connection) form stays the more specific one when the third argument is Nothing.
+        public virtual DataSet OpenRecordset(string strSQL, [System.Runtime.InteropServices.Optional, System.Runtime.InteropServices.DefaultParameterValue(CLE__APP.DBTIPO.DBAZI)] CLE__APP.DBTIPO tipo, object tableName)
         {
             DataSet ds = null;
-            return OpenRecordset(strSQL, tipo, tableName, ref ds, null);
+            return OpenRecordset(strSQL, tipo, Convert.ToString(tableName), ref ds, null);
         }
 
         // Fills (or replaces) the table tableName of ds with the query's rows.
@@ -254,6 +256,32 @@ namespace SytaVan
             if (result.Rows.Count == 0) { descr = ""; dtt = result; return false; }
             descr = result.Columns.Contains(k[1]) ? CLN__STD.NTSCStr(result.Rows[0][k[1]]) : "";
             if (dtt is DataTable given) { given.Clear(); given.Merge(result); } else dtt = result;
+            return true;
+        }
+
+        // Sets the default value of each column of ds.Tables(table) from the database column's default.
+        public virtual bool SetTableDefaultValueFromDB(string table, ref DataSet ds)
+        {
+            if (ds == null || !ds.Tables.Contains(table)) return false;
+            var t = ds.Tables[table];
+            var defs = OpenRecordset("SELECT COLUMN_NAME, COLUMN_DEFAULT FROM INFORMATION_SCHEMA.COLUMNS WHERE TABLE_NAME = " + CLN__STD.CStrSQL(table));
+            foreach (DataRow r in defs.Rows)
+            {
+                string col = CLN__STD.NTSCStr(r[0]);
+                if (!t.Columns.Contains(col) || r[1] is DBNull) continue;
+                string d = CLN__STD.NTSCStr(r[1]).Trim();
+                while (d.StartsWith("(") && d.EndsWith(")")) d = d.Substring(1, d.Length - 2).Trim();
+                if (d.StartsWith("N'")) d = d.Substring(1);
+                if (d.StartsWith("'") && d.EndsWith("'") && d.Length >= 2) d = d.Substring(1, d.Length - 2).Replace("''", "'");
+                var c = t.Columns[col];
+                try
+                {
+                    if (d.Equals("getdate()", StringComparison.OrdinalIgnoreCase)) c.DefaultValue = DateTime.Now;
+                    else if (c.DataType == typeof(DateTime)) c.DefaultValue = CLN__STD.NTSCDate(d);
+                    else c.DefaultValue = Convert.ChangeType(d, c.DataType, System.Globalization.CultureInfo.InvariantCulture);
+                }
+                catch (Exception) { }
+            }
             return true;
         }
 

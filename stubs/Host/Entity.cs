@@ -1,4 +1,4 @@
-// Stands in for the host ERP's entity base classes CLE__BASE and CLE__BASN: the Init life cycle that
+// Stands in for the host ERP's entity base classes CLE__BASN and CLE__BASE: the Init life cycle that
 // loads the data class by name (strNomeDal, e.g. BDHHBUSF -> CLDHHBUSF), events to the form
 // (RemoteEvent), and for CLE__BASN the shared DataSet with column events, Nuovo/Salva/Ripristina.
 using System;
@@ -6,7 +6,7 @@ using System.Data;
 
 namespace SytaVan
 {
-    public class CLE__BASE : IDisposable
+    public class CLE__BASN : IDisposable
     {
         public CLE__APP oApp;
         public INT__SCRIPT oScript;
@@ -18,6 +18,8 @@ namespace SytaVan
         public object FormChiamante;
         public DataSet dsShared;
         public bool bHasChanges;
+        public bool RecordIsChanged { get { return bHasChanges; } set { bHasChanges = value; } }
+        public CLU__CLIE.Enum_ModoClasse nEditMode;
         public string strPrevCelValue = "";
         public event NTSEventHandler RemoteEvent;
 
@@ -48,12 +50,20 @@ namespace SytaVan
         public virtual void AfterColUpdate(object sender, DataColumnChangeEventArgs e) { }
         public virtual void SetDefaultValue(ref DataSet ds) { }
         public virtual string ChiediAChild(string strAsk, string strParams) { return ""; }
-        public virtual void GestisciEventiEntity(object sender, ref NTSEventArgs e) { ThrowRemoteEvent(e); }
+        public virtual void GestisciEventiEntity(object sender, ref NTSEventArgs e) { ThrowRemoteEvent(ref e); }
 
         public virtual bool NTSGetDataAutocompletamento(string strTabName, string strDescr, bool IsCrmUser, ref DataSet dsOut)
         {
             dsOut = new DataSet();
             return false;
+        }
+
+        // Script hook that may veto an action: no scripts are installed, so nothing is vetoed.
+        public virtual bool Eval(string action) { return true; }
+
+        public string GestError(object ex, object sender, string strExtra = "", object infoError = null, string strLogFile = "", bool bThrow = false)
+        {
+            return CLN__STD.GestError(ex, sender, strExtra, infoError ?? oApp?.InfoError, string.IsNullOrEmpty(strLogFile) ? oApp?.ErrorLogFile : strLogFile, bThrow);
         }
 
         // Errors are passed on to the caller (the host rethrows them as NTSException).
@@ -66,7 +76,7 @@ namespace SytaVan
         public virtual long ModuliExtDittaDitt(string ditta) { return Mask("ModuliExtDitta", ditta); }
         public virtual long ModuliSupDittaDitt(string ditta) { return Mask("ModuliSupDitta", ditta); }
 
-        public virtual void ThrowRemoteEvent(NTSEventArgs e)
+        public virtual void ThrowRemoteEvent(ref NTSEventArgs e)
         {
             if (RemoteEvent != null) RemoteEvent(this, ref e);
             else if (e != null && !string.IsNullOrEmpty(e.Message) && oApp != null)
@@ -141,7 +151,8 @@ namespace SytaVan
         public virtual void Dispose() { ocldBase?.Dispose(); }
     }
 
-    public class CLE__BASN : CLE__BASE
+    // Entities of both kinds share one base: CLE__BASE is a CLE__BASN (code casts either way up).
+    public class CLE__BASE : CLE__BASN
     {
     }
 }

@@ -21,6 +21,21 @@ namespace SytaVan
         public decimal[] dImpsca = new decimal[100], dImpscaval = new decimal[100];
         public CLE__APP oApp;
 
+        public class ParamCalcScad
+        {
+            public int nCodpaga;
+            public string strDatrif = "";
+            public decimal dTotfat, dTotfatval, dIva, dIvaval, dSpese, dSpeseval;
+            public string[] strDatsca = new string[100];
+            public decimal[] dImpsca = new decimal[100], dImpscaval = new decimal[100];
+        }
+
+        // Document totals handed back by the host's calculations.
+        public class OutTestata
+        {
+            public decimal dTotimpocontr, dTotimporighe, dTotimpon, dTotiva, dTotdoc, dTotmerce, dTotomag;
+        }
+
         // Splits the document total into instalments by the payment terms (tabpaga): number of
         // instalments, days to the first and between them, end of month, VAT on the first one.
         // The arrays are 1-based; returns the number of instalments (0 when the terms are unknown).
@@ -128,7 +143,7 @@ namespace SytaVan
     }
 
     // Warehouse documents (testmag/movmag as TESTA/CORPO with the et_/ec_ column names).
-    public class CLEVEBOLL : CLE__BASN
+    public class CLEVEBOLL : CLEMGDOCU
     {
         public bool bGestPVR, bNew, bUsaKeyMag, bHasChangesET, bFlag1;
         public DataTable dttET = new DataTable("ET");
@@ -197,7 +212,8 @@ namespace SytaVan
         public int gnCrighe, lCurContiva1, lNumeroReg;
 
         public void ResetVar() { bNew = false; bHasChanges = false; PrinIsChanged = false; }
-        public void CalcolaDtcomiva() { if (string.IsNullOrEmpty(strDtcomiva)) strDtcomiva = strDatreg; }
+        // The VAT competence date: the registration date unless one is set.
+        public string CalcolaDtcomiva() { if (string.IsNullOrEmpty(strDtcomiva)) strDtcomiva = strDatreg; return strDtcomiva; }
 
         // Next protocol number of the VAT register (numbering type "P<register type>", series, year).
         public int RitornaNumPro(string tregiva, string serie, int regiva, int n)
@@ -243,6 +259,8 @@ namespace SytaVan
         }
 
         // VAT totals of the entry: the MOVIVA rows' taxable amount and tax.
+        public decimal dTotImponib, dTotImposta;
+        public bool CalcolaTotGriIVA(DataSet ds) { return CalcolaTotGriIVA(ds, ref dTotImponib, ref dTotImposta); }
         public bool CalcolaTotGriIVA(DataSet ds, ref decimal dImponib, ref decimal dImposta)
         {
             dImponib = 0; dImposta = 0;
@@ -273,15 +291,27 @@ namespace SytaVan
     // Host programs whose data the plug-ins read when they are integrated into them.
     public class CLEORGSOR : CLE__BASN { public bool bNew; public bool RunQueryBeforePrint(params object[] args) { return true; } }
     public class CLERAGRDA : CLE__BASN { }
+    public class CLECGSCAD : CLE__BASN { }
+
+    // Host class utilities: the editing mode of an entity.
+    public class CLU__CLIE
+    {
+        public enum Enum_ModoClasse { Browse, Edit, Add, EditAddGrid }
+    }
     public class CLERAGSRO : CLE__BASN { public DataSet dsTestrdoShared; }
     public class CLECSGCHI : CLE__BASN { }
     public class CLECSGSCO : CLE__BASN { }
     public class CLESQVAFO : CLE__BASN { }
     public class CLECEANCE : CLE__BASN { }
     public class CLEMGSCHC : CLE__BASN { public DataSet dsSelect; public string strTipo = ""; }
-    public class CLEMGDOCU : CLE__BASN { }
+    public class CLEMGDOCU : CLE__BASN
+    {
+        public bool bModuloCRM, bIsCRMUser;
+        public string strContrFidoInsolinInsDoc = "";
+        public virtual bool InitExt() { return true; }
+    }
     public class CLEMGARTI : CLE__BASN { public bool bNew; }
-    public class CLEMGANLO : CLE__BASN { public bool RecordIsChanged; }
+    public class CLEMGANLO : CLE__BASN { }
     public class CLECGSTPN : CLE__BASN { public DataSet dsSharedPers; }
     public class CLECGPART : CLE__BASN { public DataSet dsSharedPers; }
     public class CLEVEFADI : CLEVEBOLL { public string strNoteFatture = ""; }
@@ -294,7 +324,7 @@ namespace SytaVan
     public class CLECICOMM : CLE__BASN { }
     public class CLEGROUPBY : CLE__BASN
     {
-        public void NTSGroupBy(DataTable dtIn, ref DataTable dtOut, string columns, string filter, string groupBy) { new NTSGridView().NTSGroupBy(dtIn, ref dtOut, columns, filter, groupBy); }
+        public bool NTSGroupBy(DataTable dtIn, ref DataTable dtOut, string select, string filter, string groupBy) { return GroupBy.Run(dtIn, ref dtOut, select, filter, groupBy); }
     }
     public class CLECRGLEA : CLE__BASN { }
     public class CLECRGSOF : CLE__BASN
@@ -425,6 +455,19 @@ namespace SytaVan
         public DataSet dsVmai = new DataSet();
         public Panel pnAllegati = new Panel { Dock = DockStyle.Bottom, Height = 60 };
         public NTSXXVMAI() { Controls.Add(pnAllegati); }
+    }
+
+    // Key of a host document (company, type, year, series, number).
+    public class NTSDoc
+    {
+        public NTSDoc(string ditta, string tipork, int anno, string serie, int numdoc) { strDitta = ditta; strTipork = tipork; nAnno = anno; strSerie = serie; lNumdoc = numdoc; }
+        public string strDitta, strTipork, strSerie;
+        public int nAnno, lNumdoc;
+    }
+
+    public class CLE__BCON : CLE__BASN
+    {
+        public enum TIPO_ACQUISIZIONE { nessuna }
     }
 
     public class NTSFolderBrowserDialog : System.ComponentModel.Component

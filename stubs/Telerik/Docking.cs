@@ -20,9 +20,16 @@ namespace Telerik.WinControls.UI.Docking
   /// <summary>A window of the dock (a panel shown as a tab of its strip).</summary>
   public class DockWindow : Panel, ISupportInitialize
   {
-    public DockWindow() { host = new RadHost(() => new RadPanelElement()); }
+    public DockWindow() { host = new RadHost(this, () => new RadPanelElement()); }
     public DockWindow(string text) : this() { Text = text; }
-    public DockState DockState { get; set; }
+    DockState dockState;
+    internal DockTabStrip Home;
+    /// <summary>Hidden takes the window's tab away (its strip goes when it has none left); the other states show it docked.</summary>
+    public DockState DockState
+    {
+      get { return dockState; }
+      set { if (dockState == value) return; PreviousDockState = dockState; dockState = value; Home?.UpdateWindow(this); }
+    }
     public DockState PreviousDockState { get; set; }
     public virtual DockType DockType { get { return DockType.ToolWindow; } }
     public DockWindowCloseAction CloseAction { get; set; }
@@ -30,7 +37,6 @@ namespace Telerik.WinControls.UI.Docking
     public ToolStripCaptionButtons ToolCaptionButtons { get; set; }
     public string Caption { get; set; }
     public Image Image { get; set; }
-    public bool AllowedDockState2 { get; set; }
     public RadDock DockManager { get { Control c = Parent; while (c != null && !(c is RadDock)) c = c.Parent; return (RadDock)c; } }
     public DockTabStrip TabStrip { get { Control c = Parent; while (c != null && !(c is DockTabStrip)) c = c.Parent; return (DockTabStrip)c; } }
     [Browsable(true)] public override string Text { get { return base.Text; } set { base.Text = value; if (Parent is TabPage p) p.Text = value; } }
@@ -79,9 +85,20 @@ namespace Telerik.WinControls.UI.Docking
     internal void Add(DockWindow w)
     {
       TabPage p = new TabPage(w.Text) { Name = w.Name };
-      w.Dock = DockStyle.Fill; p.Controls.Add(w); Tabs.TabPages.Add(p);
+      w.Dock = DockStyle.Fill; p.Controls.Add(w); w.Home = this;
+      if (w.DockState != DockState.Hidden) Tabs.TabPages.Add(p);
+      Visible = Tabs.TabCount > 0 || this is DocumentTabStrip;
     }
-    internal bool Remove(DockWindow w) { TabPage p = w.Parent as TabPage; if (p == null || p.Parent != Tabs) return false; Tabs.TabPages.Remove(p); p.Controls.Remove(w); return true; }
+    internal void UpdateWindow(DockWindow w)
+    {
+      TabPage p = w.Parent as TabPage;
+      if (p == null) return;
+      bool shown = p.Parent == Tabs;
+      if (w.DockState == DockState.Hidden && shown) Tabs.TabPages.Remove(p);
+      else if (w.DockState != DockState.Hidden && !shown) { Tabs.TabPages.Add(p); Tabs.SelectedTab = p; }
+      Visible = Tabs.TabCount > 0 || this is DocumentTabStrip;
+    }
+    internal bool Remove(DockWindow w) { TabPage p = w.Parent as TabPage; if (p == null || p.Parent != Tabs) return false; Tabs.TabPages.Remove(p); p.Controls.Remove(w); w.Home = null; Visible = Tabs.TabCount > 0 || this is DocumentTabStrip; return true; }
     internal void Select(DockWindow w) { if (w.Parent is TabPage p) Tabs.SelectedTab = p; }
     public IEnumerable<DockWindow> Windows { get { return Tabs.TabPages.Cast<TabPage>().SelectMany(p => p.Controls.OfType<DockWindow>()); } }
     public DockWindow ActiveWindow { get { return Tabs.SelectedTab?.Controls.OfType<DockWindow>().FirstOrDefault(); } set { if (value != null) Select(value); } }
@@ -89,14 +106,10 @@ namespace Telerik.WinControls.UI.Docking
     public bool TabStripVisible { get; set; } = true;
     public bool ShowItemCloseButton { get; set; }
     public bool CanUpdateChildIndex { get; set; }
-    public TabStripAlignment TabStripAlignment { get; set; }
   }
-  public enum TabStripAlignment { Default, Left, Top, Right, Bottom }
   public class DocumentTabStrip : DockTabStrip { }
   public class ToolTabStrip : DockTabStrip
   {
-    public bool CaptionVisible { get; set; } = true;
-    public bool AutoHidePosition2 { get; set; }
   }
   public class DocumentContainer : RadSplitContainer { public DocumentContainer() { SizeInfo.SizeMode = SplitPanelSizeMode.Fill; } }
 
@@ -107,7 +120,6 @@ namespace Telerik.WinControls.UI.Docking
     public DockWindow[] DocumentArray { get { return dock.Strips.OfType<DocumentTabStrip>().SelectMany(s => s.Windows).ToArray(); } }
     public IEnumerable<DockWindow> DocumentEnumerator { get { return DocumentArray; } }
     public DockWindow ActiveDocument { get { return dock.MainStrip?.ActiveWindow; } set { if (value != null) dock.ActivateWindow(value); } }
-    public bool BoldActiveDocument { get; set; }
   }
   public class DockWindowEventArgs : EventArgs { public DockWindowEventArgs(DockWindow w) { DockWindow = w; } public DockWindow DockWindow { get; private set; } }
   public class DockWindowCancelEventArgs : CancelEventArgs { public DockWindowCancelEventArgs(DockWindow w) { NewWindow = w; } public DockWindow NewWindow { get; private set; } public DockWindow OldWindow { get; set; } }
@@ -119,16 +131,12 @@ namespace Telerik.WinControls.UI.Docking
   {
     DocumentContainer main; Form mdiForm; bool autoDetect;
     public event DockWindowEventHandler ActiveWindowChanged;
-    public event DockWindowCancelEventHandler ActiveWindowChanging;
     public event DockWindowCancelEventHandler DockWindowClosing;
     public event DockWindowEventHandler DockWindowClosed;
-    public event DockWindowEventHandler DockWindowAdded;
     public RadDock() { DocumentManager = new DocumentManager(this); }
     public DocumentManager DocumentManager { get; private set; }
     public DocumentContainer MainDocumentContainer { get { return main; } set { main = value; } }
-    public bool MainDocumentContainerVisible { get; set; } = true;
     public bool AutoDetectMdiChildren { get { return autoDetect; } set { autoDetect = value; HookMdi(); } }
-    public ToolWindowInsertOrder ToolWindowInsertOrder { get; set; }
     internal IEnumerable<DockTabStrip> Strips { get { return All(this).OfType<DockTabStrip>(); } }
     static IEnumerable<Control> All(Control c) { foreach (Control x in c.Controls) { yield return x; foreach (Control y in All(x)) yield return y; } }
     internal DocumentTabStrip MainStrip
@@ -142,7 +150,6 @@ namespace Telerik.WinControls.UI.Docking
         return s;
       }
     }
-    public DockWindow[] DockWindows2 { get { return Strips.SelectMany(s => s.Windows).ToArray(); } }
     public DockWindowCollection DockWindows { get { return new DockWindowCollection(Strips.SelectMany(s => s.Windows).ToList()); } }
     public DockWindow ActiveWindow
     {
@@ -152,11 +159,10 @@ namespace Telerik.WinControls.UI.Docking
     internal void OnActiveChanged(DockWindow w) { if (w != null) ActiveWindowChanged?.Invoke(this, new DockWindowEventArgs(w)); }
     public void ActivateWindow(DockWindow w)
     {
-      if (ActiveWindowChanging != null) { DockWindowCancelEventArgs a = new DockWindowCancelEventArgs(w); ActiveWindowChanging(this, a); if (a.Cancel) return; }
       w.EnsureVisible();
       if (w is HostWindow h && h.Content is Form f) f.Activate();
     }
-    public void AddDocument(DockWindow window) { MainStrip.Add(window); window.DockState = DockState.TabbedDocument; DockWindowAdded?.Invoke(this, new DockWindowEventArgs(window)); ActivateWindow(window); }
+    public void AddDocument(DockWindow window) { MainStrip.Add(window); window.DockState = DockState.TabbedDocument; ActivateWindow(window); }
     public HostWindow AddDocument(Control content) { HostWindow h = new HostWindow(content); AddDocument(h); return h; }
     public void DockWindow(DockWindow window, DockPosition position)
     {
@@ -211,7 +217,6 @@ namespace Telerik.WinControls.UI.Docking
       }
     }
   }
-  public enum ToolWindowInsertOrder { Default, InFront, ToBack }
   public class DockWindowCollection : System.Collections.ObjectModel.ReadOnlyCollection<DockWindow>
   {
     internal DockWindowCollection(IList<DockWindow> l) : base(l) { }
