@@ -44,6 +44,11 @@ namespace SytaVan
                 Action pick = () => { if (grid.CurrentRow != null) { chosen = Convert.ToString(grid.CurrentRow.Cells[0].Value); f.DialogResult = DialogResult.OK; } };
                 grid.CellDoubleClick += (s, e) => pick();
                 grid.KeyDown += (s, e) => { if (e.KeyCode == Keys.Enter) { e.Handled = true; pick(); } };
+                filter.KeyDown += (s, e) =>
+                {
+                    if (e.KeyCode == Keys.Enter) { e.Handled = true; e.SuppressKeyPress = true; pick(); }
+                    else if (e.KeyCode == Keys.Down) { e.Handled = true; grid.Focus(); }
+                };
                 f.KeyPreview = true;
                 f.KeyDown += (s, e) => { if (e.KeyCode == Keys.Escape) f.DialogResult = DialogResult.Cancel; };
                 if (f.ShowDialog() == DialogResult.OK && chosen != null) { strIn = chosen; return true; }
@@ -82,7 +87,11 @@ namespace SytaVan
         // ActivatedFirst: the first activation, or the first showing when no activation comes
         // (a display without a window manager).
         protected override void OnActivated(EventArgs e) { base.OnActivated(e); RaiseActivatedFirst(e); }
-        protected override void OnShown(EventArgs e) { base.OnShown(e); BeginInvoke((Action)(() => RaiseActivatedFirst(EventArgs.Empty))); }
+        protected override void OnShown(EventArgs e)
+        {
+            base.OnShown(e);
+            if (IsHandleCreated && !IsDisposed) BeginInvoke((Action)(() => RaiseActivatedFirst(EventArgs.Empty)));
+        }
         void RaiseActivatedFirst(EventArgs e)
         {
             if (NTSActiveFirstOccured || IsDisposed) return;
@@ -131,12 +140,22 @@ namespace SytaVan
         bool skipEnterOnce;
         protected override bool ProcessDialogKey(Keys keyData)
         {
-            if (keyData == Keys.Enter && enterAsTab && !(ActiveControl is Button) && !(ActiveControl is DataGridView) && !(ActiveControl is TextBoxBase tb && tb.Multiline))
+            if (keyData == Keys.Enter && enterAsTab && EnterMovesOn())
             {
                 if (skipEnterOnce) { skipEnterOnce = false; return base.ProcessDialogKey(keyData); }
                 return SelectNextControl(ActiveControl, true, true, true, true);
             }
             return base.ProcessDialogKey(keyData);
+        }
+
+        // Enter acts as Tab on plain fields: not on buttons, grids or multi-line text.
+        bool EnterMovesOn()
+        {
+            Control c = ActiveControl;
+            while (c is ContainerControl cc && cc.ActiveControl != null) c = cc.ActiveControl;
+            for (var p = c; p != null && p != this; p = p.Parent)
+                if (p is Button || p is DataGridView || p is DevExpress.XtraGrid.GridControl || p is ListBox || (p is TextBoxBase tb && tb.Multiline)) return false;
+            return c != null;
         }
 
         public Control NTSFindControlByName(Control root, string name)
