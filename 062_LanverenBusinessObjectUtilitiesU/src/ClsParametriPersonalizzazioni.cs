@@ -130,7 +130,8 @@ namespace Lanveren.BusinessObject.Utilities.Utility
             TracciaAssociazioneLotti = 98,
             SDK_BFILE_TRAFFICO_DATI = 99,
             IdNaturaOrdine = 100,
-            IdNaturaOfferta = 101
+            IdNaturaOfferta = 101,
+            ControllaFileFirmatiPrimaConservazioneDaWeb = 102
 
         }
 
