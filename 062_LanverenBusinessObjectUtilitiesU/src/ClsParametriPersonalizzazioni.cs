@@ -127,11 +127,17 @@ namespace Lanveren.BusinessObject.Utilities.Utility
             MilliSecondiDiAttesaInvioFattElettr = 95,
             LimiteDocumentiRecentiDashboard = 96,
             pzProgramm_Documenti_GestisciIndirizziEmail = 97,
-            TracciaAssociazioneLotti = 98,
-            SDK_BFILE_TRAFFICO_DATI = 99,
-            IdNaturaOrdine = 100,
-            IdNaturaOfferta = 101,
-            ControllaFileFirmatiPrimaConservazioneDaWeb = 102
+
+            // Settings read by the main window (022) that the list above lacks.
+            TEMPO_REFRESH_RIQUADRO_DOCUMENTI = 98,
+            FE_MOSTRA_FUNZIONALITA_POSTEITALANE = 99,
+
+            // Settings read by 054, 056, 058 and 061 that the list above lacks.
+            TracciaAssociazioneLotti = 100,
+            SDK_BFILE_TRAFFICO_DATI = 101,
+            IdNaturaOrdine = 102,
+            IdNaturaOfferta = 103,
+            ControllaFileFirmatiPrimaConservazioneDaWeb = 104
 
         }
 

@@ -178,7 +178,7 @@ namespace SytaVan
         // Asks whether to save pending changes; returns the answer (Yes when there is nothing to save).
         public DialogResult NTSChiediSalva(object sender = null, bool bChanged = true, bool bCancel = true, string strMsg = "")
         {
-            if (!bChanged) return DialogResult.No;
+            if (!bChanged) return DialogResult.Yes;
             if (oApp == null || oApp.Batch) return DialogResult.Yes;
             return MessageBox.Show(string.IsNullOrEmpty(strMsg) ? "Salvare le modifiche?" : strMsg, Text, bCancel ? MessageBoxButtons.YesNoCancel : MessageBoxButtons.YesNo, MessageBoxIcon.Question);
         }
@@ -240,6 +240,8 @@ namespace SytaVan
                 if (c is INTSBindable b && !string.IsNullOrEmpty(b.NTSDbField))
                 {
                     string col = b.NTSDbField.Contains(".") ? b.NTSDbField.Substring(b.NTSDbField.LastIndexOf('.') + 1) : b.NTSDbField;
+                    // Fields of another table (e.g. a search box's "tabella.lista") are not bound to this source.
+                    if (bs.GetItemProperties(null).Find(col, true) == null) { NTSFormAddDataBinding(bs, c); continue; }
                     c.DataBindings.Clear();
                     c.DataBindings.Add(b.BindingProperty, bs, col, true, DataSourceUpdateMode.OnValidation);
                 }
