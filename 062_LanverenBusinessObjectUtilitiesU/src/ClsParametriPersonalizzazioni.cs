@@ -108,6 +108,11 @@ namespace Lanveren.BusinessObject.Utilities.Utility
             PathLocalUser = PATH_APPOGGIO_UTENTE,
             FatturaPA_PermettiCancellazioneDocEasyDaRifiutate = FE_ABILITA_CANCELLAZIONE_FE_RIFIUTATE_DOCEASY,
             RegistraLogExportCategorie = LOG_EXPORT_MASSIVO,
+            SFTP_FE_CLI_Server = FE_SFTP_SERVER,
+            SFTP_FE_CLI_Server_User = FE_SFTP_USER,
+            SFTP_FE_CLI_Server_Password = FE_SFTP_PASSWORD,
+            SFTP_FE_CLI_Server_Porta = FE_SFTP_PORTA,
+            SFTP_FE_CLI_Server_RemoteDir = FE_SFTP_REMOTE_DIR,
 
             // Settings read by the business classes that the list above lacks.
             AnniPrecedentiChiusuraLotti = 86,
@@ -125,8 +130,31 @@ namespace Lanveren.BusinessObject.Utilities.Utility
 
             // Settings read by the main window (022) that the list above lacks.
             TEMPO_REFRESH_RIQUADRO_DOCUMENTI = 98,
-            FE_MOSTRA_FUNZIONALITA_POSTEITALANE = 99
+            FE_MOSTRA_FUNZIONALITA_POSTEITALANE = 99,
 
+            // Settings read by 054, 056, 058 and 061 that the list above lacks.
+            TracciaAssociazioneLotti = 100,
+            SDK_BFILE_TRAFFICO_DATI = 101,
+            IdNaturaOrdine = 102,
+            IdNaturaOfferta = 103,
+            ControllaFileFirmatiPrimaConservazioneDaWeb = 104
+
+        }
+
+        /// <summary>
+        /// The setting's value for the current company and user read as a number (0 when it is
+        /// missing or not a number).
+        /// </summary>
+        public static double RecuperaValoreNumerico(Paramtri parametro)
+        {
+            string valore;
+            if (!Lanveren.BusinessObject.GestoreFramework.ClsElencoParametriValori.GetValore(parametro, Lanveren.BusinessObject.GestoreFramework.ClsFramework.CodiceDitta, Lanveren.BusinessObject.GestoreFramework.ClsFramework.Login, out valore))
+                return 0;
+            double numero;
+            if (double.TryParse(valore, System.Globalization.NumberStyles.Float, System.Globalization.CultureInfo.CurrentCulture, out numero)
+                || double.TryParse(valore, System.Globalization.NumberStyles.Float, System.Globalization.CultureInfo.InvariantCulture, out numero))
+                return numero;
+            return 0;
         }
     }
 }
