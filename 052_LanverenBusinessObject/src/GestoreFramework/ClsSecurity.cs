@@ -432,7 +432,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
         public static string GetPathApplicazione()
         {
             string path = Assembly.GetExecutingAssembly().Location;
-            string[] listaPath = path.Split(new char[] { '\\' });
+            string[] listaPath = path.Split(new char[] { '\\', Path.DirectorySeparatorChar });
             string exe = listaPath[listaPath.Count() - 1];
             path = path.Substring(0, path.Length - exe.Length);
             return path;
