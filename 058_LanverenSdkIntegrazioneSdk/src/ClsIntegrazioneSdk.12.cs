@@ -280,7 +280,7 @@ namespace Lanveren.Sdk.IntegrazioneSdk
                     var categorieammesse = docIstanziato.BusSalvataggio.GetCategorieArchiviazione(out strNomiCategoria, out strNomiRegistri);
 
 
-                    var v = ClsCategoria.GetTestateVisibiliOrderBy("Descrizione", true);
+                    var v = ClsCategoria.GetTestateVisibiliOrderBy("Descrizione", true, null);
 
                     // The loop runs backwards so removing an element does not shift the entries
                     // that are still to be checked.

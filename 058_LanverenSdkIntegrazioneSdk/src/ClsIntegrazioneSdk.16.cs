@@ -176,7 +176,7 @@ namespace Lanveren.Sdk.IntegrazioneSdk
                 objDoc.PathCompletoFileDowload = PathFile;
                 string nomeFile = ClsGestoreFiles.GetNomeFilesFromPath(PathFile);
                 // The name comes from the last segment of PathFile.
-                objDoc.SetNomeFile(nomeFile, PathFile);
+                objDoc.SetNomeFile(nomeFile);
 
                 // This step can append text to MsgError and still let the save go ahead. A true
                 // result may therefore come with a non-empty MsgError.

@@ -81,7 +81,7 @@ namespace Lanveren.Sdk.IntegrazioneSdk
 
                 List<string> listcodiceDitaImprontaNotifiche = new List<string>();
 
-                ClsFE_Consolle_Collection listFeConsolle = ClsFE_Consolle.GetAllCollection();
+                ClsFE_Consolle_Collection listFeConsolle = ClsFE_Consolle.GetAllCollection(null);
                 foreach (ClsFE_Consolle feConsolle in listFeConsolle)
                 {
                     // Codes are collected without duplicates, so each company's mailbox is read
