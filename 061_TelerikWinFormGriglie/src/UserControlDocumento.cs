@@ -1106,6 +1106,7 @@ namespace TelerikWinFormGriglie
                                 dt.AutoSize = true;
                                 dt.Format = DateTimePickerFormat.Short;
                                 dt.Name = nomecontrollo;
+                                dt.Opening += DateTimePickerElement_Opening;
                                 // 1900-01-01 is also the value DateTimePickerElement_Opening
                                 // treats as unset.
                                 dt.MinDate = dt.MinDate = new DateTime(1900, 1, 1);
