@@ -70,7 +70,7 @@ namespace Vintasoft.Barcode
             if (filter == "/DCTDecode")
                 return Image.FromStream(new MemoryStream(raw));
             if (filter == "/FlateDecode")
-                raw = new FlateDecode().Decode(raw, (FilterParms)null);
+                raw = image.Stream.UnfilteredValue;
             else if (!string.IsNullOrEmpty(filter))
                 throw new NotSupportedException("PDF image filter " + filter + " is not read.");
 
