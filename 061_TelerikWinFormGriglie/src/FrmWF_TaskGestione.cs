@@ -1383,6 +1383,7 @@ namespace TelerikWinFormGriglie
             ResumeLayout(false);
             PerformLayout();
             this.gridCorpoCatego.RowValidated += this.gridCorpoCatego_RowValidated;
+            this.cbTask.KeyDown += this.cbModelli_KeyDown;
         }
     }
 }
