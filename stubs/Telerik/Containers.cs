@@ -34,7 +34,7 @@ namespace Telerik.WinControls.UI
     public string Description { get; set; }
     public Image Image { get; set; }
     public RadPageViewItem Item { get; } = new RadPageViewItem();
-    public Size ItemSize { get; set; }
+    public SizeF ItemSize { get; set; }
   }
   public class RadPageViewPageCollection : IEnumerable<RadPageViewPage>
   {
