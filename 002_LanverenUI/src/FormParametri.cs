@@ -11,6 +11,7 @@ using System.Windows.Forms;
 using Lanveren.BusinessObject;
 using Lanveren.BusinessObject.GestoreFramework;
 using Lanveren.BusinessObject.Utilities;
+using Utility = Lanveren.BusinessObject.Utilities.Utility;
 using Lanveren.Resources;
 
 
