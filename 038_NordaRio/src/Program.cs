@@ -27,7 +27,7 @@ namespace NordaRio
                 string sDitta = args[1];
                 bool bLetturaCorretta = false;
 
-                if (ClsSecurity.ValidaLoginBusinessFile(sUtente, "", sDitta, ref bLoggato, false, false, ClsStrutture.enumTipoProvenienzaLog.ConsoleExe, ref bLetturaCorretta))
+                if (ClsSecurity.ValidaLoginBusinessFile(sUtente, "", sDitta, out bLoggato, false, false, ClsStrutture.enumTipoProvenienzaLog.ConsoleExe, ref bLetturaCorretta))
                 {
                     ClsStrutture.enumPermessi enumPermessi = ClsSecurity.GetPermessoUtenteVersoDitta(sUtente, sDitta);
                     // Only read-write or administrator rights let the job continue. Any other
