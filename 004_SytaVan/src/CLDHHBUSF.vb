@@ -167,7 +167,7 @@ Partial Public Class CLDHHBUSF
 
 			' A custom class can replace this search. The result table is read back from args(3),
 			' so the order of the args list must match the parameter order.
-			If CLN__STD.CheckInvokeCustomFunction(Me.CustomClass, Me, System.Reflection.MethodBase.GetCurrentMethod, args, RetName) Then
+			If CLN__STD.CheckInvokeCustomFunction(Me.CustomClass, Me, System.Reflection.MethodBase.GetCurrentMethod, args.ToArray(), RetName) Then
 				dttOut = CType(args(3), DataTable)
 
 				Return CType(RetName, Boolean)
