@@ -261,7 +261,7 @@ namespace TelerikWinFormGriglie.FatturaElettronica
             ddl.Items.Add(new RadListDataItem(">", ">"));
             ddl.Items.Add(new RadListDataItem("<>", "<>"));
             // "da" marks a range. Choosing it reveals the second operator and the A field, and
-            // GetTipoFiltroDataNumero maps it to TipoFiltro.Da.
+            // GetTipoFiltroDataNumero maps it to TipoFiltro.Between.
             ddl.Items.Add(new RadListDataItem("da", "da"));
         }
 
@@ -372,8 +372,8 @@ namespace TelerikWinFormGriglie.FatturaElettronica
             {
                 ClsFiltroFatturaElettronica newItem = new ClsFiltroFatturaElettronica();
                 newItem.Value = this.ddlDittaZalveNixormatica.SelectedValue.ToString();
-                newItem.TipoFiltro = TipoFiltro.Uguale;
-                newItem.Campo = NomeColonna.ditta_impronta;
+                newItem.TipoFiltro = TipoFiltro.AddWhereUguale;
+                newItem.Campo = NomeColonna.CodiceDittaZalveNixormatica;
                 // Values from the fixed combos are always plain equality on a non-date column.
                 newItem.TipoCampoData = false;
                 retVal.Add(newItem);
@@ -383,8 +383,8 @@ namespace TelerikWinFormGriglie.FatturaElettronica
             {
                 ClsFiltroFatturaElettronica newItem = new ClsFiltroFatturaElettronica();
                 newItem.Value = this.ddlStatoCodice.SelectedValue.ToString();
-                newItem.TipoFiltro = TipoFiltro.Uguale;
-                newItem.Campo = NomeColonna.codice_stato;
+                newItem.TipoFiltro = TipoFiltro.AddWhereUguale;
+                newItem.Campo = NomeColonna.StatoCodice;
                 newItem.TipoCampoData = false;
                 retVal.Add(newItem);
             }
@@ -393,8 +393,8 @@ namespace TelerikWinFormGriglie.FatturaElettronica
             {
                 ClsFiltroFatturaElettronica newItem = new ClsFiltroFatturaElettronica();
                 newItem.Value = this.ddlstatoPA.SelectedValue.ToString();
-                newItem.TipoFiltro = TipoFiltro.Uguale;
-                newItem.Campo = NomeColonna.codice_stato_pa;
+                newItem.TipoFiltro = TipoFiltro.AddWhereUguale;
+                newItem.Campo = NomeColonna.StatoPA;
                 newItem.TipoCampoData = false;
                 retVal.Add(newItem);
             }
@@ -403,8 +403,8 @@ namespace TelerikWinFormGriglie.FatturaElettronica
             {
                 ClsFiltroFatturaElettronica newItem = new ClsFiltroFatturaElettronica();
                 newItem.Value = this.ddlStatoSdi.SelectedValue.ToString();
-                newItem.TipoFiltro = TipoFiltro.Uguale;
-                newItem.Campo = NomeColonna.codice_stato_sdi;
+                newItem.TipoFiltro = TipoFiltro.AddWhereUguale;
+                newItem.Campo = NomeColonna.StatoSDI;
                 newItem.TipoCampoData = false;
                 retVal.Add(newItem);
             }
@@ -413,7 +413,7 @@ namespace TelerikWinFormGriglie.FatturaElettronica
             {
                 ClsFiltroFatturaElettronica newItem = new ClsFiltroFatturaElettronica();
                 newItem.Value = this.ddlTipoArchiviazione.SelectedValue.ToString();
-                newItem.TipoFiltro = TipoFiltro.Uguale;
+                newItem.TipoFiltro = TipoFiltro.AddWhereUguale;
                 newItem.Campo = NomeColonna.TipoArchiviazione;
                 newItem.TipoCampoData = false;
                 retVal.Add(newItem);
@@ -427,7 +427,7 @@ namespace TelerikWinFormGriglie.FatturaElettronica
                 // The operator's value string decides the filter type. The text box supplies the
                 // value only.
                 newItem.TipoFiltro = this.GetTipoFiltroString(this.ddlOperatoreNomeFileOriginale.SelectedValue.ToString());
-                if (newItem.TipoFiltro == TipoFiltro.Contiene)
+                if (newItem.TipoFiltro == TipoFiltro.AddWhereLike)
                 {
                     // For "contiene" the text is wrapped in percent signs as a LIKE pattern, so
                     // "abc" becomes "%abc%". Empty text gives "%%". The other operators pass the
@@ -438,7 +438,7 @@ namespace TelerikWinFormGriglie.FatturaElettronica
                 {
                     newItem.Value = this.txtNomeFileOriginale.Text;
                 }
-                newItem.Campo = NomeColonna.FileName;
+                newItem.Campo = NomeColonna.NomeFileOriginale;
                 newItem.TipoCampoData = false;
                 retVal.Add(newItem);
             }
@@ -447,7 +447,7 @@ namespace TelerikWinFormGriglie.FatturaElettronica
             {
                 ClsFiltroFatturaElettronica newItem = new ClsFiltroFatturaElettronica();
                 newItem.TipoFiltro = this.GetTipoFiltroString(this.ddlOperatoreIdSdi.SelectedValue.ToString());
-                if (newItem.TipoFiltro == TipoFiltro.Contiene)
+                if (newItem.TipoFiltro == TipoFiltro.AddWhereLike)
                 {
                     newItem.Value = "%" + this.txtSdi.Text + "%";
                 }
@@ -455,7 +455,7 @@ namespace TelerikWinFormGriglie.FatturaElettronica
                 {
                     newItem.Value = this.txtSdi.Text;
                 }
-                newItem.Campo = NomeColonna.SDIIDSDI;
+                newItem.Campo = NomeColonna.IdSdi;
                 newItem.TipoCampoData = false;
                 retVal.Add(newItem);
             }
@@ -464,7 +464,7 @@ namespace TelerikWinFormGriglie.FatturaElettronica
             {
                 ClsFiltroFatturaElettronica newItem = new ClsFiltroFatturaElettronica();
                 newItem.TipoFiltro = this.GetTipoFiltroString(this.ddlOperatoreU_MsgIdPec.SelectedValue.ToString());
-                if (newItem.TipoFiltro == TipoFiltro.Contiene)
+                if (newItem.TipoFiltro == TipoFiltro.AddWhereLike)
                 {
                     newItem.Value = "%" + this.txtU_MsgIdPec.Text + "%";
                 }
@@ -481,7 +481,7 @@ namespace TelerikWinFormGriglie.FatturaElettronica
             {
                 ClsFiltroFatturaElettronica newItem = new ClsFiltroFatturaElettronica();
                 newItem.TipoFiltro = this.GetTipoFiltroString(this.ddlOperatoreNote.SelectedValue.ToString());
-                if (newItem.TipoFiltro == TipoFiltro.Contiene)
+                if (newItem.TipoFiltro == TipoFiltro.AddWhereLike)
                 {
                     newItem.Value = "%" + this.txtNote.Text + "%";
                 }
@@ -498,7 +498,7 @@ namespace TelerikWinFormGriglie.FatturaElettronica
             {
                 ClsFiltroFatturaElettronica newItem = new ClsFiltroFatturaElettronica();
                 newItem.TipoFiltro = this.GetTipoFiltroString(this.ddlDocTipo.SelectedValue.ToString());
-                if (newItem.TipoFiltro == TipoFiltro.Contiene)
+                if (newItem.TipoFiltro == TipoFiltro.AddWhereLike)
                 {
                     newItem.Value = "%" + this.txtDocTipo.Text + "%";
                 }
@@ -506,7 +506,7 @@ namespace TelerikWinFormGriglie.FatturaElettronica
                 {
                     newItem.Value = this.txtDocTipo.Text;
                 }
-                newItem.Campo = NomeColonna.FEDocTipo;
+                newItem.Campo = NomeColonna.DocTipo;
                 newItem.TipoCampoData = false;
                 retVal.Add(newItem);
             }
@@ -515,7 +515,7 @@ namespace TelerikWinFormGriglie.FatturaElettronica
             {
                 ClsFiltroFatturaElettronica newItem = new ClsFiltroFatturaElettronica();
                 newItem.TipoFiltro = this.GetTipoFiltroString(this.ddlDocCliente.SelectedValue.ToString());
-                if (newItem.TipoFiltro == TipoFiltro.Contiene)
+                if (newItem.TipoFiltro == TipoFiltro.AddWhereLike)
                 {
                     newItem.Value = "%" + this.txtDocCliente.Text + "%";
                 }
@@ -523,7 +523,7 @@ namespace TelerikWinFormGriglie.FatturaElettronica
                 {
                     newItem.Value = this.txtDocCliente.Text;
                 }
-                newItem.Campo = NomeColonna.FEDocClienteFornitore;
+                newItem.Campo = NomeColonna.DocCliente;
                 newItem.TipoCampoData = false;
                 retVal.Add(newItem);
             }
@@ -532,7 +532,7 @@ namespace TelerikWinFormGriglie.FatturaElettronica
             {
                 ClsFiltroFatturaElettronica newItem = new ClsFiltroFatturaElettronica();
                 newItem.TipoFiltro = this.GetTipoFiltroString(this.ddlDocClienteRagioneSociale.SelectedValue.ToString());
-                if (newItem.TipoFiltro == TipoFiltro.Contiene)
+                if (newItem.TipoFiltro == TipoFiltro.AddWhereLike)
                 {
                     newItem.Value = "%" + this.txtDocClienteRagioneSociale.Text + "%";
                 }
@@ -540,7 +540,7 @@ namespace TelerikWinFormGriglie.FatturaElettronica
                 {
                     newItem.Value = this.txtDocClienteRagioneSociale.Text;
                 }
-                newItem.Campo = NomeColonna.FEDocClienteFornitore;
+                newItem.Campo = NomeColonna.DocClienteRagioneSociale;
                 newItem.TipoCampoData = false;
                 retVal.Add(newItem);
             }
@@ -549,7 +549,7 @@ namespace TelerikWinFormGriglie.FatturaElettronica
             {
                 ClsFiltroFatturaElettronica newItem = new ClsFiltroFatturaElettronica();
                 newItem.TipoFiltro = this.GetTipoFiltroString(this.ddlDocSerie.SelectedValue.ToString());
-                if (newItem.TipoFiltro == TipoFiltro.Contiene)
+                if (newItem.TipoFiltro == TipoFiltro.AddWhereLike)
                 {
                     newItem.Value = "%" + this.txtDocSerie.Text + "%";
                 }
@@ -557,7 +557,7 @@ namespace TelerikWinFormGriglie.FatturaElettronica
                 {
                     newItem.Value = this.txtDocSerie.Text;
                 }
-                newItem.Campo = NomeColonna.FEDocSerie;
+                newItem.Campo = NomeColonna.DocSerie;
                 newItem.TipoCampoData = false;
                 retVal.Add(newItem);
             }
@@ -575,7 +575,7 @@ namespace TelerikWinFormGriglie.FatturaElettronica
                 // the operator is not "da". Whatever the user last left there, or the time set in
                 // SetDataCorrente, is passed along.
                 newItem.Value1 = Convert.ToDateTime(this.dtDataInvioSdiA.Value.ToShortDateString());
-                newItem.Campo = NomeColonna.SDIDATAINVIOSDI;
+                newItem.Campo = NomeColonna.DataInvioSdi;
                 // TipoCampoData true tells the consumer that Value and Value1 hold DateTime values
                 // rather than text.
                 newItem.TipoCampoData = true;
@@ -588,7 +588,7 @@ namespace TelerikWinFormGriglie.FatturaElettronica
                 newItem.TipoFiltro = this.GetTipoFiltroDataNumero(this.ddloperatore1DataPresaInCaricoPA.SelectedValue.ToString());
                 newItem.Value = Convert.ToDateTime(this.dtDataPresaInCaricoPA_DA.Value.ToShortDateString());
                 newItem.Value1 = Convert.ToDateTime(this.dtDataPresaInCaricoPA_A.Value.ToShortDateString());
-                newItem.Campo = NomeColonna.FEDataPresaInCaricoPA;
+                newItem.Campo = NomeColonna.DataPresaInCaricoPA;
                 newItem.TipoCampoData = true;
                 retVal.Add(newItem);
             }
@@ -599,7 +599,7 @@ namespace TelerikWinFormGriglie.FatturaElettronica
                 newItem.TipoFiltro = this.GetTipoFiltroDataNumero(this.ddlOperatore1DataGenerazioneXML.SelectedValue.ToString());
                 newItem.Value = Convert.ToDateTime(this.dtDataGenerazioneXML_DA.Value.ToShortDateString());
                 newItem.Value1 = Convert.ToDateTime(this.dtDataGenerazioneXML_A.Value.ToShortDateString());
-                newItem.Campo = NomeColonna.FEDataGenerazioneXML;
+                newItem.Campo = NomeColonna.DataGenerazioneXML;
                 newItem.TipoCampoData = true;
                 retVal.Add(newItem);
             }
@@ -610,7 +610,7 @@ namespace TelerikWinFormGriglie.FatturaElettronica
                 newItem.TipoFiltro = this.GetTipoFiltroDataNumero(this.ddlOperatore1DocData.SelectedValue.ToString());
                 newItem.Value = Convert.ToDateTime(this.dtDocDataDA.Value.ToShortDateString());
                 newItem.Value1 = Convert.ToDateTime(this.dtDocDataA.Value.ToShortDateString());
-                newItem.Campo = NomeColonna.FEDocData;
+                newItem.Campo = NomeColonna.DocData;
                 newItem.TipoCampoData = true;
                 retVal.Add(newItem);
             }
@@ -623,7 +623,7 @@ namespace TelerikWinFormGriglie.FatturaElettronica
                 // TipoCampoData stays false. Non-numeric input passes through as typed.
                 newItem.Value = this.txtDocNumeroDa.Text;
                 newItem.Value1 = this.txtDocNumeroA.Text;
-                newItem.Campo = NomeColonna.FEDocNumero;
+                newItem.Campo = NomeColonna.DocNum;
                 newItem.TipoCampoData = false;
                 retVal.Add(newItem);
             }
@@ -643,16 +643,16 @@ namespace TelerikWinFormGriglie.FatturaElettronica
             switch (p)
             {
                 case "=":
-                    return TipoFiltro.Uguale;
+                    return TipoFiltro.AddWhereUguale;
 
                 case "<>":
-                    return TipoFiltro.Diverso;
+                    return TipoFiltro.AddWhereDiverso;
 
                 case "contiene":
-                    return TipoFiltro.Contiene;
+                    return TipoFiltro.AddWhereLike;
 
                 default:
-                    return TipoFiltro.Uguale;
+                    return TipoFiltro.AddWhereUguale;
             }
         }
 
@@ -668,28 +668,28 @@ namespace TelerikWinFormGriglie.FatturaElettronica
             switch (p)
             {
                 case "=":
-                    return TipoFiltro.Uguale;
+                    return TipoFiltro.AddWhereUguale;
 
                 case "<":
-                    return TipoFiltro.CompreseMinoreDi;
+                    return TipoFiltro.AddWhereMinore;
 
                 case "<=":
-                    return TipoFiltro.CompreseMinoreUgualeDi;
+                    return TipoFiltro.AddWhereMinoreUguale;
 
                 case ">=":
-                    return TipoFiltro.CompreseMaggioreUgualeDi;
+                    return TipoFiltro.AddWhereMaggioreUguale;
 
                 case ">":
-                    return TipoFiltro.CompreseMaggioreDi;
+                    return TipoFiltro.AddWhereMaggiore;
 
                 case "<>":
-                    return TipoFiltro.Diverso;
+                    return TipoFiltro.AddWhereDiverso;
 
                 case "da":
-                    return TipoFiltro.Da;
+                    return TipoFiltro.Between;
 
                 default:
-                    return TipoFiltro.Uguale;
+                    return TipoFiltro.AddWhereUguale;
             }
         }
 
