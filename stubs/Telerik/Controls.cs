@@ -373,7 +373,8 @@ namespace Telerik.WinControls.UI
     readonly RadTextBoxElement textElement = new RadTextBoxElement();
     public RadTextBoxItem TextBoxItem { get { textElement.Owner = box; return textElement.TextBoxItem; } }
     public CommonDialog Dialog { get { return DialogType == BrowseEditorDialogType.FolderBrowserDialog ? (CommonDialog)FolderBrowserDialog : DialogType == BrowseEditorDialogType.SaveFileDialog ? SaveFileDialog : OpenFileDialog; } }
-    public bool ReadOnly { get { return box.ReadOnly; } set { box.ReadOnly = value; button.Enabled = !value; } }
+    // Read-only stops typing in the text field only; the browse button still picks the file (as Telerik's).
+    public bool ReadOnly { get { return box.ReadOnly; } set { box.ReadOnly = value; } }
     public string Value
     {
       get { return box.Text; }
