@@ -73,7 +73,7 @@ namespace RegistrazioneBF
             string database = null;
             string username = null;
             string password = null;
-            if (ClsFramework.GetParametriConnectionString(ref tipodb, ref server, ref database, ref username, ref password))
+            if (ClsFramework.GetParametriConnectionString(out tipodb, out server, out database, out username, out password))
             {
                 this.txtDATABASE.Text = database;
                 this.txtPASSWORD.Text = password;
@@ -128,7 +128,7 @@ namespace RegistrazioneBF
             bool vRisultatoTest = false;
             // A failed test does not block the save. The operator is asked to confirm, and any
             // answer other than Yes leaves the form open without writing anything.
-            if (!lConnessioni.TestConnessione(ref vRisultatoTest))
+            if (!lConnessioni.TestConnessione(out vRisultatoTest))
             {
                 if (ClsMessaggioCustom.show(enumErrore.CLUBBER_TEST_CONNESSIONE_FALLITO, MessageBoxButtonsBF.YesNo) != DialogResultBF.Yes) return;
             }
@@ -163,7 +163,7 @@ namespace RegistrazioneBF
             }
 
             bool vRisultatoTest = false;
-            if (lConnessioni.TestConnessione(ref vRisultatoTest))
+            if (lConnessioni.TestConnessione(out vRisultatoTest))
             {
                 ClsException.GestException(enumErrore.CLUBBER_TEST_CONNESSIONE_SUCCESSO, enumErrorType.EM);
             }

@@ -81,7 +81,7 @@ namespace RegistrazioneBF
             {
                 // Any exception is swallowed here and versDB stays 0. A failed lookup is therefore
                 // treated the same as a new database.
-                ClsFramework.TrovaVersioneDatabase(ref versDB);
+                ClsFramework.TrovaVersioneDatabase(out versDB);
             }
             catch
             {
