@@ -56,7 +56,7 @@ namespace ArchiviazioneFileSystem
                         if(! blnUtenteAbilitato)
                         {
                             ClsException.TipoMessaggio = ClsStrutture.enumMessaggeType.Interattiva;
-                            ClsException.GestException(enumErrore.UTENTE_NON_ABILITATO, enumErrorType.Interactive);
+                            ClsException.GestException(enumErrore.BF_UTENTE_NON_ABILITATO_MODULO, enumErrorType.Interactive);
                             Application.Exit();
                             return;
                         }else

@@ -2,6 +2,7 @@ using System;
 using System.Collections.Generic;
 using System.Windows.Forms;
 using Lanveren.BusinessObject.Utilities;
+using Utility = Lanveren.BusinessObject.Utilities.Utility;
 using Lanveren.BusinessObject.Utilities.Utility;
 using Lanveren.BusinessObject.GestoreFramework;
 
@@ -85,7 +86,7 @@ namespace ArchiviazioneFileSystem
                 TestaCategoria fCat = new TestaCategoria(this);
                 cmbCategoria.DisplayMember = "Descrizione";
                 cmbCategoria.ValueMember = "Codice";
-                List<TestaCategoria> listCategorie = ClsCategoria.GetTestateVisibiliOrderBy("Descrizione");
+                List<TestaCategoria> listCategorie = ClsCategoria.GetTestateVisibiliOrderBy("Descrizione", true, null);
                 cmbCategoria.DataSource = listCategorie;
 
                 int iWidth = 0;
@@ -94,7 +95,7 @@ namespace ArchiviazioneFileSystem
                 // Size is restored only when a saved size exists for this login. Otherwise the
                 // designer client size of 592x214 stays. CenterToScreen runs after the resize so
                 // the new size is centred, not the old one.
-                if (rec.GetRecent(ClsFramework.Login, "FORM_ARCHIVIAZIONE_MASSIMA_IMPOSTAZIONI", ref iWidth, ref iHeight))
+                if (rec.GetRecent(ClsFramework.Login, "FORM_ARCHIVIAZIONE_MASSIMA_IMPOSTAZIONI", out iWidth, out iHeight))
                 {
                     this.Width = iWidth;
                     this.Height = iHeight;
@@ -199,7 +200,7 @@ namespace ArchiviazioneFileSystem
                                                                    optScartaSeNomeFileEsistente.IsChecked,
                                                                    optAggiorna.IsChecked,
                                                                    chkMantieniFile.Checked,
-                                                                   ref sLog);
+                                                                   out sLog);
             Cursor.Current = Cursors.Default;
 
 
