@@ -92,7 +92,7 @@ namespace TelerikWinFormGriglie
             // No leaves the grid as it is.
             if (bEditMode)
             {
-                if (ClsMessaggioCustom.show(enumErrore.MessOpeCorrotta, MessageBoxButtonsBF.SiNo) == DialogResultBF.No)
+                if (ClsMessaggioCustom.show(enumErrore.MessOpeCorrotta, MessageBoxButtonsBF.YesNo) == DialogResultBF.No)
                 {
                     return;
                 }

@@ -441,7 +441,7 @@ namespace TelerikWinFormGriglie
                 // change, answering Yes discards the edit first.
                 if (bInModifica && !bSdk && !AttivaVisualizzazioneInserimento && bRefreshCombo)
                 {
-                    if (ClsMessaggioCustom.show(enumErrore.UtenteNonInseritoInMappatura, MessageBoxButtonsBF.YESNO) == DialogResultBF.NO)
+                    if (ClsMessaggioCustom.show(enumErrore.UtenteNonInseritoInMappatura, MessageBoxButtonsBF.YesNo) == DialogResultBF.NO)
                     {
                         e.Cancel = true;
                         return;
