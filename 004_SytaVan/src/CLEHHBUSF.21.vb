@@ -6,10 +6,11 @@ Imports SytaVan.CLN__STD
 Partial Public Class CLEHHBUSF
     Inherits CLE__BASN
 
-    Public Const MSG_LICENZE_ESAURITE As String = "Attenzione! " & vbCrLf &
-                            "E' stato raggiunto il limite massimo delle attivazioni per utente dei Moduli contenuti nella licenza di Business File." & vbCrLf &
-                            "Tutte le funzionalità integrate con Business File sono disattivate. " & vbCrLf &
-                            "Verificare che non siano aperti più programmi di Business File rispetto al numero di utenze acquistate controllando il numero di utenti connessi con il programma di verifica"
+    ' MSG_LICENZE_ESAURITE: declared in CLEHHBUSF.11.vb.
+'    Public Const MSG_LICENZE_ESAURITE As String = "Attenzione! " & vbCrLf &
+'                            "E' stato raggiunto il limite massimo delle attivazioni per utente dei Moduli contenuti nella licenza di Business File." & vbCrLf &
+'                            "Tutte le funzionalità integrate con Business File sono disattivate. " & vbCrLf &
+'                            "Verificare che non siano aperti più programmi di Business File rispetto al numero di utenze acquistate controllando il numero di utenti connessi con il programma di verifica"
 
     Public Overridable Sub FattDiffInterattiva_Cancellazione(ByVal nomeFattElettrPass As String, ByVal idSdiFattElettrPass As String)
         Dim informazioniSalvataggio As Utility.ClsBusSalvataggio = Nothing

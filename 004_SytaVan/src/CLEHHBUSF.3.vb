@@ -27,7 +27,8 @@ Partial Public Class CLEHHBUSF
     ''' Upper length limit for a tax code built from country prefix plus VAT number in the
     ''' tax-representative destination.
     ''' </summary>
-    Public Const KEY_NOTIFY = 16
+    ' KEY_NOTIFY: declared in CLEHHBUSF.vb.
+'    Public Const KEY_NOTIFY = 16
 
     Public businessFileAttivo As enumBusinessFileAttivo = enumBusinessFileAttivo.NON_TESTATO
     Public hhformlulereg As New DataTable
@@ -72,7 +73,8 @@ Partial Public Class CLEHHBUSF
 
 #Region "Oggetti condivisi tra Business e BusinessFile"
 
-    Public Overridable Property ObjAggiornamentoDB As CLEQQAGDB
+    ' ObjAggiornamentoDB: declared in CLEHHBUSF.4.vb (with its backing field).
+'    Public Overridable Property ObjAggiornamentoDB As CLEQQAGDB
 
 #End Region
 

@@ -12,7 +12,8 @@ Imports System.Security.Cryptography.X509Certificates
 Partial Public Class CLEHHBUSF
     Inherits CLE__BASN
 
-    Public Overridable Property Entity As CLE__BASN
+    ' Entity: declared in CLEHHBUSF.4.vb (with its backing field).
+'    Public Overridable Property Entity As CLE__BASN
 
 
 #Region "Rendering/archiviazione fatture passive elettroniche"

@@ -14,7 +14,8 @@ Partial Public Class CLEHHBUSF
     ''' <summary>
     ''' Its Handle is passed to the SDK insert as the owner window. It is 0 when no form is set.
     ''' </summary>
-    Public WithEvents FormChiamante As FRM__CHIL
+    ' FormChiamante: declared in CLEHHBUSF.4.vb (with its backing field).
+'    Public WithEvents FormChiamante As FRM__CHIL
 
 #Region " AngraficaGenerale "
     Public Overridable Sub AngraficaGenerale_ArchiviazioneDaToolbar()

@@ -51,11 +51,12 @@ Partial Public Class CLEHHBUSF
     Private _strCodPagaArt62_30GG As String
     Private _strCodPagaArt62_60GG As String
 
-    Public Const MSG_LICENZE_ESAURITE =
-        "Attenzione! " & vbNewLine &
-        "E' stato raggiunto il limite massimo delle attivazioni per utente dei Moduli contenuti nella licenza di Business File." & vbNewLine &
-        "Tutte le funzionalità integrate con Business File sono disattivate. " & vbNewLine &
-        "Verificare che non siano aperti più programmi di Business File rispetto al numero di utenze acquistate controllando il numero di utenti connessi con il programma di verifica"
+    ' MSG_LICENZE_ESAURITE: declared in CLEHHBUSF.11.vb.
+'    Public Const MSG_LICENZE_ESAURITE =
+'        "Attenzione! " & vbNewLine &
+'        "E' stato raggiunto il limite massimo delle attivazioni per utente dei Moduli contenuti nella licenza di Business File." & vbNewLine &
+'        "Tutte le funzionalità integrate con Business File sono disattivate. " & vbNewLine &
+'        "Verificare che non siano aperti più programmi di Business File rispetto al numero di utenze acquistate controllando il numero di utenti connessi con il programma di verifica"
 
     Private cnTimer As System.Timers.Timer
 
