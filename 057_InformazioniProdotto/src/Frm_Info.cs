@@ -5,6 +5,7 @@ using Lanveren.BusinessObject.GestoreFramework;
 using Lanveren.BusinessObject.Utilities;
 using Lanveren.BusinessObject.Utilities.Utility;
 using Telerik.WinControls.UI;
+using DatiLicenza = Lanveren.Model.DB.KEY_DatiLicenza;
 
 namespace InformazioniProdotto
 {
