@@ -12,6 +12,7 @@ using Lanveren.BusinessObject.Utilities;
 using Telerik.WinControls;
 using Telerik.WinControls.UI;
 using TelerikWinFormGriglie;
+using RegistrazioneBF;
 #pragma warning disable CS1591
 
 namespace BusinessFile

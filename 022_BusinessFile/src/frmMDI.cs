@@ -3,6 +3,7 @@ using Lanveren.BusinessObject.GestoreFramework;
 using Lanveren.BusinessObject.Utilities;
 using Lanveren.BusinessObject.Utilities.Utility;
 using TelerikWinFormGriglie;
+using RegistrazioneBF;
 using Telerik.WinControls;
 using Telerik.WinControls.Data;
 using Telerik.WinControls.UI;
@@ -926,7 +927,7 @@ namespace BusinessFile
                     SetStatusBarDocumentiVisione();
 
                     string parValue = string.Empty;
-                    if (ClsElencoParametriValori.GetValore(ClsParametriPersonalizzazioni.Paramtri.TEMPO_REFRESH_RIQUADRO_DOCUMENTI, ClsFramework.CodiceDitta, ClsFramework.Login, ref parValue))
+                    if (ClsElencoParametriValori.GetValore(ClsParametriPersonalizzazioni.Paramtri.TEMPO_REFRESH_RIQUADRO_DOCUMENTI, ClsFramework.CodiceDitta, ClsFramework.Login, out parValue))
                     {
                         if (!string.IsNullOrEmpty(parValue))
                         {
@@ -1285,7 +1286,7 @@ namespace BusinessFile
                             string parValue = string.Empty;
                             // The parameter must equal "S" after Trim, ignoring case, so "s" and "
                             // S " pass and "Si" does not. A failed read leaves the console hidden.
-                            if (ClsElencoParametriValori.GetValore(ClsParametriPersonalizzazioni.Paramtri.FE_MOSTRA_FUNZIONALITA_POSTEITALANE, ClsFramework.CodiceDitta, ClsFramework.Login, ref parValue) && parValue.Trim().ToLower() == "S".ToLower())
+                            if (ClsElencoParametriValori.GetValore(ClsParametriPersonalizzazioni.Paramtri.FE_MOSTRA_FUNZIONALITA_POSTEITALANE, ClsFramework.CodiceDitta, ClsFramework.Login, out parValue) && parValue.Trim().ToLower() == "S".ToLower())
                             {
                                 this.MDI_MenuItemActivate(this.rdmStrumentiFatturazioneElettronicaConsole);
                             }
@@ -1304,7 +1305,7 @@ namespace BusinessFile
                             string superUtenteWorkFlow = string.Empty;
                             // Workflow settings are for administrators or for the workflow super
                             // user.
-                            ClsUtenti.IsSuperUtenteWorkFlow(ref isSuperUtenteWorkFlow, ref superUtenteWorkFlow);
+                            ClsUtenti.IsSuperUtenteWorkFlow(out isSuperUtenteWorkFlow, out superUtenteWorkFlow);
                             if (ClsFramework.IsAmministratore || isSuperUtenteWorkFlow)
                             {
                                 this.MDI_MenuItemActivate(this.rdmImpostazioniWorkflowModelli);
@@ -2169,7 +2170,7 @@ namespace BusinessFile
         private void rdmImpostazioniParametriConnessioneDb_Click(object sender, EventArgs e)
         {
             // The using block disposes the dialog once it closes.
-            using (TelerikWinFormGriglie.Frm_ParametriConnessione form = new TelerikWinFormGriglie.Frm_ParametriConnessione())
+            using (RegistrazioneBF.Frm_ParametriConnessione form = new RegistrazioneBF.Frm_ParametriConnessione())
             {
                 form.StartPosition = FormStartPosition.CenterScreen;
                 form.ShowDialog();
