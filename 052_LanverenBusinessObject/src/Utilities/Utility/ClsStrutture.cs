@@ -117,10 +117,10 @@ namespace Lanveren.BusinessObject.Utilities.Utility
             Testuale = 6,
             Batch = 7,
             Interattiva = 8,
-            LogSoloFile = 9,
+            LogSoloFile = FILE, // written to the log file only (035's argument-count message, 038's log)
             PopUp = 10,
             Log = 11,
-            Notifica = 12,
+            Notifica = FILE,
             FILE = 13,
             Visibile = WINDOWS,
             EsceptionEvent = 15,
@@ -131,8 +131,8 @@ namespace Lanveren.BusinessObject.Utilities.Utility
             UTENTE = 20,
             CodiceHtml = 21,
             Nulla = 22,
-            G = 23,
-            A = 24,
+            G = FILE, // the archiving runs' per-file log lines (ClsArchiviazioneMassiva)
+            A = DB, // kept in the list, read back as the last error's description
             MessageBoxOnError = 25,
             Nothing = 26,
             showInStack = 27,
@@ -517,6 +517,7 @@ namespace Lanveren.BusinessObject.Utilities.Utility
             FromCommandLine = 26,
             Solo = 27,
             Enterprice_Suite_Desktop = 28,
+            SDK = 29, // the integration SDK (058) logging in for the program that drives it
             login = Login,
         }
 
