@@ -229,6 +229,32 @@ namespace Lanveren.Model.DB
             }
         }
 
-
+        /// <summary>
+        /// Renames the e-invoice xml name (ie_nome_fattura) stored on the archived rows of the
+        /// business company and firm, from par_XmlName to par_XmlNewName (the name without its
+        /// extra extension). Never throws: returns false with the message in err.
+        /// </summary>
+        public static bool RemoveExtFromFePaXmlName(string par_AzBusiness, string par_CoddittaBusiness, string par_XmlName, string par_XmlNewName, ref string err)
+        {
+            try
+            {
+                err = "";
+                SqlCommand cmd = new SqlCommand();
+                cmd.CommandText = "update [BUS_SalvataggioDoc] set ie_nome_fattura = @NomeNuovo"
+                    + " where [AziendaBusiness] = @AziendaBusiness and [codditt] = @CodDittaBusiness"
+                    + " and ie_nome_fattura = @NomeFattura COLLATE SQL_Latin1_General_CP1_CS_AS";
+                cmd.Parameters.Add(new SqlParameter("@NomeNuovo", SqlDbType.NVarChar) { Value = par_XmlNewName });
+                cmd.Parameters.Add(new SqlParameter("@AziendaBusiness", SqlDbType.NVarChar) { Value = par_AzBusiness });
+                cmd.Parameters.Add(new SqlParameter("@CodDittaBusiness", SqlDbType.NVarChar) { Value = par_CoddittaBusiness });
+                cmd.Parameters.Add(new SqlParameter("@NomeFattura", SqlDbType.NVarChar) { Value = par_XmlName });
+                TnetSql.ExecuteNonQuery(cmd);
+                return true;
+            }
+            catch (Exception ex)
+            {
+                err = ex.Message;
+                return false;
+            }
+        }
     }
 }

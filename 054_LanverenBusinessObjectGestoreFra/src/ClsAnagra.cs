@@ -40,5 +40,30 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             return conti;
         }
+
+        /// <summary>
+        /// Il tipo dell'anagrafica (an_tipo: cliente, fornitore...) del conto dato, usato come tipo
+        /// dell'oggetto del gestionale letto da barcode.
+        /// </summary>
+        public bool TipologiaOggettoAnagrafeClientiFornitori(string codditt, int conto, ref string tipoOggetto, ref string msgErrore)
+        {
+            string CodAzienda = ClsFramework.AziendaBusiness;
+            if (string.IsNullOrEmpty(CodAzienda))
+            {
+                msgErrore = "Nessun azienda business associata alla ditta: " + ClsFramework.CodiceDitta;
+                return false;
+            }
+            SqlCommand cmd = new SqlCommand("SELECT an_tipo FROM anagra WHERE codditt = @codditt AND an_conto = @conto");
+            cmd.Parameters.AddWithValue("@codditt", codditt);
+            cmd.Parameters.AddWithValue("@conto", conto);
+            DataTable dt = TnetSql.ExecuteReaderBus(cmd, CodAzienda);
+            if (dt == null || dt.Rows.Count == 0 || dt.Rows[0][0] == DBNull.Value)
+            {
+                msgErrore = "Nessun record trovato nel database del gestionale, in fase di ricerca tipo oggetto, tramite i dati letti da barcode";
+                return false;
+            }
+            tipoOggetto = dt.Rows[0][0].ToString();
+            return true;
+        }
     }
 }

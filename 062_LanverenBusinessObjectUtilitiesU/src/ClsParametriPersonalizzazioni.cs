@@ -137,7 +137,14 @@ namespace Lanveren.BusinessObject.Utilities.Utility
             SDK_BFILE_TRAFFICO_DATI = 101,
             IdNaturaOrdine = 102,
             IdNaturaOfferta = 103,
-            ControllaFileFirmatiPrimaConservazioneDaWeb = 104
+            ControllaFileFirmatiPrimaConservazioneDaWeb = 104,
+
+            // Settings read by 047 and 058 (barcode archiving, viewer, document rows) that the list above lacks.
+            Barcode_CategCollegabili = 105,
+            AggiornaBarcodeAltreCategorie = 106,
+            ElencoCategorieFiltrateVisualizzatore = 107,
+            IdPostazioniArchSostitutivaBarCode = 108,
+            BOLMAGPARTREF = 109
 
         }
 
