@@ -230,7 +230,7 @@ namespace TorroTia
 
                 // Cancelling returns before the engine is created; the finally block still
                 // restores the cursor set above.
-                if(ClsMessaggioCustom.show(enumErrore.Errore2509, MessageBoxButtonsBF.OkCancel) == DialogResultBF.Cancel)
+                if(ClsMessaggioCustom.show(enumErrore.Errore2509, MessageBoxButtonsBF.OKCancel) == DialogResultBF.Cancel)
                 {
                     return;
                 }

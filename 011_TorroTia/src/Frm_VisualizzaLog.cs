@@ -124,7 +124,7 @@ namespace TorroTia
                 this.cmdDataLog.DisplayMember = "Note";
                 this.cmdDataLog.ValueMember = "Id_Elab";
                 var c2 = new clsGestione_Diff_Log();
-                this.cmbAvvertimenti.DataSource = c2.Alert;
+                this.cmbAvvertimenti.DataSource = c2.get_Alert();
                 this.opTutti.IsChecked = true;
                 this.loadGriglia();
                 return true;

@@ -740,6 +740,9 @@ namespace TorroTia
                 MSG_ROWVALIDATING_COLUMN_NAME = GetMsg("4951AF0F-23BB-4E4E-B7B0-C0777FB63C04");
                 #region Background
                 BackgroundWorker1 = new BackgroundWorker();
+                BackgroundWorker1.WorkerSupportsCancellation = true;
+                BackgroundWorker1.DoWork += BackgroundWorker1_DoWork;
+                BackgroundWorker1.RunWorkerCompleted += BackgroundWorker1_RunWorkerCompleted;
                 #endregion
 
                 #region Binding
@@ -867,6 +870,9 @@ namespace TorroTia
 
         private void UpdateStatusBar()
         {
+            // The worker clears the status bar's items after the change.
+            if (!BackgroundWorker1.IsBusy)
+                BackgroundWorker1.RunWorkerAsync();
         }
 
         private void DeleteItemStatusBar(int count)
@@ -2096,6 +2102,7 @@ namespace TorroTia
         {
             for (int i = 0; i < 10000; i++)
             {
+                if (BackgroundWorker1.CancellationPending) { e.Cancel = true; return; }
                 System.Threading.Thread.Sleep(100);
                 DeleteItemStatusBar(i++);
             }

@@ -9,6 +9,7 @@ using System.Text.RegularExpressions;
 using Lanveren.Sdk.IntegrazioneSdk;
 using System.Data.SqlClient;
 using System.Data.OleDb;
+using Utility = Lanveren.BusinessObject.Utilities.Utility;
 
 namespace VelnoZo
 {
@@ -399,7 +400,7 @@ namespace VelnoZo
                 // from the configuration; a positive value is used as the only category.
                 if (codcategoria <= 0)
                 {
-                    bEsiste = AccessoDB.LinkDiff.clsLD_Engine.get_LinkOggettiCategorie(oDittaBus.AziendaBusiness, oOggetti.Codice, sTipoDoc, nmroReg, TabellaVista, ref lstCategorieRicercate);
+                    bEsiste = AccessoDB.LinkDiff.clsLD_Engine.get_LinkOggettiCategorie(oDittaBus.AziendaBusiness, oOggetti.Codice, sTipoDoc, nmroReg, TabellaVista, out lstCategorieRicercate);
                 }
                 else
                 {
@@ -433,7 +434,7 @@ namespace VelnoZo
                     string _TipiAssociazione = "";
                     // The three comma lists come back aligned by position: business field, archive
                     // field and match type with the same index.
-                    if (!AccessoDB.LinkDiff.clsLD_Engine.get_LinkCampiOggetto_CampiCategorie(oDittaBus.AziendaBusiness, oOggetti.Codice, sTipoDoc, nmroReg, codCatBF, TabellaVista, ref _BusCampiRicercati, ref _BfCampiCercati, ref _TipiAssociazione))
+                    if (!AccessoDB.LinkDiff.clsLD_Engine.get_LinkCampiOggetto_CampiCategorie(oDittaBus.AziendaBusiness, oOggetti.Codice, sTipoDoc, nmroReg, codCatBF, TabellaVista, out _BusCampiRicercati, out _BfCampiCercati, out _TipiAssociazione))
                     {
                         oclsGestDiffLog.appendE("E21", oDittaBus.DittaBusiness, ClsFramework.UtenteBusiness, codCatBF, tipoElaborazione, new string[] { oDittaBus.DittaBusiness, oOggetti.Codice, "'" + (nmroReg == string.Empty ? "" : nmroReg).ToString() + "'" });
                         nDocEsitoNegativo = nDocEsitoNegativo + 1;
@@ -571,7 +572,7 @@ namespace VelnoZo
 
 
                         //filtro ditta e sottofiltro tipo documento e numero documento
-                        string filtro = UtilityBF.get_ListFildsOggettiBus(oOggetti, UtilityBF.TypeSep.AndList, UtilityBF.TypeOperat.esatto, drRecordDocumento, ClsFramework.AziendaBusiness, "codditt");
+                        string filtro = UtilityBF.get_ListFildsOggettiBus(oOggetti, UtilityBF.TypeSep.TSAnd, UtilityBF.TypeOperat.Equals, drRecordDocumento, ClsFramework.AziendaBusiness, "codditt");
                         // No save key of the file matches this record exactly, so new keys are
                         // built and archived deferred; otherwise the archive number is only added
                         // to the records already linked.
@@ -599,7 +600,7 @@ namespace VelnoZo
                                     TipoOggetto = drRecordDocumento["an_tipo"].ToString();
 
                                     // For customers the lead is looked up with destination 0.
-                                    if (!(objLeads.GetLeadsFromClieForn(drRecordDocumento["codditt"].ToString(), (int)drRecordDocumento["an_conto"], 0, out conto, out strErrore)))
+                                    if (!(objLeads.GetLeadsFromClieForn(drRecordDocumento["codditt"].ToString(), (int)drRecordDocumento["an_conto"], 0, ref conto, ref strErrore)))
                                     {
                                         oclsGestDiffLog.appendE("E39", oDittaBus.DittaBusiness, ClsFramework.UtenteBusiness, codCatBF, tipoElaborazione, arr);
                                         nDocEsitoNegativo = nDocEsitoNegativo + 1;
@@ -607,7 +608,7 @@ namespace VelnoZo
                                     }
 
                                     LstLeads.Add(conto);
-                                    SytaVan.CLEHHCRAR.ClientiFornitori_CreazioneChiaviSalvataggio(ClsFramework.AziendaBusiness, drRecordDocumento["codditt"].ToString(), (int)drRecordDocumento["an_conto"], LstLeads, out lstInfoSalvataggio);
+                                    SytaVan.CLEHHCRAR.ClientiFornitori_CreazioneChiaviSalvataggio(ClsFramework.AziendaBusiness, drRecordDocumento["codditt"].ToString(), (int)drRecordDocumento["an_conto"], LstLeads, ref lstInfoSalvataggio);
                                     break;
 
                                 case "DOC_MAG":
@@ -661,8 +662,8 @@ namespace VelnoZo
                                     if (!objLeads.GetLeadsFromClieForn(drRecordDocumento["codditt"].ToString(),
                                                                         Convert.ToInt32(drRecordDocumento["tm_conto"]),
                                                                         Convert.ToInt32(drRecordDocumento["tm_coddest"]),
-                                                                        out conto,
-                                                                        out strErrore))
+                                                                        ref conto,
+                                                                        ref strErrore))
                                     {
                                         oclsGestDiffLog.appendE("E36", oDittaBus.DittaBusiness, ClsFramework.UtenteBusiness, codCatBF, tipoElaborazione, arr);
                                         nDocEsitoNegativo = nDocEsitoNegativo + 1;
@@ -690,7 +691,7 @@ namespace VelnoZo
                                                                                                         false,
                                                                                                         false,
                                                                                                         false,
-                                                                                                        out lstInfoSalvataggio))
+                                                                                                        ref lstInfoSalvataggio))
                                     { }
                                     else
                                     {
@@ -728,8 +729,8 @@ namespace VelnoZo
                                     if (!objLeads.GetLeadsFromClieForn(drRecordDocumento["codditt"].ToString(),
                                                                         contoCliente,
                                                                         contoDestinazione,
-                                                                        out conto,
-                                                                        out strErrore))
+                                                                        ref conto,
+                                                                        ref strErrore))
                                     {
                                         oclsGestDiffLog.appendE("E36", oDittaBus.DittaBusiness, ClsFramework.UtenteBusiness, codCatBF, tipoElaborazione, arr);
                                         nDocEsitoNegativo = nDocEsitoNegativo + 1;
@@ -767,7 +768,7 @@ namespace VelnoZo
                                                                                                         false,
                                                                                                         false,
                                                                                                         false,
-                                                                                                        out lstInfoSalvataggio))
+                                                                                                        ref lstInfoSalvataggio))
                                     { }
                                     else
                                     {
@@ -823,8 +824,8 @@ namespace VelnoZo
                                     if (!objLeads.GetLeadsFromClieForn(drRecordDocumento["codditt"].ToString(),
                                                                         Convert.ToInt32(drRecordDocumento["td_conto"]),
                                                                         Convert.ToInt32(drRecordDocumento["td_coddest"]),
-                                                                        out conto,
-                                                                        out strErrore))
+                                                                        ref conto,
+                                                                        ref strErrore))
                                     {
                                         oclsGestDiffLog.appendE("E36", oDittaBus.DittaBusiness, ClsFramework.UtenteBusiness, codCatBF, tipoElaborazione, arr);
                                         nDocEsitoNegativo = nDocEsitoNegativo + 1;
@@ -850,7 +851,7 @@ namespace VelnoZo
                                                                                                         dtclieFit,
                                                                                                         dtCommesse,
                                                                                                         dtCentri,
-                                                                                                        out lstInfoSalvataggio))
+                                                                                                        ref lstInfoSalvataggio))
                                     { }
                                     else
                                     {
@@ -872,8 +873,8 @@ namespace VelnoZo
                                     if (!oCreazioneChiaviSalvataggio.SDK_BAR_SerieRegistroPrimaNota(drRecordDocumento["codditt"].ToString(),
                                                                                                 (DateTime)drRecordDocumento["pn_datreg"],
                                                                                                 (int)drRecordDocumento["pn_numReg"],
-                                                                                                out dtClass,
-                                                                                                out strErrore))
+                                                                                                ref dtClass,
+                                                                                                ref strErrore))
                                     {
                                         return false;
                                     }
@@ -882,9 +883,9 @@ namespace VelnoZo
                                     // replace the default "*", and they decide the series and
                                     // register used for archiving below.
                                     if (!SytaVan.CLEHHCRAR.PrimaNota_CercaInfoRegistro(dtClass,
-                                                                                                out Flusso,
-                                                                                                out Pagina,
-                                                                                                out strErrore))
+                                                                                                ref Flusso,
+                                                                                                ref Pagina,
+                                                                                                ref strErrore))
                                     {
                                         oclsGestDiffLog.appendE("E38", oDittaBus.DittaBusiness, ClsFramework.UtenteBusiness, codCatBF, tipoElaborazione, arr);
                                         nDocEsitoNegativo = nDocEsitoNegativo + 1;
@@ -894,8 +895,8 @@ namespace VelnoZo
                                     if (!objPrinot.PrimaNota_GetClientiFornitori(drRecordDocumento["codditt"].ToString(),
                                         (DateTime)drRecordDocumento["pn_datreg"],
                                         (int)drRecordDocumento["pn_numReg"],
-                                        out dtCliFor,
-                                        out strErrore))
+                                        ref dtCliFor,
+                                        ref strErrore))
                                     {
                                         oclsGestDiffLog.appendE("E37", oDittaBus.DittaBusiness, ClsFramework.UtenteBusiness, codCatBF, tipoElaborazione, arr);
                                         nDocEsitoNegativo = nDocEsitoNegativo + 1;
@@ -917,7 +918,7 @@ namespace VelnoZo
                                                                     (DateTime)drRecordDocumento["pn_datreg"],
                                                                     (int)drRecordDocumento["pn_numreg"],
                                                                     out LstLeads,
-                                                                    out strErrore))
+                                                                    ref strErrore))
                                     {
                                         oclsGestDiffLog.appendE("E36", oDittaBus.DittaBusiness, ClsFramework.UtenteBusiness, codCatBF, tipoElaborazione, arr);
                                         nDocEsitoNegativo = nDocEsitoNegativo + 1;
@@ -935,7 +936,7 @@ namespace VelnoZo
                                                                                                         dtCliFor,
                                                                                                         LstLeads,
                                                                                                         dtCommesse,
-                                                                                                        out lstInfoSalvataggio))
+                                                                                                        ref lstInfoSalvataggio))
                                     { }
                                     else
                                     {
@@ -980,7 +981,7 @@ namespace VelnoZo
                                     if (SytaVan.CLEHHCRAR.generic_CreazioneChiaviSalvataggio
                                         (oOggetti.TabellaGestionale,
                                         campiFiltro,
-                                        out lstInfoSalvataggio)
+                                        ref lstInfoSalvataggio)
                                         )
                                     { }
                                     else
@@ -1053,9 +1054,9 @@ namespace VelnoZo
                         {
                             // Builds the filters and the list of archive-number fields used to add
                             // this file's number to the records already linked to it.
-                            string valUguali = UtilityBF.get_ListFildsOggettiBus(oOggetti, UtilityBF.TypeSep.AndList, UtilityBF.TypeOperat.uguale, drRecordDocumento, ClsFramework.AziendaBusiness, "codditt");
-                            filtro = UtilityBF.get_ListFildsOggettiBus(oOggetti, UtilityBF.TypeSep.AndList, UtilityBF.TypeOperat.esatto, drRecordDocumento, ClsFramework.AziendaBusiness);
-                            string fieldsNAssoc = UtilityBF.get_ListFildsOggettiBus(oOggetti, UtilityBF.TypeSep.virgola, UtilityBF.TypeOperat.NAssoc, drRecordDocumento, ClsFramework.AziendaBusiness, "codditt");
+                            string valUguali = UtilityBF.get_ListFildsOggettiBus(oOggetti, UtilityBF.TypeSep.TSAnd, UtilityBF.TypeOperat.Equals, drRecordDocumento, ClsFramework.AziendaBusiness, "codditt");
+                            filtro = UtilityBF.get_ListFildsOggettiBus(oOggetti, UtilityBF.TypeSep.TSAnd, UtilityBF.TypeOperat.Equals, drRecordDocumento, ClsFramework.AziendaBusiness);
+                            string fieldsNAssoc = UtilityBF.get_ListFildsOggettiBus(oOggetti, UtilityBF.TypeSep.TSComma, UtilityBF.TypeOperat.NotOperat, drRecordDocumento, ClsFramework.AziendaBusiness, "codditt");
                             int ret = AccessoDB.LinkDiff.clsLD_Engine.set_NAssocSuArchivioBF(filtro, fieldsNAssoc, valUguali, oOggetti.Codice.ToString(), codCatBF, NAssoc, drRecordDocumento_BF, ClsFramework.AziendaBusiness);
                             switch (ret)
                             {

@@ -13,6 +13,15 @@ namespace Lanveren.Model.DB
 		protected override string NomeTabella { get { return "DIFF_log"; } }
 		protected override string[] ChiaviPrimarie { get { return new string[] { "Id_Elab", "NRiga" }; } }
 
+		public DIFF_log() { }
+
+		/// <summary>One row of run idElab as 023's run log writes it. The log browser reads the rows by the company they carry, so it goes in AziendaBusiness too.</summary>
+		public DIFF_log(int idElab, int nRiga, DateTime dataElab, string tipoElab, string utente, string esito, string note, int codCategoria, string dittaBusiness)
+		{
+			Id_Elab = idElab; NRiga = nRiga; DataElab = dataElab; TipoElab = tipoElab; Utente = utente;
+			Esito = esito; Note = note; CodCategoria = codCategoria; DittaBusiness = dittaBusiness; AziendaBusiness = dittaBusiness;
+		}
+
 		public int Id_Elab { get; set; }
 		public int NRiga { get; set; }
 		public string AziendaBusiness { get; set; }
