@@ -442,6 +442,9 @@ namespace Lanveren.BusinessObject.GestoreFramework
             documento.AggionacampiValori(dictCampiValori);
         }
 
+        /// <summary>The barcode read from the file the document is archived from (set by the SDK's barcode archiving).</summary>
+        public string ValoreBarcode { get; set; }
+
         public static bool VerificaMappaturaBarcode(int iCodiceCategoria, int iCodiceMappatura, CorpoMappaturaBarcode_Collection collBarcode, string strBarcode)
         {
             return VerificaMappaturaBarcode(iCodiceCategoria, iCodiceMappatura, collBarcode, strBarcode, true);

@@ -47,6 +47,29 @@ namespace Lanveren.BusinessObject.GestoreFramework
             };
         }
 
+        /// <summary>
+        /// I campi che danno la serie della fattura (quelli la cui descrizione nomina la serie).
+        /// </summary>
+        public static DataTable GetAllBySerie()
+        {
+            return GetAllByDescrizione("Serie");
+        }
+
+        /// <summary>
+        /// I campi che danno il numero della fattura (quelli la cui descrizione nomina il numero).
+        /// </summary>
+        public static DataTable GetAllByNumero()
+        {
+            return GetAllByDescrizione("Numero");
+        }
+
+        private static DataTable GetAllByDescrizione(string parola)
+        {
+            SqlCommand cmd = new SqlCommand("SELECT * FROM FE_Campi_Import WHERE Descizione LIKE @Descrizione ORDER BY ID");
+            cmd.Parameters.AddWithValue("@Descrizione", "%" + parola + "%");
+            return TnetSql.ExecuteReader(cmd);
+        }
+
         private static string Testo(DataRow r, string colonna)
         {
             return r.Table.Columns.Contains(colonna) && r[colonna] != DBNull.Value ? r[colonna].ToString().Trim() : null;

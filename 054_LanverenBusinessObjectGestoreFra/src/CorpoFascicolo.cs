@@ -79,6 +79,36 @@ namespace Lanveren.BusinessObject.GestoreFramework
             return GetByPkFascicolo(codFascicolo, codCategoria, idDocumento) ?? new CorpoFascicolo();
         }
 
+        /// <summary>
+        /// I collegamenti del fascicolo creati dalla fascicolazione automatica.
+        /// </summary>
+        public static CorpoFascicoli_Collection GetAutomaticiByCodiceFascicolo(int codFascicolo)
+        {
+            SqlCommand cmd = new SqlCommand(SELECT + "WHERE CodFascicolo = @CodFascicolo AND DaFascicolazioneAutomatica = 'S' ORDER BY CodProspettiva, ChiaveProspettiva");
+            cmd.Parameters.AddWithValue("@CodFascicolo", codFascicolo);
+            return Leggi(cmd);
+        }
+
+        /// <summary>
+        /// I collegamenti automatici del fascicolo i cui documenti sono archiviati sulla registrazione
+        /// di prima nota data (data e numero, ditta e azienda business in BUS_SalvataggioDoc).
+        /// </summary>
+        public static CorpoFascicoli_Collection GetAutomaticiDaPrimaNotaByCodiceFascicolo(int codFascicolo, string dataReg, string numReg, string codditt, string aziendaBusiness)
+        {
+            SqlCommand cmd = new SqlCommand(SELECT + "WHERE CodFascicolo = @CodFascicolo AND DaFascicolazioneAutomatica = 'S' AND EXISTS (SELECT 1 FROM BUS_SalvataggioDoc b"
+                + " WHERE b.CodiceCategoria = Fascicoli_Corpo.CodProspettiva AND b.ChiaveRecordCategoria = Fascicoli_Corpo.ChiaveProspettiva"
+                + " AND b.codditt = @codditt AND b.AziendaBusiness = @AziendaBusiness AND b.pn_datreg = @pn_datreg AND b.pn_numreg = @pn_numreg)"
+                + " ORDER BY CodProspettiva, ChiaveProspettiva");
+            DateTime data;
+            int numero;
+            cmd.Parameters.AddWithValue("@CodFascicolo", codFascicolo);
+            cmd.Parameters.AddWithValue("@codditt", (object)codditt ?? DBNull.Value);
+            cmd.Parameters.AddWithValue("@AziendaBusiness", (object)aziendaBusiness ?? DBNull.Value);
+            cmd.Parameters.AddWithValue("@pn_datreg", DateTime.TryParse(dataReg, out data) ? (object)data : DBNull.Value);
+            cmd.Parameters.AddWithValue("@pn_numreg", int.TryParse(numReg, out numero) ? (object)numero : DBNull.Value);
+            return Leggi(cmd);
+        }
+
         public void Insert()
         {
             TnetSql.ExecuteNonQuery(GetInsertCommand());
