@@ -201,7 +201,7 @@ Partial Public Class CLEHHBUSF
 			informazioniSalvataggio = New ClsBusSalvataggio
 
 			With informazioniSalvataggio
-				If Not ConsoleEmail_CreazioneChiaviSalvataggio(oApp.Db.Nome, codditt, messageId, .ListaInfoSalvataggio) Then Exit Function
+				If Not CLEHHCRAR.ConsoleEmail_CreazioneChiaviSalvataggio(oApp.Db.Nome, codditt, messageId, .ListaInfoSalvataggio) Then Exit Function
 			End With
 
 			Return True

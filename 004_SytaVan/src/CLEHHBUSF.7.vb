@@ -194,7 +194,7 @@ Partial Public Class CLEHHBUSF
                 codanag = oEntity.lConto
             End If
 
-            If Not Anagen_CreazioneChiaviSalvataggio(oApp.Db.Nome,
+            If Not CLEHHCRAR.Anagen_CreazioneChiaviSalvataggio(oApp.Db.Nome,
                                                       codditt,
                                                       codanag,
                                                       informazioniSalvataggio.ListaInfoSalvataggio) Then
@@ -522,7 +522,7 @@ Partial Public Class CLEHHBUSF
                 Return False
             End If
 
-            If Not ClientiFornitori_CreazioneChiaviSalvataggio(oApp.Db.Nome,
+            If Not CLEHHCRAR.ClientiFornitori_CreazioneChiaviSalvataggio(oApp.Db.Nome,
                                  codditt,
                                  codanag,
                                  listaCodiciLead,

@@ -1,0 +1,36 @@
+' Members of CLEHHBUSF that its files and the plug-ins call and no file of the class declares.
+Partial Public Class CLEHHBUSF
+
+    ' The guard at the top of each job (Me("<job>"), Me.IsEnabled("<job>")): the job runs only when the
+    ' archive integration is active for this installation (Test_BusinessFile).
+    Default Public ReadOnly Property Item(ByVal strMetodo As String) As Boolean
+        Get
+            Return IsEnabled(strMetodo)
+        End Get
+    End Property
+
+    Public Overridable Function IsEnabled(ByVal strMetodo As String) As Boolean
+        Return Test_BusinessFile(strMetodo)
+    End Function
+
+    ' Test_BusinessFile for the named job (CLEHHBUSF.18.vb): the same check, the name goes to the log when it fails.
+    Public Overridable Function Test_BusinessFile(ByVal strMetodo As String) As Boolean
+        If Test_BusinessFile() Then Return True
+        CLN__STD.WriteLog("", "CLEHHBUSF." & strMetodo & ": archive integration not active")
+        Return False
+    End Function
+
+    ' Called by 009 on the entity; the work is the data class's, for the current company.
+    Public Overridable Function PrimaNota_GetDataReg(ByVal strDataRicezione As String, ByVal nCodModello As Integer, ByRef msgError As String) As Date
+        Return ocldHhBusF.PrimaNota_GetDataReg(strDittaCorrente, strDataRicezione, nCodModello, msgError)
+    End Function
+
+    Public Overridable Function FaepCADC_IsModuloCADC_Escomp_Attivo(ByVal strDitta As String, ByVal dtDatReg As Date, ByRef strMsgError As String) As Boolean
+        Return ocldHhBusF.FaepCADC_IsModuloCADC_Escomp_Attivo(strDitta, dtDatReg, strMsgError)
+    End Function
+
+    Public Overridable Function PrimaNota_NuovoProgCA(ByVal nProgr As Integer) As Integer
+        Return ocldHhBusF.PrimaNota_NuovoProgCA(strDittaCorrente, nProgr)
+    End Function
+
+End Class
