@@ -19,5 +19,16 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 cf = cf.Substring(pos + 1);
             codiceFiscale = cf.Trim();
         }
+
+        /// <summary>
+        /// La data (gg/mm/aaaa) e l'ora (hh:mm:ss) correnti, lette una volta sola, come i log dei
+        /// programmi batch le scrivono (036: nome del file degli errori di avvio e intestazione).
+        /// </summary>
+        public static void GetDataCompleta(ref string data, ref string ora)
+        {
+            System.DateTime adesso = System.DateTime.Now;
+            data = adesso.ToString("dd/MM/yyyy", System.Globalization.CultureInfo.InvariantCulture);
+            ora = adesso.ToString("HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture);
+        }
     }
 }
