@@ -33,4 +33,13 @@ Partial Public Class CLEHHBUSF
         Return ocldHhBusF.PrimaNota_NuovoProgCA(strDittaCorrente, nProgr)
     End Function
 
+    ' Fields of the received e-invoice XML that 024 offers for the series and the number (the SDK's lists).
+    Public Overridable Function BF_Get_FE_Campi_XML_Serie() As DataTable
+        Return Lanveren.Sdk.IntegrazioneSdk.ClsIntegrazioneSdk.Get_FE_Campi_XML_Serie()
+    End Function
+
+    Public Overridable Function BF_Get_FE_Campi_XML_Numero() As DataTable
+        Return Lanveren.Sdk.IntegrazioneSdk.ClsIntegrazioneSdk.Get_FE_Campi_XML_Numero()
+    End Function
+
 End Class
