@@ -526,7 +526,7 @@ namespace Lanveren.Sdk.IntegrazioneSdk
                 }
 
                 // Only aziendaBus is passed here. dittaBus is used just for the login.
-                outp = Lanveren.BusinessObject.GestoreFramework.ClsFE_QueryCustom.CreaMappaturaTipDocPrimaNota(aziendaBus, lstCodiciCausale, out errore);
+                outp = Lanveren.Model.DB.QueryCustom.CreaMappaturaTipDocPrimaNota(aziendaBus, lstCodiciCausale, out errore);
             }
             catch (Exception e)
             {

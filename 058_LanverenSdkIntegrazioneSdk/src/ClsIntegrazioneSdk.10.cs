@@ -471,7 +471,7 @@ namespace Lanveren.Sdk.IntegrazioneSdk
                                     // first, and the new document is loaded from the copy, so
                                     // deleting the original below does not remove the new
                                     // document's source.
-                                    ClsGestoreFiles.CopiaFile(pathCompletoFileArchiviato, sCartellaFilesArchiviati, out newPathCompletoFileReIndicizzato, TipoImpersonator.ndi_ftpEsitiService);
+                                    ClsGestoreFiles.CopiaFile(pathCompletoFileArchiviato, sCartellaFilesArchiviati, out newPathCompletoFileReIndicizzato, TipoImpersonator.Tutto);
 
                                     string sError1 = string.Empty;
                                     // Id 0 is passed so a new document is built in the destination

@@ -277,7 +277,7 @@ namespace Lanveren.Sdk.IntegrazioneSdk
                 {
 
                     string strNomiCategoria, strNomiRegistri;
-                    var categorieammesse = docIstanziato.BusSalvataggio.GetCategorieArchiviazione(out strNomiCategoria, out strNomiRegistri);
+                    var categorieammesse = docIstanziato.BusSalvataggio.GetCategorieArchiviazione(out strNomiCategoria, out strNomiRegistri, false, false, false);
 
 
                     var v = ClsCategoria.GetTestateVisibiliOrderBy("Descrizione", true, null);

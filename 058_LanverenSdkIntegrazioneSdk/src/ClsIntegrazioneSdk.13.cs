@@ -131,7 +131,7 @@ namespace Lanveren.Sdk.IntegrazioneSdk
             bool bRiavviaProcessi = false;
             bool SaltaControllaProcessiInBackground = false;
             string ErrorBusinessIdDocfascicoli = "";
-            TipoMessaggio = enumMessaggeType.Errore;
+            TipoMessaggio = enumMessaggeType.DB;
             bool bNoPermessiValidazione;
             // The caller's message mode is saved and forced to Errore only for the validation
             // call, so failures are collected in ClsException.lstErrore instead of shown; it is
@@ -148,9 +148,9 @@ namespace Lanveren.Sdk.IntegrazioneSdk
                     // Only the last collected error is reported, because validation may append
                     // several and the newest is the one that stopped the login.
                     ErrorBusinessIdDocfascicoli = ClsException.lstErrore[ClsException.lstErrore.Count - 1].Descrizione;
-                    if (ClsException.TipoMessaggio == enumMessaggeType.Messaggio)
+                    if (ClsException.TipoMessaggio == enumMessaggeType.WINDOWS)
                         System.Windows.Forms.MessageBox.Show(ErrorBusinessIdDocfascicoli);
-                    else if (ClsException.TipoMessaggio == enumMessaggeType.SDK)
+                    else if (ClsException.TipoMessaggio == enumMessaggeType.DB)
                         ClsException.GestException(ErrorBusinessIdDocfascicoli, enumErrorType.ERR, "LoginBusinessFile");
                 }
                 return false;
@@ -169,28 +169,28 @@ namespace Lanveren.Sdk.IntegrazioneSdk
                     if (ClsSecurity.bChiaveLanveRenValida)
                     {
                         // The second argument is false here, passed the same way in both branches.
-                        if (!busSecurity.IsUtenteAbilitatoModulo(enumModuli.BusinessFilePlus, false))
+                        if (!busSecurity.IsUtenteAbilitatoModulo(enumModuli.Business, false))
                         {
-                            ErrorBusinessIdDocfascicoli = "Modulo: " + busSecurity.GetNomeModuloFromId(enumModuli.BusinessFilePlus) + " non abilitato su questo computer.";
-                            if (ClsException.TipoMessaggio == enumMessaggeType.Messaggio)
+                            ErrorBusinessIdDocfascicoli = "Modulo: " + busSecurity.GetNomeModuloFromId(enumModuli.Business) + " non abilitato su questo computer.";
+                            if (ClsException.TipoMessaggio == enumMessaggeType.WINDOWS)
                                 System.Windows.Forms.MessageBox.Show(ErrorBusinessIdDocfascicoli);
-                            else if (ClsException.TipoMessaggio == enumMessaggeType.SDK)
+                            else if (ClsException.TipoMessaggio == enumMessaggeType.DB)
                                 ClsException.GestException(ErrorBusinessIdDocfascicoli, enumErrorType.ERR, "LoginBusinessFile");
-                            else if (ClsException.TipoMessaggio == enumMessaggeType.Errore)
+                            else if (ClsException.TipoMessaggio == enumMessaggeType.DB)
                                 ClsException.AddErrore(ErrorBusinessIdDocfascicoli, "LoginBusinessFile");
                             return false;
                         }
                     }
                     else
                     {
-                        if (!busSecurity.IsUtenteAbilitatoModulo(enumModuli.idDocFascicoli, false))
+                        if (!busSecurity.IsUtenteAbilitatoModulo(enumModuli.Fascicoli, false))
                         {
-                            ErrorBusinessIdDocfascicoli = "Modulo: " + busSecurity.GetNomeModuloFromId(enumModuli.idDocFascicoli) + " non abilitato su questo computer.";
-                            if (ClsException.TipoMessaggio == enumMessaggeType.Messaggio)
+                            ErrorBusinessIdDocfascicoli = "Modulo: " + busSecurity.GetNomeModuloFromId(enumModuli.Fascicoli) + " non abilitato su questo computer.";
+                            if (ClsException.TipoMessaggio == enumMessaggeType.WINDOWS)
                                 System.Windows.Forms.MessageBox.Show(ErrorBusinessIdDocfascicoli);
-                            else if (ClsException.TipoMessaggio == enumMessaggeType.SDK)
+                            else if (ClsException.TipoMessaggio == enumMessaggeType.DB)
                                 ClsException.GestException(ErrorBusinessIdDocfascicoli, enumErrorType.ERR, "LoginBusinessFile");
-                            else if (ClsException.TipoMessaggio == enumMessaggeType.Errore)
+                            else if (ClsException.TipoMessaggio == enumMessaggeType.DB)
                                 ClsException.AddErrore(ErrorBusinessIdDocfascicoli, "LoginBusinessFile");
                             return false;
                         }
@@ -719,9 +719,9 @@ namespace Lanveren.Sdk.IntegrazioneSdk
             listaFiltri.Add(FiltroCampo);
             // Errors from the search are collected instead of shown, and the mode is then set to
             // SDK, not restored to its earlier value.
-            ClsException.TipoMessaggio = enumMessaggeType.Errore;
+            ClsException.TipoMessaggio = enumMessaggeType.DB;
             List<int> retVal = ClsDocumento.GetListaDocumenti(codiceCategoria, listaFiltri);
-            ClsException.TipoMessaggio = enumMessaggeType.SDK;
+            ClsException.TipoMessaggio = enumMessaggeType.DB;
 
             // ho trovato dei documenti
             if ((retVal != null))

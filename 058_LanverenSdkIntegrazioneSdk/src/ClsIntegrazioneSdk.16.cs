@@ -158,7 +158,7 @@ namespace Lanveren.Sdk.IntegrazioneSdk
                             // Fields of type "d" (any case) are stored as a date with the time
                             // part dropped. Text that Convert.ToDateTime cannot parse throws here
                             // and fails the whole call, not only that field.
-                            if (string.Equals(objDoc.ValoriCorpo[i].Tipo, "d", StringComparison.OrdinalIgnoreCase))
+                            if (string.Equals(objDoc.ValoriCorpo[i].CorpoCat.Tipo, "d", StringComparison.OrdinalIgnoreCase))
                             {
                                 objDoc.ValoriCorpo[i].Valore = Convert.ToString(Convert.ToDateTime(item.Value).Date);
                             }

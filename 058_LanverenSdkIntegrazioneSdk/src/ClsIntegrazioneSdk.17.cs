@@ -230,7 +230,7 @@ namespace Lanveren.Sdk.IntegrazioneSdk
         {
             TipoMessaggioCorrente = ClsException.TipoMessaggio;
             ClsException.AzzeraListaMessaggiErrore();
-            ClsException.TipoMessaggio = enumMessaggeType.Grid;
+            ClsException.TipoMessaggio = enumMessaggeType.DB;
 
             bool byPassSkipAutenticaUtente = false;
             string errReply = "";
@@ -468,7 +468,7 @@ namespace Lanveren.Sdk.IntegrazioneSdk
                 }
 
                 enumMessaggeType tipomessaggio = ClsException.TipoMessaggio;
-                ClsException.TipoMessaggio = enumMessaggeType.Grid;
+                ClsException.TipoMessaggio = enumMessaggeType.DB;
                 ClsException.AzzeraListaMessaggiErrore();
 
                 bool esito = docApertura.SalvaDocumento();
@@ -508,7 +508,7 @@ namespace Lanveren.Sdk.IntegrazioneSdk
                 }
 
                 enumMessaggeType tipomessaggio = ClsException.TipoMessaggio;
-                ClsException.TipoMessaggio = enumMessaggeType.Grid;
+                ClsException.TipoMessaggio = enumMessaggeType.DB;
                 ClsException.AzzeraListaMessaggiErrore();
 
                 //Documento nuovo
@@ -644,7 +644,7 @@ namespace Lanveren.Sdk.IntegrazioneSdk
                 ClsDocumento doc = ClsDocumento.GetDocumentoById(idCategoria, idDocumento, false);
                 if (doc != null)
                 {
-                    if (doc.PermessoDoc != enumPermessi.Cancella)
+                    if (doc.PermessoDoc != ClsStrutture.enumPermessi.ControlloCompleto)
                     {
                         msgErrore = clsErrori.GetErrorDescription(enumErrore.Nessunautorizzazioneeliminareilrecord, new string[] { });
 

@@ -87,7 +87,7 @@ namespace Lanveren.Sdk.IntegrazioneSdk
                     // GetCategorieArchiviazione overwrites the local serie with the final series;
                     // an empty category list, or one without the mapped category, rejects the
                     // document.
-                    List<int> catArchiv = document.BusSalvataggio.GetCategorieArchiviazione(out serie, out serieSplit);
+                    List<int> catArchiv = document.BusSalvataggio.GetCategorieArchiviazione(out serie, out serieSplit, false, false, false);
                     if (catArchiv.Count == 0)
                     {
                         strErrori += clsErrori.GetErrorDescription(enumErrore.CATEGORIA_MANCANTE_COLLEGATA_DOCUMENTO, msgWarnings);

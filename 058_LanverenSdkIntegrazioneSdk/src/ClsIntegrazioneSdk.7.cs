@@ -1177,7 +1177,7 @@ namespace Lanveren.Sdk.IntegrazioneSdk
                    ref isFatturaPassiva,
                    ref objClsFE_TipoDocumento,
                    ref msgErrore, ref objClsDocumentoTest, ref dtDocumento, ref CivicoSede,
-                 ref serieNumDoc, ref codiceFiscaleCedente, ref codiceFiscaleCessionario, ref partitaIvaeCedente, ref partitaIvaecessionario, ref xmlContenuto, ref objFatturaElettronica, ref versione, bRinominafileParametro))
+                 ref serieNumDoc, ref codiceFiscaleCedente, ref codiceFiscaleCessionario, ref partitaIvaeCedente, ref partitaIvaecessionario, ref objFatturaElettronica, ref versione, bRinominafileParametro))
             {
                 return false;
             }

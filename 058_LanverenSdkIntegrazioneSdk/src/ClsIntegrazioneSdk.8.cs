@@ -625,7 +625,7 @@ namespace Lanveren.Sdk.IntegrazioneSdk
 
                 // The query's own result is not checked. Success is reported once the call returns
                 // without throwing, and strErrori may still carry text from it.
-                ClsFE_QueryCustom.RemoveExtFromFePaXmlName(aziendaBus, dittaBus, xmlName, xmlNewName, ref strErrori);
+                Lanveren.Model.DB.FE_QueryCustom.RemoveExtFromFePaXmlName(aziendaBus, dittaBus, xmlName, xmlNewName, ref strErrori);
                 return true;
 
             }

@@ -97,7 +97,7 @@ namespace Lanveren.Sdk.IntegrazioneSdk
                 var clsAnagrafeDitte = new ClsDitte();
                 // A null result or an exception both return false, and the message is shown only
                 // for the null case.
-                ClsAnagDitte clsD = clsAnagrafeDitte.GetByPK(codiceDitta);
+                ClsDitte clsD = clsAnagrafeDitte.GetByPK(codiceDitta);
                 if (clsD == null)
                 {
                     if (bVisMsgDittaNonEsistente)
@@ -564,7 +564,7 @@ namespace Lanveren.Sdk.IntegrazioneSdk
                     return false;
                 }
                 enumMessaggeType TipoMessaggio = ClsException.TipoMessaggio;
-                ClsException.TipoMessaggio = enumMessaggeType.TXT;
+                ClsException.TipoMessaggio = enumMessaggeType.FILE;
                 ClsException.AzzeraListaMessaggiErrore();
                 if (!ChekDittaLogin())
                 {
@@ -659,7 +659,7 @@ namespace Lanveren.Sdk.IntegrazioneSdk
                 // copied into the log file, and the saved mode is put back near the end. An
                 // exception escaping to the outer catch skips that restore.
                 enumMessaggeType TipoMessaggio = ClsException.TipoMessaggio;
-                ClsException.TipoMessaggio = enumMessaggeType.TXT;
+                ClsException.TipoMessaggio = enumMessaggeType.FILE;
                 // The message list is emptied before the checks. This keeps errors from earlier
                 // calls out of this run's log.
                 ClsException.AzzeraListaMessaggiErrore();
@@ -740,7 +740,7 @@ namespace Lanveren.Sdk.IntegrazioneSdk
                                     // flagged. Its data must not change until the package is
                                     // regenerated or the signature removed, as the logged message
                                     // states.
-                                    if (clsASLottiTestata.PDA_Stato == StatoPacchettoVersato.PACCHETTO_VALIDO.ToString())
+                                    if (clsASLottiTestata.PDA_Stato == StatoPacchettoVersato.PacchettoArchiviato.ToString())
                                     {
                                         ClsGestoreFiles.CustomLog(clsErrori.GetErrorDescription(enumErrore.TDOC_ERR_2116_GENERA_IL_PDA_STACCA_FIRMA_PRIMA_DI_MODIFICARE_I_DATI, new string[] { clsASLottiTestata.CodDescrittivo }));
                                         bok = false;

@@ -1874,7 +1874,7 @@ namespace Lanveren.BusinessObject
                         int mmRigaPartReference = 0;
                         bool BolMagPartRef = false;
 
-                        if (ClsElencoParametriValori.GetValore(ClsParametriPersonalizzazioni.Paramtri.BOLMAGPARTREF, ClsFramework.CodiceDitta, ClsFramework.Login, ref StrBolMagPartRef))
+                        if (ClsElencoParametriValori.GetValore(ClsParametriPersonalizzazioni.Paramtri.BOLMAGPARTREF, ClsFramework.CodiceDitta, ClsFramework.Login, out StrBolMagPartRef))
                         {
                             // The parameter is a list separated by ';'. Spaces are removed and a
                             // trailing ';' is added, so that the last entry also splits cleanly,
