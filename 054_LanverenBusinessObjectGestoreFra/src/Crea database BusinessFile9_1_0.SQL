@@ -2289,3 +2289,22 @@ INSERT INTO [dbo].[FW_Messaggi] ([IdMessaggio], [Testo]) VALUES
   ('FAE1DBA3-08C8-45B8-8FAC-FB2BD3D1C960', N'Invia e-mail di notifica in caso di errori/anomalie rilevati durante l’acquisizione'),
   ('FE3C2844-59AB-49D2-ABEC-74FAEA004AB8', N'Elabora')
 GO
+-- Tables of the DocEasy state alignment read and written by ClsFE_Doceasy (050), beside
+-- FE_Allineamento_Documenti of the main schema.
+CREATE TABLE [dbo].[FE_Allineamento_Elab_Log] (
+  [IdElaborazione] INT NOT NULL,
+  [DataLog] DATETIME NULL,
+  [Messaggio] NVARCHAR(MAX) NULL
+)
+GO
+CREATE TABLE [dbo].[FE_Allineamento_Log] (
+  [IdBusinessFile] INT NULL,
+  [IdDocEasy] INT NULL,
+  [NumeroDocumento] NVARCHAR(50) NULL,
+  [DataDocumento] DATETIME NULL,
+  [CodiceCategoria] INT NULL,
+  [ChiaveRecordCategoria] INT NULL,
+  [Piattaforma] NVARCHAR(2) NULL,
+  [Log] NVARCHAR(MAX) NULL
+)
+GO
