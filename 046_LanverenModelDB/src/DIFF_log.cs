@@ -52,9 +52,10 @@ namespace Lanveren.Model.DB
 			return Seleziona("Id_Elab = @Id AND AziendaBusiness = @Azienda ORDER BY NRiga", "@Id", par_Id_Elab, "@Azienda", par_AziendaBusiness);
 		}
 
+		/// <summary>The log browser passes an outcome code (W20) or a kind of outcome (I%, W%, E%).</summary>
 		public static DIFF_log_Collection GetByEsito(object par_Id_Elab, object par_AziendaBusiness, object par_Esito)
 		{
-			return Seleziona("Id_Elab = @Id AND AziendaBusiness = @Azienda AND Esito = @Esito ORDER BY NRiga", "@Id", par_Id_Elab, "@Azienda", par_AziendaBusiness, "@Esito", par_Esito);
+			return Seleziona("Id_Elab = @Id AND AziendaBusiness = @Azienda AND Esito LIKE @Esito ORDER BY NRiga", "@Id", par_Id_Elab, "@Azienda", par_AziendaBusiness, "@Esito", par_Esito);
 		}
 
 		/// <summary>Id of the next deferred-filing run.</summary>
