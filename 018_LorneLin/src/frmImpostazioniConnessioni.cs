@@ -10,6 +10,8 @@ using System.Xml.Serialization;
 
 using Lanveren.BusinessObject.Utilities.Utility;
 using Lanveren.BusinessObject.Utilities;
+using Utility = Lanveren.BusinessObject.Utilities.Utility;
+using Telerik.WinControls;
 
 using Lanveren.BusinessObject.GestoreFramework;
 
@@ -324,8 +326,8 @@ namespace LorneLin
             bool result = false;
             DataTable ElencoRPaths = new DataTable();
             string messaggioErrore = "";
-            if (bElencoRpt) result = busCorrente.GetElencoPathRpt(ref isArchproc, ref ElencoRPaths, ref messaggioErrore);
-            else result = busCorrente.GetElencoPathAgg(ref isArchproc, ref ElencoRPaths, ref messaggioErrore);
+            if (bElencoRpt) result = busCorrente.GetElencoPathRpt(out isArchproc, ref ElencoRPaths, ref messaggioErrore);
+            else result = busCorrente.GetElencoPathAgg(out isArchproc, ref ElencoRPaths, ref messaggioErrore);
 
             if (result && isArchproc && ElencoRPaths != null && ElencoRPaths.Rows.Count > 0)
             {
@@ -357,7 +359,7 @@ namespace LorneLin
             bool connessioneOk = false;
             // A true result means the test passed. On false, connessioneOk chooses between the
             // error message and the info message.
-            if (busCorrente.TestConnessione(ref connessioneOk))
+            if (busCorrente.TestConnessione(out connessioneOk))
             {
                 ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore.ElaborazioneConfermata, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.messaggio);
             }
@@ -658,8 +660,8 @@ namespace LorneLin
                     if (ClsGestoreFiles.EsistenzaFile(pathFileTarget_xml, false)) ClsGestoreFiles.DeleteFile(pathFileTarget_xml, false);
                     if (ClsGestoreFiles.EsistenzaFile(pathFileTarget, false)) ClsGestoreFiles.DeleteFile(pathFileTarget, false);
                     
-                    ClsGestoreFiles.CopiaFile(pathSorgenteXml, pathFileTarget_xml, TipoImpersonator.Macchina, false);                    
-                    ClsGestoreFiles.CopiaFile(pathSorgenteZip, pathFileTarget, TipoImpersonator.Macchina, false);
+                    ClsGestoreFiles.CopiaFile(pathSorgenteXml, pathFileTarget_xml, TipoImpersonator.Nessuno, false);                    
+                    ClsGestoreFiles.CopiaFile(pathSorgenteZip, pathFileTarget, TipoImpersonator.Nessuno, false);
 
                     this.VerificaIntegrazione();
                 }

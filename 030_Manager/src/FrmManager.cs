@@ -11,7 +11,7 @@ using Lanveren.BusinessObject.Utilities.Utility;
 using Telerik.WinControls;
 using Telerik.WinControls.UI;
 using Frm_Info = InformazioniProdotto.Frm_Info;
-using Frm_ParametriConnessione = TelerikWinFormGriglie.Frm_ParametriConnessione;
+using Frm_ParametriConnessione = RegistrazioneBF.Frm_ParametriConnessione;
 using FrmLogin = Login.FrmLogin;
 using System.ComponentModel;
 
