@@ -2,7 +2,8 @@
 Partial Public Class CLEHHBUSF
 
     ' The guard at the top of each job (Me("<job>"), Me.IsEnabled("<job>")): the job runs only when the
-    ' archive integration is active for this installation (Test_BusinessFile).
+    ' archive integration is active (Test_BusinessFile) and the SDK object is made with its module check
+    ' (IstanziaOggettoSdk); the jobs use objSdk right after it.
     Default Public ReadOnly Property Item(ByVal strMetodo As String) As Boolean
         Get
             Return IsEnabled(strMetodo)
@@ -10,7 +11,22 @@ Partial Public Class CLEHHBUSF
     End Property
 
     Public Overridable Function IsEnabled(ByVal strMetodo As String) As Boolean
-        Return Test_BusinessFile(strMetodo)
+        If Not Test_BusinessFile(strMetodo) Then Return False
+        Return IstanziaOggettoSdk()
+    End Function
+
+    ' Events of the jobs that run from the workflow side: possible when the integration is active.
+    Public Overridable Function WorkFlow_TestEventiBusinessFilePossibili() As Boolean
+        Return Test_BusinessFile()
+    End Function
+
+    ' Renames a received e-invoice's XML in the archive (019's fix of names stored with ".xml").
+    Public Overridable Function FattElettr_RemoveExtFromFePaXmlName(ByVal xmlName As String, ByVal xmlNewName As String, ByRef strErrori As String) As Boolean
+        If Not Me("FattElettr_RemoveExtFromFePaXmlName") Then
+            strErrori = "Modulo integrazione con Business non presente in BusinessFile"
+            Return False
+        End If
+        Return objSdk.RemoveExtFromFePaXmlName(oApp.Db.Nome, strDittaCorrente, oApp.User.Nome, xmlName, xmlNewName, strErrori)
     End Function
 
     ' Test_BusinessFile for the named job (CLEHHBUSF.18.vb): the same check, the name goes to the log when it fails.
