@@ -71,6 +71,42 @@ namespace DeferredLink.Tests
             Assert.Contains(clsGestione_Diff_Log.W20, new clsGestione_Diff_Log().get_Alert().Keys);
         }
 
+        // The rows of the newest run, in order: its outcome codes.
+        private string EsitiUltimaElaborazione()
+        {
+            int id = Convert.ToInt32(db.Valore("SELECT MAX(Id_Elab) FROM DIFF_log"));
+            System.Collections.Generic.List<string> esiti = new System.Collections.Generic.List<string>();
+            using (SqlConnection cn = new SqlConnection("Data Source=" + SuiteDb.Server + ";Initial Catalog=" + db.Nome + ";User ID=sa;Password=BusinessFile!2026"))
+            using (SqlCommand cmd = new SqlCommand("SELECT Esito FROM DIFF_log WHERE Id_Elab = @id ORDER BY NRiga", cn))
+            {
+                cmd.Parameters.AddWithValue("@id", id);
+                cn.Open();
+                using (SqlDataReader r = cmd.ExecuteReader())
+                    while (r.Read()) esiti.Add(r.GetString(0));
+            }
+            return string.Join(",", esiti);
+        }
+
+        [Fact]
+        public void CD_Engine_DittaSenzaDittaGestionale_RegistraE10()
+        {
+            clsLD_Engine engine = new clsLD_Engine { tipoElaborazione = "A" };
+            ClsBusOggetti oggetto = new ClsBusOggetti { Codice = "ANAGRAFE_CLIENTI" };
+            Assert.True(engine.CD_Engine(new System.Collections.Generic.List<ClsDitte> { new ClsDitte("NOLINK", "") }, oggetto,
+                new System.Collections.Generic.List<object>(), "1", "9", true));
+            Assert.Equal("I1,E10,I33", EsitiUltimaElaborazione());
+        }
+
+        [Fact]
+        public void CD_EngineBFToBus_DittaSenzaDittaGestionale_RegistraE10()
+        {
+            clsLD_Engine engine = new clsLD_Engine { tipoElaborazione = "A" };
+            ClsBusOggetti oggetto = new ClsBusOggetti { Codice = "ANAGRAFE_CLIENTI" };
+            Assert.True(engine.CD_EngineBFToBus(new System.Collections.Generic.List<ClsDitte> { new ClsDitte("NOLINK", "") }, oggetto,
+                new System.Collections.Generic.List<object>(), "1", "9", true, 30));
+            Assert.Equal("I1,E10,I33", EsitiUltimaElaborazione());
+        }
+
         [Fact]
         public void Console_CodiceSchedulazioneInesistente_NessunaElaborazione()
         {
