@@ -58,4 +58,24 @@ Partial Public Class CLEHHBUSF
         Return Lanveren.Sdk.IntegrazioneSdk.ClsIntegrazioneSdk.Get_FE_Campi_XML_Numero()
     End Function
 
+    ' Renames a table read as strNomeTabella (TESTORD, MOVMAG...) to the shared name (TESTA/CORPO) and its
+    ' columns from strPrefisso (td_, mm_...) to strNuovoPrefisso (et_/ec_), so that one key builder serves them.
+    Public Overridable Function CambiaPrefissoCampiDatatable(ByRef dt As DataTable, ByVal strNomeTabella As String, ByVal strNuovoNome As String,
+                                                             ByVal strPrefisso As String, ByVal strNuovoPrefisso As String) As Boolean
+        Try
+            If dt Is Nothing Then Return False
+            If dt.TableName = "" OrElse String.Equals(dt.TableName, strNomeTabella, StringComparison.OrdinalIgnoreCase) Then dt.TableName = strNuovoNome
+            For Each col As DataColumn In dt.Columns
+                If col.ColumnName.StartsWith(strPrefisso, StringComparison.OrdinalIgnoreCase) Then
+                    Dim strNuovo As String = strNuovoPrefisso & col.ColumnName.Substring(strPrefisso.Length)
+                    If Not dt.Columns.Contains(strNuovo) Then col.ColumnName = strNuovo
+                End If
+            Next
+            Return True
+        Catch ex As Exception
+            GestException(ex)
+            Return False
+        End Try
+    End Function
+
 End Class
