@@ -78,4 +78,8 @@ Partial Public Class CLEHHBUSF
         End Try
     End Function
 
+    Public Overridable Function FaepCADC_GetPdcCgDittaCorrente(ByVal strDitta As String, ByRef strPdcCg As String, ByRef strMsgError As String) As Boolean
+        Return ocldHhBusF.FaepCADC_GetPdcCgDittaCorrente(strDitta, strPdcCg, strMsgError)
+    End Function
+
 End Class
