@@ -12,7 +12,8 @@ Imports SytaVan.BNSQVAFO
 Partial Public Class CLEHHBUSF
     Inherits CLE__BASN
 
-    Public WithEvents Entity As CLE__BASN
+    ' Entity: declared in CLEHHBUSF.4.vb (with its backing field).
+'    Public WithEvents Entity As CLE__BASN
 
     Public Overridable Function FattDiffInterattiva_GeneraPDF(ByRef listaPDF() As String) As Boolean
         Dim strReport As String = "Reports1"
