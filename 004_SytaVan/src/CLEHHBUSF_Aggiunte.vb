@@ -15,6 +15,23 @@ Partial Public Class CLEHHBUSF
         Return IstanziaOggettoSdk()
     End Function
 
+    ' The same guard under the names some files call it by.
+    Public Overridable Function EventoPossibile(ByVal strMetodo As String) As Boolean
+        Return IsEnabled(strMetodo)
+    End Function
+
+    Public Overridable Function IsFunctionEnabled(ByVal strMetodo As String) As Boolean
+        Return IsEnabled(strMetodo)
+    End Function
+
+    Public Overridable Function Localization(ByVal strMetodo As String) As Boolean
+        Return IsEnabled(strMetodo)
+    End Function
+
+    Public Overridable Function TestImpostazioni_AbilitazioneMetodo(ByVal strMetodo As String) As Boolean
+        Return IsEnabled(strMetodo)
+    End Function
+
     ' Events of the jobs that run from the workflow side: possible when the integration is active.
     Public Overridable Function WorkFlow_TestEventiBusinessFilePossibili() As Boolean
         Return Test_BusinessFile()

@@ -45,4 +45,20 @@ Partial Public Class CLEHHBUSF
         FEFV_XSLTFormato2 = 2
     End Enum
 
+    ' Where the received e-invoices zoom (019 FRMQQFAEP) is opened from: passed as its name in strParam.
+    Public Enum enumFattElettrPassZoomFrom As Integer
+        FROM_DOCMAG = 0
+        FROM_PN = 1
+        FROM_FATDIFFINT = 2
+        FromApriPn = 3
+        FromNuovoPn = 4
+        FromDocumentiCollegatiManualmente = 5
+        DaPN = 6
+        DaNonPN = 7
+        DaContabOndemand = 8
+        OrdFrn = 9
+        CarCF = 10
+        IdcCF = 11
+    End Enum
+
 End Class
