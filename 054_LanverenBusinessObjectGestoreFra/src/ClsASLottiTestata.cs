@@ -293,6 +293,11 @@ namespace Lanveren.BusinessObject.GestoreFramework
             get { return _SaltaControlliFirmaValida; }
             set { _SaltaControlliFirmaValida = value; }
         }
+        /// <summary>
+        /// Code of the Naturay lot this lot went into (null when none); not stored with the header.
+        /// </summary>
+        public int? CodiceLottoNaturay { get; set; }
+
         public string StatoDocEasy
         {
             get { return _StatoDocEasy; }

@@ -373,7 +373,8 @@ namespace Lanveren.BusinessObject.GestoreFramework
         {
             IPdV,
             IPdD,
-            IPdCHECK
+            IPdCHECK,
+            Memory
         };
 
         /// <summary>

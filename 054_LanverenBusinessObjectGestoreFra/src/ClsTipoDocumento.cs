@@ -733,7 +733,8 @@ namespace Lanveren.BusinessObject.GestoreFramework
         {
             Mittente = 1,
             Autore = 2,
-            Destinatario = 3
+            Destinatario = 3,
+            Consegna = 4
         }
 
         #endregion

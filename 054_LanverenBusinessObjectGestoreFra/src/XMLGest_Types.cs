@@ -43,7 +43,13 @@ namespace Lanveren.BusinessObject.GestoreFramework
     {
         PacchettoInlavorazione,
         PacchettoVersato,
-        PacchettoArchiviato
+        PacchettoArchiviato,
+        // States of the package as the conservation service reports them (061's lots screen).
+        EsitoPositivo,
+        ERROR,
+        VELTADEX_CONVERSATO,
+        Versato,
+        CHIUSO
     }
 
     public enum RisultatoOperazione : int

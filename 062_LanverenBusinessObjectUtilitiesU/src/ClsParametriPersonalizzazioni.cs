@@ -144,7 +144,22 @@ namespace Lanveren.BusinessObject.Utilities.Utility
             AggiornaBarcodeAltreCategorie = 106,
             ElencoCategorieFiltrateVisualizzatore = 107,
             IdPostazioniArchSostitutivaBarCode = 108,
-            BOLMAGPARTREF = 109
+            BOLMAGPARTREF = 109,
+
+            // Settings read by 061's screens (search view, viewer, protocol, lots, GDPR) that the list above lacks.
+            LATERALE = 110,
+            VIS_MODIFICA_RISULTATI_SDK = 111,
+            PKJ_OpenInModifica = 112,
+            SCA_AttivaSalvaIntera = 113,
+            ProtocolloSNT = 114,
+            ProtocolloImpegnativo = 115,
+            ProtocolloImpegnativoSitoDoc = 116,
+            AbilitaMessaggioNessunUtentePass = 117,
+            AbilitaFinestraBus = 118,
+            APERURA_INTERFACCIA_MULTIRICERCA = 119,
+            AMMINISTRATORE_RICHIEDE_REGISTRAZIONE_NUOVI_UTENTI = 120,
+            TimeOutStatoFenberia = 121,
+            VisualizzaLottiDiDefaultAprilottas = 122
 
         }
 

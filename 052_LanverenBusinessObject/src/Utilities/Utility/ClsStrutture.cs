@@ -445,12 +445,22 @@ namespace Lanveren.BusinessObject.Utilities.Utility
         public enum enumStatoLotto
         {
             NonEsistente = 0,
-            Aperto = 1,
-            Chiuso = 2,
+            // Description: the letter the lot header stores in Stato (ClsASLottiTestata).
+            [Description("A")] Aperto = 1,
+            [Description("C")] Chiuso = 2,
             InviatoAFtp = 3,
             NR = 4,
-            Firmato = 5,
+            [Description("F")] Firmato = 5,
             APERTO = Aperto,
+        }
+
+        /// <summary>
+        /// Whether the users are told of the documents in view of a category (its NotificheUtenti).
+        /// </summary>
+        public enum TipoNotificheVisione
+        {
+            [Description("Nessuna notifica")] Nessuna = 0,
+            [Description("Notifica agli utenti")] Utenti = 1,
         }
 
         public enum enumTipoCancellazione

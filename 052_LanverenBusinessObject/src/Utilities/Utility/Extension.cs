@@ -43,5 +43,16 @@ namespace Lanveren.BusinessObject.Utilities.Utility
             return TnetConvert.ToDatetimeOrNull(data);
         }
 
+        /// <summary>
+        /// Testo dell'attributo Description del valore (il nome del valore se non ne ha).
+        /// </summary>
+        public static string GetDescription(this System.Enum valore)
+        {
+            System.Reflection.FieldInfo campo = valore.GetType().GetField(valore.ToString());
+            System.ComponentModel.DescriptionAttribute attr = campo == null ? null
+                : (System.ComponentModel.DescriptionAttribute)System.Attribute.GetCustomAttribute(campo, typeof(System.ComponentModel.DescriptionAttribute));
+            return attr == null ? valore.ToString() : attr.Description;
+        }
+
     }
 }

@@ -2848,5 +2848,7 @@ namespace Lanveren.BusinessObject.Utilities.Utility
         /// appended without touching this line.
         /// </summary>
         Zoom_NoRisultatiRicerca = 74,
+        // Message of 061's attribute update for a document that is no longer in the archive.
+        DOCUMENTO_NON_TROVATO = 4585,
     }
 }
