@@ -276,7 +276,7 @@ namespace TelerikWinFormGriglie
                 // untrimmed.
                 if (this.bNoteObbligatorie && string.IsNullOrEmpty(this.txtNote.Text.Trim()))
                 {
-                    ClsException.GestException(Guids.FrmWF_ConfermaAttivita_NoteObbligatorie, enumErrorType.ERRORE);
+                    ClsException.GestException(enumErrore.frmWF_ConfermaAttivita_NoteObbligatorie, enumErrorType.ERRORE);
                     return;
                 }
 

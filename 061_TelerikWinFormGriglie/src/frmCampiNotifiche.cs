@@ -373,7 +373,7 @@ namespace TelerikWinFormGriglie
                 {
                     if (!SalvaRiga(row, out strErrore))
                     {
-                        Utility.ClsException.GestException(MESS.C1653_ERRORESCHEDA, Utility.enumErrorType.ERRORE, new string[] { strErrore });
+                        Utility.ClsException.GestException(MESS._1653, Utility.enumErrorType.ERRORE, new string[] { strErrore });
                         return false;
                     }
                 }
@@ -414,7 +414,7 @@ namespace TelerikWinFormGriglie
                 // is turned off in the designer.
                 if ((grd.SelectedRows.Count > 0) && (grd.MasterView.CurrentRow != null))
                 {
-                    if (ClsMessaggioCustom.showOptionSiNo(MESS.C0637_CANCELLAREDEFINITIVAMENTE) == Utility.DialogResultBF.Yes)
+                    if (ClsMessaggioCustom.showOptionSiNo(MESS.ConfermareCancellaRighe) == Utility.DialogResultBF.Yes)
                     {
                         ClsCampiNotifiche campoEliminare = (ClsCampiNotifiche)grd.MasterView.CurrentRow.DataBoundItem;
                         if (campoEliminare != null)

@@ -572,7 +572,7 @@ namespace TelerikWinFormGriglie
                     if (int.TryParse(idCategoria, out _idCategoria) && int.TryParse(idCampo, out _idCampo))
                     {
                         ClsDocumento doc = ClsDocumento.GetDocumentoById(_idCategoria, _idCampo, false);
-                        ClsGestoreFiles.CopiaFile(doc.PathCompletoFileFirmato, pathFile, TipoImpersonator.DigitalArc);
+                        ClsGestoreFiles.CopiaFile(doc.PathCompletoFileFirmato, pathFile, TipoImpersonator.Tutto);
                     }
                 }
                 else //Altrimenti recupero il pacchetto dall'indice del pacchetto
@@ -605,7 +605,7 @@ namespace TelerikWinFormGriglie
                     // then does not open.
                     if (ClsGestoreFiles.EsistenzaFile(path_PdD, true))
                     {
-                        ClsGestoreFiles.CopiaFile(path_PdD, pathFile, TipoImpersonator.DigitalArc);
+                        ClsGestoreFiles.CopiaFile(path_PdD, pathFile, TipoImpersonator.Tutto);
                     }
                 }
 

@@ -702,7 +702,7 @@ namespace TelerikWinFormGriglie
                         ClsGestoreFiles.DeleteFile(pathFileDaFirmareFiltered, false);
 
                     // Copio il file da firmare nel percorso in cui l'utente applicativo ha i permessi di delete 
-                    ClsGestoreFiles.CopiaFile(pathFileDaFirmare, pathFileDaFirmareFiltered, TipoImpersonator.AllUsers);
+                    ClsGestoreFiles.CopiaFile(pathFileDaFirmare, pathFileDaFirmareFiltered, TipoImpersonator.Tutto);
 
                     // Cancello il file originale del client nel caso in cui esso esista
                     if (ClsGestoreFiles.EsistenzaFile(pathFileDaFirmare, true))
@@ -766,7 +766,7 @@ namespace TelerikWinFormGriglie
 						ClsGestoreFiles.CopiaFile(
 							pathFileDaFirmare ,
 							pathFileDaFirmareDest,
-							TipoImpersonator.SystemUsers
+							TipoImpersonator.Tutto
 						);
 
 						ClsGestoreFiles.DeleteFile(pathFileDaFirmare, false);
@@ -782,7 +782,7 @@ namespace TelerikWinFormGriglie
 						ClsGestoreFiles.CopiaFile(
 							pathFileDaFirmare ,
 							pathFileDaFirmareDest,
-							TipoImpersonator.SystemUsers
+							TipoImpersonator.Tutto
 						);
 
 						ClsGestoreFiles.DeleteFile(pathFileDaFirmare, false);
@@ -796,7 +796,7 @@ namespace TelerikWinFormGriglie
 						ClsGestoreFiles.CopiaFile(
 							pathFileDaFirmare ,
 							pathFileDaFirmareDest,
-							TipoImpersonator.SystemUsers
+							TipoImpersonator.Tutto
 						);
 
 						ClsGestoreFiles.DeleteFile(pathFileDaFirmare, false);

@@ -118,7 +118,7 @@ namespace TelerikWinFormGriglie
             // The descriptions are displayed while the codes are stored. The list comes from the
             // RegimeFiscale decoding table rather than from fixed items.
             ClsFE_Decodifica_Collection LColl = new ClsFE_Decodifica_Collection();
-            LColl = ClsFE_Decodifica.GetAllCollection(FE_TabellaDecodifica.RegimeFiscale);
+            LColl = ClsFE_Decodifica.GetAllCollection(FE_TabellaDecodifica.FE_RegimeFiscale);
             ddlFE_Cedente_RegimeFiscale.DataSource = LColl;
             ddlFE_Cedente_RegimeFiscale.DisplayMember = "Descrizione";
             ddlFE_Cedente_RegimeFiscale.ValueMember = "Codice";

@@ -13,7 +13,7 @@ namespace TelerikWinFormGriglie
 		private const string NomeClasse = "frm_FE_DataEntry";
 
 		public ClsRecent rec = new ClsRecent();
-		FE_TabellaDecodifica TipoCorrente = FE_TabellaDecodifica.Tipologia;
+		FE_TabellaDecodifica TipoCorrente = FE_TabellaDecodifica.FE_TipoDocumento;
 		ClsFE_Entity_Collection objCorrente = new ClsFE_Entity_Collection();
 		private bool bEffettuateModifiche;
 
@@ -221,7 +221,7 @@ namespace TelerikWinFormGriglie
 		{
 			// Reloading drops every unsaved edit, so the dirty flag starts clear.
 			bEffettuateModifiche = false;
-			FE_TabellaDecodifica tipo = FE_TabellaDecodifica.Tipologia;
+			FE_TabellaDecodifica tipo = FE_TabellaDecodifica.FE_TipoDocumento;
 			Telerik.WinControls.UI.GridViewComboBoxColumn gridViewCmbTipologia = (Telerik.WinControls.UI.GridViewComboBoxColumn)grd.Columns["ddlCodFE"];
 
 			ClsFE_Decodifica_Collection CodDoc = new ClsFE_Decodifica_Collection();
@@ -231,7 +231,7 @@ namespace TelerikWinFormGriglie
 			Telerik.WinControls.UI.GridViewComboBoxColumn gridViewCmbCategoria = (Telerik.WinControls.UI.GridViewComboBoxColumn)grd.Columns["ddlCategoria"];
 			Telerik.WinControls.UI.GridViewCommandColumn gridViewBtnDettaglio = (Telerik.WinControls.UI.GridViewCommandColumn)grd.Columns["DettaglioCampi"];
 
-			if (tipo == FE_TabellaDecodifica.Tipologia)
+			if (tipo == FE_TabellaDecodifica.FE_TipoDocumento)
 			{
 				gridViewCmbCategoria.WrapText = true;
 				gridViewCmbCategoria.DataSource = ClsCategoria.GetTestateNoVersioningOrderBy("Descrizione");

@@ -65,8 +65,8 @@ namespace TelerikWinFormGriglie
             dt.Columns.Add("Codice", typeof(string));
             // Codes are the enum names. Every check in this form compares against
             // TipoSoggettoEmittente ToString(), so these strings must stay in step with the enum.
-            dt.Rows.Add(new object[] { "Cedente/Prestatore", TipoSoggettoEmittente.Cedente_Prestatore.ToString()});
-            dt.Rows.Add(new object[] { "Terzo soggetto", TipoSoggettoEmittente.Terzo_soggetto.ToString() });
+            dt.Rows.Add(new object[] { "Cedente/Prestatore", TipoSoggettoEmittente.CP.ToString()});
+            dt.Rows.Add(new object[] { "Terzo soggetto", TipoSoggettoEmittente.TS.ToString() });
 
             ((GridViewComboBoxColumn)grd.Columns["ddlSoggettoEmittente"]).DataSource=dt;
 
@@ -168,9 +168,9 @@ namespace TelerikWinFormGriglie
 
                                 }
                                 //il soggetto cedente/prestatore può essere uno solo
-                                if (objCorrente.SoggettoEmittente==TipoSoggettoEmittente.Cedente_Prestatore.ToString())
+                                if (objCorrente.SoggettoEmittente==TipoSoggettoEmittente.CP.ToString())
                                 {
-                                    if (objRow.SoggettoEmittente == TipoSoggettoEmittente.Cedente_Prestatore.ToString())
+                                    if (objRow.SoggettoEmittente == TipoSoggettoEmittente.CP.ToString())
                                     {
                                         strErrore = clsErrori.GetErrorDescription(enumErrore.ERR_1212, new string[] { });
                                         return false;
@@ -339,7 +339,7 @@ namespace TelerikWinFormGriglie
                         {
                             // A cedente/prestatore must have no Partita Iva, and a terzo soggetto
                             // must have one. Here a value made only of spaces counts as blank.
-                            if (e.Row.Cells[0].Value.ToString() == TipoSoggettoEmittente.Cedente_Prestatore.ToString())
+                            if (e.Row.Cells[0].Value.ToString() == TipoSoggettoEmittente.CP.ToString())
                             {
                                 if (e.Value != null)
                                 {
@@ -354,7 +354,7 @@ namespace TelerikWinFormGriglie
 
                         if (e.Row.Cells[0].Value != null)
                         {
-                            if (e.Row.Cells[0].Value.ToString() == TipoSoggettoEmittente.Terzo_soggetto.ToString())
+                            if (e.Row.Cells[0].Value.ToString() == TipoSoggettoEmittente.TS.ToString())
                             {
                                 if (e.Value == null || e.Value.ToString().Trim()=="")
                                 {
@@ -369,7 +369,7 @@ namespace TelerikWinFormGriglie
                     {
                         if(e.Value!=null)
                         {
-                            if (e.Value.ToString() == TipoSoggettoEmittente.Cedente_Prestatore.ToString())
+                            if (e.Value.ToString() == TipoSoggettoEmittente.CP.ToString())
                             {
                                 if (e.Row.Cells[1].Value != null)
                                 {
@@ -480,7 +480,7 @@ namespace TelerikWinFormGriglie
             }
             else
             {
-                if (strGrdSoggettoEmittente == TipoSoggettoEmittente.Cedente_Prestatore.ToString())
+                if (strGrdSoggettoEmittente == TipoSoggettoEmittente.CP.ToString())
                 {
                     if (!string.IsNullOrEmpty(strGrdPartitaIva))
                     {
@@ -488,7 +488,7 @@ namespace TelerikWinFormGriglie
                         bErrore = true;
                     }
                 }
-                else if (strGrdSoggettoEmittente == TipoSoggettoEmittente.Terzo_soggetto.ToString())
+                else if (strGrdSoggettoEmittente == TipoSoggettoEmittente.TS.ToString())
                 {
                     if (string.IsNullOrEmpty(strGrdPartitaIva))
                     {

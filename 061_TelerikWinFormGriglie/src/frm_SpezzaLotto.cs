@@ -87,7 +87,7 @@ namespace TelerikWinFormGriglie
             this.lblLotto.Text = "Lotto: " + DescLotto;
             //quino devo caricare il numero di record da ingressare di default
             string val = string.Empty;
-            ClsElencoParametriValori.GetValore(ClsParametriPersonalizzazioni.Paramtri.SpezzaLottoRecIn,
+            ClsElencoParametriValori.GetValore(ClsParametriPersonalizzazioni.Paramtri.NUMERO_RECORD_IN_SPEZZA_LOTTO,
                     ClsFramework.CodiceDitta,
                     ClsFramework.Login,
                     out val);

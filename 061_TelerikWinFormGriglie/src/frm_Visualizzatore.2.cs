@@ -186,7 +186,7 @@ namespace TelerikWinFormGriglie
                 ClsGestoreFiles.DeleteFile(pathDocDaDuplicare);
             }
 
-            ClsGestoreFiles.CopiaFile(docDaDuplicare.PathCompletoFileDowload, pathDocDaDuplicare, TipoImpersonator.ImpersonatePortale);
+            ClsGestoreFiles.CopiaFile(docDaDuplicare.PathCompletoFileDowload, pathDocDaDuplicare, TipoImpersonator.Tutto);
 
             // The source file is deleted only when this method downloaded it, so a file that
             // already existed locally is kept.
@@ -522,7 +522,7 @@ namespace TelerikWinFormGriglie
                     if (btnFiltraDocumenti.Enabled && !bSdk && !bInModifica && !bSdk && cmbCambiaCategoria.SelectedValue != null && cmbCambiaCategoria.SelectedIndex != -1 && listaDocumenti != null && listaDocumenti.Count > 0)
                     {
                         string VALORE = "";
-                        if (ClsElencoParametriValori.GetValore(ClsParametriPersonalizzazioni.Paramtri.VisualizzaUltimoDocumento, ClsFramework.CodiceDitta, ClsFramework.Login, out VALORE))
+                        if (ClsElencoParametriValori.GetValore(ClsParametriPersonalizzazioni.Paramtri.DOCUMENTI_VIEW_LISTA_ULTIMOINSERITO, ClsFramework.CodiceDitta, ClsFramework.Login, out VALORE))
                         {
                             // Only the value "S" enables the option; comparison ignores spaces and
                             // case.
@@ -532,7 +532,7 @@ namespace TelerikWinFormGriglie
                             }
                         }
                         VALORE = "";
-                        if (ClsElencoParametriValori.GetValore(ClsParametriPersonalizzazioni.Paramtri.VisualizzaFiltroListaDocumenti, ClsFramework.CodiceDitta, ClsFramework.Login, out VALORE))
+                        if (ClsElencoParametriValori.GetValore(ClsParametriPersonalizzazioni.Paramtri.DOCUMENTI_VIEW_FILTRO_AUTOMATICO, ClsFramework.CodiceDitta, ClsFramework.Login, out VALORE))
                         {
                             if (VALORE.Trim().ToUpper() == "S")
                             {

@@ -385,7 +385,7 @@ namespace TelerikWinFormGriglie
             }
             catch
             {
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore.GENERICO, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ATTENZIONE);
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore.ERR_GENERICO_GENERALE, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ATTENZIONE);
                 return false;
             }
         }

@@ -656,7 +656,7 @@ namespace TelerikWinFormGriglie
             }
 
             string valParam = string.Empty;
-            ClsElencoParametriValori.GetValore(ClsParametriPersonalizzazioni.Paramtri.ABILITA_CHECKBOX_MANTIENI_FILE_ORIGINARIO_VISUALIZZATORE, ClsFramework.CodiceDitta, ClsFramework.Login, out valParam);
+            ClsElencoParametriValori.GetValore(ClsParametriPersonalizzazioni.Paramtri.MANTIENIFILE_ATTIVO, ClsFramework.CodiceDitta, ClsFramework.Login, out valParam);
             // Only the parameter value "S" (case-insensitive) checks the box; any other value
             // leaves the current state, so the Outlook constructors that already checked and
             // disabled it stay checked.

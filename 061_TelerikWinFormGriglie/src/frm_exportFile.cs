@@ -442,7 +442,7 @@ public class frm_exportFile : VELTADEX_RadForm
             ClsGestoreFiles.TrovaEstensione(ClsGestoreFiles.GetNomeFilesFromPath(docCorrente.PathCompletoFileFirmato), out extension);
             text2 += extension;
             // If the copy fails, text2 is emptied so the zip holds only the main file.
-            if (!ClsGestoreFiles.CopiaFileDeleteDest(docCorrente.PathCompletoFileFirmato, text2, TipoImpersonator.ImpClient))
+            if (!ClsGestoreFiles.CopiaFileDeleteDest(docCorrente.PathCompletoFileFirmato, text2, TipoImpersonator.Tutto))
                 text2 = "";
         }
 

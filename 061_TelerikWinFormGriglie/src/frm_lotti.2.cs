@@ -523,7 +523,7 @@ namespace TelerikWinFormGriglie
 
                 // Enum.GetName returns the member name, so a closed batch is refused when
                 // PDA_Stato is the string "EsitoPositivo".
-                if (objASLottiTestata.Stato == ClsASLottiTestata.enumStatoLotto.Chiuso.GetDescription())
+                if (objASLottiTestata.Stato == ClsStrutture.enumStatoLotto.Chiuso.GetDescription())
                 {
                     if(objASLottiTestata.PDA_Stato == Enum.GetName(typeof(StatoPacchettoVersato), StatoPacchettoVersato.EsitoPositivo))
                     {
@@ -841,7 +841,7 @@ namespace TelerikWinFormGriglie
                 }
 
 
-                if (objASLottiTestata.Stato == ClsASLottiTestata.enumStatoLotto.Chiuso.GetDescription())
+                if (objASLottiTestata.Stato == ClsStrutture.enumStatoLotto.Chiuso.GetDescription())
                 {
                     if (objASLottiTestata.StatoArancia == enumAVArchiviaLista.STATO_INVIATO.GetDescription() || objASLottiTestata.StatoArancia == enumAVArchiviaLista.STATO_ATTESA.GetDescription() || objASLottiTestata.StatoArancia == enumAVArchiviaLista.STATO_ARCHIVIATO.GetDescription())
                     {
@@ -850,7 +850,7 @@ namespace TelerikWinFormGriglie
                     }
                 }
 
-                if (objASLottiTestata.Stato == ClsASLottiTestata.enumStatoLotto.Chiuso.GetDescription())
+                if (objASLottiTestata.Stato == ClsStrutture.enumStatoLotto.Chiuso.GetDescription())
                 {
                     if (objASLottiTestata.PDA_Stato == Enum.GetName(typeof(StatoPacchettoVersato), StatoPacchettoVersato.EsitoPositivo))
                     {
@@ -860,7 +860,7 @@ namespace TelerikWinFormGriglie
 
                 }
 
-                if (objASLottiTestata.Stato.ToUpper().Trim() == ClsASLottiTestata.enumStatoLotto.Chiuso.GetDescription() && objASLottiTestata.Stato.ToUpper().Trim() ==  ClsASLottiTestata.enumStatoLotto.Firmato.GetDescription())
+                if (objASLottiTestata.Stato.ToUpper().Trim() == ClsStrutture.enumStatoLotto.Chiuso.GetDescription() && objASLottiTestata.Stato.ToUpper().Trim() ==  ClsStrutture.enumStatoLotto.Firmato.GetDescription())
                 {
                     Utility.ClsException.GestException(enumErrore.ErrAperturaLoto, Utility.enumErrorType.ATTENZIONE, Array.Empty<string>());
                     return;
@@ -873,7 +873,7 @@ namespace TelerikWinFormGriglie
                     // CopiaLottiFirmati runs before the password prompt below, so the copy can
                     // already have happened when the password is then refused and the batch stays
                     // signed.
-                    if(objASLottiTestata.Stato  == ClsASLottiTestata.enumStatoLotto.Firmato.GetDescription())
+                    if(objASLottiTestata.Stato  == ClsStrutture.enumStatoLotto.Firmato.GetDescription())
                     {
                         //Utilizzo del nuovo motore per copiare i documenti firmati in una struttura esterna
                         //Il metodo si occuperà di chiudere effettivamente il lotto Lancio quello obsoleto per gestione in caso di problemi
@@ -883,7 +883,7 @@ namespace TelerikWinFormGriglie
                     }
 
                     //Controllo se lo date nascono firmato devo obbligare a reimmettere le credenziali per aprirlo
-                    if (objASLottiTestata.Stato == ClsASLottiTestata.enumStatoLotto.Firmato.GetDescription())
+                    if (objASLottiTestata.Stato == ClsStrutture.enumStatoLotto.Firmato.GetDescription())
                     {
                         // A signed batch reopens only after the password form confirms through
                         // GetProcedi.

@@ -74,7 +74,7 @@ namespace TelerikWinFormGriglie
                 if (listaStatiA.Contains("ARCHIVIATO"))
                 {
                     ddlStatoArancia.SelectedValue = "ARCHIVIATO";
-                    ddlOperatoreStatoArancia.SelectedValue = Lanveren.BusinessObject.Utilities.Utility.TipoFiltro.Equal;
+                    ddlOperatoreStatoArancia.SelectedValue = Lanveren.BusinessObject.Utilities.Utility.TipoFiltro.AddWhereUguale;
                 }
 
                 // Popolazione filtro operatore codice
@@ -101,7 +101,7 @@ namespace TelerikWinFormGriglie
                 ddlOperatoreStato.DataSource = ddlOperatoreStato_all;
                 ddlOperatoreStato.DisplayMember = "Value";
                 ddlOperatoreStato.ValueMember = "Key";
-                ddlOperatoreStato.SelectedValue = Lanveren.BusinessObject.Utilities.Utility.TipoFiltro.Equal;
+                ddlOperatoreStato.SelectedValue = Lanveren.BusinessObject.Utilities.Utility.TipoFiltro.AddWhereUguale;
 
                 // Popolazione filtro stato conservazione
                 Dictionary<string, string> listaStatiConservazione = new Dictionary<string, string>();
@@ -120,7 +120,7 @@ namespace TelerikWinFormGriglie
                 ddlOperatoreStatoConservazione.DataSource = ddlOperatoreStatoConservazione_all;
                 ddlOperatoreStatoConservazione.DisplayMember = "Value";
                 ddlOperatoreStatoConservazione.ValueMember = "Key";
-                ddlOperatoreStatoConservazione.SelectedValue = Lanveren.BusinessObject.Utilities.Utility.TipoFiltro.Equal;
+                ddlOperatoreStatoConservazione.SelectedValue = Lanveren.BusinessObject.Utilities.Utility.TipoFiltro.AddWhereUguale;
 
                 // Popolazione filtro stato doceasy
                 List<string> listaStatiDoceasy = ClsASLottiTestata.GetTipiWS();
@@ -209,15 +209,15 @@ namespace TelerikWinFormGriglie
         private ClsASLottiTestata_Collection GetLottiFiltrati()
         {
             string codice = txtCodice.Text;
-            Lanveren.BusinessObject.Utilities.Utility.TipoFiltro opc = Lanveren.BusinessObject.Utilities.Utility.TipoFiltro.Null;
+            Lanveren.BusinessObject.Utilities.Utility.TipoFiltro opc = Lanveren.BusinessObject.Utilities.Utility.TipoFiltro.NessunFiltro;
             if (!string.IsNullOrEmpty(codice))
             {
                 // The operator is read only when a code was typed. With an empty box the code
-                // filter stays TipoFiltro.Null, whatever operator is shown.
+                // filter stays TipoFiltro.NessunFiltro, whatever operator is shown.
                 opc = (Lanveren.BusinessObject.Utilities.Utility.TipoFiltro)ddlOperatoreCodici.SelectedValue;
 
                 // Like matches the text anywhere in the code. For example, "123" becomes "%123%".
-                if (opc == TipoFiltro.Like)
+                if (opc == TipoFiltro.AddWhereLike)
                     codice = "%" + codice + "%";
 
             }
@@ -231,9 +231,9 @@ namespace TelerikWinFormGriglie
             string conservazione = ddlStatoConservazione.SelectedValue.ToString();
             Lanveren.BusinessObject.Utilities.Utility.TipoFiltro opconservazione = (Lanveren.BusinessObject.Utilities.Utility.TipoFiltro)ddlOperatoreStatoConservazione.SelectedValue;
 
-            Lanveren.BusinessObject.Utilities.Utility.TipoFiltro opdoceasy = Lanveren.BusinessObject.Utilities.Utility.TipoFiltro.Null;
+            Lanveren.BusinessObject.Utilities.Utility.TipoFiltro opdoceasy = Lanveren.BusinessObject.Utilities.Utility.TipoFiltro.NessunFiltro;
             string doceasy = "";
-            Lanveren.BusinessObject.Utilities.Utility.TipoFiltro opArancia = Lanveren.BusinessObject.Utilities.Utility.TipoFiltro.Null;
+            Lanveren.BusinessObject.Utilities.Utility.TipoFiltro opArancia = Lanveren.BusinessObject.Utilities.Utility.TipoFiltro.NessunFiltro;
             string arancia = "";
 
             // The value is taken only while the list is visible. Otherwise the operator is still
@@ -286,32 +286,32 @@ namespace TelerikWinFormGriglie
                 classe = ddlClasse.SelectedValue.ToString();
             }
 
-            Lanveren.BusinessObject.Utilities.Utility.TipoFiltro opdatacreaz_da = Lanveren.BusinessObject.Utilities.Utility.TipoFiltro.Null;
+            Lanveren.BusinessObject.Utilities.Utility.TipoFiltro opdatacreaz_da = Lanveren.BusinessObject.Utilities.Utility.TipoFiltro.NessunFiltro;
             var datacreaz1 = (object)null;
             var datacreaz2 = (object)null;
 
-            if (opdatacreaz_da != Lanveren.BusinessObject.Utilities.Utility.TipoFiltro.Null)
+            if (opdatacreaz_da != Lanveren.BusinessObject.Utilities.Utility.TipoFiltro.NessunFiltro)
             {
                 datacreaz1 = dtDataCreazioneDa.Value;
                 if (opdatacreaz_da == Lanveren.BusinessObject.Utilities.Utility.TipoFiltro.Between)
                     datacreaz2 = dtDataCreazionaA.Value;
             }
-            Lanveren.BusinessObject.Utilities.Utility.TipoFiltro opdatafirma_da = Lanveren.BusinessObject.Utilities.Utility.TipoFiltro.Null;
+            Lanveren.BusinessObject.Utilities.Utility.TipoFiltro opdatafirma_da = Lanveren.BusinessObject.Utilities.Utility.TipoFiltro.NessunFiltro;
             var datafirma1 = (object)null;
             var datafirma2 = (object)null;
 
-            if (opdatafirma_da != Lanveren.BusinessObject.Utilities.Utility.TipoFiltro.Null)
+            if (opdatafirma_da != Lanveren.BusinessObject.Utilities.Utility.TipoFiltro.NessunFiltro)
             {
                 datafirma1 = dtDataFirmaDa.Value;
                 if (opdatafirma_da == Lanveren.BusinessObject.Utilities.Utility.TipoFiltro.Between)
                     datafirma2 = dtDataFirmaA.Value;
             }
 
-            Lanveren.BusinessObject.Utilities.Utility.TipoFiltro opdatachiusura_da = Lanveren.BusinessObject.Utilities.Utility.TipoFiltro.Null;
+            Lanveren.BusinessObject.Utilities.Utility.TipoFiltro opdatachiusura_da = Lanveren.BusinessObject.Utilities.Utility.TipoFiltro.NessunFiltro;
             var datachiusura1 = (object)null;
             var datachiusura2 = (object)null;
 
-            if (opdatachiusura_da != Lanveren.BusinessObject.Utilities.Utility.TipoFiltro.Null)
+            if (opdatachiusura_da != Lanveren.BusinessObject.Utilities.Utility.TipoFiltro.NessunFiltro)
             {
                 datachiusura1 = dtDataChiusuraDa.Value;
                 if (opdatachiusura_da == Lanveren.BusinessObject.Utilities.Utility.TipoFiltro.Between)

@@ -80,7 +80,7 @@ namespace TelerikWinFormGriglie
                         ClsException.GestException(enumErrore.BF713);
                         return;
                     }
-                    Dictionary<int, List<int>> arrIDDocLotto = ClsAS_IndiciPacchetti.GetAllDocByCodicelottoTipo(oLottoSelezionato.Codice.Value, ClsAS_IndiciPacchetti.TipoDoc.ControlloIntegritaPeriodica.ToString());
+                    Dictionary<int, List<int>> arrIDDocLotto = ClsAS_IndiciPacchetti.GetAllDocByCodicelottoTipo(oLottoSelezionato.Codice.Value, ClsAS_IndiciPacchetti.TipoDoc.IPdCHECK.ToString());
                     if (arrIDDocLotto.Count > 0)
                     {
                         frm_Visualizzatore frm_img = new frm_Visualizzatore(arrIDDocLotto, true);
@@ -112,7 +112,7 @@ namespace TelerikWinFormGriglie
         {
             try
             {
-                var arrIDDocLotto = ClsAS_IndiciPacchetti.GetAllDocByTipo(ClsAS_IndiciPacchetti.TipoDoc.IndicePdD.ToString());
+                var arrIDDocLotto = ClsAS_IndiciPacchetti.GetAllDocByTipo(ClsAS_IndiciPacchetti.TipoDoc.IPdD.ToString());
                 if (arrIDDocLotto.Count > 0)
                 {
                     frm_Visualizzatore frm_img = new frm_Visualizzatore(arrIDDocLotto, true);

@@ -1457,7 +1457,7 @@ namespace TelerikWinFormGriglie.Fascicoli
 			string _sValore = string.Empty;
 
 			Lanveren.BusinessObject.GestoreFramework.ClsElencoParametriValori.
-				GetValore(ClsParametriPersonalizzazioni.Paramtri.AperturaFasciolo_ImpostaDataAperturaAllaCreazione,
+				GetValore(ClsParametriPersonalizzazioni.Paramtri.DATA_DEFAULT_FASCICOLI_NOW,
 				Lanveren.BusinessObject.GestoreFramework.ClsFramework.CodiceDitta,
 				Lanveren.BusinessObject.GestoreFramework.ClsFramework.Login, out _sValore);
 			fascicoloCorrente.DataApertura = System.Convert.ToDateTime("01/01/1900");

@@ -628,7 +628,7 @@ namespace TelerikWinFormGriglie.Visualizzatore
 			string _Valore = "";
 			// Linking fields to base tables runs only when the customisation parameter exists and
 			// its value is "S".
-			if (!BusinessObject.GestoreFramework.ClsElencoParametriValori.GetValore(BusinessObject.Utilities.Utility.ClsParametriPersonalizzazioni.Paramtri.RicercaDocumentiMultifileTabBase, BusinessObject.GestoreFramework.ClsFramework.CodiceDitta, BusinessObject.GestoreFramework.ClsFramework.Login, out _Valore))
+			if (!BusinessObject.GestoreFramework.ClsElencoParametriValori.GetValore(BusinessObject.Utilities.Utility.ClsParametriPersonalizzazioni.Paramtri.FILTRO_DOCUMENTI_MULTIFILE_OR_TABELLE_BASE, BusinessObject.GestoreFramework.ClsFramework.CodiceDitta, BusinessObject.GestoreFramework.ClsFramework.Login, out _Valore))
 				return;
 
 			if (_Valore.Trim().ToUpper() != "S")
