@@ -102,7 +102,7 @@ Partial Public Class CLEHHBUSF
 
 
             If bVisualizzazione Then
-                If Not VisualizzazioneForzataDocAltriElementi("BSCRGSOF", , , , , , bVisualizzaDocTutteVersioni) Then
+                If Not VisualizzazioneForzataDocAltriElementi("BSCRGSOF", False, False, False, False, False, bVisualizzaDocTutteVersioni) Then
                     CRM_OfferteRighe_CreaArrayValoriChiavi = False
                     Exit Function
                 End If

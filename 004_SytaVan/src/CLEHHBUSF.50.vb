@@ -74,11 +74,11 @@ Partial Public Class CLEHHBUSF
             End If
 
             'se fascicolazione automatica non è possibile non faccio niente
-            If Not FascicolazioneAutomaticaPossibile(informazioniFascicolazione, "AZIONI", , , , bVisMsgFascicoloNonAutomatico) Then
+            If Not FascicolazioneAutomaticaPossibile(informazioniFascicolazione, "AZIONI", "", "*", "", bVisMsgFascicoloNonAutomatico) Then
                 Return False
             End If
 
-            If Not EseguiFascicolazioneAutomatica("AZIONI", , bTemporaneo, informazioniFascicolazione) Then
+            If Not EseguiFascicolazioneAutomatica("AZIONI", "", bTemporaneo, informazioniFascicolazione) Then
                 Return False
             End If
 
@@ -143,7 +143,7 @@ Partial Public Class CLEHHBUSF
                 Exit Sub
             End If
 
-            VisualizzazioneDaSdk("AGENTI", , , , InformazioniVisualizzazione)
+            VisualizzazioneDaSdk("AGENTI", "", "*", "*", InformazioniVisualizzazione)
 
         Catch ex As Exception
             GestException(ex)
@@ -169,7 +169,7 @@ Partial Public Class CLEHHBUSF
             InformazioniCancellazione = New ClsBusSalvataggio
 
             'definisco le chiavi per richiamare la cancellazione
-            If Not CLEHHCRAR.Azioni_CreazioneChiaviSalvataggio(DittaCorrente.DbNome, codditt, CodAzione, CodAnagra, InformazioniCancellazione.ListaInfoSalvataggio) Then
+            If Not CLEHHCRAR.Azioni_CreazioneChiaviSalvataggio(oApp.Db.Nome, codditt, CodAzione, CodAnagra, InformazioniCancellazione.ListaInfoSalvataggio) Then
                 Exit Sub
             End If
 
@@ -480,7 +480,7 @@ Partial Public Class CLEHHBUSF
         Try
             If Not Me("CreaMappaturaTipDocPrimaNota_BusinessFile") OrElse Not IsModuloFatturazioneElettronicaAbilitato Then Return False
 
-            Return objSdk.SDK_CreaMappaturaTipDocPrimaNota(oApp.Db.Nome, DittaCorrente.DbNome, oApp.User.Nome, lstCodiciCausale, strErrori)
+            Return objSdk.SDK_CreaMappaturaTipDocPrimaNota(oApp.Db.Nome, strDittaCorrente, oApp.User.Nome, lstCodiciCausale, strErrori)
 
         Catch ex As Exception
             GestException(ex)
