@@ -106,7 +106,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             return false;
         }
 
-        public static List<TestaCategoria> GetTestateVisibiliOrderBy(string strNomeColonna, bool bscrittura, int? codCategoria)
+        public static List<TestaCategoria> GetTestateVisibiliOrderBy(string strNomeColonna, bool bscrittura, int? codCategoria = null)
         {
             // Without the extra argument, administrator rights are not forced, so
             // non-administrators go through the per-user association check.

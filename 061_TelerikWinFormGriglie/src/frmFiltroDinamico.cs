@@ -399,7 +399,7 @@ namespace TelerikWinFormGriglie
                         }
 
                         this.idCategoriaCorrente = codice;
-                        ClsDocumento clsDoc = ClsDocumento.GetDocumentoById(codice);
+                        ClsDocumento clsDoc = ClsDocumento.GetDocumentoById(codice, 0);
                         // The revisions checkbox is enabled only for documents that manage
                         // revisions.
                         this.chkVisualizzaVersioni.Enabled = clsDoc.GestisciRevisioni;

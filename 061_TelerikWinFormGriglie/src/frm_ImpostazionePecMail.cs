@@ -291,7 +291,7 @@ namespace TelerikWinFormGriglie
 
                 string sDataCorrezione = "";
                 string sOraCorrezione = "";
-                Utility.ClsHelper.GetDataCompleta(ref sDataCorrezione, ref sOraCorrezione);
+                ClsHelper.GetDataCompleta(ref sDataCorrezione, ref sOraCorrezione);
                 // Slashes become underscores and colons are removed so the value can be used in a
                 // file name, e.g. "a/b:c" becomes "a_bc".
                 sDataCorrezione = sDataCorrezione.Replace("/", "_").Replace(":", "");

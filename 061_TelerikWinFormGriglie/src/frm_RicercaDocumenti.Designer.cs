@@ -517,7 +517,7 @@ namespace TelerikWinFormGriglie
 
                 if (_ultimaRicercaAttiva.codiceCategoria > 0)
                 {
-                    docAppoggio = ClsDocumento.GetDocumentoById(_ultimaRicercaAttiva.codiceCategoria);
+                    docAppoggio = ClsDocumento.GetDocumentoById(_ultimaRicercaAttiva.codiceCategoria, 0);
                 }
 
                 txtNumeroFiltrati.Text = _ultimaRicercaAttiva.numElementiTrovati.ToString();

@@ -144,17 +144,17 @@ namespace TelerikWinFormGriglie
         /// </summary>
         private void ImpostazioniFiltri()
         {
-            DataTable origini_distinct = ClsGDPR_Log.GetdistinctIdMacchina();
+            List<string> origini_distinct = ClsGDPR_Log.GetdistinctIdMacchina();
             cmbIdMacchina.DataSource = origini_distinct;
 
 
-            DataTable _nomepc = ClsGDPR_Log.GetdistinctNomePc();
+            List<string> _nomepc = ClsGDPR_Log.GetdistinctNomePc();
             cmbNomePc.DataSource = _nomepc;
 
-            DataTable _nomeprg = ClsGDPR_Log.GetdistinctNomeProgramma();
+            List<string> _nomeprg = ClsGDPR_Log.GetdistinctNomeProgramma();
             cmbNomeProgramma.DataSource = _nomeprg;
 
-            DataTable _attivita = ClsGDPR_Log.GetdistinctEvento();
+            List<string> _attivita = ClsGDPR_Log.GetdistinctEvento();
             cmbEvento.DataSource = _attivita;
 
 
