@@ -242,6 +242,21 @@ namespace Lanveren.BusinessObject.Utilities
         {
             ImpostaLarghezza(gridCorrente, 15);
         }
+
+        /// <summary>
+        /// Le colonne di date della griglia mostrano la data come gg/mm/aaaa.
+        /// </summary>
+        public static void ImpostaData(RadGridView gridCorrente)
+        {
+            if (gridCorrente == null)
+                return;
+            foreach (GridViewColumn item in gridCorrente.Columns)
+            {
+                GridViewDataColumn colonna = item as GridViewDataColumn;
+                if (colonna != null && (colonna.DataType == typeof(DateTime) || colonna.DataType == typeof(DateTime?)))
+                    colonna.FormatString = "{0:dd/MM/yyyy}";
+            }
+        }
         #region ImpostaLarghezza
         /// <summary>
         /// Metodo che calcola la larghezza delle colonne in base la testata.

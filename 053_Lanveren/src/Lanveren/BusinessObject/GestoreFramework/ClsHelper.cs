@@ -30,5 +30,14 @@ namespace Lanveren.BusinessObject.GestoreFramework
             data = adesso.ToString("dd/MM/yyyy", System.Globalization.CultureInfo.InvariantCulture);
             ora = adesso.ToString("HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture);
         }
+
+        /// <summary>
+        /// Il nome di file con ogni carattere non valido nei nomi di file sostituito da "_"
+        /// (gli allegati e gli esporti salvati sul disco).
+        /// </summary>
+        public static string GetPathCharsChek(string nome)
+        {
+            return string.Join("_", (nome ?? string.Empty).Split(System.IO.Path.GetInvalidFileNameChars()));
+        }
     }
 }
