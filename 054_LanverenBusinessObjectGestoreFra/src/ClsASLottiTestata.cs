@@ -1823,6 +1823,21 @@ namespace Lanveren.BusinessObject.GestoreFramework
             return ChiudiLotto(out elencoDocNonFirmati,bSaltaControlliData, ref sPathLog, null, null, out errore);
         }
 
+        /// <summary>
+        /// The screens' form: the error of a failed close is added to sbErrori, which collects
+        /// the messages of every attempt, and the log file's path comes back in sPathLog.
+        /// </summary>
+        public bool ChiudiLotto(out List<Utility.Documento> elencoDocNonFirmati, bool bSaltaControlliData, ref System.Text.StringBuilder sbErrori,
+                                BackgroundWorker worker, DoWorkEventArgs eventworker, out string sPathLog)
+        {
+            sPathLog = string.Empty;
+            string errore;
+            bool esito = ChiudiLotto(out elencoDocNonFirmati, bSaltaControlliData, ref sPathLog, worker, eventworker, out errore);
+            if (!string.IsNullOrEmpty(errore))
+                sbErrori.AppendLine(errore);
+            return esito;
+        }
+
         public event EventHandler ElaborazioneLotto;
         protected virtual void OnElaborazioneLotto(EventArgsElaborazione e)
         {

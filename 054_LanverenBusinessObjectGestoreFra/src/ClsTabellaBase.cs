@@ -25,7 +25,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
 
         #region Costruttori
 
-        public ClsTabellaBase(object senderPerGestore)
+        public ClsTabellaBase(object senderPerGestore = null)
             : base(senderPerGestore)
         {
         }

@@ -33,7 +33,36 @@ namespace Lanveren.BusinessObject.GestoreFramework
             DataTable dt = TnetSql.ExecuteReader(cmd);
             if (dt == null || dt.Rows.Count == 0)
                 return null;
-            DataRow r = dt.Rows[0];
+            return DaRiga(dt.Rows[0]);
+        }
+
+        /// <summary>
+        /// Tutti i campi, in ordine di ID.
+        /// </summary>
+        public static Cls_FE_Campi_Import_Collection GetAllCollection()
+        {
+            return DaTabella(TnetSql.ExecuteReader(new SqlCommand("SELECT * FROM FE_Campi_Import ORDER BY ID")));
+        }
+
+        /// <summary>
+        /// I campi che danno la serie della fattura, come collezione.
+        /// </summary>
+        public static Cls_FE_Campi_Import_Collection GetAllCollectionBySerie()
+        {
+            return DaTabella(GetAllBySerie());
+        }
+
+        private static Cls_FE_Campi_Import_Collection DaTabella(DataTable dt)
+        {
+            Cls_FE_Campi_Import_Collection lista = new Cls_FE_Campi_Import_Collection();
+            if (dt != null)
+                foreach (DataRow r in dt.Rows)
+                    lista.Add(DaRiga(r));
+            return lista;
+        }
+
+        private static Cls_FE_Campi_Import DaRiga(DataRow r)
+        {
             return new Cls_FE_Campi_Import
             {
                 ID = Convert.ToInt32(r["ID"]),
@@ -79,5 +108,9 @@ namespace Lanveren.BusinessObject.GestoreFramework
         {
             return r.Table.Columns.Contains(colonna) && r[colonna] != DBNull.Value ? Convert.ToInt32(r[colonna]) : 0;
         }
+    }
+
+    public class Cls_FE_Campi_Import_Collection : System.Collections.Generic.List<Cls_FE_Campi_Import>
+    {
     }
 }

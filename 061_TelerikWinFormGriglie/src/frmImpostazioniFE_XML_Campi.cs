@@ -142,7 +142,7 @@ namespace TelerikWinFormGriglie
             Cls_FE_Campi_Import_Collection campi = Cls_FE_Campi_Import.GetAllCollection();
 
             Cls_FE_Campi_Import nullValue = new Cls_FE_Campi_Import();
-            nullValue.FE_Codice_Campo = 0;
+            nullValue.ID = 0;
             nullValue.Descizione = "";
 
             // The blank entry with code 0 lets a row whose FE_Codice_Campo is 0 show an empty
@@ -318,7 +318,7 @@ namespace TelerikWinFormGriglie
             gridViewComboBoxColumn1.FieldName = "FE_Codice_Campo";
             gridViewComboBoxColumn1.HeaderText = "Campo XML";
             gridViewComboBoxColumn1.Name = "CampoFE";
-            gridViewComboBoxColumn1.ValueMember = "FE_Codice_Campo";
+            gridViewComboBoxColumn1.ValueMember = "ID";
             gridViewComboBoxColumn1.Width = 532;
             this.grGrid.MasterTemplate.Columns.AddRange(new GridViewDataColumn[] {
             gridViewTextBoxColumn1,

@@ -72,7 +72,7 @@ namespace TelerikWinFormGriglie
 
             var _with2 = (GridViewComboBoxColumn)grd.Columns["ddlCodiceCampo"];
             _with2.DisplayMember = "Descizione";
-            _with2.ValueMember = "FE_Codice_Campo";
+            _with2.ValueMember = "ID";
             _with2.DataSource = Cls_FE_Campi_Import.GetAllCollectionBySerie();
 
             // Replaces the bound collection, so rows added earlier and not yet saved disappear

@@ -639,7 +639,7 @@ namespace TelerikWinFormGriglie
                 }
                 else
                 {
-                    ClsException.GestException(strRepErrore, enumErrorType.ERRORE, new[] { "DocEasy_InvioDocumenti", origLotto.CodDescrittivo });
+                    ClsException.GestException(strRepErrore, enumErrorType.ERRORE, "DocEasy_InvioDocumenti");
                 }
 
 

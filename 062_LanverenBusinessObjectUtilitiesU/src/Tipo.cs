@@ -32,7 +32,7 @@ namespace Lanveren.BusinessObject.Utilities.Utility
 			_descrizione = "Alfanumerico";
 		}
 
-		private Tipo(string lettera, string descrizione)
+		public Tipo(string lettera, string descrizione)
 		{
 			_lettera = lettera;
 			_descrizione = descrizione;
