@@ -187,7 +187,8 @@ namespace Vintasoft.Imaging
                     if (quante > 1)
                         immagine.SelectActiveFrame(FrameDimension.Page, i);
                     Bitmap bmp = new Bitmap(immagine);
-                    bmp.SetResolution(immagine.HorizontalResolution, immagine.VerticalResolution);
+                    if (immagine.HorizontalResolution > 0 && immagine.VerticalResolution > 0)
+                        bmp.SetResolution(immagine.HorizontalResolution, immagine.VerticalResolution);
                     pagine.Add(new VintasoftImage(bmp) { SourceInfo = new ImageSourceInfo(filename, i) });
                     progress((i + 1) * 100 / quante);
                 }

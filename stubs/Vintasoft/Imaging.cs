@@ -52,7 +52,15 @@ namespace Vintasoft.Imaging
         public int Height { get { return Bitmap.Height; } }
         public PixelFormat PixelFormat { get { return Bitmap.PixelFormat; } }
         public int BitsPerPixel { get { return Image.GetPixelFormatSize(Bitmap.PixelFormat); } }
-        public Resolution Resolution { get { return new Resolution(Bitmap.HorizontalResolution, Bitmap.VerticalResolution); } }
+        /// <summary>The bitmap's resolution; 96 DPI where it has none.</summary>
+        public Resolution Resolution
+        {
+            get
+            {
+                return Bitmap.HorizontalResolution > 0 && Bitmap.VerticalResolution > 0
+                    ? new Resolution(Bitmap.HorizontalResolution, Bitmap.VerticalResolution) : new Resolution(96, 96);
+            }
+        }
         public ImageSourceInfo SourceInfo { get; internal set; } = new ImageSourceInfo(null, 0);
         /// <summary>True while a processing command changes the bitmap.</summary>
         public bool IsProcessing { get; internal set; }
@@ -74,7 +82,8 @@ namespace Vintasoft.Imaging
         internal void SetBitmap(Bitmap bitmap)
         {
             Bitmap old = Bitmap;
-            bitmap.SetResolution(old.HorizontalResolution, old.VerticalResolution);
+            if (old.HorizontalResolution > 0 && old.VerticalResolution > 0)
+                bitmap.SetResolution(old.HorizontalResolution, old.VerticalResolution);
             Bitmap = bitmap;
             old.Dispose();
             IsChanged = true;
