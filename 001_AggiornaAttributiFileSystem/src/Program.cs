@@ -34,7 +34,8 @@ namespace AggiornaAttributiFileSystem
                 // Attaches to the parent process's console (-1 is ATTACH_PARENT_PROCESS) so
                 // batch-mode output reaches the calling shell; the return value is ignored, so a
                 // launch without a console still proceeds.
-                Helper.AttachConsole(-1);
+                if (Environment.OSVersion.Platform == PlatformID.Win32NT) // kernel32 is Windows' own
+                    Helper.AttachConsole(-1);
 
                 ClsAggiornaAttributiFileSystem x = new ClsAggiornaAttributiFileSystem();
 
