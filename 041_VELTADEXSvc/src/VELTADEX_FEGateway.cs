@@ -280,7 +280,7 @@ namespace VELTADEX.Svc
         private void InitializeComponent()
         {
             this.components = new System.ComponentModel.Container();
-            this.ServiceName = "VELTADEX_FEGateway";
+            this.ServiceName = "FEGateway Servizio";
 
         }
 
