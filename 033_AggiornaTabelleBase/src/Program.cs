@@ -129,7 +129,7 @@ namespace AggiornaTabelleBase
                     // cycles; for example "user company 3 7" processes only cycles 3 and 7.
                     if (args.Length == 2) //esecuzione di tutti i cicli
                     {
-                        bRet = ClsAlimentaTabelleBaseMassiva.AlimentaMassiva(null, ref strMessagge);
+                        bRet = ClsAlimentaTabelleBaseMassiva.AlimentaMassiva(null, out strMessagge);
                     }
                     else //esecuzione di uno o più cicli alla volta
                     {
@@ -148,7 +148,7 @@ namespace AggiornaTabelleBase
                             }
                         }
 
-                        bRet = ClsAlimentaTabelleBaseMassiva.AlimentaMassiva(lstCicli, ref strMessagge);
+                        bRet = ClsAlimentaTabelleBaseMassiva.AlimentaMassiva(lstCicli, out strMessagge);
                     }
 
                     // Success is also sent through GestException so it reaches the log.

@@ -64,7 +64,7 @@ namespace AggiornaTabelleBase
                 // Size is restored only when a size was saved for this login under this key, the
                 // same one FormClosed writes; otherwise the designer size and CenterScreen start
                 // position stay.
-                if (this.rec.GetRecent(ClsFramework.Login, "FORM_AGG_MASSIVO_TABELLE_BASE_IMPOSTAZIONI", ref width, ref heigh) == true)
+                if (this.rec.GetRecent(ClsFramework.Login, "FORM_AGG_MASSIVO_TABELLE_BASE_IMPOSTAZIONI", out width, out heigh) == true)
                 {
                     this.Width = width;
                     this.Height = heigh;
@@ -131,7 +131,7 @@ namespace AggiornaTabelleBase
                 String DisconnetionMessage = string.Empty;
                 // DisconnetionMessage is filled by the call and only shown to the user when it
                 // returns false.
-                bool esito = ClsAlimentaTabelleBaseMassiva.AlimentaMassiva(list_tb, ref DisconnetionMessage);
+                bool esito = ClsAlimentaTabelleBaseMassiva.AlimentaMassiva(list_tb, out DisconnetionMessage);
                 Application.UseWaitCursor = false;
                 if (esito == true)
                 {
@@ -159,6 +159,16 @@ namespace AggiornaTabelleBase
         private void btnDeseleziona_Click(object sender, EventArgs e)
         {
             Seleziona(false);
+        }
+
+        /// <summary>
+        /// Selects (true) or deselects (false) every base table of the list, as btnSalva_Click reads them.
+        /// </summary>
+        private void Seleziona(bool bSeleziona)
+        {
+            foreach (TestaTabellaBase tb in this.tb_coll)
+                tb.Selected = bSeleziona;
+            this.testaTabellaBaseCollectionBindingSource.ResetBindings(false);
         }
 
         private void btnEsci_Click(object sender, EventArgs e)
