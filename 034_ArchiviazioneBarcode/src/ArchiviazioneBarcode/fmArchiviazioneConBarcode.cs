@@ -369,13 +369,13 @@ namespace ArchiviazioneBarcode
                 // If no option is checked, the default no-archive option is used. It matches the
                 // designer's initial selection.
                 opzioniArchSeFilePresente opzioneCaricamentoSeFilePresente =
-                    opzioniArchSeFilePresente.nessunaArch;
+                    opzioniArchSeFilePresente.NON_ARCHIVIARE;
                 if (this.optNessunaArchviazione.IsChecked)
-                    opzioneCaricamentoSeFilePresente = opzioniArchSeFilePresente.nessunaArch;
+                    opzioneCaricamentoSeFilePresente = opzioniArchSeFilePresente.NON_ARCHIVIARE;
                 else if (this.optSostituisciFile.IsChecked)
-                    opzioneCaricamentoSeFilePresente = opzioniArchSeFilePresente.rimpiazza;
+                    opzioneCaricamentoSeFilePresente = opzioniArchSeFilePresente.SOSTITUISCI_SE_PRESENTE;
                 else if (this.optAppendFile.IsChecked)
-                    opzioneCaricamentoSeFilePresente = opzioniArchSeFilePresente.aggiunta;
+                    opzioneCaricamentoSeFilePresente = opzioniArchSeFilePresente.AGGIUNGI_FILE;
 
                 int numeroFilePrevisti = 0;
                 // An empty or non-numeric field stops the run here. A value of 0 means the

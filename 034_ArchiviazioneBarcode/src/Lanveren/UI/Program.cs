@@ -145,14 +145,14 @@ namespace Lanveren.UI
                         if (String.IsNullOrEmpty(pathInputOld))
                             pathInput = pathInputNew;
 
-                        opzioniArchSeFilePresente opzioneSeFilePresente = opzioniArchSeFilePresente.Scelta_Chiedi;
+                        opzioniArchSeFilePresente opzioneSeFilePresente = opzioniArchSeFilePresente.NON_ARCHIVIARE;
                         // A non-numeric value throws, which the outer catch logs as critical.
                         // Numbers outside 0–2 keep the default Scelta_Chiedi.
                         switch (Convert.ToInt32(args[8]))
                         {
-                            case 0: opzioneSeFilePresente = opzioniArchSeFilePresente.Scelta_Chiedi; break;
-                            case 1: opzioneSeFilePresente = opzioniArchSeFilePresente.Scelta_Sostituisci; break;
-                            case 2: opzioneSeFilePresente = opzioniArchSeFilePresente.Scelta_Deposita; break;
+                            case 0: opzioneSeFilePresente = opzioniArchSeFilePresente.NON_ARCHIVIARE; break;
+                            case 1: opzioneSeFilePresente = opzioniArchSeFilePresente.SOSTITUISCI_SE_PRESENTE; break;
+                            case 2: opzioneSeFilePresente = opzioniArchSeFilePresente.AGGIUNGI_FILE; break;
 
                         }
 
