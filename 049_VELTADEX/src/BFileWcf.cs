@@ -586,7 +586,7 @@ namespace VELTADEX
         /// <param name="ditta">nome ditta (database)</param>
         /// <param name="codiceLinguaISO">codice lingua ISO</param>
         /// <returns>string JSON</returns>
-        public string SDK_GetValoreCategoriaUpload(string username, string password, string ditta, string codiceLinguaISO)
+        public string SDK_GetValoreCategoriaUpload(string username, string password, string codiceLinguaISO, string ditta)
         {
             using (BFile businessBfile = new BFile())
             {
