@@ -139,7 +139,7 @@ namespace ElroZo
             try
             {
                 string strVal = "";
-                if (ClsElencoParametriValori.GetValore(ClsParametriPersonalizzazioni.Paramtri.Outlook_Gestione_Log, ClsFramework.CodiceDitta, ClsFramework.Login, ref strVal))
+                if (ClsElencoParametriValori.GetValore(ClsParametriPersonalizzazioni.Paramtri.Outlook_Gestione_Log, ClsFramework.CodiceDitta, ClsFramework.Login, out strVal))
                 {
                     if (strVal.Trim().ToUpper() == "S")
                     {
@@ -192,6 +192,10 @@ namespace ElroZo
                     frm_Outlook.ElaborazioneNonVisibile = true;
                 }
             }
+            // The mail's values at the places of the old command line (0 id, 1 date, 2 file, 3 temporary folder,
+            // 4 sender, 9 user, 10 company) that the clean-up's log reads.
+            _args = new string[] { ParametriPath.MsgID, ParametriPath.DataCreazione, ParametriPath.PathFile, ParametriPath.PathCartellaTmp, ParametriPath.Sender,
+                                   "", "", "", "", ClsFramework.Login, ClsFramework.CodiceDitta };
             Application.Run(frm_Outlook);
 
             DeleteMessage();
@@ -229,7 +233,7 @@ namespace ElroZo
                     Directory.Delete(path, true);
 
                     string strVal = "";
-                    if (ClsElencoParametriValori.GetValore(ClsParametriPersonalizzazioni.Paramtri.Outlook_Gestione_Log, ClsFramework.CodiceDitta, ClsFramework.Login, ref strVal))
+                    if (ClsElencoParametriValori.GetValore(ClsParametriPersonalizzazioni.Paramtri.Outlook_Gestione_Log, ClsFramework.CodiceDitta, ClsFramework.Login, out strVal))
                     {
                         if (strVal.Trim().ToUpper() == "S")
                         {
