@@ -314,6 +314,9 @@ namespace Telerik.WinControls.UI
   {
     readonly RadDateTimePickerElement element = new RadDateTimePickerElement();
     public event ValueChangingEventHandler ValueChanging;
+    /// <summary>Raised as the calendar drops down.</summary>
+    public event CancelEventHandler Opening;
+    protected override void OnDropDown(EventArgs e) { Opening?.Invoke(this, new CancelEventArgs()); base.OnDropDown(e); }
     public RadDateTimePicker() { host = new RadHost(this, () => element); }
     public RadDateTimePickerElement DateTimePickerElement { get { return element; } }
     public string NullText { get; set; }

@@ -51,6 +51,8 @@ namespace Telerik.WinControls.UI
     }
     public RadListDataItem this[int index] { get { return Wrap(native()[index]); } set { native()[index] = value; } }
     public int Count { get { return native().Count; } }
+    /// <summary>The first item (null when empty).</summary>
+    public RadListDataItem First { get { return Count > 0 ? this[0] : null; } }
     public bool IsReadOnly { get { return IsBound; } }
     public void Add(RadListDataItem item) { item.Owner = owner; native().Add(item); }
     public void Add(string text) { Add(new RadListDataItem(text)); }

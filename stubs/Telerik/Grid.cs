@@ -226,7 +226,7 @@ namespace Telerik.WinControls.UI
     public IEnumerator<GridViewDataColumn> GetEnumerator() { List<GridViewDataColumn> l = new List<GridViewDataColumn>(); foreach (DataGridViewColumn c in N) l.Add(GridViewDataColumn.Of(c)); return l.GetEnumerator(); }
     IEnumerator IEnumerable.GetEnumerator() { return GetEnumerator(); }
     public void BeginUpdate() { } public void EndUpdate() { }
-    public GridViewDataColumn GetColumnByFieldName(string fieldName) { return this.FirstOrDefault(c => c.FieldName == fieldName); }
+    public GridViewDataColumn[] GetColumnByFieldName(string fieldName) { return this.Where(c => c.FieldName == fieldName).ToArray(); }
   }
 
   /// <summary>A grid column: a DataGridView column of the matching kind.</summary>

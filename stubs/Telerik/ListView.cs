@@ -183,6 +183,7 @@ namespace Telerik.WinControls.UI
       set { foreach (ListViewItem i in base.Items) i.Selected = i == value; }
     }
     public new IList<ListViewDataItem> SelectedItems { get { return base.SelectedItems.OfType<ListViewDataItem>().ToList(); } }
+    public new IList<ListViewDataItem> CheckedItems { get { return base.CheckedItems.OfType<ListViewDataItem>().ToList(); } }
     public int SelectedIndex { get { return SelectedItem == null ? -1 : SelectedItem.Index; } set { SelectedItem = value >= 0 && value < Items.Count ? Items[value] : null; } }
     public ListViewDataItem CurrentItem { get { return FocusedItem as ListViewDataItem ?? SelectedItem; } set { if (value != null) { value.Focused = true; value.Selected = true; } } }
     public void CheckAllItems() { foreach (ListViewItem i in base.Items) i.Checked = true; }
