@@ -1,0 +1,168 @@
+using System;
+using System.Data.SqlClient;
+using System.IO;
+using System.Linq;
+using System.Windows.Forms;
+using Lanveren.BusinessObject.Utilities.Utility;
+using Telerik.WinControls.UI;
+using Xunit;
+
+namespace AdminPrograms.Tests
+{
+	public class AdminProgramsTests
+	{
+		// 032 AggiornaProgrammi: the share holds a newer update number, so its files (and a subfolder) are copied
+		// into the install folder (the current directory); the share is named in VELTADEXPathAggiornamenti.txt
+		// beside the exe.
+		[Fact]
+		public void AggiornaProgrammi_CopiesNewerUpdateFromShare()
+		{
+			string share = TestDatabase.CartellaTemp(), locale = TestDatabase.CartellaTemp();
+			File.WriteAllText(Path.Combine(share, "VELTADEXAggNumber.txt"), "2");
+			File.WriteAllText(Path.Combine(share, "Programma.txt"), "nuovo");
+			Directory.CreateDirectory(Path.Combine(share, "Report"));
+			File.WriteAllText(Path.Combine(share, "Report", "Stampa.rpt"), "report");
+			File.WriteAllText(Path.Combine(locale, "VELTADEXAggNumber.txt"), "1");
+			string fileCartella = Path.Combine(Path.GetDirectoryName(typeof(DraraNex.frmAggiornamenti).Assembly.Location), "VELTADEXPathAggiornamenti.txt");
+			File.WriteAllText(fileCartella, share);
+			string cwd = Environment.CurrentDirectory;
+			Environment.CurrentDirectory = locale;
+			try
+			{
+				using (DraraNex.frmAggiornamenti form = new DraraNex.frmAggiornamenti())
+				{
+					IntPtr h = form.Handle;
+					object[] a = { false, false, false, false };
+					Assert.True((bool)TestDatabase.Chiama(form, "EseguiAggiornamenti", a));
+					Assert.False((bool)a[2]);
+				}
+				Assert.Equal("nuovo", File.ReadAllText(Path.Combine(locale, "Programma.txt")));
+				Assert.Equal("report", File.ReadAllText(Path.Combine(locale, "Report", "Stampa.rpt")));
+				Assert.Equal("2", File.ReadAllText(Path.Combine(locale, "VELTADEXAggNumber.txt")));
+			}
+			finally
+			{
+				Environment.CurrentDirectory = cwd;
+				File.Delete(fileCartella);
+			}
+		}
+
+		// 002 BFLive: the local update check compares the program's update number with the shared folder's,
+		// which the parameters name (automatic updates on).
+		[Fact]
+		public void BFLive_LocalUpdateCheckComparesWithShare()
+		{
+			string db = TestDatabase.Crea();
+			string share = TestDatabase.CartellaTemp();
+			File.WriteAllText(Path.Combine(share, "VELTADEXAggNumber.txt"), "2");
+			TestDatabase.Esegui(db, "UPDATE Parametri SET CartellaAggiornamenti = @c, AggiornamentiAutomatici = @a",
+				new SqlParameter("@c", share), new SqlParameter("@a", "S"));
+			string locale = Path.Combine(Lanveren.BusinessObject.GestoreFramework.ClsFramework.PATH_APPLICAZIONE, "VELTADEXAggNumber.txt");
+			File.WriteAllText(locale, "1");
+			try
+			{
+				Lanveren.BusinessObject.BFLive live = new Lanveren.BusinessObject.BFLive();
+				bool aggiornato = true, controlla = false;
+				string err = null;
+				Assert.True(live.ControllaAggiornamentiLocali(ref aggiornato, ref controlla, ref err), err);
+				Assert.True(controlla);
+				Assert.False(aggiornato);
+
+				File.WriteAllText(locale, "2");
+				Assert.True(live.ControllaAggiornamentiLocali(ref aggiornato, ref controlla, ref err), err);
+				Assert.True(aggiornato);
+			}
+			finally
+			{
+				File.Delete(locale);
+			}
+		}
+
+		// 003 BeltaNia: ngen is started from the framework folder for each of the suite's exes; Mono's folder
+		// holds no ngen.exe, and what starting it answers is reported.
+		[Fact]
+		public void BeltaNia_ReportsWhatStartingNgenAnswers()
+		{
+			TestDatabase.Crea();
+			ClsException.SetMessaggiArray(true);
+			try
+			{
+				using (BeltaNia.FrmElabora form = new BeltaNia.FrmElabora())
+				{
+					form.Show();
+					Application.DoEvents();
+					ClsException.SetMessaggiArray(true);
+					Assert.Equal("AdminTools.exe", form.assemblies[0]);
+					string framework = TestDatabase.Campo<RadTextBox>(form, "txtPathCartellaFramework").Text;
+					Assert.False(File.Exists(framework + "ngen.exe"));
+					TestDatabase.Chiama(form, "Elabora");
+					Assert.Contains(ClsException.GetListaMessaggiErrore(), e => e.Descrizione.Contains(framework + "ngen.exe"));
+				}
+			}
+			finally
+			{
+				ClsException.GetListaMessaggiErrore(true);
+			}
+		}
+
+		// 018 IntegraBus /s: on a database whose ERP connections are not configured yet the silent update can't
+		// run, so the connections form opens instead; closed, the program exits with code 0.
+		[Fact]
+		public void IntegraBus_SilentUpdateOpensConnectionsWhenNotConfigured()
+		{
+			TestDatabase.Crea();
+			ClsException.SetMessaggiArray(true);
+			string aperto = null;
+			Timer timer = new Timer { Interval = 500 };
+			timer.Tick += (s, e) =>
+			{
+				if (Application.OpenForms.Count == 0) return;
+				timer.Stop();
+				aperto = Application.OpenForms[0].GetType().Name;
+				Application.Exit();
+			};
+			try
+			{
+				timer.Start();
+				Type program = typeof(LorneLin.frmImpostazioniConnessioni).Assembly.GetType("LorneLin.Program");
+				Assert.Equal(0, (int)TestDatabase.Chiama(program, "Main", new object[] { new[] { "/s" } }));
+				Assert.Equal("frmImpostazioniConnessioni", aperto);
+			}
+			finally
+			{
+				timer.Dispose();
+				ClsException.GetListaMessaggiErrore(true);
+			}
+		}
+
+		// 030 AdminTools: the active sessions listed by the form are deleted from the database (behind the
+		// administrator login).
+		[Fact]
+		public void AdminTools_DeletesActiveSession()
+		{
+			string db = TestDatabase.Crea();
+			TestDatabase.Esegui(db, "INSERT INTO ConnessioniAttive (UtenteWindows, NomeMacchina, NomeModulo, PID, UID, NomeForm, Login, DataOraInizio) VALUES (@u, @m, @mod, @pid, @uid, @f, @l, @d)",
+				new SqlParameter("@u", "utente"), new SqlParameter("@m", "PC01"), new SqlParameter("@mod", "BusinessFile"),
+				new SqlParameter("@pid", 1234), new SqlParameter("@uid", 1), new SqlParameter("@f", "frmMDI"),
+				new SqlParameter("@l", "Admin"), new SqlParameter("@d", DateTime.Now));
+			ClsException.SetMessaggiArray(true);
+			try
+			{
+				using (Manager.FrmManager form = new Manager.FrmManager())
+				{
+					TestDatabase.Chiama(form, "LoadSessioni");
+					RadGridView grid = TestDatabase.Campo<RadGridView>(form, "GrdSessioni");
+					Lanveren.BusinessObject.GestoreFramework.ClsConnessioniAttive sessione =
+						((System.Collections.IEnumerable)((BindingSource)grid.DataSource).DataSource).Cast<Lanveren.BusinessObject.GestoreFramework.ClsConnessioniAttive>().Single();
+					Assert.Equal("PC01", sessione.NomeMacchina);
+					Assert.True(sessione.Delete());
+				}
+				Assert.Equal(0, Convert.ToInt32(TestDatabase.Esegui(db, "SELECT COUNT(*) FROM ConnessioniAttive")));
+			}
+			finally
+			{
+				ClsException.GetListaMessaggiErrore(true);
+			}
+		}
+	}
+}
