@@ -60,7 +60,7 @@ namespace VELTADEX.Svc
             string _stringError = null;
             // Folders are created before the timers so the first runs find them. A failure is only
             // logged, and the service still starts.
-            if (!_feGateway.SDK_CreaRootCartelle(ref _stringError))
+            if (!_feGateway.SDK_CreaRootCartelle(out _stringError))
             {
                 _feGateway.SDK_ScriviLog(_stringError);
             }
@@ -206,7 +206,7 @@ namespace VELTADEX.Svc
                 {
                     string _esitoSvc = null;
                     Console.WriteLine("SVC -> Esecuzione SDK_ElaboraFattureEmesse() iniziata ");
-                    if (!_fegateway.SDK_ElaboraFattureEmesse(ref _esitoSvc))
+                    if (!_fegateway.SDK_ElaboraFattureEmesse(out _esitoSvc))
                     {
                         Console.WriteLine("SVC -> Esecuzione SDK_ElaboraFattureEmesse() errore: " + _esitoSvc);
                     }
@@ -257,7 +257,7 @@ namespace VELTADEX.Svc
                 {
                     string _esitoSvc = null;
                     Console.WriteLine("SVC -> Esecuzione SDK_ElaboraFattureRicevute() iniziata ");
-                    if (!_fegateway.SDK_ElaboraFattureRicevute(ref _esitoSvc))
+                    if (!_fegateway.SDK_ElaboraFattureRicevute(out _esitoSvc))
                     {
                         Console.WriteLine("SVC -> Esecuzione SDK_ElaboraFattureRicevute() errore: " + _esitoSvc);
                     }
