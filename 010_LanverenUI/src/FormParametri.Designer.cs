@@ -889,16 +889,16 @@ namespace Lanveren.UI
             CboProviderInvioFeEmesse.Items.Add(new RadListDataItem()
             {
                 Text = "Pec/Sdi",
-                Value = Convert.ToInt32(BusinessObject.FEGateway.EnumTipoDriverFornitore.SDIPEC)
+                Value = Convert.ToInt32(BusinessObject.FEGateway.EnumTipoDriverFornitore.PEC)
             });
             CboProviderInvioFeEmesse.Items.Add(new RadListDataItem()
             {
                 Text = "DocEasy",
-                Value = Convert.ToInt32(BusinessObject.FEGateway.EnumTipoDriverFornitore.DOCEASY)
+                Value = Convert.ToInt32(BusinessObject.FEGateway.EnumTipoDriverFornitore.DOC)
             });
             CboProviderInvioFeEmesse.SelectedValue = oFEGateway.Setting_IdProviderInvioFattureEmesse > 0 ?
                                                     oFEGateway.Setting_IdProviderInvioFattureEmesse :
-                                                    Convert.ToInt32(BusinessObject.FEGateway.EnumTipoDriverFornitore.SDIPEC);
+                                                    Convert.ToInt32(BusinessObject.FEGateway.EnumTipoDriverFornitore.PEC);
             ChkFirmaFattElettrEmesse.Checked = oFEGateway.Setting_FirmaFattElettrEmessa;
 
             ChkArchiviaInBusinessFile.Checked = oFEGateway.Setting_ArchiviaFepaBf;
@@ -1299,7 +1299,7 @@ namespace Lanveren.UI
                 if (CboProviderInvioFeEmesse.SelectedIndex == 0)
                 {
                     Show("Attenzione! Selezionare un Provider per l'invio e la ricezione delle Fatture Elettroniche", 
-                        Lanveren.BusinessObject.Utilities.Utility.MessageBoxButtonsBF.Ok);
+                        Lanveren.BusinessObject.Utilities.Utility.MessageBoxButtonsBF.OK);
                     return false;
                 }
 
@@ -1417,7 +1417,7 @@ namespace Lanveren.UI
             if (TestPreSalva())
             {
                 Show("Attenzione! Alcuni parametri sono stati modificati, prima di proseguire occorre salvare", 
-                    Lanveren.BusinessObject.Utilities.Utility.MessageBoxButtonsBF.Ok);
+                    Lanveren.BusinessObject.Utilities.Utility.MessageBoxButtonsBF.OK);
                 return;
             }
 
@@ -1464,7 +1464,7 @@ namespace Lanveren.UI
             if (TestPreSalva())
             {
                 Show("Attenzione! Alcuni parametri sono stati modificati, prima di proseguire occorre salvare",
-                    Lanveren.BusinessObject.Utilities.Utility.MessageBoxButtonsBF.Ok);
+                    Lanveren.BusinessObject.Utilities.Utility.MessageBoxButtonsBF.OK);
                 return;
             }
 
@@ -1512,7 +1512,7 @@ namespace Lanveren.UI
             if (TestPreSalva())
             {
                 Show("Attenzione! Alcuni parametri sono stati modificati, prima di proseguire occorre salvare",
-                    Lanveren.BusinessObject.Utilities.Utility.MessageBoxButtonsBF.Ok);
+                    Lanveren.BusinessObject.Utilities.Utility.MessageBoxButtonsBF.OK);
                 return;
             }
 
@@ -1560,7 +1560,7 @@ namespace Lanveren.UI
             if (TestPreSalva())
             {
                 Show("Attenzione! Alcuni parametri sono stati modificati, prima di proseguire occorre salvare",
-                    Lanveren.BusinessObject.Utilities.Utility.MessageBoxButtonsBF.Ok);
+                    Lanveren.BusinessObject.Utilities.Utility.MessageBoxButtonsBF.OK);
                 return;
             }
 
@@ -1612,7 +1612,7 @@ namespace Lanveren.UI
             if (TestPreSalva())
             {
                 Show("Attenzione! Alcuni parametri sono stati modificati, prima di proseguire occorre salvare",
-                    Lanveren.BusinessObject.Utilities.Utility.MessageBoxButtonsBF.Ok);
+                    Lanveren.BusinessObject.Utilities.Utility.MessageBoxButtonsBF.OK);
                 return;
             }
 
