@@ -13,6 +13,7 @@ using Telerik.WinControls;
 using Telerik.WinControls.UI;
 using TelerikWinFormGriglie;
 using RegistrazioneBF;
+using Utility = Lanveren.BusinessObject.Utilities.Utility;
 #pragma warning disable CS1591
 
 namespace BusinessFile
