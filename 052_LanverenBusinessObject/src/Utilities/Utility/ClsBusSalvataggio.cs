@@ -32,6 +32,12 @@ namespace Lanveren.BusinessObject.Utilities.Utility
         CONFIMPORTjSON,
         CONFIMPORTnumRB,
         DBInstext,
+        Testata,
+        Servizio,
+        Business,
+        BusinessFile,
+        NTS364_Documenti,
+        TipoProvenienzaOrdinaria = Standard,
     }
 
     /// <summary>
@@ -78,5 +84,25 @@ namespace Lanveren.BusinessObject.Utilities.Utility
         /// Se valorizzata, la ricerca dei documenti si limita a queste categorie.
         /// </summary>
         public List<int> lstCategorieRicerca { get; set; }
+
+        /// <summary>
+        /// Aggiunge a destinazione le righe chiave di origine non già presenti;
+        /// con bSoloSecondarie le righe aggiunte non sono principali, così resta principale quella di destinazione.
+        /// </summary>
+        public static void MergeBusSalvataggio(ClsBusSalvataggio destinazione, ClsBusSalvataggio origine, bool bSoloSecondarie)
+        {
+            if (destinazione == null || origine == null || origine.ListaInfoSalvataggio == null || ReferenceEquals(destinazione, origine))
+                return;
+            if (destinazione.ListaInfoSalvataggio == null)
+                destinazione.ListaInfoSalvataggio = new List<ClsInfoSalvataggio>();
+            foreach (ClsInfoSalvataggio info in origine.ListaInfoSalvataggio)
+            {
+                if (info == null || destinazione.ListaInfoSalvataggio.Contains(info))
+                    continue;
+                if (bSoloSecondarie)
+                    info.bPrincipale = false;
+                destinazione.ListaInfoSalvataggio.Add(info);
+            }
+        }
     }
 }

@@ -161,6 +161,8 @@ namespace Lanveren.BusinessObject.Utilities.Utility
             Stack = 50,
             MSG = 51,
             enMsgConsolle = 52,
+            NoPopup = 53,
+            OggettoConSolaDescrizioneSDK = 54,
             LOG = Log,
             file = FILE,
         }
@@ -269,7 +271,11 @@ namespace Lanveren.BusinessObject.Utilities.Utility
             MR_BusinessFilePlus = 99,
             ENTERPRISE_SUITE = 100,
             VENDITE = 101,
+            NsoMod = 102,
+            BundleArchAutom94Mod = 103,
+            BundleArchAutom96Mod = 104,
             SicurezzaEstesa = SICUREZZAESTESA,
+            NSO = NsoMod,
         }
 
         public enum enumOggettiPerDiritti

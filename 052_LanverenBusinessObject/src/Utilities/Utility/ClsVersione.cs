@@ -37,6 +37,17 @@ namespace Lanveren.BusinessObject.Utilities.Utility
             FatturaSemplificataV1_0_1 = VSemplificata_1_0,
             FSM10_1_0_1 = VSemplificata_1_0,
             FeFsm10 = VSemplificata_1_0,
+            Versione_1_1 = v1_1,
+            Normale = v1_2,
+            Versione_1_2_1 = v1_2_1,
+            Normale_1_2_1 = v1_2_1,
+            Versione_Semplificata_1_0_1 = VSemplificata_1_0,
+            Semplificata_1_0_1 = VSemplificata_1_0,
+            FatturaElettronicaSemplificata1_0_1 = VSemplificata_1_0,
+
+            // Versione non ancora letta.
+            NonDefinita = -2,
+            None = NonDefinita,
         }
 
         /// <summary>
