@@ -16,5 +16,33 @@ namespace UtilityOutlook
         public string MailEntryID { get; set; }
         public string Oggetto { get; set; }
         public string MailBody { get; set; }
+        public string UsaCategoriaForzata { get; set; }
+        public string BloccaOggettoBusiness { get; set; }
+        public OutlookIntegrazioneImpostazioni impostazioni { get; set; }
+    }
+
+    // The settings part (element names as elrozo.exe reads them, 063 UtilityOutlook.cs): user and company,
+    // window shown, automatic save, archiving by category, the ERP objects with their key fields.
+    public class OutlookIntegrazioneImpostazioni
+    {
+        public string utente { get; set; }
+        public string ditta { get; set; }
+        public string VisualizzaScelte { get; set; }
+        public string SalvataggioAutomatico { get; set; }
+        public string ArchiviazioneByCategoria { get; set; }
+        public OutlookIntegrazioneImpostazioniOggettoBUS[] BUSNESS { get; set; }
+    }
+
+    public class OutlookIntegrazioneImpostazioniOggettoBUS
+    {
+        public string codOggetto { get; set; }
+        public string principale { get; set; }
+        public OutlookIntegrazioneImpostazioniOggettoBUSAttributo[] ChiaveBus { get; set; }
+    }
+
+    public class OutlookIntegrazioneImpostazioniOggettoBUSAttributo
+    {
+        public string nomeCampo { get; set; }
+        public string valore { get; set; }
     }
 }

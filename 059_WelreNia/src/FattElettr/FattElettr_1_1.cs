@@ -9,6 +9,8 @@ namespace FattElettr_1_1
     [XmlRoot("FatturaElettronica", Namespace = "http://www.fatturapa.gov.it/sdi/fatturapa/v1.1", IsNullable = false)]
     public partial class FatturaElettronicaType
     {
+        [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
+        public FatturaElettronicaHeaderType FatturaElettronicaHeader;
         [XmlElement("FatturaElettronicaBody", Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
         public FatturaElettronicaBodyType[] FatturaElettronicaBody;
         [XmlAttribute]
@@ -61,6 +63,63 @@ namespace FattElettr_1_1
         public string DescrizioneAttachment;
         [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified, DataType = "base64Binary")]
         public byte[] Attachment;
+    }
+
+    // The header's elements the code reads: recipient code, VAT number and tax code of supplier and customer.
+    [Serializable]
+    [XmlType(Namespace = "http://www.fatturapa.gov.it/sdi/fatturapa/v1.1")]
+    public partial class FatturaElettronicaHeaderType
+    {
+        [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
+        public DatiTrasmissioneType DatiTrasmissione;
+        [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
+        public CedentePrestatoreType CedentePrestatore;
+        [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
+        public CessionarioCommittenteType CessionarioCommittente;
+    }
+
+    [Serializable]
+    [XmlType(Namespace = "http://www.fatturapa.gov.it/sdi/fatturapa/v1.1")]
+    public partial class DatiTrasmissioneType
+    {
+        [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
+        public string CodiceDestinatario;
+    }
+
+    [Serializable]
+    [XmlType(Namespace = "http://www.fatturapa.gov.it/sdi/fatturapa/v1.1")]
+    public partial class CedentePrestatoreType
+    {
+        [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
+        public DatiAnagraficiType DatiAnagrafici;
+    }
+
+    [Serializable]
+    [XmlType(Namespace = "http://www.fatturapa.gov.it/sdi/fatturapa/v1.1")]
+    public partial class CessionarioCommittenteType
+    {
+        [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
+        public DatiAnagraficiType DatiAnagrafici;
+    }
+
+    [Serializable]
+    [XmlType(Namespace = "http://www.fatturapa.gov.it/sdi/fatturapa/v1.1")]
+    public partial class DatiAnagraficiType
+    {
+        [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
+        public IdFiscaleType IdFiscaleIVA;
+        [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
+        public string CodiceFiscale;
+    }
+
+    [Serializable]
+    [XmlType(Namespace = "http://www.fatturapa.gov.it/sdi/fatturapa/v1.1")]
+    public partial class IdFiscaleType
+    {
+        [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
+        public string IdPaese;
+        [XmlElement(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
+        public string IdCodice;
     }
 
     [Serializable]
