@@ -7,6 +7,7 @@ using Lanveren.BusinessObject.Utilities.Utility;
 using Lanveren.Sdk.IntegrazioneSdk;
 using Lanveren.BusinessObject.GestoreFramework;
 using Lanveren.BusinessObject;
+using BusinessFile.ArchiviazioneBarcode;
 
 namespace Lanveren.UI
 {
