@@ -6,9 +6,9 @@ using System.Linq;
 using Lanveren.BusinessObject.GestoreFiles;
 using Lanveren.BusinessObject.Utilities.Utility;
 using Lanveren.Model.DB;
-using FattElPec = Lanveren.BusinessObject.GestoreFramework.FattElettr_1_1;
-using FattElPec2 = Lanveren.BusinessObject.GestoreFramework.FattElettr_1_2_1;
-using FattElPecSms = Lanveren.BusinessObject.GestoreFramework.FattElettr_Semplificata_1_0_1;
+using FattElPec = global::FattElettr_1_1;
+using FattElPec2 = global::FattElettr_1_2_1;
+using FattElPecSms = global::FattElettr_Semplificata_1_0_1;
 using Utility = Lanveren.BusinessObject.Utilities.Utility;
 
 namespace Lanveren.BusinessObject.GestoreFramework
@@ -503,9 +503,9 @@ namespace Lanveren.BusinessObject.GestoreFramework
             ClsASZalveNixAnagrafiDitte objDitta = null;
             if (versione == Utility.ClsVersione.VersioneFatturaElettronica.v1_1)
             {
-                Lanveren.BusinessObject.GestoreFramework.FattElettr_1_1.FatturaElettronicaType fatturaElettronicaXml = null;
+                FattElPec.FatturaElettronicaType fatturaElettronicaXml = null;
 
-                fatturaElettronicaXml = (Lanveren.BusinessObject.GestoreFramework.FattElettr_1_1.FatturaElettronicaType)ClsUtilityXml.DeSerializeFromFile(fileDaImportare, typeof(Lanveren.BusinessObject.GestoreFramework.FattElettr_1_1.FatturaElettronicaType));
+                fatturaElettronicaXml = (FattElPec.FatturaElettronicaType)ClsUtilityXml.DeSerializeFromFile(fileDaImportare, typeof(FattElPec.FatturaElettronicaType));
                 objFatturaElettronica = fatturaElettronicaXml;
                 var objXml = new ClsXml();
                 // XSD validation runs only when the validation parameter is on. Deserialization
