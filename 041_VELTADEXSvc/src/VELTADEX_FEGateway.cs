@@ -39,7 +39,8 @@ namespace VELTADEX.Svc
             // UserInteractive is false when the Service Control Manager starts the process, and
             // ServiceBase.Run only works in that case, so a console launch goes through
             // RunInteractive instead.
-            if (Environment.UserInteractive)
+            // Mono reports UserInteractive false always, and there is no Service Control Manager on Unix.
+            if (Environment.UserInteractive || Environment.OSVersion.Platform == PlatformID.Unix)
             {
                 RunInteractive(services);
             }
