@@ -50,7 +50,7 @@ Partial Public Class CLEHHBUSF
                 Dim bHasArchLic As Boolean = False
                 Dim bLicCheckOK As Boolean = True
 
-                If Not objSdk.IsUtenteAbilitatoModulo(ClsStrutture.enumModuli.BusFileMod, oApp.User.Nome, bImpegnaModulo) Then
+                If Not objSdk.IsUtenteAbilitatoModulo(ClsStrutture.enumModuli.Archiviazione, oApp.User.Nome, bImpegnaModulo) Then
                     ' Verifico se il controllo licenza ha dato errore (ossia se si è trattato di una mancanza di connessione o alro parametro tecnico) 
                     If objSdk.SDK_CC_Failed Then
                         bLicCheckOK = False
@@ -61,7 +61,7 @@ Partial Public Class CLEHHBUSF
 
                 Dim bHasVisLic As Boolean = False
                 Dim bVisLicCheckOK As Boolean = True
-                If Not objSdk.IsUtenteAbilitatoModulo(ClsStrutture.enumModuli.VisualFileMod, oApp.User.Nome, bImpegnaModulo) Then
+                If Not objSdk.IsUtenteAbilitatoModulo(ClsStrutture.enumModuli.Visualizzatore, oApp.User.Nome, bImpegnaModulo) Then
                     ' Verifico se il controllo licenza ha dato errore (ossia se si è trattato di una mancanza di connessione o alro parametro tecnico) 
                     If objSdk.SDK_CC_Failed Then
                         bVisLicCheckOK = False
@@ -77,7 +77,7 @@ Partial Public Class CLEHHBUSF
                 Else
                     ' Under SBC the viewing licence alone is not enough; the archiving licence is
                     ' required, and objSdk is disposed and cleared before returning False.
-                    If IsSBC() AndAlso Not objSdk.IsUtenteAbilitatoModulo(ClsStrutture.enumModuli.BusFileMod, oApp.User.Nome, bImpegnaModulo) Then
+                    If IsSBC() AndAlso Not objSdk.IsUtenteAbilitatoModulo(ClsStrutture.enumModuli.Archiviazione, oApp.User.Nome, bImpegnaModulo) Then
                         objSdk.Dispose()
                         objSdk = Nothing
                         VerificaLicenzaModuli = False
@@ -157,7 +157,7 @@ Partial Public Class CLEHHBUSF
     Public Function IsIntegrazioneAttiva() As Boolean
         Try
             If Not IstanziaOggettoSdk() Then Return False
-            If Not objSdk.IsUtenteAbilitatoModuloPerIntegrazioneBusiness(ClsStrutture.enumModuli.BusFileIntegrationMod, oApp.User.Nome, False) Then
+            If Not objSdk.IsUtenteAbilitatoModuloPerIntegrazioneBusiness(ClsStrutture.enumModuli.IntegrazioneBusiness, oApp.User.Nome, False) Then
                 Return False
             Else
                 If Not objSdk.IsDittaMappataInBF(DirectCast(oApp.Db, CLA__DBAS).Nome, oApp.Db.Ditta) Then
@@ -211,15 +211,15 @@ Partial Public Class CLEHHBUSF
                 ' it is tied to that form.
                 objSdk.SDK_ImpegnoModuliPKNomeForm(strNomeProgramma)
 
-                If Not objSdk.IsUtenteAbilitatoModuloPerIntegrazioneBusiness(ClsStrutture.enumModuli.BusFileIntegrationMod, oApp.User.Nome, bImpegnaModuli) Then
+                If Not objSdk.IsUtenteAbilitatoModuloPerIntegrazioneBusiness(ClsStrutture.enumModuli.IntegrazioneBusiness, oApp.User.Nome, bImpegnaModuli) Then
                     If CKIN_bNewCheckIntegrazione Then
                         CKIN_cNewCheckIntegrazione.ErrorList.Add(New CKIN_ErrorItem("Modulo integrazione non trovato", True))
                     End If
                     If EnableShowLicenseFailureMessageDaToolbar Then
                         Dim bVisAssegnato As Boolean = False
-                        bVisAssegnato = objSdk.IsModuloAssegnatoUtente(ClsStrutture.enumModuli.VisualFileMod, oApp.User.Nome, True)
+                        bVisAssegnato = objSdk.IsModuloAssegnatoUtente(ClsStrutture.enumModuli.Visualizzatore, oApp.User.Nome, True)
                         Dim bArchAssegnato As Boolean = False
-                        bArchAssegnato = objSdk.IsModuloAssegnatoUtente(ClsStrutture.enumModuli.BusFileMod, oApp.User.Nome, True)
+                        bArchAssegnato = objSdk.IsModuloAssegnatoUtente(ClsStrutture.enumModuli.Archiviazione, oApp.User.Nome, True)
                         If objSdk.SDK_CC_Failed Then
                             ' And binds tighter than OrElse, so this reads bArchAssegnato OrElse
                             ' (bVisAssegnato And Not BusFCalledBySalva). The message always
@@ -278,7 +278,7 @@ Partial Public Class CLEHHBUSF
             If Not IstanziaOggettoSdk() Then
                 Return False
             Else
-                Return objSdk.IsUtenteAbilitatoModulo(ClsStrutture.enumModuli.FattElettronicaMod, oApp.User.Nome, False)
+                Return objSdk.IsUtenteAbilitatoModulo(ClsStrutture.enumModuli.FatturaElettronicaActive, oApp.User.Nome, False)
             End If
         End Get
     End Property
@@ -314,7 +314,7 @@ Partial Public Class CLEHHBUSF
         Get
             Try
                 If Not IstanziaOggettoSdk() Then Return False
-                Return objSdk.IsUtenteAbilitatoModulo(ClsStrutture.enumModuli.BusFileMod, oApp.User.Nome, False) AndAlso Not IsSBC()
+                Return objSdk.IsUtenteAbilitatoModulo(ClsStrutture.enumModuli.Archiviazione, oApp.User.Nome, False) AndAlso Not IsSBC()
             Catch ex As Exception
                 GestException(ex)
             End Try
@@ -327,7 +327,7 @@ Partial Public Class CLEHHBUSF
             Try
                 If Not IstanziaOggettoSdk() Then Return False
                 Dim bControllaLicenza As Boolean = True
-                Return objSdk.IsModuloAssegnatoUtente(ClsStrutture.enumModuli.BusFileIntegrationMod, oApp.User.Nome, bControllaLicenza)
+                Return objSdk.IsModuloAssegnatoUtente(ClsStrutture.enumModuli.IntegrazioneBusiness, oApp.User.Nome, bControllaLicenza)
             Catch ex As Exception
                 GestException(ex)
             End Try
@@ -368,7 +368,7 @@ Partial Public Class CLEHHBUSF
             Try
                 If bControlliEffettuati Then Return True
                 If Not IstanziaOggettoSdk() Then Return False
-                Return objSdk.IsUtenteAbilitatoModulo(ClsStrutture.enumModuli.BusFileMod, oApp.User.Nome, False)
+                Return objSdk.IsUtenteAbilitatoModulo(ClsStrutture.enumModuli.Archiviazione, oApp.User.Nome, False)
             Catch ex As Exception
                 GestException(ex)
             End Try
@@ -380,7 +380,7 @@ Partial Public Class CLEHHBUSF
         Get
             Try
                 If Not IstanziaOggettoSdk() Then Return False
-                Return objSdk.IsUtenteAbilitatoModulo(ClsStrutture.enumModuli.ArchEmailMod, oApp.User.Nome, False)
+                Return objSdk.IsUtenteAbilitatoModulo(ClsStrutture.enumModuli.MAIL_MAN, oApp.User.Nome, False)
             Catch ex As Exception
                 GestException(ex)
             End Try
@@ -392,7 +392,7 @@ Partial Public Class CLEHHBUSF
         Get
             Try
                 If Not IstanziaOggettoSdk() Then Return False
-                If Not objSdk.IsUtenteAbilitatoModulo(ClsStrutture.enumModuli.VisualFileMod, oApp.User.Nome, False) Then
+                If Not objSdk.IsUtenteAbilitatoModulo(ClsStrutture.enumModuli.Visualizzatore, oApp.User.Nome, False) Then
                     If CKIN_bNewCheckIntegrazione Then
                         CKIN_cNewCheckIntegrazione.ErrorList.Add(New CKIN_ErrorItem("Modulo visualizzazione non trovato", True))
                     End If
@@ -416,7 +416,7 @@ Partial Public Class CLEHHBUSF
         Get
             Try
                 If Not IstanziaOggettoSdk() Then Return False
-                Return objSdk.IsUtenteAbilitatoModulo(ClsStrutture.enumModuli.BusFileMod, oApp.User.Nome, False)
+                Return objSdk.IsUtenteAbilitatoModulo(ClsStrutture.enumModuli.Archiviazione, oApp.User.Nome, False)
             Catch ex As Exception
                 GestException(ex)
             End Try
@@ -428,7 +428,7 @@ Partial Public Class CLEHHBUSF
         Get
             Try
                 If Not IstanziaOggettoSdk() Then Return False
-                Return objSdk.IsModuloAssegnatoUtente(ClsStrutture.enumModuli.BusFileMod, oApp.User.Nome, True)
+                Return objSdk.IsModuloAssegnatoUtente(ClsStrutture.enumModuli.Archiviazione, oApp.User.Nome, True)
             Catch ex As Exception
                 GestException(ex)
             End Try
@@ -441,7 +441,7 @@ Partial Public Class CLEHHBUSF
             If Not IstanziaOggettoSdk() Then
                 Return False
             Else
-                Return objSdk.IsUtenteAbilitatoModulo(ClsStrutture.enumModuli.DocEasyMod, oApp.User.Nome, False)
+                Return objSdk.IsUtenteAbilitatoModulo(ClsStrutture.enumModuli.modulo_docEasy, oApp.User.Nome, False)
             End If
         End Get
     End Property

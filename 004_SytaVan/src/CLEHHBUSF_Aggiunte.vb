@@ -99,4 +99,71 @@ Partial Public Class CLEHHBUSF
         Return ocldHhBusF.FaepCADC_GetPdcCgDittaCorrente(strDitta, strPdcCg, strMsgError)
     End Function
 
+    ' The CRM actions' archiving jobs (CLEHHBUSF.50.vb) run only when the archive integration is active.
+    Public Overridable Function CountFunzionalita() As Boolean
+        Return Test_BusinessFile("CountFunzionalita")
+    End Function
+
+    ' CA-DC lookups of the journal models (CLEHHBUSF.51.vb, 009, 021): the data class's, for the given company.
+    Public Overridable Function FaepCADC_GetPdcCaDcDittaCorrente(ByVal strDitta As String, ByRef strPdcCaDc As String, ByRef strMsgError As String) As Boolean
+        Return ocldHhBusF.FaepCADC_GetPdcCaDcDittaCorrente(strDitta, strPdcCaDc, strMsgError)
+    End Function
+
+    ' The analytic causale of a CG causale; the same for either sign of the customer/supplier account.
+    Public Overridable Function FaepCADC_GetCauCaCaDcDaCauCG(ByVal nCodCauCG As Integer, ByVal strSegnoContoCF As String, ByRef nCauCA As Integer, ByRef strMsgError As String) As Boolean
+        Return ocldHhBusF.FaepCADC_GetCauCaCaDcDaCauCG(strDittaCorrente, nCodCauCG, nCauCA, strMsgError)
+    End Function
+
+    ' The analytic pairs of a counterpart line: for each analytic account (the counterpart's own, else those of
+    ' the host's split of its CG account, anacent2) Riga1 books the amount's share on the analytic account
+    ' opposite the customer/supplier account, Riga2 balances it on the CG account with the same sign as that.
+    ' False when there is no analytic account for the line.
+    Public Overridable Function FaepCADC_PrimaNota_GetRigheCADC(ByVal strDitta As String, ByVal strPdcCg As String, ByVal strPdcCaDc As String,
+                                                             ByVal oControp As FAEP_ModelloContropartita, ByVal nContoCF As Integer,
+                                                             ByVal strSegnoContoCF As String, ByVal nCauCA As Integer,
+                                                             ByRef listaRigheCADC As List(Of RigaCADC),
+                                                             ByVal strRichDocPag As String, ByVal strRichDocCpCa As String) As Boolean
+        Dim msgError As String = ""
+        Try
+            If listaRigheCADC Is Nothing Then listaRigheCADC = New List(Of RigaCADC)
+            Dim conti As New List(Of Integer)
+            If oControp.ContoCA <> 0 Then
+                conti.Add(oControp.ContoCA)
+            Else
+                Dim dtt As DataTable = Nothing
+                If Not ocldHhBusF.FaepCADC_GetContoCaFromRipartiz(strDitta, oControp.Codice, strPdcCg, strPdcCaDc, dtt, msgError) Then
+                    Throw New Exception(msgError)
+                End If
+                For Each dtr As DataRow In dtt.Rows
+                    conti.Add(NTSCInt(dtr("anc2_contoca")))
+                Next
+            End If
+            If conti.Count = 0 Then Return False
+
+            Dim strSegnoCA As String = If(strSegnoContoCF = "A", "D", "A")
+            Dim nCausale As Integer = If(oControp.CADC_CauCA <> 0, oControp.CADC_CauCA, nCauCA)
+            Dim decPerc As Decimal = Math.Round(100D / conti.Count, 2)
+            Dim decResiduo As Decimal = oControp.Importo
+            For i As Integer = 0 To conti.Count - 1
+                Dim decImporto As Decimal = If(i = conti.Count - 1, decResiduo, Math.Round(oControp.Importo * decPerc / 100D, 2))
+                decResiduo -= decImporto
+                Dim riga1 As New RigaCADCx With {.FlgDarAve = strSegnoCA, .CodCauCA = nCausale, .ContoCA = conti(i),
+                                                 .CodCena = oControp.CentroDiCosto, .CodCommessa = oControp.Commessa,
+                                                 .CodFamiglia = If(String.IsNullOrEmpty(oControp.Famiglia), " ", oControp.Famiglia),
+                                                 .CodDivi = oControp.CADC_Divi, .CodStab = oControp.CADC_Stab,
+                                                 .CodArt = If(String.IsNullOrEmpty(oControp.CADC_Art), " ", oControp.CADC_Art),
+                                                 .CodCli = oControp.CADC_Cli, .Importo = decImporto, .Perc = decPerc,
+                                                 .RichiestaDate = oControp.RichiestaDate}
+                Dim riga2 As RigaCADCx = CType(riga1.Clone(), RigaCADCx)
+                riga2.FlgDarAve = strSegnoContoCF
+                riga2.ContoCG = oControp.Codice
+                listaRigheCADC.Add(New RigaCADC With {.Riga1 = riga1, .Riga2 = riga2})
+            Next
+            Return True
+        Catch ex As Exception
+            GestException(ex)
+            Return False
+        End Try
+    End Function
+
 End Class

@@ -285,4 +285,10 @@ namespace SytaVan
 
         internal static Type GetElementTypeOrSelf(this Type t) { return t.IsByRef ? t.GetElementType() : t; }
     }
+
+    // The host's versions, as the main version number that CLE__APP.BUSNET_VERSION holds.
+    public enum eVersion
+    {
+        e_22_R2 = 22,
+    }
 }

@@ -81,6 +81,58 @@ namespace SytaVan
             return true;
         }
 
+        // ---- general numbering, not per company (table tabnumg: type, series, year -> last number) ----
+        // Returns the next number; with bAggiorna it is taken (written back as the last one).
+        public virtual int LegNumg(string tipo, string serie = " ", int anno = 0, bool bAggiorna = false, DbConnection dbConn = null)
+        {
+            const string where = " WHERE tb_numtipo = @tipo AND tb_numserie = @serie AND tb_numcodl = @anno";
+            bool own = dbConn == null;
+            var conn = dbConn ?? ApriDB();
+            try
+            {
+                if (conn.State != ConnectionState.Open) conn.Open();
+                Func<string, SqlCommand> cmd = sql =>
+                {
+                    var c = Command(sql, conn, null);
+                    c.Parameters.AddWithValue("@tipo", tipo);
+                    c.Parameters.AddWithValue("@serie", serie);
+                    c.Parameters.AddWithValue("@anno", anno);
+                    return c;
+                };
+                object v;
+                using (var c = cmd("SELECT tb_numprog FROM tabnumg" + where)) v = c.ExecuteScalar();
+                int prossimo = CLN__STD.NTSCInt(v) + 1;
+                if (bAggiorna)
+                {
+                    string sql = v == null || v is DBNull
+                        ? "INSERT INTO tabnumg (tb_numtipo, tb_numserie, tb_numcodl, tb_numprog) VALUES (@tipo, @serie, @anno, @prog)"
+                        : "UPDATE tabnumg SET tb_numprog = @prog" + where;
+                    using (var c = cmd(sql)) { c.Parameters.AddWithValue("@prog", prossimo); c.ExecuteNonQuery(); }
+                }
+                return prossimo;
+            }
+            finally { if (own) conn.Dispose(); }
+        }
+
+        // Reads the rows of a company's table (with an optional further condition and order) into table strTabella of ds.
+        public virtual bool LeggiTabellaSemplice(string ditta, string strTabella, ref DataSet ds, bool bFiller = false, string strWhere = "", string strOrderBy = "")
+        {
+            string sql = "SELECT * FROM " + strTabella + " WHERE codditt = @ditta" +
+                (string.IsNullOrWhiteSpace(strWhere) ? "" : " AND (" + strWhere + ")") +
+                (string.IsNullOrWhiteSpace(strOrderBy) ? "" : " ORDER BY " + strOrderBy);
+            var t = new DataTable(strTabella);
+            using (var c = ApriDB())
+            using (var cmd = Command(sql, c, null))
+            {
+                cmd.Parameters.AddWithValue("@ditta", ditta);
+                new SqlDataAdapter(cmd).Fill(t);
+            }
+            if (ds == null) ds = new DataSet();
+            if (ds.Tables.Contains(strTabella)) ds.Tables.Remove(strTabella);
+            ds.Tables.Add(t);
+            return true;
+        }
+
         // ---- SQL text from a DataTable's columns (those starting with prefix) ----
         static string Literal(object v)
         {

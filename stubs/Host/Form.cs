@@ -65,6 +65,8 @@ namespace SytaVan
         public CLE__EVNT oSharedControls;
         public string DittaCorrente = "";
         public string strComando = "";
+        // The program's file name (e.g. "BNVEBOLL"), from which the host names its reports.
+        public string strNomeFile = "";
         public string GctlTipoDoc = "";
         public string HelpContext = "";
         public DataTable dttSmartArt = new DataTable();

@@ -303,6 +303,8 @@ namespace SytaVan
     public class CLECSGSCO : CLE__BASN { }
     public class CLESQVAFO : CLE__BASN { }
     public class CLECEANCE : CLE__BASN { }
+    // The host's consultation of e-invoices (BNFECONS): its selected document in dsShared.
+    public class CLEFECONS : CLE__BASN { public bool bNew; }
     public class CLEMGSCHC : CLE__BASN { public DataSet dsSelect; public string strTipo = ""; }
     public class CLEMGDOCU : CLE__BASN
     {

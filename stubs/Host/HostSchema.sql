@@ -686,6 +686,7 @@ CREATE TABLE tabanaz (
   tb_azpiva varchar(255) NOT NULL DEFAULT '',
   tb_azcodfis varchar(255) NOT NULL DEFAULT '',
   tb_azcodpcon varchar(255) NOT NULL DEFAULT '',
+  tb_azcodpcca varchar(255) NOT NULL DEFAULT '',
   tb_aznazion1 varchar(255) NOT NULL DEFAULT '',
   tb_codesco varchar(255) NOT NULL DEFAULT '',
   tb_escomp int NOT NULL DEFAULT 0,
@@ -733,6 +734,7 @@ CREATE TABLE tabcauc (
   tb_descauc varchar(255) NOT NULL DEFAULT '',
   tb_causale int NOT NULL DEFAULT 0,
   tb_codmodello int NOT NULL DEFAULT 0,
+  tb_caucaca int NOT NULL DEFAULT 0,
   tb_numregi2 int NOT NULL DEFAULT 0,
   tb_segnoiva varchar(255) NOT NULL DEFAULT '',
   tb_tipmov varchar(255) NOT NULL DEFAULT '',
@@ -902,6 +904,14 @@ CREATE TABLE tabnuma (
   tb_numcodl int NOT NULL,
   tb_numprog int NOT NULL DEFAULT 0,
   PRIMARY KEY (codditt, tb_numtipo, tb_numserie, tb_numcodl)
+);
+
+CREATE TABLE tabnumg (
+  tb_numtipo varchar(4) NOT NULL,
+  tb_numserie varchar(3) NOT NULL,
+  tb_numcodl int NOT NULL,
+  tb_numprog int NOT NULL DEFAULT 0,
+  PRIMARY KEY (tb_numtipo, tb_numserie, tb_numcodl)
 );
 
 CREATE TABLE OPERAT (

@@ -15,6 +15,9 @@ namespace SytaVan
     [StandardModule]
     public static partial class CLN__STD
     {
+        // True in the host's "Friendly" edition (its own update-server file); this host is the standard edition.
+        public static bool FRIENDLY = false;
+
         static readonly CultureInfo It = CultureInfo.CurrentCulture;
 
         static bool IsNull(object o) { return o == null || o is DBNull; }
