@@ -1195,7 +1195,7 @@ namespace Lanveren.UI
                     }
                 }
             }
-            catch (InvalidOperationException)
+            catch (Exception ex) when (ex is InvalidOperationException || ex is NotImplementedException) // Mono's controller on Unix: no services to ask
             {
                 isSvcAttivo = false;
                 GestException("Il servizio non è installato o non è possibile identificarlo con il nome FEGateway Servizio",
