@@ -109,6 +109,16 @@ Partial Public Class CLEHHBUSF
         Return ocldHhBusF.FaepCADC_GetPdcCaDcDittaCorrente(strDitta, strPdcCaDc, strMsgError)
     End Function
 
+    ' The analytic accounting in use for the current company (009, 021): "CADC" when its current financial year keeps
+    ' the analytic double entry (TABESCO.tb_gestcadp), else none ("").
+    Public Overridable Function FaepCADC_LeggiAbilitazioneCA(ByRef strModuloCA_Attivo As String, ByRef strMsgError As String) As Boolean
+        strModuloCA_Attivo = ""
+        Dim bCADC As Boolean = ocldHhBusF.FaepCADC_IsModuloCADC_Escomp_Attivo(strDittaCorrente, Date.Today, strMsgError)
+        If strMsgError <> "" Then Return False
+        If bCADC Then strModuloCA_Attivo = TipoCaAttivaCADC
+        Return True
+    End Function
+
     ' The analytic causale of a CG causale; the same for either sign of the customer/supplier account.
     Public Overridable Function FaepCADC_GetCauCaCaDcDaCauCG(ByVal nCodCauCG As Integer, ByVal strSegnoContoCF As String, ByRef nCauCA As Integer, ByRef strMsgError As String) As Boolean
         Return ocldHhBusF.FaepCADC_GetCauCaCaDcDaCauCG(strDittaCorrente, nCodCauCG, nCauCA, strMsgError)
