@@ -5,7 +5,7 @@ Imports System.IO
 
 ''' <summary>
 ''' The host as the launcher sets it up: an ERP database of the tests' own on the SQL Server stand-in
-''' (host tables from stubs/Host/HostSchema.sql, the suite's tables from ErpTables.sql), the
+''' (host tables from stubs/Host/HostSchema.sql, the suite's tables from ErpTables*.sql), the
 ''' application object in batch mode (messages go to the log file) and the menu object.
 ''' </summary>
 Public Module ErpHost
@@ -33,7 +33,7 @@ Public Module ErpHost
         csb.InitialCatalog = strDb
         Using c As New SqlConnection(csb.ConnectionString)
             c.Open()
-            For Each f As String In {"HostSchema.sql", "ErpTables.sql"}
+            For Each f As String In {"HostSchema.sql"}.Concat(Directory.GetFiles(AppDomain.CurrentDomain.BaseDirectory, "ErpTables*.sql").Select(AddressOf Path.GetFileName).OrderBy(Function(n) n))
                 For Each stmt As String In File.ReadAllText(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, f)).Split({";" & vbLf}, StringSplitOptions.RemoveEmptyEntries)
                     Dim strSql As String = String.Join(vbLf, stmt.Split({vbLf}, StringSplitOptions.None).Where(Function(l) Not l.TrimStart.StartsWith("--")))
                     If strSql.Trim = "" Then Continue For
