@@ -178,9 +178,9 @@ Public Class CLEQQMAPT
             ds.Tables(TabellaInMap.Natura.ToString).Columns("Natura").DefaultValue = ""
 
             'condizione di pagamento
-            ds.Tables(TabellaInMap.CondizionePagamento).Columns("dt_ini_val").DefaultValue = CLN__STD.IntSetDate("01/01/1900")
+            ds.Tables(TabellaInMap.Natura).Columns("dt_ini_val").DefaultValue = CLN__STD.IntSetDate("01/01/1900")
             ' 01/01/1900 to 31/12/2099 is the open-ended validity given to new rows.
-            ds.Tables(TabellaInMap.CondizionePagamento).Columns("dt_fine_val").DefaultValue = CLN__STD.IntSetDate("31/12/2099")
+            ds.Tables(TabellaInMap.Natura).Columns("dt_fine_val").DefaultValue = CLN__STD.IntSetDate("31/12/2099")
 
             'tipi documento
             ds.Tables(TabellaInMap.TipoDocumento).Columns("codditt").DefaultValue = strDittaCorrente

@@ -49,7 +49,7 @@ Partial Public Class FRMQQMAPT
             ' Init already reaches GestisciEventiEntity.
             AddHandler oCleMapt.RemoteEvent, AddressOf GestisciEventiEntity
 
-            If Not oCleMapt.Init(oApp, oScript, oMenu.oCleComm, "LANBERIA_FE_Map_ModalitaPagamento", False) Then Return False
+            If Not oCleMapt.Init(oApp, oScript, oMenu.oCleComm, "LANBERIA_FE_Map_ModalitaPagamento", False, "", "") Then Return False
 
         End If
 
@@ -262,7 +262,7 @@ Partial Public Class FRMQQMAPT
             GctlSetRoules()
 
             ' Effettuo il controllo sulla presenza delle strutture dati nel database
-            If oCleMapt.Test_TableExist("LANBERIA_FE_Map_ModalitaPagamento") = False Then
+            If oCleMapt.Test_TableExist("LANBERIA_FE_Map_ModalitaPagamento", False) = False Then
                 oApp.MsgBoxErr("Attenzione!" & vbCrLf & "Impossibile Procedere: Strutture Dati inesistenti." & vbCrLf & _
                                "E' necessario creare le strutture dati con l'apposita procedura da Business File.")
                 Me.Close()

@@ -138,7 +138,7 @@ Partial Public Class FRMQQMAPT
                         Me.grvTipPag.SetFocusedValue(aValori(0))
                     End If
                 End If
-            ElseIf Me.tbMap.SelectedTabPageIndex = 1 AndAlso Me.grvCodIva.FocusedColumn.Name = "id_codiceiva" Then
+            ElseIf Me.tbMap.SelectedTabPageIndex = 2 AndAlso Me.grvCodIva.FocusedColumn.Name = "id_codiceiva" Then
                 cSql = "select tb_codciva as codiceNts, tb_desciva as descrizioneNts from tabciva"
                 ' Only zero-rate VAT codes are offered in this lookup.
                 cWhere = " where tb_aliq = 0"
@@ -161,7 +161,7 @@ Partial Public Class FRMQQMAPT
                 If Me.NTSZOOM.strIn <> NTSCStr(Me.grvTipDoc.EditingValue) Then
                     Me.grvTipDoc.SetFocusedValue(Me.NTSZOOM.strIn)
                 End If
-            ElseIf Me.tbMap.SelectedTabPageIndex = 8 AndAlso Me.grvGtdfe.FocusedColumn.Name = "tipodocumento" Then
+            ElseIf Me.tbMap.SelectedTabPageIndex = 8 AndAlso Me.grvGtdfe.FocusedColumn.Name = "TipoDocumento" Then
                 cSql = "SELECT TipoDocumento AS codiceNts,Descrizione AS descrizioneNts FROM LANBERIA_FE_Map_D_TipiDocumento "
                 ' This tab also accepts TD08. The counters tab below offers only TD16 to TD19.
                 cWhere = "WHERE TipoDocumento IN ('TD16' ,'TD17','TD18','TD19','TD08')"
@@ -176,7 +176,7 @@ Partial Public Class FRMQQMAPT
                         Me.grvGtdfe.SetFocusedRowCellValue(Me.xx_descrtipodoc, aValori(1))
                     End If
                 End If
-            ElseIf Me.tbMap.SelectedTabPageIndex = 10 AndAlso Me.grvNumeratorePN.FocusedColumn.Name = "tipodocumento2" Then
+            ElseIf Me.tbMap.SelectedTabPageIndex = 10 AndAlso Me.grvNumeratorePN.FocusedColumn.Name = "TipoDocumento2" Then
                 cSql = "SELECT TipoDocumento AS codiceNts,Descrizione AS descrizioneNts FROM LANBERIA_FE_Map_D_TipiDocumento "
                 cWhere = "WHERE TipoDocumento IN ('TD16' ,'TD17','TD18','TD19')"
                 frmZoom.Init(oMenu, "ZOOMTABTIPODOCFE2", oZm, cSql, cWhere, "Tipo Documento", "Descr. Tipo Documento", "Descrizione", "Zoom", Me.DittaCorrente, Nothing, False)
@@ -220,7 +220,7 @@ Partial Public Class FRMQQMAPT
         End Try
     End Sub
 
-    Public Overridable Sub tlbImportaTipiDocDaDocMag_ItemClick(sender As Object, e As DevExpress.XtraBars.ItemClickEventArgs) Handles tlbImportTipiDocDaDocMag.ItemClick
+    Public Overridable Sub tlbImportaTipiDocDaDocMag_ItemClick(sender As Object, e As DevExpress.XtraBars.ItemClickEventArgs) Handles tlbImportTipiDocDaDocMag.ItemClick, tlbImporta.ItemClick
         Dim aribTipiDoc As New DataTable
         Dim frmImpo As FRMQQIMPO = Nothing
         Try

@@ -1,3 +1,4 @@
+#If Not BNQQMAPT Then
 ''' <summary>
 ''' Member names match the tab Tag strings in Salva and the table names in loadGrid.
 ''' </summary>
@@ -14,6 +15,7 @@ Public Enum TabellaInMap
     TipiDocumentoPrimaNota
     ContatoriPrimaNota
 End Enum
+#Else
 
 Partial Public Class FRMQQMAPT
     Inherits FRM__CHIL
@@ -189,3 +191,4 @@ Partial Public Class FRMQQMAPT
 
 
 End Class
+#End If

@@ -541,17 +541,12 @@ namespace SytaVan
             return true;
         }
 
-        public bool NTSSalvaRigaCorrente(BindingSource bs, bool changed, bool bFiller)
+        // Ends the focused row's edit; Yes tells the caller to save the changes, None that there are none.
+        public DialogResult NTSSalvaRigaCorrente(BindingSource bs, bool changed, bool bFiller)
         {
             CloseEditor();
-            if (changed && NTSBeforeRowUpdate != null)
-            {
-                var a = new RowAllowEventArgs(FocusedRowHandle, true);
-                NTSBeforeRowUpdate(this, a);
-                if (!a.Allow) return false;
-            }
             bs?.EndEdit();
-            return true;
+            return changed ? DialogResult.Yes : DialogResult.None;
         }
 
         public bool NTSSalvaCella() { return PostEditor(); }

@@ -252,7 +252,9 @@ namespace SytaVan
 
         public virtual bool ValCodiceDb(string codice, string ditta, string tabella, string tipo, ref string descr, ref object dtt, string p1 = "", string p2 = "", string p3 = "", DbConnection dbConn = null)
         {
-            return ValCodice(oApp, codice, ditta, tabella, tipo, ref descr, ref dtt, p1);
+            // p1 narrows the lookup when it is a condition ("Opinuso='S'"); a plain value (015 passes the field's
+            // current code there) is no condition.
+            return ValCodice(oApp, codice, ditta, tabella, tipo, ref descr, ref dtt, p1 != null && p1.IndexOfAny(new[] { '=', '<', '>' }) >= 0 ? p1 : "");
         }
 
         // Key and description column of the host's code tables; TABxxxx tables follow tb_codxxxx/tb_desxxxx.
