@@ -137,7 +137,7 @@ Public Class CLEQQMAPX
         ' Removing first keeps at most one subscription of this handler on the object.
         RemoveHandler ocleBusF.RemoteEvent, AddressOf GestioneEccezioniBF
         AddHandler ocleBusF.RemoteEvent, AddressOf GestioneEccezioniBF
-        Me.ocleBusF.Init(Me.oApp, Me.oScript, Me.oCleComm)
+        Me.ocleBusF.Init(Me.oApp, Me.oScript, Me.oCleComm, "", False, "", "")
         ' Entity is set only after Init has run on the new object.
         Me.ocleBusF.Entity = Me
         Return True
@@ -602,7 +602,7 @@ Public Class CLEQQMAPX
             dttTestata.Rows.Add(rowCopia)
 
             'Qui fa il TEST PRE SALVA ed il salvataggio della riga duplicata
-            If Me.TestPreSalva Then
+            If Me.TestPreSalvaRegole Then
                 Return Me.SalvaRegola()
             Else
                 Me.ThrowRemoteEvent(New NTSEventArgs(String.Empty, Me.oApp.Tr(Me, 129240922052478150, "Impossibile duplicare il modello'" & lIdRegola & "': alcuni dati di origine non sono validi.")))

@@ -44,7 +44,7 @@ Partial Public Class FRMQQMAPX
             ' Events raised by the entity reach GestisciEventiEntity, which needs oCleMapx to be
             ' assigned first.
             AddHandler oCleMapx.RemoteEvent, AddressOf GestisciEventiEntity
-            If Not oCleMapx.Init(oApp, oScript, oMenu.oCleComm, strNomeTabellaPrincipale, False) Then
+            If Not oCleMapx.Init(oApp, oScript, oMenu.oCleComm, strNomeTabellaPrincipale, False, "", "") Then
                 Return False
             Else
                 Return True

@@ -422,10 +422,12 @@ namespace SytaVan
     public class NTSGridColumn : DevExpress.XtraGrid.Columns.GridColumn
     {
         public bool Enabled { get { return OptionsColumn.AllowEdit; } set { OptionsColumn.AllowEdit = value; } }
-        public RepositoryItemComboBox NTSRepositoryComboBox { get; set; } = new RepositoryItemComboBox();
-        public RepositoryItemCheckEdit NTSRepositoryItemCheck { get; set; } = new RepositoryItemCheckEdit();
-        public RepositoryItemMemoEdit NTSRepositoryItemMemo { get; set; } = new RepositoryItemMemoEdit();
-        public RepositoryItemTextEdit NTSRepositoryItemText { get; set; } = new RepositoryItemTextEdit();
+        // The designers set these to Nothing; the host makes them again when the column is set up.
+        RepositoryItemComboBox rCmb; RepositoryItemCheckEdit rChk; RepositoryItemMemoEdit rMemo; RepositoryItemTextEdit rTxt;
+        public RepositoryItemComboBox NTSRepositoryComboBox { get { return rCmb ??= new RepositoryItemComboBox(); } set { rCmb = value; } }
+        public RepositoryItemCheckEdit NTSRepositoryItemCheck { get { return rChk ??= new RepositoryItemCheckEdit(); } set { rChk = value; } }
+        public RepositoryItemMemoEdit NTSRepositoryItemMemo { get { return rMemo ??= new RepositoryItemMemoEdit(); } set { rMemo = value; } }
+        public RepositoryItemTextEdit NTSRepositoryItemText { get { return rTxt ??= new RepositoryItemTextEdit(); } set { rTxt = value; } }
         public string NTSTipoColonna { get; set; } = "";
         public bool NTSForzaVisZoom { get; set; }
         public bool NTSSmartArt { get; set; }

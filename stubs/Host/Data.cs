@@ -206,6 +206,7 @@ namespace SytaVan
         {
             dtt = OpenRecordset("SELECT * FROM " + tableName + " WHERE 1 = 0", CLE__APP.DBTIPO.DBAZI, dbConn);
             dtt.TableName = tableName;
+            new DataSet().Tables.Add(dtt); // as the host's: the table comes in a DataSet (callers merge dtt.DataSet)
             return true;
         }
 
