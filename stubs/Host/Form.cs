@@ -202,6 +202,7 @@ namespace SytaVan
         public virtual void GestisciEventiEntity(object sender, ref NTSEventArgs e)
         {
             if (e == null || string.IsNullOrEmpty(e.Message) || oApp == null) return;
+            if (e.TipoEvento == "GRIAGG") return; // "table§column" changed: the bound grids show it already, no message
             if (e.TipoEvento.StartsWith("MSG_YESNO", StringComparison.OrdinalIgnoreCase))
                 e.RetValue = oApp.MsgBoxInfoYesNo_DefNo(e.Message) == DialogResult.Yes ? "Y" : "N";
             else if (e.TipoEvento.StartsWith("MSG_ERR", StringComparison.OrdinalIgnoreCase)) oApp.MsgBoxErr(e.Message);
