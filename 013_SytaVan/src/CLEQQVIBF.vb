@@ -210,14 +210,14 @@ Public Class CLEQQVIBF
             ' Users enabled for the BusinessFile or Anagrafica module see every visible category.
             ' Everyone else sees only the categories in the security decoding table, plus the
             ' attachments and notifications categories from the parameters.
-            If Not oSecurity.IsUtenteAbilitatoModuloB(ClsStrutture.enumModuli.BusinessFile, bNoDefaultPadre) And Not oSecurity.IsUtenteAbilitatoModuloB(ClsStrutture.enumModuli.Anagrafica, bNoDefaultPadre) Then
+            If Not oSecurity.IsUtenteAbilitatoModuloB(ClsStrutture.enumModuli.BusinessFile, bNoDefaultPadre) And Not oSecurity.IsUtenteAbilitatoModuloB(ClsStrutture.enumModuli.ModuloAnagrafiche, bNoDefaultPadre) Then
                 Dim lstCategorieAmmesse As New List(Of Integer)
                 Dim ParametriModulo As ClsParametri = Nothing
 
                 Dim _feTabDecodCollect As ClsFE_Entity_Collection
                 Dim idCategoria As Integer
 
-                _feTabDecodCollect = ClsFE_Entity.GetAllCollection(FE_TabellaDecodifica.SecurityCategoria)
+                _feTabDecodCollect = ClsFE_Entity.GetAllCollection(FE_TabellaDecodifica.FE_TipoDocumento)
                 If Not _feTabDecodCollect Is Nothing AndAlso _feTabDecodCollect.Count > 0 Then
                     For Each tabDeco As ClsFE_Entity In _feTabDecodCollect
                         lstCategorieAmmesse.Add(tabDeco.CodCategoria)
@@ -737,7 +737,7 @@ Public Class CLEQQVIBF
 
         Try
 
-            Return ClsElencoParametriValori.GetValore(ClsParametriPersonalizzazioni.Paramtri.FiltroDocumentiLarghezzatext, ClsFramework.CodiceDitta, ClsFramework.Login, strValore)
+            Return ClsElencoParametriValori.GetValore(ClsParametriPersonalizzazioni.Paramtri.FILTRO_DOCUMENTI_LARGHEZZA_TEXT, ClsFramework.CodiceDitta, ClsFramework.Login, strValore)
 
         Catch excGen As Exception
             Call CLN__STD.GestErr(excGen, Me, "")

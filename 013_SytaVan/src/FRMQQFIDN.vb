@@ -50,7 +50,7 @@ Partial Public Class FRMQQFIDN
         AddHandler oCleVibf.RemoteEvent, AddressOf GestisciEventiEntity
 
         'si occupa di istanziare tutte le entity che verranno poi richiamate via via.
-        If Not oCleVibf.Init(oApp, oScript, oMenu.oCleComm) Then Return False
+        If Not oCleVibf.Init(oApp, oScript, oMenu.oCleComm, "", False, "", "") Then Return False
 
         Return True
     End Function
@@ -747,7 +747,7 @@ Partial Public Class FRMQQFIDN
             Dim sDs As String = oCleVibf.GetNomeFiltro("lbl", v.CorpoCat)
             Dim iLunghezza As Integer
 
-            iLunghezza = oCleVibf.GetLunghezzaLabel(v.CorpoCat.Descrizione)
+            iLunghezza = oCleVibf.GetLunghezzaLabel(v.CorpoCat.Descrizione, 0)
             If Me.pnTop.Controls(sDs) Is Nothing Then
                 Dim lb As New NTSLabel
                 lb.Parent = pnTop

@@ -239,7 +239,7 @@ Partial Public Class FRMQQVIBF
         End Try
     End Sub
 
-    Private Sub FRMQQVIBF_ResizeEnd(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub FRMQQVIBF_ResizeEnd(ByVal sender As Object, ByVal e As EventArgs) Handles Me.ResizeEnd
         Try
             'se sono stati caricati documenti allora carica immagine anteprima
             CaricaAnteprima(iPaginaPdf)
@@ -867,7 +867,7 @@ Partial Public Class FRMQQVIBF
                 oCleVibf.ImpostaFiltroAggiuntivoDocumenti(Convert.ToInt32(oCleVibf.oDocCorrente.IdCategoria), oFiltroPerCategoria)
 
                 oCallParams.dPar1 = Convert.ToDecimal(oCleVibf.oDocCorrente.IdCategoria)
-                oCallParams.ctlPar1 = ClsStrutture.enumProvenienzaZoom.PerCategoria
+                oCallParams.ctlPar1 = ClsStrutture.enumProvenienzaZoom.Categoria
                 oCallParams.ctlPar2 = lstFiltriDocCorrente
                 oCallParams.ctlPar3 = lstFiltriDocumenti
                 oCallParams.ctlPar4 = oFiltroPerCategoria
