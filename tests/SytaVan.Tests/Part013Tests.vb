@@ -1,0 +1,40 @@
+''' <summary>
+''' 013 FRMQQVIBF (VISUALIZZATORE), opened as 004's CLEHHBUSF.AperturaVisualizzatoreSbc opens it (RunChild of
+''' BNQQVIBF with the documents to show). The viewer reads the archive through 004's CLEHHBUSF and 058's SDK,
+''' whose login is behind the integration licence, which the stand-in database refuses.
+''' </summary>
+Public Class Part013Tests
+
+    ' Opened with the documents to show, the viewer makes its entity and Business File's, then stops at
+    ' the refused integration licence and closes.
+    <Fact>
+    Public Sub Vibf_SenzaLicenzaIntegrazioneSiChiude()
+        Dim menu = NuovoMenu()
+        Dim busf As New CLEHHBUSF
+        Assert.True(busf.Init(menu.App, Nothing, menu.oCleComm, "", False, "", ""))
+        Dim docs As New Dictionary(Of Integer, List(Of Integer)) From {{3, New List(Of Integer) From {10, 11}}}
+        Assert.True(busf.AperturaVisualizzatoreSbc(Ditta, docs))
+        Application.DoEvents()
+        Assert.False(Application.OpenForms.Cast(Of Form).Any(Function(f) TypeOf f Is FRMQQVIBF AndAlso Not f.IsDisposed))
+        Assert.Contains("Modulo integrazione con Business non presente in BusinessFile", Log(menu))
+    End Sub
+
+    ' Behind the check: the host hands the viewer the documents found by the SDK (category|id@id;...);
+    ' with more than one document the document toolbar is shown.
+    <Fact>
+    Public Sub Vibf_CaricaVisualizzatoreDaSdk()
+        Dim menu = NuovoMenu()
+        Dim frm As FRMQQVIBF = menu.NTSNewForm("SytaVan", "FRMQQVIBF", "BNQQVIBF", New CLE__CLDP, Ditta)
+        RemoveHandler frm.Load, AddressOf frm.FRMQQVIBF_Load
+        frm.Show()
+        frm.InitControls()
+        Application.DoEvents()
+        frm.ChiediAChild("CARICA_VISUALIZZATORE", "3|10@11;5|20")
+        Assert.True(frm.oCleVibf.bSdk)
+        Assert.Equal({10, 11}, frm.oCleVibf.dicListaDocumentiSDK(3).ToArray)
+        Assert.Equal({20}, frm.oCleVibf.dicListaDocumentiSDK(5).ToArray)
+        Assert.True(frm.pnToolbarAnteprima.Visible)
+        frm.Close()
+    End Sub
+
+End Class
