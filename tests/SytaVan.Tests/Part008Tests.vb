@@ -10,6 +10,8 @@ Public Class Part008Tests
         Esegui("INSERT INTO LANBERIA_FE_Map_Xml_SezioniDett (sf_idsezdett, sf_idsezxml, sf_descrizione, sf_tipodato, sf_lunghezza) VALUES (10, 1, 'Causale', 'varchar', 200)")
         Esegui("INSERT INTO LANBERIA_FE_Map_Xml_TipiOperazioni (to_idtipoopz, to_descrizione) VALUES ('S', 'Sostituisci')")
         Esegui("INSERT INTO LANBERIA_FE_TabTipork (hh_tipork, hh_descr) VALUES ('A', 'Fattura immediata emessa')")
+        Esegui("INSERT INTO LANBERIA_FE_Map_Xml_SezioniDett (sf_idsezdett, sf_idsezxml, sf_descrizione, sf_tipodato, sf_lunghezza) VALUES (11, 1, 'NumeroColli', 'int', 0)")
+        Esegui("INSERT INTO LANBERIA_FE_Map_Xml_TabelleBus (tx_idtabellabus, tx_idsezxml, tx_descrizione) VALUES (1, 1, 'testmag')")
     End Sub
 
     ' A new rule is saved for the company; then a fixed-value parameter of it.
@@ -67,6 +69,31 @@ Public Class Part008Tests
         frm.tlbDuplica_ItemClick(Nothing, Nothing)
         Assert.Contains("Inserire un ordine di applicazione per la regola", Log(menu))
         Assert.Equal(1, Esegui("SELECT * FROM LANBERIA_FE_Map_Xml_Regole WHERE rg_note = 'senza ordine'").Rows.Count)
+        frm.Close()
+    End Sub
+
+    ' A parameter reading a business field (type C) whose database type does not fit the XML field is
+    ' refused: a date column of testmag for an int field.
+    <Fact>
+    Public Sub Mapx_ParametroCampoDiTipoDiversoRifiutato()
+        Sezione()
+        Esegui("INSERT INTO LANBERIA_FE_Map_Xml_Regole (codditt, rg_idsezxml, rg_idtipoopz, rg_ordineapp, rg_tipork, rg_note) VALUES (@p0, 1, 'S', 5, 'A', 'colli')", Ditta)
+        Dim menu = NuovoMenu()
+        Dim frm As FRMQQMAPX = ApriForm(menu, "FRMQQMAPX", "BNQQMAPX", New CLE__CLDP)
+        Dim dtt = frm.dsRegole.Tables("LANBERIA_FE_Map_Xml_Regole")
+        Dim dr = dtt.Select("rg_note = 'colli'")(0)
+        frm.grvRegola.FocusedRowHandle = dtt.Rows.IndexOf(dr)
+        frm.grParametri.Controls(0).Focus()
+        frm.tlbNuovo_ItemClick(Nothing, Nothing)
+        frm.grvParametri.SetFocusedRowCellValue(frm.dr_idsezdett, 11)
+        frm.grvParametri.SetFocusedRowCellValue(frm.dr_tipovalore, "C")
+        frm.grvParametri.SetFocusedRowCellValue(frm.dr_idtabellabus, 1)
+        frm.grvParametri.SetFocusedRowCellValue(frm.dr_campo, "tm_datdoc")
+        frm.grvParametri.SetFocusedRowCellValue(frm.dr_ordineapp, 1)
+        frm.grvParametri.UpdateCurrentRow()
+        frm.tlbSalva_ItemClick(Nothing, Nothing)
+        Assert.Contains("Il campo scelto contiene dati di tipo data e ora mentre la sezione XML accetta solamente dati di tipo intero", Log(menu))
+        Assert.Equal(0, Esegui("SELECT * FROM LANBERIA_FE_Map_Xml_RegoleDett WHERE dr_idregola = @p0", dr("rg_idregola")).Rows.Count)
         frm.Close()
     End Sub
 
