@@ -867,7 +867,7 @@ Partial Public Class FRMQQVIBF
                 oCleVibf.ImpostaFiltroAggiuntivoDocumenti(Convert.ToInt32(oCleVibf.oDocCorrente.IdCategoria), oFiltroPerCategoria)
 
                 oCallParams.dPar1 = Convert.ToDecimal(oCleVibf.oDocCorrente.IdCategoria)
-                oCallParams.ctlPar1 = ClsStrutture.enumProvenienzaZoom.Categoria
+                oCallParams.ctlPar1 = ClsStrutture.enumProvenienzaZoom.Griglia
                 oCallParams.ctlPar2 = lstFiltriDocCorrente
                 oCallParams.ctlPar3 = lstFiltriDocumenti
                 oCallParams.ctlPar4 = oFiltroPerCategoria
