@@ -7,7 +7,7 @@ Partial Public Class CLEQQCOFE
     Inherits CLE__BASE
 
 
-    Public WithEvents ObjBusf As CLEHHBUSF
+    ' ObjBusf: one copy kept, the property in CLEQQCOFE.vb that creates the object on first use.
 
     ''' <summary>
     ''' Matches s exactly and case-sensitively against the RegimeFiscaleType member names. o is set
