@@ -565,11 +565,17 @@ Partial Public Class CLEQQCOFE
 
   Public Overridable Function DatiAllegati_Apri() As Boolean
     Try
+      If Not Me.dsDatiAllegati Is Nothing AndAlso dsDatiAllegati.Tables.Contains(TABELLA_DATI_ALLEGATI) Then
+        RemoveHandler dsDatiAllegati.Tables(TABELLA_DATI_ALLEGATI).ColumnChanging, AddressOf BeforeColUpdate_DatiAllegati
+        RemoveHandler dsDatiAllegati.Tables(TABELLA_DATI_ALLEGATI).ColumnChanged, AddressOf AfterColUpdate_DatiAllegati
+      End If
       ' Each call replaces the attachment data set for the document in idBusRifPerInsCig.
       dsDatiAllegati = New DataSet
       If oCldCofe.DatiAllegati_Apri(idBusRifPerInsCig, dsDatiAllegati) = False Then
         Return False
       End If
+      AddHandler dsDatiAllegati.Tables(TABELLA_DATI_ALLEGATI).ColumnChanging, AddressOf BeforeColUpdate_DatiAllegati
+      AddHandler dsDatiAllegati.Tables(TABELLA_DATI_ALLEGATI).ColumnChanged, AddressOf AfterColUpdate_DatiAllegati
       Return True
     Catch Err As Exception
       ' GestErrorCallThrow chooses between rethrowing and raising the error as a remote event. In

@@ -96,7 +96,7 @@ Partial Public Class CLEQQCOFE
 
 
             ' Hooks are found only if their name carries this prefix exactly as built here.
-            strFunName = "BeforeColUpdate_DatiDatiAllegati_" & e.Column.ColumnName.ToLower
+            strFunName = "BeforeColUpdate_DatiAllegati_" & e.Column.ColumnName.ToLower
             mi = Me.GetType().GetMethod(strFunName)
             If Not mi Is Nothing Then
                 mi.Invoke(Me, New Object() {sender, e})
