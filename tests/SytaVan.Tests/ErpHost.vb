@@ -1,12 +1,13 @@
 Imports System.Data.SqlClient
 Imports System.IO
+Imports Lanveren.BusinessObject.Utilities.Utility
 
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
 ''' <summary>
 ''' The host as the launcher sets it up: an ERP database of the tests' own on the SQL Server stand-in
-''' (host tables from stubs/Host/HostSchema.sql, the suite's tables from ErpTables*.sql), the
-''' application object in batch mode (messages go to the log file) and the menu object.
+''' (host tables from stubs/Host/HostSchema.sql and ErpTables*.sql, the suite's tables from the integration
+''' update AggBusiness), the application object in batch mode (messages go to the log file) and the menu object.
 ''' </summary>
 Public Module ErpHost
 
@@ -41,6 +42,12 @@ Public Module ErpHost
                         cmd.ExecuteNonQuery()
                     End Using
                 Next
+            Next
+            ' The suite's own tables, as the integration update creates them (AggBusiness beside the program).
+            For Each q As queryXml In clsFile.ReadXml(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "AggBusiness"))
+                Using cmd As New SqlCommand(q.query, c)
+                    cmd.ExecuteNonQuery()
+                End Using
             Next
         End Using
         Return csb.ConnectionString
