@@ -17,7 +17,7 @@ Partial Public Class FRMQQCOFE
     'Richiesto da Progettazione Windows Form
     Private components As System.ComponentModel.IContainer
 
-    Friend WithEvents btnApriPrimaNota As SytaVan.SOLNONEXBarMenuItem
+    Friend WithEvents btnApriPrimaNota As SytaVan.NTSBarMenuItem
 
     ''' <summary>
     ''' Prepares the console before it is shown. It returns True only when the business entity was

@@ -733,6 +733,35 @@ namespace SqlServerStandIn
             return Convert.ToInt32(ret);
         }
 
+        /// <summary>The columns an inline table-valued function returns.</summary>
+        public List<string> TableFunctionColumns(string name)
+        {
+            var qs = ((ProcBody(name) as FunctionStatementBody)?.ReturnType as SelectFunctionReturnType)?.SelectStatement.QueryExpression as QuerySpecification;
+            if (qs == null) return new List<string>();
+            return qs.SelectElements.OfType<SelectScalarExpression>().Select(e => e.ColumnName?.Value ?? (e.Expression as ColumnReferenceExpression)?.MultiPartIdentifier.Identifiers.Last().Value).Where(n => n != null).ToList();
+        }
+
+        /// <summary>One column of the first row of an inline table-valued function (OUTER APPLY, through tsql_tvf).</summary>
+        public object CallTableFunction(string name, string col, object[] args)
+        {
+            var body = ProcBody(name) as FunctionStatementBody;
+            if (body == null || !(body.ReturnType is SelectFunctionReturnType rt)) throw new SqlError(208, "Invalid object name '" + name + "'.");
+            var frame = new Dictionary<string, Var>();
+            for (int i = 0; i < body.Parameters.Count; i++)
+            {
+                var t = SqlType.Parse(TypeText(body.Parameters[i].DataType));
+                frame[body.Parameters[i].VariableName.Value.ToLowerInvariant()] = new Var(t, Values.Convert(i < args.Length ? args[i] : null, t));
+            }
+            var save = Frame; Frame = frame;
+            try
+            {
+                var tr = new Translator(this, rt.SelectStatement);
+                using (var c = Command("SELECT " + Translator.Q(col) + " FROM (" + tr.Emit(rt.SelectStatement.QueryExpression) + ") LIMIT 1", tr.Vars))
+                    return c.ExecuteScalar() ?? DBNull.Value;
+            }
+            finally { Frame = save; }
+        }
+
         /// <summary>A scalar user function called from SQL (through tsql_udf).</summary>
         public object CallFunction(string name, object[] args)
         {

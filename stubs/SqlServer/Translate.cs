@@ -18,6 +18,7 @@ namespace SqlServerStandIn
         public Translator(Engine e, TSqlFragment root)
         {
             eng = e; toks = root.ScriptTokenStream; tables = Tables(root).ToList();
+            root.Accept(new ApplyCollector(this));
             root.Accept(new Collector(this));
         }
         class Collector : TSqlFragmentVisitor
@@ -25,11 +26,33 @@ namespace SqlServerStandIn
             readonly Translator t; public Collector(Translator t) { this.t = t; }
             public override void Visit(TSqlFragment n)
             {
-                if (n.FirstTokenIndex < 0 || !Handled(n)) return;
+                if (n.FirstTokenIndex < 0 || !(Handled(n) || t.IsApply(n))) return;
                 if (!t.starts.TryGetValue(n.FirstTokenIndex, out var l)) t.starts[n.FirstTokenIndex] = l = new List<TSqlFragment>();
                 l.Add(n);
             }
         }
+        // OUTER APPLY fn(args) AS x of an inline table-valued function: the join is dropped and each x.col (or an
+        // unqualified column the function returns) becomes tsql_tvf('fn', 'col', args), the column of its first row.
+        readonly Dictionary<string, (string fn, IList<ScalarExpression> args, List<string> cols)> applies = new Dictionary<string, (string, IList<ScalarExpression>, List<string>)>(StringComparer.OrdinalIgnoreCase);
+        class ApplyCollector : TSqlFragmentVisitor
+        {
+            readonly Translator t; public ApplyCollector(Translator t) { this.t = t; }
+            public override void Visit(UnqualifiedJoin n)
+            {
+                if (n.UnqualifiedJoinType == UnqualifiedJoinType.OuterApply && n.SecondTableReference is SchemaObjectFunctionTableReference sf && sf.Alias != null && t.eng.IsUserFunction(sf.SchemaObject.BaseIdentifier.Value))
+                    t.applies[sf.Alias.Value] = (sf.SchemaObject.BaseIdentifier.Value, sf.Parameters, t.eng.TableFunctionColumns(sf.SchemaObject.BaseIdentifier.Value));
+            }
+        }
+        string ApplyColumn(ColumnReferenceExpression cr)
+        {
+            if (applies.Count == 0 || cr.MultiPartIdentifier == null || cr.MultiPartIdentifier.Count > 2) return null;
+            var ids = cr.MultiPartIdentifier.Identifiers; string col = ids.Last().Value;
+            var hit = ids.Count == 2 ? (applies.TryGetValue(ids[0].Value, out var a) ? a : default) : applies.Values.FirstOrDefault(x => x.cols.Contains(col, StringComparer.OrdinalIgnoreCase));
+            if (hit.fn == null) return null;
+            return "tsql_tvf(" + Lit(hit.fn) + ", " + Lit(col) + (hit.args.Count > 0 ? ", " + Args(hit.args) : "") + ")";
+        }
+
+        bool IsApply(TSqlFragment n) => applies.Count > 0 && (n is ColumnReferenceExpression || n is UnqualifiedJoin);
         static bool Handled(TSqlFragment n) => n is FunctionCall || n is CastCall || n is ConvertCall || n is TryCastCall || n is TryConvertCall
             || n is BinaryExpression b && b.BinaryExpressionType == BinaryExpressionType.Add || n is GlobalVariableExpression || n is NamedTableReference
             || n is QuerySpecification || n is SelectScalarExpression || n is InsertSpecification || n is DeleteSpecification || n is AssignmentSetClause
@@ -39,7 +62,7 @@ namespace SqlServerStandIn
         public string Emit(TSqlFragment f)
         {
             if (f == null) return "";
-            if (!active.Contains(f) && Handled(f))
+            if (!active.Contains(f) && (Handled(f) || IsApply(f)))
             {
                 active.Add(f);
                 try { var s = Handle(f); if (s != null) return s; } finally { active.Remove(f); }
@@ -136,7 +159,11 @@ namespace SqlServerStandIn
                 case IIfCall ii: return "(CASE WHEN " + Emit(ii.Predicate) + " THEN " + Emit(ii.ThenExpression) + " ELSE " + Emit(ii.ElseExpression) + " END)";
                 case LeftFunctionCall lf: return "tsql_left(" + Args(lf.Parameters) + ")";
                 case RightFunctionCall rf: return "tsql_right(" + Args(rf.Parameters) + ")";
+                case UnqualifiedJoin uj:
+                    return uj.SecondTableReference is SchemaObjectFunctionTableReference sf && sf.Alias != null && applies.ContainsKey(sf.Alias.Value) ? Emit(uj.FirstTableReference) : null;
                 case ColumnReferenceExpression cr:
+                    if (ApplyColumn(cr) is string ac) return ac;
+                    if (cr.MultiPartIdentifier == null || cr.MultiPartIdentifier.Count <= 2) return null;
                     return string.Join(".", cr.MultiPartIdentifier.Identifiers.Skip(cr.MultiPartIdentifier.Count - 2).Select(i => Q(i.Value)));
                 case NamedTableReference nt:
                     {
