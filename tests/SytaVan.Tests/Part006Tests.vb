@@ -83,4 +83,25 @@ Public Class Part006Tests
         frm.Close()
     End Sub
 
+    ' Attachments (FRMALLEGAT's data): a new row is numbered and marked manual by the column hook; one attached
+    ' automatically can't be deleted.
+    <Fact>
+    Public Sub Cofe_AllegatoNuovoNumeratoAutomaticoNonCancellabile()
+        Esegui("INSERT INTO LANBERIA_FE_Allegati (ID_DatiGenerali, ID_Allegati, NomeAttachment, Manuale, DaPrimaNota) VALUES (5, 3, 'ddt.pdf', 'N', 'N')")
+        Dim menu = NuovoMenu()
+        Dim cle = Apri(menu).oCleCofe
+        cle.idBusRifPerInsCig = 5
+        Assert.True(cle.DatiAllegati_Apri())
+        Dim dtt = cle.dsDatiAllegati.Tables(CLEQQCOFE.TABELLA_DATI_ALLEGATI)
+        Dim dr = dtt.NewRow
+        dtt.Rows.Add(dr)
+        dr("NomeAttachment") = "contratto.pdf"
+        Assert.Equal(4, CInt(dr("ID_Allegati")))
+        Assert.Equal(5, CInt(dr("ID_DatiGenerali")))
+        Assert.Equal("S", dr("Manuale"))
+        Assert.False(cle.DatiAllegati_TestPreCancella(dtt.Select("ID_Allegati = 3")(0)))
+        Assert.Contains("solo i documenti inseriti manualmente", Log(menu))
+        Assert.True(cle.DatiAllegati_TestPreCancella(dr))
+    End Sub
+
 End Class
