@@ -402,7 +402,7 @@ namespace DevExpress.XtraTab
 
     public class XtraTabPageCollection
     {
-        readonly XtraTabControl owner;
+        readonly TabControl owner; // the WinForms pages (XtraTabControl.TabPages is this collection)
         internal XtraTabPageCollection(XtraTabControl owner) { this.owner = owner; }
         public int Count { get { return owner.TabPages.Count; } }
         public XtraTabPage this[int index] { get { return (XtraTabPage)owner.TabPages[index]; } }

@@ -55,3 +55,23 @@ SELECT tm.codditt AS codditt,
   CASE WHEN @modulocoge = 'S' THEN 1 ELSE 0 END AS hh_modulocogeattivo
 FROM testmag tm
 WHERE tm.codditt = @codditt AND tm.tm_tipork = @tipork AND tm.tm_anno = @anno AND tm.tm_serie = @serie AND tm.tm_numdoc = @numdoc;
+-- The actions offered per starting state (FRMAZIONI); its rows come with the suite's integration update.
+CREATE TABLE LANBERIA_FE_TabAzioni (
+  hh_azione varchar(5) NOT NULL, hh_descr varchar(100), hh_tipo varchar(1), hh_stato varchar(3), hh_order int
+);
+-- One check run of FRMCHECKFE (cc_instid), its documents and their anomalies.
+CREATE TABLE LANBERIA_FE_CheckConsolle (
+  cc_instid int NOT NULL, codditt varchar(12), cc_Anomalia varchar(1000), xx_selezionato varchar(1), hh_prog int, hh_xxconto int,
+  hh_xxconto_des varchar(80), hh_tipoDoc varchar(1), hh_tipork varchar(1), xx_tipork varchar(50), hh_anno int, hh_serie varchar(3),
+  hh_numdoc int, xx_datdoc datetime, hh_xxtotdoc decimal(18,2), hh_Id_DatiGenerali int, hh_Id_BusinessFile int, hh_obbl_CIG varchar(1),
+  xx_stato varchar(3), xx_stato_sdi varchar(50), hh_xxdest int, hh_xxdest_des varchar(80), hh_xxpiva varchar(20), hh_xxcodfis varchar(20),
+  hh_xxtipobf int, hh_xxtipobf_des varchar(80), hh_bolloindoc varchar(1), hh_xxbollo decimal(18,2), xx_righe_cig int,
+  hh_beneficiario varchar(200), hh_causale varchar(200), hh_note varchar(200), xx_stato_pa varchar(50), xx_stato_doceasy varchar(50),
+  xx_nome_file_orig varchar(260), xx_id_sdi varchar(50), xx_data_invio_sdi datetime, xx_data_presa_carico_pa datetime,
+  xx_u_msg_id_pec varchar(100), xx_data_gen_xml datetime, xx_tipo_arch varchar(1), hh_note_descr varchar(200), xx_tipo varchar(1),
+  hh_num_fatt_manuale varchar(20), numeroregistrazione int, dataregistrazione datetime
+);
+-- The sending states of each provider (SDI, DocEasy), in display order.
+CREATE TABLE LANBERIA_FE_StatiProvider (
+  hh_provider varchar(20) NOT NULL, hh_codicestato varchar(50) NOT NULL, hh_descrizione varchar(100), hh_ordine int
+);
