@@ -102,14 +102,17 @@ Public Class PluginTests
         frm.Close()
     End Sub
 
-    ' 017: the window needs the Business File entity (BEHHBUSF); without it the host gets no form and
-    ' the log says why.
+    ' 017: with no up-to-date Business File database the window closes as it opens; a reprint code must
+    ' be numeric before anything is printed.
     <Fact>
-    Public Sub Stbg_SenzaBusinessFileNonSiApre()
+    Public Sub Stbg_SenzaBusinessFileSiChiudeERistampaNumerica()
         Dim menu = NuovoMenu()
         Dim frm = ApriForm(menu, "FRMHHSTBG", "BNHHSTBG", New CLE__CLDP)
-        Assert.Null(frm)
-        Assert.Contains("BEHHBUSF", Log(menu))
+        Assert.False(frm.Visible)
+        Dim frm2 As FRMHHSTBG = menu.NTSNewForm("SytaVan", "FRMHHSTBG", "BNHHSTBG", New CLE__CLDP, Ditta)
+        frm2.edCodiceBarcodeRistampa.Text = "12A"
+        frm2.cmdConferma_Click(frm2, EventArgs.Empty)
+        Assert.Contains("Il valore del barcode deve essere numerico", Log(menu))
     End Sub
 
 End Class
