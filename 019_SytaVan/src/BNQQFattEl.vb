@@ -1,4 +1,6 @@
 #Region "Classi"
+' The form's part builds in BNQQFAEP; the models below are the entity's (BEQQFAEP defines BEQQFAEP).
+#If Not BEQQFAEP Then
 
 Partial Public Class FRMQQFAEP
     Inherits FRM__CHIL
@@ -38,7 +40,9 @@ Partial Public Class FRMQQFAEP
     Public WithEvents pnPanel2 As NTSPanel
 End Class
 
+#End If
 #End Region
+#If BEQQFAEP Then
 
 #Region " Classi "
 
@@ -160,3 +164,4 @@ End Class
 #End Region
 
 #End Region
+#End If

@@ -1318,7 +1318,7 @@ Public Class CLDQQFAEP
                 End If
 
                 Select Case dNotificaSdi.tipo
-                    Case ZalvoLia.DatiNotificheSdi.TipoNotifica.Scarto_Esito
+                    Case ZalvoLia.DatiNotificheSdi.TipoNotifica.SCARTO_ESITO_COMMITTENTE
                         '== Scarto esito
                         'Recupera nome e id sdi fattura dalla notifica
                         strSQL = "SELECT ie_nome_fattura AS Nome, ie_id_sdi AS IdSdi FROM LANBERIA_FEPA_Fatture" & _

@@ -71,7 +71,7 @@ Partial Public Class CLEQQFAEP
                             ' Notifications of this type go to notificheInvoiceNext, which is the
                             ' list passed to ImportaFatturePassive. All other types go to
                             ' TrattaNotificheSdiPec.
-                            If notifica.tipo = ZalvoLia.DatiNotificheSdi.TipoNotifica.NotifichePassiveEsitoFattAttiva Then
+                            If notifica.tipo = ZalvoLia.DatiNotificheSdi.TipoNotifica.METADATI_FATTURA Then
                                 notificheInvoiceNext.Add(notifica)
                             Else
                                 notificheFattPassive.Add(notifica)
@@ -210,7 +210,7 @@ Partial Public Class CLEQQFAEP
 
         Dim bLottoImportato As Boolean = False
 
-        Dim versioneFatturaElettronica As Utility.ClsVersione.VersioneFatturaElettronica = Utility.ClsVersione.VersioneFatturaElettronica.VERSIONE_1_2
+        Dim versioneFatturaElettronica As Utility.ClsVersione.VersioneFatturaElettronica = Utility.ClsVersione.VersioneFatturaElettronica.Versione_1_2_1
         Dim nFtDocFromImportPassiveFattEl As Integer = 0
 
         Dim dataRicezioneFAU As Date = Nothing
@@ -307,7 +307,7 @@ Partial Public Class CLEQQFAEP
                             Continue For
                         End If
 
-                        If versioneFatturaElettronica <> Utility.ClsVersione.VersioneFatturaElettronica.VERSIONE_1_2 And versioneFatturaElettronica <> Utility.ClsVersione.VersioneFatturaElettronica.VERSIONE_FSM_1_0 Then
+                        If versioneFatturaElettronica <> Utility.ClsVersione.VersioneFatturaElettronica.Versione_1_2_1 And versioneFatturaElettronica <> Utility.ClsVersione.VersioneFatturaElettronica.Versione_Semplificata_1_0_1 Then
                             strWarning &= intestazioneLog & intestazioneLogNonImportate & "La versione del file XML non è valida, è diversa da 1.2 e da  FSM10"
                             oCldFaep.ScriviLog(RIF_FILENAME, messageId, "Versione del file ", "La versione del file XML non è valida, è diversa da 1.2 e da  FSM10")
                             Continue For
@@ -328,7 +328,7 @@ Partial Public Class CLEQQFAEP
                     ' This check repeats the one above for the signed branch, whose version is
                     ' only known after extraction. Plain XML files have already passed the same
                     ' test.
-                    If versioneFatturaElettronica <> Utility.ClsVersione.VersioneFatturaElettronica.VERSIONE_1_2 And versioneFatturaElettronica <> Utility.ClsVersione.VersioneFatturaElettronica.VERSIONE_FSM_1_0 Then
+                    If versioneFatturaElettronica <> Utility.ClsVersione.VersioneFatturaElettronica.Versione_1_2_1 And versioneFatturaElettronica <> Utility.ClsVersione.VersioneFatturaElettronica.Versione_Semplificata_1_0_1 Then
                         strWarning &= intestazioneLog & intestazioneLogNonImportate & "La versione del file XML non è valida, è diversa da 1.2"
                         oCldFaep.ScriviLog(RIF_FILENAME, messageId, "Versioen File", "La versione del file XML non è valida, è diversa da 1.2")
                         Continue For
@@ -337,9 +337,9 @@ Partial Public Class CLEQQFAEP
                     ' Only the variable matching the current version is assigned here. The other
                     ' one may still hold a previous file's invoice, but it is only read under its
                     ' own version's branches.
-                    If versioneFatturaElettronica = Utility.ClsVersione.VersioneFatturaElettronica.VERSIONE_1_2 Then
+                    If versioneFatturaElettronica = Utility.ClsVersione.VersioneFatturaElettronica.Versione_1_2_1 Then
                         objFattElettrSDI = objFattElettr
-                    ElseIf versioneFatturaElettronica = Utility.ClsVersione.VersioneFatturaElettronica.VERSIONE_FSM_1_0 Then
+                    ElseIf versioneFatturaElettronica = Utility.ClsVersione.VersioneFatturaElettronica.Versione_Semplificata_1_0_1 Then
                         objFattElettrSDISemplificata = objFattElettr
                     End If
 
@@ -351,7 +351,7 @@ Partial Public Class CLEQQFAEP
                     ' *
                     If dataRicezione <> Nothing Then
                         Dim bDataDocMaggioreDataRicezione = False
-                        If versioneFatturaElettronica = Utility.ClsVersione.VersioneFatturaElettronica.VERSIONE_1_2 Then
+                        If versioneFatturaElettronica = Utility.ClsVersione.VersioneFatturaElettronica.Versione_1_2_1 Then
                             For countFatture As Integer = 0 To objFattElettrSDI.FatturaElettronicaBody.Length - 1
                                 ' Only the date parts are compared. With a receipt date of 10/03,
                                 ' a body dated 10/03 at 23:00 passes and a body dated 11/03 blocks
@@ -365,7 +365,7 @@ Partial Public Class CLEQQFAEP
 
                                 End If
                             Next
-                        ElseIf versioneFatturaElettronica = Utility.ClsVersione.VersioneFatturaElettronica.VERSIONE_FSM_1_0 Then
+                        ElseIf versioneFatturaElettronica = Utility.ClsVersione.VersioneFatturaElettronica.Versione_Semplificata_1_0_1 Then
                             For countFatture As Integer = 0 To objFattElettrSDISemplificata.FatturaElettronicaBody.Length - 1
                                 If objFattElettrSDISemplificata.FatturaElettronicaBody(countFatture).DatiGenerali.DatiGeneraliDocumento.Data.Date > dataRicezione.Date Then
 
@@ -394,7 +394,7 @@ Partial Public Class CLEQQFAEP
                     fileIn = Path.GetFileName(objFatturaPassiva.pathFile)
                     intestazioneLogImpostazioni = ""
 
-                    If versioneFatturaElettronica = Utility.ClsVersione.VersioneFatturaElettronica.VERSIONE_1_2 Then
+                    If versioneFatturaElettronica = Utility.ClsVersione.VersioneFatturaElettronica.Versione_1_2_1 Then
                         ' Recupero le date iniziali e le imposto nel file xml passivo
                         If Not AnalizzaDateXmlFornitore(objFattElettrSDI, msgWarningTMP) Then
                             strWarning &= intestazioneLog & intestazioneLogNonImportate & strWarning & vbCrLf & msgWarningTMP
@@ -414,7 +414,7 @@ Partial Public Class CLEQQFAEP
                         intestazioneLogImpostazioni = CreateIntestazioneLog(objFatturaPassiva.nomeFileNoExt, objFattElettrSDI)
                     End If
 
-                    If versioneFatturaElettronica = Utility.ClsVersione.VersioneFatturaElettronica.VERSIONE_FSM_1_0 Then
+                    If versioneFatturaElettronica = Utility.ClsVersione.VersioneFatturaElettronica.Versione_Semplificata_1_0_1 Then
                         ' Recupero le date iniziali e le imposto nel file xml passivo
                         If Not AnalizzaDateXmlFornitoreFSM10(objFattElettrSDISemplificata, msgWarningTMP) Then
                             strWarning &= intestazioneLog & intestazioneLogNonImportate & strWarning & vbCrLf & msgWarningTMP
@@ -457,13 +457,13 @@ Partial Public Class CLEQQFAEP
                     End If
 
                     Dim log As String = ""
-                    If versioneFatturaElettronica = Utility.ClsVersione.VersioneFatturaElettronica.VERSIONE_1_2 Then
+                    If versioneFatturaElettronica = Utility.ClsVersione.VersioneFatturaElettronica.Versione_1_2_1 Then
                         ' Only this version's analysis fills log. The simplified version leaves it
                         ' "".
                         tipoDt = AnalizzaFatture(objFattElettrSDI, RIF_FILENAME, bLottoImportato, sStreamXML, objFatturaPassiva.pathFile, datonotifica, serieDocDefault, nFtDocFromImportPassiveFattEl, msgWarningTMP, datonotifica.idSdi, datonotifica.fatturaPassiva.formato, dataRicezioneFAU, datonotifica.fatturaPassiva.note, idProvider, "", log, completamenteImportata)
                     End If
 
-                    If versioneFatturaElettronica = Utility.ClsVersione.VersioneFatturaElettronica.VERSIONE_FSM_1_0 Then
+                    If versioneFatturaElettronica = Utility.ClsVersione.VersioneFatturaElettronica.Versione_Semplificata_1_0_1 Then
                         tipoDt = AnalizzaFattureFSM10(objFattElettrSDISemplificata, RIF_FILENAME, bLottoImportato, sStreamXML, objFatturaPassiva.pathFile, datonotifica, serieDocDefault, nFtDocFromImportPassiveFattEl, msgWarningTMP, datonotifica.idSdi, datonotifica.fatturaPassiva.formato, dataRicezioneFAU, datonotifica.fatturaPassiva.note, idProvider, "", completamenteImportata)
                     End If
 

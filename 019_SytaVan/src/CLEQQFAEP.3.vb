@@ -63,7 +63,7 @@ Partial Public Class CLEQQFAEP
                 'Dati anagrafici
                 If objFattElettrSDI.FatturaElettronicaHeader.CedentePrestatore.DatiAnagrafici IsNot Nothing Then
                     dtApp = objFattElettrSDI.FatturaElettronicaHeader.CedentePrestatore.DatiAnagrafici.DataIscrizioneAlbo
-                    If Not CheckFormatDt(Year(dtApp), Month(dtApp), Day(dtApp)) Then
+                    If Not CheckFormatDt(Year(dtApp), Month(dtApp), DateAndTime.Day(dtApp)) Then
                         objFattElettrSDI.FatturaElettronicaHeader.CedentePrestatore.DatiAnagrafici.DataIscrizioneAlbo = dtDefault
                     End If
                 End If
@@ -77,7 +77,7 @@ Partial Public Class CLEQQFAEP
                     If objFattElettrSDI.FatturaElettronicaBody(i0).DatiGenerali.DatiOrdineAcquisto IsNot Nothing Then
                         For i1 = 0 To objFattElettrSDI.FatturaElettronicaBody(i0).DatiGenerali.DatiOrdineAcquisto.Length - 1
                             dtApp = objFattElettrSDI.FatturaElettronicaBody(i0).DatiGenerali.DatiOrdineAcquisto(i1).Data
-                            If Not CheckFormatDt(Year(dtApp), Month(dtApp), Day(dtApp)) Then
+                            If Not CheckFormatDt(Year(dtApp), Month(dtApp), DateAndTime.Day(dtApp)) Then
                                 objFattElettrSDI.FatturaElettronicaBody(i0).DatiGenerali.DatiOrdineAcquisto(i1).Data = dtDefault
                             End If
                         Next
@@ -86,7 +86,7 @@ Partial Public Class CLEQQFAEP
                     'Dati generali documento
                     If objFattElettrSDI.FatturaElettronicaBody(i0).DatiGenerali.DatiGeneraliDocumento IsNot Nothing Then
                         dtApp = objFattElettrSDI.FatturaElettronicaBody(i0).DatiGenerali.DatiGeneraliDocumento.Data
-                        If Not CheckFormatDt(Year(dtApp), Month(dtApp), Day(dtApp)) Then
+                        If Not CheckFormatDt(Year(dtApp), Month(dtApp), DateAndTime.Day(dtApp)) Then
                             ' The document date falls back to 1970-01-01 rather than dtDefault, so
                             ' a replaced document date stays distinct from every other replaced
                             ' date.
@@ -98,7 +98,7 @@ Partial Public Class CLEQQFAEP
                     If objFattElettrSDI.FatturaElettronicaBody(i0).DatiGenerali.DatiContratto IsNot Nothing Then
                         For i1 = 0 To objFattElettrSDI.FatturaElettronicaBody(i0).DatiGenerali.DatiContratto.Length - 1
                             dtApp = objFattElettrSDI.FatturaElettronicaBody(i0).DatiGenerali.DatiContratto(i1).Data
-                            If Not CheckFormatDt(Year(dtApp), Month(dtApp), Day(dtApp)) Then
+                            If Not CheckFormatDt(Year(dtApp), Month(dtApp), DateAndTime.Day(dtApp)) Then
                                 objFattElettrSDI.FatturaElettronicaBody(i0).DatiGenerali.DatiContratto(i1).Data = dtDefault
                             End If
                         Next
@@ -108,7 +108,7 @@ Partial Public Class CLEQQFAEP
                     If objFattElettrSDI.FatturaElettronicaBody(i0).DatiGenerali.DatiConvenzione IsNot Nothing Then
                         For i1 = 0 To objFattElettrSDI.FatturaElettronicaBody(i0).DatiGenerali.DatiConvenzione.Length - 1
                             dtApp = objFattElettrSDI.FatturaElettronicaBody(i0).DatiGenerali.DatiConvenzione(i1).Data
-                            If Not CheckFormatDt(Year(dtApp), Month(dtApp), Day(dtApp)) Then
+                            If Not CheckFormatDt(Year(dtApp), Month(dtApp), DateAndTime.Day(dtApp)) Then
                                 objFattElettrSDI.FatturaElettronicaBody(i0).DatiGenerali.DatiConvenzione(i1).Data = dtDefault
                             End If
                         Next
@@ -118,7 +118,7 @@ Partial Public Class CLEQQFAEP
                     If objFattElettrSDI.FatturaElettronicaBody(i0).DatiGenerali.DatiRicezione IsNot Nothing Then
                         For i1 = 0 To objFattElettrSDI.FatturaElettronicaBody(i0).DatiGenerali.DatiRicezione.Length - 1
                             dtApp = objFattElettrSDI.FatturaElettronicaBody(i0).DatiGenerali.DatiRicezione(i1).Data
-                            If Not CheckFormatDt(Year(dtApp), Month(dtApp), Day(dtApp)) Then
+                            If Not CheckFormatDt(Year(dtApp), Month(dtApp), DateAndTime.Day(dtApp)) Then
                                 objFattElettrSDI.FatturaElettronicaBody(i0).DatiGenerali.DatiRicezione(i1).Data = dtDefault
                             End If
                         Next
@@ -128,7 +128,7 @@ Partial Public Class CLEQQFAEP
                     If objFattElettrSDI.FatturaElettronicaBody(i0).DatiGenerali.DatiFattureCollegate IsNot Nothing Then
                         For i1 = 0 To objFattElettrSDI.FatturaElettronicaBody(i0).DatiGenerali.DatiFattureCollegate.Length - 1
                             dtApp = objFattElettrSDI.FatturaElettronicaBody(i0).DatiGenerali.DatiFattureCollegate(i1).Data
-                            If Not CheckFormatDt(Year(dtApp), Month(dtApp), Day(dtApp)) Then
+                            If Not CheckFormatDt(Year(dtApp), Month(dtApp), DateAndTime.Day(dtApp)) Then
                                 objFattElettrSDI.FatturaElettronicaBody(i0).DatiGenerali.DatiFattureCollegate(i1).Data = dtDefault
                             End If
                         Next
@@ -138,7 +138,7 @@ Partial Public Class CLEQQFAEP
                     If objFattElettrSDI.FatturaElettronicaBody(i0).DatiGenerali.DatiDDT IsNot Nothing Then
                         For i1 = 0 To objFattElettrSDI.FatturaElettronicaBody(i0).DatiGenerali.DatiDDT.Length - 1
                             dtApp = objFattElettrSDI.FatturaElettronicaBody(i0).DatiGenerali.DatiDDT(i1).DataDDT
-                            If Not CheckFormatDt(Year(dtApp), Month(dtApp), Day(dtApp)) Then
+                            If Not CheckFormatDt(Year(dtApp), Month(dtApp), DateAndTime.Day(dtApp)) Then
                                 objFattElettrSDI.FatturaElettronicaBody(i0).DatiGenerali.DatiDDT(i1).DataDDT = dtDefault
                             End If
                         Next
@@ -149,15 +149,15 @@ Partial Public Class CLEQQFAEP
                         ' Only the date part of the date-time fields is checked; a replacement
                         ' sets the time to midnight as well.
                         dtAppTime = objFattElettrSDI.FatturaElettronicaBody(i0).DatiGenerali.DatiTrasporto.DataOraRitiro
-                        If Not CheckFormatDt(Year(dtAppTime), Month(dtAppTime), Day(dtAppTime)) Then
+                        If Not CheckFormatDt(Year(dtAppTime), Month(dtAppTime), DateAndTime.Day(dtAppTime)) Then
                             objFattElettrSDI.FatturaElettronicaBody(i0).DatiGenerali.DatiTrasporto.DataOraRitiro = dtDefaultTime
                         End If
                         dtApp = objFattElettrSDI.FatturaElettronicaBody(i0).DatiGenerali.DatiTrasporto.DataInizioTrasporto
-                        If Not CheckFormatDt(Year(dtApp), Month(dtApp), Day(dtApp)) Then
+                        If Not CheckFormatDt(Year(dtApp), Month(dtApp), DateAndTime.Day(dtApp)) Then
                             objFattElettrSDI.FatturaElettronicaBody(i0).DatiGenerali.DatiTrasporto.DataInizioTrasporto = dtDefault
                         End If
                         dtAppTime = objFattElettrSDI.FatturaElettronicaBody(i0).DatiGenerali.DatiTrasporto.DataOraConsegna
-                        If Not CheckFormatDt(Year(dtAppTime), Month(dtAppTime), Day(dtAppTime)) Then
+                        If Not CheckFormatDt(Year(dtAppTime), Month(dtAppTime), DateAndTime.Day(dtAppTime)) Then
                             objFattElettrSDI.FatturaElettronicaBody(i0).DatiGenerali.DatiTrasporto.DataOraConsegna = dtDefaultTime
                         End If
                     End If
@@ -165,7 +165,7 @@ Partial Public Class CLEQQFAEP
                     'Fattura principale
                     If objFattElettrSDI.FatturaElettronicaBody(i0).DatiGenerali.FatturaPrincipale IsNot Nothing Then
                         dtApp = objFattElettrSDI.FatturaElettronicaBody(i0).DatiGenerali.FatturaPrincipale.DataFatturaPrincipale
-                        If Not CheckFormatDt(Year(dtApp), Month(dtApp), Day(dtApp)) Then
+                        If Not CheckFormatDt(Year(dtApp), Month(dtApp), DateAndTime.Day(dtApp)) Then
                             objFattElettrSDI.FatturaElettronicaBody(i0).DatiGenerali.FatturaPrincipale.DataFatturaPrincipale = dtDefault
                         End If
                     End If
@@ -175,7 +175,7 @@ Partial Public Class CLEQQFAEP
                 'Dati veicoli
                 If objFattElettrSDI.FatturaElettronicaBody(i0).DatiVeicoli IsNot Nothing Then
                     dtApp = objFattElettrSDI.FatturaElettronicaBody(i0).DatiVeicoli.Data
-                    If Not CheckFormatDt(Year(dtApp), Month(dtApp), Day(dtApp)) Then
+                    If Not CheckFormatDt(Year(dtApp), Month(dtApp), DateAndTime.Day(dtApp)) Then
                         objFattElettrSDI.FatturaElettronicaBody(i0).DatiVeicoli.Data = dtDefault
                     End If
                 End If
@@ -186,19 +186,19 @@ Partial Public Class CLEQQFAEP
                         If objFattElettrSDI.FatturaElettronicaBody(i0).DatiPagamento(i1).DettaglioPagamento IsNot Nothing Then
                             For ia = 0 To objFattElettrSDI.FatturaElettronicaBody(i0).DatiPagamento(i1).DettaglioPagamento.Length - 1
                                 dtApp = objFattElettrSDI.FatturaElettronicaBody(i0).DatiPagamento(i1).DettaglioPagamento(ia).DataRiferimentoTerminiPagamento
-                                If Not CheckFormatDt(Year(dtApp), Month(dtApp), Day(dtApp)) Then
+                                If Not CheckFormatDt(Year(dtApp), Month(dtApp), DateAndTime.Day(dtApp)) Then
                                     objFattElettrSDI.FatturaElettronicaBody(i0).DatiPagamento(i1).DettaglioPagamento(ia).DataRiferimentoTerminiPagamento = dtDefault
                                 End If
                                 dtApp = objFattElettrSDI.FatturaElettronicaBody(i0).DatiPagamento(i1).DettaglioPagamento(ia).DataScadenzaPagamento
-                                If Not CheckFormatDt(Year(dtApp), Month(dtApp), Day(dtApp)) Then
+                                If Not CheckFormatDt(Year(dtApp), Month(dtApp), DateAndTime.Day(dtApp)) Then
                                     objFattElettrSDI.FatturaElettronicaBody(i0).DatiPagamento(i1).DettaglioPagamento(ia).DataScadenzaPagamento = dtDefault
                                 End If
                                 dtApp = objFattElettrSDI.FatturaElettronicaBody(i0).DatiPagamento(i1).DettaglioPagamento(ia).DataLimitePagamentoAnticipato
-                                If Not CheckFormatDt(Year(dtApp), Month(dtApp), Day(dtApp)) Then
+                                If Not CheckFormatDt(Year(dtApp), Month(dtApp), DateAndTime.Day(dtApp)) Then
                                     objFattElettrSDI.FatturaElettronicaBody(i0).DatiPagamento(i1).DettaglioPagamento(ia).DataLimitePagamentoAnticipato = dtDefault
                                 End If
                                 dtApp = objFattElettrSDI.FatturaElettronicaBody(i0).DatiPagamento(i1).DettaglioPagamento(ia).DataDecorrenzaPenale
-                                If Not CheckFormatDt(Year(dtApp), Month(dtApp), Day(dtApp)) Then
+                                If Not CheckFormatDt(Year(dtApp), Month(dtApp), DateAndTime.Day(dtApp)) Then
                                     objFattElettrSDI.FatturaElettronicaBody(i0).DatiPagamento(i1).DettaglioPagamento(ia).DataDecorrenzaPenale = dtDefault
                                 End If
                             Next
@@ -213,18 +213,18 @@ Partial Public Class CLEQQFAEP
                     If objFattElettrSDI.FatturaElettronicaBody(i0).DatiBeniServizi.DettaglioLinee IsNot Nothing Then
                         For i1 = 0 To objFattElettrSDI.FatturaElettronicaBody(i0).DatiBeniServizi.DettaglioLinee.Length - 1
                             dtApp = objFattElettrSDI.FatturaElettronicaBody(i0).DatiBeniServizi.DettaglioLinee(i1).DataInizioPeriodo
-                            If Not CheckFormatDt(Year(dtApp), Month(dtApp), Day(dtApp)) Then
+                            If Not CheckFormatDt(Year(dtApp), Month(dtApp), DateAndTime.Day(dtApp)) Then
                                 objFattElettrSDI.FatturaElettronicaBody(i0).DatiBeniServizi.DettaglioLinee(i1).DataInizioPeriodo = dtDefault
                             End If
                             dtApp = objFattElettrSDI.FatturaElettronicaBody(i0).DatiBeniServizi.DettaglioLinee(i1).DataFinePeriodo
-                            If Not CheckFormatDt(Year(dtApp), Month(dtApp), Day(dtApp)) Then
+                            If Not CheckFormatDt(Year(dtApp), Month(dtApp), DateAndTime.Day(dtApp)) Then
                                 objFattElettrSDI.FatturaElettronicaBody(i0).DatiBeniServizi.DettaglioLinee(i1).DataFinePeriodo = dtDefault
                             End If
                             'Altri Dati Gestionali
                             If objFattElettrSDI.FatturaElettronicaBody(i0).DatiBeniServizi.DettaglioLinee(i1).AltriDatiGestionali IsNot Nothing Then
                                 For ia = 0 To objFattElettrSDI.FatturaElettronicaBody(i0).DatiBeniServizi.DettaglioLinee(i1).AltriDatiGestionali.Length - 1
                                     dtApp = objFattElettrSDI.FatturaElettronicaBody(i0).DatiBeniServizi.DettaglioLinee(i1).AltriDatiGestionali(ia).RiferimentoData
-                                    If Not CheckFormatDt(Year(dtApp), Month(dtApp), Day(dtApp)) Then
+                                    If Not CheckFormatDt(Year(dtApp), Month(dtApp), DateAndTime.Day(dtApp)) Then
                                         objFattElettrSDI.FatturaElettronicaBody(i0).DatiBeniServizi.DettaglioLinee(i1).AltriDatiGestionali(ia).RiferimentoData = dtDefault
                                     End If
                                 Next
@@ -267,7 +267,7 @@ Partial Public Class CLEQQFAEP
                 'Dati generali documento
                 If objFattElettrSDI.FatturaElettronicaBody(i0).DatiGenerali.DatiGeneraliDocumento IsNot Nothing Then
                     dtApp = objFattElettrSDI.FatturaElettronicaBody(i0).DatiGenerali.DatiGeneraliDocumento.Data
-                    If Not CheckFormatDt(Year(dtApp), Month(dtApp), Day(dtApp)) Then
+                    If Not CheckFormatDt(Year(dtApp), Month(dtApp), DateAndTime.Day(dtApp)) Then
                         ' Same 1970-01-01 fallback as the ordinary invoice format, keeping both
                         ' formats consistent for the document date.
                         objFattElettrSDI.FatturaElettronicaBody(i0).DatiGenerali.DatiGeneraliDocumento.Data = DateSerial(1970, 1, 1)
@@ -275,7 +275,7 @@ Partial Public Class CLEQQFAEP
                 End If
                 If objFattElettrSDI.FatturaElettronicaBody(i0).DatiGenerali.DatiFatturaRettificata IsNot Nothing Then
                     dtApp = objFattElettrSDI.FatturaElettronicaBody(i0).DatiGenerali.DatiFatturaRettificata.DataFR
-                    If Not CheckFormatDt(Year(dtApp), Month(dtApp), Day(dtApp)) Then
+                    If Not CheckFormatDt(Year(dtApp), Month(dtApp), DateAndTime.Day(dtApp)) Then
                         objFattElettrSDI.FatturaElettronicaBody(i0).DatiGenerali.DatiFatturaRettificata.DataFR = dtDefault
                     End If
                 End If

@@ -510,11 +510,11 @@ Partial Public Class CLEQQFAEP
             'Determino tipo documento
             Select Case tipoDoc
                 ' Credit and debit notes both map to "N"; any other type is treated as an invoice.
-                Case FattElettr_Semplificata_1_0_1.TipoDocumentoType.Fattura
+                Case FattElettr_Semplificata_1_0_1.TipoDocumentoType.TD07
                     tipoDocBus = "F"
-                Case FattElettr_Semplificata_1_0_1.TipoDocumentoType.NotaCredito
+                Case FattElettr_Semplificata_1_0_1.TipoDocumentoType.TD08
                     tipoDocBus = "N"
-                Case FattElettr_Semplificata_1_0_1.TipoDocumentoType.NotaDebito
+                Case FattElettr_Semplificata_1_0_1.TipoDocumentoType.TD09
                     tipoDocBus = "N"
                 Case Else
                     tipoDocBus = "F"

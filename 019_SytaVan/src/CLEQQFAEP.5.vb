@@ -324,7 +324,7 @@ Partial Public Class CLEQQFAEP
             ' A failed notification only adds a warning and the loop goes on. True is returned
             ' even with warnings; False only when an exception fills msgErrore.
             For Each notificaPec As DatiNotificaPec In notifichePec
-                If Not oCldFaep.TrattaNotificaPassiva(GestorePEC.TipoNotifica.NotificaPec, notificaPec, strErrore) Then
+                If Not oCldFaep.TrattaNotificaPassiva(GestorePEC.TipoNotifica.PEC, notificaPec, strErrore) Then
                     strWarning &= vbCrLf & "-------------------------------------" & vbCrLf &
                         "--> Errore in fase di scrittura notifica PEC con oggetto: " & notificaPec.oggetto & " e id notifica: " & notificaPec.uniqueMessageId_EmailNotifica & vbCrLf &
                         strErrore
@@ -332,7 +332,7 @@ Partial Public Class CLEQQFAEP
             Next
 
             For Each notificaSdi As DatiNotificheSdi In notificheSdi
-                If Not oCldFaep.TrattaNotificaPassiva(GestorePEC.TipoNotifica.NotificaSdi, notificaSdi, strErrore) Then
+                If Not oCldFaep.TrattaNotificaPassiva(GestorePEC.TipoNotifica.SDI, notificaSdi, strErrore) Then
                     strWarning &= vbCrLf & "-------------------------------------" & vbCrLf &
                         "--> Errore in fase di scrittura notifica SDI con nome file fattura: " & notificaSdi.nomeFileFattura & ", message-id committente: " & notificaSdi.messageIdCommittente & " e id notifica: " & notificaSdi.uniqueMessageId_EmailNotifica & vbCrLf &
                         strErrore
@@ -405,7 +405,7 @@ Partial Public Class CLEQQFAEP
                     ' If no file was produced, saving is skipped but the invoice is still marked
                     ' as sent below.
                     Dim strXML As String = File.ReadAllText(strPathFileNotifica)
-                    If Not oCldFaep.SalvaNotificaPassiva(Nothing, True, NTSCStr(drNotificaEsito("nomeFattura")), NTSCStr(drNotificaEsito("idSDi")), Date.Now, strXML, 0, "", GestorePEC.ProtocolTypeInvioNotificheFE.ESITO, "", "", strDatiFatturaN, strErrore) Then
+                    If Not oCldFaep.SalvaNotificaPassiva(Nothing, True, NTSCStr(drNotificaEsito("nomeFattura")), NTSCStr(drNotificaEsito("idSDi")), Date.Now, strXML, 0, "", IIf(NTSCStr(drNotificaEsito("stato")) = "A", DatiNotificheSdi.TipoNotifica.ESITO_PA_ACCETTATA, DatiNotificheSdi.TipoNotifica.ESITO_PA_RIFIUTATA), "", "", strDatiFatturaN, strErrore) Then
                         strWarning &= vbCrLf & "-------------------------------------" & vbCrLf &
                             "--> Nome fattura: " & NTSCStr(drNotificaEsito("nomeFattura")) & " - id SDI: " & NTSCStr(drNotificaEsito("idSdi")) & " - stato: " & NTSCStr(IIf(NTSCStr(drNotificaEsito("stato")) = "A", "Accettata", "Rifiutata")) & vbCrLf &
                             strErrore

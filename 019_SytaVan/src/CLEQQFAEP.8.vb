@@ -225,7 +225,7 @@ Partial Public Class CLEQQFAEP
         Dim nRigaLotto As Integer
         Dim strNomeFileFattura As String = ""
         Dim strMsgAggiornamentoLotto As String = ""
-        Dim versioneFE As Utility.ClsVersione.VersioneFatturaElettronica = Utility.ClsVersione.VersioneFatturaElettronica.V_1_2
+        Dim versioneFE As Utility.ClsVersione.VersioneFatturaElettronica = Utility.ClsVersione.VersioneFatturaElettronica.Versione_1_2_1
         Dim estensione As String = ""
         Dim strInfoSolelettura As String = ""
 
@@ -370,7 +370,7 @@ Partial Public Class CLEQQFAEP
                         strWarning &= vbCrLf & strMsgAggiornamentoLotto & "La versione del file XML non è valida"
                         Continue For
                     Else
-                        If versioneFE <> Utility.ClsVersione.VersioneFatturaElettronica.V_1_2 And versioneFE <> Utility.ClsVersione.VersioneFatturaElettronica.FSM10 Then
+                        If versioneFE <> Utility.ClsVersione.VersioneFatturaElettronica.Versione_1_2_1 And versioneFE <> Utility.ClsVersione.VersioneFatturaElettronica.Versione_Semplificata_1_0_1 Then
                             strWarning &= vbCrLf & strMsgAggiornamentoLotto & "La versione del file XML non è valida, è diversa da 1.2 e da  FSM10"
                             Continue For
                         End If
@@ -388,16 +388,16 @@ Partial Public Class CLEQQFAEP
                     Continue For
                 End If
 
-                If versioneFE = Utility.ClsVersione.VersioneFatturaElettronica.V_1_2 Then
+                If versioneFE = Utility.ClsVersione.VersioneFatturaElettronica.Versione_1_2_1 Then
                     fatturaXML = CType(fatturaObj, FattElettr_1_2_1.FatturaElettronicaType)
 
                 Else
-                    If versioneFE = Utility.ClsVersione.VersioneFatturaElettronica.FSM10 Then
+                    If versioneFE = Utility.ClsVersione.VersioneFatturaElettronica.Versione_Semplificata_1_0_1 Then
                         fatturaXMLSemplificata = CType(fatturaObj, FattElettr_Semplificata_1_0_1.FatturaElettronicaType)
                     End If
                 End If
 
-                If versioneFE = Utility.ClsVersione.VersioneFatturaElettronica.V_1_2 Then
+                If versioneFE = Utility.ClsVersione.VersioneFatturaElettronica.Versione_1_2_1 Then
                     If Not AnalizzaDateXmlFornitore(fatturaXML, strErrMsg) Then
                         strWarning = strWarning & vbCrLf & strMsgAggiornamentoLotto & strErrMsg
                         Continue For
@@ -414,7 +414,7 @@ Partial Public Class CLEQQFAEP
                 Dim cf_token As String = ""
                 Dim ceckPivaecf As Boolean = False
 
-                If versioneFE = Utility.ClsVersione.VersioneFatturaElettronica.V_1_2 Then
+                If versioneFE = Utility.ClsVersione.VersioneFatturaElettronica.Versione_1_2_1 Then
                     If Not ceckPivaecf And Not strCessionarioCommittentePIVA Is Nothing AndAlso Not fatturaXML.FatturaElettronicaHeader.CessionarioCommittente.DatiAnagrafici.IdFiscaleIVA Is Nothing Then  'VEDI strCessionarioCommittentePIVA=dati business
                         If Not fatturaXML.FatturaElettronicaHeader.CessionarioCommittente.DatiAnagrafici.IdFiscaleIVA.IdCodice Is Nothing Then
                             piva_token = fatturaXML.FatturaElettronicaHeader.CessionarioCommittente.DatiAnagrafici.IdFiscaleIVA.IdCodice.Trim
@@ -435,7 +435,7 @@ Partial Public Class CLEQQFAEP
 
                 End If
 
-                If versioneFE = Utility.ClsVersione.VersioneFatturaElettronica.FSM10 Then
+                If versioneFE = Utility.ClsVersione.VersioneFatturaElettronica.Versione_Semplificata_1_0_1 Then
 
                     If Not AnalizzaDateXmlFornitoreFSM10(fatturaXMLSemplificata, strErrMsg) Then
                         strWarning = strWarning & vbCrLf & strMsgAggiornamentoLotto & strErrMsg
@@ -467,11 +467,11 @@ Partial Public Class CLEQQFAEP
                     Dim bImportato As Boolean = False
 
                     Dim msgWarningAnalizza As String = ""
-                    If versioneFE = Utility.ClsVersione.VersioneFatturaElettronica.V_1_2 Then
+                    If versioneFE = Utility.ClsVersione.VersioneFatturaElettronica.Versione_1_2_1 Then
                         bImportato = AnalizzaFatture(fatturaXML, strNomeFileFattura, lottoFatturaInCorso, data, doc.PathFile, Nothing, serieDocDefault, nRigaLotto, strErrMsg, strIdSDI, "", doc.DataRicezione, "", strTipoDOc, doc.ID.ToString, msgWarningAnalizza, idDatiGen)
                     End If
 
-                    If versioneFE = Utility.ClsVersione.VersioneFatturaElettronica.FSM10 Then
+                    If versioneFE = Utility.ClsVersione.VersioneFatturaElettronica.Versione_Semplificata_1_0_1 Then
                         bImportato = AnalizzaFattureFSM10(fatturaXMLSemplificata, strNomeFileFattura, lottoFatturaInCorso, data, doc.PathFile, Nothing, serieDocDefault, nRigaLotto, strErrMsg, strIdSDI, "", doc.DataRicezione, "", strTipoDOc, doc.ID.ToString, idDatiGen)
                     End If
 

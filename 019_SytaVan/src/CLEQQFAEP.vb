@@ -689,9 +689,9 @@ Partial Public Class CLEQQFAEP
 
 			' Only 0 means plain SMTP; any other value of the SSL flag selects SMTP over SSL.
 			If intImapSSL = 0 Then
-				smtpProtocol = ZalvoLia.GestorePEC.enumProtServerSmtp.smtp
+				smtpProtocol = ZalvoLia.GestorePEC.enumProtServerSmtp.NESSUNO
 			Else
-				smtpProtocol = ZalvoLia.GestorePEC.enumProtServerSmtp.smtpSSL
+				smtpProtocol = ZalvoLia.GestorePEC.enumProtServerSmtp.SSL
 			End If
 
 			Return True

@@ -75,7 +75,7 @@ Partial Public Class FRMIMPORTDOC
     End Sub
 
 
-    Public Overrides Sub GestisciEventiEntity(ByVal sender As Object, ByRef e As SOLNONEXEventArgs)
+    Public Overrides Sub GestisciEventiEntity(ByVal sender As Object, ByRef e As NTSEventArgs)
         Try
             Select Case e.TipoEvento
 

@@ -281,11 +281,11 @@ Partial Public Class FRMQQFAEP
                 result = GetTipoSchedulazione()
                 If result = TipoSchedulazione.IMPORT_DA_PEC Then
                     Me.Importa()
-                ElseIf result = TipoSchedulazione.IMPORT_DA_SDI_SFTP Then
+                ElseIf result = TipoSchedulazione.IMPORT_DA_CARTELLA Then
                     EsecuzioneSchedulataBatch()
-                ElseIf result = TipoSchedulazione.ORDINI_MAPPA_PRODOTTO Then
+                ElseIf result = TipoSchedulazione.IMPORT_DA_PROVIDER Then
                     EsecuzioneSchedulataBatchFE_PassiveProvider()
-                ElseIf result = TipoSchedulazione.IMPORT_FATT_PASS_DOC_EASY Then
+                ElseIf result = TipoSchedulazione.IMPORT_DA_DOCEASY Then
                     EsecuzioneSchedulataBatchDocEasy()
                 Else
                     Me.Close()
@@ -657,7 +657,7 @@ Partial Public Class FRMQQFAEP
             Else
                 oCleFaep.EsecuzioneProvider(oApp.Batch, dataOraEsecuzione, lstDir, strQueryResultProvider, strQueryResult)
                 If lstDir IsNot Nothing AndAlso lstDir.Count > 0 Then
-                    For Each item In lstDir
+                    For Each item As String In lstDir
                         directoryToProcess = item
                         lstSubFiles = Directory.GetFiles(directoryToProcess).ToList
                         If lstSubFiles.Count > 0 Then
@@ -688,7 +688,7 @@ Partial Public Class FRMQQFAEP
                 End If
 
                 If lstDir IsNot Nothing AndAlso lstDir.Count > 0 Then
-                    For Each item In lstDir
+                    For Each item As String In lstDir
                         Dim directoryDaCancellare As String = item
                         ' Only directories left with no files are deleted. Those still holding
                         ' files, such as the excluded .txt ones, are kept.
