@@ -14,6 +14,7 @@ Partial Class FRMAPRIPRIMANOTA
     Private components As System.ComponentModel.IComponent
 
     Public WithEvents cmdConferma As NTSButton
+    Public WithEvents cmdEsci As NTSButton
     Public WithEvents lbCausalelabel As NTSLabel
     Public WithEvents edCausaleRegistrazione As NTSTextBoxNum
     Public WithEvents lbDataRegistrazione As NTSLabel
@@ -28,6 +29,7 @@ Partial Class FRMAPRIPRIMANOTA
 
     Public Overridable Sub InitializeComponent()
         Me.cmdConferma = New SytaVan.NTSButton
+        Me.cmdEsci = New SytaVan.NTSButton
         Me.lbCausalelabel = New SytaVan.NTSLabel
         Me.edCausaleRegistrazione = New SytaVan.NTSTextBoxNum
         Me.lbDataRegistrazione = New SytaVan.NTSLabel
@@ -53,6 +55,13 @@ Partial Class FRMAPRIPRIMANOTA
         Me.cmdConferma.Name = "cmdConferma"
         Me.cmdConferma.Size = New System.Drawing.Size(120, 26)
         Me.cmdConferma.Text = "Conferma"
+        '
+        'cmdEsci
+        '
+        Me.cmdEsci.Location = New System.Drawing.Point(338, 172)
+        Me.cmdEsci.Name = "cmdEsci"
+        Me.cmdEsci.Size = New System.Drawing.Size(120, 26)
+        Me.cmdEsci.Text = "Esci"
         '
         'lbCausalelabel
         '
@@ -197,6 +206,7 @@ Partial Class FRMAPRIPRIMANOTA
         Me.Controls.Add(Me.edCausaleRegistrazione)
         Me.Controls.Add(Me.lbCausalelabel)
         Me.Controls.Add(Me.cmdConferma)
+        Me.Controls.Add(Me.cmdEsci)
         Me.MaximizeBox = False
         Me.MinimizeBox = False
         Me.Name = "FRMAPRIPRIMANOTA"

@@ -175,7 +175,7 @@ Partial Public Class FRMAPRIPRIMANOTA
 
 #Region "Funzioni varie"
 
-    Public Overridable Sub cmdEsci_Click(sender As Object, e As EventArgs)
+    Public Overridable Sub cmdEsci_Click(sender As Object, e As EventArgs) Handles cmdEsci.Click
         Try
             oPar.bPar1 = False
             Me.Close()

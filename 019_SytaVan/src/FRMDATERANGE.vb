@@ -19,7 +19,7 @@ Public Class FRMDATERANGE
     Public WithEvents ckSdiGatewayArrivodoc As NTSCheckBox
     Public WithEvents ckSdiGatewayScartifatt As NTSCheckBox
     Public WithEvents cmdConferma As NTSButton
-    Public WithEvents cmdAnnulla As NTSButton
+    Public WithEvents cmdEsci As NTSButton
 
     Public Function Init(ByRef Menu As CLE__MENU, ByRef Param As CLE__CLDP, Optional ByVal Ditta As String = "", Optional ByRef SharedControls As CLE__EVNT = Nothing) As Boolean
         Try
@@ -48,8 +48,8 @@ Public Class FRMDATERANGE
         ckSdiGatewayArrivodoc = New NTSCheckBox With {.Name = "ckSdiGatewayArrivodoc", .Text = "Lettura documenti arrivati da SDI gateway", .Location = New Point(12, 93), .Size = New Size(300, 19), .Checked = True}
         ckSdiGatewayScartifatt = New NTSCheckBox With {.Name = "ckSdiGatewayScartifatt", .Text = "Lettura scarti fatture da SDI gateway", .Location = New Point(12, 116), .Size = New Size(300, 19), .Checked = True}
         cmdConferma = New NTSButton With {.Name = "cmdConferma", .Text = "Conferma", .Location = New Point(120, 148), .Size = New Size(95, 26)}
-        cmdAnnulla = New NTSButton With {.Name = "cmdAnnulla", .Text = "Annulla", .Location = New Point(222, 148), .Size = New Size(95, 26)}
-        Me.Controls.AddRange(New Control() {lbDaData, edDaData, lbAData, edAData, ckPosizioneFeMail, ckSdiGatewayArrivodoc, ckSdiGatewayScartifatt, cmdConferma, cmdAnnulla})
+        cmdEsci = New NTSButton With {.Name = "cmdEsci", .Text = "Esci", .Location = New Point(222, 148), .Size = New Size(95, 26)}
+        Me.Controls.AddRange(New Control() {lbDaData, edDaData, lbAData, edAData, ckPosizioneFeMail, ckSdiGatewayArrivodoc, ckSdiGatewayScartifatt, cmdConferma, cmdEsci})
         Me.ClientSize = New Size(330, 186)
         Me.FormBorderStyle = FormBorderStyle.FixedDialog
         Me.StartPosition = FormStartPosition.CenterParent
@@ -79,7 +79,7 @@ Public Class FRMDATERANGE
         End Try
     End Sub
 
-    Public Overridable Sub cmdAnnulla_Click(ByVal sender As Object, ByVal e As EventArgs) Handles cmdAnnulla.Click
+    Public Overridable Sub cmdEsci_Click(ByVal sender As Object, ByVal e As EventArgs) Handles cmdEsci.Click
         oPar.bPar1 = False
         Me.Close()
     End Sub

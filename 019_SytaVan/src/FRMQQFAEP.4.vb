@@ -500,7 +500,7 @@ Partial Public Class FRMQQFAEP
 
             If msgFinale.Trim <> "" Then
                 existFile = Path.Combine(oApp.AscDir, "ImportFattElettrMassiva.txt")
-                File.WriteAllText(existFile, outMsg)
+                File.WriteAllText(existFile, msgFinale)
                 If oCleFaep.IsSbc Then
                     IS_ShowFileOnSbc(existFile)
                 Else
