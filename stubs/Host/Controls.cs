@@ -217,6 +217,8 @@ namespace SytaVan
         public NTSComboBox() { combo.SelectedValueChanged += (s, e) => SelectedValueChanged?.Invoke(this, e); }
         public event EventHandler SelectedValueChanged;
         public object DataSource { get { return combo.DataSource; } set { combo.DataSource = value; } }
+        // A bound list raises its change event once its value member is set (the code reads SelectedValue in it).
+        protected override void OnSelectedIndexChanged(EventArgs e) { if (combo.DataSource != null && string.IsNullOrEmpty(combo.ValueMember)) return; base.OnSelectedIndexChanged(e); }
         public string DisplayMember { get { return combo.DisplayMember; } set { combo.DisplayMember = value; } }
         public string ValueMember { get { return combo.ValueMember; } set { combo.ValueMember = value; } }
         public object SelectedValue { get { return combo.SelectedValue; } set { combo.SelectedValue = value ?? DBNull.Value; } }

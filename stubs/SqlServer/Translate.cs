@@ -364,7 +364,9 @@ namespace SqlServerStandIn
         {
             var kind = xml.Options.First(); bool elements = xml.Options.Any(o => o.OptionKind == XmlForClauseOptions.Elements || o.OptionKind == XmlForClauseOptions.ElementsXsiNil || o.OptionKind == XmlForClauseOptions.ElementsAbsent);
             string tag = kind.Value?.Value ?? "row";
-            var cols = eng.Describe(inner, Vars);
+            List<(string, string)> cols;
+            // a correlated subquery can't be described on its own: its names then come from the select list (PATH)
+            try { cols = eng.Describe(inner, Vars); } catch (Exception) { cols = qs.SelectElements.Select(se => ((string)null, "")).ToList(); }
             var parts = new List<string>();
             if (kind.OptionKind == XmlForClauseOptions.Path)
             {
@@ -375,7 +377,7 @@ namespace SqlServerStandIn
             for (int i = 0; i < cols.Count; i++)
             {
                 string name = cols[i].Item1;
-                if (kind.OptionKind == XmlForClauseOptions.Path && (name == null || name.StartsWith("(") || name.Contains(" ") || name.Contains("'") || name.Contains("+")))
+                if (kind.OptionKind == XmlForClauseOptions.Path && (name == null || name == "text()" || name.StartsWith("(") || name.Contains(" ") || name.Contains("'") || name.Contains("+")))
                     parts.Add("ifnull(tsql_xmltext(" + Q("c" + i) + ", " + Lit(cols[i].Item2) + "), '')");
                 else if (elements) parts.Add("ifnull('<" + name + ">' || tsql_xmltext(" + Q("c" + i) + ", " + Lit(cols[i].Item2) + ") || '</" + name + ">', '')");
                 else parts.Add("ifnull(' " + name + "=\"' || tsql_xmltext(" + Q("c" + i) + ", " + Lit(cols[i].Item2) + ") || '\"', '')");
