@@ -438,7 +438,8 @@ namespace SytaVan
         public bool SOLNONEXForzaVisZoom { get { return NTSForzaVisZoom; } set { NTSForzaVisZoom = value; } }
         public string NTSDescr { get; private set; } = "";
 
-        void Describe(string descr) { NTSDescr = descr ?? ""; if (string.IsNullOrEmpty(Caption)) Caption = descr; }
+        // The host binds a column named after its field when the designer gives no FieldName.
+        void Describe(string descr) { NTSDescr = descr ?? ""; if (string.IsNullOrEmpty(Caption)) Caption = descr; if (string.IsNullOrEmpty(FieldName)) FieldName = Name; }
 
         public void NTSSetParam(CLE__MENU menu, string descr) { Describe(descr); }
         public void NTSSetParam(CLE__MENU menu, string descr, object p1, object p2 = null, object p3 = null, object p4 = null) { Describe(descr); }

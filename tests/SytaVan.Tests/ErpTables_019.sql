@@ -13,7 +13,7 @@ CREATE TABLE LANBERIA_FEPA_Fatture (
   ie_nome_lotto_rif varchar(100) NULL, ie_numAllegati int NOT NULL DEFAULT 0, ie_esenzioneN6 int NOT NULL DEFAULT 0,
   ie_numreg int NOT NULL DEFAULT 0, ie_datreg datetime NULL, ie_tiporkDocMag varchar(1) NOT NULL DEFAULT ' ', ie_annoDocMag int NOT NULL DEFAULT 0,
   ie_serieDocMag varchar(3) NOT NULL DEFAULT ' ', ie_numDocDocMag int NOT NULL DEFAULT 0, ie_Id_DatiGenerali int NOT NULL DEFAULT 0,
-  ie_statoContabile int NULL, ie_operatoreAssegnato varchar(50) NULL, ie_codModelloContabile int NOT NULL DEFAULT 0,
+  ie_statoContabile int NULL, ie_operatoreAssegnato varchar(50) NULL, ie_codModelloContabile int NULL DEFAULT 0,
   ie_modelloAutomatico varchar(1) NOT NULL DEFAULT 'N', ie_docStampato varchar(1) NOT NULL DEFAULT 'N', ie_selezionaSftp int NULL, ie_Prog int NULL,
   ie_tregiva varchar(1) NULL, ie_nregiva int NULL, ie_numpro int NULL, ie_alfpro varchar(10) NULL, ie_dtcomiva datetime NULL, ie_escomp int NULL,
   ie_idproces int NOT NULL DEFAULT 0, ie_pn_descr varchar(100) NULL,
