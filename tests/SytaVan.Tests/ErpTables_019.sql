@@ -41,3 +41,4 @@ CREATE TABLE LANBERIA_FE_AnagraExt (codditt varchar(12) NOT NULL, hh_conto int N
 CREATE TABLE LANBERIA_FE_Parametri (
   codditt varchar(12) NOT NULL, hh_codice varchar(50) NOT NULL, hh_valore varchar(max) NULL, hh_descrizione varchar(max) NULL, hh_gruppo varchar(100) NULL,
   PRIMARY KEY (codditt, hh_codice));
+CREATE TABLE LANBERIA_FEPA_Log (lg_id int IDENTITY(1,1) PRIMARY KEY, lg_nome_fattura varchar(100) NULL, lg_idsdi varchar(50) NULL, lg_descrizione varchar(max) NULL, lg_data datetime NULL);

@@ -61,4 +61,39 @@ Public Class Part019Tests
         frm.Dispose()
     End Sub
 
+    ' Manual import of a received invoice file (what the console does after its file dialog): an invoice addressed
+    ' to another VAT number than the company's is refused, logged and not stored.
+    <Fact>
+    Public Sub Faep_ImportManuale_DestinatarioDiversoRifiutato()
+        Esegui("DELETE FROM tabanaz WHERE codditt = @p0; INSERT INTO tabanaz (codditt, tb_azrags, tb_azpiva) VALUES (@p0, 'DEMO SPA', '01234567890')", Ditta)
+        Dim strDir As String = IO.Path.Combine(IO.Path.GetTempPath(), "p019_" & Guid.NewGuid.ToString("N"))
+        IO.Directory.CreateDirectory(strDir)
+        Dim strFile As String = IO.Path.Combine(strDir, "IT05550550550_00A01.xml")
+        IO.File.WriteAllText(strFile, FatturaXml("99999999999"))
+        Dim menu = NuovoMenu()
+        Dim frm = ApriConsolle(menu)
+        Dim strWarning As String = "", strErr As String = ""
+        Assert.True(frm.oCleFaep.EsecuzioneManuale({strFile}, New Date(2026, 12, 1), strWarning, strErr), strErr)
+        Assert.Contains("è diversa quella della ditta corrente", strWarning)
+        Assert.Contains("IMPORTATI 0 DOCUMENTI", strWarning)
+        Assert.Equal(0, Esegui("SELECT * FROM LANBERIA_FEPA_Fatture WHERE ie_nome_fattura LIKE 'IT05550550550_00A01%'").Rows.Count)
+        Assert.Equal(1, Esegui("SELECT * FROM LANBERIA_FEPA_Log WHERE lg_nome_fattura = 'IT05550550550_00A01'").Rows.Count)
+        frm.Dispose()
+    End Sub
+
+    Private Shared Function FatturaXml(ByVal strPivaDestinatario As String) As String
+        Return "<?xml version=""1.0"" encoding=""UTF-8""?>" &
+            "<p:FatturaElettronica versione=""FPR12"" xmlns:p=""http://ivaservizi.agenziaentrate.gov.it/docs/xsd/fatture/v1.2"">" &
+            "<FatturaElettronicaHeader><DatiTrasmissione><IdTrasmittente><IdPaese>IT</IdPaese><IdCodice>05550550550</IdCodice></IdTrasmittente>" &
+            "<ProgressivoInvio>00A01</ProgressivoInvio><FormatoTrasmissione>FPR12</FormatoTrasmissione><CodiceDestinatario>0000000</CodiceDestinatario></DatiTrasmissione>" &
+            "<CedentePrestatore><DatiAnagrafici><IdFiscaleIVA><IdPaese>IT</IdPaese><IdCodice>05550550550</IdCodice></IdFiscaleIVA><Anagrafica><Denominazione>FORNITORE SRL</Denominazione></Anagrafica><RegimeFiscale>RF01</RegimeFiscale></DatiAnagrafici>" &
+            "<Sede><Indirizzo>VIA ROMA 1</Indirizzo><CAP>20100</CAP><Comune>MILANO</Comune><Nazione>IT</Nazione></Sede></CedentePrestatore>" &
+            "<CessionarioCommittente><DatiAnagrafici><IdFiscaleIVA><IdPaese>IT</IdPaese><IdCodice>" & strPivaDestinatario & "</IdCodice></IdFiscaleIVA><Anagrafica><Denominazione>CLIENTE SPA</Denominazione></Anagrafica></DatiAnagrafici>" &
+            "<Sede><Indirizzo>VIA VERDI 2</Indirizzo><CAP>10100</CAP><Comune>TORINO</Comune><Nazione>IT</Nazione></Sede></CessionarioCommittente></FatturaElettronicaHeader>" &
+            "<FatturaElettronicaBody><DatiGenerali><DatiGeneraliDocumento><TipoDocumento>TD01</TipoDocumento><Divisa>EUR</Divisa><Data>2026-11-20</Data><Numero>A01</Numero><ImportoTotaleDocumento>122.00</ImportoTotaleDocumento></DatiGeneraliDocumento></DatiGenerali>" &
+            "<DatiBeniServizi><DettaglioLinee><NumeroLinea>1</NumeroLinea><Descrizione>CONSULENZA</Descrizione><PrezzoUnitario>100.00</PrezzoUnitario><PrezzoTotale>100.00</PrezzoTotale><AliquotaIVA>22.00</AliquotaIVA></DettaglioLinee>" &
+            "<DatiRiepilogo><AliquotaIVA>22.00</AliquotaIVA><ImponibileImporto>100.00</ImponibileImporto><Imposta>22.00</Imposta><EsigibilitaIVA>I</EsigibilitaIVA></DatiRiepilogo></DatiBeniServizi></FatturaElettronicaBody>" &
+            "</p:FatturaElettronica>"
+    End Function
+
 End Class
