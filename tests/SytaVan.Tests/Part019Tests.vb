@@ -5,9 +5,9 @@
 ''' </summary>
 Public Class Part019Tests
 
-    Private Shared Function ApriConsolle(ByVal menu As CLE__MENU) As FRMQQFAEP
+    Private Shared Function ApriConsolle(ByVal menu As CLE__MENU, Optional ByVal par As CLE__CLDP = Nothing) As FRMQQFAEP
         Dim frm As New FRMQQFAEP
-        Assert.True(frm.Init(menu, Nothing, Ditta))
+        Assert.True(frm.Init(menu, par, Ditta))
         frm.InitControls()
         Dim dtt As DataTable = Nothing
         frm.GetDataTableStatiContabili("(qualsiasi)", "", dtt)
@@ -59,6 +59,22 @@ Public Class Part019Tests
         Assert.Equal(" ", CStr(dtt.Rows(0)("ie_stato")))
         Assert.Contains("Non è possibile impostare lo stato Rifiutato", Log(menu))
         frm.Dispose()
+    End Sub
+
+    ' Selection mode (opened by another program with its parameters): the chosen invoice goes back to the caller,
+    ' which must have a supplier account and a document type.
+    <Fact>
+    Public Sub Faep_SelezioneRestituisceFattura()
+        NuovaFattura("IT01234567890_C0001", "9201", 1005, "A")
+        Dim menu = NuovoMenu()
+        Dim par As New CLE__CLDP With {.strParam = CLEHHBUSF.enumFattElettrPassZoomFrom.OrdFrn.ToString}
+        Dim frm = ApriConsolle(menu, par)
+        frm.edDaConto.Text = "1005"
+        frm.edAConto.Text = "1005"
+        frm.cmdRicerca_Click(frm, EventArgs.Empty)
+        frm.cmdConferma_Click(frm, EventArgs.Empty)
+        Assert.True(par.bPar1)
+        Assert.Equal("IT01234567890_C0001", CStr(CType(par.ctlPar1, DataRow)("ie_nome_fattura")))
     End Sub
 
     ' Manual import of a received invoice file (what the console does after its file dialog): an invoice addressed
