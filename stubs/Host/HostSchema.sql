@@ -684,7 +684,7 @@ CREATE TABLE tabanaz (
   tb_azrags varchar(255) NOT NULL DEFAULT '',
   tb_azrags1 varchar(255) NOT NULL DEFAULT '',
   tb_azpiva varchar(255) NOT NULL DEFAULT '',
-  tb_azcodfis varchar(255) NOT NULL DEFAULT '',
+  tb_azcodf varchar(255) NOT NULL DEFAULT '',
   tb_azcodpcon varchar(255) NOT NULL DEFAULT '',
   tb_azcodpcca varchar(255) NOT NULL DEFAULT '',
   tb_aznazion1 varchar(255) NOT NULL DEFAULT '',
