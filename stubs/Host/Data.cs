@@ -65,20 +65,22 @@ namespace SytaVan
         }
 
         // ---- document numbering (table tabnuma: type, series, year -> last number) ----
+        // The last number; with bFiller (the callers' "next number" flag) the next one.
         public virtual int LegNuma(string ditta, string tipo, string serie = " ", int anno = 0, bool bFiller = false, DbConnection dbConn = null)
         {
             var t = OpenRecordset("SELECT tb_numprog FROM tabnuma WHERE codditt = " + CLN__STD.CStrSQL(ditta) + " AND tb_numtipo = " + CLN__STD.CStrSQL(tipo) +
                 " AND tb_numserie = " + CLN__STD.CStrSQL(serie) + " AND tb_numcodl = " + anno, CLE__APP.DBTIPO.DBAZI, dbConn);
-            return t.Rows.Count == 0 ? 0 : CLN__STD.NTSCInt(t.Rows[0][0]);
+            return (t.Rows.Count == 0 ? 0 : CLN__STD.NTSCInt(t.Rows[0][0])) + (bFiller ? 1 : 0);
         }
 
-        public virtual bool AggNuma(string ditta, string tipo, string serie, int anno, int numero, bool bFiller1 = false, bool bFiller2 = false, string strFiller = "", DbConnection dbConn = null)
+        // Writes numero as the last number and returns it.
+        public virtual int AggNuma(string ditta, string tipo, string serie, int anno, int numero, bool bFiller1 = false, bool bFiller2 = false, string strFiller = "", DbConnection dbConn = null)
         {
             string where = " WHERE codditt = " + CLN__STD.CStrSQL(ditta) + " AND tb_numtipo = " + CLN__STD.CStrSQL(tipo) + " AND tb_numserie = " + CLN__STD.CStrSQL(serie) + " AND tb_numcodl = " + anno;
             if (Execute("UPDATE tabnuma SET tb_numprog = " + numero + where, CLE__APP.DBTIPO.DBAZI, dbConn) == 0)
                 Execute("INSERT INTO tabnuma (codditt, tb_numtipo, tb_numserie, tb_numcodl, tb_numprog) VALUES (" + CLN__STD.CStrSQL(ditta) + ", " + CLN__STD.CStrSQL(tipo) + ", " +
                     CLN__STD.CStrSQL(serie) + ", " + anno + ", " + numero + ")", CLE__APP.DBTIPO.DBAZI, dbConn);
-            return true;
+            return numero;
         }
 
         // ---- general numbering, not per company (table tabnumg: type, series, year -> last number) ----
