@@ -226,11 +226,13 @@ Public Class CLDQQMRFP
                 Case DataRowState.Deleted
                     Esegui("DELETE FROM " & strTab & " WHERE " & Where(chiavi, dtr, DataRowVersion.Original, valori), valori.ToArray)
                 Case DataRowState.Added
-                    For Each c As String In colonne
+                    ' Columns left empty take the table's defaults.
+                    Dim nuove As List(Of String) = colonne.Where(Function(c) Not IsDBNull(dtr(c))).ToList
+                    For Each c As String In nuove
                         valori.Add(Valore(dtr(c)))
                     Next
-                    Esegui("INSERT INTO " & strTab & " (" & String.Join(", ", colonne) & ") VALUES (" &
-                           String.Join(", ", colonne.Select(Function(c, i) "@p" & i)) & ")", valori.ToArray)
+                    Esegui("INSERT INTO " & strTab & " (" & String.Join(", ", nuove) & ") VALUES (" &
+                           String.Join(", ", nuove.Select(Function(c, i) "@p" & i)) & ")", valori.ToArray)
                 Case DataRowState.Modified
                     For Each c As String In colonne
                         valori.Add(Valore(dtr(c)))
@@ -239,7 +241,7 @@ Public Class CLDQQMRFP
                     Esegui("UPDATE " & strTab & " SET " & strSet & " WHERE " & Where(chiavi, dtr, DataRowVersion.Original, valori), valori.ToArray)
             End Select
         Next
-        dtt.AcceptChanges()
+        ' The rows' states are accepted by the caller once the whole template is written.
         Return True
     End Function
 

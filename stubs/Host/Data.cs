@@ -261,8 +261,8 @@ namespace SytaVan
         static readonly Dictionary<string, string[]> Keys = new Dictionary<string, string[]>(StringComparer.OrdinalIgnoreCase)
         {
             { "ANAGRA", new[] { "an_conto", "an_descr1", "1" } },
-            { "ANAGRAS", new[] { "an_conto", "an_descr1", "1" } },
-            { "ANAGRAF", new[] { "an_conto", "an_descr1", "1" } },
+            { "ANAGRAS", new[] { "an_conto", "an_descr1", "1", "anagra" } },
+            { "ANAGRAF", new[] { "an_conto", "an_descr1", "1", "anagra" } },
             { "ANAGEN", new[] { "an_conto", "an_descr1", "1" } },
             { "ANAGCA", new[] { "ac_conto", "ac_descr1", "1" } },
             { "ARTICO", new[] { "ar_codart", "ar_descr", "1" } },
@@ -296,7 +296,8 @@ namespace SytaVan
             KeyOf(tabella, out key, out dcol, out perDitta);
             var k = new[] { key, dcol };
             perDitta = perDitta && !string.IsNullOrEmpty(ditta);
-            string sql = "SELECT * FROM " + tabella + " WHERE " + k[0] + " = @code" + (perDitta ? " AND codditt = @ditta" : "") +
+            string[] t;   // ANAGRAS/ANAGRAF are the accounts of anagra
+            string sql = "SELECT * FROM " + (Keys.TryGetValue(tabella, out t) && t.Length > 3 ? t[3] : tabella) + " WHERE " + k[0] + " = @code" + (perDitta ? " AND codditt = @ditta" : "") +
                 (string.IsNullOrWhiteSpace(extraWhere) ? "" : " AND (" + extraWhere + ")");
             var result = new DataTable(tabella);
             using (var c = app.OpenConnection())

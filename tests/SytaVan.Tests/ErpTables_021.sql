@@ -62,3 +62,6 @@ CREATE TABLE LANBERIA_FE_Map_D_Natura (
 );
 -- host ERP tables
 ALTER TABLE anagra ADD an_partite varchar(1) NOT NULL DEFAULT 'N';
+ALTER TABLE tabciva ADD tb_tipacq varchar(1) NOT NULL DEFAULT ' ';
+ALTER TABLE tabciva ADD tb_rilanacq varchar(1) NOT NULL DEFAULT ' ';
+ALTER TABLE tabcauc ADD tb_flriten varchar(1) NOT NULL DEFAULT 'N';
