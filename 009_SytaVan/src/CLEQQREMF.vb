@@ -140,7 +140,7 @@ Public Class CLEQQREMF
 
 			RemoveHandler oCleBusf.RemoteEvent, AddressOf GestioneEccezioniBF
 			AddHandler oCleBusf.RemoteEvent, AddressOf GestioneEccezioniBF
-			If Not oCleBusf.Init(oApp, oScript, oCleComm, strNomeTabella) Then Return False
+			If Not oCleBusf.Init(oApp, oScript, oCleComm, strNomeTabella, False, "", "") Then Return False
 			' Gives the busf entity a back reference to this entity.
 			oCleBusf.Entity = Me
 			Return True

@@ -117,7 +117,7 @@ Partial Public Class FRMQQREMF
             edAData.Text = Date.Today.ToString("dd/MM/yyyy")
             edAOra.NTSSetParam(oMenu, "Da Ora", 8, False)
             edAOra.Text = "24:00:00"
-            edAOra.NTSSetParam(oMenu, "Riferimenti", 50, True)
+            edRiferimenti.NTSSetParam(oMenu, "Riferimenti", 50, True)
 
             ' These overwrite the defaults set above. ElabStartTime is taken when the form object
             ' is created, so the first log load starts at this run.

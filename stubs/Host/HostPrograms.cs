@@ -195,7 +195,7 @@ namespace SytaVan
 
     // Journal entries (prinot/moviva as PRINOT/MOVIVA). The document fields are plain values; the
     // edXxx_Validated hooks take the value the plug-in proposes.
-    public class CLECGPRIN : CLE__BASN
+    public partial class CLECGPRIN : CLE__BASN
     {
         public string ALFPRO1_DOCUMENTO = "", ALFPRO2_DOCUMENTO = "", DATA_DOCUMENTO = "", DESCRIZIONE_DOCUMENTO = "",
             SERIE_DOCUMENTO = "", SERIE_PARTITA_DOCUMENTO = "", strContoCF = "", strDatreg = "", strSegnoContoCf = "",
