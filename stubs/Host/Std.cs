@@ -191,7 +191,7 @@ namespace SytaVan
             Type t = null;
             Assembly asm = null;
             try { asm = LoadAssembly(assemblyName, dirs); }
-            catch (IOException) { }
+            catch (Exception) { }   // not found (a resolver of a plug-in may throw instead): the host's own programs below
             if (asm != null)
             {
                 t = asm.GetType("SytaVan." + className, false, true) ?? asm.GetType(className, false, true);
