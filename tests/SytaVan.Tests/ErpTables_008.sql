@@ -1,5 +1,6 @@
 -- 008 FRMQQMAPX (XML mapping of the e-invoices): the rules and their parameters, and the lists they are
--- built from (XML sections and their fields, operation types, business tables, document types).
+-- built from (XML sections and their fields, operation types, business tables; the document types,
+-- LANBERIA_FE_TabTipork, come with the integration update).
 IF OBJECT_ID('LANBERIA_FE_Map_Xml_Regole') IS NULL CREATE TABLE LANBERIA_FE_Map_Xml_Regole (
   rg_idregola int IDENTITY(1,1) PRIMARY KEY,
   codditt varchar(12) NOT NULL,
@@ -48,8 +49,4 @@ IF OBJECT_ID('LANBERIA_FE_Map_Xml_TipiOperazioni') IS NULL CREATE TABLE LANBERIA
 IF OBJECT_ID('LANBERIA_FE_Map_Xml_SezioniTipiOperazioni') IS NULL CREATE TABLE LANBERIA_FE_Map_Xml_SezioniTipiOperazioni (
   so_idsezxml int NOT NULL,
   so_idtipoopz varchar(1) NOT NULL
-);
-IF OBJECT_ID('LANBERIA_FE_TabTipork') IS NULL CREATE TABLE LANBERIA_FE_TabTipork (
-  hh_tipork varchar(1) NOT NULL PRIMARY KEY,
-  hh_descr varchar(100) NOT NULL DEFAULT ''
 );

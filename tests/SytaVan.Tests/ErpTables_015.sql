@@ -1,5 +1,6 @@
--- 015 FRMQQMAPT (e-invoice code mappings): the mapping tables the form edits, the FatturaPA code lists
--- (LANBERIA_FE_Map_D_*) its combos and checks read, and the company parameters the import reads.
+-- 015 FRMQQMAPT (e-invoice code mappings): the mapping tables the form edits and the FatturaPA code lists
+-- (LANBERIA_FE_Map_D_*) its combos and checks read (the natures, LANBERIA_FE_Map_D_Natura, are 021's; the
+-- company parameters, LANBERIA_FE_Parametri, come with the integration update).
 IF OBJECT_ID('LANBERIA_FE_Map_ModalitaPagamento') IS NULL CREATE TABLE LANBERIA_FE_Map_ModalitaPagamento (
   ID_TipoPagamento smallint NOT NULL DEFAULT 0,
   ID_CodicePagamento smallint NOT NULL DEFAULT 0,
@@ -65,11 +66,6 @@ IF OBJECT_ID('LANBERIA_FE_Map_D_ModalitaPagamento') IS NULL CREATE TABLE LANBERI
   ModalitaPagamento varchar(4) NOT NULL PRIMARY KEY,
   Descrizione varchar(255) NOT NULL DEFAULT ''
 );
-IF OBJECT_ID('LANBERIA_FE_Map_D_Natura') IS NULL CREATE TABLE LANBERIA_FE_Map_D_Natura (
-  Natura varchar(10) NOT NULL PRIMARY KEY,
-  Descrizione varchar(255) NOT NULL DEFAULT '',
-  dt_obsolescenza datetime NULL
-);
 IF OBJECT_ID('LANBERIA_FE_Map_D_CausaliPagamento') IS NULL CREATE TABLE LANBERIA_FE_Map_D_CausaliPagamento (
   CausalePagamento varchar(10) NOT NULL PRIMARY KEY,
   Descrizione varchar(255) NOT NULL DEFAULT ''
@@ -91,10 +87,4 @@ IF OBJECT_ID('LANBERIA_FE_Map_D_TipiDocumento') IS NULL CREATE TABLE LANBERIA_FE
   Descrizione varchar(255) NOT NULL DEFAULT '',
   tipork_ammessi varchar(100) NOT NULL DEFAULT '',
   fl_acconto varchar(1) NOT NULL DEFAULT 'N'
-);
-IF OBJECT_ID('LANBERIA_FE_Parametri') IS NULL CREATE TABLE LANBERIA_FE_Parametri (
-  codditt varchar(12) NOT NULL,
-  hh_anno int NOT NULL DEFAULT 0,
-  hh_codice varchar(100) NOT NULL,
-  hh_valore varchar(255) NULL
 );

@@ -9,7 +9,7 @@ Public Class Part008Tests
         Esegui("INSERT INTO LANBERIA_FE_Map_Xml_Sezioni (sz_idsezxml, sz_descrizione) VALUES (1, 'DatiGeneraliDocumento')")
         Esegui("INSERT INTO LANBERIA_FE_Map_Xml_SezioniDett (sf_idsezdett, sf_idsezxml, sf_descrizione, sf_tipodato, sf_lunghezza) VALUES (10, 1, 'Causale', 'varchar', 200)")
         Esegui("INSERT INTO LANBERIA_FE_Map_Xml_TipiOperazioni (to_idtipoopz, to_descrizione) VALUES ('S', 'Sostituisci')")
-        Esegui("INSERT INTO LANBERIA_FE_TabTipork (hh_tipork, hh_descr) VALUES ('A', 'Fattura immediata emessa')")
+        Esegui("INSERT INTO LANBERIA_FE_TabTipork (hh_tipork, hh_descr) VALUES ('D', 'Fattura differita emessa')")
         Esegui("INSERT INTO LANBERIA_FE_Map_Xml_SezioniDett (sf_idsezdett, sf_idsezxml, sf_descrizione, sf_tipodato, sf_lunghezza) VALUES (11, 1, 'NumeroColli', 'int', 0)")
         Esegui("INSERT INTO LANBERIA_FE_Map_Xml_TabelleBus (tx_idtabellabus, tx_idsezxml, tx_descrizione) VALUES (1, 1, 'testmag')")
     End Sub
@@ -26,7 +26,7 @@ Public Class Part008Tests
         frm.grvRegola.SetFocusedRowCellValue(frm.rg_idsezxml, 1)
         frm.grvRegola.SetFocusedRowCellValue(frm.rg_idtipoopz, "S")
         frm.grvRegola.SetFocusedRowCellValue(frm.rg_ordineapp, 7)
-        frm.grvRegola.SetFocusedRowCellValue(frm.rg_tipork, "A")
+        frm.grvRegola.SetFocusedRowCellValue(frm.rg_tipork, "D")
         frm.grvRegola.UpdateCurrentRow()
         frm.tlbSalva_ItemClick(Nothing, Nothing)
         Dim db = Esegui("SELECT rg_idregola, rg_idsezxml, rg_idtipoopz, rg_tipork FROM LANBERIA_FE_Map_Xml_Regole WHERE codditt = @p0 AND rg_ordineapp = 7", Ditta)
@@ -53,7 +53,7 @@ Public Class Part008Tests
     <Fact>
     Public Sub Mapx_DuplicaRegola()
         Sezione()
-        Esegui("INSERT INTO LANBERIA_FE_Map_Xml_Regole (codditt, rg_idsezxml, rg_idtipoopz, rg_ordineapp, rg_tipork, rg_note) VALUES (@p0, 1, 'S', 3, 'A', 'causale fissa'), (@p0, 1, 'S', 0, 'A', 'senza ordine')", Ditta)
+        Esegui("INSERT INTO LANBERIA_FE_Map_Xml_Regole (codditt, rg_idsezxml, rg_idtipoopz, rg_ordineapp, rg_tipork, rg_note) VALUES (@p0, 1, 'S', 3, 'D', 'causale fissa'), (@p0, 1, 'S', 0, 'D', 'senza ordine')", Ditta)
         Dim menu = NuovoMenu()
         Dim frm As FRMQQMAPX = ApriForm(menu, "FRMQQMAPX", "BNQQMAPX", New CLE__CLDP)
         frm.grRegola.Controls(0).Focus()
@@ -62,7 +62,7 @@ Public Class Part008Tests
         frm.tlbDuplica_ItemClick(Nothing, Nothing)
         Dim db = Esegui("SELECT rg_ordineapp, rg_tipork FROM LANBERIA_FE_Map_Xml_Regole WHERE rg_note = 'causale fissa'")
         Assert.Equal(2, db.Rows.Count)
-        Assert.True(db.Rows.Cast(Of DataRow).All(Function(r) CInt(r("rg_ordineapp")) = 3 AndAlso CStr(r("rg_tipork")) = "A"))
+        Assert.True(db.Rows.Cast(Of DataRow).All(Function(r) CInt(r("rg_ordineapp")) = 3 AndAlso CStr(r("rg_tipork")) = "D"))
 
         dtt = frm.dsRegole.Tables("LANBERIA_FE_Map_Xml_Regole")
         frm.grvRegola.FocusedRowHandle = dtt.Rows.IndexOf(dtt.Select("rg_note = 'senza ordine'")(0))
@@ -77,7 +77,7 @@ Public Class Part008Tests
     <Fact>
     Public Sub Mapx_ParametroCampoDiTipoDiversoRifiutato()
         Sezione()
-        Esegui("INSERT INTO LANBERIA_FE_Map_Xml_Regole (codditt, rg_idsezxml, rg_idtipoopz, rg_ordineapp, rg_tipork, rg_note) VALUES (@p0, 1, 'S', 5, 'A', 'colli')", Ditta)
+        Esegui("INSERT INTO LANBERIA_FE_Map_Xml_Regole (codditt, rg_idsezxml, rg_idtipoopz, rg_ordineapp, rg_tipork, rg_note) VALUES (@p0, 1, 'S', 5, 'D', 'colli')", Ditta)
         Dim menu = NuovoMenu()
         Dim frm As FRMQQMAPX = ApriForm(menu, "FRMQQMAPX", "BNQQMAPX", New CLE__CLDP)
         Dim dtt = frm.dsRegole.Tables("LANBERIA_FE_Map_Xml_Regole")
