@@ -332,7 +332,7 @@ Partial Public Class CLDHHBUSF
             sSQL = "select tb_tipmov " &
                                  " from    LANBERIA_FEPA_ModelliRegistrazione " &
                                  "   inner join    tabcauc on tb_causale = tb_codcauc " &
-                                  String.Format(" where codditt = {0} and tb_codmodello = {1}", CLN__STD.CStrSQL(codditt), nCodModello)
+                                  String.Format(" where LANBERIA_FEPA_ModelliRegistrazione.codditt = {0} and tb_codmodello = {1}", CLN__STD.CStrSQL(codditt), nCodModello)
 
             Dim dtMemory As DataTable = OpenRecordset(sSQL)
             If dtMemory.Rows.Count > 0 AndAlso (dtMemory.Rows(0).Item("tb_tipmov").ToUpper.Trim = "E") Then
@@ -418,7 +418,7 @@ Partial Public Class CLDHHBUSF
             Dim sSQL As String = "select tb_causale, tb_tipreg, tb_numregi, tb_segnoiva " &
                                  " from    LANBERIA_FEPA_ModelliRegistrazione " &
                                  "   inner join    tabcauc on tb_causale = tb_codcauc " &
-                                  String.Format(" where codditt = {0} and tb_codmodello = {1}", CLN__STD.CStrSQL(codditt), nCodModello)
+                                  String.Format(" where LANBERIA_FEPA_ModelliRegistrazione.codditt = {0} and tb_codmodello = {1}", CLN__STD.CStrSQL(codditt), nCodModello)
 
             Dim dtMemory As DataTable = OpenRecordset(sSQL)
             If dtMemory.Rows.Count > 0 Then

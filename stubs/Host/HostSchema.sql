@@ -4,6 +4,7 @@
 
 CREATE TABLE anagra (
   codditt varchar(12) NOT NULL,
+  an_partite varchar(1) NOT NULL DEFAULT 'N',
   an_abi varchar(255) NOT NULL DEFAULT '',
   an_accperidett varchar(255) NOT NULL DEFAULT '',
   an_banc1 varchar(255) NOT NULL DEFAULT '',
@@ -696,6 +697,8 @@ CREATE TABLE tabanaz (
 
 CREATE TABLE tabciva (
   codditt varchar(12) NOT NULL,
+  tb_tipacq varchar(1) NOT NULL DEFAULT ' ',
+  tb_rilanacq varchar(1) NOT NULL DEFAULT ' ',
   tb_codciva int NOT NULL,
   tb_desciva varchar(255) NOT NULL DEFAULT '',
   tb_aliq decimal(18,6) NOT NULL DEFAULT 0,
@@ -730,11 +733,11 @@ CREATE TABLE tabstpg (
 
 CREATE TABLE tabcauc (
   codditt varchar(12) NOT NULL,
+  tb_flriten varchar(1) NOT NULL DEFAULT 'N',
   tb_codcauc int NOT NULL,
   tb_descauc varchar(255) NOT NULL DEFAULT '',
-  tb_causale int NOT NULL DEFAULT 0,
-  tb_codmodello int NOT NULL DEFAULT 0,
   tb_caucaca int NOT NULL DEFAULT 0,
+  tb_numregi int NOT NULL DEFAULT 0,
   tb_numregi2 int NOT NULL DEFAULT 0,
   tb_segnoiva varchar(255) NOT NULL DEFAULT '',
   tb_tipmov varchar(255) NOT NULL DEFAULT '',
@@ -945,3 +948,11 @@ CREATE TABLE MENUPOP (
 );
 
 INSERT INTO tabinsg (tb_codinsg, tb_desinsg) VALUES (1, '');
+CREATE TABLE CAUCSET (
+  cs_codcauc int NOT NULL,
+  cs_riga int NOT NULL,
+  cs_darave varchar(1) NOT NULL DEFAULT '',
+  cs_conto int NOT NULL DEFAULT 0,
+  cs_autdescau int NOT NULL DEFAULT 0,
+  PRIMARY KEY (cs_codcauc, cs_riga)
+);
