@@ -916,7 +916,7 @@ Public Class CLEQQCNSO
 
 				ok = ImportaOrdiniNsoPec(bBatch, notificheNso, lNumNotificheFatture, strMsgErroriImp, lNumErroriImp, strWarning, strMsgErrore)
 
-				strWarning = strWarning & vbNewLine & vbNewLine & "IMPORTATI " & nNumFatELPECImp & " DOCUMENTI"
+				strWarning = strWarning & vbNewLine & vbNewLine & "IMPORTATI " & lNumNotificheFatture & " DOCUMENTI"
 
 				If strErrori2.Trim <> "" Then
 					strWarning = strWarning & vbNewLine & "=================================="
@@ -1592,7 +1592,7 @@ Public Class CLEQQCNSO
 				Return False
 			End If
 
-			drRow.Item("or_id_stato") = CLDHHBUSF.StatoNSO.AChiusura
+			drRow.Item("or_id_stato") = CLDHHBUSF.StatoNSO.CHIUSO_A_SALDO
 			drRow.Item("xx_descrizione_stato") = oCldCNSO.DecodificaStato(NTSCInt(drRow.Item("or_id_stato")))
 
 			drRow.AcceptChanges()
