@@ -13,6 +13,10 @@ Partial Public Class FRMQQCKIN
     ''' before Elaborazione runs.
     ''' </summary>
     Public oCleCkin As CLEQQCKIN
+    ''' <summary>The parameters the caller passed to Init (kept twice, as the Init sets both).</summary>
+    Public oCallParams As CLE__CLDP
+    Public oPar As CLE__CLDP
+    Private components As System.ComponentModel.IContainer
     ''' <summary>
     ''' This must exist before LoadToolTips is called, because that method begins with tt.RemoveAll.
     ''' </summary>

@@ -134,6 +134,6 @@ Partial Public Class FRMQQCKIN
 End Class
 
 Public Class CKIN_TAG
-    Public CkEsito As String = ""
-    Public CkDoc As String = ""
+    Public Property CkEsito As String = ""
+    Public Property CkDoc As String = ""
 End Class

@@ -79,6 +79,16 @@ Partial Public Class FRMQQCKIN
 	Public WithEvents lbCheck_LnkBus_PathAgg As NTSCore.NTSLabel
 	Public WithEvents lbCheck_LnkBus_PathRpt As NTSCore.NTSLabel
 	Public WithEvents tlbZoom As NTSCore.NTSBarButtonItem
+	Public WithEvents NtsBarManager1 As NTSCore.NTSBarManager
+	Public WithEvents tlbMain As NTSCore.NTSBar
+	Public WithEvents tlbElabora As NTSCore.NTSBarButtonItem
+	Public WithEvents tlbEsci As NTSCore.NTSBarButtonItem
+	Public WithEvents barDockControlTop As DevExpress.XtraBars.BarDockControl
+	Public WithEvents barDockControlBottom As DevExpress.XtraBars.BarDockControl
+	Public WithEvents barDockControlLeft As DevExpress.XtraBars.BarDockControl
+	Public WithEvents barDockControlRight As DevExpress.XtraBars.BarDockControl
+	Public WithEvents pnDb As NTSCore.NTSPanel
+	Public WithEvents lbLnkBF_Sql As NTSCore.NTSLabel
 	Public WithEvents lbCheck_LnkBus_ObjBusf As NTSCore.NTSLabel
 	Public WithEvents edLnkBus_ObjBusf As NTSCore.NTSTextBoxStr
 	Public WithEvents lbLnkBus_ObjBusf As NTSCore.NTSLabel

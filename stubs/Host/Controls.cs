@@ -366,7 +366,7 @@ namespace SytaVan
         public NTSBarManager() { }
         public NTSBarManager(IContainer c) : base(c) { }
     }
-    public class NTSBar : DevExpress.XtraBars.Bar
+    public partial class NTSBar : DevExpress.XtraBars.Bar
     {
         public Size FloatSize { get; set; }
         public void NTSSetToolTip() { }
