@@ -77,7 +77,7 @@ Partial Public Class FRMQQCNSO
             AddHandler oCleCnso.RemoteEvent, AddressOf GestisciEventiEntity
             ' If Init fails, the form is not usable. The extra message appears only when no
             ' business file was loaded. Either way the caller gets False.
-            If oCleCnso.Init(oApp, NTSScript, oMenu.oCleComm, oCleCnso.NOME_TAB_ORDINI) = False Then
+            If oCleCnso.Init(oApp, NTSScript, oMenu.oCleComm, oCleCnso.NOME_TAB_ORDINI, False, "", "") = False Then
                 If oCleCnso.ocleBusf Is Nothing Then
                     oApp.MsgBoxInfo("BusinessFile non trovato, non è possibile aprire la console")
                 End If

@@ -366,7 +366,7 @@ Partial Public Class FRMQQCNSO
 
     End Sub
 
-    Public Overridable Sub tlbImportaNSOFs_ItemClick(sender As Object, e As DevExpress.XtraBars.ItemClickEventArgs) Handles tlbImportaNSOFs.ItemClick
+    Public Overridable Sub tlbImportaNSOFs_ItemClick(sender As Object, e As DevExpress.XtraBars.ItemClickEventArgs) Handles tlbImportaNSOFs.ItemClick, tlbImport.ItemClick
 
 
         Me.Cursor = Cursors.WaitCursor
@@ -639,7 +639,7 @@ Partial Public Class FRMQQCNSO
 
     End Sub
 
-    Public Overridable Sub tlbEliminaNso_ItemClick(sender As Object, e As DevExpress.XtraBars.ItemClickEventArgs) Handles tlbEliminaNso.ItemClick
+    Public Overridable Sub tlbEliminaNso_ItemClick(sender As Object, e As DevExpress.XtraBars.ItemClickEventArgs) Handles tlbEliminaNso.ItemClick, tlbElimina.ItemClick
 
         Dim messageErrore As String = ""
 

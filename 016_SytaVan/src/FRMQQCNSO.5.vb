@@ -108,7 +108,7 @@ Partial Public Class FRMQQCNSO
   End Sub
 #End Region
 
-  Private Sub NtsBarHelp_ItemClick(sender As Object, e As ItemClickEventArgs) Handles tlbGuida.ItemClick
+  Private Sub NtsBarHelp_ItemClick(sender As Object, e As ItemClickEventArgs)
     ' F1 is sent back to the form so the usual help handling opens for this screen.
     SendKeys.Send("{F1}")
   End Sub
@@ -504,7 +504,7 @@ Partial Public Class FRMQQCNSO
 
   End Sub
 
-  Private Sub tlbViewXML_ItemClick(sender As Object, e As ItemClickEventArgs) Handles tlbApriImpegnoCliente.ItemClick
+  Private Sub tlbViewXML_ItemClick(sender As Object, e As ItemClickEventArgs)
 
     Try
       If grvNso.NTSGetCurrentDataRow Is Nothing Then Exit Sub

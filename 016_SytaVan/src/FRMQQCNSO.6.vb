@@ -226,4 +226,56 @@ Partial Public Class FRMQQCNSO
 
     End Sub
 
+    Private Sub tlbStampa_ItemClick(sender As System.Object, e As DevExpress.XtraBars.ItemClickEventArgs) Handles tlbStampa.ItemClick
+        Try
+            grNso.Print()
+        Catch ex As Exception
+            GestErr(ex, Me, "")
+        End Try
+    End Sub
+
+    Private Sub tlbStampaVideo_ItemClick(sender As System.Object, e As DevExpress.XtraBars.ItemClickEventArgs) Handles tlbStampaVideo.ItemClick
+        Try
+            grNso.ShowPrintPreview()
+        Catch ex As Exception
+            GestErr(ex, Me, "")
+        End Try
+    End Sub
+
+    ''' <summary>The orders of the grid as an Excel sheet in AscDir, then opened.</summary>
+    Private Sub tlbToExcel_ItemClick(sender As System.Object, e As DevExpress.XtraBars.ItemClickEventArgs) Handles tlbToExcel.ItemClick
+        Dim strFile As String = ""
+        Try
+            If dcNso Is Nothing OrElse dcNso.DataSource Is Nothing Then Exit Sub
+            strFile = Path.Combine(oApp.AscDir, "BNQQCNSO_" & DateTime.Now.ToString("yyyyMMdd_HHmmss") & ".xls")
+            grNso.ExportToXls(strFile)
+            If oCleCnso.IsSbc Then
+                IS_ShowFileOnSbc(strFile)
+            Else
+                Process.Start(strFile)
+            End If
+        Catch ex As Exception
+            GestErr(ex, Me, "")
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' The console's scheduling file: the import of the orders from PEC, the run GetTipoSchedulazione
+    ''' takes by default (the dialogs of the other imports write their own).
+    ''' </summary>
+    Private Sub tlbCreaBub_ItemClick(sender As System.Object, e As DevExpress.XtraBars.ItemClickEventArgs) Handles tlbCreaBub.ItemClick
+        Dim strFile As String = oApp.AscDir & "\BNQQCNSO.BUB"
+        Try
+            If File.Exists(strFile) Then
+                If oApp.MsgBoxInfoYesNo_DefNo(oApp.Tr(Me, 128744957738192000, "Esiste già un file con nome |" & strFile & "|: sovrascriverlo?")) = Windows.Forms.DialogResult.No Then Exit Sub
+            End If
+            Using sw As New StreamWriter(strFile, False)
+                sw.WriteLine("TIPO_SCHEDULAZIONE=" & CInt(TipoSchedulazione.IMPORT_DA_PEC))
+            End Using
+            oApp.MsgBoxInfo(oApp.Tr(Me, 128744371685129000, "Creato file |" & strFile & "| correttamente"))
+        Catch ex As Exception
+            GestErr(ex, Me, "")
+        End Try
+    End Sub
+
 End Class
