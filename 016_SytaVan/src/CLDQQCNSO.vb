@@ -156,12 +156,15 @@ Public Class CLDQQCNSO
 							 strSQL &= " AND " & strCond.Replace("@p", "@p" & v.Count)
 							 v.Add(valore)
 						 End Sub
-			If daDataEmissione > DateTime.MinValue Then filtro("O.or_issue_date >= @p", daDataEmissione.Date)
-			If aDataEmissione > DateTime.MinValue Then filtro("O.or_issue_date < @p", aDataEmissione.Date.AddDays(1))
-			If daDataRicezione > DateTime.MinValue Then filtro("O.or_data_ricezione >= @p", daDataRicezione.Date)
-			If aDataRicezione > DateTime.MinValue Then filtro("O.or_data_ricezione < @p", aDataRicezione.Date.AddDays(1))
-			If daDataAssegnazione > DateTime.MinValue Then filtro("O.or_data_assegnazione >= @p", daDataAssegnazione.Date)
-			If aDataAssegnazione > DateTime.MinValue Then filtro("O.or_data_assegnazione < @p", aDataAssegnazione.Date.AddDays(1))
+			' A date left at its empty value (1900-01-01 or before) does not filter; an order with no date
+			' counts as 1900-01-01, so the console's default ranges 1900-2099 keep it.
+			Dim daA = Sub(strCol As String, dDa As DateTime, dA As DateTime)
+						  If dDa > NullDate Then filtro("ISNULL(" & strCol & ", '19000101') >= @p", dDa.Date)
+						  If dA > NullDate Then filtro("ISNULL(" & strCol & ", '19000101') < @p", dA.Date.AddDays(1))
+					  End Sub
+			daA("O.or_issue_date", daDataEmissione, aDataEmissione)
+			daA("O.or_data_ricezione", daDataRicezione, aDataRicezione)
+			daA("O.or_data_assegnazione", daDataAssegnazione, aDataAssegnazione)
 			If anno > 0 Then
 				filtro("O.or_issue_date >= @p", New DateTime(anno, 1, 1))
 				filtro("O.or_issue_date < @p", New DateTime(anno + 1, 1, 1))
