@@ -10,10 +10,10 @@ Partial Public Class FRMQQCKIN
 
   Public bElabON As Boolean
 
-  Public CKIN_Color_BF_Dark As System.Drawing.Color
-  Public CKIN_Color_BF_Light As System.Drawing.Color
-  Public CKIN_Color_Bus_Dark As System.Drawing.Color
-  Public CKIN_Color_Bus_Light As System.Drawing.Color
+  Public CKIN_Color_BF_Dark As System.Drawing.Color = Color.DarkOrange
+  Public CKIN_Color_BF_Light As System.Drawing.Color = Color.Orange
+  Public CKIN_Color_Bus_Dark As System.Drawing.Color = Color.DeepSkyBlue
+  Public CKIN_Color_Bus_Light As System.Drawing.Color = Color.LightSkyBlue
 
   Public WithEvents fmDLL As NTSGroupBox
   Public WithEvents fmDB As NTSGroupBox

@@ -20,7 +20,7 @@ Partial Public Class FRMQQCKIN
     ''' <summary>
     ''' This must exist before LoadToolTips is called, because that method begins with tt.RemoveAll.
     ''' </summary>
-    Public tt As ToolTip
+    Public tt As New ToolTip
 
     Public WithEvents pnArc As SytaVan.NTSPanel
 

@@ -15,15 +15,15 @@ Partial Public Class FRMQQCKIN
     Public dtrBusConnAZ As DataRow
 
     'X colorare tab e groupbox
-    Public CKIN_Color_Ok_Dark As System.Drawing.Color
+    Public CKIN_Color_Ok_Dark As System.Drawing.Color = Color.Green
     ''' <summary>
     ''' All four colours must be assigned before any check runs. An unassigned Color is Color.Empty,
     ''' and a Control given an Empty BackColor takes its parent's background, so no green or red cue
     ''' appears.
     ''' </summary>
-    Public CKIN_Color_Ok_Light As System.Drawing.Color
-    Public CKIN_Color_Ko_Dark As System.Drawing.Color
-    Public CKIN_Color_Ko_Light As System.Drawing.Color
+    Public CKIN_Color_Ok_Light As System.Drawing.Color = Color.LightGreen
+    Public CKIN_Color_Ko_Dark As System.Drawing.Color = Color.Red
+    Public CKIN_Color_Ko_Light As System.Drawing.Color = Color.LightCoral
 
 #Region " Controlli"
 

@@ -38,7 +38,7 @@ namespace DevExpress.Utils
         public Color BackColor2 { get; set; }
         public Color ForeColor { get; set; }
         public Color BorderColor { get; set; }
-        public Font Font { get; set; }
+        public Font Font { get { return font ?? System.Windows.Forms.Control.DefaultFont; } set { font = value; } } Font font; // never null, as in DevExpress
         public Image Image { get; set; }
         public System.Drawing.Drawing2D.LinearGradientMode GradientMode { get; set; }
         public FontStyle FontStyleDelta { get; set; }
