@@ -35,37 +35,43 @@ Public Class Part016Tests
         Esegui("INSERT INTO anagra (codditt, an_conto, an_tipo, an_descr1, an_pariva) VALUES (@p0, 1001, 'C', 'ASL UNO', '01234567890')", Ditta)
         Dim menu = NuovoMenu()
         Dim frm = ApriConsole(menu)
-        Dim ent As CLEQQCNSO = frm.oCleCnso
-        Dim docSBD As UBL_SBD.StandardBusinessDocument = Nothing, docOrdine As UBL_Ordine.OrderType = Nothing
-        Assert.True(ent.ocleBusf.NSO_GetObjDocumentAndOrder(ent.ocleBusf.GetUTF8ByteArray(Ordine), docSBD, docOrdine, ""))
         Dim conto As Integer = 0, idSbd As Integer = 0, idNso As Integer = 0, err As String = ""
-        Assert.True(ent.NSO_ControlloValiditaDatiFornitore(docOrdine.SellerSupplierParty.Party.EndpointID.Value, err), err)
-        ent.DeterminaDatiBusiness("IT01234567890", "IT01234567890", conto, docOrdine.BuyerCustomerParty, err, "")
-        Assert.Equal(1001, conto)
-        Assert.True(ent.InsertXML_NSO(docSBD, docOrdine, "ordine7", "MAN", 0, "test", New Date(2026, 12, 14), conto, conto, idSbd, idNso, err), err)
-        Assert.False(ent.InsertXML_NSO(docSBD, docOrdine, "ordine7", "MAN", 0, "test", New Date(2026, 12, 14), conto, conto, idSbd, idNso, err))
-        Assert.Equal(2, Esegui("SELECT * FROM LANBERIA_NSO_Order_Line WHERE codditt = @p0 AND ol_id_nso = @p1", Ditta, idNso).Rows.Count)
+        Try
+            Dim ent As CLEQQCNSO = frm.oCleCnso
+            Dim docSBD As UBL_SBD.StandardBusinessDocument = Nothing, docOrdine As UBL_Ordine.OrderType = Nothing
+            Assert.True(ent.ocleBusf.NSO_GetObjDocumentAndOrder(ent.ocleBusf.GetUTF8ByteArray(Ordine), docSBD, docOrdine, ""))
+            Assert.True(ent.NSO_ControlloValiditaDatiFornitore(docOrdine.SellerSupplierParty.Party.EndpointID.Value, err), err)
+            ent.DeterminaDatiBusiness("IT01234567890", "IT01234567890", conto, docOrdine.BuyerCustomerParty, err, "")
+            Assert.Equal(1001, conto)
+            Assert.True(ent.InsertXML_NSO(docSBD, docOrdine, "ordine7", "MAN", 0, "test", New Date(2026, 12, 14), conto, conto, idSbd, idNso, err), err)
+            Assert.False(ent.InsertXML_NSO(docSBD, docOrdine, "ordine7", "MAN", 0, "test", New Date(2026, 12, 14), conto, conto, idSbd, idNso, err))
+            Assert.Equal(2, Esegui("SELECT * FROM LANBERIA_NSO_Order_Line WHERE codditt = @p0 AND ol_id_nso = @p1", Ditta, idNso).Rows.Count)
 
-        CType(frm.Controls.Find("edIdOrdine", True)(0), Control).Text = "ORD"
-        Assert.True(frm.LeggiOrdiniNSO())
-        Dim dtt = frm.dsNso.Tables("LANBERIA_NSO_Order")
-        Dim r = dtt.Rows.Cast(Of DataRow).Single
-        Assert.Equal("ASL UNO", r("xx_cliente"))
-        Assert.Equal("CIG123", r("or_originator_document_reference_id"))
-        Assert.Equal("CUP", r("xx_tipo_reference"))
-        Assert.Equal(150D, CDec(r("or_tax_exclusive_amountt")))
-        CType(frm.Controls.Find("edIdOrdine", True)(0), Control).Text = "ALTRO"
-        Assert.True(frm.LeggiOrdiniNSO())
-        Assert.Empty(frm.dsNso.Tables("LANBERIA_NSO_Order").Rows)
+            CType(frm.Controls.Find("edIdOrdine", True)(0), Control).Text = "D-7"
+            Assert.True(frm.LeggiOrdiniNSO())
+            Dim dtt = frm.dsNso.Tables("LANBERIA_NSO_Order")
+            Dim r = dtt.Rows.Cast(Of DataRow).Single
+            Assert.Equal("ASL UNO", r("xx_cliente"))
+            Assert.Equal("CIG123", r("or_originator_document_reference_id"))
+            Assert.Equal("CUP", r("xx_tipo_reference"))
+            Assert.Equal(150D, CDec(r("or_tax_exclusive_amountt")))
+            CType(frm.Controls.Find("edIdOrdine", True)(0), Control).Text = "ORD-70"
+            Assert.True(frm.LeggiOrdiniNSO())
+            Assert.Empty(frm.dsNso.Tables("LANBERIA_NSO_Order").Rows)
 
-        CType(frm.Controls.Find("edIdOrdine", True)(0), Control).Text = ""
-        Assert.True(frm.LeggiOrdiniNSO())
-        frm.grvNso.FocusedRowHandle = 0
-        frm.tlbViewSetStatoSaldo.PerformClick()
-        Assert.Equal(4, CInt(Esegui("SELECT or_id_stato FROM LANBERIA_NSO_Order WHERE codditt = @p0 AND or_id_nso = @p1", Ditta, idNso).Rows(0)(0)))
-        Assert.Equal("Chiuso a saldo", frm.grvNso.NTSGetCurrentDataRow()("xx_descrizione_stato"))
-        frm.tlbViewRipristinaStato_ItemClick(frm, Nothing)
-        Assert.Equal(1, CInt(Esegui("SELECT or_id_stato FROM LANBERIA_NSO_Order WHERE codditt = @p0 AND or_id_nso = @p1", Ditta, idNso).Rows(0)(0)))
+            CType(frm.Controls.Find("edIdOrdine", True)(0), Control).Text = "ORD-7"
+            Assert.True(frm.LeggiOrdiniNSO())
+            frm.grvNso.FocusedRowHandle = 0
+            frm.tlbViewSetStatoSaldo.PerformClick()
+            Assert.Equal(4, CInt(Esegui("SELECT or_id_stato FROM LANBERIA_NSO_Order WHERE codditt = @p0 AND or_id_nso = @p1", Ditta, idNso).Rows(0)(0)))
+            Assert.Equal("Chiuso a saldo", frm.grvNso.NTSGetCurrentDataRow()("xx_descrizione_stato"))
+            frm.tlbViewRipristinaStato_ItemClick(frm, Nothing)
+            Assert.Equal(1, CInt(Esegui("SELECT or_id_stato FROM LANBERIA_NSO_Order WHERE codditt = @p0 AND or_id_nso = @p1", Ditta, idNso).Rows(0)(0)))
+        Finally
+            ' The database is shared by the tests: what this one stored goes.
+            frm.oCleCnso.oCldCNSO.CallSpDelete(Ditta, idSbd, idNso, err)
+            Esegui("DELETE FROM anagra WHERE codditt = @p0 AND an_conto = 1001", Ditta)
+        End Try
     End Sub
 
     ' A file whose order can't be archived (the archive is not active here) leaves no order behind; the log says why.
