@@ -286,7 +286,7 @@ Partial Public Class FRMQQCKIN
 
             ' Is compares exact types, so a control derived from SOLNONEXTextBoxStr does not get the
             ' zoom.
-            If oCtrl.GetType Is GetType(SOLNONEXTextBoxStr) Then
+            If oCtrl.GetType Is GetType(NTSTextBoxStr) Then
 
                 If Not oCtrl.Tag Is Nothing Then
 
@@ -489,7 +489,7 @@ Partial Public Class FRMQQCKIN
 
                 ' Puts back SOLNONEXOldValue whenever a field loses focus while bElabON is False, so
                 ' any typed text is discarded; while bElabON is True the text is left as it is.
-                CType(sender, SOLNONEXTextBoxStr).Text = CType(sender, SOLNONEXTextBoxStr).SOLNONEXOldValue
+                CType(sender, NTSTextBoxStr).Text = CType(sender, NTSTextBoxStr).SOLNONEXOldValue
 
             End If
 
