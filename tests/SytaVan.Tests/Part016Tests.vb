@@ -79,7 +79,7 @@ Public Class Part016Tests
     Public Sub Cnso_ImportSenzaArchiviazioneAnnullato()
         Dim menu = NuovoMenu()
         Dim frm = ApriConsole(menu)
-        Dim f As String = Path.Combine(Path.GetTempPath(), "ordine_" & Guid.NewGuid.ToString("N") & ".xml")
+        Dim f As String = Path.Combine(Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), Guid.NewGuid.ToString("N"))).FullName, "ordine8.xml")
         File.WriteAllText(f, Ordine.Replace("ORD-7", "ORD-8"))
         Dim idSbd As Integer = 0, idNso As Integer = 0, err As String = ""
         Assert.False(frm.oCleCnso.ImportNSO(f, CLEQQCNSO.ProviderImport.MAN, 0, Date.Today, "", idSbd, idNso, err))
