@@ -32,7 +32,7 @@ Public Class Part016Tests
     ' closed at balance and reopened.
     <Fact>
     Public Sub Cnso_ImportaFiltraChiudiRiapri()
-        Esegui("INSERT INTO anagra (codditt, an_conto, an_tipo, an_descr1, an_pariva) VALUES (@p0, 1001, 'C', 'ASL UNO', '01234567890')", Ditta)
+        Esegui("INSERT INTO anagra (codditt, an_conto, an_tipo, an_descr1, an_pariva) VALUES (@p0, 3001, 'C', 'ASL UNO', '01234567890')", Ditta)
         Dim menu = NuovoMenu()
         Dim frm = ApriConsole(menu)
         Dim conto As Integer = 0, idSbd As Integer = 0, idNso As Integer = 0, err As String = ""
@@ -42,7 +42,7 @@ Public Class Part016Tests
             Assert.True(ent.ocleBusf.NSO_GetObjDocumentAndOrder(ent.ocleBusf.GetUTF8ByteArray(Ordine), docSBD, docOrdine, ""))
             Assert.True(ent.NSO_ControlloValiditaDatiFornitore(docOrdine.SellerSupplierParty.Party.EndpointID.Value, err), err)
             ent.DeterminaDatiBusiness("IT01234567890", "IT01234567890", conto, docOrdine.BuyerCustomerParty, err, "")
-            Assert.Equal(1001, conto)
+            Assert.Equal(3001, conto)
             Assert.True(ent.InsertXML_NSO(docSBD, docOrdine, "ordine7", "MAN", 0, "test", New Date(2026, 12, 14), conto, conto, idSbd, idNso, err), err)
             Assert.False(ent.InsertXML_NSO(docSBD, docOrdine, "ordine7", "MAN", 0, "test", New Date(2026, 12, 14), conto, conto, idSbd, idNso, err))
             Assert.Equal(2, Esegui("SELECT * FROM LANBERIA_NSO_Order_Line WHERE codditt = @p0 AND ol_id_nso = @p1", Ditta, idNso).Rows.Count)
@@ -70,7 +70,7 @@ Public Class Part016Tests
         Finally
             ' The database is shared by the tests: what this one stored goes.
             frm.oCleCnso.oCldCNSO.CallSpDelete(Ditta, idSbd, idNso, err)
-            Esegui("DELETE FROM anagra WHERE codditt = @p0 AND an_conto = 1001", Ditta)
+            Esegui("DELETE FROM anagra WHERE codditt = @p0 AND an_conto = 3001", Ditta)
         End Try
     End Sub
 
