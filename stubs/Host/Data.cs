@@ -9,7 +9,7 @@ using System.Linq;
 
 namespace SytaVan
 {
-    public class CLD__BASE : IDisposable
+    public partial class CLD__BASE : IDisposable
     {
         public CLE__APP oApp;
         public string strDittaCorrente = "";
