@@ -3,12 +3,6 @@ Imports DevExpress.XtraGrid
 Partial Public Class FRMQQFDIN
     Inherits FRM__CHIL
 
-    ''' <summary>
-    ''' Declared As Object, so dttET and bHasChanges are resolved at run time. A missing member only
-    ''' fails when the click handler runs.
-    ''' </summary>
-    Public Property oCleFdin As Object
-
 
 #Region " Routine standard "
 

@@ -288,7 +288,7 @@ Partial Public Class FRMQQFDIN
         End Try
     End Function
     '------------------------------------------------------------------------------------------------------------
-    Public Overridable Sub grvXmlDDT_T_SOLNONEXFocusedRowChanged(sender As Object, e As FocusedRowChangedEventArgs) Handles grvXmlDDT_Elenco.SOLNONEXFocusedRowChanged
+    Public Overridable Sub grvXmlDDT_T_SOLNONEXFocusedRowChanged(sender As Object, e As FocusedRowChangedEventArgs) Handles grvXmlDDT_Elenco.NTSFocusedRowChanged
         ' Each focus change on the delivery note list resets the delivery note details before
         ' AddBtnChek runs again.
         Try

@@ -4,8 +4,6 @@ Imports DevExpress.XtraEditors
 Partial Public Class FRMQQFDIN
     Inherits SytaVan.FRM__CHIL
 
-    Public Property oCleFdin As Object
-
     ''' <summary>
     ''' A new BindingSource on each call replaces any earlier binding. Returns False only when an
     ''' exception was handled.

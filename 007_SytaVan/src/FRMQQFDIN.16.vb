@@ -3,8 +3,6 @@ Imports SytaVan.CLN__STD
 Partial Public Class FRMQQFDIN
     Inherits FRM__CHIL
 
-    Public Property oCleFdin As Object
-
     Public Overridable Sub SelJoinedDdtBus()
         Try
 
