@@ -220,6 +220,8 @@ namespace SytaVan
         public Form NTSNewForm(string nameSpace, string className, string assemblyName, object param, string ditta)
         {
             string asm = string.IsNullOrEmpty(assemblyName) ? "BN" + className.Substring(Math.Min(3, className.Length)) : assemblyName;
+            // A program's class (RunChild("BSVEBOLL", "CLSVEBOLL", ...)) opens that program's form FRMxxxx.
+            if (className.StartsWith("CLS", StringComparison.OrdinalIgnoreCase)) className = "FRM" + className.Substring(3);
             var o = CLN__STD.CreateByName(asm, className, App.NetDir, App.ServerDir);
             var frm = o as Form;
             if (frm == null) throw new InvalidOperationException(className + " is not a form");

@@ -408,7 +408,7 @@ namespace SytaVan
     }
 
     // The document window: its head as a record, its lines (CORPO) in grvRighe, the entity oCleBoll.
-    public class FRMVEBOLL : HostRecordForm
+    public partial class FRMVEBOLL : HostRecordForm
     {
         public CLEVEBOLL oCleBoll = new CLEVEBOLL();
         public DataSet dsBoll;
@@ -432,6 +432,7 @@ namespace SytaVan
             var p = oParam ?? new CLE__CLDP();
             CLE__APP app = oApp; INT__SCRIPT scr = oScript; object comm = oMenu.oCleComm;
             oCleBoll.Init(ref app, ref scr, ref comm, "", false, "", "");
+            if (NuovoDaFatturaRicevuta(p, out var testa)) return testa;
             oCleBoll.ApriDoc(DittaCorrente, false, p.strTipo, p.nAnno, p.strAlfpar, p.nNumero, ref dsBoll);
             grRighe.DataSource = dsBoll.Tables["CORPO"];
             grvRighe.PopulateColumns();
