@@ -404,17 +404,17 @@ namespace DevExpress.XtraTab
     {
         readonly XtraTabControl owner;
         internal XtraTabPageCollection(XtraTabControl owner) { this.owner = owner; }
-        public int Count { get { return owner.TabPages.Count; } }
-        public XtraTabPage this[int index] { get { return (XtraTabPage)owner.TabPages[index]; } }
-        public void Add(XtraTabPage page) { owner.TabPages.Add(page); }
-        public XtraTabPage Add(string text) { var p = new XtraTabPage(text); owner.TabPages.Add(p); return p; }
-        public void AddRange(XtraTabPage[] pages) { owner.TabPages.AddRange(pages); }
-        public void Remove(XtraTabPage page) { owner.TabPages.Remove(page); }
-        public void Insert(int index, XtraTabPage page) { owner.TabPages.Insert(index, page); }
-        public int IndexOf(XtraTabPage page) { return owner.TabPages.IndexOf(page); }
-        public bool Contains(XtraTabPage page) { return owner.TabPages.Contains(page); }
-        public void Clear() { owner.TabPages.Clear(); }
-        public System.Collections.IEnumerator GetEnumerator() { return owner.TabPages.GetEnumerator(); }
+        public int Count { get { return ((TabControl)owner).TabPages.Count; } }
+        public XtraTabPage this[int index] { get { return (XtraTabPage)((TabControl)owner).TabPages[index]; } }
+        public void Add(XtraTabPage page) { ((TabControl)owner).TabPages.Add(page); }
+        public XtraTabPage Add(string text) { var p = new XtraTabPage(text); ((TabControl)owner).TabPages.Add(p); return p; }
+        public void AddRange(XtraTabPage[] pages) { ((TabControl)owner).TabPages.AddRange(pages); }
+        public void Remove(XtraTabPage page) { ((TabControl)owner).TabPages.Remove(page); }
+        public void Insert(int index, XtraTabPage page) { ((TabControl)owner).TabPages.Insert(index, page); }
+        public int IndexOf(XtraTabPage page) { return ((TabControl)owner).TabPages.IndexOf(page); }
+        public bool Contains(XtraTabPage page) { return ((TabControl)owner).TabPages.Contains(page); }
+        public void Clear() { ((TabControl)owner).TabPages.Clear(); }
+        public System.Collections.IEnumerator GetEnumerator() { return ((TabControl)owner).TabPages.GetEnumerator(); }
     }
 
     public class XtraTabControl : TabControl, ISupportInitialize
