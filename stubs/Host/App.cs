@@ -144,7 +144,8 @@ namespace SytaVan
                 if (t.Rows.Count == 0 && App.User.Nome != "")
                     t = Query("SELECT re_valprop FROM REGEDIT WHERE re_nomprog = @p0 AND re_nomprop = @p1 AND re_opnome = '' AND re_codditt = @p2",
                         Path_(prog, section, sub), key, (ditta ?? "").Trim());
-                return t.Rows.Count > 0 ? CLN__STD.NTSCStr(t.Rows[0][0]) : strDefault;
+                // A "." or empty first default is a placeholder: the value then defaults to the last argument.
+                return t.Rows.Count > 0 ? CLN__STD.NTSCStr(t.Rows[0][0]) : (strDefault == "." || strDefault == "") && !string.IsNullOrEmpty(strDefault2) ? strDefault2 : strDefault;
             }
             catch (Exception ex)
             {

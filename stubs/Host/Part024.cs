@@ -28,6 +28,8 @@ namespace SytaVan
             var a = s.Split(';');
             string tipork = a[1], serie = string.IsNullOrEmpty(a[16]) ? " " : a[16];
             int anno = CLN__STD.NTSCInt(a[2]), conto = CLN__STD.NTSCInt(a[3]), numero = CLN__STD.NTSCInt(a[17]);
+            try
+            {
             if (numero == 0) numero = oCleBoll.LegNuma(tipork, serie, anno) + 1;
             oCleBoll.ApriDoc(DittaCorrente, false, tipork, anno, serie, numero, ref dsBoll);
             grRighe.DataSource = dsBoll.Tables["CORPO"];
@@ -67,8 +69,10 @@ namespace SytaVan
             if (a[7] == "S" && oCleBoll.Salva(false))
             {
                 p.bPar1 = true;
-                Shown += (o, e) => Close();
+                Shown += (o, e) => BeginInvoke(new Action(Close));
             }
+            }
+            catch (Exception ex) { CLN__STD.GestError(ex, this, "", null, oApp.ErrorLogFile); }
             return true;
         }
 

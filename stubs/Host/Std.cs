@@ -191,7 +191,7 @@ namespace SytaVan
             Type t = null;
             Assembly asm = null;
             try { asm = LoadAssembly(assemblyName, dirs); }
-            catch (IOException) { }
+            catch (Exception) { } // not found, or a plug-in's AssemblyResolve handler refusing the name: the host's own program below
             if (asm != null)
             {
                 t = asm.GetType("SytaVan." + className, false, true) ?? asm.GetType(className, false, true);

@@ -109,3 +109,9 @@ IF OBJECT_ID('LANBERIA_FE_RifNuLinOrdAcq') IS NULL CREATE TABLE LANBERIA_FE_RifN
   ID_DatiOrdineAcquisto int NOT NULL,
   RiferimentoNumeroLinea int NOT NULL
 );
+IF OBJECT_ID('LANBERIA_FE_ScontoMaggRighe') IS NULL CREATE TABLE LANBERIA_FE_ScontoMaggRighe (
+  ID_DatiGenerali int NOT NULL,
+  ID_DettaglioLinee int NOT NULL,
+  tipo varchar(2) NOT NULL DEFAULT '',
+  Percentuale decimal(18,6) NOT NULL DEFAULT 0
+);

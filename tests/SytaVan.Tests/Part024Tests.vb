@@ -1,37 +1,45 @@
 ''' <summary>024 FRMQQFEIM: immediate invoices made from a received e-invoice, as 019's console opens the form.</summary>
 Public Class Part024Tests
 
-    Private Const Conto As Integer = 20010001
-
-    ' A received invoice of 125.00 + VAT referring to the supplier's order 5 (one line of 10 x 12.50).
-    Private Shared Sub FatturaRicevuta(ByVal strNome As String, ByVal dTotale As Decimal)
+    ' A received invoice (id nId) of 125.00 + VAT from supplier Conto referring to the supplier's order nId (one line of 10 x 12.50).
+    Private Shared Sub FatturaRicevuta(ByVal strNome As String, ByVal dTotale As Decimal, ByVal Conto As Integer, ByVal nId As Integer)
+        If Esegui("SELECT * FROM artico WHERE codditt = @p0 AND ar_codart = 'ART01'", Ditta).Rows.Count = 0 Then
+            Esegui("INSERT INTO artico (codditt, ar_codart, ar_descr) VALUES (@p0, 'ART01', 'VITE M4')", Ditta)
+        End If
         Esegui("INSERT INTO anagra (codditt, an_conto, an_descr1, an_tipo) VALUES (@p0, @p1, 'FORNITORE SPA', 'F')", Ditta, Conto)
-        Esegui("INSERT INTO testord (codditt, td_tipork, td_anno, td_serie, td_numord, td_conto, td_flevas, td_datord) VALUES (@p0, 'O', 2026, ' ', 5, @p1, 'N', '2026-11-10')", Ditta, Conto)
+        Esegui("INSERT INTO testord (codditt, td_tipork, td_anno, td_serie, td_numord, td_conto, td_flevas, td_datord) VALUES (@p0, 'O', 2026, ' ', @p2, @p1, 'N', '2026-11-10')", Ditta, Conto, nId)
         Esegui("INSERT INTO movord (codditt, mo_tipork, mo_anno, mo_serie, mo_numord, mo_riga, mo_codart, mo_descr, mo_quant, mo_prezzo, mo_flevas, mo_codiva) " &
-               "VALUES (@p0, 'O', 2026, ' ', 5, 1, 'ART01', 'VITE M4', 10, 12.5, 'N', 22)", Ditta)
+               "VALUES (@p0, 'O', 2026, ' ', @p1, 1, 'ART01', 'VITE M4', 10, 12.5, 'N', 22)", Ditta, nId)
         Esegui("INSERT INTO LANBERIA_FEPA_Fatture (codditt, ie_nome_fattura, ie_id_sdi, ie_Id_DatiGenerali, ie_ragSoc, ie_contoBus, ie_tipoDoc, ie_numDoc, ie_dataDoc, ie_totale) " &
-               "VALUES (@p0, @p1, '4711', 7, 'FORNITORE SPA', @p2, 'TD01', 'F-88', '2026-12-01', @p3)", Ditta, strNome, Conto, dTotale)
-        Esegui("INSERT INTO LANBERIA_FE_Header (ID_DatiGenerali) VALUES (7)")
-        Esegui("INSERT INTO LANBERIA_FE_DatiGenerali (ID_DatiGenerali, TipoDocumento, Numero, Data, ImportoTotaleDocumento) VALUES (7, 'TD01', 'F-88', '2026-12-01', @p0)", dTotale)
-        Esegui("INSERT INTO LANBERIA_FE_DatiRiepilogo (ID_DatiGenerali, ID_DatiRiepilogo, AliquotaIVA, ImponibileImporto, Imposta) VALUES (7, 1, 22, 125, 27.5)")
-        Esegui("INSERT INTO LANBERIA_FE_DettLinee (ID_DatiGenerali, ID_DettaglioLinee, NumeroLinea, Descrizione, Quantita, PrezzoUnitario, PrezzoTotale, AliquotaIVA) VALUES (7, 1, 1, 'VITE M4', 10, 12.5, 125, 22)")
-        Esegui("INSERT INTO LANBERIA_FE_DatiOrdineAcq (ID_DatiGenerali, ID_DatiOrdineAcquisto, IdDocumento, Data) VALUES (7, 1, '5', '2026-11-10')")
-        Esegui("INSERT INTO LANBERIA_FE_RifNuLinOrdAcq (ID_DatiGenerali, ID_DatiOrdineAcquisto, RiferimentoNumeroLinea) VALUES (7, 1, 1)")
+               "VALUES (@p0, @p1, '4711', @p4, 'FORNITORE SPA', @p2, 'TD01', 'F-88', '2026-12-01', @p3)", Ditta, strNome, Conto, dTotale, nId)
+        Esegui("INSERT INTO LANBERIA_FE_Header (ID_DatiGenerali) VALUES (@p0)", nId)
+        Esegui("INSERT INTO LANBERIA_FE_DatiGenerali (ID_DatiGenerali, TipoDocumento, Numero, Data, ImportoTotaleDocumento) VALUES (@p1, 'TD01', 'F-88', '2026-12-01', @p0)", dTotale, nId)
+        Esegui("INSERT INTO LANBERIA_FE_DatiRiepilogo (ID_DatiGenerali, ID_DatiRiepilogo, AliquotaIVA, ImponibileImporto, Imposta) VALUES (@p0, 1, 22, 125, 27.5)", nId)
+        Esegui("INSERT INTO LANBERIA_FE_DettLinee (ID_DatiGenerali, ID_DettaglioLinee, NumeroLinea, Descrizione, Quantita, PrezzoUnitario, PrezzoTotale, AliquotaIVA) VALUES (@p0, 1, 1, 'VITE M4', 10, 12.5, 125, 22)", nId)
+        Esegui("INSERT INTO LANBERIA_FE_DatiOrdineAcq (ID_DatiGenerali, ID_DatiOrdineAcquisto, IdDocumento, Data) VALUES (@p0, 1, '5', '2026-11-10')", nId)
+        Esegui("INSERT INTO LANBERIA_FE_RifNuLinOrdAcq (ID_DatiGenerali, ID_DatiOrdineAcquisto, RiferimentoNumeroLinea) VALUES (@p0, 1, 1)", nId)
     End Sub
 
+    ' Opened from the host's menu: the e-invoicing module has no licence here, so the received invoice's data are
+    ' picked and loaded as the console's start does (ChekSelectedFatt, LoadFattElettrPass), then the supplier's
+    ' order line is chosen and the immediate invoice (type L) saved by the host's document program through CLEVEBOLL.
     <Fact>
     Public Sub Feim_FatturaImmediataSalvataDaFatturaRicevuta()
-        FatturaRicevuta("IT01234567890_FEIM1.xml", 152.5D)
+        Const Conto As Integer = 20010001
+        FatturaRicevuta("IT01234567890_FEIM1.xml", 152.5D, Conto, 7)
         Dim menu = NuovoMenu()
-        Dim par As New CLE__CLDP With {.strPar1 = "BNQQFAEP", .strParam = "APRI;IT01234567890_FEIM1.xml;4711;" & Conto}
-        Dim frm As FRMQQFEIM = ApriForm(menu, "FRMQQFEIM", "BNQQFEIM", par)
+        Dim frm As FRMQQFEIM = ApriForm(menu, "FRMQQFEIM", "BNQQFEIM")
         Assert.True(frm IsNot Nothing, Log(menu))
-        Assert.Equal("IT01234567890_FEIM1.xml", frm.oCleFEIM.NomeFattElettrPassiva_qq)
-        Assert.Equal(CStr(Conto), frm.edForn.Text)
+        Dim strErr As String = ""
+        Assert.True(frm.ChekSelectedFatt("IT01234567890_FEIM1.xml", "4711", Conto, Conto, strErr), strErr)
+        Assert.True(frm.LoadFattElettrPass("IT01234567890_FEIM1.xml", "4711", strErr), strErr)
+        Assert.Equal(125D, CDec(frm.oCleFEIM.dttXml_CastIvaFatt.Rows(0)("XmlFattCastIvaImponibile")))
+        frm.edForn.Text = CStr(Conto)
         frm.ckContabilizza.Checked = False
+        frm.ckSalvAutomatico.Checked = True
         frm.tlbNuovo_ItemClick(frm, Nothing)
         Dim righe = frm.dsHlmo.Tables("MOVORD")
-        Assert.Equal(1, righe.Rows.Count)
+        Assert.True(righe.Rows.Count = 1, Log(menu))
         righe.Rows(0)("xx_seleziona") = "S"
         frm.tlbSalva_ItemClick(frm, Nothing)
         Dim testa = Esegui("SELECT * FROM testmag WHERE codditt = @p0 AND tm_tipork = 'L'", Ditta)
@@ -39,8 +47,27 @@ Public Class Part024Tests
         Assert.Equal(Conto, CInt(testa.Rows(0)("tm_conto")))
         Dim corpo = Esegui("SELECT * FROM movmag WHERE codditt = @p0 AND mm_tipork = 'L'", Ditta)
         Assert.Equal("ART01", CStr(corpo.Rows(0)("mm_codart")))
-        Assert.Equal(5, CInt(corpo.Rows(0)("mm_ornum")))
+        Assert.Equal(7, CInt(corpo.Rows(0)("mm_ornum")))
         Assert.Equal(125D, CDec(corpo.Rows(0)("mm_valore")))
+    End Sub
+
+    ' The VAT competence date may lie at most one year before or after the registration: else nothing is saved.
+    <Fact>
+    Public Sub Feim_CompetenzaIvaFuoriAnnoNonSalva()
+        Const Conto As Integer = 20010002
+        FatturaRicevuta("IT01234567890_FEIM2.xml", 152.5D, Conto, 8)
+        Dim menu = NuovoMenu()
+        Dim frm As FRMQQFEIM = ApriForm(menu, "FRMQQFEIM", "BNQQFEIM")
+        frm.edForn.Text = CStr(Conto)
+        frm.ckContabilizza.Checked = False
+        frm.tlbNuovo_ItemClick(frm, Nothing)
+        frm.dsHlmo.Tables("MOVORD").Rows(0)("xx_seleziona") = "S"
+        frm.edDatCompIva.TextData = frm.edDatreg.TextData.AddYears(-2)
+        Dim nEsito As Integer = -1
+        frm.Salva(nEsito)
+        Assert.Equal(0, nEsito)
+        Assert.Contains("data di competenza IVA", Log(menu))
+        Assert.Equal(0, Esegui("SELECT * FROM testmag WHERE codditt = @p0 AND tm_tipork = 'L'", Ditta).Rows.Count)
     End Sub
 
 End Class
