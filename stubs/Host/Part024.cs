@@ -43,7 +43,8 @@ namespace SytaVan
             et["codditt"] = DittaCorrente; et["et_tipork"] = tipork; et["et_anno"] = anno; et["et_serie"] = serie; et["et_numdoc"] = numero;
             et["et_conto"] = conto; et["et_datdoc"] = CLN__STD.NTSCDate(a[9]); et["et_dtcomiva"] = CLN__STD.NTSCDate(a[10]);
             et["et_datreg"] = CLN__STD.NTSCDate(a[11]); et["et_datpar"] = CLN__STD.NTSCDate(a[12]); et["et_alfpar"] = a[13];
-            et["et_numpar"] = CLN__STD.NTSCInt(a[14]); et["et_numdocex"] = a[15];
+            et["et_numpar"] = CLN__STD.NTSCInt(a[14]);
+            et["et_numdocex"] = Convert.ChangeType(testa.Columns["et_numdocex"].DataType == typeof(string) ? (object)a[15] : CLN__STD.NTSCInt(a[15]), testa.Columns["et_numdocex"].DataType);
             var corpo = dsBoll.Tables["CORPO"];
             decimal tot = 0;
             int riga = 0;
@@ -55,8 +56,8 @@ namespace SytaVan
                     ec["ec_riga"] = ++riga;
                     foreach (var c in new[] { "codart", "descr", "quant", "prezzo", "codiva", "magaz", "commeca", "codcena" })
                         if (righe.Columns.Contains("mo_" + c) && corpo.Columns.Contains("ec_" + c)) ec["ec_" + c] = mo["mo_" + c];
-                    decimal valore = righe.Columns.Contains("mo_valore") && !(mo["mo_valore"] is DBNull) ? CLN__STD.NTSCDec(mo["mo_valore"])
-                        : Math.Round(CLN__STD.NTSCDec(mo["mo_quant"]) * CLN__STD.NTSCDec(mo["mo_prezzo"]), 2);
+                    decimal valore = righe.Columns.Contains("mo_valore") ? CLN__STD.NTSCDec(mo["mo_valore"]) : 0;
+                    if (valore == 0) valore = Math.Round(CLN__STD.NTSCDec(mo["mo_quant"]) * CLN__STD.NTSCDec(mo["mo_prezzo"]), 2);
                     ec["ec_valore"] = valore;
                     tot += valore;
                     foreach (var c in new[] { "tipork|ortipo", "anno|oranno", "serie|orserie", "numord|ornum", "riga|orriga" })
@@ -66,13 +67,11 @@ namespace SytaVan
             et["et_totdoc"] = tot;
             testa.Rows.Add(et);
             oCleBoll.bHasChanges = true;
-            if (a[7] == "S" && oCleBoll.Salva(false))
-            {
-                p.bPar1 = true;
-                Shown += (o, e) => BeginInvoke(new Action(Close));
-            }
+            if (a[7] == "S" && oCleBoll.Salva(false)) p.bPar1 = true;
             }
             catch (Exception ex) { CLN__STD.GestError(ex, this, "", null, oApp.ErrorLogFile); }
+            // Saved, or in batch mode where nobody can act on the window: it closes.
+            if (p.bPar1 || oApp.Batch) Shown += (o, e) => BeginInvoke(new Action(Close));
             return true;
         }
 

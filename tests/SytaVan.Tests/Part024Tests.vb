@@ -42,10 +42,10 @@ Public Class Part024Tests
         Assert.True(righe.Rows.Count = 1, Log(menu))
         righe.Rows(0)("xx_seleziona") = "S"
         frm.tlbSalva_ItemClick(frm, Nothing)
-        Dim testa = Esegui("SELECT * FROM testmag WHERE codditt = @p0 AND tm_tipork = 'L'", Ditta)
+        Dim testa = Esegui("SELECT * FROM testmag WHERE codditt = @p0 AND tm_tipork = 'L' AND tm_conto = @p1", Ditta, Conto)
         Assert.True(testa.Rows.Count = 1, Log(menu))
         Assert.Equal(Conto, CInt(testa.Rows(0)("tm_conto")))
-        Dim corpo = Esegui("SELECT * FROM movmag WHERE codditt = @p0 AND mm_tipork = 'L'", Ditta)
+        Dim corpo = Esegui("SELECT * FROM movmag WHERE codditt = @p0 AND mm_tipork = 'L' AND mm_numdoc = @p1", Ditta, testa.Rows(0)("tm_numdoc"))
         Assert.Equal("ART01", CStr(corpo.Rows(0)("mm_codart")))
         Assert.Equal(7, CInt(corpo.Rows(0)("mm_ornum")))
         Assert.Equal(125D, CDec(corpo.Rows(0)("mm_valore")))
@@ -67,7 +67,7 @@ Public Class Part024Tests
         frm.Salva(nEsito)
         Assert.Equal(0, nEsito)
         Assert.Contains("data di competenza IVA", Log(menu))
-        Assert.Equal(0, Esegui("SELECT * FROM testmag WHERE codditt = @p0 AND tm_tipork = 'L'", Ditta).Rows.Count)
+        Assert.Equal(0, Esegui("SELECT * FROM testmag WHERE codditt = @p0 AND tm_tipork = 'L' AND tm_conto = @p1", Ditta, Conto).Rows.Count)
     End Sub
 
 End Class
