@@ -191,7 +191,7 @@ namespace SytaVan
         }
     }
 
-    public class CLEVEFDIN : CLEVEBOLL { }
+    public partial class CLEVEFDIN : CLEVEBOLL { }
 
     // Journal entries (prinot/moviva as PRINOT/MOVIVA). The document fields are plain values; the
     // edXxx_Validated hooks take the value the plug-in proposes.
