@@ -57,4 +57,25 @@ Public Class Part007Tests
         Assert.Equal("", CStr(Esegui("SELECT tm_tiporkfat FROM testmag WHERE codditt = @p0 AND tm_tipork = 'M' AND tm_numdoc = 32", Ditta).Rows(0)(0)))
     End Sub
 
+    ' With the received document's series or number missing the save asks for confirmation, and the answer No
+    ' (the default, as in batch mode) leaves the delivery notes uninvoiced.
+    <Fact>
+    Public Sub Fdin_RiferimentiIncompletiNonSalva()
+        Const Conto As Integer = 20020002
+        DdtEFattura(Conto, 4, "IT01234567890_FDIN2.xml")
+        Dim menu = NuovoMenu()
+        Dim frm As FRMQQFDIN = ApriForm(menu, "FRMQQFDIN", "BNQQFDIN")
+        frm.edForn.Text = CStr(Conto)
+        frm.ckContabilizza.Checked = False
+        frm.tlbNuovo_ItemClick(frm, Nothing)
+        frm.dttDoc.Select("tm_numdoc = 41")(0)("xx_sel") = "S"
+        frm.edTm_datpar.Text = Today.ToShortDateString
+        frm.edTm_alfpar.Text = ""
+        Dim nEsito As Integer = -1
+        frm.Salva(nEsito)
+        Assert.Equal(0, nEsito)
+        Assert.Contains("non sono completi", Log(menu))
+        Assert.Equal(0, Esegui("SELECT * FROM testmag WHERE codditt = @p0 AND tm_tipork = 'K' AND tm_conto = @p1", Ditta, Conto).Rows.Count)
+    End Sub
+
 End Class
