@@ -4,7 +4,7 @@ Public Class Part024Tests
     ' A received invoice (id nId) of 125.00 + VAT from supplier Conto referring to the supplier's order nId (one line of 10 x 12.50).
     Private Shared Sub FatturaRicevuta(ByVal strNome As String, ByVal dTotale As Decimal, ByVal Conto As Integer, ByVal nId As Integer)
         If Esegui("SELECT * FROM artico WHERE codditt = @p0 AND ar_codart = 'ART01'", Ditta).Rows.Count = 0 Then
-            Esegui("INSERT INTO artico (codditt, ar_codart, ar_descr) VALUES (@p0, 'ART01', 'VITE M4')", Ditta)
+            Esegui("INSERT INTO artico (codditt, ar_codart, ar_descr) VALUES (@p0, 'ART01', 'BULLONE M4')", Ditta)
         End If
         Esegui("INSERT INTO anagra (codditt, an_conto, an_descr1, an_tipo) VALUES (@p0, @p1, 'FORNITORE SPA', 'F')", Ditta, Conto)
         Esegui("INSERT INTO testord (codditt, td_tipork, td_anno, td_serie, td_numord, td_conto, td_flevas, td_datord) VALUES (@p0, 'O', 2026, ' ', @p2, @p1, 'N', '2026-11-10')", Ditta, Conto, nId)
