@@ -144,7 +144,8 @@ namespace SytaVan
                 if (t.Rows.Count == 0 && App.User.Nome != "")
                     t = Query("SELECT re_valprop FROM REGEDIT WHERE re_nomprog = @p0 AND re_nomprop = @p1 AND re_opnome = '' AND re_codditt = @p2",
                         Path_(prog, section, sub), key, (ditta ?? "").Trim());
-                return t.Rows.Count > 0 ? CLN__STD.NTSCStr(t.Rows[0][0]) : strDefault;
+                // A "." or empty first default is a placeholder: the value then defaults to the last argument.
+                return t.Rows.Count > 0 ? CLN__STD.NTSCStr(t.Rows[0][0]) : (strDefault == "." || strDefault == "") && !string.IsNullOrEmpty(strDefault2) ? strDefault2 : strDefault;
             }
             catch (Exception ex)
             {
@@ -220,6 +221,8 @@ namespace SytaVan
         public Form NTSNewForm(string nameSpace, string className, string assemblyName, object param, string ditta)
         {
             string asm = string.IsNullOrEmpty(assemblyName) ? "BN" + className.Substring(Math.Min(3, className.Length)) : assemblyName;
+            // A program's class (RunChild("BSVEBOLL", "CLSVEBOLL", ...)) opens that program's form FRMxxxx.
+            if (className.StartsWith("CLS", StringComparison.OrdinalIgnoreCase)) className = "FRM" + className.Substring(3);
             var o = CLN__STD.CreateByName(asm, className, App.NetDir, App.ServerDir);
             var frm = o as Form;
             if (frm == null) throw new InvalidOperationException(className + " is not a form");
