@@ -3,6 +3,7 @@ Imports System.IO
 Imports Lanveren.BusinessObject.Utilities.Utility
 
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+<Assembly: ErpHost.DatabasePerTest>
 
 ''' <summary>
 ''' The host as the launcher sets it up: an ERP database of the tests' own on the SQL Server stand-in
@@ -14,6 +15,15 @@ Public Module ErpHost
     Public Const Server As String = "127.0.0.1,14330"
     Public Const Ditta As String = "DEMO"
     Private _conn As String
+
+    ''' <summary>Each test starts on a new ERP database of its own.</summary>
+    <AttributeUsage(AttributeTargets.Assembly)>
+    Public Class DatabasePerTest
+        Inherits Xunit.Sdk.BeforeAfterTestAttribute
+        Public Overrides Sub Before(ByVal methodUnderTest As Reflection.MethodInfo)
+            _conn = Nothing
+        End Sub
+    End Class
 
     Public ReadOnly Property Connessione As String
         Get

@@ -1,11 +1,7 @@
 ''' <summary>008 FRMQQMAPX (MAPPATURA XML FATTURAZIONE ELETTRONICA), opened as the host opens BNQQMAPX.</summary>
 Public Class Part008Tests
 
-    Private Shared bSezione As Boolean
-
     Private Sub Sezione()
-        If bSezione Then Return
-        bSezione = True
         Esegui("INSERT INTO LANBERIA_FE_Map_Xml_Sezioni (sz_idsezxml, sz_descrizione) VALUES (1, 'DatiGeneraliDocumento')")
         Esegui("INSERT INTO LANBERIA_FE_Map_Xml_SezioniDett (sf_idsezdett, sf_idsezxml, sf_descrizione, sf_tipodato, sf_lunghezza) VALUES (10, 1, 'Causale', 'varchar', 200)")
         Esegui("INSERT INTO LANBERIA_FE_Map_Xml_TipiOperazioni (to_idtipoopz, to_descrizione) VALUES ('S', 'Sostituisci')")

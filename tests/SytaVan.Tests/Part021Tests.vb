@@ -1,11 +1,7 @@
 ''' <summary>021 FRMQQMRFP: the journal-entry models of received invoices, through the form as 014's "Gestione" opens it.</summary>
 Public Class Part021Tests
 
-    Private Shared bDati As Boolean
-
     Private Shared Sub DatiBase()
-        If bDati Then Return
-        bDati = True
         If Esegui("SELECT * FROM tabanaz WHERE codditt = @p0", Ditta).Rows.Count = 0 Then
             Esegui("INSERT INTO tabanaz (codditt, tb_azrags, tb_escomp) VALUES (@p0, 'DITTA DEMO', 2026)", Ditta)
         End If
