@@ -216,14 +216,14 @@ namespace Lanveren.Sdk.IntegrazioneSdk
 
                 if (!ClsGestoreFiles.EsistenzaCartella(dirApp, false))
                 {
-                    ClsGestoreFiles.CreaCartelle(dirApp, false);
+                    ClsGestoreFiles.CreaCartelle(dirApp + Path.DirectorySeparatorChar, false);
                 }
 
                 dirApp = Path.Combine(dirApp, CARTELLA_APP_FATTEL);
 
                 if (!ClsGestoreFiles.EsistenzaCartella(dirApp, false))
                 {
-                    ClsGestoreFiles.CreaCartelle(dirApp, false);
+                    ClsGestoreFiles.CreaCartelle(dirApp + Path.DirectorySeparatorChar, false);
                 }
 
                 string nomeFile = null;

@@ -683,7 +683,7 @@ namespace Lanveren.Sdk.IntegrazioneSdk
         {
             string formatstring = "#." + new string('0', numDecimali);
             CultureInfo culture = new CultureInfo("it-IT");
-            return Convert.ToDecimal(((decimal)value).ToString(formatstring), culture);
+            return Convert.ToDecimal(((decimal)value).ToString(formatstring, culture), culture);
         }
 
         /// <summary>
