@@ -671,9 +671,9 @@ namespace Lanveren.Model.DB
             {
 
                 campo.CodScheda = codiceCategoria;
-                if (campo.NumCampo == 0)
+                if (campo.NumCampo == null || campo.NumCampo == 0)
                 {
-                    campo.NumCampo = index + 1;
+                    campo.NumCampo = ++index;
                 }
                 if (campo.Posizione == 0)
                 {

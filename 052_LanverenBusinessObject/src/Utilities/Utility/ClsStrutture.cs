@@ -304,7 +304,7 @@ namespace Lanveren.BusinessObject.Utilities.Utility
             Insert = 6,
             Update = 7,
             Eliminazione = 8,
-            Nuovo = 9,
+            Nuovo = Inserimento,
             ASSOCIA = 10,
             INSERIMENTO = Inserimento,
             MODIFICA = Modifica,
