@@ -1,5 +1,6 @@
 using System;
 using System.Collections.Generic;
+using System.Data;
 using System.IO;
 using System.Linq;
 using System.Reflection;
@@ -79,6 +80,134 @@ namespace BusinessFile.Tests
 			Assert.False(Categoria("Ordini", Campo("Cliente", "Cliente", 1), Campo("Cliente2", "Cliente", 2)).SalvaCategoria(enumOperazione.Nuovo));
 			Assert.Contains("stesso nome", Messaggi());
 			Assert.Single(ClsCategoria.GetTestateOrderBy("Descrizione"), t => t.Codice == codice);
+		}
+
+		private static string Cartella()
+		{
+			string dir = Path.Combine(Path.GetTempPath(), "corejobs_" + Guid.NewGuid().ToString("N"));
+			Directory.CreateDirectory(dir);
+			return dir;
+		}
+
+		[Fact]
+		public void Documento_ArchivedIntoCategory_ReadBackWithItsFileInTheArchive()
+		{
+			int codice = NuovaCategoria("Contratti");
+			string archivio = Cartella(), sorgente = Path.Combine(Cartella(), "contratto.txt");
+			File.WriteAllText(sorgente, "contratto 2026");
+			Assert.True(ClsParametri.setPathBaseFileIndicizzati(archivio));
+
+			// As the SDK (058) archives a file: an empty document of the category, its file and values, then the save.
+			ClsDocumento doc = ClsDocumento.GetDocumentoById(codice, 0, false);
+			doc.LoadStreamFromfile(sorgente, false);
+			doc.PathCompletoFile = sorgente;
+			doc.SetNomeFile("contratto.txt");
+			doc.MantieniFileOriginale = true;
+			doc.ValoriCorpo.Single(v => v.CorpoCat.Descrizione == "Cliente").Valore = "Rossi";
+			Assert.True(doc.SalvaDocumento(), Messaggi());
+
+			ClsCategoria cat = new ClsCategoria();
+			Assert.True(cat.ValorizzaClasseCategoriaByCodice(codice), Messaggi());
+			DataTable righe = cat.GetRecordCategoria(false, 0, new List<ClsFiltroGenerico>());
+			Assert.NotNull(righe);
+			DataRow riga = Assert.Single(righe.Rows.Cast<DataRow>());
+			string archiviato = Convert.ToString(riga["PathFile"]);
+			Assert.StartsWith(archivio, archiviato);
+			Assert.Equal("contratto 2026", File.ReadAllText(archiviato));
+			Assert.Contains("Rossi", riga.ItemArray.Select(Convert.ToString));
+		}
+
+		private static CorpoTabellaBase CampoTabella(string nome, int posizione, bool chiave)
+		{
+			return new CorpoTabellaBase { Nome = nome, DescrizioneCategoria = nome, Tipo = "A", Lunghezza = 20, Posizione = posizione, ChiavePrimaria = chiave ? "S" : "N",
+				Obbligatorio = chiave ? "S" : "N", Univoco = "N", Visibile = "S", Autoincrementante = "N", ValDefault = "" };
+		}
+
+		[Fact]
+		public void TabellaBase_CreatedAndFedWithValues()
+		{
+			ClsTabellaBase nuova = new ClsTabellaBase();
+			nuova.TestataTB = new TestaTabellaBase { Descrizione = "Clienti" };
+			nuova.CorpoTB = new List<CorpoTabellaBase> { CampoTabella("Codice", 1, true), CampoTabella("Ragione", 2, false) };
+			Assert.True(nuova.CreaTabellaBase(), Messaggi());
+			int codice = ClsTabellaBase.GetTestateTabellaBaseOrderBy("Descrizione").Single(t => t.Descrizione == "Clienti").Codice.Value;
+
+			// As frm_AlimentaTabellaBase adds a row: one value per visible field of the table.
+			ClsTabellaBase clienti = new ClsTabellaBase(codice);
+			List<ClsValoriCorpoTabellaBase> valori = clienti.CorpoTB.Select(c => new ClsValoriCorpoTabellaBase { CorpoTabellaBase = c, Valore = c.Nome == "Codice" ? "C01" : "Rossi Spa" }).ToList();
+			Assert.NotEqual(-1, clienti.InsertTabDinamicaTabellaBase(valori, true));
+			DataRow riga = Assert.Single(clienti.GetTabellaBase(false, new List<ClsFiltroGenerico>()).Rows.Cast<DataRow>());
+			Assert.Equal("C01", riga["Codice"]);
+			Assert.Equal("Rossi Spa", riga["Ragione"]);
+		}
+
+		[Fact]
+		public void UtentiGruppiDiritti_GroupRightsOpenTheCategoryToItsUsers()
+		{
+			int codice = NuovaCategoria("Bilanci");
+			Assert.True(ClsGruppi.SetGruppi(new List<ClsGruppi> { new ClsGruppi { CodGruppo = "Contabili", DescrizioneEstesa = "Contabilità" } }), Messaggi());
+
+			// Frm_Utenti's save encrypts the new user's password with the licence's code: with no licence it is refused.
+			ClsUtenti utente = new ClsUtenti { Login = "mrossi" };
+			Assert.False(ClsUtenti.SetUtenti(new List<ClsUtenti> { utente }));
+			Assert.Null(ClsUtenti.GetUtenteByUtenteBusiness("mrossi"));
+			// The user's own save (its work folders) stores a user without a password.
+			Assert.True(utente.SetUtente(), Messaggi());
+			Assert.True(ClsAssociazioneGruppiUtenti.SetAssociazioneGruppi(new List<ClsAssociazioneGruppiUtenti> { new ClsAssociazioneGruppiUtenti { Utente = "mrossi", IsAssociato = true } }, "Contabili"));
+			List<ClsAssociazioneGruppiUtenti> gruppi;
+			Assert.True(ClsAssociazioneGruppiUtenti.GetAssociazioneUtenti("mrossi", out gruppi));
+			Assert.Contains(gruppi, g => g.CodGruppo == "Contabili" && g.IsAssociato);
+
+			// Without group rights the user does not see the category; the administrator does.
+			Assert.Contains(ClsCategoria.GetTestateVisibiliOrderBy("Descrizione", false), t => t.Codice == codice);
+			Sessione("mrossi", false);
+			Assert.DoesNotContain(ClsCategoria.GetTestateVisibiliOrderBy("Descrizione", false), t => t.Codice == codice);
+
+			Assert.True(ClsDirittiGruppi.SetDirittiGruppoDaOggetto(new List<ClsDirittiGruppi> { new ClsDirittiGruppi { CodGruppo = "Contabili", Tipo = "C", Codice = codice, Lettura = true } }, "C", codice), Messaggi());
+			Assert.Contains(ClsDirittiGruppi.GetDirittiGruppiDaOggetto("C", codice), d => d.CodGruppo == "Contabili" && d.Lettura && !d.Scrittura);
+			Assert.Contains(ClsCategoria.GetTestateVisibiliOrderBy("Descrizione", false), t => t.Codice == codice);
+			Assert.DoesNotContain(ClsCategoria.GetTestateVisibiliOrderBy("Descrizione", true), t => t.Codice == codice);
+		}
+
+		[Fact]
+		public void Messaggi_InTheUserLanguageOrTheDefault()
+		{
+			Guid id = new Guid("01C2C2D3-7F77-4578-99E4-DDE63530DD79");
+			new ClsFwMessaggiLing { IdMessaggio = id, CodLingua = 2, Testo = "Archive" }.Save();
+			try
+			{
+				ClsSecurity.gMessaggi = null;
+				ClsFramework.CodiceLingua = 2;
+				Assert.Equal("Archive", ClsSecurity.GetMsg(id.ToString()));
+				ClsFramework.CodiceLingua = 1;
+				Assert.Equal("Archivia", ClsSecurity.GetMsg(id.ToString()));
+			}
+			finally
+			{
+				ClsFramework.CodiceLingua = 1;
+				ClsSecurity.gMessaggi = null;
+			}
+		}
+
+		[Fact]
+		public void ParametriERecent_SavedAndReadBack()
+		{
+			string cartella = Cartella();
+			string errore;
+			Assert.Equal("", ClsParametri.getPathBaseFileIndicizzati(out errore));
+			Assert.False(ClsParametri.setPathBaseFileIndicizzati(Path.Combine(cartella, "manca")));
+			Assert.True(ClsParametri.setPathBaseFileIndicizzati(cartella));
+			Assert.Equal(cartella, ClsParametri.getPathBaseFileIndicizzati(out errore));
+
+			ClsRecent recent = new ClsRecent();
+			Assert.True(recent.SetRecentValore("Admin", "frm_RicercaDocumenti", "cmbCategoria", "Fatture"));
+			Assert.True(recent.SetRecentValore("Admin", "frm_RicercaDocumenti", "cmbCategoria", "Contratti"));
+			Assert.Equal("Contratti", new ClsRecent().GetRecentValore("Admin", "frm_RicercaDocumenti", "cmbCategoria"));
+			Assert.True(recent.SetRecent("Admin", "frm_RicercaDocumenti", 800, 600));
+			int larghezza, altezza;
+			Assert.True(new ClsRecent().GetRecent("Admin", "frm_RicercaDocumenti", out larghezza, out altezza));
+			Assert.Equal(800, larghezza);
+			Assert.Equal(600, altezza);
 		}
 	}
 }
