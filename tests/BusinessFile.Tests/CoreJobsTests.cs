@@ -127,7 +127,7 @@ namespace BusinessFile.Tests
 		public void TabellaBase_CreatedAndFedWithValues()
 		{
 			ClsTabellaBase nuova = new ClsTabellaBase();
-			nuova.TestataTB = new TestaTabellaBase { Descrizione = "Clienti" };
+			nuova.TestataTB = new TestaTabellaBase { Descrizione = "Clienti", CaricamentoAutomaticoDatiInCategorie = "N", Generale = "S", Schedulazione = "N" };
 			nuova.CorpoTB = new List<CorpoTabellaBase> { CampoTabella("Codice", 1, true), CampoTabella("Ragione", 2, false) };
 			Assert.True(nuova.CreaTabellaBase(), Messaggi());
 			int codice = ClsTabellaBase.GetTestateTabellaBaseOrderBy("Descrizione").Single(t => t.Descrizione == "Clienti").Codice.Value;
@@ -163,6 +163,9 @@ namespace BusinessFile.Tests
 			Sessione("mrossi", false);
 			Assert.DoesNotContain(ClsCategoria.GetTestateVisibiliOrderBy("Descrizione", false), t => t.Codice == codice);
 
+			// Rights rest on three levels: the group on the category, the company on the category, the group in the company.
+			Assert.True(ClsDirittiGruppiDitta.SetDirittiGruppoDittaDaGruppi(new List<ClsDirittiGruppiDitta> { new ClsDirittiGruppiDitta(null) { CodGruppo = "Contabili", CodiceDitta = "DEFAULT", Lettura = true, Scrittura = true } }, "Contabili"), Messaggi());
+			Assert.DoesNotContain(ClsCategoria.GetTestateVisibiliOrderBy("Descrizione", false), t => t.Codice == codice);
 			Assert.True(ClsDirittiGruppi.SetDirittiGruppoDaOggetto(new List<ClsDirittiGruppi> { new ClsDirittiGruppi { CodGruppo = "Contabili", Tipo = "C", Codice = codice, Lettura = true } }, "C", codice), Messaggi());
 			Assert.Contains(ClsDirittiGruppi.GetDirittiGruppiDaOggetto("C", codice), d => d.CodGruppo == "Contabili" && d.Lettura && !d.Scrittura);
 			Assert.Contains(ClsCategoria.GetTestateVisibiliOrderBy("Descrizione", false), t => t.Codice == codice);
