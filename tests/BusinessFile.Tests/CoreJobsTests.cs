@@ -17,9 +17,12 @@ namespace BusinessFile.Tests
 	public class CoreJobsTests : IDisposable
 	{
 		private readonly string db;
+		private readonly System.Globalization.CultureInfo cultura = System.Threading.Thread.CurrentThread.CurrentCulture;
 
 		public CoreJobsTests()
 		{
+			// The program's forms (048 VELTADEX_RadForm) run in Italian: dates are day/month/year.
+			System.Threading.Thread.CurrentThread.CurrentCulture = new System.Globalization.CultureInfo("it-IT");
 			db = TestDatabase.Crea();
 			Sessione("Admin", true);
 			ClsException.SetMessaggiArray(true);
@@ -29,6 +32,7 @@ namespace BusinessFile.Tests
 		{
 			ClsException.GetListaMessaggiErrore(true);
 			Sessione(string.Empty, false);
+			System.Threading.Thread.CurrentThread.CurrentCulture = cultura;
 		}
 
 		private static void Sessione(string login, bool amministratore)
@@ -97,14 +101,18 @@ namespace BusinessFile.Tests
 			File.WriteAllText(sorgente, "contratto 2026");
 			Assert.True(ClsParametri.setPathBaseFileIndicizzati(archivio));
 
-			// As the SDK (058) archives a file: an empty document of the category, its file and values, then the save.
+			// As the SDK (058) archives a file for the ERP plug-ins (004), with the document rights checks turned off
+			// (SetDisabilitaControlliDocFascicoli): an empty document of the category, its file and values, then the save.
+			ClsSecurity.SetBypassControlliDocFascicoli(true);
 			ClsDocumento doc = ClsDocumento.GetDocumentoById(codice, 0, false);
 			doc.LoadStreamFromfile(sorgente, false);
 			doc.PathCompletoFile = sorgente;
 			doc.SetNomeFile("contratto.txt");
 			doc.MantieniFileOriginale = true;
 			doc.ValoriCorpo.Single(v => v.CorpoCat.Descrizione == "Cliente").Valore = "Rossi";
-			Assert.True(doc.SalvaDocumento(), Messaggi());
+			bool salvato = doc.SalvaDocumento();
+			ClsSecurity.SetBypassControlliDocFascicoli(false);
+			Assert.True(salvato, Messaggi());
 
 			ClsCategoria cat = new ClsCategoria();
 			Assert.True(cat.ValorizzaClasseCategoriaByCodice(codice), Messaggi());
@@ -141,19 +149,24 @@ namespace BusinessFile.Tests
 			Assert.Equal("Rossi Spa", riga["Ragione"]);
 		}
 
+		// A user put into a new group, the group with rights in the company, as Frm_Gruppo, Frm_AssociazioneGruppoUtenti and
+		// Frm_DirittiGruppiDitta save them; the user is stored through its own save (no password).
+		private static void UtenteDelGruppo(string login, string gruppo)
+		{
+			Assert.True(ClsGruppi.SetGruppi(new List<ClsGruppi> { new ClsGruppi { CodGruppo = gruppo, DescrizioneEstesa = gruppo } }), Messaggi());
+			Assert.True(new ClsUtenti { Login = login }.SetUtente(), Messaggi());
+			Assert.True(ClsAssociazioneGruppiUtenti.SetAssociazioneGruppi(new List<ClsAssociazioneGruppiUtenti> { new ClsAssociazioneGruppiUtenti { Utente = login, IsAssociato = true } }, gruppo), Messaggi());
+			Assert.True(ClsDirittiGruppiDitta.SetDirittiGruppoDittaDaGruppi(new List<ClsDirittiGruppiDitta> { new ClsDirittiGruppiDitta(null) { CodGruppo = gruppo, CodiceDitta = "DEFAULT", Lettura = true, Scrittura = true } }, gruppo), Messaggi());
+		}
+
 		[Fact]
 		public void UtentiGruppiDiritti_GroupRightsOpenTheCategoryToItsUsers()
 		{
 			int codice = NuovaCategoria("Bilanci");
-			Assert.True(ClsGruppi.SetGruppi(new List<ClsGruppi> { new ClsGruppi { CodGruppo = "Contabili", DescrizioneEstesa = "Contabilità" } }), Messaggi());
-
 			// Frm_Utenti's save encrypts the new user's password with the licence's code: with no licence it is refused.
-			ClsUtenti utente = new ClsUtenti { Login = "mrossi" };
-			Assert.False(ClsUtenti.SetUtenti(new List<ClsUtenti> { utente }));
+			Assert.False(ClsUtenti.SetUtenti(new List<ClsUtenti> { new ClsUtenti { Login = "mrossi" } }));
 			Assert.Null(ClsUtenti.GetUtenteByUtenteBusiness("mrossi"));
-			// The user's own save (its work folders) stores a user without a password.
-			Assert.True(utente.SetUtente(), Messaggi());
-			Assert.True(ClsAssociazioneGruppiUtenti.SetAssociazioneGruppi(new List<ClsAssociazioneGruppiUtenti> { new ClsAssociazioneGruppiUtenti { Utente = "mrossi", IsAssociato = true } }, "Contabili"));
+			UtenteDelGruppo("mrossi", "Contabili");
 			List<ClsAssociazioneGruppiUtenti> gruppi;
 			Assert.True(ClsAssociazioneGruppiUtenti.GetAssociazioneUtenti("mrossi", out gruppi));
 			Assert.Contains(gruppi, g => g.CodGruppo == "Contabili" && g.IsAssociato);
@@ -164,8 +177,6 @@ namespace BusinessFile.Tests
 			Assert.DoesNotContain(ClsCategoria.GetTestateVisibiliOrderBy("Descrizione", false), t => t.Codice == codice);
 
 			// Rights rest on three levels: the group on the category, the company on the category, the group in the company.
-			Assert.True(ClsDirittiGruppiDitta.SetDirittiGruppoDittaDaGruppi(new List<ClsDirittiGruppiDitta> { new ClsDirittiGruppiDitta(null) { CodGruppo = "Contabili", CodiceDitta = "DEFAULT", Lettura = true, Scrittura = true } }, "Contabili"), Messaggi());
-			Assert.DoesNotContain(ClsCategoria.GetTestateVisibiliOrderBy("Descrizione", false), t => t.Codice == codice);
 			Assert.True(ClsDirittiGruppi.SetDirittiGruppoDaOggetto(new List<ClsDirittiGruppi> { new ClsDirittiGruppi { CodGruppo = "Contabili", Tipo = "C", Codice = codice, Lettura = true } }, "C", codice), Messaggi());
 			Assert.Contains(ClsDirittiGruppi.GetDirittiGruppiDaOggetto("C", codice), d => d.CodGruppo == "Contabili" && d.Lettura && !d.Scrittura);
 			Assert.Contains(ClsCategoria.GetTestateVisibiliOrderBy("Descrizione", false), t => t.Codice == codice);
