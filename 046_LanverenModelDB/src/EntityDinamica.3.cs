@@ -23,7 +23,7 @@ namespace Lanveren.Model.DB
                     if (errore.Equals(string.Empty))
                     {
 
-                        GetValori(ClsStrutture.Prefisso.P.ToString(), recordTestataProspettiva.Descrizione, icodLotto, icodiceCategoria, out dtb);
+                        GetValori(ClsStrutture.Prefisso.P_.ToString(), recordTestataProspettiva.Descrizione, icodLotto, icodiceCategoria, out dtb);
                     }
                     else
                         dtb = null;
@@ -96,7 +96,7 @@ namespace Lanveren.Model.DB
                     List<StrutturaProspettive> listaStruttura = StrutturaProspettive.GetByCodice(iCodice);
                     if (errore.Equals(string.Empty))
                     {
-                        GetValori(iTop, ClsStrutture.Prefisso.P.ToString(), recordTestataProspettiva.Descrizione, lstFiltro, filtroAndOr, listaStruttura, strOrdinamento, campiVisibili, bVisibilitaEstesa, login, idCategoria, true, out dtb);
+                        GetValori(iTop, ClsStrutture.Prefisso.P_.ToString(), recordTestataProspettiva.Descrizione, lstFiltro, filtroAndOr, listaStruttura, strOrdinamento, campiVisibili, bVisibilitaEstesa, login, idCategoria, true, out dtb);
                     }
                     else
                         return false;
@@ -153,7 +153,7 @@ namespace Lanveren.Model.DB
                     List<StrutturaProspettive> listaStruttura = StrutturaProspettive.GetByCodice(iCodice);
                     if (errore.Equals(string.Empty))
                     {
-                        GetValori(iTop, ClsStrutture.Prefisso.P.ToString(), recordTestataProspettiva.Descrizione, lstFiltro, filtroAndOr, listaStruttura, strOrdinamento, campiVisibili, bVisibilitaEstesa, login, idCategoria, bCount, out dtb);
+                        GetValori(iTop, ClsStrutture.Prefisso.P_.ToString(), recordTestataProspettiva.Descrizione, lstFiltro, filtroAndOr, listaStruttura, strOrdinamento, campiVisibili, bVisibilitaEstesa, login, idCategoria, bCount, out dtb);
                     }
                     else
                         dtb = null;
@@ -190,7 +190,7 @@ namespace Lanveren.Model.DB
                     else
                     {
                         recordTestata = recordTestataProspettiva;
-                        string sql = " CREATE TABLE [" + EscapeNomeOggetto(ClsStrutture.Prefisso.P.ToString() + recordTestataProspettiva.Descrizione) + " ](";
+                        string sql = " CREATE TABLE [" + EscapeNomeOggetto(ClsStrutture.Prefisso.P_.ToString() + recordTestataProspettiva.Descrizione) + " ](";
                         string sqlcampi = string.Empty;
                         string sqlfinesql = string.Empty;
                         string sqlDefault = string.Empty;
@@ -217,14 +217,14 @@ namespace Lanveren.Model.DB
                                     if (istr.ValDefault != null)
                                     {
                                         tipo = Tipo.GetTipoGenericByLettera(istr.Tipo);
-                                        sqlfinesql = " ALTER TABLE [" + EscapeNomeOggetto(ClsStrutture.Prefisso.P.ToString() + recordTestataProspettiva.Descrizione) + "] ADD DEFAULT ( " + tipo.GetFormatoParametroByOperatore(istr.ValDefault) + ") FOR [" + EscapeNomeOggetto(istr.Nome) + "]";
+                                        sqlfinesql = " ALTER TABLE [" + EscapeNomeOggetto(ClsStrutture.Prefisso.P_.ToString() + recordTestataProspettiva.Descrizione) + "] ADD DEFAULT ( " + tipo.GetFormatoParametroByOperatore(istr.ValDefault) + ") FOR [" + EscapeNomeOggetto(istr.Nome) + "]";
                                     }
                                 }
 
                                 if (sqlchiave != string.Empty)
                                 {
                                     sqlchiave = sqlchiave.TrimEnd(',');
-                                    sqlDefault = "CONSTRAINT [dbo].[" + EscapeNomeOggetto(ClsStrutture.Prefisso.P.ToString() + recordTestataProspettiva.Descrizione) + "]ASC, CONSTRAINT [" + EscapeNomeOggetto("PK_" + ClsStrutture.Prefisso.P.ToString() + recordTestataProspettiva.Descrizione) + "] PRIMARY KEY CLUSTERED (" + Environment.NewLine + sqlchiave +
+                                    sqlDefault = "CONSTRAINT [dbo].[" + EscapeNomeOggetto(ClsStrutture.Prefisso.P_.ToString() + recordTestataProspettiva.Descrizione) + "]ASC, CONSTRAINT [" + EscapeNomeOggetto("PK_" + ClsStrutture.Prefisso.P_.ToString() + recordTestataProspettiva.Descrizione) + "] PRIMARY KEY CLUSTERED (" + Environment.NewLine + sqlchiave +
                                                   ") ON [PRIMARY]) ON [PRIMARY]";
                                 }
                                 else
@@ -425,13 +425,13 @@ namespace Lanveren.Model.DB
 
             if (bCancellaSeEsiste)
             {
-                if (IsTabellaEsistente(ClsStrutture.Prefisso.P.ToString() + NomeTabella))
+                if (IsTabellaEsistente(ClsStrutture.Prefisso.P_.ToString() + NomeTabella))
                 {
-                    sql = "DROP TABLE [" + EscapeNomeOggetto(ClsStrutture.Prefisso.P.ToString() + NomeTabella) + "] ";
+                    sql = "DROP TABLE [" + EscapeNomeOggetto(ClsStrutture.Prefisso.P_.ToString() + NomeTabella) + "] ";
                 }
             }
 
-            sql = sql + " CREATE TABLE [" + EscapeNomeOggetto(ClsStrutture.Prefisso.P.ToString() + NomeTabella) + " ] (";
+            sql = sql + " CREATE TABLE [" + EscapeNomeOggetto(ClsStrutture.Prefisso.P_.ToString() + NomeTabella) + " ] (";
 
             string sqlcampi = string.Empty;
 

@@ -116,7 +116,7 @@ namespace Lanveren.Model.DB
 
                             // The key is [IdCampo],[CodiceDitta], so each row of the data table is
                             // unique per field id and company.
-                            SqlCommand sqlcommand_inseriscichiaveprimariaTable = new SqlCommand(InserisciChiavePrimaria(ClsStrutture.Prefisso.P.ToString() + recordTestataProspettiva.Descrizione, campiChiavePrimaria, out errore));
+                            SqlCommand sqlcommand_inseriscichiaveprimariaTable = new SqlCommand(InserisciChiavePrimaria(ClsStrutture.Prefisso.P_.ToString() + recordTestataProspettiva.Descrizione, campiChiavePrimaria, out errore));
                             transactCommandCollection.AddCommand(sqlcommand_inseriscichiaveprimariaTable);
 
                             // Starts the per-category "RC" counter at 0. Each later modify raises
@@ -360,7 +360,7 @@ namespace Lanveren.Model.DB
                     SqlCommand sqlcommand_creazionetabellatemporanea = CreaScriptNuovaCategoria(nomeTabellaTemporanea, lstStrutturaProspettiva, true);
                     transactCommandCollection.AddCommand(sqlcommand_creazionetabellatemporanea);
 
-                    SqlCommand sqlcommand_inseriscichiaveprimariaTable = new SqlCommand(InserisciChiavePrimaria(ClsStrutture.Prefisso.P.ToString() + nomeTabellaTemporanea, campiChiavePrimaria, out errore));
+                    SqlCommand sqlcommand_inseriscichiaveprimariaTable = new SqlCommand(InserisciChiavePrimaria(ClsStrutture.Prefisso.P_.ToString() + nomeTabellaTemporanea, campiChiavePrimaria, out errore));
                     transactCommandCollection.AddCommand(sqlcommand_inseriscichiaveprimariaTable);
 
                     //Copia i campi nella tabella temporanea
@@ -369,30 +369,30 @@ namespace Lanveren.Model.DB
 
                     // The target name is the temporary table; the source is the current table
                     // named by the stored description.
-                    SqlCommand sqlcommand_selectinto = new SqlCommand("INSERT INTO " + NomeDelimitato(ClsStrutture.Prefisso.P.ToString() +
+                    SqlCommand sqlcommand_selectinto = new SqlCommand("INSERT INTO " + NomeDelimitato(ClsStrutture.Prefisso.P_.ToString() +
                                                 recordTestataProspettiva.Descrizione +
                                                 "_Tempkkk") + " (" +
-                                                campiInPassaggio + ") SELECT " + campiInPassaggio + " FROM " + NomeDelimitato(ClsStrutture.Prefisso.P.ToString() + recordProspettive.Descrizione));
+                                                campiInPassaggio + ") SELECT " + campiInPassaggio + " FROM " + NomeDelimitato(ClsStrutture.Prefisso.P_.ToString() + recordProspettive.Descrizione));
                     transactCommandCollection.AddCommand(sqlcommand_selectinto);
 
                     //Droppa la tabella attuale
-                    SqlCommand sqlcommand_droptable = new SqlCommand("DROP TABLE " + NomeDelimitato(ClsStrutture.Prefisso.P.ToString() + recordProspettive.Descrizione) + " ");
+                    SqlCommand sqlcommand_droptable = new SqlCommand("DROP TABLE " + NomeDelimitato(ClsStrutture.Prefisso.P_.ToString() + recordProspettive.Descrizione) + " ");
                     transactCommandCollection.AddCommand(sqlcommand_droptable);
 
                     // The key is removed from the temporary table before the rename and added
                     // again after it under the final table name.
-                    SqlCommand sqlcommand_cancellachiaveprimariaTable = new SqlCommand(CancellaChiavePrimaria(ClsStrutture.Prefisso.P.ToString() + nomeTabellaTemporanea));
+                    SqlCommand sqlcommand_cancellachiaveprimariaTable = new SqlCommand(CancellaChiavePrimaria(ClsStrutture.Prefisso.P_.ToString() + nomeTabellaTemporanea));
 
                     transactCommandCollection.AddCommand(sqlcommand_cancellachiaveprimariaTable);
 
 
                     // rinomina la tabella temporanea
-                    SqlCommand sqlcommand_renametable = new SqlCommand("EXECUTE sp_rename N'" + ("dbo." + NomeDelimitato(ClsStrutture.Prefisso.P.ToString() + nomeTabellaTemporanea)).Replace("'", "''") + "', N'" + (ClsStrutture.Prefisso.P.ToString() +
+                    SqlCommand sqlcommand_renametable = new SqlCommand("EXECUTE sp_rename N'" + ("dbo." + NomeDelimitato(ClsStrutture.Prefisso.P_.ToString() + nomeTabellaTemporanea)).Replace("'", "''") + "', N'" + (ClsStrutture.Prefisso.P_.ToString() +
                                                 recordTestataProspettiva.Descrizione).Replace("'", "''") + "', 'OBJECT'");
                     transactCommandCollection.AddCommand(sqlcommand_renametable);
 
                    
-                    SqlCommand sqlcommand_inseriscichiaveprimariaTable1 = new SqlCommand(InserisciChiavePrimaria(ClsStrutture.Prefisso.P.ToString() + recordTestataProspettiva.Descrizione, campiChiavePrimaria, out errore));
+                    SqlCommand sqlcommand_inseriscichiaveprimariaTable1 = new SqlCommand(InserisciChiavePrimaria(ClsStrutture.Prefisso.P_.ToString() + recordTestataProspettiva.Descrizione, campiChiavePrimaria, out errore));
                     transactCommandCollection.AddCommand(sqlcommand_inseriscichiaveprimariaTable1);
                     
 
@@ -426,7 +426,7 @@ namespace Lanveren.Model.DB
                             if (campoAggiuntivoEsterno.CodTabella != 0 && campoAggiuntivoEsterno.ChiavePrimaria != "S" && campoAggiuntivoEsterno.CampoAggiuntivo == "N")
                             {
                                 string troveCampoSql = string.Empty;
-                                string tabellaDettaglio = NomeDelimitato(ClsStrutture.Prefisso.P.ToString() + recordTestataProspettiva.Descrizione);
+                                string tabellaDettaglio = NomeDelimitato(ClsStrutture.Prefisso.P_.ToString() + recordTestataProspettiva.Descrizione);
                                 string tabellaEsterna = NomeDelimitato(ClsStrutture.Prefisso.TB_ + r_tabelle.Descrizione);
                                 // Fills the new column from the external table by joining the
                                 // detail key column to the external key column.

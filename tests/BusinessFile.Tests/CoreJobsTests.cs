@@ -77,7 +77,7 @@ namespace BusinessFile.Tests
 		public void Categoria_SavedListedWithItsTable_RefusesEmptyNameAndDuplicateFields()
 		{
 			int codice = NuovaCategoria("Fatture");
-			Assert.Equal(1L, Convert.ToInt64(TestDatabase.Valore(db, "SELECT COUNT(*) FROM sys.tables WHERE name = 'PFatture'")));
+			Assert.Equal(1L, Convert.ToInt64(TestDatabase.Valore(db, "SELECT COUNT(*) FROM sys.tables WHERE name = 'P_Fatture'")));
 
 			Assert.False(Categoria("", Campo("Cliente", "Cliente", 1)).SalvaCategoria(enumOperazione.Nuovo));
 			Assert.Contains("obbligatorio", Messaggi());
@@ -110,17 +110,21 @@ namespace BusinessFile.Tests
 			doc.SetNomeFile("contratto.txt");
 			doc.MantieniFileOriginale = true;
 			doc.ValoriCorpo.Single(v => v.CorpoCat.Descrizione == "Cliente").Valore = "Rossi";
-			bool salvato = doc.SalvaDocumento();
+			string esito;
+			bool salvato = doc.SalvaDocumento(out esito);
 			ClsSecurity.SetBypassControlliDocFascicoli(false);
-			Assert.True(salvato, Messaggi());
+			Assert.True(salvato, esito + Messaggi());
 
 			ClsCategoria cat = new ClsCategoria();
 			Assert.True(cat.ValorizzaClasseCategoriaByCodice(codice), Messaggi());
 			DataTable righe = cat.GetRecordCategoria(false, 0, new List<ClsFiltroGenerico>());
 			Assert.NotNull(righe);
 			DataRow riga = Assert.Single(righe.Rows.Cast<DataRow>());
-			string archiviato = Convert.ToString(riga["PathFile"]);
-			Assert.StartsWith(archivio, archiviato);
+			// PathFile is relative to the archive folder (Cartella Indicizzati\Categoria_<code>\...); without MONO_IOMAP
+			// the backslashes stay in the file's name.
+			string relativo = Convert.ToString(riga["PathFile"]);
+			Assert.StartsWith("Cartella Indicizzati\\Categoria_" + codice + "\\", relativo);
+			string archiviato = new[] { Path.Combine(archivio, relativo.Replace('\\', '/')), archivio + "\\" + relativo }.Single(File.Exists);
 			Assert.Equal("contratto 2026", File.ReadAllText(archiviato));
 			Assert.Contains("Rossi", riga.ItemArray.Select(Convert.ToString));
 		}

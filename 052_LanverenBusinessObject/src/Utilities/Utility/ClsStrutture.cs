@@ -563,7 +563,7 @@ namespace Lanveren.BusinessObject.Utilities.Utility
             F = 5,
             B = 6,
             L = 7,
-            IDCampo = 8,
+            IDCampo = RC,
             BUS_SALVATAGGIODOC = 9,
         }
 
