@@ -370,7 +370,7 @@ namespace Lanveren.Model.DB
         /// <returns></returns>
         public static SqlCommand CreaScriptNuovaTabellaBase(Tabelle recordTestataTabella, List<CampiTabella> lstCampiTabella)
         {
-            string sql = " CREATE TABLE [" + EscapeNomeOggetto(ClsStrutture.Prefisso.B.ToString() + recordTestataTabella.Descrizione) + " ](";
+            string sql = " CREATE TABLE [" + EscapeNomeOggetto(ClsStrutture.Prefisso.T_.ToString() + recordTestataTabella.Descrizione) + " ](";
             string sqlcampi = string.Empty;
             string sqlchiave = string.Empty;
             string sqlDefault = string.Empty;
@@ -381,7 +381,7 @@ namespace Lanveren.Model.DB
                 {
                     if (sqlchiave.Equals(string.Empty))
                     {
-                        sqlchiave = "CONSTRAINT [" + EscapeNomeOggetto("PK_" + ClsStrutture.Prefisso.B.ToString() + recordTestataTabella.Descrizione) + "] PRIMARY KEY CLUSTERED ([" + EscapeNomeOggetto(itab.Nome) + "] ASC,";
+                        sqlchiave = "CONSTRAINT [" + EscapeNomeOggetto("PK_" + ClsStrutture.Prefisso.T_.ToString() + recordTestataTabella.Descrizione) + "] PRIMARY KEY CLUSTERED ([" + EscapeNomeOggetto(itab.Nome) + "] ASC,";
                     }
                     else
                     {
@@ -394,7 +394,7 @@ namespace Lanveren.Model.DB
                     Random r = new Random();
                     r.Next();
                     Tipo tipo = Tipo.GetTipoGenericByLettera(itab.Tipo);
-                    sqlDefault = sqlDefault + " ALTER TABLE [" + EscapeNomeOggetto(ClsStrutture.Prefisso.B.ToString() + recordTestataTabella.Descrizione) + "] ADD CONSTRAINT [" + EscapeNomeOggetto("DF_" + ClsStrutture.Prefisso.B.ToString() + recordTestataTabella.Descrizione + "_" + itab.Nome + r.Next().ToString()) + "]DEFAULT ( " + tipo.GetFormatoParametroByOperatore(itab.ValDefault) + ") FOR [" + EscapeNomeOggetto(itab.Nome) + "]";
+                    sqlDefault = sqlDefault + " ALTER TABLE [" + EscapeNomeOggetto(ClsStrutture.Prefisso.T_.ToString() + recordTestataTabella.Descrizione) + "] ADD CONSTRAINT [" + EscapeNomeOggetto("DF_" + ClsStrutture.Prefisso.T_.ToString() + recordTestataTabella.Descrizione + "_" + itab.Nome + r.Next().ToString()) + "]DEFAULT ( " + tipo.GetFormatoParametroByOperatore(itab.ValDefault) + ") FOR [" + EscapeNomeOggetto(itab.Nome) + "]";
                 }
             }
             if (!sqlchiave.Equals(string.Empty))
@@ -795,7 +795,7 @@ namespace Lanveren.Model.DB
         {
             Tabelle tabella = Tabelle.GetByPk(codTabella);
             CampiTabella campo = CampiTabella.GetByPk(codTabella, codCampo);
-            string sql = "SELECT MAX([" + EscapeNomeOggetto(campo.Nome) + "]) AS massimo FROM  [" + EscapeNomeOggetto(ClsStrutture.Prefisso.B.ToString() + tabella.Descrizione) + "]";
+            string sql = "SELECT MAX([" + EscapeNomeOggetto(campo.Nome) + "]) AS massimo FROM  [" + EscapeNomeOggetto(ClsStrutture.Prefisso.T_.ToString() + tabella.Descrizione) + "]";
             DataTable dtb = TnetSql.ExecuteReader(sql);
 
             try

@@ -338,7 +338,7 @@ namespace Lanveren.Model.DB
                     List<CampiTabella> lstCampiTabella = CampiTabella.GetByCodice(iCodice);
                     if (errore.Equals(string.Empty))
                     {
-                        GetValori(iTop, ClsStrutture.Prefisso.Tabella.ToString(), tabella.Descrizione, lstFiltro, strFiltroAndOr, lstCampiTabella, orderBy, out tabellaBase);
+                        GetValori(iTop, ClsStrutture.Prefisso.T_.ToString(), tabella.Descrizione, lstFiltro, strFiltroAndOr, lstCampiTabella, orderBy, out tabellaBase);
                     }
                     else
                     {
@@ -378,7 +378,7 @@ namespace Lanveren.Model.DB
                     List<CampiTabella> lstCampiTabella = CampiTabella.GetByCodice(iCodice);
                     if (errore.Equals(string.Empty))
                     {
-                        GetValori(iTop, ClsStrutture.Prefisso.Tabella.ToString(), tabella.Descrizione, lstFiltro, strFiltroAndOr, lstCampiTabella, orderBy, out tabellaBase);
+                        GetValori(iTop, ClsStrutture.Prefisso.T_.ToString(), tabella.Descrizione, lstFiltro, strFiltroAndOr, lstCampiTabella, orderBy, out tabellaBase);
                     }
                     else
                     {
@@ -431,7 +431,7 @@ namespace Lanveren.Model.DB
                             }
                             lstFiltro.Add(filtro);
                         }
-                        GetValoriFromTabBase(iTop, ClsStrutture.Prefisso.Tabella.ToString(), tabella.Descrizione, lstFiltro, strFiltroAndOr, lstCampiTabella, out tabellaBase);
+                        GetValoriFromTabBase(iTop, ClsStrutture.Prefisso.T_.ToString(), tabella.Descrizione, lstFiltro, strFiltroAndOr, lstCampiTabella, out tabellaBase);
                     }
                     else
                     {

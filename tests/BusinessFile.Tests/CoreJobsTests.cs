@@ -141,13 +141,17 @@ namespace BusinessFile.Tests
 			ClsTabellaBase nuova = new ClsTabellaBase();
 			nuova.TestataTB = new TestaTabellaBase { Descrizione = "Clienti", CaricamentoAutomaticoDatiInCategorie = "N", Generale = "S", Schedulazione = "N" };
 			nuova.CorpoTB = new List<CorpoTabellaBase> { CampoTabella("Codice", 1, true), CampoTabella("Ragione", 2, false) };
+			// The rights lists for a table not yet saved (code 0), as ClsTabellaBase reads them for an existing one.
+			nuova.DirittiGruppi = ClsDirittiGruppi.GetDirittiGruppiDaOggetto("T", 0);
+			nuova.DirittiDitta = ClsDirittiDitta.GetDirittiDittaDaOggetto(ClsFramework.CodiceDitta, "T", 0);
 			Assert.True(nuova.CreaTabellaBase(), Messaggi());
+			Assert.True(Messaggi() == "", Messaggi());
 			int codice = ClsTabellaBase.GetTestateTabellaBaseOrderBy("Descrizione").Single(t => t.Descrizione == "Clienti").Codice.Value;
 
 			// As frm_AlimentaTabellaBase adds a row: one value per visible field of the table.
 			ClsTabellaBase clienti = new ClsTabellaBase(codice);
 			List<ClsValoriCorpoTabellaBase> valori = clienti.CorpoTB.Select(c => new ClsValoriCorpoTabellaBase { CorpoTabellaBase = c, Valore = c.Nome == "Codice" ? "C01" : "Rossi Spa" }).ToList();
-			Assert.NotEqual(-1, clienti.InsertTabDinamicaTabellaBase(valori, true));
+			Assert.True(clienti.InsertTabDinamicaTabellaBase(valori, true) != -1, Messaggi());
 			DataRow riga = Assert.Single(clienti.GetTabellaBase(false, new List<ClsFiltroGenerico>()).Rows.Cast<DataRow>());
 			Assert.Equal("C01", riga["Codice"]);
 			Assert.Equal("Rossi Spa", riga["Ragione"]);
