@@ -93,6 +93,24 @@ namespace BusinessFile.Tests
 			return dir;
 		}
 
+		// A file archived into a category as the SDK (058) archives it for the ERP plug-ins (004), with the document rights
+		// checks turned off (SetDisabilitaControlliDocFascicoli): an empty document of the category, its file and values, the save.
+		private static int Archivia(int codice, string sorgente)
+		{
+			ClsSecurity.SetBypassControlliDocFascicoli(true);
+			ClsDocumento doc = ClsDocumento.GetDocumentoById(codice, 0, false);
+			doc.LoadStreamFromfile(sorgente, false);
+			doc.PathCompletoFile = sorgente;
+			doc.SetNomeFile(Path.GetFileName(sorgente));
+			doc.MantieniFileOriginale = true;
+			doc.ValoriCorpo.Single(v => v.CorpoCat.Descrizione == "Cliente").Valore = "Rossi";
+			string esito;
+			bool salvato = doc.SalvaDocumento(out esito);
+			ClsSecurity.SetBypassControlliDocFascicoli(false);
+			Assert.True(salvato, esito + Messaggi());
+			return doc.IdDocumento.Value;
+		}
+
 		[Fact]
 		public void Documento_ArchivedIntoCategory_ReadBackWithItsFileInTheArchive()
 		{
@@ -101,19 +119,7 @@ namespace BusinessFile.Tests
 			File.WriteAllText(sorgente, "contratto 2026");
 			Assert.True(ClsParametri.setPathBaseFileIndicizzati(archivio));
 
-			// As the SDK (058) archives a file for the ERP plug-ins (004), with the document rights checks turned off
-			// (SetDisabilitaControlliDocFascicoli): an empty document of the category, its file and values, then the save.
-			ClsSecurity.SetBypassControlliDocFascicoli(true);
-			ClsDocumento doc = ClsDocumento.GetDocumentoById(codice, 0, false);
-			doc.LoadStreamFromfile(sorgente, false);
-			doc.PathCompletoFile = sorgente;
-			doc.SetNomeFile("contratto.txt");
-			doc.MantieniFileOriginale = true;
-			doc.ValoriCorpo.Single(v => v.CorpoCat.Descrizione == "Cliente").Valore = "Rossi";
-			string esito;
-			bool salvato = doc.SalvaDocumento(out esito);
-			ClsSecurity.SetBypassControlliDocFascicoli(false);
-			Assert.True(salvato, esito + Messaggi());
+			Archivia(codice, sorgente);
 
 			ClsCategoria cat = new ClsCategoria();
 			Assert.True(cat.ValorizzaClasseCategoriaByCodice(codice), Messaggi());
@@ -127,6 +133,35 @@ namespace BusinessFile.Tests
 			string archiviato = new[] { Path.Combine(archivio, relativo.Replace('\\', '/')), archivio + "\\" + relativo }.Single(File.Exists);
 			Assert.Equal("contratto 2026", File.ReadAllText(archiviato));
 			Assert.Contains("Rossi", riga.ItemArray.Select(Convert.ToString));
+		}
+
+		[Fact]
+		public void Lotto_OpenedWithADocument()
+		{
+			// Behind the module check of 022's menu, the lot screen asks for the lots group of the substitute-archiving parameters.
+			int codice = NuovaCategoria("Registri");
+			string sorgente = Path.Combine(Cartella(), "registro.txt");
+			File.WriteAllText(sorgente, "registro");
+			Assert.True(ClsParametri.setPathBaseFileIndicizzati(Cartella()));
+			int documento = Archivia(codice, sorgente);
+			ClsASLottiTestata lotto = new ClsASLottiTestata { CodDescrittivo = "LOTTO-2026", Stato = "A", AnnoImpostaZalveNix = 2026, Note = "", ClasseRaggruppamento = "" };
+			string errore;
+			Assert.Equal(1, new ClsASFDParametri { CodGruppo = "Contabili" }.Insert());
+			Assert.False(ClsASLottiTestata.IsUtenteAbilitatoLotti(out errore));
+			Assert.Equal(1, new ClsASFDParametri { id = 1, CodGruppo = "Amministratori" }.Update(true));
+			Assert.True(ClsASLottiTestata.IsUtenteAbilitatoLotti(out errore), errore);
+
+			// A lot needs a document type (frm_lotti saves its grid row through Insert).
+			Assert.Equal(-1, lotto.Insert());
+			Assert.Equal(1, new TestaTipoDocumento { Codice = 1, Descrizione = "Registri IVA", TipoProceduraPostel = "", TipoDocZalveNix = 0 }.Insert());
+			lotto.TipoDocumento = 1;
+			Assert.True(lotto.Insert() != -1, Messaggi());
+
+			int codLotto;
+			Assert.False(ClsArchiviazSostitutiva.IsRecordAssociatoALotto("DEFAULT", codice, documento, out codLotto));
+			Assert.True(new ClsASLottiCorpo { CodLotto = lotto.Codice, CodCategoria = codice, CodCampo = documento }.Insert() != -1, Messaggi());
+			Assert.True(ClsArchiviazSostitutiva.IsRecordAssociatoALotto("DEFAULT", codice, documento, out codLotto));
+			Assert.Equal(lotto.Codice, codLotto);
 		}
 
 		private static CorpoTabellaBase CampoTabella(string nome, int posizione, bool chiave)
