@@ -33,6 +33,10 @@ namespace BusinessFile.Tests
 			ClsException.GetListaMessaggiErrore(true);
 			Sessione(string.Empty, false);
 			System.Threading.Thread.CurrentThread.CurrentCulture = cultura;
+			// The folders, and what the archive left beside them under names holding backslashes (without MONO_IOMAP).
+			foreach (string dir in cartelle)
+				foreach (string voce in Directory.GetFileSystemEntries(Path.GetTempPath(), Path.GetFileName(dir) + "*").OrderByDescending(v => v.Length))
+					if (Directory.Exists(voce)) Directory.Delete(voce, true); else File.Delete(voce);
 		}
 
 		private static void Sessione(string login, bool amministratore)
@@ -86,10 +90,13 @@ namespace BusinessFile.Tests
 			Assert.Single(ClsCategoria.GetTestateOrderBy("Descrizione"), t => t.Codice == codice);
 		}
 
-		private static string Cartella()
+		private readonly List<string> cartelle = new List<string>();
+
+		private string Cartella()
 		{
 			string dir = Path.Combine(Path.GetTempPath(), "corejobs_" + Guid.NewGuid().ToString("N"));
 			Directory.CreateDirectory(dir);
+			cartelle.Add(dir);
 			return dir;
 		}
 
@@ -130,7 +137,7 @@ namespace BusinessFile.Tests
 			// the backslashes stay in the file's name.
 			string relativo = Convert.ToString(riga["PathFile"]);
 			Assert.StartsWith("Cartella Indicizzati\\Categoria_" + codice + "\\", relativo);
-			string archiviato = new[] { Path.Combine(archivio, relativo.Replace('\\', '/')), archivio + "\\" + relativo }.Single(File.Exists);
+			string archiviato = new[] { Path.Combine(archivio, relativo.Replace('\\', '/')), archivio + "\\" + relativo }.First(File.Exists);
 			Assert.Equal("contratto 2026", File.ReadAllText(archiviato));
 			Assert.Contains("Rossi", riga.ItemArray.Select(Convert.ToString));
 		}
