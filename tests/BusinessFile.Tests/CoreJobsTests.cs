@@ -70,7 +70,7 @@ namespace BusinessFile.Tests
 		}
 
 		// A category with one user field, saved as Frm_Categorie saves a new one.
-		internal static int NuovaCategoria(string nome)
+		private static int NuovaCategoria(string nome)
 		{
 			ClsCategoria cat = Categoria(nome, Campo("Cliente", "Cliente", 1));
 			Assert.True(cat.SalvaCategoria(enumOperazione.Nuovo), Messaggi());
@@ -243,6 +243,8 @@ namespace BusinessFile.Tests
 				ClsSecurity.gMessaggi = null;
 				ClsFramework.CodiceLingua = 2;
 				Assert.Equal("Archive", ClsSecurity.GetMsg(id.ToString()));
+				// A message with no text in the user's language falls back to the default.
+				Assert.Equal("Duplica DatiPEC", ClsSecurity.GetMsg("03CD1D45-7563-4227-B1B3-A76796DFD6BC"));
 				ClsFramework.CodiceLingua = 1;
 				Assert.Equal("Archivia", ClsSecurity.GetMsg(id.ToString()));
 			}
