@@ -304,7 +304,7 @@ namespace Lanveren.BusinessObject.Utilities.Utility
             Insert = 6,
             Update = 7,
             Eliminazione = 8,
-            Nuovo = 9,
+            Nuovo = Inserimento,
             ASSOCIA = 10,
             INSERIMENTO = Inserimento,
             MODIFICA = Modifica,
@@ -563,7 +563,7 @@ namespace Lanveren.BusinessObject.Utilities.Utility
             F = 5,
             B = 6,
             L = 7,
-            IDCampo = 8,
+            IDCampo = RC,
             BUS_SALVATAGGIODOC = 9,
         }
 

@@ -1,0 +1,279 @@
+using System;
+using System.Collections.Generic;
+using System.Data;
+using System.IO;
+using System.Linq;
+using System.Reflection;
+using Lanveren.BusinessObject.GestoreFramework;
+using Lanveren.BusinessObject.Utilities.Utility;
+using MainProgram.Tests;
+using Xunit;
+using static Lanveren.BusinessObject.Utilities.Utility.ClsStrutture;
+
+namespace BusinessFile.Tests
+{
+	// The jobs of the core library (046/052-055/062) on a database of the test's own, called as the forms of 061
+	// call them; each starts behind the login, with the user and company a successful sign-in leaves.
+	public class CoreJobsTests : IDisposable
+	{
+		private readonly string db;
+		private readonly System.Globalization.CultureInfo cultura = System.Threading.Thread.CurrentThread.CurrentCulture;
+
+		public CoreJobsTests()
+		{
+			// The program's forms (048 VELTADEX_RadForm) run in Italian: dates are day/month/year.
+			System.Threading.Thread.CurrentThread.CurrentCulture = new System.Globalization.CultureInfo("it-IT");
+			db = TestDatabase.Crea();
+			Sessione("Admin", true);
+			ClsException.SetMessaggiArray(true);
+		}
+
+		public void Dispose()
+		{
+			ClsException.GetListaMessaggiErrore(true);
+			Sessione(string.Empty, false);
+			System.Threading.Thread.CurrentThread.CurrentCulture = cultura;
+			// The folders, and what the archive left beside them under names holding backslashes (without MONO_IOMAP).
+			foreach (string dir in cartelle)
+				foreach (string voce in Directory.GetFileSystemEntries(Path.GetTempPath(), Path.GetFileName(dir) + "*").OrderByDescending(v => v.Length))
+					if (Directory.Exists(voce)) Directory.Delete(voce, true); else File.Delete(voce);
+		}
+
+		private static void Sessione(string login, bool amministratore)
+		{
+			typeof(ClsFramework).GetField("gLogin", BindingFlags.Static | BindingFlags.NonPublic).SetValue(null, login);
+			typeof(ClsFramework).GetField("gIsAmministratore", BindingFlags.Static | BindingFlags.NonPublic).SetValue(null, amministratore);
+			ClsFramework.gCodiceDitta = "DEFAULT";
+		}
+
+		private static string Messaggi()
+		{
+			return string.Join(Environment.NewLine, ClsException.GetListaMessaggiErrore().Select(e => e.Descrizione));
+		}
+
+		private static CorpoCategoria Campo(string nome, string descrizione, int posizione)
+		{
+			// Empty grid cells become 0, as the form converts them.
+			return new CorpoCategoria { Nome = nome, Descrizione = descrizione, Tipo = "A", Lunghezza = 50, Posizione = posizione, Visibile = true,
+				NumCampo = 0, CodCampo = 0, CodGruppo = 0, CodTabella = 0, CodCategoria = 0, ValDefault = "" };
+		}
+
+		// A new category as Frm_Categorie fills it: header, fields, and the lists read for code 0.
+		private static ClsCategoria Categoria(string nome, params CorpoCategoria[] campi)
+		{
+			ClsCategoria cat = new ClsCategoria();
+			cat.TestataCAT = new TestaCategoria { Descrizione = nome, TipoProtocollo = "", SerieProtocollo = "" };
+			cat.CorpoCAT = campi.ToList();
+			cat.UtenteVisibilita = ClsUtenteVisibilita.GetUtenteVisibilita(0);
+			cat.BarcodeMappatura = ClsBarcodeMappatura.GetBarcodeMappatura(0);
+			return cat;
+		}
+
+		// A category with one user field, saved as Frm_Categorie saves a new one.
+		private static int NuovaCategoria(string nome)
+		{
+			ClsCategoria cat = Categoria(nome, Campo("Cliente", "Cliente", 1));
+			Assert.True(cat.SalvaCategoria(enumOperazione.Nuovo), Messaggi());
+			return ClsCategoria.GetTestateOrderBy("Descrizione").Single(t => t.Descrizione == nome).Codice.Value;
+		}
+
+		[Fact]
+		public void Categoria_SavedListedWithItsTable_RefusesEmptyNameAndDuplicateFields()
+		{
+			int codice = NuovaCategoria("Fatture");
+			Assert.Equal(1L, Convert.ToInt64(TestDatabase.Valore(db, "SELECT COUNT(*) FROM sys.tables WHERE name = 'P_Fatture'")));
+
+			Assert.False(Categoria("", Campo("Cliente", "Cliente", 1)).SalvaCategoria(enumOperazione.Nuovo));
+			Assert.Contains("obbligatorio", Messaggi());
+			Assert.False(Categoria("Ordini", Campo("Cliente", "Cliente", 1), Campo("Cliente2", "Cliente", 2)).SalvaCategoria(enumOperazione.Nuovo));
+			Assert.Contains("stesso nome", Messaggi());
+			Assert.Single(ClsCategoria.GetTestateOrderBy("Descrizione"), t => t.Codice == codice);
+		}
+
+		private readonly List<string> cartelle = new List<string>();
+
+		private string Cartella()
+		{
+			string dir = Path.Combine(Path.GetTempPath(), "corejobs_" + Guid.NewGuid().ToString("N"));
+			Directory.CreateDirectory(dir);
+			cartelle.Add(dir);
+			return dir;
+		}
+
+		// A file archived into a category as the SDK (058) archives it for the ERP plug-ins (004), with the document rights
+		// checks turned off (SetDisabilitaControlliDocFascicoli): an empty document of the category, its file and values, the save.
+		private static int Archivia(int codice, string sorgente)
+		{
+			ClsSecurity.SetBypassControlliDocFascicoli(true);
+			ClsDocumento doc = ClsDocumento.GetDocumentoById(codice, 0, false);
+			doc.LoadStreamFromfile(sorgente, false);
+			doc.PathCompletoFile = sorgente;
+			doc.SetNomeFile(Path.GetFileName(sorgente));
+			doc.MantieniFileOriginale = true;
+			doc.ValoriCorpo.Single(v => v.CorpoCat.Descrizione == "Cliente").Valore = "Rossi";
+			string esito;
+			bool salvato = doc.SalvaDocumento(out esito);
+			ClsSecurity.SetBypassControlliDocFascicoli(false);
+			Assert.True(salvato, esito + Messaggi());
+			return doc.IdDocumento.Value;
+		}
+
+		[Fact]
+		public void Documento_ArchivedIntoCategory_ReadBackWithItsFileInTheArchive()
+		{
+			int codice = NuovaCategoria("Contratti");
+			string archivio = Cartella(), sorgente = Path.Combine(Cartella(), "contratto.txt");
+			File.WriteAllText(sorgente, "contratto 2026");
+			Assert.True(ClsParametri.setPathBaseFileIndicizzati(archivio));
+
+			Archivia(codice, sorgente);
+
+			ClsCategoria cat = new ClsCategoria();
+			Assert.True(cat.ValorizzaClasseCategoriaByCodice(codice), Messaggi());
+			DataTable righe = cat.GetRecordCategoria(false, 0, new List<ClsFiltroGenerico>());
+			Assert.NotNull(righe);
+			DataRow riga = Assert.Single(righe.Rows.Cast<DataRow>());
+			// PathFile is relative to the archive folder (Cartella Indicizzati\Categoria_<code>\...); without MONO_IOMAP
+			// the backslashes stay in the file's name.
+			string relativo = Convert.ToString(riga["PathFile"]);
+			Assert.StartsWith("Cartella Indicizzati\\Categoria_" + codice + "\\", relativo);
+			string archiviato = new[] { Path.Combine(archivio, relativo.Replace('\\', '/')), archivio + "\\" + relativo }.First(File.Exists);
+			Assert.Equal("contratto 2026", File.ReadAllText(archiviato));
+			Assert.Contains("Rossi", riga.ItemArray.Select(Convert.ToString));
+		}
+
+		[Fact]
+		public void Lotto_OpenedWithADocument()
+		{
+			// Behind the module check of 022's menu, the lot screen asks for the lots group of the substitute-archiving parameters.
+			int codice = NuovaCategoria("Registri");
+			string sorgente = Path.Combine(Cartella(), "registro.txt");
+			File.WriteAllText(sorgente, "registro");
+			Assert.True(ClsParametri.setPathBaseFileIndicizzati(Cartella()));
+			int documento = Archivia(codice, sorgente);
+			ClsASLottiTestata lotto = new ClsASLottiTestata { CodDescrittivo = "LOTTO-2026", Stato = "A", AnnoImpostaZalveNix = 2026, Note = "", ClasseRaggruppamento = "" };
+			string errore;
+			Assert.Equal(1, new ClsASFDParametri { CodGruppo = "Contabili" }.Insert());
+			Assert.False(ClsASLottiTestata.IsUtenteAbilitatoLotti(out errore));
+			Assert.Equal(1, new ClsASFDParametri { id = 1, CodGruppo = "Amministratori" }.Update(true));
+			Assert.True(ClsASLottiTestata.IsUtenteAbilitatoLotti(out errore), errore);
+
+			// A lot needs a document type (frm_lotti saves its grid row through Insert).
+			Assert.Equal(-1, lotto.Insert());
+			Assert.Equal(1, new TestaTipoDocumento { Codice = 1, Descrizione = "Registri IVA", TipoProceduraPostel = "", TipoDocZalveNix = 0 }.Insert());
+			lotto.TipoDocumento = 1;
+			Assert.True(lotto.Insert() != -1, Messaggi());
+
+			int codLotto;
+			Assert.False(ClsArchiviazSostitutiva.IsRecordAssociatoALotto("DEFAULT", codice, documento, out codLotto));
+			Assert.True(new ClsASLottiCorpo { CodLotto = lotto.Codice, CodCategoria = codice, CodCampo = documento }.Insert() != -1, Messaggi());
+			Assert.True(ClsArchiviazSostitutiva.IsRecordAssociatoALotto("DEFAULT", codice, documento, out codLotto));
+			Assert.Equal(lotto.Codice, codLotto);
+		}
+
+		private static CorpoTabellaBase CampoTabella(string nome, int posizione, bool chiave)
+		{
+			return new CorpoTabellaBase { Nome = nome, DescrizioneCategoria = nome, Tipo = "A", Lunghezza = 20, Posizione = posizione, ChiavePrimaria = chiave ? "S" : "N",
+				Obbligatorio = chiave ? "S" : "N", Univoco = "N", Visibile = "S", Autoincrementante = "N", ValDefault = "" };
+		}
+
+		[Fact]
+		public void TabellaBase_CreatedAndFedWithValues()
+		{
+			ClsTabellaBase nuova = new ClsTabellaBase();
+			nuova.TestataTB = new TestaTabellaBase { Descrizione = "Clienti", CaricamentoAutomaticoDatiInCategorie = "N", Generale = "S", Schedulazione = "N" };
+			nuova.CorpoTB = new List<CorpoTabellaBase> { CampoTabella("Codice", 1, true), CampoTabella("Ragione", 2, false) };
+			// The rights lists for a table not yet saved (code 0), as ClsTabellaBase reads them for an existing one.
+			nuova.DirittiGruppi = ClsDirittiGruppi.GetDirittiGruppiDaOggetto("T", 0);
+			nuova.DirittiDitta = ClsDirittiDitta.GetDirittiDittaDaOggetto(ClsFramework.CodiceDitta, "T", 0);
+			Assert.True(nuova.CreaTabellaBase(), Messaggi());
+			Assert.True(Messaggi() == "", Messaggi());
+			int codice = ClsTabellaBase.GetTestateTabellaBaseOrderBy("Descrizione").Single(t => t.Descrizione == "Clienti").Codice.Value;
+
+			// As frm_AlimentaTabellaBase adds a row: one value per visible field of the table.
+			ClsTabellaBase clienti = new ClsTabellaBase(codice);
+			List<ClsValoriCorpoTabellaBase> valori = clienti.CorpoTB.Select(c => new ClsValoriCorpoTabellaBase { CorpoTabellaBase = c, Valore = c.Nome == "Codice" ? "C01" : "Rossi Spa" }).ToList();
+			Assert.True(clienti.InsertTabDinamicaTabellaBase(valori, true) != -1, Messaggi());
+			DataRow riga = Assert.Single(clienti.GetTabellaBase(false, new List<ClsFiltroGenerico>()).Rows.Cast<DataRow>());
+			Assert.Equal("C01", riga["Codice"]);
+			Assert.Equal("Rossi Spa", riga["Ragione"]);
+		}
+
+		// A user put into a new group, the group with rights in the company, as Frm_Gruppo, Frm_AssociazioneGruppoUtenti and
+		// Frm_DirittiGruppiDitta save them; the user is stored through its own save (no password).
+		private static void UtenteDelGruppo(string login, string gruppo)
+		{
+			Assert.True(ClsGruppi.SetGruppi(new List<ClsGruppi> { new ClsGruppi { CodGruppo = gruppo, DescrizioneEstesa = gruppo } }), Messaggi());
+			Assert.True(new ClsUtenti { Login = login }.SetUtente(), Messaggi());
+			Assert.True(ClsAssociazioneGruppiUtenti.SetAssociazioneGruppi(new List<ClsAssociazioneGruppiUtenti> { new ClsAssociazioneGruppiUtenti { Utente = login, IsAssociato = true } }, gruppo), Messaggi());
+			Assert.True(ClsDirittiGruppiDitta.SetDirittiGruppoDittaDaGruppi(new List<ClsDirittiGruppiDitta> { new ClsDirittiGruppiDitta(null) { CodGruppo = gruppo, CodiceDitta = "DEFAULT", Lettura = true, Scrittura = true } }, gruppo), Messaggi());
+		}
+
+		[Fact]
+		public void UtentiGruppiDiritti_GroupRightsOpenTheCategoryToItsUsers()
+		{
+			int codice = NuovaCategoria("Bilanci");
+			// Frm_Utenti's save encrypts the new user's password with the licence's code: with no licence it is refused.
+			Assert.False(ClsUtenti.SetUtenti(new List<ClsUtenti> { new ClsUtenti { Login = "mrossi" } }));
+			Assert.Null(ClsUtenti.GetUtenteByUtenteBusiness("mrossi"));
+			UtenteDelGruppo("mrossi", "Contabili");
+			List<ClsAssociazioneGruppiUtenti> gruppi;
+			Assert.True(ClsAssociazioneGruppiUtenti.GetAssociazioneUtenti("mrossi", out gruppi));
+			Assert.Contains(gruppi, g => g.CodGruppo == "Contabili" && g.IsAssociato);
+
+			// Without group rights the user does not see the category; the administrator does.
+			Assert.Contains(ClsCategoria.GetTestateVisibiliOrderBy("Descrizione", false), t => t.Codice == codice);
+			Sessione("mrossi", false);
+			Assert.DoesNotContain(ClsCategoria.GetTestateVisibiliOrderBy("Descrizione", false), t => t.Codice == codice);
+
+			// Rights rest on three levels: the group on the category, the company on the category, the group in the company.
+			Assert.True(ClsDirittiGruppi.SetDirittiGruppoDaOggetto(new List<ClsDirittiGruppi> { new ClsDirittiGruppi { CodGruppo = "Contabili", Tipo = "C", Codice = codice, Lettura = true } }, "C", codice), Messaggi());
+			Assert.Contains(ClsDirittiGruppi.GetDirittiGruppiDaOggetto("C", codice), d => d.CodGruppo == "Contabili" && d.Lettura && !d.Scrittura);
+			Assert.Contains(ClsCategoria.GetTestateVisibiliOrderBy("Descrizione", false), t => t.Codice == codice);
+			Assert.DoesNotContain(ClsCategoria.GetTestateVisibiliOrderBy("Descrizione", true), t => t.Codice == codice);
+		}
+
+		[Fact]
+		public void Messaggi_InTheUserLanguageOrTheDefault()
+		{
+			Guid id = new Guid("01C2C2D3-7F77-4578-99E4-DDE63530DD79");
+			new ClsFwMessaggiLing { IdMessaggio = id, CodLingua = 2, Testo = "Archive" }.Save();
+			try
+			{
+				ClsSecurity.gMessaggi = null;
+				ClsFramework.CodiceLingua = 2;
+				Assert.Equal("Archive", ClsSecurity.GetMsg(id.ToString()));
+				// A message with no text in the user's language falls back to the default.
+				Assert.Equal("Duplica DatiPEC", ClsSecurity.GetMsg("03CD1D45-7563-4227-B1B3-A76796DFD6BC"));
+				ClsFramework.CodiceLingua = 1;
+				Assert.Equal("Archivia", ClsSecurity.GetMsg(id.ToString()));
+			}
+			finally
+			{
+				ClsFramework.CodiceLingua = 1;
+				ClsSecurity.gMessaggi = null;
+			}
+		}
+
+		[Fact]
+		public void ParametriERecent_SavedAndReadBack()
+		{
+			string cartella = Cartella();
+			string errore;
+			Assert.Equal("", ClsParametri.getPathBaseFileIndicizzati(out errore));
+			Assert.False(ClsParametri.setPathBaseFileIndicizzati(Path.Combine(cartella, "manca")));
+			Assert.True(ClsParametri.setPathBaseFileIndicizzati(cartella));
+			Assert.Equal(cartella, ClsParametri.getPathBaseFileIndicizzati(out errore));
+
+			ClsRecent recent = new ClsRecent();
+			Assert.True(recent.SetRecentValore("Admin", "frm_RicercaDocumenti", "cmbCategoria", "Fatture"));
+			Assert.True(recent.SetRecentValore("Admin", "frm_RicercaDocumenti", "cmbCategoria", "Contratti"));
+			Assert.Equal("Contratti", new ClsRecent().GetRecentValore("Admin", "frm_RicercaDocumenti", "cmbCategoria"));
+			Assert.True(recent.SetRecent("Admin", "frm_RicercaDocumenti", 800, 600));
+			int larghezza, altezza;
+			Assert.True(new ClsRecent().GetRecent("Admin", "frm_RicercaDocumenti", out larghezza, out altezza));
+			Assert.Equal(800, larghezza);
+			Assert.Equal(600, altezza);
+		}
+	}
+}
