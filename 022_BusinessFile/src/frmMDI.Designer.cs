@@ -608,6 +608,8 @@ namespace BusinessFile
             this.lvDocumentiRecenti.CellFormatting += new System.EventHandler<Telerik.WinControls.UI.ListViewCellFormattingEventArgs>(this.lvDocumentiRecenti_CellFormatting);
             this.lvDocumentiRecenti.ViewTypeChanged += new System.EventHandler(this.radLvDocumentiRecenti_ViewTypeChanged);
             this.lvDocumentiRecenti.DoubleClick += new System.EventHandler(this.lvDocumentiRecenti_DoubleClick);
+            this.lvDocumentiRecenti.ItemDataBound += new Telerik.WinControls.UI.ListViewItemEventHandler(this.lvDocumentiRecenti_ItemDataBound);
+            this.lvDocumentiRecenti.BindingCompleted += new System.EventHandler(this.radLvDocumentiRecenti_BindingCompleted);
             // 
             // rdpviewGrid: the recent-documents page
             // 

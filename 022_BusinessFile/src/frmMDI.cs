@@ -872,12 +872,17 @@ namespace BusinessFile
                     if (ClsFramework.Login == string.Empty)
                     {
                         frmLogin = new Login.FrmLogin(false);
+                        // Mono's Application.Exit (the login's refusals) raises this form's Closing too: no question before a sign-in.
+                        this.isForzaUscitaMdi = true;
                         frmLogin.ShowDialog(this);
+                        this.isForzaUscitaMdi = false;
                         // Declining the login forces the exit without the quit question.
                         if (!frmLogin.GetAttivaProgramma())
                         {
                             this.isForzaUscitaMdi = true;
                             this.Close();
+                            // Under Mono the login's Application.Exit disposed this window and ended only the dialog's loop.
+                            Environment.Exit(0);
                             return;
                         }
                     }

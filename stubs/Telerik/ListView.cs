@@ -128,7 +128,7 @@ namespace Telerik.WinControls.UI
   }
 
   /// <summary>List view over ListView; binding fills the items (and, with no columns, the columns) from the data source.</summary>
-  public class RadListView : ListView, ISupportInitialize
+  public partial class RadListView : ListView, ISupportInitialize
   {
     readonly RadListViewElement element = new RadListViewElement();
     object dataSource; ListViewType viewType; bool refreshing;
@@ -204,10 +204,12 @@ namespace Telerik.WinControls.UI
       {
         ListViewDataItem item = new ListViewDataItem(Convert.ToString(d != null ? d.GetValue(o) : o)) { DataBoundItem = o, Value = v != null ? v.GetValue(o) : o };
         if (ck != null && ck.GetValue(o) is bool b) item.Checked = b;
+        OnItemDataBound(item);
         list.Add(item);
       }
       base.Items.AddRange(list.ToArray());
       RefreshView();
+      OnBindingCompleted();
     }
     /// <summary>Lays the WinForms columns and cells out again from the visible columns, sort order and formatting events.</summary>
     internal void RefreshView()
