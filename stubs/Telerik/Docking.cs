@@ -94,11 +94,13 @@ namespace Telerik.WinControls.UI.Docking
       TabPage p = w.Parent as TabPage;
       if (p == null) return;
       bool shown = p.Parent == Tabs;
-      if (w.DockState == DockState.Hidden && shown) Tabs.TabPages.Remove(p);
+      if (w.DockState == DockState.Hidden && shown) RemovePage(p);
       else if (w.DockState != DockState.Hidden && !shown) { Tabs.TabPages.Add(p); Tabs.SelectedTab = p; }
       Visible = Tabs.TabCount > 0 || this is DocumentTabStrip;
     }
-    internal bool Remove(DockWindow w) { TabPage p = w.Parent as TabPage; if (p == null || p.Parent != Tabs) return false; Tabs.TabPages.Remove(p); p.Controls.Remove(w); w.Home = null; Visible = Tabs.TabCount > 0 || this is DocumentTabStrip; return true; }
+    internal bool Remove(DockWindow w) { TabPage p = w.Parent as TabPage; if (p == null || p.Parent != Tabs) return false; RemovePage(p); p.Controls.Remove(w); w.Home = null; Visible = Tabs.TabCount > 0 || this is DocumentTabStrip; return true; }
+    /// <summary>Mono's TabControl keeps its selected index past the end when a page goes: the last page's selection moves back first.</summary>
+    void RemovePage(TabPage p) { if (Tabs.TabCount > 1 && Tabs.SelectedIndex == Tabs.TabCount - 1) Tabs.SelectedIndex = Tabs.TabCount - 2; Tabs.TabPages.Remove(p); }
     internal void Select(DockWindow w) { if (w.Parent is TabPage p) Tabs.SelectedTab = p; }
     public IEnumerable<DockWindow> Windows { get { return Tabs.TabPages.Cast<TabPage>().SelectMany(p => p.Controls.OfType<DockWindow>()); } }
     public DockWindow ActiveWindow { get { return Tabs.SelectedTab?.Controls.OfType<DockWindow>().FirstOrDefault(); } set { if (value != null) Select(value); } }

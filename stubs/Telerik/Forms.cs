@@ -15,7 +15,7 @@ namespace Telerik.WinControls.UI
   public class RadForm : Form, ISupportInitialize
   {
     readonly RadFormElement element = new RadFormElement();
-    public RadForm() { host = new RadHost(this, () => element); }
+    public RadForm() { host = new RadHost(this, () => element); SetStyle(ControlStyles.SupportsTransparentBackColor, true); }
     public RadFormElement FormElement { get { return element; } }
     public bool IsDesignMode { get { return DesignMode; } }
     // common
