@@ -64,7 +64,7 @@ namespace Telerik.WinControls.UI
       Grid.CellValidated += (s, e) => { if (e.RowIndex >= 0 && e.ColumnIndex >= 0 && e.RowIndex < Grid.Rows.Count) CellValidated?.Invoke(this, new CellValidatedEventArgs(Wrap(Grid.Rows[e.RowIndex]), Column(e.ColumnIndex), Grid.Rows[e.RowIndex].Cells[e.ColumnIndex].Value)); };
       ((NativeGrid)Grid).RowChanging = (oldIndex, newIndex) =>
       {
-        if (Grid.Disposing) return true; // rows cleared as the grid goes: no validation, as in the original
+        if (Disposing || Grid.Disposing) return true; // rows cleared as the grid goes: no validation, as in the original
         GridViewRowInfo r = Wrap(Grid.Rows[oldIndex]), n = newIndex >= 0 && newIndex < Grid.Rows.Count ? Wrap(Grid.Rows[newIndex]) : null;
         if (CurrentRowChanging != null) { CurrentRowChangingEventArgs a = new CurrentRowChangingEventArgs(r, n); CurrentRowChanging(this, a); if (a.Cancel) return false; }
         if (RowValidating != null) { RowValidatingEventArgs a = new RowValidatingEventArgs(r); RowValidating(this, a); if (a.Cancel) return false; }

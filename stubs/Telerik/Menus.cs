@@ -133,7 +133,7 @@ namespace Telerik.WinControls.UI
   }
 
   /// <summary>Pop-up menu over ContextMenuStrip.</summary>
-  public class RadDropDownMenu : ContextMenuStrip, IHierarchicalItem
+  public partial class RadDropDownMenu : ContextMenuStrip, IHierarchicalItem
   {
     readonly RadItemOwnerCollection items = new RadItemOwnerCollection();
     public RadDropDownMenu() { MenuItems.Bind(items, base.Items, this); }
