@@ -85,13 +85,22 @@ namespace MainProgram.Tests
 			LoginTests.Utente(string.Empty, null);
 		}
 
-		// Walks every menu item; under Mono the pages after the first two hosted ones are refused with "Form cannot be
-		// added to the Controls collection that has a valid MDI parent" (MDI client and the dock stand-in's hosting),
-		// and some screens fail in their own constructors: skipped until those are mended.
-		[Fact(Skip = "MDI pages after the first two hosted ones are refused under Mono (dock stand-in); see the comment above")]
+		// Screens that refuse on a new database with their own message instead of opening.
+		static readonly Dictionary<string, string> Rifiuti = new Dictionary<string, string>
+		{
+			{ "rdmStrumentiTabelleBaseAlimenta", "NoRecord" },
+		};
+
+		// Walks every menu item: each opens its screen (errors the screens raise on the UI thread count as failures).
+		// Skipped while five screens still fail: Frm_Info and FormSyncPec format texts that the new database lacks
+		// (GetMsg gives null), frm_AlimentaTabellaBase closes itself in Load as an MDI child (Mono's MDI manager then
+		// fails), frmPacchettoDistribuzione's grid and Frm_ElaboraLink's date picker fail as the screens open.
+		[Fact(Skip = "five screens still fail as they open under Mono (see the comment above)")]
 		public void MenuItems_EachOpensItsScreen()
 		{
-			TestDatabase.Crea();
+			string db = TestDatabase.Crea();
+			// The digital-preservation parameters name the administrators as the lots' managers and verifiers.
+			TestDatabase.Valore(db, "INSERT INTO ASFD_Parametri (id, CodGruppo, CodGruppoVerificatore) VALUES (1, @g, @g)", new SqlParameter("@g", "Amministratori"));
 			frmMDI mdi = Finestra();
 			List<string> aperte = new List<string>();
 			// Dialogs are closed as soon as they show; their type is noted.
@@ -106,6 +115,9 @@ namespace MainProgram.Tests
 			};
 			chiudiDialoghi.Start();
 			List<string> mancate = new List<string>();
+			string corrente = null;
+			System.Threading.ThreadExceptionEventHandler errori = (s, e) => mancate.Add(corrente + ": " + e.Exception.GetBaseException().Message);
+			Application.ThreadException += errori;
 			try
 			{
 				RadMenu menu = LoginTests.Campo<RadMenu>(mdi, "radMenuMDI");
@@ -113,6 +125,7 @@ namespace MainProgram.Tests
 				Assert.Equal(Schermate.Count, voci.Count);
 				foreach (RadMenuItem voce in voci)
 				{
+					corrente = voce.Name;
 					aperte.Clear();
 					List<Form> prima = Application.OpenForms.Cast<Form>().ToList();
 					try
@@ -127,7 +140,8 @@ namespace MainProgram.Tests
 					}
 					List<Form> nuove = Application.OpenForms.Cast<Form>().Except(prima).ToList();
 					aperte.AddRange(nuove.Select(f => f.GetType().Name));
-					if (!aperte.Contains(Schermate[voce.Name]))
+					string rifiuto;
+					if (Rifiuti.TryGetValue(voce.Name, out rifiuto) ? !ClsException.GetListaMessaggiErrore().Any(m => m.Descrizione == rifiuto) : !aperte.Contains(Schermate[voce.Name]))
 						mancate.Add(voce.Name + " -> [" + string.Join(", ", aperte) + "] " + string.Join(" | ", ClsException.GetListaMessaggiErrore().Select(m => m.Descrizione.Split('\n')[0])));
 					ClsException.AzzeraListaMessaggiErrore();
 					foreach (Form f in nuove)
@@ -141,6 +155,7 @@ namespace MainProgram.Tests
 			finally
 			{
 				chiudiDialoghi.Stop();
+				Application.ThreadException -= errori;
 				Chiudi(mdi);
 			}
 			Assert.True(mancate.Count == 0, string.Join(Environment.NewLine, mancate));
