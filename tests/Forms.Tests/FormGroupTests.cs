@@ -1,0 +1,94 @@
+using System;
+using System.Collections.Generic;
+using System.Data.SqlClient;
+using System.Linq;
+using System.Reflection;
+using System.Windows.Forms;
+using BusinessFile;
+using Lanveren.BusinessObject.GestoreFramework;
+using Lanveren.BusinessObject.Utilities.Utility;
+using MainProgram.Tests;
+using Telerik.WinControls.UI;
+using TelerikWinFormGriglie;
+using Xunit;
+
+namespace Forms.Tests
+{
+	// One test per job group of the forms library (061), each screen opened by its menu item of the main window (022)
+	// as after a successful sign-in (the tests start behind the login and licence check).
+	public class FormGroupTests : IDisposable
+	{
+		readonly string db;
+		readonly frmMDI mdi;
+		readonly List<string> errori = new List<string>();
+		readonly System.Threading.ThreadExceptionEventHandler gestore;
+
+		public FormGroupTests()
+		{
+			db = TestDatabase.Crea();
+			typeof(ClsFramework).GetField("gLogin", BindingFlags.Static | BindingFlags.NonPublic).SetValue(null, "Admin");
+			ClsFramework.gCodiceDitta = "DEFAULT";
+			typeof(ClsFramework).GetField("gIsAmministratore", BindingFlags.Static | BindingFlags.NonPublic).SetValue(null, true);
+			frmSplashScreen.form = (frmSplashScreen)Activator.CreateInstance(typeof(frmSplashScreen), true);
+			mdi = new frmMDI();
+			mdi.Load -= (EventHandler)Delegate.CreateDelegate(typeof(EventHandler), mdi, "frmMDI_Load");
+			mdi.Show();
+			Application.DoEvents();
+			ClsException.SetMessaggiArray(true);
+			gestore = (s, e) => errori.Add(e.Exception.GetBaseException().Message);
+			Application.ThreadException += gestore;
+		}
+
+		public void Dispose()
+		{
+			Application.ThreadException -= gestore;
+			typeof(frmMDI).GetField("isForzaUscitaMdi", BindingFlags.Instance | BindingFlags.NonPublic).SetValue(mdi, true);
+			mdi.Close();
+			mdi.Dispose();
+			ClsException.GetListaMessaggiErrore(true);
+			typeof(ClsFramework).GetField("gLogin", BindingFlags.Static | BindingFlags.NonPublic).SetValue(null, string.Empty);
+			ClsFramework.gCodiceDitta = null;
+		}
+
+		static T Campo<T>(object form, string nome)
+		{
+			return (T)form.GetType().GetField(nome, BindingFlags.Instance | BindingFlags.NonPublic).GetValue(form);
+		}
+
+		static void Esegui(object form, string metodo)
+		{
+			form.GetType().GetMethod(metodo, BindingFlags.Instance | BindingFlags.NonPublic).Invoke(form, new object[] { form, EventArgs.Empty });
+			Application.DoEvents();
+		}
+
+		// The screen that the menu item opens (hosted as a document of the main window).
+		T Apri<T>(string voce) where T : Form
+		{
+			typeof(frmMDI).GetMethod(voce + "_Click", BindingFlags.Instance | BindingFlags.NonPublic).Invoke(mdi, new object[] { mdi, EventArgs.Empty });
+			Application.DoEvents();
+			T form = Application.OpenForms.OfType<T>().LastOrDefault();
+			Assert.True(form != null, voce + ": " + string.Join(" | ", errori.Concat(ClsException.GetListaMessaggiErrore().Select(m => m.Descrizione.Split('\n')[0]))));
+			return form;
+		}
+
+		object Valore(string sql, params SqlParameter[] parametri)
+		{
+			return TestDatabase.Valore(db, sql, parametri);
+		}
+
+		// A. Users, groups and rights: a group's extended description changed in the grid is saved to Gruppi.
+		[Fact]
+		public void A_Gruppi_SavesTheChangedGroup()
+		{
+			Valore("INSERT INTO Gruppi_Anagrafe (CodGruppo, DescrizioneEstesa, flagAmministratore, AbilitaWatermark) VALUES ('Ufficio', 'Ufficio', 'N', 0)");
+			Frm_Gruppo form = Apri<Frm_Gruppo>("rdmImpostazioniAnagraficaGruppi");
+			RadGridView grd = Campo<RadGridView>(form, "grd");
+			GridViewRowInfo riga = grd.Rows.First(r => (string)r.Cells["CodGruppo"].Value == "Ufficio");
+			grd.CurrentRow = riga;
+			riga.Cells["DescrizioneEstesa"].Value = "Gestori dell'archivio";
+			Esegui(form, "btnSalvaRiga_Click");
+			Assert.Empty(errori);
+			Assert.Equal("Gestori dell'archivio", Valore("SELECT DescrizioneEstesa FROM Gruppi_Anagrafe WHERE CodGruppo = 'Ufficio'"));
+		}
+	}
+}
