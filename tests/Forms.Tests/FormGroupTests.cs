@@ -22,6 +22,9 @@ namespace Forms.Tests
 		readonly frmMDI mdi;
 		readonly List<string> errori = new List<string>();
 		readonly System.Threading.ThreadExceptionEventHandler gestore;
+		// Dialogs (messages, questions) are closed as soon as they show; their type is noted.
+		readonly Timer chiudiDialoghi = new Timer { Interval = 200 };
+		readonly List<string> dialoghi = new List<string>();
 
 		public FormGroupTests()
 		{
@@ -37,10 +40,20 @@ namespace Forms.Tests
 			ClsException.SetMessaggiArray(true);
 			gestore = (s, e) => errori.Add(e.Exception.GetBaseException().Message);
 			Application.ThreadException += gestore;
+			chiudiDialoghi.Tick += (s, e) =>
+			{
+				foreach (Form f in Application.OpenForms.Cast<Form>().Where(f => f.Modal).ToList())
+				{
+					dialoghi.Add(f.GetType().Name);
+					f.Close();
+				}
+			};
+			chiudiDialoghi.Start();
 		}
 
 		public void Dispose()
 		{
+			chiudiDialoghi.Stop();
 			Application.ThreadException -= gestore;
 			typeof(frmMDI).GetField("isForzaUscitaMdi", BindingFlags.Instance | BindingFlags.NonPublic).SetValue(mdi, true);
 			mdi.Close();
@@ -89,6 +102,18 @@ namespace Forms.Tests
 			Esegui(form, "btnSalvaRiga_Click");
 			Assert.Empty(errori);
 			Assert.Equal("Gestori dell'archivio", Valore("SELECT DescrizioneEstesa FROM Gruppi_Anagrafe WHERE CodGruppo = 'Ufficio'"));
+		}
+			// F. Digital preservation: a grouping class's description changed in the grid is saved to AS_ClassiRaggruppamento.
+		[Fact]
+		public void F_ClassiRaggruppamento_SavesTheClasses()
+		{
+			Valore("INSERT INTO AS_ClassiRaggruppamento (Codice, Descrizione) VALUES ('FATT', 'Fatture')");
+			frm_ClassiRaggruppamento form = Apri<frm_ClassiRaggruppamento>("rdmImpostazioniArchivSostClassiRagg");
+			RadGridView grd = Campo<RadGridView>(form, "grd");
+			grd.Rows.First(r => (string)r.Cells["Codice"].Value == "FATT").Cells["Descrizione"].Value = "Fatture attive";
+			Esegui(form, "btnSalva_Click");
+			Assert.Empty(errori);
+			Assert.Equal("Fatture attive", Valore("SELECT Descrizione FROM AS_ClassiRaggruppamento WHERE Codice = 'FATT'"));
 		}
 	}
 }
