@@ -103,7 +103,20 @@ namespace Forms.Tests
 			Assert.Empty(errori);
 			Assert.Equal("Gestori dell'archivio", Valore("SELECT DescrizioneEstesa FROM Gruppi_Anagrafe WHERE CodGruppo = 'Ufficio'"));
 		}
-			// F. Digital preservation: a grouping class's description changed in the grid is saved to AS_ClassiRaggruppamento.
+			// D. Integration with the ERP database: a dossier-name function entered for an object is saved to BUS_Oggetti.
+		[Fact]
+		public void D_NomeFascicolo_SavesTheObjectsFunction()
+		{
+			Valore("INSERT INTO BUS_Oggetti (Codice, Descrizione, AmmetteFascAuto, Visibile) VALUES ('DDT', 'Documenti di trasporto', 'S', 'S')");
+			frmNomeFascicolo form = Apri<frmNomeFascicolo>("rdmImpostazioniIntegrazioneNomeFascicoli");
+			RadGridView grd = Campo<RadGridView>(form, "grdBusOggetti");
+			grd.Rows.First(r => (string)r.Cells["Codice"].Value == "DDT").Cells["FunzioneNomeFascicolo"].Value = "DDT_{Numero}";
+			Esegui(form, "btnSalva_Click");
+			Assert.Empty(errori);
+			Assert.Equal("DDT_{Numero}", Valore("SELECT FunzioneNomeFascicolo FROM BUS_Oggetti WHERE Codice = 'DDT'"));
+		}
+
+		// F. Digital preservation: a grouping class's description changed in the grid is saved to AS_ClassiRaggruppamento.
 		[Fact]
 		public void F_ClassiRaggruppamento_SavesTheClasses()
 		{
