@@ -128,5 +128,19 @@ namespace Forms.Tests
 			Assert.Empty(errori);
 			Assert.Equal("Fatture attive", Valore("SELECT Descrizione FROM AS_ClassiRaggruppamento WHERE Codice = 'FATT'"));
 		}
+			// H. Workflow: a new e-mail model (code, subject, body) is saved to WF_Email.
+		[Fact]
+		public void H_ModelliEmail_SavesANewModel()
+		{
+			FrmWF_Email form = Apri<FrmWF_Email>("rdmImpostazioniWorkflowModelliEmail");
+			Esegui(form, "btnNuovo_Click");
+			Campo<RadTextBox>(form, "txtNuovo").Text = "SOLLECITO";
+			Campo<RadTextBox>(form, "txtOggetto").Text = "Documento in attesa";
+			Campo<RadTextBox>(form, "txtTestEmail").Text = "Il documento attende la sua approvazione.";
+			Esegui(form, "btnSalva_Click");
+			Assert.Empty(errori);
+			Assert.Equal("Documento in attesa", Valore("SELECT Testo FROM WF_Email WHERE wfe_CodiceEmail = 'SOLLECITO'"));
+			Assert.Equal("Il documento attende la sua approvazione.", Valore("SELECT Corpo FROM WF_Email WHERE wfe_CodiceEmail = 'SOLLECITO'"));
+		}
 	}
 }
