@@ -103,7 +103,20 @@ namespace Forms.Tests
 			Assert.Empty(errori);
 			Assert.Equal("Gestori dell'archivio", Valore("SELECT DescrizioneEstesa FROM Gruppi_Anagrafe WHERE CodGruppo = 'Ufficio'"));
 		}
-			// D. Integration with the ERP database: a dossier-name function entered for an object is saved to BUS_Oggetti.
+			// B. Categories, metadata, base tables: a metadatum's description changed in the grid is saved to Metadato.
+		[Fact]
+		public void B_Metadato_SavesTheChangedMetadatum()
+		{
+			Valore("INSERT INTO Metadato (Nome, Tipo, Descrizione, Lunghezza) VALUES ('Cliente', 'S', 'Cliente', 50)");
+			Frm_Metadato form = Apri<Frm_Metadato>("rdmImpostazioniMetadati");
+			RadGridView grd = Campo<RadGridView>(form, "grd");
+			grd.Rows.First(r => (string)r.Cells["Nome"].Value == "Cliente").Cells["Descrizione"].Value = "Ragione sociale del cliente";
+			Esegui(form, "btnSalva_Click");
+			Assert.Empty(errori);
+			Assert.Equal("Ragione sociale del cliente", Valore("SELECT Descrizione FROM Metadato WHERE Nome = 'Cliente'"));
+		}
+
+		// D. Integration with the ERP database: a dossier-name function entered for an object is saved to BUS_Oggetti.
 		[Fact]
 		public void D_NomeFascicolo_SavesTheObjectsFunction()
 		{
