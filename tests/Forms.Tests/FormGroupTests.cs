@@ -116,6 +116,17 @@ namespace Forms.Tests
 			Assert.Equal("Ragione sociale del cliente", Valore("SELECT Descrizione FROM Metadato WHERE Nome = 'Cliente'"));
 		}
 
+		// C. Settings: the barcode archiving parameters entered in Frm_ParametriBarcode are saved to Barcode_Parametri.
+		[Fact]
+		public void C_ParametriBarcode_SavesTheParameters()
+		{
+			Frm_ParametriBarcode form = Apri<Frm_ParametriBarcode>("rdmImpostazioniParametriBarcode");
+			Campo<RadMaskedEditBox>(form, "txtNumeroMassimoPagine").Text = "25";
+			Esegui(form, "btnSalva_Click");
+			Assert.Empty(errori);
+			Assert.Equal(25, Convert.ToInt32(Valore("SELECT NumeroMassimoPagine FROM Barcode_Parametri WHERE id = 1")));
+		}
+
 		// D. Integration with the ERP database: a dossier-name function entered for an object is saved to BUS_Oggetti.
 		[Fact]
 		public void D_NomeFascicolo_SavesTheObjectsFunction()
