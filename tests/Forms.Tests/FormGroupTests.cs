@@ -22,7 +22,6 @@ namespace Forms.Tests
 		readonly frmMDI mdi;
 		readonly List<string> errori = new List<string>();
 		readonly System.Threading.ThreadExceptionEventHandler gestore;
-		// Dialogs (messages, questions) are closed as soon as they show; their type is noted.
 		readonly Timer chiudiDialoghi = new Timer { Interval = 200 };
 		readonly List<string> dialoghi = new List<string>();
 
@@ -32,14 +31,8 @@ namespace Forms.Tests
 			typeof(ClsFramework).GetField("gLogin", BindingFlags.Static | BindingFlags.NonPublic).SetValue(null, "Admin");
 			ClsFramework.gCodiceDitta = "DEFAULT";
 			typeof(ClsFramework).GetField("gIsAmministratore", BindingFlags.Static | BindingFlags.NonPublic).SetValue(null, true);
-			frmSplashScreen.form = (frmSplashScreen)Activator.CreateInstance(typeof(frmSplashScreen), true);
-			mdi = new frmMDI();
-			mdi.Load -= (EventHandler)Delegate.CreateDelegate(typeof(EventHandler), mdi, "frmMDI_Load");
-			mdi.Show();
-			Application.DoEvents();
+			// Messages are kept in the list; dialogs (questions) are closed as soon as they show, their type noted.
 			ClsException.SetMessaggiArray(true);
-			gestore = (s, e) => errori.Add(e.Exception.GetBaseException().Message);
-			Application.ThreadException += gestore;
 			chiudiDialoghi.Tick += (s, e) =>
 			{
 				foreach (Form f in Application.OpenForms.Cast<Form>().Where(f => f.Modal).ToList())
@@ -49,15 +42,23 @@ namespace Forms.Tests
 				}
 			};
 			chiudiDialoghi.Start();
+			gestore = (s, e) => errori.Add(e.Exception.GetBaseException().Message);
+			Application.ThreadException += gestore;
+			frmSplashScreen.form = (frmSplashScreen)Activator.CreateInstance(typeof(frmSplashScreen), true);
+			mdi = new frmMDI();
+			mdi.Load -= (EventHandler)Delegate.CreateDelegate(typeof(EventHandler), mdi, "frmMDI_Load");
+			mdi.Show();
+			Application.DoEvents();
+			ClsException.SetMessaggiArray(true);
 		}
 
 		public void Dispose()
 		{
-			chiudiDialoghi.Stop();
 			Application.ThreadException -= gestore;
 			typeof(frmMDI).GetField("isForzaUscitaMdi", BindingFlags.Instance | BindingFlags.NonPublic).SetValue(mdi, true);
 			mdi.Close();
 			mdi.Dispose();
+			chiudiDialoghi.Dispose();
 			ClsException.GetListaMessaggiErrore(true);
 			typeof(ClsFramework).GetField("gLogin", BindingFlags.Static | BindingFlags.NonPublic).SetValue(null, string.Empty);
 			ClsFramework.gCodiceDitta = null;
