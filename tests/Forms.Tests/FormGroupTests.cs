@@ -1,0 +1,171 @@
+using System;
+using System.Collections.Generic;
+using System.Data.SqlClient;
+using System.Linq;
+using System.Reflection;
+using System.Windows.Forms;
+using BusinessFile;
+using Lanveren.BusinessObject.GestoreFramework;
+using Lanveren.BusinessObject.Utilities.Utility;
+using MainProgram.Tests;
+using Telerik.WinControls.UI;
+using TelerikWinFormGriglie;
+using Xunit;
+
+namespace Forms.Tests
+{
+	// One test per job group of the forms library (061), each screen opened by its menu item of the main window (022)
+	// as after a successful sign-in (the tests start behind the login and licence check).
+	public class FormGroupTests : IDisposable
+	{
+		readonly string db;
+		readonly frmMDI mdi;
+		readonly List<string> errori = new List<string>();
+		readonly System.Threading.ThreadExceptionEventHandler gestore;
+		readonly Timer chiudiDialoghi = new Timer { Interval = 200 };
+		readonly List<string> dialoghi = new List<string>();
+
+		public FormGroupTests()
+		{
+			db = TestDatabase.Crea();
+			typeof(ClsFramework).GetField("gLogin", BindingFlags.Static | BindingFlags.NonPublic).SetValue(null, "Admin");
+			ClsFramework.gCodiceDitta = "DEFAULT";
+			typeof(ClsFramework).GetField("gIsAmministratore", BindingFlags.Static | BindingFlags.NonPublic).SetValue(null, true);
+			// Messages are kept in the list; dialogs (questions) are closed as soon as they show, their type noted.
+			ClsException.SetMessaggiArray(true);
+			chiudiDialoghi.Tick += (s, e) =>
+			{
+				foreach (Form f in Application.OpenForms.Cast<Form>().Where(f => f.Modal).ToList())
+				{
+					dialoghi.Add(f.GetType().Name);
+					f.Close();
+				}
+			};
+			chiudiDialoghi.Start();
+			gestore = (s, e) => errori.Add(e.Exception.GetBaseException().Message);
+			Application.ThreadException += gestore;
+			frmSplashScreen.form = (frmSplashScreen)Activator.CreateInstance(typeof(frmSplashScreen), true);
+			mdi = new frmMDI();
+			mdi.Load -= (EventHandler)Delegate.CreateDelegate(typeof(EventHandler), mdi, "frmMDI_Load");
+			mdi.Show();
+			Application.DoEvents();
+			ClsException.SetMessaggiArray(true);
+		}
+
+		public void Dispose()
+		{
+			Application.ThreadException -= gestore;
+			typeof(frmMDI).GetField("isForzaUscitaMdi", BindingFlags.Instance | BindingFlags.NonPublic).SetValue(mdi, true);
+			mdi.Close();
+			mdi.Dispose();
+			chiudiDialoghi.Dispose();
+			ClsException.GetListaMessaggiErrore(true);
+			typeof(ClsFramework).GetField("gLogin", BindingFlags.Static | BindingFlags.NonPublic).SetValue(null, string.Empty);
+			ClsFramework.gCodiceDitta = null;
+		}
+
+		static T Campo<T>(object form, string nome)
+		{
+			return (T)form.GetType().GetField(nome, BindingFlags.Instance | BindingFlags.NonPublic).GetValue(form);
+		}
+
+		static void Esegui(object form, string metodo)
+		{
+			form.GetType().GetMethod(metodo, BindingFlags.Instance | BindingFlags.NonPublic).Invoke(form, new object[] { form, EventArgs.Empty });
+			Application.DoEvents();
+		}
+
+		// The screen that the menu item opens (hosted as a document of the main window).
+		T Apri<T>(string voce) where T : Form
+		{
+			typeof(frmMDI).GetMethod(voce + "_Click", BindingFlags.Instance | BindingFlags.NonPublic).Invoke(mdi, new object[] { mdi, EventArgs.Empty });
+			Application.DoEvents();
+			T form = Application.OpenForms.OfType<T>().LastOrDefault();
+			Assert.True(form != null, voce + ": " + string.Join(" | ", errori.Concat(ClsException.GetListaMessaggiErrore().Select(m => m.Descrizione.Split('\n')[0]))));
+			return form;
+		}
+
+		object Valore(string sql, params SqlParameter[] parametri)
+		{
+			return TestDatabase.Valore(db, sql, parametri);
+		}
+
+		// A. Users, groups and rights: a group's extended description changed in the grid is saved to Gruppi.
+		[Fact]
+		public void A_Gruppi_SavesTheChangedGroup()
+		{
+			Valore("INSERT INTO Gruppi_Anagrafe (CodGruppo, DescrizioneEstesa, flagAmministratore, AbilitaWatermark) VALUES ('Ufficio', 'Ufficio', 'N', 0)");
+			Frm_Gruppo form = Apri<Frm_Gruppo>("rdmImpostazioniAnagraficaGruppi");
+			RadGridView grd = Campo<RadGridView>(form, "grd");
+			GridViewRowInfo riga = grd.Rows.First(r => (string)r.Cells["CodGruppo"].Value == "Ufficio");
+			grd.CurrentRow = riga;
+			riga.Cells["DescrizioneEstesa"].Value = "Gestori dell'archivio";
+			Esegui(form, "btnSalvaRiga_Click");
+			Assert.Empty(errori);
+			Assert.Equal("Gestori dell'archivio", Valore("SELECT DescrizioneEstesa FROM Gruppi_Anagrafe WHERE CodGruppo = 'Ufficio'"));
+		}
+			// B. Categories, metadata, base tables: a metadatum's description changed in the grid is saved to Metadato.
+		[Fact]
+		public void B_Metadato_SavesTheChangedMetadatum()
+		{
+			Valore("INSERT INTO Metadato (Nome, Tipo, Descrizione, Lunghezza) VALUES ('Cliente', 'S', 'Cliente', 50)");
+			Frm_Metadato form = Apri<Frm_Metadato>("rdmImpostazioniMetadati");
+			RadGridView grd = Campo<RadGridView>(form, "grd");
+			grd.Rows.First(r => (string)r.Cells["Nome"].Value == "Cliente").Cells["Descrizione"].Value = "Ragione sociale del cliente";
+			Esegui(form, "btnSalva_Click");
+			Assert.Empty(errori);
+			Assert.Equal("Ragione sociale del cliente", Valore("SELECT Descrizione FROM Metadato WHERE Nome = 'Cliente'"));
+		}
+
+		// C. Settings: the barcode archiving parameters entered in Frm_ParametriBarcode are saved to Barcode_Parametri.
+		[Fact]
+		public void C_ParametriBarcode_SavesTheParameters()
+		{
+			Frm_ParametriBarcode form = Apri<Frm_ParametriBarcode>("rdmImpostazioniParametriBarcode");
+			Campo<RadMaskedEditBox>(form, "txtNumeroMassimoPagine").Text = "25";
+			Esegui(form, "btnSalva_Click");
+			Assert.Empty(errori);
+			Assert.Equal(25, Convert.ToInt32(Valore("SELECT NumeroMassimoPagine FROM Barcode_Parametri WHERE id = 1")));
+		}
+
+		// D. Integration with the ERP database: a dossier-name function entered for an object is saved to BUS_Oggetti.
+		[Fact]
+		public void D_NomeFascicolo_SavesTheObjectsFunction()
+		{
+			Valore("INSERT INTO BUS_Oggetti (Codice, Descrizione, AmmetteFascAuto, Visibile) VALUES ('DDT', 'Documenti di trasporto', 'S', 'S')");
+			frmNomeFascicolo form = Apri<frmNomeFascicolo>("rdmImpostazioniIntegrazioneNomeFascicoli");
+			RadGridView grd = Campo<RadGridView>(form, "grdBusOggetti");
+			grd.Rows.First(r => (string)r.Cells["Codice"].Value == "DDT").Cells["FunzioneNomeFascicolo"].Value = "DDT_{Numero}";
+			Esegui(form, "btnSalva_Click");
+			Assert.Empty(errori);
+			Assert.Equal("DDT_{Numero}", Valore("SELECT FunzioneNomeFascicolo FROM BUS_Oggetti WHERE Codice = 'DDT'"));
+		}
+
+		// F. Digital preservation: a grouping class's description changed in the grid is saved to AS_ClassiRaggruppamento.
+		[Fact]
+		public void F_ClassiRaggruppamento_SavesTheClasses()
+		{
+			Valore("INSERT INTO AS_ClassiRaggruppamento (Codice, Descrizione) VALUES ('FATT', 'Fatture')");
+			frm_ClassiRaggruppamento form = Apri<frm_ClassiRaggruppamento>("rdmImpostazioniArchivSostClassiRagg");
+			RadGridView grd = Campo<RadGridView>(form, "grd");
+			grd.Rows.First(r => (string)r.Cells["Codice"].Value == "FATT").Cells["Descrizione"].Value = "Fatture attive";
+			Esegui(form, "btnSalva_Click");
+			Assert.Empty(errori);
+			Assert.Equal("Fatture attive", Valore("SELECT Descrizione FROM AS_ClassiRaggruppamento WHERE Codice = 'FATT'"));
+		}
+			// H. Workflow: a new e-mail model (code, subject, body) is saved to WF_Email.
+		[Fact]
+		public void H_ModelliEmail_SavesANewModel()
+		{
+			FrmWF_Email form = Apri<FrmWF_Email>("rdmImpostazioniWorkflowModelliEmail");
+			Esegui(form, "btnNuovo_Click");
+			Campo<RadTextBox>(form, "txtNuovo").Text = "SOLLECITO";
+			Campo<RadTextBox>(form, "txtOggetto").Text = "Documento in attesa";
+			Campo<RadTextBox>(form, "txtTestEmail").Text = "Il documento attende la sua approvazione.";
+			Esegui(form, "btnSalva_Click");
+			Assert.Empty(errori);
+			Assert.Equal("Documento in attesa", Valore("SELECT Testo FROM WF_Email WHERE wfe_CodiceEmail = 'SOLLECITO'"));
+			Assert.Equal("Il documento attende la sua approvazione.", Valore("SELECT Corpo FROM WF_Email WHERE wfe_CodiceEmail = 'SOLLECITO'"));
+		}
+	}
+}
