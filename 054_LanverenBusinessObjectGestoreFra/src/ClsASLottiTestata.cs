@@ -2694,7 +2694,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             {
                 // Esistenza del gruppo nei parametri
                 ClsASFDParametri parametri = ClsASFDParametri.GetRecordParametri();
-                if (string.IsNullOrEmpty(parametri.CodGruppo))
+                if (string.IsNullOrEmpty(parametri?.CodGruppo))
                 {
                     Errore = "Gruppo abilitato alla gestione dei lotti non censito.";
                     return false;
@@ -2722,7 +2722,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             Errore = "";
             // Esistenza del gruppo nei parametri
             ClsASFDParametri parametri = ClsASFDParametri.GetRecordParametri();
-            if (string.IsNullOrEmpty(parametri.CodGruppoVerificatore))
+            if (string.IsNullOrEmpty(parametri?.CodGruppoVerificatore))
             {
                 Errore = "Gruppo abilitato alla gestione dei lotti non censito.";
                 return false;
