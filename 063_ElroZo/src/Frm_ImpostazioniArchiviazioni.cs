@@ -16,7 +16,6 @@ using TelerikWinFormGriglie;
 using Telerik.WinControls;
 using Telerik.WinControls.UI;
 using static Lanveren.BusinessObject.Utilities.Utility.ClsStrutture;
-using MIDENIA;
 using static ElroZo.UtilityOutlook;
 
 namespace ElroZo
@@ -468,7 +467,7 @@ namespace ElroZo
             {
 
                 string puntamentiaete = string.Empty;
-                IntegrazioneOutlook.OUTLOOK_IntegrazioneByCategorie(this.Id_Msg, PathCartellaTmp, objOutlook, bAutomatico, ElencoCampi, codiceCategoria, bForzaCategoria, ref puntamentiaete);
+                IntegrazioneOutlook.OUTLOOK_IntegrazioneByCategorie(this.Id_Msg, PathCartellaTmp, objOutlook, bAutomatico, ElencoCampi, codiceCategoria, bForzaCategoria, out puntamentiaete);
                 // Messages collected during category filing are read back. Errors are shown one
                 // per line, and only when there are none does the info text appear.
                 ClsException.TipoMessaggio = enumMessaggeType.MSG;
@@ -986,7 +985,7 @@ namespace ElroZo
             string par_valore = "";
             // Logging runs only when the customisation parameter is "S" for the current company
             // and login.
-            if (ClsElencoParametriValori.GetValore(ClsParametriPersonalizzazioni.Paramtri.Abilita_Log_Salvataggio_Filtro_OutlookOMP, ClsFramework.CodiceDitta, ClsFramework.Login, ref par_valore) && par_valore.Trim().ToUpper() == "S")
+            if (ClsElencoParametriValori.GetValore(ClsParametriPersonalizzazioni.Paramtri.LOG_OUTLOOK_ADDIN, ClsFramework.CodiceDitta, ClsFramework.Login, out par_valore) && par_valore.Trim().ToUpper() == "S")
             {
 
                 var tipo = string.Empty;

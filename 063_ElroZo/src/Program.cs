@@ -82,7 +82,7 @@ namespace ElroZo
                     Application.Exit();
                     return;
                 }
-                if (!ClsSecurity.GetBFUserByWindowsUserName(UtenteWindows, ref UtenteBF, ref CodDittaBF))
+                if (!ClsSecurity.GetBFUserByWindowsUserName(UtenteWindows, out UtenteBF, out CodDittaBF))
                 {
                     Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException("Attenzione, l'utente '" + UtenteWindows + "' non è correttamente configurato nella gestione Utenti di Business File per Outlook Add-in",
                                                                                        Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERROR_EXCEPTION,
@@ -139,7 +139,7 @@ namespace ElroZo
             try
             {
                 string strVal = "";
-                if (ClsElencoParametriValori.GetValore(ClsParametriPersonalizzazioni.Paramtri.Outlook_Gestione_Log, ClsFramework.CodiceDitta, ClsFramework.Login, out strVal))
+                if (ClsElencoParametriValori.GetValore(ClsParametriPersonalizzazioni.Paramtri.LOG_OUTLOOK_ADDIN, ClsFramework.CodiceDitta, ClsFramework.Login, out strVal))
                 {
                     if (strVal.Trim().ToUpper() == "S")
                     {
@@ -233,7 +233,7 @@ namespace ElroZo
                     Directory.Delete(path, true);
 
                     string strVal = "";
-                    if (ClsElencoParametriValori.GetValore(ClsParametriPersonalizzazioni.Paramtri.Outlook_Gestione_Log, ClsFramework.CodiceDitta, ClsFramework.Login, out strVal))
+                    if (ClsElencoParametriValori.GetValore(ClsParametriPersonalizzazioni.Paramtri.LOG_OUTLOOK_ADDIN, ClsFramework.CodiceDitta, ClsFramework.Login, out strVal))
                     {
                         if (strVal.Trim().ToUpper() == "S")
                         {

@@ -1,7 +1,5 @@
 using Lanveren.BusinessObject.GestoreFramework;
-using Lanveren.BusinessObject.Translate;
 using Lanveren.BusinessObject.Utilities.Utility;
-using Lanveren.BusinessObject.XLCS;
 using Lanveren.Sdk.IntegrazioneSdk;
 using System;
 using System.Collections.Generic;
