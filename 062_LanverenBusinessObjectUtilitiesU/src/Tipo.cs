@@ -21,6 +21,11 @@ namespace Lanveren.BusinessObject.Utilities.Utility
 			Temporale = DATA,
 			DoubleNumerico = DECIMALE,
 			Logico = 4,
+			// Names the WCF library (049) uses; a link field has no letter of its own here.
+			STRINGA = TESTO,
+			NUMERICO = NUMERO,
+			BOOLEANO = Logico,
+			LINK = 5,
 		}
 
 		private string _lettera;

@@ -186,6 +186,7 @@ namespace VELTADEX.BusinessObject
         /// Converts the downloaded KB to GB and maps the SDK percentage to ok, warning or blocked,
         /// plus a localized text.
         /// </summary>
+        [Obsolete("Calls the SDK's SDK_BFile_StatusQuota, which the SDK marks as no longer applied")]
         public String GetStatusQuota(string codiceLinguaISO, int totaleKBDocScaricati)
         {
             string errore = string.Empty;
