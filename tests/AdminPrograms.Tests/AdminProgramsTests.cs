@@ -164,5 +164,43 @@ namespace AdminPrograms.Tests
 				ClsException.GetListaMessaggiErrore(true);
 			}
 		}
+
+		// 039 IntegraBusDitte: frmAssociaDitte links an ERP company to an archive company (BUS_Ditte). The ERP
+		// database is the connection in BUS_Connessioni; its company list is read with that connection's
+		// password, which is keyed on licence data a new database lacks, so the test hands the combo the ERP
+		// company as that read returns it.
+		[Fact]
+		public void IntegraBusDitte_LinksErpCompanyToArchiveCompany()
+		{
+			string db = TestDatabase.Crea();
+			TestDatabase.Esegui(db, "INSERT INTO BUS_Connessioni (AziendaBusiness, Descrizione, Server, DB, TipoDatabase, TipoArcProc) VALUES (@a, @d, @s, @n, @t, @p)",
+				new SqlParameter("@a", "ERP01"), new SqlParameter("@d", "ERP di prova"), new SqlParameter("@s", TestDatabase.Server),
+				new SqlParameter("@n", "ERP01"), new SqlParameter("@t", "SQLSERVER"), new SqlParameter("@p", "N"));
+			ClsException.SetMessaggiArray(true);
+			try
+			{
+				using (QuateRa.frmAssociaDitte form = new QuateRa.frmAssociaDitte())
+				{
+					form.Show();
+					RadDropDownList aziende = TestDatabase.Campo<RadDropDownList>(form, "cmbAziendBusiness");
+					aziende.SelectedValue = "ERP01";
+					Assert.Equal("ERP01", aziende.SelectedValue);
+					Assert.Contains("Non è stato possibile effettuare la connessione al db: ERP01", ClsException.GetListaMessaggiErrore(true));
+					RadDropDownList ditteErp = TestDatabase.Campo<RadDropDownList>(form, "cmbDittaBusness");
+					ditteErp.DataSource = new Lanveren.BusinessObject.GestoreFramework.ClsTabanaz.tabanaz_Collection { new Lanveren.BusinessObject.GestoreFramework.ClsTabanaz { CodDitt = "AZ1", Tb_Azrags1 = "Azienda uno" } };
+					ditteErp.SelectedValue = "AZ1";
+					RadDropDownList ditteBF = TestDatabase.Campo<RadDropDownList>(form, "cmbDittaBF");
+					ditteBF.SelectedValue = "DEFAULT";
+					Assert.Equal("DEFAULT", ditteBF.SelectedValue);
+
+					TestDatabase.Chiama(form, "btnAssocia_Click", form, EventArgs.Empty);
+				}
+				Assert.Equal(1, Convert.ToInt32(TestDatabase.Esegui(db, "SELECT COUNT(*) FROM BUS_Ditte WHERE DittaBed = 'DEFAULT' AND AziendaBusiness = 'ERP01' AND DittaBusiness = 'AZ1'")));
+			}
+			finally
+			{
+				ClsException.GetListaMessaggiErrore(true);
+			}
+		}
 	}
 }
