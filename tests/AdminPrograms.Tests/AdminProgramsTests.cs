@@ -186,6 +186,7 @@ namespace AdminPrograms.Tests
 					aziende.SelectedValue = "ERP01";
 					Assert.Equal("ERP01", aziende.SelectedValue);
 					Assert.Contains("Non è stato possibile effettuare la connessione al db: ERP01", ClsException.GetListaMessaggiErrore(true));
+					ClsException.SetMessaggiArray(true);
 					RadDropDownList ditteErp = TestDatabase.Campo<RadDropDownList>(form, "cmbDittaBusness");
 					ditteErp.DataSource = new Lanveren.BusinessObject.GestoreFramework.ClsTabanaz.tabanaz_Collection { new Lanveren.BusinessObject.GestoreFramework.ClsTabanaz { CodDitt = "AZ1", Tb_Azrags1 = "Azienda uno" } };
 					ditteErp.SelectedValue = "AZ1";
