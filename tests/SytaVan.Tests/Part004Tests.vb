@@ -1,0 +1,113 @@
+Imports System.IO
+Imports Lanveren.BusinessObject.Utilities.Utility
+
+''' <summary>
+''' 004, CLEHHBUSF (BEHHBUSF, data class CLDHHBUSF in BDHHBUSF) as the plug-ins create it: NTSIstanziaDll(..., "BNHHBUSF",
+''' "BEHHBUSF") and Init. Archiving, viewing and barcodes go through 058's SDK behind the Business File integration and
+''' licence checks, which stay: the tests run what stands up to the check and right after it.
+''' </summary>
+Public Class Part004Tests
+
+    Private Shared Function NuovaBusf(ByVal menu As CLE__MENU) As CLEHHBUSF
+        Dim o As Object = Nothing, strErr As String = ""
+        Assert.True(CLN__STD.NTSIstanziaDll(menu.App.ServerDir, menu.App.NetDir, "BNHHBUSF", "BEHHBUSF", o, strErr), strErr)
+        Dim busf As CLEHHBUSF = o
+        Assert.True(busf.Init(menu.App, Nothing, menu.oCleComm, "", False, "", ""), Log(menu))
+        Return busf
+    End Function
+
+    ' A customer's documents: archiving from the toolbar (and, through the same guard, viewing and the generic
+    ' barcode) is refused while the archive integration is not active; the keys it would archive under are the
+    ' customer's and the lead tied to it.
+    <Fact>
+    Public Sub Busf_ClienteArchiviazioneRifiutataChiaviCliente()
+        Esegui("INSERT INTO anagra (codditt, an_conto, an_descr1, an_tipo) VALUES (@p0, 4001, 'BIANCHI SRL', 'C')", Ditta)
+        Esegui("INSERT INTO leads (codditt, le_codlead, le_conto, le_coddest) VALUES (@p0, 77, 4001, 0)", Ditta)
+        Dim menu = NuovoMenu()
+        Dim busf = NuovaBusf(menu)
+        Dim strLog As String = Path.Combine(Path.GetTempPath(), "SytaVanHost.log")
+        Dim nInizio As Long = If(File.Exists(strLog), New FileInfo(strLog).Length, 0)
+        busf.ClientiFornitori_ArchiviazioneDaToolbar()
+        busf.Generico_StampaBarcodeGenerico(1)
+        Assert.Null(busf.objSdk)
+        Dim strNuovo As String = File.ReadAllText(strLog).Substring(CInt(nInizio))
+        Assert.Contains("CLEHHBUSF.ClientiFornitori_ArchiviazioneDaToolbar: archive integration not active", strNuovo)
+
+        Dim leads As List(Of Integer) = Nothing
+        Assert.True(busf.GetListaLeads(Ditta, 4001, 0, False, False, True, leads))
+        Dim lista As List(Of ClsInfoSalvataggio) = Nothing
+        Assert.True(CLEHHCRAR.ClientiFornitori_CreazioneChiaviSalvataggio(menu.App.Db.Nome, Ditta, 4001, leads, lista))
+        Dim princ = lista.Single(Function(i) i.bPrincipale)
+        Assert.Equal("anagra", princ.TabellaGestionale)
+        Assert.Equal("4001", princ.ListCampiValore("an_conto"))
+        Assert.Equal("77", lista.Single(Function(i) i.TabellaGestionale = "leads").ListCampiValore("le_codlead"))
+    End Sub
+
+    ' A received invoice XML is read and its body stored in the LANBERIA_FE_* tables under a new general-data id, as
+    ' InsertXML_Acquisto does.
+    <Fact>
+    Public Sub Busf_ImportaFatturaRicevuta()
+        Dim menu = NuovoMenu()
+        Dim busf = NuovaBusf(menu)
+        Dim strFile As String = Path.Combine(Path.GetTempPath(), "p004_" & Guid.NewGuid.ToString("N") & ".xml")
+        File.WriteAllText(strFile, FatturaXml())
+        Dim versione As ClsVersione.VersioneFatturaElettronica
+        Assert.True(ClsVersione.GetVersioneXmlFatturaElettr(strFile, versione))
+        Dim obj As Object = Nothing, strErr As String = ""
+        Assert.True(busf.FattElettr_GetObjFattElettrStreamXml(versione, busf.GetUTF8ByteArray(File.ReadAllText(strFile)), obj, strErr), strErr)
+        ' The new general-data id comes from the ERP database's function (CLDHHBUSF.Get_IDDatiGenerali asks the host's
+        ' MASTER connection for it, which the host stand-in points at the server's master database).
+        Dim nId As Integer = CInt(Esegui("SELECT dbo.Fnc_LANBERIA_Get_New_DatiGenerali()").Rows(0)(0))
+        Assert.True(busf.ocldHhBusF.Insert_FE_XML(obj, nId, "A", 0, strErr), strErr & Log(menu))
+        Dim dg = Esegui("SELECT TipoDocumento, NumeroDocumento FROM LANBERIA_FE_DatiGenerali WHERE ID_DatiGenerali = @p0", nId)
+        Assert.Equal("TD01", dg.Rows(0)("TipoDocumento"))
+        Assert.Equal("A77", dg.Rows(0)("NumeroDocumento"))
+        Assert.Equal("CONSULENZA", Esegui("SELECT Descrizione FROM LANBERIA_FE_DettLinee WHERE ID_DatiGenerali = @p0", nId).Rows(0)(0))
+    End Sub
+
+    ' An NSO order's lines are linked to the commitment's rows by line number; a row with no order line is unlinked.
+    <Fact>
+    Public Sub Busf_CollegaOrdineNso()
+        Esegui("INSERT INTO LANBERIA_NSO_Order (codditt, or_id_nso, or_id_sbd, or_id, or_issue_date, or_buyer_customer_party_endpoint_id, or_contract_id) VALUES (@p0, 5, 1, 'ORD-5', '2026-10-01', 'UFXYZ1', 'CT-9')", Ditta)
+        Esegui("INSERT INTO LANBERIA_NSO_OrderMovord (codditt, ot_id_nso, ot_id_sbd, ot_tipork, ot_anno, ot_serie, ot_numord, ot_riga) VALUES (@p0, 5, 1, 'R', 2026, 'A', 12, 1)", Ditta)
+        Esegui("INSERT INTO LANBERIA_NSO_OrderLineMovord (codditt, olt_id_nso, olt_id_sbd, olt_riga, olt_id_line, olt_tipork, olt_anno, olt_serie, olt_numord) VALUES (@p0, 5, 1, 1, '10', 'R', 2026, 'A', 12)", Ditta)
+        Dim dttET As New DataTable
+        For Each c As String In {"et_tipork", "et_anno", "et_serie", "et_numdoc"}
+            dttET.Columns.Add(c)
+        Next
+        dttET.Rows.Add("R", 2026, "A", 12)
+        Dim dttEC As New DataTable
+        dttEC.Columns.Add("ec_riga", GetType(Integer))
+        For Each c As String In {"xx_veltadex_id_nso", "xx_veltadex_id_sbd", "xx_veltadex_id", "xx_veltadex_issue_date", "xx_veltadex_endpoint_id", "xx_veltadex_reference_id",
+                                 "xx_veltadex_additional_id_cup", "xx_veltadex_additional_id_conv", "xx_veltadex_contract_id", "xx_veltadex_tax_exclusive_amountt", "xx_veltadex_id_linea"}
+            dttEC.Columns.Add(c, GetType(Object))
+        Next
+        dttEC.Rows.Add(1)
+        dttEC.Rows.Add(2)
+        dttEC.Rows(1)("xx_veltadex_id_nso") = 9
+        Dim menu = NuovoMenu()
+        Dim busf = NuovaBusf(menu)
+        busf.CollegaOrdiniNSO(Ditta, dttET, dttEC)
+        Assert.Equal(5, CInt(dttEC.Rows(0)("xx_veltadex_id_nso")))
+        Assert.Equal("ORD-5", dttEC.Rows(0)("xx_veltadex_id"))
+        Assert.Equal("CT-9", dttEC.Rows(0)("xx_veltadex_contract_id"))
+        Assert.Equal("10", CStr(dttEC.Rows(0)("xx_veltadex_id_linea")))
+        Assert.Equal(0, CInt(dttEC.Rows(1)("xx_veltadex_id_nso")))
+    End Sub
+
+    Private Shared Function FatturaXml() As String
+        Return "<?xml version=""1.0"" encoding=""UTF-8""?>" &
+            "<p:FatturaElettronica versione=""FPR12"" xmlns:p=""http://ivaservizi.agenziaentrate.gov.it/docs/xsd/fatture/v1.2"">" &
+            "<FatturaElettronicaHeader><DatiTrasmissione><IdTrasmittente><IdPaese>IT</IdPaese><IdCodice>05550550550</IdCodice></IdTrasmittente>" &
+            "<ProgressivoInvio>00A77</ProgressivoInvio><FormatoTrasmissione>FPR12</FormatoTrasmissione><CodiceDestinatario>0000000</CodiceDestinatario></DatiTrasmissione>" &
+            "<CedentePrestatore><DatiAnagrafici><IdFiscaleIVA><IdPaese>IT</IdPaese><IdCodice>05550550550</IdCodice></IdFiscaleIVA><Anagrafica><Denominazione>FORNITORE SRL</Denominazione></Anagrafica><RegimeFiscale>RF01</RegimeFiscale></DatiAnagrafici>" &
+            "<Sede><Indirizzo>VIA ROMA 1</Indirizzo><CAP>20100</CAP><Comune>MILANO</Comune><Nazione>IT</Nazione></Sede></CedentePrestatore>" &
+            "<CessionarioCommittente><DatiAnagrafici><IdFiscaleIVA><IdPaese>IT</IdPaese><IdCodice>01234567890</IdCodice></IdFiscaleIVA><Anagrafica><Denominazione>DEMO SPA</Denominazione></Anagrafica></DatiAnagrafici>" &
+            "<Sede><Indirizzo>VIA VERDI 2</Indirizzo><CAP>10100</CAP><Comune>TORINO</Comune><Nazione>IT</Nazione></Sede></CessionarioCommittente></FatturaElettronicaHeader>" &
+            "<FatturaElettronicaBody><DatiGenerali><DatiGeneraliDocumento><TipoDocumento>TD01</TipoDocumento><Divisa>EUR</Divisa><Data>2026-11-20</Data><Numero>A77</Numero><ImportoTotaleDocumento>122.00</ImportoTotaleDocumento></DatiGeneraliDocumento></DatiGenerali>" &
+            "<DatiBeniServizi><DettaglioLinee><NumeroLinea>1</NumeroLinea><Descrizione>CONSULENZA</Descrizione><PrezzoUnitario>100.00</PrezzoUnitario><PrezzoTotale>100.00</PrezzoTotale><AliquotaIVA>22.00</AliquotaIVA></DettaglioLinee>" &
+            "<DatiRiepilogo><AliquotaIVA>22.00</AliquotaIVA><ImponibileImporto>100.00</ImponibileImporto><Imposta>22.00</Imposta><EsigibilitaIVA>I</EsigibilitaIVA></DatiRiepilogo></DatiBeniServizi></FatturaElettronicaBody>" &
+            "</p:FatturaElettronica>"
+    End Function
+
+End Class
