@@ -200,3 +200,13 @@ RETURNS int AS
 BEGIN
   RETURN (SELECT ISNULL(MAX(ID_DatiGenerali), 0) + 1 FROM LANBERIA_FE_DatiGenerali)
 END;
+-- host ERP tables
+-- The chart of accounts that CLDHHBUSF.PrimaNota_GetModelloRegistrazione joins for the counter-accounts' accruals and
+-- purchase types.
+CREATE TABLE anagpc (
+  pc_codpcon varchar(255) NOT NULL DEFAULT '',
+  pc_conto int NOT NULL,
+  pc_accperi varchar(1) NOT NULL DEFAULT '',
+  pc_tipacq varchar(1) NOT NULL DEFAULT '',
+  pc_flci varchar(1) NOT NULL DEFAULT ''
+);

@@ -58,11 +58,17 @@ Public Class Part004Tests
         ' The new general-data id comes from the ERP database's function (CLDHHBUSF.Get_IDDatiGenerali asks the host's
         ' MASTER connection for it, which the host stand-in points at the server's master database).
         Dim nId As Integer = CInt(Esegui("SELECT dbo.Fnc_LANBERIA_Get_New_DatiGenerali()").Rows(0)(0))
-        Assert.True(busf.ocldHhBusF.Insert_FE_XML(obj, nId, "A", 0, strErr), strErr & Log(menu))
-        Dim dg = Esegui("SELECT TipoDocumento, NumeroDocumento FROM LANBERIA_FE_DatiGenerali WHERE ID_DatiGenerali = @p0", nId)
-        Assert.Equal("TD01", dg.Rows(0)("TipoDocumento"))
-        Assert.Equal("A77", dg.Rows(0)("NumeroDocumento"))
-        Assert.Equal("CONSULENZA", Esegui("SELECT Descrizione FROM LANBERIA_FE_DettLinee WHERE ID_DatiGenerali = @p0", nId).Rows(0)(0))
+        Try
+            Assert.True(busf.ocldHhBusF.Insert_FE_XML(obj, nId, "A", 0, strErr), strErr & Log(menu))
+            Dim dg = Esegui("SELECT TipoDocumento, NumeroDocumento FROM LANBERIA_FE_DatiGenerali WHERE ID_DatiGenerali = @p0", nId)
+            Assert.Equal("TD01", dg.Rows(0)("TipoDocumento"))
+            Assert.Equal("A77", dg.Rows(0)("NumeroDocumento"))
+            Assert.Equal("CONSULENZA", Esegui("SELECT Descrizione FROM LANBERIA_FE_DettLinee WHERE ID_DatiGenerali = @p0", nId).Rows(0)(0))
+        Finally
+            ' The other plug-ins' tests number their invoices from 1 in the same database.
+            Esegui("DELETE FROM LANBERIA_FE_DatiGenerali WHERE ID_DatiGenerali = @p0; DELETE FROM LANBERIA_FE_Header WHERE ID_DatiGenerali = @p0; " &
+                   "DELETE FROM LANBERIA_FE_DettLinee WHERE ID_DatiGenerali = @p0; DELETE FROM LANBERIA_FE_DatiRiepilogo WHERE ID_DatiGenerali = @p0", nId)
+        End Try
     End Sub
 
     ' An NSO order's lines are linked to the commitment's rows by line number; a row with no order line is unlinked.
@@ -87,12 +93,48 @@ Public Class Part004Tests
         dttEC.Rows(1)("xx_veltadex_id_nso") = 9
         Dim menu = NuovoMenu()
         Dim busf = NuovaBusf(menu)
-        busf.CollegaOrdiniNSO(Ditta, dttET, dttEC)
-        Assert.Equal(5, CInt(dttEC.Rows(0)("xx_veltadex_id_nso")))
-        Assert.Equal("ORD-5", dttEC.Rows(0)("xx_veltadex_id"))
-        Assert.Equal("CT-9", dttEC.Rows(0)("xx_veltadex_contract_id"))
-        Assert.Equal("10", CStr(dttEC.Rows(0)("xx_veltadex_id_linea")))
-        Assert.Equal(0, CInt(dttEC.Rows(1)("xx_veltadex_id_nso")))
+        Try
+            busf.CollegaOrdiniNSO(Ditta, dttET, dttEC)
+            Assert.Equal(5, CInt(dttEC.Rows(0)("xx_veltadex_id_nso")))
+            Assert.Equal("ORD-5", dttEC.Rows(0)("xx_veltadex_id"))
+            Assert.Equal("CT-9", dttEC.Rows(0)("xx_veltadex_contract_id"))
+            Assert.Equal("10", CStr(dttEC.Rows(0)("xx_veltadex_id_linea")))
+            Assert.Equal(0, CInt(dttEC.Rows(1)("xx_veltadex_id_nso")))
+        Finally
+            ' 025's zoom test counts the company's orders in the same database.
+            Esegui("DELETE FROM LANBERIA_NSO_Order WHERE codditt = @p0 AND or_id_nso = 5", Ditta)
+        End Try
+    End Sub
+
+    ' The journal model of a received invoice: the registration model (causal, counter-account at 100%, VAT code) and the
+    ' invoice's VAT summary make the entry's VAT line and counter-account line for the supplier.
+    <Fact>
+    Public Sub Busf_CompilaModelloRegistrazione()
+        If Esegui("SELECT * FROM tabanaz WHERE codditt = @p0", Ditta).Rows.Count = 0 Then
+            Esegui("INSERT INTO tabanaz (codditt, tb_azrags, tb_escomp) VALUES (@p0, 'DITTA DEMO', 2026)", Ditta)
+        End If
+        Esegui("INSERT INTO tabcauc (codditt, tb_codcauc, tb_descauc, tb_tipreg, tb_segnoiva) VALUES (@p0, 41, 'FATTURA ACQUISTO', 'A', 'A')", Ditta)
+        Esegui("INSERT INTO tabciva (codditt, tb_codciva, tb_desciva, tb_aliq) VALUES (@p0, 41, 'IVA 22%', 22)", Ditta)
+        Esegui("INSERT INTO anagra (codditt, an_conto, an_descr1, an_tipo) VALUES (@p0, 40010001, 'SERVIZI', 'S'), (@p0, 4101, 'FORNITORE SRL', 'F')", Ditta)
+        Esegui("INSERT INTO LANBERIA_FEPA_ModelliRegistrazione (codditt, tb_codmodello, tb_descrmodello, tb_causale, tb_tipodocumento, tb_regauto, tb_tipocontrop) VALUES (@p0, 41, 'SERVIZI', 41, 'F', 'N', 2)", Ditta)
+        Esegui("INSERT INTO LANBERIA_FEPA_MODELLI_IVA (codditt, mi_codmodello, mi_riga, mi_codiva, mi_aliqiva) VALUES (@p0, 41, 1, 41, 22)", Ditta)
+        Esegui("INSERT INTO LANBERIA_FEPA_MODELLI_CONTROP (codditt, mc_codmodello, mc_riga, mc_codcontocontr, mc_percentuale) VALUES (@p0, 41, 1, 40010001, 100)", Ditta)
+        Esegui("INSERT INTO LANBERIA_FE_DatiRiepilogo (ID_DatiGenerali, ID_DatiRiepilogo, AliquotaIVA, ImponibileImporto, Imposta, EsigibilitaIVA) VALUES (4100, 1, 22, 100, 22, 'I')")
+        Esegui("INSERT INTO LANBERIA_FE_DettLinee (ID_DatiGenerali, ID_DettaglioLinee, NumeroLinea, Descrizione, PrezzoTotale, AliquotaIVA) VALUES (4100, 1, 1, 'CONSULENZA', 100, 22)")
+        Esegui("INSERT INTO LANBERIA_FEPA_Fatture (codditt, ie_nome_fattura, ie_id_sdi, ie_contoBus, ie_tipoDoc, ie_tipoDocBus, ie_numDoc, ie_dataDoc, ie_totale, ie_id_DatiGenerali) " &
+               "VALUES (@p0, 'IT05550550550_00M41', '4141', 4101, 'TD01', 'F', 'M41', '2026-11-20', 122, 4100)", Ditta)
+        Dim dr As DataRow = Esegui("SELECT * FROM LANBERIA_FEPA_Fatture WHERE ie_nome_fattura = 'IT05550550550_00M41'").Rows(0)
+        Dim menu = NuovoMenu()
+        Dim busf = NuovaBusf(menu)
+        Dim modello As FAEP_ModelloRegistrazionePrimaNota = Nothing, strErr As String = ""
+        Assert.True(busf.PrimaNota_CompilaModelloRegistrazione(41, New Date(2026, 11, 25), False, dr, modello, strErr), strErr & Log(menu))
+        Assert.Equal(41, modello.Causale)
+        Assert.Equal(4101, modello.Conto)
+        Assert.Equal(122D, modello.TotaleDocumento)
+        Assert.True(modello.CodiciControp.Count = 1, String.Join("|", modello.ErrorList.Select(Function(e) e.Messaggio)))
+        Assert.Equal(40010001, modello.CodiciControp(0).Codice)
+        Assert.Equal(100D, modello.CodiciControp(0).Importo)
+        Assert.Equal(1, modello.CodiciIva.Count)
     End Sub
 
     Private Shared Function FatturaXml() As String
