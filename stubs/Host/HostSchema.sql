@@ -956,3 +956,13 @@ CREATE TABLE CAUCSET (
   cs_autdescau int NOT NULL DEFAULT 0,
   PRIMARY KEY (cs_codcauc, cs_riga)
 );
+
+-- The chart of accounts that CLDHHBUSF.PrimaNota_GetModelloRegistrazione joins for the counter-accounts' accruals and
+-- purchase types.
+CREATE TABLE anagpc (
+  pc_codpcon varchar(255) NOT NULL DEFAULT '',
+  pc_conto int NOT NULL,
+  pc_accperi varchar(1) NOT NULL DEFAULT '',
+  pc_tipacq varchar(1) NOT NULL DEFAULT '',
+  pc_flci varchar(1) NOT NULL DEFAULT ''
+);
