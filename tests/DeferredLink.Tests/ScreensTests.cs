@@ -25,7 +25,7 @@ namespace DeferredLink.Tests
             Assert.True(db.Creato, db.Messaggi);
             if (Convert.ToInt32(db.Valore("SELECT COUNT(*) FROM BUS_Ditte")) == 0)
             {
-                db.Valore("INSERT INTO BUS_Connessioni (AziendaBusiness, Descrizione, Server, Login, Password, DB, TipoDatabase) VALUES ('AZ1', 'ERP', @s, 'sa', '', 'AZ1', 'SQLSERVER')",
+                db.Valore("INSERT INTO BUS_Connessioni (AziendaBusiness, Descrizione, Server, Login, Password, DB, TipoArcProc, TipoDatabase) VALUES ('AZ1', 'ERP', @s, 'sa', '', 'AZ1', 'N', 'SQLSERVER')",
                     new SqlParameter("@s", SuiteDb.Server));
                 db.Valore("INSERT INTO BUS_Ditte (DittaBed, AziendaBusiness, DittaBusiness) VALUES ('DEFAULT', 'AZ1', 'D1')");
                 db.Valore("INSERT INTO BUS_Oggetti (Codice, Descrizione, Fl_Diff, TabellaGestionale, CampoRicerca, Visibile) VALUES ('ANAGRAFE_CLIENTI', 'Clienti', 'S', 'anagra', 'an_conto', 'S')");
@@ -83,14 +83,6 @@ namespace DeferredLink.Tests
             return string.Join(",", righe);
         }
 
-        private static string Messaggi()
-        {
-            return string.Join(" | ", ClsException.GetListaMessaggiErrore().Select(m => m.Descrizione));
-        }
-
-        // A schedule is edited, saved and deleted. Which range its object takes (dates or codes) is read from the ERP
-        // database, whose connection is opened with the licence's key: with no licence that read stops (the load reports
-        // it; a new schedule's button fails there), and the rest of the job goes on.
         [Fact]
         public void Schedula_ModificataSalvataConISuoiCampiEPoiEliminata()
         {
@@ -164,6 +156,28 @@ namespace DeferredLink.Tests
             // a category yet, so no ERP document is read (reading one would need the licensed ERP connection).
             Assert.Equal(prima + 1, Convert.ToInt32(db.Valore("SELECT MAX(Id_Elab) FROM DIFF_log")));
             Assert.Equal("M D1 I1,M D1 I33", Esiti());
+        }
+
+        // The field links screen opens on the session's ERP company and the deferred-link objects; the ERP tables an
+        // object's categories are linked to are listed from the ERP database, whose connection is opened with the
+        // licence's key: with no licence the load stops there (reported), and no link is written.
+        [Fact]
+        public void AssociaCategorie_AziendaEOggetti_TabelleDelGestionaleDietroLaLicenza()
+        {
+            using (TorroTia.frm_DiffAssociaCategorieLink form = new TorroTia.frm_DiffAssociaCategorieLink())
+            {
+                form.Show();
+                Application.DoEvents();
+                Assert.Equal("AZ1", Campo<RadDropDownList>(form, "cmbAziendeBusiness").SelectedValue);
+                Assert.Equal("ANAGRAFE_CLIENTI", Campo<RadDropDownList>(form, "cmbOggettiBusiness").SelectedValue);
+                Assert.Contains(ClsException.GetListaMessaggiErrore(), m => m.Chiamante == "GetAllTables");
+                form.Close();
+            }
+            // 046's TnetSql.GetScringaconnessioneDbAlternativo keeps the ERP company as the current database when the
+            // connection fails (its catch does not clear it), so every later query of the process goes to the ERP;
+            // cleared here until 046 is mended, for the tests that follow.
+            typeof(TnetSql).GetField("_idDbAlternativo", BindingFlags.Static | BindingFlags.NonPublic).SetValue(null, string.Empty);
+            Assert.Equal(0, Convert.ToInt32(db.Valore("SELECT COUNT(*) FROM DIFF_LinkOggettiCategorie")));
         }
     }
 }
