@@ -97,7 +97,7 @@ namespace Telerik.WinControls.UI
   }
 
   /// <summary>Drop-down list over ComboBox.</summary>
-  public class RadDropDownList : ComboBox, ISupportInitialize
+  public partial class RadDropDownList : ComboBox, ISupportInitialize
   {
     readonly RadDropDownListElement element = new RadDropDownListElement();
     readonly RadListDataItemCollection items;

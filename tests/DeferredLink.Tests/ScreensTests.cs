@@ -124,6 +124,8 @@ namespace DeferredLink.Tests
             {
                 form.Show();
                 Application.DoEvents();
+                // the load filled the runs and the warning list, so the filters are open to the user
+                Assert.True(Campo<Control>(form, "pnRighePerTipo").Enabled);
                 // The company list shows the ERP companies (value DittaBusiness); the user picks the session's one.
                 Campo<RadDropDownList>(form, "cmbDitteBusiness").SelectedValue = "D1";
                 RadGridView griglia = Campo<RadGridView>(form, "grdLog");
