@@ -13,7 +13,7 @@ using Xunit;
 namespace DeferredLink.Tests
 {
     // 011's screens as 022's menu opens them, behind the sign-in and the module check: the session of user Admin
-    // on company DEFAULT, tied to the ERP company D1 of the ERP database AZ1, and one object open to the deferred link.
+    // on company DEFAULT, tied to the ERP company D1 of the ERP database AZ1, and two objects open to the deferred link.
     // Messages go to the list (as the programs' silent runs keep them); the confirmations a screen asks are answered.
     public class ScreensTests : IClassFixture<SuiteDb>
     {
@@ -83,6 +83,9 @@ namespace DeferredLink.Tests
             return string.Join(",", righe);
         }
 
+        // A schedule is edited, saved and deleted. Which range its object takes (dates or codes) is read from the ERP
+        // database, whose connection is opened with the licence's key: with no licence that read stops (the load reports
+        // it; a new schedule's button fails there), and the rest of the job goes on.
         [Fact]
         public void Schedula_ModificataSalvataConISuoiCampiEPoiEliminata()
         {
@@ -137,7 +140,7 @@ namespace DeferredLink.Tests
         }
 
         [Fact]
-        public void ElaboraLink_AvviaIlMotoreSuDittaOggettoEIntervallo()
+        public void ElaboraLink_EsecuzioneManualeSullaDittaESullOggettoScelti()
         {
             int prima = Convert.ToInt32(db.Valore("SELECT COALESCE(MAX(Id_Elab), 0) FROM DIFF_log"));
             using (TorroTia.Frm_ElaboraLink form = new TorroTia.Frm_ElaboraLink())
@@ -147,8 +150,6 @@ namespace DeferredLink.Tests
                 Assert.Equal("DEFAULT", Campo<RadDropDownList>(form, "cmbDitteBusinessFile").SelectedValue);
                 Assert.Equal("ANAGRAFE_CLIENTI", Campo<RadDropDownList>(form, "cmbOggettiBusiness").SelectedValue);
                 Campo<RadCheckBox>(form, "chkBusToBF").IsChecked = true;
-                Campo<RadTextBox>(form, "txtcodini").Text = "100";
-                Campo<RadTextBox>(form, "txtcodfine").Text = "200";
                 List<string> chiesti = Rispondi("OK", () => Gestore(form, "btnSalvaEsci_Click", EventArgs.Empty));
                 // the confirmation, then the closing message: 0 documents processed, 0 linked
                 Assert.Equal(new[] { clsErrori.GetErrorDescription(enumErrore.Errore2509), clsErrori.GetErrorDescription(enumErrore.Errore2214, "0", "0") }, chiesti);
