@@ -162,6 +162,7 @@ public static class TnetSql
         }
         catch (Exception)
         {
+            _idDbAlternativo = string.Empty;
             return null;
         }
     }

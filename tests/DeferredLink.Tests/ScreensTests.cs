@@ -176,10 +176,6 @@ namespace DeferredLink.Tests
                 Assert.Contains(ClsException.GetListaMessaggiErrore(), m => m.Chiamante == "GetAllTables");
                 form.Close();
             }
-            // 046's TnetSql.GetScringaconnessioneDbAlternativo keeps the ERP company as the current database when the
-            // connection fails (its catch does not clear it), so every later query of the process goes to the ERP;
-            // cleared here until 046 is mended, for the tests that follow.
-            typeof(TnetSql).GetField("_idDbAlternativo", BindingFlags.Static | BindingFlags.NonPublic).SetValue(null, string.Empty);
             Assert.Equal(0, Convert.ToInt32(db.Valore("SELECT COUNT(*) FROM DIFF_LinkOggettiCategorie")));
         }
     }
