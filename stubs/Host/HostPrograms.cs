@@ -232,7 +232,7 @@ namespace SytaVan
             string where = " WHERE codditt = " + CLN__STD.CStrSQL(strDittaCorrente) + " AND {0}_datreg = " + CLN__STD.CDataSQL(strDatreg) + " AND {0}_numreg = " + numreg;
             var pn = ocldBase.OpenRecordset("SELECT * FROM prinot" + string.Format(where, "pn") + " ORDER BY pn_riga"); pn.TableName = "PRINOT";
             var mi = ocldBase.OpenRecordset("SELECT * FROM moviva" + string.Format(where, "mi") + " ORDER BY mi_riga"); mi.TableName = "MOVIVA";
-            ds = new DataSet(); ds.Tables.Add(pn); ds.Tables.Add(mi);
+            ds = new DataSet(); ds.Tables.Add(pn); ds.Tables.Add(mi); ApriTabelle(ds);
             dsShared = ds; bNew = pn.Rows.Count == 0;
             AttachColumnEvents();
             return true;
@@ -279,6 +279,7 @@ namespace SytaVan
         public override bool Salva(bool bDelete)
         {
             if (dsShared == null) return false;
+            if (bNew && lNumeroReg > 0) CompletaNuova();
             if (dsShared.Tables.Contains("PRINOT")) HostTables.Save(oApp, dsShared.Tables["PRINOT"], "prinot", "codditt", "pn_datreg", "pn_numreg", "pn_riga");
             if (dsShared.Tables.Contains("MOVIVA")) HostTables.Save(oApp, dsShared.Tables["MOVIVA"], "moviva", "codditt", "mi_datreg", "mi_numreg", "mi_riga");
             return base.Salva(bDelete);

@@ -742,6 +742,7 @@ CREATE TABLE tabcauc (
   tb_segnoiva varchar(255) NOT NULL DEFAULT '',
   tb_tipmov varchar(255) NOT NULL DEFAULT '',
   tb_tipreg varchar(255) NOT NULL DEFAULT '',
+  tb_seqobb varchar(1) NOT NULL DEFAULT 'N',
   PRIMARY KEY (codditt, tb_codcauc)
 );
 
@@ -948,6 +949,22 @@ CREATE TABLE MENUPOP (
 );
 
 INSERT INTO tabinsg (tb_codinsg, tb_desinsg) VALUES (1, '');
+CREATE TABLE pnnote (
+  codditt varchar(12) NOT NULL,
+  py_datreg datetime NOT NULL,
+  py_numreg int NOT NULL,
+  py_note_1 varchar(255) NOT NULL DEFAULT '',
+  py_note_2 varchar(255) NOT NULL DEFAULT '',
+  py_note_3 varchar(255) NOT NULL DEFAULT '',
+  py_note_4 varchar(255) NOT NULL DEFAULT '',
+  py_note_5 varchar(255) NOT NULL DEFAULT '',
+  py_note_6 varchar(255) NOT NULL DEFAULT '',
+  py_note_7 varchar(255) NOT NULL DEFAULT '',
+  py_note_8 varchar(255) NOT NULL DEFAULT '',
+  py_numdocex varchar(255) NOT NULL DEFAULT '',
+  PRIMARY KEY (codditt, py_datreg, py_numreg)
+);
+
 CREATE TABLE CAUCSET (
   cs_codcauc int NOT NULL,
   cs_riga int NOT NULL,
