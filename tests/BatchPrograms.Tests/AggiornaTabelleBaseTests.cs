@@ -1,5 +1,6 @@
 using System.Reflection;
 using Lanveren.BusinessObject.GestoreFramework;
+using Lanveren.BusinessObject.Utilities.Utility;
 using Xunit;
 
 namespace BatchPrograms.Tests
@@ -15,7 +16,16 @@ namespace BatchPrograms.Tests
         {
             ArchiviazioneFileSystemTests.Utente("Admin", "DEFAULT");
             string errore;
-            Assert.False(ClsAlimentaTabelleBaseMassiva.AlimentaMassiva(null, out errore));
+            // The batch run shows no message box (a test before may have turned showing on).
+            ClsException.VisualizzaMessaggio = false;
+            try
+            {
+                Assert.False(ClsAlimentaTabelleBaseMassiva.AlimentaMassiva(null, out errore));
+            }
+            finally
+            {
+                ClsException.VisualizzaMessaggio = true;
+            }
             Assert.Equal("Tabelle di base non trovate", errore);
         }
 
