@@ -1,0 +1,131 @@
+using System;
+using System.Collections.Generic;
+using System.Data.SqlClient;
+using System.IO;
+using System.Linq;
+using System.Reflection;
+using Lanveren.BusinessObject.GestoreFramework;
+using Lanveren.BusinessObject.Utilities.Utility;
+using Lanveren.Sdk.IntegrazioneSdk;
+using Xunit;
+
+namespace Sdk.Tests
+{
+    // 058 jobs on an ERP object (an order of the host ERP): a file archived against it, then found by its key.
+    // The SDK's own login (LoginBusinessFile) stays refused without a licence; the jobs start behind it, with
+    // the session the login leaves once its checks pass (user, company, administrator flag).
+    public class SdkArchiviaRicercaTests : IDisposable
+    {
+        private readonly string _dir = Path.Combine(Path.GetTempPath(), "sdkarch_" + Guid.NewGuid().ToString("N"));
+        private readonly string _db;
+        private readonly int _categoria;
+        private readonly int _campoCliente;
+        private readonly System.Globalization.CultureInfo _cultura = System.Threading.Thread.CurrentThread.CurrentCulture;
+
+        public SdkArchiviaRicercaTests()
+        {
+            // The suite runs in Italian (048 VELTADEX_RadForm): dates are day/month/year.
+            System.Threading.Thread.CurrentThread.CurrentCulture = new System.Globalization.CultureInfo("it-IT");
+            Directory.CreateDirectory(_dir);
+            _db = SdkDatabase.Crea("SdkArch");
+            SdkDatabase.Utente("Admin", "DEFAULT");
+            typeof(ClsFramework).GetField("gIsAmministratore", BindingFlags.Static | BindingFlags.NonPublic).SetValue(null, true);
+            ClsException.SetMessaggiArray(true);
+            Assert.True(ClsParametri.setPathBaseFileIndicizzati(_dir));
+
+            // The category, as Frm_Categorie saves a new one, with its index fields.
+            ClsCategoria cat = new ClsCategoria();
+            cat.TestataCAT = new TestaCategoria { Descrizione = "Ordini", TipoProtocollo = "", SerieProtocollo = "" };
+            cat.CorpoCAT = new List<CorpoCategoria> { Campo("Cliente", 1), Campo("Note", 2) };
+            cat.UtenteVisibilita = ClsUtenteVisibilita.GetUtenteVisibilita(0);
+            cat.BarcodeMappatura = ClsBarcodeMappatura.GetBarcodeMappatura(0);
+            Assert.True(cat.SalvaCategoria(ClsStrutture.enumOperazione.Nuovo), Messaggi());
+            _categoria = ClsCategoria.GetTestateOrderBy("Descrizione").Single(t => t.Descrizione == "Ordini").Codice.Value;
+            _campoCliente = new ClsCategoria().GetByCodice(_categoria).Single(c => c.Nome == "Cliente").NumCampo.Value;
+
+            // The ERP link as the integration screens store it: company and user of the ERP, and its order
+            // object (key fields; type O, any series and register linked to the category).
+            SdkDatabase.Valore(_db, "INSERT INTO BUS_Ditte (DittaBed, AziendaBusiness, DittaBusiness) VALUES ('DEFAULT', 'AZ1', 'D1')");
+            SdkDatabase.Valore(_db, "INSERT INTO BUS_Utenti (UtenteBed, UtenteBusiness) VALUES ('Admin', 'erp')");
+            SdkDatabase.Valore(_db, "INSERT INTO BUS_Oggetti (Codice, Descrizione, TabellaGestionale, CampiSalvataggioDoc) VALUES ('ORDINI', 'Ordini', 'testord', 'codditt,td_tipork,td_anno,td_serie,td_numord')");
+            SdkDatabase.Valore(_db, "INSERT INTO BUS_LinkOggettiCategorie (AziendaBusiness, CodOggetto, TipologiaOggetto, Serie, Registro, CodCategoria, ProgressivoTipo, TabellaGestionale, ArchiviazioneAutomatica) " +
+                "VALUES ('AZ1', 'ORDINI', 'O', '*', '*', @c, 1, 'testord', 'S')", new SqlParameter("@c", _categoria));
+        }
+
+        public void Dispose()
+        {
+            ClsException.GetListaMessaggiErrore(true);
+            SdkDatabase.Utente(string.Empty, null);
+            System.Threading.Thread.CurrentThread.CurrentCulture = _cultura;
+            try { Directory.Delete(_dir, true); } catch { }
+        }
+
+        private static CorpoCategoria Campo(string nome, int posizione)
+        {
+            return new CorpoCategoria { Nome = nome, Descrizione = nome, Tipo = "A", Lunghezza = 50, Posizione = posizione, Visibile = true,
+                NumCampo = 0, CodCampo = 0, CodGruppo = 0, CodTabella = 0, CodCategoria = 0, ValDefault = "" };
+        }
+
+        private static string Messaggi()
+        {
+            return string.Join(Environment.NewLine, ClsException.GetListaMessaggiErrore().Select(e => e.Descrizione));
+        }
+
+        // The ERP order by its key, as the host's plug-in (004) passes it.
+        private static ClsBusSalvataggio Ordine(int numero, enumTipoProvenienza provenienza)
+        {
+            return new ClsBusSalvataggio
+            {
+                AziendaBus = "AZ1", DittaBUS = "D1", UtenteBUS = "erp", CodiceOggetto = "ORDINI", TipoOggetto = "O", Serie = "A", Registro = "",
+                Provenienza = provenienza,
+                ListaInfoSalvataggio = new List<ClsInfoSalvataggio> { new ClsInfoSalvataggio { bPrincipale = true, TabellaGestionale = "testord",
+                    ListCampiValore = new Dictionary<string, string> { { "codditt", "D1" }, { "td_tipork", "O" }, { "td_anno", "2026" }, { "td_serie", "A" }, { "td_numord", numero.ToString() } } } }
+            };
+        }
+
+        // Archived through the SDK's automatic indexing as the plug-in's batch archiving runs it (document checks off);
+        // the provenance of a caller already logged in (PrenotaXMLGenerico) is the SDK's own way past its login.
+        private int Archivia(int numero, string cliente)
+        {
+            string file = Path.Combine(_dir, "ordine" + numero + ".txt");
+            File.WriteAllText(file, "ordine " + numero);
+            int id;
+            string errore;
+            ClsIntegrazioneSdk sdk = new ClsIntegrazioneSdk();
+            sdk.SetDisabilitaControlliDocFascicoli(true);
+            bool esito = sdk.SDKIndicizzazioneAutomatica(Ordine(numero, enumTipoProvenienza.PrenotaXMLGenerico), file, false, _categoria,
+                new Dictionary<int, string> { { _campoCliente, cliente } }, out id, out errore);
+            sdk.SetDisabilitaControlliDocFascicoli(false);
+            Assert.True(esito, errore + Messaggi());
+            return id;
+        }
+
+        [Fact]
+        public void Archivia_DocumentoLegatoAllOrdine()
+        {
+            int id = Archivia(101, "Rossi");
+
+            // The link to the ERP object, the index value, the file in the archive.
+            Assert.Equal(101L, Convert.ToInt64(SdkDatabase.Valore(_db, "SELECT td_numord FROM BUS_SalvataggioDoc WHERE CodiceCategoria = @c AND ChiaveRecordCategoria = @i AND Principale = 'S'",
+                new SqlParameter("@c", _categoria), new SqlParameter("@i", id))));
+            ClsDocumento doc = ClsDocumento.GetDocumentoById(_categoria, id, false);
+            Assert.Equal("Rossi", doc.ValoriCorpo.Single(v => v.CorpoCat.Nome == "Cliente").Valore);
+            Assert.Equal("ordine 101", new StreamReader(doc.StreamFile).ReadToEnd());
+        }
+
+        [Fact]
+        public void Ricerca_TrovaSoloIDocumentiDellOrdine()
+        {
+            int id = Archivia(101, "Rossi");
+            Archivia(102, "Bianchi");
+
+            // SDK_RicercaDocByCategoria's steps once its login has passed: the ERP key, its mapping, the search.
+            ClsInfoBus bus = ClsIntegrazioneSdk.SetBusSalvataggio(Ordine(101, enumTipoProvenienza.Standard));
+            ClsDocumento doc = new ClsDocumento(new ClsIntegrazioneSdk());
+            string errore;
+            Assert.True(doc.ControllaMappatura(bus, false, out errore), errore);
+            Dictionary<int, List<int>> trovati = bus.GetRicercaDocumenti(false);
+            Assert.Equal(new[] { id }, trovati[_categoria].ToArray());
+        }
+    }
+}
