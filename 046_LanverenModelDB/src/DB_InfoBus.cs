@@ -374,7 +374,7 @@ namespace Lanveren.Model.DB
         }
         public static bool ChekCampi(List<string> campi, ref List<string> ElencoCampiNonPresenti)
         {
-            ElencoCampiNonPresenti = new List<string>();
+            ElencoCampiNonPresenti = ElencoCampiNonPresenti ?? new List<string>();
             string[] dbnames = campi.Select(x => string.Format("'{0}'", EscapeApici(x))).ToArray();
             DataTable dt = TnetSql.ExecuteReader(("SELECT column_name " +
                 " FROM information_schema.COLUMNS " +

@@ -85,18 +85,22 @@ namespace Sdk.Tests
 
         // Archived through the SDK's automatic indexing as the plug-in's batch archiving runs it (document checks off);
         // the provenance of a caller already logged in (PrenotaXMLGenerico) is the SDK's own way past its login.
-        private int Archivia(int numero, string cliente)
+        private bool Archivia(ClsBusSalvataggio ordine, string cliente, out int id, out string errore)
         {
-            string file = Path.Combine(_dir, "ordine" + numero + ".txt");
-            File.WriteAllText(file, "ordine " + numero);
-            int id;
-            string errore;
+            string file = Path.Combine(_dir, "ordine" + ordine.ListaInfoSalvataggio[0].ListCampiValore["td_numord"] + ".txt");
+            File.WriteAllText(file, "ordine " + ordine.ListaInfoSalvataggio[0].ListCampiValore["td_numord"]);
             ClsIntegrazioneSdk sdk = new ClsIntegrazioneSdk();
             sdk.SetDisabilitaControlliDocFascicoli(true);
-            bool esito = sdk.SDKIndicizzazioneAutomatica(Ordine(numero, enumTipoProvenienza.PrenotaXMLGenerico), file, false, _categoria,
-                new Dictionary<int, string> { { _campoCliente, cliente } }, out id, out errore);
+            bool esito = sdk.SDKIndicizzazioneAutomatica(ordine, file, false, _categoria, new Dictionary<int, string> { { _campoCliente, cliente } }, out id, out errore);
             sdk.SetDisabilitaControlliDocFascicoli(false);
-            Assert.True(esito, errore + Messaggi());
+            return esito;
+        }
+
+        private int Archivia(int numero, string cliente)
+        {
+            int id;
+            string errore;
+            Assert.True(Archivia(Ordine(numero, enumTipoProvenienza.PrenotaXMLGenerico), cliente, out id, out errore), errore + Messaggi());
             return id;
         }
 
@@ -111,6 +115,19 @@ namespace Sdk.Tests
             ClsDocumento doc = ClsDocumento.GetDocumentoById(_categoria, id, false);
             Assert.Equal("Rossi", doc.ValoriCorpo.Single(v => v.CorpoCat.Nome == "Cliente").Valore);
             Assert.Equal("ordine 101", new StreamReader(doc.StreamFile).ReadToEnd());
+        }
+
+        [Fact]
+        public void Archivia_ChiaveConCampoSconosciuto_RifiutataSenzaSalvare()
+        {
+            // Every key field of the object must be a column of the link table (BUS_SalvataggioDoc).
+            ClsBusSalvataggio ordine = Ordine(101, enumTipoProvenienza.PrenotaXMLGenerico);
+            ordine.ListaInfoSalvataggio[0].ListCampiValore.Add("numero_ordine", "101");
+            int id;
+            string errore;
+            Assert.False(Archivia(ordine, "Rossi", out id, out errore));
+            Assert.Contains("numero_ordine", errore);
+            Assert.Equal(0L, Convert.ToInt64(SdkDatabase.Valore(_db, "SELECT COUNT(*) FROM BUS_SalvataggioDoc")));
         }
 
         [Fact]
