@@ -2,7 +2,8 @@
 # PEC mailbox and SMTP relay for the mail tests (tests/Sdk.Tests/PecMailTests.cs), from Debian's packages,
 # on 127.0.0.1 only: dovecot (IMAP 1143 with STARTTLS, IMAPS 1993, LMTP delivery) and postfix (SMTP 2525,
 # STARTTLS, AUTH through dovecot; mail for @pec.test goes to dovecot). One mailbox: pec@pec.test, password
-# PecTest2026. Self-signed certificate. Installs what is missing (as root), then waits until both listen.
+# PecTest2026, with a 100 MB quota (the IMAP QUOTA extension). Self-signed certificate. Installs what is
+# missing (as root), then waits until both listen.
 set -euo pipefail
 D=/tmp/ci-mail
 if ! command -v dovecot >/dev/null || ! command -v postfix >/dev/null || [ ! -e /usr/lib/dovecot/lmtp ]; then
@@ -27,6 +28,14 @@ disable_plaintext_auth = no
 auth_mechanisms = plain login
 first_valid_uid = 8
 mail_location = maildir:$D/mail/%u
+mail_plugins = quota
+protocol imap {
+  mail_plugins = \$mail_plugins imap_quota
+}
+plugin {
+  quota = maildir:User quota
+  quota_rule = *:storage=100M
+}
 passdb {
   driver = passwd-file
   args = $D/users
