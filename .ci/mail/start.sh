@@ -5,6 +5,7 @@
 # PecTest2026, with a 100 MB quota (the IMAP QUOTA extension). Self-signed certificate. Installs what is
 # missing (as root), then waits until both listen.
 set -euo pipefail
+export PATH="$PATH:/usr/sbin:/sbin"
 D=/tmp/ci-mail
 if ! command -v dovecot >/dev/null || ! command -v postfix >/dev/null || [ ! -e /usr/lib/dovecot/lmtp ]; then
   echo "postfix postfix/main_mailer_type select No configuration" | debconf-set-selections
@@ -82,7 +83,7 @@ postfix stop 2>/dev/null || true
 postfix start
 
 for i in $(seq 30); do
-  ss -ltn | grep -q '127.0.0.1:1993 ' && ss -ltn | grep -q '127.0.0.1:2525 ' && exit 0
+  (exec 3<>/dev/tcp/127.0.0.1/1993 && exec 4<>/dev/tcp/127.0.0.1/2525) 2>/dev/null && exit 0
   sleep 1
 done
 echo "mail servers did not start (see $D/dovecot.log, /var/log/ci-mail-postfix.log)" >&2
