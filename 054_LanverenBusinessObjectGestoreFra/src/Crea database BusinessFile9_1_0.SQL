@@ -2072,7 +2072,7 @@ INSERT INTO [dbo].[GDPR_Parametri] ([ID], [ModuloGDPR], [PasswordStrong], [Sched
 INSERT INTO [dbo].[Barcode_Parametri] ([id], [PercentualeTolleranza], [ProgressivoBarcodeGenerico], [CodCategoriaArchiviazioneBarcodeGenerici], [GestisciBarcodeSpecifici], [GestisciBarcodeGenerici], [UtilizzaSerieTreCaratteri], [NumeroMassimoPagine], [PercentualeTolleranzaPaginaBianca], [NumeroBarcodePrevisti], [IntervalloScansione])
   VALUES (1, 100, 0, 0, N'S', N'N', N'N', 0, 0, 5, 3)
 GO
--- Screen texts that the comment beside their GetMsg call gives (the other texts are not known here).
+-- Screen texts that the comment beside their GetMsg call gives, and the format texts the screens fill in (program name, version, company code); the other texts are not known here.
 INSERT INTO [dbo].[FW_Messaggi] ([IdMessaggio], [Testo]) VALUES
   ('01C2C2D3-7F77-4578-99E4-DDE63530DD79', N'Archivia'),
   ('03CD1D45-7563-4227-B1B3-A76796DFD6BC', N'Duplica DatiPEC'),
@@ -2191,11 +2191,13 @@ INSERT INTO [dbo].[FW_Messaggi] ([IdMessaggio], [Testo]) VALUES
   ('86B1334A-444D-4C6F-931F-652A5D4AC6AE', N'Duplica associazione categorie oggetti'),
   ('8B519D80-CB63-4D88-B566-0D223829CE84', N'Modalità riconoscimento Barcode'),
   ('8C0D9FDD-7D42-4DAB-982C-B4C475939AC4', N'Diritti fascicolo'),
+  ('8C2E036A-C48D-43CB-8BDA-F128271413EF', N'Versione {0}'),
   ('8C527473-9196-4261-B882-E19B3559A458', N'Categorie'),
   ('8D2D2D33-4CCD-46FA-97B0-EC5E5E176307', N'Decripto'),
   ('8F3BF6AA-F1BA-4A16-9370-B867D4D836D5', N'Filtra per tipo record'),
   ('8F529146-A1BB-477F-8722-258E527DFA66', N'Opzioni archiviazione se presente'),
   ('900E16CD-BA2E-4C54-9CC3-C78AD8E67774', N'Documenti in visione'),
+  ('931A7D9D-E3C5-4443-8789-9B6EB57DEF41', N'Informazioni su {0}'),
   ('93F56076-C948-4EE2-8659-2B9AB25CE98D', N'Associazione categoria - protocollo'),
   ('942BFB4C-6FA6-4ADA-8E45-83C878765EB8', N'Numero protocollo intelligente'),
   ('98124DBE-B3DE-4209-8AAF-530139FE3578', N'General Data Protection Regulation (GDPR)'),
@@ -2232,6 +2234,7 @@ INSERT INTO [dbo].[FW_Messaggi] ([IdMessaggio], [Testo]) VALUES
   ('B4020212-AA25-4185-B196-AEB0FD62E555', N'Deseleziona lettura'),
   ('B59BC3A1-D624-4AA8-8631-C0B71B99BC6D', N'Diritti ditta'),
   ('B59D62D4-4072-43DC-8601-23D0EF75693E', N'Aggiorna dati categoria con dati gestionale'),
+  ('B74CEC57-0F1E-4632-8234-9D6238722BBF', N'Ditta {0}'),
   ('B859FD71-865E-4834-BC73-F33FD6BACB31', N'documento con numero di protocollo intelligente'),
   ('BA994250-D141-4FE4-8504-A22C5AAA366F', N'Riepilogo dati compilati sul documento'),
   ('BB86C363-1202-4082-8028-3504CD1103C7', N'Cartella input (cartella in cui devono risiedere i file da analizzare)'),
