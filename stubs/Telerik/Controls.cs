@@ -310,7 +310,7 @@ namespace Telerik.WinControls.UI
   }
 
   /// <summary>Date picker with a nullable value: a null (or out-of-range, e.g. DateTime.MinValue) value shows empty.</summary>
-  public class RadDateTimePicker : DateTimePicker, ISupportInitialize
+  public partial class RadDateTimePicker : DateTimePicker, ISupportInitialize
   {
     readonly RadDateTimePickerElement element = new RadDateTimePickerElement();
     public event ValueChangingEventHandler ValueChanging;

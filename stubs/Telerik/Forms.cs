@@ -12,7 +12,7 @@ namespace Telerik.WinControls.UI
   {
   }
 
-  public class RadForm : Form, ISupportInitialize
+  public partial class RadForm : Form, ISupportInitialize
   {
     readonly RadFormElement element = new RadFormElement();
     public RadForm() { host = new RadHost(this, () => element); SetStyle(ControlStyles.SupportsTransparentBackColor, true); }

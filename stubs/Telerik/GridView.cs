@@ -470,7 +470,9 @@ namespace Telerik.WinControls.UI
         busy = true;
         try { if (!RowChanging(old, rowIndex)) return false; } finally { busy = false; }
       }
-      bool done = base.SetCurrentCellAddressCore(columnIndex, rowIndex, setAnchorCellAddress, validateCurrentCell, throughMouseClick);
+      // Mono cancels the new row on leaving it through a nested move that clears the current cell under this one: cancel it first.
+      if (rowIndex < 0 && !busy && CurrentCell != null && CurrentCell.RowIndex == NewRowIndex) { busy = true; try { CancelEdit(); } finally { busy = false; } }
+      bool done = rowIndex < 0 && CurrentCell == null || base.SetCurrentCellAddressCore(columnIndex, rowIndex, setAnchorCellAddress, validateCurrentCell, throughMouseClick);
       if (leaving && done) RowChanged?.Invoke(old);
       return done;
     }
