@@ -88,14 +88,11 @@ namespace MainProgram.Tests
 		// Screens that refuse on a new database with their own message instead of opening.
 		static readonly Dictionary<string, string> Rifiuti = new Dictionary<string, string>
 		{
-			{ "rdmStrumentiTabelleBaseAlimenta", "NoRecord" },
+			{ "rdmStrumentiTabelleBaseAlimenta", "NoRecord" }, { "rdmAiutoInformazioni", "clsSecurity_ErrDatiLicenzaMancantiDataBase" },
 		};
 
 		// Walks every menu item: each opens its screen (errors the screens raise on the UI thread count as failures).
-		// Skipped while five screens still fail: Frm_Info and FormSyncPec format texts that the new database lacks
-		// (GetMsg gives null), frm_AlimentaTabellaBase closes itself in Load as an MDI child (Mono's MDI manager then
-		// fails), frmPacchettoDistribuzione's grid and Frm_ElaboraLink's date picker fail as the screens open.
-		[Fact(Skip = "five screens still fail as they open under Mono (see the comment above)")]
+		[Fact]
 		public void MenuItems_EachOpensItsScreen()
 		{
 			string db = TestDatabase.Crea();
