@@ -2072,8 +2072,9 @@ INSERT INTO [dbo].[GDPR_Parametri] ([ID], [ModuloGDPR], [PasswordStrong], [Sched
 INSERT INTO [dbo].[Barcode_Parametri] ([id], [PercentualeTolleranza], [ProgressivoBarcodeGenerico], [CodCategoriaArchiviazioneBarcodeGenerici], [GestisciBarcodeSpecifici], [GestisciBarcodeGenerici], [UtilizzaSerieTreCaratteri], [NumeroMassimoPagine], [PercentualeTolleranzaPaginaBianca], [NumeroBarcodePrevisti], [IntervalloScansione])
   VALUES (1, 100, 0, 0, N'S', N'N', N'N', 0, 0, 5, 3)
 GO
--- Screen texts that the comment beside their GetMsg call gives, and the format texts the screens fill in (program name, version, company code); the other texts are not known here.
+-- Screen texts that the comment beside their GetMsg call gives or the screen's designer text shows (login, password change), and the format texts the screens fill in (program name, version, company code); the other texts are not known here.
 INSERT INTO [dbo].[FW_Messaggi] ([IdMessaggio], [Testo]) VALUES
+  ('00213629-0747-49A3-9C35-C12D9BC752E6', N'Nome utente'),
   ('01C2C2D3-7F77-4578-99E4-DDE63530DD79', N'Archivia'),
   ('03CD1D45-7563-4227-B1B3-A76796DFD6BC', N'Duplica DatiPEC'),
   ('048F72A6-C332-4214-A1EC-22286EAE78A4', N'apertura cartella'),
@@ -2082,6 +2083,7 @@ INSERT INTO [dbo].[FW_Messaggi] ([IdMessaggio], [Testo]) VALUES
   ('088C066A-1CC1-46C1-AD0B-57EDC513B611', N'Gestione Gruppi'),
   ('09BAD64B-E03F-4641-9513-750F2E3FBF5C', N'Indirizzo Posta Elettronica'),
   ('0A0BE8E8-DFF6-4BF5-9665-D35AFC17CAC2', N'Copia impostazioni'),
+  ('0B68E6D4-12A0-453D-9350-CD0978437A0D', N'Password'),
   ('0D2640AD-C3EA-4F79-AA34-9A031FB527F6', N'Gestione Watermark'),
   ('0E7110A5-F5CF-4E87-B1E0-62FF49F6E293', N'Nome file notifica xml'),
   ('0ECCDE89-E852-4093-A96B-711DE144DCB1', N'Tupi di file gestibili'),
@@ -2091,6 +2093,7 @@ INSERT INTO [dbo].[FW_Messaggi] ([IdMessaggio], [Testo]) VALUES
   ('117743FF-56F1-4780-843B-21386BD8C556', N'Documenti in visione'),
   ('11D0AF1A-CCD4-429E-911C-5750AC80E858', N'File da caricare'),
   ('134BEBBA-7215-45FA-A293-FABD53FAD72D', N'Categoria'),
+  ('137BB78B-0922-4026-8CF7-8ABDC2081111', N'Altro utente'),
   ('14B0A7DA-A7A7-4F1D-BD65-D116B82F1153', N'Database'),
   ('14CA9C5F-E0A9-497C-8444-65F4EDEC0903', N'Associa File a Lotto'),
   ('16B7F81B-8A8A-4CC1-8F5E-A1D79020FAA7', N'Cancella file firmato'),
@@ -2109,6 +2112,7 @@ INSERT INTO [dbo].[FW_Messaggi] ([IdMessaggio], [Testo]) VALUES
   ('26379ABF-1BF1-4DAD-88E5-8292ACEE269D', N'Gestione campi personalizzati'),
   ('26BB17C9-C48C-4025-8C1A-45B3023FE0D2', N'Zoom'),
   ('271CAD35-F2AE-4D7C-A360-967DACE956DF', N'Server Imap'),
+  ('2721D458-3927-4100-B05E-67DA31290823', N'Utente'),
   ('27A55397-1D5E-4F75-9E7A-5BCE266CB55C', N'Info licenza'),
   ('2965AFDD-AAC4-46E7-AC2B-0210AC0E0228', N'Diritti ditta'),
   ('2A72FE7D-68DA-4DCC-BE24-51BB21068874', N'Tipo'),
@@ -2129,6 +2133,7 @@ INSERT INTO [dbo].[FW_Messaggi] ([IdMessaggio], [Testo]) VALUES
   ('35A53619-F94B-4367-8680-FBF77E9B939D', N'Protocollo connessione Imap'),
   ('36B21422-6144-43EC-99B8-836E73ED0B94', N'Cartella delle stampe massive (stampe massive):'),
   ('36D45EA4-7003-4378-8444-31281B7AA5EA', N'Visibilità utente'),
+  ('385ECB59-3709-4EA5-8E7A-C29699439649', N'Selezionare una ditta'),
   ('389CD9ED-1051-49E7-B8F1-3E8441CD51AB', N'Documento associato ad un lotto'),
   ('3BF9D2D4-9E64-457B-A602-F31DF05DCA83', N'Max num. giorni senza accedere'),
   ('3D9D40C5-CEBE-40C6-97F6-55A96499A62D', N'Impostazione log azioni'),
@@ -2159,6 +2164,7 @@ INSERT INTO [dbo].[FW_Messaggi] ([IdMessaggio], [Testo]) VALUES
   ('5771289A-6E7C-40FB-9362-BAE6F8C7B2C8', N'Barcode generici'),
   ('578198DD-2A5D-4724-8B9D-D4A9DB7EB1B7', N'Duplica'),
   ('57D7A87D-2DB5-4448-B04C-E3CB2AC5B464', N'Visualizza'),
+  ('596E86FA-E472-45E1-9EB0-A0CE678ACE8D', N'Lingua'),
   ('59C1CD24-DB3B-483B-B9CA-915893235F6E', N'Salta pagine bianche'),
   ('5A33F9FA-9365-46A5-B194-B7179DF34B3E', N'Errori'),
   ('5AAF973C-775E-4596-8060-5A0E4A7C22CB', N'Indirizzo Posta Elettronica SDI'),
@@ -2169,6 +2175,8 @@ INSERT INTO [dbo].[FW_Messaggi] ([IdMessaggio], [Testo]) VALUES
   ('64D95830-021B-41D6-8D1F-C915718A387C', N'Spezza File'),
   ('6A468838-D620-4929-AF79-1BD833B18D82', N'Filtra su stessa email'),
   ('6A898914-A9B6-4C86-B730-EC7A21EEEA8A', N'Numero protocollo'),
+  ('6CE18043-7BC9-40C4-9CE8-3B736C137C5C', N'Ditta'),
+  ('6D829A1A-E744-45B6-B097-B09FE1E6D234', N'Nuova password'),
   ('6DC49B77-17C1-4A98-B53A-DFB78A113E01', N'Sposta campo sovrastante(MAIUSC+INVIO)'),
   ('6E818A25-F84D-4CCC-A20F-BA8D30F8591D', N'Elimina File selezionati'),
   ('6F7B3F2B-9D2C-4619-9EC7-68ED57D110A7', N'Stato documento (Locked / Unlocked)'),
@@ -2180,6 +2188,7 @@ INSERT INTO [dbo].[FW_Messaggi] ([IdMessaggio], [Testo]) VALUES
   ('73FFE574-A496-4094-A503-2E3402D9E77A', N'Blocco su riutilizzo ultime(n) password'),
   ('74924BEE-E639-41BE-AD4A-BA279CE90916', N'Cambio Ditta'),
   ('76AE592B-70F6-40A4-A901-E12E72BB6F9A', N'Cartella dei file indicizzati:'),
+  ('7D5659D7-32CF-4D21-95B8-DF1E0DA61394', N'Accedi'),
   ('7DB4AE17-C3A8-4247-AD64-7B98D1909EA7', N'Giorni recupero e-mail'),
   ('7DDEAD47-7AD8-4682-8144-E6F231EEBABA', N'Numero di documenti complessivi attesi dallo spezza file (0=non fare il controllo)'),
   ('7E7CACDF-DEFE-484C-B4BE-44BCB37F1FCB', N'Impostazione crittografia'),
@@ -2242,6 +2251,7 @@ INSERT INTO [dbo].[FW_Messaggi] ([IdMessaggio], [Testo]) VALUES
   ('BD515E74-3644-43D2-9C23-4B1B691C73E4', N'Gruppo'),
   ('BDD13363-2FF7-4830-A766-82A81A0204AD', N'Cripto'),
   ('BFE098CB-BDFC-47AD-9A55-8BEA912FA24B', N'Oggetto Business'),
+  ('C0C4D576-0412-4B15-BA1D-06D9BE7240BA', N'Annulla'),
   ('C10BF279-AE95-4E59-A8A8-F45E255E3C95', N'Impostazioni'),
   ('C5DFE2EE-B53A-4043-9FF3-F18E52308635', N'Cartella degli Aggiornamenti:'),
   ('C774BBD3-B40E-4235-8902-6907B0C18DA4', N'Impostazioni'),
@@ -2267,6 +2277,7 @@ INSERT INTO [dbo].[FW_Messaggi] ([IdMessaggio], [Testo]) VALUES
   ('E2F1DCB5-8F84-4E72-836A-DE0325B03217', N'Controllo correttezza tutte le associazioni'),
   ('E3508397-385D-4C07-B8BE-4372B4338BAB', N'Password'),
   ('E47CCACB-BEB8-4699-9BD4-2C26C056CC4D', N'Path sorgenti'),
+  ('E511729A-B915-4675-84BE-BC0185F6FBEE', N'Password'),
   ('E55D8CA0-686C-484E-939F-A0CB9AD7E7A2', N'Mantieni files importati'),
   ('E564005B-F0C4-48A4-94CD-748AD14A63E8', N'Scarica file originale'),
   ('E59F6452-12F3-4E0B-9D1B-236200CDE71F', N'Aggiorna'),
@@ -2276,6 +2287,7 @@ INSERT INTO [dbo].[FW_Messaggi] ([IdMessaggio], [Testo]) VALUES
   ('E734AFB5-B1F1-4A9E-8CF1-E11406A0FF4F', N'Blocca'),
   ('E783E986-CAA0-4431-9068-CF2F2B8346EC', N'Spezza lotto'),
   ('E9463917-73B1-4046-8D7E-8F6861AC52AA', N'Sostituisci il file esistente'),
+  ('EAEDD651-1125-4728-AA26-50933DE0E93B', N'Accedi con le tue credenziali'),
   ('EBBA8862-5D8F-4ACE-8E6B-0BDA7F5FA7AE', N'Seleziona lettura'),
   ('EBC67650-0102-4C29-A659-7D72787A2346', N'Rimuovi File'),
   ('ED5B9E30-A608-4504-9C6F-E00181ABA974', N'Aggiorna attributi'),
@@ -2283,6 +2295,7 @@ INSERT INTO [dbo].[FW_Messaggi] ([IdMessaggio], [Testo]) VALUES
   ('EFC28249-BB60-4AD4-A1D3-3A1441B58EA0', N'Carica documento da Autocad'),
   ('F10DABF6-5191-4DEA-BB2C-13598600B1ED', N'Toglie da fascicolo'),
   ('F238EE00-FB01-469E-9A9C-75CEFE665C38', N'Ordinamento 2'),
+  ('F2BC0CA1-B29A-4FF3-AA4B-95B3188C73AC', N'Conferma password'),
   ('F5DEC66C-9F5C-4F2D-8C31-479060059805', N'Chiudi'),
   ('F74340A9-ABD0-4D03-B3AF-0DF8622DB2BF', N'Password'),
   ('F76FEE19-5057-4B72-86A8-BA44F7FC51C0', N'Ditta'),
@@ -2291,6 +2304,13 @@ INSERT INTO [dbo].[FW_Messaggi] ([IdMessaggio], [Testo]) VALUES
   ('F98AC367-8741-4B80-A221-D50398ED3307', N'Associazione gruppo agli utenti di sistema'),
   ('FAE1DBA3-08C8-45B8-8FAC-FB2BD3D1C960', N'Invia e-mail di notifica in caso di errori/anomalie rilevati durante l’acquisizione'),
   ('FE3C2844-59AB-49D2-ABEC-74FAEA004AB8', N'Elabora')
+GO
+-- The licence refusals the login can show (ClsSecurity.LeggiLicenzaDaDB), by their enumErrore number (IdProgr).
+INSERT INTO [dbo].[FW_Messaggi] ([IdMessaggio], [IdProgr], [Testo]) VALUES
+  ('A5EBEE89-48F2-4EDC-8E10-F2F2FD82FE29', 564, N'Dati dei moduli acquistati non presenti'),
+  ('E26079DF-9684-4843-81CE-0261BD91A4A9', 1993, N'Dati di licenza non corretti'),
+  ('D6363F13-3690-41F3-8678-91825B90D08B', 2434, N'Licenza scaduta'),
+  ('59E469DF-5228-4F06-B54B-5A859F410E3D', 2529, N'Dati di licenza mancanti nel database')
 GO
 -- Tables of the DocEasy state alignment read and written by ClsFE_Doceasy (050), beside
 -- FE_Allineamento_Documenti of the main schema.

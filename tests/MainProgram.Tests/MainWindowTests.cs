@@ -86,9 +86,9 @@ namespace MainProgram.Tests
 		}
 
 		// Screens that refuse on a new database with their own message instead of opening.
-		static readonly Dictionary<string, string> Rifiuti = new Dictionary<string, string>
+		static readonly Dictionary<string, enumErrore> Rifiuti = new Dictionary<string, enumErrore>
 		{
-			{ "rdmStrumentiTabelleBaseAlimenta", "NoRecord" }, { "rdmAiutoInformazioni", "clsSecurity_ErrDatiLicenzaMancantiDataBase" },
+			{ "rdmStrumentiTabelleBaseAlimenta", enumErrore.NoRecord }, { "rdmAiutoInformazioni", enumErrore.clsSecurity_ErrDatiLicenzaMancantiDataBase },
 		};
 
 		// Walks every menu item: each opens its screen (errors the screens raise on the UI thread count as failures).
@@ -137,8 +137,8 @@ namespace MainProgram.Tests
 					}
 					List<Form> nuove = Application.OpenForms.Cast<Form>().Except(prima).ToList();
 					aperte.AddRange(nuove.Select(f => f.GetType().Name));
-					string rifiuto;
-					if (Rifiuti.TryGetValue(voce.Name, out rifiuto) ? !ClsException.GetListaMessaggiErrore().Any(m => m.Descrizione == rifiuto) : !aperte.Contains(Schermate[voce.Name]))
+					enumErrore rifiuto;
+					if (Rifiuti.TryGetValue(voce.Name, out rifiuto) ? !ClsException.GetListaMessaggiErrore().Any(m => m.Descrizione == clsErrori.GetErrorDescription(rifiuto)) : !aperte.Contains(Schermate[voce.Name]))
 						mancate.Add(voce.Name + " -> [" + string.Join(", ", aperte) + "] " + string.Join(" | ", ClsException.GetListaMessaggiErrore().Select(m => m.Descrizione.Split('\n')[0])));
 					ClsException.AzzeraListaMessaggiErrore();
 					foreach (Form f in nuove)
