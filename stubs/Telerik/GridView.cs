@@ -379,6 +379,8 @@ namespace Telerik.WinControls.UI
     internal void RaiseCellValueChanged(GridViewRowInfo row, GridViewDataColumn column)
     {
       object sender = ValueSender ?? (column?.Native is DataGridViewCheckBoxColumn ? new GridCheckBoxCellElement(row, column) : (object)new GridDataCellElement(row, column));
+      // .NET's BindingSource reports a change to its current record as ItemChanged (Mono's does not): so does the grid.
+      if (Grid.DataSource is BindingSource bs && !(bs.List is IBindingList) && row?.DataBoundItem != null) { int i = bs.IndexOf(row.DataBoundItem); if (i >= 0) bs.ResetItem(i); }
       CellValueChanged?.Invoke(sender, new GridViewCellEventArgs(row, column, ActiveEditor));
     }
 
