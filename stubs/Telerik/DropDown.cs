@@ -125,10 +125,11 @@ namespace Telerik.WinControls.UI
     }
     public new object SelectedValue
     {
-      get { if (DataSource != null) return base.SelectedValue; return SelectedItem?.Value; }
+      // Without a ValueMember an item's value is the item itself (bound or not).
+      get { if (DataSource != null && !string.IsNullOrEmpty(ValueMember)) return base.SelectedValue; return SelectedItem?.Value; }
       set
       {
-        if (DataSource != null) { base.SelectedValue = value; return; }
+        if (DataSource != null && !string.IsNullOrEmpty(ValueMember)) { base.SelectedValue = value; return; }
         for (int i = 0; i < items.Count; i++) if (Equals(items[i].Value, value)) { SelectedIndex = i; return; }
         SelectedIndex = -1;
       }
