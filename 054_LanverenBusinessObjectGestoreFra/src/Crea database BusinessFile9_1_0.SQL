@@ -930,6 +930,17 @@ CREATE TABLE [dbo].[FE_Allineamento_Documenti] (
   [Piattaforma] NVARCHAR(2) NULL
 )
 GO
+CREATE TABLE [dbo].[FE_Campi_Import] (
+  [ID] INT NOT NULL PRIMARY KEY,
+  [Descizione] NVARCHAR(255) NULL,
+  [XPathNavigator] NVARCHAR(MAX) NULL,
+  [TipoCampo] NVARCHAR(50) NULL,
+  [LunghezzaCampo] INT NULL,
+  [Separatore] NVARCHAR(10) NULL,
+  [IndiceSeparatore] INT NULL,
+  [ID_Alternativo] NVARCHAR(255) NULL
+)
+GO
 CREATE TABLE [dbo].[FE_Consolle] (
   [ID_Record] INT NOT NULL PRIMARY KEY,
   [CodiceCategoria] INT NULL,
