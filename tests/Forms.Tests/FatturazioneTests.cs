@@ -187,5 +187,37 @@ namespace Forms.Tests
 			Assert.True(errori.Count == 0, Messaggi());
 			Assert.Equal("09876543210", Valore("SELECT PartitaIva FROM FE_SoggettiEmittenti WHERE FE_Codice_Campo = 3"));
 		}
+
+		// The series of a document type's mapping changed in the grid is saved to FE_TipoDocumento.
+		[Fact]
+		public void DataEntry_SavesTheDocumentTypesSeries()
+		{
+			Valore("INSERT INTO TestataProspettiva (Codice, Descrizione) VALUES (7, 'Fatture')");
+			Valore("INSERT INTO FE_DEC_TipoDocumento (Codice, Descrizione) VALUES ('TD01', 'Fattura')");
+			Valore("INSERT INTO FE_TipoDocumento (idTipoDocumento, CodFE, CodiceCategoria, Serie) VALUES (5, 'TD01', 7, '*')");
+			frm_FE_DataEntry form = Apri<frm_FE_DataEntry>("rdmImpostazioniFatturaElettronicaMappTipiDoc");
+			Campo<RadGridView>(form, "grd").Rows.Single().Cells["Serie"].Value = "A";
+			Esegui(form, "btnSalva_Click");
+			Assert.True(errori.Count == 0, Messaggi());
+			Assert.Equal("A", Valore("SELECT Serie FROM FE_TipoDocumento WHERE idTipoDocumento = 5"));
+		}
+
+		// The console lists the invoices that its filter finds; a note written for the current one is saved to FE_Consolle.
+		[Fact]
+		public void Consolle_ListsTheInvoiceAndSavesItsNote()
+		{
+			Valore("INSERT INTO FE_Consolle (ID_Record, CodiceCategoria, CodiceDitta, StatoCodice, DocNum, DocData) VALUES (9, 7, 'DEFAULT', 'G', '12', '2026-12-01')");
+			frm_FE_Consolle form = Apri<frm_FE_Consolle>("rdmStrumentiFatturazioneElettronicaConsole");
+			RadGridView grd = Campo<RadGridView>(form, "grdConsolle");
+			grd.CurrentRow = grd.Rows.Single();
+			Dialogo<frm_FE_Consolle_EditNote>(d =>
+			{
+				Campo<RadTextBox>(d, "txtNote").Text = "Sollecitare il cliente";
+				Esegui(d, "btnSalva_Click");
+			});
+			Esegui(form, "btnNote_Click");
+			Assert.True(errori.Count == 0, Messaggi());
+			Assert.Equal("Sollecitare il cliente", Valore("SELECT Note FROM FE_Consolle WHERE ID_Record = 9"));
+		}
 	}
 }
