@@ -37,12 +37,15 @@ namespace Lanveren.Model.DB
 			return GetByChiavi(par_FE_Mappatura_Testata_ID, par_CodiceCategoria, par_NumCampoCategoria);
 		}
 
+		/// <summary>All the fields of the category, each with the invoice field mapped to it (header id and field 0 where none).</summary>
 		public static FE_Mappature_Dettaglio_Collection GetCampiCategoriaFEDettagli(object par_CodiceCategoria)
 		{
-			return Seleziona("CodiceCategoria = @Cat ORDER BY FE_Codice_Campo", "@Cat", par_CodiceCategoria);
+			return GetByDataReader(Comando("SELECT s.CodScheda AS CodiceCategoria, ISNULL(d.FE_Mappatura_Testata_ID, 0) AS FE_Mappatura_Testata_ID, ISNULL(d.FE_Codice_Campo, 0) AS FE_Codice_Campo, s.NumCampo AS NumCampoCategoria, d.Versione, s.Nome AS nomeCampoCategoriaTmp, s.NumCampo AS numCampoCategoriaTmp FROM StrutturaProspettive s LEFT OUTER JOIN FE_Mappature_Dettaglio d ON d.CodiceCategoria = s.CodScheda AND d.NumCampoCategoria = s.NumCampo WHERE s.CodScheda = @Cat ORDER BY s.Posizione, s.NumCampo",
+				"@Cat", par_CodiceCategoria));
 		}
 
-		/// <summary>Replaces the category's rows of the version with those given, in one transaction.</summary>
+		/// <summary>Replaces the category's rows of the version with those given, in one transaction; the
+		/// category is the header (FE_Mappatura_Testata_ID) of the rows it saves.</summary>
 		public static void Salva(FE_Mappature_Dettaglio_Collection dettagli, object par_CodiceCategoria, object par_Versione)
 		{
 			TnetSqlCommandCollection coll = new TnetSqlCommandCollection();
@@ -50,6 +53,7 @@ namespace Lanveren.Model.DB
 			foreach (FE_Mappature_Dettaglio d in dettagli ?? new FE_Mappature_Dettaglio_Collection())
 			{
 				d.Versione = par_Versione == null ? null : par_Versione.ToString();
+				d.FE_Mappatura_Testata_ID = System.Convert.ToInt32(par_CodiceCategoria);
 				coll.AddCommand(d.GetInsertCommand());
 			}
 			TnetSql.ExecuteTransaction(coll);

@@ -202,6 +202,37 @@ namespace Forms.Tests
 			Assert.Equal("A", Valore("SELECT Serie FROM FE_TipoDocumento WHERE idTipoDocumento = 5"));
 		}
 
+		// A category field mapped to an invoice XML field on the screen is saved; a document of the category then takes
+		// that field's value from an invoice (ValorizzaAttributiFEdaFile).
+		[Fact]
+		public void MappaturaXml_SavesTheFieldAndFillsTheDocumentFromAnInvoice()
+		{
+			// A category with one user field, saved as Frm_Categorie saves a new one.
+			ClsCategoria cat = new ClsCategoria { TestataCAT = new TestaCategoria { Descrizione = "Fatture", TipoProtocollo = "", SerieProtocollo = "" },
+				UtenteVisibilita = ClsUtenteVisibilita.GetUtenteVisibilita(0), BarcodeMappatura = ClsBarcodeMappatura.GetBarcodeMappatura(0) };
+			cat.CorpoCAT = new List<CorpoCategoria> { new CorpoCategoria { Nome = "NumeroFattura", Descrizione = "Numero", Tipo = "A", Lunghezza = 20, Posizione = 1,
+				Visibile = true, NumCampo = 0, CodCampo = 0, CodGruppo = 0, CodTabella = 0, CodCategoria = 0, ValDefault = "" } };
+			Assert.True(cat.SalvaCategoria(ClsStrutture.enumOperazione.Nuovo), Messaggi());
+			int codice = Convert.ToInt32(Valore("SELECT Codice FROM TestataProspettiva WHERE Descrizione = 'Fatture'"));
+			int numCampo = Convert.ToInt32(Valore("SELECT NumCampo FROM StrutturaProspettive WHERE Nome = 'NumeroFattura'"));
+			Valore("INSERT INTO FE_Campi_Import (ID, Descizione, XPathNavigator, TipoCampo) VALUES (4, 'Numero', 'FatturaElettronicaBody/DatiGenerali/DatiGeneraliDocumento/Numero', 'A')");
+
+			frmImpostazioniFE_XML_Campi form = Apri<frmImpostazioniFE_XML_Campi>("rdmImpostazioniCategorieMappatura");
+			Campo<RadGridView>(form, "grGrid").Rows.Single(r => (string)r.Cells["nomeCampoCategoria"].Value == "NumeroFattura").Cells["CampoFE"].Value = 4;
+			Esegui(form, "tlbSalvaEdEsci_Click");
+			Assert.True(errori.Count == 0, Messaggi());
+			Assert.Equal(4, Valore("SELECT FE_Codice_Campo FROM FE_Mappature_Dettaglio WHERE CodiceCategoria = " + codice + " AND NumCampoCategoria = " + numCampo));
+
+			string xml = System.IO.Path.GetTempFileName();
+			System.IO.File.WriteAllText(xml, "<FatturaElettronica><FatturaElettronicaBody><DatiGenerali><DatiGeneraliDocumento><Numero>FT-12</Numero></DatiGeneraliDocumento></DatiGenerali></FatturaElettronicaBody></FatturaElettronica>");
+			ClsDocumento doc = ClsDocumento.GetDocumentoById(codice, 0, false);
+			DateTime data = DateTime.MinValue;
+			string cf = "", piva = "", numero = "", rs = "", cfPrestatore = "", err = "";
+			Assert.True(doc.ValorizzaAttributiFEdaFile("", xml, false, ref data, ref cf, ref piva, ref numero, ref rs, ref cfPrestatore, ref err), err + Messaggi());
+			System.IO.File.Delete(xml);
+			Assert.Equal("FT-12", doc.ValoriCorpo.Single(v => v.CorpoCat.Nome == "NumeroFattura").Valore);
+		}
+
 		// The console lists the invoices that its filter finds; a note written for the current one is saved to FE_Consolle.
 		[Fact]
 		public void Consolle_ListsTheInvoiceAndSavesItsNote()
