@@ -1815,7 +1815,6 @@ CREATE TABLE [dbo].[StrutturaProspettive] (
   [Univoco] NVARCHAR(1) NULL,
   [Visibile] NVARCHAR(1) NULL,
   [ValDefault] NVARCHAR(255) NULL,
-  [CodCategoria] INT NULL,
   PRIMARY KEY ([CodScheda], [NumCampo])
 )
 GO

@@ -347,6 +347,7 @@ namespace TelerikWinFormGriglie
             this.btnPrevDocumento.Click += this.btnPrevDocumento_Click;
             this.btnNextDocumento.Click += this.btnNextDocumento_Click;
             this.btnUltimoDocumento.Click += this.btnUltimoDocumento_Click;
+            this.lvFiles.SelectedIndexChanged += this.lvFiles_SelectedIndexChanged;
             this.txtFilterListView.TextChanging += this.txtFilterListView_TextChanging;
             this.btnRicaricaFiles.Click += this.btnRicaricaFiles_Click;
             this.btnOpen.Click += this.btnOpen_Click;

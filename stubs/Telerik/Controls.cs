@@ -339,7 +339,7 @@ namespace Telerik.WinControls.UI
     public void SetToNullValue() { NullableValue = null; }
     public new DateTimePickerFormat Format { get { return format; } set { format = value; if (!isNull) base.Format = value; } }
     public new string CustomFormat { get { return customFormat; } set { customFormat = value; if (!isNull) base.CustomFormat = value; } }
-    public override string Text { get { return isNull ? "" : base.Text; } set { if (string.IsNullOrWhiteSpace(value)) SetNull(); else { DateTime d; if (DateTime.TryParse(value, Culture, DateTimeStyles.None, out d) || DateTime.TryParse(value, CultureInfo.CurrentCulture, DateTimeStyles.None, out d)) Value = d; } } }
+    public override string Text { get { return isNull ? "" : Testo(); } set { if (string.IsNullOrWhiteSpace(value)) SetNull(); else { DateTime d; if (DateTime.TryParse(value, Culture, DateTimeStyles.None, out d) || DateTime.TryParse(value, CultureInfo.CurrentCulture, DateTimeStyles.None, out d)) Value = d; } } }
     void SetNull()
     {
       if (isNull) return;

@@ -36,7 +36,7 @@ namespace Telerik.WinControls.UI
   }
 
   /// <summary>Items of a list control: its WinForms items (RadListDataItem when unbound, data rows when bound).</summary>
-  public class RadListDataItemCollection : IList<RadListDataItem>
+  public partial class RadListDataItemCollection : IList<RadListDataItem>
   {
     readonly ListControl owner; readonly Func<IList> native;
     readonly Dictionary<object, RadListDataItem> bound = new Dictionary<object, RadListDataItem>();
@@ -54,7 +54,7 @@ namespace Telerik.WinControls.UI
     /// <summary>The first item (null when empty).</summary>
     public RadListDataItem First { get { return Count > 0 ? this[0] : null; } }
     public bool IsReadOnly { get { return IsBound; } }
-    public void Add(RadListDataItem item) { item.Owner = owner; native().Add(item); }
+    public void Add(RadListDataItem item) { if (IsBound) Sciogli(); item.Owner = owner; native().Add(item); }
     public void Add(string text) { Add(new RadListDataItem(text)); }
     public void AddRange(IEnumerable<RadListDataItem> items) { foreach (RadListDataItem i in items) Add(i); }
     public void AddRange(params string[] items) { foreach (string i in items) Add(i); }
