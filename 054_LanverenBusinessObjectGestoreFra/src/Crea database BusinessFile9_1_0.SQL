@@ -2322,6 +2322,14 @@ INSERT INTO [dbo].[FW_Messaggi] ([IdMessaggio], [IdProgr], [Testo]) VALUES
   ('D6363F13-3690-41F3-8678-91825B90D08B', 2434, N'Licenza scaduta'),
   ('59E469DF-5228-4F06-B54B-5A859F410E3D', 2529, N'Dati di licenza mancanti nel database')
 GO
+-- The document search's title and its three kinds of search: frm_RicercaDocumenti writes its caption as
+-- "<title> : <kind>" on every search and stops without them; the kinds are named as its tool windows.
+INSERT INTO [dbo].[FW_Messaggi] ([IdMessaggio], [Testo]) VALUES
+  ('2C28DBE4-C97B-4675-A487-EEF073B69DEB', N'Ricerca documenti'),
+  ('427B044F-0B1F-4D33-A558-EEE8655A2149', N'Ricerca testuale'),
+  ('65226486-E566-4CAE-A2A9-7A7DC4145E4A', N'Ricerca per categoria'),
+  ('D5310055-39D3-4F83-982D-272B2962F0F1', N'Ricerca estesa')
+GO
 -- Tables of the DocEasy state alignment read and written by ClsFE_Doceasy (050), beside
 -- FE_Allineamento_Documenti of the main schema.
 CREATE TABLE [dbo].[FE_Allineamento_Elab_Log] (
