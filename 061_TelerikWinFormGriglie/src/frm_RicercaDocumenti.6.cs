@@ -21,9 +21,15 @@ namespace TelerikWinFormGriglie
     {
         #region Ricerca estesa
 
-        /// <summary>The AND/OR choice and the saved searches; the first one is loaded.</summary>
+        /// <summary>The AND/OR choice, the kinds of row (metadata, system field, categories), the metadata whose type
+        /// gives a row its operators, and the saved searches; the first one is loaded.</summary>
         private void LoadRicercaEstesa()
         {
+            TipofiltroRiga.Clear();
+            TipofiltroRiga.Add("M", "Metadato");
+            TipofiltroRiga.Add("S", "Campo di sistema");
+            TipofiltroRiga.Add("C", "Categorie");
+            collMetadati = new ClsMetadato().GetAllCollection();
             ddlTipoFiltro.Items.Clear();
             ddlTipoFiltro.Items.Add(new RadListDataItem("AND", "AND"));
             ddlTipoFiltro.Items.Add(new RadListDataItem("OR", "OR"));

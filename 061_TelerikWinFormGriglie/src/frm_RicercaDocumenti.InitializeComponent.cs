@@ -370,6 +370,10 @@ namespace TelerikWinFormGriglie
             this.dwRicerca.Controls.Add(this.radPanel8);
             this.dwRicerca.Controls.Add(this.menuListView);
             this.grdRisultatiRicercaEstesa.Dock = System.Windows.Forms.DockStyle.Fill;
+            // The extended search's results, one row per category (ClsRicercaRisultati); its columns are not generated.
+            this.grdRisultatiRicercaEstesa.Columns.Add(new GridViewTextBoxColumn("Categoria") { HeaderText = "Categoria" });
+            this.grdRisultatiRicercaEstesa.Columns.Add(new GridViewTextBoxColumn("numElementiTrovati") { HeaderText = "Documenti trovati" });
+            this.grdRisultatiRicercaEstesa.Columns.Add(new GridViewTextBoxColumn("Dettaglio") { HeaderText = "Dettaglio" });
             this.documentWindow1.Controls.Add(this.grdRisultatiRicercaEstesa);
             this.documentTabStrip1.Controls.Add(this.dwRicerca);
             this.documentTabStrip1.Controls.Add(this.documentWindow1);
@@ -388,11 +392,6 @@ namespace TelerikWinFormGriglie
             this.Controls.Add(this.radMenu1);
             this.chkVisualizzaScaduti.ToggleStateChanged += this.chk_ToggleStateChanged;
             this.chkVisualizzaNoInLotto.ToggleStateChanged += this.chk_ToggleStateChanged;
-            this.BtnRicercaEstesaCerca.Click += this.btnRicercaEstsesaCerca_Click;
-            this.cmbOrdinamentoListView.SelectedIndexChanged += new Telerik.WinControls.UI.Data.PositionChangedEventHandler(this.cmbOrdinamentoListView_SelectedIndexChanged);
-            this.btnListViewMenu.Click += this.btnListViewMenu_Click;
-            this.btnIconViewMenu.Click += this.btnIconViewMenu_Click;
-            this.btnDetailsViewMenu.Click += this.btnDetailsViewMenu_Click;
             this.rlwRicercaRet.ViewTypeChanged += this.lv_ViewTypeChanged;
             this.menuListView.Rows.Add(this.commandBarRowElement1);
             this.commandBarRowElement1.Strips.Add(this.menuLisViewStrip);

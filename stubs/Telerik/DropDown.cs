@@ -129,7 +129,7 @@ namespace Telerik.WinControls.UI
       get { if (DataSource != null && !string.IsNullOrEmpty(ValueMember)) return base.SelectedValue; return SelectedItem?.Value; }
       set
       {
-        if (DataSource != null && !string.IsNullOrEmpty(ValueMember)) { base.SelectedValue = value; return; }
+        if (DataSource != null && !string.IsNullOrEmpty(ValueMember) && value != null) { base.SelectedValue = value; return; }
         for (int i = 0; i < items.Count; i++) if (Equals(items[i].Value, value)) { SelectedIndex = i; return; }
         SelectedIndex = -1;
       }
