@@ -444,7 +444,8 @@ namespace Lanveren.BusinessObject.Utilities.Utility
             Griglia = 1,
             Categoria = 2,
             TabellaBase = 3,
-            DOCUMENTI = 4,
+            // The viewer opens the filter of its category's documents with it (frmFiltroDinamico reads a category).
+            DOCUMENTI = Categoria,
             Fascicolo_Browser = 5,
         }
 
