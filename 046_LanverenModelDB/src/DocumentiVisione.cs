@@ -58,11 +58,14 @@ namespace Lanveren.Model.DB
 			return System.Convert.ToInt32(Scalare("SELECT COUNT(*) FROM DocumentiVisione WHERE LoginDestinatario = @Login AND CodiceDitta = @Ditta AND ISNULL(FlgLetto, 'N') <> 'S'", "@Login", par_Login, "@Ditta", par_CodiceDitta));
 		}
 
-		/// <summary>Documents passed to the user (read or unread ones, or those of all users).</summary>
+		/// <summary>Documents passed to the user, or to all users: the unread ones only (bLetto, as the review list
+		/// opens and reloads after marking), else all of them.</summary>
 		public static DataTable GetdtDocumentiByUser(object par_Login, object par_CodiceDitta, bool bLetto, bool bAllUser)
 		{
-			return Leggi("SELECT v.*, t.Descrizione AS Categoria FROM DocumentiVisione v LEFT OUTER JOIN TestataProspettiva t ON t.Codice = v.CodiceCategoria WHERE v.CodiceDitta = @Ditta"
-				+ (bAllUser ? "" : " AND v.LoginDestinatario = @Login") + (bLetto ? " AND v.FlgLetto = 'S'" : " AND ISNULL(v.FlgLetto, 'N') <> 'S'") + " ORDER BY v.DataAssegnazione DESC",
+			// The review list (061 frmFiltroDocumentiInVisualizzazione) reads the row id, note and read flag by these names.
+			return Leggi("SELECT v.*, v.ID AS DocumentiVisioneID, v.Note AS Note_Assegnazione, CAST(CASE WHEN v.FlgLetto = 'S' THEN 1 ELSE 0 END AS bit) AS Letto, "
+				+ "t.Descrizione AS Categoria FROM DocumentiVisione v LEFT OUTER JOIN TestataProspettiva t ON t.Codice = v.CodiceCategoria WHERE v.CodiceDitta = @Ditta"
+				+ (bAllUser ? "" : " AND v.LoginDestinatario = @Login") + (bLetto ? " AND ISNULL(v.FlgLetto, 'N') <> 'S'" : "") + " ORDER BY v.DataAssegnazione DESC",
 				"@Ditta", par_CodiceDitta, "@Login", par_Login);
 		}
 
