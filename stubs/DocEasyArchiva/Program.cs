@@ -13,8 +13,9 @@
 //   POST api/DocumentoAttivo/{id}/notificaSdI, POST api/DocumentoPassivo, GET api/DocumentoPassivo/elenco/{fromId},
 //   GET api/DocumentoPassivo/{id}/file, POST api/LibroFiscale, POST api/LUL.
 // ARCHIVA: POST api/b2b/SogeiInvoices (multipart file), GET api/b2b/filemetadati?folder=, GET api/b2b/filemetadato?folder=&id=,
-//   GET api/b2b/fatturapassiva?folder=&id=, GET api/b2b/delete?folder=&id=. A received invoice of folder F is
-//   data/archiva/F/<id>.xml (or .xml.p7m) with its metadata data/archiva/F/<id>.json ({"NOME_FILE_INPUT": ...}).
+//   GET api/b2b/fatturapassiva?folder=&id=<id>.xml (or .xml.p7m), GET api/b2b/delete?folder=&id=. A received invoice of
+//   folder F is data/archiva/F/<id>.xml (or .xml.p7m) with its metadata data/archiva/F/<id>.json ({"NOME_FILE_INPUT": ...});
+//   an uploaded one is kept so in folder "inviate". Only the upload carries the bearer token, so only it asks for one.
 using System;
 using System.Collections.Generic;
 using System.IO;
@@ -76,7 +77,7 @@ namespace DocEasyArchivaStandIn
             if (lower.StartsWith("/api/b2b/"))
             {
                 string auth = req.Headers["Authorization"] ?? "";
-                if (!auth.StartsWith("Bearer ") || !bearers.Contains(auth.Substring(7))) { Reply(ctx, 401, ""); return; }
+                if (lower == "/api/b2b/sogeiinvoices" && (!auth.StartsWith("Bearer ") || !bearers.Contains(auth.Substring(7)))) { Reply(ctx, 401, ""); return; }
                 Archiva(ctx, lower.Substring("/api/b2b/".Length), body);
                 return;
             }
@@ -215,7 +216,11 @@ namespace DocEasyArchivaStandIn
                         string outDir = Path.Combine(data, "archiva", "inviate");
                         Directory.CreateDirectory(outDir);
                         foreach (var part in Multipart(body, b.Groups[1].Value))
+                        {
                             File.WriteAllBytes(Path.Combine(outDir, Sicuro(part.Key)), part.Value);
+                            string idInviata = Regex.Replace(Sicuro(part.Key), @"\.xml(\.p7m)?$", "", RegexOptions.IgnoreCase);
+                            File.WriteAllText(Path.Combine(outDir, idInviata + ".json"), Json(new JsonObject { ["NOME_FILE_INPUT"] = part.Key }));
+                        }
                         Reply(ctx, 200, "{\"esito\":\"OK\"}");
                         return;
                     }
@@ -229,11 +234,8 @@ namespace DocEasyArchivaStandIn
                     ReplyFile(ctx, Path.Combine(dir, id + ".json"));
                     return;
                 case "fatturapassiva":
-                    {
-                        string file = Directory.Exists(dir) ? Directory.GetFiles(dir, id + ".*").FirstOrDefault(f => !f.EndsWith(".json")) : null;
-                        ReplyFile(ctx, file);
-                        return;
-                    }
+                    ReplyFile(ctx, Path.Combine(dir, id));
+                    return;
                 case "delete":
                     if (Directory.Exists(dir))
                         foreach (string f in Directory.GetFiles(dir, id + ".*")) File.Delete(f);
