@@ -380,25 +380,26 @@ namespace SqlServerStandIn
             {
                 var sets = qs.SelectElements.Cast<SelectSetVariable>().ToList();
                 string sql = tr.Emit(ss);
-                // @v = @v + x over the rows: the query runs with @v as '' (or 0) and the row values are added up here
-                var acc = sets.Select(Translator.IsAcc).ToArray(); var saved = new Dictionary<Var, object>();
-                for (int i = 0; i < sets.Count; i++) if (acc[i] && sets[i].AssignmentKind == AssignmentKind.Equals) { var v = GetVar(sets[i].Variable.Name); saved[v] = v.Value; v.Value = SqlType.IsText(v.Type.Name) ? (object)"" : 0L; }
-                SqliteCommand cmd; try { cmd = Command(sql, tr.Vars); } finally { foreach (var kv in saved) kv.Key.Value = kv.Value; }
-                using (var c = cmd) using (var r = c.ExecuteReader())
-                {
-                    long n = 0;
-                    while (r.Read())
+                // @v = @v + x, COALESCE(@v + ',', '') + x... over the rows: the assignment is worked out row by row, so each row
+                // is read by a query of its own (LIMIT 1 OFFSET n) that sees @v as the rows before left it
+                bool acc = sets.Any(Translator.IsAcc);
+                long n = 0;
+                for (bool more = true; more; )
+                    using (var c = Command(acc ? "SELECT * FROM (" + sql + ") LIMIT 1 OFFSET " + n : sql, tr.Vars)) using (var r = c.ExecuteReader())
                     {
-                        n++;
-                        for (int i = 0; i < sets.Count; i++)
+                        more = false;
+                        while (r.Read())
                         {
-                            var v = GetVar(sets[i].Variable.Name); object x = r.IsDBNull(i) ? null : r.GetValue(i);
-                            if (acc[i]) x = Functions.Add(Values.ToDb(v.Value), x);
-                            v.Value = Values.Convert(x, v.Type);
+                            n++; more = acc;
+                            for (int i = 0; i < sets.Count; i++)
+                            {
+                                var v = GetVar(sets[i].Variable.Name); object x = r.IsDBNull(i) ? null : r.GetValue(i);
+                                if (sets[i].AssignmentKind == AssignmentKind.AddEquals) x = Functions.Add(Values.ToDb(v.Value), x);
+                                v.Value = Values.Convert(x, v.Type);
+                            }
                         }
                     }
-                    RowCount = n;
-                }
+                RowCount = n;
                 return;
             }
             string text = tr.Emit(ss);

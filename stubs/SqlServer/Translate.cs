@@ -245,17 +245,12 @@ namespace SqlServerStandIn
         bool IsDate(ScalarExpression e) => e is ColumnReferenceExpression c && c.ColumnType == ColumnType.Regular && eng.ColumnType(c, tables)?.IsDate == true;
         string AsDate(ScalarExpression e) => e is NullLiteral ? "NULL" : "tsql_cast('datetime', " + Emit(e) + ", NULL)";
 
-        /// <summary>SELECT @v = @v + x (or @v += x) adds up x over the rows.</summary>
+        /// <summary>SELECT @v = f(@v, x): the expression reads the variable it sets.</summary>
         public static bool IsAcc(SelectSetVariable sv)
         {
-            if (sv.AssignmentKind == AssignmentKind.AddEquals) return true;
-            ScalarExpression e = sv.Expression;
-            while (true)
-            {
-                while (e is ParenthesisExpression p) e = p.Expression;
-                if (e is BinaryExpression b && b.BinaryExpressionType == BinaryExpressionType.Add) e = b.FirstExpression; else break;
-            }
-            return e is VariableReference v && v.Name.Equals(sv.Variable.Name, StringComparison.OrdinalIgnoreCase) && e != sv.Expression;
+            for (int i = sv.Expression.FirstTokenIndex; i <= sv.Expression.LastTokenIndex; i++)
+                if (sv.ScriptTokenStream[i].TokenType == TSqlTokenType.Variable && sv.ScriptTokenStream[i].Text.Equals(sv.Variable.Name, StringComparison.OrdinalIgnoreCase)) return true;
+            return false;
         }
         static bool InFrom(TableReference target, FromClause from)
         {
