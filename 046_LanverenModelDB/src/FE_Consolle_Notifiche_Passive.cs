@@ -67,9 +67,11 @@ namespace Lanveren.Model.DB
 			return Massimo("Id_Notifica");
 		}
 
+		/// <summary>Null when the document has no passive notification (its caller reads null as "not a passive PEC e-invoice").</summary>
 		public static FE_Consolle_Notifiche_Passive_Collection GetByPkDocumento(object par_CodiceCategoria, object par_ChiaveRecordCategoria)
 		{
-			return Seleziona("CodiceCategoria = @Cat AND ChiaveRecordCategoria = @Doc ORDER BY Id_Notifica", "@Cat", par_CodiceCategoria, "@Doc", par_ChiaveRecordCategoria);
+			FE_Consolle_Notifiche_Passive_Collection c = Seleziona("CodiceCategoria = @Cat AND ChiaveRecordCategoria = @Doc ORDER BY Id_Notifica", "@Cat", par_CodiceCategoria, "@Doc", par_ChiaveRecordCategoria);
+			return c.Count > 0 ? c : null;
 		}
 
 		public static FE_Consolle_Notifiche_Passive_Collection GetByPkNomeFatturaId_Sdi(object par_NomeFattura, object par_Id_Sdi)

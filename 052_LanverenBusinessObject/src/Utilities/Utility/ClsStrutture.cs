@@ -339,7 +339,7 @@ namespace Lanveren.BusinessObject.Utilities.Utility
             TOTALE = 21,
             Scrive = SCRITTURA,
             Execute = 23,
-            ControlloCompleto = 24,
+            ControlloCompleto = SCRITTURA,
             Proprietario = 25,
             Gestione = 26,
             NessunAccesso = 27,
