@@ -2070,7 +2070,7 @@ INSERT INTO [dbo].[Parametri] ([id], [Versione], [instid], [IdRicercaEstesa], [C
   [FiltroAutomaticoInRicercaInCategoria], [RicercaAutomaticamenteFascicoli], [ValidazioneUtentiBusiness], [CartellaAggiornamenti], [AggiornamentiAutomatici], [TopGriglia], [CancellaRevisioni],
   [BloccaModificheRevisioni], [AbilitaActiveDirectory], [AggiornaStatoDocEasyAutomatico], [AbilitaCheckInOut], [AbilitaCheckInOutFileGrafici], [AbilitaCheckInOutMantieniTipoFile], [CodiceChk],
   [VersioneComp], [VersioneCompDb], [AggiornaStatoAranciaAutomatico])
-  VALUES (1, 90100, 0, 0, N'', N'', N'S', N'', N'S', N'S', 1000, N'N', 10240, N'N', N'S', N'S', N'S', N'', N'N', 100, 1, N'S', N'N', N'S', N'N', N'N', N'N', N'', 0, 0, N'S')
+  VALUES (0, 90100, 0, 0, N'', N'', N'S', N'', N'S', N'S', 1000, N'N', 10240, N'N', N'S', N'S', N'S', N'', N'N', 100, 1, N'S', N'N', N'S', N'N', N'N', N'N', N'', 0, 0, N'S')
 INSERT INTO [dbo].[Ditte] ([Codice], [Descrizione]) VALUES (N'DEFAULT', N'DEFAULT')
 INSERT INTO [dbo].[Gruppi_Anagrafe] ([CodGruppo], [DescrizioneEstesa], [flagAmministratore], [AbilitaWatermark]) VALUES (N'Amministratori', N'Amministratori', N'S', 0)
 INSERT INTO [dbo].[Utenti] ([Login], [Password], [CartellaSorgente], [CartellaScollegati], [CartellaReindicizzati], [CartellaModificati], [AttivoWeb], [Barcode_CartellaBase], [Barcode_CartellaInputSpezzamento], [Barcode_CartellaInputArchDiretta], [CartellaEstratti], [DataModificaPassword], [Disattivo], [ObbligoCambioPwd], [isWinUserToOutlook], [isWinUserToBFlive])
@@ -2082,7 +2082,7 @@ INSERT INTO [dbo].[GDPR_Parametri] ([ID], [ModuloGDPR], [PasswordStrong], [Sched
 INSERT INTO [dbo].[Barcode_Parametri] ([id], [PercentualeTolleranza], [ProgressivoBarcodeGenerico], [CodCategoriaArchiviazioneBarcodeGenerici], [GestisciBarcodeSpecifici], [GestisciBarcodeGenerici], [UtilizzaSerieTreCaratteri], [NumeroMassimoPagine], [PercentualeTolleranzaPaginaBianca], [NumeroBarcodePrevisti], [IntervalloScansione])
   VALUES (1, 100, 0, 0, N'S', N'N', N'N', 0, 0, 5, 3)
 GO
--- Screen texts that the comment beside their GetMsg call gives or the screen's designer text shows (login, password change), and the format texts the screens fill in (program name, version, company code); the other texts are not known here.
+-- Screen texts that the comment beside their GetMsg call gives or the screen's designer text shows (login, password change), and the format texts the screens fill in (program name, version, company code, the viewer's summary line per category), the e-invoice attribute update's captions; the other texts are not known here.
 INSERT INTO [dbo].[FW_Messaggi] ([IdMessaggio], [Testo]) VALUES
   ('00213629-0747-49A3-9C35-C12D9BC752E6', N'Nome utente'),
   ('01C2C2D3-7F77-4578-99E4-DDE63530DD79', N'Archivia'),
@@ -2145,6 +2145,7 @@ INSERT INTO [dbo].[FW_Messaggi] ([IdMessaggio], [Testo]) VALUES
   ('36D45EA4-7003-4378-8444-31281B7AA5EA', N'Visibilità utente'),
   ('385ECB59-3709-4EA5-8E7A-C29699439649', N'Selezionare una ditta'),
   ('389CD9ED-1051-49E7-B8F1-3E8441CD51AB', N'Documento associato ad un lotto'),
+  ('3BC8812C-A0EC-40DE-A9DF-39EDD895510D', N'Aggiorna attributi da documento/i FE'),
   ('3BF9D2D4-9E64-457B-A602-F31DF05DCA83', N'Max num. giorni senza accedere'),
   ('3D9D40C5-CEBE-40C6-97F6-55A96499A62D', N'Impostazione log azioni'),
   ('3DA61385-3300-40C8-9DCB-302381134728', N'Associa a piu di una categoria'),
@@ -2153,6 +2154,7 @@ INSERT INTO [dbo].[FW_Messaggi] ([IdMessaggio], [Testo]) VALUES
   ('403B7F8D-8B19-43F8-8EE0-DFF2935727D9', N'Log'),
   ('405875DE-2ABE-40D2-8CC1-757B2C05ED29', N'Scarica file multipli da documento/i FE'),
   ('40C14456-6138-46FF-B982-D2996BAEBC64', N'Opzioni'),
+  ('40EA7AAD-2374-4A09-B7E0-0E992911FB90', N'Annulla'),
   ('422FF48C-BC2F-4746-9B6F-C45A6F8FCD36', N'Sposta ordine campo selezionato'),
   ('458F6C9C-5DFB-4598-ABFE-827972CC41E7', N'Rinomina'),
   ('459D0473-8325-4670-B195-F2D1606CDCD4', N'Seleziona tutti'),
@@ -2180,6 +2182,7 @@ INSERT INTO [dbo].[FW_Messaggi] ([IdMessaggio], [Testo]) VALUES
   ('5AAF973C-775E-4596-8060-5A0E4A7C22CB', N'Indirizzo Posta Elettronica SDI'),
   ('5B03CF36-9075-40E2-8560-59CE0F815D3D', N'Duplica impostazioni oggetto corrente tra aziende'),
   ('5B7D4C48-B78A-4107-A0CE-762896815B6D', N'Mappatura barcode'),
+  ('5E229ACC-964E-4A71-86BC-3E3BD5BA0C0A', N'Log'),
   ('608DB055-B341-47BA-BD4F-E09705986229', N'Mette in fascicolo tutti'),
   ('64434C1E-5453-47E4-9B36-6E800AB4C571', N'Deseleziona tutti'),
   ('64D95830-021B-41D6-8D1F-C915718A387C', N'Spezza File'),
@@ -2195,6 +2198,7 @@ INSERT INTO [dbo].[FW_Messaggi] ([IdMessaggio], [Testo]) VALUES
   ('71207B8C-FCFD-4CAA-AF93-D131615D2C04', N'Filtra su stessa email'),
   ('7156D7A9-6885-4653-A464-638EB0899EDD', N'OK'),
   ('720C8A66-FBDC-4F51-A401-FD408A615679', N'Sposta campo sottostante(INVIO)'),
+  ('722A1F2D-9862-417A-9BE3-DCE292BB1F61', N'Ditta {0}'),
   ('73FFE574-A496-4094-A503-2E3402D9E77A', N'Blocco su riutilizzo ultime(n) password'),
   ('74924BEE-E639-41BE-AD4A-BA279CE90916', N'Cambio Ditta'),
   ('76AE592B-70F6-40A4-A901-E12E72BB6F9A', N'Cartella dei file indicizzati:'),
@@ -2204,6 +2208,7 @@ INSERT INTO [dbo].[FW_Messaggi] ([IdMessaggio], [Testo]) VALUES
   ('7E7CACDF-DEFE-484C-B4BE-44BCB37F1FCB', N'Impostazione crittografia'),
   ('7FE83523-613D-41B3-A2CA-9E5E0252CF0C', N'Verifica categoria'),
   ('80C02ADE-87A5-4007-95C3-645CE349D24C', N'Scarica ed edita con Autocad'),
+  ('82F5057F-96D9-48C1-8C4D-7D53AA8B39B0', N'{0}: {1} documenti'),
   ('85228237-7D0E-4075-8116-A6018C9FBBD5', N'Visualizza indici pacchetto di distribuzione'),
   ('85F7A37F-6BB7-45FF-B2CF-CB590B7E55EA', N'Seleziona scrittura'),
   ('8611DCAF-0211-482A-AD87-D4E1CC0F466A', N'Cerca:'),
@@ -2251,6 +2256,7 @@ INSERT INTO [dbo].[FW_Messaggi] ([IdMessaggio], [Testo]) VALUES
   ('B1F33ACE-636C-4E7E-A569-057F89EB39C6', N'Firma documento'),
   ('B226C1E5-DCC4-49AF-AE7D-AB44BF78E498', N'Crea pacchetto di distribuzione'),
   ('B4020212-AA25-4185-B196-AEB0FD62E555', N'Deseleziona lettura'),
+  ('B5166C55-D295-455F-9512-CEF85C82C51B', N'Elaborazione terminata'),
   ('B59BC3A1-D624-4AA8-8631-C0B71B99BC6D', N'Diritti ditta'),
   ('B59D62D4-4072-43DC-8601-23D0EF75693E', N'Aggiorna dati categoria con dati gestionale'),
   ('B74CEC57-0F1E-4632-8234-9D6238722BBF', N'Ditta {0}'),
@@ -2265,6 +2271,7 @@ INSERT INTO [dbo].[FW_Messaggi] ([IdMessaggio], [Testo]) VALUES
   ('C10BF279-AE95-4E59-A8A8-F45E255E3C95', N'Impostazioni'),
   ('C5DFE2EE-B53A-4043-9FF3-F18E52308635', N'Cartella degli Aggiornamenti:'),
   ('C774BBD3-B40E-4235-8902-6907B0C18DA4', N'Impostazioni'),
+  ('C8809AEB-B3FA-4337-9306-0C8EDBC950BE', N'Elaborazione annullata'),
   ('C895068D-1E63-437C-BC30-412CA47F15FE', N'Utente'),
   ('C8A92B73-80BF-47C2-9D1F-17FA88DE1BD2', N'Visualizzatore documenti'),
   ('C9454AC5-EC4B-482E-BA82-CFC257D71F18', N'Ricarica la cartella dopo aver modificato il contenuto esternamente'),
@@ -2275,6 +2282,8 @@ INSERT INTO [dbo].[FW_Messaggi] ([IdMessaggio], [Testo]) VALUES
   ('CF3F9749-7E32-477C-9709-E0769A7B8C9D', N'Ordinamento 1'),
   ('D2B74AD3-58D4-40F2-B20A-29759957F070', N'Abilita Filtri'),
   ('D2F0A68B-CFC9-474C-A77A-1114D78A952A', N'Apre la cartella'),
+  ('D4F62311-258F-4C4A-9010-A7051ACDFA35', N'Elaborazione terminata con errori'),
+  ('D56023FA-0B61-4452-B8BB-66DE6FD5FB6D', N'Aggiornamento attributi in corso'),
   ('D6055DB9-3E95-4A73-8AE3-DE8540CBD150', N'Diritti lotti'),
   ('D61CC592-871F-4C88-B404-91256527ECA3', N'Path file mappatura'),
   ('D68C1309-1B8B-47D9-81DA-A9EF6B582447', N'Deseleziona scrittura'),
@@ -2287,6 +2296,7 @@ INSERT INTO [dbo].[FW_Messaggi] ([IdMessaggio], [Testo]) VALUES
   ('E2F1DCB5-8F84-4E72-836A-DE0325B03217', N'Controllo correttezza tutte le associazioni'),
   ('E3508397-385D-4C07-B8BE-4372B4338BAB', N'Password'),
   ('E47CCACB-BEB8-4699-9BD4-2C26C056CC4D', N'Path sorgenti'),
+  ('E4BF3E0A-6285-4A68-8BD2-881BE2D2AD95', N'Nessun documento'),
   ('E511729A-B915-4675-84BE-BC0185F6FBEE', N'Password'),
   ('E55D8CA0-686C-484E-939F-A0CB9AD7E7A2', N'Mantieni files importati'),
   ('E564005B-F0C4-48A4-94CD-748AD14A63E8', N'Scarica file originale'),
