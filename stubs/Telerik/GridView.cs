@@ -478,6 +478,13 @@ namespace Telerik.WinControls.UI
       if (leaving && done) RowChanged?.Invoke(old);
       return done;
     }
+    // Mono turns an empty image cell's DBNull into an image through the ImageConverter, which throws while painting:
+    // an empty cell is given no image, which the grid draws as its missing-image mark.
+    protected override void OnCellFormatting(DataGridViewCellFormattingEventArgs e)
+    {
+      base.OnCellFormatting(e);
+      if (!e.FormattingApplied && e.DesiredType == typeof(Image) && (e.Value == null || e.Value is DBNull)) { e.Value = null; e.FormattingApplied = true; }
+    }
   }
 
   /// <summary>Saves and loads the columns' order, width and visibility as XML.</summary>
