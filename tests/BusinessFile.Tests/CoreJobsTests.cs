@@ -231,6 +231,8 @@ namespace BusinessFile.Tests
 			Assert.Contains(ClsDirittiGruppi.GetDirittiGruppiDaOggetto("C", codice), d => d.CodGruppo == "Contabili" && d.Lettura && !d.Scrittura);
 			Assert.Contains(ClsCategoria.GetTestateVisibiliOrderBy("Descrizione", false), t => t.Codice == codice);
 			Assert.DoesNotContain(ClsCategoria.GetTestateVisibiliOrderBy("Descrizione", true), t => t.Codice == codice);
+			// The document checks ask for the category's permission under its own name: read, not write.
+			Assert.Equal(ClsStrutture.enumPermessi.LETTURA, ClsSecurity.GetPermesso("mrossi", "DEFAULT", ClsStrutture.enumTipoDiOggetto.Categoria, codice));
 		}
 
 		[Fact]

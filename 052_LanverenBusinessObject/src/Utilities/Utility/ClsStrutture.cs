@@ -492,7 +492,7 @@ namespace Lanveren.BusinessObject.Utilities.Utility
             categoriaTabellaDiBase = 0,
             categoriaUII = 1,
             CategoriaFascicolo = 2,
-            Categoria = 3,
+            Categoria = categoriaUII,
             Documento = 4,
             ENTITY = 5,
         }
