@@ -126,7 +126,9 @@ namespace BusinessFile.Tests
 			File.WriteAllText(sorgente, "contratto 2026");
 			Assert.True(ClsParametri.setPathBaseFileIndicizzati(archivio));
 
-			Archivia(codice, sorgente);
+			int id = Archivia(codice, sorgente);
+			// The provider send takes the archived documents the user may write.
+			Assert.Single(FE_Utility.GetListaDocForProvider(new ClsFE_Consolle_Collection { new ClsFE_Consolle { Selezionato = true, StatoCodice = "ARC", CodiceCategoria = codice, ChiaveRecordCategoria = id, ID_Record = 1 } }));
 
 			ClsCategoria cat = new ClsCategoria();
 			Assert.True(cat.ValorizzaClasseCategoriaByCodice(codice), Messaggi());
