@@ -16,80 +16,8 @@ namespace Forms.Tests
 {
 	// One test per job group of the forms library (061), each screen opened by its menu item of the main window (022)
 	// as after a successful sign-in (the tests start behind the login and licence check).
-	public class FormGroupTests : IDisposable
+	public class FormGroupTests : MenuTest
 	{
-		readonly string db;
-		readonly frmMDI mdi;
-		readonly List<string> errori = new List<string>();
-		readonly System.Threading.ThreadExceptionEventHandler gestore;
-		readonly Timer chiudiDialoghi = new Timer { Interval = 200 };
-		readonly List<string> dialoghi = new List<string>();
-
-		public FormGroupTests()
-		{
-			db = TestDatabase.Crea();
-			typeof(ClsFramework).GetField("gLogin", BindingFlags.Static | BindingFlags.NonPublic).SetValue(null, "Admin");
-			ClsFramework.gCodiceDitta = "DEFAULT";
-			typeof(ClsFramework).GetField("gIsAmministratore", BindingFlags.Static | BindingFlags.NonPublic).SetValue(null, true);
-			// Messages are kept in the list; dialogs (questions) are closed as soon as they show, their type noted.
-			ClsException.SetMessaggiArray(true);
-			chiudiDialoghi.Tick += (s, e) =>
-			{
-				foreach (Form f in Application.OpenForms.Cast<Form>().Where(f => f.Modal).ToList())
-				{
-					dialoghi.Add(f.GetType().Name);
-					f.Close();
-				}
-			};
-			chiudiDialoghi.Start();
-			gestore = (s, e) => errori.Add(e.Exception.GetBaseException().Message);
-			Application.ThreadException += gestore;
-			frmSplashScreen.form = (frmSplashScreen)Activator.CreateInstance(typeof(frmSplashScreen), true);
-			mdi = new frmMDI();
-			mdi.Load -= (EventHandler)Delegate.CreateDelegate(typeof(EventHandler), mdi, "frmMDI_Load");
-			mdi.Show();
-			Application.DoEvents();
-			ClsException.SetMessaggiArray(true);
-		}
-
-		public void Dispose()
-		{
-			Application.ThreadException -= gestore;
-			typeof(frmMDI).GetField("isForzaUscitaMdi", BindingFlags.Instance | BindingFlags.NonPublic).SetValue(mdi, true);
-			mdi.Close();
-			mdi.Dispose();
-			chiudiDialoghi.Dispose();
-			ClsException.GetListaMessaggiErrore(true);
-			typeof(ClsFramework).GetField("gLogin", BindingFlags.Static | BindingFlags.NonPublic).SetValue(null, string.Empty);
-			ClsFramework.gCodiceDitta = null;
-		}
-
-		static T Campo<T>(object form, string nome)
-		{
-			return (T)form.GetType().GetField(nome, BindingFlags.Instance | BindingFlags.NonPublic).GetValue(form);
-		}
-
-		static void Esegui(object form, string metodo)
-		{
-			form.GetType().GetMethod(metodo, BindingFlags.Instance | BindingFlags.NonPublic).Invoke(form, new object[] { form, EventArgs.Empty });
-			Application.DoEvents();
-		}
-
-		// The screen that the menu item opens (hosted as a document of the main window).
-		T Apri<T>(string voce) where T : Form
-		{
-			typeof(frmMDI).GetMethod(voce + "_Click", BindingFlags.Instance | BindingFlags.NonPublic).Invoke(mdi, new object[] { mdi, EventArgs.Empty });
-			Application.DoEvents();
-			T form = Application.OpenForms.OfType<T>().LastOrDefault();
-			Assert.True(form != null, voce + ": " + string.Join(" | ", errori.Concat(ClsException.GetListaMessaggiErrore().Select(m => m.Descrizione.Split('\n')[0]))));
-			return form;
-		}
-
-		object Valore(string sql, params SqlParameter[] parametri)
-		{
-			return TestDatabase.Valore(db, sql, parametri);
-		}
-
 		// A. Users, groups and rights: a group's extended description changed in the grid is saved to Gruppi.
 		[Fact]
 		public void A_Gruppi_SavesTheChangedGroup()
