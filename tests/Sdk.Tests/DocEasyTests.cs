@@ -21,10 +21,7 @@ namespace Sdk.Tests
 
         public DocEasyTests()
         {
-            string dll = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "stubs", "DocEasyArchiva", "bin", "Debug", "DocEasyArchivaStandIn.dll"));
-            _server = Process.Start(new ProcessStartInfo("dotnet", "\"" + dll + "\" --port " + Porta + " --data \"" + _dati + "\" --user utente.api:Segreta_1")
-            { UseShellExecute = false, RedirectStandardOutput = true });
-            Assert.StartsWith("listening on", _server.StandardOutput.ReadLine());
+            _server = SdkDatabase.DocEasyArchiva(Porta, _dati, "--user utente.api:Segreta_1");
         }
 
         public void Dispose()

@@ -35,10 +35,7 @@ namespace Sdk.Tests
         {
             // The suite runs in Italian (048 VELTADEX_RadForm): the archive writes dates as day/month/year.
             System.Threading.Thread.CurrentThread.CurrentCulture = new System.Globalization.CultureInfo("it-IT");
-            string dll = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "stubs", "DocEasyArchiva", "bin", "Debug", "DocEasyArchivaStandIn.dll"));
-            _server = Process.Start(new ProcessStartInfo("dotnet", "\"" + dll + "\" --port " + Porta + " --data \"" + _dati + "\" --bearer Token_Archiva_1")
-            { UseShellExecute = false, RedirectStandardOutput = true });
-            Assert.StartsWith("listening on", _server.StandardOutput.ReadLine());
+            _server = SdkDatabase.DocEasyArchiva(Porta, _dati, "--bearer Token_Archiva_1");
         }
 
         public void Dispose()

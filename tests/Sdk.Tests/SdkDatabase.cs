@@ -1,5 +1,7 @@
 using System;
 using System.Data.SqlClient;
+using System.Diagnostics;
+using System.IO;
 using System.Reflection;
 using Lanveren.BusinessObject.GestoreFramework;
 using Lanveren.BusinessObject.Utilities.Utility;
@@ -21,6 +23,16 @@ namespace Sdk.Tests
             using (ClsGestioneDB gestione = new ClsGestioneDB(null))
                 Assert.True(gestione.CreaNuovoDatabase(Server, nome, "sa", "BusinessFile!2026", "SQLSERVER", false, true), ClsException.GetListaMessaggiErrore(true));
             return nome;
+        }
+
+        // The DocEasy / ARCHIVA web API stand-in (stubs/DocEasyArchiva) on 127.0.0.1, keeping what it receives in dati.
+        internal static Process DocEasyArchiva(int porta, string dati, string accesso)
+        {
+            string dll = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "stubs", "DocEasyArchiva", "bin", "Debug", "DocEasyArchivaStandIn.dll"));
+            Process server = Process.Start(new ProcessStartInfo("dotnet", "\"" + dll + "\" --port " + porta + " --data \"" + dati + "\" " + accesso)
+            { UseShellExecute = false, RedirectStandardOutput = true });
+            Assert.StartsWith("listening on", server.StandardOutput.ReadLine());
+            return server;
         }
 
         internal static void Utente(string login, string ditta)
