@@ -84,7 +84,10 @@ namespace SytaVan
 
         public bool CheckInitGlobali() { return true; }
         public bool CaricaColonneUnbound(DataRow row, ref bool bCalcolacod) { return true; }
-        public int GetMaxLenNewConto(int nMastro) { return 4; }
+        // The width of a group's progressive in its account codes: from the digits of the group's accounts, else the
+        // layout the plug-ins' comments give (group 1101, progressive 25 -> 110100025).
+        public int GetMaxLenNewConto(int nMastro) { int c = UltimoConto(nMastro); return c > nMastro ? (int)Math.Pow(10, c.ToString().Length - nMastro.ToString().Length) : 100000; }
+        int UltimoConto(int nMastro) { return CLN__STD.NTSCInt(oApp.oMenu.Query("SELECT MAX(an_conto) FROM anagra WHERE codditt = @p0 AND an_codmast = @p1", strDittaCorrente, nMastro).Rows[0][0]); }
 
         public bool LeggiDatiDitta(string ditta, ref bool bGestAnaExt)
         {
@@ -93,18 +96,20 @@ namespace SytaVan
             return t.Rows.Count > 0;
         }
 
-        // The ledger account: its description and kind (C/F) from tabmast.
+        // The ledger account: its description and kind (C/F) from tabmast, and the next progressive of its accounts.
         public bool TestMastro(int nMastro, ref string descr, string codpcon, ref string tipoConto, ref int nReturn)
         {
             var t = ocldBase.OpenRecordset("SELECT * FROM tabmast WHERE codditt = " + CLN__STD.CStrSQL(strDittaCorrente) + " AND tb_codmast = " + nMastro);
             if (t.Rows.Count == 0) return false;
             descr = CLN__STD.NTSCStr(t.Rows[0]["tb_desmast"]);
             tipoConto = CLN__STD.NTSCStr(t.Rows[0]["tb_tipomast"]);
-            nReturn = nMastro;
+            int c = UltimoConto(nMastro);
+            nReturn = c > 0 ? c - nMastro * GetMaxLenNewConto(nMastro) + 1 : 1;
             return true;
         }
 
-        // Opens the account conto (conto -1: an empty table to add one) into ds.Tables("ANAGRA").
+        // Opens the account conto (conto -1: an empty table to add one) into ds.Tables("ANAGRA"); a new account (bNuovo)
+        // that is not there yet gets its row, with the table's defaults.
         public bool Apri(string ditta, bool bNuovo, int conto, ref string descrEstesa, ref DataSet ds)
         {
             strDittaCorrente = ditta;
@@ -117,6 +122,7 @@ namespace SytaVan
             lConto = conto;
             bNew = t.Rows.Count == 0;
             if (!bNew) descrEstesa = CLN__STD.NTSCStr(t.Rows[0]["an_descr1"]);
+            else if (bNuovo && conto > 0 && ocldBase.SetTableDefaultValueFromDB("anagra", ref ds)) t.Rows.Add(t.NewRow());
             AttachColumnEvents();
             return true;
         }
@@ -137,6 +143,8 @@ namespace SytaVan
         public override bool Salva(bool bDelete)
         {
             if (dsShared == null || !dsShared.Tables.Contains("ANAGRA")) return false;
+            // A new account is inserted, whatever edits its row went through since it was opened.
+            if (bNew) foreach (DataRow r in dsShared.Tables["ANAGRA"].Rows) if (r.RowState != DataRowState.Deleted && r.RowState != DataRowState.Added) { r.AcceptChanges(); r.SetAdded(); }
             HostTables.Save(oApp, dsShared.Tables["ANAGRA"], "anagra", "codditt", "an_conto");
             return base.Salva(bDelete);
         }
