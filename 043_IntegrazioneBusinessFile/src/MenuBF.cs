@@ -217,7 +217,7 @@ namespace IntegrazioneBusinessFile
                     return;
                 }
 
-                string pathExeGestione = BFAddIn.PathDllIntegrazione + @"\elrozo.exe";
+                string pathExeGestione = Path.Combine(BFAddIn.PathDllIntegrazione, "elrozo.exe");
                 if (!System.IO.File.Exists(pathExeGestione))
                 {
                     bw_ElaboraCompleted(this, new RunWorkerCompletedEventArgs(null, null, false));

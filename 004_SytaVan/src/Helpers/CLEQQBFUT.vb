@@ -1,5 +1,5 @@
-' Stands in for the host's helper entity BEQQBFUT (CLEQQBFUT), not part of this code: CLEHHBUSF hands it
-' its errors and the archive's messages, and it passes them on to the listeners as remote events.
+' The suite's helper entity BEQQBFUT (CLEQQBFUT), which CLEHHBUSF loads: CLEHHBUSF hands it its errors and
+' the archive's messages, and it passes them on to the listeners as remote events.
 Public Class CLEQQBFUT
     Inherits CLE__BASN
 

@@ -37,6 +37,8 @@ namespace OutlookHost
                 {
                     Console.WriteLine("Outlook (stand-in): pressing \"" + button.Label + "\" on \"" + mail.Subject + "\"");
                     button.PerformClick();
+                    // Outlook keeps running while the add-in's work (which waits for elrozo.exe) ends: the button is enabled again.
+                    while (!button.Enabled) System.Threading.Thread.Sleep(100);
                 }
             }
             return 0;
