@@ -312,6 +312,7 @@ namespace DevExpress.XtraGrid.Views.Base
             g.CellFormatting += (s, e) =>
             {
                 if (e.RowIndex < 0) return;
+                if (g.Columns[e.ColumnIndex] is DataGridViewComboBoxColumn cc && LookUpCell.Find(cc.DataSource, cc.ValueMember, cc.DisplayMember, e.Value, out object text)) { e.Value = text; e.FormattingApplied = true; }
                 OnCellFormatting(e);
                 if (CustomColumnDisplayText != null)
                 {
@@ -363,7 +364,7 @@ namespace DevExpress.XtraGrid.Views.Base
                     dc = cc;
                 }
                 else if (c.ColumnEdit is RepositoryItemLookUpEdit lu)
-                    dc = new DataGridViewComboBoxColumn { DataSource = lu.DataSource, DisplayMember = lu.DisplayMember, ValueMember = lu.ValueMember, DisplayStyle = DataGridViewComboBoxDisplayStyle.Nothing };
+                    dc = new DataGridViewComboBoxColumn { CellTemplate = new LookUpCell(), DataSource = lu.DataSource, DisplayMember = lu.DisplayMember, ValueMember = lu.ValueMember, DisplayStyle = DataGridViewComboBoxDisplayStyle.Nothing };
                 else dc = new DataGridViewTextBoxColumn();
                 dc.Name = c.Name ?? c.FieldName;
                 dc.DataPropertyName = c.FieldName;
@@ -502,6 +503,32 @@ namespace DevExpress.XtraGrid.Views.Base
         public void InvalidateRow(int rowHandle) { if (IsValidRowHandle(rowHandle)) Dgv.InvalidateRow(rowHandle); }
         public void RefreshRow(int rowHandle) { InvalidateRow(rowHandle); }
         public override void RefreshData() { GridControl?.Grid.Refresh(); }
+    }
+}
+
+namespace DevExpress.XtraGrid.Views.Base
+{
+    // A look-up column's cell: it shows the text (DisplayMember) of its value and stores the value
+    // (ValueMember) of the item whose text was chosen.
+    class LookUpCell : DataGridViewComboBoxCell
+    {
+        public override object ParseFormattedValue(object formattedValue, DataGridViewCellStyle cellStyle, TypeConverter formattedValueTypeConverter, TypeConverter valueTypeConverter)
+        {
+            if (!Find(DataSource, DisplayMember, ValueMember, formattedValue, out object v)) return base.ParseFormattedValue(formattedValue, cellStyle, formattedValueTypeConverter, valueTypeConverter);
+            var type = Nullable.GetUnderlyingType(ValueType ?? typeof(object)) ?? ValueType;
+            return v == null || v is DBNull || type == null || type.IsInstanceOfType(v) ? v : Convert.ChangeType(v, type);
+        }
+
+        // The item of the list whose column "from" holds key: its column "to".
+        internal static bool Find(object list, string from, string to, object key, out object result)
+        {
+            result = null;
+            var t = list as DataTable ?? (list as DataView)?.Table;
+            if (t == null || string.IsNullOrEmpty(from) || string.IsNullOrEmpty(to) || key == null || key is DBNull) return false;
+            foreach (DataRow r in t.Rows)
+                if (r.RowState != DataRowState.Deleted && string.Equals(Convert.ToString(r[from]), Convert.ToString(key))) { result = r[to]; return true; }
+            return false;
+        }
     }
 }
 

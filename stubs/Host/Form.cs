@@ -111,11 +111,16 @@ namespace SytaVan
             return f;
         }
 
-        // Role-based customisation of controls (GCTL): no rules are defined in the stand-in, so the
-        // form's own visibility/enabled state stands.
-        public virtual void GctlSetVisible(object ctl, bool bFiller = false) { }
-        public virtual void GctlSetEnable(object ctl, bool bFiller = false) { }
-        public virtual void GctlSetVisEnab(object ctl, bool bFiller = false) { }
+        // Role-based customisation of controls (GCTL): no role rules are defined in the stand-in, so
+        // each call makes the control (a control, toolbar item, grid view or column) visible, enabled, or both.
+        public virtual void GctlSetVisible(object ctl, bool bFiller = false) { GctlSet(ctl, "Visible"); }
+        public virtual void GctlSetEnable(object ctl, bool bFiller = false) { GctlSet(ctl, "Enabled"); }
+        public virtual void GctlSetVisEnab(object ctl, bool bFiller = false) { GctlSet(ctl, "Visible"); GctlSet(ctl, "Enabled"); }
+        static void GctlSet(object ctl, string property)
+        {
+            var p = ctl?.GetType().GetProperties().FirstOrDefault(x => x.Name == property && x.PropertyType == typeof(bool) && x.CanWrite);
+            p?.SetValue(ctl, true);
+        }
         public virtual bool GctlControllaOutNotEqual() { return true; }
 
         // The session is not a remote (SBC) client: files are opened locally by the plug-in.
@@ -170,7 +175,7 @@ namespace SytaVan
         {
             var c = ActiveControl;
             while (c is ContainerControl cc && cc.ActiveControl != null) c = cc.ActiveControl;
-            for (; c != null; c = c.Parent) if (c is INTSZoomable) return c;
+            for (; c != null; c = c.Parent) if (c is INTSZoomable || c is DevExpress.XtraGrid.GridControl) return c;
             return null;
         }
 
@@ -232,8 +237,18 @@ namespace SytaVan
             for (; c != null; c = c.Parent) if (c is INTSZoomable z) { z.NTSZoom(); return; }
         }
 
-        // Validates the control that has the focus, as leaving it would.
-        public virtual bool ValidaLastControl() { return Validate(); }
+        // Commits the pending edit of the focused field (or grid cell) to its binding, as leaving it would.
+        public virtual bool ValidaLastControl()
+        {
+            var c = ActiveControl;
+            while (c is ContainerControl cc && cc.ActiveControl != null) c = cc.ActiveControl;
+            for (; c != null && c != this; c = c.Parent)
+            {
+                if (c is DataGridView g && g.IsCurrentCellInEditMode) g.EndEdit();
+                foreach (Binding b in c.DataBindings) b.WriteValue();
+            }
+            return true;
+        }
 
         // Binds each control whose NTSDbField names a column of the source to that column.
         public void NTSFormAddDataBinding(BindingSource bs, Control root)

@@ -695,6 +695,17 @@ CREATE TABLE tabanaz (
   PRIMARY KEY (codditt)
 );
 
+-- The company the launcher opens (its setting Ditta).
+IF NOT EXISTS (SELECT 1 FROM tabanaz WHERE codditt = 'DEMO') INSERT INTO tabanaz (codditt, tb_azrags) VALUES ('DEMO', 'DEMO');
+
+-- The company's further settings (024 reads ac_contabft, 006 ac_di2dich).
+CREATE TABLE anaditac (
+  codditt varchar(12) NOT NULL,
+  ac_contabft varchar(1) NOT NULL DEFAULT 'S',
+  ac_di2dich varchar(1) NOT NULL DEFAULT 'N',
+  PRIMARY KEY (codditt)
+);
+
 CREATE TABLE tabciva (
   codditt varchar(12) NOT NULL,
   tb_tipacq varchar(1) NOT NULL DEFAULT ' ',
