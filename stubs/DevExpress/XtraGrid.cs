@@ -50,7 +50,8 @@ namespace DevExpress.XtraGrid
         object dataSource;
         string dataMember;
 
-        public GridControl() { Size = new Size(400, 200); Controls.Add(Grid); }
+        // Leaving the grid posts its focused row.
+        public GridControl() { Size = new Size(400, 200); Controls.Add(Grid); Leave += (s, e) => (main as ColumnView)?.UpdateCurrentRow(); }
 
         public BaseView MainView { get { return main; } set { main = value; if (value != null) { value.GridControl = this; if (!ViewCollection.Contains(value)) ViewCollection.Add(value); } } }
         public BaseView DefaultView { get { return main; } }
@@ -71,7 +72,27 @@ namespace DevExpress.XtraGrid
             if (dataMember != null) Grid.DataMember = dataMember;
             Grid.DataSource = dataSource;
             if (v != null) v.RaiseDataSourceChanged();
+            Follow();
         }
+
+        // The focused row follows the data's current position: a row added through the binding becomes the focused row.
+        CurrencyManager position;
+        void Follow()
+        {
+            if (position != null) position.PositionChanged -= OnPositionChanged;
+            position = dataSource == null || Grid.BindingContext == null ? null : Grid.BindingContext[dataSource, dataMember ?? ""] as CurrencyManager;
+            if (position != null) { position.PositionChanged += OnPositionChanged; OnPositionChanged(position, EventArgs.Empty); }
+        }
+
+        void OnPositionChanged(object sender, EventArgs e)
+        {
+            if (main is ColumnView v && position.Position >= 0 && position.Position < Grid.Rows.Count && v.FocusedRowHandle != position.Position) v.FocusedRowHandle = position.Position;
+        }
+
+        internal void EndCurrentEdit() { position?.EndCurrentEdit(); }
+
+        // The data's current row while the grid has no current cell of its own (rows the grid has not laid out yet).
+        internal int Position { get { return position == null || position.Position >= Grid.Rows.Count ? -1 : position.Position; } }
 
         public void BeginInit() { }
         public void EndInit() { if (main is ColumnView v) v.BuildColumns(); }
@@ -387,7 +408,7 @@ namespace DevExpress.XtraGrid.Views.Base
 
         public int FocusedRowHandle
         {
-            get { var g = Dgv; return g?.CurrentCell == null ? InvalidRowHandle : g.CurrentCell.RowIndex; }
+            get { var g = Dgv; return g?.CurrentCell != null ? g.CurrentCell.RowIndex : GridControl.Position >= 0 ? GridControl.Position : InvalidRowHandle; }
             set
             {
                 var g = Dgv;
@@ -471,7 +492,7 @@ namespace DevExpress.XtraGrid.Views.Base
         public void HideEditor() { Dgv?.EndEdit(); }
         public void CloseEditor() { Dgv?.EndEdit(); }
         public bool PostEditor() { return Dgv == null || Dgv.EndEdit(); }
-        public void UpdateCurrentRow() { Dgv?.EndEdit(); (RowItem(FocusedRowHandle) as DataRowView)?.EndEdit(); }
+        public void UpdateCurrentRow() { Dgv?.EndEdit(); (RowItem(FocusedRowHandle) as DataRowView)?.EndEdit(); GridControl?.EndCurrentEdit(); }
         public void DeleteRow(int rowHandle) { if (RowItem(rowHandle) is DataRowView drv) drv.Delete(); else if (IsValidRowHandle(rowHandle)) Dgv.Rows.RemoveAt(rowHandle); }
         public void DeleteSelectedRows() { foreach (var r in GetSelectedRows().OrderByDescending(i => i)) DeleteRow(r); }
         public void AddNewRow()

@@ -237,14 +237,14 @@ namespace SytaVan
             for (; c != null; c = c.Parent) if (c is INTSZoomable z) { z.NTSZoom(); return; }
         }
 
-        // Commits the pending edit of the focused field (or grid cell) to its binding, as leaving it would.
+        // Commits the pending edit of the focused field (or grid row) to its binding, as leaving it would.
         public virtual bool ValidaLastControl()
         {
             var c = ActiveControl;
             while (c is ContainerControl cc && cc.ActiveControl != null) c = cc.ActiveControl;
             for (; c != null && c != this; c = c.Parent)
             {
-                if (c is DataGridView g && g.IsCurrentCellInEditMode) g.EndEdit();
+                if (c is DevExpress.XtraGrid.GridControl g) (g.MainView as DevExpress.XtraGrid.Views.Base.ColumnView)?.UpdateCurrentRow();
                 foreach (Binding b in c.DataBindings) b.WriteValue();
             }
             return true;

@@ -6,7 +6,7 @@
 Public Class Part006Tests
 
     Private Shared Sub Fatture()
-        Esegui("INSERT INTO LANBERIA_FE_TabTipork (hh_tipork, hh_descr) VALUES ('A', 'Fatture immediate'), ('N', 'Note di credito')")
+        Esegui("DELETE FROM LANBERIA_FE_TabTipork; INSERT INTO LANBERIA_FE_TabTipork (hh_tipork, hh_descr) VALUES ('A', 'Fatture immediate'), ('N', 'Note di credito')")
         Esegui("INSERT INTO anagra (codditt, an_conto, an_descr1) VALUES (@p0, 1001, 'ROSSI SPA'), (@p0, 1002, 'COMUNE DI BRESSO')", Ditta)
         Esegui("INSERT INTO testmag (codditt, tm_tipork, tm_anno, tm_serie, tm_numdoc, tm_conto, tm_datdoc) VALUES " &
                "(@p0, 'A', 2026, 'A', 10, 1001, '2026-03-02'), (@p0, 'A', 2026, 'A', 11, 1002, '2026-03-05'), (@p0, 'N', 2026, 'A', 3, 1001, '2026-03-06')", Ditta)
