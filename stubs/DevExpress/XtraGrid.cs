@@ -156,7 +156,13 @@ namespace DevExpress.XtraGrid.Columns
         public int Width { get { return width; } set { width = value; if (Column != null) Column.Width = Math.Max(2, value); } }
         public int AbsoluteIndex { get { return View == null ? -1 : View.Columns.IndexOf(this); } }
         public ColumnView View { get; internal set; }
-        public RepositoryItem ColumnEdit { get; set; }
+        RepositoryItem edit;
+        // A new list for a look-up column shows in its cells at once.
+        public RepositoryItem ColumnEdit
+        {
+            get { return edit; }
+            set { edit = value; if (Column is DataGridViewComboBoxColumn cc && value is RepositoryItemLookUpEdit lu) { cc.DataSource = lu.DataSource; cc.DisplayMember = lu.DisplayMember; cc.ValueMember = lu.ValueMember; } }
+        }
         public OptionsColumn OptionsColumn { get; } = new OptionsColumn();
         public OptionsColumnFilter OptionsFilter { get; } = new OptionsColumnFilter();
         public AppearanceObject AppearanceCell { get; } = new AppearanceObject();
