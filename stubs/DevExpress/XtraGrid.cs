@@ -320,7 +320,17 @@ namespace DevExpress.XtraGrid.Views.Base
             };
             g.CellValueChanged += (s, e) => { if (e.RowIndex >= 0) CellValueChanged?.Invoke(this, new CellValueChangedEventArgs(e.RowIndex, ColumnOf(e.ColumnIndex), g.Rows[e.RowIndex].Cells[e.ColumnIndex].Value)); };
             g.CellParsing += (s, e) => CellValueChanging?.Invoke(this, new CellValueChangedEventArgs(e.RowIndex, ColumnOf(e.ColumnIndex), e.Value));
-            g.CurrentCellDirtyStateChanged += (s, e) => { if (g.CurrentCell is DataGridViewCheckBoxCell && g.IsCurrentCellDirty) g.CommitEdit(DataGridViewDataErrorContexts.Commit); };
+            // A click on a check box changes the value at once: CellValueChanging with the new value, then the commit
+            // (Mono toggles the cell on its content click without marking it dirty).
+            Action checkClick = () =>
+            {
+                if (!(g.CurrentCell is DataGridViewCheckBoxCell cb) || !cb.IsInEditMode) return;
+                var cc = (DataGridViewCheckBoxColumn)cb.OwningColumn;
+                CellValueChanging?.Invoke(this, new CellValueChangedEventArgs(cb.RowIndex, ColumnOf(cb.ColumnIndex), Convert.ToBoolean(cb.EditingCellFormattedValue) ? cc.TrueValue ?? true : cc.FalseValue ?? false));
+                g.CommitEdit(DataGridViewDataErrorContexts.Commit);
+            };
+            g.CurrentCellDirtyStateChanged += (s, e) => { if (g.IsCurrentCellDirty) checkClick(); };
+            g.CellContentClick += (s, e) => checkClick();
             g.CellBeginEdit += (s, e) =>
             {
                 var c = new CancelEventArgs(!Editable || !CanEdit(e.RowIndex, ColumnOf(e.ColumnIndex)));
