@@ -393,7 +393,7 @@ namespace DevExpress.XtraGrid.Views.Base
                 c.View = this;
                 DataGridViewColumn dc;
                 if (c.ColumnEdit is RepositoryItemCheckEdit ce)
-                    dc = new DataGridViewCheckBoxColumn { TrueValue = ce.ValueChecked, FalseValue = ce.ValueUnchecked, IndeterminateValue = ce.ValueGrayed };
+                    dc = new DataGridViewCheckBoxColumn { CellTemplate = new CheckCell(), TrueValue = ce.ValueChecked, FalseValue = ce.ValueUnchecked, IndeterminateValue = ce.ValueGrayed };
                 else if (c.ColumnEdit is RepositoryItemComboBox cb)
                 {
                     var cc = new DataGridViewComboBoxColumn { DisplayStyle = DataGridViewComboBoxDisplayStyle.Nothing };
@@ -545,6 +545,16 @@ namespace DevExpress.XtraGrid.Views.Base
 
 namespace DevExpress.XtraGrid.Views.Base
 {
+    // A check box column's cell stores the column's checked or unchecked value (Mono's stores the Boolean).
+    class CheckCell : DataGridViewCheckBoxCell
+    {
+        public override object ParseFormattedValue(object formattedValue, DataGridViewCellStyle cellStyle, TypeConverter formattedValueTypeConverter, TypeConverter valueTypeConverter)
+        {
+            var v = formattedValue is bool b ? (b ? TrueValue : FalseValue) : null;
+            return v ?? base.ParseFormattedValue(formattedValue, cellStyle, formattedValueTypeConverter, valueTypeConverter);
+        }
+    }
+
     // A look-up column's cell: it shows the text (DisplayMember) of its value and stores the value
     // (ValueMember) of the item whose text was chosen.
     class LookUpCell : DataGridViewComboBoxCell

@@ -20,31 +20,41 @@ Public Class Part024Tests
         Esegui("INSERT INTO LANBERIA_FE_RifNuLinOrdAcq (ID_DatiGenerali, ID_DatiOrdineAcquisto, RiferimentoNumeroLinea) VALUES (@p0, 1, 1)", nId)
     End Sub
 
-    ' Opened from the host's menu: the e-invoicing module has no licence here, so the received invoice's data are
-    ' picked and loaded as the console's start does (ChekSelectedFatt, LoadFattElettrPass), then the supplier's
-    ' order line is chosen and the immediate invoice (type L) saved by the host's document program through CLEVEBOLL.
-    <Fact>
-    Public Sub Feim_FatturaImmediataSalvataDaFatturaRicevuta()
-        Const Conto As Integer = 20010001
-        FatturaRicevuta("IT01234567890_FEIM1.xml", 152.5D, Conto, 7)
-        Dim menu = NuovoMenu()
+    ' Nuovo on the supplier lists its open order lines; one is ticked in the list and the invoice saved from the toolbar.
+    Private Shared Function NuovaFattura(ByVal menu As CLE__MENU, ByVal Conto As Integer) As FRMQQFEIM
         Dim frm As FRMQQFEIM = ApriForm(menu, "FRMQQFEIM", "BNQQFEIM")
         Assert.True(frm IsNot Nothing, Log(menu))
-        Dim strErr As String = ""
-        Assert.True(frm.ChekSelectedFatt("IT01234567890_FEIM1.xml", "4711", Conto, Conto, strErr), strErr)
-        Assert.True(frm.LoadFattElettrPass("IT01234567890_FEIM1.xml", "4711", strErr), strErr)
-        Assert.Equal(125D, CDec(frm.oCleFEIM.dttXml_CastIvaFatt.Rows(0)("XmlFattCastIvaImponibile")))
+        frm.edForn.Focus()
         frm.edForn.Text = CStr(Conto)
         frm.ckContabilizza.Checked = False
         frm.ckSalvAutomatico.Checked = True
-        frm.tlbNuovo_ItemClick(frm, Nothing)
-        Dim righe = frm.dsHlmo.Tables("MOVORD")
-        Assert.True(righe.Rows.Count = 1, Log(menu))
-        righe.Rows(0)("xx_seleziona") = "S"
-        frm.tlbSalva_ItemClick(frm, Nothing)
+        frm.tlbNuovo.PerformClick()
+        Assert.True(frm.tlbSalva.Enabled, Log(menu))
+        frm.edTm_datpar.Focus()
+        frm.edTm_datpar.TextData = frm.edDatreg.TextData
+        frm.edTm_alfpar.Focus()
+        frm.edTm_alfpar.Text = "F"
+        frm.edTm_numpar.Focus()
+        frm.edTm_numpar.Text = "88"
+        Dim g = CType(frm.grHlmo.Controls(0), DataGridView)
+        g.Focus()
+        g.CurrentCell = g.Rows(0).Cells(frm.xx_seleziona.Name)
+        ' A click on the check box.
+        GetType(DataGridView).GetMethod("OnCellContentClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(g, {New DataGridViewCellEventArgs(g.CurrentCell.ColumnIndex, 0)})
+        Return frm
+    End Function
+
+    ' Opened from the host's menu: the supplier's order line is ticked and the immediate invoice (type L) saved by the
+    ' host's document program through CLEVEBOLL.
+    <Fact>
+    Public Sub Feim_FatturaImmediataSalvataDaOrdine()
+        Const Conto As Integer = 20010001
+        FatturaRicevuta("IT01234567890_FEIM1.xml", 152.5D, Conto, 7)
+        Dim menu = NuovoMenu()
+        Dim frm = NuovaFattura(menu, Conto)
+        frm.tlbSalva.PerformClick()
         Dim testa = Esegui("SELECT * FROM testmag WHERE codditt = @p0 AND tm_tipork = 'L' AND tm_conto = @p1", Ditta, Conto)
         Assert.True(testa.Rows.Count = 1, Log(menu))
-        Assert.Equal(Conto, CInt(testa.Rows(0)("tm_conto")))
         Dim corpo = Esegui("SELECT * FROM movmag WHERE codditt = @p0 AND mm_tipork = 'L' AND mm_numdoc = @p1", Ditta, testa.Rows(0)("tm_numdoc"))
         Assert.Equal("ART01", CStr(corpo.Rows(0)("mm_codart")))
         Assert.Equal(7, CInt(corpo.Rows(0)("mm_ornum")))
@@ -57,15 +67,10 @@ Public Class Part024Tests
         Const Conto As Integer = 20010002
         FatturaRicevuta("IT01234567890_FEIM2.xml", 152.5D, Conto, 8)
         Dim menu = NuovoMenu()
-        Dim frm As FRMQQFEIM = ApriForm(menu, "FRMQQFEIM", "BNQQFEIM")
-        frm.edForn.Text = CStr(Conto)
-        frm.ckContabilizza.Checked = False
-        frm.tlbNuovo_ItemClick(frm, Nothing)
-        frm.dsHlmo.Tables("MOVORD").Rows(0)("xx_seleziona") = "S"
+        Dim frm = NuovaFattura(menu, Conto)
+        frm.edDatCompIva.Focus()
         frm.edDatCompIva.TextData = frm.edDatreg.TextData.AddYears(-2)
-        Dim nEsito As Integer = -1
-        frm.Salva(nEsito)
-        Assert.Equal(0, nEsito)
+        frm.tlbSalva.PerformClick()
         Assert.Contains("data di competenza IVA", Log(menu))
         Assert.Equal(0, Esegui("SELECT * FROM testmag WHERE codditt = @p0 AND tm_tipork = 'L' AND tm_conto = @p1", Ditta, Conto).Rows.Count)
     End Sub
