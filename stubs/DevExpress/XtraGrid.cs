@@ -122,9 +122,11 @@ namespace DevExpress.XtraGrid.Columns
 
     public class OptionsColumn
     {
-        public bool AllowEdit { get; set; } = true;
+        bool allowEdit = true, readOnly;
+        internal Action Changed;
+        public bool AllowEdit { get { return allowEdit; } set { allowEdit = value; Changed?.Invoke(); } }
         public bool AllowFocus { get; set; } = true;
-        public bool ReadOnly { get; set; }
+        public bool ReadOnly { get { return readOnly; } set { readOnly = value; Changed?.Invoke(); } }
         public DefaultBoolean AllowSort { get; set; }
         public bool AllowSize { get; set; } = true;
         public bool AllowMove { get; set; } = true;
@@ -164,6 +166,8 @@ namespace DevExpress.XtraGrid.Columns
             set { edit = value; if (Column is DataGridViewComboBoxColumn cc && value is RepositoryItemLookUpEdit lu) { cc.DataSource = lu.DataSource; cc.DisplayMember = lu.DisplayMember; cc.ValueMember = lu.ValueMember; } }
         }
         public OptionsColumn OptionsColumn { get; } = new OptionsColumn();
+        // A column enabled or disabled after the grid is built takes effect in its cells at once.
+        public GridColumn() { OptionsColumn.Changed = () => { if (Column != null) Column.ReadOnly = !OptionsColumn.AllowEdit || OptionsColumn.ReadOnly; }; }
         public OptionsColumnFilter OptionsFilter { get; } = new OptionsColumnFilter();
         public AppearanceObject AppearanceCell { get; } = new AppearanceObject();
         public AppearanceObject AppearanceHeader { get; } = new AppearanceObject();
@@ -417,7 +421,11 @@ namespace DevExpress.XtraGrid.Views.Base
                 g.Columns.Add(dc);
             }
             g.ReadOnly = !Editable;
+            g.AllowUserToAddRows = AllowNewItemRow;
         }
+
+        // The new-item row where the user types a new row (GridView's NewItemRowPosition).
+        protected virtual bool AllowNewItemRow { get { return false; } }
 
         public int RowCount { get { return Dgv == null ? 0 : Dgv.Rows.Count - (Dgv.AllowUserToAddRows ? 1 : 0); } }
         public int DataRowCount { get { return RowCount; } }
@@ -514,10 +522,13 @@ namespace DevExpress.XtraGrid.Views.Base
         public void AddNewRow()
         {
             var g = Dgv;
+            bool newItemRow = g != null && g.AllowUserToAddRows;
+            if (newItemRow) g.AllowUserToAddRows = false;
             if (g?.DataSource is BindingSource bs) { bs.AddNew(); }
             else if (g?.DataSource is DataTable dt) { dt.Rows.Add(dt.NewRow()); }
             else if (g?.DataSource is DataView dv) { dv.AddNew(); }
             MoveLast();
+            if (newItemRow) g.AllowUserToAddRows = true;
         }
         public void ClearColumnsFilter() { }
         public string ActiveFilterString { get; set; }
@@ -707,6 +718,7 @@ namespace DevExpress.XtraGrid.Views.Grid
         public event EventHandler InitNewRow;
 
         public override bool Editable { get { return OptionsBehavior.Editable && !OptionsBehavior.ReadOnly; } }
+        protected override bool AllowNewItemRow { get { return OptionsView.NewItemRowPosition != NewItemRowPosition.None && Editable; } }
 
         protected override void OnCellFormatting(DataGridViewCellFormattingEventArgs e)
         {

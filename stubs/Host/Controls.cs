@@ -529,6 +529,7 @@ namespace SytaVan
         }
 
         public override bool Editable { get { return base.Editable && (NTSAllowUpdate || NTSAllowInsert); } }
+        protected override bool AllowNewItemRow { get { return base.AllowNewItemRow && NTSAllowInsert; } }
 
         public void NTSSetParam(CLE__MENU menu, string descr) { NTSMenu = menu; NTSDescr = descr ?? ""; }
 
