@@ -480,8 +480,10 @@ namespace SytaVan
     public class NTSGridView : DevExpress.XtraGrid.Views.Grid.GridView
     {
         public bool NTSAllowDelete { get; set; } = true;
-        public bool NTSAllowInsert { get; set; } = true;
-        public bool NTSAllowUpdate { get; set; } = true;
+        // Rows allowed by the program: inserting gives the new-item row, inserting or updating makes the grid editable.
+        bool allowInsert = true, allowUpdate = true;
+        public bool NTSAllowInsert { get { return allowInsert; } set { allowInsert = value; if (value) { OptionsBehavior.Editable = true; if (OptionsView.NewItemRowPosition == DevExpress.XtraGrid.Views.Grid.NewItemRowPosition.None) OptionsView.NewItemRowPosition = DevExpress.XtraGrid.Views.Grid.NewItemRowPosition.Bottom; } } }
+        public bool NTSAllowUpdate { get { return allowUpdate; } set { allowUpdate = value; if (value) OptionsBehavior.Editable = true; } }
         public bool NTSForceShowGroupPanel { get; set; }
         public object NTSMenuContext { get; set; }
         public string NTSPictureChecked { get; set; } = "";
