@@ -564,6 +564,15 @@ namespace DevExpress.XtraGrid.Views.Base
             var v = formattedValue is bool b ? (b ? TrueValue : FalseValue) : null;
             return v ?? base.ParseFormattedValue(formattedValue, cellStyle, formattedValueTypeConverter, valueTypeConverter);
         }
+
+        // The box shows the stored value ticked when it is the checked value (Mono ticks Booleans only).
+        protected override void Paint(Graphics graphics, Rectangle clipBounds, Rectangle cellBounds, int rowIndex, DataGridViewElementStates elementState, object value, object formattedValue, string errorText, DataGridViewCellStyle cellStyle, DataGridViewAdvancedBorderStyle advancedBorderStyle, DataGridViewPaintParts paintParts)
+        {
+            base.Paint(graphics, clipBounds, cellBounds, rowIndex, elementState, value, formattedValue, errorText, cellStyle, advancedBorderStyle, paintParts & ~DataGridViewPaintParts.ContentForeground);
+            if ((paintParts & DataGridViewPaintParts.ContentForeground) == 0) return;
+            bool on = IsInEditMode ? Convert.ToBoolean(EditingCellFormattedValue) : value is bool b ? b : TrueValue != null && string.Equals(Convert.ToString(value), Convert.ToString(TrueValue));
+            CheckBoxRenderer.DrawCheckBox(graphics, new Point(cellBounds.X + (cellBounds.Width - 13) / 2, cellBounds.Y + (cellBounds.Height - 13) / 2), on ? System.Windows.Forms.VisualStyles.CheckBoxState.CheckedNormal : System.Windows.Forms.VisualStyles.CheckBoxState.UncheckedNormal);
+        }
     }
 
     // A look-up column's cell: it shows the text (DisplayMember) of its value and stores the value
