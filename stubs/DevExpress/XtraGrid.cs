@@ -50,7 +50,8 @@ namespace DevExpress.XtraGrid
         object dataSource;
         string dataMember;
 
-        public GridControl() { Size = new Size(400, 200); Controls.Add(Grid); }
+        // Leaving the grid posts its focused row.
+        public GridControl() { Size = new Size(400, 200); Controls.Add(Grid); Leave += (s, e) => (main as ColumnView)?.UpdateCurrentRow(); }
 
         public BaseView MainView { get { return main; } set { main = value; if (value != null) { value.GridControl = this; if (!ViewCollection.Contains(value)) ViewCollection.Add(value); } } }
         public BaseView DefaultView { get { return main; } }
@@ -71,7 +72,27 @@ namespace DevExpress.XtraGrid
             if (dataMember != null) Grid.DataMember = dataMember;
             Grid.DataSource = dataSource;
             if (v != null) v.RaiseDataSourceChanged();
+            Follow();
         }
+
+        // The focused row follows the data's current position: a row added through the binding becomes the focused row.
+        CurrencyManager position;
+        void Follow()
+        {
+            if (position != null) position.PositionChanged -= OnPositionChanged;
+            position = dataSource == null || Grid.BindingContext == null ? null : Grid.BindingContext[dataSource, dataMember ?? ""] as CurrencyManager;
+            if (position != null) { position.PositionChanged += OnPositionChanged; OnPositionChanged(position, EventArgs.Empty); }
+        }
+
+        void OnPositionChanged(object sender, EventArgs e)
+        {
+            if (main is ColumnView v && position.Position >= 0 && position.Position < Grid.Rows.Count && v.FocusedRowHandle != position.Position) v.FocusedRowHandle = position.Position;
+        }
+
+        internal void EndCurrentEdit() { position?.EndCurrentEdit(); }
+
+        // The data's current row while the grid has no current cell of its own (rows the grid has not laid out yet).
+        internal int Position { get { return position == null || position.Position >= Grid.Rows.Count ? -1 : position.Position; } }
 
         public void BeginInit() { }
         public void EndInit() { if (main is ColumnView v) v.BuildColumns(); }
@@ -101,9 +122,11 @@ namespace DevExpress.XtraGrid.Columns
 
     public class OptionsColumn
     {
-        public bool AllowEdit { get; set; } = true;
+        bool allowEdit = true, readOnly;
+        internal Action Changed;
+        public bool AllowEdit { get { return allowEdit; } set { allowEdit = value; Changed?.Invoke(); } }
         public bool AllowFocus { get; set; } = true;
-        public bool ReadOnly { get; set; }
+        public bool ReadOnly { get { return readOnly; } set { readOnly = value; Changed?.Invoke(); } }
         public DefaultBoolean AllowSort { get; set; }
         public bool AllowSize { get; set; } = true;
         public bool AllowMove { get; set; } = true;
@@ -135,8 +158,16 @@ namespace DevExpress.XtraGrid.Columns
         public int Width { get { return width; } set { width = value; if (Column != null) Column.Width = Math.Max(2, value); } }
         public int AbsoluteIndex { get { return View == null ? -1 : View.Columns.IndexOf(this); } }
         public ColumnView View { get; internal set; }
-        public RepositoryItem ColumnEdit { get; set; }
+        RepositoryItem edit;
+        // A new list for a look-up column shows in its cells at once.
+        public RepositoryItem ColumnEdit
+        {
+            get { return edit; }
+            set { edit = value; if (Column is DataGridViewComboBoxColumn cc && value is RepositoryItemLookUpEdit lu) { cc.DataSource = lu.DataSource; cc.DisplayMember = lu.DisplayMember; cc.ValueMember = lu.ValueMember; } }
+        }
         public OptionsColumn OptionsColumn { get; } = new OptionsColumn();
+        // A column enabled or disabled after the grid is built takes effect in its cells at once.
+        public GridColumn() { OptionsColumn.Changed = () => { if (Column != null) Column.ReadOnly = !OptionsColumn.AllowEdit || OptionsColumn.ReadOnly; }; }
         public OptionsColumnFilter OptionsFilter { get; } = new OptionsColumnFilter();
         public AppearanceObject AppearanceCell { get; } = new AppearanceObject();
         public AppearanceObject AppearanceHeader { get; } = new AppearanceObject();
@@ -293,7 +324,17 @@ namespace DevExpress.XtraGrid.Views.Base
             };
             g.CellValueChanged += (s, e) => { if (e.RowIndex >= 0) CellValueChanged?.Invoke(this, new CellValueChangedEventArgs(e.RowIndex, ColumnOf(e.ColumnIndex), g.Rows[e.RowIndex].Cells[e.ColumnIndex].Value)); };
             g.CellParsing += (s, e) => CellValueChanging?.Invoke(this, new CellValueChangedEventArgs(e.RowIndex, ColumnOf(e.ColumnIndex), e.Value));
-            g.CurrentCellDirtyStateChanged += (s, e) => { if (g.CurrentCell is DataGridViewCheckBoxCell && g.IsCurrentCellDirty) g.CommitEdit(DataGridViewDataErrorContexts.Commit); };
+            // A click on a check box changes the value at once: CellValueChanging with the new value, then the commit
+            // (Mono toggles the cell on its content click without marking it dirty).
+            Action checkClick = () =>
+            {
+                if (!(g.CurrentCell is DataGridViewCheckBoxCell cb) || !cb.IsInEditMode) return;
+                var cc = (DataGridViewCheckBoxColumn)cb.OwningColumn;
+                CellValueChanging?.Invoke(this, new CellValueChangedEventArgs(cb.RowIndex, ColumnOf(cb.ColumnIndex), Convert.ToBoolean(cb.EditingCellFormattedValue) ? cc.TrueValue ?? true : cc.FalseValue ?? false));
+                g.CommitEdit(DataGridViewDataErrorContexts.Commit);
+            };
+            g.CurrentCellDirtyStateChanged += (s, e) => { if (g.IsCurrentCellDirty) checkClick(); };
+            g.CellContentClick += (s, e) => checkClick();
             g.CellBeginEdit += (s, e) =>
             {
                 var c = new CancelEventArgs(!Editable || !CanEdit(e.RowIndex, ColumnOf(e.ColumnIndex)));
@@ -312,6 +353,7 @@ namespace DevExpress.XtraGrid.Views.Base
             g.CellFormatting += (s, e) =>
             {
                 if (e.RowIndex < 0) return;
+                if (g.Columns[e.ColumnIndex] is DataGridViewComboBoxColumn cc && LookUpCell.Find(cc.DataSource, cc.ValueMember, cc.DisplayMember, e.Value, out object text)) { e.Value = text; e.FormattingApplied = true; }
                 OnCellFormatting(e);
                 if (CustomColumnDisplayText != null)
                 {
@@ -355,7 +397,7 @@ namespace DevExpress.XtraGrid.Views.Base
                 c.View = this;
                 DataGridViewColumn dc;
                 if (c.ColumnEdit is RepositoryItemCheckEdit ce)
-                    dc = new DataGridViewCheckBoxColumn { TrueValue = ce.ValueChecked, FalseValue = ce.ValueUnchecked, IndeterminateValue = ce.ValueGrayed };
+                    dc = new DataGridViewCheckBoxColumn { CellTemplate = new CheckCell(), TrueValue = ce.ValueChecked, FalseValue = ce.ValueUnchecked, IndeterminateValue = ce.ValueGrayed };
                 else if (c.ColumnEdit is RepositoryItemComboBox cb)
                 {
                     var cc = new DataGridViewComboBoxColumn { DisplayStyle = DataGridViewComboBoxDisplayStyle.Nothing };
@@ -363,7 +405,7 @@ namespace DevExpress.XtraGrid.Views.Base
                     dc = cc;
                 }
                 else if (c.ColumnEdit is RepositoryItemLookUpEdit lu)
-                    dc = new DataGridViewComboBoxColumn { DataSource = lu.DataSource, DisplayMember = lu.DisplayMember, ValueMember = lu.ValueMember, DisplayStyle = DataGridViewComboBoxDisplayStyle.Nothing };
+                    dc = new DataGridViewComboBoxColumn { CellTemplate = new LookUpCell(), DataSource = lu.DataSource, DisplayMember = lu.DisplayMember, ValueMember = lu.ValueMember, DisplayStyle = DataGridViewComboBoxDisplayStyle.Nothing };
                 else dc = new DataGridViewTextBoxColumn();
                 dc.Name = c.Name ?? c.FieldName;
                 dc.DataPropertyName = c.FieldName;
@@ -379,14 +421,18 @@ namespace DevExpress.XtraGrid.Views.Base
                 g.Columns.Add(dc);
             }
             g.ReadOnly = !Editable;
+            g.AllowUserToAddRows = AllowNewItemRow;
         }
+
+        // The new-item row where the user types a new row (GridView's NewItemRowPosition).
+        protected virtual bool AllowNewItemRow { get { return false; } }
 
         public int RowCount { get { return Dgv == null ? 0 : Dgv.Rows.Count - (Dgv.AllowUserToAddRows ? 1 : 0); } }
         public int DataRowCount { get { return RowCount; } }
 
         public int FocusedRowHandle
         {
-            get { var g = Dgv; return g?.CurrentCell == null ? InvalidRowHandle : g.CurrentCell.RowIndex; }
+            get { var g = Dgv; return g?.CurrentCell != null ? g.CurrentCell.RowIndex : GridControl.Position >= 0 ? GridControl.Position : InvalidRowHandle; }
             set
             {
                 var g = Dgv;
@@ -470,16 +516,19 @@ namespace DevExpress.XtraGrid.Views.Base
         public void HideEditor() { Dgv?.EndEdit(); }
         public void CloseEditor() { Dgv?.EndEdit(); }
         public bool PostEditor() { return Dgv == null || Dgv.EndEdit(); }
-        public void UpdateCurrentRow() { Dgv?.EndEdit(); (RowItem(FocusedRowHandle) as DataRowView)?.EndEdit(); }
+        public void UpdateCurrentRow() { Dgv?.EndEdit(); (RowItem(FocusedRowHandle) as DataRowView)?.EndEdit(); GridControl?.EndCurrentEdit(); }
         public void DeleteRow(int rowHandle) { if (RowItem(rowHandle) is DataRowView drv) drv.Delete(); else if (IsValidRowHandle(rowHandle)) Dgv.Rows.RemoveAt(rowHandle); }
         public void DeleteSelectedRows() { foreach (var r in GetSelectedRows().OrderByDescending(i => i)) DeleteRow(r); }
         public void AddNewRow()
         {
             var g = Dgv;
+            bool newItemRow = g != null && g.AllowUserToAddRows;
+            if (newItemRow) g.AllowUserToAddRows = false;
             if (g?.DataSource is BindingSource bs) { bs.AddNew(); }
             else if (g?.DataSource is DataTable dt) { dt.Rows.Add(dt.NewRow()); }
             else if (g?.DataSource is DataView dv) { dv.AddNew(); }
             MoveLast();
+            if (newItemRow) g.AllowUserToAddRows = true;
         }
         public void ClearColumnsFilter() { }
         public string ActiveFilterString { get; set; }
@@ -502,6 +551,51 @@ namespace DevExpress.XtraGrid.Views.Base
         public void InvalidateRow(int rowHandle) { if (IsValidRowHandle(rowHandle)) Dgv.InvalidateRow(rowHandle); }
         public void RefreshRow(int rowHandle) { InvalidateRow(rowHandle); }
         public override void RefreshData() { GridControl?.Grid.Refresh(); }
+    }
+}
+
+namespace DevExpress.XtraGrid.Views.Base
+{
+    // A check box column's cell stores the column's checked or unchecked value (Mono's stores the Boolean).
+    class CheckCell : DataGridViewCheckBoxCell
+    {
+        public override object ParseFormattedValue(object formattedValue, DataGridViewCellStyle cellStyle, TypeConverter formattedValueTypeConverter, TypeConverter valueTypeConverter)
+        {
+            var v = formattedValue is bool b ? (b ? TrueValue : FalseValue) : null;
+            return v ?? base.ParseFormattedValue(formattedValue, cellStyle, formattedValueTypeConverter, valueTypeConverter);
+        }
+
+        // The box shows the stored value ticked when it is the checked value (Mono ticks Booleans only).
+        protected override void Paint(Graphics graphics, Rectangle clipBounds, Rectangle cellBounds, int rowIndex, DataGridViewElementStates elementState, object value, object formattedValue, string errorText, DataGridViewCellStyle cellStyle, DataGridViewAdvancedBorderStyle advancedBorderStyle, DataGridViewPaintParts paintParts)
+        {
+            base.Paint(graphics, clipBounds, cellBounds, rowIndex, elementState, value, formattedValue, errorText, cellStyle, advancedBorderStyle, paintParts & ~DataGridViewPaintParts.ContentForeground);
+            if ((paintParts & DataGridViewPaintParts.ContentForeground) == 0) return;
+            bool on = IsInEditMode ? Convert.ToBoolean(EditingCellFormattedValue) : value is bool b ? b : TrueValue != null && string.Equals(Convert.ToString(value), Convert.ToString(TrueValue));
+            CheckBoxRenderer.DrawCheckBox(graphics, new Point(cellBounds.X + (cellBounds.Width - 13) / 2, cellBounds.Y + (cellBounds.Height - 13) / 2), on ? System.Windows.Forms.VisualStyles.CheckBoxState.CheckedNormal : System.Windows.Forms.VisualStyles.CheckBoxState.UncheckedNormal);
+        }
+    }
+
+    // A look-up column's cell: it shows the text (DisplayMember) of its value and stores the value
+    // (ValueMember) of the item whose text was chosen.
+    class LookUpCell : DataGridViewComboBoxCell
+    {
+        public override object ParseFormattedValue(object formattedValue, DataGridViewCellStyle cellStyle, TypeConverter formattedValueTypeConverter, TypeConverter valueTypeConverter)
+        {
+            if (!Find(DataSource, DisplayMember, ValueMember, formattedValue, out object v)) return base.ParseFormattedValue(formattedValue, cellStyle, formattedValueTypeConverter, valueTypeConverter);
+            var type = Nullable.GetUnderlyingType(ValueType ?? typeof(object)) ?? ValueType;
+            return v == null || v is DBNull || type == null || type.IsInstanceOfType(v) ? v : Convert.ChangeType(v, type);
+        }
+
+        // The item of the list whose column "from" holds key: its column "to".
+        internal static bool Find(object list, string from, string to, object key, out object result)
+        {
+            result = null;
+            var t = list as DataTable ?? (list as DataView)?.Table;
+            if (t == null || string.IsNullOrEmpty(from) || string.IsNullOrEmpty(to) || key == null || key is DBNull) return false;
+            foreach (DataRow r in t.Rows)
+                if (r.RowState != DataRowState.Deleted && string.Equals(Convert.ToString(r[from]), Convert.ToString(key))) { result = r[to]; return true; }
+            return false;
+        }
     }
 }
 
@@ -633,6 +727,7 @@ namespace DevExpress.XtraGrid.Views.Grid
         public event EventHandler InitNewRow;
 
         public override bool Editable { get { return OptionsBehavior.Editable && !OptionsBehavior.ReadOnly; } }
+        protected override bool AllowNewItemRow { get { return OptionsView.NewItemRowPosition != NewItemRowPosition.None && Editable; } }
 
         protected override void OnCellFormatting(DataGridViewCellFormattingEventArgs e)
         {
