@@ -883,7 +883,18 @@ CREATE TABLE tabstat (
   tb_codstat int NOT NULL,
   tb_desstat varchar(255) NOT NULL DEFAULT '',
   tb_ue varchar(255) NOT NULL DEFAULT '',
+  tb_siglaiso varchar(3) NOT NULL DEFAULT '',
+  tb_isstato varchar(1) NOT NULL DEFAULT 'S',
   PRIMARY KEY (codditt, tb_codstat)
+);
+
+CREATE TABLE ANAGEN (
+  ag_codanag int NOT NULL,
+  ag_descr1 varchar(255) NOT NULL DEFAULT '',
+  ag_pariva varchar(255) NOT NULL DEFAULT '',
+  ag_codfis varchar(255) NOT NULL DEFAULT '',
+  ag_estpariva varchar(255) NULL,
+  PRIMARY KEY (ag_codanag)
 );
 
 CREATE TABLE tabtacq (
