@@ -101,6 +101,8 @@ namespace Manager
                 else
                 {
                     Close();
+                    // Under Mono the login's Application.Exit ended only the dialog's loop, not this window's.
+                    Environment.Exit(0);
                     return;
                 }
 

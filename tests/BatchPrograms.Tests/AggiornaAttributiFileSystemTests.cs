@@ -36,7 +36,7 @@ namespace BatchPrograms.Tests
                 "<RECORDMANCANTI>S</RECORDMANCANTI><RECORDMULTIPLI>S</RECORDMULTIPLI></PARAMETRI>");
 
             ClsAggiornaAttributiFileSystem job = new ClsAggiornaAttributiFileSystem();
-            Assert.False(job.ElaboraParametriInputAggiornaAttributiFS(new[] { parametri }, ClsStrutture.enumTipoProvenienzaLog.ProgramSetup));
+            Assert.False(job.ElaboraParametriInputAggiornaAttributiFS(new[] { parametri }, ClsStrutture.enumTipoProvenienzaLog.FromCommandLine));
 
             // the files were read and checked; the category 42 of the profile has no field 1
             Assert.StartsWith(log, job.FileLogGenerato);

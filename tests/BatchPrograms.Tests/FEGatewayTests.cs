@@ -60,11 +60,12 @@ namespace BatchPrograms.Tests
 
         private static void AllAvvioSalva()
         {
+            ModuliEMessaggiTests.PremiOkSuiMessaggi();
             EventHandler salva = null;
             salva = (s, e) =>
             {
                 Lanveren.UI.FormParametri form = System.Linq.Enumerable.FirstOrDefault(System.Linq.Enumerable.OfType<Lanveren.UI.FormParametri>(Application.OpenForms));
-                if (form == null) return;
+                if (form == null || ModuliEMessaggiTests.DentroIlLoad) return;
                 Application.Idle -= salva;
                 Campo<RadTextBox>(form, "TxtUsername").Text = "Admin";
                 Campo<RadTextBox>(form, "TxtPassword").Text = "segreta";

@@ -107,14 +107,14 @@ namespace Lanveren.BusinessObject.Utilities.Utility
 
         public enum enumMessaggeType
         {
-            SOLOWARNING = 0,
-            Standard = 1,
+            SOLOWARNING = WINDOWS, // 002 BFLive's settings window shows its warnings
+            Standard = WINDOWS, // 010 FEGateway's settings window shows its messages
             // Shown in a window, as WINDOWS (the login and the main window set these before a message).
             MessageBox = WINDOWS,
             MB_Windows = 3,
             ControlloValore = DB, // the silent runs (AggiornaDatabase /s) read the messages back from the list, as DB keeps them
-            Gui = 5,
-            Testuale = 6,
+            Gui = WINDOWS, // 033's interactive run
+            Testuale = FILE, // 033's batch run writes to the log file it creates
             Batch = 7,
             Interattiva = 8,
             LogSoloFile = FILE, // written to the log file only (035's argument-count message, 038's log)
@@ -172,7 +172,7 @@ namespace Lanveren.BusinessObject.Utilities.Utility
             BASE = 0,
             ARCH_SUP = 1,
             ARCH_SOST = 2,
-            MAIL_MAN = 3,
+            MAIL_MAN = AddInOutlook, // mail: "Integrazione con MS Outlook e E-Mail Integrata"
             PEC_MAN = 4,
             DATASYNCH = 5,
             WORKFLOW = 6,
@@ -181,14 +181,14 @@ namespace Lanveren.BusinessObject.Utilities.Utility
             ModuloAnagrafiche = 9,
             ModuloDifferito = 10,
             ADMIN_BF = 11,
-            SistemAteco = 12,
-            CompensiINAIL = 13,
+            SistemAteco = ModuloBase, // 033's "Archiviazione Tabella di base"
+            CompensiINAIL = Business, // 033's "verifica modulo business"
             Business = 14,
-            ArchBarcode = 15,
-            IntegrazioneBusiness = 16,
-            Archiviazione = 17,
-            BusinessFile = 18,
-            ArchiviazionePec = 19,
+            ArchBarcode = ModuloBase, // archiving by barcode
+            IntegrazioneBusiness = Business, // "BF10 (Integrazione Business)"
+            Archiviazione = ModuloBase, // archiving: "Modulo Base"
+            BusinessFile = ModuloBase, // the program's base module
+            ArchiviazionePec = AddInOutlook, // mail archiving
             ArchivioFatturazioneElettronica = 20,
             GDPR_Privacy = 21,
             GESTIONE_BAK_UTENTI = 22,
@@ -271,9 +271,9 @@ namespace Lanveren.BusinessObject.Utilities.Utility
             MR_BusinessFilePlus = 99,
             ENTERPRISE_SUITE = 100,
             VENDITE = 101,
-            NsoMod = 102,
-            BundleArchAutom94Mod = 103,
-            BundleArchAutom96Mod = 104,
+            NsoMod = SopPortDistribDigitali, // "Console NSO"
+            BundleArchAutom94Mod = GestConsFE, // BF94
+            BundleArchAutom96Mod = GestioneFEBundle, // BF96
             SicurezzaEstesa = SICUREZZAESTESA,
             NSO = NsoMod,
         }
@@ -527,7 +527,7 @@ namespace Lanveren.BusinessObject.Utilities.Utility
             Desktop = 19,
             BtnChiudiClick_frmarchiviabarcode = 20,
             ArchiviaBarcode_StopSchedulazioneAvanzata = 21,
-            BatchProfilo = 22,
+            BatchProfilo = ProgramSetup, // 001's batch run from a parameters file with its profile
             Framework = 23,
             MAIN = 24,
             CMD_OpenDocument = 25,
