@@ -445,6 +445,13 @@ namespace DevExpress.XtraEditors
             if (Appearance.Options.UseFont && Appearance.Font != null) Font = Appearance.Font;
             base.OnLayout(e);
         }
+        // Mono leaves out the caption of a button less than a text line and 8 pixels high (the designers' 21): it is drawn here then.
+        protected override void OnPaint(PaintEventArgs e)
+        {
+            base.OnPaint(e);
+            if (ClientSize.Height - 8 < TextRenderer.MeasureText(Text, Font).Height)
+                TextRenderer.DrawText(e.Graphics, Text, Font, ClientRectangle, Enabled ? ForeColor : SystemColors.GrayText, TextFormatFlags.HorizontalCenter | TextFormatFlags.VerticalCenter);
+        }
     }
 
     public class PanelControl : Panel, ISupportInitialize

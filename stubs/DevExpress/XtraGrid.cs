@@ -41,7 +41,7 @@ namespace DevExpress.XtraGrid
 
     public class GridControl : Control, ISupportInitialize
     {
-        internal readonly DataGridView Grid = new DataGridView
+        internal readonly DataGridView Grid = new NewItemRowGrid
         {
             Dock = DockStyle.Fill, AutoGenerateColumns = false, AllowUserToAddRows = false, AllowUserToDeleteRows = false,
             SelectionMode = DataGridViewSelectionMode.CellSelect, MultiSelect = false, RowHeadersWidth = 24
@@ -93,6 +93,13 @@ namespace DevExpress.XtraGrid
 
         // The data's current row while the grid has no current cell of its own (rows the grid has not laid out yet).
         internal int Position { get { return position == null || position.Position >= Grid.Rows.Count ? -1 : position.Position; } }
+
+        // Mono's DataGridView adds two rows when the user enters its new-item row (the added row's position change
+        // enters the new-item row again): the user's row is added as the view's AddNewRow adds it.
+        class NewItemRowGrid : DataGridView
+        {
+            protected override void OnUserAddedRow(DataGridViewRowEventArgs e) { if (ContainsFocus) (((GridControl)Parent).main as ColumnView)?.AddNewRow(); else base.OnUserAddedRow(e); }
+        }
 
         public void BeginInit() { }
         public void EndInit() { if (main is ColumnView v) v.BuildColumns(); }
@@ -193,6 +200,9 @@ namespace DevExpress.XtraGrid.Columns
         public GridColumn ColumnByName(string name) { return this.FirstOrDefault(c => string.Equals(c.Name, name, StringComparison.OrdinalIgnoreCase)); }
         public GridColumn AddField(string fieldName) { var c = new GridColumn { FieldName = fieldName, Name = "col" + fieldName, Caption = fieldName }; Add(c); return c; }
         public GridColumn AddVisible(string fieldName) { var c = AddField(fieldName); c.Visible = true; return c; }
+        // A column already in the view is not added again.
+        public new void Add(GridColumn column) { if (!Contains(column)) base.Add(column); }
+        public void AddRange(GridColumn[] columns) { foreach (var c in columns) Add(c); }
     }
 }
 
@@ -522,12 +532,14 @@ namespace DevExpress.XtraGrid.Views.Base
         public void AddNewRow()
         {
             var g = Dgv;
+            var column = FocusedColumn;
             bool newItemRow = g != null && g.AllowUserToAddRows;
             if (newItemRow) g.AllowUserToAddRows = false;
             if (g?.DataSource is BindingSource bs) { bs.AddNew(); }
             else if (g?.DataSource is DataTable dt) { dt.Rows.Add(dt.NewRow()); }
             else if (g?.DataSource is DataView dv) { dv.AddNew(); }
             MoveLast();
+            FocusedColumn = column;
             if (newItemRow) g.AllowUserToAddRows = true;
         }
         public void ClearColumnsFilter() { }
