@@ -161,7 +161,9 @@ namespace DevExpress.XtraGrid.Columns
         public string Caption { get { return caption; } set { caption = value; if (Column != null) Column.HeaderText = value; } }
         public string FieldName { get { return fieldName; } set { fieldName = value; if (Column != null) Column.DataPropertyName = value; } }
         public bool Visible { get { return visible; } set { visible = value; if (Column != null) Column.Visible = value; } }
-        public int VisibleIndex { get; set; } = -1;
+        internal int visibleIndex = -1;
+        // A column shown at an index takes that place and moves the view's columns from there on one place right.
+        public int VisibleIndex { get { return visibleIndex; } set { if (View != null && !View.Loading) View.Place(this, value); else visibleIndex = value; } }
         public int Width { get { return width; } set { width = value; if (Column != null) Column.Width = Math.Max(2, value); } }
         public int AbsoluteIndex { get { return View == null ? -1 : View.Columns.IndexOf(this); } }
         public ColumnView View { get; internal set; }
@@ -201,7 +203,8 @@ namespace DevExpress.XtraGrid.Columns
         public GridColumn AddField(string fieldName) { var c = new GridColumn { FieldName = fieldName, Name = "col" + fieldName, Caption = fieldName }; Add(c); return c; }
         public GridColumn AddVisible(string fieldName) { var c = AddField(fieldName); c.Visible = true; return c; }
         // A column already in the view is not added again.
-        public new void Add(GridColumn column) { if (!Contains(column)) base.Add(column); }
+        public new void Add(GridColumn column) { if (!Contains(column)) { base.Add(column); column.View = View; } }
+        internal ColumnView View;
         public void AddRange(GridColumn[] columns) { foreach (var c in columns) Add(c); }
     }
 }
@@ -219,8 +222,10 @@ namespace DevExpress.XtraGrid.Views.Base
         public bool ActiveFilterEnabled { get; set; } = true;
         public Rectangle CustomizationFormBounds { get; set; }
         public object Tag { get; set; }
-        public void BeginInit() { }
-        public virtual void EndInit() { }
+        // While the designer sets the view up, column indexes are taken as given.
+        internal bool Loading;
+        public void BeginInit() { Loading = true; }
+        public virtual void EndInit() { Loading = false; }
         public virtual void BeginUpdate() { }
         public virtual void EndUpdate() { }
         public virtual void BeginDataUpdate() { }
@@ -287,7 +292,8 @@ namespace DevExpress.XtraGrid.Views.Base
     public class ColumnView : BaseView
     {
         public const int InvalidRowHandle = -2147483648;
-        public GridColumnCollection Columns { get; } = new GridColumnCollection();
+        public GridColumnCollection Columns { get; }
+        public ColumnView() { Columns = new GridColumnCollection { View = this }; }
         public StyleFormatConditionCollection FormatConditions { get; } = new StyleFormatConditionCollection();
         public AppearanceObject AppearanceEvenRow { get; } = new AppearanceObject();
         public AppearanceObject AppearanceFocusedRow { get; } = new AppearanceObject();
@@ -325,10 +331,11 @@ namespace DevExpress.XtraGrid.Views.Base
             if (wired || Dgv == null) return;
             wired = true;
             var g = Dgv;
+            // A grid with no data source yet has no rows: the DataGridView's new-item row it focuses is no row change.
             g.CurrentCellChanged += (s, e) =>
             {
                 int row = FocusedRowHandle;
-                if (row != lastRow) { int prev = lastRow; lastRow = row; OnFocusedRowChanged(new FocusedRowChangedEventArgs(prev, row)); }
+                if (row != lastRow && GridControl.DataSource != null) { int prev = lastRow; lastRow = row; OnFocusedRowChanged(new FocusedRowChangedEventArgs(prev, row)); }
                 var col = FocusedColumn;
                 if (col != lastColumn) { var prev = lastColumn; lastColumn = col; FocusedColumnChanged?.Invoke(this, new FocusedColumnChangedEventArgs(prev, col)); }
             };
@@ -393,6 +400,14 @@ namespace DevExpress.XtraGrid.Views.Base
             if (index < 0 || Dgv == null || index >= Dgv.Columns.Count) return null;
             var dc = Dgv.Columns[index];
             return Columns.FirstOrDefault(c => c.Column == dc);
+        }
+
+        internal void Place(GridColumn column, int index)
+        {
+            var shown = Columns.Where(c => c != column && c.VisibleIndex >= 0).OrderBy(c => c.VisibleIndex).ToList();
+            column.visibleIndex = -1;
+            if (index >= 0) shown.Insert(Math.Min(index, shown.Count), column);
+            for (int i = 0; i < shown.Count; i++) shown[i].visibleIndex = i;
         }
 
         // Builds one DataGridView column per GridColumn (visible ones in VisibleIndex order).
