@@ -32,11 +32,12 @@ namespace BatchPrograms.Tests
 
         private static void LeggiDidascalie()
         {
+            ModuliEMessaggiTests.PremiOkSuiMessaggi();
             EventHandler leggi = null;
             leggi = (s, e) =>
             {
                 Form form = Application.OpenForms.OfType<Lanveren.UI.FormParametri>().FirstOrDefault();
-                if (form == null) return;
+                if (form == null || ModuliEMessaggiTests.DentroIlLoad) return;
                 Application.Idle -= leggi;
                 AppDomain.CurrentDomain.SetData("didascalie", new[] { "PageViewParametri", "BtnVerificaEnviroment", "radGroupBox1", "radLabel10", "LabelStatoServizio", "BtnAvviaServizio" }
                     .Select(n => ((Control)form.GetType().GetField(n, System.Reflection.BindingFlags.Instance | System.Reflection.BindingFlags.NonPublic).GetValue(form)).Text).ToArray());
