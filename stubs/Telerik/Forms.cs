@@ -1,4 +1,4 @@
-// Stand-in for Telerik UI for WinForms: RadForm and ShapedForm (plain System.Windows.Forms.Form),
+// Stand-in for Telerik UI for WinForms: RadForm and ShapedForm (System.Windows.Forms.Form; RadForm's Validate commits the focused grid's edit),
 // localization providers and the data event types shared by the list controls.
 using System;
 using System.Collections.Generic;
@@ -23,6 +23,9 @@ namespace Telerik.WinControls.UI
     public virtual string ThemeClassName { get { return GetType().FullName; } set { } } public string ThemeName { get; set; }
     public void BeginInit() { } public void EndInit() { }
     protected override void OnLoad(EventArgs e) { host.Load(); base.OnLoad(e); }
+    // Mono's ContainerControl.Validate does nothing ("not yet implemented"): as on .NET, validating the focused grid
+    // commits its pending cell edit to the bound item.
+    public new bool Validate() { for (Control c = ActiveControl; c != null; c = c.Parent) if (c is RadGridView g) return g.EndEdit() && base.Validate(); return base.Validate(); }
   }
 
   public class ShapedForm : Form, ISupportInitialize

@@ -462,11 +462,13 @@ namespace Telerik.WinControls.UI
   /// <summary>DataGridView that asks before the current row changes (row validation of the grid, raised here on every runtime).</summary>
   internal sealed class NativeGrid : DataGridView
   {
-    internal Func<int, int, bool> RowChanging; internal Action<int> RowChanged; bool busy;
+    internal Func<int, int, bool> RowChanging; internal Action<int> RowChanged; bool busy, rebinding;
+    // Mono's grid binds again as its handle is made, clearing its current cell: the original leaves no row there (no row validation).
+    protected override void OnHandleCreated(EventArgs e) { rebinding = true; try { base.OnHandleCreated(e); } finally { rebinding = false; } }
     protected override bool SetCurrentCellAddressCore(int columnIndex, int rowIndex, bool setAnchorCellAddress, bool validateCurrentCell, bool throughMouseClick)
     {
       int old = CurrentCellAddress.Y;
-      bool leaving = !busy && old >= 0 && old < Rows.Count && old != rowIndex && RowChanging != null;
+      bool leaving = !busy && !rebinding && old >= 0 && old < Rows.Count && old != rowIndex && RowChanging != null;
       if (leaving)
       {
         busy = true;
