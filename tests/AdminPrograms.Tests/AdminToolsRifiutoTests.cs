@@ -17,25 +17,39 @@ namespace AdminPrograms.Tests
 			{
 				WorkingDirectory = AppDomain.CurrentDomain.BaseDirectory, UseShellExecute = false, RedirectStandardOutput = true, RedirectStandardError = true
 			};
-			using (Process p = Process.Start(psi))
+			// A display of its own, so the keys go to no other test's windows.
+			string schermo = ":" + (400 + Process.GetCurrentProcess().Id % 500);
+			psi.EnvironmentVariables["DISPLAY"] = schermo;
+			Process xvfb = Process.Start(new ProcessStartInfo("Xvfb", schermo + " -nolisten tcp") { UseShellExecute = false });
+			try
 			{
+				IntPtr prova = IntPtr.Zero;
+				for (int i = 0; i < 50 && (prova = XOpenDisplay(schermo)) == IntPtr.Zero; i++)
+					System.Threading.Thread.Sleep(200);
+				Assert.NotEqual(IntPtr.Zero, prova);
+				XCloseDisplay(prova);
+				Process p = Process.Start(psi);
 				p.OutputDataReceived += (s, e) => { };
 				p.ErrorDataReceived += (s, e) => { };
 				p.BeginOutputReadLine();
 				p.BeginErrorReadLine();
 				for (int i = 0; i < 60 && !p.WaitForExit(1000); i++)
-					Invio();
+					Invio(schermo);
 				bool finito = p.HasExited;
 				if (!finito) p.Kill();
 				Assert.True(finito, "AdminTools.exe is still running after the refusal's OK");
 			}
+			finally
+			{
+				xvfb.Kill();
+			}
 		}
 
-		// Return pressed in the newest window shown on the tests' X display (top of the stacking order, mapped and
+		// Return pressed in the newest window shown on the test's X display (top of the stacking order, mapped and
 		// named: the login, then its refusal), sent to the client that made it (there is no window manager to focus it).
-		private static void Invio()
+		private static void Invio(string schermo)
 		{
-			IntPtr display = XOpenDisplay(null);
+			IntPtr display = XOpenDisplay(schermo);
 			try
 			{
 				IntPtr root = XDefaultRootWindow(display), r, parent, figli, nome;
