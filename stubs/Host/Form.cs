@@ -155,11 +155,18 @@ namespace SytaVan
             return base.ProcessDialogKey(keyData);
         }
 
-        // Enter acts as Tab on plain fields: not on buttons, grids or multi-line text.
-        bool EnterMovesOn()
+        // The control that has the focus, inside nested containers.
+        Control FocusedControl()
         {
             Control c = ActiveControl;
             while (c is ContainerControl cc && cc.ActiveControl != null) c = cc.ActiveControl;
+            return c;
+        }
+
+        // Enter acts as Tab on plain fields: not on buttons, grids or multi-line text.
+        bool EnterMovesOn()
+        {
+            Control c = FocusedControl();
             for (var p = c; p != null && p != this; p = p.Parent)
                 if (p is Button || p is DataGridView || p is DevExpress.XtraGrid.GridControl || p is ListBox || (p is TextBoxBase tb && tb.Multiline)) return false;
             return c != null;
@@ -173,8 +180,7 @@ namespace SytaVan
 
         public Control NTSFindControlForZoom()
         {
-            var c = ActiveControl;
-            while (c is ContainerControl cc && cc.ActiveControl != null) c = cc.ActiveControl;
+            var c = FocusedControl();
             for (; c != null; c = c.Parent) if (c is INTSZoomable || c is DevExpress.XtraGrid.GridControl) return c;
             return null;
         }
@@ -232,16 +238,14 @@ namespace SytaVan
         // F5 on a field: raises the field's zoom (its ButtonClick / NTSZoom handler).
         public virtual void NTSCallStandardZoom()
         {
-            var c = ActiveControl;
-            while (c is ContainerControl cc && cc.ActiveControl != null) c = cc.ActiveControl;
+            var c = FocusedControl();
             for (; c != null; c = c.Parent) if (c is INTSZoomable z) { z.NTSZoom(); return; }
         }
 
         // Commits the pending edit of the focused field (or grid row) to its binding, as leaving it would.
         public virtual bool ValidaLastControl()
         {
-            var c = ActiveControl;
-            while (c is ContainerControl cc && cc.ActiveControl != null) c = cc.ActiveControl;
+            var c = FocusedControl();
             for (; c != null && c != this; c = c.Parent)
             {
                 if (c is DevExpress.XtraGrid.GridControl g) (g.MainView as DevExpress.XtraGrid.Views.Base.ColumnView)?.UpdateCurrentRow();

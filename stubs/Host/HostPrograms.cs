@@ -86,7 +86,8 @@ namespace SytaVan
         public bool CaricaColonneUnbound(DataRow row, ref bool bCalcolacod) { return true; }
         // The width of a group's progressive in its account codes: from the digits of the group's accounts, else the
         // layout the plug-ins' comments give (group 1101, progressive 25 -> 110100025).
-        public int GetMaxLenNewConto(int nMastro) { int c = UltimoConto(nMastro); return c > nMastro ? (int)Math.Pow(10, c.ToString().Length - nMastro.ToString().Length) : 100000; }
+        public int GetMaxLenNewConto(int nMastro) { return Larghezza(nMastro, UltimoConto(nMastro)); }
+        static int Larghezza(int nMastro, int ultimo) { return ultimo > nMastro ? (int)Math.Pow(10, ultimo.ToString().Length - nMastro.ToString().Length) : 100000; }
         int UltimoConto(int nMastro) { return CLN__STD.NTSCInt(oApp.oMenu.Query("SELECT MAX(an_conto) FROM anagra WHERE codditt = @p0 AND an_codmast = @p1", strDittaCorrente, nMastro).Rows[0][0]); }
 
         public bool LeggiDatiDitta(string ditta, ref bool bGestAnaExt)
@@ -104,7 +105,7 @@ namespace SytaVan
             descr = CLN__STD.NTSCStr(t.Rows[0]["tb_desmast"]);
             tipoConto = CLN__STD.NTSCStr(t.Rows[0]["tb_tipomast"]);
             int c = UltimoConto(nMastro);
-            nReturn = c > 0 ? c - nMastro * GetMaxLenNewConto(nMastro) + 1 : 1;
+            nReturn = c > 0 ? c - nMastro * Larghezza(nMastro, c) + 1 : 1;
             return true;
         }
 
