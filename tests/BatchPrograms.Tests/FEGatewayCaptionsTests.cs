@@ -1,5 +1,4 @@
 using System;
-using System.IO;
 using System.Linq;
 using System.Windows.Forms;
 using Xunit;
@@ -15,19 +14,8 @@ namespace BatchPrograms.Tests
         [Fact]
         public void FEGateway_ShowsItsDesignerCaptions()
         {
-            string cartella = AppDomain.CurrentDomain.BaseDirectory;
-            AppDomain dominio = AppDomain.CreateDomain("FEGateway.exe", null, new AppDomainSetup { ApplicationBase = cartella });
-            try
-            {
-                dominio.DoCallBack(LeggiDidascalie);
-                dominio.ExecuteAssembly(Path.Combine(cartella, "FEGateway.exe"), new string[] { });
-                Assert.Equal(new[] { "Parametri FE Gateway", "Verifica configurazione Ambiente", "Conf. Fatture Elettroniche Ricevute",
-                    "'NumCampo' Anno Protocollo", "Stato del servizio : Non avviato", "Avvia il servizio" }, (string[])dominio.GetData("didascalie"));
-            }
-            finally
-            {
-                AppDomain.Unload(dominio);
-            }
+            Assert.Equal(new[] { "Parametri FE Gateway", "Verifica configurazione Ambiente", "Conf. Fatture Elettroniche Ricevute",
+                "'NumCampo' Anno Protocollo", "Stato del servizio : Non avviato", "Avvia il servizio" }, (string[])FEGatewayTests.Esegui("FEGateway.exe", LeggiDidascalie, null, "didascalie"));
         }
 
         private static void LeggiDidascalie()

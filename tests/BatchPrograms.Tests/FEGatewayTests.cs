@@ -30,7 +30,9 @@ namespace BatchPrograms.Tests
             return doc.GetElementsByTagName(chiave).Item(0).InnerText;
         }
 
-        private static string Esegui(string exe, CrossAppDomainDelegate prima, CrossAppDomainDelegate dopo)
+        // Runs the program in a domain of its own and gives back what it or the callbacks left in the domain's data
+        // under the name dato.
+        internal static object Esegui(string exe, CrossAppDomainDelegate prima, CrossAppDomainDelegate dopo, string dato = "uscita")
         {
             AppDomain dominio = AppDomain.CreateDomain(exe, null, new AppDomainSetup { ApplicationBase = Cartella });
             try
@@ -38,7 +40,7 @@ namespace BatchPrograms.Tests
                 if (prima != null) dominio.DoCallBack(prima);
                 dominio.ExecuteAssembly(Path.Combine(Cartella, exe), new string[] { });
                 if (dopo != null) dominio.DoCallBack(dopo);
-                return (string)dominio.GetData("uscita");
+                return dominio.GetData(dato);
             }
             finally
             {
@@ -86,7 +88,7 @@ namespace BatchPrograms.Tests
             string cifrata = "", errore = "";
             Assert.True(Lanveren.BusinessObject.GestoreFramework.ClsEncryptionSecurity.EncryptDataWcf(Hash, ref cifrata, ref errore), errore);
             db.Valore("UPDATE Utenti SET Password = @p, ObbligoCambioPwd = 'N' WHERE Login = 'Admin'", new System.Data.SqlClient.SqlParameter("@p", cifrata));
-            string uscita = Esegui("VELTADEX_FEGateway_Cmd.exe", null, GiroFattureEmesse);
+            string uscita = (string)Esegui("VELTADEX_FEGateway_Cmd.exe", null, GiroFattureEmesse);
             Assert.Contains("SVC -> Esecuzione SDK_ElaboraFattureEmesse() errore: ", uscita);
             Assert.Contains("Errore lettura dati licenza", uscita);
             Assert.True(Directory.Exists(Path.Combine(Cartella, "VELTADEX_FE_Gateway", "FE Emesse Elaborate")));

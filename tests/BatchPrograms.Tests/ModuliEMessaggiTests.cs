@@ -94,17 +94,7 @@ namespace BatchPrograms.Tests
         [Fact]
         public void FEGateway_VerificaCredenzialiSenzaCampiMostraIlMessaggio()
         {
-            AppDomain dominio = AppDomain.CreateDomain("FEGateway", null, new AppDomainSetup { ApplicationBase = AppDomain.CurrentDomain.BaseDirectory });
-            try
-            {
-                dominio.DoCallBack(AllAvvioVerifica);
-                dominio.ExecuteAssembly(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "FEGateway.exe"), new string[] { });
-                Assert.Equal("Tutti i campi sono obbligatori", dominio.GetData("messaggio"));
-            }
-            finally
-            {
-                AppDomain.Unload(dominio);
-            }
+            Assert.Equal("Tutti i campi sono obbligatori", FEGatewayTests.Esegui("FEGateway.exe", AllAvvioVerifica, null, "messaggio"));
         }
 
         private static void AllAvvioVerifica()

@@ -25,21 +25,13 @@ Public Class MapxAperturaZoomTests
     Public Sub Zoom_PrimaColonnaCodice()
         Dim menu = NuovoMenu()
         Dim frm As FRMQQMAPX = ApriForm(menu, "FRMQQMAPX", "BNQQMAPX", New CLE__CLDP)
-        Dim g = CType(frm.grRegola.Controls(0), DataGridView)
-        g.Focus()
+        CType(frm.grRegola.Controls(0), DataGridView).Focus()
         frm.tlbNuovo.PerformClick()
-        g.CurrentCell = g.Rows(g.CurrentCell.RowIndex).Cells(frm.xx_tipoopz.Name)
         Dim colonne As String() = Nothing
-        Dim t As New Timer With {.Interval = 300}
-        AddHandler t.Tick, Sub()
-                               Dim f = Application.OpenForms.OfType(Of FRMQQZOOM).FirstOrDefault
-                               If f Is Nothing Then Exit Sub
-                               t.Stop()
-                               colonne = CType(f.grZoom.Controls(0), DataGridView).Columns.Cast(Of DataGridViewColumn).Where(Function(c) c.Visible).OrderBy(Function(c) c.DisplayIndex).Select(Function(c) c.DataPropertyName.ToLower).ToArray
-                               f.cmdAnnulla.PerformClick()
-                           End Sub
-        t.Start()
-        frm.tlbZoom.PerformClick()
+        ZoomGrigliaTests.ZoomOperazione(frm, Sub(f)
+                                                 colonne = CType(f.grZoom.Controls(0), DataGridView).Columns.Cast(Of DataGridViewColumn).Where(Function(c) c.Visible).OrderBy(Function(c) c.DisplayIndex).Select(Function(c) c.DataPropertyName.ToLower).ToArray
+                                                 f.cmdAnnulla.PerformClick()
+                                             End Sub)
         Assert.Equal({"codicents", "descrizionents"}, colonne)
         frm.Close()
     End Sub

@@ -12,7 +12,7 @@ Public Class Part008Tests
     End Sub
 
     ' Types a value in a cell of the focused row, or picks it by its text from the cell's list.
-    Private Shared Sub Scrivi(ByVal gr As NTSGrid, ByVal col As NTSGridColumn, ByVal strTesto As String)
+    Friend Shared Sub Scrivi(ByVal gr As NTSGrid, ByVal col As NTSGridColumn, ByVal strTesto As String)
         Dim g = CType(gr.Controls(0), DataGridView)
         Clicca(gr, g.CurrentCell.RowIndex, col)
         g.BeginEdit(True)
@@ -23,18 +23,6 @@ Public Class Part008Tests
             g.EditingControl.Text = strTesto
         End If
         g.EndEdit()
-    End Sub
-
-    ' The zoom window the next toolbar click opens: its first row is chosen.
-    Private Shared Sub ScegliNelloZoom()
-        Dim t As New Timer With {.Interval = 300}
-        AddHandler t.Tick, Sub()
-                               Dim f = Application.OpenForms.OfType(Of FRMQQZOOM).FirstOrDefault
-                               If f Is Nothing Then Exit Sub
-                               t.Stop()
-                               f.cmdSeleziona.PerformClick()
-                           End Sub
-        t.Start()
     End Sub
 
     ' A new rule: section and document type picked from their lists, the operation from the zoom of its cell, saved from
@@ -49,9 +37,7 @@ Public Class Part008Tests
         Scrivi(frm.grRegola, frm.rg_idsezxml, "DatiGeneraliDocumento")
         Scrivi(frm.grRegola, frm.rg_tipork, "Fattura Differita Emessa")
         Scrivi(frm.grRegola, frm.rg_ordineapp, "7")
-        Clicca(frm.grRegola, frm.grvRegola.FocusedRowHandle, frm.xx_tipoopz)
-        ScegliNelloZoom()
-        frm.tlbZoom.PerformClick()
+        ZoomGrigliaTests.ZoomOperazione(frm, Sub(f) f.cmdSeleziona.PerformClick())
         frm.tlbSalva.PerformClick()
         Dim db = Esegui("SELECT rg_idregola, rg_idsezxml, rg_idtipoopz, rg_tipork FROM LANBERIA_FE_Map_Xml_Regole WHERE codditt = @p0 AND rg_ordineapp = 7", Ditta)
         Assert.True(db.Rows.Count = 1, Log(menu))

@@ -7,7 +7,7 @@ Imports System.Drawing
 Public Class ZoomGrigliaTests
 
     ' The zoom of the "Operazione" cell of the focused rule, from the toolbar; the lookup window is handed to azione.
-    Private Shared Sub ZoomOperazione(ByVal frm As FRMQQMAPX, ByVal azione As Action(Of FRMQQZOOM))
+    Friend Shared Sub ZoomOperazione(ByVal frm As FRMQQMAPX, ByVal azione As Action(Of FRMQQZOOM))
         Dim g = CType(frm.grRegola.Controls(0), DataGridView)
         g.Focus()
         g.CurrentCell = g.Rows(g.CurrentCell.RowIndex).Cells(frm.xx_tipoopz.Name)
@@ -90,15 +90,7 @@ Public Class ZoomGrigliaTests
         For Each x In {New With {.Col = CType(frm.rg_idsezxml, NTSGridColumn), .Testo = "DatiGeneraliDocumento"},
                        New With {.Col = CType(frm.rg_tipork, NTSGridColumn), .Testo = "Fattura Differita Emessa"},
                        New With {.Col = CType(frm.rg_ordineapp, NTSGridColumn), .Testo = "7"}}
-            g.CurrentCell = g.Rows(g.CurrentCell.RowIndex).Cells(x.Col.Name)
-            g.BeginEdit(True)
-            If TypeOf g.EditingControl Is ComboBox Then
-                Dim cb = CType(g.EditingControl, ComboBox)
-                cb.SelectedIndex = cb.FindStringExact(x.Testo)
-            Else
-                g.EditingControl.Text = x.Testo
-            End If
-            g.EndEdit()
+            Part008Tests.Scrivi(frm.grRegola, x.Col, x.Testo)
         Next
         ZoomOperazione(frm, Sub(f) f.cmdSeleziona.PerformClick())
         frm.tlbSalva.PerformClick()
