@@ -78,13 +78,15 @@ namespace AdminPrograms.Tests
 			}
 		}
 
-		// 003 BeltaNia: ngen is started from the framework folder for each of the suite's exes; Mono's folder
-		// holds no ngen.exe, and what starting it answers is reported.
+		// 003 BeltaNia: ngen is started from the framework folder typed in the form (here stubs/Ngen's, which Mono
+		// runs as a managed exe) for each of the suite's exes, with the action chosen; each command is logged.
 		[Fact]
-		public void BeltaNia_ReportsWhatStartingNgenAnswers()
+		public void BeltaNia_RunsNgenForEachProgram()
 		{
 			TestDatabase.Crea();
 			ClsException.SetMessaggiArray(true);
+			string ngen = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../../stubs/Ngen/bin/Debug")) + "/";
+			Assert.True(File.Exists(ngen + "ngen.exe"), "build stubs/Ngen (the solution) first: " + ngen);
 			try
 			{
 				using (BeltaNia.FrmElabora form = new BeltaNia.FrmElabora())
@@ -92,11 +94,16 @@ namespace AdminPrograms.Tests
 					form.Show();
 					Application.DoEvents();
 					ClsException.SetMessaggiArray(true);
-					Assert.Equal("AdminTools.exe", form.assemblies[0]);
-					string framework = TestDatabase.Campo<RadTextBox>(form, "txtPathCartellaFramework").Text;
-					Assert.False(File.Exists(framework + "ngen.exe"));
+					TestDatabase.Campo<RadTextBox>(form, "txtPathCartellaFramework").Text = ngen;
+					TestDatabase.Campo<RadRadioButton>(form, "opUninstall").IsChecked = true;
+					string cartella = TestDatabase.Campo<RadTextBox>(form, "txtPathBusinessFile").Text;
 					TestDatabase.Chiama(form, "Elabora");
-					Assert.Contains(ClsException.GetListaMessaggiErrore(), e => e.Descrizione.Contains(framework + "ngen.exe"));
+					string[] log = TestDatabase.Campo<RadTextBox>(form, "txtLogMultiRiga").Text
+						.Split(new[] { Environment.NewLine }, StringSplitOptions.RemoveEmptyEntries);
+					Assert.Equal(20, form.assemblies.Count);
+					Assert.Equal(form.assemblies.Count, log.Length);
+					for (int i = 0; i < log.Length; i++)
+						Assert.EndsWith(ngen + "ngen.exe uninstall \"" + cartella + "\\" + form.assemblies[i] + "\"", log[i]);
 				}
 			}
 			finally
