@@ -1058,7 +1058,7 @@ namespace TorroTia
                     CodOggetto.IsVisible = false;
                     grdTesta.MasterTemplate.Columns.Add(CodOggetto);
 
-                    GridViewComboBoxColumn CodCategoria = new GridViewComboBoxColumn("Categoria");
+                    GridViewComboBoxColumn CodCategoria = new GridViewComboBoxColumn("CodCategoria");
                     CodCategoria.HeaderText = "Categoria";
                     CodCategoria.Width = 150;
                     CodCategoria.FieldName = "CodCategoria";
@@ -1075,7 +1075,8 @@ namespace TorroTia
                                 delegate (ClsBusOggetti x) { return x.Codice == key_CodOggettoBus; });
 
 
-                    GridViewComboBoxColumn TipologiaOggetto = new GridViewComboBoxColumn("Tipologia Oggetto");
+                    GridViewComboBoxColumn TipologiaOggetto = new GridViewComboBoxColumn("TipologiaOggetto");
+                    TipologiaOggetto.HeaderText = "Tipologia Oggetto";
                     TipologiaOggetto.FieldName = "TipologiaOggetto";
                     TipologiaOggetto.Width = 150;
 
