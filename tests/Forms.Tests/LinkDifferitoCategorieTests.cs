@@ -1,4 +1,6 @@
 using System.Data.SqlClient;
+using System.Linq;
+using Lanveren.BusinessObject.GestoreFramework;
 using Telerik.WinControls.UI;
 using Xunit;
 
@@ -30,6 +32,57 @@ namespace Forms.Tests
 
 			Assert.Equal("A", testa.Rows[0].Cells["Serie"].Value);
 			Assert.Contains(dialoghi, d => d.Contains("Connessione al database: AZ1"));
+		}
+
+		// Company AZ1 with an object that admits a document type (types FA and NC), category 1 and its link to type FA
+		// with one field mapping; the screen opened from the menu.
+		TorroTia.frm_DiffAssociaCategorieLink ApriFatture()
+		{
+			Valore("INSERT INTO BUS_Connessioni (AziendaBusiness, Descrizione, Server, Login, Password, DB, TipoArcProc, TipoDatabase) VALUES ('AZ1', 'ERP', '127.0.0.1,14330', 'sa', '', 'AZ1', 'N', 'SQLSERVER')");
+			Valore("INSERT INTO BUS_Ditte (DittaBed, AziendaBusiness, DittaBusiness) VALUES ('DEFAULT', 'AZ1', 'D1')");
+			Valore("INSERT INTO BUS_Oggetti (Codice, Descrizione, Fl_Diff, TabellaGestionale, CampoRicerca, AmmetteTipoDoc, AmmetteSerie, AmmetteRegistro, Visibile) VALUES ('FATT', 'Fatture', 'S', 'testmag', 'tm_numdoc', 'S', 'N', 'N', 'S')");
+			Valore("INSERT INTO BUS_CodificaInternaOggetti (CodOggetto, TipologiaOggetto, DescrizioneEstesa) VALUES ('FATT', 'FA', 'Fattura'), ('FATT', 'NC', 'Nota credito')");
+			Valore("INSERT INTO TestataProspettiva (Codice, Descrizione) VALUES (1, 'Fatture')");
+			Valore("INSERT INTO DIFF_LinkOggettiCategorie (AziendaBusiness, CodOggetto, TipologiaOggetto, CodCategoria, Serie, Registro, TabellaGestionale) VALUES ('AZ1', 'FATT', 'FA', 1, '*', '*', 'testmag')");
+			Valore("INSERT INTO DIFF_Link_CampiOggetto_CampiCategoria (AziendaBusiness, CodOggetto, TipologiaOggetto, CodCategoria, NomeCampoBus, CodiceCampoBed, Serie, Registro) VALUES ('AZ1', 'FATT', 'FA', 1, 'tm_numdoc', 5, '*', '*')");
+			ClsFramework.ForzaLettura_AziendaBusiness();
+			return Apri<TorroTia.frm_DiffAssociaCategorieLink>("rdmImpostazioniLinkDiffOggettiCat");
+		}
+
+		// A link saved without a category (type NC) beside the one of type FA: leaving it, the user stays on it with the
+		// required-column message naming the category column. The seed has no text for that message: the test gives it one.
+		[Fact]
+		public void AssociaCategorie_UnaRigaSenzaCategoriaHaIlMessaggioDellaCategoria()
+		{
+			Valore("INSERT INTO DIFF_LinkOggettiCategorie (AziendaBusiness, CodOggetto, TipologiaOggetto, Serie, Registro, TabellaGestionale) VALUES ('AZ1', 'FATT', 'NC', '*', '*', 'testmag')");
+			Valore("IF NOT EXISTS (SELECT 1 FROM FW_Messaggi WHERE IdMessaggio = '4951AF0F-23BB-4E4E-B7B0-C0777FB63C04') INSERT INTO FW_Messaggi (IdMessaggio, Testo) VALUES ('4951AF0F-23BB-4E4E-B7B0-C0777FB63C04', 'Campo obbligatorio: {0}')");
+			ClsSecurity.gMessaggi = null;
+			RadGridView testa = Campo<RadGridView>(ApriFatture(), "grdTesta");
+			GridViewRowInfo senza = testa.Rows.First(r => ((ClsDIFF_LinkOggettiCategorie)r.DataBoundItem).CodCategoria == null), altra = testa.Rows.First(r => r != senza);
+
+			testa.CurrentRow = senza;
+			testa.CurrentRow = altra;
+
+			Assert.Same(senza.DataBoundItem, testa.CurrentRow.DataBoundItem);
+			Assert.Equal("Campo obbligatorio: Categoria", senza.ErrorText);
+		}
+
+		// Duplica associazione categorie oggetti on the link of type FA, type NC chosen in its dialog: the link and its
+		// field mapping are copied to NC with category 1.
+		[Fact]
+		public void AssociaCategorie_DuplicaCopiaLaRigaSelezionataSulTipoScelto()
+		{
+			TorroTia.frm_DiffAssociaCategorieLink form = ApriFatture();
+			Dialogo<TelerikWinFormGriglie.Frm_Seleziona>(f =>
+			{
+				Campo<RadDropDownList>(f, "cmb").SelectedValue = "NC";
+				Esegui(f, "btnConferma_Click");
+			});
+			Esegui(form, "btnDuplicaAssociazCategorieOggetti_Click");
+
+			Assert.True(1 == System.Convert.ToInt32(Valore("SELECT CodCategoria FROM DIFF_LinkOggettiCategorie WHERE TipologiaOggetto = 'NC'")), Messaggi());
+			Assert.Equal("tm_numdoc", Valore("SELECT NomeCampoBus FROM DIFF_Link_CampiOggetto_CampiCategoria WHERE TipologiaOggetto = 'NC' AND CodCategoria = 1"));
+			Assert.Equal(2, Campo<RadGridView>(form, "grdTesta").Rows.Count);
 		}
 	}
 }
