@@ -2082,7 +2082,7 @@ INSERT INTO [dbo].[GDPR_Parametri] ([ID], [ModuloGDPR], [PasswordStrong], [Sched
 INSERT INTO [dbo].[Barcode_Parametri] ([id], [PercentualeTolleranza], [ProgressivoBarcodeGenerico], [CodCategoriaArchiviazioneBarcodeGenerici], [GestisciBarcodeSpecifici], [GestisciBarcodeGenerici], [UtilizzaSerieTreCaratteri], [NumeroMassimoPagine], [PercentualeTolleranzaPaginaBianca], [NumeroBarcodePrevisti], [IntervalloScansione])
   VALUES (1, 100, 0, 0, N'S', N'N', N'N', 0, 0, 5, 3)
 GO
--- Screen texts that the comment beside their GetMsg call gives or the screen's designer text shows (login, password change), and the format texts the screens fill in (program name, version, company code, the viewer's summary line per category), the e-invoice attribute update's captions.
+-- Screen texts that the comment beside their GetMsg call gives or the screen's designer text shows (login, password change), and the format texts the screens fill in (program name, version, company code, the viewer's summary line per category, the grids' required-column message), the e-invoice attribute update's captions.
 INSERT INTO [dbo].[FW_Messaggi] ([IdMessaggio], [Testo]) VALUES
   ('00213629-0747-49A3-9C35-C12D9BC752E6', N'Nome utente'),
   ('01C2C2D3-7F77-4578-99E4-DDE63530DD79', N'Archivia'),
@@ -2161,6 +2161,7 @@ INSERT INTO [dbo].[FW_Messaggi] ([IdMessaggio], [Testo]) VALUES
   ('45B52227-19E8-4FE7-94FD-2AC1523F5013', N'Categoria corrente'),
   ('48C50D0E-3889-49AC-948F-B5D58FA00504', N'Associazione campi categoria -  campi del gestionale'),
   ('48F05963-E4F5-4CBD-B649-A522429D4CCE', N'Attivazione modulo Privacy e GDPR'),
+  ('4951AF0F-23BB-4E4E-B7B0-C0777FB63C04', N'Il campo {0} è obbligatorio'),
   ('496F826E-5723-48AB-8908-88F232F04A33', N'Annulla scaricamento'),
   ('4A7AD070-5F4A-43D9-9717-7E92AA57B1FE', N'Percorso cartelle Locali:'),
   ('4B4FD369-463B-4C4A-B002-22EBC37C5855', N'Server'),

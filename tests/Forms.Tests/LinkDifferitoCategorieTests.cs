@@ -50,13 +50,11 @@ namespace Forms.Tests
 		}
 
 		// A link saved without a category (type NC) beside the one of type FA: leaving it, the user stays on it with the
-		// required-column message naming the category column. The seed has no text for that message: the test gives it one.
+		// required-column message naming the category column.
 		[Fact]
 		public void AssociaCategorie_UnaRigaSenzaCategoriaHaIlMessaggioDellaCategoria()
 		{
 			Valore("INSERT INTO DIFF_LinkOggettiCategorie (AziendaBusiness, CodOggetto, TipologiaOggetto, Serie, Registro, TabellaGestionale) VALUES ('AZ1', 'FATT', 'NC', '*', '*', 'testmag')");
-			Valore("IF NOT EXISTS (SELECT 1 FROM FW_Messaggi WHERE IdMessaggio = '4951AF0F-23BB-4E4E-B7B0-C0777FB63C04') INSERT INTO FW_Messaggi (IdMessaggio, Testo) VALUES ('4951AF0F-23BB-4E4E-B7B0-C0777FB63C04', 'Campo obbligatorio: {0}')");
-			ClsSecurity.gMessaggi = null;
 			RadGridView testa = Campo<RadGridView>(ApriFatture(), "grdTesta");
 			GridViewRowInfo senza = testa.Rows.First(r => ((ClsDIFF_LinkOggettiCategorie)r.DataBoundItem).CodCategoria == null), altra = testa.Rows.First(r => r != senza);
 
@@ -64,7 +62,7 @@ namespace Forms.Tests
 			testa.CurrentRow = altra;
 
 			Assert.Same(senza.DataBoundItem, testa.CurrentRow.DataBoundItem);
-			Assert.Equal("Campo obbligatorio: Categoria", senza.ErrorText);
+			Assert.Equal("Il campo Categoria è obbligatorio", senza.ErrorText);
 		}
 
 		// Duplica associazione categorie oggetti on the link of type FA, type NC chosen in its dialog: the link and its

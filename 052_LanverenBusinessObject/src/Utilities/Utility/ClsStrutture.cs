@@ -423,8 +423,8 @@ namespace Lanveren.BusinessObject.Utilities.Utility
 
         public enum enumProvenienzaFormSeleziona
         {
-            DuplicaAssocCategoriaOggetti = 0,
-            DuplicaAziendeOggetto = 1,
+            DuplicaAssocCategoriaOggetti = DUPLICA_OGGETTO,
+            DuplicaAziendeOggetto = AZIENDA,
             Utenti = 2,
             GRUPPO = 3,
             UTENTE = 4,
