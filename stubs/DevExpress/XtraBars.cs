@@ -262,7 +262,7 @@ namespace DevExpress.XtraBars
 
         internal ToolStrip Build(bool mainMenu)
         {
-            ToolStrip ts = mainMenu ? new MenuStrip() : new ToolStrip();
+            ToolStrip ts = mainMenu ? new MenuStrip() : new BarStrip();
             ts.Dock = DockStyle == BarDockStyle.Bottom ? System.Windows.Forms.DockStyle.Bottom : System.Windows.Forms.DockStyle.Top;
             ts.Text = Text;
             ts.GripStyle = ToolStripGripStyle.Hidden;
@@ -274,6 +274,13 @@ namespace DevExpress.XtraBars
             Strip = ts;
             return ts;
         }
+    }
+
+    // A bar's strip. When a link comes back from the overflow (a link before it hidden, or the form made wider), Mono
+    // lays the overflow's old links out once more, over the place the strip has just given it: a second pass puts it back.
+    class BarStrip : ToolStrip
+    {
+        protected override void OnLayout(LayoutEventArgs e) { base.OnLayout(e); base.OnLayout(e); }
     }
 
     public class Bars : List<Bar>
@@ -327,7 +334,7 @@ namespace DevExpress.XtraBars
         public void EndUpdate() { }
         public void ForceInitialize() { Build(); }
 
-        // Puts one strip per bar on the form (top bars first, in DockRow order).
+        // Puts one strip per bar on the form (top bars first, in DockRow order); the form takes the items' shortcuts.
         void Build()
         {
             if (built || form == null) return;
@@ -340,6 +347,16 @@ namespace DevExpress.XtraBars
                 form.Controls.Add(ts);
                 if (b == MainMenu && form is Form f && ts is MenuStrip ms) f.MainMenuStrip = ms;
             }
+            form.KeyDown += RunShortcut;
+        }
+
+        // A key pressed on the form runs the enabled, visible item (of the manager or linked in its bars) whose shortcut it is.
+        void RunShortcut(object sender, KeyEventArgs e)
+        {
+            var item = Items.Concat(Bars.SelectMany(b => b.LinksPersistInfo.Select(l => l.Item))).FirstOrDefault(i => i != null && i.Enabled && i.Visible && i.ItemShortcut?.Key == e.KeyData);
+            if (item == null) return;
+            e.Handled = true;
+            item.PerformClick();
         }
     }
 
