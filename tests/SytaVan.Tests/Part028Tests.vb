@@ -19,4 +19,20 @@ Public Class Part028Tests
         frm.Close()
     End Sub
 
+    ' F2 pressed in the description field runs the toolbar's Nuovo (its shortcut): the typed scheme is saved.
+    <Fact>
+    Public Sub Sche_F2EsegueNuovo()
+        Dim menu = NuovoMenu()
+        Dim frm As FRMQQSCHE = ApriForm(menu, "FRMQQSCHE", "BNQQSCHE", New CLE__CLDP With {.strParam = "NUOV;"})
+        Assert.NotNull(frm)
+        frm.edTb_desschema.Focus()
+        frm.edTb_desschema.Text = "Schema F2"
+        ' The key-down message as the keyboard sends it to the focused box: first the pre-processing, then the box.
+        Dim box As Control = frm.edTb_desschema.Controls(0)
+        Dim msg = Message.Create(box.Handle, &H100, New IntPtr(Keys.F2), IntPtr.Zero)
+        If Not box.PreProcessMessage(msg) Then GetType(Control).GetMethod("WndProc", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(box, {msg})
+        Assert.True(Esegui("SELECT * FROM LANBERIA_FEPA_SchemiFattureDifferite WHERE codditt = @p0 AND tb_desschema = 'Schema F2'", Ditta).Rows.Count = 1, Log(menu))
+        frm.Close()
+    End Sub
+
 End Class
