@@ -142,10 +142,12 @@ namespace SytaVan
         // The number a new deferred invoice takes: the last one of its type, series and year + 1.
         public new int LegNuma(string tipo, string serie, int anno) { return ocldBase.LegNuma(strDittaCorrente, tipo, serie, anno) + 1; }
 
-        // Saves the invoice (testmag K with the chosen notes' lines) and marks those notes as invoiced by it.
+        // Saves the invoice (testmag K with the chosen notes' lines, its header as typed: the form's pending edit committed)
+        // and marks those notes as invoiced by it.
         public bool SalvaDocumento(string strFiller)
         {
             var testa = dttET.Rows[0];
+            testa.EndEdit();
             if (dsShared.Tables["ELENCODDT"].Rows.Count == 0) { var e = new NTSEventArgs("", "Selezionare almeno un DDT."); ThrowRemoteEvent(ref e); return false; }
             testa["tm_numdocex"] = Convert.ChangeType(dttET.Columns["tm_numdocex"].DataType == typeof(string) ? (object)strNumdocex : CLN__STD.NTSCInt(strNumdocex), dttET.Columns["tm_numdocex"].DataType);
             var righe = dsShared.Tables["CORPO"].Copy();

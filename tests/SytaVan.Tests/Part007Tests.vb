@@ -53,6 +53,20 @@ Public Class Part007Tests
         Assert.Equal("", CStr(Esegui("SELECT tm_tiporkfat FROM testmag WHERE codditt = @p0 AND tm_tipork = 'M' AND tm_numdoc = 32", Ditta).Rows(0)(0)))
     End Sub
 
+    ' The invoice carries the received document's date, series and number as typed.
+    <Fact>
+    Public Sub Fdin_DocumentoRicevutoSalvato()
+        Const Conto As Integer = 20020003
+        Ddt(Conto, 5)
+        Dim menu = NuovoMenu()
+        NuovaFattura(menu, Conto, 51, "A")
+        Dim fatt = Esegui("SELECT tm_datpar, tm_alfpar, tm_numpar FROM testmag WHERE codditt = @p0 AND tm_tipork = 'K' AND tm_conto = @p1", Ditta, Conto)
+        Assert.True(fatt.Rows.Count = 1, Log(menu))
+        Assert.Equal(Today, CDate(fatt.Rows(0)("tm_datpar")))
+        Assert.Equal("A", CStr(fatt.Rows(0)("tm_alfpar")))
+        Assert.Equal(9, CInt(fatt.Rows(0)("tm_numpar")))
+    End Sub
+
     ' With the received document's series missing the save asks for confirmation, and the answer No
     ' (the default, as in batch mode) leaves the delivery notes uninvoiced.
     <Fact>
