@@ -151,7 +151,7 @@ namespace SytaVan
         }
     }
 
-    // Warehouse documents (testmag/movmag as TESTA/CORPO with the et_/ec_ column names).
+    // Warehouse documents (testmag as TESTMAG, movmag as CORPO with the ec_ column names); number 0 opens a new document.
     public class CLEVEBOLL : CLEMGDOCU
     {
         public bool bGestPVR, bNew, bUsaKeyMag, bHasChangesET, bFlag1;
@@ -168,14 +168,14 @@ namespace SytaVan
                 " AND {0}_serie = " + CLN__STD.CStrSQL(serie) + " AND {0}_numdoc = " + numdoc;
             var testa = ocldBase.OpenRecordset("SELECT * FROM testmag" + string.Format(where, "tm"));
             var corpo = ocldBase.OpenRecordset("SELECT * FROM movmag" + string.Format(where, "mm") + " ORDER BY mm_riga");
-            CLN__STD.CambiaPrefissoCampiDatatable(ref testa, "", "TESTA", "tm_", "et_");
+            testa.TableName = "TESTMAG";
             CLN__STD.CambiaPrefissoCampiDatatable(ref corpo, "", "CORPO", "mm_", "ec_");
             ds = new DataSet();
             ds.Tables.Add(testa); ds.Tables.Add(corpo);
             dsShared = ds;
             bNew = testa.Rows.Count == 0;
             AttachColumnEvents();
-            return !bNew;
+            return numdoc == 0 || !bNew;
         }
 
         public bool RipristinaDocumento() { return Ripristina(0, ""); }
@@ -185,8 +185,8 @@ namespace SytaVan
         public override bool Salva(bool bDelete)
         {
             if (dsShared == null) return false;
-            if (dsShared.Tables.Contains("TESTA"))
-                HostTables.Save(oApp, Renamed(dsShared.Tables["TESTA"], "et_", "tm_"), "testmag", "codditt", "tm_tipork", "tm_anno", "tm_serie", "tm_numdoc");
+            if (dsShared.Tables.Contains("TESTMAG"))
+                HostTables.Save(oApp, dsShared.Tables["TESTMAG"], "testmag", "codditt", "tm_tipork", "tm_anno", "tm_serie", "tm_numdoc");
             if (dsShared.Tables.Contains("CORPO"))
                 HostTables.Save(oApp, Renamed(dsShared.Tables["CORPO"], "ec_", "mm_"), "movmag", "codditt", "mm_tipork", "mm_anno", "mm_serie", "mm_numdoc", "mm_riga");
             return base.Salva(bDelete);

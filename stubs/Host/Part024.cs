@@ -33,18 +33,18 @@ namespace SytaVan
             if (numero == 0) numero = oCleBoll.LegNuma(tipork, serie, anno) + 1;
             oCleBoll.ApriDoc(DittaCorrente, false, tipork, anno, serie, numero, ref dsBoll);
             grRighe.DataSource = dsBoll.Tables["CORPO"];
-            testa = dsBoll.Tables["TESTA"];
+            testa = dsBoll.Tables["TESTMAG"];
             if (!oCleBoll.bNew)
             {
                 oApp.MsgBoxErr("Il documento " + tipork + " " + anno + "/" + serie + "/" + numero + " esiste già.");
                 return true;
             }
             var et = NuovaRiga(testa);
-            et["codditt"] = DittaCorrente; et["et_tipork"] = tipork; et["et_anno"] = anno; et["et_serie"] = serie; et["et_numdoc"] = numero;
-            et["et_conto"] = conto; et["et_datdoc"] = CLN__STD.NTSCDate(a[9]); et["et_dtcomiva"] = CLN__STD.NTSCDate(a[10]);
-            et["et_datreg"] = CLN__STD.NTSCDate(a[11]); et["et_datpar"] = CLN__STD.NTSCDate(a[12]); et["et_alfpar"] = a[13];
-            et["et_numpar"] = CLN__STD.NTSCInt(a[14]);
-            et["et_numdocex"] = Convert.ChangeType(testa.Columns["et_numdocex"].DataType == typeof(string) ? (object)a[15] : CLN__STD.NTSCInt(a[15]), testa.Columns["et_numdocex"].DataType);
+            et["codditt"] = DittaCorrente; et["tm_tipork"] = tipork; et["tm_anno"] = anno; et["tm_serie"] = serie; et["tm_numdoc"] = numero;
+            et["tm_conto"] = conto; et["tm_datdoc"] = CLN__STD.NTSCDate(a[9]); et["tm_dtcomiva"] = CLN__STD.NTSCDate(a[10]);
+            et["tm_datreg"] = CLN__STD.NTSCDate(a[11]); et["tm_datpar"] = CLN__STD.NTSCDate(a[12]); et["tm_alfpar"] = a[13];
+            et["tm_numpar"] = CLN__STD.NTSCInt(a[14]);
+            et["tm_numdocex"] = Convert.ChangeType(testa.Columns["tm_numdocex"].DataType == typeof(string) ? (object)a[15] : CLN__STD.NTSCInt(a[15]), testa.Columns["tm_numdocex"].DataType);
             var corpo = dsBoll.Tables["CORPO"];
             decimal tot = 0;
             int riga = 0;
@@ -64,7 +64,7 @@ namespace SytaVan
                         if (righe.Columns.Contains("mo_" + c.Split('|')[0])) ec["ec_" + c.Split('|')[1]] = mo["mo_" + c.Split('|')[0]];
                     corpo.Rows.Add(ec);
                 }
-            et["et_totdoc"] = tot;
+            et["tm_totdoc"] = tot;
             testa.Rows.Add(et);
             oCleBoll.bHasChanges = true;
             if (a[7] == "S" && oCleBoll.Salva(false)) p.bPar1 = true;

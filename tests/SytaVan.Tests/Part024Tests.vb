@@ -20,10 +20,17 @@ Public Class Part024Tests
         Esegui("INSERT INTO LANBERIA_FE_RifNuLinOrdAcq (ID_DatiGenerali, ID_DatiOrdineAcquisto, RiferimentoNumeroLinea) VALUES (@p0, 1, 1)", nId)
     End Sub
 
-    ' Nuovo on the supplier lists its open order lines; one is ticked in the list and the invoice saved from the toolbar.
-    Private Shared Function NuovaFattura(ByVal menu As CLE__MENU, ByVal Conto As Integer) As FRMQQFEIM
+    ' Opened as the launcher opens it; the received invoice strNome is loaded as the console or the XML zoom load the one
+    ' chosen (both behind the integration licence); Nuovo lists the supplier's open orders, those the invoice refers to
+    ' ticked, and one of their lines is ticked in the list.
+    Private Shared Function NuovaFattura(ByVal menu As CLE__MENU, ByVal Conto As Integer, ByVal strNome As String) As FRMQQFEIM
         Dim frm As FRMQQFEIM = ApriForm(menu, "FRMQQFEIM", "BNQQFEIM")
         Assert.True(frm IsNot Nothing, Log(menu))
+        ' The new document is open: today's dates are set.
+        Assert.Equal(Today, frm.edDatDoc.TextData)
+        Assert.Equal(Today, frm.edDatreg.TextData)
+        Dim strErr As String = ""
+        Assert.True(frm.LoadFattElettrPass(strNome, "4711", strErr), strErr & Log(menu))
         frm.edForn.Focus()
         frm.edForn.Text = CStr(Conto)
         frm.ckContabilizza.Checked = False
@@ -44,14 +51,20 @@ Public Class Part024Tests
         Return frm
     End Function
 
-    ' Opened from the host's menu: the supplier's order line is ticked and the immediate invoice (type L) saved by the
-    ' host's document program through CLEVEBOLL.
+    ' The order line the invoice refers to is ticked and the immediate invoice (type L) saved by the
+    ' host's document program through CLEVEBOLL, in its document's year with the received document as typed.
     <Fact>
     Public Sub Feim_FatturaImmediataSalvataDaOrdine()
         Const Conto As Integer = 20010001
         FatturaRicevuta("IT01234567890_FEIM1.xml", 152.5D, Conto, 7)
+        ' Another open order of the supplier, which the invoice does not refer to.
+        Esegui("INSERT INTO testord (codditt, td_tipork, td_anno, td_serie, td_numord, td_conto, td_flevas, td_datord) VALUES (@p0, 'O', 2026, ' ', 9, @p1, 'N', '2026-10-01')", Ditta, Conto)
+        Esegui("INSERT INTO movord (codditt, mo_tipork, mo_anno, mo_serie, mo_numord, mo_riga, mo_codart, mo_descr, mo_quant, mo_prezzo, mo_flevas, mo_codiva) " &
+               "VALUES (@p0, 'O', 2026, ' ', 9, 1, 'ART01', 'VITE M4', 4, 12.5, 'N', 22)", Ditta)
         Dim menu = NuovoMenu()
-        Dim frm = NuovaFattura(menu, Conto)
+        Dim frm = NuovaFattura(menu, Conto, "IT01234567890_FEIM1.xml")
+        ' The supplier's settings for the invoice were read (no column error): only the order it refers to is listed.
+        Assert.Equal(1, CType(frm.grHlmo.Controls(0), DataGridView).Rows.Count)
         frm.tlbSalva.PerformClick()
         Dim testa = Esegui("SELECT * FROM testmag WHERE codditt = @p0 AND tm_tipork = 'L' AND tm_conto = @p1", Ditta, Conto)
         Assert.True(testa.Rows.Count = 1, Log(menu))
@@ -59,6 +72,10 @@ Public Class Part024Tests
         Assert.Equal("ART01", CStr(corpo.Rows(0)("mm_codart")))
         Assert.Equal(7, CInt(corpo.Rows(0)("mm_ornum")))
         Assert.Equal(125D, CDec(corpo.Rows(0)("mm_valore")))
+        Assert.Equal(2026, CInt(testa.Rows(0)("tm_anno")))
+        Assert.Equal(Today, CDate(testa.Rows(0)("tm_datpar")))
+        Assert.Equal("F", CStr(testa.Rows(0)("tm_alfpar")))
+        Assert.Equal(88, CInt(testa.Rows(0)("tm_numpar")))
     End Sub
 
     ' The VAT competence date may lie at most one year before or after the registration: else nothing is saved.
@@ -67,7 +84,7 @@ Public Class Part024Tests
         Const Conto As Integer = 20010002
         FatturaRicevuta("IT01234567890_FEIM2.xml", 152.5D, Conto, 8)
         Dim menu = NuovoMenu()
-        Dim frm = NuovaFattura(menu, Conto)
+        Dim frm = NuovaFattura(menu, Conto, "IT01234567890_FEIM2.xml")
         frm.edDatCompIva.Focus()
         frm.edDatCompIva.TextData = frm.edDatreg.TextData.AddYears(-2)
         frm.tlbSalva.PerformClick()
