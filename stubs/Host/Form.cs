@@ -155,6 +155,18 @@ namespace SytaVan
             return base.ProcessDialogKey(keyData);
         }
 
+        // Closing a form validates the focused field only, as on Windows (Mono's close validates every field, hidden and
+        // disabled ones too, so an empty required one would keep the form open).
+        public override bool ValidateChildren()
+        {
+            Control c = FocusedControl();
+            if (c == null || c == this || !c.CausesValidation) return true;
+            var e = new CancelEventArgs();
+            typeof(Control).GetMethod("OnValidating", System.Reflection.BindingFlags.NonPublic | System.Reflection.BindingFlags.Instance).Invoke(c, new object[] { e });
+            if (!e.Cancel) typeof(Control).GetMethod("OnValidated", System.Reflection.BindingFlags.NonPublic | System.Reflection.BindingFlags.Instance).Invoke(c, new object[] { EventArgs.Empty });
+            return !e.Cancel;
+        }
+
         // The control that has the focus, inside nested containers.
         Control FocusedControl()
         {

@@ -67,6 +67,20 @@ Public Class Part007Tests
         Assert.Equal(9, CInt(fatt.Rows(0)("tm_numpar")))
     End Sub
 
+    ' Esci, the toolbar's last link, is drawn after Nuovo and not over it, and a click on it closes the form (its hidden
+    ' required fields are not checked on closing).
+    <Fact>
+    Public Sub Fdin_EsciChiudeLaFinestra()
+        Dim menu = NuovoMenu()
+        Dim frm As FRMQQFDIN = ApriForm(menu, "FRMQQFDIN", "BNQQFDIN")
+        Assert.True(frm IsNot Nothing, Log(menu))
+        Dim voci = frm.Controls.OfType(Of ToolStrip).SelectMany(Function(t) t.Items.Cast(Of ToolStripItem)).ToList
+        Dim esci = voci.First(Function(i) i.Text = "Esci"), nuovo = voci.First(Function(i) i.Text = "Nuovo")
+        Assert.True(esci.Bounds.Left >= nuovo.Bounds.Right, esci.Bounds.ToString & " " & nuovo.Bounds.ToString)
+        esci.PerformClick()
+        Assert.True(frm.IsDisposed, Log(menu))
+    End Sub
+
     ' With the received document's series missing the save asks for confirmation, and the answer No
     ' (the default, as in batch mode) leaves the delivery notes uninvoiced.
     <Fact>
