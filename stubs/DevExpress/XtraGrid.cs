@@ -162,8 +162,8 @@ namespace DevExpress.XtraGrid.Columns
         public string FieldName { get { return fieldName; } set { fieldName = value; if (Column != null) Column.DataPropertyName = value; } }
         public bool Visible { get { return visible; } set { visible = value; if (Column != null) Column.Visible = value; } }
         internal int visibleIndex = -1;
-        // A column shown at an index takes that place and moves the view's columns from there on one place right.
-        public int VisibleIndex { get { return visibleIndex; } set { if (View != null && !View.Loading) View.Place(this, value); else visibleIndex = value; } }
+        // A column shown at an index takes that place and moves the view's columns from there on one place right; -1 hides it.
+        public int VisibleIndex { get { return visibleIndex; } set { Visible = value >= 0; if (View != null && !View.Loading) View.Place(this, value); else visibleIndex = value; } }
         public int Width { get { return width; } set { width = value; if (Column != null) Column.Width = Math.Max(2, value); } }
         public int AbsoluteIndex { get { return View == null ? -1 : View.Columns.IndexOf(this); } }
         public ColumnView View { get; internal set; }

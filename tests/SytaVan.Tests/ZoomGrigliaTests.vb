@@ -61,22 +61,26 @@ Public Class ZoomGrigliaTests
         frm.Close()
     End Sub
 
-    ' A second search keeps the lookup's columns (one per column of the query).
+    ' A second search keeps the lookup's columns (one per column of the query); a column the caller hides is not shown.
     <Fact>
     Public Sub Zoom_RicercaNonDuplicaColonne()
         Dim menu = NuovoMenu()
         Dim frm = ApriMapx(menu)
         frm.tlbNuovo.PerformClick()
-        Dim colonne As New List(Of Integer)
+        Dim colonne As New List(Of Integer), mostrate As String() = Nothing
         ZoomOperazione(frm, Sub(f)
                                 f.cmdRicerca.PerformClick()
                                 colonne.Add(f.grvZoom.Columns.Count)
+                                f.arrColonneNonVisibili = {"codiceNts"}
                                 f.cmdRicerca.PerformClick()
                                 colonne.Add(f.grvZoom.Columns.Count)
-                                colonne.Add(CType(f.grZoom.Controls(0), DataGridView).Columns.Count)
+                                Dim g = CType(f.grZoom.Controls(0), DataGridView)
+                                colonne.Add(g.Columns.Count)
+                                mostrate = g.Columns.Cast(Of DataGridViewColumn).Where(Function(c) c.Visible).Select(Function(c) c.DataPropertyName).ToArray
                                 f.cmdAnnulla.PerformClick()
                             End Sub)
         Assert.Equal({2, 2, 2}, colonne.ToArray)
+        Assert.Equal({"descrizioneNts"}, mostrate)
         frm.Close()
     End Sub
 
