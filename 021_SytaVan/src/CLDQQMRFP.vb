@@ -234,10 +234,12 @@ Public Class CLDQQMRFP
                     Esegui("INSERT INTO " & strTab & " (" & String.Join(", ", nuove) & ") VALUES (" &
                            String.Join(", ", nuove.Select(Function(c, i) "@p" & i)) & ")", valori.ToArray)
                 Case DataRowState.Modified
-                    For Each c As String In colonne
+                    ' Columns still empty keep what the table holds (the defaults the INSERT left them).
+                    Dim scritte As List(Of String) = colonne.Where(Function(c) Not (IsDBNull(dtr(c)) AndAlso IsDBNull(dtr(c, DataRowVersion.Original)))).ToList
+                    For Each c As String In scritte
                         valori.Add(Valore(dtr(c)))
                     Next
-                    Dim strSet As String = String.Join(", ", colonne.Select(Function(c, i) c & " = @p" & i))
+                    Dim strSet As String = String.Join(", ", scritte.Select(Function(c, i) c & " = @p" & i))
                     Esegui("UPDATE " & strTab & " SET " & strSet & " WHERE " & Where(chiavi, dtr, DataRowVersion.Original, valori), valori.ToArray)
             End Select
         Next

@@ -75,4 +75,21 @@ Public Class Part021Tests
         frm.Close()
     End Sub
 
+    ' A model saved with its competence period and XML default left empty (the table's defaults fill them), then changed
+    ' and saved again, keeps its change.
+    <Fact>
+    Public Sub Mrfp_ModelloSalvatoDueVolte()
+        DatiBase()
+        Dim menu = NuovoMenu()
+        Dim frm = NuovoModello(menu, "PRIMA", 100)
+        frm.tlbSalva.PerformClick()
+        Scrivi(frm.edtb_descrmodello, "SECONDA")
+        frm.tlbSalva.PerformClick()
+        Dim db = Esegui("SELECT tb_descrmodello, tb_periodocomp, tb_periodocomp_default_xml FROM LANBERIA_FEPA_ModelliRegistrazione WHERE codditt = @p0", Ditta)
+        Assert.True(db.Rows.Count = 1, Log(menu))
+        Assert.Equal("SECONDA", db.Rows(0)("tb_descrmodello"))
+        Assert.Equal({" ", "A"}, {db.Rows(0)("tb_periodocomp"), db.Rows(0)("tb_periodocomp_default_xml")})
+        frm.Close()
+    End Sub
+
 End Class
