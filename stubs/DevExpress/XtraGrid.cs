@@ -70,19 +70,23 @@ namespace DevExpress.XtraGrid
             if (v != null) v.BuildColumns();
             Grid.DataSource = null;
             if (dataMember != null) Grid.DataMember = dataMember;
+            Follow();
             Grid.DataSource = dataSource;
             if (v != null) v.RaiseDataSourceChanged();
-            Follow();
         }
 
         // The focused row follows the data's current position: a row added through the binding becomes the focused row.
         CurrencyManager position;
         void Follow()
         {
-            if (position != null) position.PositionChanged -= OnPositionChanged;
+            if (position != null) { position.PositionChanged -= OnPositionChanged; position.ListChanged -= OnListChanged; }
             position = dataSource == null || Grid.BindingContext == null ? null : Grid.BindingContext[dataSource, dataMember ?? ""] as CurrencyManager;
-            if (position != null) { position.PositionChanged += OnPositionChanged; OnPositionChanged(position, EventArgs.Empty); }
+            if (position != null) { position.PositionChanged += OnPositionChanged; position.ListChanged += OnListChanged; OnPositionChanged(position, EventArgs.Empty); }
         }
+
+        // Mono's CurrencyManager hands a BindingSource's new list on to the grid with the old list's position, and the grid then
+        // moves to a row the new list may not have: joined before the grid binds, this brings the position into the list first.
+        void OnListChanged(object sender, ListChangedEventArgs e) { if (position.Position >= position.Count) position.Refresh(); }
 
         void OnPositionChanged(object sender, EventArgs e)
         {

@@ -75,6 +75,33 @@ Public Class Part021Tests
         frm.Close()
     End Sub
 
+    ' A save whose second VAT line, the focused one, is refused (no nature) reloads the grids from the database, where the
+    ' VAT grid has fewer rows than the row it was on: all the grids reload, so the counter-account then changed is saved.
+    <Fact>
+    Public Sub Mrfp_IvaRifiutataRicaricaGriglie()
+        DatiBase()
+        Esegui("INSERT INTO tabciva (codditt, tb_codciva, tb_desciva, tb_aliq) VALUES (@p0, 10, 'IVA 10%', 10)", Ditta)
+        Dim menu = NuovoMenu()
+        Dim frm = NuovoModello(menu, "SENZA NATURA", 100)
+        frm.tsGriglie.SelectedTabPage = frm.tabIva
+        frm.grIva.Focus()
+        frm.grvIva.AddNewRow()
+        frm.grvIva.SetFocusedRowCellValue(frm.mi_codiva, 10)
+        frm.tlbSalva.PerformClick()
+        Assert.Contains("è obbligatorio impostare una natura operazione", Log(menu))
+        Assert.Equal(0, frm.grvIva.RowCount)
+        frm.grvIva.AddNewRow()
+        frm.grvIva.SetFocusedRowCellValue(frm.mi_codiva, 22)
+        frm.grvIva.SetFocusedRowCellValue(frm.mi_flcee, "M")
+        frm.tsGriglie.SelectedTabPage = frm.tabContropartite
+        frm.grContro.Focus()
+        frm.grvContro.SetFocusedRowCellValue(frm.mc_percentuale, 50)
+        frm.tlbSalva.PerformClick()
+        Assert.True(1 = Esegui("SELECT * FROM LANBERIA_FEPA_MODELLI_IVA WHERE codditt = @p0 AND mi_codiva = 22", Ditta).Rows.Count, Log(menu))
+        Assert.Equal(50D, CDec(Esegui("SELECT mc_percentuale FROM LANBERIA_FEPA_MODELLI_CONTROP WHERE codditt = @p0", Ditta).Rows(0)(0)))
+        frm.Close()
+    End Sub
+
     ' A model saved with its competence period and XML default left empty (the table's defaults fill them), then changed
     ' and saved again, keeps its change.
     <Fact>
