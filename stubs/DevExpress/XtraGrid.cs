@@ -99,9 +99,11 @@ namespace DevExpress.XtraGrid
         internal int Position { get { return position == null || position.Position >= Grid.Rows.Count ? -1 : position.Position; } }
 
         // Mono's DataGridView adds two rows when the user enters its new-item row (the added row's position change
-        // enters the new-item row again): the user's row is added as the view's AddNewRow adds it.
+        // enters the new-item row again): the user's row is added as the view's AddNewRow adds it. A click gives the grid the
+        // focus, as on Windows (Mono gives none to a grid already its form's active control once a message box took the focus).
         class NewItemRowGrid : DataGridView
         {
+            protected override void OnMouseDown(MouseEventArgs e) { if (!ContainsFocus) Focus(); base.OnMouseDown(e); }
             protected override void OnUserAddedRow(DataGridViewRowEventArgs e) { if (ContainsFocus) (((GridControl)Parent).main as ColumnView)?.AddNewRow(); else base.OnUserAddedRow(e); }
         }
 

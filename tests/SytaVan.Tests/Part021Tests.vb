@@ -75,8 +75,56 @@ Public Class Part021Tests
         frm.Close()
     End Sub
 
+    ' The program's messages (CLE__APP's MsgBox...) shown while azione runs, answered as the user answers them: their
+    ' first button (Yes, OK).
+    Private Shared Sub RispondiMessaggi(ByVal menu As CLE__MENU, ByVal azione As Action)
+        Dim t As New Timer With {.Interval = 200}
+        AddHandler t.Tick, Sub()
+                               For Each f In Application.OpenForms.OfType(Of Form).Where(Function(x) x.Modal).ToList
+                                   f.Controls.OfType(Of Button).OrderBy(Function(b) b.Left).First.PerformClick()
+                               Next
+                           End Sub
+        menu.App.Batch = False
+        t.Start()
+        Try
+            azione()
+        Finally
+            t.Stop()
+            menu.App.Batch = True
+        End Try
+    End Sub
+
+    ' A message as the mouse or keyboard sends it to a control (a key first to the pre-processing, as Windows does).
+    Private Shared Sub Invia(ByVal c As Control, ByVal nMsg As Integer, ByVal wParam As Integer, ByVal lParam As Integer)
+        Dim msg = Message.Create(c.Handle, nMsg, New IntPtr(wParam), New IntPtr(lParam))
+        If nMsg = &H100 AndAlso c.PreProcessMessage(msg) Then Exit Sub
+        GetType(Control).GetMethod("WndProc", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(c, {msg})
+    End Sub
+
+    ' The control of the form that has the keyboard focus, Nothing when none has it.
+    Private Shared Function ConFocus(ByVal c As Control) As Control
+        If c.Focused Then Return c
+        Return c.Controls.Cast(Of Control).Select(Function(x) ConFocus(x)).FirstOrDefault(Function(x) x IsNot Nothing)
+    End Function
+
+    ' A click on a cell, then keys typed: each goes to the control that has the focus (lost when none has it).
+    Private Shared Sub CliccaEDigita(ByVal frm As Form, ByVal g As DataGridView, ByVal nRiga As Integer, ByVal strColonna As String, ByVal strTasti As String)
+        Dim r = g.GetCellDisplayRectangle(g.Columns(strColonna).Index, nRiga, False)
+        Dim lParam As Integer = (r.Y + r.Height \ 2) << 16 Or (r.X + r.Width \ 2)
+        Invia(g, &H201, 1, lParam)
+        Invia(g, &H202, 0, lParam)
+        For Each ch In strTasti
+            Dim c = ConFocus(frm)
+            If c Is Nothing Then Continue For
+            Invia(c, &H100, If(ch = vbTab, Keys.Tab, CType(AscW(Char.ToUpper(ch)), Keys)), 0)
+            c = ConFocus(frm)
+            If ch <> vbTab AndAlso c IsNot Nothing Then Invia(c, &H102, AscW(ch), 0)
+        Next
+    End Sub
+
     ' A save whose second VAT line, the focused one, is refused (no nature) reloads the grids from the database, where the
-    ' VAT grid has fewer rows than the row it was on: all the grids reload, so the counter-account then changed is saved.
+    ' VAT grid has fewer rows than the row it was on: all the grids reload. After the save's messages the user clicks the
+    ' VAT grid's new-item row and types a code: one row with that code, saved with the counter-account then changed.
     <Fact>
     Public Sub Mrfp_IvaRifiutataRicaricaGriglie()
         DatiBase()
@@ -87,16 +135,19 @@ Public Class Part021Tests
         frm.grIva.Focus()
         frm.grvIva.AddNewRow()
         frm.grvIva.SetFocusedRowCellValue(frm.mi_codiva, 10)
-        frm.tlbSalva.PerformClick()
-        Assert.Contains("è obbligatorio impostare una natura operazione", Log(menu))
+        RispondiMessaggi(menu, AddressOf frm.tlbSalva.PerformClick)
+        Assert.Equal(0, Esegui("SELECT * FROM LANBERIA_FEPA_MODELLI_IVA WHERE codditt = @p0", Ditta).Rows.Count)
         Assert.Equal(0, frm.grvIva.RowCount)
-        frm.grvIva.AddNewRow()
-        frm.grvIva.SetFocusedRowCellValue(frm.mi_codiva, 22)
-        frm.grvIva.SetFocusedRowCellValue(frm.mi_flcee, "M")
+        Dim g = CType(frm.grIva.Controls(0), DataGridView)
+        CliccaEDigita(frm, g, g.NewRowIndex, frm.mi_codiva.Name, "22" & vbTab)
+        Assert.Equal(1, frm.grvIva.RowCount)
+        Assert.Equal(22, CInt(frm.grvIva.GetRowCellValue(0, frm.mi_codiva)))
+        Part008Tests.Scrivi(frm.grIva, frm.mi_flcee, "Merci")
         frm.tsGriglie.SelectedTabPage = frm.tabContropartite
         frm.grContro.Focus()
         frm.grvContro.SetFocusedRowCellValue(frm.mc_percentuale, 50)
         frm.tlbSalva.PerformClick()
+        Assert.True(1 = Esegui("SELECT * FROM LANBERIA_FEPA_MODELLI_IVA WHERE codditt = @p0", Ditta).Rows.Count, Log(menu))
         Assert.True(1 = Esegui("SELECT * FROM LANBERIA_FEPA_MODELLI_IVA WHERE codditt = @p0 AND mi_codiva = 22", Ditta).Rows.Count, Log(menu))
         Assert.Equal(50D, CDec(Esegui("SELECT mc_percentuale FROM LANBERIA_FEPA_MODELLI_CONTROP WHERE codditt = @p0", Ditta).Rows(0)(0)))
         frm.Close()
