@@ -95,7 +95,7 @@ Public Class Part021Tests
     End Sub
 
     ' A message as the mouse or keyboard sends it to a control (a key first to the pre-processing, as Windows does).
-    Private Shared Sub Invia(ByVal c As Control, ByVal nMsg As Integer, ByVal wParam As Integer, ByVal lParam As Integer)
+    Friend Shared Sub Invia(ByVal c As Control, ByVal nMsg As Integer, ByVal wParam As Integer, ByVal lParam As Integer)
         Dim msg = Message.Create(c.Handle, nMsg, New IntPtr(wParam), New IntPtr(lParam))
         If nMsg = &H100 AndAlso c.PreProcessMessage(msg) Then Exit Sub
         GetType(Control).GetMethod("WndProc", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(c, {msg})

@@ -27,10 +27,8 @@ Public Class Part028Tests
         Assert.NotNull(frm)
         frm.edTb_desschema.Focus()
         frm.edTb_desschema.Text = "Schema F2"
-        ' The key-down message as the keyboard sends it to the focused box: first the pre-processing, then the box.
-        Dim box As Control = frm.edTb_desschema.Controls(0)
-        Dim msg = Message.Create(box.Handle, &H100, New IntPtr(Keys.F2), IntPtr.Zero)
-        If Not box.PreProcessMessage(msg) Then GetType(Control).GetMethod("WndProc", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(box, {msg})
+        ' The key-down message as the keyboard sends it to the focused box.
+        Part021Tests.Invia(frm.edTb_desschema.Controls(0), &H100, Keys.F2, 0)
         Assert.True(Esegui("SELECT * FROM LANBERIA_FEPA_SchemiFattureDifferite WHERE codditt = @p0 AND tb_desschema = 'Schema F2'", Ditta).Rows.Count = 1, Log(menu))
         frm.Close()
     End Sub
