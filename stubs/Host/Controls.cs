@@ -530,7 +530,11 @@ namespace SytaVan
             NTSRowColChange?.Invoke(this, ref a);
         }
 
-        public override bool Editable { get { return base.Editable && (NTSAllowUpdate || NTSAllowInsert); } }
+        // With neither updates nor inserts only the check boxes the program leaves enabled can be changed: the selection
+        // flags a user ticks (014's multi-selection zoom, 006's import results, 024's order headers).
+        public override bool Editable { get { return base.Editable && (NTSAllowUpdate || NTSAllowInsert || Columns.Any(IsCheck)); } }
+        protected override bool CanEdit(int rowHandle, DevExpress.XtraGrid.Columns.GridColumn column) { return base.CanEdit(rowHandle, column) && (NTSAllowUpdate || NTSAllowInsert || IsCheck(column)); }
+        static bool IsCheck(DevExpress.XtraGrid.Columns.GridColumn c) { return c?.ColumnEdit is RepositoryItemCheckEdit; }
         protected override bool AllowNewItemRow { get { return base.AllowNewItemRow && NTSAllowInsert; } }
 
         public void NTSSetParam(CLE__MENU menu, string descr) { NTSMenu = menu; NTSDescr = descr ?? ""; }
