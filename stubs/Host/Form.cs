@@ -225,7 +225,9 @@ namespace SytaVan
         public virtual void GestisciEventiEntity(object sender, ref NTSEventArgs e)
         {
             if (e == null || string.IsNullOrEmpty(e.Message) || oApp == null) return;
-            if (e.TipoEvento == "GRIAGG") return; // "table§column" changed: the bound grids show it already, no message
+            // An event of a type of its own tells the form something (GRIAGG "table§column" changed, 024's SELTUTTO S/N,
+            // AGGLBLS progress...): no message. Messages come with no type, MSG_* or ERROR.
+            if (e.TipoEvento != "" && !e.TipoEvento.StartsWith("MSG_", StringComparison.OrdinalIgnoreCase) && e.TipoEvento != "ERROR") return;
             if (e.TipoEvento.StartsWith("MSG_YESNO", StringComparison.OrdinalIgnoreCase))
                 e.RetValue = oApp.MsgBoxInfoYesNo_DefNo(e.Message) == DialogResult.Yes ? "Y" : "N";
             else if (e.TipoEvento.StartsWith("MSG_ERR", StringComparison.OrdinalIgnoreCase)) oApp.MsgBoxErr(e.Message);
