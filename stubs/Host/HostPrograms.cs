@@ -180,7 +180,8 @@ namespace SytaVan
 
         public bool RipristinaDocumento() { return Ripristina(0, ""); }
         public bool RunQueryBeforePrint(params object[] args) { return true; }
-        public int LegNuma(string tipo, string serie, int anno) { return ocldBase.LegNuma(strDittaCorrente, tipo, serie, anno); }
+        // The number a new document takes: the last one of its type, series and year + 1.
+        public int LegNuma(string tipo, string serie, int anno) { return ocldBase.LegNuma(strDittaCorrente, tipo, serie, anno) + 1; }
 
         public override bool Salva(bool bDelete)
         {
@@ -189,6 +190,10 @@ namespace SytaVan
                 HostTables.Save(oApp, dsShared.Tables["TESTMAG"], "testmag", "codditt", "tm_tipork", "tm_anno", "tm_serie", "tm_numdoc");
             if (dsShared.Tables.Contains("CORPO"))
                 HostTables.Save(oApp, Renamed(dsShared.Tables["CORPO"], "ec_", "mm_"), "movmag", "codditt", "mm_tipork", "mm_anno", "mm_serie", "mm_numdoc", "mm_riga");
+            // A new document takes its number: the numbering moves on to it.
+            if (bNew && dsShared.Tables.Contains("TESTMAG"))
+                foreach (DataRow r in dsShared.Tables["TESTMAG"].Rows)
+                    ocldBase.AggNuma(strDittaCorrente, CLN__STD.NTSCStr(r["tm_tipork"]), CLN__STD.NTSCStr(r["tm_serie"]), CLN__STD.NTSCInt(r["tm_anno"]), CLN__STD.NTSCInt(r["tm_numdoc"]));
             return base.Salva(bDelete);
         }
 
@@ -397,13 +402,14 @@ namespace SytaVan
             DittaCorrente = string.IsNullOrEmpty(Ditta) ? oApp.Ditta : Ditta;
             Size = new Size(700, 500);
             var save = new Button { Text = "Salva", Dock = DockStyle.Bottom };
-            save.Click += (s, e) => { Grid.EndEdit(); HostTables.Save(oApp, Record, Table, Keys); Record.AcceptChanges(); };
+            save.Click += (s, e) => { Grid.EndEdit(); SalvaRecord(); Record.AcceptChanges(); };
             Controls.Add(Grid); Controls.Add(save);
             Load += (s, e) => { Record = Query(); Grid.DataSource = Record; Text = Table + " " + strComando; };
             return true;
         }
 
         protected virtual DataTable Query() { return new DataTable(); }
+        protected virtual void SalvaRecord() { HostTables.Save(oApp, Record, Table, Keys); }
     }
 
     public class FRM__CLIE : HostRecordForm
@@ -448,6 +454,14 @@ namespace SytaVan
             grvRighe.PopulateColumns();
             return oMenu.Query("SELECT * FROM testmag WHERE codditt = @p0 AND tm_tipork = @p1 AND tm_anno = @p2 AND tm_serie = @p3 AND tm_numdoc = @p4",
                 DittaCorrente, p.strTipo, p.nAnno, p.strAlfpar, p.nNumero);
+        }
+
+        // A document made here (its head is the entity's TESTMAG) is saved by the entity: head and lines.
+        protected override void SalvaRecord()
+        {
+            if (dsBoll == null || Record != dsBoll.Tables["TESTMAG"]) { base.SalvaRecord(); return; }
+            oCleBoll.bHasChanges = true;
+            oCleBoll.Salva(false);
         }
     }
 

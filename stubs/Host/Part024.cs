@@ -30,9 +30,10 @@ namespace SytaVan
             int anno = CLN__STD.NTSCInt(a[2]), conto = CLN__STD.NTSCInt(a[3]), numero = CLN__STD.NTSCInt(a[17]);
             try
             {
-            if (numero == 0) numero = oCleBoll.LegNuma(tipork, serie, anno) + 1;
+            if (numero == 0) numero = oCleBoll.LegNuma(tipork, serie, anno);
             oCleBoll.ApriDoc(DittaCorrente, false, tipork, anno, serie, numero, ref dsBoll);
             grRighe.DataSource = dsBoll.Tables["CORPO"];
+            grvRighe.PopulateColumns();
             testa = dsBoll.Tables["TESTMAG"];
             if (!oCleBoll.bNew)
             {
