@@ -72,6 +72,7 @@ namespace DevExpress.XtraGrid
             if (dataMember != null) Grid.DataMember = dataMember;
             Follow();
             Grid.DataSource = dataSource;
+            if (position != null) position.ListChanged += OnItemAddedAgain;
             if (v != null) v.RaiseDataSourceChanged();
         }
 
@@ -79,7 +80,7 @@ namespace DevExpress.XtraGrid
         CurrencyManager position;
         void Follow()
         {
-            if (position != null) { position.PositionChanged -= OnPositionChanged; position.ListChanged -= OnListChanged; }
+            if (position != null) { position.PositionChanged -= OnPositionChanged; position.ListChanged -= OnListChanged; position.ListChanged -= OnItemAddedAgain; }
             position = dataSource == null || Grid.BindingContext == null ? null : Grid.BindingContext[dataSource, dataMember ?? ""] as CurrencyManager;
             if (position != null) { position.PositionChanged += OnPositionChanged; position.ListChanged += OnListChanged; OnPositionChanged(position, EventArgs.Empty); }
         }
@@ -87,6 +88,13 @@ namespace DevExpress.XtraGrid
         // Mono's CurrencyManager hands a BindingSource's new list on to the grid with the old list's position, and the grid then
         // moves to a row the new list may not have: joined before the grid binds, this brings the position into the list first.
         void OnListChanged(object sender, ListChangedEventArgs e) { if (position.Position >= position.Count) position.Refresh(); }
+
+        // Mono's DataView reports a row added through AddNew as added again when the row is committed, and Mono's grid lays out
+        // another row for it, with no data behind it: joined after the grid binds, this takes that row out again.
+        void OnItemAddedAgain(object sender, ListChangedEventArgs e)
+        {
+            if (e.ListChangedType == ListChangedType.ItemAdded && Grid.Rows.Count - (Grid.NewRowIndex >= 0 ? 1 : 0) > position.Count) Grid.Rows.RemoveAt(position.Count);
+        }
 
         void OnPositionChanged(object sender, EventArgs e)
         {

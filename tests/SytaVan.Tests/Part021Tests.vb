@@ -145,6 +145,8 @@ Public Class Part021Tests
         Part008Tests.Scrivi(frm.grIva, frm.mi_flcee, "Merci")
         frm.tsGriglie.SelectedTabPage = frm.tabContropartite
         frm.grContro.Focus()
+        ' The line, committed as the user leaves the grid, shows once: above the new-item row, no blank row.
+        Assert.True(2 = g.Rows.Count AndAlso g.Rows(1).IsNewRow, g.Rows.Count.ToString)
         frm.grvContro.SetFocusedRowCellValue(frm.mc_percentuale, 50)
         frm.tlbSalva.PerformClick()
         Assert.True(1 = Esegui("SELECT * FROM LANBERIA_FEPA_MODELLI_IVA WHERE codditt = @p0", Ditta).Rows.Count, Log(menu))
