@@ -486,6 +486,12 @@ namespace Telerik.WinControls.UI
     {
       base.OnCellFormatting(e);
       if (!e.FormattingApplied && e.DesiredType == typeof(Image) && (e.Value == null || e.Value is DBNull)) { e.Value = null; e.FormattingApplied = true; }
+      // Mono's combo cell shows its value as it is: a combo column with a list shows the DisplayMember of the item whose ValueMember is the value.
+      if (!e.FormattingApplied && e.ColumnIndex >= 0 && Columns[e.ColumnIndex] is DataGridViewComboBoxColumn c && c.DataSource != null && e.Value != null && !(e.Value is DBNull) && !string.IsNullOrEmpty(c.ValueMember))
+      {
+        PropertyDescriptorCollection p = ListBindingHelper.GetListItemProperties(c.DataSource); PropertyDescriptor v = p.Find(c.ValueMember, true), d = p.Find(c.DisplayMember ?? "", true) ?? v;
+        if (v != null) foreach (object i in ListBindingHelper.GetList(c.DataSource) as IEnumerable ?? new object[0]) if (Equals(Convert.ToString(v.GetValue(i)), Convert.ToString(e.Value))) { e.Value = Convert.ToString(d.GetValue(i)); e.FormattingApplied = true; break; }
+      }
     }
   }
 

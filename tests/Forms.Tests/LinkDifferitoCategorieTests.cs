@@ -71,6 +71,10 @@ namespace Forms.Tests
 		public void AssociaCategorie_DuplicaCopiaLaRigaSelezionataSulTipoScelto()
 		{
 			TorroTia.frm_DiffAssociaCategorieLink form = ApriFatture();
+			// The link's row shows the category's description and the type's "type - description"; its cells keep the codes.
+			RadGridView testa = Campo<RadGridView>(form, "grdTesta");
+			System.Windows.Forms.DataGridViewRow riga = ((System.Windows.Forms.DataGridView)testa.Controls[0]).Rows[0];
+			Assert.Equal(new object[] { "Fatture", "FA - Fattura", 1, "FA" }, new[] { riga.Cells["CodCategoria"].FormattedValue, riga.Cells["TipologiaOggetto"].FormattedValue, testa.Rows[0].Cells["CodCategoria"].Value, testa.Rows[0].Cells["TipologiaOggetto"].Value });
 			Dialogo<TelerikWinFormGriglie.Frm_Seleziona>(f =>
 			{
 				Campo<RadDropDownList>(f, "cmb").SelectedValue = "NC";
@@ -80,7 +84,7 @@ namespace Forms.Tests
 
 			Assert.True(1 == System.Convert.ToInt32(Valore("SELECT CodCategoria FROM DIFF_LinkOggettiCategorie WHERE TipologiaOggetto = 'NC'")), Messaggi());
 			Assert.Equal("tm_numdoc", Valore("SELECT NomeCampoBus FROM DIFF_Link_CampiOggetto_CampiCategoria WHERE TipologiaOggetto = 'NC' AND CodCategoria = 1"));
-			Assert.Equal(2, Campo<RadGridView>(form, "grdTesta").Rows.Count);
+			Assert.Equal(2, testa.Rows.Count);
 		}
 	}
 }
