@@ -38,7 +38,8 @@ Public Class Part007Tests
         Return frm
     End Function
 
-    ' The invoice (testmag K) gets the ticked note's line; that note is marked as invoiced, the other is not.
+    ' The invoice (testmag K) gets the ticked note's line and the received document as typed; that note is marked as
+    ' invoiced, the other is not.
     <Fact>
     Public Sub Fdin_FatturaDifferitaDaDdt()
         Const Conto As Integer = 20020001
@@ -51,19 +52,9 @@ Public Class Part007Tests
         Assert.Equal(31, CInt(righe.Rows(0)("mm_ornum")))
         Assert.Equal("K", CStr(Esegui("SELECT tm_tiporkfat FROM testmag WHERE codditt = @p0 AND tm_tipork = 'M' AND tm_numdoc = 31", Ditta).Rows(0)(0)))
         Assert.Equal("", CStr(Esegui("SELECT tm_tiporkfat FROM testmag WHERE codditt = @p0 AND tm_tipork = 'M' AND tm_numdoc = 32", Ditta).Rows(0)(0)))
-    End Sub
-
-    ' The invoice carries the received document's date, series and number as typed.
-    <Fact>
-    Public Sub Fdin_DocumentoRicevutoSalvato()
-        Const Conto As Integer = 20020003
-        Ddt(Conto, 5)
-        Dim menu = NuovoMenu()
-        NuovaFattura(menu, Conto, 51, "A")
-        Dim fatt = Esegui("SELECT tm_datpar, tm_alfpar, tm_numpar FROM testmag WHERE codditt = @p0 AND tm_tipork = 'K' AND tm_conto = @p1", Ditta, Conto)
-        Assert.True(fatt.Rows.Count = 1, Log(menu))
+        ' The received document's date, series and number as typed.
         Assert.Equal(Today, CDate(fatt.Rows(0)("tm_datpar")))
-        Assert.Equal("A", CStr(fatt.Rows(0)("tm_alfpar")))
+        Assert.Equal("FD", CStr(fatt.Rows(0)("tm_alfpar")))
         Assert.Equal(9, CInt(fatt.Rows(0)("tm_numpar")))
     End Sub
 
