@@ -366,7 +366,7 @@ namespace Telerik.WinControls.UI
   public enum EditMode { OnValueChange, OnValidate }
   public class GridViewComboBoxColumn : GridViewDataColumn
   {
-    public GridViewComboBoxColumn() : base(new DataGridViewComboBoxColumn()) { }
+    public GridViewComboBoxColumn() : base(new DataGridViewComboBoxColumn { CellTemplate = new ListComboCell() }) { }
     public GridViewComboBoxColumn(string fieldName) : this() { Name = fieldName; FieldName = fieldName; }
     public GridViewComboBoxColumn(string uniqueName, string fieldName) : this() { Name = uniqueName; FieldName = fieldName; }
     internal GridViewComboBoxColumn(DataGridViewColumn native) : base(native) { }
@@ -377,6 +377,21 @@ namespace Telerik.WinControls.UI
     public RadDropDownStyle DropDownStyle { get; set; }
     public AutoCompleteMode AutoCompleteMode { get; set; }
     public bool DisplayMemberSort { get { return C.Sorted; } set { C.Sorted = value; } }
+  }
+  /// <summary>Mono's combo cell with a list starts its editor on the list's current item and commits the picked item's
+  /// text: the editor starts on the item shown in the cell, and a pick commits the item's ValueMember, as the original does.</summary>
+  internal sealed class ListComboCell : DataGridViewComboBoxCell
+  {
+    public override void InitializeEditingControl(int rowIndex, object initialFormattedValue, DataGridViewCellStyle dataGridViewCellStyle)
+    {
+      base.InitializeEditingControl(rowIndex, initialFormattedValue, dataGridViewCellStyle);
+      if (DataSource != null && DataGridView.EditingControl is ComboBox cb) cb.SelectedIndex = cb.FindStringExact(initialFormattedValue as string);
+    }
+    public override object ParseFormattedValue(object formattedValue, DataGridViewCellStyle cellStyle, TypeConverter formattedValueTypeConverter, TypeConverter valueTypeConverter)
+    {
+      if (IsInEditMode && DataGridView.EditingControl is ComboBox cb && cb.DataSource != null && !string.IsNullOrEmpty(cb.ValueMember) && Equals(formattedValue, cb.Text)) return cb.SelectedValue;
+      return base.ParseFormattedValue(formattedValue, cellStyle, formattedValueTypeConverter, valueTypeConverter);
+    }
   }
   public class GridViewCommandColumn : GridViewDataColumn
   {

@@ -50,7 +50,8 @@ namespace Forms.Tests
 		}
 
 		// A link saved without a category (type NC) beside the one of type FA: leaving it, the user stays on it with the
-		// required-column message naming the category column.
+		// required-column message naming the category column. Picking category "Fatture" in the cell's drop-down gives
+		// the link category 1, and the user can leave it.
 		[Fact]
 		public void AssociaCategorie_UnaRigaSenzaCategoriaHaIlMessaggioDellaCategoria()
 		{
@@ -63,6 +64,18 @@ namespace Forms.Tests
 
 			Assert.Same(senza.DataBoundItem, testa.CurrentRow.DataBoundItem);
 			Assert.Equal("Il campo Categoria è obbligatorio", senza.ErrorText);
+
+			// The screen at a size that shows its rows (here the hosted form stays at 200 x 100, where the head grid has
+			// no height), then the pick in the category cell's drop-down as the user makes it.
+			testa.FindForm().Size = new System.Drawing.Size(1000, 700);
+			testa.CurrentColumn = testa.Columns["CodCategoria"];
+			testa.BeginEdit();
+			System.Windows.Forms.ComboBox scelta = (System.Windows.Forms.ComboBox)((System.Windows.Forms.DataGridView)testa.Controls[0]).EditingControl;
+			scelta.SelectedIndex = scelta.FindStringExact("Fatture");
+			testa.CurrentRow = altra;
+
+			Assert.Equal(1, ((ClsDIFF_LinkOggettiCategorie)senza.DataBoundItem).CodCategoria);
+			Assert.Same(altra.DataBoundItem, testa.CurrentRow.DataBoundItem);
 		}
 
 		// Duplica associazione categorie oggetti on the link of type FA, type NC chosen in its dialog: the link and its
