@@ -139,9 +139,6 @@ namespace SytaVan
 
         public string GeneraTestoMemoCastelletti() { return ""; }
 
-        // The number a new deferred invoice takes: the last one of its type, series and year + 1.
-        public new int LegNuma(string tipo, string serie, int anno) { return ocldBase.LegNuma(strDittaCorrente, tipo, serie, anno) + 1; }
-
         // Saves the invoice (testmag K with the chosen notes' lines, its header as typed: the form's pending edit committed)
         // and marks those notes as invoiced by it.
         public bool SalvaDocumento(string strFiller)

@@ -31,9 +31,7 @@ Public Class Part007Tests
         frm.edTm_numpar.Text = "9"
         Dim g = CType(frm.grDDT.Controls(0), DataGridView)
         g.Focus()
-        g.CurrentCell = g.Rows(frm.dttDoc.Rows.IndexOf(frm.dttDoc.Select("tm_numdoc = " & nDdt)(0))).Cells(frm.xx_sel.Name)
-        ' A click on the check box.
-        GetType(DataGridView).GetMethod("OnCellContentClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(g, {New DataGridViewCellEventArgs(g.CurrentCell.ColumnIndex, g.CurrentCell.RowIndex)})
+        Part024Tests.Spunta(g, frm.dttDoc.Rows.IndexOf(frm.dttDoc.Select("tm_numdoc = " & nDdt)(0)), frm.xx_sel.Name)
         frm.tlbSalva.PerformClick()
         Return frm
     End Function

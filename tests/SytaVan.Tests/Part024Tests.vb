@@ -13,7 +13,7 @@ Public Class Part024Tests
     End Sub
 
     ' A click on the check box of a grid's cell.
-    Private Shared Sub Spunta(ByVal g As DataGridView, ByVal nRiga As Integer, ByVal strColonna As String)
+    Friend Shared Sub Spunta(ByVal g As DataGridView, ByVal nRiga As Integer, ByVal strColonna As String)
         g.CurrentCell = g.Rows(nRiga).Cells(strColonna)
         GetType(DataGridView).GetMethod("OnCellContentClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(g, {New DataGridViewCellEventArgs(g.CurrentCell.ColumnIndex, nRiga)})
     End Sub
