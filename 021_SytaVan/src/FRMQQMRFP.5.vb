@@ -192,8 +192,8 @@ Partial Public Class FRMQQMRFP
                 ' The audit fields are stamped only after the pre-save checks pass.
                 If Not TestPreSalva() Then Return False
                 'aggiorna campi standard
-                dsMrfp.Tables(oCleMrfp.strTabModelli).Rows(dcModelli.Position).Item("tb_operat") = oApp.User.Nome
-                dsMrfp.Tables(oCleMrfp.strTabModelli).Rows(dcModelli.Position).Item("tb_ultagg") = Now.ToString
+                CType(dcModelli.Current, DataRowView).Row.Item("tb_operat") = oApp.User.Nome
+                CType(dcModelli.Current, DataRowView).Row.Item("tb_ultagg") = Now.ToString
                 If nRes = Windows.Forms.DialogResult.Yes Then
                     ' If the header is not saved, the grids are not saved either.
                     If Not oCleMrfp.SalvaModello(False) Then Return False
@@ -279,7 +279,7 @@ Partial Public Class FRMQQMRFP
             ' With no current template, no grid is loaded and the call counts as done.
             If grvLista.NTSGetCurrentDataRow() Is Nothing Then Return True
             ' The grids are loaded for the current template's code and its causale.
-            oCleMrfp.ApriGriglie(dsMrfp, NTSCInt(dsMrfp.Tables(oCleMrfp.strTabModelli).Rows(dcModelli.Position)("tb_codmodello")), NTSCInt(dsMrfp.Tables(oCleMrfp.strTabModelli).Rows(dcModelli.Position)("tb_causale").ToString))
+            oCleMrfp.ApriGriglie(dsMrfp, NTSCInt(CType(dcModelli.Current, DataRowView).Row("tb_codmodello")), NTSCInt(CType(dcModelli.Current, DataRowView).Row("tb_causale").ToString))
             dcIva.DataSource = dsMrfp.Tables(oCleMrfp.strTabIva)
             dcFornitori.DataSource = dsMrfp.Tables(oCleMrfp.strTabFornitori)
             dcControp.DataSource = dsMrfp.Tables(oCleMrfp.strTabContropartite)

@@ -89,6 +89,15 @@ namespace DevExpress.XtraGrid
         // moves to a row the new list may not have: joined before the grid binds, this brings the position into the list first.
         void OnListChanged(object sender, ListChangedEventArgs e) { if (position.Position >= position.Count) position.Refresh(); }
 
+        // Mono's CurrencyManager, when a filter shortens its list, pushes its current item to the bound fields before it brings its
+        // position into the list: reading past the list's end fails, the reset stops there (the DataView swallows the error) and the
+        // grid keeps its old rows. Before the grid moves, the reset is run to its end with the bindings suspended, then for them.
+        internal void EndStoppedReset()
+        {
+            if (position == null || position.Position < position.Count) return;
+            position.SuspendBinding(); position.Refresh(); position.ResumeBinding(); position.Refresh();
+        }
+
         // Mono's DataView reports a row added through AddNew as added again when the row is committed, and Mono's grid lays out
         // another row for it, with no data behind it: joined after the grid binds, this takes that row out again.
         void OnItemAddedAgain(object sender, ListChangedEventArgs e)
@@ -474,6 +483,7 @@ namespace DevExpress.XtraGrid.Views.Base
             get { var g = Dgv; return g?.CurrentCell != null ? g.CurrentCell.RowIndex : GridControl.Position >= 0 ? GridControl.Position : InvalidRowHandle; }
             set
             {
+                GridControl?.EndStoppedReset();
                 var g = Dgv;
                 if (g == null || value < 0 || value >= g.Rows.Count) return;
                 int col = g.CurrentCell != null ? g.CurrentCell.ColumnIndex : FirstVisibleColumn();

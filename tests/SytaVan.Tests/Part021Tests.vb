@@ -172,4 +172,30 @@ Public Class Part021Tests
         frm.Close()
     End Sub
 
+    ' "Cerca" (a text typed in the list's search field, then left) finding one model shows that model with its VAT lines.
+    ' Searched again with the full list back and model 2 picked, the list shows only the model found.
+    <Fact>
+    Public Sub Mrfp_Cerca()
+        DatiBase()
+        For i = 1 To 3
+            Esegui("INSERT INTO LANBERIA_FEPA_ModelliRegistrazione (codditt, tb_codmodello, tb_descrmodello, tb_causale) VALUES (@p0, @p1, @p2, 11)", Ditta, i, {"ACQUISTI MERCI", "SERVIZI", "MANUTENZIONI"}(i - 1))
+        Next
+        Esegui("INSERT INTO LANBERIA_FEPA_MODELLI_IVA (codditt, mi_codmodello, mi_riga, mi_codiva, mi_aliqiva, mi_flcee) VALUES (@p0, 2, 1, 22, 22, 'M')", Ditta)
+        Dim menu = NuovoMenu()
+        Dim frm As FRMQQMRFP = ApriForm(menu, "FRMQQMRFP", "BNQQMRFP")
+        Dim cerca = Sub(strTesto As String)
+                        Scrivi(frm.edLista, strTesto)
+                        frm.grLista.Focus()
+                    End Sub
+        cerca("SERVIZI")
+        Assert.Equal("2", frm.edtb_codmodello.Text)
+        Assert.Equal(1, frm.grvIva.RowCount)
+        Assert.Equal("1", frm.grvIva.GetRowCellDisplayText(0, frm.mi_riga))
+        cerca("")
+        frm.grvLista.FocusedRowHandle = 1
+        cerca("MANUTENZIONI")
+        Assert.True(1 = frm.grvLista.RowCount AndAlso frm.edtb_codmodello.Text = "3", Log(menu))
+        frm.Close()
+    End Sub
+
 End Class
