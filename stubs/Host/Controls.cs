@@ -26,6 +26,10 @@ namespace SytaVan
         public string Tooltip { get; set; }
         public void NTSSetParam(CLE__MENU menu, string descr) { AccessibleDescription = descr; }
         public void NTSSetToolTip() { }
+
+        // Mono's label draws no line taller than the space left for it (its text format's LineLimit), so a caption whose font is
+        // taller than the label stays blank: it is drawn clipped, as on Windows.
+        public NTSLabel() { if (typeof(Label).GetField("string_format", System.Reflection.BindingFlags.NonPublic | System.Reflection.BindingFlags.Instance)?.GetValue(this) is StringFormat f) f.FormatFlags &= ~StringFormatFlags.LineLimit; }
     }
 
     public class NTSButton : SimpleButton
