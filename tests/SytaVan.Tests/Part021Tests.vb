@@ -194,7 +194,8 @@ Public Class Part021Tests
         cerca("")
         frm.grvLista.FocusedRowHandle = 1
         cerca("MANUTENZIONI")
-        Assert.True(1 = frm.grvLista.RowCount AndAlso frm.edtb_codmodello.Text = "3", Log(menu))
+        Assert.Equal(1, frm.grvLista.RowCount)
+        Assert.Equal("3", frm.edtb_codmodello.Text)
         frm.Close()
     End Sub
 
