@@ -202,7 +202,7 @@ CREATE TABLE testmag (
   tm_codvalu int NOT NULL DEFAULT 0,
   tm_coidcodice varchar(255) NOT NULL DEFAULT '',
   tm_commeca int NOT NULL DEFAULT 0,
-  tm_contfatt varchar(255) NOT NULL DEFAULT '',
+  tm_contfatt int NOT NULL DEFAULT 0,
   tm_conto int NOT NULL DEFAULT 0,
   tm_datapag datetime NULL,
   tm_datdoc datetime NULL,
@@ -1004,4 +1004,32 @@ CREATE TABLE anagpc (
   pc_accperi varchar(1) NOT NULL DEFAULT '',
   pc_tipacq varchar(1) NOT NULL DEFAULT '',
   pc_flci varchar(1) NOT NULL DEFAULT ''
+);
+
+-- 006's Importa search and console opening: the host release, the documents' further data, the customers' history, the stamp-duty table.
+CREATE TABLE release (
+  rel_maior int NOT NULL
+);
+IF NOT EXISTS (SELECT 1 FROM release) INSERT INTO release (rel_maior) VALUES (23);
+CREATE TABLE testmagc (
+  codditt varchar(12) NOT NULL,
+  tm_tipork varchar(50) NOT NULL,
+  tm_anno int NOT NULL,
+  tm_serie varchar(50) NOT NULL,
+  tm_numdoc int NOT NULL,
+  tm_numdocex varchar(50) NOT NULL DEFAULT '',
+  PRIMARY KEY (codditt, tm_tipork, tm_anno, tm_serie, tm_numdoc)
+);
+CREATE TABLE anasto (
+  as_codanag int NOT NULL,
+  as_datini datetime NOT NULL,
+  as_datfin datetime NULL,
+  as_persfg varchar(1) NOT NULL DEFAULT '',
+  as_codfis varchar(255) NOT NULL DEFAULT '',
+  as_pariva varchar(255) NOT NULL DEFAULT '',
+  PRIMARY KEY (as_codanag, as_datini)
+);
+CREATE TABLE tabbotr (
+  tb_codbotr int NOT NULL PRIMARY KEY,
+  tb_impftes decimal(18,6) NOT NULL DEFAULT 0
 );
