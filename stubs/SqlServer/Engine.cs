@@ -211,7 +211,7 @@ namespace SqlServerStandIn
                         Done(null); return;
                     }
                 case ProcedureStatementBody pb: StoreProc(pb.ProcedureReference.Name.BaseIdentifier.Value, "P", pb, pb is CreateProcedureStatement); return;
-                case FunctionStatementBody fb: StoreProc(fb.Name.BaseIdentifier.Value, fb.ReturnType is ScalarFunctionReturnType ? "FN" : "IF", fb, fb is CreateFunctionStatement); return;
+                case FunctionStatementBody fb: StoreProc(fb.Name.BaseIdentifier.Value, fb.ReturnType is ScalarFunctionReturnType ? "FN" : fb.ReturnType is SelectFunctionReturnType ? "IF" : "TF", fb, fb is CreateFunctionStatement); return;
                 case CreateTriggerStatement _: case AlterTriggerStatement _: Done(null); return;
                 case CreateDatabaseStatement cd:
                     {
@@ -734,34 +734,77 @@ namespace SqlServerStandIn
             return Convert.ToInt32(ret);
         }
 
-        /// <summary>The columns an inline table-valued function returns.</summary>
+        /// <summary>The columns a table-valued function returns (inline: its query's, multi-statement: its table's).</summary>
         public List<string> TableFunctionColumns(string name)
         {
-            var qs = ((ProcBody(name) as FunctionStatementBody)?.ReturnType as SelectFunctionReturnType)?.SelectStatement.QueryExpression as QuerySpecification;
-            if (qs == null) return new List<string>();
-            return qs.SelectElements.OfType<SelectScalarExpression>().Select(e => e.ColumnName?.Value ?? (e.Expression as ColumnReferenceExpression)?.MultiPartIdentifier.Identifiers.Last().Value).Where(n => n != null).ToList();
+            var body = ProcBody(name) as FunctionStatementBody;
+            if (body?.ReturnType is TableValuedFunctionReturnType tv) return tv.DeclareTableVariableBody.Definition.ColumnDefinitions.Select(c => c.ColumnIdentifier.Value).ToList();
+            if (!(body?.ReturnType is SelectFunctionReturnType rt)) return new List<string>();
+            var save = Frame; Frame = FunctionFrame(body, new object[0]);
+            try { var tr = new Translator(this, rt.SelectStatement); return Describe(tr.Emit(rt.SelectStatement).TrimEnd().TrimEnd(';'), tr.Vars).Select(c => c.Item1).ToList(); }
+            finally { Frame = save; }
         }
 
-        /// <summary>One column of the first row of an inline table-valued function (OUTER APPLY, through tsql_tvf).</summary>
-        public object CallTableFunction(string name, string col, object[] args)
+        /// <summary>All rows of a table-valued function as a JSON array of objects (through tsql_tvf; the query reads it with json_each).</summary>
+        public string CallTableFunction(string name, object[] args)
         {
             var body = ProcBody(name) as FunctionStatementBody;
-            if (body == null || !(body.ReturnType is SelectFunctionReturnType rt)) throw new SqlError(208, "Invalid object name '" + name + "'.");
+            if (body == null || !(body.ReturnType is SelectFunctionReturnType || body.ReturnType is TableValuedFunctionReturnType)) throw new SqlError(208, "Invalid object name '" + name + "'.");
+            var save = Frame; var saveOut = Out; long saveCount = RowCount; Frame = FunctionFrame(body, args); Out = new NullSink();
+            try
+            {
+                string sql; var vars = new HashSet<string>();
+                if (body.ReturnType is SelectFunctionReturnType rt) { var tr = new Translator(this, rt.SelectStatement); sql = "SELECT * FROM (" + tr.Emit(rt.SelectStatement).TrimEnd().TrimEnd(';') + ")"; vars = tr.Vars; }
+                else
+                {
+                    // RETURNS @t TABLE (...): the body fills a temp table of the function's own, emptied at each call
+                    var tv = (TableValuedFunctionReturnType)body.ReturnType; string vn = tv.DeclareTableVariableBody.VariableName.Value, real = "tvf:" + name + ":" + vn;
+                    Frame[vn.ToLowerInvariant()] = new Var(null, real);
+                    if (Scalar("SELECT 1 FROM sqlite_temp_master WHERE name = @n", P("@n", real)) == null) Exec(CreateTableSql(real, tv.DeclareTableVariableBody.Definition, true, new Translator(this, tv)));
+                    else Exec("DELETE FROM temp." + Translator.Q(real));
+                    try { RunList(body.StatementList.Statements); } catch (ReturnEx) { }
+                    sql = "SELECT * FROM temp." + Translator.Q(real);
+                }
+                using (var c = Command(sql, vars)) using (var r = c.ExecuteReader())
+                using (var ms = new MemoryStream())
+                {
+                    using (var w = new System.Text.Json.Utf8JsonWriter(ms))
+                    {
+                        w.WriteStartArray();
+                        while (r.Read())
+                        {
+                            w.WriteStartObject();
+                            for (int i = 0; i < r.FieldCount; i++)
+                                switch (r.IsDBNull(i) ? null : r.GetValue(i))
+                                {
+                                    case null: w.WriteNull(r.GetName(i)); break;
+                                    case long l: w.WriteNumber(r.GetName(i), l); break;
+                                    case double d: w.WriteNumber(r.GetName(i), d); break;
+                                    case byte[] bs: w.WriteBase64String(r.GetName(i), bs); break;
+                                    case object o: w.WriteString(r.GetName(i), Values.Text(o)); break;
+                                }
+                            w.WriteEndObject();
+                        }
+                        w.WriteEndArray();
+                    }
+                    return Encoding.UTF8.GetString(ms.ToArray());
+                }
+            }
+            finally { Frame = save; Out = saveOut; RowCount = saveCount; }
+        }
+        Dictionary<string, Var> FunctionFrame(FunctionStatementBody body, object[] args)
+        {
             var frame = new Dictionary<string, Var>();
             for (int i = 0; i < body.Parameters.Count; i++)
             {
                 var t = SqlType.Parse(TypeText(body.Parameters[i].DataType));
                 frame[body.Parameters[i].VariableName.Value.ToLowerInvariant()] = new Var(t, Values.Convert(i < args.Length ? args[i] : null, t));
             }
-            var save = Frame; Frame = frame;
-            try
-            {
-                var tr = new Translator(this, rt.SelectStatement);
-                using (var c = Command("SELECT " + Translator.Q(col) + " FROM (" + tr.Emit(rt.SelectStatement.QueryExpression) + ") LIMIT 1", tr.Vars))
-                    return c.ExecuteScalar() ?? DBNull.Value;
-            }
-            finally { Frame = save; }
+            return frame;
         }
+        /// <summary>The temp table behind a table variable (a multi-statement function's return table has a name of its own).</summary>
+        public string TableVarName(string name) => Frame.TryGetValue(name.ToLowerInvariant(), out var v) && v.Type == null && v.Value is string s ? s : name.ToLowerInvariant();
+        class NullSink : ISink { public void Rows(List<Column> cols, List<object[]> rows) { } public void Done(long? count) { } public void Info(string msg) { } }
 
         /// <summary>A scalar user function called from SQL (through tsql_udf).</summary>
         public object CallFunction(string name, object[] args)

@@ -96,7 +96,7 @@ namespace SqlServerStandIn
             F(c, "tsql_right", a => { string s = S(A(a, 0)); if (s == null || A(a, 1) == null) return null; int n = Math.Max(0, Math.Min(Convert.ToInt32(a[1]), s.Length)); return s.Substring(s.Length - n); });
             F(c, "tsql_xmltext", a => XmlText(A(a, 0), S(A(a, 1))));
             F(c, "tsql_udf", a => eng.CallFunction(S(a[0]), a.Skip(1).Select(N).ToArray()));
-            F(c, "tsql_tvf", a => eng.CallTableFunction(S(a[0]), S(a[1]), a.Skip(2).Select(N).ToArray()));
+            F(c, "tsql_tvf", a => eng.CallTableFunction(S(a[0]), a.Skip(1).Select(N).ToArray()));
             F(c, "tsql_typename", a => SqlType.Parse(S(A(a, 0)) == "INTEGER" ? "int" : S(A(a, 0)))?.Name);
             F(c, "tsql_typeinfo", a => TypeInfo(S(A(a, 0)), S(A(a, 1))));
             F(c, "tsql_typeid", a => { var n = SqlType.Parse(S(A(a, 0)) == "INTEGER" ? "int" : S(A(a, 0)))?.Name; return n != null && Catalog.TypeIds.TryGetValue(n, out int id) ? (object)(long)id : 231L; });

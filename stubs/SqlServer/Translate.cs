@@ -31,28 +31,44 @@ namespace SqlServerStandIn
                 l.Add(n);
             }
         }
-        // OUTER APPLY fn(args) AS x of an inline table-valued function: the join is dropped and each x.col (or an
-        // unqualified column the function returns) becomes tsql_tvf('fn', 'col', args), the column of its first row.
-        readonly Dictionary<string, (string fn, IList<ScalarExpression> args, List<string> cols)> applies = new Dictionary<string, (string, IList<ScalarExpression>, List<string>)>(StringComparer.OrdinalIgnoreCase);
+        // Table-valued functions run in the engine: tsql_tvf('fn', args) gives all their rows as a JSON array of objects.
+        // fn(args) AS x whose arguments are constants becomes a derived table over json_each. Where they name columns of the
+        // outer rows (CROSS/OUTER APPLY), it is joined as json_each(...) AS x, which SQLite evaluates for each row, and each
+        // x.col (or an unqualified column it returns that no table has) becomes json_extract(x.value, '$."col"'). A
+        // subquery under CROSS/OUTER APPLY is turned into such a JSON array too. OUTER APPLY is a LEFT JOIN ... ON 1.
+        readonly Dictionary<string, List<string>> applies = new Dictionary<string, List<string>>(StringComparer.OrdinalIgnoreCase);
         class ApplyCollector : TSqlFragmentVisitor
         {
             readonly Translator t; public ApplyCollector(Translator t) { this.t = t; }
+            public override void Visit(SchemaObjectFunctionTableReference sf)
+            {
+                if (t.IsTvf(sf) && Correlated(sf)) t.applies[Alias(sf)] = t.eng.TableFunctionColumns(sf.SchemaObject.BaseIdentifier.Value);
+            }
             public override void Visit(UnqualifiedJoin n)
             {
-                if (n.UnqualifiedJoinType == UnqualifiedJoinType.OuterApply && n.SecondTableReference is SchemaObjectFunctionTableReference sf && sf.Alias != null && t.eng.IsUserFunction(sf.SchemaObject.BaseIdentifier.Value))
-                    t.applies[sf.Alias.Value] = (sf.SchemaObject.BaseIdentifier.Value, sf.Parameters, t.eng.TableFunctionColumns(sf.SchemaObject.BaseIdentifier.Value));
+                if (IsApplyJoin(n) && n.SecondTableReference is QueryDerivedTable qd && qd.QueryExpression is QuerySpecification qs)
+                    t.applies[qd.Alias.Value] = qd.Columns.Count > 0 ? qd.Columns.Select(c => c.Value).ToList() : SelectNames(qs);
             }
         }
+        static bool IsApplyJoin(UnqualifiedJoin n) => n.UnqualifiedJoinType == UnqualifiedJoinType.CrossApply || n.UnqualifiedJoinType == UnqualifiedJoinType.OuterApply;
+        static string Alias(SchemaObjectFunctionTableReference sf) => sf.Alias?.Value ?? sf.SchemaObject.BaseIdentifier.Value;
+        static List<string> SelectNames(QuerySpecification qs) => qs.SelectElements.OfType<SelectScalarExpression>().Select(e => e.ColumnName?.Value ?? (e.Expression as ColumnReferenceExpression)?.MultiPartIdentifier.Identifiers.Last().Value).Where(n => n != null).ToList();
+        static bool Correlated(SchemaObjectFunctionTableReference sf) { var v = new ColumnFinder(); foreach (var p in sf.Parameters) p.Accept(v); return v.Found; }
+        class ColumnFinder : TSqlFragmentVisitor { public bool Found; public override void Visit(ColumnReferenceExpression n) { if (n.ColumnType == ColumnType.Regular) Found = true; } }
+        bool IsTvf(SchemaObjectFunctionTableReference sf) => eng.IsUserFunction(sf.SchemaObject.BaseIdentifier.Value);
+        string TvfCall(SchemaObjectFunctionTableReference sf) => "tsql_tvf(" + Lit(sf.SchemaObject.BaseIdentifier.Value) + (sf.Parameters.Count > 0 ? ", " + Args(sf.Parameters) : "") + ")";
+        static string JsonCol(string alias, string col) => "json_extract(" + (alias == null ? "value" : Q(alias) + ".value") + ", " + Lit("$.\"" + col.Replace("\"", "\\\"") + "\"") + ")";
         string ApplyColumn(ColumnReferenceExpression cr)
         {
             if (applies.Count == 0 || cr.MultiPartIdentifier == null || cr.MultiPartIdentifier.Count > 2) return null;
             var ids = cr.MultiPartIdentifier.Identifiers; string col = ids.Last().Value;
-            var hit = ids.Count == 2 ? (applies.TryGetValue(ids[0].Value, out var a) ? a : default) : applies.Values.FirstOrDefault(x => x.cols.Contains(col, StringComparer.OrdinalIgnoreCase));
-            if (hit.fn == null) return null;
-            return "tsql_tvf(" + Lit(hit.fn) + ", " + Lit(col) + (hit.args.Count > 0 ? ", " + Args(hit.args) : "") + ")";
+            var hit = ids.Count == 2 ? applies.FirstOrDefault(a => a.Key.Equals(ids[0].Value, StringComparison.OrdinalIgnoreCase))
+                : eng.ColumnType(cr, tables) != null ? default : applies.FirstOrDefault(a => a.Value.Contains(col, StringComparer.OrdinalIgnoreCase));
+            if (hit.Key == null) return null;
+            return JsonCol(hit.Key, hit.Value.FirstOrDefault(c => c.Equals(col, StringComparison.OrdinalIgnoreCase)) ?? col);
         }
 
-        bool IsApply(TSqlFragment n) => applies.Count > 0 && (n is ColumnReferenceExpression || n is UnqualifiedJoin);
+        bool IsApply(TSqlFragment n) => n is UnqualifiedJoin uj && IsApplyJoin(uj) || n is SchemaObjectFunctionTableReference sf && IsTvf(sf) || applies.Count > 0 && n is ColumnReferenceExpression;
         static bool Handled(TSqlFragment n) => n is FunctionCall || n is CastCall || n is ConvertCall || n is TryCastCall || n is TryConvertCall
             || n is BinaryExpression b && b.BinaryExpressionType == BinaryExpressionType.Add || n is GlobalVariableExpression || n is NamedTableReference
             || n is QuerySpecification || n is SelectScalarExpression || n is InsertSpecification || n is DeleteSpecification || n is AssignmentSetClause
@@ -160,7 +176,23 @@ namespace SqlServerStandIn
                 case LeftFunctionCall lf: return "tsql_left(" + Args(lf.Parameters) + ")";
                 case RightFunctionCall rf: return "tsql_right(" + Args(rf.Parameters) + ")";
                 case UnqualifiedJoin uj:
-                    return uj.SecondTableReference is SchemaObjectFunctionTableReference sf && sf.Alias != null && applies.ContainsKey(sf.Alias.Value) ? Emit(uj.FirstTableReference) : null;
+                    {
+                        if (!IsApplyJoin(uj)) return null;
+                        bool outer = uj.UnqualifiedJoinType == UnqualifiedJoinType.OuterApply; string right;
+                        if (uj.SecondTableReference is QueryDerivedTable qd && applies.TryGetValue(qd.Alias.Value, out var cols))
+                        {
+                            var inner = qd.Columns.Count > 0 ? SelectNames((QuerySpecification)qd.QueryExpression) : cols;
+                            right = "json_each((SELECT json_group_array(json_object(" + string.Join(", ", cols.Select((c, i) => Lit(c) + ", " + Q(inner[i]))) + ")) FROM (" + Emit(qd.QueryExpression) + "))) AS " + Q(qd.Alias.Value);
+                        }
+                        else right = Emit(uj.SecondTableReference);
+                        return Emit(uj.FirstTableReference) + (outer ? " LEFT JOIN " : " JOIN ") + right + (outer ? " ON 1" : "");
+                    }
+                case SchemaObjectFunctionTableReference sf:
+                    {
+                        string alias = Alias(sf);
+                        if (applies.ContainsKey(alias)) return "json_each(" + TvfCall(sf) + ") AS " + Q(alias);
+                        return "(SELECT " + string.Join(", ", eng.TableFunctionColumns(sf.SchemaObject.BaseIdentifier.Value).Select(c => JsonCol(null, c) + " AS " + Q(c))) + " FROM json_each(" + TvfCall(sf) + ")) AS " + Q(alias);
+                    }
                 case ColumnReferenceExpression cr:
                     if (ApplyColumn(cr) is string ac) return ac;
                     if (cr.MultiPartIdentifier == null || cr.MultiPartIdentifier.Count <= 2) return null;
@@ -183,7 +215,7 @@ namespace SqlServerStandIn
                     }
                 case QualifiedJoin qj2: // A JOIN B JOIN C ON .. ON ..: SQLite needs the inner join in parentheses
                     return Range(qj2.FirstTokenIndex, qj2.LastTokenIndex, new Dictionary<TSqlFragment, string> { [qj2.SecondTableReference] = "(" + Emit(qj2.SecondTableReference) + ")" });
-                case VariableTableReference vt: return "temp." + Q(vt.Variable.Name.ToLowerInvariant()) + (vt.Alias != null ? " AS " + Q(vt.Alias.Value) : "");
+                case VariableTableReference vt: return "temp." + Q(eng.TableVarName(vt.Variable.Name)) + (vt.Alias != null ? " AS " + Q(vt.Alias.Value) : "");
                 case QueryDerivedTable qd:
                     {
                         // (query) AS u(a, b): SQLite names no columns there, so the query is wrapped and its columns renamed
@@ -196,7 +228,8 @@ namespace SqlServerStandIn
                 case SelectSetVariable sv: return Emit(sv.Expression);
                 case TableHint _: return "";
                 case SelectScalarExpression se:
-                    return Emit(se.Expression) + (se.ColumnName != null ? " AS " + Q(se.ColumnName.Value ?? Text(se.ColumnName).Trim('\'', '[', ']')) : "");
+                    return Emit(se.Expression) + (se.ColumnName != null ? " AS " + Q(se.ColumnName.Value ?? Text(se.ColumnName).Trim('\'', '[', ']'))
+                        : se.Expression is ColumnReferenceExpression cr2 && ApplyColumn(cr2) != null ? " AS " + Q(cr2.MultiPartIdentifier.Identifiers.Last().Value) : "");
                 case QuerySpecification qs: return Query(qs);
                 case InsertSpecification ins:
                     if (ins.OutputClause != null || ins.OutputIntoClause != null) throw new SqlError(40000, "OUTPUT clause is not supported by the stand-in.");
