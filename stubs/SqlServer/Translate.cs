@@ -20,7 +20,34 @@ namespace SqlServerStandIn
             eng = e; toks = root.ScriptTokenStream; tables = Tables(root).ToList();
             root.Accept(new ApplyCollector(this));
             root.Accept(new Collector(this));
+            root.Accept(new ScopeCollector(this));
         }
+        // Where one alias names an applied function or subquery in one query and a table in another (a subquery's
+        // "F2" beside an applied "F2"), a column x.col belongs to the nearest query whose FROM names x; an unqualified
+        // column to a table of the queries around it (not one inside an applied subquery).
+        readonly List<(string alias, TableReference r, int from, int to)> scopes = new List<(string, TableReference, int, int)>();
+        class ScopeCollector : TSqlFragmentVisitor
+        {
+            readonly Translator t; public ScopeCollector(Translator t) { this.t = t; }
+            public override void Visit(QuerySpecification qs) { if (qs.FromClause != null) foreach (var r in qs.FromClause.TableReferences) Add(r, qs); }
+            void Add(TableReference r, QuerySpecification qs)
+            {
+                switch (r)
+                {
+                    case JoinTableReference j: Add(j.FirstTableReference, qs); Add(j.SecondTableReference, qs); break;
+                    case JoinParenthesisTableReference p: Add(p.Join, qs); break;
+                    case NamedTableReference n: t.scopes.Add((n.Alias?.Value ?? n.SchemaObject.BaseIdentifier.Value, n, qs.FirstTokenIndex, qs.LastTokenIndex)); break;
+                    case TableReferenceWithAlias a when a.Alias != null: t.scopes.Add((a.Alias.Value, a, qs.FirstTokenIndex, qs.LastTokenIndex)); break;
+                }
+            }
+        }
+        bool AppliedHere(ColumnReferenceExpression cr, string alias)
+        {
+            var near = scopes.Where(x => x.alias.Equals(alias, StringComparison.OrdinalIgnoreCase) && x.from <= cr.FirstTokenIndex && cr.LastTokenIndex <= x.to).OrderBy(x => x.to - x.from).FirstOrDefault();
+            return near.alias == null || !(near.r is NamedTableReference);
+        }
+        List<NamedTableReference> Visible(ColumnReferenceExpression cr) =>
+            scopes.Count == 0 ? tables : scopes.Where(x => x.from <= cr.FirstTokenIndex && cr.LastTokenIndex <= x.to).Select(x => x.r).OfType<NamedTableReference>().ToList();
         class Collector : TSqlFragmentVisitor
         {
             readonly Translator t; public Collector(Translator t) { this.t = t; }
@@ -63,8 +90,8 @@ namespace SqlServerStandIn
             if (applies.Count == 0 || cr.MultiPartIdentifier == null || cr.MultiPartIdentifier.Count > 2) return null;
             var ids = cr.MultiPartIdentifier.Identifiers; string col = ids.Last().Value;
             var hit = ids.Count == 2 ? applies.FirstOrDefault(a => a.Key.Equals(ids[0].Value, StringComparison.OrdinalIgnoreCase))
-                : eng.ColumnType(cr, tables) != null ? default : applies.FirstOrDefault(a => a.Value.Contains(col, StringComparer.OrdinalIgnoreCase));
-            if (hit.Key == null) return null;
+                : eng.ColumnType(cr, Visible(cr)) != null ? default : applies.FirstOrDefault(a => a.Value.Contains(col, StringComparer.OrdinalIgnoreCase));
+            if (hit.Key == null || ids.Count == 2 && !AppliedHere(cr, hit.Key)) return null;
             return JsonCol(hit.Key, hit.Value.FirstOrDefault(c => c.Equals(col, StringComparison.OrdinalIgnoreCase)) ?? col);
         }
 
@@ -73,7 +100,7 @@ namespace SqlServerStandIn
             || n is BinaryExpression b && b.BinaryExpressionType == BinaryExpressionType.Add || n is GlobalVariableExpression || n is NamedTableReference
             || n is QuerySpecification || n is SelectScalarExpression || n is InsertSpecification || n is DeleteSpecification || n is AssignmentSetClause
             || n is ColumnReferenceExpression c && c.MultiPartIdentifier != null && c.MultiPartIdentifier.Count > 2 || n is ParameterlessCall
-            || n is IIfCall || n is VariableTableReference || n is QualifiedJoin qj && qj.SecondTableReference is QualifiedJoin || n is BooleanComparisonExpression || n is QueryDerivedTable q && q.Columns.Count > 0 || n is BooleanTernaryExpression || n is SelectSetVariable || n is LeftFunctionCall || n is RightFunctionCall || n is TopRowFilter || n is TableHint || n is UpdateSpecification;
+            || n is IIfCall || n is VariableTableReference || n is QualifiedJoin qj && qj.SecondTableReference is JoinTableReference || n is BooleanComparisonExpression || n is QueryDerivedTable q && q.Columns.Count > 0 || n is BooleanTernaryExpression || n is SelectSetVariable || n is LeftFunctionCall || n is RightFunctionCall || n is TopRowFilter || n is TableHint || n is UpdateSpecification;
 
         public string Emit(TSqlFragment f)
         {
@@ -213,7 +240,7 @@ namespace SqlServerStandIn
                         if (num(bc.FirstExpression) || num(bc.SecondExpression) || bc.FirstExpression is ColumnReferenceExpression && bc.SecondExpression is ColumnReferenceExpression) return null;
                         return Range(bc.FirstTokenIndex, bc.LastTokenIndex, new Dictionary<TSqlFragment, string> { [bc.SecondExpression] = "(" + Emit(bc.SecondExpression) + ") COLLATE NOCASE" });
                     }
-                case QualifiedJoin qj2: // A JOIN B JOIN C ON .. ON ..: SQLite needs the inner join in parentheses
+                case QualifiedJoin qj2: // A JOIN B JOIN C ON .. ON .. (or A JOIN B CROSS APPLY C ON ..): SQLite needs the inner join in parentheses
                     return Range(qj2.FirstTokenIndex, qj2.LastTokenIndex, new Dictionary<TSqlFragment, string> { [qj2.SecondTableReference] = "(" + Emit(qj2.SecondTableReference) + ")" });
                 case VariableTableReference vt: return "temp." + Q(eng.TableVarName(vt.Variable.Name)) + (vt.Alias != null ? " AS " + Q(vt.Alias.Value) : "");
                 case QueryDerivedTable qd:

@@ -104,4 +104,118 @@ Public Class Part006Tests
         Assert.True(cle.DatiAllegati_TestPreCancella(dr))
     End Sub
 
+    ' The ERP's sales documents of March: invoice 20 to ALFA SRL (recipient code ABC1234, a line at 22% and one at 10%,
+    ' one instalment by bank transfer) and invoice 21 to a customer whose VAT number starts with 8, which the search rejects.
+    Private Shared Sub FattureDaImportare()
+        Esegui("INSERT INTO tabtpbf (codditt, tb_codtpbf, tb_destpbf) VALUES (@p0, 1, 'Fattura')", Ditta)
+        Esegui("INSERT INTO LANBERIA_FE_Map_TipiDocumento (codditt, hh_tipork, hh_tipobf, hh_tipo_doc_fe, hh_dt_ini_val, hh_dt_fine_val) VALUES (@p0, 'A', 0, 'TD01', '2019-01-01', '2099-12-31')", Ditta)
+        Esegui("INSERT INTO LANBERIA_FE_Map_ModalitaPagamento (ID_TipoPagamento, ID_CodicePagamento, ModalitaPagamento) VALUES (1, 0, 'MP05')")
+        Esegui("INSERT INTO tabciva (codditt, tb_codciva, tb_desciva, tb_aliq) VALUES (@p0, 22, 'IVA 22%', 22), (@p0, 10, 'IVA 10%', 10)", Ditta)
+        Esegui("INSERT INTO tabpaga (codditt, tb_codpaga, tb_despaga, tb_tippaga) VALUES (@p0, 1, 'Bonifico 30 gg', 1)", Ditta)
+        Esegui("INSERT INTO anagra (codditt, an_conto, an_descr1, an_persfg, an_pariva, an_codfis, an_coduffpa, an_indir, an_cap, an_citta, an_prov) VALUES " &
+               "(@p0, 1101, 'ALFA SRL', 'G', '01234567897', '01234567897', 'ABC1234', 'Via Roma 1', '20100', 'Milano', 'MI'), " &
+               "(@p0, 1102, 'CIRCOLO BETA', 'G', '80012345678', '80012345678', '', 'Via Po 2', '10100', 'Torino', 'TO')", Ditta)
+        Esegui("INSERT INTO testmag (codditt, tm_tipork, tm_anno, tm_serie, tm_numdoc, tm_conto, tm_datdoc, tm_tipobf, tm_codpaga, tm_totdoc, tm_impsca_1, tm_datsca_1, tm_tippaga_1) VALUES " &
+               "(@p0, 'A', 2026, 'A', 20, 1101, '2026-03-10', 1, 1, 354, 354, '2026-04-09', 1), (@p0, 'A', 2026, 'A', 21, 1102, '2026-03-12', 1, 1, 122, 122, '2026-04-11', 1)", Ditta)
+        Esegui("INSERT INTO movmag (codditt, mm_tipork, mm_anno, mm_serie, mm_numdoc, mm_riga, mm_descr, mm_quant, mm_prezzo, mm_valore, mm_codiva) VALUES " &
+               "(@p0, 'A', 2026, 'A', 20, 1, 'Consulenza', 2, 100, 200, 22), (@p0, 'A', 2026, 'A', 20, 2, 'Manuale tecnico', 1, 100, 100, 10), (@p0, 'A', 2026, 'A', 21, 1, 'Quota', 1, 100, 100, 22)", Ditta)
+    End Sub
+
+    ' Importa as the toolbar opens it (FRMIMPORT on the console's entity): Ricerca on March, then Conferma.
+    Private Shared Function Importa(menu As CLE__MENU, frm As FRMQQCOFE) As FRMIMPORT
+        Dim imp As FRMIMPORT = frm.NTSNewFormModal("FRMIMPORT")
+        imp.InitEntity(frm.oCleCofe)
+        Assert.True(imp.Init(menu, New CLE__CLDP, Ditta))
+        imp.Show()
+        Application.DoEvents()
+        imp.edAnno.Text = "2026"
+        imp.edDaData.Text = "2026-03-01"
+        imp.edAData.Text = "2026-03-31"
+        Assert.True(imp.Ricerca(), Log(menu))
+        imp.Conferma()
+        Return imp
+    End Function
+
+    ' Importa: the search lists the invoice to bring in and the rejected one with its reason; Conferma brings the
+    ' invoice into the console with its e-invoice data.
+    <Fact>
+    Public Sub Cofe_ImportaRicercaEConferma()
+        FattureDaImportare()
+        Dim menu = NuovoMenu()
+        Dim frm = Apri(menu)
+        Dim imp = Importa(menu, frm)
+        Dim ric = imp.dsRicerca.Tables(FRMIMPORT.IMP_RICERCA)
+        Assert.Equal({20}, ric.Rows.Cast(Of DataRow).Select(Function(r) CInt(r("tm_numdoc"))).ToArray)
+        Assert.Equal("TD01", ric.Rows(0)("hh_TD"))
+        Assert.Equal("ALFA SRL", ric.Rows(0)("xx_ragsoc"))
+        Dim scarti = imp.dsRicerca.Tables(FRMIMPORT.IMP_SCARTI)
+        Assert.Equal({21}, scarti.Rows.Cast(Of DataRow).Select(Function(r) CInt(r("ic_numdoc"))).ToArray)
+        Assert.StartsWith("E007 - Documento con P.Iva/Cod.Fisc. non correttamente valorizzati", CStr(scarti.Rows(0)("ic_ScartoDesc")))
+        imp.Close()
+        ' The console lists the invoice (the step after its licence check), with its e-invoice data.
+        Dim ds As DataSet = Nothing
+        Assert.True(frm.oCleCofe.oCldCofe.ApriDatiBusiness(Ditta, 2026, "A", "", "ZZZ", 0, 999999999, 0, 999999999, #1/1/2026#, #12/31/2026#, 0, "", CLEQQCOFE.TIPOLOGIA_CLIENTE_TUTTI_COD, False, ds))
+        Dim dtt = ds.Tables(FRMQQCOFE.TESTA)
+        Assert.Equal({20}, dtt.Rows.Cast(Of DataRow).Select(Function(r) CInt(r("hh_numdoc"))).ToArray)
+        Assert.Equal(354D, CDec(dtt.Rows(0)("hh_xxtotdoc")))
+        Dim id = CInt(dtt.Rows(0)("hh_Id_DatiGenerali"))
+        Dim dg = Esegui("SELECT TipoDocumento, Numero, ClienteCodiceDestinatario, ClienteDenominazione, ImportoTotaleDocumento FROM LANBERIA_FE_DatiGenerali WHERE ID_DatiGenerali = @p0", id).Rows(0)
+        Assert.Equal({"TD01", "20/A", "ABC1234", "ALFA SRL"}, {dg(0), dg(1), dg(2), dg(3)})
+        Assert.Equal(354D, CDec(dg(4)))
+        Assert.Equal({"Consulenza", "Manuale tecnico"}, Esegui("SELECT Descrizione FROM LANBERIA_FE_DettLinee WHERE ID_DatiGenerali = @p0 ORDER BY NumeroLinea", id).Rows.Cast(Of DataRow).Select(Function(r) CStr(r(0))).ToArray)
+        Assert.Equal("MP05", Esegui("SELECT ModalitaPagamento FROM LANBERIA_FE_DettPagamento WHERE ID_DatiGenerali = @p0", id).Rows(0)(0))
+        frm.Close()
+    End Sub
+
+    ' Generating the XML (Simulazione from the toolbar) of the imported invoice: the run stops at Business File's
+    ' e-invoice module check (it stays); behind it, the invoice the console built is written as the FatturaPA file.
+    <Fact>
+    Public Sub Cofe_SimulazioneGeneraXmlFattura()
+        FattureDaImportare()
+        Dim menu = NuovoMenu()
+        Dim frm = Apri(menu)
+        Importa(menu, frm).Close()
+        Dim cle = frm.oCleCofe
+        Dim ds As DataSet = Nothing
+        Assert.True(cle.oCldCofe.ApriDatiBusiness(Ditta, 2026, "A", "", "ZZZ", 0, 999999999, 0, 999999999, #1/1/2026#, #12/31/2026#, 0, "", CLEQQCOFE.TIPOLOGIA_CLIENTE_TUTTI_COD, False, ds))
+        cle.dsShared = ds
+        cle.AssociaEventiADsShared()
+        frm.dsCofe = ds
+        frm.CaricaGriglia()
+        Dim dr = ds.Tables(FRMQQCOFE.TESTA).Rows(0)
+        dr("xx_selezionato") = "S"
+        frm.GenerazioneFatturaElettronica(True, False)
+        Dim id = CInt(dr("hh_Id_DatiGenerali"))
+        Assert.Contains("Modulo fatturazione elettronica non abilitato", CStr(Esegui("SELECT hh_note FROM LANBERIA_FE_TestMag WHERE hh_Id_DatiGenerali = @p0", id).Rows(0)(0)))
+        ' Behind the check: the invoice structure, made into the FatturaPA 1.2.1 file and validated as 052 does.
+        Dim fattura As FattElettrScambio.FatturaElettronicaType = Nothing
+        Dim strErr As String = ""
+        Assert.True(cle.CreazioneStrutturaDatiFattElettr(id, fattura, strErr), strErr)
+        Dim par As New Lanveren.BusinessObject.GestoreFramework.ClsFE_Parametri With {
+            .Tramisttente_IdPaese = "IT", .Tramisttente_IdCodice = "09876543210", .Cedente_IdPaese = "IT", .Cedente_IdCodice = "09876543210",
+            .Cedente_Denominazione = "DEMO SRL", .Cedente_RegimeFiscale = "RF01", .Cedente_Indirizzo = "Via Dante 3", .Cedente_Cap = "20121",
+            .Cedente_Comune = "Milano", .Cedente_Nazione = "IT", .Cedente_Rea_Presente = False}
+        Dim sdk As New Lanveren.Sdk.IntegrazioneSdk.ClsIntegrazioneSdk
+        Dim flags = Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic
+        Dim args As Object() = {fattura, par, Nothing, ""}
+        Assert.True(CBool(GetType(Lanveren.Sdk.IntegrazioneSdk.ClsIntegrazioneSdk).GetMethod("CreazioneOggettoFatturazioneElettronica", flags, Nothing,
+            {GetType(FattElettrScambio.FatturaElettronicaType), par.GetType, GetType(FattElettr_1_2_1.FatturaElettronicaType).MakeByRefType, GetType(String).MakeByRefType}, Nothing).Invoke(sdk, args)), CStr(args(3)))
+        Dim tipoXml = GetType(Lanveren.Sdk.IntegrazioneSdk.ClsIntegrazioneSdk).GetNestedType("enumTipoXml", Reflection.BindingFlags.NonPublic)
+        Dim scrivi As Object() = {[Enum].Parse(tipoXml, "FINALE"), GetType(FattElettr_1_2_1.FatturaElettronicaType), args(2), "IT09876543210_00001.xml", Nothing, ""}
+        Assert.True(CBool(GetType(Lanveren.Sdk.IntegrazioneSdk.ClsIntegrazioneSdk).GetMethod("ScriviFileXml", flags).Invoke(sdk, scrivi)), CStr(scrivi(5)))
+        Dim path = CStr(scrivi(4))
+        Try
+            Dim xsd As New Lanveren.BusinessObject.GestoreFramework.ClsXml
+            Assert.True(xsd.ValidazioneXml(path, xsd.XsdFatturaElettronica_v1_2_1, strErr), strErr)
+            Dim body = System.Xml.Linq.XDocument.Load(path).Root.Element("FatturaElettronicaBody")
+            Dim beni = body.Element("DatiBeniServizi")
+            Assert.Equal({"Consulenza", "Manuale tecnico"}, beni.Elements("DettaglioLinee").Select(Function(l) l.Element("Descrizione").Value).ToArray)
+            Assert.Equal({"10.00:100.00:10.00", "22.00:200.00:44.00"}, beni.Elements("DatiRiepilogo").Select(Function(r) r.Element("AliquotaIVA").Value & ":" & r.Element("ImponibileImporto").Value & ":" & r.Element("Imposta").Value).ToArray)
+            Assert.Equal("354.00", body.Element("DatiGenerali").Element("DatiGeneraliDocumento").Element("ImportoTotaleDocumento").Value)
+        Finally
+            IO.File.Delete(path)
+        End Try
+        frm.Close()
+    End Sub
+
 End Class
