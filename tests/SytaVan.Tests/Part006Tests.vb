@@ -180,11 +180,12 @@ Public Class Part006Tests
         Assert.True(cle.oCldCofe.ApriDatiBusiness(Ditta, 2026, "A", "", "ZZZ", 0, 999999999, 0, 999999999, #1/1/2026#, #12/31/2026#, 0, "", CLEQQCOFE.TIPOLOGIA_CLIENTE_TUTTI_COD, False, ds))
         cle.dsShared = ds
         cle.AssociaEventiADsShared()
-        frm.dsCofe = ds
-        frm.CaricaGriglia()
+        ' The toolbar's Simulazione, for each selected row (the console's states, which Business File gives, stay out).
         Dim dr = ds.Tables(FRMQQCOFE.TESTA).Rows(0)
-        dr("xx_selezionato") = "S"
-        frm.GenerazioneFatturaElettronica(True, False)
+        Dim ok As Boolean
+        Assert.True(cle.CheckPrinotBeforeGeneraFE(True, Ditta, dr, True))
+        Assert.True(cle.GenerazioneFatturaElettronica(True, False, dr, ok))
+        Assert.False(ok)
         Dim id = CInt(dr("hh_Id_DatiGenerali"))
         Assert.Contains("Modulo fatturazione elettronica non abilitato", CStr(Esegui("SELECT hh_note FROM LANBERIA_FE_TestMag WHERE hh_Id_DatiGenerali = @p0", id).Rows(0)(0)))
         ' Behind the check: the invoice structure, made into the FatturaPA 1.2.1 file and validated as 052 does.
@@ -200,14 +201,19 @@ Public Class Part006Tests
         Dim args As Object() = {fattura, par, Nothing, ""}
         Assert.True(CBool(GetType(Lanveren.Sdk.IntegrazioneSdk.ClsIntegrazioneSdk).GetMethod("CreazioneOggettoFatturazioneElettronica", flags, Nothing,
             {GetType(FattElettrScambio.FatturaElettronicaType), par.GetType, GetType(FattElettr_1_2_1.FatturaElettronicaType).MakeByRefType, GetType(String).MakeByRefType}, Nothing).Invoke(sdk, args)), CStr(args(3)))
+        CType(args(2), FattElettr_1_2_1.FatturaElettronicaType).FatturaElettronicaHeader.DatiTrasmissione.ProgressivoInvio = "00001"
         Dim tipoXml = GetType(Lanveren.Sdk.IntegrazioneSdk.ClsIntegrazioneSdk).GetNestedType("enumTipoXml", Reflection.BindingFlags.NonPublic)
         Dim scrivi As Object() = {[Enum].Parse(tipoXml, "FINALE"), GetType(FattElettr_1_2_1.FatturaElettronicaType), args(2), "IT09876543210_00001.xml", Nothing, ""}
-        Assert.True(CBool(GetType(Lanveren.Sdk.IntegrazioneSdk.ClsIntegrazioneSdk).GetMethod("ScriviFileXml", flags).Invoke(sdk, scrivi)), CStr(scrivi(5)))
+        Assert.True(CBool(GetType(Lanveren.Sdk.IntegrazioneSdk.ClsIntegrazioneSdk).GetMethod("ScriviFileXml", flags, Nothing,
+            {tipoXml, GetType(Type), GetType(Object), GetType(String), GetType(String).MakeByRefType, GetType(String).MakeByRefType}, Nothing).Invoke(sdk, scrivi)), CStr(scrivi(5)))
         Dim path = CStr(scrivi(4))
         Try
             Dim xsd As New Lanveren.BusinessObject.GestoreFramework.ClsXml
             Assert.True(xsd.ValidazioneXml(path, xsd.XsdFatturaElettronica_v1_2_1, strErr), strErr)
-            Dim body = System.Xml.Linq.XDocument.Load(path).Root.Element("FatturaElettronicaBody")
+            Dim root = System.Xml.Linq.XDocument.Load(path).Root
+            Assert.Equal("FPR12", root.Attribute("versione").Value)
+            Assert.Equal("ABC1234", root.Element("FatturaElettronicaHeader").Element("DatiTrasmissione").Element("CodiceDestinatario").Value)
+            Dim body = root.Element("FatturaElettronicaBody")
             Dim beni = body.Element("DatiBeniServizi")
             Assert.Equal({"Consulenza", "Manuale tecnico"}, beni.Elements("DettaglioLinee").Select(Function(l) l.Element("Descrizione").Value).ToArray)
             Assert.Equal({"10.00:100.00:10.00", "22.00:200.00:44.00"}, beni.Elements("DatiRiepilogo").Select(Function(r) r.Element("AliquotaIVA").Value & ":" & r.Element("ImponibileImporto").Value & ":" & r.Element("Imposta").Value).ToArray)
