@@ -207,6 +207,12 @@ Public Class Part006Tests
         Assert.True(CBool(GetType(Lanveren.Sdk.IntegrazioneSdk.ClsIntegrazioneSdk).GetMethod("ScriviFileXml", flags, Nothing,
             {tipoXml, GetType(Type), GetType(Object), GetType(String), GetType(String).MakeByRefType, GetType(String).MakeByRefType}, Nothing).Invoke(sdk, scrivi)), CStr(scrivi(5)))
         Dim path = CStr(scrivi(4))
+        ' 052 reads the schemas beside the core library, which the test runner runs from a copy of its own.
+        Dim strXsd As String = IO.Path.Combine(IO.Path.GetDirectoryName(GetType(Lanveren.BusinessObject.GestoreFramework.ClsXml).Assembly.Location), "Xsd")
+        IO.Directory.CreateDirectory(strXsd)
+        For Each f As String In IO.Directory.GetFiles(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Xsd"))
+            IO.File.Copy(f, IO.Path.Combine(strXsd, IO.Path.GetFileName(f)), True)
+        Next
         Try
             Dim xsd As New Lanveren.BusinessObject.GestoreFramework.ClsXml
             Assert.True(xsd.ValidazioneXml(path, xsd.XsdFatturaElettronica_v1_2_1, strErr), strErr)
