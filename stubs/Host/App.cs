@@ -58,12 +58,9 @@ namespace SytaVan
             return c;
         }
 
-        public string ConnectionFor(DBTIPO tipo)
-        {
-            if (tipo != DBTIPO.MASTER) return ConnectionString;
-            var b = new SqlConnectionStringBuilder(ConnectionString) { InitialCatalog = "master" };
-            return b.ConnectionString;
-        }
+        // Every kind of database is the ERP database here: the host's MASTER database holds the suite's objects too
+        // (the e-invoice storage asks it for the new general-data id).
+        public string ConnectionFor(DBTIPO tipo) { return ConnectionString; }
 
         // Translation hook: texts are shown as written.
         public string Tr(ref object sender, long id, string text) { return text; }

@@ -1005,3 +1005,38 @@ CREATE TABLE anagpc (
   pc_tipacq varchar(1) NOT NULL DEFAULT '',
   pc_flci varchar(1) NOT NULL DEFAULT ''
 );
+
+-- Received e-invoices (019, 024): article barcodes and supplier codes, withholding-tax payees, workflow processes.
+CREATE TABLE barcode (
+  codditt varchar(12) NOT NULL,
+  bc_code varchar(255) NOT NULL,
+  bc_codart varchar(255) NOT NULL DEFAULT '',
+  PRIMARY KEY (codditt, bc_code)
+);
+
+CREATE TABLE codarfo (
+  codditt varchar(12) NOT NULL,
+  caf_codart varchar(255) NOT NULL,
+  caf_conto int NOT NULL,
+  caf_codarfo varchar(255) NOT NULL DEFAULT '',
+  PRIMARY KEY (codditt, caf_codart, caf_conto)
+);
+
+CREATE TABLE d7percip (
+  codditt varchar(12) NOT NULL,
+  pe_7conto int NOT NULL,
+  pe_7codanag int NOT NULL DEFAULT 0,
+  PRIMARY KEY (codditt, pe_7conto)
+);
+
+CREATE TABLE wfmproces (
+  mpr_idproces int NOT NULL,
+  mpr_stato varchar(255) NOT NULL DEFAULT '',
+  PRIMARY KEY (mpr_idproces)
+);
+
+CREATE TABLE wfiproces (
+  ipr_idproces int NOT NULL,
+  ipr_note varchar(255) NOT NULL DEFAULT '',
+  PRIMARY KEY (ipr_idproces)
+);

@@ -14,6 +14,7 @@ namespace SqlServerStandIn
         readonly Dictionary<int, List<TSqlFragment>> starts = new Dictionary<int, List<TSqlFragment>>();
         readonly HashSet<TSqlFragment> active = new HashSet<TSqlFragment>();
         public readonly HashSet<string> Vars = new HashSet<string>();
+        readonly HashSet<ScalarExpression> dates = new HashSet<ScalarExpression>(); // values for date columns (INSERT ... SELECT)
         readonly List<NamedTableReference> tables;
         public Translator(Engine e, TSqlFragment root)
         {
@@ -228,7 +229,7 @@ namespace SqlServerStandIn
                 case SelectSetVariable sv: return Emit(sv.Expression);
                 case TableHint _: return "";
                 case SelectScalarExpression se:
-                    return Emit(se.Expression) + (se.ColumnName != null ? " AS " + Q(se.ColumnName.Value ?? Text(se.ColumnName).Trim('\'', '[', ']'))
+                    return (dates.Contains(se.Expression) ? AsDate(se.Expression) : Emit(se.Expression)) + (se.ColumnName != null ? " AS " + Q(se.ColumnName.Value ?? Text(se.ColumnName).Trim('\'', '[', ']'))
                         : se.Expression is ColumnReferenceExpression cr2 && ApplyColumn(cr2) != null ? " AS " + Q(cr2.MultiPartIdentifier.Identifiers.Last().Value) : "");
                 case QuerySpecification qs: return Query(qs);
                 case InsertSpecification ins:
@@ -247,6 +248,16 @@ namespace SqlServerStandIn
                                     if (decl != null && SqlType.Parse(decl).IsDate) repl[row.ColumnValues[i]] = AsDate(row.ColumnValues[i]);
                                 }
                             if (repl.Count > 0) src = Range(vs.FirstTokenIndex, vs.LastTokenIndex, repl);
+                        }
+                        else if (ins.InsertSource is SelectInsertSource sis && sis.Select is QuerySpecification iq && ins.Target is NamedTableReference tt2 && ins.Columns.Count > 0)
+                        {
+                            // INSERT ... SELECT 'yyyyMMdd': a value for a date column is brought to the stored form too
+                            var cols = eng.TableColumns(tt2.SchemaObject.BaseIdentifier.Value);
+                            for (int i = 0; i < iq.SelectElements.Count && i < ins.Columns.Count; i++)
+                            {
+                                var decl = cols.FirstOrDefault(c => c.Item1.Equals(ins.Columns[i].MultiPartIdentifier.Identifiers.Last().Value, StringComparison.OrdinalIgnoreCase)).Item2;
+                                if (decl != null && SqlType.Parse(decl).IsDate && iq.SelectElements[i] is SelectScalarExpression de && !(de.Expression is ColumnReferenceExpression)) dates.Add(de.Expression);
+                            }
                         }
                         return "INSERT INTO " + Emit(ins.Target) + (ins.Columns.Count > 0 ? " (" + string.Join(", ", ins.Columns.Select(c => Q(c.MultiPartIdentifier.Identifiers.Last().Value))) + ") " : " ") + (src ?? Emit(ins.InsertSource));
                     }

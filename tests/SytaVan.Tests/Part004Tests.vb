@@ -56,7 +56,7 @@ Public Class Part004Tests
         Dim obj As Object = Nothing, strErr As String = ""
         Assert.True(busf.FattElettr_GetObjFattElettrStreamXml(versione, busf.GetUTF8ByteArray(File.ReadAllText(strFile)), obj, strErr), strErr)
         ' The new general-data id comes from the ERP database's function (CLDHHBUSF.Get_IDDatiGenerali asks the host's
-        ' MASTER connection for it, which the host stand-in points at the server's master database).
+        ' MASTER connection, the ERP database, for it).
         Dim nId As Integer = CInt(Esegui("SELECT dbo.Fnc_LANBERIA_Get_New_DatiGenerali()").Rows(0)(0))
         Try
             Assert.True(busf.ocldHhBusF.Insert_FE_XML(obj, nId, "A", 0, strErr), strErr & Log(menu))

@@ -97,7 +97,67 @@ Public Class Part019Tests
         frm.Dispose()
     End Sub
 
-    Private Shared Function FatturaXml(ByVal strPivaDestinatario As String) As String
+    ' Manual import of a received invoice with the optional sections (reason, withholding, pension fund, discount, order /
+    ' contract / receipt references with their lines, transport, article code and other data on a line). By hand it
+    ' stores the body, stops at the archiving (the Business File integration module's check) and its clean-up removes
+    ' what it stored. Behind that check each section is stored, the posting procedures run (a registration of the same
+    ' document already in the ERP gets linked) and the console lists the invoice; the step of Elimina behind the archive
+    ' module's check empties the tables.
+    <Fact>
+    Public Sub Faep_ImportManuale_SezioniFacoltative()
+        DittaEFornitore()
+        Dim menu = NuovoMenu()
+        Dim frm = ApriConsolle(menu)
+        Dim strFile As String = IO.Path.Combine(IO.Path.GetTempPath(), "p019_" & Guid.NewGuid.ToString("N"), "IT05550550550_00B01.xml")
+        IO.Directory.CreateDirectory(IO.Path.GetDirectoryName(strFile))
+        IO.File.WriteAllText(strFile, FatturaXml("01234567890", True))
+        Dim strWarning As String = "", strErr As String = ""
+        Assert.True(frm.oCleFaep.EsecuzioneManuale({strFile}, New Date(2026, 12, 1), strWarning, strErr), strErr)
+        Assert.Contains("IMPORTATI 0 DOCUMENTI", strWarning)
+        Assert.Contains("Modulo integrazione con Business non presente", Log(menu))
+        Assert.Equal(0, Esegui("SELECT * FROM LANBERIA_FE_DatiGenerali").Rows.Count)
+        Assert.DoesNotContain("Invalid", CStr(Esegui("SELECT lg_descrizione FROM LANBERIA_FEPA_Log").Rows(0)(0)))
+        Dim nId As Integer = ImportaFattura(frm, "IT05550550550_00B01")
+        For Each t In {"DatiGenerali_Ritenuta", "DatiCassaPrev", "ScontoMaggTesta", "Causali", "DatiOrdineAcq", "RifNuLinOrdAcq", "DatiContratto", "RifNuLinContr",
+                       "DatiRicezione", "RifNuLinDatiRic", "DatiTrasporto", "CodiceArticolo", "AltriDatiGest"}
+            Assert.True(Esegui("SELECT * FROM LANBERIA_FE_" & t & " WHERE ID_DatiGenerali = @p0", nId).Rows.Count = 1, t)
+        Next
+        Assert.Equal(4D, CDec(Esegui("SELECT AlCassa FROM LANBERIA_FE_DatiCassaPrev WHERE ID_DatiGenerali = @p0", nId).Rows(0)(0)))
+        Assert.Equal(41, CInt(Esegui("SELECT ie_numreg FROM LANBERIA_FEPA_Fatture WHERE ie_nome_fattura = 'IT05550550550_00B01'").Rows(0)(0)))
+        frm.edDaConto.Text = "20030001"
+        frm.edAConto.Text = "20030001"
+        frm.cmdRicerca_Click(frm, EventArgs.Empty)
+        Assert.Equal({"IT05550550550_00B01"}, frm.dsFaep.Tables("LANBERIA_FEPA_Fatture").Rows.Cast(Of DataRow).Select(Function(r) CStr(r("ie_nome_fattura"))).ToArray)
+        Assert.True(frm.oCleFaep.oCldFaep.CancellazioneFatturaInBusiness(nId, strErr), strErr)
+        For Each t In {"DatiGenerali", "DatiGenerali_Ritenuta", "Causali", "RifNuLinContr", "DatiTrasporto", "CodiceArticolo", "AltriDatiGest", "DettLinee"}
+            Assert.True(Esegui("SELECT * FROM LANBERIA_FE_" & t & " WHERE ID_DatiGenerali = @p0", nId).Rows.Count = 0, t)
+        Next
+        frm.Dispose()
+    End Sub
+
+    ' The company and the supplier 20030001, with a registration of its document 77 already in the ERP.
+    Friend Shared Sub DittaEFornitore()
+        Esegui("DELETE FROM tabanaz WHERE codditt = @p0; INSERT INTO tabanaz (codditt, tb_azrags, tb_azpiva) VALUES (@p0, 'DEMO SPA', '01234567890')", Ditta)
+        Esegui("INSERT INTO anagra (codditt, an_conto, an_descr1, an_tipo, an_pariva) VALUES (@p0, 20030001, 'FORNITORE SRL', 'F', '05550550550')", Ditta)
+        Esegui("INSERT INTO prinot (codditt, pn_datreg, pn_numreg, pn_riga, pn_conto, pn_contocf, pn_numdoc, pn_datdocu) VALUES (@p0, '2026-11-22', 41, 1, 20030001, 20030001, 77, '2026-11-20')", Ditta)
+    End Sub
+
+    ' The received invoice strNome of supplier 20030001 with the optional sections (document 77, its line, article
+    ' ART01, refers to the supplier's order 5), imported as the console's AnalizzaFatture does behind the archiving's
+    ' check: the body stored, the console row written, the posting procedures run. Gives the general-data id.
+    Friend Shared Function ImportaFattura(ByVal frm As FRMQQFAEP, ByVal strNome As String) As Integer
+        Dim obj As Object = Nothing, strErr As String = "", nId As Integer
+        Dim busf = frm.oCleFaep.ocleBusf
+        Assert.True(busf.FattElettr_GetObjFattElettrStreamXml(Lanveren.BusinessObject.Utilities.Utility.ClsVersione.VersioneFatturaElettronica.Versione_1_2_1, busf.GetUTF8ByteArray(FatturaXml("01234567890", True)), obj, strErr), strErr)
+        Assert.True(busf.InsertXML_Acquisto(CType(obj, FattElettr_1_2_1.FatturaElettronicaType), 0, nId, strErr), strErr)
+        NuovaFattura(strNome, "9301", 20030001, "A")
+        Esegui("UPDATE LANBERIA_FEPA_Fatture SET ie_Id_DatiGenerali = @p0, ie_numDocBus = 77 WHERE ie_nome_fattura = @p1", nId, strNome)
+        Assert.True(frm.oCleFaep.oCldFaep.CallSpRegistrazionePrimaNota(strNome, "9301", strErr), strErr)
+        Assert.True(frm.oCleFaep.oCldFaep.CallSpPer(strNome, "9301", strErr), strErr)
+        Return nId
+    End Function
+
+    Private Shared Function FatturaXml(ByVal strPivaDestinatario As String, Optional ByVal bSezioni As Boolean = False) As String
         Return "<?xml version=""1.0"" encoding=""UTF-8""?>" &
             "<p:FatturaElettronica versione=""FPR12"" xmlns:p=""http://ivaservizi.agenziaentrate.gov.it/docs/xsd/fatture/v1.2"">" &
             "<FatturaElettronicaHeader><DatiTrasmissione><IdTrasmittente><IdPaese>IT</IdPaese><IdCodice>05550550550</IdCodice></IdTrasmittente>" &
@@ -106,8 +166,18 @@ Public Class Part019Tests
             "<Sede><Indirizzo>VIA ROMA 1</Indirizzo><CAP>20100</CAP><Comune>MILANO</Comune><Nazione>IT</Nazione></Sede></CedentePrestatore>" &
             "<CessionarioCommittente><DatiAnagrafici><IdFiscaleIVA><IdPaese>IT</IdPaese><IdCodice>" & strPivaDestinatario & "</IdCodice></IdFiscaleIVA><Anagrafica><Denominazione>CLIENTE SPA</Denominazione></Anagrafica></DatiAnagrafici>" &
             "<Sede><Indirizzo>VIA VERDI 2</Indirizzo><CAP>10100</CAP><Comune>TORINO</Comune><Nazione>IT</Nazione></Sede></CessionarioCommittente></FatturaElettronicaHeader>" &
-            "<FatturaElettronicaBody><DatiGenerali><DatiGeneraliDocumento><TipoDocumento>TD01</TipoDocumento><Divisa>EUR</Divisa><Data>2026-11-20</Data><Numero>A01</Numero><ImportoTotaleDocumento>122.00</ImportoTotaleDocumento></DatiGeneraliDocumento></DatiGenerali>" &
-            "<DatiBeniServizi><DettaglioLinee><NumeroLinea>1</NumeroLinea><Descrizione>CONSULENZA</Descrizione><PrezzoUnitario>100.00</PrezzoUnitario><PrezzoTotale>100.00</PrezzoTotale><AliquotaIVA>22.00</AliquotaIVA></DettaglioLinee>" &
+            "<FatturaElettronicaBody><DatiGenerali><DatiGeneraliDocumento><TipoDocumento>TD01</TipoDocumento><Divisa>EUR</Divisa><Data>2026-11-20</Data>" &
+            If(bSezioni, "<Numero>77</Numero><DatiRitenuta><TipoRitenuta>RT02</TipoRitenuta><ImportoRitenuta>20.00</ImportoRitenuta><AliquotaRitenuta>20.00</AliquotaRitenuta><CausalePagamento>A</CausalePagamento></DatiRitenuta>" &
+                "<DatiCassaPrevidenziale><TipoCassa>TC22</TipoCassa><AlCassa>4.00</AlCassa><ImportoContributoCassa>4.00</ImportoContributoCassa><ImponibileCassa>100.00</ImponibileCassa><AliquotaIVA>22.00</AliquotaIVA></DatiCassaPrevidenziale>" &
+                "<ScontoMaggiorazione><Tipo>SC</Tipo><Percentuale>5.00</Percentuale></ScontoMaggiorazione><ImportoTotaleDocumento>122.00</ImportoTotaleDocumento><Causale>FORNITURA DI NOVEMBRE</Causale></DatiGeneraliDocumento>" &
+                "<DatiOrdineAcquisto><RiferimentoNumeroLinea>1</RiferimentoNumeroLinea><IdDocumento>5</IdDocumento><Data>2026-11-10</Data></DatiOrdineAcquisto>" &
+                "<DatiContratto><RiferimentoNumeroLinea>1</RiferimentoNumeroLinea><IdDocumento>C-2026</IdDocumento></DatiContratto>" &
+                "<DatiRicezione><RiferimentoNumeroLinea>1</RiferimentoNumeroLinea><IdDocumento>R-9</IdDocumento></DatiRicezione>" &
+                "<DatiTrasporto><MezzoTrasporto>FURGONE</MezzoTrasporto><NumeroColli>2</NumeroColli><DataInizioTrasporto>2026-11-18</DataInizioTrasporto></DatiTrasporto></DatiGenerali>",
+                "<Numero>A01</Numero><ImportoTotaleDocumento>122.00</ImportoTotaleDocumento></DatiGeneraliDocumento></DatiGenerali>") &
+            "<DatiBeniServizi><DettaglioLinee><NumeroLinea>1</NumeroLinea>" & If(bSezioni, "<CodiceArticolo><CodiceTipo>INTERNO</CodiceTipo><CodiceValore>ART01</CodiceValore></CodiceArticolo>", "") &
+            "<Descrizione>CONSULENZA</Descrizione>" & If(bSezioni, "<Quantita>8.00</Quantita>", "") & "<PrezzoUnitario>" & If(bSezioni, "12.50", "100.00") & "</PrezzoUnitario><PrezzoTotale>100.00</PrezzoTotale><AliquotaIVA>22.00</AliquotaIVA>" &
+            If(bSezioni, "<AltriDatiGestionali><TipoDato>LOTTO</TipoDato><RiferimentoTesto>L-123</RiferimentoTesto></AltriDatiGestionali>", "") & "</DettaglioLinee>" &
             "<DatiRiepilogo><AliquotaIVA>22.00</AliquotaIVA><ImponibileImporto>100.00</ImponibileImporto><Imposta>22.00</Imposta><EsigibilitaIVA>I</EsigibilitaIVA></DatiRiepilogo></DatiBeniServizi></FatturaElettronicaBody>" &
             "</p:FatturaElettronica>"
     End Function
