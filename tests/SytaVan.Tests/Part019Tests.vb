@@ -5,7 +5,7 @@
 ''' </summary>
 Public Class Part019Tests
 
-    Private Shared Function ApriConsolle(ByVal menu As CLE__MENU, Optional ByVal par As CLE__CLDP = Nothing) As FRMQQFAEP
+    Friend Shared Function ApriConsolle(ByVal menu As CLE__MENU, Optional ByVal par As CLE__CLDP = Nothing) As FRMQQFAEP
         Dim frm As New FRMQQFAEP
         Assert.True(frm.Init(menu, par, Ditta))
         frm.InitControls()

@@ -79,6 +79,32 @@ Public Class Part024Tests
         Assert.Equal(88, CInt(testa.Rows(0)("tm_numpar")))
     End Sub
 
+    ' Opened from 019 (APRI;invoice;SdI id;supplier) for a received invoice whose line refers to the supplier's order 5:
+    ' the XML's lines are listed with their article code, and Nuovo matches them to the order's lines by our article
+    ' code (the supplier's scheme): order 5 and its line are ticked.
+    <Fact>
+    Public Sub Feim_ApertaDaFaep_RigheXmlAbbinateAllOrdine()
+        Part019Tests.DittaEFornitore()
+        Esegui("INSERT INTO artico (codditt, ar_codart, ar_descr) VALUES (@p0, 'ART01', 'BULLONE M4')", Ditta)
+        Esegui("INSERT INTO testord (codditt, td_tipork, td_anno, td_serie, td_numord, td_conto, td_flevas, td_datord) VALUES (@p0, 'O', 2026, ' ', 5, 20030001, 'N', '2026-11-10')", Ditta)
+        Esegui("INSERT INTO movord (codditt, mo_tipork, mo_anno, mo_serie, mo_numord, mo_riga, mo_codart, mo_descr, mo_quant, mo_prezzo, mo_flevas, mo_codiva) " &
+               "VALUES (@p0, 'O', 2026, ' ', 5, 1, 'ART01', 'VITE M4', 10, 12.5, 'N', 22)", Ditta)
+        Esegui("INSERT INTO LANBERIA_FEPA_SchemiFattureDifferite (codditt, tb_codschema, tb_codice_articolo_nostro, tb_articolo_codice_tipo) VALUES (@p0, 1, 'S', 'INTERNO')", Ditta)
+        Esegui("INSERT INTO LANBERIA_FE_AnagraExt (codditt, hh_conto, hh_destdiv, hh_codschema) VALUES (@p0, 20030001, 0, 1)", Ditta)
+        Dim menu = NuovoMenu()
+        Part019Tests.ImportaFattura(Part019Tests.ApriConsolle(menu), "IT05550550550_00B02")
+        Dim frm As FRMQQFEIM = ApriForm(menu, "FRMQQFEIM", "BNQQFEIM", New CLE__CLDP With {.strPar1 = "BNQQFAEP", .strParam = "APRI;IT05550550550_00B02;9301;20030001"})
+        Assert.True(frm IsNot Nothing AndAlso frm.bCalledFromConsFE, Log(menu))
+        Dim xml = frm.oCleFEIM.dttXml_Ordini_R
+        Assert.True(xml IsNot Nothing AndAlso xml.Rows.Count = 1, Log(menu))
+        Assert.Equal("ART01", CStr(xml.Rows(0)("XmlOrdineRArtCod")))
+        frm.tlbNuovo.PerformClick()
+        Assert.Equal("S", CStr(frm.dsTesta.Tables("TESTORD").Select("td_numord = 5")(0)("xx_selez")))
+        Dim riga = frm.dsHlmo.Tables("MOVORD").Select("mo_numord = 5")(0)
+        Assert.Equal("S", CStr(riga("xx_seleziona")))
+        Assert.Equal(8D, CDec(riga("xx_quadaeva")))
+    End Sub
+
     ' The VAT competence date may lie at most one year before or after the registration: else nothing is saved.
     <Fact>
     Public Sub Feim_CompetenzaIvaFuoriAnnoNonSalva()
