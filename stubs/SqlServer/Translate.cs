@@ -14,13 +14,41 @@ namespace SqlServerStandIn
         readonly Dictionary<int, List<TSqlFragment>> starts = new Dictionary<int, List<TSqlFragment>>();
         readonly HashSet<TSqlFragment> active = new HashSet<TSqlFragment>();
         public readonly HashSet<string> Vars = new HashSet<string>();
+        readonly HashSet<ScalarExpression> dates = new HashSet<ScalarExpression>(); // values for date columns (INSERT ... SELECT)
         readonly List<NamedTableReference> tables;
         public Translator(Engine e, TSqlFragment root)
         {
             eng = e; toks = root.ScriptTokenStream; tables = Tables(root).ToList();
             root.Accept(new ApplyCollector(this));
             root.Accept(new Collector(this));
+            root.Accept(new ScopeCollector(this));
         }
+        // Where one alias names an applied function or subquery in one query and a table in another (a subquery's
+        // "F2" beside an applied "F2"), a column x.col belongs to the nearest query whose FROM names x; an unqualified
+        // column to a table of the queries around it (not one inside an applied subquery).
+        readonly List<(string alias, TableReference r, int from, int to)> scopes = new List<(string, TableReference, int, int)>();
+        class ScopeCollector : TSqlFragmentVisitor
+        {
+            readonly Translator t; public ScopeCollector(Translator t) { this.t = t; }
+            public override void Visit(QuerySpecification qs) { if (qs.FromClause != null) foreach (var r in qs.FromClause.TableReferences) Add(r, qs); }
+            void Add(TableReference r, QuerySpecification qs)
+            {
+                switch (r)
+                {
+                    case JoinTableReference j: Add(j.FirstTableReference, qs); Add(j.SecondTableReference, qs); break;
+                    case JoinParenthesisTableReference p: Add(p.Join, qs); break;
+                    case NamedTableReference n: t.scopes.Add((n.Alias?.Value ?? n.SchemaObject.BaseIdentifier.Value, n, qs.FirstTokenIndex, qs.LastTokenIndex)); break;
+                    case TableReferenceWithAlias a when a.Alias != null: t.scopes.Add((a.Alias.Value, a, qs.FirstTokenIndex, qs.LastTokenIndex)); break;
+                }
+            }
+        }
+        bool AppliedHere(ColumnReferenceExpression cr, string alias)
+        {
+            var near = scopes.Where(x => x.alias.Equals(alias, StringComparison.OrdinalIgnoreCase) && x.from <= cr.FirstTokenIndex && cr.LastTokenIndex <= x.to).OrderBy(x => x.to - x.from).FirstOrDefault();
+            return near.alias == null || !(near.r is NamedTableReference);
+        }
+        List<NamedTableReference> Visible(ColumnReferenceExpression cr) =>
+            scopes.Count == 0 ? tables : scopes.Where(x => x.from <= cr.FirstTokenIndex && cr.LastTokenIndex <= x.to).Select(x => x.r).OfType<NamedTableReference>().ToList();
         class Collector : TSqlFragmentVisitor
         {
             readonly Translator t; public Collector(Translator t) { this.t = t; }
@@ -31,33 +59,49 @@ namespace SqlServerStandIn
                 l.Add(n);
             }
         }
-        // OUTER APPLY fn(args) AS x of an inline table-valued function: the join is dropped and each x.col (or an
-        // unqualified column the function returns) becomes tsql_tvf('fn', 'col', args), the column of its first row.
-        readonly Dictionary<string, (string fn, IList<ScalarExpression> args, List<string> cols)> applies = new Dictionary<string, (string, IList<ScalarExpression>, List<string>)>(StringComparer.OrdinalIgnoreCase);
+        // Table-valued functions run in the engine: tsql_tvf('fn', args) gives all their rows as a JSON array of objects.
+        // fn(args) AS x whose arguments are constants becomes a derived table over json_each. Where they name columns of the
+        // outer rows (CROSS/OUTER APPLY), it is joined as json_each(...) AS x, which SQLite evaluates for each row, and each
+        // x.col (or an unqualified column it returns that no table has) becomes json_extract(x.value, '$."col"'). A
+        // subquery under CROSS/OUTER APPLY is turned into such a JSON array too. OUTER APPLY is a LEFT JOIN ... ON 1.
+        readonly Dictionary<string, List<string>> applies = new Dictionary<string, List<string>>(StringComparer.OrdinalIgnoreCase);
         class ApplyCollector : TSqlFragmentVisitor
         {
             readonly Translator t; public ApplyCollector(Translator t) { this.t = t; }
+            public override void Visit(SchemaObjectFunctionTableReference sf)
+            {
+                if (t.IsTvf(sf) && Correlated(sf)) t.applies[Alias(sf)] = t.eng.TableFunctionColumns(sf.SchemaObject.BaseIdentifier.Value);
+            }
             public override void Visit(UnqualifiedJoin n)
             {
-                if (n.UnqualifiedJoinType == UnqualifiedJoinType.OuterApply && n.SecondTableReference is SchemaObjectFunctionTableReference sf && sf.Alias != null && t.eng.IsUserFunction(sf.SchemaObject.BaseIdentifier.Value))
-                    t.applies[sf.Alias.Value] = (sf.SchemaObject.BaseIdentifier.Value, sf.Parameters, t.eng.TableFunctionColumns(sf.SchemaObject.BaseIdentifier.Value));
+                if (IsApplyJoin(n) && n.SecondTableReference is QueryDerivedTable qd && qd.QueryExpression is QuerySpecification qs)
+                    t.applies[qd.Alias.Value] = qd.Columns.Count > 0 ? qd.Columns.Select(c => c.Value).ToList() : SelectNames(qs);
             }
         }
+        static bool IsApplyJoin(UnqualifiedJoin n) => n.UnqualifiedJoinType == UnqualifiedJoinType.CrossApply || n.UnqualifiedJoinType == UnqualifiedJoinType.OuterApply;
+        static string Alias(SchemaObjectFunctionTableReference sf) => sf.Alias?.Value ?? sf.SchemaObject.BaseIdentifier.Value;
+        static List<string> SelectNames(QuerySpecification qs) => qs.SelectElements.OfType<SelectScalarExpression>().Select(e => e.ColumnName?.Value ?? (e.Expression as ColumnReferenceExpression)?.MultiPartIdentifier.Identifiers.Last().Value).Where(n => n != null).ToList();
+        static bool Correlated(SchemaObjectFunctionTableReference sf) { var v = new ColumnFinder(); foreach (var p in sf.Parameters) p.Accept(v); return v.Found; }
+        class ColumnFinder : TSqlFragmentVisitor { public bool Found; public override void Visit(ColumnReferenceExpression n) { if (n.ColumnType == ColumnType.Regular) Found = true; } }
+        bool IsTvf(SchemaObjectFunctionTableReference sf) => eng.IsUserFunction(sf.SchemaObject.BaseIdentifier.Value);
+        string TvfCall(SchemaObjectFunctionTableReference sf) => "tsql_tvf(" + Lit(sf.SchemaObject.BaseIdentifier.Value) + (sf.Parameters.Count > 0 ? ", " + Args(sf.Parameters) : "") + ")";
+        static string JsonCol(string alias, string col) => "json_extract(" + (alias == null ? "value" : Q(alias) + ".value") + ", " + Lit("$.\"" + col.Replace("\"", "\\\"") + "\"") + ")";
         string ApplyColumn(ColumnReferenceExpression cr)
         {
             if (applies.Count == 0 || cr.MultiPartIdentifier == null || cr.MultiPartIdentifier.Count > 2) return null;
             var ids = cr.MultiPartIdentifier.Identifiers; string col = ids.Last().Value;
-            var hit = ids.Count == 2 ? (applies.TryGetValue(ids[0].Value, out var a) ? a : default) : applies.Values.FirstOrDefault(x => x.cols.Contains(col, StringComparer.OrdinalIgnoreCase));
-            if (hit.fn == null) return null;
-            return "tsql_tvf(" + Lit(hit.fn) + ", " + Lit(col) + (hit.args.Count > 0 ? ", " + Args(hit.args) : "") + ")";
+            var hit = ids.Count == 2 ? applies.FirstOrDefault(a => a.Key.Equals(ids[0].Value, StringComparison.OrdinalIgnoreCase))
+                : eng.ColumnType(cr, Visible(cr)) != null ? default : applies.FirstOrDefault(a => a.Value.Contains(col, StringComparer.OrdinalIgnoreCase));
+            if (hit.Key == null || ids.Count == 2 && !AppliedHere(cr, hit.Key)) return null;
+            return JsonCol(hit.Key, hit.Value.FirstOrDefault(c => c.Equals(col, StringComparison.OrdinalIgnoreCase)) ?? col);
         }
 
-        bool IsApply(TSqlFragment n) => applies.Count > 0 && (n is ColumnReferenceExpression || n is UnqualifiedJoin);
+        bool IsApply(TSqlFragment n) => n is UnqualifiedJoin uj && IsApplyJoin(uj) || n is SchemaObjectFunctionTableReference sf && IsTvf(sf) || applies.Count > 0 && n is ColumnReferenceExpression;
         static bool Handled(TSqlFragment n) => n is FunctionCall || n is CastCall || n is ConvertCall || n is TryCastCall || n is TryConvertCall
             || n is BinaryExpression b && b.BinaryExpressionType == BinaryExpressionType.Add || n is GlobalVariableExpression || n is NamedTableReference
             || n is QuerySpecification || n is SelectScalarExpression || n is InsertSpecification || n is DeleteSpecification || n is AssignmentSetClause
             || n is ColumnReferenceExpression c && c.MultiPartIdentifier != null && c.MultiPartIdentifier.Count > 2 || n is ParameterlessCall
-            || n is IIfCall || n is VariableTableReference || n is QualifiedJoin qj && qj.SecondTableReference is QualifiedJoin || n is BooleanComparisonExpression || n is QueryDerivedTable q && q.Columns.Count > 0 || n is BooleanTernaryExpression || n is SelectSetVariable || n is LeftFunctionCall || n is RightFunctionCall || n is TopRowFilter || n is TableHint || n is UpdateSpecification;
+            || n is IIfCall || n is VariableTableReference || n is QualifiedJoin qj && qj.SecondTableReference is JoinTableReference || n is BooleanComparisonExpression || n is QueryDerivedTable q && q.Columns.Count > 0 || n is BooleanTernaryExpression || n is SelectSetVariable || n is LeftFunctionCall || n is RightFunctionCall || n is TopRowFilter || n is TableHint || n is UpdateSpecification;
 
         public string Emit(TSqlFragment f)
         {
@@ -160,7 +204,23 @@ namespace SqlServerStandIn
                 case LeftFunctionCall lf: return "tsql_left(" + Args(lf.Parameters) + ")";
                 case RightFunctionCall rf: return "tsql_right(" + Args(rf.Parameters) + ")";
                 case UnqualifiedJoin uj:
-                    return uj.SecondTableReference is SchemaObjectFunctionTableReference sf && sf.Alias != null && applies.ContainsKey(sf.Alias.Value) ? Emit(uj.FirstTableReference) : null;
+                    {
+                        if (!IsApplyJoin(uj)) return null;
+                        bool outer = uj.UnqualifiedJoinType == UnqualifiedJoinType.OuterApply; string right;
+                        if (uj.SecondTableReference is QueryDerivedTable qd && applies.TryGetValue(qd.Alias.Value, out var cols))
+                        {
+                            var inner = qd.Columns.Count > 0 ? SelectNames((QuerySpecification)qd.QueryExpression) : cols;
+                            right = "json_each((SELECT json_group_array(json_object(" + string.Join(", ", cols.Select((c, i) => Lit(c) + ", " + Q(inner[i]))) + ")) FROM (" + Emit(qd.QueryExpression) + "))) AS " + Q(qd.Alias.Value);
+                        }
+                        else right = Emit(uj.SecondTableReference);
+                        return Emit(uj.FirstTableReference) + (outer ? " LEFT JOIN " : " JOIN ") + right + (outer ? " ON 1" : "");
+                    }
+                case SchemaObjectFunctionTableReference sf:
+                    {
+                        string alias = Alias(sf);
+                        if (applies.ContainsKey(alias)) return "json_each(" + TvfCall(sf) + ") AS " + Q(alias);
+                        return "(SELECT " + string.Join(", ", eng.TableFunctionColumns(sf.SchemaObject.BaseIdentifier.Value).Select(c => JsonCol(null, c) + " AS " + Q(c))) + " FROM json_each(" + TvfCall(sf) + ")) AS " + Q(alias);
+                    }
                 case ColumnReferenceExpression cr:
                     if (ApplyColumn(cr) is string ac) return ac;
                     if (cr.MultiPartIdentifier == null || cr.MultiPartIdentifier.Count <= 2) return null;
@@ -181,9 +241,9 @@ namespace SqlServerStandIn
                         if (num(bc.FirstExpression) || num(bc.SecondExpression) || bc.FirstExpression is ColumnReferenceExpression && bc.SecondExpression is ColumnReferenceExpression) return null;
                         return Range(bc.FirstTokenIndex, bc.LastTokenIndex, new Dictionary<TSqlFragment, string> { [bc.SecondExpression] = "(" + Emit(bc.SecondExpression) + ") COLLATE NOCASE" });
                     }
-                case QualifiedJoin qj2: // A JOIN B JOIN C ON .. ON ..: SQLite needs the inner join in parentheses
+                case QualifiedJoin qj2: // A JOIN B JOIN C ON .. ON .. (or A JOIN B CROSS APPLY C ON ..): SQLite needs the inner join in parentheses
                     return Range(qj2.FirstTokenIndex, qj2.LastTokenIndex, new Dictionary<TSqlFragment, string> { [qj2.SecondTableReference] = "(" + Emit(qj2.SecondTableReference) + ")" });
-                case VariableTableReference vt: return "temp." + Q(vt.Variable.Name.ToLowerInvariant()) + (vt.Alias != null ? " AS " + Q(vt.Alias.Value) : "");
+                case VariableTableReference vt: return "temp." + Q(eng.TableVarName(vt.Variable.Name)) + (vt.Alias != null ? " AS " + Q(vt.Alias.Value) : "");
                 case QueryDerivedTable qd:
                     {
                         // (query) AS u(a, b): SQLite names no columns there, so the query is wrapped and its columns renamed
@@ -196,7 +256,8 @@ namespace SqlServerStandIn
                 case SelectSetVariable sv: return Emit(sv.Expression);
                 case TableHint _: return "";
                 case SelectScalarExpression se:
-                    return Emit(se.Expression) + (se.ColumnName != null ? " AS " + Q(se.ColumnName.Value ?? Text(se.ColumnName).Trim('\'', '[', ']')) : "");
+                    return (dates.Contains(se.Expression) ? AsDate(se.Expression) : Emit(se.Expression)) + (se.ColumnName != null ? " AS " + Q(se.ColumnName.Value ?? Text(se.ColumnName).Trim('\'', '[', ']'))
+                        : se.Expression is ColumnReferenceExpression cr2 && ApplyColumn(cr2) != null ? " AS " + Q(cr2.MultiPartIdentifier.Identifiers.Last().Value) : "");
                 case QuerySpecification qs: return Query(qs);
                 case InsertSpecification ins:
                     if (ins.OutputClause != null || ins.OutputIntoClause != null) throw new SqlError(40000, "OUTPUT clause is not supported by the stand-in.");
@@ -214,6 +275,16 @@ namespace SqlServerStandIn
                                     if (decl != null && SqlType.Parse(decl).IsDate) repl[row.ColumnValues[i]] = AsDate(row.ColumnValues[i]);
                                 }
                             if (repl.Count > 0) src = Range(vs.FirstTokenIndex, vs.LastTokenIndex, repl);
+                        }
+                        else if (ins.InsertSource is SelectInsertSource sis && sis.Select is QuerySpecification iq && ins.Target is NamedTableReference tt2 && ins.Columns.Count > 0)
+                        {
+                            // INSERT ... SELECT 'yyyyMMdd': a value for a date column is brought to the stored form too
+                            var cols = eng.TableColumns(tt2.SchemaObject.BaseIdentifier.Value);
+                            for (int i = 0; i < iq.SelectElements.Count && i < ins.Columns.Count; i++)
+                            {
+                                var decl = cols.FirstOrDefault(c => c.Item1.Equals(ins.Columns[i].MultiPartIdentifier.Identifiers.Last().Value, StringComparison.OrdinalIgnoreCase)).Item2;
+                                if (decl != null && SqlType.Parse(decl).IsDate && iq.SelectElements[i] is SelectScalarExpression de && !(de.Expression is ColumnReferenceExpression)) dates.Add(de.Expression);
+                            }
                         }
                         return "INSERT INTO " + Emit(ins.Target) + (ins.Columns.Count > 0 ? " (" + string.Join(", ", ins.Columns.Select(c => Q(c.MultiPartIdentifier.Identifiers.Last().Value))) + ") " : " ") + (src ?? Emit(ins.InsertSource));
                     }
