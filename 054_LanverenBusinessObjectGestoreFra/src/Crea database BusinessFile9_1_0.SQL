@@ -2026,6 +2026,10 @@ CREATE TABLE [dbo].[XMLGest_MappaturaTagFiltri_CampiCategorie] (
   [Key] NVARCHAR(255) NULL
 )
 GO
+CREATE TABLE [dbo].[XMLGest_MappaturaTagFiltri_Categorie] (
+  [CodCategoria] INT NULL
+)
+GO
 -- Fields of each category (StrutturaProspettive) with their link to the storage document type fields.
 CREATE VIEW [dbo].[As_CategorieDocumentiCorpo] AS
 SELECT sp.Descrizione AS CategoriaDescrizione, sp.Tipo AS CategoriaTipo, sp.Lunghezza AS CategoriaLunghezza,

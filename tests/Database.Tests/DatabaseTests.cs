@@ -72,12 +72,14 @@ namespace Database.Tests
         public void AggiornaDatabase_EsegueIlFileDAggiornamento()
         {
             db.ImpostaVersione(90000);
+            db.Valore("DROP TABLE XMLGest_MappaturaTagFiltri_Categorie");
             decimal prima, dopo;
             bool cambioPassword = false;
             using (ClsGestioneDB gestione = new ClsGestioneDB(null))
                 Assert.True(gestione.AggiornaDatabase(true, false, "", "", "", "", "", out prima, out dopo, ClsStrutture.enumTipoProvenienzaLog.Install, ref cambioPassword),
                     ClsException.GetListaMessaggiErrore(true));
             Assert.Equal(90100, Convert.ToInt32(db.Valore("SELECT Versione FROM Parametri")));
+            Assert.Equal(0, Convert.ToInt32(db.Valore("SELECT COUNT(*) FROM XMLGest_MappaturaTagFiltri_Categorie")));
         }
 
         [Fact]

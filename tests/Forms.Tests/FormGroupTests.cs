@@ -45,6 +45,27 @@ namespace Forms.Tests
 			Assert.Equal("Ragione sociale del cliente", Valore("SELECT Descrizione FROM Metadato WHERE Nome = 'Cliente'"));
 		}
 
+		// B. A new category with no documents, deleted on Frm_Categorie (Elimina, Yes, the user's password): its header
+		// and its fields are gone.
+		[Fact]
+		public void B_Categorie_EliminaUnaCategoriaSenzaDocumenti()
+		{
+			ClsCategoria cat = new ClsCategoria { TestataCAT = new TestaCategoria { Descrizione = "Preventivi", TipoProtocollo = "", SerieProtocollo = "" },
+				UtenteVisibilita = ClsUtenteVisibilita.GetUtenteVisibilita(0), BarcodeMappatura = ClsBarcodeMappatura.GetBarcodeMappatura(0) };
+			cat.CorpoCAT = new List<CorpoCategoria> { new CorpoCategoria { Nome = "Cliente", Descrizione = "Cliente", Tipo = "A", Lunghezza = 50, Posizione = 1,
+				Visibile = true, NumCampo = 0, CodCampo = 0, CodGruppo = 0, CodTabella = 0, CodCategoria = 0, ValDefault = "" } };
+			Assert.True(cat.SalvaCategoria(ClsStrutture.enumOperazione.Nuovo), Messaggi());
+			int codice = Convert.ToInt32(Valore("SELECT Codice FROM TestataProspettiva WHERE Descrizione = 'Preventivi'"));
+			Assert.True(ClsParametri.setPathBaseFileIndicizzati(System.IO.Path.GetTempPath()));
+			Frm_Categorie form = Apri<Frm_Categorie>("rdmImpostazioniCategorieStruttura");
+			Campo<RadDropDownList>(form, "cmbCategoria").SelectedValue = codice;
+			Dialogo<frm_Messaggio_Custom>(f => ((Button)f.AcceptButton).PerformClick());
+			Dialogo<Frm_RichiediPassword>(f => Esegui(f, "btnOk_Click"));
+			Esegui(form, "btnEliminaCategoria_Click");
+			Assert.True(0 == Convert.ToInt32(Valore("SELECT COUNT(*) FROM TestataProspettiva WHERE Codice = " + codice)), Messaggi());
+			Assert.Equal(0, Convert.ToInt32(Valore("SELECT COUNT(*) FROM StrutturaProspettive WHERE CodScheda = " + codice)));
+		}
+
 		// C. Settings: the barcode archiving parameters entered in Frm_ParametriBarcode are saved to Barcode_Parametri.
 		[Fact]
 		public void C_ParametriBarcode_SavesTheParameters()

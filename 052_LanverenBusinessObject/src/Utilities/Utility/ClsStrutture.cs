@@ -299,7 +299,7 @@ namespace Lanveren.BusinessObject.Utilities.Utility
             Modifica = 1,
             Copia = 2,
             CANCELLAZIONE = 3,
-            CAT_ELIMINA = 4,
+            CAT_ELIMINA = CANCELLAZIONE,
             NOPERAZIONE = 5,
             Insert = 6,
             Update = 7,
