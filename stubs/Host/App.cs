@@ -87,7 +87,7 @@ namespace SytaVan
         public DialogResult MsgBoxInfoOkCancel_DefCancel(string text) { return Box(text, MessageBoxButtons.OKCancel, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2, DialogResult.Cancel); }
     }
 
-    // Activation data of the host: read from the host's own settings (REGEDIT, section
+    // Activation data of the host: read from the host's own settings (REGPROP, section
     // <profile>\ActKey); without them nothing is active. No key is made here.
     public class CLA__ACTKEY
     {
@@ -132,18 +132,14 @@ namespace SytaVan
             }
         }
 
-        // ---- settings and recent values (table REGEDIT) ----
-        static string Path_(string prog, string section, string sub) { return prog + "\\" + section + (string.IsNullOrEmpty(sub) || sub == "." ? "" : "\\" + sub); }
-
+        // ---- settings and recent values (table REGPROP: program, section, sub-section, key, user, company) ----
         public string GetSettingBus(string prog, string section, string sub, string key, string strDefault, string ditta = " ", string strDefault2 = "")
         {
             try
             {
-                var t = Query("SELECT re_valprop FROM REGEDIT WHERE re_nomprog = @p0 AND re_nomprop = @p1 AND re_opnome = @p2 AND re_codditt = @p3",
-                    Path_(prog, section, sub), key, App.User.Nome, (ditta ?? "").Trim());
-                if (t.Rows.Count == 0 && App.User.Nome != "")
-                    t = Query("SELECT re_valprop FROM REGEDIT WHERE re_nomprog = @p0 AND re_nomprop = @p1 AND re_opnome = '' AND re_codditt = @p2",
-                        Path_(prog, section, sub), key, (ditta ?? "").Trim());
+                // The user's own value first, then the one for all users; within each, the company's, then all companies'.
+                var t = Query("SELECT rp_valprop FROM REGPROP WHERE rp_liv1 = @p0 AND rp_liv2 = @p1 AND rp_liv3 = @p2 AND rp_nomprop = @p3 AND rp_idut IN (@p4, '') AND rp_idaz IN (@p5, '') ORDER BY rp_idut DESC, rp_idaz DESC",
+                    prog, section, sub, key, App.User.Nome, (ditta ?? "").Trim());
                 // A "." or empty first default is a placeholder: the value then defaults to the last argument.
                 return t.Rows.Count > 0 ? CLN__STD.NTSCStr(t.Rows[0][0]) : (strDefault == "." || strDefault == "") && !string.IsNullOrEmpty(strDefault2) ? strDefault2 : strDefault;
             }
@@ -167,10 +163,10 @@ namespace SytaVan
             {
                 string user = bUser ? App.User.Nome : "";
                 string d = (ditta ?? "").Trim();
-                if (Exec("UPDATE REGEDIT SET re_valprop = @p4 WHERE re_nomprog = @p0 AND re_nomprop = @p1 AND re_opnome = @p2 AND re_codditt = @p3",
-                        Path_(prog, section, sub), key, user, d, value ?? "") == 0)
-                    Exec("INSERT INTO REGEDIT (re_nomprog, re_nomprop, re_opnome, re_codditt, re_valprop) VALUES (@p0, @p1, @p2, @p3, @p4)",
-                        Path_(prog, section, sub), key, user, d, value ?? "");
+                if (Exec("UPDATE REGPROP SET rp_valprop = @p6 WHERE rp_liv1 = @p0 AND rp_liv2 = @p1 AND rp_liv3 = @p2 AND rp_nomprop = @p3 AND rp_idut = @p4 AND rp_idaz = @p5",
+                        prog, section, sub, key, user, d, value ?? "") == 0)
+                    Exec("INSERT INTO REGPROP (rp_liv1, rp_liv2, rp_liv3, rp_nomprop, rp_idut, rp_idaz, rp_valprop) VALUES (@p0, @p1, @p2, @p3, @p4, @p5, @p6)",
+                        prog, section, sub, key, user, d, value ?? "");
                 return true;
             }
             catch (Exception ex)

@@ -69,7 +69,7 @@ namespace SytaVan
         // Errors are passed on to the caller (the host rethrows them as NTSException).
         public virtual bool GestErrorCallThrow() { return true; }
 
-        // Module masks of the company: from the host's settings (REGEDIT <profile>\ActKey, per
+        // Module masks of the company: from the host's settings (REGPROP <profile>\ActKey, per
         // company); nothing is active without them. No key is made here.
         long Mask(string key, string ditta) { return oApp?.oMenu == null ? 0 : CLN__STD.NTSCLng(oApp.oMenu.GetSettingBus("Business", oApp.Profilo + "\\ActKey", ".", key, "0", ditta, "0")); }
         public virtual long ModuliDittaDitt(string ditta) { return Mask("ModuliDitta", ditta); }

@@ -1005,3 +1005,25 @@ CREATE TABLE anagpc (
   pc_tipacq varchar(1) NOT NULL DEFAULT '',
   pc_flci varchar(1) NOT NULL DEFAULT ''
 );
+
+-- The host's settings (CLE__MENU GetSettingBus/SaveSettingBus): branches (REGDIR) and their values (REGPROP), per user and company where set.
+CREATE TABLE REGDIR (
+  rd_liv1 varchar(100) NOT NULL,
+  rd_liv2 varchar(100) NOT NULL,
+  rd_liv3 varchar(100) NOT NULL,
+  rd_diput varchar(1) NOT NULL DEFAULT 'N',
+  rd_dipaz varchar(1) NOT NULL DEFAULT 'N',
+  rd_diptdoc varchar(1) NOT NULL DEFAULT 'N',
+  PRIMARY KEY (rd_liv1, rd_liv2, rd_liv3)
+);
+CREATE TABLE REGPROP (
+  rp_liv1 varchar(100) NOT NULL,
+  rp_liv2 varchar(100) NOT NULL,
+  rp_liv3 varchar(100) NOT NULL,
+  rp_idut varchar(20) NOT NULL DEFAULT '',
+  rp_idaz varchar(12) NOT NULL DEFAULT '',
+  rp_idtdoc varchar(1) NOT NULL DEFAULT '',
+  rp_nomprop varchar(100) NOT NULL,
+  rp_valprop varchar(4000) NOT NULL DEFAULT '',
+  PRIMARY KEY (rp_liv1, rp_liv2, rp_liv3, rp_idut, rp_idaz, rp_idtdoc, rp_nomprop)
+);

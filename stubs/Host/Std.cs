@@ -239,7 +239,7 @@ namespace SytaVan
             return text;
         }
 
-        // Host settings kept in the ERP database (table REGEDIT) when connected, else in memory.
+        // Host settings kept in the ERP database (table REGPROP) when connected, else in memory.
         public static string GetSettingReg(string appName, string section, string key, string strDefault)
         {
             var m = CLE__APP.Current?.oMenu;

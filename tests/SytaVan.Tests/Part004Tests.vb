@@ -43,6 +43,26 @@ Public Class Part004Tests
         Assert.Equal("77", lista.Single(Function(i) i.TabellaGestionale = "leads").ListCampiValore("le_codlead"))
     End Sub
 
+    ' 018 IntegraBus's switch "Disattiva/Attiva integrazione" turned off, then on, as its button runs it on an ERP database
+    ' (046 QueryCustom.BusIntegrazione on REGDIR/REGPROP) and as 018 reads it back: CLEHHBUSF reads the option off, then on,
+    ' through the host's settings. The wizard reaches each ERP database through its stored connection, whose password is
+    ' keyed on the licence code (TnetSql reads KEY_DatiLicenza), so the switch runs here on the ERP database as the
+    ' current connection, behind that point.
+    <Fact>
+    Public Sub Busf_LeggeLIntegrazioneDiIntegraBus()
+        TnetSql.ConnectionString = Connessione
+        Try
+            For Each bAttiva As Boolean In {False, True}
+                Dim strErr As String = ""
+                Assert.True(Lanveren.Model.DB.QueryCustom.BusIntegrazione(bAttiva, "", strErr), strErr)
+                Assert.Equal(bAttiva, Lanveren.Model.DB.QueryCustom.BusIsIntegrato("", strErr))
+                Assert.Equal(bAttiva, NuovaBusf(NuovoMenu()).bBusinessFileAttivoAll)
+            Next
+        Finally
+            TnetSql.ConnectionString = ""
+        End Try
+    End Sub
+
     ' A received invoice XML is read and its body stored in the LANBERIA_FE_* tables under a new general-data id, as
     ' InsertXML_Acquisto does.
     <Fact>
