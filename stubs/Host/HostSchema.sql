@@ -1067,6 +1067,7 @@ CREATE TABLE anasto (
 CREATE TABLE tabbotr (
   tb_codbotr int NOT NULL PRIMARY KEY,
   tb_impftes decimal(18,6) NOT NULL DEFAULT 0
+);
 -- The host's settings (CLE__MENU GetSettingBus/SaveSettingBus): branches (REGDIR) and their values (REGPROP), per user and company where set.
 CREATE TABLE REGDIR (
   rd_liv1 varchar(100) NOT NULL,
