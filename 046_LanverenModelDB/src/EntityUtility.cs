@@ -21,9 +21,9 @@ namespace Lanveren.Model.DB
 			string nomi = "@N0";
 			cmd.Parameters.AddWithValue("@N0", nomeTabella);
 			int i = 1;
-			foreach (string prefisso in Enum.GetNames(typeof(ClsStrutture.Prefisso)))
+			foreach (System.Reflection.FieldInfo prefisso in typeof(ClsStrutture.Prefisso).GetFields())
 			{
-				cmd.Parameters.AddWithValue("@N" + i, prefisso + nomeTabella);
+				cmd.Parameters.AddWithValue("@N" + i, prefisso.GetValue(null) + nomeTabella);
 				nomi += ", @N" + i++;
 			}
 			cmd.CommandText = "SELECT COUNT(*) FROM INFORMATION_SCHEMA.TABLES WHERE TABLE_NAME IN (" + nomi + ")";

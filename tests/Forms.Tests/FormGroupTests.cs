@@ -64,6 +64,7 @@ namespace Forms.Tests
 			Esegui(form, "btnEliminaCategoria_Click");
 			Assert.True(0 == Convert.ToInt32(Valore("SELECT COUNT(*) FROM TestataProspettiva WHERE Codice = " + codice)), Messaggi());
 			Assert.Equal(0, Convert.ToInt32(Valore("SELECT COUNT(*) FROM StrutturaProspettive WHERE CodScheda = " + codice)));
+			Assert.IsType<DBNull>(Valore("SELECT OBJECT_ID('P_Preventivi')"));
 		}
 
 		// C. Settings: the barcode archiving parameters entered in Frm_ParametriBarcode are saved to Barcode_Parametri.

@@ -32,23 +32,20 @@ namespace Lanveren.BusinessObject.Utilities.Utility
             frm_SAL_DocEasy = 11,
         }
 
-        public enum Prefisso
+        /// <summary>
+        /// Prefisso del nome delle tabelle dinamiche: il testo di ogni membro (ToString, o unito a una stringa) è quello che
+        /// precede la descrizione nel nome della tabella. Fascicoli, Categoria, Cat e DATIDINAMICI sono la tabella della
+        /// categoria (P_), Tabelle e TabellaBase quella della tabella base (T_).
+        /// </summary>
+        public sealed class Prefisso
         {
-            P_ = 0,
-            PAGINE = 1,
-            P = 2,
-            B = 3,
-            Tabelle = 4,
-            Fascicoli = 5,
-            TD_ = 6,
-            TB_ = 7,
-            T_ = 8,
-            Tabella = 9,
-            Categoria = 10,
-            DATIDINAMICI = 11,
-            Cat = 12,
-            _BF_ = 13,
-            TabellaBase = 14,
+            private readonly string testo;
+            private Prefisso(string testo) { this.testo = testo; }
+            public override string ToString() { return testo; }
+
+            public static readonly Prefisso P_ = new Prefisso("P_"), PAGINE = new Prefisso("PAGINE"), P = new Prefisso("P"), B = new Prefisso("B"),
+                T_ = new Prefisso("T_"), TD_ = new Prefisso("TD_"), TB_ = new Prefisso("TB_"), Tabella = new Prefisso("Tabella"), _BF_ = new Prefisso("_BF_");
+            public static readonly Prefisso Fascicoli = P_, Categoria = P_, Cat = P_, DATIDINAMICI = P_, Tabelle = T_, TabellaBase = T_;
         }
 
         public enum TipoLog
