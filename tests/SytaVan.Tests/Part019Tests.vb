@@ -97,8 +97,9 @@ Public Class Part019Tests
         frm.Dispose()
     End Sub
 
-    ' Manual import of a received invoice with the optional sections (reason, withholding, pension fund, discount, order /
-    ' contract / receipt references with their lines, transport, article code and other data on a line). By hand it
+    ' The console's opening check, then the manual import of a received invoice with the optional sections (reason,
+    ' withholding, pension fund, discount, order / contract / receipt references with their lines, transport, article
+    ' code and other data on a line). By hand it
     ' stores the body, stops at the archiving (the Business File integration module's check) and its clean-up removes
     ' what it stored. Behind that check each section is stored, the posting procedures run (a registration of the same
     ' document already in the ERP gets linked) and the console lists the invoice; the step of Elimina behind the archive
@@ -108,6 +109,10 @@ Public Class Part019Tests
         DittaEFornitore()
         Dim menu = NuovoMenu()
         Dim frm = ApriConsolle(menu)
+        ' The opening's check of the suite's data: the company has no e-invoice parameters.
+        Dim bBlocca As Boolean, strMsg As String = ""
+        Assert.False(frm.oCleFaep.VerificaFEPassive(bBlocca, strMsg))
+        Assert.Contains("Parametri della fatturazione elettronica assenti", strMsg)
         Dim strFile As String = IO.Path.Combine(IO.Path.GetTempPath(), "p019_" & Guid.NewGuid.ToString("N"), "IT05550550550_00B01.xml")
         IO.Directory.CreateDirectory(IO.Path.GetDirectoryName(strFile))
         IO.File.WriteAllText(strFile, FatturaXml("01234567890", True))
