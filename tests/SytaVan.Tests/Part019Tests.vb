@@ -124,7 +124,7 @@ Public Class Part019Tests
         Assert.DoesNotContain("Invalid", CStr(Esegui("SELECT lg_descrizione FROM LANBERIA_FEPA_Log").Rows(0)(0)))
         Dim nId As Integer = ImportaFattura(frm, "IT05550550550_00B01")
         For Each t In {"DatiGenerali_Ritenuta", "DatiCassaPrev", "ScontoMaggTesta", "Causali", "DatiOrdineAcq", "RifNuLinOrdAcq", "DatiContratto", "RifNuLinContr",
-                       "DatiRicezione", "RifNuLinDatiRic", "DatiTrasporto", "CodiceArticolo", "AltriDatiGest"}
+                       "DatiRicezione", "RifNuLinDatiRic", "DatiTrasporto", "CodiceArticolo", "AltriDatiGest", "ScontoMaggRighe"}
             Assert.True(Esegui("SELECT * FROM LANBERIA_FE_" & t & " WHERE ID_DatiGenerali = @p0", nId).Rows.Count = 1, t)
         Next
         Assert.Equal(4D, CDec(Esegui("SELECT AlCassa FROM LANBERIA_FE_DatiCassaPrev WHERE ID_DatiGenerali = @p0", nId).Rows(0)(0)))
@@ -181,7 +181,7 @@ Public Class Part019Tests
                 "<DatiTrasporto><MezzoTrasporto>FURGONE</MezzoTrasporto><NumeroColli>2</NumeroColli><DataInizioTrasporto>2026-11-18</DataInizioTrasporto></DatiTrasporto></DatiGenerali>",
                 "<Numero>A01</Numero><ImportoTotaleDocumento>122.00</ImportoTotaleDocumento></DatiGeneraliDocumento></DatiGenerali>") &
             "<DatiBeniServizi><DettaglioLinee><NumeroLinea>1</NumeroLinea>" & If(bSezioni, "<CodiceArticolo><CodiceTipo>INTERNO</CodiceTipo><CodiceValore>ART01</CodiceValore></CodiceArticolo>", "") &
-            "<Descrizione>CONSULENZA</Descrizione>" & If(bSezioni, "<Quantita>8.00</Quantita>", "") & "<PrezzoUnitario>" & If(bSezioni, "12.50", "100.00") & "</PrezzoUnitario><PrezzoTotale>100.00</PrezzoTotale><AliquotaIVA>22.00</AliquotaIVA>" &
+            "<Descrizione>CONSULENZA</Descrizione>" & If(bSezioni, "<Quantita>8.00</Quantita>", "") & "<PrezzoUnitario>" & If(bSezioni, "12.50", "100.00") & "</PrezzoUnitario>" & If(bSezioni, "<ScontoMaggiorazione><Tipo>SC</Tipo><Percentuale>10.00</Percentuale></ScontoMaggiorazione>", "") & "<PrezzoTotale>100.00</PrezzoTotale><AliquotaIVA>22.00</AliquotaIVA>" &
             If(bSezioni, "<AltriDatiGestionali><TipoDato>LOTTO</TipoDato><RiferimentoTesto>L-123</RiferimentoTesto></AltriDatiGestionali>", "") & "</DettaglioLinee>" &
             "<DatiRiepilogo><AliquotaIVA>22.00</AliquotaIVA><ImponibileImporto>100.00</ImponibileImporto><Imposta>22.00</Imposta><EsigibilitaIVA>I</EsigibilitaIVA></DatiRiepilogo></DatiBeniServizi></FatturaElettronicaBody>" &
             "</p:FatturaElettronica>"
