@@ -270,10 +270,7 @@ namespace SqlServerStandIn
                             var repl = new Dictionary<TSqlFragment, string>();
                             foreach (var row in vs.RowValues)
                                 for (int i = 0; i < row.ColumnValues.Count && i < names.Count; i++)
-                                {
-                                    var decl = cols.FirstOrDefault(c => c.Item1.Equals(names[i], StringComparison.OrdinalIgnoreCase)).Item2;
-                                    if (decl != null && SqlType.Parse(decl).IsDate) repl[row.ColumnValues[i]] = AsDate(row.ColumnValues[i]);
-                                }
+                                    if (IsDateColumn(cols, names[i])) repl[row.ColumnValues[i]] = AsDate(row.ColumnValues[i]);
                             if (repl.Count > 0) src = Range(vs.FirstTokenIndex, vs.LastTokenIndex, repl);
                         }
                         else if (ins.InsertSource is SelectInsertSource sis && sis.Select is QuerySpecification iq && ins.Target is NamedTableReference tt2 && ins.Columns.Count > 0)
@@ -281,10 +278,7 @@ namespace SqlServerStandIn
                             // INSERT ... SELECT 'yyyyMMdd': a value for a date column is brought to the stored form too
                             var cols = eng.TableColumns(tt2.SchemaObject.BaseIdentifier.Value);
                             for (int i = 0; i < iq.SelectElements.Count && i < ins.Columns.Count; i++)
-                            {
-                                var decl = cols.FirstOrDefault(c => c.Item1.Equals(ins.Columns[i].MultiPartIdentifier.Identifiers.Last().Value, StringComparison.OrdinalIgnoreCase)).Item2;
-                                if (decl != null && SqlType.Parse(decl).IsDate && iq.SelectElements[i] is SelectScalarExpression de && !(de.Expression is ColumnReferenceExpression)) dates.Add(de.Expression);
-                            }
+                                if (IsDateColumn(cols, ins.Columns[i].MultiPartIdentifier.Identifiers.Last().Value) && iq.SelectElements[i] is SelectScalarExpression de && !(de.Expression is ColumnReferenceExpression)) dates.Add(de.Expression);
                         }
                         return "INSERT INTO " + Emit(ins.Target) + (ins.Columns.Count > 0 ? " (" + string.Join(", ", ins.Columns.Select(c => Q(c.MultiPartIdentifier.Identifiers.Last().Value))) + ") " : " ") + (src ?? Emit(ins.InsertSource));
                     }
@@ -314,6 +308,11 @@ namespace SqlServerStandIn
             return null;
         }
         bool IsDate(ScalarExpression e) => e is ColumnReferenceExpression c && c.ColumnType == ColumnType.Regular && eng.ColumnType(c, tables)?.IsDate == true;
+        static bool IsDateColumn(List<(string, string)> cols, string name)
+        {
+            var decl = cols.FirstOrDefault(c => c.Item1.Equals(name, StringComparison.OrdinalIgnoreCase)).Item2;
+            return decl != null && SqlType.Parse(decl).IsDate;
+        }
         string AsDate(ScalarExpression e) => e is NullLiteral ? "NULL" : "tsql_cast('datetime', " + Emit(e) + ", NULL)";
 
         /// <summary>SELECT @v = f(@v, x): the expression reads the variable it sets.</summary>
