@@ -38,6 +38,8 @@ namespace SqlServerStandIn
         public static void Register(Engine eng)
         {
             var c = eng.Conn;
+            // text compares as SQL Server's default collation does: case and trailing spaces ignored ('' = ' ')
+            c.CreateCollation("NOCASE", (x, y) => string.Compare(x.TrimEnd(' '), y.TrimEnd(' '), StringComparison.OrdinalIgnoreCase));
             F(c, "tsql_add", a => Add(a[0], a[1]));
             F(c, "tsql_cast", a => Cast(S(a[0]), A(a, 1), A(a, 2), false));
             F(c, "tsql_trycast", a => Cast(S(a[0]), A(a, 1), A(a, 2), true));

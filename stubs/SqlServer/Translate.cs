@@ -251,7 +251,7 @@ namespace SqlServerStandIn
                         return "(SELECT " + string.Join(", ", names.Select((n, i) => Q(n.Item1) + (i < qd.Columns.Count ? " AS " + Q(qd.Columns[i].Value) : ""))) + " FROM (" + inner + ")) AS " + Q(qd.Alias.Value);
                     }
                 case BooleanTernaryExpression te:
-                    if (!IsDate(te.FirstExpression)) return null;
+                    if (!IsDate(te.FirstExpression)) return Range(te.FirstTokenIndex, te.LastTokenIndex, new Dictionary<TSqlFragment, string> { [te.FirstExpression] = "(" + Emit(te.FirstExpression) + ") COLLATE NOCASE" });
                     return Range(te.FirstTokenIndex, te.LastTokenIndex, new Dictionary<TSqlFragment, string> { [te.SecondExpression] = AsDate(te.SecondExpression), [te.ThirdExpression] = AsDate(te.ThirdExpression) });
                 case SelectSetVariable sv: return Emit(sv.Expression);
                 case TableHint _: return "";
