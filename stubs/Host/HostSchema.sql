@@ -715,7 +715,6 @@ CREATE TABLE tabciva (
   tb_aliq decimal(18,6) NOT NULL DEFAULT 0,
   tb_desmaga varchar(255) NOT NULL DEFAULT '',
   tb_revcharge varchar(255) NOT NULL DEFAULT '',
-  tb_segnoiva2 varchar(255) NOT NULL DEFAULT '',
   PRIMARY KEY (codditt, tb_codciva)
 );
 
@@ -751,6 +750,7 @@ CREATE TABLE tabcauc (
   tb_numregi int NOT NULL DEFAULT 0,
   tb_numregi2 int NOT NULL DEFAULT 0,
   tb_segnoiva varchar(255) NOT NULL DEFAULT '',
+  tb_segnoiva2 varchar(255) NOT NULL DEFAULT '',
   tb_tipmov varchar(255) NOT NULL DEFAULT '',
   tb_tipreg varchar(255) NOT NULL DEFAULT '',
   tb_seqobb varchar(1) NOT NULL DEFAULT 'N',
@@ -907,10 +907,10 @@ CREATE TABLE tabtacq (
 CREATE TABLE tabinsg (
   tb_codinsg int NOT NULL,
   tb_desinsg varchar(255) NOT NULL DEFAULT '',
-  tb_mod_1 int NOT NULL DEFAULT 0,
-  tb_mod_12 int NOT NULL DEFAULT 0,
-  tb_mod3_10 int NOT NULL DEFAULT 0,
-  tb_mod3_11 int NOT NULL DEFAULT 0,
+  tb_mod_1 varchar(1) NOT NULL DEFAULT 'N',
+  tb_mod_12 varchar(1) NOT NULL DEFAULT 'N',
+  tb_mod3_10 varchar(1) NOT NULL DEFAULT 'N',
+  tb_mod3_11 varchar(1) NOT NULL DEFAULT 'N',
   tb_seriemaxlen int NOT NULL DEFAULT 1,
   PRIMARY KEY (tb_codinsg)
 );

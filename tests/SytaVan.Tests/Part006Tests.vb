@@ -121,6 +121,41 @@ Public Class Part006Tests
                "(@p0, 'A', 2026, 'A', 20, 1, 'Consulenza', 2, 100, 200, 22), (@p0, 'A', 2026, 'A', 20, 2, 'Manuale tecnico', 1, 100, 100, 10), (@p0, 'A', 2026, 'A', 21, 1, 'Quota', 1, 100, 100, 22)", Ditta)
     End Sub
 
+    ' The invoice structure of the console's id made into the FatturaPA 1.2.1 file and validated as 052 does; its root.
+    Private Shared Function FileXml(cle As CLEQQCOFE, id As Integer) As System.Xml.Linq.XElement
+        Dim fattura As FattElettrScambio.FatturaElettronicaType = Nothing
+        Dim strErr As String = ""
+        Assert.True(cle.CreazioneStrutturaDatiFattElettr(id, fattura, strErr), strErr)
+        Dim par As New Lanveren.BusinessObject.GestoreFramework.ClsFE_Parametri With {
+            .Tramisttente_IdPaese = "IT", .Tramisttente_IdCodice = "09876543210", .Cedente_IdPaese = "IT", .Cedente_IdCodice = "09876543210",
+            .Cedente_Denominazione = "DEMO SRL", .Cedente_RegimeFiscale = "RF01", .Cedente_Indirizzo = "Via Dante 3", .Cedente_Cap = "20121",
+            .Cedente_Comune = "Milano", .Cedente_Nazione = "IT", .Cedente_Rea_Presente = False}
+        Dim sdk As New Lanveren.Sdk.IntegrazioneSdk.ClsIntegrazioneSdk
+        Dim flags = Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic
+        Dim args As Object() = {fattura, par, Nothing, ""}
+        Assert.True(CBool(GetType(Lanveren.Sdk.IntegrazioneSdk.ClsIntegrazioneSdk).GetMethod("CreazioneOggettoFatturazioneElettronica", flags, Nothing,
+            {GetType(FattElettrScambio.FatturaElettronicaType), par.GetType, GetType(FattElettr_1_2_1.FatturaElettronicaType).MakeByRefType, GetType(String).MakeByRefType}, Nothing).Invoke(sdk, args)), CStr(args(3)))
+        CType(args(2), FattElettr_1_2_1.FatturaElettronicaType).FatturaElettronicaHeader.DatiTrasmissione.ProgressivoInvio = "00001"
+        Dim tipoXml = GetType(Lanveren.Sdk.IntegrazioneSdk.ClsIntegrazioneSdk).GetNestedType("enumTipoXml", Reflection.BindingFlags.NonPublic)
+        Dim scrivi As Object() = {[Enum].Parse(tipoXml, "FINALE"), GetType(FattElettr_1_2_1.FatturaElettronicaType), args(2), "IT09876543210_00001.xml", Nothing, ""}
+        Assert.True(CBool(GetType(Lanveren.Sdk.IntegrazioneSdk.ClsIntegrazioneSdk).GetMethod("ScriviFileXml", flags, Nothing,
+            {tipoXml, GetType(Type), GetType(Object), GetType(String), GetType(String).MakeByRefType, GetType(String).MakeByRefType}, Nothing).Invoke(sdk, scrivi)), CStr(scrivi(5)))
+        Dim path = CStr(scrivi(4))
+        ' 052 reads the schemas beside the core library, which the test runner runs from a copy of its own.
+        Dim strXsd As String = IO.Path.Combine(IO.Path.GetDirectoryName(GetType(Lanveren.BusinessObject.GestoreFramework.ClsXml).Assembly.Location), "Xsd")
+        IO.Directory.CreateDirectory(strXsd)
+        For Each f As String In IO.Directory.GetFiles(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Xsd"))
+            If Not IO.File.Exists(IO.Path.Combine(strXsd, IO.Path.GetFileName(f))) Then IO.File.Copy(f, IO.Path.Combine(strXsd, IO.Path.GetFileName(f)))
+        Next
+        Try
+            Dim xsd As New Lanveren.BusinessObject.GestoreFramework.ClsXml
+            Assert.True(xsd.ValidazioneXml(path, xsd.XsdFatturaElettronica_v1_2_1, strErr), strErr)
+            Return System.Xml.Linq.XDocument.Load(path).Root
+        Finally
+            IO.File.Delete(path)
+        End Try
+    End Function
+
     ' Importa as the toolbar opens it (FRMIMPORT on the console's entity): Ricerca on March, then Conferma.
     Private Shared Function Importa(menu As CLE__MENU, frm As FRMQQCOFE) As FRMIMPORT
         Dim imp As FRMIMPORT = frm.NTSNewFormModal("FRMIMPORT")
@@ -188,45 +223,104 @@ Public Class Part006Tests
         Assert.False(ok)
         Dim id = CInt(dr("hh_Id_DatiGenerali"))
         Assert.Contains("Modulo fatturazione elettronica non abilitato", CStr(Esegui("SELECT hh_note FROM LANBERIA_FE_TestMag WHERE hh_Id_DatiGenerali = @p0", id).Rows(0)(0)))
-        ' Behind the check: the invoice structure, made into the FatturaPA 1.2.1 file and validated as 052 does.
-        Dim fattura As FattElettrScambio.FatturaElettronicaType = Nothing
+        ' Behind the check: the FatturaPA 1.2.1 file of the invoice the console built.
+        Dim root = FileXml(cle, id)
+        Assert.Equal("FPR12", root.Attribute("versione").Value)
+        Assert.Equal("ABC1234", root.Element("FatturaElettronicaHeader").Element("DatiTrasmissione").Element("CodiceDestinatario").Value)
+        Dim body = root.Element("FatturaElettronicaBody")
+        Dim beni = body.Element("DatiBeniServizi")
+        Assert.Equal({"Consulenza", "Manuale tecnico"}, beni.Elements("DettaglioLinee").Select(Function(l) l.Element("Descrizione").Value).ToArray)
+        Assert.Equal({"10.00:100.00:10.00", "22.00:200.00:44.00"}, beni.Elements("DatiRiepilogo").Select(Function(r) r.Element("AliquotaIVA").Value & ":" & r.Element("ImponibileImporto").Value & ":" & r.Element("Imposta").Value).ToArray)
+        Assert.Equal("354.00", body.Element("DatiGenerali").Element("DatiGeneraliDocumento").Element("ImportoTotaleDocumento").Value)
+        frm.Close()
+    End Sub
+
+    ' The accounting of March: registration 7 of 16 March integrates the German supplier's service invoice 12 of 10 March
+    ' (causal 50, mapped to TD17), 1000.00 at 22% in the purchase and the sales VAT register; the company's own account
+    ' 1900. The ERP keeps the company's accounts (tabinsg).
+    Private Shared Sub IntegrazioneDaPrimaNota()
+        Esegui("UPDATE tabinsg SET tb_mod3_11 = 'S'")
+        Esegui("DELETE FROM LANBERIA_FE_TabTipork; INSERT INTO LANBERIA_FE_TabTipork (hh_tipork, hh_descr, hh_isAutofattura) VALUES ('2', 'Autofatture/Integrazione', 'S')")
+        Esegui("INSERT INTO LANBERIA_FE_Parametri (codditt, hh_anno, hh_codice, hh_valore) VALUES (@p0, 0, 'ContoClienteDitta', '1900')", Ditta)
+        Esegui("INSERT INTO LANBERIA_FE_Map_TipiDocumento_Causali (Causale, TipoDocumento, Fatt_NC) VALUES (50, 'TD17', 'F')")
+        Esegui("INSERT INTO tabcauc (codditt, tb_codcauc, tb_descauc, tb_tipreg) VALUES (@p0, 50, 'INTEGRAZIONE SERVIZI UE', 'A')", Ditta)
+        Esegui("INSERT INTO tabciva (codditt, tb_codciva, tb_desciva, tb_aliq) VALUES (@p0, 22, 'IVA 22%', 22)", Ditta)
+        Esegui("INSERT INTO anagra (codditt, an_conto, an_descr1, an_tipo, an_persfg, an_pariva, an_codfis, an_coduffpa, an_indir, an_cap, an_citta, an_prov, an_estcodiso) VALUES " &
+               "(@p0, 1900, 'DEMO SRL', 'C', 'G', '09876543210', '09876543210', 'KRRH6B9', 'Via Dante 3', '20121', 'Milano', 'MI', ''), " &
+               "(@p0, 2001, 'SOFTWARE GMBH', 'F', 'G', '123456789', '', '', 'Hauptstrasse 5', '10115', 'Berlin', '', 'DE')", Ditta)
+        Esegui("INSERT INTO prinot (codditt, pn_datreg, pn_numreg, pn_riga, pn_causale, pn_conto, pn_darave, pn_importo, pn_codiva, pn_imponib, pn_numdoc, pn_datdoc) VALUES " &
+               "(@p0, '2026-03-16', 7, 1, 50, 2001, 'A', -1000, 0, 0, 12, '2026-03-10'), (@p0, '2026-03-16', 7, 2, 50, 60010001, 'D', 1000, 0, 0, 12, '2026-03-10'), " &
+               "(@p0, '2026-03-16', 7, 3, 50, 20010001, 'D', 220, 22, 1000, 12, '2026-03-10'), (@p0, '2026-03-16', 7, 4, 50, 30010001, 'A', -220, 22, -1000, 12, '2026-03-10')", Ditta)
+        Esegui("INSERT INTO moviva (codditt, mi_datreg, mi_numreg, mi_riga, mi_tregiva, mi_codiva, mi_aliqiva, mi_imponib, mi_importo) VALUES " &
+               "(@p0, '2026-03-16', 7, 1, 'A', 22, 22, 1000, 220), (@p0, '2026-03-16', 7, 2, 'V', 22, 22, 1000, 220)", Ditta)
+    End Sub
+
+    ' Importa from the accounting: the TD17 registration is listed and brought in with its date, total and supplier; its
+    ' e-invoice has the supplier as seller, the company as customer, the VAT rows and the related invoice, and its file is valid.
+    <Fact>
+    Public Sub Cofe_ImportaIntegrazioneDaPrimaNota()
+        IntegrazioneDaPrimaNota()
+        Dim menu = NuovoMenu()
+        Dim frm = Apri(menu)
+        Dim imp = Importa(menu, frm)
+        Dim ric = imp.dsRicerca.Tables(FRMIMPORT.IMP_RICERCA)
+        Assert.True(ric.Rows.Count = 1, Log(menu) & String.Join("|", imp.dsRicerca.Tables(FRMIMPORT.IMP_SCARTI).Rows.Cast(Of DataRow).Select(Function(r) CStr(r("ic_ScartoDesc")))))
+        Assert.Equal({"TD17"}, ric.Rows.Cast(Of DataRow).Select(Function(r) CStr(r("hh_TD"))).ToArray)
+        imp.Close()
+        Dim ds As DataSet = Nothing
+        Dim cle = frm.oCleCofe
+        Assert.True(cle.oCldCofe.ApriDatiBusiness(Ditta, 2026, "%", "", "ZZZ", 0, 999999999, 0, 999999999, #1/1/2026#, #12/31/2026#, 0, "", CLEQQCOFE.TIPOLOGIA_CLIENTE_TUTTI_COD, False, ds))
+        Assert.True(ds.Tables(FRMQQCOFE.TESTA).Rows.Count = 1, Log(menu))
+        Dim dr = ds.Tables(FRMQQCOFE.TESTA).Rows(0)
+        Assert.Equal({"16/03/2026", "1220", "2001", "SOFTWARE GMBH", "TD17", "Autofatture/Integrazione", "P"},
+                     {CDate(dr("hh_xxdatdoc")).ToString("dd/MM/yyyy"), CDec(dr("hh_xxtotdoc")).ToString("0.##"), CStr(dr("hh_contopn")), CStr(dr("xx_desc_contopn")), CStr(dr("xx_tipo_documento")), CStr(dr("xx_tipork")), CStr(dr("xx_tipo"))})
+        Dim id = CInt(dr("hh_Id_DatiGenerali"))
+        Dim root = FileXml(cle, id)
+        Dim header = root.Element("FatturaElettronicaHeader")
+        Assert.Equal({"DE", "123456789", "SOFTWARE GMBH"}, {header.Element("CedentePrestatore").Element("DatiAnagrafici").Element("IdFiscaleIVA").Element("IdPaese").Value,
+                     header.Element("CedentePrestatore").Element("DatiAnagrafici").Element("IdFiscaleIVA").Element("IdCodice").Value,
+                     header.Element("CedentePrestatore").Element("DatiAnagrafici").Element("Anagrafica").Element("Denominazione").Value})
+        Assert.Equal("DEMO SRL", header.Element("CessionarioCommittente").Element("DatiAnagrafici").Element("Anagrafica").Element("Denominazione").Value)
+        Dim body = root.Element("FatturaElettronicaBody")
+        Assert.Equal("TD17", body.Element("DatiGenerali").Element("DatiGeneraliDocumento").Element("TipoDocumento").Value)
+        Assert.Equal({"12", "2026-03-10"}, {body.Element("DatiGenerali").Element("DatiFattureCollegate").Element("IdDocumento").Value, body.Element("DatiGenerali").Element("DatiFattureCollegate").Element("Data").Value})
+        Assert.Equal({"22.00:1000.00:220.00"}, body.Element("DatiBeniServizi").Elements("DatiRiepilogo").Select(Function(r) r.Element("AliquotaIVA").Value & ":" & r.Element("ImponibileImporto").Value & ":" & r.Element("Imposta").Value).ToArray)
+        frm.Close()
+    End Sub
+
+    ' A public administration's invoice whose first line comes from its order 5 with a CIG: Conferma stores the order
+    ' section with that CIG and the check before archiving passes; a rebuild without "dati bollo" keeps a stamp changed in the console.
+    <Fact>
+    Public Sub Cofe_ImportaDatiOrdineCigERielaborazioneSenzaBollo()
+        FattureDaImportare()
+        Esegui("UPDATE anagra SET an_coduffpa = 'UFABCD' WHERE codditt = @p0 AND an_conto = 1101", Ditta)
+        Esegui("INSERT INTO testord (codditt, td_tipork, td_anno, td_serie, td_numord, td_conto, td_datord, td_cig) VALUES (@p0, 'R', 2026, 'A', 5, 1101, '2026-02-20', 'Z1A2B3C4D5')", Ditta)
+        Esegui("UPDATE movmag SET mm_ortipo = 'R', mm_oranno = 2026, mm_orserie = 'A', mm_ornum = 5, mm_orriga = 1 WHERE codditt = @p0 AND mm_numdoc = 20 AND mm_riga = 1", Ditta)
+        Dim menu = NuovoMenu()
+        Dim frm = Apri(menu)
+        Importa(menu, frm).Close()
+        Dim cle = frm.oCleCofe
+        Dim ds As DataSet = Nothing
+        Assert.True(cle.oCldCofe.ApriDatiBusiness(Ditta, 2026, "A", "", "ZZZ", 0, 999999999, 0, 999999999, #1/1/2026#, #12/31/2026#, 0, "", CLEQQCOFE.TIPOLOGIA_CLIENTE_TUTTI_COD, False, ds))
+        Dim dr = ds.Tables(FRMQQCOFE.TESTA).Rows(0)
+        Dim id = CInt(dr("hh_Id_DatiGenerali"))
+        Assert.Equal("S", dr("hh_Obbl_CIG"))
+        Dim ord = Esegui("SELECT IdDocumento, CodiceCIG FROM LANBERIA_FE_DatiOrdineAcq WHERE Id_DatiGenerali = @p0", id)
+        Assert.Equal({"5/A", "Z1A2B3C4D5"}, {ord.Rows(0)(0), ord.Rows(0)(1)})
+        Assert.Equal({1}, Esegui("SELECT RiferimentoNumeroLinea FROM LANBERIA_FE_RifNuLinOrdAcq WHERE Id_DatiGenerali = @p0", id).Rows.Cast(Of DataRow).Select(Function(r) CInt(r(0))).ToArray)
         Dim strErr As String = ""
-        Assert.True(cle.CreazioneStrutturaDatiFattElettr(id, fattura, strErr), strErr)
-        Dim par As New Lanveren.BusinessObject.GestoreFramework.ClsFE_Parametri With {
-            .Tramisttente_IdPaese = "IT", .Tramisttente_IdCodice = "09876543210", .Cedente_IdPaese = "IT", .Cedente_IdCodice = "09876543210",
-            .Cedente_Denominazione = "DEMO SRL", .Cedente_RegimeFiscale = "RF01", .Cedente_Indirizzo = "Via Dante 3", .Cedente_Cap = "20121",
-            .Cedente_Comune = "Milano", .Cedente_Nazione = "IT", .Cedente_Rea_Presente = False}
-        Dim sdk As New Lanveren.Sdk.IntegrazioneSdk.ClsIntegrazioneSdk
-        Dim flags = Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic
-        Dim args As Object() = {fattura, par, Nothing, ""}
-        Assert.True(CBool(GetType(Lanveren.Sdk.IntegrazioneSdk.ClsIntegrazioneSdk).GetMethod("CreazioneOggettoFatturazioneElettronica", flags, Nothing,
-            {GetType(FattElettrScambio.FatturaElettronicaType), par.GetType, GetType(FattElettr_1_2_1.FatturaElettronicaType).MakeByRefType, GetType(String).MakeByRefType}, Nothing).Invoke(sdk, args)), CStr(args(3)))
-        CType(args(2), FattElettr_1_2_1.FatturaElettronicaType).FatturaElettronicaHeader.DatiTrasmissione.ProgressivoInvio = "00001"
-        Dim tipoXml = GetType(Lanveren.Sdk.IntegrazioneSdk.ClsIntegrazioneSdk).GetNestedType("enumTipoXml", Reflection.BindingFlags.NonPublic)
-        Dim scrivi As Object() = {[Enum].Parse(tipoXml, "FINALE"), GetType(FattElettr_1_2_1.FatturaElettronicaType), args(2), "IT09876543210_00001.xml", Nothing, ""}
-        Assert.True(CBool(GetType(Lanveren.Sdk.IntegrazioneSdk.ClsIntegrazioneSdk).GetMethod("ScriviFileXml", flags, Nothing,
-            {tipoXml, GetType(Type), GetType(Object), GetType(String), GetType(String).MakeByRefType, GetType(String).MakeByRefType}, Nothing).Invoke(sdk, scrivi)), CStr(scrivi(5)))
-        Dim path = CStr(scrivi(4))
-        ' 052 reads the schemas beside the core library, which the test runner runs from a copy of its own.
-        Dim strXsd As String = IO.Path.Combine(IO.Path.GetDirectoryName(GetType(Lanveren.BusinessObject.GestoreFramework.ClsXml).Assembly.Location), "Xsd")
-        IO.Directory.CreateDirectory(strXsd)
-        For Each f As String In IO.Directory.GetFiles(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Xsd"))
-            IO.File.Copy(f, IO.Path.Combine(strXsd, IO.Path.GetFileName(f)), True)
-        Next
-        Try
-            Dim xsd As New Lanveren.BusinessObject.GestoreFramework.ClsXml
-            Assert.True(xsd.ValidazioneXml(path, xsd.XsdFatturaElettronica_v1_2_1, strErr), strErr)
-            Dim root = System.Xml.Linq.XDocument.Load(path).Root
-            Assert.Equal("FPR12", root.Attribute("versione").Value)
-            Assert.Equal("ABC1234", root.Element("FatturaElettronicaHeader").Element("DatiTrasmissione").Element("CodiceDestinatario").Value)
-            Dim body = root.Element("FatturaElettronicaBody")
-            Dim beni = body.Element("DatiBeniServizi")
-            Assert.Equal({"Consulenza", "Manuale tecnico"}, beni.Elements("DettaglioLinee").Select(Function(l) l.Element("Descrizione").Value).ToArray)
-            Assert.Equal({"10.00:100.00:10.00", "22.00:200.00:44.00"}, beni.Elements("DatiRiepilogo").Select(Function(r) r.Element("AliquotaIVA").Value & ":" & r.Element("ImponibileImporto").Value & ":" & r.Element("Imposta").Value).ToArray)
-            Assert.Equal("354.00", body.Element("DatiGenerali").Element("DatiGeneraliDocumento").Element("ImportoTotaleDocumento").Value)
-        Finally
-            IO.File.Delete(path)
-        End Try
+        Assert.True(cle.TestPreArchivia(dr, strErr), strErr)
+        ' The stamp chosen in the console and saved, then the rebuild as FRMRIELAB hands it on (order data only).
+        cle.dsShared = ds
+        cle.AssociaEventiADsShared()
+        frm.dsCofe = ds
+        frm.CaricaGriglia()
+        dr("hh_xxbollo") = 2D
+        Assert.True(frm.Salva())
+        Assert.True(cle.AggiornaDatiFatture(True, False, {dr}), Log(menu))
+        Assert.Equal(2D, CDec(Esegui("SELECT hh_xxbollo FROM LANBERIA_FE_TestMag WHERE hh_Id_DatiGenerali = @p0", id).Rows(0)(0)))
+        Assert.Equal(2D, CDec(Esegui("SELECT ImportoBollo FROM LANBERIA_FE_DatiGenerali WHERE ID_DatiGenerali = @p0", id).Rows(0)(0)))
+        Assert.Equal("Z1A2B3C4D5", Esegui("SELECT CodiceCIG FROM LANBERIA_FE_DatiOrdineAcq WHERE Id_DatiGenerali = @p0", id).Rows(0)(0))
         frm.Close()
     End Sub
 
