@@ -322,6 +322,7 @@ namespace DevExpress.XtraGrid.Views.Base
         public AppearanceObject AppearanceFocusedRow { get; } = new AppearanceObject();
         bool wired;
         int lastRow = InvalidRowHandle;
+        object lastItem;
         GridColumn lastColumn;
 
         public event FocusedRowChangedEventHandler FocusedRowChanged;
@@ -354,11 +355,9 @@ namespace DevExpress.XtraGrid.Views.Base
             if (wired || Dgv == null) return;
             wired = true;
             var g = Dgv;
-            // A grid with no data source yet has no rows: the DataGridView's new-item row it focuses is no row change.
             g.CurrentCellChanged += (s, e) =>
             {
-                int row = FocusedRowHandle;
-                if (row != lastRow && GridControl.DataSource != null) { int prev = lastRow; lastRow = row; OnFocusedRowChanged(new FocusedRowChangedEventArgs(prev, row)); }
+                CheckFocusedRow();
                 var col = FocusedColumn;
                 if (col != lastColumn) { var prev = lastColumn; lastColumn = col; FocusedColumnChanged?.Invoke(this, new FocusedColumnChangedEventArgs(prev, col)); }
             };
@@ -409,6 +408,15 @@ namespace DevExpress.XtraGrid.Views.Base
             g.DoubleClick += (s, e) => DoubleClick?.Invoke(this, e);
             g.Click += (s, e) => Click?.Invoke(this, e);
             g.ColumnHeaderMouseClick += (s, e) => ColumnFilterChanged?.Invoke(this, EventArgs.Empty);
+        }
+
+        // The focused row changes when its handle does, or when another data row is now under the same handle (a filter or
+        // reset of the list). A grid with no data source yet has no rows: the DataGridView's new-item row it focuses is no row change.
+        void CheckFocusedRow()
+        {
+            int row = FocusedRowHandle;
+            object item = (RowItem(row) as DataRowView)?.Row ?? RowItem(row);
+            if ((row != lastRow || item != lastItem) && GridControl.DataSource != null) { int prev = lastRow; lastRow = row; lastItem = item; OnFocusedRowChanged(new FocusedRowChangedEventArgs(prev, row)); }
         }
 
         protected virtual void OnFocusedRowChanged(FocusedRowChangedEventArgs e) { FocusedRowChanged?.Invoke(this, e); }
@@ -488,6 +496,7 @@ namespace DevExpress.XtraGrid.Views.Base
                 if (g == null || value < 0 || value >= g.Rows.Count) return;
                 int col = g.CurrentCell != null ? g.CurrentCell.ColumnIndex : FirstVisibleColumn();
                 if (col >= 0) g.CurrentCell = g.Rows[value].Cells[col];
+                CheckFocusedRow();
             }
         }
 

@@ -199,4 +199,39 @@ Public Class Part021Tests
         frm.Close()
     End Sub
 
+    ' The three models of the issue: 1 and 3 with a VAT line at 10 % and 4 %, 2 with one at 22 %.
+    Private Shared Sub TreModelli()
+        DatiBase()
+        Esegui("INSERT INTO tabciva (codditt, tb_codciva, tb_desciva, tb_aliq) VALUES (@p0, 4, 'IVA 4%', 4)", Ditta)
+        For i = 1 To 3
+            Esegui("INSERT INTO LANBERIA_FEPA_ModelliRegistrazione (codditt, tb_codmodello, tb_descrmodello, tb_causale, tb_tipodocumento) VALUES (@p0, @p1, @p2, 11, 'F')", Ditta, i, {"SERVIZI CONSULENZA", "MANUTENZIONI IMPIANTI", "ACQUISTI MERCI"}(i - 1))
+            Esegui("INSERT INTO LANBERIA_FEPA_MODELLI_IVA (codditt, mi_codmodello, mi_riga, mi_codiva, mi_aliqiva, mi_flcee) VALUES (@p0, @p1, 1, @p2, @p2, 'M')", Ditta, i, {10, 22, 4}(i - 1))
+        Next
+    End Sub
+
+    ' "SERVIZI", then "MANUTENZIONI" (the list's first row both times): the VAT grid shows model 2's line, and a line
+    ' added and saved is stored under model 2.
+    <Fact>
+    Public Sub Mrfp_CercaDuePrimeRighe()
+        TreModelli()
+        Dim menu = NuovoMenu()
+        Dim frm As FRMQQMRFP = ApriForm(menu, "FRMQQMRFP", "BNQQMRFP")
+        Scrivi(frm.edLista, "SERVIZI")
+        frm.grLista.Focus()
+        Scrivi(frm.edLista, "MANUTENZIONI")
+        frm.grLista.Focus()
+        Assert.Equal("2", frm.edtb_codmodello.Text)
+        Assert.Equal(1, frm.grvIva.RowCount)
+        Assert.Equal(22, CInt(frm.grvIva.GetRowCellValue(0, frm.mi_codiva)))
+        frm.tsGriglie.SelectedTabPage = frm.tabIva
+        frm.grIva.Focus()
+        frm.grvIva.AddNewRow()
+        frm.grvIva.SetFocusedRowCellValue(frm.mi_codiva, 4)
+        frm.grvIva.SetFocusedRowCellValue(frm.mi_flcee, "M")
+        frm.tlbSalva.PerformClick()
+        Assert.True(2 = Esegui("SELECT * FROM LANBERIA_FEPA_MODELLI_IVA WHERE codditt = @p0 AND mi_codmodello = 2", Ditta).Rows.Count, Log(menu))
+        Assert.Equal(1, Esegui("SELECT * FROM LANBERIA_FEPA_MODELLI_IVA WHERE codditt = @p0 AND mi_codmodello = 1", Ditta).Rows.Count)
+        frm.Close()
+    End Sub
+
 End Class
