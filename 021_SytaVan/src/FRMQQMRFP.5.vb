@@ -45,8 +45,11 @@ Partial Public Class FRMQQMRFP
             Dim dvTmp As DataRow()
             bNew = True
             oCleMrfp.NuovoModello()
-            ' Later writes go through dcModelli.Position, so the position is moved to the last
-            ' row, where the new template is expected.
+            ' Later writes go through dcModelli.Current, so the search is cleared (its filter would
+            ' keep the new row out of the list) and the position is moved to the last row, where
+            ' the new template is expected.
+            edLista.Text = ""
+            dcModelli.Filter = ""
             dcModelli.MoveLast()
             NuovoNumeroModello()
             SetStato(1)
@@ -60,16 +63,16 @@ Partial Public Class FRMQQMRFP
                     dvTmp = dsMrfp.Tables(oCleMrfp.strTabModelli).Select("tb_codmodello = " & pCodModelloOrigine)
                     If dvTmp.Length = 0 Then Return False
                     ' The code comes from the text box, which NuovoNumeroModello has just filled.
-                    dsMrfp.Tables(oCleMrfp.strTabModelli).Rows(dcModelli.Position).Item("tb_codmodello") = NTSCInt(edtb_codmodello.Text)
-                    dsMrfp.Tables(oCleMrfp.strTabModelli).Rows(dcModelli.Position).Item("tb_operat") = oApp.User.Nome
-                    dsMrfp.Tables(oCleMrfp.strTabModelli).Rows(dcModelli.Position).Item("tb_ultagg") = Now.ToString
+                    CType(dcModelli.Current, DataRowView).Row.Item("tb_codmodello") = NTSCInt(edtb_codmodello.Text)
+                    CType(dcModelli.Current, DataRowView).Row.Item("tb_operat") = oApp.User.Nome
+                    CType(dcModelli.Current, DataRowView).Row.Item("tb_ultagg") = Now.ToString
                     For nC As Integer = 0 To dsMrfp.Tables(oCleMrfp.strTabModelli).Columns.Count - 1
                         sColName = dsMrfp.Tables(oCleMrfp.strTabModelli).Columns(nC).ColumnName.ToUpper
                         ' Every column is copied from the source except the new code, tb_regauto
                         ' and the two audit fields. Names are compared in upper case, so a column
                         ' spelled in different case is still excluded.
                         If Not (sColName = "tb_codmodello".ToUpper Or sColName = "tb_regauto".ToUpper Or sColName = "tb_operat".ToUpper Or sColName = "tb_ultagg".ToUpper) Then
-                            dsMrfp.Tables(oCleMrfp.strTabModelli).Rows(dcModelli.Position).Item(sColName) = dvTmp(0).Item(sColName)
+                            CType(dcModelli.Current, DataRowView).Row.Item(sColName) = dvTmp(0).Item(sColName)
                         End If
                     Next
                     ' The header is saved first, without the confirmation prompt, and the grids
@@ -337,8 +340,8 @@ Partial Public Class FRMQQMRFP
             ' not the searched one, becomes the code shown and stored on the row.
             nNumaModello = oCleMrfp.ocldBase.AggNuma(DittaCorrente, "MF", " ", 0, nNumaModello, True, True, "", Nothing)
             CType(edtb_codmodello, NTSTextBox).Text = nNumaModello.ToString
-            dsMrfp.Tables(oCleMrfp.strTabModelli).Rows(dcModelli.Position).Item("tb_codmodello") = CType(edtb_codmodello, NTSTextBox).Text
-            dsMrfp.Tables(oCleMrfp.strTabModelli).Rows(dcModelli.Position).Item("tb_ultagg") = Now.ToShortDateString
+            CType(dcModelli.Current, DataRowView).Row.Item("tb_codmodello") = CType(edtb_codmodello, NTSTextBox).Text
+            CType(dcModelli.Current, DataRowView).Row.Item("tb_ultagg") = Now.ToShortDateString
             oCleMrfp.bHasChanges = True
         Catch ex As Exception
             GestErr(ex, Me, "")

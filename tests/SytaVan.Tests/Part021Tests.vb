@@ -234,4 +234,30 @@ Public Class Part021Tests
         frm.Close()
     End Sub
 
+    ' With "MANUTENZIONI" searched, Nuovo, a description and Salva store a new model under a new code; the others keep
+    ' their codes and descriptions.
+    <Fact>
+    Public Sub Mrfp_NuovoConRicerca()
+        TreModelli()
+        Dim menu = NuovoMenu()
+        Dim frm As FRMQQMRFP = ApriForm(menu, "FRMQQMRFP", "BNQQMRFP")
+        Scrivi(frm.edLista, "MANUTENZIONI")
+        frm.grLista.Focus()
+        frm.tlbNuovo.PerformClick()
+        Scrivi(frm.edtb_descrmodello, "NUOVO MODELLO")
+        Scrivi(frm.edtb_causale, "11")
+        frm.edtb_tipodocbus.Focus()
+        frm.edtb_tipodocbus.SelectedValue = "F"
+        frm.grIva.Focus()
+        frm.grvIva.AddNewRow()
+        frm.grvIva.SetFocusedRowCellValue(frm.mi_codiva, 22)
+        frm.tlbSalva.PerformClick()
+        Dim db = Esegui("SELECT tb_codmodello, tb_descrmodello FROM LANBERIA_FEPA_ModelliRegistrazione WHERE codditt = @p0 ORDER BY tb_codmodello", Ditta)
+        Assert.True(4 = db.Rows.Count, Log(menu))
+        Assert.Equal({"1 SERVIZI CONSULENZA", "2 MANUTENZIONI IMPIANTI", "3 ACQUISTI MERCI"}, db.Rows.Cast(Of DataRow).Take(3).Select(Function(r) r(0).ToString & " " & r(1).ToString))
+        Assert.True(CInt(db.Rows(3)(0)) > 3)
+        Assert.Equal("NUOVO MODELLO", db.Rows(3)(1))
+        frm.Close()
+    End Sub
+
 End Class
