@@ -415,7 +415,8 @@ namespace DevExpress.XtraGrid.Views.Base
         void CheckFocusedRow()
         {
             int row = FocusedRowHandle;
-            object item = (RowItem(row) as DataRowView)?.Row ?? RowItem(row);
+            object item = RowItem(row);
+            item = (item as DataRowView)?.Row ?? item;
             if ((row != lastRow || item != lastItem) && GridControl.DataSource != null) { int prev = lastRow; lastRow = row; lastItem = item; OnFocusedRowChanged(new FocusedRowChangedEventArgs(prev, row)); }
         }
 

@@ -39,7 +39,7 @@ namespace SqlServerStandIn
         {
             var c = eng.Conn;
             // text compares as SQL Server's default collation does: case and trailing spaces ignored ('' = ' ')
-            c.CreateCollation("NOCASE", (x, y) => string.Compare(x.TrimEnd(' '), y.TrimEnd(' '), StringComparison.OrdinalIgnoreCase));
+            c.CreateCollation("NOCASE", (x, y) => x.AsSpan().TrimEnd(' ').CompareTo(y.AsSpan().TrimEnd(' '), StringComparison.OrdinalIgnoreCase));
             F(c, "tsql_add", a => Add(a[0], a[1]));
             F(c, "tsql_cast", a => Cast(S(a[0]), A(a, 1), A(a, 2), false));
             F(c, "tsql_trycast", a => Cast(S(a[0]), A(a, 1), A(a, 2), true));

@@ -264,7 +264,7 @@ Public Class Part006Tests
         Dim frm = Apri(menu)
         Dim imp = Importa(menu, frm)
         Dim ric = imp.dsRicerca.Tables(FRMIMPORT.IMP_RICERCA)
-        Assert.True(ric.Rows.Count = 1, Log(menu) & String.Join("|", imp.dsRicerca.Tables(FRMIMPORT.IMP_SCARTI).Rows.Cast(Of DataRow).Select(Function(r) CStr(r("ic_ScartoDesc")))))
+        Assert.True(ric.Rows.Count = 1, Log(menu))
         Assert.Equal({"TD17"}, ric.Rows.Cast(Of DataRow).Select(Function(r) CStr(r("hh_TD"))).ToArray)
         imp.Close()
         Dim ds As DataSet = Nothing
