@@ -944,10 +944,13 @@ namespace Lanveren.UI
                         // when the user clicks it.
                         if (IsFEGatewaySvcInstalled())
                         {
-                            if (FormParametri.Show(Utility.clsErrori.GetErrorDescription(Utility.enumErrore.Interno_OkAggiornaProgrammi), Utility.MessageBoxButtonsBF.YesNo) == Utility.DialogResultBF.Yes)
+                            this.Invoke(new Action(() =>
                             {
-                                EseguiAggiornamentiUI(false);
-                            }
+                                if (FormParametri.Show(Utility.clsErrori.GetErrorDescription(Utility.enumErrore.Interno_OkAggiornaProgrammi), Utility.MessageBoxButtonsBF.YesNo) == Utility.DialogResultBF.Yes)
+                                {
+                                    EseguiAggiornamentiUI(false);
+                                }
+                            }));
                         }
                         else
                         {
@@ -985,7 +988,7 @@ namespace Lanveren.UI
                             // With silent installation on and the window hidden,
                             // GetWindowStateNormal is false. The handler then skips both prompts
                             // and downloads and installs the components with no user step.
-                            NotifyIcon_BalloonTipClicked(notifyIcon, new EventArgs());
+                            this.Invoke(new Action(() => NotifyIcon_BalloonTipClicked(notifyIcon, new EventArgs())));
                         }
                     }
                 }
