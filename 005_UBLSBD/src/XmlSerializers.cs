@@ -245,7 +245,7 @@ namespace UBL_SBD {
         /// <remarks/>
         [System.Xml.Serialization.XmlArrayAttribute(Form=System.Xml.Schema.XmlSchemaForm.Unqualified)]
         [System.Xml.Serialization.XmlArrayItemAttribute("eComStringAttributeValuePairList", typeof(EcomStringAttributeValuePairListType), Form=System.Xml.Schema.XmlSchemaForm.Unqualified, IsNullable=false)]
-        public EcomStringAttributeValuePairListType[][] avpList;
+        public EcomStringAttributeValuePairListType[] avpList;
     }
     
     /// <remarks/>

@@ -44,5 +44,17 @@ namespace Libraries.Tests
             Assert.Equal("0201", again.BuyerCustomerParty.Party.EndpointID.schemeID);
             Assert.Equal("ciao", Encoding.ASCII.GetString(again.AdditionalDocumentReference[0].Attachment.EmbeddedDocumentBinaryObject.Value));
         }
+
+        [Fact]
+        public void Gs1OrderLineIsReadWithItsEndCustomerAttributes()
+        {
+            string xml = "<order xmlns=\"urn:gs1:ecom:order:xsd:3\"><orderLineItem xmlns=\"\"><lineItemNumber>1</lineItemNumber>" +
+                "<endCustomerRelatedDetails><avpList><eComStringAttributeValuePairList attributeName=\"reparto\">R7</eComStringAttributeValuePairList></avpList></endCustomerRelatedDetails>" +
+                "</orderLineItem></order>";
+            XmlSerializer serializer = new XmlSerializer(typeof(UBL_SBD.OrderType), new XmlRootAttribute("order") { Namespace = "urn:gs1:ecom:order:xsd:3" });
+            UBL_SBD.OrderType order = (UBL_SBD.OrderType)serializer.Deserialize(new StringReader(xml));
+            Assert.Equal("1", order.orderLineItem[0].lineItemNumber);
+            Assert.Equal("R7", order.orderLineItem[0].endCustomerRelatedDetails.avpList[0].Value);
+        }
     }
 }
