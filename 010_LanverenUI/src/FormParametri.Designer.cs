@@ -999,7 +999,8 @@ namespace Lanveren.UI
                         (sender as Telerik.WinControls.UI.RadButton).Tag.ToString() == "START")
                     {
                         sc.Start();
-                        while (sc.Status == System.ServiceProcess.ServiceControllerStatus.Stopped)
+                        while (sc.Status == System.ServiceProcess.ServiceControllerStatus.Stopped ||
+                               sc.Status == System.ServiceProcess.ServiceControllerStatus.StartPending)
                         {
                             System.Threading.Thread.Sleep(1000);
                             sc.Refresh();

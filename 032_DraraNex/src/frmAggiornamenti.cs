@@ -191,10 +191,11 @@ namespace DraraNex
                             {
                                 service.Start();
 
-                                // Polls once a second until the service leaves Stopped. There is
-                                // no timeout, so a service that never starts hangs the closing
-                                // form.
-                                while (service.Status == ServiceControllerStatus.Stopped)
+                                // Polls once a second until the service is past Stopped and
+                                // StartPending. There is no timeout, so a service that never starts
+                                // hangs the closing form.
+                                while (service.Status == ServiceControllerStatus.Stopped ||
+                                       service.Status == ServiceControllerStatus.StartPending)
                                 {
                                     Thread.Sleep(1000);
                                     service.Refresh();
