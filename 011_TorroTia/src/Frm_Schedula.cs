@@ -227,7 +227,7 @@ namespace TorroTia
         {
             // This returns early only for the same type without reload. The callers shown here
             // always pass reload true.
-            if (tipoOggetto == cmbOggettiBusiness.SelectedValue.ToString() && !reload)
+            if (!reload && tipoOggetto == cmbOggettiBusiness.SelectedValue?.ToString())
                 return;
 
 
@@ -575,7 +575,7 @@ namespace TorroTia
                             m_objDiffSched.EliminaDIFF_Schedulazione((int)m_objDiffSched.id);
                     }
                     
-                    if (BindingSource1.Position > 0)
+                    if (BindingSource1.Position >= 0)
                         BindingSource1.RemoveAt(BindingSource1.Position);
 
                     LoadDatasource();
@@ -720,6 +720,7 @@ namespace TorroTia
 
             foreach (RadListDataItem item in items)
             {
+                source.Items.Remove(item);
                 target.Items.Add(item);
                 m_objDiffSched.isChange = true;
             }

@@ -115,6 +115,22 @@ namespace DeferredLink.Tests
             }
         }
 
+        // The deleted schedule, the first and only one, leaves the screen's list.
+        [Fact]
+        public void Schedula_EliminataLaPrimaNonRestaInElenco()
+        {
+            db.Valore("INSERT INTO DIFF_Schedulazione (Id, Login, DittaBF, OggettoBusiness, ElencoTipiDoc, CODINI, codFine, assMultipla, Bus_To_BF, BF_To_Bus, GiorniBefore) " +
+                "VALUES (2, 'admin', 'DEFAULT', 'DOC_MAG', '', '0', '999', 'N', 'S', 'N', 0)");
+            using (TorroTia.Frm_Schedula form = new TorroTia.Frm_Schedula())
+            {
+                form.Show();
+                Application.DoEvents();
+                Rispondi("Sì", () => Gestore(form, "btnElimina_Click", EventArgs.Empty));
+                Assert.Equal(0, Campo<BindingSource>(form, "BindingSource1").Count);
+                form.Close();
+            }
+        }
+
         [Fact]
         public void VisualizzaLog_RigheDellUltimaElaborazioneFiltratePerEsito()
         {
