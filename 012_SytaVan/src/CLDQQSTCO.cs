@@ -73,11 +73,12 @@ namespace SytaVan
 				{
 					DataRow rw = rowNews[j];
 					strSql = "UPDATE LANBERIA_FE_StatoContabile " +
-						" SET tb_Descrizione=" + CLN__STD.CStrSQL(rowNews[j]["tb_descrizione"]) + ", " +
+						" SET tb_IdStatoContabile=" + CLN__STD.NTSCInt(rw["tb_idstatocontabile"]) + ", " +
+						"tb_Descrizione=" + CLN__STD.CStrSQL(rowNews[j]["tb_descrizione"]) + ", " +
 						"tb_FatturaRegistrabile=" + CLN__STD.CStrSQL(rowNews[j]["tb_FatturaRegistrabile"]) + ", " +
 						"tb_OrdineVisualizzazione= " + CLN__STD.NTSCInt(rowNews[j]["tb_OrdineVisualizzazione"]) + ", " +
 						"tb_backcolor = " + CLN__STD.NTSCInt(rowNews[j]["tb_backcolor"]) +
-						" WHERE tb_IdStatoContabile = " + CLN__STD.NTSCInt(rw["tb_idstatocontabile"]);
+						" WHERE tb_IdStatoContabile = " + CLN__STD.NTSCInt(rw["tb_idstatocontabile", DataRowVersion.Original]);
 					Execute(strSql);
 					rw = null;
 				}
