@@ -142,8 +142,8 @@ namespace SytaVan
 				// nRow indexes the rows that match strFilter, not the whole table; an index out of
 				// range ends in the catch and returns false.
 				dsShared.Tables["LANBERIA_FE_StatoContabile"].Select(strFilter)[nRow].RejectChanges();
-				// The flag is cleared even if other rows still hold changes.
-				this.bHasChanges = false;
+				// The flag stays set while other rows still hold changes.
+				this.bHasChanges = dsShared.Tables["LANBERIA_FE_StatoContabile"].GetChanges() != null;
 				functionReturnValue = true;
 			}
 			catch (Exception)

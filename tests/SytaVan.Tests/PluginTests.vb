@@ -36,6 +36,26 @@ Public Class PluginTests
         Assert.Equal(1, Esegui("SELECT * FROM LANBERIA_FE_StatoContabile WHERE tb_IdStatoContabile = 7").Rows.Count)
     End Sub
 
+    ' 012: restoring one edited status leaves the entity changed while another row still holds its edit.
+    <Fact>
+    Public Sub Stco_RipristinoDiUnaRigaLasciaLeAltreModifiche()
+        Dim menu = NuovoMenu()
+        Dim o As Object = Nothing, strErr As String = ""
+        Assert.True(CLN__STD.NTSIstanziaDll(menu.App.ServerDir, menu.App.NetDir, "BNQQSTCO", "BEQQSTCO", o, strErr), strErr)
+        Dim ent As CLEQQSTCO = o
+        Assert.True(ent.Init(menu.App, Nothing, menu.oCleComm, "", False, "", ""))
+        Dim ds As DataSet = Nothing
+        Assert.True(ent.Apri(Ditta, ds))
+        Dim dtt = ds.Tables("LANBERIA_FE_StatoContabile")
+        For Each id As Integer In {21, 22}
+            ent.Nuovo()
+            dtt.Rows(dtt.Rows.Count - 1)("tb_idstatocontabile") = id
+            dtt.Rows(dtt.Rows.Count - 1)("tb_descrizione") = "Stato " & id
+        Next
+        Assert.True(ent.Ripristina(0, "tb_idstatocontabile = 22"))
+        Assert.True(ent.RecordIsChanged)
+    End Sub
+
     ' 014: the lookup searches the caller's query with the typed * wildcard.
     <Fact>
     Public Sub Zoom_RicercaConAsterisco()
