@@ -170,9 +170,8 @@ namespace LorneLin
             //Per visulizzare i dati corretti nonostante il Binding caricare Manualmente i campi
             if (!string.IsNullOrEmpty(CodAzienda))
             {
-                // This relies on the grid's current row index matching the record's position in
-                // bindListConnessioni.
-                busCorrente = bindListConnessioni[grdDatabase.CurrentRow.Index];          
+                // The record is taken from the item bound to the grid's current row.
+                busCorrente = grdDatabase.CurrentRow.DataBoundItem as ClsBusConnessioni;          
                 gbGestione.Text = "Modifica connessione";
                 btnCancella.Enabled = true;
             }
@@ -400,8 +399,8 @@ namespace LorneLin
 
         private void btnCancella_Click(object sender, EventArgs e)
         {
-            // Deletion applies only to an existing record (type selector disabled). The row is
-            // removed by the grid's current index, which assumes the same order as the list.
+            // Deletion applies only to an existing record (type selector disabled). The record
+            // being edited is removed from the list.
             if (bindListConnessioni.Count > 0)
             {
                 if (ClsMessaggioCustom.showOptionSiNo(enumErrore.DeleteConfirmMessage) == Utility.DialogResultBF.Si)
@@ -410,7 +409,7 @@ namespace LorneLin
                     if (!ddlTipoConnesssione.Enabled)
                     {
                         busCorrente.Delete();
-                        bindListConnessioni.RemoveAt(grdDatabase.CurrentRow.Index);
+                        bindListConnessioni.Remove(busCorrente);
                     }
                 }
             }
@@ -418,7 +417,7 @@ namespace LorneLin
 
         /// <summary>
         /// A blank new record (IsNew) is not saved. An existing record is updated, and any other
-        /// filled record is inserted.
+        /// filled record is inserted when its data is valid and its code is unique.
         /// </summary>
         private void Salva()
         {          
@@ -456,6 +455,7 @@ namespace LorneLin
                 }
                 else
                 {                     
+                    if (!busCorrente.ValidaDati() || !ControlloChiave()) return;
                     busCorrente.Insert();
                     
                     // If adding to the bound list moves the current row, the handler would run

@@ -142,6 +142,34 @@ namespace AdminPrograms.Tests
 			}
 		}
 
+		// 018 IntegraBus: a new connection holding only its code is refused by the data check (its message closed),
+		// not stored.
+		[Fact]
+		public void IntegraBus_ConnessioneIncompletaNonSalvata()
+		{
+			string db = TestDatabase.Crea();
+			ClsException.SetMessaggiArray(true);
+			Timer chiudi = new Timer { Interval = 200 };
+			chiudi.Tick += (s, e) => { foreach (Form f in Application.OpenForms.Cast<Form>().Where(f => f.Modal).ToList()) f.Close(); };
+			try
+			{
+				chiudi.Start();
+				using (LorneLin.frmImpostazioniConnessioni form = new LorneLin.frmImpostazioniConnessioni())
+				{
+					form.Show();
+					Application.DoEvents();
+					TestDatabase.Campo<RadTextBox>(form, "txtCodice").Text = "AZX";
+					TestDatabase.Chiama(form, "Salva");
+				}
+				Assert.Equal(0, Convert.ToInt32(TestDatabase.Esegui(db, "SELECT COUNT(*) FROM BUS_Connessioni WHERE AziendaBusiness = 'AZX'")));
+			}
+			finally
+			{
+				chiudi.Dispose();
+				ClsException.GetListaMessaggiErrore(true);
+			}
+		}
+
 		// 030 AdminTools: the active sessions listed by the form are deleted from the database (behind the
 		// administrator login).
 		[Fact]
