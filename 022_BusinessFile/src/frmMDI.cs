@@ -780,8 +780,9 @@ namespace BusinessFile
         /// <param name="e">Argomenti Evento</param>
         protected override void OnClosing(CancelEventArgs e)
         {
-            // This asks for confirmation, saves the tile order, and disposes the desktop, the menu
-            // control and the ping timer. It then closes all docked windows. All of this is
+            // This asks for confirmation, saves the tile order and closes all docked windows. Only
+            // when they all close does it dispose the desktop, the menu control and the ping
+            // timer. All of this is
             // skipped while a process named AggiornaProgrammi is running. In that case the form
             // closes with no question and no save, and base.OnClosing is not called.
             Cursor.Current = Cursors.WaitCursor;
@@ -819,6 +820,16 @@ namespace BusinessFile
                     // The tile order is written before frmDesktop and the menu control are
                     // disposed below.
                     this.SaveRadPanorama();
+                    // The screens are closed before the desktop; CloseAllWindows returns false if
+                    // any docked window stays open, and the close is then cancelled before
+                    // anything is disposed.
+                    bool isCloseAll = radDockMDI.DocumentManager.DocumentArray.Where(w => w != frmDesktop).All(w => radDockMDI.CloseWindow(w))
+                        && radDockMDI.CloseAllWindows();
+                    if (!isCloseAll)
+                    {
+                        e.Cancel = true;
+                        return;
+                    }
                     if (!frmDesktop.IsDisposed)
                     {
                         frmDesktop.Dispose();
@@ -830,9 +841,6 @@ namespace BusinessFile
                     CC_Elimina = true;
                     timerSessionePing.Dispose();
 
-                    // CloseAllWindows returns false if any docked window stays open, and the close
-                    // is then cancelled.
-                    bool isCloseAll = radDockMDI.CloseAllWindows();
                     e.Cancel = !isCloseAll;
 
                     // Only reached on the branch where AggiornaProgrammi is not running.
@@ -887,7 +895,7 @@ namespace BusinessFile
                         }
                     }
 
-                    if (frmLogin != null && ClsFramework.Login != string.Empty)
+                    if (ClsFramework.Login != string.Empty)
                     {
                         // When launched from the SDK, menu visibility is left as designed. When
                         // launched standalone from outside, every item is hidden.

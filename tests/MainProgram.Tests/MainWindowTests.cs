@@ -188,5 +188,30 @@ namespace MainProgram.Tests
 				Chiudi(mdi);
 			}
 		}
+
+		// A screen that refuses to close keeps the main window open, and its desktop with it.
+		[Fact]
+		public void Closing_RefusedByAScreen_KeepsTheDesktop()
+		{
+			TestDatabase.Crea();
+			frmMDI mdi = Finestra();
+			Form schermata = new Form { TopLevel = false };
+			FormClosingEventHandler rifiuta = (s, e) => e.Cancel = true;
+			schermata.FormClosing += rifiuta;
+			try
+			{
+				LoginTests.Campo<RadDock>(mdi, "radDockMDI").AddDocument(schermata);
+				schermata.Show();
+				typeof(frmMDI).GetField("isForzaUscitaMdi", BindingFlags.Instance | BindingFlags.NonPublic).SetValue(mdi, true);
+				mdi.Close();
+				Assert.False(mdi.IsDisposed);
+				Assert.False(LoginTests.Campo<DocumentWindow>(mdi, "frmDesktop").IsDisposed);
+			}
+			finally
+			{
+				schermata.FormClosing -= rifiuta;
+				Chiudi(mdi);
+			}
+		}
 	}
 }
