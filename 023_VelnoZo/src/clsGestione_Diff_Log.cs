@@ -438,11 +438,11 @@ namespace VelnoZo
 
                 foreach (clsDiff_log oDIFF_logs in this.lDIFFlog)
                 {
-                    // Only entries whose position is past _indexInsert go into the batch.
-                    // _indexInsert counts the rows already written directly, starting at 1. For
-                    // example, if _indexInsert is 4, the entries at positions 1 to 4 are skipped
-                    // and positions 5 onward are batched.
-                    if (_index > _indexInsert)
+                    // Only entries whose position is at or past _indexInsert go into the batch.
+                    // _indexInsert is one past the rows already written directly, starting at 1.
+                    // For example, if _indexInsert is 4, the entries at positions 1 to 3 are
+                    // skipped and positions 4 onward are batched.
+                    if (_index >= _indexInsert)
                     {//quelli non ancora stampati
                         DIFF_log oDiff_log = new DIFF_log(Id_Elab, this._index, oDIFF_logs.DataElab, oDIFF_logs.TipoElab, oDIFF_logs.Utente, oDIFF_logs.Esito, oDIFF_logs.Note, oDIFF_logs.CodCategoria, oDIFF_logs.DittaBusiness);
                         LogCommands.AddCommand(oDiff_log.GetInsertCommand());
