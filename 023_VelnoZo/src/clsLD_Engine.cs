@@ -126,6 +126,11 @@ namespace VelnoZo
                             }
 
 
+                            if (dtOggettiTipDoc == null)
+                            {
+                                continue;
+                            }
+
                             // A table with no documents only logs a warning and moves on to the
                             // next table; nothing is counted as processed.
                             if (dtOggettiTipDoc.Rows.Count == 0)
@@ -309,6 +314,10 @@ namespace VelnoZo
                                             {
                                                 DataTable dtOggettiTipDocBus = new DataTable();
                                                 dtOggettiTipDocBus = CD_EseguiBF_To_BUS(oClsBusDittaBus.DittaBusiness, oOggetti, linkCategoria.TabellaGestionale, sTipoDoc, Value1, Value2, rrr);
+                                                if (dtOggettiTipDocBus == null)
+                                                {
+                                                    continue;
+                                                }
                                                 // An archived document with no matching business
                                                 // document still counts as processed, but not as a
                                                 // negative outcome.

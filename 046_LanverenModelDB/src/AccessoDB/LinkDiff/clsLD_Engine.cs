@@ -327,7 +327,7 @@ namespace AccessoDB.LinkDiff
 
                 sql = "SELECT COUNT(*)  FROM [" + Utility.ClsStrutture.Prefisso.PAGINE.ToString() + NameWin + "]  WHERE CodiceDitta = '" + Escape(dittaBusFile) + "'";
                 dtb = TnetSql.ExecuteReader(sql);
-                if (dtb.Rows.Count == 0)
+                if (dtb.Rows.Count == 0 || System.Convert.ToInt64(dtb.Rows[0][0]) == 0)
                 {
                     codErr = "24";
                     return false;
