@@ -1167,8 +1167,11 @@ namespace ChilkatWrapper
             {
                 object[] param = new object[1] { index };
                 object result = DynaInvoke.InvokeMethod(_classDinamicInvoc, "GetFileObject", param);
+                if (result == null) return null;
+                SFtpFileWrapper file = new SFtpFileWrapper();
+                file._classDinamicInvoc.ClassObject = result;
 
-                return (SFtpFileWrapper)result;
+                return file;
             }
             else
             {
@@ -1437,8 +1440,11 @@ namespace ChilkatWrapper
             {
                 object[] param = new object[1] { handle };
                 object result = DynaInvoke.InvokeMethod(_classDinamicInvoc, "ReadDir", param);
+                if (result == null) return null;
+                SFtpDirWrapper dir = new SFtpDirWrapper();
+                dir._classDinamicInvoc.ClassObject = result;
 
-                return (SFtpDirWrapper)result;
+                return dir;
             }
             else
             {
