@@ -622,6 +622,7 @@ namespace Manager
 
         private void GrdSessioni_UserDeletingRow(object sender, GridViewRowCancelEventArgs e)
         {
+            e.Cancel = true;
             Delete(GrdSessioni);
         }
         #endregion
