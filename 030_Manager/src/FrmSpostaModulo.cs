@@ -72,9 +72,9 @@ namespace Manager
         {
             // With nothing selected the outputs keep their null values and the form still closes,
             // so the caller sees null as "no destination".
-            if (!string.IsNullOrEmpty(cmbLogin.SelectedText))
+            if (cmbLogin.SelectedValue != null && !string.IsNullOrEmpty(cmbLogin.Text))
             {
-                NomeLginDestinazione = cmbLogin.SelectedText.ToString();
+                NomeLginDestinazione = cmbLogin.Text;
                 IdMacchinaDestinazione = cmbLogin.SelectedValue.ToString();
             }
 

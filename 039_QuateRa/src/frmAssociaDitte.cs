@@ -532,7 +532,7 @@ namespace QuateRa
                 // instead. That text comes from the single item added in
                 // cmbDittaBusness_SelectedIndexChanged, whose text and value are both the linked
                 // company code.
-                if (codDittaBF == "" && cmbDittaBF.SelectedText != null) { codDittaBF = cmbDittaBF.SelectedText; }
+                if (codDittaBF == "" && cmbDittaBF.Text != null) { codDittaBF = cmbDittaBF.Text; }
 
                 if (codDittaBF == "")
                 {
