@@ -353,6 +353,12 @@ namespace AggiornaDataBaseBF
                 return;
             }
 
+            if (this.cmbTipoDB.SelectedValue == null)
+            {
+                ClsException.GestException(enumErrore.VALORI_NON_TROVATI, enumErrorType.ERROR_MESSAGE);
+                return;
+            }
+
             bool isAppServer = false;
             // Logs in as the Admin user with an empty password before touching categories. If it
             // fails, nothing is changed.
@@ -399,6 +405,12 @@ namespace AggiornaDataBaseBF
 
             if (simulazione && (DialogResultBF)ClsMessaggioCustom.showOptionSiNo(enumErrore.SIMULA_ELABORA_DATABASE, this.txtDATABASE.Text) == DialogResultBF.No)
             {
+                return;
+            }
+
+            if (this.cmbTipoDB.SelectedValue == null)
+            {
+                ClsException.GestException(enumErrore.VALORI_NON_TROVATI, enumErrorType.ERROR_MESSAGE);
                 return;
             }
 
@@ -454,6 +466,12 @@ namespace AggiornaDataBaseBF
                 return;
             }
 
+            if (this.cmbTipoDB.SelectedValue == null)
+            {
+                ClsException.GestException(enumErrore.VALORI_NON_TROVATI, enumErrorType.ERROR_MESSAGE);
+                return;
+            }
+
             ClsGestioneDB gestDB = new ClsGestioneDB();
             gestDB.senderPerGestore = this;
             gestDB.ConversioneCharToNvarCharSuDatabase(this.txtServer.Text, this.txtDATABASE.Text, txtUTENTE.Text, this.txtPASSWORD.Text, this.cmbTipoDB.SelectedValue.ToString());
@@ -485,11 +503,11 @@ namespace AggiornaDataBaseBF
         {
             // Tools that write to the database are disabled while simulating. Licence- and
             // version-gated tools stay disabled whenever their flag is false.
-            this.rdmnuAggiornaCategorie.Enabled = !chkSimulazione.Checked;
-            this.rdmnuConvertiNVarchar.Enabled = !chkSimulazione.Checked;
+            this.rdmnuAggiornaCategorie.Enabled = !chkSimulazione.Checked && !InstallazionePersonalizzata;
+            this.rdmnuConvertiNVarchar.Enabled = !chkSimulazione.Checked && !InstallazionePersonalizzata;
             if (RiversaIndiciLotti)
             {
-                this.rdmnuIndiciLotti.Enabled = !chkSimulazione.Checked;
+                this.rdmnuIndiciLotti.Enabled = !chkSimulazione.Checked && !InstallazionePersonalizzata;
             }
             else
             {
@@ -498,7 +516,7 @@ namespace AggiornaDataBaseBF
 
             if (AggiornaScadenzaCertificati)
             {
-                this.rdmnuAggiornaCert.Enabled = !chkSimulazione.Checked;
+                this.rdmnuAggiornaCert.Enabled = !chkSimulazione.Checked && !InstallazionePersonalizzata;
             }
             else
             {
@@ -506,7 +524,7 @@ namespace AggiornaDataBaseBF
             }
             if (AggiornaPassword)
             {
-                this.rdmnuCryptPwd.Enabled = !chkSimulazione.Checked;
+                this.rdmnuCryptPwd.Enabled = !chkSimulazione.Checked && !InstallazionePersonalizzata;
             }
             else
             {

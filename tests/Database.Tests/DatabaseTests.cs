@@ -114,6 +114,24 @@ namespace Database.Tests
             }
         }
 
+        // 031 with /p (custom install): unchecking Simulazione leaves the tools that write to the database disabled.
+        [Fact]
+        public void AggiornaDB_InstallazionePersonalizzata_StrumentiRestanoDisabilitati()
+        {
+            using (AggiornaDataBaseBF.Frm_AggiornaDB form = new AggiornaDataBaseBF.Frm_AggiornaDB { InstallazionePersonalizzata = true })
+            {
+                form.Show();
+                Campo<Telerik.WinControls.UI.RadCheckBox>(form, "chkSimulazione").Checked = false;
+                Assert.False(Campo<Lanveren.BusinessObject.Utilities.VELTADEX_RadMenuItem>(form, "rdmnuAggiornaCategorie").Enabled);
+                Assert.False(Campo<Lanveren.BusinessObject.Utilities.VELTADEX_RadMenuItem>(form, "rdmnuConvertiNVarchar").Enabled);
+            }
+        }
+
+        private static T Campo<T>(object oggetto, string nome)
+        {
+            return (T)oggetto.GetType().GetField(nome, System.Reflection.BindingFlags.Instance | System.Reflection.BindingFlags.NonPublic).GetValue(oggetto);
+        }
+
         private static int Esegui(string argomenti, out string output)
         {
             ProcessStartInfo psi = new ProcessStartInfo("mono", "AggiornaDatabase.exe " + argomenti)
