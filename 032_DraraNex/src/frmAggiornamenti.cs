@@ -887,10 +887,10 @@ namespace DraraNex
             {
                 if (File.Exists(path))
                 {
-                    // Opening with FileMode.Open and the default share mode asks for exclusive
+                    // Opening with FileMode.Open, read access and no sharing asks for exclusive
                     // access, so any other open handle makes this throw. The handle is closed at
                     // once, and a missing file is never reported as locked.
-                    using (File.Open(path, FileMode.Open)) { }
+                    using (File.Open(path, FileMode.Open, FileAccess.Read, FileShare.None)) { }
                 }
 
             }
