@@ -158,8 +158,11 @@ namespace AggiornaTabelleBase
                         ClsException.GestException("\nElaborazione terminata.");
                 }
             }
-            catch (Exception)
-            { return; }
+            catch (Exception ex)
+            {
+                ClsException.GestException("\n" + ex.ToString());
+                return;
+            }
             finally
             {
                 ClsException.TipoMessaggio = enmPrec;
