@@ -211,9 +211,8 @@ namespace ArchiviazioneBarcode
                 // The expected count only applies when file splitting is enabled.
                 this.edNumeroFilePrevisti.Enabled = this.chkSpezzaFile.Checked;
 
-                // This runs on every change of mode, of Archivia File and of Spezza File, so it
-                // always overwrites the user's earlier choice of archive option. Toggling Spezza
-                // File alone also resets that choice.
+                // This runs on every change of mode, of Archivia File and of Spezza File. Outside
+                // specific mode it forces append each time.
                 if (!this.optRiconoscimentoBarcodeSpecifici.IsChecked)
                 {
                     this.chkArchiviazioneMultipla.Checked = false;
@@ -229,9 +228,6 @@ namespace ArchiviazioneBarcode
                 {
                     this.chkArchiviazioneMultipla.Enabled = true;
                     this.chkEliminaPagineBianche.Enabled = true;
-                    // In specific mode the archive option is reset to no archiving. Users who want
-                    // replace or append must pick it again after choosing the mode.
-                    this.optNessunaArchviazione.IsChecked = true;
                 }
             }
             catch (Exception ex)
@@ -298,6 +294,10 @@ namespace ArchiviazioneBarcode
 
         private void optRiconoscimentoBarcodeSpecifici_CheckedChanged(object sender, EventArgs e)
         {
+            // In specific mode the archive option is reset to no archiving. Users who want
+            // replace or append must pick it again after choosing the mode.
+            if (this.optRiconoscimentoBarcodeSpecifici.IsChecked)
+                this.optNessunaArchviazione.IsChecked = true;
             this.EditabilitaOpzioniArchiviazione();
         }
 
