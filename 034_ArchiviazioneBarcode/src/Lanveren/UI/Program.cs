@@ -160,7 +160,7 @@ namespace Lanveren.UI
                         // Positional mapping: 0 user, 1 password, 2 company code, 3 work folder, 4
                         // split, 6 archive, 9 generic, 10 custom. E-mail and multi-category are
                         // always off in this mode, and the return value is not checked.
-                        EsecuzioneBatch(objSdk, args[0], args[1], args[2], Convert.ToInt32(args[4]) == 1, Convert.ToInt32(args[6]) == 1, opzioneSeFilePresente, Convert.ToInt32(args[9]) == 1, Convert.ToInt32(args[10]) == 1, bEliminaPrimaPaginaPDF, false, pathInput, args[3], false, false, logErrori, ref msgErrore);
+                        EsecuzioneBatch(objSdk, args[0], args[1], args[2], Convert.ToInt32(args[4]) == 1, Convert.ToInt32(args[6]) == 1, opzioneSeFilePresente, Convert.ToInt32(args[9]) == 1, Convert.ToInt32(args[10]) == 1, false, false, pathInput, args[3], false, bEliminaPrimaPaginaPDF, logErrori, ref msgErrore);
                     }
                     #endregion
 
