@@ -131,8 +131,8 @@ namespace NTSP_MailPec
                         return;
                     }
 
-                    // The batch branch runs no company-permission check, unlike the interactive
-                    // one; only the two module checks apply.
+                    // The batch branch runs the two module checks and the company-permission
+                    // check, as the interactive one does.
                     using (ClsSecurity oSecurity = new ClsSecurity(null))
                     {
                         Risposta = true;
@@ -147,6 +147,15 @@ namespace NTSP_MailPec
                         if (!(oSecurity.IsUtenteAbilitatoModulo(enumModuli.ArchiviazionePec, Risposta)))
                         {
                             strMsgErrori += GetErrorDescription(enumErrore.BF_UTENTE_NON_ABILITATO_MODULO);
+                            ScriviLogErroriStartBatch(oMail_Avvio.cartella_log, strMsgErrori);
+                            return;
+                        }
+
+                        // GetPermessoUtenteVersoDitta answers LETTURA, SCRITTURA or NEGATO.
+                        enumPermessi Diritto = ClsSecurity.GetPermessoUtenteVersoDitta(oIntegrazione.UtenteBusinessFile, oIntegrazione.DittaBusinessFile);
+                        if (Diritto != enumPermessi.LETTURA & Diritto != enumPermessi.SCRITTURA)
+                        {
+                            strMsgErrori += "\nAttenzione non si hanno i diritti di lettura e scrittura sulla ditta.";
                             ScriviLogErroriStartBatch(oMail_Avvio.cartella_log, strMsgErrori);
                             return;
                         }
