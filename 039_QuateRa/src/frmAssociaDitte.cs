@@ -685,6 +685,11 @@ namespace QuateRa
             Program.ExitApplication(1, "");
         }
 
+        private void btnChiudi_Click(object sender, EventArgs e)
+        {
+            this.Close();
+        }
+
         private void grdBusDitte_SelectionChanged(object sender, EventArgs e)
         {
         }
@@ -1245,7 +1250,6 @@ namespace QuateRa
             this.radMenu.Name = "radMenu";
             this.radMenu.Size = new System.Drawing.Size(843, 50);
             this.radMenu.TabIndex = 1;
-            this.radMenu.Click += new System.EventHandler(this.btnSalva_Click);
             // 
             // btnSalva
             // 
@@ -1267,6 +1271,7 @@ namespace QuateRa
             this.btnChiudi.Text = "Chiudi";
             this.btnChiudi.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageAboveText;
             this.btnChiudi.ToolTipText = "Chiudi";
+            this.btnChiudi.Click += new System.EventHandler(this.btnChiudi_Click);
             // 
             // frmAssociaDitte
             // 
