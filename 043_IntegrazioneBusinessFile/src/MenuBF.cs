@@ -286,7 +286,9 @@ namespace IntegrazioneBusinessFile
 
                 if (headerslower.Contains("message-id".ToLower()))
                 {
-                    iFoundPosition = headerslower.IndexOf("message-id:".ToLower());
+                    iFoundPosition = headerslower.StartsWith("message-id:") ? 0 : headerslower.IndexOf("\nmessage-id:");
+                    if (iFoundPosition < 0)
+                        iFoundPosition = headerslower.IndexOf("message-id:".ToLower());
                     int startPosition = headers.IndexOf("<", iFoundPosition);
                     int endPosition = headers.IndexOf(">", startPosition);
                     string idsmtp = headers.Substring(startPosition, endPosition - startPosition + 1);
@@ -368,7 +370,14 @@ namespace IntegrazioneBusinessFile
 
         private void bw_ElaboraCompleted(object sender, RunWorkerCompletedEventArgs e)
         {
-           if (msgForm != null) msgForm.Close();
+           Form form = msgForm;
+           if (form != null)
+           {
+               if (form.InvokeRequired)
+                   form.BeginInvoke(new MethodInvoker(form.Close));
+               else
+                   form.Close();
+           }
     
         }
 
