@@ -415,7 +415,7 @@ namespace ZalvoLia
                 }
 
                 //PEC - Se ho trovato l'UUID all'interno della fatturasenza '<' '>' allora è una notifica PEC
-                if (tipoNotifica == TipoNotifica.NESSUNO)
+                if (tipoNotifica == TipoNotifica.NESSUNO || string.IsNullOrEmpty(dominioMittenteNotificheSdi))
                 {
                     node = doc.DocumentElement.SelectSingleNode("/postacert/dati/msgid");
                     if (node != null && node.InnerText.Contains(INTESTAZIONE_UID_FATTEL))
@@ -724,7 +724,7 @@ namespace ZalvoLia
                 dati.tipo = objNotificaEP.Esito == EsitoCommittente_Type.EC01 ? DatiNotificheSdi.TipoNotifica.ESITO_PA_ACCETTATA : DatiNotificheSdi.TipoNotifica.ESITO_PA_RIFIUTATA;
                 dati.idSdi = objNotificaEP.IdentificativoSdI;
                 dati.descrizione = objNotificaEP.Descrizione;
-                dati.nomeFileFattura = fileXmlNotifica.Substring(0, fileXmlNotifica.IndexOf("_EC_"));
+                dati.nomeFileFattura = Path.GetFileName(fileXmlNotifica).Substring(0, Path.GetFileName(fileXmlNotifica).ToUpper().IndexOf("_EC_"));
             }
             #endregion
             #region DT - Decorrenza termini

@@ -90,6 +90,26 @@ namespace Libraries.Tests
                 Assert.Equal(new[] { errore }, sdi.errori);
         }
 
+        // The mails read from a file carry no SDI sender domain: a PEC receipt of one of the company's invoices is still a PEC notice.
+        [Fact]
+        public void PecReceiptIsRecognisedWithoutTheSdiDomain()
+        {
+            string emlPath = Path.Combine(_dir, "pec.eml");
+            File.WriteAllText(emlPath, string.Format(Eml, "nota.txt", "nota"));
+            EmailWrapper em = new EmailWrapper(Component);
+            Assert.True(em.LoadEml(emlPath));
+            File.WriteAllText(Path.Combine(_dir, "daticert.xml"), "<postacert tipo=\"avvenuta-consegna\" errore=\"nessuno\"><intestazione><mittente>azienda@pec.example.it</mittente>" +
+                "<destinatari>sdi01@pec.fatturapa.it</destinatari><oggetto>CONSEGNA: fattura</oggetto></intestazione><dati><identificativo>opec.43</identificativo><msgid>&lt;VELTADEX_FEL_42@pec.example.it&gt;</msgid></dati></postacert>");
+
+            GestorePEC.TipoNotifica tipo = GestorePEC.TipoNotifica.NESSUNO;
+            object dati;
+            string err = "";
+            Assert.True(new GestorePEC() { PathChilkatAssembly = Component }.AnalizzaMail(true, Path.Combine(_dir, "daticert.xml"), "", "", "",
+                em, new ZipWrapper(Component), _dir, "", "", true, ref tipo, out dati, ref err), err);
+            Assert.Equal(GestorePEC.TipoNotifica.PEC, tipo);
+            Assert.Equal(DatiNotificaPec.TipoAvviso.CONSEGNA, ((DatiNotificaPec)dati).tipo);
+        }
+
         [Fact]
         public void EsitoCommittenteIsWrittenInTheSdiSchema()
         {
