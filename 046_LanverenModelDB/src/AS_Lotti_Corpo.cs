@@ -588,13 +588,14 @@ namespace Lanveren.Model.DB
         #region SAVE
         /// <summary>
         /// Chooses between insert and update from IsNew alone, without checking the database. IsNew
-        /// is not cleared after an insert, so a second Save inserts again.
+        /// is cleared after an insert, so a second Save updates the row.
         /// </summary>
         public void Save()
         {
             if (IsNew)
             {
                 Insert();
+                _IsNew = false;
             }
             else
             {
