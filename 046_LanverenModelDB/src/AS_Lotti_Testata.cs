@@ -3465,14 +3465,14 @@ WHERE     (AS_Lotti_Testata.AnnoImpostaZalveNix = " + Anno.ToString() + ") AND (
                 int codCategoria = Convert.ToInt32(dr["CodCategoria"]);
                 String TabellaCat = "[" + Lanveren.BusinessObject.Utilities.Utility.ClsStrutture.Prefisso.P_.ToString() + prospettiva.Descrizione + "]";
 
-                // The table name is built from the category description. The WHERE clause,
-                // however, always refers to the fixed table "[P_Documenti Attivi]".
+                // The table name is built from the category description, and the WHERE clause
+                // refers to the same table.
                 SqlCommand cmd = new SqlCommand(" SELECT        " + TabellaCat +
        ".IdCampo" +
        "  FROM    [AS_Lotti_Testata] INNER JOIN " + TabellaCat + " ON [AS_Lotti_Testata].[CodiceDitta] = " + TabellaCat + ".[CodiceDitta] " +
        " INNER JOIN    AS_Lotti_Corpo ON [AS_Lotti_Testata].[Codice] = [AS_Lotti_Corpo].CodLotto " +
        " AND " + TabellaCat + ".IdCampo = AS_Lotti_Corpo.CodCampo" +
-       " WHERE     [P_Documenti Attivi].FirmaDigitale='N' " +
+       " WHERE     " + TabellaCat + ".FirmaDigitale='N' " +
        "   and   (AS_Lotti_Testata.Codice = @codiceLotto) " +
        " AND (AS_Lotti_Corpo.CodCategoria =@codiceCategoria)");
                 SqlParameter param1 = new SqlParameter("@codiceLotto", codLotto);
