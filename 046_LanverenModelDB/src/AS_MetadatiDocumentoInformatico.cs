@@ -300,12 +300,15 @@ namespace Lanveren.Model.DB
 		}
 		
 		/// <summary>
-		/// Returns the new identity but neither stores it in idMetadatoDocumentoInformatico nor
-		/// clears IsNew, so a second Save on the same object inserts again.
+		/// Returns the new identity, stores it in idMetadatoDocumentoInformatico and clears
+		/// IsNew, so a second Save on the same object updates the row.
 		/// </summary>
 		public int Insert() {
 			SqlCommand Cmd=GetInsertCommand();
-			return Convert.ToInt32(TnetSql.ExecuteScalar(Cmd).ToString());
+			int newId = Convert.ToInt32(TnetSql.ExecuteScalar(Cmd).ToString());
+			_idMetadatoDocumentoInformatico = newId;
+			_IsNew = false;
+			return newId;
 		}
 		#endregion
 
