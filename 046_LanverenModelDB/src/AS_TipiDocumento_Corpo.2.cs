@@ -856,7 +856,7 @@ namespace Lanveren.Model.DB
             else
             {
                 // The comparison lowercases both sides, so "s", "S" and " S " all count as set.
-                return dt.Rows[0].Field<string>(0).ToString().ToLower().Trim() == "S".ToLower();
+                return (dt.Rows[0].Field<string>(0) ?? "").ToLower().Trim() == "S".ToLower();
             }
         }
 
