@@ -256,9 +256,9 @@ namespace Lanveren.Model.DB {
 			
 			this.AddParameters(cmd);
 			
-			// The SET list is empty because both columns make up the key and there is nothing else
-			// to set.
-			cmd.CommandText = "UPDATE AS_VisibilitaVerificatore SET  WHERE CodiceTipoDocumento = @CodiceTipoDocumento AND Anno = @Anno";
+			// The SET list only writes a key column back with its own value, because both columns
+			// make up the key and there is nothing else to set.
+			cmd.CommandText = "UPDATE AS_VisibilitaVerificatore SET Anno = @Anno WHERE CodiceTipoDocumento = @CodiceTipoDocumento AND Anno = @Anno";
 			return cmd;
 		}
 
