@@ -18,9 +18,9 @@ namespace Lanveren.Model.DB {
             // alias, so any text added after this SELECT can still refer to columns as
             // AS_ZalveNix_AnagrafiDitte.Column.
             this.select = "SELECT * FROM (SELECT * FROM AS_ZalveNix_AnagrafiDitte) AS AS_ZalveNix_AnagrafiDitte";
-            // TOP 1 sits inside the subquery, so any condition added after this text applies only
-            // to the one row already picked. It does not pick the first row that matches.
-            this.selectTop1 = "SELECT * FROM (SELECT Top 1 * FROM AS_ZalveNix_AnagrafiDitte) AS AS_ZalveNix_AnagrafiDitte";
+            // TOP 1 sits outside the subquery, so any condition added after this text is applied
+            // first and the row returned is one that matches.
+            this.selectTop1 = "SELECT Top 1 * FROM (SELECT * FROM AS_ZalveNix_AnagrafiDitte) AS AS_ZalveNix_AnagrafiDitte";
 
             // Each key must match a column name exactly. The SqlDbType paired with it is the type
             // declared for that column whenever a value for it is bound.
