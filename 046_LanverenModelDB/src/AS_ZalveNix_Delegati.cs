@@ -1083,9 +1083,12 @@ namespace Lanveren.Model.DB
 		/// </summary>
 		public void Save()
 		{
-			// The new Id returned by Insert is not stored back into this object here.
+			// The new Id returned by Insert is stored back into this object, so a later Save updates it.
 			if(IsNew)
-				Insert();
+			{
+				_Id = Insert();
+				_IsNew = false;
+			}
 			else
 				Update();
 		}
