@@ -367,7 +367,7 @@ namespace AccessoDB.LinkDiff
             try
             {
                 dtb = TnetSql.ExecuteReader("SELECT Count(*) As nRecord FROM BUS_SalvataggioDoc WHERE CodiceCategoria = " + codCategoria.ToString() + " AND ChiaveRecordCategoria = " + idCampo.ToString() + " AND " + StringSql);
-                if (dtb.Rows.Count == 0)
+                if (dtb.Rows.Count == 0 || System.Convert.ToInt64(dtb.Rows[0]["nRecord"]) == 0)
                     return false;
                 return true;
             }
