@@ -33,7 +33,7 @@ namespace AccessoDB.Personalizzazioni
                                                        "[" + campoNumero + "] AS Numero  " +
                                                        "FROM [" + nomeTabella + "] " +
                                                        " WHERE [" + campoCodCliente + "] IN (" + listaClienti + ") " +
-                                                       " AND [" + campoData + "] BETWEEN CONVERT(datetime,'" + daData.ToShortDateString() + "',103) AND CONVERT(datetime,'" + aData.ToShortDateString() + "',103) " +
+                                                       " AND [" + campoData + "] BETWEEN CONVERT(datetime,'" + daData.ToString("dd/MM/yyyy", System.Globalization.CultureInfo.InvariantCulture) + "',103) AND CONVERT(datetime,'" + aData.ToString("dd/MM/yyyy", System.Globalization.CultureInfo.InvariantCulture) + "',103) " +
                                                        " AND " + campoCodiceDitta + "='" + (CodiceDitta ?? "").Replace("'", "''") + "'");
 
             if (ListaFile.Rows.Count > 0)
