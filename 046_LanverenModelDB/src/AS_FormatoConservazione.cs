@@ -168,10 +168,11 @@ namespace Lanveren.Model.DB
         /// </summary>
         private static string VerificaOrdinamento(string ColsOrder)
         {
-            // Only letters, digits, underscore, whitespace, comma, dot and square brackets are
-            // allowed, e.g. "[ExtensionFile] DESC, Nomeformatoconservazione"; a semicolon or quote
-            // throws ArgumentException. Null and empty pass through unchanged.
-            if (!string.IsNullOrEmpty(ColsOrder) && !Regex.IsMatch(ColsOrder, @"^[A-Za-z0-9_\s,\.\[\]]*$"))
+            // Only a comma-separated list of column names (plain, dotted or bracketed), each
+            // optionally followed by ASC or DESC, is allowed, e.g. "[ExtensionFile] DESC,
+            // Nomeformatoconservazione"; anything else throws ArgumentException. Null and empty
+            // pass through unchanged.
+            if (!string.IsNullOrEmpty(ColsOrder) && !Regex.IsMatch(ColsOrder, @"(?i)^(\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?\s*(,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?\s*)*)?$"))
                 throw new ArgumentException("Stringa di ordinamento non valida", "ColsOrder");
             return ColsOrder;
         }

@@ -144,12 +144,12 @@ namespace Lanveren.Model.DB
 		}
 
 		/// <summary>
-		/// Allows only word characters, spaces, commas, brackets and dots because the text is
-		/// concatenated into ORDER BY; for example "Tipo DESC, [Univoco]" passes while "Tipo; DROP"
-		/// is rejected. Null or empty passes through unchanged.
+		/// Allows only a comma-separated list of column names (plain, dotted or bracketed), each
+		/// optionally followed by ASC or DESC, because the text is concatenated into ORDER BY; for
+		/// example "Tipo DESC, [Univoco]" passes while "Tipo; DROP" is rejected. Null or empty passes through unchanged.
 		/// </summary>
 		private static string VerificaOrdinamento(string ColsOrder) {
-			if (!string.IsNullOrEmpty(ColsOrder) && !Regex.IsMatch(ColsOrder, @"^[\w\s,\[\]\.]*$")) {
+			if (!string.IsNullOrEmpty(ColsOrder) && !Regex.IsMatch(ColsOrder, @"(?i)^(\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?\s*(,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?\s*)*)?$")) {
 				throw new ArgumentException("Ordinamento non valido", "ColsOrder");
 			}
 			return ColsOrder;

@@ -97,13 +97,13 @@ namespace Lanveren.Model.DB {
 		}
 
 		/// <summary>
-		/// Only word characters, spaces, commas, dots and square brackets are allowed, since the
-		/// text is put straight into ORDER BY. Null or empty passes through, which leaves a bare
+		/// Only a comma-separated list of column names (plain, dotted or bracketed), each optionally
+		/// followed by ASC or DESC, is allowed, since the text is put straight into ORDER BY. Null or empty passes through, which leaves a bare
 		/// ORDER BY in the callers.
 		/// </summary>
 		private static string VerificaOrdinamento(string ColsOrder)
 		{
-			if (!String.IsNullOrEmpty(ColsOrder) && !System.Text.RegularExpressions.Regex.IsMatch(ColsOrder, @"^[\w\s,\.\[\]]+$"))
+			if (!String.IsNullOrEmpty(ColsOrder) && !System.Text.RegularExpressions.Regex.IsMatch(ColsOrder, @"(?i)^(\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?\s*(,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?\s*)*)?$"))
 			{
 				throw new Exception("Ordinamento non valido");
 			}

@@ -485,16 +485,16 @@ namespace Lanveren.Model.DB
         } 
 
         /// <summary>
-        /// Accepts only letters, digits, underscore, square brackets, dot, comma and whitespace.
-        /// That is enough for a column list such as "Codice, [Descrizione] DESC". Quotes,
-        /// semicolons, dashes and parentheses make it throw ArgumentException. Null or empty input
+        /// Accepts only a comma-separated list of column names (plain, dotted or bracketed), each
+        /// optionally followed by ASC or DESC, such as "Codice, [Descrizione] DESC". Anything else
+        /// makes it throw ArgumentException. Null or empty input
         /// is returned unchanged.
         /// </summary>
         private static string CheckColsOrder(string colsOrder)
         {
             // The pattern is anchored at both ends, so a single disallowed character anywhere
             // rejects the whole string.
-            if (!String.IsNullOrEmpty(colsOrder) && !Regex.IsMatch(colsOrder, @"^[A-Za-z0-9_\[\]\.,\s]*$"))
+            if (!String.IsNullOrEmpty(colsOrder) && !Regex.IsMatch(colsOrder, @"(?i)^(\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?\s*(,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?\s*)*)?$"))
                 throw new ArgumentException("Ordinamento non valido: " + colsOrder);
             return colsOrder;
         }

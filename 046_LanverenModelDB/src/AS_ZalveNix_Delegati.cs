@@ -539,11 +539,11 @@ namespace Lanveren.Model.DB
 		/// <returns>Colonne di ordinamento</returns>
 		private static string CheckColsOrder(string ColsOrder)
 		{
-			// Only letters, digits, underscore, whitespace, commas, dots and square brackets are
-			// allowed, because the value is concatenated into ORDER BY. "Cognome DESC, [Nome]"
-			// passes, while anything containing quotes, semicolons, dashes or parentheses throws.
+			// Only a comma-separated list of column names (plain, dotted or bracketed), each
+			// optionally followed by ASC or DESC, is allowed, because the value is concatenated
+			// into ORDER BY. "Cognome DESC, [Nome]" passes, while anything else throws.
 			// A null value is passed through unchecked.
-			if (ColsOrder != null && !Regex.IsMatch(ColsOrder, @"^[\w\s,\.\[\]]*$"))
+			if (ColsOrder != null && !Regex.IsMatch(ColsOrder, @"(?i)^(\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?\s*(,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?\s*)*)?$"))
 			{
 				throw new ArgumentException("Colonne di ordinamento non valide");
 			}

@@ -244,12 +244,12 @@ namespace Lanveren.Model.DB
 		}
 		
 		/// <summary>
-		/// Same ORDER BY check as the other entity: only word characters, spaces, commas, dots and
-		/// brackets.
+		/// ORDER BY check: a comma-separated list of column names (plain, dotted or bracketed),
+		/// each optionally followed by ASC or DESC.
 		/// </summary>
 		private static string VerificaOrdinamento(string ColsOrder)
 		{
-			if (ColsOrder != null && !Regex.IsMatch(ColsOrder, @"^[\w\s,\.\[\]]*$"))
+			if (ColsOrder != null && !Regex.IsMatch(ColsOrder, @"^(\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?\s*(,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?\s*)*)?$", RegexOptions.IgnoreCase))
 				throw new ArgumentException("Ordinamento non valido", "ColsOrder");
 			return ColsOrder;
 		}

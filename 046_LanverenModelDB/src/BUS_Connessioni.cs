@@ -229,10 +229,10 @@ namespace Lanveren.Model.DB{
 		/// </summary>
 		private static string CheckColsOrder(string ColsOrder)
 		{
-			// Only letters, digits, underscore, whitespace, commas, dots and square brackets are
-			// accepted, enough for a column list such as "[Server], DB DESC". Anything else throws
+			// Only a comma-separated list of column names (plain, dotted or bracketed), each
+			// optionally followed by ASC or DESC, is accepted, such as "[Server], DB DESC". Anything else throws
 			// before the text reaches ORDER BY. A null or empty value is returned as is.
-			if (!string.IsNullOrEmpty(ColsOrder) && !System.Text.RegularExpressions.Regex.IsMatch(ColsOrder, @"^[\w\s,\[\]\.]+$"))
+			if (!string.IsNullOrEmpty(ColsOrder) && !System.Text.RegularExpressions.Regex.IsMatch(ColsOrder, @"(?i)^(\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?\s*(,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?\s*)*)?$"))
 			{
 				throw new ArgumentException("Ordinamento non valido: " + ColsOrder);
 			}

@@ -343,11 +343,11 @@ namespace Lanveren.Model.DB
 
 		private static void ControllaOrdinamento(string ColsOrder)
 		{
-			// Only letters, digits, underscore, whitespace, comma, dot and square brackets pass,
-			// which still allows "Col DESC, Other" and bracketed names; anything else throws
+			// Only a comma-separated list of column names (plain, dotted or bracketed), each
+			// optionally followed by ASC or DESC, passes, such as "Col DESC, Other"; anything else throws
 			// before the text is concatenated into ORDER BY. A null value passes this check,
 			// producing "ORDER BY " with nothing after it.
-			if (ColsOrder != null && !Regex.IsMatch(ColsOrder, @"^[A-Za-z0-9_\s,\.\[\]]*$"))
+			if (ColsOrder != null && !Regex.IsMatch(ColsOrder, @"(?i)^(\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?\s*(,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?\s*)*)?$"))
 			{
 				throw new ArgumentException("Ordinamento non valido", "ColsOrder");
 			}

@@ -127,12 +127,12 @@ namespace Lanveren.Model.DB
 		}
 		
 		/// <summary>
-		/// Only word characters, spaces, commas, dots and square brackets pass, because the text is
-		/// concatenated into ORDER BY. A null value passes and yields a bare ORDER BY.
+		/// Only a comma-separated list of column names (plain, dotted or bracketed), each optionally
+		/// followed by ASC or DESC, passes, because the text is concatenated into ORDER BY. A null value passes and yields a bare ORDER BY.
 		/// </summary>
 		private static string VerificaOrdinamento(string ColsOrder)
 		{
-			if (ColsOrder != null && !Regex.IsMatch(ColsOrder, @"^[\w\s,\.\[\]]*$"))
+			if (ColsOrder != null && !Regex.IsMatch(ColsOrder, @"(?i)^(\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?\s*(,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?\s*)*)?$"))
 				throw new ArgumentException("Ordinamento non valido", "ColsOrder");
 			return ColsOrder;
 		}

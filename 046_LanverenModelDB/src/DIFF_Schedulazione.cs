@@ -196,9 +196,9 @@ namespace Lanveren.Model.DB
         // Ammette solo nomi di colonna, ASC/DESC e virgole nella clausola ORDER BY
         private static void VerificaOrdinamento(string ColsOrder)
         {
-            // Anchored at both ends, so one character outside the set rejects the whole string.
-            // For example, "DataIni DESC, Id" passes and "Id;" is rejected.
-            if (ColsOrder != null && !Regex.IsMatch(ColsOrder, @"^[A-Za-z0-9_\[\]\.\s,]*$"))
+            // Anchored at both ends, so anything but column names with ASC/DESC and commas rejects
+            // the whole string. For example, "DataIni DESC, Id" passes and "Id;" is rejected.
+            if (ColsOrder != null && !Regex.IsMatch(ColsOrder, @"(?i)^(\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?\s*(,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?\s*)*)?$"))
             {
                 throw new ArgumentException("Ordinamento non valido", "ColsOrder");
             }

@@ -142,10 +142,11 @@ public bool IsNew
 
 		private static string VerificaOrdinamento(string ColsOrder)
 		{
-			// An ORDER BY clause cannot be passed as a parameter, so it is concatenated; only word
-			// characters, spaces, commas, dots and square brackets are accepted. Null or empty
+			// An ORDER BY clause cannot be passed as a parameter, so it is concatenated; only a
+			// comma-separated list of column names (plain, dotted or bracketed), each optionally
+			// followed by ASC or DESC, is accepted. Null or empty
 			// passes through unchanged.
-			if (!String.IsNullOrEmpty(ColsOrder) && !Regex.IsMatch(ColsOrder, @"^[\w\s,\.\[\]]*$"))
+			if (!String.IsNullOrEmpty(ColsOrder) && !Regex.IsMatch(ColsOrder, @"(?i)^(\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?\s*(,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?\s*)*)?$"))
 			{
 				throw new ArgumentException("Ordinamento non valido", "ColsOrder");
 			}

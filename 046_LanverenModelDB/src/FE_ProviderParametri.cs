@@ -198,9 +198,9 @@ namespace Lanveren.Model.DB
 		/// </summary>
 		private static string VerificaOrdinamento(string ColsOrder)
 		{
-			// Allows only letters, digits, underscore, whitespace, comma, dot and square brackets,
-			// e.g. "[ordine] DESC, Parametro"; null or empty passes unchanged.
-			if (!string.IsNullOrEmpty(ColsOrder) && !Regex.IsMatch(ColsOrder, @"^[A-Za-z0-9_\s,\.\[\]]+$"))
+			// Allows only a comma-separated list of column names (plain, dotted or bracketed), each
+			// optionally followed by ASC or DESC, e.g. "[ordine] DESC, Parametro"; null or empty passes unchanged.
+			if (!string.IsNullOrEmpty(ColsOrder) && !Regex.IsMatch(ColsOrder, @"(?i)^(\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?\s*(,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?\s*)*)?$"))
 				throw new ArgumentException("Ordinamento non valido", "ColsOrder");
 			return ColsOrder;
 		}

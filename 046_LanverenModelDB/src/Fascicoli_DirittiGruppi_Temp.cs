@@ -97,10 +97,11 @@ namespace Lanveren.Model.DB
 
 		private static string VerificaOrdinamento(string ColsOrder)
 		{
-			// Only letters, digits, underscore, brackets, dots, commas and whitespace may pass,
-			// because the text is concatenated into ORDER BY; "CodGruppo DESC, instid" passes, "x;
+			// Only a comma-separated list of column names (plain, dotted or bracketed), each
+			// optionally followed by ASC or DESC, may pass, because the text is concatenated into
+			// ORDER BY; "CodGruppo DESC, instid" passes, "x;
 			// DROP" throws. A null value passes the check and leaves an empty ORDER BY.
-			if (ColsOrder != null && !Regex.IsMatch(ColsOrder, @"^[A-Za-z0-9_\[\]\.,\s]*$"))
+			if (ColsOrder != null && !Regex.IsMatch(ColsOrder, @"^(\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?\s*(,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?\s*)*)?$", RegexOptions.IgnoreCase))
 				throw new ArgumentException("Clausola di ordinamento non valida", "ColsOrder");
 			return ColsOrder;
 		}

@@ -356,10 +356,10 @@ namespace Lanveren.Model.DB {
         /// </summary>
         private static string VerificaOrdinamento(string ColsOrder)
         {
-            // Allows only word characters, whitespace, commas, dots and square brackets. So
-            // "Username DESC, [Mailbox]" passes, while quotes, semicolons, dashes and parentheses
-            // are refused.
-            if (!String.IsNullOrEmpty(ColsOrder) && !Regex.IsMatch(ColsOrder, @"^[\w\s,\.\[\]]*$"))
+            // Allows only a comma-separated list of column names (plain, dotted or bracketed), each
+            // optionally followed by ASC or DESC. So "Username DESC, [Mailbox]" passes, while
+            // anything else is refused.
+            if (!String.IsNullOrEmpty(ColsOrder) && !Regex.IsMatch(ColsOrder, @"(?i)^(\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?\s*(,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?\s*)*)?$"))
                 throw new ArgumentException("Campo ColsOrder: ordinamento non valido");
             return ColsOrder;
         }

@@ -2098,12 +2098,13 @@ namespace Lanveren.Model.DB
 		// ammette solo nomi di colonna, spazi, virgole, punti e parentesi quadre
 		private static string VerificaOrdinamento(string ColsOrder)
 		{
-			// Null or empty input is returned as it is. Anything else may contain only word
-			// characters, whitespace, brackets, dots and commas. For example, "Versione DESC,
+			// Null or empty input is returned as it is. Anything else must be a comma-separated list
+			// of column names (plain, dotted or bracketed), each optionally followed by ASC or
+			// DESC. For example, "Versione DESC,
 			// [id]" passes, while "id; DELETE" throws ArgumentException because of the semicolon.
 			// The text is concatenated directly after ORDER BY, so this check is the only guard on
 			// it.
-			if (!String.IsNullOrEmpty(ColsOrder) && !Regex.IsMatch(ColsOrder, @"^[\w\s\[\]\.,]+$"))
+			if (!String.IsNullOrEmpty(ColsOrder) && !Regex.IsMatch(ColsOrder, @"(?i)^(\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?\s*(,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?\s*)*)?$"))
 			{
 				throw new ArgumentException("Ordinamento non valido");
 			}

@@ -368,8 +368,9 @@ namespace Lanveren.Model.DB
         }
 
         /// <summary>
-        /// Accepts only letters, digits, underscore, comma, space, brackets and dot because the
-        /// ORDER BY text is concatenated into SQL rather than passed as a parameter. Null or empty
+        /// Accepts only letters, digits, underscore, comma, space, brackets and dot, making up a
+        /// comma-separated list of column names each optionally followed by ASC or DESC, because
+        /// the ORDER BY text is concatenated into SQL rather than passed as a parameter. Null or empty
         /// input passes through unchanged, which leaves a bare ORDER BY and fails in SQL.
         /// </summary>
         private static string VerificaOrdinamento(string ColsOrder)
@@ -383,6 +384,8 @@ namespace Lanveren.Model.DB
                     if (!char.IsLetterOrDigit(ch) && ch != '_' && ch != ',' && ch != ' ' && ch != '[' && ch != ']' && ch != '.')
                         throw new Exception("Ordinamento non valido");
                 }
+                if (!System.Text.RegularExpressions.Regex.IsMatch(ColsOrder, @"(?i)^(\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?\s*(,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?\s*)*)?$"))
+                    throw new Exception("Ordinamento non valido");
             }
             return ColsOrder;
         }

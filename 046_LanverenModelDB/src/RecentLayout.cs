@@ -104,13 +104,14 @@ namespace Lanveren.Model.DB
         }
 
         /// <summary>
-        /// The sort text goes straight into the SQL, so only letters, digits, underscore, dot,
-        /// brackets, whitespace and commas are accepted, e.g. "Ditta DESC, [Utente]". Null or empty
+        /// The sort text goes straight into the SQL, so only a comma-separated list of column names
+        /// (plain, dotted or bracketed), each optionally followed by ASC or DESC, is accepted, e.g.
+        /// "Ditta DESC, [Utente]". Null or empty
         /// passes unchanged, which leaves a bare ORDER BY and makes the SQL fail.
         /// </summary>
         private static string VerificaOrdinamento(string ColsOrder)
         {
-            if (!string.IsNullOrEmpty(ColsOrder) && !Regex.IsMatch(ColsOrder, @"^[A-Za-z0-9_\.\[\]\s,]*$"))
+            if (!string.IsNullOrEmpty(ColsOrder) && !Regex.IsMatch(ColsOrder, @"(?i)^(\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?\s*(,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?\s*)*)?$"))
                 throw new ArgumentException("Ordinamento non valido", "ColsOrder");
             return ColsOrder;
         }

@@ -102,12 +102,12 @@ namespace Lanveren.Model.DB
         }
 
         /// <summary>
-        /// Only letters, digits, underscore, dot, brackets, whitespace and commas are allowed,
-        /// because the text goes straight into ORDER BY. Null or empty passes unchanged.
+        /// Only a comma-separated list of column names (plain, dotted or bracketed), each optionally
+        /// followed by ASC or DESC, is allowed, because the text goes straight into ORDER BY. Null or empty passes unchanged.
         /// </summary>
         private static string VerificaOrdinamento(string ColsOrder)
         {
-            if (!string.IsNullOrEmpty(ColsOrder) && !Regex.IsMatch(ColsOrder, @"^[A-Za-z0-9_\.\[\]\s,]*$"))
+            if (!string.IsNullOrEmpty(ColsOrder) && !Regex.IsMatch(ColsOrder, @"(?i)^(\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?\s*(,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?\s*)*)?$"))
                 throw new ArgumentException("Ordinamento non valido", "ColsOrder");
             return ColsOrder;
         }

@@ -461,15 +461,15 @@ namespace Lanveren.Model.DB
 		}
 
 		/// <summary>
-		/// Accepts only column names, commas, dots, brackets and spaces in an ORDER BY list
+		/// Accepts only column names (plain, dotted or bracketed), each optionally followed by ASC or DESC, in an ORDER BY list
 		/// </summary>
 		private static string CheckColsOrder(string ColsOrder)
 		{
 			// A null or empty list is returned unchanged. The caller then appends "ORDER BY " with
 			// nothing after it, so the SQL fails at the server, not here. Any other input must be
-			// only word characters, whitespace, commas, dots and square brackets, or
-			// ArgumentException is thrown.
-			if (!string.IsNullOrEmpty(ColsOrder) && !Regex.IsMatch(ColsOrder, @"^[\w\s,\.\[\]]+$"))
+			// a comma-separated list of column names (plain, dotted or bracketed), each optionally
+			// followed by ASC or DESC, or ArgumentException is thrown.
+			if (!string.IsNullOrEmpty(ColsOrder) && !Regex.IsMatch(ColsOrder, @"^(\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?\s*(,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?\s*)*)?$", RegexOptions.IgnoreCase))
 				throw new ArgumentException("Elenco colonne di ordinamento non valido", "ColsOrder");
 			return ColsOrder;
 		}

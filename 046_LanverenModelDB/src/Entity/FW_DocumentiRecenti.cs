@@ -254,13 +254,14 @@ namespace Lanveren.Model.DB.Entity
 		}
 
 		/// <summary>
-		/// Accepts only word characters, whitespace, commas, dots and square brackets, for example
-		/// "[Data] DESC, Login". Any other character throws ArgumentException. A null or empty
+		/// Accepts only a comma-separated list of column names (plain, dotted or bracketed), each
+		/// optionally followed by ASC or DESC, for example "[Data] DESC, Login". Anything else
+		/// throws ArgumentException. A null or empty
 		/// value is returned as given.
 		/// </summary>
 		private static string VerificaOrdinamento(string ColsOrder)
 		{
-			if (!string.IsNullOrEmpty(ColsOrder) && !System.Text.RegularExpressions.Regex.IsMatch(ColsOrder, @"^[\w\s,\.\[\]]*$"))
+			if (!string.IsNullOrEmpty(ColsOrder) && !System.Text.RegularExpressions.Regex.IsMatch(ColsOrder, @"(?i)^(\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?\s*(,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?\s*)*)?$"))
 			{
 				throw new ArgumentException("Ordinamento non valido");
 			}
