@@ -619,6 +619,7 @@ namespace Lanveren.Model.DB
 			if (IsNew)
 			{
 				this.Insert();
+				IsNew = false;
 				return;
 			}
 			this.Update();
@@ -697,11 +698,10 @@ namespace Lanveren.Model.DB
             // returns false.
             Barcode_Parametri barcode_parametri = GetByPk(1);
             // The sequence wraps at 999999999 back to 0, so 999999998 + 1 gives 0 rather than
-            // 999999999. Reading and writing are two separate round trips with no lock, so
-            // concurrent callers can receive the same number.
-            progressivo = (barcode_parametri.ProgressivoBarcodeGenerico.Value + 1) % 999999999;
+            // 999999999. The increment and the read of the new value run in one transaction, whose
+            // UPDATE locks the row, so each caller receives its own number.
+            progressivo = Convert.ToInt32(TnetSql.ExecuteScalar(new SqlCommand("UPDATE Barcode_Parametri SET ProgressivoBarcodeGenerico = (ProgressivoBarcodeGenerico + 1) % 999999999 WHERE id = 1 SELECT ProgressivoBarcodeGenerico FROM Barcode_Parametri WHERE id = 1")));
             barcode_parametri.ProgressivoBarcodeGenerico = progressivo;
-            barcode_parametri.Update();
             return true;
         }
 
