@@ -287,9 +287,12 @@ namespace Lanveren.Model.DB
 		
 		public int Insert()
 		{
-			// Returns the new Id but does not store it in Id nor clear IsNew; a following Save
-			// inserts again.
-			return Convert.ToInt32(TnetSql.ExecuteScalar(GetInsertCommand()).ToString());
+			// Returns the new Id, stores it in Id and clears IsNew; a following Save
+			// updates the row.
+			int nuovoId = Convert.ToInt32(TnetSql.ExecuteScalar(GetInsertCommand()).ToString());
+			_Id = nuovoId;
+			_IsNew = false;
+			return nuovoId;
 		}
 		
 		public SqlCommand GetUpdateCommand()
