@@ -51,9 +51,8 @@ namespace Lanveren.Model.DB
                 {
                     list.Add(name);
                 }
-                // List<string>.Sort compares whole names as strings, not numbers, so scripts run
-                // in string order. "_azienda_10.sql" sorts before "_azienda_9.sql" unless version
-                // numbers are zero-padded to the same width.
+                // List<string>.Sort compares whole names as strings, not numbers; the selected
+                // scripts are ordered again by their version number before they run.
                 list.Sort();
                 for (int j = 0; j < list.Count; j++)
                 {
@@ -79,10 +78,10 @@ namespace Lanveren.Model.DB
                     }
                 }
 
+                strScriptSQLAzienda.Sort((a, b) => VersioneScript(a).CompareTo(VersioneScript(b)));
                 if (strScriptSQLAzienda.Count > 0)
                 {
                     // Ho preso i file da eseguire
-                    TnetSql.BeginTransaction(TnetSql.ConnectionString);
                     foreach (string currentFile in strScriptSQLAzienda)
                     {
 
@@ -104,7 +103,7 @@ namespace Lanveren.Model.DB
                         }
                     }
                 }
-                if (keyValues.Count > 1)
+                if (keyValues.Count > 0)
                 {
                     TnetSql.ExecuteTransaction(keyValues);
                 }
@@ -205,6 +204,11 @@ namespace Lanveren.Model.DB
             }
             // Reached only if Regex.Split throws; the caller then skips the file.
             return null;
+        }
+        private static int VersioneScript(string strPath)
+        {
+            string strVersione = strPath.Remove(0, strPath.LastIndexOf("_") + 1);
+            return Convert.ToInt32(strVersione.Substring(0, strVersione.LastIndexOf(".")));
         }
         public void Dispose()
         {
