@@ -363,7 +363,7 @@ namespace Lanveren.Model.DB
                 " FROM information_schema.COLUMNS " +
                 " WHERE table_name = 'BUS_SalvataggioDoc' " +
                 " and column_name='" + EscapeApici(campo) + "'"));
-            if (dt != null)
+            if (dt != null && dt.Rows.Count > 0)
             {
                 return true;
             }
@@ -399,7 +399,7 @@ namespace Lanveren.Model.DB
             DataTable dt = TnetSql.ExecuteReader(("SELECT 1 " +
                 " FROM INFORMATION_SCHEMA.TABLES " +
                 " WHERE TABLE_NAME = '" + EscapeApici(tableName) + "'"));
-            if (dt != null)
+            if (dt != null && dt.Rows.Count > 0)
             {
                 return true;
             }
@@ -550,7 +550,7 @@ namespace Lanveren.Model.DB
                     querycommand = GetQueryRicercaDocumenti(strWhere, ListaValoriPrincipaleControllati, RicercaSulPrincipale, TipoPrincipale, archiviazioneAutomatica, ArchiviazioneBarcode, codCategoria, out cmdIn, true);
                     if (bPermessoCategoria)
                     {
-                        if ((strWhere == String.Empty) && (!RicercaSulPrincipale))
+                        if ((strWhere == String.Empty) && (!RicercaSulPrincipale) && !archiviazioneAutomatica && !ArchiviazioneBarcode && !codCategoria.HasValue)
                             querycommand = querycommand + " WHERE CodiceCategoria =" + codiceCategoria.ToString();
                         else
                             querycommand = querycommand + " And  CodiceCategoria =" + codiceCategoria.ToString();
@@ -593,6 +593,8 @@ namespace Lanveren.Model.DB
                 else
                     sqlCommand += " WHERE S.Principale='" + EscapeApici(TipoPrincipale) + "'";
             }
+            if (strWhere == String.Empty && !RicercaSulPrincipale && (archiviazioneAutomatica || ArchiviazioneBarcode || codCategoria.HasValue))
+                sqlCommand += " WHERE 1=1";
             if (archiviazioneAutomatica)
             {
                 sqlCommand += " AND DaArchiviazioneAutomatica='S'";
