@@ -176,11 +176,10 @@ namespace Lanveren.Model.DB {
                 AddStringParameter(insertCmd, "@CodOggetto", codiceOggetto);
                 transaction.AddCommand(insertCmd);
 
-                // TipologiaOggetto is not in this column list, so the copied field mappings leave
-                // it to the table default.
-                SqlCommand insertCmdLink = new SqlCommand("INSERT INTO DIFF_Link_CampiOggetto_CampiCategoria (AziendaBusiness, CodOggetto, ProgressivoTipo, CodCategoria, Serie, CodiceCampoBed, NomeCampoBus, Registro) SELECT " +
+                // TipologiaOggetto is copied along with the other columns of the field mappings.
+                SqlCommand insertCmdLink = new SqlCommand("INSERT INTO DIFF_Link_CampiOggetto_CampiCategoria (AziendaBusiness, CodOggetto, TipologiaOggetto, ProgressivoTipo, CodCategoria, Serie, CodiceCampoBed, NomeCampoBus, Registro) SELECT " +
                         "@AziendaBusinessDestinazione, " +
-                        "CodOggetto, ProgressivoTipo, CodCategoria, Serie, CodiceCampoBed, NomeCampoBus, Registro FROM DIFF_Link_CampiOggetto_CampiCategoria " +
+                        "CodOggetto, TipologiaOggetto, ProgressivoTipo, CodCategoria, Serie, CodiceCampoBed, NomeCampoBus, Registro FROM DIFF_Link_CampiOggetto_CampiCategoria " +
                         "WHERE AziendaBusiness = @AziendaBusinessOrigine " +
                         "AND CodOggetto = @CodOggetto");
                 AddStringParameter(insertCmdLink, "@AziendaBusinessDestinazione", AziendaBusinessDestinazione);
@@ -226,11 +225,10 @@ namespace Lanveren.Model.DB {
                 AddStringParameter(insertCmd, "@AziendaBusinessOrigine", AziendaBusinessOrigine);
                 transactionCmd.AddCommand(insertCmd);
 
-                // TipologiaOggetto is left out here as well, and copied rows take the column
-                // default.
-                SqlCommand insertCmdLink = new SqlCommand("INSERT INTO DIFF_Link_CampiOggetto_CampiCategoria (AziendaBusiness, CodOggetto, ProgressivoTipo, CodCategoria, NomeCampoBus, CodiceCampoBed, Serie, Registro) SELECT " +
+                // TipologiaOggetto is copied here as well.
+                SqlCommand insertCmdLink = new SqlCommand("INSERT INTO DIFF_Link_CampiOggetto_CampiCategoria (AziendaBusiness, CodOggetto, TipologiaOggetto, ProgressivoTipo, CodCategoria, NomeCampoBus, CodiceCampoBed, Serie, Registro) SELECT " +
                         "@AziendaBusinessDestinazione, " +                        
-                        "CodOggetto, ProgressivoTipo, CodCategoria, NomeCampoBus, CodiceCampoBed, Serie, Registro FROM DIFF_Link_CampiOggetto_CampiCategoria WHERE AziendaBusiness=@AziendaBusinessOrigine");
+                        "CodOggetto, TipologiaOggetto, ProgressivoTipo, CodCategoria, NomeCampoBus, CodiceCampoBed, Serie, Registro FROM DIFF_Link_CampiOggetto_CampiCategoria WHERE AziendaBusiness=@AziendaBusinessOrigine");
                 AddStringParameter(insertCmdLink, "@AziendaBusinessDestinazione", AziendaBusinessDestinazione);
                 AddStringParameter(insertCmdLink, "@AziendaBusinessOrigine", AziendaBusinessOrigine);
                 transactionCmd.AddCommand(insertCmdLink);

@@ -71,6 +71,16 @@ namespace DeferredLink.Tests
             Assert.Contains(clsGestione_Diff_Log.W20, new clsGestione_Diff_Log().get_Alert().Keys);
         }
 
+        // Impostazioni > Link differito, Duplica between ERP companies (011 frm_DiffAssociaCategorieLink): the field
+        // mappings come over with their object type.
+        [Fact]
+        public void DuplicaAssociazioneTraAziende_LeMappatureTengonoLaTipologia()
+        {
+            db.Valore("INSERT INTO DIFF_Link_CampiOggetto_CampiCategoria (AziendaBusiness, CodOggetto, TipologiaOggetto, CodCategoria, NomeCampoBus, CodiceCampoBed, Serie, Registro) VALUES ('DUPORIG', 'FATT', 'FA', 1, 'tm_numdoc', 5, '*', '*')");
+            Assert.True(ClsDIFF_LinkOggettiCategorie.DuplicaAssociazioneTraAziende("DUPORIG", "DUPDEST"));
+            Assert.Equal("FA", db.Valore("SELECT TipologiaOggetto FROM DIFF_Link_CampiOggetto_CampiCategoria WHERE AziendaBusiness = 'DUPDEST'"));
+        }
+
         // The rows of the newest run, in order: its outcome codes.
         private string EsitiUltimaElaborazione()
         {
