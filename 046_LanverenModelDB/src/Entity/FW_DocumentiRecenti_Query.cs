@@ -19,7 +19,7 @@ namespace Lanveren.Model.DB.Entity
 			// later still refer to FW_DocumentiRecenti.
 			select = "SELECT * FROM (SELECT * FROM FW_DocumentiRecenti) AS FW_DocumentiRecenti";
 
-			selectTop1 = "SELECT * FROM (SELECT Top 1 * FROM FW_DocumentiRecenti) AS FW_DocumentiRecenti";
+			selectTop1 = "SELECT Top 1 * FROM (SELECT * FROM FW_DocumentiRecenti) AS FW_DocumentiRecenti";
 
             // Each column maps to its SqlDbType, so parameters built on a column get the matching
             // database type.
