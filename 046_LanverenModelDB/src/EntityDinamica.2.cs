@@ -858,7 +858,7 @@ namespace Lanveren.Model.DB
 "  inner join strutturaprospettive on [UTENTEVISIBILITA].Codcategoria = strutturaprospettive.codscheda " +
 " and [UTENTEVISIBILITA].Codcampo = strutturaprospettive.numcampo  where codCategoria=" + idCategoria.ToString() +
 " and Gruppi_AssociazioneUtenti.utente='" + sLoginSql + "'"
-            + " and  ([LETTURA]='S') " + "  group by strutturaprospettive.Descrizione");
+            + " and  ([SCRITTURA]='S') " + "  group by strutturaprospettive.Descrizione");
 
             //Per ogni riga del DataTable aggiunge i campi del gruppo
             if (dtRetGruppo != null)
