@@ -184,9 +184,8 @@ namespace Lanveren.Model.DB
 						cmdColl.AddCommand(cmdAzzeraCategoria);
 
 						// The count is read now, before any queued delete has run, so it reflects
-						// the rows in the category table as they were on entry. Since the count
-						// returns 0 on any error, a table that cannot be read counts as empty and
-						// lets the full removal go ahead.
+						// the rows in the category table as they were on entry. A missing table
+						// counts as empty, while a failed count throws and stops the removal.
 						if (GetNumeroRecordTabellaDinamica(ClsStrutture.Prefisso.Fascicoli, recordTestataProspettiva.Descrizione) == 0)
 						{
 							//fine collegamento campi
@@ -456,16 +455,17 @@ namespace Lanveren.Model.DB
 			int numeroRecord;
 			try
 			{
-				string strSQL = "SELECT COUNT(*) AS NumeroRecord FROM  " +
-				DelimitaNome(p.ToString() + nomeTabella);
-				// Any failure here, including a missing table, yields 0. Callers read 0 as
-				// "empty".
+				string nomeDelimitato = DelimitaNome(p.ToString() + nomeTabella);
+				string strSQL = "IF OBJECT_ID(N'" + nomeDelimitato.Replace("'", "''") + "') IS NULL SELECT 0 ELSE SELECT COUNT(*) AS NumeroRecord FROM  " +
+				nomeDelimitato;
+				// A missing table yields 0, and callers read 0 as "empty". Any other failure
+				// is passed on to the caller.
 				numeroRecord =Convert.ToInt32(TnetSql.ExecuteReader(strSQL).Rows[0].Field<int>(0));
 				numeroRecord = Convert.ToInt32(numeroRecord.ToString());
 			   }
 			catch
 			{
-				numeroRecord = 0;
+				throw;
 			}
 
 			return numeroRecord;
@@ -935,7 +935,7 @@ namespace Lanveren.Model.DB
 					// ExecuteNonQuery returns -1 for statements that are not INSERT, UPDATE or
 					// DELETE, so -1 is the normal outcome of the column drop. Only then is the
 					// metadata row deleted.
-					if (DropColonnaTabDinamica(CampoTabella.CodCampo, CampoTabella.CodTabella, ClsStrutture.Prefisso.Tabelle) == -1)
+					if (DropColonnaTabDinamica(CampoTabella.CodTabella, CampoTabella.CodCampo, ClsStrutture.Prefisso.Tabelle) == -1)
 					{
 						CampoTabella.Delete();
 						befault = "OK.";
