@@ -253,7 +253,7 @@ namespace Lanveren.Model.DB
                     {
                         if (strValore1Formattato != string.Empty)
                         {
-                            filter = filter + " " + filtroAndOr;
+                            filter = filter + " AND ";
                         }
 
                         filter = filter + " " + descrizione + " <= " + strValore2Formattato + " ";
@@ -267,6 +267,10 @@ namespace Lanveren.Model.DB
                         }
                         filtroWhere += filter;
 
+                    }
+                    else
+                    {
+                        continue;
                     }
                 }
                 else
@@ -299,17 +303,17 @@ namespace Lanveren.Model.DB
                     else
                     {
 
+                        if (strOperat.Trim().ToUpper() == "IN")
+                        {
+                            strValore1Formattato = strValore1Formattato.Replace("'(", "(");
+                            strValore1Formattato = strValore1Formattato.Replace(")'", ")");
+                        }
                         if (!bFirst)
                         {
                             filtroWhere += filtroAndOr + descrizione + " " + strOperat + " " + strValore1Formattato + " ";
                         }
                         else
                         {
-                            if (strOperat.Trim().ToUpper() == "IN")
-                            {
-                                strValore1Formattato = strValore1Formattato.Replace("'(", "(");
-                                strValore1Formattato = strValore1Formattato.Replace(")'", ")");
-                            }
                             filtroWhere += descrizione + " " + strOperat + " " + strValore1Formattato + " ";
                         }
                     }
