@@ -235,7 +235,7 @@ namespace Lanveren.Model.DB
             // Only category tables ("P_") have an IdCampo sequence; the next value is MAX(IdCampo)
             // + 1. Any other prefix returns -1.
             if (prefisso == ClsStrutture.Prefisso.P_)
-                return (Convert.ToInt32(TnetSql.ExecuteReader("SELECT MAX(IdCampo) AS massimo FROM  " + QuotaNomeOggetto(prefisso.ToString() + strNomeTabella)).Rows[0].Field<int>(0).ToString()) + 1);
+                return (Convert.ToInt32((TnetSql.ExecuteReader("SELECT MAX(IdCampo) AS massimo FROM  " + QuotaNomeOggetto(prefisso.ToString() + strNomeTabella)).Rows[0].Field<int?>(0) ?? 0).ToString()) + 1);
             else
                 return -1;
         }
@@ -934,10 +934,10 @@ namespace Lanveren.Model.DB
             com.Parameters.Add(pandTipoDocZalveNix);
 
             DataTable dt = TnetSql.ExecuteReader(com);
-            if (dt != null && dt.Rows.Count > 0)
+            if (dt != null && dt.Rows.Count > 0 && dt.Rows[0][0] != DBNull.Value)
             {
-                // MIN over no rows returns a single NULL row, so Convert.ToDateTime receives
-                // DBNull here.
+                // MIN over no rows returns a single NULL row, which is skipped so the default
+                // value is kept.
                 dttEsito = Convert.ToDateTime(dt.Rows[0][0]);
             }
 
