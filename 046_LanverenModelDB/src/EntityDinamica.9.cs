@@ -302,7 +302,7 @@ namespace Lanveren.Model.DB
             if (dt != null)
             if (dt != null && dt.Rows.Count > 0)
             {
-                return dt.AsEnumerable().Select(row => Convert.ToString(row[0])).ToList<string>();
+                return dt.AsEnumerable().SelectMany(row => row.ItemArray.Select(v => Convert.ToString(v))).ToList<string>();
             }
             else
             {
