@@ -793,11 +793,11 @@ namespace Lanveren.Model.DB
             {
 
 
-                // FileXML64 is filled from FileXml only when it is empty. Encoding.ASCII turns
-                // every non-ASCII character into '?' before Base64.
+                // FileXML64 is filled from FileXml only when it is empty. The text is encoded
+                // as UTF-8 before Base64.
                 if (String.IsNullOrEmpty(FileXML64) && !String.IsNullOrEmpty(FileXml))
                 {
-                    Byte[] bytes = System.Text.Encoding.ASCII.GetBytes(FileXml);
+                    Byte[] bytes = System.Text.Encoding.UTF8.GetBytes(FileXml);
                     String res = Convert.ToBase64String(bytes);
                     this.FileXML64 = res;
                 }

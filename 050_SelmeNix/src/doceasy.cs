@@ -308,10 +308,9 @@ namespace SelmeNix
                                                             int chiaveRecordCategoria = NotificaSdi.ChiaveRecordCategoria.Value;
                                                             using (ClsDocumento documentoAssociato = ClsDocumento.GetDocumentoById(codiceCategoria, chiaveRecordCategoria,false))
                                                             {
-                                                                // The notice XML is turned into bytes with ASCII
-                                                                // encoding before base64, so characters outside
-                                                                // ASCII do not travel unchanged.
-                                                                string contentFileNotificaBase64 = Convert.ToBase64String(Encoding.ASCII.GetBytes(NotificaSdi.FileXml));
+                                                                // The notice XML is turned into bytes with UTF-8
+                                                                // encoding before base64.
+                                                                string contentFileNotificaBase64 = Convert.ToBase64String(Encoding.UTF8.GetBytes(NotificaSdi.FileXml));
                                                                 string nomeFile = documentoAssociato.GetNomeFileOriginale();
                                                                 int idxEstensione = nomeFile.LastIndexOf("."); 
                                                                 // A notice name with another extension gets ".xml"

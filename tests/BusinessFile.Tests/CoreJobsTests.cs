@@ -173,6 +173,18 @@ namespace BusinessFile.Tests
 			Assert.Equal(lotto.Codice, codLotto);
 		}
 
+		[Fact]
+		public void NotificaSdi_LaCopiaBase64TieneIlTestoUtf8()
+		{
+			// A notice stored as 054 Cls_FE_GestioneNotifiche.ArchivioNotifica stores it; the insert fills its Base64 copy.
+			string xml = "<NotificaScarto><Descrizione>Fattura già presente</Descrizione></NotificaScarto>";
+			ClsFE_Consolle_Notifiche notifica = new ClsFE_Consolle_Notifiche { ID_Record = 1, Tipo = "S", FileXml = xml };
+			string errore = "";
+			Assert.True(notifica.Insert(null, false, ref errore), errore);
+			string copia = Convert.ToString(TestDatabase.Valore(db, "SELECT FileXML64 FROM FE_Consolle_Notifiche WHERE Id_Notifica = " + notifica.Id_Notifica));
+			Assert.Equal(xml, System.Text.Encoding.UTF8.GetString(Convert.FromBase64String(copia)));
+		}
+
 		private static CorpoTabellaBase CampoTabella(string nome, int posizione, bool chiave)
 		{
 			return new CorpoTabellaBase { Nome = nome, DescrizioneCategoria = nome, Tipo = "A", Lunghezza = 20, Posizione = posizione, ChiavePrimaria = chiave ? "S" : "N",
