@@ -23,7 +23,7 @@ namespace Lanveren.Model.DB
             this.select =
                 "SELECT * FROM (SELECT * FROM FE_Consolle_Notifiche) AS FE_Consolle_Notifiche";
             this.selectTop1 =
-                    "SELECT * FROM (SELECT Top 1 * FROM FE_Consolle_Notifiche) AS FE_Consolle_Notifiche";
+                    "SELECT Top 1 * FROM (SELECT * FROM FE_Consolle_Notifiche) AS FE_Consolle_Notifiche";
 
 			// controllo del tipo delle colonne 
 			EntityQuery_ColumnSqlDbType tempColumnSqldbtype = new EntityQuery_ColumnSqlDbType();
