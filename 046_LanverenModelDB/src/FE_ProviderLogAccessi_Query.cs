@@ -26,9 +26,9 @@ namespace Lanveren.Model.DB
             // columns added later refer to FE_ProviderLogAccessi columns as if querying the table
             // directly.
             select = "SELECT * FROM (SELECT * FROM FE_ProviderLogAccessi) AS FE_ProviderLogAccessi";
-            // Top 1 is applied inside the subquery, before any outer WHERE, so a filtered
-            // single-row read is chosen from one arbitrary row rather than from the matches.
-            selectTop1 = "SELECT * FROM (SELECT Top 1 * FROM FE_ProviderLogAccessi) AS FE_ProviderLogAccessi";
+            // Top 1 is applied on the outer query, after any outer WHERE, so a filtered
+            // single-row read is chosen from the matching rows.
+            selectTop1 = "SELECT Top 1 * FROM (SELECT * FROM FE_ProviderLogAccessi) AS FE_ProviderLogAccessi";
 
             // mappa il tipo SqlDbType delle colonne della tabella
             EntityQuery_ColumnSqlDbType mappaTipi = new EntityQuery_ColumnSqlDbType();
