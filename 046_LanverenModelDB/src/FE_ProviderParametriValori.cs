@@ -408,6 +408,7 @@ namespace Lanveren.Model.DB
             if (this.IsNew)
             {
                 this.Insert();
+                this.IsNew = false;
             }
             else
             {
