@@ -303,7 +303,9 @@ namespace Lanveren.Model.DB
         {
             SqlCommand cmd = this.GetInsertCommand();
 
-            return TnetSql.ExecuteNonQuery(cmd);
+            int result = TnetSql.ExecuteNonQuery(cmd);
+            this.IsNew = false;
+            return result;
         }
 
         public SqlCommand GetUpdateCommand()
