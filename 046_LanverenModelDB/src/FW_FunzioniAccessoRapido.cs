@@ -422,13 +422,14 @@ namespace Lanveren.Model.DB
 		  	}
 
 		  	/// <summary>
-		  	/// Choose insert or update from IsNew. IsNew is not changed here, so a second Save on a
-		  	/// new instance inserts again.
+		  	/// Choose insert or update from IsNew. After an insert IsNew becomes false, so a second
+		  	/// Save on the same instance updates.
 		  	/// </summary>
 		  	public void Save()
 		  	{
 		  		if (IsNew) {
 		  			Insert();
+		  			IsNew = false;
 		  		}
 		  		else {
 		  			Update();
