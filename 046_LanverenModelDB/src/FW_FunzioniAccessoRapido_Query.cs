@@ -13,7 +13,7 @@ namespace Lanveren.Model.DB
 			// The outer alias keeps the table name usable as a column qualifier in WHERE and ORDER
 			// BY clauses added by the base query.
 			select = "SELECT * FROM (SELECT * FROM FW_FunzioniAccessoRapido) AS FW_FunzioniAccessoRapido";
-			selectTop1 = "SELECT * FROM (SELECT Top 1 * FROM FW_FunzioniAccessoRapido) AS FW_FunzioniAccessoRapido";
+			selectTop1 = "SELECT Top 1 * FROM (SELECT * FROM FW_FunzioniAccessoRapido) AS FW_FunzioniAccessoRapido";
 
 			{EntityQuery_ColumnSqlDbType a = new EntityQuery_ColumnSqlDbType();	
 				a.Add("ID_FunzioneAccessoRapido",SqlDbType.Int);
