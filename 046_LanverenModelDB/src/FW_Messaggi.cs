@@ -320,7 +320,7 @@ namespace Lanveren.Model.DB
 			}
 			par_IdMessaggio.SqlDbType = SqlDbType.UniqueIdentifier;
 			cmd.Parameters.Add( par_IdMessaggio );
-			var par_IdProgr = new SqlParameter( "@IdProgr", IdProgr );
+			var par_IdProgr = new SqlParameter( "@IdProgr", (object)IdProgr ?? DBNull.Value );
 			par_IdProgr.SqlDbType = SqlDbType.Int;
 			cmd.Parameters.Add( par_IdProgr );
 			SqlParameter par_Livello1;
