@@ -381,10 +381,11 @@ namespace Lanveren.Model.DB
 		/// </summary>
 		
 		public void Save(){
-			// IsNew alone chooses INSERT or UPDATE; it is not reset to false after a successful
-			// insert, so calling Save twice inserts twice.
+			// IsNew alone chooses INSERT or UPDATE; it is reset to false after the insert, so a
+			// later Save issues an UPDATE.
 			if (this.IsNew){
 				this.Insert();
+				this.IsNew = false;
 				return;
 			}
 			
