@@ -417,10 +417,11 @@ namespace Lanveren.Model.DB
 		/// </summary>
 		
 		public void Save(){
-			// IsNew alone chooses INSERT or UPDATE, and it is not cleared after an insert, so a
-			// second Save inserts again.
+			// IsNew alone chooses INSERT or UPDATE, and it is cleared after an insert, so a
+			// second Save updates.
 			if (this.IsNew){
 				this.Insert();
+				this.IsNew = false;
 				return;
 			}
 			
