@@ -844,8 +844,8 @@ namespace Lanveren.Model.DB
                        
                         break;
                     case Lanveren.BusinessObject.Utilities.Utility.TipoFiltro.tra:
-                        System.DateTime par_DataDatra = new DateTime(par_DataDa.Year, par_DataDa.Month, par_DataDa.Day, 23, 59, 59);
-                        System.DateTime par_DataAtra = new DateTime(par_DataDa.Year, par_DataDa.Month, par_DataDa.Day, 0, 0, 0);
+                        System.DateTime par_DataDatra = new DateTime(par_DataDa.Year, par_DataDa.Month, par_DataDa.Day, 0, 0, 0);
+                        System.DateTime par_DataAtra = new DateTime(par_DataA.Year, par_DataA.Month, par_DataA.Day, 23, 59, 59);
                         Qpers.AddWhereMaggiore("Data", par_DataDatra);
                         Qpers.AddWhereMinore("Data", par_DataAtra);
                         break;
@@ -1010,10 +1010,9 @@ namespace Lanveren.Model.DB
             try
             {
                 GDPR_Log ins = new GDPR_Log();
-                // The id comes from MAX(id)+1 read in a separate statement, so it is not reserved;
-                // two writers that read the same maximum produce the same id, and the second
-                // insert then fails or duplicates depending on the table's key. On an empty table
-                // GetMax returns 0, so the first row gets id 1.
+                // The id set here is only provisional; the insert below computes MAX(id)+1 within
+                // the same statement under an exclusive table lock, so concurrent writers get
+                // distinct ids. On an empty table the first row gets id 1.
                 ins.id = GetMax() + 1;
                 ins.Origine = _Origine.ToString();
                 ins.Login = _Login;
@@ -1032,7 +1031,9 @@ namespace Lanveren.Model.DB
                 // GetEntryAssembly can return null when called from unmanaged hosts, and the
                 // resulting exception ends up as the -1 return.
                 ins.NomeProgramma = System.Reflection.Assembly.GetEntryAssembly().ManifestModule.Name;
-                return ins.Insert();
+                SqlCommand cmd = ins.GetInsertCommand();
+                cmd.CommandText = @"INSERT INTO GDPR_Log(id, Login, Evento, Note, CodiceDitta, categoria, idCampo, NomeFileCancellato, Origine, Data, NomePC, NomeProgramma, IdMacchina) SELECT isnull(max([id]),0) + 1, @Login, @Evento, @Note, @CodiceDitta, @categoria, @idCampo, @NomeFileCancellato, @Origine, @Data, @NomePC, @NomeProgramma, @IdMacchina FROM GDPR_Log WITH (TABLOCKX, HOLDLOCK)";
+                return TnetSql.ExecuteNonQuery(cmd);
             }
             catch (Exception)
             {
