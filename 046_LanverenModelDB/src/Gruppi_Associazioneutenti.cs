@@ -412,7 +412,7 @@ namespace Lanveren.Model.DB
 		Verifica();
 		SqlCommand cmd = new SqlCommand();
 		AddParameters(cmd);
-		cmd.CommandText="UPDATE Gruppi_AssociazioneUtenti SET " + 
+		cmd.CommandText="UPDATE Gruppi_AssociazioneUtenti SET CodGruppo = @CodGruppo, Utente = @Utente " + 
 		" WHERE CodGruppo = @CodGruppo AND Utente = @Utente";
 		return cmd;
 	}
