@@ -283,9 +283,9 @@ namespace Lanveren.Model.DB
             SqlCommand cmd = new SqlCommand();
 
             this.AddParameters(cmd);
-            // The SET list is empty because the key is the only column.
+            // The key is the only column, so the SET list assigns it its own value.
             string sqlSTR = @"UPDATE HH_Clienti_GetDoc" +
-					" SET " +
+					" SET CodCliente = @CodCliente" +
 					" WHERE " +
 					"CodCliente = @CodCliente";
 
