@@ -89,7 +89,7 @@ namespace Lanveren.Model.DB
                                             + " IF NOT EXISTS(select * from progressivi where Tipologia = 'RC' and codice = @codCategoria) "
                                             + "   begin "
                                             + "     declare @nomeCategoria VARCHAR(500) "
-                                            + "     SELECT  @nomeCategoria = '[P_' + Descrizione + ']' FROM testataprospettiva "
+                                            + "     SELECT  @nomeCategoria = QUOTENAME('P_' + Descrizione) FROM testataprospettiva "
                                             + " WHERE  codice = @codCategoria "
                                             + "     declare @sql_ins VARCHAR(MAX)  "
                                             + "     set @sql_ins='insert into progressivi(tipologia,codice,progressivo)SELECT ''RC'','+ CAST(@codCategoria AS varchar(10))  +',isnull (Max(idcampo),0) from '+@nomeCategoria "
