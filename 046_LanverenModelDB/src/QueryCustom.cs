@@ -148,7 +148,7 @@ namespace Lanveren.Model.DB
                         par.Value = attributo.valoreCampo;
                         if (attributo.TipoCampo == "V")
                         {
-                            par.Value = attributo.valoreCampo.Replace(".", ",");
+                            par.Value = attributo.valoreCampo.Replace(".", System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator);
                         }
                         par.SqlDbType = GetSqlDbType(attributo.TipoCampo);
                     }
@@ -581,12 +581,12 @@ namespace Lanveren.Model.DB
             if (bPerAssociazioneTabelleDiBase)
             {
                 Query = "SELECT D.DittaBusiness,C.* FROM BUS_Ditte D JOIN BUS_Connessioni C ON D.AziendaBusiness = C.AziendaBusiness WHERE D.DittaBed=@codiceDitta";
-                valoreDitta = "[" + codiceDitta + "]";
+                valoreDitta = codiceDitta;
             }
             else
             {
                 Query = "SELECT * FROM BUS_Connessioni WHERE AziendaBusiness=@codiceDitta";
-                valoreDitta = "[" + codiceDitta + "]+";
+                valoreDitta = codiceDitta;
             }
 
             SqlCommand cmd = new SqlCommand(Query);
@@ -605,10 +605,10 @@ namespace Lanveren.Model.DB
                                                     "WHERE A.AziendaBusiness = @codAzienda AND A.CodOggetto = @codOggetto AND " +
                                                     "A.ProgressivoTipo = " + progressivoTipo + " AND A.CodCategoria = " + codCategoria + " AND A.Serie = @serie" +
                                                     " AND A.Registro = @registro");
-            cmd.Parameters.AddWithValue("@codAzienda", "[" + codAzienda + "]");
-            cmd.Parameters.AddWithValue("@codOggetto", "[" + codOggetto + "]");
-            cmd.Parameters.AddWithValue("@serie", "[" + serie + "]");
-            cmd.Parameters.AddWithValue("@registro", "[" + registro + "]");
+            cmd.Parameters.AddWithValue("@codAzienda", codAzienda ?? "");
+            cmd.Parameters.AddWithValue("@codOggetto", codOggetto ?? "");
+            cmd.Parameters.AddWithValue("@serie", serie ?? "");
+            cmd.Parameters.AddWithValue("@registro", registro ?? "");
             DataTable dtb = TnetSql.ExecuteReader(cmd);
 
             if (dtb.Rows.Count > 0) return dtb;
@@ -683,7 +683,7 @@ namespace Lanveren.Model.DB
             SqlCommand cmd = new SqlCommand();
             cmd.CommandText = @" SELECT     Ditte.Codice,Ditte.Descrizione 
  FROM    Ditte LEFT OUTER JOIN BUS_Ditte ON Ditte.Codice = BUS_Ditte.DittaBed
-WHERE  BUS_Ditte.AziendaBusiness IS NULL OR . 
+WHERE  BUS_Ditte.AziendaBusiness IS NULL OR 
  BUS_Ditte.AziendaBusiness = @AziendaBusiness ";
             SqlParameter par = new SqlParameter("@AziendaBusiness", idAziendaBusiness);
             cmd.Parameters.Add(par);
