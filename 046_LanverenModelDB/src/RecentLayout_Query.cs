@@ -19,7 +19,7 @@ namespace Lanveren.Model.DB
         public RecentLayout_Query()
         {
             select = "SELECT * FROM (SELECT * FROM RecentLayout) AS RecentLayout";
-            selectTop1 = "SELECT * FROM (SELECT Top 1 * FROM RecentLayout) AS RecentLayout";
+            selectTop1 = "SELECT Top 1 * FROM (SELECT * FROM RecentLayout) AS RecentLayout";
             // Declares the SQL type of each column used in filters; it must match AddParameters in
             // RecentLayout, which sends Utente and Ditta as VarChar.
             EntityQuery_ColumnSqlDbType columnCollectionSqldbtype = new EntityQuery_ColumnSqlDbType();
