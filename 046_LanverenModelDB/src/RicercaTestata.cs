@@ -639,10 +639,11 @@ public class RicercaTestata : EntityGeneric
 	public void Save()
 	{
 		// IsNew is true after construction and false after loading from a reader. It decides
-		// whether Save runs an INSERT or an UPDATE, and Save itself never changes it.
+		// whether Save runs an INSERT or an UPDATE, and Save sets it to false after an INSERT.
 		if (IsNew == true)
 		{
 			Insert();
+			IsNew = false;
 		}
 		else
 		{
