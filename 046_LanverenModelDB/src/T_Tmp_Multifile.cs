@@ -540,7 +540,7 @@ public class T_Tmp_Multifile : EntityGeneric
 		AddParameters(cmd);
 
 		// Query da lanciare per l'aggiornamento
-		cmd.CommandText = "UPDATE T_Tmp_Multifile SET Id_Key_Tmp = @Id_Key_Tmp,Utente = @Utente,ValoreNumerico = @ValoreNumerico,ValoreStringa = @ValoreStringa,ValoreDecimale = @ValoreDecimale,ValoreData = @ValoreData";
+		cmd.CommandText = "UPDATE T_Tmp_Multifile SET Id_Key_Tmp = @Id_Key_Tmp,Utente = @Utente,ValoreNumerico = @ValoreNumerico,ValoreStringa = @ValoreStringa,ValoreDecimale = @ValoreDecimale,ValoreData = @ValoreData WHERE Id_Key_Tmp = @Id_Key_Tmp";
 		return cmd;
 	}
 
