@@ -48,11 +48,17 @@ namespace Lanveren.Model.DB
             // known column, optionally bracketed and followed by ASC or DESC. It returns the text
             // unchanged. For example, "Descrizione DESC, [Codice]" passes, while "Descrizione DESC
             // ASC" fails because that part has three tokens.
-            Tabelle_Collection lstResult = GetByDataReader(new SqlCommand("SELECT * FROM Tabelle ORDER BY " + VerificaOrdinamento(ColsOrder) + " "));
-
-            if (UsabackUp)
+            Tabelle_Collection lstResult;
+            try
             {
-                TnetSql.ResetStringaConnessione();
+                lstResult = GetByDataReader(new SqlCommand("SELECT * FROM Tabelle ORDER BY " + VerificaOrdinamento(ColsOrder) + " "));
+            }
+            finally
+            {
+                if (UsabackUp)
+                {
+                    TnetSql.ResetStringaConnessione();
+                }
             }
 
             return lstResult;
@@ -509,15 +515,16 @@ namespace Lanveren.Model.DB
 
             if (dtUnivoci2 != null)
             {
-                // Each mapped unique field is checked in turn. A null or empty result stops at
-                // that field and reports its source field and table names.
+                // Each mapped unique field is checked in turn. A null result, or one with
+                // duplicate values, stops at that field and reports its source field and table names.
                 foreach (DataRow r in dtUnivoci2.Rows)
                 {
                     //ho mappato sul campo CampoTabellaGestionale della tabella TabellaGestionale mappata
                     sqlUnivoci = @"SELECT COUNT([" + r["CampoTabellaGestionale"]?.ToString() + "]) FROM [" + r["TabellaGestionale"]?.ToString() + "]" +
                         WhereGestionale +
-                        "GROUP BY [" + r["TabellaGestionale"]?.ToString() + "] HAVING COUNT(*) > 1";
-                    dtUnivoci = TnetSql.ExecuteReader(cmdUnivoci);
+                        " GROUP BY [" + r["CampoTabellaGestionale"]?.ToString() + "] HAVING COUNT(*) > 1";
+                    cmdC.CommandText = sqlUnivoci;
+                    dtUnivoci = TnetSql.ExecuteReaderBus(cmdC, AziendaBusiness);
 
                     if(dtUnivoci == null)
                     {
@@ -527,7 +534,7 @@ namespace Lanveren.Model.DB
                         return false;
                     }
 
-                    if(dtUnivoci.Rows.Count ==0)
+                    if(dtUnivoci.Rows.Count > 0)
                     {
                         descrCampoTabellaGestionale = r["CampoTabellaGestionale"].ToString();
                         descrTabellaGestionale = r["TabellaGestionale"].ToString();
