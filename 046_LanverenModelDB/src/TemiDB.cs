@@ -115,8 +115,8 @@ namespace Lanveren.Model.DB
 		{
 
 			Temi t = new Temi();
-			// DBNull columns leave the property at its constructor default. For IsTemaScuro that
-			// default is true, not null.
+			// DBNull columns leave the property at its constructor default, except IsTemaScuro,
+			// which is set to null.
 			if (rd["idTema"] != System.DBNull.Value)
 				t.idTema = Convert.ToInt32(rd["idTema"]);
 			if (rd["NomeRisorsa"] != System.DBNull.Value)
@@ -125,6 +125,8 @@ namespace Lanveren.Model.DB
 				t.Descrizione = Convert.ToString(rd["Descrizione"]);
 			if (rd["IsTemaScuro"] != System.DBNull.Value)
 				t.IsTemaScuro = Convert.ToBoolean(rd["IsTemaScuro"]);
+			else
+				t.IsTemaScuro = null;
 			// Rows loaded from the database are marked as existing, so Save issues an UPDATE
 			// instead of an INSERT.
 			t.IsNew = false;
