@@ -285,14 +285,14 @@ public class TnetConvert
 		string vl = valore.ToString();
 
 		// With no comma and exactly one dot the dot is treated as decimal separator: "12.50"
-		// becomes "12,50". "1.234.567" keeps its dots.
+		// becomes "12,50" under a comma-decimal culture. "1.234.567" keeps its dots.
 		if ((vl.Split(',').Length == 1 && vl.Split('.').Length == 2))
-			vl = vl.Replace('.', ',');
+			vl = vl.Replace(".", System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator);
 
 		try
 		{
-			// Convert.ToDecimal uses the current culture, so the swapped comma is read as decimal
-			// only under a comma-decimal culture.
+			// Convert.ToDecimal uses the current culture, so the dot is replaced with that
+			// culture's decimal separator.
 			return Convert.ToDecimal(vl);
 		}
 		catch (Exception ex)
@@ -320,7 +320,7 @@ public class TnetConvert
 		string vl = valore.ToString();
 
 		if ((vl.Split(',').Length == 1 && vl.Split('.').Length == 2))
-			vl = vl.Replace('.', ',');
+			vl = vl.Replace(".", System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator);
 
 		try
 		{
