@@ -26,9 +26,9 @@ namespace Lanveren.Model.DB
 
 
 
-            // A plain lowercase "<br>" is removed here before the line-break regex runs, so only
-            // other spellings (such as "<br />" or "<BR>") become newlines.
-            string text = html.Replace("<br>", "");
+            // Every spelling of the line break tag (including "<br>") is left for the line-break
+            // regex below, which turns it into a newline.
+            string text = html;
 
             //Decode html specific characters
             text = System.Net.WebUtility.HtmlDecode(text);
