@@ -619,11 +619,12 @@ public static class TnetSql
     /// <param name="cmd">comando di update, insert o delete</param>
     public static int ExecuteNonQuery(SqlCommand cmd, string idDbAlternativo)
     {
+        SqlConnection cn = null;
         try
         {
             _idDbAlternativo = idDbAlternativo;
 
-            SqlConnection cn = new SqlConnection(_strConn);
+            cn = new SqlConnection(_strConn);
             cmd.Connection = cn;
             cn.Open();
 
@@ -645,6 +646,10 @@ public static class TnetSql
             _parametriDbAlternativo = string.Empty;
 
             throw new Exception(ex.Message, ex);
+        }
+        finally
+        {
+            if (cn != null) cn.Dispose();
         }
     }
 
@@ -891,7 +896,7 @@ public static class TnetSql
                 {
                     case DbType.Boolean:
                         // Booleans are written as 1/0, the way T-SQL bit literals look.
-                        value = Convert.ToBoolean(p.Value) ? "1" : "0";
+                        value = p.Value == DBNull.Value ? "NULL" : (Convert.ToBoolean(p.Value) ? "1" : "0");
                         break;
                     case DbType.String:
                     case DbType.AnsiString:

@@ -123,5 +123,13 @@ namespace BusinessFile.Tests
 			Assert.Contains("FROM DirittiDitta", cmd.CommandText);
 			Assert.Equal(SqlDbType.Int, cmd.Parameters[0].SqlDbType);
 		}
+
+		[Fact]
+		public void TnetSql_GetSqlQuery_WritesANullBitAsNull()
+		{
+			// Every command of a transaction is written out this way before it runs.
+			SqlCommand upd = new Temi { idTema = 1, NomeRisorsa = "R", Descrizione = "Chiaro", IsTemaScuro = null }.GetUpdateCommand();
+			Assert.Equal("UPDATE Temi SET NomeRisorsa = 'R',Descrizione = 'Chiaro',IsTemaScuro = NULL WHERE idTema = 1", TnetSql.GetSqlQuery(upd));
+		}
 	}
 }
