@@ -461,7 +461,7 @@ WHERE sysobjects.name=@sysobjectsName or  @sysobjectsName is null
         /// <returns>true o false</returns>
         public static bool chekSelect(string idDb, string Tabella, string campo)
         {
-            string testStrSql = "Select top 1 " + campo + " from " + Tabella;
+            string testStrSql = "Select top 1 " + (campo == "*" ? campo : "[" + (campo ?? string.Empty).Replace("]", "]]") + "]") + " from [" + (Tabella ?? string.Empty).Replace("]", "]]") + "]";
             return  chekSql(idDb, testStrSql);
         }
 
