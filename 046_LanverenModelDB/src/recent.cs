@@ -268,7 +268,9 @@ namespace Lanveren.Model.DB
 	/// <returns></returns>
 	public int Insert()
 	{
-		return TnetSql.ExecuteNonQuery(GetInsertCommand());
+		int righe = TnetSql.ExecuteNonQuery(GetInsertCommand());
+		_IsNew = false;
+		return righe;
 	}
 		
 	/// <summary>
