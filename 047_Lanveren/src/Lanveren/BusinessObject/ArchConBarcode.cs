@@ -435,7 +435,7 @@ namespace Lanveren.BusinessObject
 
                         ClsIntegrazioneSdk.ScriviFile(cartellaLog, FILE_LOG_TOTALE, logFileNonArchiviati, false, false, ref data2);
 
-                        if (!string.IsNullOrEmpty(logFileNonArchiviati))
+                        if (!string.IsNullOrEmpty(logFileNonArchiviatiAutomatica))
                         {
                             fileDaAllegare.Add(Path.Combine(cartellaLog, FILE_LOG_TOTALE));
                         }
@@ -2893,12 +2893,22 @@ namespace Lanveren.BusinessObject
         {
             try
             {
-                // The pattern name*ext matches every piece named name_N.ext. It can also match
-                // other files in the folder whose names merely start with the same text.
-                string[] files = Directory.GetFiles(cartella, Path.GetFileNameWithoutExtension(nomeFile) + "*" + Path.GetExtension(nomeFile));
+                // The pattern name_*ext lists the candidates, and only files named exactly
+                // name_N.ext, with N made of digits, are deleted.
+                string radice = Path.GetFileNameWithoutExtension(nomeFile) + "_";
+                string[] files = Directory.GetFiles(cartella, radice + "*" + Path.GetExtension(nomeFile));
 
                 foreach (string file in files)
                 {
+                    string nomeSpezzatura = Path.GetFileNameWithoutExtension(file);
+                    if (!string.Equals(Path.GetExtension(file), Path.GetExtension(nomeFile), StringComparison.OrdinalIgnoreCase)
+                        || !nomeSpezzatura.StartsWith(radice, StringComparison.OrdinalIgnoreCase)
+                        || nomeSpezzatura.Length == radice.Length
+                        || !nomeSpezzatura.Substring(radice.Length).All(char.IsDigit))
+                    {
+                        continue;
+                    }
+
                     if (!objSdk.CancellaFile(file, ref eccezioni))
                     {
                         eccezioni += Path.GetFileName(file) + Environment.NewLine;
