@@ -149,11 +149,14 @@ namespace Lanveren.BusinessObject.Utilities
       }
     }
 
-    protected override void OnClosing(System.ComponentModel.CancelEventArgs e)
+    protected override void OnFormClosing(FormClosingEventArgs e)
     {
-      // The base is called first, but the steps below still run even if a handler set e.Cancel, so
-      // layouts are saved and the lock is released on a cancelled close too.
-      base.OnClosing(e);
+      // The base raises FormClosing first (Closing has already run), and the steps below are
+      // skipped if a Closing or FormClosing handler set e.Cancel, so layouts are saved and the lock
+      // is released only when the form really closes.
+      base.OnFormClosing(e);
+      if (e.Cancel)
+        return;
       //Ripristino il tipo di messaggio iniziale se non sono stati disabilitate
       ClsException.TipoMessaggio = ClsException.TipoMessaggioAttuale;
 
