@@ -72,6 +72,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             public static bool Authenticate(string domain, string userName, string password)
             {
                 bool authentic = false;
+                if (String.IsNullOrEmpty(password)) return authentic;
                 try
                 {
                     DirectoryEntry entry = new DirectoryEntry("LDAP://" + domain, userName, password);
@@ -126,6 +127,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     // Subtree scope searches the whole tree below the root, not just its first
                     // level.
                     ds.SearchScope = SearchScope.Subtree;
+                    ds.PageSize = 1000;
 
                     if (B_ATTIVA_LOG == true) ClsDebug.ScriviLogActiveDirectory("GetAllADUsers- gruppo =  "+ gruppo);
 
@@ -163,7 +165,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                         // of these groups is listed once.
                         foreach (string Gruppo in ElencoGruppo)
                         {
-                            ds.Filter = string.Format("(&(memberOf={0})(samAccountType=805306368)) ", Gruppo);
+                            ds.Filter = string.Format("(&(memberOf={0})(samAccountType=805306368)) ", EscapeLdapFilter(Gruppo));
 
                             if (B_ATTIVA_LOG == true) ClsDebug.ScriviLogActiveDirectory("GetAllADUsers- Filtro gruppo =  " + ds.Filter);
 
@@ -285,7 +287,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 try
                 {
                     DirectorySearcher ldapGroupsSearch = new DirectorySearcher(root);
-                    ldapGroupsSearch.Filter = string.Format("(&(memberOf={0})(objectClass=group))", GruppoID);
+                    ldapGroupsSearch.Filter = string.Format("(&(memberOf={0})(objectClass=group))", EscapeLdapFilter(GruppoID));
                     ldapGroupsSearch.PropertiesToLoad.Add("distinguishedName");
                     SearchResultCollection rgroups = ldapGroupsSearch.FindAll();
 
@@ -333,7 +335,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     {
                         // In current-user mode no explicit credentials are passed, so the bind
                         // uses the process identity.
-                        root = new DirectoryEntry("LDAP://" + root.Properties["defaultNamingContext"][0]?.ToString());
+                        root = new DirectoryEntry("LDAP://" + new DirectoryEntry("LDAP://RootDSE").Properties["defaultNamingContext"][0]?.ToString());
                     }
 
 
@@ -343,6 +345,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     ds.PropertiesToLoad.Add("memberof");
                     ds.PropertiesToLoad.Add("member");
                     ds.Filter = "(&(objectCategory=Group))";
+                    ds.PageSize = 1000;
 
                     SearchResultCollection results = ds.FindAll();
                
