@@ -4,9 +4,21 @@ using System.Data;
 using System.IO;
 using System.Linq;
 using System.Reflection;
+using System.Security.Cryptography;
+using System.Security.Cryptography.X509Certificates;
+using System.Security.Cryptography.Xml;
+using System.Xml;
 using Lanveren.BusinessObject.GestoreFramework;
 using Lanveren.BusinessObject.Utilities.Utility;
 using MainProgram.Tests;
+using Org.BouncyCastle.Asn1.X509;
+using Org.BouncyCastle.Crypto;
+using Org.BouncyCastle.Crypto.Generators;
+using Org.BouncyCastle.Crypto.Operators;
+using Org.BouncyCastle.Crypto.Parameters;
+using Org.BouncyCastle.Math;
+using Org.BouncyCastle.Security;
+using Org.BouncyCastle.X509;
 using Xunit;
 using static Lanveren.BusinessObject.Utilities.Utility.ClsStrutture;
 
@@ -290,6 +302,48 @@ namespace BusinessFile.Tests
 			Assert.True(new ClsRecent().GetRecent("Admin", "frm_RicercaDocumenti", out larghezza, out altezza));
 			Assert.Equal(800, larghezza);
 			Assert.Equal(600, altezza);
+		}
+
+		// 053 ClsDigitalSign: a signed XML counts as signed only while its signature verifies.
+		[Fact]
+		public void ChekFileFirmatoXML_RefusesAFileChangedAfterSigning()
+		{
+			RsaKeyPairGenerator chiavi = new RsaKeyPairGenerator();
+			chiavi.Init(new KeyGenerationParameters(new SecureRandom(), 2048));
+			AsymmetricCipherKeyPair coppia = chiavi.GenerateKeyPair();
+			X509V3CertificateGenerator gen = new X509V3CertificateGenerator();
+			gen.SetSerialNumber(BigInteger.One);
+			gen.SetIssuerDN(new X509Name("CN=Firmatario"));
+			gen.SetSubjectDN(new X509Name("CN=Firmatario"));
+			gen.SetNotBefore(DateTime.UtcNow.AddDays(-1));
+			gen.SetNotAfter(DateTime.UtcNow.AddDays(1));
+			gen.SetPublicKey(coppia.Public);
+			X509Certificate2 cert = new X509Certificate2(gen.Generate(new Asn1SignatureFactory("SHA256WITHRSA", coppia.Private)).GetEncoded());
+			using (RSA rsa = DotNetUtilities.ToRSA((RsaPrivateCrtKeyParameters)coppia.Private))
+			{
+				XmlDocument doc = new XmlDocument { PreserveWhitespace = true };
+				doc.LoadXml("<Fattura><Importo>100</Importo></Fattura>");
+				SignedXml firma = new SignedXml(doc) { SigningKey = rsa, KeyInfo = new KeyInfo() };
+				Reference rif = new Reference("");
+				rif.AddTransform(new XmlDsigEnvelopedSignatureTransform());
+				firma.AddReference(rif);
+				firma.KeyInfo.AddClause(new KeyInfoX509Data(cert));
+				firma.ComputeSignature();
+				doc.DocumentElement.AppendChild(doc.ImportNode(firma.GetXml(), true));
+				string path = Path.Combine(Path.GetTempPath(), "firmato_" + Guid.NewGuid().ToString("N") + ".xml");
+				doc.Save(path);
+				try
+				{
+					string errore = "";
+					Assert.True(ClsDigitalSign.ChekFileFirmatoXML(path, false, ref errore), errore);
+					File.WriteAllText(path, File.ReadAllText(path).Replace("<Importo>100<", "<Importo>900<"));
+					Assert.False(ClsDigitalSign.ChekFileFirmatoXML(path, false, ref errore));
+				}
+				finally
+				{
+					File.Delete(path);
+				}
+			}
 		}
 	}
 }

@@ -757,6 +757,11 @@ namespace Lanveren.BusinessObject.GestoreFramework
                         Errore = Errore + "File non firmato";
                         return false;
                     }
+                    if (!VerificaFirmaXML(doc, (XmlElement)elemList[0]))
+                    {
+                        Errore = Errore + "Firma non valida";
+                        return false;
+                    }
                     return true;
 
                 }
@@ -773,6 +778,26 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 return false;
 
             }
+        }
+
+        private static bool VerificaFirmaXML(XmlDocument doc, XmlElement elementoFirma)
+        {
+            SignedXml signedXml = new SignedXml(doc);
+            signedXml.LoadXml(elementoFirma);
+            if (signedXml.KeyInfo == null)
+                return false;
+            foreach (KeyInfoClause clausola in signedXml.KeyInfo)
+            {
+                var datiX509 = clausola as KeyInfoX509Data;
+                if (datiX509 == null || datiX509.Certificates == null)
+                    continue;
+                foreach (X509Certificate certificato in datiX509.Certificates)
+                {
+                    if (signedXml.CheckSignature(new X509Certificate2(certificato), true))
+                        return true;
+                }
+            }
+            return false;
         }
 
         public static bool GetCodFiscale_Nome_CognomeByFirmaXML(string pathFileFirmato_Assoluto, bool bImpersonator, out string CodFiscale, out string Nome, out string Cognome, out string Paese, ref string Errore)
@@ -866,7 +891,9 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 if (parte.Length > 13 && parteNormalizzata.Substring(0, 13) == "SERIALNUMBER=")
                     CodFiscale = parteNormalizzata.Substring(13);
                 if (parte.Length > 2 && parteNormalizzata.Substring(0, 2) == "G=")
-                    Cognome = parteNormalizzata.Substring(2);
+                    Nome = parteNormalizzata.Substring(2);
+                if (parte.Length > 3 && parteNormalizzata.Substring(0, 3) == "SN=")
+                    Cognome = parteNormalizzata.Substring(3);
                 if (parte.Length > 2 && parteNormalizzata.Substring(0, 2) == "C=")
                     Paese = parteNormalizzata.Substring(2);
             }
