@@ -1532,13 +1532,13 @@ namespace Lanveren.BusinessObject.GestoreFramework
                                             // their own category and record key, with an empty
                                             // signed name.
                                             elencoDocCopiati.Add(new Utility.Documento(notificaItem.CodiceCategoria.Value, notificaItem.ChiaveRecordCategoria.Value, fileNameNotifica, ""));
-                                            doc.TrovaImprontaFile(workFileNameAndPathNotifiche, out errore);
+                                            object ImprontaNotifica = doc.TrovaImprontaFile(workFileNameAndPathNotifiche, out errore);
                                             if (errore != string.Empty)
                                             {
                                                 return false;
                                             }
                                             
-                                            string Impronta_SHA_256_Notifica = BitConverter.ToString((byte[])Impronta).Replace("-", "").Replace(" ", "");
+                                            string Impronta_SHA_256_Notifica = BitConverter.ToString((byte[])ImprontaNotifica).Replace("-", "").Replace(" ", "");
                                             docNotifica.Impronta_SHA256 = Impronta_SHA_256_Notifica;
                                             docNotifica.NomeFile = fileNameNotifica;
                                             docs.Add(docNotifica);
