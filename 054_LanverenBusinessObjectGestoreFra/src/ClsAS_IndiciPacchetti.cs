@@ -491,11 +491,9 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 // compare with.
                 _indice.Tipo = _Tipo.ToString();
 
-                // The outcome of Insert is not checked: the method returns true once the file is
-                // filed, even if the index record was not saved, and any message is only appended
-                // to error.
-                _indice.Insert(ref error);
-                return true;
+                // The outcome of Insert is returned: if the index record was not saved the method
+                // returns false, and any message is appended to error.
+                return _indice.Insert(ref error);
             }
             catch (Exception ex)
             {
