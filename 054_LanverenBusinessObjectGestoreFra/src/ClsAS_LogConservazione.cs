@@ -326,7 +326,7 @@ FOR
 
 SELECT Codice
 	,'P_' + [Descrizione] AS TlbCategoria
-    ,[Descrizione] AS DescrCategoria
+    ,REPLACE([Descrizione], '''', '''''') AS DescrCategoria
 FROM [dbo].[TestataProspettiva]
 
 OPEN @Cursor;
