@@ -355,10 +355,10 @@ namespace Lanveren.BusinessObject.GestoreFramework
             catch (Exception ex)
             {
                 ClsException.GestException("Attenzione errore nell'elaborazione dei file. " + ex.Message, enumErrorType.ERRORE, "ArchiviazioneMassiva");
-                // On an unexpected error the temporary log is renamed to the general log name, not
-                // to the timestamped .log name.
-                FileLog = Rinominafile(FileLog, NomeFileLog);
+                // On an unexpected error the temporary log is renamed to the general log name when
+                // one is set, not to the timestamped .log name.
                 ClsException.TipoMessaggio = TipoMessaggioBk;
+                FileLog = Rinominafile(FileLog, string.IsNullOrEmpty(NomeFileLog) ? NomeFileLogTempOrdinato : NomeFileLog);
                 return false;
             }
         }
@@ -370,7 +370,15 @@ namespace Lanveren.BusinessObject.GestoreFramework
             string Estensione = System.IO.Path.GetExtension(FileLog);
             if (Estensione.ToLower() == ".tmp")
             {
-                System.IO.File.Move(FileLog, nomeFileRename);
+                if (System.IO.File.Exists(nomeFileRename))
+                {
+                    System.IO.File.AppendAllText(nomeFileRename, System.IO.File.ReadAllText(FileLog));
+                    System.IO.File.Delete(FileLog);
+                }
+                else
+                {
+                    System.IO.File.Move(FileLog, nomeFileRename);
+                }
                 FileLog = nomeFileRename;
             }
             return FileLog;

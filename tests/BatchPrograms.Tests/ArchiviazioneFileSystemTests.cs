@@ -38,5 +38,25 @@ namespace BatchPrograms.Tests
             Assert.Contains("il codice categoria del file delle mappature e la categoria impostata non coincidono", testo);
             Assert.True(File.Exists(Path.Combine(cartella, "0001_Rossi.zz9")));
         }
+
+        [Fact]
+        public void ArchiviazioneMassiva_SecondaElaborazioneNelLogDellaCartella()
+        {
+            Utente("Admin", "DEFAULT");
+            string cartella = Path.Combine(Path.GetTempPath(), "arch035_" + Guid.NewGuid().ToString("N"));
+            Directory.CreateDirectory(cartella);
+            string mappa = Path.Combine(Path.GetTempPath(), "mappa035_" + Guid.NewGuid().ToString("N") + ".xml");
+            File.WriteAllText(mappa, "<?xml version=\"1.0\"?><CATEGORIA_ELAB><CODCAT>7</CODCAT><SEPARATORE>_</SEPARATORE><SCHESICNUMCAMPOFIDEA>0</SCHESICNUMCAMPOFIDEA><ITEMS /></CATEGORIA_ELAB>");
+
+            // The log name is the same for every run when the daily reset is off: a second run finds it there.
+            string log;
+            File.WriteAllText(Path.Combine(cartella, "0001_Rossi.zz9"), "contenuto");
+            ClsArchiviazioneMassiva.ArchiviazioneMassiva(cartella, mappa, 8, false, false, true, out log);
+            File.WriteAllText(Path.Combine(cartella, "0002_Bianchi.zz9"), "contenuto");
+            ClsArchiviazioneMassiva.ArchiviazioneMassiva(cartella, mappa, 8, false, false, true, out log);
+
+            Assert.Equal(Path.Combine(cartella, ClsArchiviazioneMassiva.C_NomeFileLog), log);
+            Assert.Contains("0002_Bianchi.zz9#Esito:ERRORE# estensione non ammessa", File.ReadAllText(log));
+        }
     }
 }
