@@ -17,6 +17,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
         /// </summary>
         public static object senderStatico;
         private const string NomeClasse = "ClsAsZalveNixDelegati";
+        private static readonly object _insertLock = new object();
 
         public ClsAsZalveNixDelegati()
         {
@@ -268,14 +269,17 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 if (!Valida())
                     return -1;
 
-                // The next Id is the current maximum plus one, read before the insert, so two
-                // concurrent inserts can get the same Id; the Id is assigned even if the insert
+                // The next Id is the current maximum plus one, read and inserted under a lock
+                // shared by every instance in this process; the Id is assigned even if the insert
                 // then fails.
-                this.Id = Lanveren.Model.DB.AS_ZalveNix_Delegati.GetMax() + 1;
+                lock (_insertLock)
+                {
+                    this.Id = Lanveren.Model.DB.AS_ZalveNix_Delegati.GetMax() + 1;
 
-                // If ValorizzaRecordByDB returns null, the call throws, and the catch turns that
-                // into -1.
-                return ValorizzaRecordByDB().Insert();
+                    // If ValorizzaRecordByDB returns null, the call throws, and the catch turns that
+                    // into -1.
+                    return ValorizzaRecordByDB().Insert();
+                }
             }
             catch (Exception Err)
             {
