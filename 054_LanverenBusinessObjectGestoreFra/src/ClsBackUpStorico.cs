@@ -737,9 +737,8 @@ namespace Lanveren.BusinessObject.GestoreFramework
 
                 }
 
-                // A failing category is logged and skipped, and the rest still run. ResetDbBackUp
-                // has already been called by then, though, so the following iterations no longer
-                // have the backup database set.
+                // A failing category is logged and skipped, and the rest still run against the
+                // backup database.
                 foreach (String nuovoCodiceCateoria in elencoCodiciDaInsert)
                 {
                     if (!String.IsNullOrEmpty(nuovoCodiceCateoria))
@@ -747,7 +746,6 @@ namespace Lanveren.BusinessObject.GestoreFramework
                         if (!BackUpStorico.BackUpCategorie(Convert.ToInt32(nuovoCodiceCateoria), ClsFramework.CodiceDitta, DataInizio.Value, DataFine.Value, CategorieFiltroDataCreazione, ref elencoDocumenti, CartellaBackupIndicizzati, CategoriaCancellaRecord, CodiceBackUp, ref elencoDocumentiCategoriaCancella, out err, ref log))
                         {
                             log = log + "Errore in fase di storicizzazione delle categorie. Err:" + err + Environment.NewLine;
-                            dB.ResetDbBackUp();
                             continue;
                         }
                     }
@@ -772,9 +770,9 @@ namespace Lanveren.BusinessObject.GestoreFramework
                         return false;
                     }
                         // Each category handled here is appended to ElencoCodiciCategorie with
-                        // ','. That separator differs from the ';' used when the list is split on
-                        // input and on restore.
-                        ElencoCodiciCategorie = ElencoCodiciCategorie + "," + IdCategorie.ToString();
+                        // ';', the same separator used when the list is split on input and on
+                        // restore.
+                        ElencoCodiciCategorie = ElencoCodiciCategorie + ";" + IdCategorie.ToString();
                 }
 
             }
@@ -898,11 +896,11 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 /*indicizzati e firmati*/
                 ClsGestoreFiles.CopiaDirectory(cartellaBackUpIndicizzati, cartellaIndicizzati, true, ref errLocal, true, true);
                 ClsGestoreFiles.CopiaDirectory(cartellaBackUpFirmati, cartellaFirmati, true, ref errLocal, true, true);
+                if (!String.IsNullOrEmpty(errLocal))
+                    log = log + "Copia file indicizzati e firmati non effettuata correttamente. " + "Errore : '" + errLocal + "'" + Environment.NewLine;
 
-                // Path.Combine returns the second argument unchanged when it is rooted. A leading
-                // backslash makes it rooted, so this path does not depend on
-                // CartellaBackupIndicizzati.
-                String cartellaStorageLottiFirmati = System.IO.Path.Combine( CartellaBackupIndicizzati, @"\LOTTI") ;
+                // The batch files are read from the LOTTI subfolder of CartellaBackupIndicizzati.
+                String cartellaStorageLottiFirmati = System.IO.Path.Combine( CartellaBackupIndicizzati, "LOTTI") ;
                 String cartellaLotti = ASFD_Parametri.GetPathBaseLottiFirmati();
                 ClsGestoreFiles.CopiaDirectory(cartellaStorageLottiFirmati, cartellaLotti, true, ref errLocal, true, true);
 
