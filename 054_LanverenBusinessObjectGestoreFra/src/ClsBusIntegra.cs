@@ -425,6 +425,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
 
                             strMessaggioElaborazione = Utility.clsErrori.GetErrorDescription(Utility.enumErrore.IGN195, new string[] { objInt.ArcProc, objInt.PathAgg, strErrori });
                             strErrore = strErrore + strMessaggioElaborazione + Environment.NewLine;
+                            bErrore = true;
 
                             Model.DB.LOG_ATTIVITA_BUSINESSFILE.LogAttivita(ClsFramework.CodiceDitta, ClsFramework.Login, Model.DB.LOG_TIPO_OPERAZIONE.LOG_INIZIO, strMessaggioElaborazione, "", Model.DB.LOG_CLIENTE.CLIENTE.ToString(), ref id_Fine_log, ref sDump);
                         }
@@ -456,7 +457,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                             pathDestImmag = Path.Combine(pathDestImmag, "Pers");
                         }
 
-                        // Unlike the DLL copy, a failed image copy stops all further processing
+                        // Like the DLL copy, a failed image copy stops all further processing
                         // through bErrore.
                         if (!Lanveren.BusinessObject.GestoreFiles.ClsGestoreFiles.CopiaDirectory(pathOrigenImmag, pathDestImmag, true, ref strErrori, false, true))
                         {
