@@ -351,8 +351,8 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 ClsBusOggetti _clsOggetto = ClsBusOggetti.GetByPK(codOggetto);
                 if (_clsOggetto != null)
                 {
-                    // The answer is read from AmmetteArchConBarcode.
-                    if (_clsOggetto.AmmetteArchConBarcode == true)
+                    // The answer is read from AmmetteArchAuto.
+                    if (_clsOggetto.AmmetteArchAuto == true)
                     {
                         return true;
                     }
