@@ -351,7 +351,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     case ".xlsx":
                     case ".xls":
                     case ".csv":
-                        patNormale = pathOriginale.Replace(estensione.ToLower(), "_thumb.jpg");
+                        patNormale = Path.Combine(Path.GetDirectoryName(pathOriginale), Path.GetFileNameWithoutExtension(pathOriginale) + "_thumb.jpg");
                         break;
                     case ".jpg":
                     case ".jpeg":
@@ -361,7 +361,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     case ".tif":
                     case ".tiff":
                     case ".tga":
-                        patNormale = pathOriginale.Replace(estensione.ToLower(), string.Format("_thumb{0}", estensione.ToLower()));
+                        patNormale = Path.Combine(Path.GetDirectoryName(pathOriginale), Path.GetFileNameWithoutExtension(pathOriginale) + string.Format("_thumb{0}", estensione.ToLower()));
                         break;
                     default:
                         // tipo non supportato: esco.
