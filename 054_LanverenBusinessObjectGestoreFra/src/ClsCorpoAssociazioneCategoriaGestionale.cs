@@ -576,8 +576,7 @@ using Utility = Lanveren.BusinessObject.Utilities.Utility;
 
         /// <summary>
         /// Never returns null for a row that is missing: it returns an empty object whose fields
-        /// are all null, so check a key field to tell the two apart. CodOggetto is not copied from
-        /// the record, so it stays null.
+        /// are all null, so check a key field to tell the two apart.
         /// </summary>
         public static ClsCorpoAssociazioneCategoriaGestionale GetByPk(object par_AziendaBusiness, object par_CodOggetto, object par_ProgressivoTipo, object par_CodCategoria, object par_CodiceCampoBed, object par_Serie, object par_Registro)
         {
@@ -597,6 +596,7 @@ using Utility = Lanveren.BusinessObject.Utilities.Utility;
                     res._AziendaBusiness = campo.AziendaBusiness;
                     res._CodCategoria = campo.CodCategoria;
                     res._CodiceCampoBed = campo.CodiceCampoBed;
+                    res._CodOggetto = campo.CodOggetto;
                     res._IsNew = campo.IsNew;
                     res._NomeCampoBus = campo.NomeCampoBus;
                     res._ProgressivoTipo = campo.ProgressivoTipo;
