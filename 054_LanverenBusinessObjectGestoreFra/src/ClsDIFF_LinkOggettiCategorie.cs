@@ -182,6 +182,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     _IsNew = ditteDB.IsNew,
                     _Serie = ditteDB.Serie,
                     _TipologiaOggetto = ditteDB.TipologiaOggetto,
+                    _Registro = ditteDB.Registro,
                     _TabellaGestionale = ditteDB.TabellaGestionale
                 };
             }
@@ -332,8 +333,8 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 if (null == objColDB) return objColLibrary;
                 foreach (var objDB in objColDB)
                 {
-                    // Items built here carry company, category, object, IsNew, series, type and
-                    // table, as copied by GetDitteGestitiByDB.
+                    // Items built here carry company, category, object, IsNew, series, type,
+                    // register and table, as copied by GetDitteGestitiByDB.
                     objColLibrary.Add(GetDitteGestitiByDB(objDB));
                 }
                 return objColLibrary;
