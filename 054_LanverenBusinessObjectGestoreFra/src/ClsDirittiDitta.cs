@@ -277,11 +277,11 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 }
                 if (ret == true)
                 {
-                    // Entries with Codice 0 take the target codice before the comparison below, so
-                    // callers may leave it unset.
+                    // Entries with no Codice or Codice 0 take the target codice before the comparison
+                    // below, so callers may leave it unset.
                     for (int i = 0; i < lst.Count; i++)
                     {
-                        if (lst[i].Codice == 0)
+                        if (lst[i].Codice == null || lst[i].Codice == 0)
                         {
                             lst[i].Codice = codice;
                         }

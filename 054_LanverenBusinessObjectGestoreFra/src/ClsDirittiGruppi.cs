@@ -362,7 +362,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     //assegna codice se è ancora 0
                     for (int i = 0; i < lst.Count; i++)
                     {
-                        if (lst[i].Codice == 0)
+                        if (lst[i].Codice == null || lst[i].Codice == 0)
                             lst[i].Codice = codice;
                     }
                     foreach (var item in lst)
