@@ -164,6 +164,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
         #region CRUD
         public bool Insert(ref string erroreRet)
         {
+            int idPrecedente = this.ID;
             try
             {
                 // The new ID is the current maximum plus one, read just before the insert; two
@@ -174,6 +175,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
+                this.ID = idPrecedente;
                 erroreRet = "Inserimento non effettuato. Err: '" + ex.ToString() + "'";
                 return false;
             }
