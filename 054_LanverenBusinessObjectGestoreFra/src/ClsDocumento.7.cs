@@ -704,6 +704,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                             pathfileTRUACONOR = path_Firme + nomeFileTSD + estensioneFirma;
                             if (!ClsGestoreFiles.EsistenzaFile(pathfileTRUACONOR, true))
                             {
+                                estensioneFirma = "";
                                 pathfileTRUACONOR = path_Firme + nomeFileTSD;
                                 if (!ClsGestoreFiles.EsistenzaFile(pathfileTRUACONOR, true))
                                 {
