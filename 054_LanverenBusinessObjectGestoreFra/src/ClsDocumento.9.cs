@@ -340,10 +340,10 @@ namespace Lanveren.BusinessObject.GestoreFramework
                         {
                             using (Package zip = Package.Open(pathZip, FileMode.OpenOrCreate))
                             {
-                                // The part URI is built from the source path as a relative URI, so
-                                // a path that cannot form a valid part URI throws and the whole
-                                // method ends with false.
-                                var partUriDocument = PackUriHelper.CreatePartUri(new Uri(sFile, UriKind.Relative));
+                                // The part URI is built from the source file name as a relative
+                                // URI, so a name that cannot form a valid part URI throws and the
+                                // whole method ends with false.
+                                var partUriDocument = PackUriHelper.CreatePartUri(new Uri(Path.GetFileName(sFile), UriKind.Relative));
                                 // An existing part with the same URI is replaced, so a duplicate
                                 // file ends up stored only once.
                                 if (zip.PartExists(partUriDocument))
