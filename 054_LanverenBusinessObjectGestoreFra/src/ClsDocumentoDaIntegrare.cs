@@ -143,7 +143,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 // mi serve per poter inserire nel campo valore delle chiavi la chiave
 
                 // eseguo tutti i controlli preliminari
-                if (ControlliPreliminariFunzioniSDK(this.lstInfoSalvataggio) == true)
+                if (ControlliPreliminariFunzioniSDK(lstInfoSalvataggio) == true)
                 {
                     // faccio la push delle query nella transazione
                     // Stringa per effettuare insert in base dati da valore chiave
@@ -248,7 +248,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                         sqlFin = valoriCampiElementoPrincipale + "," + valoriCampiElementoSecondario;
                     }
 
-                    sql = @"INSERT INTO BUS_SalvataggioDoc ([Id],CodiceCategoria,ChiaveRecordCategoria,DaArchiviazioneAutomatica,DaAssociazioneDifferita,DaArchiviazioneConBarcode," + valoriComuni + ") SELECT " + valoreIDentity.ToString() + ',' + codCategoria.ToString() + ',' + chiaveRecord.ToString() + ",'" + bDacorporazioneAutomatica + "','" + bDaassociazioneDifferita + "','" + bDaarchiviazioneTramiteBarcode + "'," + sqlFin;
+                    sql += @"INSERT INTO BUS_SalvataggioDoc ([Id],CodiceCategoria,ChiaveRecordCategoria,DaArchiviazioneAutomatica,DaAssociazioneDifferita,DaArchiviazioneConBarcode," + valoriComuni + ") SELECT " + valoreIDentity.ToString() + ',' + codCategoria.ToString() + ',' + chiaveRecord.ToString() + ",'" + bDacorporazioneAutomatica + "','" + bDaassociazioneDifferita + "','" + bDaarchiviazioneTramiteBarcode + "'," + sqlFin + ";";
                 }
 
                 return true;
@@ -369,7 +369,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 {
                     if (bConsideraCodiceDittaEAzienda == true || !campoValore.Key.Equals("codditt"))
                     {
-                        if (!campoValore.Key.Equals("AziendaBusiness"))
+                        if (bConsideraCodiceDittaEAzienda == true || !campoValore.Key.Equals("AziendaBusiness"))
                         {
                             if (bPerGestionale == true || !campoValore.Key.Equals("AziendaBusiness"))
                             {
