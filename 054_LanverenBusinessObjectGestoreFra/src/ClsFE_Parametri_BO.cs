@@ -1354,8 +1354,8 @@ namespace Lanveren.BusinessObject.GestoreFramework
         }
 
         /// <summary>
-        /// Sets the counter on par and writes the whole record through Update. It returns true
-        /// whenever Update does not throw, whatever row count Update returns. Exceptions are
+        /// Sets the counter on par and writes the whole record through Update. It returns false
+        /// when Update throws or updates no row. Exceptions are
         /// reported through strErrore and not logged.
         /// </summary>
         public bool AggiornaProgressivo(string progressivo, ref  ClsFE_Parametri par, ref string strErrore)
@@ -1366,7 +1366,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
 
                 var dbPar = new Lanveren.Model.DB.FE_Parametri();
                 int count = par.ValorizzaRecord().Update();
-                return true;
+                return count > 0;
             }
             catch (Exception ex)
             {
