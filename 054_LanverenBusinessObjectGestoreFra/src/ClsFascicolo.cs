@@ -353,9 +353,9 @@ namespace Lanveren.BusinessObject.GestoreFramework
                         listCategoria = Lanveren.Model.DB.filtro.GetListaCategorieByFascicolo(ClsFramework.CodiceDitta, codFasc);
                         IsTutteCategorie = false;
                     }
-                    // ImportFascicolo fills msgErrore here, but the assignment after the try
-                    // replaces it with msg. msg stays empty unless an exception was caught.
-                    res = ImportFascicolo(listCategoria, codFasc, idFascicoloDestinazione, IsDuplica, IsTutteCategorie, out msgErrore);
+                    // ImportFascicolo fills msg here, and the assignment after the try copies it
+                    // into msgErrore. A caught exception replaces msg with the exception text.
+                    res = ImportFascicolo(listCategoria, codFasc, idFascicoloDestinazione, IsDuplica, IsTutteCategorie, out msg);
                 }
             }
             catch (Exception e)
@@ -376,10 +376,10 @@ namespace Lanveren.BusinessObject.GestoreFramework
         public static bool ImportFascicolo(List<Categoria> lstCategorieDImportare,int icodFasc, int IdFascicoloDestinazione,bool bDuplica, bool IsTutteCategorie, out string strErrore)
         {
             strErrore = "";
+            ClsStrutture.enumMessaggeType tipoMess = ClsException.TipoMessaggio;
             try
             {
                 // Disabilito gli errori!
-                ClsStrutture.enumMessaggeType tipoMess = ClsException.TipoMessaggio;
                 ClsException.TipoMessaggio = ClsStrutture.enumMessaggeType.Nessuno;
                 ClsException.AzzeraListaMessaggiErrore();
 
@@ -535,7 +535,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                                             // exactly one business object for this company. Zero
                                             // or several objects leave the business data as it was
                                             // saved.
-                                            if (oggetti != null && oggetti.Count == 1)
+                                            if (oggetti != null && oggetti.Count == 1 && docDest.BusSalvataggio != null)
                                             {
                                                 docDest.BusSalvataggio.AziendaBus = dittabus.AziendaBusiness;
                                                 docDest.BusSalvataggio.DittaBUS = dittabus.DittaBusiness;
@@ -599,6 +599,8 @@ namespace Lanveren.BusinessObject.GestoreFramework
             {
                 /* Messaggio Utente */
                 strErrore = " Attenzione errore in fase di import. Err: " + ex.Message;
+                ClsException.AzzeraListaMessaggiErrore();
+                ClsException.TipoMessaggio = tipoMess;
 
                 return false;
             }
