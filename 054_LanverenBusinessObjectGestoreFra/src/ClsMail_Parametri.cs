@@ -121,9 +121,9 @@ namespace Lanveren.BusinessObject.GestoreFramework
 
             objDb.CodiceDitta = this.CodiceDitta;
             objDb.ProtocolloSmtp = this.ProtocolloSmtp;
-            // This runs after the encryption step, so the flag saved is the object's own
-            // Converita. Callers such as Update set it again afterwards.
-            objDb.Converita = this.Converita;
+            // The object's own Converita is used only when the encryption step did not set the
+            // flag. Callers such as Update set it again afterwards.
+            objDb.Converita = objDb.Converita ?? this.Converita;
             return objDb;
 
         }
