@@ -108,10 +108,10 @@ namespace Lanveren.BusinessObject.GestoreFramework
                         {
                             //in update confrontiamo il campo col documento letto in data base
                             if (doc.IdDocumento != 0)                            {
-                                // If the stored document has no value for this field, Find returns
-                                // null and the NullReferenceException ends the whole check in the
-                                // catch.
-                                if (documento.ValoriCorpo.Find(x => x.CorpoCat.NumCampo == campoNotifiche.NumCampo).Valore == value.Valore)                                {                                    
+                                // If the stored document cannot be read or has no value for this
+                                // field, the field counts as changed and the rule fires.
+                                ValoriCorpoDocumento valoreSalvato = documento == null || documento.ValoriCorpo == null ? null : documento.ValoriCorpo.Find(x => x.CorpoCat.NumCampo == campoNotifiche.NumCampo);
+                                if (valoreSalvato != null && valoreSalvato.Valore == value.Valore)                                {                                    
                                         controllaCampo = false;
                                 }
                             }
