@@ -258,7 +258,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                                     utenteTarget.CartellaSorgente = utenteMaster.CartellaSorgente;
                                     utenteTarget.CartellaEstratti = utenteMaster.CartellaEstratti;
                                     utenteTarget.TitoloForm = utenteMaster.TitoloForm;
-                                    utenteTarget.ObbligoCambioPwd = "N";
+                                    utenteTarget.ObbligoCambioPwd = "S";
                                     utenteTarget.Insert();
                                     if (!string.IsNullOrEmpty(gruppo))
                                     { 
