@@ -183,6 +183,8 @@ namespace Lanveren.BusinessObject.GestoreFramework
         {
             return new ClsOpportun()
             {
+                codditt = objDb.codditt
+               ,
                 op_codoppo = objDb.op_codoppo
                ,
                 op_codlead = objDb.op_codlead
