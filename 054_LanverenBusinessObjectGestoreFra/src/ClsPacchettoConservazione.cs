@@ -975,9 +975,9 @@ namespace Lanveren.BusinessObject.GestoreFramework
             info.Verifica = new VerificaType();
             info.Verifica.FirmatoDigitalmente = doc.IsFirmato;
 
-            // EstensioneFisica has already had ".tsd" removed, so this comparison is never true
-            // and MarcaturaTemporale is always false here.
-            if (EstensioneFisica.ToLower() == ".tsd")
+            // EstensioneFisica has already had ".tsd" removed, so the timestamp is detected from
+            // the extension of the original file.
+            if (System.IO.Path.GetExtension(sPathCompletoFile).ToLower() == ".tsd")
                 info.Verifica.MarcaturaTemporale = true;
             else
                 info.Verifica.MarcaturaTemporale = false;
