@@ -463,6 +463,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
 
                         // The hash is taken from the copy in the temporary folder. For
                         // pre-conservation batches a failure here does not stop the package.
+                        hash = null;
                         if (!ClsPacchettoConservazione.EstraiInfoFile(Path.GetFullPath(Path.Combine(PathLocalImprontaFiglio, docConservaz.nomeFile)), true, ref CommonOrig, ref CommonOU, ref CommonSerialNumber, ref Identificativo_Lotto, ref DataChiusura, ref hash, ref Errore) && !bLottoPreConservazione)
                         {
                             return false;
