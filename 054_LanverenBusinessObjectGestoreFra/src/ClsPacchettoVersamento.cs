@@ -365,8 +365,8 @@ namespace Lanveren.BusinessObject.GestoreFramework
             testata.PDA_Stato = StatoPacchettoVersato.PacchettoArchiviato.ToString();
             testata.PDA_ProduttoreSoftware = objRapportoDiVersamento.DatiGenerali.CreatingApplication.Producer;
             testata.PDA_VersioneSoftware = objRapportoDiVersamento.DatiGenerali.CreatingApplication.Version;
-            // This overwrites the manager name set a few lines above with the application name.
-            testata.PDA_ResponsabileConservazione_Nome = objRapportoDiVersamento.DatiGenerali.CreatingApplication.Name;
+            // The manager name is read again from the report, where it was set to the same value.
+            testata.PDA_ResponsabileConservazione_Nome = objRapportoDiVersamento.DatiGenerali.ResponsabileConservazioneNomeCognome;
             testata.PDA_utente = ClsFramework.Login;
             testata.PDA_PDA_ResponsabileConservazione_CodFiscale = objRapportoDiVersamento.DatiGenerali.Firma.CodFiscale.ToString().Replace("TINIT-", "").Trim();
             testata.DataUltimaVerificaIntegrita = objRapportoDiVersamento.DatiGenerali.DataVersamento;
@@ -2364,7 +2364,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     string xx = "";
                     // la notifica viene messa nella stessa cartella del documento padre
                     string cartellaPadre = tagPadre;
-                    if (Path.GetDirectoryName(tagPadre).Length >= 6)
+                    if (!string.IsNullOrEmpty(tagPadre) && Path.GetDirectoryName(tagPadre).Length >= 6)
                     {
                         cartellaPadre = Path.GetDirectoryName(tagPadre).Substring(6);
                     }
