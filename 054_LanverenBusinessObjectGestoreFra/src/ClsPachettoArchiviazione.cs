@@ -713,7 +713,7 @@ public class ClsPachettoArchiviazione : ClsPacchettoConservazione
                 nodeAgenId.Attribute(xNs + "scheme").SetValue(sincro.Agent_IDScheme.NationalHealthCareAuthority);
                 // The prefix is added only to codes that lack it. A code shorter than 2 characters
                 // throws here and the catch turns it into a failure.
-                if ((RespConserv_CodFiscale.Substring(0, 2)).ToLower() != "IT")
+                if ((RespConserv_CodFiscale.Substring(0, 2)).ToUpper() != "IT")
                 {
                     RespConserv_CodFiscale = "IT:" + RespConserv_CodFiscale;
                 }
@@ -724,8 +724,8 @@ public class ClsPachettoArchiviazione : ClsPacchettoConservazione
                 // Old name content is cleared before the serialized name element is added.
                 nodeAgentName.RemoveAll();
                 sincro.NameAndSurname objNS = new sincro.NameAndSurname();
-                objNS.FirstName = RespConserv_Cognome;
-                objNS.LastName = RespConserv_Nome;
+                objNS.FirstName = RespConserv_Nome;
+                objNS.LastName = RespConserv_Cognome;
                 string strNameAndSurname = "";
                 bRet = SerializizerObjectToString(objNS, typeof(sincro.NameAndSurname), ref strNameAndSurname, ref error);
                 if (!bRet)
@@ -1452,7 +1452,7 @@ public class ClsPachettoArchiviazione : ClsPacchettoConservazione
                         string sErroreFile = "";
                         //controllo se il file fisicamente esiste nel pacchetto di versamento
                         string pathFileDaoccorrenza = _file.Path;
-                        if (pathFileDaoccorrenza.Length > 6)
+                        if (pathFileDaoccorrenza.Length > 7 && pathFileDaoccorrenza.Substring(0, 7).ToLower() == "file://")
                         {
                             pathFileDaoccorrenza = pathFileDaoccorrenza.Substring(7).Replace("/", "\\");
                         }
