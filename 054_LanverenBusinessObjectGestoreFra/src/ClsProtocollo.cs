@@ -236,9 +236,9 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 // The record snapshot is taken only after all defaults above are applied.
                 Protocollo db = ValorizzaRecord();
 
-                // Returns true once the database insert runs; the insert's own return value is
-                // discarded.
-                _ = db.Insert(ClsFramework.CodiceDitta, ClsFramework.Login, ref erroreRet);
+                // Returns false when the database insert fails; the data layer fills erroreRet.
+                if (!db.Insert(ClsFramework.CodiceDitta, ClsFramework.Login, ref erroreRet))
+                    return false;
                 // Hands back the id chosen above, not one read back from the database.
                 ProtocoloID = this._ProtocoloID.Value;
 
