@@ -125,7 +125,8 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 // The id must be copied back before the filters are saved, because
                 // AggiornaCollezioneFiltri stamps this key on every filter row.
                 this.IdTestataRicerca = rTestata.IdTestataRicerca;
-                this.AggiornaCollezioneFiltri(rTestata);
+                if (!this.AggiornaCollezioneFiltri(rTestata))
+                    return -1;
 
                 // The header is updated a second time so that the CodificaQuery rebuilt from the
                 // filters is stored; the Insert above saved it as read from the object.
@@ -152,7 +153,8 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 RicercaTestata rTestata = ValorizzaRecordByDB();
                 // Filters are rewritten first because that step rebuilds rTestata.CodificaQuery,
                 // which the Update below then persists.
-                this.AggiornaCollezioneFiltri(rTestata);
+                if (!this.AggiornaCollezioneFiltri(rTestata))
+                    return -1;
                 return rTestata.Update();
             }
             catch (Exception Err)
