@@ -260,7 +260,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             finally
             {
-                oParametri.Dispose(true);
+                if (oParametri != null && !ListParametri.Contains(oParametri)) { oParametri.Dispose(true); }
                 oDitte.Dispose(true);
             }
             return false;
@@ -1010,7 +1010,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             if (email.NumAttachedMessages > 0)
             {
-                for (int i = 0; i < email.NumAttachments; i++)
+                for (int i = 0; i < email.NumAttachedMessages; i++)
                 {
                     EmailWrapper email2ndLevel = email.GetAttachedMessage(i);
                     for (int j = 0; j < email2ndLevel.NumAttachments; j++)

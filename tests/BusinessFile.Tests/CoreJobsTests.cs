@@ -197,6 +197,19 @@ namespace BusinessFile.Tests
 			Assert.Equal(xml, System.Text.Encoding.UTF8.GetString(Convert.FromBase64String(copia)));
 		}
 
+		[Fact]
+		public void SyncPec_CompanyWithoutEInvoiceSettingsIsSkipped()
+		{
+			// As the PEC sync screen reads the e-invoice settings of a company linked to an anagraphic that has none.
+			TestDatabase.Valore(db, "INSERT INTO AS_ZalveNix_AnagrafiDitte (Codice) VALUES ('AZ9')");
+			TestDatabase.Valore(db, "INSERT INTO AS_ZalveNix_DitteBFDitteImpronta (CodiceDittaBF, CodiceAnagrafeDittaImprInf, Predefinito) VALUES ('DEFAULT', 'AZ9', 'S')");
+			List<ClsFE_Parametri> parametri;
+			string errore;
+			using (ClsSyncPec sync = new ClsSyncPec(null))
+				Assert.True(sync.LeggiParametriDitteImpInf("DEFAULT", out parametri, out errore));
+			Assert.Empty(parametri);
+		}
+
 		private static CorpoTabellaBase CampoTabella(string nome, int posizione, bool chiave)
 		{
 			return new CorpoTabellaBase { Nome = nome, DescrizioneCategoria = nome, Tipo = "A", Lunghezza = 20, Posizione = posizione, ChiavePrimaria = chiave ? "S" : "N",
