@@ -152,9 +152,9 @@ namespace Lanveren.BusinessObject.GestoreFramework
             {
                 tabanaz record = new tabanaz();
 
-                // This writes tb_azrags1 into tb_aznazion1, so it does not mirror the read mapping
+                // This writes tb_azrags1 into tb_azrags1, so it mirrors the read mapping
                 // in GettabanazGestitiByDB.
-                record.tb_aznazion1 = tb_azrags1;
+                record.tb_azrags1 = tb_azrags1;
                 record.codditt = codditt;
 
                 return record;
