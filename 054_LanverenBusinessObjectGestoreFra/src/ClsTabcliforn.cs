@@ -282,8 +282,8 @@ namespace Lanveren.BusinessObject.GestoreFramework
         #region Gestione Entita tabcena generata da T4
 
         /// <summary>
-        /// Each .Value throws when its nullable column is null, and the catch then returns null for
-        /// the whole record, so one empty numeric column loses the row.
+        /// Each nullable column that is null maps to the default value of its property, so an empty
+        /// numeric column does not lose the row.
         /// </summary>
         public static ClsTabcena GetDB(Model.DB.tabcena db)
         {
@@ -291,24 +291,24 @@ namespace Lanveren.BusinessObject.GestoreFramework
             {
                 ClsTabcena ris = new ClsTabcena();
                 ris.codditt = db.codditt;
-                ris.tb_codcena = db.tb_codcena.Value;
+                ris.tb_codcena = db.tb_codcena.GetValueOrDefault();
                 ris.tb_descena = db.tb_descena;
                 ris.tb_nomresp = db.tb_nomresp;
                 ris.tb_tipcena = db.tb_tipcena;
-                ris.tb_codsett = db.tb_codsett.Value;
+                ris.tb_codsett = db.tb_codsett.GetValueOrDefault();
                 ris.tb_tipripa = db.tb_tipripa;
-                ris.tb_contoripa = db.tb_contoripa.Value;
+                ris.tb_contoripa = db.tb_contoripa.GetValueOrDefault();
                 ris.tb_origripa = db.tb_origripa;
                 ris.tb_artfam = db.tb_artfam;
-                ris.tb_mastroripa = db.tb_mastroripa.Value;
-                ris.tb_coddivi = db.tb_coddivi.Value;
-                ris.tb_nteste = db.tb_nteste.Value;
-                ris.tb_nmq = db.tb_nmq.Value;
-                ris.tb_naltro = db.tb_naltro.Value;
-                ris.tb_codstab = db.tb_codstab.Value;
+                ris.tb_mastroripa = db.tb_mastroripa.GetValueOrDefault();
+                ris.tb_coddivi = db.tb_coddivi.GetValueOrDefault();
+                ris.tb_nteste = db.tb_nteste.GetValueOrDefault();
+                ris.tb_nmq = db.tb_nmq.GetValueOrDefault();
+                ris.tb_naltro = db.tb_naltro.GetValueOrDefault();
+                ris.tb_codstab = db.tb_codstab.GetValueOrDefault();
                 ris.tb_coddica = db.tb_coddica;
                 ris.tb_coddicv = db.tb_coddicv;
-                ris.tb_codtcdc = db.tb_codtcdc.Value;
+                ris.tb_codtcdc = db.tb_codtcdc.GetValueOrDefault();
                 return ris;
             }
             catch (Exception ex)
