@@ -1691,10 +1691,15 @@ namespace Lanveren.BusinessObject.GestoreFramework
 
                 // Any failure of Insert is reported as "association already present for this
                 // category", whatever the real cause. Insert also returns 0 without throwing when
-                // Valida fails, and that case is not detected here.
+                // Valida fails, and that case is treated as a failure too.
                 try
                 {
-                    linkCategoriaTabGestionaleGestiti.Insert();
+                    if (linkCategoriaTabGestionaleGestiti.Insert() == 0)
+                    {
+                        ClsException.GestException(enumErrore.ERR_ASSOCIANAZIONE_PRESENTE_X_QUESTA_CATEGORIA, enumErrorType.ERRORE);
+                        progressivoReturned = progressivo;
+                        return false;
+                    }
                 }
                 catch
                 {
