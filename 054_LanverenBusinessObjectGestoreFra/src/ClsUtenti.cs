@@ -655,9 +655,13 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 else
                 {
                     string Errore = "";
-                    // The update error text is collected but not checked, so an update failure
-                    // still returns true.
+                    // The update error text is checked, so an update failure returns false.
                     u.Update(ref Errore);
+                    if (!String.IsNullOrEmpty(Errore))
+                    {
+                        ClsException.GestException(Errore, enumErrorType.ERRORE, "SetUtente");
+                        return false;
+                    }
                 }
 
                 // The history entry is written after the user row has been saved, and it stores
@@ -1065,7 +1069,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
 
             // The match ignores case, so "Admin" and "ADMIN" are both left out. This runs after
             // the try block, so on an error lstUtenti is null here.
-            lst = lstUtenti.FindAll(x => x.Login.ToLower() != "admin".ToLower());
+            lst = (lstUtenti != null) ? lstUtenti.FindAll(x => x.Login.ToLower() != "admin".ToLower()) : null;
             return bRet;
         }
 
