@@ -889,6 +889,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     }
 
                     //CHECK SULLE CATEGORIE CHE DEVONO ESSERE CHIUSE
+                    if (idCategorieWorkFlow != null)
                     foreach (clsWF_MTesta_Categorie item in idCategorieWorkFlow)
                     {
                         if (item.flgObblig)
