@@ -319,6 +319,11 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 foreach (Documento cur in listaDoc)
                 {
                     ClsDocumento documento = ClsDocumento.GetDocumentoById(cur.idCategoria, cur.idDocumento, false);
+                    if (documento == null && !bFromWs)
+                    {
+                        DocNonScaricati.Add(new Documento(cur.idCategoria, cur.idDocumento));
+                        continue;
+                    }
                     // se è da fare la permanenza faccio il check sulla visibilità..
                     if (!bFromWs || (documento != null && documento.PermessoDoc != ClsStrutture.enumPermessi.Nessuno))
                     {
