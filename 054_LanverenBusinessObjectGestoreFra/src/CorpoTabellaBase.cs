@@ -265,7 +265,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     Univoco = campiTabellaDB.Univoco,
                     ValDefault = campiTabellaDB.ValDefault,
                     Visibile = campiTabellaDB.Visibile,
-                    Autoincrementante = campiTabellaDB.Visibile
+                    Autoincrementante = campiTabellaDB.Autoincrementante
                 };
             }
             catch (Exception ex)
