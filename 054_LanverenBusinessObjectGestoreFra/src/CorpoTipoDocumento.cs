@@ -497,6 +497,7 @@ namespace Lanveren.BusinessObject.GestoreFramework {
                     CodCampoObbligatorietaAlternativa = campiTabellaDB.CodCampoObbligatorietaAlternativa,
                     AttributoDocEasy = campiTabellaDB.AttributoDocEasy,
                     AttributoConservazione = campiTabellaDB.AttributoConservazione,
+                    AttributoArancia = campiTabellaDB.AttributoArancia,
                     AmmettiSpazio = (campiTabellaDB.AmmettiSpazio == "S") ? true : false,
                     MetadatoDocumentoInformatico = campiTabellaDB.MetadatoDocumentoInformatico,
                     IsNew = false
@@ -673,7 +674,7 @@ namespace Lanveren.BusinessObject.GestoreFramework {
                 }
                 AS_TipiDocumento_Corpo retVal = new AS_TipiDocumento_Corpo
                 {
-                    CampoControlloProgrLottoPrecedenti = this.CampoRottura ? "S" : "N",
+                    CampoControlloProgrLottoPrecedenti = this.CampoControlloProgrLottoPrecedenti ? "S" : "N",
                     CampoRottura = this.CampoRottura ? "S" : "N",
                     CodCampo = this.CodCampo,
                     Lunghezza = this.Lunghezza,

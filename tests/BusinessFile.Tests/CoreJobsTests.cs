@@ -198,6 +198,19 @@ namespace BusinessFile.Tests
 		}
 
 		[Fact]
+		public void TipoDocumento_CampoSavedWithItsOwnFlagsAndAttributes()
+		{
+			// As the document-type form saves a break field that is not checked against earlier lots.
+			CorpoTipoDocumento campo = new CorpoTipoDocumento { CodTipoDocumento = 1, Descrizione = "Numero", Tipo = "A", Lunghezza = 20, CampoRottura = true,
+				CampoControlloProgrLottoPrecedenti = false, AttributoArancia = "numero" };
+			Assert.True(campo.Insert() > 0, Messaggi());
+			CorpoTipoDocumento letto = CorpoTipoDocumento.GetByPk(1, campo.CodCampo.Value);
+			Assert.True(letto.CampoRottura);
+			Assert.False(letto.CampoControlloProgrLottoPrecedenti);
+			Assert.Equal("numero", letto.AttributoArancia);
+		}
+
+		[Fact]
 		public void SyncPec_CompanyWithoutEInvoiceSettingsIsSkipped()
 		{
 			// As the PEC sync screen reads the e-invoice settings of a company linked to an anagraphic that has none.
