@@ -65,7 +65,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 {
                     ClsFiltroGenerico filtro = new ClsFiltroGenerico();
                     filtro.NomeFiltro = CorpoCategoriaAttributo.Nome;
-                    if (filtro.Operatore == "=")
+                    if (impostazioni.categoria.TipoFiltro == "=")
                     {
                         filtro.Operatore = " IN ";
                     }
@@ -100,7 +100,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     ClsFiltroGenerico filtro = new ClsFiltroGenerico();
                     filtro.NomeFiltro = CampoTabellaBase.Nome;
                     string apici = "";
-                    if (filtro.Operatore == "=")
+                    if (impostazioni.tabellaBase.TipoFiltro == "=")
                     {
                         filtro.Operatore = " IN ";
                         apici = "'";
@@ -121,7 +121,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                             impostazioni.tabellaBase.valori[i] = " CONVERT(DATETIME, " + apici + impostazioni.tabellaBase.valori[i] + apici + ", 102) ";
                         }
                     }
-                    if (filtro.Operatore == "=")
+                    if (impostazioni.tabellaBase.TipoFiltro == "=")
                     {
                         filtro.Valore = "(" + String.Join(" , ", impostazioni.tabellaBase.valori) + ")";
                     }
