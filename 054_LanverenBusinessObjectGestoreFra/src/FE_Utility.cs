@@ -104,10 +104,10 @@ namespace Lanveren.BusinessObject.GestoreFramework
                         // An empty statoCod means "not set yet". A blank first status is therefore
                         // replaced by the next row's status rather than compared.
                         if (statoCod == "")
-                            statoCod = item.StatoCodice.Trim().ToUpper();
+                            statoCod = (item.StatoCodice ?? "").Trim().ToUpper();
                         else
                         {
-                            if (statoCod != item.StatoCodice.Trim().ToUpper())
+                            if (statoCod != (item.StatoCodice ?? "").Trim().ToUpper())
                             {                                
                                 return false;
                             }
