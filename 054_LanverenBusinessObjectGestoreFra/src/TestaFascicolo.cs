@@ -470,7 +470,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
         {
             try
             {
-                using (TestaFascicolo testa = new TestaFascicolo(null))
+                TestaFascicolo testa = new TestaFascicolo(null);
                 {
                     // Only the value "S" maps to true. Any other value, including null, maps to
                     // false.
@@ -763,7 +763,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             msgError = "";
             // Every failed check appends its message, so all problems are reported together rather
             // than only the first one.
-            if (Descrizione == string.Empty)
+            if (string.IsNullOrEmpty(Descrizione))
             {
                 msgError += clsErrori.GetErrorDescription(enumErrore.TESTA_DESCRIZIONE_VUOTA);
                 result = false;
