@@ -3,6 +3,7 @@ using Lanveren.Model.DB;
 using System;
 using System.Collections.Generic;
 using System.Data;
+using System.Globalization;
 using System.IO;
 using System.Linq;
 using System.Net.Mail;
@@ -139,7 +140,8 @@ namespace Lanveren.BusinessObject.GestoreFramework
         }
 
         /// <summary>
-        /// Formats a value by the column's SQL type. Numbers pass through as they are. Strings are
+        /// Formats a value by the column's SQL type. Numbers are written with a '.' decimal point,
+        /// and an empty number or date becomes NULL. Strings are
         /// quoted with single quotes doubled (O'Neil becomes 'O''Neil'). Dates keep only
         /// yyyy-MM-dd, parsed with the current culture. Any other type returns "".
         /// </summary>
@@ -158,7 +160,13 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 case "int":
                 case "tinyint":
                 case "money":
-                    valReturn = value;
+                    decimal num;
+                    if (string.IsNullOrEmpty(value))
+                        valReturn = "NULL";
+                    else if (decimal.TryParse(value, NumberStyles.Number, CultureInfo.CurrentCulture, out num))
+                        valReturn = num.ToString(CultureInfo.InvariantCulture);
+                    else
+                        valReturn = value;
                     break;
                 case "varchar":
                 case "nvarchar":
@@ -169,7 +177,10 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 case "date":
                 case "smalldatetime":
                 case "datetime":
-                    valReturn = "'" + Convert.ToDateTime(value).ToString("yyyy-MM-dd") + "'";
+                    if (string.IsNullOrEmpty(value))
+                        valReturn = "NULL";
+                    else
+                        valReturn = "'" + Convert.ToDateTime(value).ToString("yyyy-MM-dd") + "'";
                     break;
             }
             return valReturn;
