@@ -64,7 +64,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 ClsXMLGestLinkOggettiCategorieCorpo c = new ClsXMLGestLinkOggettiCategorieCorpo();
                 c.CodOggetto = t.CodOggetto;
                 c.CodTipoDocumento = t.CodTipoDocumento;
-                c.CodTipoDocumento = t.CodTipoDocumento;
+                c.CodCategoria = t.CodCategoria;
                 c.CodCampoCategoria = t.CodCampoCategoria;
                 c.TagXml = t.TagXml;
                 return c;
