@@ -36,6 +36,10 @@ namespace Lanveren.BusinessObject.GestoreFramework
             {
                 return false;
             }
+            catch (ArgumentException)
+            {
+                return false;
+            }
         }
 
 
@@ -139,7 +143,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     DateTime inizio_data_mail = DateTime.MinValue;
                     // By default the window ends the day after DataFineAggiornamento, because
                     // SENTBEFORE excludes its own day.
-                    DateTime fine_data_mail = m.DataFineAggiornamento.AddDays(1);
+                    DateTime fine_data_mail = m.DataFineAggiornamento == DateTime.MaxValue ? DateTime.MaxValue : m.DataFineAggiornamento.AddDays(1);
                     bool inizio_data_manuale = false;
                     if (data_inizio_recupero != null
                         && data_inizio_recupero != DateTime.MinValue
@@ -254,9 +258,9 @@ namespace Lanveren.BusinessObject.GestoreFramework
 
                             for (int j = 0; j < msg.NumTo; j++)
                                 oMsg.Destinatario += msg.GetTo(j) + ";";
-                            // The sender is trimmed and lowered but the account address is not, so
-                            // an address with capitals is always counted as INGRESSO.
-                            oMsg.Tipo = oMsg.Mittente.Trim().ToLower() == m.indirizzoMittente ? "USCITA" : "INGRESSO";
+                            // Both the sender and the account address are trimmed and lowered
+                            // before they are compared.
+                            oMsg.Tipo = oMsg.Mittente.Trim().ToLower() == m.indirizzoMittente.Trim().ToLower() ? "USCITA" : "INGRESSO";
 
                             int IdOldDocumentoPerModifica = 0;
                             int idTipologia = m.CodCategoria;
