@@ -57,12 +57,14 @@ namespace Lanveren.BusinessObject.GestoreFramework
             try
             {
                 // The stored rows are filtered by company, object code, object type, category and
-                // series; each row's Registro is copied from the stored record as it is.
+                // series, then here by register when one is given.
                 Lanveren.Model.DB.DIFF_Link_CampiOggetto_CampiCategoria_Collection coll = Lanveren.Model.DB.DIFF_Link_CampiOggetto_CampiCategoria.GetByAziendaBusCodOggetto(aziendaBusiness, codOggetto, tipologiaAggetto, codiceCategoria, serie);
                 clsDIFF_Link_CampiOggetto_CampiCategoria.clsDIFF_Link_CampiOggetto_CampiCategoria_Collection collDiff = new clsDIFF_Link_CampiOggetto_CampiCategoria.clsDIFF_Link_CampiOggetto_CampiCategoria_Collection();
 
                 foreach (DIFF_Link_CampiOggetto_CampiCategoria item in coll)
                 {
+                    if (!String.IsNullOrEmpty(Registro) && item.Registro != Registro)
+                        continue;
                     clsDIFF_Link_CampiOggetto_CampiCategoria collItem = new clsDIFF_Link_CampiOggetto_CampiCategoria();
                     collItem.AziendaBusiness = item.AziendaBusiness.ToString();
                     collItem.CodCategoria = item.CodCategoria;
