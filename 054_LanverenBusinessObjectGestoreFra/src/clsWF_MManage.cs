@@ -409,6 +409,16 @@ public void Init(){
                     // already has a positive code, so this counter is not used.
                     int cod = Lanveren.Model.DB.WF_Mod_Corpo.GetMax() + 1;
                     foreach (clsWF_MCorpo oCC in ocol_Corpo) {
+                        if (!oCC.deleted && oCC.codice < 1) {
+                            IEnumerable<clsWF_MCorpo> oPadreS = ocol_Corpo.Where(p => p.padreId == oCC.codice );
+                            foreach (clsWF_MCorpo oPadre in oPadreS.ToList()) {
+                                oPadre.padreId = cod;
+                            }
+                            oCC.codice = cod;
+                            cod++;
+                        }
+                    }
+                    foreach (clsWF_MCorpo oCC in ocol_Corpo) {
                         if (!oCC.deleted) {
                             if (oCC.CodiceWmt == 0) {
                                 oCC.CodiceWmt = oTesta.Codice;
