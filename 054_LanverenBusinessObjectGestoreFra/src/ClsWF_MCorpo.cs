@@ -527,11 +527,11 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     obj.email = csObj.wmc_email;
                     // Here a flag is true only when its text is exactly "S". Anything else counts
                     // as false.
-                    obj.flgAbiliNote = (csObj.wmc_flgAbiliNote.ToString() == "S" ? true : false);
-                    obj.flgCancPrevTask = (csObj.wmc_flgCancPrevTask.ToString() == "S" ? true : false);
-                    obj.flgDistattivo = (csObj.wmc_flgDistattivo.ToString() == "S" ? true : false);
-                    obj.flgChiusura = (csObj.wmc_flgChiusura.ToString() == "S" ? true : false);
-                    obj.flgDocuFull = (csObj.wmc_flgDocuFull.ToString() == "S" ? true : false);
+                    obj.flgAbiliNote = (csObj.wmc_flgAbiliNote == "S" ? true : false);
+                    obj.flgCancPrevTask = (csObj.wmc_flgCancPrevTask == "S" ? true : false);
+                    obj.flgDistattivo = (csObj.wmc_flgDistattivo == "S" ? true : false);
+                    obj.flgChiusura = (csObj.wmc_flgChiusura == "S" ? true : false);
+                    obj.flgDocuFull = (csObj.wmc_flgDocuFull == "S" ? true : false);
                     obj.ggStima = csObj.wmc_ggStima.GetValueOrDefault();
                     // The stored row number is cast to int. Keep this in step with the
                     // single-record mapper above.
@@ -555,7 +555,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                             corpoObj.codiceTp = item.wmg_codiceTp.GetValueOrDefault();
                             corpoObj.codiceWmc = item.wmg_codiceWmc.GetValueOrDefault();
 
-                            corpoObj.flgObblig = item.wmg_flgObblig.ToString() == "S" ? true : false;
+                            corpoObj.flgObblig = item.wmg_flgObblig == "S" ? true : false;
 
                             obj.oCorpo_Cat.Add(corpoObj);
                         }

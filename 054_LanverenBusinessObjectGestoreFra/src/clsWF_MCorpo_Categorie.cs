@@ -144,7 +144,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 clsWF_MCorpo_Categorie result;
                 result = new clsWF_MCorpo_Categorie()
                 {
-                    flgObblig = db.wmg_flgObblig.ToString() == "S" ? true : false,
+                    flgObblig = db.wmg_flgObblig == "S" ? true : false,
                     codiceTp = db.wmg_codiceTp ?? 0,
                     codiceWmc = db.wmg_codiceWmc ?? 0,
                 };
@@ -168,7 +168,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 foreach (WF_Mod_Corpo_Categorie item in db)
                 {
                     clsWF_MCorpo_Categorie result = new clsWF_MCorpo_Categorie();
-					result.flgObblig = item.wmg_flgObblig.ToString() == "S" ? true : false;
+					result.flgObblig = item.wmg_flgObblig == "S" ? true : false;
 					result.codiceTp = item.wmg_codiceTp ?? 0;
 					result.codiceWmc = item.wmg_codiceWmc ?? 0;
                     results.Add(result);

@@ -175,7 +175,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     clsWF_MTesta_Categorie result = new clsWF_MTesta_Categorie();
                     result.CodiceWmt = item.wmp_CodiceWmt ?? 0;
                     result.CodiceTp = item.wmp_CodiceTp ?? 0;
-                    result.flgObblig = item.wmp_flgObblig.ToString()=="S" ?true:false;
+                    result.flgObblig = item.wmp_flgObblig == "S" ? true : false;
                     results.Add(result);
                 }
 
