@@ -101,7 +101,7 @@ namespace Lanveren.BusinessObject.GestoreFiles
                         // The thumbnail path is built by string replacement of the extension, so
                         // "a.pdf" becomes "a_thumb.jpg"; if the extension text also occurs earlier
                         // in the path, every occurrence is replaced.
-                        bReturn = ClsGestoreFiles.SalvaFileByPathAssoluto(streamOut, pathFile.Replace(extFile, "_thumb.jpg"), true, bDocCrypt);
+                        bReturn = ClsGestoreFiles.SalvaFileByPathAssoluto(streamOut, pathFile.Replace(pathFile.Substring(pathFile.Length - extFile.Length), "_thumb.jpg"), true, bDocCrypt);
                         break;
                     
                     case ".jpg":
@@ -115,7 +115,7 @@ namespace Lanveren.BusinessObject.GestoreFiles
                         streamOut = new MemoryStream(ImageToByteArray(System.Drawing.Image.FromStream(file), costWidth, costHeight));
                         // Image thumbnails keep the source extension, for example "b.png" becomes
                         // "b_thumb.png", but the bytes are always JPEG from ImageToByteArray.
-                        bReturn = ClsGestoreFiles.SalvaFileByPathAssoluto(streamOut, pathFile.Replace(extFile, String.Format("_thumb{0}", extFile)), true, bDocCrypt);
+                        bReturn = ClsGestoreFiles.SalvaFileByPathAssoluto(streamOut, pathFile.Replace(pathFile.Substring(pathFile.Length - extFile.Length), String.Format("_thumb{0}", extFile)), true, bDocCrypt);
                         break;
                 }
                 // A stream of zero length is not closed here; an unmatched extension leaves
@@ -251,7 +251,7 @@ namespace Lanveren.BusinessObject.GestoreFiles
                     case ".csv":
                         try
                         {
-                            DeleteFile(pathFile.Replace(extFile, "_thumb.jpg"), bImpersonator);
+                            DeleteFile(pathFile.Replace(pathFile.Substring(pathFile.Length - extFile.Length), "_thumb.jpg"), bImpersonator);
                             bReturn = true;
                         }
                         catch
@@ -270,7 +270,7 @@ namespace Lanveren.BusinessObject.GestoreFiles
                     case ".tga":
                         try
                         {
-                            ClsGestoreFiles.DeleteFile(pathFile.Replace(extFile, String.Format("_thumb{0}", extFile)), bImpersonator);
+                            ClsGestoreFiles.DeleteFile(pathFile.Replace(pathFile.Substring(pathFile.Length - extFile.Length), String.Format("_thumb{0}", extFile)), bImpersonator);
                             bReturn = true;
                         }
                         catch
@@ -750,7 +750,7 @@ namespace Lanveren.BusinessObject.GestoreFiles
                     case ".csv":
                         try
                         {
-                            imageIn = ImageToByteArray(Image.FromStream(GetStreamByPathRelativo(pathFile.Replace(extFile, "_thumb.jpg"), bCreaImpersonator, bImpersonate)), costWidth, costHeight);
+                            imageIn = ImageToByteArray(Image.FromStream(GetStreamByPathRelativo(pathFile.Replace(pathFile.Substring(pathFile.Length - extFile.Length), "_thumb.jpg"), bCreaImpersonator, bImpersonate)), costWidth, costHeight);
                         }
                         catch { }
                         break;
@@ -764,7 +764,7 @@ namespace Lanveren.BusinessObject.GestoreFiles
                     case ".tga":
                         try
                         {
-                            imageIn = ImageToByteArray(Image.FromStream(GetStreamByPathRelativo(pathFile.Replace(extFile, String.Format("_thumb{0}", extFile)), bCreaImpersonator, bImpersonate)), costWidth, costHeight);
+                            imageIn = ImageToByteArray(Image.FromStream(GetStreamByPathRelativo(pathFile.Replace(pathFile.Substring(pathFile.Length - extFile.Length), String.Format("_thumb{0}", extFile)), bCreaImpersonator, bImpersonate)), costWidth, costHeight);
                         }
                         catch { }
                         break;
@@ -1744,7 +1744,8 @@ namespace Lanveren.BusinessObject.GestoreFiles
                         string temppath = Path.Combine(destDirName, subdir.Name);
 
                         // Copy the subdirectories.
-                        baseCopiaDirectory(subdir.FullName, temppath, bCopiaSottodirectory, overwrite, ref error);
+                        if (!baseCopiaDirectory(subdir.FullName, temppath, bCopiaSottodirectory, overwrite, ref error))
+                            return false;
                     }
                 }
 
@@ -2284,6 +2285,10 @@ namespace Lanveren.BusinessObject.GestoreFiles
         {
             string pathFileDeassociati = string.Empty;
             bool bCartellaScollegatiInesistente = false;
+            if (!TrovaCartellaFileDeassociati(out pathFileDeassociati, Utility.ClsStrutture.enumTipoScollegamento.Cancellazione))
+            {
+                return false;
+            }
             if (ScollegaFile(pathassoluto, pathFileDeassociati, bCartellaScollegatiInesistente, bImpersonator))
             {
                 return true;
@@ -3589,15 +3594,15 @@ namespace Lanveren.BusinessObject.GestoreFiles
                     }
                     else
                     {
-                        // The FileStreams opened here are never closed, so the file stays locked
-                        // until they are finalized. nomeFile_Assoluto is a value parameter and
+                        // The FileStreams opened here are closed at once, so the file is not kept
+                        // locked. nomeFile_Assoluto is a value parameter and
                         // does not reach the caller.
-                        System.IO.File.Open(logFile, System.IO.FileMode.Append);
+                        System.IO.File.Open(logFile, System.IO.FileMode.Append).Close();
                     }
 
                     if (!bOpenInAppend)
                     {
-                        System.IO.File.Open(logFile, System.IO.FileMode.OpenOrCreate);
+                        System.IO.File.Open(logFile, System.IO.FileMode.OpenOrCreate).Close();
                     }
 
                     nomeFile_Assoluto = logFile;
@@ -4393,7 +4398,10 @@ namespace Lanveren.BusinessObject.GestoreFiles
 
                 try
                 {
-                    CopiaFile(fileDaCopiare, pathFileDestinazione, _tipoImpersonator);
+                    if (!CopiaFile(fileDaCopiare, pathFileDestinazione, _tipoImpersonator))
+                    {
+                        return false;
+                    }
                 }
                 catch
                 {
@@ -4949,7 +4957,7 @@ namespace Lanveren.BusinessObject.GestoreFiles
 
                 if (!bImpersonator || !ClsFramework.SicurezzaAbilitata)
                 {
-                    using (Stream uploadHandle = System.IO.File.OpenWrite(pathassoluto))
+                    using (Stream uploadHandle = System.IO.File.Create(pathassoluto))
                     {
                         CopyStream(stream, uploadHandle);
                     }
@@ -4960,7 +4968,7 @@ namespace Lanveren.BusinessObject.GestoreFiles
                     {
                         if (imp.bUtenteValido)
                         {
-                            using (Stream uploadHandle = System.IO.File.OpenWrite(pathassoluto))
+                            using (Stream uploadHandle = System.IO.File.Create(pathassoluto))
                             {
                                 CopyStream(stream, uploadHandle);
                             }

@@ -157,6 +157,25 @@ namespace BusinessFile.Tests
 		}
 
 		[Fact]
+		public void File_SavedOverALongerOneWithItsThumbnail_KeepsExactlyTheNewBytes()
+		{
+			string doc = Path.Combine(Cartella(), "SCAN.PNG");
+			File.WriteAllBytes(doc, new byte[100000]);
+			byte[] png;
+			using (System.Drawing.Bitmap bmp = new System.Drawing.Bitmap(800, 600))
+			using (MemoryStream ms = new MemoryStream())
+			{
+				bmp.Save(ms, System.Drawing.Imaging.ImageFormat.Png);
+				png = ms.ToArray();
+			}
+
+			Assert.True(Lanveren.BusinessObject.GestoreFiles.ClsGestoreFiles.SalvaFileByPathAssoluto(new MemoryStream(png), doc, false));
+			Assert.True(Lanveren.BusinessObject.GestoreFiles.ClsGestoreFiles.GeneraThumbnail(new MemoryStream(png), doc, false));
+			Assert.Equal(png, File.ReadAllBytes(doc));
+			Assert.True(File.Exists(Path.Combine(Path.GetDirectoryName(doc), "SCAN_thumb.png")));
+		}
+
+		[Fact]
 		public void Lotto_OpenedWithADocument()
 		{
 			// Behind the module check of 022's menu, the lot screen asks for the lots group of the substitute-archiving parameters.
