@@ -1457,7 +1457,7 @@ namespace PelvoVia
                 if (!Elem_doc.Descendants(TAG_DA_PAGINA).Any())
                 {
                     strMsgErrore = "Errore in fase di lettura file xml " + pathXml + " tag DaPagina mancante";
-                    return true;
+                    return false;
                 }
                 string daPag_S = Elem_doc.Element(TAG_DA_PAGINA).Value.ToString();
                 int daPag_int = 0;
@@ -1717,7 +1717,7 @@ namespace PelvoVia
 
                 }
                 ClsGestoreFiles.LogFilePath = "";
-                return false;
+                return true;
             }
             catch (Exception ex)
             {
@@ -1891,8 +1891,9 @@ namespace PelvoVia
 
                 return ListaDocumenti;
             }
-            catch
+            catch (Exception ex)
             {
+                log = log + " Errore nella ricerca dei documenti. Err: " + ex.Message;
                 bErrori = true;
                 return null;
             }

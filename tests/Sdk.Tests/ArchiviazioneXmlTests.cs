@@ -78,5 +78,34 @@ namespace Sdk.Tests
                 SdkDatabase.Utente(string.Empty, null);
             }
         }
+
+        [Fact]
+        public void DocumentoSenzaDaPagina_FermaLaDivisioneConErrore()
+        {
+            SdkDatabase.Crea("SdkXml");
+            SdkDatabase.Utente("Admin", "DEFAULT");
+            ClsException.SetMessaggiArray(true);
+            try
+            {
+                string pdf = Path.Combine(_dir, "scansione.pdf");
+                using (PdfDocument doc = new PdfDocument())
+                {
+                    doc.AddPage();
+                    doc.Save(pdf);
+                }
+                XElement senzaPagina = Documento("102", 1, 1);
+                senzaPagina.Element("DaPagina").Remove();
+                string xml = Path.Combine(_dir, "scansione.xml");
+                new XDocument(new XElement("ListaDocumenti", Documento("101", 1, 1), senzaPagina)).Save(xml);
+                string log = _dir + "\\archiviazione.log";
+
+                Assert.False(IntegrazioneXML.SDKXML_ArchiviazioneAutomaticaMassivaTramiteSpezzamentoPdf(xml, pdf, Path.Combine(_dir, "lavoro"), false, false, false, false, false, ref log));
+            }
+            finally
+            {
+                ClsException.GetListaMessaggiErrore(true);
+                SdkDatabase.Utente(string.Empty, null);
+            }
+        }
     }
 }
