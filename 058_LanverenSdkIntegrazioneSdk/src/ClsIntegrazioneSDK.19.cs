@@ -57,6 +57,7 @@ namespace Lanveren.Sdk.IntegrazioneSdk
                 }
                 // GetZipFile reports through PathTmpDelete the working folder it used. That folder
                 // is removed straight after zipping, whatever the result.
+                PercorsoInCartella(PathTmp, NomeZip);
                 string PathTmpDelete = "";
                 bool bret = ClsDocumento.GetZipFile(PathTmp, ClsFramework.Login, NomeZip, lstDoc, out PathTmpDelete, out Errore);
                 ClsGestoreFiles.DeletePath(PathTmpDelete, false);
@@ -184,6 +185,7 @@ namespace Lanveren.Sdk.IntegrazioneSdk
 
 
 
+                PercorsoInCartella(PathTmp, NomeZip);
                 string PathTmpDelete = "";
                 bool bret = ClsDocumento.GetZipFile(PathTmp, ClsFramework.Login, NomeZip, lstDoc, out PathTmpDelete, out Errore);
                 ClsGestoreFiles.DeletePath(PathTmpDelete, false);
@@ -300,6 +302,7 @@ namespace Lanveren.Sdk.IntegrazioneSdk
                 // Log collects the steps, so any later failure message shows how far the process
                 // went.
                 Log += "1 Prima GetZipFile _PathTmp: '" + PathTmp + "' NomeZip: '" + NomeZip + "' Doc trovati: '" + lstDoc.Count.ToString() + Environment.NewLine;
+                PercorsoInCartella(PathTmp, NomeZip);
                 string PathTmpDelete = "";
                 bool bret = ClsDocumento.GetZipFile(PathTmp, ClsFramework.Login, NomeZip, lstDoc, out PathTmpDelete, out Errore);
                 
@@ -377,6 +380,7 @@ namespace Lanveren.Sdk.IntegrazioneSdk
 
                 Log = Log + "PathTmp " + PathTmp + " NomeZip:" + NomeZip + " Doc " + lstDoc.Count.ToString();
 
+                PercorsoInCartella(PathTmp, NomeZip);
                 string PathTmpDelete = "";
                 // The extra true argument sets this call apart from the other zip calls.
                 bool bret = ClsDocumento.GetZipFile(PathTmp, ClsFramework.Login, NomeZip, lstDoc, out PathTmpDelete, out Errore,true);
@@ -442,6 +446,7 @@ namespace Lanveren.Sdk.IntegrazioneSdk
                 
                 Log = Log + "PathTmp " + PathTmp + " NomeZip:" + NomeZip + " Doc " + lstDoc.Count.ToString();
 
+                PercorsoInCartella(PathTmp, NomeZip);
                 string PathTmpDelete = "";
                 bool bret = ClsDocumento.GetZipFile(PathTmp, ClsFramework.Login, NomeZip, lstDoc, out PathTmpDelete, out Errore);
                 
