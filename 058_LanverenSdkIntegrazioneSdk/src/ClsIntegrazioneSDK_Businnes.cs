@@ -445,7 +445,7 @@ namespace Lanveren.Sdk.IntegrazioneSdk
                     }
                 }
 
-                return true;
+                return ret;
             }
             catch (Exception ex)
             {
