@@ -297,6 +297,10 @@ namespace Lanveren.Sdk.IntegrazioneSdk
                         }
                     }
                 }
+                else
+                {
+                    bResult = false;
+                }
                 PrintDebugTime("5.1.8");
                 return bResult;
             }
@@ -608,8 +612,11 @@ namespace Lanveren.Sdk.IntegrazioneSdk
                         }
                     }
                 }
-                // A failed login returns true with empty lists and all flags false, which looks
-                // the same as "nothing found".
+                else
+                {
+                    bResult = false;
+                }
+                // A failed login returns false with empty lists and all flags false.
                 return bResult;
             }
             catch (Exception exc)
@@ -857,7 +864,7 @@ namespace Lanveren.Sdk.IntegrazioneSdk
                         }
                     }
                 }
-                return true;
+                return bResult;
             }
             else
             {
