@@ -779,9 +779,10 @@ namespace Lanveren.Sdk.IntegrazioneSdk
                         foreach (int iddoc in kvp.Value)
                         {
                             ClsInfoBus busSdkAggiorna = busSalvataggioUpdate;
-                            // A document that fails to load gives null here, the exception
-                            // propagates to the caller since this method has no catch.
+                            // A document that fails to load gives null here and is skipped.
                             ClsDocumento docVersioneSelezionata = ClsDocumento.GetDocumentoById(kvp.Key, iddoc, false);
+                            if (docVersioneSelezionata == null)
+                                continue;
                             docVersioneSelezionata.BusSalvataggio = busSdkAggiorna;
                             if (!docVersioneSelezionata.AggiornaAtributiDaMappatura(out MsgError))
                             {
