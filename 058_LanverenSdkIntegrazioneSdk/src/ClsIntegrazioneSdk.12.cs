@@ -414,15 +414,17 @@ namespace Lanveren.Sdk.IntegrazioneSdk
 
         private void FrmWF_Consolle_currentFormClose(object sender, EventArgs e)
         {
+            var consolle = sender as TelerikWinFormGriglie.FrmWF_Consolle ?? frmWF_Consolle;
             try
             {
-                frmWF_Consolle.currentFormClose -= FrmWF_Consolle_currentFormClose;
+                consolle.currentFormClose -= FrmWF_Consolle_currentFormClose;
             }
             catch
             {
             }
-            frmWF_Consolle.Dispose();
-            frmWF_Consolle = null;
+            consolle.Dispose();
+            if (consolle == frmWF_Consolle)
+                frmWF_Consolle = null;
         }
 
         private bool IndicizzazioneBase(ClsBusSalvataggio busSalvataggioSDK, out ClsDocumento doc, out string MsgError)
