@@ -99,7 +99,7 @@ namespace Lanveren.Sdk.IntegrazioneSdk
                         if (barcode != string.Empty)
                         {
                             Lanveren.BusinessObject.GestoreFramework.ValoriCorpoDocumento valoreCorpoBarcode = bFObjRet.ValoriCorpo.Find((c) => c.CorpoCat.Nome.Equals("BarcodeNTSP"));
-                            if (valoreCorpoBarcode.Valore.Trim() == string.Empty)
+                            if (valoreCorpoBarcode != null && valoreCorpoBarcode.Valore.Trim() == string.Empty)
                                 valoreCorpoBarcode.Valore = barcode;
                         }
 
@@ -540,10 +540,10 @@ namespace Lanveren.Sdk.IntegrazioneSdk
                                 }
                             }
                         }
-                        MsgError = clsErrori.GetErrorDescription(enumErrore.NO_CAT_DEF_BD, new string[] { });
                     }
                     else
                     {
+                        MsgError = clsErrori.GetErrorDescription(enumErrore.NO_CAT_DEF_BD, new string[] { });
                         return false;
                     }
                 }
