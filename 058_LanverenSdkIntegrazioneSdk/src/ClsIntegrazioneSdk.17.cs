@@ -155,6 +155,14 @@ namespace Lanveren.Sdk.IntegrazioneSdk
                             }
                         }
                     }
+                    else
+                    {
+                        result = false;
+                    }
+                }
+                else
+                {
+                    result = false;
                 }
 
             }
@@ -186,7 +194,7 @@ namespace Lanveren.Sdk.IntegrazioneSdk
             catch (Exception exception)
             {
                 errore = exception.Message;
-                return result;
+                return false;
             }
 
         }
