@@ -125,7 +125,7 @@ namespace Lanveren.Sdk.IntegrazioneSdk
                 }
 
                 // A numRegPN of 0 means there is no prima nota registration. When it is nonzero,
-                // the "prinot" key is built from dataRegPN alone; numRegPN itself is not stored.
+                // the "prinot" key is built from dataRegPN and numRegPN.
                 if (numRegPN != 0)
                 {
                     infoSalvataggio = new ClsInfoSalvataggio();
@@ -136,6 +136,7 @@ namespace Lanveren.Sdk.IntegrazioneSdk
                     infoSalvataggio.ListCampiValore.Add("AziendaBusiness", codAzienda);
                     infoSalvataggio.ListCampiValore.Add("codditt", codditt);
                     infoSalvataggio.ListCampiValore.Add("pn_datreg", dataRegPN);
+                    infoSalvataggio.ListCampiValore.Add("pn_numreg", numRegPN.ToString());
                     informazioniSalvataggio.ListaInfoSalvataggio.Add(infoSalvataggio);
                 }
               
