@@ -41,6 +41,7 @@ namespace Lanveren.Sdk.IntegrazioneSdk
                 infoSalvataggio.ListCampiValore.Add("mo_vers", versione.ToString());
             }
             infoSalvataggio.ListCampiValore.Add("mo_riga", riga.ToString());
+            informazioniSalvataggio.ListaInfoSalvataggio.Add(infoSalvataggio);
 
             infoSalvataggio = new ClsInfoSalvataggio();
             infoSalvataggio.bPrincipale = false;
