@@ -586,9 +586,9 @@ namespace Lanveren.Sdk.IntegrazioneSdk
                     header.TerzoIntermediarioOSoggettoEmittente = new FattElettr_1_2_1.TerzoIntermediarioSoggettoEmittenteType();
                     header.TerzoIntermediarioOSoggettoEmittente.DatiAnagrafici = new FattElettr_1_2_1.DatiAnagraficiTerzoIntermediarioType();
 
-                    // IdFiscaleIVA is created when either identifier exists. With only a fiscal
-                    // code it stays an empty VAT id object.
-                    if (objIn.FatturaElettronicaHeader.TerzoIntermediarioOSoggettoEmittente.DatiAnagrafici.IdFiscaleIVA != null || !string.IsNullOrEmpty(objIn.FatturaElettronicaHeader.TerzoIntermediarioOSoggettoEmittente.DatiAnagrafici.CodiceFiscale))
+                    // IdFiscaleIVA is created only when the input carries a VAT id. With only a
+                    // fiscal code it is left out.
+                    if (objIn.FatturaElettronicaHeader.TerzoIntermediarioOSoggettoEmittente.DatiAnagrafici.IdFiscaleIVA != null)
                     {
                         header.TerzoIntermediarioOSoggettoEmittente.DatiAnagrafici.IdFiscaleIVA = new FattElettr_1_2_1.IdFiscaleType();
                     }

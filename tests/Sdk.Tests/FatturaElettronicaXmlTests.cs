@@ -102,6 +102,32 @@ namespace Sdk.Tests
         }
 
         [Fact]
+        public void TerzoIntermediarioConIlSoloCodiceFiscale_SenzaIdFiscaleIVA()
+        {
+            ClsFE_Parametri par = new ClsFE_Parametri
+            {
+                Tramisttente_IdPaese = "IT", Tramisttente_IdCodice = "01234567890",
+                Cedente_IdPaese = "IT", Cedente_IdCodice = "01234567890", Cedente_Denominazione = "Azienda Demo Srl", Cedente_RegimeFiscale = "RF01",
+                Cedente_Indirizzo = "Via Milano 2", Cedente_Cap = "20100", Cedente_Comune = "Milano", Cedente_Nazione = "IT", Cedente_Rea_Presente = false
+            };
+            Scambio.FatturaElettronicaType fattura = Fattura();
+            fattura.FatturaElettronicaHeader.TerzoIntermediarioOSoggettoEmittente = new Scambio.TerzoIntermediarioSoggettoEmittenteType
+            {
+                DatiAnagrafici = new Scambio.DatiAnagraficiTerzoIntermediarioType
+                {
+                    CodiceFiscale = "VRDLGU70A01F205X",
+                    Anagrafica = new Scambio.AnagraficaType { Items = new[] { "Luigi", "Verdi" }, ItemsElementName = new[] { Scambio.ItemsChoiceType.Nome, Scambio.ItemsChoiceType.Cognome } }
+                }
+            };
+            object[] args = { fattura, par, null, "" };
+            Assert.True((bool)Privato(new ClsIntegrazioneSdk(), "CreazioneOggettoFatturazioneElettronica",
+                new[] { typeof(Scambio.FatturaElettronicaType), typeof(ClsFE_Parametri), typeof(FattElettr_1_2_1.FatturaElettronicaType).MakeByRefType(), typeof(string).MakeByRefType() }, args), (string)args[3]);
+            FattElettr_1_2_1.DatiAnagraficiTerzoIntermediarioType terzo = ((FattElettr_1_2_1.FatturaElettronicaType)args[2]).FatturaElettronicaHeader.TerzoIntermediarioOSoggettoEmittente.DatiAnagrafici;
+            Assert.Equal("VRDLGU70A01F205X", terzo.CodiceFiscale);
+            Assert.Null(terzo.IdFiscaleIVA);
+        }
+
+        [Fact]
         public void SenzaCedenteNeiParametri_RifiutataConIMessaggi()
         {
             ClsFE_Parametri par = new ClsFE_Parametri { Tramisttente_IdPaese = "IT", Tramisttente_IdCodice = "01234567890", Cedente_Rea_Presente = false };
