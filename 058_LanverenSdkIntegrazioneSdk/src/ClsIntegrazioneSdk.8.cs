@@ -88,13 +88,20 @@ namespace Lanveren.Sdk.IntegrazioneSdk
             // on the same instance that was started.
             var worker = (MyTaskWorkerDelegate)((AsyncResult)ar).AsyncDelegate;
             var asyncOp = (AsyncOperation)ar.AsyncState;
-            // EndInvoke rethrows any exception from InitVisualizzatore here on the pool thread. In
-            // that case the completion below is never posted and MyTaskCompleted is not raised.
-            worker.EndInvoke(ar);
+            // EndInvoke rethrows any exception from InitVisualizzatore here on the pool thread. It
+            // is caught and carried in the completion args, so MyTaskCompleted is always raised.
+            Exception erroreTask = null;
+            try
+            {
+                worker.EndInvoke(ar);
+            }
+            catch (Exception ex)
+            {
+                erroreTask = ex;
+            }
 
-            // Completion always reports no error and not cancelled, so subscribers cannot tell
-            // from these args whether the work succeeded.
-            var notStuck = new AsyncCompletedEventArgs(null, false, null);
+            // Completion reports any error from the work and never reports cancelled.
+            var notStuck = new AsyncCompletedEventArgs(erroreTask, false, null);
             asyncOp.PostOperationCompleted(e => OnMyTaskCompleted((AsyncCompletedEventArgs)e), notStuck);
         }
 
