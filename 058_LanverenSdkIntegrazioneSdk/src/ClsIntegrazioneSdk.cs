@@ -941,10 +941,10 @@ namespace Lanveren.Sdk.IntegrazioneSdk
                 if (!bSimulazione)
 				{
 					// Missing save information is filled in from the current session before
-					// archiving. infoSalvataggio must be non-null here when not simulating, and
-					// the public simulation path passes null only together with bSimulazione true.
-					if (string.IsNullOrEmpty(infoSalvataggio.AziendaBus)) infoSalvataggio.AziendaBus = this.AziendaBusiness;
-					if (string.IsNullOrEmpty(infoSalvataggio.CodiceOggetto)) infoSalvataggio.DittaBUS = dittaBF;
+					// archiving. A null infoSalvataggio is left as it is; SDKArchiviazioneDifferitaFE
+					// still needs it and reports the failure.
+					if (infoSalvataggio != null && string.IsNullOrEmpty(infoSalvataggio.AziendaBus)) infoSalvataggio.AziendaBus = this.AziendaBusiness;
+					if (infoSalvataggio != null && string.IsNullOrEmpty(infoSalvataggio.DittaBUS)) infoSalvataggio.DittaBUS = dittaBF;
                     bdomlog = SDKArchiviazioneDifferitaFE(xxtipodoc, elencoTagValoriAssociazione, infoSalvataggio, pathFileXmlFinale, dittaBF, dittaZalveNix, bFromXML, idConsolleOld, ref cancellazioneeffettuata, ref idConsolle, ref strErrori);
 					//Copia del file xml finale nella cartella indicata nei parametri di personalizzazione
 					try
