@@ -183,6 +183,7 @@ namespace Lanveren.Sdk.IntegrazioneSdk
                 frmVisualizzatore.Show();
                 return;
             }
+            var tipomsgold = ClsException.TipoMessaggio;
             try
             {
                 string PathCompleto = "";
@@ -199,7 +200,6 @@ namespace Lanveren.Sdk.IntegrazioneSdk
                     PathCompleto = Path.Combine(PathCompleto, Id_Msg);
                 }
 
-                var tipomsgold = ClsException.TipoMessaggio;
                 // Errors are switched to log mode and the error list cleared so that saving many
                 // files does not stop on a message box.
                 ClsException.TipoMessaggio = ClsStrutture.enumMessaggeType.LOG;
@@ -287,6 +287,10 @@ namespace Lanveren.Sdk.IntegrazioneSdk
             {
                 ClsException.GestException(ex.Message, enumErrorType.WRR, "OUTLOOK_IntegrazioneByCategorie");
             }
+            finally
+            {
+                ClsException.TipoMessaggio = tipomsgold;
+            }
 
 
         }
@@ -311,7 +315,7 @@ namespace Lanveren.Sdk.IntegrazioneSdk
                 Azienda = objDitteBusiness.AziendaBusiness;
                 Ditta = objDitteBusiness.DittaBusiness;
 
-                ClsBusUtenti objutente = ClsBusUtenti.GetByUtenteBusiness(ClsFramework.Login);
+                ClsBusUtenti objutente = ClsBusUtenti.GetByUtenteBed(ClsFramework.Login);
                 if (objutente == null)
                 {
                     err = $"Utente: '{ClsFramework.Login}' non associato a nessun utente di business. ";
@@ -495,6 +499,7 @@ namespace Lanveren.Sdk.IntegrazioneSdk
                     {
                         FileArchiviati += files[index];
                     }
+                    ClsException.TipoMessaggio = tipomsgold;
 
                 }
             }
