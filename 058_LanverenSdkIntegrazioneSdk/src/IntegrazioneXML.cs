@@ -452,8 +452,8 @@ namespace Lanveren.Sdk.IntegrazioneSdk
                 {
                     return false;
                 }
-                // Returns true even when the batch does not exist or ValidaCancellazione refuses
-                // the delete. Callers cannot tell a deletion from a no-op.
+                // Returns false when the batch does not exist or ValidaCancellazione refuses
+                // the delete.
                 ClsASLottiTestata clsLotto = ClsASLottiTestata.GetByPk(codLotto);
                 if (clsLotto != null)
                 {
@@ -461,9 +461,10 @@ namespace Lanveren.Sdk.IntegrazioneSdk
                     if (clsLotto.ValidaCancellazione())
                     {
                         clsLotto.Delete();
+                        return true;
                     }
                 }
-                return true;
+                return false;
             }
             catch (Exception exc)
             {
@@ -1238,12 +1239,12 @@ namespace Lanveren.Sdk.IntegrazioneSdk
                 {
                     string msgerr = "";
                     bool bcanc = true;
-                    // A failed XML lookup returns true without deleting anything. Only the result
+                    // A failed XML lookup returns false without deleting anything. Only the result
                     // of Cancellazione tells whether something was removed.
                     return ClsIntegrazioneSdk.Cancellazione(objXmlDaElaborare, ref  msgerr, ref bcanc, true);
 
                 }
-                return true;
+                return false;
 
             }
             catch
