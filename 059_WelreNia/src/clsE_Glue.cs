@@ -171,6 +171,7 @@ namespace WelreNia
                                 // Questo metodo serve se vion spedit la fattura direttamente da BF
                                 ClsFE_Consolle ownFEConsolle = new ClsFE_Consolle();
                                 ownFEConsolle = (ClsFE_Consolle)ownFEConsolle.GetByPk(f.IdRecord);
+                                bool bConsolleAggiornata = true;
 
                                 // The upload is still counted even if the console record is
                                 // missing. In that case the local files are not deleted.
@@ -185,22 +186,34 @@ namespace WelreNia
                                     ownFEConsolle.NomeFileInvioProvider = sNomeFileOriginaleFileSigned;
 
                                     string errUpdate = "";
-                                    // Any update error is ignored, so the counter can grow while
-                                    // the record still shows the old state.
+                                    // An update error fails the invoice: it is not counted and
+                                    // the local files are kept.
                                     ownFEConsolle.Update(ref errUpdate);
 
-                                    sMsgLog += string.Format(" - Fattura inviata correttamente. In attesa di ricevere la notifica di accettazione da Sistema di Interscambio.");
-
-                                    // cancello il file di fattura e quello zippato
-                                    try
+                                    if (!string.IsNullOrEmpty(errUpdate))
                                     {
-                                        ClsGestoreFiles.DeleteFile(sPathFileDaInviare);
-                                        ClsGestoreFiles.DeleteFile(sPathFileZIP);
+                                        bRet = false;
+                                        bConsolleAggiornata = false;
+                                        sMsgLog += string.Format(" - Fattura inviata ma errore nell'aggiornamento della consolle. Errore: '{0}'", errUpdate);
                                     }
-                                    catch { }
+                                    else
+                                    {
+                                        sMsgLog += string.Format(" - Fattura inviata correttamente. In attesa di ricevere la notifica di accettazione da Sistema di Interscambio.");
+
+                                        // cancello il file di fattura e quello zippato
+                                        try
+                                        {
+                                            ClsGestoreFiles.DeleteFile(sPathFileDaInviare);
+                                            ClsGestoreFiles.DeleteFile(sPathFileZIP);
+                                        }
+                                        catch { }
+                                    }
                                 }
 
-                                numeroFattureInviate = numeroFattureInviate + 1;
+                                if (bConsolleAggiornata)
+                                {
+                                    numeroFattureInviate = numeroFattureInviate + 1;
+                                }
                             }
                             else
                             {
