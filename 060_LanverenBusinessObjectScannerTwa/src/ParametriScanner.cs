@@ -238,7 +238,7 @@ namespace Lanveren.BusinessObject.ScannerTwain
                 }
                 // The shown description is both the new profile's name and the key used to find
                 // the target user's existing profile.
-                string profiloDes = this.cmbProfili.SelectedText.ToString();
+                string profiloDes = this.cmbProfili.SelectedItem.Text;
 
                 frmSelezionaUtenti frmSelUtenti = new frmSelezionaUtenti(profiloDes);
                 frmSelUtenti.ShowDialog();
