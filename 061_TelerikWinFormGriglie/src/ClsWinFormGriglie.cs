@@ -48,9 +48,6 @@ namespace TelerikWinFormGriglie
             try
             {
                 grid.GridNavigator.SelectNextRow(1);
-                // Stepping forward and then back leaves the current row where it was, while the
-                // column reset below still runs.
-                grid.GridNavigator.SelectPreviousRow(1);
                 grid.Columns[0].IsCurrent = true;
             }
             catch
@@ -61,8 +58,6 @@ namespace TelerikWinFormGriglie
         {
             try
             {
-                grid.GridNavigator.SelectPreviousRow(1);
-                // Stepping back twice moves the current row up by two rows.
                 grid.GridNavigator.SelectPreviousRow(1);
                 grid.Columns[0].IsCurrent = true;
             }
@@ -113,9 +108,9 @@ namespace TelerikWinFormGriglie
         public static bool AnnullaIfInsertInteroVuoto(GridViewRowInfo rigaCorrente, string strNomeColonna, out string errore)
         {
             errore = String.Empty;
-            // Only a stored 0 counts as missing; a null cell passes as valid. The unboxing cast
+            // A null cell or a stored 0 counts as missing. The unboxing cast
             // throws if the cell holds anything other than a boxed int.
-            if (rigaCorrente.Cells[strNomeColonna].Value != null && (int)rigaCorrente.Cells[strNomeColonna].Value == 0)
+            if (rigaCorrente.Cells[strNomeColonna].Value == null || (int)rigaCorrente.Cells[strNomeColonna].Value == 0)
             {
                 //colonna obbligatoria
                 rigaCorrente.ErrorText = rigaCorrente.ErrorText + " Colonna " + rigaCorrente.Cells[strNomeColonna].ColumnInfo.HeaderText + ": E\' obbligatorio inserire un valore.";
@@ -133,9 +128,9 @@ namespace TelerikWinFormGriglie
         {
             errore = String.Empty;
             ClsMetadato clMetadato = new ClsMetadato();
-            // Value.ToString() throws NullReferenceException on an empty cell, and the limit is
+            // An empty cell passes the check, and the limit is
             // looked up by column name, not by header text.
-            if (rigaCorrente.Cells[strNomeColonna].Value.ToString().Length > clMetadato.GetLengthPerson(strNomeColonna))
+            if (rigaCorrente.Cells[strNomeColonna].Value != null && rigaCorrente.Cells[strNomeColonna].Value.ToString().Length > clMetadato.GetLengthPerson(strNomeColonna))
             {
                 rigaCorrente.ErrorText = rigaCorrente.ErrorText + " Colonna " + strNomeColonna + ": La lunghezza massima consentita è errata.";
                 errore = rigaCorrente.ErrorText;
@@ -152,9 +147,9 @@ namespace TelerikWinFormGriglie
         public static bool AnnullaIfAlfanumericoHaLunghezzaNulla(GridViewRowInfo rigaCorrente, string  strLunghezza, out string errore)
         {
             errore = String.Empty;
-            // The length is required only when the type cell holds "A"; a null type cell throws
-            // here.
-            if (rigaCorrente.Cells["cmbTipo"].Value.ToString().Equals("A"))
+            // The length is required only when the type cell holds "A"; a null type cell does not
+            // require it.
+            if (rigaCorrente.Cells["cmbTipo"].Value != null && rigaCorrente.Cells["cmbTipo"].Value.ToString().Equals("A"))
             {
                 if (rigaCorrente.Cells["Lunghezza"].Value == null || String.IsNullOrEmpty(rigaCorrente.Cells["Lunghezza"].Value.ToString()))
                 {
@@ -201,8 +196,8 @@ namespace TelerikWinFormGriglie
         {
             try
             {
-                // With no sort descriptors at all the method returns true, so an unsorted grid
-                // counts as sorted on any column.
+                // With no sort descriptors at all the method returns false, so an unsorted grid
+                // counts as not sorted on any column.
                 if (grd.MasterTemplate.SortDescriptors.Count > 0)
                 {
                     if (!grd.MasterTemplate.SortDescriptors.Contains(nomeColonna))
@@ -210,7 +205,7 @@ namespace TelerikWinFormGriglie
                         return false;
                     }
                 }
-                return true;
+                return grd.MasterTemplate.SortDescriptors.Count > 0;
             }
             catch (Exception e)
             {
