@@ -286,11 +286,17 @@ namespace TelerikWinFormGriglie
                      Utility.DialogResultBF.No)
                     return;
 
+                // Deleting needs a second confirmation, asked here on the UI thread.
+                bool eliminaEmail = opEliminaEmail.IsChecked;
+                if (eliminaEmail && Show(GetMsg("0340D485-8234-444D-856B-5DA4E565597C"),
+                    Utility.MessageBoxButtonsBF.YesNo) == Utility.DialogResultBF.No)
+                    return;
+
                 Cursor.Current = Cursors.WaitCursor;
 
                 // START THE ASYNCHRONOUS OPERATION.
                 if (!BackgroundWorker1.IsBusy)
-                    BackgroundWorker1.RunWorkerAsync();
+                    BackgroundWorker1.RunWorkerAsync(new bool[] { eliminaEmail, OpPecFattureAttive.IsChecked, OpPecFatturePassive.IsChecked });
 
                 AbilitaPulsatiToolbar(false);
             }
@@ -368,7 +374,8 @@ namespace TelerikWinFormGriglie
             // A running job stops only when its processing observes the request.
             this.BackgroundWorker1.CancelAsync();
             this.BackgroundWorker2.CancelAsync();
-            AbilitaPulsatiToolbar(true);
+            if (!this.BackgroundWorker1.IsBusy && !this.BackgroundWorker2.IsBusy)
+                AbilitaPulsatiToolbar(true);
         }
 
         /// <summary>
@@ -569,10 +576,10 @@ namespace TelerikWinFormGriglie
         }
 
         /// <summary>
-        /// This runs on a worker thread but reads radio button state and can open a modal dialog.
+        /// This runs on a worker thread; the delete choice and the invoice type come as the worker
+        /// argument, read from the radio buttons on the UI thread.
         /// The worker and the DoWork args are passed down so the processing job has the
-        /// cancellation state. Move and delete are exclusive flags on ClsSyncPec, set from the
-        /// radio buttons.
+        /// cancellation state. Move and delete are exclusive flags on ClsSyncPec.
         /// </summary>
         private void BackgroundWorker1_DoWork(object sender, DoWorkEventArgs e)
         {
@@ -584,26 +591,23 @@ namespace TelerikWinFormGriglie
             {
                 using (ClsSyncPec CtrServ = new ClsSyncPec(null))
                 {
-                    if (opSpostaEmail.IsChecked)
+                    bool[] scelte = (bool[])e.Argument;
+                    bool eliminaEmail = scelte[0];
+                    if (!eliminaEmail)
                     {
                         CtrServ.IsSpostaEmail = true;
                         CtrServ.IsEliminaEmail = false;
                     }
-                    if (opEliminaEmail.IsChecked)
+                    if (eliminaEmail)
                     {
-                        // Deleting needs a second confirmation. Answering No returns before any
-                        // processing and leaves e.Result null.
-                        if (Show(GetMsg("0340D485-8234-444D-856B-5DA4E565597C"),
-                            Utility.MessageBoxButtonsBF.YesNo) == Utility.DialogResultBF.No)
-                            return;
-
+                        // The second confirmation for deleting was already given on the UI thread.
                         CtrServ.IsEliminaEmail = true;
                         CtrServ.IsSpostaEmail = false;
                     }
 
                     // ELABORO FATTURE ATTIVE
                     //=======================
-                    if (OpPecFattureAttive.IsChecked)
+                    if (scelte[1])
                     {
                         CtrServ.ScriviLog("****************************************************************************");
                         // Log lines carry a 24-hour time of day, for example "(14:05:09)".
@@ -621,7 +625,7 @@ namespace TelerikWinFormGriglie
                         CtrServ.ScriviLog("");
                         Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(GetMsg("0B0BCD0A-E089-47AB-B9CE-20BCE7189304"), Utility.enumErrorType.INFORMAZIONE, "BackgroundWorker1_DoWork");
                     }
-                    else if (OpPecFatturePassive.IsChecked)
+                    else if (scelte[2])
                     {
                         CtrServ.ScriviLog("****************************************************************************");
                         CtrServ.ScriviLog("(" + DateTime.Now.ToString("HH:mm:ss") + ") Esecuzione ElaboraNotifichePassive() iniziata");
