@@ -355,6 +355,10 @@ namespace TelerikWinFormGriglie
         {
             try
             {
+                if (!ClsFramework.IsAmministratore)
+                {
+                    return;
+                }
                 string strErrore = string.Empty;
                 if (!this.EliminaRiga(this.grd.MasterView.CurrentRow, out strErrore))
                 {
@@ -482,7 +486,7 @@ namespace TelerikWinFormGriglie
                 // primary key each time one is requested.
                 if ((element != null) && (element.ColumnInfo.Name == "ddlParametro"))
                 {
-                    using (ClsElencoParametriValori item = (ClsElencoParametriValori)element.RowInfo.DataBoundItem)
+                    ClsElencoParametriValori item = (ClsElencoParametriValori)element.RowInfo.DataBoundItem;
                     {
                         if (item != null)
                         {
