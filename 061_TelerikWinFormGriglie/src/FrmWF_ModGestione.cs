@@ -1125,6 +1125,8 @@ namespace TelerikWinFormGriglie
 
         private void gridTestaCatego_RowValidating(object sender, Telerik.WinControls.UI.RowValidatingEventArgs e)
         {
+            if (e.Row == null)
+                return;
             if (this.bCancelAddNewRow==false)
                 if (e.Row.Cells["codiceTp"].Value == null)
                 {
