@@ -118,6 +118,8 @@ namespace TelerikWinFormGriglie
             // open and id_Attivita_Libera keeps its previous value.
             if (ClsSecurity.ValidaLogin(ClsFramework.Login, txtPassword.Text, out ret1, true, ClsStrutture.enumTipoProvenienzaLog.login, ref bPwdScaduta, ref bPrimoAccesso, ref bPwdMigliorabile))
             {
+                if (this.clsWFMCorpoCollectionBindingSource.Current == null)
+                    return;
                 id_Attivita_Libera = ((Lanveren.BusinessObject.GestoreFramework.clsWF_MCorpo)(this.clsWFMCorpoCollectionBindingSource.Current)).codice;
                 noteInserite = txtNote.Text;
                 // Non-administrators always leave bForzaChiusura false, even though the checkbox
