@@ -295,9 +295,12 @@ namespace TelerikWinFormGriglie
                 cbTask.Enabled = true;
 
                 // Setting the index can raise SelectedIndexChanged and reach VisualizzaTask. Only
-                // bLoadForm keeps that from opening the first task, which is why Load calls
-                // Status(0) while the flag is still set.
+                // bLoadForm keeps that from opening the first task, which is why the flag is set
+                // around the index change here.
+                bool bPrevLoad = bLoadForm;
+                bLoadForm = true;
                 cbTask.SelectedIndex = 0;
+                bLoadForm = bPrevLoad;
 
                 lblNomeSp.Enabled = false;
                 cbStoreProcedure.Enabled = false;
@@ -619,7 +622,7 @@ namespace TelerikWinFormGriglie
             // check.
             if (bLoadForm) return;
 
-            if (!string.IsNullOrEmpty(cbTask.SelectedValue.ToString()))
+            if (!string.IsNullOrEmpty(Convert.ToString(cbTask.SelectedValue)))
             {
                 btnModifica_Click(null, null);
             }
