@@ -532,7 +532,7 @@ namespace QuateRa
                 // instead. That text comes from the single item added in
                 // cmbDittaBusness_SelectedIndexChanged, whose text and value are both the linked
                 // company code.
-                if (codDittaBF == "" && cmbDittaBF.SelectedText != null) { codDittaBF = cmbDittaBF.SelectedText; }
+                if (codDittaBF == "" && cmbDittaBF.Text != null) { codDittaBF = cmbDittaBF.Text; }
 
                 if (codDittaBF == "")
                 {
@@ -683,6 +683,11 @@ namespace QuateRa
         private void btnSalva_Click(object sender, EventArgs e)
         {
             Program.ExitApplication(1, "");
+        }
+
+        private void btnChiudi_Click(object sender, EventArgs e)
+        {
+            this.Close();
         }
 
         private void grdBusDitte_SelectionChanged(object sender, EventArgs e)
@@ -1245,7 +1250,6 @@ namespace QuateRa
             this.radMenu.Name = "radMenu";
             this.radMenu.Size = new System.Drawing.Size(843, 50);
             this.radMenu.TabIndex = 1;
-            this.radMenu.Click += new System.EventHandler(this.btnSalva_Click);
             // 
             // btnSalva
             // 
@@ -1267,6 +1271,7 @@ namespace QuateRa
             this.btnChiudi.Text = "Chiudi";
             this.btnChiudi.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageAboveText;
             this.btnChiudi.ToolTipText = "Chiudi";
+            this.btnChiudi.Click += new System.EventHandler(this.btnChiudi_Click);
             // 
             // frmAssociaDitte
             // 

@@ -4,9 +4,21 @@ using System.Data;
 using System.IO;
 using System.Linq;
 using System.Reflection;
+using System.Security.Cryptography;
+using System.Security.Cryptography.X509Certificates;
+using System.Security.Cryptography.Xml;
+using System.Xml;
 using Lanveren.BusinessObject.GestoreFramework;
 using Lanveren.BusinessObject.Utilities.Utility;
 using MainProgram.Tests;
+using Org.BouncyCastle.Asn1.X509;
+using Org.BouncyCastle.Crypto;
+using Org.BouncyCastle.Crypto.Generators;
+using Org.BouncyCastle.Crypto.Operators;
+using Org.BouncyCastle.Crypto.Parameters;
+using Org.BouncyCastle.Math;
+using Org.BouncyCastle.Security;
+using Org.BouncyCastle.X509;
 using Xunit;
 using static Lanveren.BusinessObject.Utilities.Utility.ClsStrutture;
 
@@ -145,6 +157,25 @@ namespace BusinessFile.Tests
 		}
 
 		[Fact]
+		public void File_SavedOverALongerOneWithItsThumbnail_KeepsExactlyTheNewBytes()
+		{
+			string doc = Path.Combine(Cartella(), "SCAN.PNG");
+			File.WriteAllBytes(doc, new byte[100000]);
+			byte[] png;
+			using (System.Drawing.Bitmap bmp = new System.Drawing.Bitmap(800, 600))
+			using (MemoryStream ms = new MemoryStream())
+			{
+				bmp.Save(ms, System.Drawing.Imaging.ImageFormat.Png);
+				png = ms.ToArray();
+			}
+
+			Assert.True(Lanveren.BusinessObject.GestoreFiles.ClsGestoreFiles.SalvaFileByPathAssoluto(new MemoryStream(png), doc, false));
+			Assert.True(Lanveren.BusinessObject.GestoreFiles.ClsGestoreFiles.GeneraThumbnail(new MemoryStream(png), doc, false));
+			Assert.Equal(png, File.ReadAllBytes(doc));
+			Assert.True(File.Exists(Path.Combine(Path.GetDirectoryName(doc), "SCAN_thumb.png")));
+		}
+
+		[Fact]
 		public void Lotto_OpenedWithADocument()
 		{
 			// Behind the module check of 022's menu, the lot screen asks for the lots group of the substitute-archiving parameters.
@@ -171,6 +202,44 @@ namespace BusinessFile.Tests
 			Assert.True(new ClsASLottiCorpo { CodLotto = lotto.Codice, CodCategoria = codice, CodCampo = documento }.Insert() != -1, Messaggi());
 			Assert.True(ClsArchiviazSostitutiva.IsRecordAssociatoALotto("DEFAULT", codice, documento, out codLotto));
 			Assert.Equal(lotto.Codice, codLotto);
+		}
+
+		[Fact]
+		public void NotificaSdi_LaCopiaBase64TieneIlTestoUtf8()
+		{
+			// A notice stored as 054 Cls_FE_GestioneNotifiche.ArchivioNotifica stores it; the insert fills its Base64 copy.
+			string xml = "<NotificaScarto><Descrizione>Fattura già presente</Descrizione></NotificaScarto>";
+			ClsFE_Consolle_Notifiche notifica = new ClsFE_Consolle_Notifiche { ID_Record = 1, Tipo = "S", FileXml = xml };
+			string errore = "";
+			Assert.True(notifica.Insert(null, false, ref errore), errore);
+			string copia = Convert.ToString(TestDatabase.Valore(db, "SELECT FileXML64 FROM FE_Consolle_Notifiche WHERE Id_Notifica = " + notifica.Id_Notifica));
+			Assert.Equal(xml, System.Text.Encoding.UTF8.GetString(Convert.FromBase64String(copia)));
+		}
+
+		[Fact]
+		public void TipoDocumento_CampoSavedWithItsOwnFlagsAndAttributes()
+		{
+			// As the document-type form saves a break field that is not checked against earlier lots.
+			CorpoTipoDocumento campo = new CorpoTipoDocumento { CodTipoDocumento = 1, Descrizione = "Numero", Tipo = "A", Lunghezza = 20, CampoRottura = true,
+				CampoControlloProgrLottoPrecedenti = false, AttributoArancia = "numero" };
+			Assert.True(campo.Insert() > 0, Messaggi());
+			CorpoTipoDocumento letto = CorpoTipoDocumento.GetByPk(1, campo.CodCampo.Value);
+			Assert.True(letto.CampoRottura);
+			Assert.False(letto.CampoControlloProgrLottoPrecedenti);
+			Assert.Equal("numero", letto.AttributoArancia);
+		}
+
+		[Fact]
+		public void SyncPec_CompanyWithoutEInvoiceSettingsIsSkipped()
+		{
+			// As the PEC sync screen reads the e-invoice settings of a company linked to an anagraphic that has none.
+			TestDatabase.Valore(db, "INSERT INTO AS_ZalveNix_AnagrafiDitte (Codice) VALUES ('AZ9')");
+			TestDatabase.Valore(db, "INSERT INTO AS_ZalveNix_DitteBFDitteImpronta (CodiceDittaBF, CodiceAnagrafeDittaImprInf, Predefinito) VALUES ('DEFAULT', 'AZ9', 'S')");
+			List<ClsFE_Parametri> parametri;
+			string errore;
+			using (ClsSyncPec sync = new ClsSyncPec(null))
+				Assert.True(sync.LeggiParametriDitteImpInf("DEFAULT", out parametri, out errore));
+			Assert.Empty(parametri);
 		}
 
 		private static CorpoTabellaBase CampoTabella(string nome, int posizione, bool chiave)
@@ -278,6 +347,48 @@ namespace BusinessFile.Tests
 			Assert.True(new ClsRecent().GetRecent("Admin", "frm_RicercaDocumenti", out larghezza, out altezza));
 			Assert.Equal(800, larghezza);
 			Assert.Equal(600, altezza);
+		}
+
+		// 053 ClsDigitalSign: a signed XML counts as signed only while its signature verifies.
+		[Fact]
+		public void ChekFileFirmatoXML_RefusesAFileChangedAfterSigning()
+		{
+			RsaKeyPairGenerator chiavi = new RsaKeyPairGenerator();
+			chiavi.Init(new KeyGenerationParameters(new SecureRandom(), 2048));
+			AsymmetricCipherKeyPair coppia = chiavi.GenerateKeyPair();
+			X509V3CertificateGenerator gen = new X509V3CertificateGenerator();
+			gen.SetSerialNumber(BigInteger.One);
+			gen.SetIssuerDN(new X509Name("CN=Firmatario"));
+			gen.SetSubjectDN(new X509Name("CN=Firmatario"));
+			gen.SetNotBefore(DateTime.UtcNow.AddDays(-1));
+			gen.SetNotAfter(DateTime.UtcNow.AddDays(1));
+			gen.SetPublicKey(coppia.Public);
+			X509Certificate2 cert = new X509Certificate2(gen.Generate(new Asn1SignatureFactory("SHA256WITHRSA", coppia.Private)).GetEncoded());
+			using (RSA rsa = DotNetUtilities.ToRSA((RsaPrivateCrtKeyParameters)coppia.Private))
+			{
+				XmlDocument doc = new XmlDocument { PreserveWhitespace = true };
+				doc.LoadXml("<Fattura><Importo>100</Importo></Fattura>");
+				SignedXml firma = new SignedXml(doc) { SigningKey = rsa, KeyInfo = new KeyInfo() };
+				Reference rif = new Reference("");
+				rif.AddTransform(new XmlDsigEnvelopedSignatureTransform());
+				firma.AddReference(rif);
+				firma.KeyInfo.AddClause(new KeyInfoX509Data(cert));
+				firma.ComputeSignature();
+				doc.DocumentElement.AppendChild(doc.ImportNode(firma.GetXml(), true));
+				string path = Path.Combine(Path.GetTempPath(), "firmato_" + Guid.NewGuid().ToString("N") + ".xml");
+				doc.Save(path);
+				try
+				{
+					string errore = "";
+					Assert.True(ClsDigitalSign.ChekFileFirmatoXML(path, false, ref errore), errore);
+					File.WriteAllText(path, File.ReadAllText(path).Replace("<Importo>100<", "<Importo>900<"));
+					Assert.False(ClsDigitalSign.ChekFileFirmatoXML(path, false, ref errore));
+				}
+				finally
+				{
+					File.Delete(path);
+				}
+			}
 		}
 	}
 }
