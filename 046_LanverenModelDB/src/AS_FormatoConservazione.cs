@@ -172,7 +172,7 @@ namespace Lanveren.Model.DB
             // optionally followed by ASC or DESC, is allowed, e.g. "[ExtensionFile] DESC,
             // Nomeformatoconservazione"; anything else throws ArgumentException. Null and empty
             // pass through unchanged.
-            if (!string.IsNullOrEmpty(ColsOrder) && !Regex.IsMatch(ColsOrder, @"(?i)^(\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?\s*(,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?\s*)*)?$"))
+            if (!string.IsNullOrEmpty(ColsOrder) && !Regex.IsMatch(ColsOrder, TnetSql.ColonneOrdinamento))
                 throw new ArgumentException("Stringa di ordinamento non valida", "ColsOrder");
             return ColsOrder;
         }

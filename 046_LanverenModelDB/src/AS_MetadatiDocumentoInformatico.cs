@@ -149,7 +149,7 @@ namespace Lanveren.Model.DB
 		/// example "Tipo DESC, [Univoco]" passes while "Tipo; DROP" is rejected. Null or empty passes through unchanged.
 		/// </summary>
 		private static string VerificaOrdinamento(string ColsOrder) {
-			if (!string.IsNullOrEmpty(ColsOrder) && !Regex.IsMatch(ColsOrder, @"(?i)^(\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?\s*(,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?\s*)*)?$")) {
+			if (!string.IsNullOrEmpty(ColsOrder) && !Regex.IsMatch(ColsOrder, TnetSql.ColonneOrdinamento)) {
 				throw new ArgumentException("Ordinamento non valido", "ColsOrder");
 			}
 			return ColsOrder;

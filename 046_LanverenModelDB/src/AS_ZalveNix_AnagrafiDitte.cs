@@ -494,7 +494,7 @@ namespace Lanveren.Model.DB
         {
             // The pattern is anchored at both ends, so a single disallowed character anywhere
             // rejects the whole string.
-            if (!String.IsNullOrEmpty(colsOrder) && !Regex.IsMatch(colsOrder, @"(?i)^(\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?\s*(,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?\s*)*)?$"))
+            if (!String.IsNullOrEmpty(colsOrder) && !Regex.IsMatch(colsOrder, TnetSql.ColonneOrdinamento))
                 throw new ArgumentException("Ordinamento non valido: " + colsOrder);
             return colsOrder;
         }

@@ -543,7 +543,7 @@ namespace Lanveren.Model.DB
 			// optionally followed by ASC or DESC, is allowed, because the value is concatenated
 			// into ORDER BY. "Cognome DESC, [Nome]" passes, while anything else throws.
 			// A null value is passed through unchecked.
-			if (ColsOrder != null && !Regex.IsMatch(ColsOrder, @"(?i)^(\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?\s*(,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?\s*)*)?$"))
+			if (ColsOrder != null && !Regex.IsMatch(ColsOrder, TnetSql.ColonneOrdinamento))
 			{
 				throw new ArgumentException("Colonne di ordinamento non valide");
 			}

@@ -232,7 +232,7 @@ namespace Lanveren.Model.DB{
 			// Only a comma-separated list of column names (plain, dotted or bracketed), each
 			// optionally followed by ASC or DESC, is accepted, such as "[Server], DB DESC". Anything else throws
 			// before the text reaches ORDER BY. A null or empty value is returned as is.
-			if (!string.IsNullOrEmpty(ColsOrder) && !System.Text.RegularExpressions.Regex.IsMatch(ColsOrder, @"(?i)^(\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?\s*(,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?\s*)*)?$"))
+			if (!string.IsNullOrEmpty(ColsOrder) && !System.Text.RegularExpressions.Regex.IsMatch(ColsOrder, TnetSql.ColonneOrdinamento))
 			{
 				throw new ArgumentException("Ordinamento non valido: " + ColsOrder);
 			}

@@ -347,7 +347,7 @@ namespace Lanveren.Model.DB
 			// optionally followed by ASC or DESC, passes, such as "Col DESC, Other"; anything else throws
 			// before the text is concatenated into ORDER BY. A null value passes this check,
 			// producing "ORDER BY " with nothing after it.
-			if (ColsOrder != null && !Regex.IsMatch(ColsOrder, @"(?i)^(\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?\s*(,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?\s*)*)?$"))
+			if (ColsOrder != null && !Regex.IsMatch(ColsOrder, TnetSql.ColonneOrdinamento))
 			{
 				throw new ArgumentException("Ordinamento non valido", "ColsOrder");
 			}

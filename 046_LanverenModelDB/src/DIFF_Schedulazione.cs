@@ -198,7 +198,7 @@ namespace Lanveren.Model.DB
         {
             // Anchored at both ends, so anything but column names with ASC/DESC and commas rejects
             // the whole string. For example, "DataIni DESC, Id" passes and "Id;" is rejected.
-            if (ColsOrder != null && !Regex.IsMatch(ColsOrder, @"(?i)^(\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?\s*(,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?\s*)*)?$"))
+            if (ColsOrder != null && !Regex.IsMatch(ColsOrder, TnetSql.ColonneOrdinamento))
             {
                 throw new ArgumentException("Ordinamento non valido", "ColsOrder");
             }

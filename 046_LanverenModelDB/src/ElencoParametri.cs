@@ -146,7 +146,7 @@ public bool IsNew
 			// comma-separated list of column names (plain, dotted or bracketed), each optionally
 			// followed by ASC or DESC, is accepted. Null or empty
 			// passes through unchanged.
-			if (!String.IsNullOrEmpty(ColsOrder) && !Regex.IsMatch(ColsOrder, @"(?i)^(\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?\s*(,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?\s*)*)?$"))
+			if (!String.IsNullOrEmpty(ColsOrder) && !Regex.IsMatch(ColsOrder, TnetSql.ColonneOrdinamento))
 			{
 				throw new ArgumentException("Ordinamento non valido", "ColsOrder");
 			}

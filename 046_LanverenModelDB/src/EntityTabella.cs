@@ -174,7 +174,7 @@ namespace Lanveren.Model.DB
 		protected static void ControllaOrdinamento(string ColsOrder)
 		{
 			// Only names, commas, dots, brackets and ASC/DESC pass before the text joins ORDER BY.
-			if (ColsOrder != null && !System.Text.RegularExpressions.Regex.IsMatch(ColsOrder, @"(?i)^(\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?\s*(,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?\s*)*)?$"))
+			if (ColsOrder != null && !System.Text.RegularExpressions.Regex.IsMatch(ColsOrder, TnetSql.ColonneOrdinamento))
 				throw new ArgumentException("Ordinamento non valido", "ColsOrder");
 		}
 

@@ -101,7 +101,7 @@ namespace Lanveren.Model.DB
 			// optionally followed by ASC or DESC, may pass, because the text is concatenated into
 			// ORDER BY; "CodGruppo DESC, instid" passes, "x;
 			// DROP" throws. A null value passes the check and leaves an empty ORDER BY.
-			if (ColsOrder != null && !Regex.IsMatch(ColsOrder, @"^(\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?\s*(,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?\s*)*)?$", RegexOptions.IgnoreCase))
+			if (ColsOrder != null && !Regex.IsMatch(ColsOrder, TnetSql.ColonneOrdinamento))
 				throw new ArgumentException("Clausola di ordinamento non valida", "ColsOrder");
 			return ColsOrder;
 		}

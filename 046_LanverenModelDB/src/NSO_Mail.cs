@@ -359,7 +359,7 @@ namespace Lanveren.Model.DB {
             // Allows only a comma-separated list of column names (plain, dotted or bracketed), each
             // optionally followed by ASC or DESC. So "Username DESC, [Mailbox]" passes, while
             // anything else is refused.
-            if (!String.IsNullOrEmpty(ColsOrder) && !Regex.IsMatch(ColsOrder, @"(?i)^(\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?\s*(,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?\s*)*)?$"))
+            if (!String.IsNullOrEmpty(ColsOrder) && !Regex.IsMatch(ColsOrder, TnetSql.ColonneOrdinamento))
                 throw new ArgumentException("Campo ColsOrder: ordinamento non valido");
             return ColsOrder;
         }

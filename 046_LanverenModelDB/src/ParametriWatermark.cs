@@ -384,7 +384,7 @@ namespace Lanveren.Model.DB
                     if (!char.IsLetterOrDigit(ch) && ch != '_' && ch != ',' && ch != ' ' && ch != '[' && ch != ']' && ch != '.')
                         throw new Exception("Ordinamento non valido");
                 }
-                if (!System.Text.RegularExpressions.Regex.IsMatch(ColsOrder, @"(?i)^(\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?\s*(,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?\s*)*)?$"))
+                if (!System.Text.RegularExpressions.Regex.IsMatch(ColsOrder, TnetSql.ColonneOrdinamento))
                     throw new Exception("Ordinamento non valido");
             }
             return ColsOrder;

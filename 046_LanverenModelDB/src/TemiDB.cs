@@ -471,7 +471,7 @@ namespace Lanveren.Model.DB
 			// nothing after it, so the SQL fails at the server, not here. Any other input must be
 			// a comma-separated list of column names (plain, dotted or bracketed), each optionally
 			// followed by ASC or DESC, or ArgumentException is thrown.
-			if (!string.IsNullOrEmpty(ColsOrder) && !Regex.IsMatch(ColsOrder, @"^(\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?\s*(,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?\s*)*)?$", RegexOptions.IgnoreCase))
+			if (!string.IsNullOrEmpty(ColsOrder) && !Regex.IsMatch(ColsOrder, TnetSql.ColonneOrdinamento))
 				throw new ArgumentException("Elenco colonne di ordinamento non valido", "ColsOrder");
 			return ColsOrder;
 		}

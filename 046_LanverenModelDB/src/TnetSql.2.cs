@@ -9,6 +9,12 @@ using Lanveren.Model.DB;
 public static class TnetSql
 {
     /// <summary>
+    /// What the entities' ORDER BY checks accept: a comma-separated list of column names (plain,
+    /// dotted or bracketed), each optionally followed by ASC or DESC, in any case.
+    /// </summary>
+    public const string ColonneOrdinamento = @"(?i)^(\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?\s*(,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?\s*)*)?$";
+
+    /// <summary>
     /// Connection string for the explicit backup operations: ExecuteScalarBackUp,
     /// ExecuteTransactionBackUp and ExecuteTransaction with bBackUp.
     /// </summary>
