@@ -983,7 +983,7 @@ namespace TorroTia
             if (this.IsStateListChanged == false)
             {
                 this.grdTesta.CurrentRow = this.grdTesta.MasterView.TableAddNewRow;
-                this.grdTesta.CurrentRow.Cells[0].BeginEdit();
+                this.grdTesta.CurrentRow.Cells["CodCategoria"].BeginEdit();
             }
         }
 
@@ -1017,7 +1017,7 @@ namespace TorroTia
             if (this.IsStateListChangedCorpo == false)
             {
                 this.grdCorpo.CurrentRow = this.grdCorpo.MasterView.TableAddNewRow;
-                this.grdCorpo.CurrentRow.Cells[0].BeginEdit();
+                this.grdCorpo.CurrentRow.Cells["CodiceCampoBed"].BeginEdit();
             }
         }
 

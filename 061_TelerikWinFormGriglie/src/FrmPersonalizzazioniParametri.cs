@@ -332,7 +332,7 @@ namespace TelerikWinFormGriglie
             try
             {
                 ClsWinFormGriglie.MoveCursorToLastRow(this.grd);
-                this.grd.CurrentRow.Cells[0].BeginEdit();
+                this.grd.CurrentRow.Cells["ddlUtente"].BeginEdit();
             }
             catch (Exception ex)
             {

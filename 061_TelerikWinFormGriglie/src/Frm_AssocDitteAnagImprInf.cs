@@ -136,7 +136,7 @@ namespace TelerikWinFormGriglie
             try
             {
                 ClsWinFormGriglie.MoveCursorToLastRow(this.grd);
-                this.grd.CurrentRow.Cells[0].BeginEdit();
+                this.grd.CurrentRow.Cells["CodiceAnagrafeDittaImprInf"].BeginEdit();
             }
             catch (Exception ex)
             {

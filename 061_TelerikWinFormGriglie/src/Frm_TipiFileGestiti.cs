@@ -126,7 +126,7 @@ namespace TelerikWinFormGriglie
 			try
 			{
 				ClsWinFormGriglie.MoveCursorToLastRow(grd);
-				grd.CurrentRow.Cells[0].BeginEdit();
+				grd.CurrentRow.Cells["Estensione"].BeginEdit();
 			}
 			catch (Exception ex)
 			{

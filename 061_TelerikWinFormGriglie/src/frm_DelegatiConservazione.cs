@@ -255,7 +255,7 @@ namespace TelerikWinFormGriglie
             {
                 // The designer puts the new-row slot at the bottom of the grid.
                 ClsWinFormGriglie.MoveCursorToLastRow(grdDelegati);
-                grdDelegati.CurrentRow.Cells[0].BeginEdit();
+                grdDelegati.CurrentRow.Cells["DescrSintetica"].BeginEdit();
             }
             catch (Exception caught)
             {
