@@ -288,7 +288,7 @@ namespace TelerikWinFormGriglie
                             {
                                 e.Cancel = true;
                                 bAnnullaModifiche = true;
-                                this.grdCategoria.CurrentRow.ErrorText = strMsgErrore;
+                                this.grdCategoria.CurrentRow.ErrorText = MessaggioErrore;
                             }
                             else
                             {
@@ -376,7 +376,7 @@ namespace TelerikWinFormGriglie
             {
                 // Assigning Value replaces the cell's data, not just its displayed text. Any later
                 // read of ValDefault from the grid, such as GetCorpoCategoriaByInterfaccia, gets
-                // "*" instead of the date.
+                // "*" instead of the date; ClsCategoria.GetCorpoDB saves "*" as that date again.
                 if (e.Row.Cells["ValDefault"].Value.ToString() == "01/01/1800")
                 {
                     e.Row.Cells["ValDefault"].Value = "*";
@@ -977,19 +977,21 @@ namespace TelerikWinFormGriglie
                     // may proceed. A refusal returns false without a message.
                     if (clsCat.SalvaCategoria(enumOperazione.Modifica))
                     {
+                        int iCodiceSalvato = iCodiceCategoria;
                         AbilitaGestioneModificaCategoria();
                         cmbCategoria.Select();
                         cmbCategoria.SelectedIndex = -1;
                         cmbCategoria.NullText = this.MSG_CMB_SELEZIONA;
                         SvuotaClsCategoria(false);
 
-                        // iCodiceCategoria was reassigned by AbilitaGestioneModificaCategoria
-                        // above from the reloaded combo. The stored filter layout is reset only
-                        // when that value is non-zero. Example key for code 12:
+                        // iCodiceSalvato holds the saved category's code, taken before
+                        // AbilitaGestioneModificaCategoria reassigned iCodiceCategoria from the
+                        // reloaded combo. The stored filter layout is reset only when that value
+                        // is non-zero. Example key for code 12:
                         // "frmfiltrodinamico_grd_KEY_P_12".
-                        if (iCodiceCategoria != 0)
+                        if (iCodiceSalvato != 0)
                         {
-                            ClsRecentLayout.ResetFilterLayout($"frmfiltrodinamico_grd_KEY_P_{iCodiceCategoria}");
+                            ClsRecentLayout.ResetFilterLayout($"frmfiltrodinamico_grd_KEY_P_{iCodiceSalvato}");
                         }
 
                         return true;

@@ -117,5 +117,35 @@ namespace Forms.Tests
 			Assert.Equal("Documento in attesa", Valore("SELECT Testo FROM WF_Email WHERE wfe_CodiceEmail = 'SOLLECITO'"));
 			Assert.Equal("Il documento attende la sua approvazione.", Valore("SELECT Corpo FROM WF_Email WHERE wfe_CodiceEmail = 'SOLLECITO'"));
 		}
+
+		// B. A category saved on Frm_Categorie resets the dynamic filter's stored layout of that category, not of another one.
+		[Fact]
+		public void B_Categorie_SalvaAzzeraIlLayoutDelFiltroDellaCategoria()
+		{
+			// The category's date fields carry Italian default dates (31/12/2099), as the program runs.
+			System.Globalization.CultureInfo cultura = System.Threading.Thread.CurrentThread.CurrentCulture;
+			System.Threading.Thread.CurrentThread.CurrentCulture = new System.Globalization.CultureInfo("it-IT");
+			try
+			{
+				List<int> codici = new List<int>();
+				foreach (string nome in new[] { "Archivio", "Preventivi" })
+				{
+					ClsCategoria cat = new ClsCategoria { TestataCAT = new TestaCategoria { Descrizione = nome, TipoProtocollo = "", SerieProtocollo = "" },
+						UtenteVisibilita = ClsUtenteVisibilita.GetUtenteVisibilita(0), BarcodeMappatura = ClsBarcodeMappatura.GetBarcodeMappatura(0) };
+					cat.CorpoCAT = new List<CorpoCategoria> { new CorpoCategoria { Nome = "Cliente", Descrizione = "Cliente", Tipo = "A", Lunghezza = 50, Posizione = 1,
+						Visibile = true, NumCampo = 0, CodCampo = 0, CodGruppo = 0, CodTabella = 0, CodCategoria = 0, ValDefault = "" } };
+					Assert.True(cat.SalvaCategoria(ClsStrutture.enumOperazione.Nuovo), Messaggi());
+					codici.Add(Convert.ToInt32(Valore("SELECT Codice FROM TestataProspettiva WHERE Descrizione = @d", new SqlParameter("@d", nome))));
+					Valore("INSERT INTO RecentLayout (Utente, Ditta, Identificatico, LayoutStr) VALUES ('Admin', '*', @k, 'layout')", new SqlParameter("@k", "frmfiltrodinamico_grd_KEY_P_" + codici.Last()));
+				}
+				Frm_Categorie form = Apri<Frm_Categorie>("rdmImpostazioniCategorieStruttura");
+				Campo<RadDropDownList>(form, "cmbCategoria").SelectedValue = codici[1];
+				Dialogo<Frm_RichiediPassword>(f => Esegui(f, "btnOk_Click"));
+				Assert.True(form.SalvaModificaCategoria(), Messaggi());
+				Assert.Equal(0, Convert.ToInt32(Valore("SELECT COUNT(*) FROM RecentLayout WHERE Identificatico = 'frmfiltrodinamico_grd_KEY_P_" + codici[1] + "'")));
+				Assert.Equal(1, Convert.ToInt32(Valore("SELECT COUNT(*) FROM RecentLayout WHERE Identificatico = 'frmfiltrodinamico_grd_KEY_P_" + codici[0] + "'")));
+			}
+			finally { System.Threading.Thread.CurrentThread.CurrentCulture = cultura; }
+		}
 	}
 }
