@@ -21,10 +21,12 @@ namespace TelerikWinFormGriglie
         public Lanveren.BusinessObject.GestoreFramework.ClsRecent rec = new ClsRecent();
 
         /// <summary>
-        /// One flag for both grids. CellValueChanged sets it, and Salva, AnnullaModifiche and Load
-        /// clear it. btnEsci_Click asks to save only while it is true.
+        /// One flag per grid: bChangeRecord for the business grid, bChangeRecordArcProc for the
+        /// procedure-archive grid. CellValueChanged sets them, and Salva, AnnullaModifiche and Load
+        /// clear them. btnEsci_Click asks to save only while either is true.
         /// </summary>
         bool bChangeRecord = false;
+        bool bChangeRecordArcProc = false;
         ClsBusConnessioni busConnessioniCorrente = new ClsBusConnessioni();
 
         /// <summary>
@@ -117,7 +119,7 @@ namespace TelerikWinFormGriglie
         private void btnEsci_Click(object sender, EventArgs e)
         {
             radMenu2.Focus();
-            if (bChangeRecord == true)
+            if (bChangeRecord == true || bChangeRecordArcProc == true)
             {
                 DialogResult dialogResult = MessageBox.Show("Confermi il salvataggio?", "Business file", MessageBoxButtons.YesNoCancel, MessageBoxIcon.Question);
                 if (dialogResult == DialogResult.Yes)
@@ -202,9 +204,10 @@ namespace TelerikWinFormGriglie
         //L'utente da l'ok per il salvataggio
         public bool Salva(bool isArcProc)
         {
-            // Returns true once every row has been visited, including rows that failed ValidaDati
-            // and were skipped. False comes only from a caught exception.
+            // Returns true once every row has been visited and passed ValidaDati. Rows that fail
+            // are skipped and make the result false, as does a caught exception.
             bool bFlagFatto = false;
+            bool bTutteValide = true;
 
             try
             {
@@ -230,19 +233,28 @@ namespace TelerikWinFormGriglie
                     {
                         if (clsBusConnessioniTemp.ValidaDati() == true)
                             clsBusConnessioniTemp.Update(false);
+                        else
+                            bTutteValide = false;
                     }
                     else
                     {
                         //2) Flusso di insert
                         if (clsBusConnessioniTemp.ValidaDati() == true)
                             clsBusConnessioniTemp.Insert();
+                        else
+                            bTutteValide = false;
                     }
-
-                    // Cleared once per row. With no rows in the grid the flag keeps its previous
-                    // value.
-                    bChangeRecord = false;
                 }
-                return true;
+
+                // Cleared only for the saved grid, and only when every row was written.
+                if (bTutteValide)
+                {
+                    if (isArcProc)
+                        bChangeRecordArcProc = false;
+                    else
+                        bChangeRecord = false;
+                }
+                return bTutteValide;
             }   
             catch (Exception ex)
             {
@@ -587,7 +599,10 @@ namespace TelerikWinFormGriglie
 
                     this.ReloadGrids(isArcProc);
                 }
-                bChangeRecord = false;
+                if (isArcProc)
+                    bChangeRecordArcProc = false;
+                else
+                    bChangeRecord = false;
                 bRowOK = true;
 
 
@@ -773,6 +788,7 @@ namespace TelerikWinFormGriglie
                 // Cleared after the grids were filled in the constructor, so the exit prompt
                 // reflects only changes made after the form is shown.
                 bChangeRecord = false;
+                bChangeRecordArcProc = false;
 
             }
             catch (Exception ex)
@@ -1203,8 +1219,8 @@ namespace TelerikWinFormGriglie
 
         private void grdDatabaseArcProc_CellValueChanged(object sender, GridViewCellEventArgs e)
         {
-            // Any cell change in either grid sets the one flag shared by both grids.
-            bChangeRecord = true;
+            // Any cell change in this grid sets the procedure-archive flag.
+            bChangeRecordArcProc = true;
         }
 
         private void grdDatabaseBusiness_CellValueChanged(object sender, GridViewCellEventArgs e)
