@@ -378,11 +378,13 @@ namespace TelerikWinFormGriglie
             // is unsaved in the grid.
             if (provenienzaChiamata == ClsStrutture.enumProvenienzaChiamataMascheraDirittiGruppiDitte.Ditta)
             {
-                grid.DataSource = ClsDirittiGruppiDitta.GetDirittiGruppiDittaDaDitta(codDitta);
+                listaDirittiGruppiDitta = ClsDirittiGruppiDitta.GetDirittiGruppiDittaDaDitta(codDitta);
+                grid.DataSource = listaDirittiGruppiDitta;
             }
             else if (provenienzaChiamata == ClsStrutture.enumProvenienzaChiamataMascheraDirittiGruppiDitte.Gruppo)
             {
-                grid.DataSource = ClsDirittiGruppiDitta.GetDirittiGruppiDittaDaGruppi(codGruppo);
+                listaDirittiGruppiDitta = ClsDirittiGruppiDitta.GetDirittiGruppiDittaDaGruppi(codGruppo);
+                grid.DataSource = listaDirittiGruppiDitta;
             }
 
             ImpostazioniGriglia();
@@ -429,6 +431,10 @@ namespace TelerikWinFormGriglie
             // Rows are read in the grid's current order, which is the sort set in
             // ImpostazioniGriglia.
             List<ClsDirittiGruppiDitta> lstGruppi = GetListaGruppiByGrid(grd);
+            if (lstGruppi == null)
+            {
+                return;
+            }
             for (int i = 0; i < lstGruppi.Count; i++)
             {
                 // Case-sensitive match on the column name. Any other string changes no flag, but
@@ -500,7 +506,7 @@ namespace TelerikWinFormGriglie
                     e.Row.Cells["Scrittura"].Value != null &&
                     Convert.ToBoolean(e.Row.Cells["Scrittura"].Value))
                 {
-                    grd.CurrentRow.Cells["Lettura"].Value = true;
+                    e.Row.Cells["Lettura"].Value = true;
                 }
             }
         }
