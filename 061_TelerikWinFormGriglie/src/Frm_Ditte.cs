@@ -640,9 +640,10 @@ namespace TelerikWinFormGriglie
                 e.Row.ErrorText = string.Empty;
                 if ((e.Row != null) && (e.Row.Cells["Codice"].Value != null))
                 {
+                    ditta.Codice = e.Row.Cells["Codice"].Value.ToString();
                     if (e.Row.IsModified && e.Row is GridViewNewRowInfo)
                     {
-                        if (ditta.IsEsistente(this.lstDitte))
+                        if (this.lstDitte.Exists(d => d != e.Row.DataBoundItem && d.Codice == ditta.Codice))
                         {
                             ClsException.GestException("Codice esistente.", enumErrorType.ATTENZIONE, "grd_CellValidated");
                             e.Row.ErrorText = "Codice esistente.";
@@ -650,7 +651,7 @@ namespace TelerikWinFormGriglie
                             e.Row.Cells["Codice"].BeginEdit();
                         }
                     }
-                    else if ((e.Row != null) && ditta.IsEsistente(this.lstDitte))
+                    else if ((e.Row != null) && this.lstDitte.Exists(d => d != e.Row.DataBoundItem && d.Codice == ditta.Codice))
                     {
                         ClsException.GestException(enumErrore.CODICEESISTENTE, enumErrorType.ATTENZIONE);
                         e.Row.ErrorText = clsErrori.GetErrorDescription(Lanveren.BusinessObject.Utilities.Utility.enumErrore.CODICEESISTENTE, new string[0]);
@@ -660,9 +661,10 @@ namespace TelerikWinFormGriglie
                 e.Row.ErrorText = string.Empty;
                 if ((e.Row != null) && e.Row.Cells["Descrizione"].Value != null)
                 {
+                    ditta.Descrizione = e.Row.Cells["Descrizione"].Value.ToString();
                     if (e.Row.IsModified && e.Row is GridViewNewRowInfo)
                     {
-                        if (ditta.IsEsistente(this.lstDitte))
+                        if (this.lstDitte.Exists(d => d != e.Row.DataBoundItem && d.Descrizione == ditta.Descrizione))
                         {
                             ClsException.GestException(enumErrore.DESCRIZIONEESISTENTE, enumErrorType.ATTENZIONE);
                             e.Row.ErrorText = clsErrori.GetErrorDescription(Lanveren.BusinessObject.Utilities.Utility.enumErrore.DESCRIZIONEESISTENTE, new string[0]);
@@ -670,7 +672,7 @@ namespace TelerikWinFormGriglie
                             return;
                         }
                     }
-                    else if ((e.Row != null) && ditta.IsEsistente(this.lstDitte))
+                    else if ((e.Row != null) && this.lstDitte.Exists(d => d != e.Row.DataBoundItem && d.Descrizione == ditta.Descrizione))
                     {
                         ClsException.GestException(enumErrore.DESCRIZIONEESISTENTE, enumErrorType.ATTENZIONE);
                         e.Row.ErrorText = clsErrori.GetErrorDescription(Lanveren.BusinessObject.Utilities.Utility.enumErrore.DESCRIZIONEESISTENTE, new string[0]);
