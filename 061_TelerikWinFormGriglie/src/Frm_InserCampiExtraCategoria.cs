@@ -423,7 +423,7 @@ namespace TelerikWinFormGriglie
                 campo.Tipo = (riga.Cells["cmbTipo"].Value == null) ? null : (riga.Cells["cmbTipo"].Value).ToString();
                 campo.Univoco = (riga.Cells["Univoco"].Value == null) ? false : Convert.ToBoolean(riga.Cells["Univoco"].Value) ? true : false;
                 campo.ValDefault = riga.Cells["ValDefault"].Value != null ? riga.Cells["ValDefault"].Value.ToString() : string.Empty;
-                campo.Visibile = (riga.Cells["Visibile"].Value != null && Convert.ToBoolean(riga.Cells["Visibile"].Value)) ? false : true;
+                campo.Visibile = (riga.Cells["Visibile"].Value == null) ? true : Convert.ToBoolean(riga.Cells["Visibile"].Value);
 
                 return campo;
             }
