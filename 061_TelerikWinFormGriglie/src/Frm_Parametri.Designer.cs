@@ -1364,7 +1364,7 @@ namespace TelerikWinFormGriglie
             // 
             // TxtGiorniNotificheFePass
             // 
-            this.TxtGiorniNotificheFePass.Location = new System.Drawing.Point(330, 204);
+            this.TxtGiorniNotificheFePass.Location = new System.Drawing.Point(330, 229);
             this.TxtGiorniNotificheFePass.MaskType = Telerik.WinControls.UI.MaskType.Numeric;
             this.TxtGiorniNotificheFePass.Name = "TxtGiorniNotificheFePass";
             this.TxtGiorniNotificheFePass.Size = new System.Drawing.Size(90, 23);
@@ -1458,7 +1458,7 @@ namespace TelerikWinFormGriglie
             // 
             // TxtGiorniNotificheFeAtt
             // 
-            this.TxtGiorniNotificheFeAtt.Location = new System.Drawing.Point(330, 175);
+            this.TxtGiorniNotificheFeAtt.Location = new System.Drawing.Point(330, 200);
             this.TxtGiorniNotificheFeAtt.MaskType = Telerik.WinControls.UI.MaskType.Numeric;
             this.TxtGiorniNotificheFeAtt.Name = "TxtGiorniNotificheFeAtt";
             this.TxtGiorniNotificheFeAtt.Size = new System.Drawing.Size(90, 23);
