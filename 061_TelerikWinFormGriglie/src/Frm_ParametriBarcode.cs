@@ -241,6 +241,7 @@ namespace TelerikWinFormGriglie
                         {
                             this.txtPercentualeTolleranzaMinima.Focus();
                         }
+                        return false;
                     }
                 }
                 else
