@@ -192,10 +192,10 @@ namespace TelerikWinFormGriglie
                 // returned above.
                 foreach (Lanveren.BusinessObject.Utilities.Utility.Documento doc in this.listaDoc)
                 {
-                    // A document is kept when its category id followed by ";" occurs in
+                    // A document is kept when its category id followed by ";" is a whole entry of
                     // ElencoCategorie. With "4;7;" a document of category 7 is kept. An empty
                     // ElencoCategorie keeps nothing.
-                    if (this.ElencoCategorie.Contains(doc.idCategoria + ";"))
+                    if ((";" + this.ElencoCategorie).Contains(";" + doc.idCategoria + ";"))
                         elencoDoc.Add(doc);
                 }
                 string pathCartellaTemp = "";
