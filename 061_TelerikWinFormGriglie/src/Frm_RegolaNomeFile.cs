@@ -117,7 +117,7 @@ namespace TelerikWinFormGriglie
 
                 string errore;
                 // Ricavo Lista Dati dall'interfaccia.
-                categoriaCorrente.RegolaNomeFile = GetByInterfaccia(out errore);
+                List<ClsRegolaNomeFile> lstRegole = GetByInterfaccia(out errore);
 
                 if (!string.IsNullOrEmpty(errore))
                 {
@@ -125,6 +125,7 @@ namespace TelerikWinFormGriglie
                 }
                 else
                 {
+                    categoriaCorrente.RegolaNomeFile = lstRegole;
                     // Closing goes through the Chiudi button, so FormClosed also stores the window
                     // size.
                     btnChiudi.PerformClick();
@@ -436,10 +437,17 @@ namespace TelerikWinFormGriglie
                     {
                         if (e.Row is GridViewNewRowInfo)
                         {
-                            // A new row's position is the number of rules held by the category
-                            // plus one; e.g. 3 stored rules give 4. This does not count rows added
-                            // in the grid since then.
-                            e.Row.Cells["Progressivo"].Value = categoriaCorrente.RegolaNomeFile.Count + 1; //progressivo autonumerante
+                            // A new row's position is the highest position among the grid rows
+                            // plus one; e.g. positions 1 to 3 give 4.
+                            int progressivoMax = 0;
+                            foreach (var riga in grdRegolaFile.Rows)
+                            {
+                                if (riga.Cells["Progressivo"].Value != null)
+                                {
+                                    progressivoMax = Math.Max(progressivoMax, Convert.ToInt32(riga.Cells["Progressivo"].Value));
+                                }
+                            }
+                            e.Row.Cells["Progressivo"].Value = progressivoMax + 1; //progressivo autonumerante
                         }
                         else
                         {
