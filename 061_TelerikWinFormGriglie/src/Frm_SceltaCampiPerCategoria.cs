@@ -378,14 +378,15 @@ namespace TelerikWinFormGriglie
                         //Verifico se esiste almeno un record in Corpo associato alla tabella
                         if (!clsCategoria.EsisteTabellaBaseInCorpo(iCodiceTabellaBaseCorrente))
                         {
+                            cmbGruppo.SelectedValue = null;
                             ReloadGrid(grd);
                             //1.Nascondi cmbGruppo
                             cmbGruppo.Visible = false;
                         }
                         else if (ClsMessaggioCustom.showOptionSiNo(enumErrore.SceltaCampiGriglia, cmbTabellaBase.SelectedText.ToString()) == DialogResultBF.Yes)
                         {
-                            ReloadGrid(grd);
                             cmbGruppo.SelectedValue = null;
+                            ReloadGrid(grd);
                             cmbGruppo.Visible = false;
                         }
                         else
@@ -498,20 +499,22 @@ namespace TelerikWinFormGriglie
                 //Control chiave primaria selezionato
                 bool bFlag = false;
                 bool bFlagAlmenoUnCampoSelezioato = false;
+                bool bChiaveIncompleta = false;
                 foreach (GridViewDataRowInfo row in grd.Rows)
                 {
                     if (Convert.ToBoolean(row.Cells["chkChiavePrimaria"].Value))
                     {
                         bFlag = Convert.ToBoolean(row.Cells["chkSelezionato"].Value);
+                        bChiaveIncompleta |= !bFlag;
                     }
                     else if (Convert.ToBoolean(row.Cells["chkSelezionato"].Value))
                     {
                         bFlagAlmenoUnCampoSelezioato = true;
                     }
                 }
-                // Closing is blocked only when a non-key field is ticked and the key is not. With
-                // nothing ticked, or only the key ticked, the window closes.
-                if (!bFlag && bFlagAlmenoUnCampoSelezioato)
+                // Closing is blocked only when a non-key field is ticked and the key, or a part of
+                // it, is not. With nothing ticked, or only the key ticked, the window closes.
+                if ((!bFlag || bChiaveIncompleta) && bFlagAlmenoUnCampoSelezioato)
                 {
                     ClsException.GestException(enumErrore.SceltaCampiNoChiavePrimaria, enumErrorType.INFORMAZIONE);
                     return;

@@ -147,5 +147,36 @@ namespace Forms.Tests
 			}
 			finally { System.Threading.Thread.CurrentThread.CurrentCulture = cultura; }
 		}
+
+		// B. A base table keyed on two fields (Codice, Variante) chosen for a category's fields on Frm_Categorie with only
+		// Variante of its key and Descrizione ticked: Salva is refused and the window stays open; leaving it adds no field.
+		[Fact]
+		public void B_SceltaCampiPerCategoria_RifiutaUnaChiaveIncompleta()
+		{
+			Valore("INSERT INTO Tabelle (Codice, Descrizione, CaricamentoAutomaticoDatiInCategorie, Generale) VALUES (1, 'Articoli', 'N', 'S')");
+			Valore("INSERT INTO CampiTabella (CodTabella, CodCampo, Posizione, Nome, Tipo, Lunghezza, ChiavePrimaria, ValDefault, Univoco, Obbligatorio, Visibile, Autoincrementante) VALUES " +
+				"(1, 1, 1, 'Codice', 'A', 20, 'S', '', 'N', 'S', 'S', 'N'), (1, 2, 2, 'Variante', 'A', 10, 'S', '', 'N', 'S', 'S', 'N'), (1, 3, 3, 'Descrizione', 'A', 50, 'N', '', 'N', 'N', 'S', 'N')");
+			ClsCategoria cat = new ClsCategoria { TestataCAT = new TestaCategoria { Descrizione = "Listini", TipoProtocollo = "", SerieProtocollo = "" },
+				UtenteVisibilita = ClsUtenteVisibilita.GetUtenteVisibilita(0), BarcodeMappatura = ClsBarcodeMappatura.GetBarcodeMappatura(0) };
+			cat.CorpoCAT = new List<CorpoCategoria> { new CorpoCategoria { Nome = "Cliente", Descrizione = "Cliente", Tipo = "A", Lunghezza = 50, Posizione = 1,
+				Visibile = true, NumCampo = 0, CodCampo = 0, CodGruppo = 0, CodTabella = 0, CodCategoria = 0, ValDefault = "" } };
+			Assert.True(cat.SalvaCategoria(ClsStrutture.enumOperazione.Nuovo), Messaggi());
+			Frm_Categorie form = Apri<Frm_Categorie>("rdmImpostazioniCategorieStruttura");
+			Campo<RadDropDownList>(form, "cmbCategoria").SelectedValue = Convert.ToInt32(Valore("SELECT Codice FROM TestataProspettiva WHERE Descrizione = 'Listini'"));
+			bool aperta = false;
+			Dialogo<Frm_SceltaCampiPerCategoria>(f =>
+			{
+				Campo<RadDropDownList>(f, "cmbTabellaBase").SelectedValue = 1;
+				RadGridView grd = Campo<RadGridView>(f, "grd");
+				grd.Rows.First(r => (string)r.Cells["Nome"].Value == "Codice").Cells["chkSelezionato"].Value = false;
+				grd.Rows.First(r => (string)r.Cells["Nome"].Value == "Descrizione").Cells["chkSelezionato"].Value = true;
+				Esegui(f, "rdmSaveQuit_Click");
+				aperta = f.Visible;
+				if (aperta) Esegui(f, "rdmQuit_Click");
+			});
+			Esegui(form, "btnGestioneCampiTabellaBase_Click");
+			Assert.True(aperta, Messaggi());
+			Assert.DoesNotContain(Campo<ClsCategoria>(form, "clsCat").CorpoCAT, c => c.CodTabella == 1);
+		}
 	}
 }
