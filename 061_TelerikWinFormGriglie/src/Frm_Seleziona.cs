@@ -353,11 +353,11 @@ namespace TelerikWinFormGriglie
                         serie = this.txtSerie.Text;
                         registro = this.txtRegistro.Text;
                     
-                        // The typology text is the default. A visible combo overrides it with its
-                        // value, or with its displayed text when the selected item carries no
-                        // value.
+                        // The typology text is the default. A visible combo with entries overrides
+                        // it with its value, or with its displayed text when the selected item
+                        // carries no value.
                         itemSelezionato = this.txtTipologia.Text;
-                        if (this.cmb.Visible)                            
+                        if (this.cmb.Visible && this.cmb.Items.Count > 0)
                         {
                             //Estratto il codice tipologia e non la descrizione della tipologia di oggetto
                             if (cmb.SelectedValue != null)
@@ -425,7 +425,7 @@ namespace TelerikWinFormGriglie
             try
             {
                 //Tutte le combobox devono essere valorizzate
-                if (cmb.Visible && cmb.SelectedIndex == -1)
+                if (cmb.Visible && cmb.Items.Count > 0 && cmb.SelectedIndex == -1)
                 {
                     ClsException.GestException(enumErrore.Obbligatorioselezionarevaloredaelenco, enumErrorType.ERRORE);
                     return false;
@@ -498,6 +498,7 @@ namespace TelerikWinFormGriglie
                 itemSelezionato = null;
                 serie = null;
                 registro = null;
+                bProcedi = false;
                 this.Close();
             }
             catch (Exception ex)

@@ -99,5 +99,27 @@ namespace Forms.Tests
 			Assert.Equal("tm_numdoc", Valore("SELECT NomeCampoBus FROM DIFF_Link_CampiOggetto_CampiCategoria WHERE TipologiaOggetto = 'NC' AND CodCategoria = 1"));
 			Assert.Equal(2, testa.Rows.Count);
 		}
+
+		// Duplica associazione categorie oggetti for an object that admits a document type but has no coded types: the
+		// dialog's type list is empty, the user types type NC in its box and confirms; the link is copied to NC.
+		[Fact]
+		public void AssociaCategorie_DuplicaSuTipoDigitatoSenzaTipiCodificati()
+		{
+			Valore("INSERT INTO BUS_Connessioni (AziendaBusiness, Descrizione, Server, Login, Password, DB, TipoArcProc, TipoDatabase) VALUES ('AZ1', 'ERP', '127.0.0.1,14330', 'sa', '', 'AZ1', 'N', 'SQLSERVER')");
+			Valore("INSERT INTO BUS_Ditte (DittaBed, AziendaBusiness, DittaBusiness) VALUES ('DEFAULT', 'AZ1', 'D1')");
+			Valore("INSERT INTO BUS_Oggetti (Codice, Descrizione, Fl_Diff, TabellaGestionale, CampoRicerca, AmmetteTipoDoc, AmmetteSerie, AmmetteRegistro, Visibile) VALUES ('FATT', 'Fatture', 'S', 'testmag', 'tm_numdoc', 'S', 'N', 'N', 'S')");
+			Valore("INSERT INTO TestataProspettiva (Codice, Descrizione) VALUES (1, 'Fatture')");
+			Valore("INSERT INTO DIFF_LinkOggettiCategorie (AziendaBusiness, CodOggetto, TipologiaOggetto, CodCategoria, Serie, Registro, TabellaGestionale) VALUES ('AZ1', 'FATT', 'FA', 1, '*', '*', 'testmag')");
+			ClsFramework.ForzaLettura_AziendaBusiness();
+			TorroTia.frm_DiffAssociaCategorieLink form = Apri<TorroTia.frm_DiffAssociaCategorieLink>("rdmImpostazioniLinkDiffOggettiCat");
+			Dialogo<TelerikWinFormGriglie.Frm_Seleziona>(f =>
+			{
+				Campo<RadTextBox>(f, "txtTipologia").Text = "NC";
+				Esegui(f, "btnConferma_Click");
+			});
+			Esegui(form, "btnDuplicaAssociazCategorieOggetti_Click");
+
+			Assert.True(1 == System.Convert.ToInt32(Valore("SELECT COUNT(*) FROM DIFF_LinkOggettiCategorie WHERE TipologiaOggetto = 'NC' AND CodCategoria = 1")), Messaggi());
+		}
 	}
 }
