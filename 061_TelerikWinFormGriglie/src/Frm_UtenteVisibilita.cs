@@ -166,9 +166,9 @@ namespace TelerikWinFormGriglie
             try
             {
                 // The new-row placeholder sits at the bottom (AddNewRowPosition in the designer).
-                // Moving to the last row and opening its first cell starts a new entry.
+                // Moving to the last row and opening its user cell starts a new entry.
                 ClsWinFormGriglie.MoveCursorToLastRow(grd);
-                grd.CurrentRow.Cells[0].BeginEdit();
+                grd.CurrentRow.Cells["cmbCodUtente"].BeginEdit();
             }
             catch (Exception clsErr)
             {
@@ -346,7 +346,7 @@ namespace TelerikWinFormGriglie
                 if (e.Value != null && e.Row.Cells["Scrittura"] != null &&
                     e.Row.Cells["Scrittura"].Value != null && Convert.ToBoolean(e.Row.Cells["Scrittura"].Value) == true)
                 {
-                    grd.CurrentRow.Cells["Lettura"].Value = true;
+                    e.Row.Cells["Lettura"].Value = true;
                 }
             }
             catch (Exception clsErr)
