@@ -801,7 +801,7 @@ namespace TelerikWinFormGriglie
                                 bool bIsNewRow = e.Row is GridViewNewRowInfo;
                                 // The Windows user must not already be mapped in lstUtenti.
                                 // Whether the row is new is passed along.
-                                if (ClsUtenti.IsUtenteWindowOutlookEsistente(this.lstUtenti, e.Row.Cells["WindowsUser"].Value.ToString(), bIsNewRow))
+                                if (!string.IsNullOrEmpty(sWindowsUser) && ClsUtenti.IsUtenteWindowOutlookEsistente(this.lstUtenti, sWindowsUser, bIsNewRow))
                                 {
                                     //visualizza un messaggio di errore
                                     sErr = clsErrori.GetErrorDescription(enumErrore.eUtenteWindowsOutlookExist);
