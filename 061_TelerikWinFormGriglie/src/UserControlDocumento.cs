@@ -1343,6 +1343,7 @@ namespace TelerikWinFormGriglie
                                 rddLoc.AutoSize = true;
                                 rddLoc.Text = corpo.Valore;
                             }
+                            this.bAbilitaChange = true;
                         }
                         else if (corpo.CorpoCat.Tipo.Equals("A") || corpo.CorpoCat.Tipo.Equals("N") || corpo.CorpoCat.Tipo.Equals("V"))
                         {
