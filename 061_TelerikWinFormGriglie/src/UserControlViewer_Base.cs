@@ -1986,7 +1986,7 @@ namespace TelerikWinFormGriglie
                         imageViewer1.Images.Insert(paginaSelezionata, immagine);
                         if (paginaSelezionata > imageViewer1.FocusedIndex)
                         {
-                            DeletePage(imageViewer1.FocusedIndex - 1);
+                            DeletePage(imageViewer1.FocusedIndex);
                         }
                         else
                         {
