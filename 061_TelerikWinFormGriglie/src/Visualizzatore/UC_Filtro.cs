@@ -431,7 +431,7 @@ namespace TelerikWinFormGriglie.Visualizzatore
 					}
 				}
 
-				bAttivaTextChange = false;
+				bAttivaTextChange = true;
 			}
 			catch
 			{
@@ -756,6 +756,8 @@ namespace TelerikWinFormGriglie.Visualizzatore
 					}
 				}
 			}
+
+			bAttivaTextChange = true;
 		}
 
 		protected void txt_TextChanging(object sender, Telerik.WinControls.TextChangingEventArgs e)
