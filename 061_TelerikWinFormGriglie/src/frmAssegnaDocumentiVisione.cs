@@ -246,7 +246,7 @@ namespace TelerikWinFormGriglie
                     { }
                 }
             }
-            e.Cancel = allowEdit;
+            e.Cancel = !allowEdit;
             return;
         }
 
