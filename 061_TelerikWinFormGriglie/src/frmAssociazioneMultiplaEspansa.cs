@@ -148,7 +148,7 @@ namespace TelerikWinFormGriglie
             }
             foreach (var ctr in radPanel1.Controls)
             {
-                if (ctr.GetType().Name.ToString().ToLower() == "ucVisualizzatoreMultifile".ToString().ToLower())
+                if (ctr.GetType().Name.ToString().ToLower() == "UC_VisualizzatoreMultifile".ToString().ToLower())
                 {
                     try
                     {
