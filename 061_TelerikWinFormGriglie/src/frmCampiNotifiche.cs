@@ -364,7 +364,11 @@ namespace TelerikWinFormGriglie
                     campoNuovo.NumCampo = -1;
                     campoNuovo.Progressivo = 0;
                     campoNuovo.ValoreCampo = " ";
-                    campoNuovo.Insert();
+                    if (campoNuovo.Insert() == -1)
+                    {
+                        Utility.ClsException.GestException(MESS._1653, Utility.enumErrorType.ERRORE, new string[] { strErrore });
+                        return false;
+                    }
                 }
 
                 // Grid rows are written after the category notice, so a failing row stops the loop

@@ -178,5 +178,23 @@ namespace Forms.Tests
 			Assert.True(aperta, Messaggi());
 			Assert.DoesNotContain(Campo<ClsCategoria>(form, "clsCat").CorpoCAT, c => c.CodTabella == 1);
 		}
+
+		// B. A category's new-document notice whose address is cleared is not stored; the save is not reported as done.
+		[Fact]
+		public void B_CampiNotifiche_ANoticeNotStoredIsNotReportedAsSaved()
+		{
+			Valore("INSERT INTO TestataProspettiva (Codice, Descrizione) VALUES (7, 'Contratti')");
+			Valore("INSERT INTO CampiNotifiche (CodiceDitta, CodScheda, indirizziEmail, NumCampo, Progressivo, ValoreCampo) VALUES ('DEFAULT', 7, 'archivio@example.com', -1, 1, ' ')");
+			string indirizzo = null;
+			Dialogo<frmCampiNotifiche>(d =>
+			{
+				indirizzo = Campo<RadTextBox>(d, "txtIndirizzoEmail").Text;
+				Campo<RadTextBox>(d, "txtIndirizzoEmail").Text = "";
+				Esegui(d, "btnSalva_Click");
+			});
+			Menu("rdmImpostazioniCategorieNotifiche");
+			Assert.True("archivio@example.com" == indirizzo, Messaggi());
+			Assert.DoesNotContain(clsErrori.GetErrorDescription(enumErrore.C2303_OPERAZIONECONCLUSA), Messaggi());
+		}
 	}
 }
