@@ -149,7 +149,7 @@ namespace TelerikWinFormGriglie
                 //elenco degli elementi
                 int x = 0; int y = 0;
 
-                if (!string.IsNullOrEmpty(this.sElencoCategorie.Trim()))
+                if (this.sElencoCategorie != null && !string.IsNullOrEmpty(this.sElencoCategorie.Trim()))
                 {
                     // Preset codes that are not in the available list are ignored.
                     foreach (var item in TestaCategoria.GetCategorieTestataInLista(sElencoCategorie.Split(Convert.ToChar(";")).ToArray()))
