@@ -418,7 +418,7 @@ namespace TelerikWinFormGriglie
                         listabase.Add(filtroAggiuntivo);
                     }
                     ucFiltro.FiltriImpostati = listaFiltri;
-                    this.FiltriBase = listabase;
+                    this.FiltriBase = listabase ?? new List<ClsFiltroGenerico>();
 
                 }
                 #endregion
@@ -576,14 +576,13 @@ namespace TelerikWinFormGriglie
                     }
                     #endregion
                     #region IN ASLOTTI
-                    // The type comes from cCat, which is whichever field was looked up last above:
-                    // "Ultima Revisione", "FirmaDigitale" or "DataCreazione".
+                    // The type is always taken from letter "A", as in FiltriImpostati.
                     if (this.chkVisualizzaNoInLotto.Checked)
                     {
                         ClsFiltroGenerico fValue = new ClsFiltroGenerico()
                         {
                             NomeFiltro = "ASLotti.Ricerca",
-                            Tipo = Lanveren.BusinessObject.Utilities.Utility.Tipo.GetTipoGenericByLettera(cCat.Tipo),
+                            Tipo = Lanveren.BusinessObject.Utilities.Utility.Tipo.GetTipoGenericByLettera("A"),
                             Operatore = "=",
                             Valore = System.String.Empty
                         };
@@ -763,7 +762,8 @@ namespace TelerikWinFormGriglie
             }
             else
             {
-                CorpoTabellaBase corpoCampoNext = tabBaseCorrente.CorpoTB.Find(c => c.ChiavePrimaria == "S" && !c.Nome.Equals("CodiceDitta"));
+                CorpoTabellaBase corpoCampoNext = tabBaseCorrente == null ? null : tabBaseCorrente.CorpoTB.Find(c => c.ChiavePrimaria == "S" && !c.Nome.Equals("CodiceDitta"));
+                if (corpoCampoNext == null || this.grd.CurrentRow == null) return;
                 this.returnCodeItem = this.grd.CurrentRow.Cells[corpoCampoNext.Nome].Value.ToString();
                 this.Close();
             }
@@ -1000,7 +1000,7 @@ namespace TelerikWinFormGriglie
 
         private void btnSeleziona_Click(object sender, EventArgs e)
         {
-            CorpoTabellaBase corpoCampoNext = tabBaseCorrente.CorpoTB.Find(c => c.ChiavePrimaria == "S" && !c.Nome.Equals("CodiceDitta"));
+            CorpoTabellaBase corpoCampoNext = tabBaseCorrente == null ? null : tabBaseCorrente.CorpoTB.Find(c => c.ChiavePrimaria == "S" && !c.Nome.Equals("CodiceDitta"));
             // Cleared first so a previous choice is never returned by mistake.
             this.returnCodeItem = "";
             if (Multiselezione)
