@@ -169,7 +169,7 @@ namespace TelerikWinFormGriglie
             ClsOutlook_Mappatura_Testata_Collection coll = (ClsOutlook_Mappatura_Testata_Collection)this.grGrid.DataSource;
             // This guard runs before CurrentRow is read, so an empty grid does nothing. The same
             // guard is used by both dialog handlers.
-            if (coll == null || coll.Count == 0)
+            if (coll == null || coll.Count == 0 || this.grGrid.CurrentRow == null)
                 return;
 
             ClsOutlook_Mappatura_Testata objOut = (ClsOutlook_Mappatura_Testata)this.grGrid.CurrentRow.DataBoundItem;
@@ -200,7 +200,7 @@ namespace TelerikWinFormGriglie
         private void tlbViewCampi_Click(object sender, EventArgs e)
         {
             ClsOutlook_Mappatura_Testata_Collection coll = (ClsOutlook_Mappatura_Testata_Collection)this.grGrid.DataSource;
-            if (coll == null || coll.Count == 0)
+            if (coll == null || coll.Count == 0 || this.grGrid.CurrentRow == null)
                 return;
 
            frmImpostazioniOutlookCampi objImpCam = new frmImpostazioniOutlookCampi((ClsOutlook_Mappatura_Testata)this.grGrid.CurrentRow.DataBoundItem);
@@ -216,7 +216,7 @@ namespace TelerikWinFormGriglie
         private void btnDefultbusiess_Click(object sender, EventArgs e)
         {
             ClsOutlook_Mappatura_Testata_Collection coll = (ClsOutlook_Mappatura_Testata_Collection)this.grGrid.DataSource;
-            if (coll == null || coll.Count == 0)
+            if (coll == null || coll.Count == 0 || this.grGrid.CurrentRow == null)
                 return;
 
             frmImpostazioniBusinessDefault objBus = new frmImpostazioniBusinessDefault((ClsOutlook_Mappatura_Testata)this.grGrid.CurrentRow.DataBoundItem);
