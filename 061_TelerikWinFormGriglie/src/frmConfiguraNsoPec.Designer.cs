@@ -246,6 +246,8 @@ namespace TelerikWinFormGriglie
                         return false;
                     }
                 }
+                else
+                    return false;
                 return true;
             }
             catch (Exception ex)

@@ -295,8 +295,9 @@ namespace TelerikWinFormGriglie
             return false;
           }            
         }
-        // Also reached when the field check skipped the server call, so the caller gets true
-        // without a connection attempt.
+        else
+          return false;
+        // Reached only after the server call returned without an error message.
         return true;                  
       }
       catch (Exception exc)

@@ -132,5 +132,26 @@ namespace Forms.Tests
 			Assert.True(errori.Count == 0, Messaggi());
 			Assert.Equal("Sollecitare il cliente", Valore("SELECT Note FROM FE_Consolle WHERE ID_Record = 9"));
 		}
+
+		// The account check of a PEC mailbox with no IMAP port tries no connection and reports no verified account.
+		[Fact]
+		public void PecGestione_AccountCheckWithoutPortIsNotReportedAsVerified()
+		{
+			Valore("INSERT INTO TestataProspettiva (Codice, Descrizione) VALUES (7, 'Fatture PEC')");
+			frm_ImpostazionePecMail form = Apri<frm_ImpostazionePecMail>("rdmImpostazioniParametriEmailPec");
+			Dialogo<frmImpostazioniPecGestione>(d =>
+			{
+				Scrivi(Campo<RadTextBox>(d, "txtNome"), "fatture");
+				Scrivi(Campo<RadTextBox>(d, "txtPassword"), "segreta");
+				Scrivi(Campo<RadTextBox>(d, "txtIndirizzoImap"), "127.0.0.1");
+				Scrivi(Campo<RadDropDownList>(d, "cmbCategoria"), 7);
+				Scrivi(Campo<RadDropDownList>(d, "cmbCategoriaNotifiche"), 7);
+				Scrivi(Campo<RadDropDownList>(d, "cmbDitta"), "DEFAULT");
+				Esegui(d, "btnVerificaAccount_Click");
+			});
+			Esegui(form, "btnNuovo_Click");
+			Assert.True(errori.Count == 0, Messaggi());
+			Assert.DoesNotContain(clsErrori.GetErrorDescription(enumErrore.E003136), Messaggi());
+		}
 	}
 }
