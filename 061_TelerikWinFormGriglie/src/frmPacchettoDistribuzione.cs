@@ -662,6 +662,7 @@ namespace TelerikWinFormGriglie
             // Types "A" and "D" keep a null Tag. Every other type is tagged "N", the marker
             // txt_TextChanging checks.
             if (Tipo.Equals("A") || Tipo.Equals("D")) { } else { txt.Tag = "N"; }
+            txt.TextChanging += txt_TextChanging;
         }
         private void txt_TextChanging(object sender, TextChangingEventArgs e)
         {
