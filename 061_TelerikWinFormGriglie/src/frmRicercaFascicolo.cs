@@ -415,8 +415,9 @@ namespace TelerikWinFormGriglie
             if (rec != null)
             {
                 // Width, height and location are stored as they are at close time. A minimized or
-                // maximized window stores those bounds as well.
-                rec.SetRecent(ClsFramework.Login, "FORM_RICERCA_FASCICOLO", this.Width, this.Height, this.Location.X, this.Location.Y);
+                // maximized window stores its normal (restore) bounds instead.
+                Rectangle rBounds = this.WindowState == FormWindowState.Normal ? this.Bounds : this.RestoreBounds;
+                rec.SetRecent(ClsFramework.Login, "FORM_RICERCA_FASCICOLO", rBounds.Width, rBounds.Height, rBounds.X, rBounds.Y);
             }		
             if (ID_Key_Griglia_Layout != String.Empty)
             {

@@ -42,7 +42,8 @@ namespace TelerikWinFormGriglie
                 {
                     if (bSdk || CallByFascicoli)
                     {
-                        rec.SetRecent(ClsFramework.Login, "FORM_VISUALIZZATORE", Width, Height, Location.X, Location.Y);
+                        System.Drawing.Rectangle rBounds = WindowState == FormWindowState.Normal ? Bounds : RestoreBounds;
+                        rec.SetRecent(ClsFramework.Login, "FORM_VISUALIZZATORE", rBounds.Width, rBounds.Height, rBounds.X, rBounds.Y);
                     }
 
                     // With the attributes panel auto-hidden its real size is not meaningful, so a
