@@ -144,7 +144,10 @@ namespace TelerikWinFormGriglie
                     cmbTabBase.Focus();
 
                     clsTabBase.senderPerGestore = this;
-                    clsTabBase.TestataTB.senderPerGestore = this;
+                    if (clsTabBase.TestataTB != null)
+                    {
+                        clsTabBase.TestataTB.senderPerGestore = this;
+                    }
 
                     ClsTabellaBase.senderStatico = this;
                     TestaTabellaBase.senderStatico = this;
@@ -892,8 +895,8 @@ namespace TelerikWinFormGriglie
                     }
                 }
 
-                // Key columns are locked only for rows with index above zero.
-                if (e.RowIndex > 0)
+                // Key columns are locked only for data rows, with index zero or above.
+                if (e.RowIndex >= 0)
                 {
                      if (!string.IsNullOrEmpty(grdTabellaBase.Tag.ToString()))
                     {

@@ -196,5 +196,29 @@ namespace Forms.Tests
 			Assert.True("archivio@example.com" == indirizzo, Messaggi());
 			Assert.DoesNotContain(clsErrori.GetErrorDescription(enumErrore.C2303_OPERAZIONECONCLUSA), Messaggi());
 		}
+
+		// B. A base table's key cannot be edited in its first row either (the update would look the row up by the new key).
+		[Fact]
+		public void B_AlimentaTabellaBase_LocksTheKeyOfTheFirstRow()
+		{
+			ClsTabellaBase nuova = new ClsTabellaBase();
+			nuova.TestataTB = new TestaTabellaBase { Descrizione = "Clienti", CaricamentoAutomaticoDatiInCategorie = "N", Generale = "S", Schedulazione = "N" };
+			nuova.CorpoTB = new List<CorpoTabellaBase> {
+				new CorpoTabellaBase { Nome = "Codice", DescrizioneCategoria = "Codice", Tipo = "A", Lunghezza = 20, Posizione = 1, ChiavePrimaria = "S", Obbligatorio = "S", Univoco = "N", Visibile = "S", Autoincrementante = "N", ValDefault = "" },
+				new CorpoTabellaBase { Nome = "Ragione", DescrizioneCategoria = "Ragione", Tipo = "A", Lunghezza = 20, Posizione = 2, ChiavePrimaria = "N", Obbligatorio = "N", Univoco = "N", Visibile = "S", Autoincrementante = "N", ValDefault = "" } };
+			nuova.DirittiGruppi = ClsDirittiGruppi.GetDirittiGruppiDaOggetto("T", 0);
+			nuova.DirittiDitta = ClsDirittiDitta.GetDirittiDittaDaOggetto(ClsFramework.CodiceDitta, "T", 0);
+			Assert.True(nuova.CreaTabellaBase(), Messaggi());
+			int codice = ClsTabellaBase.GetTestateTabellaBaseOrderBy("Descrizione").Single(t => t.Descrizione == "Clienti").Codice.Value;
+			ClsTabellaBase clienti = new ClsTabellaBase(codice);
+			Assert.True(clienti.InsertTabDinamicaTabellaBase(clienti.CorpoTB.Select(c => new ClsValoriCorpoTabellaBase { CorpoTabellaBase = c, Valore = c.Nome == "Codice" ? "C01" : "Rossi Spa" }).ToList(), true) != -1, Messaggi());
+
+			frm_AlimentaTabellaBase form = Apri<frm_AlimentaTabellaBase>("rdmStrumentiTabelleBaseAlimenta");
+			Campo<RadDropDownList>(form, "cmbTabBase").SelectedValue = codice;
+			RadGridView grd = Campo<RadGridView>(form, "grdTabellaBase");
+			grd.Focus();
+			Assert.Single(grd.Rows).Cells["Codice"].BeginEdit();
+			Assert.False(grd.IsInEditMode, Messaggi());
+		}
 	}
 }
