@@ -394,15 +394,24 @@ namespace TelerikWinFormGriglie
                 // check below then skips the lookup.
                 int iCaricaCorpoSelez = Convert.ToInt32(((Telerik.WinControls.UI.RadDropDownListEditor)sender).Value);
 
-                // The selected CodCampo is used as a 1-based position in collTipiDocumento_Campi:
-                // value 3 reads element [2].
-                if (iCaricaCorpoSelez > 0 && iCaricaCorpoSelez <= collTipiDocumento_Campi.Count)
+                // The selected CodCampo is looked up by value in collTipiDocumento_Campi.
+                CorpoTipoDocumento campo = null;
+                for (int i = 0; iCaricaCorpoSelez > 0 && i < collTipiDocumento_Campi.Count; i++)
                 {
-                    grd.CurrentRow.Cells["Lunghezza"].Value = collTipiDocumento_Campi[iCaricaCorpoSelez - 1].Lunghezza;
-                    grd.CurrentRow.Cells["ProgressivoNumerico"].Value = collTipiDocumento_Campi[iCaricaCorpoSelez - 1].ProgressivoNumerico;
-                    grd.CurrentRow.Cells["ProgressivoDataDa"].Value = collTipiDocumento_Campi[iCaricaCorpoSelez - 1].ProgressivoDataDa;
-                    grd.CurrentRow.Cells["ProgressivoDataA"].Value = collTipiDocumento_Campi[iCaricaCorpoSelez - 1].ProgressivoDataA;
-                    grd.CurrentRow.Cells["Tipo"].Value = collTipiDocumento_Campi[iCaricaCorpoSelez - 1].Tipo;
+                    if (collTipiDocumento_Campi[i].CodCampo == iCaricaCorpoSelez)
+                    {
+                        campo = collTipiDocumento_Campi[i];
+                        break;
+                    }
+                }
+
+                if (campo != null)
+                {
+                    grd.CurrentRow.Cells["Lunghezza"].Value = campo.Lunghezza;
+                    grd.CurrentRow.Cells["ProgressivoNumerico"].Value = campo.ProgressivoNumerico;
+                    grd.CurrentRow.Cells["ProgressivoDataDa"].Value = campo.ProgressivoDataDa;
+                    grd.CurrentRow.Cells["ProgressivoDataA"].Value = campo.ProgressivoDataA;
+                    grd.CurrentRow.Cells["Tipo"].Value = campo.Tipo;
                 }
 
 
@@ -714,7 +723,7 @@ namespace TelerikWinFormGriglie
                 collTipiDocumento_Campi = CorpoTipoDocumento.GetByCodTipoDocumento(tipoDocumento);
             }
 
-            // Every mapping row is reset, including its category keys, because the old mappings
+            // Every mapping row is reset, keeping its category keys, because the old mappings
             // point to fields of the previous type. Saving is needed to store the reset.
             foreach (ClsAsCategorieDocumentiCorpo item in collCategorieCampi)
             {
@@ -725,9 +734,6 @@ namespace TelerikWinFormGriglie
                 item.ProgressivoDataA = false;
                 item.ProgressivoDataDa = false;
                 item.Descrizione = "";
-                item.CodCategoria = null;
-                item.CodCampoCategoria = null;
-                item.CodCampo = null;
                 item.CodTipoDocumento = null;
                 item.CampoRottura = false;
                 item.Obbligatorio = false;
