@@ -242,7 +242,7 @@ namespace TelerikWinFormGriglie
 				#region Colonne
 				//carico le colonne della griglia
 				this.grdCategorieOggetti.Columns.Clear();
-				Telerik.WinControls.UI.GridViewComboBoxColumn colCategoria = new Telerik.WinControls.UI.GridViewComboBoxColumn("Categoria");
+				Telerik.WinControls.UI.GridViewComboBoxColumn colCategoria = new Telerik.WinControls.UI.GridViewComboBoxColumn("CodCategoria");
 				colCategoria.HeaderText = "Categoria";
 				colCategoria.Width = 150;
 				colCategoria.FieldName = "CodCategoria";
@@ -267,7 +267,8 @@ namespace TelerikWinFormGriglie
 				// visibility.
 				Lanveren.BusinessObject.GestoreFramework.ClsBusOggetti rigaBus = this.coll_BusOggetti.Find(x => x.Codice == CodOggettoBus);
 
-				Telerik.WinControls.UI.GridViewComboBoxColumn colComboTipologiaOggetto = new Telerik.WinControls.UI.GridViewComboBoxColumn("Tipologia Oggetto");
+				Telerik.WinControls.UI.GridViewComboBoxColumn colComboTipologiaOggetto = new Telerik.WinControls.UI.GridViewComboBoxColumn("TipologiaOggetto");
+				colComboTipologiaOggetto.HeaderText = "Tipologia Oggetto";
 				colComboTipologiaOggetto.FieldName = "TipologiaOggetto";
 				colComboTipologiaOggetto.Width = 150;
 				if (rigaBus != null)
@@ -1159,7 +1160,7 @@ namespace TelerikWinFormGriglie
 
 		/// <summary>
 		/// New rows sit at the bottom of both grids, so moving to the last row and editing its
-		/// first cell starts a new row in the focused grid.
+		/// first visible cell starts a new row in the focused grid.
 		/// </summary>
 		private void btnNuovaRiga_Click(object sender, EventArgs e)
 		{
@@ -1168,7 +1169,7 @@ namespace TelerikWinFormGriglie
 				if (this.ActiveControl.Name == this.grdCampi.Name)
 				{
 					ClsWinFormGriglie.MoveCursorToLastRow(this.grdCampi);
-					this.grdCampi.CurrentRow.Cells[0].BeginEdit();
+					this.grdCampi.CurrentRow.Cells["CodiceCampoBed"].BeginEdit();
 				}
 				else
 				{
@@ -1418,7 +1419,7 @@ namespace TelerikWinFormGriglie
 				bool bEccezioniGenerali;
 				bool bLogCreato = this.CheckCorrettezzaAssociazione(bControlloGenerale, out bEccezioniGenerali);
 				// Errors are offered only when the check returned false with flagged exceptions;
-				// every other outcome shows the success message. Choosing Retry opens the log file
+				// a true result shows the success message. Choosing Retry opens the log file
 				// in a viewer.
 				if (!bLogCreato && bEccezioniGenerali)
 				{
@@ -1435,7 +1436,7 @@ namespace TelerikWinFormGriglie
 						VisLog.Select();
 					}
 				}
-				else
+				else if (bLogCreato)
 				{
 					if (bControlloGenerale)
 						Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore.CHECK_CORRECTNESS_ASSOCIATIONS_OK, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.INFORMAZIONE);
