@@ -285,7 +285,7 @@ namespace TelerikWinFormGriglie
             {
                 if (this.grdBusDitte.CurrentRow != grdBusDitte.Rows[j])
                 {
-                    string test = this.grdBusDitte.Rows[j].Cells["DittaBusinessCmb"].Value.ToString();
+                    string test = Convert.ToString(this.grdBusDitte.Rows[j].Cells["DittaBusinessCmb"].Value);
                     foreach (ClsTabanaz risultas in risultato)
                     {
                         if (risultas.CodDitt == test)
@@ -310,7 +310,7 @@ namespace TelerikWinFormGriglie
             {
                 if (this.grdBusDitte.CurrentRow != grdBusDitte.Rows[j])
                 {
-                    string test = this.grdBusDitte.Rows[j].Cells["DittaBedCmb"].Value.ToString();
+                    string test = Convert.ToString(this.grdBusDitte.Rows[j].Cells["DittaBedCmb"].Value);
                     foreach (ClsDitte risultas in risultato)
                     {
                         if (risultas.Codice == test)

@@ -168,7 +168,7 @@ namespace TelerikWinFormGriglie
 							// The match ignores case and surrounding spaces and skips the row
 							// being edited. A duplicate cancels the edit and leaves bEditMode
 							// unchanged.
-							if (this.grdBusUtenti.Rows[i].Cells[this.grdBusUtenti.CurrentColumn.FieldName.ToString()].Value.ToString().Trim().ToLower() == e.Value.ToString().Trim().ToLower())
+							if (Convert.ToString(this.grdBusUtenti.Rows[i].Cells[this.grdBusUtenti.CurrentColumn.FieldName.ToString()].Value).Trim().ToLower() == Convert.ToString(e.Value).Trim().ToLower())
 							{
 								ClsException.GestException(enumErrore.ValoreGiaPresente, enumErrorType.ERRORE);
 								e.Cancel = true;
@@ -209,7 +209,7 @@ namespace TelerikWinFormGriglie
 				{
 					if (this.grdBusUtenti.CurrentRow != this.grdBusUtenti.Rows[r])
 					{
-						string CmbUtenteBusiness = this.grdBusUtenti.Rows[r].Cells["UtenteBusinessCmb"].Value.ToString().Trim().ToLower();
+						string CmbUtenteBusiness = Convert.ToString(this.grdBusUtenti.Rows[r].Cells["UtenteBusinessCmb"].Value).Trim().ToLower();
 						foreach (ClsOperat objOper in Operatori)
 						{
 							if (objOper.OpNome.Trim().ToLower() == CmbUtenteBusiness)
@@ -235,7 +235,7 @@ namespace TelerikWinFormGriglie
 			{
 				if (this.grdBusUtenti.CurrentRow != this.grdBusUtenti.Rows[r])
 				{
-					string CmbUtenteBed = this.grdBusUtenti.Rows[r].Cells["UtenteBedCmb"].Value.ToString().Trim().ToLower();
+					string CmbUtenteBed = Convert.ToString(this.grdBusUtenti.Rows[r].Cells["UtenteBedCmb"].Value).Trim().ToLower();
 					foreach (ClsUtenti objUtenti in Utenti)
 					{
 						if (objUtenti.Login.Trim().ToLower() == CmbUtenteBed)
@@ -268,8 +268,10 @@ namespace TelerikWinFormGriglie
 		}
 		private void btnSalvaEsci_Click(object sender, EventArgs e)
 		{
-			Salva();
-			this.Close();
+			if (Salva())
+			{
+				this.Close();
+			}
 			return;
 		}
 		private void btnEliminaRiga_Click(object sender, EventArgs e)
@@ -438,6 +440,7 @@ namespace TelerikWinFormGriglie
 				}
 				bEditMode = false;
 				LoadGriglia();
+				risultato = true;
 			}
 			catch (Exception exc)
 			{
