@@ -110,13 +110,13 @@ namespace TelerikWinFormGriglie
                 if (e.Row == null) { return; }
                 if (e.Column == null) { return; }
                 // Null values leave before any check, including the '|' check.
-                if (e.Row.Cells[e.Column.Name].Value == null) { return; }
+                if (e.Value == null) { return; }
 
                 if (e.Column.Name == "Codice")
                 {
                     // The duplicate check runs only when the value changed, so re-confirming a
                     // row's own code does not match itself.
-                    if (e.OldValue.ToString() != e.Value.ToString())
+                    if (e.OldValue == null || e.OldValue.ToString() != e.Value.ToString())
                     {// controlla che non sia già stato inserito
                         // Uniqueness is checked only against the list loaded by ReloadGrid, not
                         // against the store.

@@ -197,6 +197,19 @@ namespace Forms.Tests
 			Assert.DoesNotContain(clsErrori.GetErrorDescription(enumErrore.C2303_OPERAZIONECONCLUSA), Messaggi());
 		}
 
+		// F. A code typed into the new row that another class already has is refused while the cell is validated.
+		[Fact]
+		public void F_ClassiRaggruppamento_RefusesADuplicateCodeInTheNewRow()
+		{
+			Valore("INSERT INTO AS_ClassiRaggruppamento (Codice, Descrizione) VALUES ('FATT', 'Fatture')");
+			frm_ClassiRaggruppamento form = Apri<frm_ClassiRaggruppamento>("rdmImpostazioniArchivSostClassiRagg");
+			RadGridView grd = Campo<RadGridView>(form, "grd");
+			grd.MasterView.TableAddNewRow.IsCurrent = true;
+			CellValidatingEventArgs e = new CellValidatingEventArgs(grd.CurrentRow, grd.Columns["Codice"], "FATT", null, null);
+			form.GetType().GetMethod("grd_CellValidating", BindingFlags.Instance | BindingFlags.NonPublic).Invoke(form, new object[] { grd, e });
+			Assert.True(e.Cancel, Messaggi());
+		}
+
 		// B. A base table's key cannot be edited in its first row either (the update would look the row up by the new key).
 		[Fact]
 		public void B_AlimentaTabellaBase_LocksTheKeyOfTheFirstRow()
