@@ -457,6 +457,7 @@ namespace TorroTia
         private void grdTesta_UserDeletingRow(object sender, GridViewRowCancelEventArgs e)
         {
             Delete();
+            e.Cancel = true;
         }
 
         private void grdTesta_CellBeginEdit(object sender, GridViewCellCancelEventArgs e)
@@ -614,6 +615,7 @@ namespace TorroTia
         private void grdCorpo_UserDeletingRow(object sender, GridViewRowCancelEventArgs e)
         {
             this.DeleteCorpo();
+            e.Cancel = true;
         }
 
         private void grdCorpo_CellBeginEdit(object sender, GridViewCellCancelEventArgs e)

@@ -226,6 +226,7 @@ namespace TelerikWinFormGriglie
         private void grdRecord_UserDeletingRow(object sender, GridViewRowCancelEventArgs e)
         {
             Delete();
+            e.Cancel = true;
         }
 
         /// <summary>

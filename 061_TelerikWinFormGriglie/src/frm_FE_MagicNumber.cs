@@ -244,6 +244,7 @@ public partial class frm_FE_MagicNumber : VELTADEX_RadForm
     private void grdRecord_UserDeletingRow(object sender, GridViewRowCancelEventArgs e)
     {
         this.Delete();
+        e.Cancel = true;
     }
 
     private void grdRecord_CellBeginEdit(object sender, GridViewCellCancelEventArgs e)
