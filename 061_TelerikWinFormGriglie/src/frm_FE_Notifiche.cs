@@ -232,13 +232,13 @@ namespace TelerikWinFormGriglie
                 }
                 if (ret.Count == 0)
                 {
-                    // Fallback when nothing ticked qualifies: open the current row's document. If
-                    // CurrentRow is null the dereference throws, and the catch logs errGetDoc and
-                    // returns an empty dictionary.
+                    // Fallback when nothing ticked qualifies: open the current row's document if the
+                    // user has a permission on it. If CurrentRow is null the dereference throws, and the
+                    // catch logs errGetDoc and returns an empty dictionary.
                     var consolle = (ClsFE_Consolle_Notifiche)this.grdConsolle_Notifiche.CurrentRow.DataBoundItem;
                     if (consolle.CodiceCategoria.HasValue)
                     {
-                        if (consolle.ChiaveRecordCategoria.HasValue)
+                        if (consolle.ChiaveRecordCategoria.HasValue && ClsDocumento.GetPermessoDocumento(consolle.CodiceCategoria.Value, consolle.ChiaveRecordCategoria.Value) != ClsStrutture.enumPermessi.Nessuno)
                         {
                             List<int> Lst = new List<int>();
                             Lst.Add(consolle.ChiaveRecordCategoria.Value);
@@ -334,7 +334,8 @@ namespace TelerikWinFormGriglie
                     var err = "";
                     bool bEsito = true;
                     // Relies on GetListaSelezionatiForDelete having just unticked the rows without
-                    // Modifica permission; every row still ticked is deleted.
+                    // Modifica permission; every row still ticked goes to Delete, which itself refuses
+                    // a row without category code and record key, or without Proprietario permission.
                     foreach (var documento in notificheColl)
                     {
                         if (documento.Selezionata)
