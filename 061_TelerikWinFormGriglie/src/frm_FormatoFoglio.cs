@@ -216,12 +216,12 @@ namespace TelerikWinFormGriglie {
             bool result = false;
             try
             {
+                grdFormatoFogli.EndEdit();
                 foreach (GridViewRowInfo rowInfo in grdFormatoFogli.Rows)
                 {
-                    // This checks the grid's edit state, not the row's, so on one call either
-                    // every row is updated or none is. A row that fails conversion yields null,
+                    // Only rows modified in the grid are updated. A row that fails conversion yields null,
                     // the Update call then throws, and the catch makes Salva return false.
-                    if (grdFormatoFogli.IsInEditMode)
+                    if (rowInfo.IsModified)
                     {
                         ValorizzaByRecordGriglia(rowInfo).Update();
                     }                    
