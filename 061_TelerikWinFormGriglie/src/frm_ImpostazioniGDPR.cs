@@ -155,6 +155,8 @@ namespace TelerikWinFormGriglie
     {
       try
       {
+        ClsCategoria.OnElaborazioneStato -= new EventHandler<EventArgsElaborazione>(objUtility_ElaborazioneStato);
+
         // Commits a cell still in edit so its CellEndEdit handler sets the change flag before the
         // flags are checked.
         grdCategorie.EndEdit();
@@ -684,6 +686,7 @@ namespace TelerikWinFormGriglie
     {
       prBarElaborazione.Text = " ";
       prBarElaborazione.Visible = true;
+      ClsCategoria.OnElaborazioneStato -= new EventHandler<EventArgsElaborazione>(objUtility_ElaborazioneStato);
       ClsCategoria.OnElaborazioneStato += new EventHandler<EventArgsElaborazione>(objUtility_ElaborazioneStato);
 
       grdDocumentiCriptati.EndEdit();
@@ -800,6 +803,7 @@ namespace TelerikWinFormGriglie
 
       prBarElaborazione.Text = " ";
       prBarElaborazione.Visible = true;
+      ClsCategoria.OnElaborazioneStato -= new EventHandler<EventArgsElaborazione>(objUtility_ElaborazioneStato);
       ClsCategoria.OnElaborazioneStato += new EventHandler<EventArgsElaborazione>(objUtility_ElaborazioneStato);
 
       DialogResultBF iRisposta = ClsMessaggioCustom.showOptionCorrenteTutteAnnulla(clsErrori.GetErrorDescription(enumErrore.GDPR_DECRIPTO, Categoria.Descrizione));
@@ -894,6 +898,7 @@ namespace TelerikWinFormGriglie
       DialogResultBF iRisposta = ClsMessaggioCustom.showOptionCorrenteTutteAnnulla(clsErrori.GetErrorDescription(enumErrore.GDPR_VERIFICA_CRIPTOGRAFIA, Categoria.Descrizione));
       prBarElaborazione.Visible = true;
       prBarElaborazione.Visible = true;
+      ClsCategoria.OnElaborazioneStato -= new EventHandler<EventArgsElaborazione>(objUtility_ElaborazioneStato);
       ClsCategoria.OnElaborazioneStato += new EventHandler<EventArgsElaborazione>(objUtility_ElaborazioneStato);
       
       if (iRisposta == DialogResultBF.Continua)
@@ -922,7 +927,7 @@ namespace TelerikWinFormGriglie
 
           string sError = "";
           ClsCategoria.VerificaCategoria(Item.Codice.Value, ref sError);
-          if (string.IsNullOrEmpty(sError))
+          if (!string.IsNullOrEmpty(sError))
             sMessagio += sError;
           else
           {

@@ -1,9 +1,12 @@
 using System;
+using System.Collections.Generic;
 using System.IO;
 using System.IO.Compression;
 using System.Linq;
 using System.Reflection;
 using System.Windows.Forms;
+using Lanveren.BusinessObject.GestoreFramework;
+using Lanveren.BusinessObject.Utilities.Utility;
 using Telerik.WinControls.UI;
 using TelerikWinFormGriglie;
 using Xunit;
@@ -56,6 +59,26 @@ namespace Forms.Tests
 			using (ZipArchive xlsx = ZipFile.OpenRead(file))
 				Assert.Contains("Cancellazione", new StreamReader(xlsx.GetEntry("xl/sharedStrings.xml").Open()).ReadToEnd());
 			File.Delete(file);
+		}
+
+		// The check of every category (Verifica categoria, Tutte) reports a category whose documents are all in order as
+		// checked.
+		[Fact]
+		public void ImpostazioniGDPR_VerificaTutteReportsTheCheckedCategory()
+		{
+			ClsCategoria cat = new ClsCategoria { TestataCAT = new TestaCategoria { Descrizione = "Contratti", TipoProtocollo = "", SerieProtocollo = "" },
+				UtenteVisibilita = ClsUtenteVisibilita.GetUtenteVisibilita(0), BarcodeMappatura = ClsBarcodeMappatura.GetBarcodeMappatura(0) };
+			cat.CorpoCAT = new List<CorpoCategoria> { new CorpoCategoria { Nome = "Cliente", Descrizione = "Cliente", Tipo = "A", Lunghezza = 50, Posizione = 1,
+				Visibile = true, NumCampo = 0, CodCampo = 0, CodGruppo = 0, CodTabella = 0, CodCategoria = 0, ValDefault = "" } };
+			Assert.True(cat.SalvaCategoria(ClsStrutture.enumOperazione.Nuovo), Messaggi());
+			Dialogo<frm_ImpostazioniGDPR>(d =>
+			{
+				Dialogo<frm_Messaggio_Custom>(f => Campo<Panel>(f, "pnlPulsanti").Controls.OfType<Button>().Single(b => b.Text == "Tutte").PerformClick());
+				Esegui(d, "btnVerificaCategoria_Click");
+			});
+			Menu("rdmImpostazioniGdpr");
+			string rapporto = dialoghi.Single(t => t.Contains("Elaborazione categoria"));
+			Assert.Contains(clsErrori.GetErrorDescription(enumErrore.GDPR_OPERAZIONE_COMPLETATA, "Contratti"), rapporto);
 		}
 	}
 }
