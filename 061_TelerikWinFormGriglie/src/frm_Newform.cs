@@ -304,6 +304,7 @@ namespace TelerikWinFormGriglie
             // Delete asks for confirmation and works on every selected row, not only the row that
             // raised the event.
             this.Delete();
+            e.Cancel = true;
         }
 
         private void grdRecord_CellBeginEdit(object sender, Telerik.WinControls.UI.GridViewCellCancelEventArgs e)
@@ -565,6 +566,7 @@ namespace TelerikWinFormGriglie
 
                     // The flag is cleared even when no bound object was found to save.
                     IsStateListChanged = false;
+                    this.initialValuesGridView = new Dictionary<int, object>();
                     UpdateStatusBar();
                 }
 
@@ -621,10 +623,11 @@ namespace TelerikWinFormGriglie
                                 }
                             }
                         }
+
+                        // The flag is cleared only when the user confirms the deletion.
+                        IsStateListChanged = false;
                     }
 
-                    // The flag is cleared even when the user cancels the confirmation.
-                    IsStateListChanged = false;
                     UpdateStatusBar();
                 }
             }
