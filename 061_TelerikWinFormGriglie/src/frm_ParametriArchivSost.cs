@@ -90,7 +90,7 @@ namespace TelerikWinFormGriglie
 
                 if (cmbRicevute.SelectedValue != null)
                 {
-                    if (!String.IsNullOrEmpty(cmbRicevute.SelectedValue.ToString()))
+                    if (!String.IsNullOrEmpty(cmbRicevute.SelectedValue.ToString()) && Convert.ToInt32(cmbRicevute.SelectedValue.ToString()) != 0)
                         oParam.idCategorieRicevute = Convert.ToInt32(cmbRicevute.SelectedValue.ToString());
                 }
 

@@ -233,5 +233,18 @@ namespace Forms.Tests
 			Assert.Single(grd.Rows).Cells["Codice"].BeginEdit();
 			Assert.False(grd.IsInEditMode, Messaggi());
 		}
+
+		// F. Digital preservation: the parameters saved with the receipts category box on its empty entry (the one the
+		// screen adds, code 0) store no category in ASFD_Parametri.
+		[Fact]
+		public void F_ParametriArchivSost_SavesNoReceiptsCategory()
+		{
+			Valore("INSERT INTO ASFD_Parametri (id) VALUES (1)");
+			frm_ParametriArchivSost form = Apri<frm_ParametriArchivSost>("rdmImpostazioniArchivSostParametri");
+			Campo<RadDropDownList>(form, "cmbRicevute").SelectedValue = 0;
+			Esegui(form, "btnSalva_Click");
+			Assert.True(errori.Count == 0, Messaggi());
+			Assert.IsType<DBNull>(Valore("SELECT idCategorieRicevute FROM ASFD_Parametri WHERE id = 1"));
+		}
 	}
 }
