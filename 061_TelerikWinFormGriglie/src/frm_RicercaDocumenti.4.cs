@@ -386,8 +386,8 @@ namespace TelerikWinFormGriglie
                     // list do not trigger LoadRicerca.
                     bAttivaCaricamento = false;
                     LoadDll();
-                    this.ddlRicerche_SelectedIndexChanged(this, null);
                     bAttivaCaricamento = true;
+                    this.ddlRicerche_SelectedIndexChanged(this, null);
                 }
             }
             catch (Exception ex)
@@ -612,7 +612,7 @@ namespace TelerikWinFormGriglie
 
                 if (txtTmp.Tag.ToString() == Utility.Tipo.GetIntero() || txtTmp.Tag.ToString() == "N")
                 {
-                    System.Text.RegularExpressions.Regex filtroNumericoDecimali = new System.Text.RegularExpressions.Regex(@"^([0-9]*|\d*\.\d{1}?\d*)$");
+                    System.Text.RegularExpressions.Regex filtroNumericoDecimali = new System.Text.RegularExpressions.Regex(@"^([0-9]*|\d*\.\d*)$");
                     if (!filtroNumericoDecimali.IsMatch(txtTmp.Text))
                     {
                         // Text that does not match empties the whole box, not just the last
