@@ -312,7 +312,7 @@ namespace TelerikWinFormGriglie
                         // The parsed value is compared through Convert.ToInt16, which rounds to
                         // the nearest integer with halves going to even: "12.4" and "12.5" are
                         // both compared as 12, "13.5" as 14.
-                        List<TestaTipoDocumento> l = collTipiDocumento_Testata.FindAll(delegate (TestaTipoDocumento x) { return x.Codice.Value == Convert.ToInt16(valore); });
+                        List<TestaTipoDocumento> l = collTipiDocumento_Testata.FindAll(delegate (TestaTipoDocumento x) { return x.Codice.HasValue && x.Codice.Value == Convert.ToInt16(valore); });
                         if (l != null && l.Count > 0)
                         {
                             ClsException.GestException(enumErrore._409, enumErrorType.ERRORE);
@@ -340,8 +340,8 @@ namespace TelerikWinFormGriglie
                             return;
                         }
 
-                        List<TestaTipoDocumento> l = collTipiDocumento_Testata.FindAll(delegate (TestaTipoDocumento x) { return x.Descrizione == e.Value.ToString(); });
-                        if (l != null && l.Count > 1)
+                        List<TestaTipoDocumento> l = collTipiDocumento_Testata.FindAll(delegate (TestaTipoDocumento x) { return !ReferenceEquals(x, e.Row.DataBoundItem) && x.Descrizione == e.Value.ToString(); });
+                        if (l != null && l.Count > 0)
                         {
                             ClsException.GestException(enumErrore._1231, enumErrorType.ERRORE);
                             e.Row.Cells[e.Column.Name].Value = e.OldValue;
@@ -379,9 +379,14 @@ namespace TelerikWinFormGriglie
                         }
                         // On failure the flag stays set and SalvaCorpo is skipped, so the prompt
                         // appears again on the next row change.
+                        e.Cancel = true;
                         return;
                     }
-                    SalvaCorpo();
+                    if (!SalvaCorpo())
+                    {
+                        e.Cancel = true;
+                        return;
+                    }
                     bEffettuateModificheCampi = false;
                 }
             }
@@ -545,8 +550,8 @@ namespace TelerikWinFormGriglie
                     }
                     // Descriptions are compared upper-cased and trimmed, so "Data " and "data"
                     // count as the same.
-                    List<CorpoTipoDocumento> l = collTipiDocumento_Campi.FindAll(delegate (CorpoTipoDocumento x) { return (x.Descrizione != null && x.Descrizione?.ToUpper().Trim() == desc); });
-                    if (l != null && l.Count > 1)
+                    List<CorpoTipoDocumento> l = collTipiDocumento_Campi.FindAll(delegate (CorpoTipoDocumento x) { return (!ReferenceEquals(x, e.Row.DataBoundItem) && x.Descrizione != null && x.Descrizione?.ToUpper().Trim() == desc); });
+                    if (l != null && l.Count > 0)
                     {
                         ClsException.GestException(string.Format("Attenzione! Il valore {0} della colonna {1} è già presente per il tipo documento.", e.Value, e.Column.Name), enumErrorType.ERRORE, "grdCampi_CellValidating");
                         e.Row.Cells[e.Column.Name].Value = e.OldValue;
