@@ -247,7 +247,17 @@ namespace TelerikWinFormGriglie
                 return;
             }
 
-            ClsAS_VisibilitaVerificatore visibilita = (ClsAS_VisibilitaVerificatore)this.grGrid.CurrentRow.DataBoundItem;
+            if (this.grGrid.CurrentRow == null)
+            {
+                return;
+            }
+
+            ClsAS_VisibilitaVerificatore visibilita = this.grGrid.CurrentRow.DataBoundItem as ClsAS_VisibilitaVerificatore;
+            if (visibilita == null)
+            {
+                return;
+            }
+
             string sqlErr = "";
 
             if (!visibilita.Delete(out sqlErr))
