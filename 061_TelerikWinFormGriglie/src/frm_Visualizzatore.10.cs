@@ -177,9 +177,15 @@ namespace TelerikWinFormGriglie
                 // Error popups are turned off during the per-category query so that a search
                 // across many categories does not show one message per category.
                 Lanveren.BusinessObject.Utilities.Utility.ClsException.VisualizzaMessaggio = false;
-                // The filters are joined with OR: any one matching attribute is enough.
-                listaDocs = Lanveren.BusinessObject.GestoreFramework.ClsDocumento.GetListaDocumenti(CodiceCategoria, listaFiltri, " OR ");
-                Lanveren.BusinessObject.Utilities.Utility.ClsException.VisualizzaMessaggio = true;
+                try
+                {
+                    // The filters are joined with OR: any one matching attribute is enough.
+                    listaDocs = Lanveren.BusinessObject.GestoreFramework.ClsDocumento.GetListaDocumenti(CodiceCategoria, listaFiltri, " OR ");
+                }
+                finally
+                {
+                    Lanveren.BusinessObject.Utilities.Utility.ClsException.VisualizzaMessaggio = true;
+                }
             }
             catch (Exception)
             {
@@ -388,6 +394,7 @@ namespace TelerikWinFormGriglie
             {
                 ucLotti.Dispose();
             }
+            base.Dispose();
             GC.SuppressFinalize(this);
         }
 
