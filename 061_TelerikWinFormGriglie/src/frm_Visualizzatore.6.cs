@@ -105,14 +105,22 @@ namespace TelerikWinFormGriglie
 
         /// <summary>
         /// The out parameter and the field end up as the same list instance, so the filters added
-        /// by GetFiltroBase are visible through both. The boolean result of GetFiltroBase is
-        /// discarded here.
+        /// by GetFiltroBase are visible through both. When GetFiltroBase returns false, a filter on
+        /// IdCampo 0 is added so that no saved document matches.
         /// </summary>
         private void ImpostaFiltribase(int codiceCategoria, out List<ClsFiltroGenerico> lstFiltri)
         {
             // Assign before filling so the caller receives the same list that is populated next.
             lstFiltri = this.lstFiltriDocCorrente;
-            GetFiltroBase(codiceCategoria, this.lstFiltriDocCorrente);
+            if (!GetFiltroBase(codiceCategoria, this.lstFiltriDocCorrente))
+            {
+                ClsFiltroGenerico filtroNessuno = new ClsFiltroGenerico();
+                filtroNessuno.NomeFiltro = "IdCampo";
+                filtroNessuno.Operatore = "=";
+                filtroNessuno.Valore = "0";
+                filtroNessuno.Tipo = Tipo.GetTipoGenericByLettera("N");
+                this.lstFiltriDocCorrente.Add(filtroNessuno);
+            }
         }
 
         /// <summary>
