@@ -207,11 +207,10 @@ namespace TelerikWinFormGriglie
             this.bCallByDuplica = DaDuplica;
             this.bSdk = bProvieneSDK;
             this.docDaDuplicare = doc;
-            // Find throws if no body value has a CorpoCat named "NomeFileOriginale" only when the
-            // result is null and .Valore is read; a document without that field makes this
-            // constructor throw.
+            // If no body value has a CorpoCat named "NomeFileOriginale" the original file name is
+            // left empty.
             if (docDaDuplicare != null && docDaDuplicare.ValoriCorpo != null)
-                snomeFileduplicato = docDaDuplicare.ValoriCorpo.Find(c => c.CorpoCat.Nome.Equals("NomeFileOriginale")).Valore;
+                snomeFileduplicato = docDaDuplicare.ValoriCorpo.Find(c => c.CorpoCat.Nome.Equals("NomeFileOriginale"))?.Valore ?? string.Empty;
 
             this.AttivaVisualizzazioneInserimento = bInserimento;
             frmVisualizzatore();
@@ -756,10 +755,9 @@ namespace TelerikWinFormGriglie
                     ClsException.GestException(msg, enumErrorType.ATTENZIONE, "btnExportAll_Click");
                     return;
                 }
-                // lDocumenti is the same list object as listaDocumenti unless replaced by the SDK
-                // list, so the removals below also remove documents from the list shown in the
-                // form.
-                List<Documento> lDocumenti = listaDocumenti;
+                // lDocumenti is a copy of listaDocumenti unless replaced by the SDK list, so the
+                // removals below do not change the list shown in the form.
+                List<Documento> lDocumenti = listaDocumenti != null ? new List<Documento>(listaDocumenti) : null;
 
                 if (bSdk && listaDocumentiSDK != null)
                 {
