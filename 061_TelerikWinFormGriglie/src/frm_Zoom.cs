@@ -229,7 +229,7 @@ namespace TelerikWinFormGriglie
                             Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore.GestioneFiltriFormException, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE);
                         }
 
-                        this.grd.DataSource = Lanveren.BusinessObject.GestoreFramework.TestaFascicolo.GetAllCollection();
+                        this.grd.DataSource = this.categoriaCorrente.GetRecordCategoria(true, Convert.ToInt32(txtTop.Text), lstFiltriFormCorrente, " AND ", GetOrdinamento(), String.Empty);
 
                         Lanveren.BusinessObject.Utilities.ClsUtilityTelerik.ImpostaLarghezza(this.grd);
                     }
