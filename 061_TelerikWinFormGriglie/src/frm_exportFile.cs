@@ -566,14 +566,17 @@ public class frm_exportFile : VELTADEX_RadForm
                     num--;
             }
 
-            using FileStream fileStream = new FileStream(_destFilename, FileMode.OpenOrCreate, FileAccess.ReadWrite);
+            using FileStream fileStream = new FileStream(_destFilename, FileMode.Create, FileAccess.ReadWrite);
             imageEncoder.SaveImage(imagesCorrente[num], fileStream);
             flag = true;
         }
         else
         {
             if (imagesCorrente.Count > 1)
+            {
                 imagesCorrente.SaveSync(_destFilename, imageEncoder);
+                return true;
+            }
 
             return false;
         }
