@@ -729,9 +729,10 @@ namespace TelerikWinFormGriglie
                 string sMsgErr = String.Empty;
                 grdLottiGestione.EndEdit();
 
+                GridViewRowInfo rigaModificata = grdLottiGestione.MasterView.CurrentRow;
                 ClsWinFormGriglie.MoveCursorToNextRow(grdLottiGestione);
 
-                if (SalvaRiga(grdLottiGestione.MasterView.CurrentRow, out sMsgErr) == true)
+                if (SalvaRiga(rigaModificata, out sMsgErr) == true)
                     ClsException.GestException(enumErrore.msgOperazioneRiuscita, Utility.enumErrorType.INFORMAZIONE);
                 else
                 {
