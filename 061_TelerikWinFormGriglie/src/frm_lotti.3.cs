@@ -511,8 +511,11 @@ namespace TelerikWinFormGriglie
                                     // fails.
                                     if (Path.GetExtension(nomeFile).ToLower() == ".xml")
                                     {
-                                        objConNot.NomeFileOriginale = nomeFileOriginale;
-                                        salva = true;
+                                        if (objConNot != null)
+                                        {
+                                            objConNot.NomeFileOriginale = nomeFileOriginale;
+                                            salva = true;
+                                        }
                                     }
                                     else if (Cls_FE_GestioneNotifiche.LetturaNotificheLocaliEml(CompletePath, out nomeFileOrig) && objConNot != null)
                                     {
