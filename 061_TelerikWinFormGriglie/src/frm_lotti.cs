@@ -289,7 +289,7 @@ public partial class frm_lotti : Lanveren.BusinessObject.Utilities.VELTADEX_RadF
 				if (Lanveren.BusinessObject.GestoreFramework.Cls_Pers_HH_Parametri_Fenberia.IsPersonalizzazioniFenberia())
 				{
 					this.MenuItemActivate(btnInviaDocumentiFenberia);
-					this.MenuItemActivate(btnInviaDocumentiFenberia);
+					this.MenuItemActivate(btnExportPdVZip);
 					this.MenuItemActivate(btnAggiornaStatoFenberia);
 					// The status column is shown only with this personalization. Otherwise it
 					// keeps its designer visibility.
