@@ -255,7 +255,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
         {
             try
             {
-                if (!ClsFunzioni.IsNumeric(percentualeTolleranza.ToString()))
+                if (!percentualeTolleranza.HasValue)
                 {
                     ClsException.GestException("Immettere un valore numerico nel campo percentuale tolleranza", enumErrorType.ERRORE, "ValidazionePercentualeTolleranza");
                     return false;

@@ -48,6 +48,7 @@ namespace Lanveren.BusinessObject.Utilities.Utility
         {
             try
             {
+                if (valore == null) return false;
                 Convert.ToInt64(valore);
                 Convert.ToDouble(valore);
                 return true;
