@@ -89,10 +89,10 @@ namespace Lanveren.BusinessObject.Utilities.Utility
                 List<queryXml> _xml = XDocument.Load(file).Descendants("Query").
                             Select(c => new queryXml
                             {
-                                ordine = (c.Attribute("ordine").Value != null ? Convert.ToInt32(c.Attribute("ordine").Value) : 0),
+                                ordine = (c.Attribute("ordine") != null ? Convert.ToInt32(c.Attribute("ordine").Value) : 0),
                                 query = c.Element("Text").Value,
                                 parametri = c.Elements("Parametri").Elements("parametro").
-                                Select(f => new { f.Value }.ToString()).ToList()
+                                Select(f => f.Value).ToList()
                             }).ToList();
 
                 if (xml == null)

@@ -131,5 +131,23 @@ namespace BusinessFile.Tests
 			SqlCommand upd = new Temi { idTema = 1, NomeRisorsa = "R", Descrizione = "Chiaro", IsTemaScuro = null }.GetUpdateCommand();
 			Assert.Equal("UPDATE Temi SET NomeRisorsa = 'R',Descrizione = 'Chiaro',IsTemaScuro = NULL WHERE idTema = 1", TnetSql.GetSqlQuery(upd));
 		}
+
+		[Fact]
+		public void ClsFile_ReadXml_QueryWithoutOrdine()
+		{
+			// A query of an update file without the ordering attribute is read with ordine 0 and its parameter's name.
+			string file = Path.Combine(Path.GetTempPath(), "corea_xml_" + System.Guid.NewGuid().ToString("N") + ".xml");
+			File.WriteAllText(file, "<Queries><Query><Text>SELECT 1</Text><Parametri><parametro>AziendaBusiness</parametro></Parametri></Query></Queries>");
+			try
+			{
+				queryXml q = Assert.Single(clsFile.ReadXml(new[] { file }));
+				Assert.Equal(0, q.ordine);
+				Assert.Equal("AziendaBusiness", Assert.Single(q.parametri));
+			}
+			finally
+			{
+				File.Delete(file);
+			}
+		}
 	}
 }
