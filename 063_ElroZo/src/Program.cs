@@ -66,6 +66,12 @@ namespace ElroZo
                 }
 
             }
+            else
+            {
+                Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException("La procedura deve essere eseguita indicando un solo parametro (file delle impostazioni di Outlook)", Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERROR_EXCEPTION, "Main");
+                Application.Exit();
+                return;
+            }
             string Ruolo = Assembly.GetExecutingAssembly().Location;
 
             if (string.IsNullOrEmpty(UtenteBF) || string.IsNullOrEmpty(CodDittaBF))
