@@ -457,6 +457,7 @@ namespace TorroTia
         private void grdTesta_UserDeletingRow(object sender, GridViewRowCancelEventArgs e)
         {
             Delete();
+            e.Cancel = true;
         }
 
         private void grdTesta_CellBeginEdit(object sender, GridViewCellCancelEventArgs e)
@@ -614,6 +615,7 @@ namespace TorroTia
         private void grdCorpo_UserDeletingRow(object sender, GridViewRowCancelEventArgs e)
         {
             this.DeleteCorpo();
+            e.Cancel = true;
         }
 
         private void grdCorpo_CellBeginEdit(object sender, GridViewCellCancelEventArgs e)
@@ -983,7 +985,7 @@ namespace TorroTia
             if (this.IsStateListChanged == false)
             {
                 this.grdTesta.CurrentRow = this.grdTesta.MasterView.TableAddNewRow;
-                this.grdTesta.CurrentRow.Cells[0].BeginEdit();
+                this.grdTesta.CurrentRow.Cells["CodCategoria"].BeginEdit();
             }
         }
 
@@ -1017,7 +1019,7 @@ namespace TorroTia
             if (this.IsStateListChangedCorpo == false)
             {
                 this.grdCorpo.CurrentRow = this.grdCorpo.MasterView.TableAddNewRow;
-                this.grdCorpo.CurrentRow.Cells[0].BeginEdit();
+                this.grdCorpo.CurrentRow.Cells["CodiceCampoBed"].BeginEdit();
             }
         }
 

@@ -117,5 +117,134 @@ namespace Forms.Tests
 			Assert.Equal("Documento in attesa", Valore("SELECT Testo FROM WF_Email WHERE wfe_CodiceEmail = 'SOLLECITO'"));
 			Assert.Equal("Il documento attende la sua approvazione.", Valore("SELECT Corpo FROM WF_Email WHERE wfe_CodiceEmail = 'SOLLECITO'"));
 		}
+
+		// B. A category saved on Frm_Categorie resets the dynamic filter's stored layout of that category, not of another one.
+		[Fact]
+		public void B_Categorie_SalvaAzzeraIlLayoutDelFiltroDellaCategoria()
+		{
+			// The category's date fields carry Italian default dates (31/12/2099), as the program runs.
+			System.Globalization.CultureInfo cultura = System.Threading.Thread.CurrentThread.CurrentCulture;
+			System.Threading.Thread.CurrentThread.CurrentCulture = new System.Globalization.CultureInfo("it-IT");
+			try
+			{
+				List<int> codici = new List<int>();
+				foreach (string nome in new[] { "Archivio", "Preventivi" })
+				{
+					ClsCategoria cat = new ClsCategoria { TestataCAT = new TestaCategoria { Descrizione = nome, TipoProtocollo = "", SerieProtocollo = "" },
+						UtenteVisibilita = ClsUtenteVisibilita.GetUtenteVisibilita(0), BarcodeMappatura = ClsBarcodeMappatura.GetBarcodeMappatura(0) };
+					cat.CorpoCAT = new List<CorpoCategoria> { new CorpoCategoria { Nome = "Cliente", Descrizione = "Cliente", Tipo = "A", Lunghezza = 50, Posizione = 1,
+						Visibile = true, NumCampo = 0, CodCampo = 0, CodGruppo = 0, CodTabella = 0, CodCategoria = 0, ValDefault = "" } };
+					Assert.True(cat.SalvaCategoria(ClsStrutture.enumOperazione.Nuovo), Messaggi());
+					codici.Add(Convert.ToInt32(Valore("SELECT Codice FROM TestataProspettiva WHERE Descrizione = @d", new SqlParameter("@d", nome))));
+					Valore("INSERT INTO RecentLayout (Utente, Ditta, Identificatico, LayoutStr) VALUES ('Admin', '*', @k, 'layout')", new SqlParameter("@k", "frmfiltrodinamico_grd_KEY_P_" + codici.Last()));
+				}
+				Frm_Categorie form = Apri<Frm_Categorie>("rdmImpostazioniCategorieStruttura");
+				Campo<RadDropDownList>(form, "cmbCategoria").SelectedValue = codici[1];
+				Dialogo<Frm_RichiediPassword>(f => Esegui(f, "btnOk_Click"));
+				Assert.True(form.SalvaModificaCategoria(), Messaggi());
+				Assert.Equal(0, Convert.ToInt32(Valore("SELECT COUNT(*) FROM RecentLayout WHERE Identificatico = 'frmfiltrodinamico_grd_KEY_P_" + codici[1] + "'")));
+				Assert.Equal(1, Convert.ToInt32(Valore("SELECT COUNT(*) FROM RecentLayout WHERE Identificatico = 'frmfiltrodinamico_grd_KEY_P_" + codici[0] + "'")));
+			}
+			finally { System.Threading.Thread.CurrentThread.CurrentCulture = cultura; }
+		}
+
+		// B. A base table keyed on two fields (Codice, Variante) chosen for a category's fields on Frm_Categorie with only
+		// Variante of its key and Descrizione ticked: Salva is refused and the window stays open; leaving it adds no field.
+		[Fact]
+		public void B_SceltaCampiPerCategoria_RifiutaUnaChiaveIncompleta()
+		{
+			Valore("INSERT INTO Tabelle (Codice, Descrizione, CaricamentoAutomaticoDatiInCategorie, Generale) VALUES (1, 'Articoli', 'N', 'S')");
+			Valore("INSERT INTO CampiTabella (CodTabella, CodCampo, Posizione, Nome, Tipo, Lunghezza, ChiavePrimaria, ValDefault, Univoco, Obbligatorio, Visibile, Autoincrementante) VALUES " +
+				"(1, 1, 1, 'Codice', 'A', 20, 'S', '', 'N', 'S', 'S', 'N'), (1, 2, 2, 'Variante', 'A', 10, 'S', '', 'N', 'S', 'S', 'N'), (1, 3, 3, 'Descrizione', 'A', 50, 'N', '', 'N', 'N', 'S', 'N')");
+			ClsCategoria cat = new ClsCategoria { TestataCAT = new TestaCategoria { Descrizione = "Listini", TipoProtocollo = "", SerieProtocollo = "" },
+				UtenteVisibilita = ClsUtenteVisibilita.GetUtenteVisibilita(0), BarcodeMappatura = ClsBarcodeMappatura.GetBarcodeMappatura(0) };
+			cat.CorpoCAT = new List<CorpoCategoria> { new CorpoCategoria { Nome = "Cliente", Descrizione = "Cliente", Tipo = "A", Lunghezza = 50, Posizione = 1,
+				Visibile = true, NumCampo = 0, CodCampo = 0, CodGruppo = 0, CodTabella = 0, CodCategoria = 0, ValDefault = "" } };
+			Assert.True(cat.SalvaCategoria(ClsStrutture.enumOperazione.Nuovo), Messaggi());
+			Frm_Categorie form = Apri<Frm_Categorie>("rdmImpostazioniCategorieStruttura");
+			Campo<RadDropDownList>(form, "cmbCategoria").SelectedValue = Convert.ToInt32(Valore("SELECT Codice FROM TestataProspettiva WHERE Descrizione = 'Listini'"));
+			bool aperta = false;
+			Dialogo<Frm_SceltaCampiPerCategoria>(f =>
+			{
+				Campo<RadDropDownList>(f, "cmbTabellaBase").SelectedValue = 1;
+				RadGridView grd = Campo<RadGridView>(f, "grd");
+				grd.Rows.First(r => (string)r.Cells["Nome"].Value == "Codice").Cells["chkSelezionato"].Value = false;
+				grd.Rows.First(r => (string)r.Cells["Nome"].Value == "Descrizione").Cells["chkSelezionato"].Value = true;
+				Esegui(f, "rdmSaveQuit_Click");
+				aperta = f.Visible;
+				if (aperta) Esegui(f, "rdmQuit_Click");
+			});
+			Esegui(form, "btnGestioneCampiTabellaBase_Click");
+			Assert.True(aperta, Messaggi());
+			Assert.DoesNotContain(Campo<ClsCategoria>(form, "clsCat").CorpoCAT, c => c.CodTabella == 1);
+		}
+
+		// B. A category's new-document notice whose address is cleared is not stored; the save is not reported as done.
+		[Fact]
+		public void B_CampiNotifiche_ANoticeNotStoredIsNotReportedAsSaved()
+		{
+			Valore("INSERT INTO TestataProspettiva (Codice, Descrizione) VALUES (7, 'Contratti')");
+			Valore("INSERT INTO CampiNotifiche (CodiceDitta, CodScheda, indirizziEmail, NumCampo, Progressivo, ValoreCampo) VALUES ('DEFAULT', 7, 'archivio@example.com', -1, 1, ' ')");
+			string indirizzo = null;
+			Dialogo<frmCampiNotifiche>(d =>
+			{
+				indirizzo = Campo<RadTextBox>(d, "txtIndirizzoEmail").Text;
+				Campo<RadTextBox>(d, "txtIndirizzoEmail").Text = "";
+				Esegui(d, "btnSalva_Click");
+			});
+			Menu("rdmImpostazioniCategorieNotifiche");
+			Assert.True("archivio@example.com" == indirizzo, Messaggi());
+			Assert.DoesNotContain(clsErrori.GetErrorDescription(enumErrore.C2303_OPERAZIONECONCLUSA), Messaggi());
+		}
+
+		// F. A code typed into the new row that another class already has is refused while the cell is validated.
+		[Fact]
+		public void F_ClassiRaggruppamento_RefusesADuplicateCodeInTheNewRow()
+		{
+			Valore("INSERT INTO AS_ClassiRaggruppamento (Codice, Descrizione) VALUES ('FATT', 'Fatture')");
+			frm_ClassiRaggruppamento form = Apri<frm_ClassiRaggruppamento>("rdmImpostazioniArchivSostClassiRagg");
+			RadGridView grd = Campo<RadGridView>(form, "grd");
+			grd.MasterView.TableAddNewRow.IsCurrent = true;
+			CellValidatingEventArgs e = new CellValidatingEventArgs(grd.CurrentRow, grd.Columns["Codice"], "FATT", null, null);
+			form.GetType().GetMethod("grd_CellValidating", BindingFlags.Instance | BindingFlags.NonPublic).Invoke(form, new object[] { grd, e });
+			Assert.True(e.Cancel, Messaggi());
+		}
+
+		// B. A base table's key cannot be edited in its first row either (the update would look the row up by the new key).
+		[Fact]
+		public void B_AlimentaTabellaBase_LocksTheKeyOfTheFirstRow()
+		{
+			ClsTabellaBase nuova = new ClsTabellaBase();
+			nuova.TestataTB = new TestaTabellaBase { Descrizione = "Clienti", CaricamentoAutomaticoDatiInCategorie = "N", Generale = "S", Schedulazione = "N" };
+			nuova.CorpoTB = new List<CorpoTabellaBase> {
+				new CorpoTabellaBase { Nome = "Codice", DescrizioneCategoria = "Codice", Tipo = "A", Lunghezza = 20, Posizione = 1, ChiavePrimaria = "S", Obbligatorio = "S", Univoco = "N", Visibile = "S", Autoincrementante = "N", ValDefault = "" },
+				new CorpoTabellaBase { Nome = "Ragione", DescrizioneCategoria = "Ragione", Tipo = "A", Lunghezza = 20, Posizione = 2, ChiavePrimaria = "N", Obbligatorio = "N", Univoco = "N", Visibile = "S", Autoincrementante = "N", ValDefault = "" } };
+			nuova.DirittiGruppi = ClsDirittiGruppi.GetDirittiGruppiDaOggetto("T", 0);
+			nuova.DirittiDitta = ClsDirittiDitta.GetDirittiDittaDaOggetto(ClsFramework.CodiceDitta, "T", 0);
+			Assert.True(nuova.CreaTabellaBase(), Messaggi());
+			int codice = ClsTabellaBase.GetTestateTabellaBaseOrderBy("Descrizione").Single(t => t.Descrizione == "Clienti").Codice.Value;
+			ClsTabellaBase clienti = new ClsTabellaBase(codice);
+			Assert.True(clienti.InsertTabDinamicaTabellaBase(clienti.CorpoTB.Select(c => new ClsValoriCorpoTabellaBase { CorpoTabellaBase = c, Valore = c.Nome == "Codice" ? "C01" : "Rossi Spa" }).ToList(), true) != -1, Messaggi());
+
+			frm_AlimentaTabellaBase form = Apri<frm_AlimentaTabellaBase>("rdmStrumentiTabelleBaseAlimenta");
+			Campo<RadDropDownList>(form, "cmbTabBase").SelectedValue = codice;
+			RadGridView grd = Campo<RadGridView>(form, "grdTabellaBase");
+			grd.Focus();
+			Assert.Single(grd.Rows).Cells["Codice"].BeginEdit();
+			Assert.False(grd.IsInEditMode, Messaggi());
+		}
+
+		// F. Digital preservation: the parameters saved with the receipts category box on its empty entry (the one the
+		// screen adds, code 0) store no category in ASFD_Parametri.
+		[Fact]
+		public void F_ParametriArchivSost_SavesNoReceiptsCategory()
+		{
+			Valore("INSERT INTO ASFD_Parametri (id) VALUES (1)");
+			frm_ParametriArchivSost form = Apri<frm_ParametriArchivSost>("rdmImpostazioniArchivSostParametri");
+			Campo<RadDropDownList>(form, "cmbRicevute").SelectedValue = 0;
+			Esegui(form, "btnSalva_Click");
+			Assert.True(errori.Count == 0, Messaggi());
+			Assert.IsType<DBNull>(Valore("SELECT idCategorieRicevute FROM ASFD_Parametri WHERE id = 1"));
+		}
 	}
 }
