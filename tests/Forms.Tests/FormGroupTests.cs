@@ -246,5 +246,19 @@ namespace Forms.Tests
 			Assert.True(errori.Count == 0, Messaggi());
 			Assert.IsType<DBNull>(Valore("SELECT idCategorieRicevute FROM ASFD_Parametri WHERE id = 1"));
 		}
+
+		// D. Integration with the ERP database: a connection whose description is cleared in the grid fails its check, so
+		// the save reports it (the exit's "save?" Yes then keeps the window open) and the stored row is unchanged.
+		[Fact]
+		public void D_ConnessioneGestionale_ARowThatFailsItsCheckIsNotReportedAsSaved()
+		{
+			Valore("INSERT INTO BUS_Connessioni (AziendaBusiness, Descrizione, Server, Login, Password, DB, TipoArcProc, DbBusiness, TipoDatabase) " +
+				"VALUES ('Contabilita', 'Contabilita', 'localhost', 'sa', '', 'Contab', 'N', 'S', 'SQLSERVER')");
+			Frm_ConnessioneGestionale form = Apri<Frm_ConnessioneGestionale>("rdmImpostazioniIntegrazioneDatabase");
+			RadGridView grd = Campo<RadGridView>(form, "grdDatabaseBusiness");
+			grd.Rows.First(r => (string)r.Cells["AziendaBusiness"].Value == "Contabilita").Cells["Descrizione"].Value = "";
+			Assert.False(form.Salva(false), Messaggi());
+			Assert.Equal("Contabilita", Valore("SELECT Descrizione FROM BUS_Connessioni WHERE AziendaBusiness = 'Contabilita'"));
+		}
 	}
 }
