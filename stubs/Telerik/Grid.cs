@@ -371,8 +371,7 @@ namespace Telerik.WinControls.UI
     public GridViewComboBoxColumn(string uniqueName, string fieldName) : this() { Name = uniqueName; FieldName = fieldName; }
     internal GridViewComboBoxColumn(DataGridViewColumn native) : base(native) { }
     DataGridViewComboBoxColumn C { get { return (DataGridViewComboBoxColumn)Native; } }
-    // The real column binds to any enumerable (061 binds dictionaries); the DataGridView column only to IList or IListSource.
-    public object DataSource { get { return C.DataSource; } set { C.DataSource = value is IEnumerable e && !(value is IList) && !(value is IListSource) && !(value is string) ? e.Cast<object>().ToList() : value; } }
+    public object DataSource { get { return C.DataSource; } set { C.DataSource = BindableSource.Of(value); } }
     public string DisplayMember { get { return C.DisplayMember; } set { C.DisplayMember = value; } }
     public string ValueMember { get { return C.ValueMember; } set { C.ValueMember = value; } }
     public RadDropDownStyle DropDownStyle { get; set; }
