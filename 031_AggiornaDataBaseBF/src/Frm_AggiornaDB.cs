@@ -353,11 +353,8 @@ namespace AggiornaDataBaseBF
                 return;
             }
 
-            if (this.cmbTipoDB.SelectedValue == null)
-            {
-                ClsException.GestException(enumErrore.VALORI_NON_TROVATI, enumErrorType.ERROR_MESSAGE);
+            if (!TipoDBScelto())
                 return;
-            }
 
             bool isAppServer = false;
             // Logs in as the Admin user with an empty password before touching categories. If it
@@ -408,11 +405,8 @@ namespace AggiornaDataBaseBF
                 return;
             }
 
-            if (this.cmbTipoDB.SelectedValue == null)
-            {
-                ClsException.GestException(enumErrore.VALORI_NON_TROVATI, enumErrorType.ERROR_MESSAGE);
+            if (!TipoDBScelto())
                 return;
-            }
 
             bool isAppServer = false;
             // ver1 and ver2 come back as the versions before and after the upgrade.
@@ -459,6 +453,15 @@ namespace AggiornaDataBaseBF
             }
         }
 
+        // The three database actions need a database type; without one the user is told and nothing runs.
+        private bool TipoDBScelto()
+        {
+            if (this.cmbTipoDB.SelectedValue != null)
+                return true;
+            ClsException.GestException(enumErrore.VALORI_NON_TROVATI, enumErrorType.ERROR_MESSAGE);
+            return false;
+        }
+
         private void btnConvertiNvarchar_Click(object sender, EventArgs e)
         {
             if ((DialogResultBF)ClsMessaggioCustom.showOptionSiNo(enumErrore.CONVERTI_INTERO_DATABASE) == DialogResultBF.No)
@@ -466,11 +469,8 @@ namespace AggiornaDataBaseBF
                 return;
             }
 
-            if (this.cmbTipoDB.SelectedValue == null)
-            {
-                ClsException.GestException(enumErrore.VALORI_NON_TROVATI, enumErrorType.ERROR_MESSAGE);
+            if (!TipoDBScelto())
                 return;
-            }
 
             ClsGestioneDB gestDB = new ClsGestioneDB();
             gestDB.senderPerGestore = this;

@@ -265,7 +265,6 @@ namespace TelerikWinFormGriglie
                     this.grdCategoria.CurrentRow.ErrorText = string.Empty;
                     e.Cancel = false;
                     bAnnullaModifiche = false;
-                    string strMsgErrore = String.Empty;
                     if (bAnnullaModifiche == false)
                     {
                         CorpoCategoria? corpoAppValidazione;

@@ -226,16 +226,13 @@ namespace TelerikWinFormGriglie
                 var sNumeroProtocollo = txtNumero.Text;
                 int iNumeroProtocollo = 0;
 
-                bool bNumeroValido = Int32.TryParse(sNumeroProtocollo, out iNumeroProtocollo);
+                // Compared with the limit computed at load. With a limit of 42, entering 42 is
+                // accepted and 43 is rejected.
+                if (!Int32.TryParse(sNumeroProtocollo, out iNumeroProtocollo) || iNumeroProtocollo < 1 || iNumeroProtocollo > iMaxProtocolloInseribile)
                 {
-                    // Compared with the limit computed at load. With a limit of 42, entering 42 is
-                    // accepted and 43 is rejected.
-                    if (!bNumeroValido || iNumeroProtocollo < 1 || iNumeroProtocollo > iMaxProtocolloInseribile)
-                    {
-                        Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore.InCOREE1738, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE);
-                        return;
-                    }
-                }                
+                    Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore.InCOREE1738, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ERRORE);
+                    return;
+                }
 
                 var sRitorno = "";
 

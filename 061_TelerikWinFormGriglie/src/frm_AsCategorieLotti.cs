@@ -395,15 +395,7 @@ namespace TelerikWinFormGriglie
                 int iCaricaCorpoSelez = Convert.ToInt32(((Telerik.WinControls.UI.RadDropDownListEditor)sender).Value);
 
                 // The selected CodCampo is looked up by value in collTipiDocumento_Campi.
-                CorpoTipoDocumento campo = null;
-                for (int i = 0; iCaricaCorpoSelez > 0 && i < collTipiDocumento_Campi.Count; i++)
-                {
-                    if (collTipiDocumento_Campi[i].CodCampo == iCaricaCorpoSelez)
-                    {
-                        campo = collTipiDocumento_Campi[i];
-                        break;
-                    }
-                }
+                CorpoTipoDocumento campo = iCaricaCorpoSelez > 0 ? collTipiDocumento_Campi.Find(c => c.CodCampo == iCaricaCorpoSelez) : null;
 
                 if (campo != null)
                 {
