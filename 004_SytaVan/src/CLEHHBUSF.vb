@@ -51,7 +51,7 @@ Partial Public Class CLEHHBUSF
     Private _strCodPagaArt62_30GG As String
     Private _strCodPagaArt62_60GG As String
 
-    ' MSG_LICENZE_ESAURITE: declared in CLEHHBUSF.11.vb.
+    ' MSG_LICENZE_ESAURITE: declared in CLEHHBUSF_OrdiniChiavi.vb.
 '    Public Const MSG_LICENZE_ESAURITE =
 '        "Attenzione! " & vbNewLine &
 '        "E' stato raggiunto il limite massimo delle attivazioni per utente dei Moduli contenuti nella licenza di Business File." & vbNewLine &

@@ -46,7 +46,7 @@ Partial Public Class CLEHHBUSF
         Return objSdk.RemoveExtFromFePaXmlName(oApp.Db.Nome, strDittaCorrente, oApp.User.Nome, xmlName, xmlNewName, strErrori)
     End Function
 
-    ' Test_BusinessFile for the named job (CLEHHBUSF.18.vb): the same check, the name goes to the log when it fails.
+    ' Test_BusinessFile for the named job (CLEHHBUSF_PrimaNotaControlli.vb): the same check, the name goes to the log when it fails.
     Public Overridable Function Test_BusinessFile(ByVal strMetodo As String) As Boolean
         If Test_BusinessFile() Then Return True
         CLN__STD.WriteLog("", "CLEHHBUSF." & strMetodo & ": archive integration not active")
@@ -99,12 +99,12 @@ Partial Public Class CLEHHBUSF
         Return ocldHhBusF.FaepCADC_GetPdcCgDittaCorrente(strDitta, strPdcCg, strMsgError)
     End Function
 
-    ' The CRM actions' archiving jobs (CLEHHBUSF.50.vb) run only when the archive integration is active.
+    ' The CRM actions' archiving jobs (CLEHHBUSF_InsertXML.vb) run only when the archive integration is active.
     Public Overridable Function CountFunzionalita() As Boolean
         Return Test_BusinessFile("CountFunzionalita")
     End Function
 
-    ' CA-DC lookups of the journal models (CLEHHBUSF.51.vb, 009, 021): the data class's, for the given company.
+    ' CA-DC lookups of the journal models (CLEHHBUSF_ModelloRegistrazione.vb, 009, 021): the data class's, for the given company.
     Public Overridable Function FaepCADC_GetPdcCaDcDittaCorrente(ByVal strDitta As String, ByRef strPdcCaDc As String, ByRef strMsgError As String) As Boolean
         Return ocldHhBusF.FaepCADC_GetPdcCaDcDittaCorrente(strDitta, strPdcCaDc, strMsgError)
     End Function

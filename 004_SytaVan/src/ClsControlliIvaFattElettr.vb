@@ -1,5 +1,5 @@
 ' Compares, rate by rate, the taxable amounts of an e-invoice's summary with those of the ERP document or
-' registration linked to it (CLEHHBUSF.15.vb, 18.vb, 23.vb).
+' registration linked to it (CLEHHBUSF_DocMagFattElettrPass.vb, CLEHHBUSF_PrimaNotaControlli.vb, CLEHHBUSF_BNQQFDIN.vb).
 Public Class ClsControlliIvaFattElettr
 
     ' Rate -> (e-invoice taxable, ERP taxable)

@@ -12,7 +12,7 @@ Imports System.Security.Cryptography.X509Certificates
 Partial Public Class CLEHHBUSF
     Inherits CLE__BASN
 
-    ' Entity: declared in CLEHHBUSF.4.vb (with its backing field).
+    ' Entity: declared in CLEHHBUSF_Proprieta.vb (with its backing field).
 '    Public Overridable Property Entity As CLE__BASN
 
 

@@ -73,7 +73,7 @@ Partial Public Class CLEHHBUSF
 
 #Region "Oggetti condivisi tra Business e BusinessFile"
 
-    ' ObjAggiornamentoDB: declared in CLEHHBUSF.4.vb (with its backing field).
+    ' ObjAggiornamentoDB: declared in CLEHHBUSF_Proprieta.vb (with its backing field).
 '    Public Overridable Property ObjAggiornamentoDB As CLEQQAGDB
 
 #End Region

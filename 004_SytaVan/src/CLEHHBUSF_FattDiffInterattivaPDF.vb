@@ -12,7 +12,7 @@ Imports SytaVan.BNSQVAFO
 Partial Public Class CLEHHBUSF
     Inherits CLE__BASN
 
-    ' Entity: declared in CLEHHBUSF.4.vb (with its backing field).
+    ' Entity: declared in CLEHHBUSF_Proprieta.vb (with its backing field).
 '    Public WithEvents Entity As CLE__BASN
 
     Public Overridable Function FattDiffInterattiva_GeneraPDF(ByRef listaPDF() As String) As Boolean

@@ -14,7 +14,7 @@ Partial Public Class CLEHHBUSF
     ''' <summary>
     ''' Its Handle is passed to the SDK insert as the owner window. It is 0 when no form is set.
     ''' </summary>
-    ' FormChiamante: declared in CLEHHBUSF.4.vb (with its backing field).
+    ' FormChiamante: declared in CLEHHBUSF_Proprieta.vb (with its backing field).
 '    Public WithEvents FormChiamante As FRM__CHIL
 
 #Region " AngraficaGenerale "

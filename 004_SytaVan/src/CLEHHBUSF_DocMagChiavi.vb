@@ -8,7 +8,7 @@ Partial Public Class CLEHHBUSF
     ''' <summary>
     ''' Shown when the caller reports that the user is not authorised by the licence.
     ''' </summary>
-    ' MSG_LICENZE_ESAURITE: declared in CLEHHBUSF.11.vb.
+    ' MSG_LICENZE_ESAURITE: declared in CLEHHBUSF_OrdiniChiavi.vb.
 '    Public Const MSG_LICENZE_ESAURITE As String = "Attenzione! " & vbCrLf &
 '             "E' stato raggiunto il limite massimo delle attivazioni per utente dei Moduli contenuti nella licenza di Business File." & vbCrLf &
 '             "Tutte le funzionalità integrate con Business File sono disattivate. " & vbCrLf &

@@ -10,7 +10,7 @@ Partial Public Class CLEHHBUSF
     ''' <summary>
     ''' Set when bUtenteLicAutoriz is False, together with NoArchAutoLicenzaUtente.
     ''' </summary>
-    ' MSG_LICENZE_ESAURITE: declared in CLEHHBUSF.11.vb.
+    ' MSG_LICENZE_ESAURITE: declared in CLEHHBUSF_OrdiniChiavi.vb.
 '    Public Const MSG_LICENZE_ESAURITE As String = "Attenzione! " & vbCrLf & "E' stato raggiunto il limite massimo delle attivazioni per utente dei Moduli contenuti nella licenza di Business File." & vbCrLf &
 '        "Tutte le funzionalità integrate con Business File sono disattivate. " & vbCrLf &
 '        "Verificare che non siano aperti più programmi di Business File rispetto al numero di utenze acquistate controllando il numero di utenti connessi con il programma di verifica"
