@@ -260,7 +260,7 @@ Partial Public Class CLEHHBUSF
             ' When auto-archiving is not configured, only mass archiving stops here. An
             ' interactive save goes on to the e-invoice linking below. A failure from
             ' Test_BusinessFile, PDF generation or the archiving call also arrives with
-            ' NoArchAuto, because the callee leaves the ByRef value as initialised at 241.
+            ' NoArchAuto, because the callee leaves the ByRef value as initialised above.
             If bArch = False AndAlso enumResultType = CLEHHBUSF.enumArchAutoResultType.NoArchAuto Then
                 If bArchiviazioneMassiva Then
                     Return False
@@ -278,7 +278,7 @@ Partial Public Class CLEHHBUSF
 
             ' Late linking to a received e-invoice runs only for tm_tipork "K" or "(" with an
             ' e-invoice name. A failure in the document step sets bOK but does not skip the
-            ' journal-entry step. The save fails at 327 only after both have been attempted.
+            ' journal-entry step. The save fails (If bOK = False) only after both have been attempted.
             If (strTm_Tipork = "K" Or strTm_Tipork = "(") AndAlso (Not String.IsNullOrEmpty(nomeFattElettrPass)) Then
                 Dim bOK As Boolean = True
 
@@ -326,7 +326,7 @@ Partial Public Class CLEHHBUSF
                                     ocldHhBusF.Prinot_SetDatiRegContByPrinot(strCodDitta, datePrinoDataReg, numPrinotNumReg, iEsComp, nomeFattElettrPass, idSdiFattElettrPass, strTmNumDoc)
                                 End If
 
-                                ' The defaults make the VAT-register update at 304 run only when
+                                ' The defaults make the VAT-register update below run only when
                                 ' PrimaNota_CercaInfoRegistro finds a code above zero.
                                 Dim strPnCodIva As String = "0"
                                 Dim strPnTipReg As String = " "

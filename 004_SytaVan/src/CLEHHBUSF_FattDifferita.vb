@@ -234,7 +234,6 @@ Partial Public Class CLEHHBUSF
                 bAltriElementiConRipetizioni = (bForzaVisualizzazioneDocumenti Or bDocumentiDaIngloblare)
             End If
 
-            'Fix Coll code 12305
             ' Faccio la stessa cosa che è fatta su K_RigaLeg in modo che le chiavi siano uguali
             ' in entrambe le situazioni
             If Not GetListaLeads(NTSCStr(rigaInEsame("codditt")), NTSCInt(rigaInEsame("tm_conto")), NTSCInt(rigaInEsame("tm_coddest")), bPerVisualizzazione, bForzaVisualizzazioneDocumenti, bDocumentiDaIngloblare, listaIdLead) Then Return False
