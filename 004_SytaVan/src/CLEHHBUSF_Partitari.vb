@@ -313,7 +313,7 @@ Partial Public Class CLEHHBUSF
     End Sub
 
     Overridable Sub VisPrimaNota_ArchiviazioneDaToolbar(ByVal drPrimaNota As DataRow)
-        Dim obj__ As CLECGSTPN = Nothing
+        Dim oCleCgStpn As CLECGSTPN = Nothing
 
         '-------Business File--------
         Dim objBusSalvataggio As Lanveren.BusinessObject.Utilities.Utility.ClsBusSalvataggio = Nothing
@@ -342,10 +342,10 @@ Partial Public Class CLEHHBUSF
                 Exit Sub
             End If
 
-            obj__ = Entity
+            oCleCgStpn = Entity
 
             'Passo 1: Istanzia e crea 2° struttura dati
-            If PrimaNota_CreaArrayValoriChiavi(True, obj__.strDittaCorrente, NTSCDate(drPrimaNota("pn_datreg")), NTSCStr(drPrimaNota("pn_numreg")), objBusSalvataggio) = False Then
+            If PrimaNota_CreaArrayValoriChiavi(True, oCleCgStpn.strDittaCorrente, NTSCDate(drPrimaNota("pn_datreg")), NTSCStr(drPrimaNota("pn_numreg")), objBusSalvataggio) = False Then
                 Exit Sub
             End If
 
@@ -357,7 +357,7 @@ Partial Public Class CLEHHBUSF
                 lngNumdoc = NTSCInt(drPrimaNota("xpn_causale"))
             End Try
 
-            If PrimaNota_CercaInfoRegistro(obj__.strDittaCorrente, NTSCDate(drPrimaNota("pn_datreg")), NTSCStr(drPrimaNota("pn_numreg")), strTipoDoc, strSerieDoc) = False Then
+            If PrimaNota_CercaInfoRegistro(oCleCgStpn.strDittaCorrente, NTSCDate(drPrimaNota("pn_datreg")), NTSCStr(drPrimaNota("pn_numreg")), strTipoDoc, strSerieDoc) = False Then
                 Exit Sub
             End If
 
@@ -376,7 +376,7 @@ Partial Public Class CLEHHBUSF
         '-------Business File--------
         Dim objBusSalvataggio As Lanveren.BusinessObject.Utilities.Utility.ClsBusSalvataggio = Nothing
         '----------------------------
-        Dim obj__ As CLECGSTPN = Nothing
+        Dim oCleCgStpn As CLECGSTPN = Nothing
         Dim lngTipoDoc As Integer = 0
 
         'DESCRIZIONE: Evento x Business File
@@ -393,10 +393,10 @@ Partial Public Class CLEHHBUSF
                 Exit Sub
             End If
 
-            obj__ = Entity
+            oCleCgStpn = Entity
 
             'Passo 1: Istanzia e crea 2° struttura dati
-            If PrimaNota_CreaArrayValoriChiavi(True, obj__.strDittaCorrente, NTSCDate(drPrimaNota("pn_datreg")), NTSCStr(drPrimaNota("pn_numreg")), objBusSalvataggio) = False Then
+            If PrimaNota_CreaArrayValoriChiavi(True, oCleCgStpn.strDittaCorrente, NTSCDate(drPrimaNota("pn_datreg")), NTSCStr(drPrimaNota("pn_numreg")), objBusSalvataggio) = False Then
                 Exit Sub
             End If
 
@@ -426,7 +426,7 @@ Partial Public Class CLEHHBUSF
         Dim strInfoBarcode As String = ""
         Dim strMessaggio As String = ""
         '----------------------------------------------------------
-        Dim obj__ As CLECGSTPN = Nothing
+        Dim oCleCgStpn As CLECGSTPN = Nothing
 
         Try
             If Me("VisPrimaNota_StampaBarcodeDaToolbar") = False Then
@@ -437,9 +437,9 @@ Partial Public Class CLEHHBUSF
                 Exit Sub
             End If
 
-            obj__ = Entity
+            oCleCgStpn = Entity
 
-            If ocldHhBusF.PrimaNota_GetInfoPerBarcode(True, obj__.strDittaCorrente, NTSCInt(drPrimaNota("pn_numreg")), NTSCDate(drPrimaNota("pn_datreg")), 0, "", 0, "", strInfoBarcode) = False Then
+            If ocldHhBusF.PrimaNota_GetInfoPerBarcode(True, oCleCgStpn.strDittaCorrente, NTSCInt(drPrimaNota("pn_numreg")), NTSCDate(drPrimaNota("pn_datreg")), 0, "", 0, "", strInfoBarcode) = False Then
                 Exit Sub
             End If
 
@@ -527,7 +527,7 @@ Partial Public Class CLEHHBUSF
         '-------Business File--------
         Dim objBusSalvataggio As Lanveren.BusinessObject.Utilities.Utility.ClsBusSalvataggio = Nothing
         '----------------------------
-        Dim obj__ As CLEVEFDIN = Nothing
+        Dim oCleVeFdin As CLEVEFDIN = Nothing
 
         'DESCRIZIONE: Archiviazione dati estratti da fattura
         'INPUT: Entity
@@ -535,10 +535,10 @@ Partial Public Class CLEHHBUSF
         'DA USARE: Nel pulsante di archiviazione
 
         Try
-            obj__ = Entity
+            oCleVeFdin = Entity
 
             'A seconda degli eventuali filtri i dati possono essere null
-            If obj__.dsShared Is Nothing OrElse obj__.dsShared.Tables.Count = 0 OrElse obj__.dsShared.Tables("TESTMAG").Rows.Count = 0 Then
+            If oCleVeFdin.dsShared Is Nothing OrElse oCleVeFdin.dsShared.Tables.Count = 0 OrElse oCleVeFdin.dsShared.Tables("TESTMAG").Rows.Count = 0 Then
                 Exit Sub
             End If
 
@@ -552,13 +552,13 @@ Partial Public Class CLEHHBUSF
             End If
 
             'Passo 1: Istanzia e crea 2° struttura dati
-            If FattDiffInterattiva_CreaArrayValoriChiavi(False, obj__.dsShared.Tables("TESTMAG"), obj__.dsShared.Tables("ELENCODDT"), objBusSalvataggio) = False Then
+            If FattDiffInterattiva_CreaArrayValoriChiavi(False, oCleVeFdin.dsShared.Tables("TESTMAG"), oCleVeFdin.dsShared.Tables("ELENCODDT"), objBusSalvataggio) = False Then
                 Exit Sub
             End If
 
             'Containerizzazione Archiviazione
             'Se dovesse fallire l'archiviazione gestista loggando e gestendo direttamente nei DLL
-            InserimentoDaSdk("DOC_MAG", NTSCStr(obj__.dsShared.Tables("TESTMAG").Rows(0)("tm_tipork")), NTSCStr(obj__.dsShared.Tables("TESTMAG").Rows(0)("tm_serie")), "*", objBusSalvataggio)
+            InserimentoDaSdk("DOC_MAG", NTSCStr(oCleVeFdin.dsShared.Tables("TESTMAG").Rows(0)("tm_tipork")), NTSCStr(oCleVeFdin.dsShared.Tables("TESTMAG").Rows(0)("tm_serie")), "*", objBusSalvataggio)
 
         Catch ex As Exception
             GestException(ex)
@@ -571,7 +571,7 @@ Partial Public Class CLEHHBUSF
         '-------Business File--------
         Dim objBusSalvataggio As Lanveren.BusinessObject.Utilities.Utility.ClsBusSalvataggio = Nothing
         '----------------------------
-        Dim obj__ As CLEVEFDIN = Nothing
+        Dim oCleVeFdin As CLEVEFDIN = Nothing
 
         'DESCRIZIONE: Visualizzazione dati estratti da fattura
         'INPUT: Entity
@@ -579,10 +579,10 @@ Partial Public Class CLEHHBUSF
         'DA USARE: Nel pulsante di archiviazione
 
         Try
-            obj__ = Entity
+            oCleVeFdin = Entity
 
             'A seconda degli eventuali filtri i dati possono essere null
-            If obj__.dsShared Is Nothing OrElse obj__.dsShared.Tables.Count = 0 OrElse obj__.dsShared.Tables("TESTMAG").Rows.Count = 0 Then
+            If oCleVeFdin.dsShared Is Nothing OrElse oCleVeFdin.dsShared.Tables.Count = 0 OrElse oCleVeFdin.dsShared.Tables("TESTMAG").Rows.Count = 0 Then
                 Exit Sub
             End If
 
@@ -596,13 +596,13 @@ Partial Public Class CLEHHBUSF
             End If
 
             'Passo 1: Istanzia e crea 2° struttura dati
-            If FattDiffInterattiva_CreaArrayValoriChiavi(True, obj__.dsShared.Tables("TESTMAG"), obj__.dsShared.Tables("ELENCODDT"), objBusSalvataggio) = False Then
+            If FattDiffInterattiva_CreaArrayValoriChiavi(True, oCleVeFdin.dsShared.Tables("TESTMAG"), oCleVeFdin.dsShared.Tables("ELENCODDT"), objBusSalvataggio) = False Then
                 Exit Sub
             End If
 
             'Containerizzazione Archiviazione
             'Se dovesse fallire l'archiviazione gestista loggando e gestendo direttamente nei DLL
-            VisualizzazioneDaSdk("DOC_MAG", NTSCStr(obj__.dsShared.Tables("TESTMAG").Rows(0)("tm_tipork")), NTSCStr(obj__.dsShared.Tables("TESTMAG").Rows(0)("tm_serie")), "*", objBusSalvataggio)
+            VisualizzazioneDaSdk("DOC_MAG", NTSCStr(oCleVeFdin.dsShared.Tables("TESTMAG").Rows(0)("tm_tipork")), NTSCStr(oCleVeFdin.dsShared.Tables("TESTMAG").Rows(0)("tm_serie")), "*", objBusSalvataggio)
 
         Catch ex As Exception
             GestException(ex)
@@ -615,7 +615,7 @@ Partial Public Class CLEHHBUSF
 
         '-------Business File -------------------
         Dim strTmp As String = ""
-        Dim obj__ As CLEVEFDIN = Nothing
+        Dim oCleVeFdin As CLEVEFDIN = Nothing
         Dim strDescrTipoDoc As String = ""
         Dim strInfoDoc As String = ""
         Dim objListCodInt As ClsBus_CodificaInternaOggetti_Collection = Nothing
@@ -629,7 +629,7 @@ Partial Public Class CLEHHBUSF
 
 
         Try
-            obj__ = Entity
+            oCleVeFdin = Entity
 
             If Me("FattDiffInterattiva_StampaBarcodeDaToolbar") = False Then
                 Exit Sub
@@ -638,7 +638,7 @@ Partial Public Class CLEHHBUSF
             ' Rows(0) needs at least one TESTMAG row. This method has no empty-data guard, so an
             ' empty or missing table goes to GestException. A False from TrovaCodInternaOggetto
             ' exits with no message.
-            If objSdk.TrovaCodInternaOggetto("DOC_MAG", NTSCStr(obj__.dsShared.Tables("TESTMAG").Rows(0)("tm_tipork")), objListCodInt) = False Then
+            If objSdk.TrovaCodInternaOggetto("DOC_MAG", NTSCStr(oCleVeFdin.dsShared.Tables("TESTMAG").Rows(0)("tm_tipork")), objListCodInt) = False Then
                 Exit Sub
             End If
             ' With no internal code found, strDescrTipoDoc stays "" and the label begins with "
@@ -650,24 +650,24 @@ Partial Public Class CLEHHBUSF
             ' For example, description "Fattura", tm_numdoc 125 and serie "A " give "Fattura num.
             ' 125/A del " followed by tm_datdoc as dd/MM/yyyy. A blank or all-space serie drops
             ' the "/" part.
-            strInfoDoc = strDescrTipoDoc & " num. " & NTSCInt(obj__.dsShared.Tables("TESTMAG").Rows(0)("tm_numdoc")) & IIf(NTSCStr(
-                obj__.dsShared.Tables("TESTMAG").Rows(0)("tm_serie")).Trim = "", "", "/" & NTSCStr(obj__.dsShared.Tables(
-                "TESTMAG").Rows(0)("tm_serie")).Trim) & " del " & Format(obj__.dsShared.Tables("TESTMAG").Rows(0)(
+            strInfoDoc = strDescrTipoDoc & " num. " & NTSCInt(oCleVeFdin.dsShared.Tables("TESTMAG").Rows(0)("tm_numdoc")) & IIf(NTSCStr(
+                oCleVeFdin.dsShared.Tables("TESTMAG").Rows(0)("tm_serie")).Trim = "", "", "/" & NTSCStr(oCleVeFdin.dsShared.Tables(
+                "TESTMAG").Rows(0)("tm_serie")).Trim) & " del " & Format(oCleVeFdin.dsShared.Tables("TESTMAG").Rows(0)(
                 "tm_datdoc"), "dd/MM/yyyy")
 
-            If IntegraStringaBarcode(obj__, strInfoDoc) = False Then
+            If IntegraStringaBarcode(oCleVeFdin, strInfoDoc) = False Then
                 Exit Sub
             End If
 
             ' The barcode is built from tm_tipork, tm_anno, tm_serie and tm_numdoc of the first
             ' row only.
-            If objSdk.CosruisciStringaPerBarcode_DocMag(NTSCStr(obj__.dsShared.Tables("TESTMAG").Rows(0)("tm_tipork")), NTSCInt(obj__.dsShared.Tables("TESTMAG").Rows(0)("tm_anno")), NTSCStr(obj__.dsShared.Tables("TESTMAG").Rows(0)("tm_serie")), NTSCInt(obj__.dsShared.Tables("TESTMAG").Rows(0)("tm_numdoc")), strTmp, strMessaggio) = False Then
+            If objSdk.CosruisciStringaPerBarcode_DocMag(NTSCStr(oCleVeFdin.dsShared.Tables("TESTMAG").Rows(0)("tm_tipork")), NTSCInt(oCleVeFdin.dsShared.Tables("TESTMAG").Rows(0)("tm_anno")), NTSCStr(oCleVeFdin.dsShared.Tables("TESTMAG").Rows(0)("tm_serie")), NTSCInt(oCleVeFdin.dsShared.Tables("TESTMAG").Rows(0)("tm_numdoc")), strTmp, strMessaggio) = False Then
                 GestMessaggi("", True, strMessaggio)
                 Exit Sub
             End If
 
             ' Unlike the prima nota labels, the document type is passed as the third argument.
-            StampaBarcode(False, strTmp, NTSCStr(obj__.dsShared.Tables("TESTMAG").Rows(0)("tm_tipork")), strInfoDoc)
+            StampaBarcode(False, strTmp, NTSCStr(oCleVeFdin.dsShared.Tables("TESTMAG").Rows(0)("tm_tipork")), strInfoDoc)
 
         Catch ex As Exception
             GestException(ex)
@@ -681,7 +681,7 @@ Partial Public Class CLEHHBUSF
         '-------Business File--------
         Dim objBusSalvataggio As Lanveren.BusinessObject.Utilities.Utility.ClsBusSalvataggio = Nothing
         '----------------------------
-        Dim obj__ As CLEVEFDIN = Nothing
+        Dim oCleVeFdin As CLEVEFDIN = Nothing
 
         'DESCRIZIONE: Cancellazione dati estratti da fattura
         'INPUT: Entity
@@ -689,10 +689,10 @@ Partial Public Class CLEHHBUSF
         'DA USARE: Nel pulsante di archiviazione
 
         Try
-            obj__ = Entity
+            oCleVeFdin = Entity
 
             'A seconda degli eventuali filtri i dati possono essere null
-            If obj__.dsShared Is Nothing OrElse obj__.dsShared.Tables.Count = 0 OrElse obj__.dsShared.Tables("TESTMAG").Rows.Count = 0 Then
+            If oCleVeFdin.dsShared Is Nothing OrElse oCleVeFdin.dsShared.Tables.Count = 0 OrElse oCleVeFdin.dsShared.Tables("TESTMAG").Rows.Count = 0 Then
                 Exit Sub
             End If
 
@@ -704,7 +704,7 @@ Partial Public Class CLEHHBUSF
             End If
 
             'Passo 1: Istanzia e crea 2° struttura dati
-            If FattDiffInterattiva_CreaArrayValoriChiavi(False, obj__.dsShared.Tables("TESTMAG"), obj__.dsShared.Tables("ELENCODDT"), objBusSalvataggio) = False Then
+            If FattDiffInterattiva_CreaArrayValoriChiavi(False, oCleVeFdin.dsShared.Tables("TESTMAG"), oCleVeFdin.dsShared.Tables("ELENCODDT"), objBusSalvataggio) = False Then
                 Exit Sub
             End If
 

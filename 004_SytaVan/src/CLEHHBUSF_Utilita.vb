@@ -121,12 +121,12 @@ Partial Public Class CLEHHBUSF
 
         If File.Exists(nomeFileInWb) = True Then
             Dim nomeCartella As String = ""
-            Dim tw As New StreamReader(nomeFileInWb)
+            Dim sr As New StreamReader(nomeFileInWb)
 
             ' All lines are joined with no separator and then trimmed. Example: lines "Pippo" and
             ' "\Paperino" give "Pippo\Paperino". A missing or blank file keeps "LANVEREN".
-            While (tw.Peek <> -1)
-                nomeCartella &= tw.ReadLine()
+            While (sr.Peek <> -1)
+                nomeCartella &= sr.ReadLine()
             End While
 
             If nomeCartella.Trim <> "" Then
