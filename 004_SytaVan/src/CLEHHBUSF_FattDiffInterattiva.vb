@@ -148,7 +148,7 @@ Partial Public Class CLEHHBUSF
                 strErrore = MSG_BF00_READONLY
                 Dim strParLog As String
                 strParLog = String.Format("errore: {0} tm_tipork: {1} tm_anno: {2} tm_serie: {3} tm_numdoc: {4}", _
-                                          CStr(CStrSQL(NTSCStr(strErrore))), CStrSQL(TipoRK), TM_anno, CStrSQL(TM_Serie), TM_Numdoc)
+                                          CStrSQL(NTSCStr(strErrore)), CStrSQL(TipoRK), TM_anno, CStrSQL(TM_Serie), TM_Numdoc)
                 Dim enumOperazLog As CLEHHBUSF.enumLogModuloOperazType = CInt(IIf(oEntity.bNew, CLEHHBUSF.enumLogModuloOperazType.INSERT, CLEHHBUSF.enumLogModuloOperazType.UPDATE))
                 ScriviLog_Modulo_BF00("FattDiffInterattiva_Salvataggio", enumOperazLog, strParLog)
                 Return False

@@ -583,11 +583,11 @@ Partial Public Class CLEHHBUSF
             If Not Me("RDO_Cancellazione") OrElse Not Me.IsModuloArchiviazioneAbilitato_PerOperazioniNonInterattive Then
                 If Me.IsModuloVisualizzazioneAbilitato Then
                     Dim strErrore As String = MSG_BF00_READONLY
-                    Dim strTipoRicOff As String = CStr(NTSCStr(Entity.dsTestrdoShared.Tables("TESTRDO").Rows(0).Item("to_rdotipork")))
+                    Dim strTipoRicOff As String = NTSCStr(Entity.dsTestrdoShared.Tables("TESTRDO").Rows(0).Item("to_rdotipork"))
                     ' CType to Short throws for a value outside -32768..32767. The exception ends
                     ' in GestException and nothing is logged.
                     Dim intAnno As Short = CType(NTSCInt(Entity.dsTestrdoShared.Tables("TESTRDO").Rows(0).Item("to_rdoanno")), Short)
-                    Dim strSerie As String = CStr(NTSCStr(Entity.dsTestrdoShared.Tables("TESTRDO").Rows(0).Item("to_rdoserie")))
+                    Dim strSerie As String = NTSCStr(Entity.dsTestrdoShared.Tables("TESTRDO").Rows(0).Item("to_rdoserie"))
                     Dim intNumero As Integer = CType(NTSCStr(Entity.dsTestrdoShared.Tables("TESTRDO").Rows(0).Item("to_rdonum")), Integer)
                     Dim strLogInfo As String =
                         String.Format("errore: {0} to_rdotipork: {1} to_rdoanno: {2} to_rdoserie: {3} to_rdonum: {4}",

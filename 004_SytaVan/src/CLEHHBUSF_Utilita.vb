@@ -701,7 +701,7 @@ Partial Public Class CLEHHBUSF
             'E' obbligatorio ordinare il dt! E' possibile avere lo stesso valore di chiave anche NON consecutivo!
             Dim drArray() As DataRow = dtOriginale.Select(Nothing, strFiltro)
             For Each objRow As DataRow In drArray
-                drOriginale = DirectCast(objRow, DataRow)
+                drOriginale = objRow
 
                 If IsNothing(dtReturn) = True Then
                     dtReturn = New DataTable
