@@ -402,9 +402,8 @@ Partial Public Class CLEHHBUSF
 			End Try
 			'''il file non ha errori di lettura sulla parte SBD
 			'''portare lo stream della parte order 
-			Dim nso = docSBD.Any.OuterXml
 			'''Caso 3 dopo aver superato eventuali problemi su XML cerca di caricare la parte Ordine.
-			streamNSO = GetUTF8ByteArray(nso)
+			streamNSO = GetUTF8ByteArray(docSBD.Any.OuterXml)
 			docOrdine = CType(ByteArrayToObject(GetType(UBL_Ordine.OrderType), streamNSO, msgErroreLettura), UBL_Ordine.OrderType)
 			Return True
 		Catch ex As Exception

@@ -629,9 +629,7 @@ Partial Public Class CLEHHBUSF
 
     Public Overridable Function GetUTF8ByteArray(ByVal s As String) As Byte()
         'ATTENZIONE : SE SI USA UTF8 CON STRINGHE STANDARD, LA FUNZIONE GETBYTES E L'AZIONE SUCCESSIVA RALLENTANO PARECCHIO
-        Dim byteArray As Byte() = System.Text.Encoding.UTF8.GetBytes(s)
-
-        Return byteArray
+        Return System.Text.Encoding.UTF8.GetBytes(s)
     End Function
 
 #End Region
