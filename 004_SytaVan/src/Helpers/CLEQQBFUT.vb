@@ -5,9 +5,7 @@ Public Class CLEQQBFUT
 
     ' Writes the error to the log and passes it on as an error event.
     Public Overridable Sub GestException(ByVal exception As Exception)
-        Dim strMsg As String = CLN__STD.GestError(exception, Me)
-        Dim e As New NTSEventArgs("ERROR", strMsg)
-        ThrowRemoteEvent(e)
+        ThrowRemoteEvent(New NTSEventArgs("ERROR", CLN__STD.GestError(exception, Me)))
     End Sub
 
     ' Passes a message of the archive on as an event of the given type and returns it.
