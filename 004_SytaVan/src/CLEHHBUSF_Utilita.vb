@@ -121,12 +121,12 @@ Partial Public Class CLEHHBUSF
 
         If File.Exists(nomeFileInWb) = True Then
             Dim nomeCartella As String = ""
-            Dim tw As New StreamReader(nomeFileInWb)
+            Dim sr As New StreamReader(nomeFileInWb)
 
             ' All lines are joined with no separator and then trimmed. Example: lines "Pippo" and
             ' "\Paperino" give "Pippo\Paperino". A missing or blank file keeps "LANVEREN".
-            While (tw.Peek <> -1)
-                nomeCartella &= tw.ReadLine()
+            While (sr.Peek <> -1)
+                nomeCartella &= sr.ReadLine()
             End While
 
             If nomeCartella.Trim <> "" Then
@@ -629,9 +629,7 @@ Partial Public Class CLEHHBUSF
 
     Public Overridable Function GetUTF8ByteArray(ByVal s As String) As Byte()
         'ATTENZIONE : SE SI USA UTF8 CON STRINGHE STANDARD, LA FUNZIONE GETBYTES E L'AZIONE SUCCESSIVA RALLENTANO PARECCHIO
-        Dim byteArray As Byte() = System.Text.Encoding.UTF8.GetBytes(s)
-
-        Return byteArray
+        Return System.Text.Encoding.UTF8.GetBytes(s)
     End Function
 
 #End Region
@@ -701,7 +699,7 @@ Partial Public Class CLEHHBUSF
             'E' obbligatorio ordinare il dt! E' possibile avere lo stesso valore di chiave anche NON consecutivo!
             Dim drArray() As DataRow = dtOriginale.Select(Nothing, strFiltro)
             For Each objRow As DataRow In drArray
-                drOriginale = DirectCast(objRow, DataRow)
+                drOriginale = objRow
 
                 If IsNothing(dtReturn) = True Then
                     dtReturn = New DataTable
