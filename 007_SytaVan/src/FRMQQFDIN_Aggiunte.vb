@@ -1,7 +1,7 @@
 Imports SytaVan.CLN__STD
 
 ' What FRMQQFDIN calls and no file of 007 holds: the form's Init and Load (as the other plug-ins' forms,
-' 024 FRMQQFEIM.4.vb), the received invoice XML helpers that stand in 024 FRMQQFEIM.11.vb / .12.vb
+' 024 FRMQQFEIM_Init.vb), the received invoice XML helpers that stand in 024 FRMQQFEIM_FatturaElettronica.vb / FRMQQFEIM_OrdiniXml.vb
 ' adapted to 007's controls (delivery notes instead of orders), and the handlers the owner names.
 Partial Public Class FRMQQFDIN
     Inherits FRM__CHIL
