@@ -2,7 +2,7 @@ Imports Lanveren.BusinessObject.Utilities.Utility
 
 Partial Public Class CLEHHCRAR
 
-    ' Declared in CLEHHCRAR.7.vb beside ConsoleEmail_CreazioneChiaviSalvataggio, their only user:
+    ' Declared in CLEHHCRAR_Produzione.vb beside ConsoleEmail_CreazioneChiaviSalvataggio, their only user:
     'Public Const SUFFISSO_EMAIL_INVIO_BOZZA As String = "@archive.example"
     'Public Const SUFFISSO_EMAIL_INVIO_DEFINITIVO As String = "0@archive-send.example"
 
