@@ -1422,9 +1422,9 @@ namespace Lanveren.Model.DB
 				bulkCmd.AddCommand(cmdav_Categorie);
 
 
-				SqlCommand cmdAzioniClick6 = new SqlCommand();
-				cmdAzioniClick6.CommandText = @"Delete from  [StrutturaProspettive] ";
-				bulkCmd.AddCommand(cmdAzioniClick6);
+				SqlCommand cmdStrutturaProspettive = new SqlCommand();
+				cmdStrutturaProspettive.CommandText = @"Delete from  [StrutturaProspettive] ";
+				bulkCmd.AddCommand(cmdStrutturaProspettive);
 
 				SqlCommand cmdMastroProspettiva = new SqlCommand();
 				cmdMastroProspettiva.CommandText = @"Delete from  [TestataProspettiva] ";
@@ -2534,7 +2534,7 @@ namespace Lanveren.Model.DB
 				bool bErroreSpostamento = false;
 				foreach (DataRow drDocumenti in dtP_Categoria.Rows)
 				{
-					string rrr = drDocumenti["PathFile"].ToString();
+					string pathFile = drDocumenti["PathFile"].ToString();
 					string nomeFileFirmato = "";
 					string pathDest = PathDestinazione + @"\" + drDocumenti["PathFile"].ToString();
 					string fileSource = PathArchivio + @"\" + drDocumenti["PathFile"].ToString();
@@ -2549,22 +2549,22 @@ namespace Lanveren.Model.DB
 					if (isFirmati == "S")
 					{
 						pathsrcFirmati = pathDest.Replace("Cartella Indicizzati", "Cartella Firmati");
-						string rr2 = rrr.Replace("Cartella Indicizzati", "Cartella Firmati");
-						if (System.IO.File.Exists(PathFirmati + @"\" + rr2 + ".p7m"))
+						string pathFileFirmato = pathFile.Replace("Cartella Indicizzati", "Cartella Firmati");
+						if (System.IO.File.Exists(PathFirmati + @"\" + pathFileFirmato + ".p7m"))
 						{
-							nomeFileFirmato = PathFirmati + @"\" + rr2 + ".p7m";
+							nomeFileFirmato = PathFirmati + @"\" + pathFileFirmato + ".p7m";
 							pathsrcFirmati += ".p7m";
 						}
-						if (System.IO.File.Exists(PathFirmati + @"\" + rr2 + ".tsd"))
+						if (System.IO.File.Exists(PathFirmati + @"\" + pathFileFirmato + ".tsd"))
 						{
-							nomeFileFirmato = PathFirmati + @"\" + rr2 + ".tsd";
+							nomeFileFirmato = PathFirmati + @"\" + pathFileFirmato + ".tsd";
 							pathsrcFirmati += ".tsd";
 						}
 
 						if (string.IsNullOrEmpty(nomeFileFirmato))
 						{
 							bErroreSpostamento = true;
-							LogStorico = LogStorico + "Dalla categoria : '" + nomeTabella + "' il file firmato " + PathFirmati + @"\" + rr2 + @" non è stato trovato." + Environment.NewLine;
+							LogStorico = LogStorico + "Dalla categoria : '" + nomeTabella + "' il file firmato " + PathFirmati + @"\" + pathFileFirmato + @" non è stato trovato." + Environment.NewLine;
 						}
 						string pathDirFirmati = System.IO.Path.GetDirectoryName(pathsrcFirmati);
 						//Creo la cartella per il file firmato

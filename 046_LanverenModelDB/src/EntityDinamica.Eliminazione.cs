@@ -927,7 +927,7 @@ namespace Lanveren.Model.DB
 		/// <returns>OK.</returns>
 		public static string EliminaCampoTabellaBase(CampiTabella CampoTabella)
 		{
-			string befault = string.Empty;
+			string esito = string.Empty;
 			try
 			{
 				if ((GetCategorieAssociateAlCampoTabellaBase(CampoTabella.CodCampo, CampoTabella.CodTabella)) == string.Empty)
@@ -938,19 +938,19 @@ namespace Lanveren.Model.DB
 					if (DropColonnaTabDinamica(CampoTabella.CodTabella, CampoTabella.CodCampo, ClsStrutture.Prefisso.Tabelle) == -1)
 					{
 						CampoTabella.Delete();
-						befault = "OK.";
+						esito = "OK.";
 					}
 					else
-						befault = "La colonna nelle Tabelle di base non è stata eliminata.";
+						esito = "La colonna nelle Tabelle di base non è stata eliminata.";
 				}
 				else
-					befault = "Esistono categorie associate alla Tabella base.";
+					esito = "Esistono categorie associate alla Tabella base.";
 			}
 			catch (Exception ex)
 			{
-				befault = ex.Message;
+				esito = ex.Message;
 			}
-			return befault;
+			return esito;
 		}
 		#endregion TabBase
 

@@ -1071,7 +1071,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
 
         public static ClsStrutture.enumPermessi GetPermessoDitta(string codiceDitta, ClsStrutture.enumTipoDiOggetto tipoTabella, long codice)
         {
-            ClsStrutture.enumPermessi ermesso;
+            ClsStrutture.enumPermessi permesso;
             string tipoTab = string.Empty;
             try
             {
@@ -1090,30 +1090,30 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 {
                     if (dirittiDitta.Scrittura == "S")
                     {
-                        ermesso = ClsStrutture.enumPermessi.SCRITTURA;
+                        permesso = ClsStrutture.enumPermessi.SCRITTURA;
                     }
                     else if (dirittiDitta.Lettura == "S")
                     {
-                        ermesso = ClsStrutture.enumPermessi.LETTURA;
+                        permesso = ClsStrutture.enumPermessi.LETTURA;
                     }
                     else
                     {
-                        ermesso = ClsStrutture.enumPermessi.NEGATO;
+                        permesso = ClsStrutture.enumPermessi.NEGATO;
                     }
                 }
                 else
                 {
-                    ermesso = ClsStrutture.enumPermessi.NEGATO;
+                    permesso = ClsStrutture.enumPermessi.NEGATO;
                 }
             }
             catch (Exception ex)
             {
-                ermesso = ClsStrutture.enumPermessi.NEGATO;
+                permesso = ClsStrutture.enumPermessi.NEGATO;
                 ClsException.GestException("Si è verificata la seguente eccezione nella routine di ottenimento tipo permesso ditta verso categorie o tabelle di base:" +
                 ex.ToString(), enumErrorType.ERRORE, "GetPermessoDitta");
              }
             // Controllo sulla visibilita
-            return ChekPermessoVisibilita(ermesso);
+            return ChekPermessoVisibilita(permesso);
         }
 
         public static ClsStrutture.enumPermessi GetPermessoIndirettoTabBase(string codiceDitta, string utente, int codiceTabBase)
