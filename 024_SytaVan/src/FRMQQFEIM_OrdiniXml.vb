@@ -186,9 +186,9 @@ Partial Public Class FRMQQFEIM
       ' get the first element in the images collection 
       imgElement = wbXmlAnte.Document.Images(0)
 
-      w = CStr(imgElement.GetAttribute("WIDTH"))
+      w = imgElement.GetAttribute("WIDTH")
 
-      h = CStr(imgElement.GetAttribute("HEIGHT"))
+      h = imgElement.GetAttribute("HEIGHT")
 
 
       ' If the height is bigger than the browser area or 

@@ -1271,7 +1271,7 @@ namespace Lanveren.Model.DB
             cmd.Parameters.Add(codTipoDocumento_par);
             // Insertion order follows the reader, so enumerating the dictionary usually keeps the
             // position order, but Dictionary does not guarantee that order.
-            return TnetSql.ExecuteReader(cmd).AsEnumerable().Select(dr => new { key = (int)dr["CodCampoCategoria"], value = (string)dr["Descrizione"] }).ToDictionary(kvp => (int)kvp.key, kvp => (string)kvp.value);
+            return TnetSql.ExecuteReader(cmd).AsEnumerable().Select(dr => new { key = (int)dr["CodCampoCategoria"], value = (string)dr["Descrizione"] }).ToDictionary(kvp => kvp.key, kvp => kvp.value);
         }
         /// <summary>
         /// Same as the plain version, but the value is AttributoDocEasy. Including CodCampo in the
@@ -1292,7 +1292,7 @@ namespace Lanveren.Model.DB
             System.Data.SqlClient.SqlParameter codTipoDocumento_par = new System.Data.SqlClient.SqlParameter("@codTipoDocumento", codTipoDocumento);
             codTipoDocumento_par.SqlDbType = System.Data.SqlDbType.Int;
             cmd.Parameters.Add(codTipoDocumento_par);
-            return TnetSql.ExecuteReader(cmd).AsEnumerable().Select(dr => new { key = (int)dr["CodCampoCategoria"], value = (string)dr["Descrizione"] }).ToDictionary(kvp => (int)kvp.key, kvp => (string)kvp.value);
+            return TnetSql.ExecuteReader(cmd).AsEnumerable().Select(dr => new { key = (int)dr["CodCampoCategoria"], value = (string)dr["Descrizione"] }).ToDictionary(kvp => kvp.key, kvp => kvp.value);
         }
         /// <summary>
         /// Same shape, ordered by CodCampo. The value comes from an AttributoFenberia column, which
@@ -1312,7 +1312,7 @@ namespace Lanveren.Model.DB
             System.Data.SqlClient.SqlParameter codTipoDocumento_par = new System.Data.SqlClient.SqlParameter("@codTipoDocumento", codTipoDocumento);
             codTipoDocumento_par.SqlDbType = System.Data.SqlDbType.Int;
             cmd.Parameters.Add(codTipoDocumento_par);
-            return TnetSql.ExecuteReader(cmd).AsEnumerable().Select(dr => new { key = (int)dr["CodCampoCategoria"], value = (string)dr["Descrizione"] }).ToDictionary(kvp => (int)kvp.key, kvp => (string)kvp.value);
+            return TnetSql.ExecuteReader(cmd).AsEnumerable().Select(dr => new { key = (int)dr["CodCampoCategoria"], value = (string)dr["Descrizione"] }).ToDictionary(kvp => kvp.key, kvp => kvp.value);
         }
 
         /// <summary>
@@ -1333,7 +1333,7 @@ namespace Lanveren.Model.DB
             System.Data.SqlClient.SqlParameter codTipoDocumento_par = new System.Data.SqlClient.SqlParameter("@codTipoDocumento", codTipoDocumento);
             codTipoDocumento_par.SqlDbType = System.Data.SqlDbType.Int;
             cmd.Parameters.Add(codTipoDocumento_par);
-            return TnetSql.ExecuteReader(cmd).AsEnumerable().Select(dr => new { key = (int)dr["CodCampoCategoria"], value = (string)dr["Descrizione"] }).ToDictionary(kvp => (int)kvp.key, kvp => (string)kvp.value);
+            return TnetSql.ExecuteReader(cmd).AsEnumerable().Select(dr => new { key = (int)dr["CodCampoCategoria"], value = (string)dr["Descrizione"] }).ToDictionary(kvp => kvp.key, kvp => kvp.value);
         }
         #endregion
     }

@@ -131,7 +131,7 @@ namespace Lanveren.Model.DB {
 						try
 						{
 							collection.TotaleRighePerPaginazione =  
-													(int) 0   ;
+													0   ;
 						}
 						catch
 						{
@@ -399,7 +399,7 @@ namespace Lanveren.Model.DB {
 						try
 						{
 							collection.TotaleRighePerPaginazione =  
-													(int) 0   ;
+													0   ;
 						}
 						catch
 						{

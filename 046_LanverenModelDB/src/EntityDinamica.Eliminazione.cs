@@ -26,7 +26,7 @@ namespace Lanveren.Model.DB
 		public static int GetProgressivoTabellaBase(string nomeCampo, string nomeTabella)
 		{
 			string strSQL = "SELECT MAX(" + DelimitaNome(nomeCampo) + ") AS massimo FROM  " +
-				DelimitaNome(((ClsStrutture.Prefisso)ClsStrutture.Prefisso.Tabelle).ToString() + nomeTabella);
+				DelimitaNome(ClsStrutture.Prefisso.Tabelle.ToString() + nomeTabella);
 			DataTable dtbMassimo = TnetSql.ExecuteReader(strSQL);
 			try
 			{
@@ -63,7 +63,7 @@ namespace Lanveren.Model.DB
 		private static int GetProgressivoCategoria(string nomeCampo, string nomeTabella)
 		{
 			string strSQL = "SELECT MAX(" + nomeCampo + ") AS massimo FROM  " +
-				DelimitaNome(((ClsStrutture.Prefisso)ClsStrutture.Prefisso.Fascicoli).ToString() + nomeTabella);
+				DelimitaNome(ClsStrutture.Prefisso.Fascicoli.ToString() + nomeTabella);
 			DataTable dtbMassimo = TnetSql.ExecuteReader(strSQL);
 			int maxArchivio;
 			try

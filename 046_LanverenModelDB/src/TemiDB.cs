@@ -246,7 +246,7 @@ namespace Lanveren.Model.DB
 				conn.Close();
 				conn.Dispose();
 			}
-			return (Temi_Collection)Col;
+			return Col;
 		}
 
 		

@@ -469,7 +469,7 @@ namespace Lanveren.Model.DB
 					return Convert.ToInt32(_Codice);
 				}
 				catch {}
-				return (int)0;
+				return 0;
 			}
 		}
 	
@@ -485,7 +485,7 @@ namespace Lanveren.Model.DB
 					return Convert.ToInt32(_CartellaCorrente);
 				}
 				catch {}
-				return (int)0;
+				return 0;
 			}
 		}
 	
@@ -498,7 +498,7 @@ namespace Lanveren.Model.DB
 					return Convert.ToInt32(_ProgressivoFile);
 				}
 				catch {}
-				return (int)0;
+				return 0;
 			}
 		}
 
@@ -511,7 +511,7 @@ namespace Lanveren.Model.DB
 					return Convert.ToInt32(_NumeroMesiValiditaDocumenti);
 				}
 				catch {}
-				return (int)0;
+				return 0;
 			}
 		}
 
@@ -524,7 +524,7 @@ namespace Lanveren.Model.DB
 					return Convert.ToInt32(_NotificheUtenti);
 				}
 				catch {}
-				return (int)0;
+				return 0;
 			}
 		}
 	
@@ -557,7 +557,7 @@ namespace Lanveren.Model.DB
 					return Convert.ToInt32(_ArgbFontWatermark);
 				}
 				catch {}
-				return (int)0;
+				return 0;
 			}
 		}
 	

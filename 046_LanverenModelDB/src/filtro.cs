@@ -224,7 +224,7 @@ namespace Lanveren.Model.DB
 
 
             SqlParameter parame;
-            if ((int)CodCategoria == 0)
+            if (CodCategoria == 0)
             {
                 parame = new SqlParameter("@CodCategoria", DBNull.Value);
             }
@@ -259,7 +259,7 @@ namespace Lanveren.Model.DB
 
 
             SqlParameter parame;
-            if ((int)CodTabella == 0)
+            if (CodTabella == 0)
             {
                 parame = new SqlParameter("@CodTabella", DBNull.Value);
             }
@@ -954,7 +954,7 @@ TestataProspettiva ON BUS_SalvataggioDoc.CodiceCategoria = TestataProspettiva.Co
             }
             cmdSqlPrincipale.CommandText = strsql;
 
-            DataTable dtRisultato = TnetSql.ExecuteReaderBus(cmdSqlPrincipale, idDb) as DataTable;
+            DataTable dtRisultato = TnetSql.ExecuteReaderBus(cmdSqlPrincipale, idDb);
             if (dtRisultato != null)
             {
                 if (dtRisultato.Rows.Count > 0)
@@ -1037,7 +1037,7 @@ TestataProspettiva ON BUS_SalvataggioDoc.CodiceCategoria = TestataProspettiva.Co
                                         }
                                         cmdSqlSecondaria.CommandText = strsqlSec;
 
-                                        DataTable dtRisultatoSecondario = TnetSql.ExecuteReaderBus(cmdSqlSecondaria, idDb) as DataTable;
+                                        DataTable dtRisultatoSecondario = TnetSql.ExecuteReaderBus(cmdSqlSecondaria, idDb);
 
                                         if (dtRisultatoSecondario != null)
                                         {

@@ -170,7 +170,7 @@ namespace WelreNia
                                 // SE non è devo Aggiornare FE_Consolle.
                                 // Questo metodo serve se vion spedit la fattura direttamente da BF
                                 ClsFE_Consolle ownFEConsolle = new ClsFE_Consolle();
-                                ownFEConsolle = (ClsFE_Consolle)ownFEConsolle.GetByPk(f.IdRecord);
+                                ownFEConsolle = ownFEConsolle.GetByPk(f.IdRecord);
                                 bool bConsolleAggiornata = true;
 
                                 // The upload is still counted even if the console record is

@@ -52,17 +52,17 @@ namespace Lanveren.Model.DB.Entity
 		public FW_DocumentiRecenti()
 		{
 			_IsNew = true;
-			_PathFile = ((string)(" "));
-			_OperatoreCreatore = ((string)(" "));
+			_PathFile = " ";
+			_OperatoreCreatore = " ";
 			// The it-IT culture reads day/month/year. This date has day and month both 1, so it is
 			// 1 January 1900 either way. The 1900 fallback in the NN_ date getters uses the same
 			// date.
 			_DataCreazione = ((System.Nullable<System.DateTime>)(System.DateTime.Parse(@"01/01/1900", new System.Globalization.CultureInfo("it-IT", false))));
-			_OperatoreUltimaModifica = ((string)(" "));
+			_OperatoreUltimaModifica = " ";
 			_DataUltimaModifica = ((System.Nullable<System.DateTime>)(System.DateTime.Parse(@"01/01/1900", new System.Globalization.CultureInfo("it-IT", false))));
 			_NumeroRevisione = ((System.Nullable<int>)(0));
-			_FirmaDigitale = ((string)("N"));
-			_SerieProtocollo = ((string)(" "));
+			_FirmaDigitale = "N";
+			_SerieProtocollo = " ";
 			_NumeroProtocollo = ((System.Nullable<int>)(0));
 		}
 		#endregion

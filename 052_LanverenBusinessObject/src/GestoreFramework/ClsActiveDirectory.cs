@@ -145,14 +145,14 @@ namespace Lanveren.BusinessObject.GestoreFramework
                         if (res.Count > 0 )
                         {
 
-                            if (B_ATTIVA_LOG == true) ClsDebug.ScriviLogActiveDirectory("GetAllADUsers- distinguishedName =  " + (string)res[0].Properties["distinguishedName"][0].ToString());
+                            if (B_ATTIVA_LOG == true) ClsDebug.ScriviLogActiveDirectory("GetAllADUsers- distinguishedName =  " + res[0].Properties["distinguishedName"][0].ToString());
 
                             // The group itself goes into the list first, then GetFiltroGruppo
                             // appends its nested groups. The loop below therefore runs one search
                             // for the group and one for each descendant.
-                            ElencoGruppo.Add((string)res[0].Properties["distinguishedName"][0].ToString());
+                            ElencoGruppo.Add(res[0].Properties["distinguishedName"][0].ToString());
 
-                            GetFiltroGruppo(root, (string)res[0].Properties["distinguishedName"][0].ToString(), ref ElencoGruppo);
+                            GetFiltroGruppo(root, res[0].Properties["distinguishedName"][0].ToString(), ref ElencoGruppo);
                         }
                         else
                         {
@@ -295,12 +295,12 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     {
                         for( int iGruppo = 0;  iGruppo < rgroups.Count ; iGruppo ++)
                         {
-                            if (!ElencoGruppi.Contains( (string)rgroups[iGruppo].Properties["distinguishedName"][0].ToString()))
+                            if (!ElencoGruppi.Contains( rgroups[iGruppo].Properties["distinguishedName"][0].ToString()))
                             {
-                                if (B_ATTIVA_LOG == true) ClsDebug.ScriviLogActiveDirectory("GetFiltroGruppo- Add Gruppo =  " + (string)rgroups[iGruppo].Properties["distinguishedName"][0].ToString());
+                                if (B_ATTIVA_LOG == true) ClsDebug.ScriviLogActiveDirectory("GetFiltroGruppo- Add Gruppo =  " + rgroups[iGruppo].Properties["distinguishedName"][0].ToString());
 
-                                ElencoGruppi.Add((string)rgroups[iGruppo].Properties["distinguishedName"][0].ToString());
-                                GetFiltroGruppo(root, (string)rgroups[iGruppo].Properties["distinguishedName"][0].ToString(), ref ElencoGruppi);
+                                ElencoGruppi.Add(rgroups[iGruppo].Properties["distinguishedName"][0].ToString());
+                                GetFiltroGruppo(root, rgroups[iGruppo].Properties["distinguishedName"][0].ToString(), ref ElencoGruppi);
                             }
                         }
                     }
