@@ -151,18 +151,18 @@ namespace TelerikWinFormGriglie {
                 if (listaDocumenti != null)
                 {
                     var mess = string.Empty;
-                    var CategorieTrasvagliatiIndici = new List<int>();
+                    var categorieDocumenti = new List<int>();
                     // This collects each category once, in the order it first appears, so the
                     // summary has one line per category.
                     foreach (var item in listaDocumenti)
                     {
-                        if (!CategorieTrasvagliatiIndici.Contains(item.idCategoria))
+                        if (!categorieDocumenti.Contains(item.idCategoria))
                         {
-                            CategorieTrasvagliatiIndici.Add(item.idCategoria);
+                            categorieDocumenti.Add(item.idCategoria);
                         }
                     }
 
-                    foreach (var item in CategorieTrasvagliatiIndici)
+                    foreach (var item in categorieDocumenti)
                     {
                         // FindAll never returns null, so each category yields a line with its
                         // count.

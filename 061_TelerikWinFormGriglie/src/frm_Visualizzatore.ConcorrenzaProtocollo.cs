@@ -635,14 +635,14 @@ namespace TelerikWinFormGriglie
 
 
                 // procedo alla verifica se il file di appoggio esiste
-                var filePatSito = "";
-                ClsElencoParametriValori.GetValore(ClsParametriPersonalizzazioni.Paramtri.ProtocolloImpegnativoSitoDoc, ClsFramework.CodiceDitta, ClsFramework.Login, out filePatSito);
+                var filePathSito = "";
+                ClsElencoParametriValori.GetValore(ClsParametriPersonalizzazioni.Paramtri.ProtocolloImpegnativoSitoDoc, ClsFramework.CodiceDitta, ClsFramework.Login, out filePathSito);
                 // With a support file configured, an empty placeholder document is saved from it
                 // before the counter changes; if the file is missing, the method returns and the
                 // counter is left untouched.
-                if (filePatSito.Trim() != string.Empty)
+                if (filePathSito.Trim() != string.Empty)
                 {
-                    var fileBasePath = System.IO.Path.Combine(ClsFramework.PATH_APPLICAZIONE, filePatSito);
+                    var fileBasePath = System.IO.Path.Combine(ClsFramework.PATH_APPLICAZIONE, filePathSito);
                     if (System.IO.File.Exists(fileBasePath))
                     {
                         // apro documento corrente e cambio docusite con file di appoggio documento 

@@ -470,7 +470,7 @@ namespace TelerikWinFormGriglie
                     //Verificaq validità firma
                     if (fe.Signature != null && fe.Signature.SignatureValue != null)
                     {
-                        String ciao = fe.Signature.SignatureValue.Value.ToString();
+                        String valoreFirma = fe.Signature.SignatureValue.Value.ToString();
                     }
                 }
                 else if (versione == Utility.ClsVersione.VersioneFatturaElettronica.FatturaV1_2)
@@ -504,7 +504,7 @@ namespace TelerikWinFormGriglie
                     //Verificaq validità firma
                     if (fe != null && fe.Signature != null && fe.Signature.SignatureValue != null)
                     {
-                        String ciao = fe.Signature.SignatureValue.Value.ToString();
+                        String valoreFirma = fe.Signature.SignatureValue.Value.ToString();
                     }
                 }
                 //NUOVA FATT. SEMPLIFICATA 1.0.1
@@ -538,7 +538,7 @@ namespace TelerikWinFormGriglie
                     //Verificaq validità firma
                     if (fe != null && fe.Signature != null && fe.Signature.SignatureValue != null)
                     {
-                        String ciao = fe.Signature.SignatureValue.Value.ToString();
+                        String valoreFirma = fe.Signature.SignatureValue.Value.ToString();
                     }
                 }
 

@@ -326,10 +326,10 @@ namespace TelerikWinFormGriglie
                             // customisation parameter is S.
                             if (ClsCategoria.IsGestioneDocumentiVisibilita(docCorrente.IdCategoria.Value))
                             {
-                                string parDdoppioneVisibilita = "";
-                                ClsElencoParametriValori.GetValore(Utility.ClsParametriPersonalizzazioni.Paramtri.AbilitaMessaggioNessunUtentePass, ClsFramework.CodiceDitta, ClsFramework.Login, out parDdoppioneVisibilita);
+                                string abilitaMessaggioNessunUtente = "";
+                                ClsElencoParametriValori.GetValore(Utility.ClsParametriPersonalizzazioni.Paramtri.AbilitaMessaggioNessunUtentePass, ClsFramework.CodiceDitta, ClsFramework.Login, out abilitaMessaggioNessunUtente);
 
-                                if (parDdoppioneVisibilita == Utility.ClsStringhe.Esito.S &&
+                                if (abilitaMessaggioNessunUtente == Utility.ClsStringhe.Esito.S &&
                                     ClsMessaggioCustom.showOptionSiNo(enumErrore.Msg_NessunUtente) == DialogResultBF.NO)
                                 {
                                     return;

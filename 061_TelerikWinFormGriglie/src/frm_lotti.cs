@@ -171,23 +171,23 @@ public partial class frm_lotti : Lanveren.BusinessObject.Utilities.VELTADEX_RadF
 				twFiltri.Hide();
 				LoadFiltri();
 				//carico griglia
-				bool cc1 = true;
+				bool caricaGriglia = true;
 				// In this constructor FiltroCodLotti is never assigned before this point, so the
 				// check always passes here. The grid is skipped only when the parameter value is
 				// "N", in any case. Any other value, including empty, loads it.
 				if (string.IsNullOrEmpty(FiltroCodLotti))
 				{
-					string Va = string.Empty;
-					Lanveren.BusinessObject.GestoreFramework.ClsElencoParametriValori.GetValore(Lanveren.BusinessObject.Utilities.Utility.ClsParametriPersonalizzazioni.Paramtri.VisualizzaLottiDiDefaultAprilottas, Lanveren.BusinessObject.GestoreFramework.ClsFramework.CodiceDitta, Lanveren.BusinessObject.GestoreFramework.ClsFramework.Login, out Va);
-					if (Va.ToUpper() == "N")
+					string visualizzaLottiDiDefault = string.Empty;
+					Lanveren.BusinessObject.GestoreFramework.ClsElencoParametriValori.GetValore(Lanveren.BusinessObject.Utilities.Utility.ClsParametriPersonalizzazioni.Paramtri.VisualizzaLottiDiDefaultAprilottas, Lanveren.BusinessObject.GestoreFramework.ClsFramework.CodiceDitta, Lanveren.BusinessObject.GestoreFramework.ClsFramework.Login, out visualizzaLottiDiDefault);
+					if (visualizzaLottiDiDefault.ToUpper() == "N")
 					{
-						cc1 = false;
+						caricaGriglia = false;
 					}
 				}
 
 				// When the parameter suppresses loading, the grid stays empty until the user
 				// searches.
-				if (cc1)
+				if (caricaGriglia)
 				{
 					ReloadGrid();
 				}
@@ -499,9 +499,9 @@ public partial class frm_lotti : Lanveren.BusinessObject.Utilities.VELTADEX_RadF
 				this.BackgroundWorker1.WorkerSupportsCancellation = true;
 
 				// Both flags are passed as true to SetStatusBar.
-				bool cc = true;
-				bool c1 = true;
-				this.SetStatusBar(cc, c1);
+				bool hideStatusBar = true;
+				bool hideCancelButton = true;
+				this.SetStatusBar(hideStatusBar, hideCancelButton);
 
 				//log
 				TxtLogging.AutoScroll = true;
