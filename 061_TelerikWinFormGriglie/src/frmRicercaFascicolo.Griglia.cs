@@ -257,7 +257,7 @@ namespace TelerikWinFormGriglie
                 // The entry is accepted only if its value parses as an int, so an empty, decimal
                 // or out-of-range entry cancels validation and keeps focus in the box. The range
                 // checks always hold for any parsed int.
-                if (int.TryParse(((object)(sender as RadMaskedEditBox).Value).ToString(), out nuovo) && nuovo >= int.MinValue && nuovo <= int.MaxValue)
+                if (int.TryParse((sender as RadMaskedEditBox).Value.ToString(), out nuovo) && nuovo >= int.MinValue && nuovo <= int.MaxValue)
                 {
                     e.Cancel = false;
                 }

@@ -324,7 +324,7 @@ namespace TelerikWinFormGriglie
                     // The current document is reloaded from the list so it shows in view mode
                     // after the edit ends.
                     int indice = ClsFunzioni.GetIndex(listaDocumenti, docCorrente.IdCategoria.Value, Convert.ToInt32(docCorrente.IdDocumento));
-                    CaricaDocumento((int)listaDocumenti[indice].idCategoria, (int)listaDocumenti[indice].idDocumento, indice);
+                    CaricaDocumento(listaDocumenti[indice].idCategoria, listaDocumenti[indice].idDocumento, indice);
                 }
             }
         }
