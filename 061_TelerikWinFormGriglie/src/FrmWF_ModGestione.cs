@@ -1148,7 +1148,7 @@ namespace TelerikWinFormGriglie
             {
                 foreach (var item in m_WF_MManage.ocol_T_Cat)
                 {
-                    ((clsWF_MTesta_Categorie)item).flgObblig = bSele;
+                    item.flgObblig = bSele;
                 }
                 this.gridTestaCatego.MasterTemplate.Refresh();
             }

@@ -33,7 +33,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), (Utility.enumErrorType)enumErrorType.ERRORE, ".ctor");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, ".ctor");
             }
         }
 
@@ -56,7 +56,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), (Utility.enumErrorType)enumErrorType.ERRORE, "btnChiudi_Click");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "btnChiudi_Click");
             }
             finally
             {
@@ -87,7 +87,7 @@ namespace TelerikWinFormGriglie
                 //1. Cancello tutte le funzioni utente accesso rapido
                 if (!Cls_FW_UtenteFunzioneAccessoRapido.DeleteAll(ref messaggioErrore))
                 {
-                    ClsException.GestException(messaggioErrore, (Utility.enumErrorType)enumErrorType.ERRORE, "btnSalva_Click");
+                    ClsException.GestException(messaggioErrore, enumErrorType.ERRORE, "btnSalva_Click");
                     return;
                 }
                 //2. Per ogni funzione di accesso rapido, inserisco le funzioni checkate. 
@@ -97,7 +97,7 @@ namespace TelerikWinFormGriglie
                     // DataSource must hold only objects of that type.
                     if (!((Cls_FW_UtenteFunzioneAccessoRapido)clsFunz.DataBoundItem).Insert(ref messaggioErrore))
                     {
-                        ClsException.GestException(messaggioErrore, (Utility.enumErrorType)enumErrorType.ERRORE, "btnSalva_Click");
+                        ClsException.GestException(messaggioErrore, enumErrorType.ERRORE, "btnSalva_Click");
                         return;
                     }
                 }
@@ -105,7 +105,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), (Utility.enumErrorType)enumErrorType.ERRORE, "btnSalva_Click");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "btnSalva_Click");
             }
             finally
             {
@@ -224,7 +224,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), (Utility.enumErrorType)enumErrorType.ERRORE, "GetVisibilita");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "GetVisibilita");
             }
             finally
             {
@@ -270,7 +270,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsException.GestException(ex.ToString(), (Utility.enumErrorType)enumErrorType.ERRORE, "CaricaGridViewFunzioniUtente");
+                ClsException.GestException(ex.ToString(), enumErrorType.ERRORE, "CaricaGridViewFunzioniUtente");
             }
             finally
             {

@@ -191,7 +191,7 @@ namespace TelerikWinFormGriglie
                 // the combo columns are not added.
                 if (cmbAziendBusiness.SelectedValue != null)
                 {
-                    var dtbBusDitte = ClsBusDitte.GetByPKAziendaBusiness((string)cmbAziendBusiness.SelectedValue.ToString());
+                    var dtbBusDitte = ClsBusDitte.GetByPKAziendaBusiness(cmbAziendBusiness.SelectedValue.ToString());
                     this.grdBusDitte.DataSource = dtbBusDitte;
                     if (dtbBusDitte != null)
                     {
@@ -228,7 +228,7 @@ namespace TelerikWinFormGriglie
                     ClsTabanaz dtbTabanaz = new ClsTabanaz();
                     if (cmbAziendBusiness.SelectedValue != null)
                     {
-                        string AziendaBusiness = (string)cmbAziendBusiness.SelectedValue.ToString();
+                        string AziendaBusiness = cmbAziendBusiness.SelectedValue.ToString();
                         cmb2.DataSource = dtbTabanaz.GetAllCollection(AziendaBusiness);
                         cmb2.FieldName = "DittaBusinessCmb";
                         cmb2.DisplayMember = "codditt";
@@ -425,17 +425,17 @@ namespace TelerikWinFormGriglie
                 busD.AziendaBusiness = "";
                 if (riga.Cells["AziendaBusiness"].Value != null)
                 {
-                    busD.AziendaBusiness = (string)riga.Cells["AziendaBusiness"].Value.ToString();
+                    busD.AziendaBusiness = riga.Cells["AziendaBusiness"].Value.ToString();
                 }
                 busD.DittaBed = "";
                 if (riga.Cells["DittaBedCmb"].Value != null)
                 {
-                    busD.DittaBed = (string)riga.Cells["DittaBedCmb"].Value.ToString();
+                    busD.DittaBed = riga.Cells["DittaBedCmb"].Value.ToString();
                 }
                 busD.DittaBusiness = "";
                 if (riga.Cells["DittaBusinessCmb"].Value != null)
                 {
-                    busD.DittaBusiness = (string)riga.Cells["DittaBusinessCmb"].Value.ToString();
+                    busD.DittaBusiness = riga.Cells["DittaBusinessCmb"].Value.ToString();
                 }
 
                 return busD;
@@ -518,17 +518,17 @@ namespace TelerikWinFormGriglie
                 dittaOriginale.AziendaBusiness = "";
                 if (riga.Cells["AziendaBusiness"].Value != null)
                 {
-                    dittaOriginale.AziendaBusiness = (string)riga.Cells["AziendaBusiness"].Value.ToString();
+                    dittaOriginale.AziendaBusiness = riga.Cells["AziendaBusiness"].Value.ToString();
                 }
                 dittaOriginale.DittaBed = "";
                 if (riga.Cells["DittaBed"].Value != null)
                 {
-                    dittaOriginale.DittaBed = (string)riga.Cells["DittaBed"].Value.ToString();
+                    dittaOriginale.DittaBed = riga.Cells["DittaBed"].Value.ToString();
                 }
                 dittaOriginale.DittaBusiness = "";
                 if (riga.Cells["DittaBusiness"].Value != null)
                 {
-                    dittaOriginale.DittaBusiness = (string)riga.Cells["DittaBusiness"].Value.ToString();
+                    dittaOriginale.DittaBusiness = riga.Cells["DittaBusiness"].Value.ToString();
                 }
 
                 // The originals come from the hidden bound columns. A row whose three originals

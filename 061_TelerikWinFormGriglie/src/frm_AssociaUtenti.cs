@@ -49,7 +49,7 @@ namespace TelerikWinFormGriglie
 				cmbArcProc.DisplayMember = "AziendaBusiness";
 				cmbArcProc.ValueMember = "AziendaBusiness";
 				ClsBusConnessioni objBusConnessioni = new ClsBusConnessioni();
-				ClsBusConnessioni.BUS_Connessioni_Collection objInfoConnessioni = (ClsBusConnessioni.BUS_Connessioni_Collection)objBusConnessioni.GetAllCollection(true);
+				ClsBusConnessioni.BUS_Connessioni_Collection objInfoConnessioni = objBusConnessioni.GetAllCollection(true);
 				this.cmbArcProc.DataSource = objInfoConnessioni;
 				if (ClsParametri.GetValidazioneUtentiBusiness() == false)
 				{

@@ -343,7 +343,7 @@ namespace TelerikWinFormGriglie
             String sFileLog = System.IO.Path.Combine(System.IO.Path.Combine(ClsFramework.PathApplicazione, ClsFramework.GetCartellaLog), "LogElaborazioneLotti.txt");
             ClsException.CreateFileLog(sFileLog);
 
-            string[] strErrori = lstErrori.Select(x => x.Descrizione.ToString()).ToArray() as string[];
+            string[] strErrori = lstErrori.Select(x => x.Descrizione.ToString()).ToArray();
             // The errors are written one per line. With an empty list the joined text is empty.
             ClsException.GestException(string.Join(Environment.NewLine, strErrori), enumErrorType.ERRORE, "ScriviFileLog_ElaborazioneLotti");
 

@@ -1127,13 +1127,13 @@ namespace TelerikWinFormGriglie.Visualizzatore
 						// value. Valore2 is taken from any visible txtA even when it is empty.
 						// This method iterates listaCampiTabellaBase, so
 						// VisualizzaFiltriTabellaBase must have run first.
-						if (((Telerik.WinControls.UI.RadDropDownList)cmb).Text.Trim() != string.Empty)
+						if (cmb.Text.Trim() != string.Empty)
 						{
 							//CaricoDatiFiltro
 							BusinessObject.Utilities.Utility.ClsFiltroGenerico filtroGen = new BusinessObject.Utilities.Utility.ClsFiltroGenerico();
 
 							filtroGen.NomeFiltro = item.Nome;
-							filtroGen.Operatore = ((Telerik.WinControls.UI.RadDropDownList)cmb).Text.Trim();
+							filtroGen.Operatore = cmb.Text.Trim();
 							filtroGen.Tipo = BusinessObject.Utilities.Utility.Tipo.GetTipoGenericByLettera(item.Tipo);
 
 							if (!item.Tipo.Equals("D"))
@@ -1168,7 +1168,7 @@ namespace TelerikWinFormGriglie.Visualizzatore
 								if (panel.Controls[dt.Name] != null)
 								{
 									dt = (BusinessObject.Utilities.VELTADEX_RadDateTimePicker)panel.Controls[dt.Name];
-									filtroGen.Valore = ((BusinessObject.Utilities.VELTADEX_RadDateTimePicker)dt).Text;
+									filtroGen.Valore = dt.Text;
 
 
 									BusinessObject.Utilities.VELTADEX_RadDateTimePicker dtA = new BusinessObject.Utilities.VELTADEX_RadDateTimePicker();
@@ -1178,7 +1178,7 @@ namespace TelerikWinFormGriglie.Visualizzatore
 										dtA = (BusinessObject.Utilities.VELTADEX_RadDateTimePicker)panel.Controls[dtA.Name];
 										if (dtA.Visible)
 										{
-											filtroGen.Valore2 = ((BusinessObject.Utilities.VELTADEX_RadDateTimePicker)dtA).Text;
+											filtroGen.Valore2 = dtA.Text;
 										}
 									}
 									filtriImpostatiTabellaBase.Add(filtroGen);
@@ -1315,7 +1315,7 @@ namespace TelerikWinFormGriglie.Visualizzatore
 									if (panel.Controls[dt.Name] != null)
 									{
 										dt = (BusinessObject.Utilities.VELTADEX_RadDateTimePicker)panel.Controls[dt.Name];
-										filtroGen.Valore = ((BusinessObject.Utilities.VELTADEX_RadDateTimePicker)dt).Text;
+										filtroGen.Valore = dt.Text;
 									}
 
 									BusinessObject.Utilities.VELTADEX_RadDateTimePicker dtA = new BusinessObject.Utilities.VELTADEX_RadDateTimePicker();
@@ -1325,7 +1325,7 @@ namespace TelerikWinFormGriglie.Visualizzatore
 										dtA = (BusinessObject.Utilities.VELTADEX_RadDateTimePicker)panel.Controls[dtA.Name];
 										if (dtA.Visible)
 										{
-											filtroGen.Valore2 = ((BusinessObject.Utilities.VELTADEX_RadDateTimePicker)dtA).Text;
+											filtroGen.Valore2 = dtA.Text;
 										}
 									}
 									// Date rows always carry the picker's text as Valore, so once
