@@ -199,7 +199,7 @@ Public Class Part021Tests
         frm.Close()
     End Sub
 
-    ' The three models of the issue: 1 and 3 with a VAT line at 10 % and 4 %, 2 with one at 22 %.
+    ' Three registration models with their VAT lines: 1 and 3 with a VAT line at 10 % and 4 %, 2 with one at 22 %.
     Private Shared Sub TreModelli()
         DatiBase()
         Esegui("INSERT INTO tabciva (codditt, tb_codciva, tb_desciva, tb_aliq) VALUES (@p0, 4, 'IVA 4%', 4)", Ditta)
