@@ -33,7 +33,7 @@ namespace BusinessFile
     {
       // Only the event args are passed on and the sender is dropped, so the target method must
       // take exactly one parameter that accepts an EventArgs.
-      method.Invoke(source, new object[1]{ (object) _args });
+      method.Invoke(source, new object[1]{ _args });
     }
   }
 
@@ -42,7 +42,7 @@ namespace BusinessFile
     private RadPanoramaElement radOwner;
 
     public CustomTileDragDropService(RadPanoramaElement owner)
-      : base((RadElement) owner)
+      : base(owner)
     {
       radOwner = owner;
     }
@@ -65,7 +65,7 @@ namespace BusinessFile
     public static frmSplashScreen form;
     public bool isForzaUscita = false;
     public static bool IsForzaUscita = false;
-    private IContainer components = (IContainer) null;
+    private IContainer components = null;
     private RadLabel radLabel3;
     private RadLabel radLabel2;
     private RadLabel lblLoadingMessage;
@@ -80,7 +80,7 @@ namespace BusinessFile
       // Set before InitializeComponent so the labels keep their fixed pixel layout.
       RadControl.EnableDpiScaling = false;
       InitializeComponent();
-      radLabel2.Text = string.Format("2009-{0} LanveRen Srl Tutti diritti sono riservati", (object) DateTime.Now.Year);
+      radLabel2.Text = string.Format("2009-{0} LanveRen Srl Tutti diritti sono riservati", DateTime.Now.Year);
       if (!ControlloConnessioneDb())
       {
         this.isForzaUscita = true;
@@ -88,7 +88,7 @@ namespace BusinessFile
       else
       {
         this.lblVersione.Text = ClsFramework.VersioneConFix_StringConPunto() + " " + ClsFramework.PlatformType();
-        this.lblLoadingMessage.Text = (string) null;
+        this.lblLoadingMessage.Text = null;
       }
     }
 
@@ -128,7 +128,7 @@ namespace BusinessFile
       this.radLabel2.TabIndex = 2;
       this.radLabel2.Text = "2009-xxxx LanveRen Srl Tutti diritti sono riservati";
       this.lblLoadingMessage.AutoSize = false;
-      this.lblLoadingMessage.Controls.Add((Control) this.radLabel3);
+      this.lblLoadingMessage.Controls.Add(this.radLabel3);
       this.lblLoadingMessage.Font = new Font("Segoe UI", 9f);
       this.lblLoadingMessage.Location = new Point(12, 158);
       this.lblLoadingMessage.Name = "lblLoadingMessage";
@@ -157,9 +157,9 @@ namespace BusinessFile
       this.BackgroundImage = (Image) resourceManager.GetObject("$this.BackgroundImage");
       this.BackgroundImageLayout = ImageLayout.None;
       this.ClientSize = new Size(600, 350);
-      this.Controls.Add((Control) this.radLabel2);
-      this.Controls.Add((Control) this.lblVersione);
-      this.Controls.Add((Control) this.lblLoadingMessage);
+      this.Controls.Add(this.radLabel2);
+      this.Controls.Add(this.lblVersione);
+      this.Controls.Add(this.lblLoadingMessage);
       this.DoubleBuffered = true;
       this.Icon = (Icon) resourceManager.GetObject("$this.Icon");
       this.Name = nameof (frmSplashScreen);
@@ -249,7 +249,7 @@ namespace BusinessFile
         frmSplashScreen.ShowSplashScreen();
         if (frmSplashScreen.IsForzaUscita)
           return;
-        Application.Run((Form) new frmMDI());
+        Application.Run(new frmMDI());
       }
       catch (Exception ex)
       {

@@ -599,7 +599,7 @@ namespace ElroZo
                     string Value = c.Text;
                     if (c.GetType().Name.ToLower().Trim() == "RadDropDownList".ToLower().Trim())
                     {
-                        RadDropDownList DDLValue = (RadDropDownList)(object)c;
+                        RadDropDownList DDLValue = (RadDropDownList)c;
                         if (DDLValue.SelectedValue == null)
                         {
                             ClsException.GestException("Attenzione il campo :'" + KeyName + "' deve essere valorizzato. ", enumErrorType.Warning);
@@ -765,7 +765,7 @@ namespace ElroZo
                     {
                         if (c1.GetType().Name.ToLower().Trim() == "RadDropDownList".ToLower().Trim())
                         {
-                            ((RadDropDownList)(object)c1).SelectedValue = item.Value;
+                            ((RadDropDownList)c1).SelectedValue = item.Value;
                         }
                     }
                 }
@@ -1183,7 +1183,7 @@ namespace ElroZo
                     var valore = ElencoChiaviBusSalvataggio.FirstOrDefault(x => x.Key.ToLower() == ctl.Name.ToLower());
                     if (ctl.GetType().Name.ToLower().Trim() == "RadDropDownList".ToLower().Trim())
                     {
-                        ((RadDropDownList)(object)ctl).SelectedValue = valore.Value;
+                        ((RadDropDownList)ctl).SelectedValue = valore.Value;
                         // While ValoriComboXML is non-null, the first value seen per dropdown is
                         // kept for Load to reapply.
                         if (ValoriComboXML != null && ValoriComboXML.Keys.Contains(ctl.Name) == false)
