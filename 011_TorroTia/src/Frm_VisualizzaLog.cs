@@ -123,8 +123,7 @@ namespace TorroTia
                 this.cmdDataLog.DataSource = diffLog;
                 this.cmdDataLog.DisplayMember = "Note";
                 this.cmdDataLog.ValueMember = "Id_Elab";
-                var c2 = new clsGestione_Diff_Log();
-                this.cmbAvvertimenti.DataSource = c2.get_Alert();
+                this.cmbAvvertimenti.DataSource = new clsGestione_Diff_Log().get_Alert();
                 this.opTutti.IsChecked = true;
                 this.loadGriglia();
                 return true;
