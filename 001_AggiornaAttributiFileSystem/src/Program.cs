@@ -37,12 +37,12 @@ namespace AggiornaAttributiFileSystem
                 if (Environment.OSVersion.Platform == PlatformID.Win32NT) // kernel32 is Windows' own
                     Helper.AttachConsole(-1);
 
-                ClsAggiornaAttributiFileSystem x = new ClsAggiornaAttributiFileSystem();
+                ClsAggiornaAttributiFileSystem aggiornaAttributi = new ClsAggiornaAttributiFileSystem();
 
                 // Batch processing runs under Italian culture, so number and date parsing follows
                 // it regardless of the machine settings.
                 Application.CurrentCulture = new CultureInfo("it-IT");
-                x.ElaboraParametriInputAggiornaAttributiFS(args, ClsStrutture.enumTipoProvenienzaLog.ProgramSetup);
+                aggiornaAttributi.ElaboraParametriInputAggiornaAttributiFS(args, ClsStrutture.enumTipoProvenienzaLog.ProgramSetup);
             }
             else
             {

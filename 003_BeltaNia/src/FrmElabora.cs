@@ -31,9 +31,9 @@ namespace BeltaNia
         private void FrmElabora_Load(object sender, EventArgs e)
         {
             // Runs before InitializeDesignComponent, whose GetMsg calls set the captions.
-            using (ClsSecurity itemMyClassTelerik = new ClsSecurity(null))
+            using (ClsSecurity sec = new ClsSecurity(null))
             {
-                itemMyClassTelerik.ImpostaFrameworkCodLinguaFromRecentFile();
+                sec.ImpostaFrameworkCodLinguaFromRecentFile();
             }
             InitializeDesignComponent();
         }

@@ -1898,7 +1898,7 @@ namespace TorroTia
                 int intCodLinkOggCategoria = -1;
                 string stringaregistrotesta = string.Empty;
                 string stringaserietesta = string.Empty;
-                string intcodCorpo = string.Empty;
+                string tipologiaOggetto = string.Empty;
                 string vdc_tbg_cod = string.Empty;
 
                 // The source key comes from the selected head row. With an empty grid, category 0
@@ -1921,7 +1921,7 @@ namespace TorroTia
                     }
                     if (this.grdTesta.SelectedRows[0].Cells["TipologiaOggetto"].Value != null)
                     {
-                        intcodCorpo = this.grdTesta.SelectedRows[0].Cells["TipologiaOggetto"].Value.ToString();
+                        tipologiaOggetto = this.grdTesta.SelectedRows[0].Cells["TipologiaOggetto"].Value.ToString();
                     }
 
                 }//fine if grd
@@ -1959,7 +1959,7 @@ namespace TorroTia
                         stringaregistrovalida,
                         stringaserietesta,
                         stringaregistrotesta,
-                        intcodCorpo
+                        tipologiaOggetto
                         ))
 
                     {

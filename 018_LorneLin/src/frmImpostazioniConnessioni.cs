@@ -749,8 +749,8 @@ namespace LorneLin
             lblNonProcedere.Visible = (!string.IsNullOrEmpty(messaggioErrore)) || incompatibilitaBloccanti;
 
            
-            string tmpAppopo = "";
-            if (ClsBusConnessioni.BusIsIntegrato(ref tmpAppopo))
+            string messaggioIntegrazione = "";
+            if (ClsBusConnessioni.BusIsIntegrato(ref messaggioIntegrazione))
             {
                 busIntegrato = true;
 
@@ -774,9 +774,9 @@ namespace LorneLin
             }
 
             // The message from BusIsIntegrato is shown whatever the result.
-            if (tmpAppopo.Trim() != "")
+            if (messaggioIntegrazione.Trim() != "")
             {
-                ClsException.GestException(tmpAppopo, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.info, "VerificaIntegrazione");
+                ClsException.GestException(messaggioIntegrazione, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.info, "VerificaIntegrazione");
             }
            
         }

@@ -310,10 +310,10 @@ namespace VelnoZo
                                         if (EntityDinamica.GetAllDocInCategoria(codCat, dayBefore, dtArchiviazionie, ref dtDocumentiBusiness, ref whereregister))
                                         {
                                             //5.
-                                            foreach (DataRow rrr in dtDocumentiBusiness.Rows)
+                                            foreach (DataRow rowDocumento in dtDocumentiBusiness.Rows)
                                             {
                                                 DataTable dtOggettiTipDocBus = new DataTable();
-                                                dtOggettiTipDocBus = CD_EseguiBF_To_BUS(oClsBusDittaBus.DittaBusiness, oOggetti, linkCategoria.TabellaGestionale, sTipoDoc, Value1, Value2, rrr);
+                                                dtOggettiTipDocBus = CD_EseguiBF_To_BUS(oClsBusDittaBus.DittaBusiness, oOggetti, linkCategoria.TabellaGestionale, sTipoDoc, Value1, Value2, rowDocumento);
                                                 if (dtOggettiTipDocBus == null)
                                                 {
                                                     continue;
@@ -590,7 +590,7 @@ namespace VelnoZo
                             Utility.ClsBusSalvataggio infoSalvataggio = new Utility.ClsBusSalvataggio();
                             List<Utility.ClsInfoSalvataggio> lstInfoSalvataggio = new List<Utility.ClsInfoSalvataggio>();
 
-                            DataTable dtclieFit = null;
+                            DataTable dtArticoli = null;
 
                             /* chiavi di salvataggio da chiamare in un metodo dell'sdk*/
                             string Flusso = "*";
@@ -629,7 +629,7 @@ namespace VelnoZo
                                                                             Convert.ToInt16(drRecordDocumento["tm_anno"]),
                                                                             drRecordDocumento["tm_serie"].ToString(),
                                                                             (int)drRecordDocumento["tm_numdoc"],
-                                                                            out dtclieFit,
+                                                                            out dtArticoli,
                                                                             out strErrore))
                                     {
                                         oclsGestDiffLog.appendE("E35", oDittaBus.DittaBusiness, ClsFramework.UtenteBusiness, codCatBF, tipoElaborazione, arr);
@@ -690,7 +690,7 @@ namespace VelnoZo
                                                                                                         (int)drRecordDocumento["tm_numdoc"],
                                                                                                         (int)drRecordDocumento["tm_conto"],
                                                                                                         LstLeads,
-                                                                                                        dtclieFit,
+                                                                                                        dtArticoli,
                                                                                                         dtCommesse,
                                                                                                         dtCentri,
                                                                                                         (int)drRecordDocumento["tm_numregef"],
@@ -796,7 +796,7 @@ namespace VelnoZo
                                                                             Convert.ToInt16(drRecordDocumento["td_anno"]),
                                                                             drRecordDocumento["td_serie"].ToString(),
                                                                             (int)drRecordDocumento["td_numOrd"],
-                                                                            out dtclieFit,
+                                                                            out dtArticoli,
                                                                             out strErrore))
                                     {
                                         oclsGestDiffLog.appendE("E35", oDittaBus.DittaBusiness, ClsFramework.UtenteBusiness, codCatBF, tipoElaborazione, arr);
@@ -857,7 +857,7 @@ namespace VelnoZo
                                                                                                         false,
                                                                                                         false,
                                                                                                         false,
-                                                                                                        dtclieFit,
+                                                                                                        dtArticoli,
                                                                                                         dtCommesse,
                                                                                                         dtCentri,
                                                                                                         ref lstInfoSalvataggio))

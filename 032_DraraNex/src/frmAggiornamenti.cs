@@ -344,7 +344,7 @@ namespace DraraNex
         /// result message is shown only for a real update, never in check-only mode, and only when
         /// there was no blocking error.
         /// </summary>
-        private void LancioEsecuzione(object sernder, DoWorkEventArgs e)
+        private void LancioEsecuzione(object sender, DoWorkEventArgs e)
         {
             try
             {

@@ -604,15 +604,15 @@ namespace Login
             this.Text = string.Format(FORM_TITLE, ClsFramework.VersioneConFix_StringConPunto());
 
             string user = string.Empty;
-            string palestra = string.Empty;
+            string ditta = string.Empty;
             Int16 codLingua = 0;
             using (ClsSecurity sec = new ClsSecurity(null))
             {
                 // Restores the last user, company and language, if a recent file exists.
-                if (sec.FileRecent(out user, out palestra, out codLingua) == true)
+                if (sec.FileRecent(out user, out ditta, out codLingua) == true)
                 {
                     this.txtUtente.Text = user;
-                    this.cmbCodiceDitta.SelectedValue = palestra;
+                    this.cmbCodiceDitta.SelectedValue = ditta;
                     // Setting the language here raises cmbLingua_SelectedValueChanged. If the
                     // language differs it rewrites the recent file and reloads the captions.
                     this.cmbLingua.SelectedValue = codLingua;

@@ -466,8 +466,8 @@ namespace ElroZo
             if (this.optCategorie.ToggleState == Telerik.WinControls.Enumerations.ToggleState.On)
             {
 
-                string puntamentiaete = string.Empty;
-                IntegrazioneOutlook.OUTLOOK_IntegrazioneByCategorie(this.Id_Msg, PathCartellaTmp, objOutlook, bAutomatico, ElencoCampi, codiceCategoria, bForzaCategoria, out puntamentiaete);
+                string report = string.Empty;
+                IntegrazioneOutlook.OUTLOOK_IntegrazioneByCategorie(this.Id_Msg, PathCartellaTmp, objOutlook, bAutomatico, ElencoCampi, codiceCategoria, bForzaCategoria, out report);
                 // Messages collected during category filing are read back. Errors are shown one
                 // per line, and only when there are none does the info text appear.
                 ClsException.TipoMessaggio = enumMessaggeType.MSG;
@@ -478,16 +478,16 @@ namespace ElroZo
                 }
                 else
                 {
-                    if (puntamentiaete.Trim() != string.Empty)
+                    if (report.Trim() != string.Empty)
                     {
-                        ClsException.GestException(puntamentiaete, enumErrorType.Info);
+                        ClsException.GestException(report, enumErrorType.Info);
                     }
 
                     // Only automatic runs close the form. A manual run stays open for another
                     // attempt.
                     if (bAutomatico == true)
                     {
-                        if (puntamentiaete.Trim() == string.Empty)
+                        if (report.Trim() == string.Empty)
                         {
                             ClsException.GestException("Nessun file è stato selezionato per l'elaborazione!", enumErrorType.Info);
                         }
@@ -1080,17 +1080,17 @@ namespace ElroZo
                 Dictionary<string, string> ElencoChiaviBusSalvataggio;
                 // The result is ignored, so verification can run on a partial key set.
                 GetElencoChiavi(out ElencoChiaviBusSalvataggio, true);
-                string puntamentiaete = "";
+                string report = "";
                 string info = "";
                 ClsIntegrazioneSdk clsInt = new ClsIntegrazioneSdk();
                 clsInt.TabellaEsistente(CRC);
-                if (IntegrazioneOutlook.OUTLOOK_VerificaOggetto(this.cmbOggetto.SelectedValue.ToString(), ElencoChiaviBusSalvataggio, ref info, ref puntamentiaete) == false)
+                if (IntegrazioneOutlook.OUTLOOK_VerificaOggetto(this.cmbOggetto.SelectedValue.ToString(), ElencoChiaviBusSalvataggio, ref info, ref report) == false)
                 {
                     // The warning is shown only on an explicit button press. lblInfo is always
                     // updated.
                     if (fromBtn == true)
                     {
-                        ClsException.GestException(puntamentiaete, enumErrorType.Warning);
+                        ClsException.GestException(report, enumErrorType.Warning);
                     }
                 }
                 lblInfo.Text = info;
