@@ -121,9 +121,8 @@ namespace ArchiviazioneFileSystem
         {
             try
             {
-                string litFileName = strFilePath;
                 // Open the file using a stream reader.
-                StreamReader srFile = new StreamReader(litFileName);
+                StreamReader srFile = new StreamReader(strFilePath);
                 string litRead = srFile.ReadToEnd();
                 // Close is skipped when ReadToEnd throws, so the reader stays open until
                 // collected.
