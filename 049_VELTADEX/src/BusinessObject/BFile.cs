@@ -1135,12 +1135,12 @@ namespace VELTADEX.BusinessObject
         /// </summary>
         private List<OperatoreJson> ConvertOperatoreToJson(string tipo, enumTipoFiltri tipoFiltri)
         {
-            List<OperatoreJson> operboList = new List<OperatoreJson>();
+            List<OperatoreJson> listaOperatori = new List<OperatoreJson>();
 
             switch (Lanveren.BusinessObject.Utilities.Utility.Tipo.GetTipoOperatoreByLettera(tipo))
             {
                 case Lanveren.BusinessObject.Utilities.Utility.Tipo.TipoOperatore.STRINGA:
-                    operboList = new List<OperatoreJson> { new OperatoreJson { Valore = "=" }, new OperatoreJson { Valore = "<>" }, new OperatoreJson { Valore = "contiene" }, new OperatoreJson { Valore = "non contiene" }, new OperatoreJson { Valore = "inizia per" }, new OperatoreJson { Valore = "finisce per" } };
+                    listaOperatori = new List<OperatoreJson> { new OperatoreJson { Valore = "=" }, new OperatoreJson { Valore = "<>" }, new OperatoreJson { Valore = "contiene" }, new OperatoreJson { Valore = "non contiene" }, new OperatoreJson { Valore = "inizia per" }, new OperatoreJson { Valore = "finisce per" } };
                     break;
                 case Lanveren.BusinessObject.Utilities.Utility.Tipo.TipoOperatore.NUMERICO:
                 case Lanveren.BusinessObject.Utilities.Utility.Tipo.TipoOperatore.DATA:
@@ -1149,20 +1149,20 @@ namespace VELTADEX.BusinessObject
                     // value gets an empty list.
                     if (tipoFiltri == enumTipoFiltri.FILTRI)
                     {
-                        operboList = new List<OperatoreJson> { new OperatoreJson { Valore = "=" }, new OperatoreJson { Valore = "<" }, new OperatoreJson { Valore = "<=" }, new OperatoreJson { Valore = ">=" }, new OperatoreJson { Valore = ">" }, new OperatoreJson { Valore = "<>" } };
+                        listaOperatori = new List<OperatoreJson> { new OperatoreJson { Valore = "=" }, new OperatoreJson { Valore = "<" }, new OperatoreJson { Valore = "<=" }, new OperatoreJson { Valore = ">=" }, new OperatoreJson { Valore = ">" }, new OperatoreJson { Valore = "<>" } };
                     }
                     else if (tipoFiltri == enumTipoFiltri.METADATI)
                     {
-                        operboList = new List<OperatoreJson> { new OperatoreJson { Valore = "=" }, new OperatoreJson { Valore = "<" }, new OperatoreJson { Valore = "<=" }, new OperatoreJson { Valore = ">=" }, new OperatoreJson { Valore = ">" }, new OperatoreJson { Valore = "<>" } };
+                        listaOperatori = new List<OperatoreJson> { new OperatoreJson { Valore = "=" }, new OperatoreJson { Valore = "<" }, new OperatoreJson { Valore = "<=" }, new OperatoreJson { Valore = ">=" }, new OperatoreJson { Valore = ">" }, new OperatoreJson { Valore = "<>" } };
                     }
                     break;
                 // Links can only be matched exactly.
                 case Lanveren.BusinessObject.Utilities.Utility.Tipo.TipoOperatore.LINK:
-                    operboList = new List<OperatoreJson> { new OperatoreJson { Valore = "=" } };
+                    listaOperatori = new List<OperatoreJson> { new OperatoreJson { Valore = "=" } };
                     break;
             }
 
-            return operboList;
+            return listaOperatori;
         }
 
         /// <summary>
