@@ -122,10 +122,10 @@ namespace LinkDifferitoConsole
                                 }
                                 else
                                 {
-                                    ClsBus_CodificaInternaOggetti clsCaus = new ClsBus_CodificaInternaOggetti();
-                                    clsCaus.TipologiaOggetto = item;
-                                    clsCaus.CodOggetto = Schedulazione.OggettoBusiness;
-                                    FiltroModuli.Add(clsCaus);
+                                    ClsBus_CodificaInternaOggetti codificaOggetto = new ClsBus_CodificaInternaOggetti();
+                                    codificaOggetto.TipologiaOggetto = item;
+                                    codificaOggetto.CodOggetto = Schedulazione.OggettoBusiness;
+                                    FiltroModuli.Add(codificaOggetto);
                                 }
 
                                 ClsBusOggetti _myOggetto = ClsBusOggetti.GetByPK(Schedulazione.OggettoBusiness);
