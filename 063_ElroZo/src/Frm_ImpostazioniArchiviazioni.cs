@@ -466,8 +466,8 @@ namespace ElroZo
             if (this.optCategorie.ToggleState == Telerik.WinControls.Enumerations.ToggleState.On)
             {
 
-                string puntamentiaete = string.Empty;
-                IntegrazioneOutlook.OUTLOOK_IntegrazioneByCategorie(this.Id_Msg, PathCartellaTmp, objOutlook, bAutomatico, ElencoCampi, codiceCategoria, bForzaCategoria, out puntamentiaete);
+                string report = string.Empty;
+                IntegrazioneOutlook.OUTLOOK_IntegrazioneByCategorie(this.Id_Msg, PathCartellaTmp, objOutlook, bAutomatico, ElencoCampi, codiceCategoria, bForzaCategoria, out report);
                 // Messages collected during category filing are read back. Errors are shown one
                 // per line, and only when there are none does the info text appear.
                 ClsException.TipoMessaggio = enumMessaggeType.MSG;
@@ -478,16 +478,16 @@ namespace ElroZo
                 }
                 else
                 {
-                    if (puntamentiaete.Trim() != string.Empty)
+                    if (report.Trim() != string.Empty)
                     {
-                        ClsException.GestException(puntamentiaete, enumErrorType.Info);
+                        ClsException.GestException(report, enumErrorType.Info);
                     }
 
                     // Only automatic runs close the form. A manual run stays open for another
                     // attempt.
                     if (bAutomatico == true)
                     {
-                        if (puntamentiaete.Trim() == string.Empty)
+                        if (report.Trim() == string.Empty)
                         {
                             ClsException.GestException("Nessun file è stato selezionato per l'elaborazione!", enumErrorType.Info);
                         }
@@ -599,7 +599,7 @@ namespace ElroZo
                     string Value = c.Text;
                     if (c.GetType().Name.ToLower().Trim() == "RadDropDownList".ToLower().Trim())
                     {
-                        RadDropDownList DDLValue = (RadDropDownList)(object)c;
+                        RadDropDownList DDLValue = (RadDropDownList)c;
                         if (DDLValue.SelectedValue == null)
                         {
                             ClsException.GestException("Attenzione il campo :'" + KeyName + "' deve essere valorizzato. ", enumErrorType.Warning);
@@ -765,7 +765,7 @@ namespace ElroZo
                     {
                         if (c1.GetType().Name.ToLower().Trim() == "RadDropDownList".ToLower().Trim())
                         {
-                            ((RadDropDownList)(object)c1).SelectedValue = item.Value;
+                            ((RadDropDownList)c1).SelectedValue = item.Value;
                         }
                     }
                 }
@@ -1080,17 +1080,17 @@ namespace ElroZo
                 Dictionary<string, string> ElencoChiaviBusSalvataggio;
                 // The result is ignored, so verification can run on a partial key set.
                 GetElencoChiavi(out ElencoChiaviBusSalvataggio, true);
-                string puntamentiaete = "";
+                string report = "";
                 string info = "";
                 ClsIntegrazioneSdk clsInt = new ClsIntegrazioneSdk();
                 clsInt.TabellaEsistente(CRC);
-                if (IntegrazioneOutlook.OUTLOOK_VerificaOggetto(this.cmbOggetto.SelectedValue.ToString(), ElencoChiaviBusSalvataggio, ref info, ref puntamentiaete) == false)
+                if (IntegrazioneOutlook.OUTLOOK_VerificaOggetto(this.cmbOggetto.SelectedValue.ToString(), ElencoChiaviBusSalvataggio, ref info, ref report) == false)
                 {
                     // The warning is shown only on an explicit button press. lblInfo is always
                     // updated.
                     if (fromBtn == true)
                     {
-                        ClsException.GestException(puntamentiaete, enumErrorType.Warning);
+                        ClsException.GestException(report, enumErrorType.Warning);
                     }
                 }
                 lblInfo.Text = info;
@@ -1183,7 +1183,7 @@ namespace ElroZo
                     var valore = ElencoChiaviBusSalvataggio.FirstOrDefault(x => x.Key.ToLower() == ctl.Name.ToLower());
                     if (ctl.GetType().Name.ToLower().Trim() == "RadDropDownList".ToLower().Trim())
                     {
-                        ((RadDropDownList)(object)ctl).SelectedValue = valore.Value;
+                        ((RadDropDownList)ctl).SelectedValue = valore.Value;
                         // While ValoriComboXML is non-null, the first value seen per dropdown is
                         // kept for Load to reapply.
                         if (ValoriComboXML != null && ValoriComboXML.Keys.Contains(ctl.Name) == false)
