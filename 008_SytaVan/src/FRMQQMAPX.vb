@@ -380,9 +380,9 @@ Partial Public Class FRMQQMAPX
             rg_codtpbf.NTSSetParamCMB(oMenu, rg_codtpbf.Caption, tbTipiBollaFatt, "tb_destpbf", "tb_codtpbf")
 
             'Combo Sezioni XML
-            Dim tbTipiSotioniMappaXml As New DataTable
-            oCleMapx.GetSezioni(tbTipiSotioniMappaXml)
-            rg_idsezxml.NTSSetParamCMB(oMenu, rg_idsezxml.Caption, tbTipiSotioniMappaXml, "xx_sezxmldescr", "sz_idsezxml")
+            Dim tbSezioniMappaXml As New DataTable
+            oCleMapx.GetSezioni(tbSezioniMappaXml)
+            rg_idsezxml.NTSSetParamCMB(oMenu, rg_idsezxml.Caption, tbSezioniMappaXml, "xx_sezxmldescr", "sz_idsezxml")
 
             'Combo tipo valore
             Dim tbTipoValore As New DataTable
@@ -402,9 +402,9 @@ Partial Public Class FRMQQMAPX
     End Sub
     Public Overridable Sub CaricaComboDettagli(lIdSezioneXml As Integer)
         Try
-            Dim tbTipiSotioniMappaXmlDett As New DataTable
-            oCleMapx.GetSezioniDett(lIdSezioneXml, tbTipiSotioniMappaXmlDett)
-            dr_idsezdett.NTSSetParamCMB(oMenu, dr_idsezdett.Caption, tbTipiSotioniMappaXmlDett, "xx_sezdettdescr", "sf_idsezdett")
+            Dim tbSezioniMappaXmlDett As New DataTable
+            oCleMapx.GetSezioniDett(lIdSezioneXml, tbSezioniMappaXmlDett)
+            dr_idsezdett.NTSSetParamCMB(oMenu, dr_idsezdett.Caption, tbSezioniMappaXmlDett, "xx_sezdettdescr", "sf_idsezdett")
 
             Dim tbTabelleBusiness As New DataTable
             oCleMapx.GetTabelleBus(lIdSezioneXml, tbTabelleBusiness)

@@ -68,14 +68,14 @@ namespace IntegrazioneBusinessFile
                 }
                 else
                 {
-                    string str = strMsgID as string;
+                    string nomeFileMsg = strMsgID as string;
 
                     string sInvalidChars = new string(Path.GetInvalidFileNameChars()) + new string(Path.GetInvalidPathChars());
-                    foreach (char invalChar in str)
+                    foreach (char invalChar in nomeFileMsg)
                         if (sInvalidChars.Contains(invalChar))
-                            str = str.Replace(invalChar.ToString(), "");
+                            nomeFileMsg = nomeFileMsg.Replace(invalChar.ToString(), "");
 
-                    pathEmailPdf = System.IO.Path.Combine(pathEmailMSG, str + ".msg");
+                    pathEmailPdf = System.IO.Path.Combine(pathEmailMSG, nomeFileMsg + ".msg");
                     ((Microsoft.Office.Interop.Outlook._MailItem)mailItem).SaveAs(pathEmailPdf, System.Reflection.Missing.Value);
                 }
                 return retCreaPDF;

@@ -81,7 +81,7 @@ namespace SelmeNix
 			ClsFE_Parametri identificativoSdi = ClsFE_Parametri.GetByPk(codiceDittaImprInf);
 			if (identificativoSdi != null)
 			{
-				string str2;
+				string valoreParametro;
         
 				using (ClsASZalveNixAnagrafiDitte cls = ClsASZalveNixAnagrafiDitte.GetByPk(codiceDittaImprInf))
 				{
@@ -102,19 +102,19 @@ namespace SelmeNix
 				// The parameter counts only when it is read successfully and, once trimmed, equals
 				// "S" ignoring case. Any other value, or a failed read, leaves API-key login
 				// enabled.
-				if ((!ClsElencoParametriValori.GetValore(ClsParametriPersonalizzazioni.Paramtri.DISABILITA_ACCESSO_DOCEASY_APIKEY, ClsFramework.CodiceDitta, ClsFramework.Login, out str2)
+				if ((!ClsElencoParametriValori.GetValore(ClsParametriPersonalizzazioni.Paramtri.DISABILITA_ACCESSO_DOCEASY_APIKEY, ClsFramework.CodiceDitta, ClsFramework.Login, out valoreParametro)
 					? false
-					: str2 != null && str2.Trim().Length > 0
-						&& str2.Trim().ToUpper() == "S"))
+					: valoreParametro != null && valoreParametro.Trim().Length > 0
+						&& valoreParametro.Trim().ToUpper() == "S"))
 				{
 					this.DisabilitaLoginApiKey = true;
 				}
 				// Only an explicit "N" (trimmed, ignoring case) turns off the check of invoices
 				// against Business data. Missing or other values keep it on.
-				if ((!ClsElencoParametriValori.GetValore(ClsParametriPersonalizzazioni.Paramtri.FE_CONTROLLO_DOCEASY_BUSINESS_IMP_MANUALI, ClsFramework.CodiceDitta, ClsFramework.Login, out str2)
+				if ((!ClsElencoParametriValori.GetValore(ClsParametriPersonalizzazioni.Paramtri.FE_CONTROLLO_DOCEASY_BUSINESS_IMP_MANUALI, ClsFramework.CodiceDitta, ClsFramework.Login, out valoreParametro)
 					? false
-					: str2 != null && str2.Trim().Length > 0
-						&& str2.Trim().ToUpper() == "N"))
+					: valoreParametro != null && valoreParametro.Trim().Length > 0
+						&& valoreParametro.Trim().ToUpper() == "N"))
 				{
 					this.AbilitaControlloFattureBusiness = false;
 				}
@@ -137,23 +137,23 @@ namespace SelmeNix
 				// company record and the key login was not disabled by parameter.
 				if (ClsParametri.getUrlWsDocEasyApi() != null &&  !this.DisabilitaLoginApiKey)
 				{
-					bool flag = false;
+					bool ambienteTest = false;
 					// The test flag is derived only from the configured URL. When the URL contains
 					// the test host name, key retrieval uses the test login and application
 					// endpoints.
 					if (ClsParametri.getUrlWsDocEasyApi().ToLower().Contains("webapi.de.aliasgrouplab.it"))
 					{
-						flag = true;
+						ambienteTest = true;
 					}
 					// The cache file name is the MD5 of the company code followed by
 					// "_ApiKey.txt", so each company code maps to exactly one key file in the
 					// user's local folder.
-					string str3 = String.Concat(ClsSecurity.CreateMD5(this.CodiceDitta), "_ApiKey.txt");
-					string str6;
-					string str7;
-					if (this.LeggiParametriApiKey(flag, str3, out str6, out str7))
+					string nomeUnivocoApiKey = String.Concat(ClsSecurity.CreateMD5(this.CodiceDitta), "_ApiKey.txt");
+					string token;
+					string errApiKey;
+					if (this.LeggiParametriApiKey(ambienteTest, nomeUnivocoApiKey, out token, out errApiKey))
 					{
-						this.Token = str6;
+						this.Token = token;
 					}
 				}
 			}
@@ -187,8 +187,8 @@ namespace SelmeNix
         {
             logScarti = "";
             numeroDocumentiInviati = 0;
-            string str = null;
-            string str1 = null;
+            string authCode = null;
+            string messaggio = null;
             int totaleDocumenti = 0;
             int numeroElaborati = 0;
             try
@@ -196,7 +196,7 @@ namespace SelmeNix
                 this.LoadConfiguration(codiceDittaImprInf);
                 // Without a successful login no document is touched and the lot is left unchanged.
                 // Only the connection error is reported.
-                if (this.LoginApiDocEasy(out str, out str1))
+                if (this.LoginApiDocEasy(out authCode, out messaggio))
                 {
                     //Per ogni Categoria che viene elaborata cambia anche l'elenco dei campi metadati 
                     Dictionary<int, string> elencoCampiAssociatiByCategoria = new Dictionary<int, string>();
@@ -260,9 +260,9 @@ namespace SelmeNix
                                     string idOggettoDoceasy = ValoreCorpoDoceasy.Valore.Trim();
                                     if (int.TryParse(idOggettoDoceasy, out int convertIdOggettoDoceasy) && convertIdOggettoDoceasy > 0)
                                     {
-                                        str1 = String.Format("Attenzione! Il documento {0} non verrà inviato perchè già elaborato in DocEasy. ID Doceasy: {1} ID Documento: {2} ID Categoria: {3}", nomeFileOriginale, idOggettoDoceasy, _DocumentoArchiviare.IdDocumento.Value, idCategoriaSuCuiMiTrovo) + Environment.NewLine;
-                                        logScarti += str1;
-                                        UpdateStatusBar(totaleDocumenti, numeroElaborati, str1.Replace("\r", "").Replace("\n", "")); 
+                                        messaggio = String.Format("Attenzione! Il documento {0} non verrà inviato perchè già elaborato in DocEasy. ID Doceasy: {1} ID Documento: {2} ID Categoria: {3}", nomeFileOriginale, idOggettoDoceasy, _DocumentoArchiviare.IdDocumento.Value, idCategoriaSuCuiMiTrovo) + Environment.NewLine;
+                                        logScarti += messaggio;
+                                        UpdateStatusBar(totaleDocumenti, numeroElaborati, messaggio.Replace("\r", "").Replace("\n", "")); 
                                         // This continue skips the lot-removal block further down,
                                         // so an already archived document stays in the lot. The
                                         // downloaded temporary file is not deleted on this path
@@ -284,7 +284,7 @@ namespace SelmeNix
                                         nomeFileConEstensione = this.GetNomeFileFirmato(nomeFileOriginale, isFirmato);
                                         if (isFE)
                                         {
-                                            if (this.UploadDocumentoAttivo(str, nomeFileConEstensione, contentFileBase64, true, out idDocEasy, out str1))
+                                            if (this.UploadDocumentoAttivo(authCode, nomeFileConEstensione, contentFileBase64, true, out idDocEasy, out messaggio))
                                             {
                                                 fattura_inviata = true;
                                                 ClsFE_Consolle _FE_Consolle = new ClsFE_Consolle();
@@ -321,11 +321,11 @@ namespace SelmeNix
                                                                     nomeFileConEstensione += ".xml";
                                                                     nomeFile = nomeFile.Substring(0, idxEstensione) + ".xml";
                                                                 }
-                                                                if (!this.UploadDocumentoAttivoNotificaSdi(str, idDocEasy, nomeFile, contentFileNotificaBase64, true, out str1))
+                                                                if (!this.UploadDocumentoAttivoNotificaSdi(authCode, idDocEasy, nomeFile, contentFileNotificaBase64, true, out messaggio))
                                                                 {
-                                                                    str1 = String.Format("Attenzione! La notifica Sdi {0} associata al documento {1} non è stata inviata. Risposta del server: {2}", nomeFile, nomeFileOriginale, str1) + Environment.NewLine;
-                                                                    logScarti += str1;
-                                                                    UpdateStatusBar(totaleDocumenti, numeroElaborati, str1.Replace("\r", "").Replace("\n", "") );
+                                                                    messaggio = String.Format("Attenzione! La notifica Sdi {0} associata al documento {1} non è stata inviata. Risposta del server: {2}", nomeFile, nomeFileOriginale, messaggio) + Environment.NewLine;
+                                                                    logScarti += messaggio;
+                                                                    UpdateStatusBar(totaleDocumenti, numeroElaborati, messaggio.Replace("\r", "").Replace("\n", "") );
                                                                 }
                                                             }
                                                         }
@@ -336,9 +336,9 @@ namespace SelmeNix
                                         else
                                         {
                                             nomeFileConEstensione = this.GetNomeFileDocumentoPdf(nomeFileUploadSenzaPath, nomeFileOriginale, estensioneFile, isFE, isFirmato);
-                                            str1 = String.Format("Attenzione! Il documento {0} non verrà inviato a Doceasy perchè non è nel formato Fattura Elettronica (xml). ID Documento: {1} ID Categoria: {2}", nomeFileOriginale, _DocumentoArchiviare.IdDocumento.Value, idCategoriaSuCuiMiTrovo) + Environment.NewLine;
-                                            logScarti += str1;
-                                            UpdateStatusBar(totaleDocumenti, numeroElaborati, str1.Replace("\r", "").Replace("\n", "") );
+                                            messaggio = String.Format("Attenzione! Il documento {0} non verrà inviato a Doceasy perchè non è nel formato Fattura Elettronica (xml). ID Documento: {1} ID Categoria: {2}", nomeFileOriginale, _DocumentoArchiviare.IdDocumento.Value, idCategoriaSuCuiMiTrovo) + Environment.NewLine;
+                                            logScarti += messaggio;
+                                            UpdateStatusBar(totaleDocumenti, numeroElaborati, messaggio.Replace("\r", "").Replace("\n", "") );
                                             // Non-electronic invoices are logged as rejects. The
                                             // continue jumps past the failure branch, so these
                                             // documents are not removed from the lot, and their
@@ -365,7 +365,7 @@ namespace SelmeNix
                                         }
                                         if (isFEPassiva)
                                         {
-                                            if (this.UploadDocumentoPassivo(str, nomeFileConEstensione, contentFileBase64, true, out idDocEasy, out str1))
+                                            if (this.UploadDocumentoPassivo(authCode, nomeFileConEstensione, contentFileBase64, true, out idDocEasy, out messaggio))
                                             {
                                                 fattura_inviata = true;
                                             }
@@ -373,9 +373,9 @@ namespace SelmeNix
                                         else
                                         {
                                             nomeFileConEstensione = this.GetNomeFileDocumentoPdf(nomeFileUploadSenzaPath, nomeFileOriginale, estensioneFile, isFEPassiva, isFirmato);
-                                            str1 = String.Format("Attenzione! Il documento {0} non verrà inviato a Doceasy perchè non è nel formato Fattura Elettronica (xml). ID Documento: {1} ID Categoria: {2}", nomeFileOriginale, _DocumentoArchiviare.IdDocumento.Value, idCategoriaSuCuiMiTrovo) + Environment.NewLine;
-                                            logScarti += str1;
-                                            UpdateStatusBar(totaleDocumenti, numeroElaborati, str1.Replace("\r", "").Replace("\n", "") );    
+                                            messaggio = String.Format("Attenzione! Il documento {0} non verrà inviato a Doceasy perchè non è nel formato Fattura Elettronica (xml). ID Documento: {1} ID Categoria: {2}", nomeFileOriginale, _DocumentoArchiviare.IdDocumento.Value, idCategoriaSuCuiMiTrovo) + Environment.NewLine;
+                                            logScarti += messaggio;
+                                            UpdateStatusBar(totaleDocumenti, numeroElaborati, messaggio.Replace("\r", "").Replace("\n", "") );    
                                             // Same rule as for active invoices: the reject is
                                             // logged, and the continue keeps the document in the
                                             // lot and leaves the temporary file.
@@ -407,16 +407,16 @@ namespace SelmeNix
                                             // The class code "LBFISC" is passed as the register
                                             // type, and the nullable dates are unwrapped because
                                             // both were checked for null above.
-                                            if (this.UploadLibroFiscale(str, "LBFISC", Convert.ToDateTime(periodoDal), Convert.ToDateTime(periodoAl), contentFileBase64, nomeFileConEstensione, out idDocEasy, out str1))
+                                            if (this.UploadLibroFiscale(authCode, "LBFISC", Convert.ToDateTime(periodoDal), Convert.ToDateTime(periodoAl), contentFileBase64, nomeFileConEstensione, out idDocEasy, out messaggio))
                                             {
                                                 fattura_inviata = true;
                                             }
                                         }
                                         else
                                         {
-                                            str1 = String.Format("Attenzione! Il documento {0} non verrà inviato per un errore nell'estrazione dei dati utili all'invio. ID Documento: {1} ID Categoria: {2} Campi 'Periodo dal' e 'Periodo al' non valorizzati", nomeFileOriginale, _DocumentoArchiviare.IdDocumento.Value, idCategoriaSuCuiMiTrovo) + Environment.NewLine;
-                                            logScarti += str1;
-                                            UpdateStatusBar(totaleDocumenti, numeroElaborati, str1.Replace("\r", "").Replace("\n", "") );    
+                                            messaggio = String.Format("Attenzione! Il documento {0} non verrà inviato per un errore nell'estrazione dei dati utili all'invio. ID Documento: {1} ID Categoria: {2} Campi 'Periodo dal' e 'Periodo al' non valorizzati", nomeFileOriginale, _DocumentoArchiviare.IdDocumento.Value, idCategoriaSuCuiMiTrovo) + Environment.NewLine;
+                                            logScarti += messaggio;
+                                            UpdateStatusBar(totaleDocumenti, numeroElaborati, messaggio.Replace("\r", "").Replace("\n", "") );    
                                             // Without both period dates the fiscal register is
                                             // only logged, and the continue again bypasses the lot
                                             // removal and the temporary-file deletion.
@@ -471,16 +471,16 @@ namespace SelmeNix
                                     // counts as present, because only null is checked.
                                     if (codiceFiscaleDipendente != null && cognomeDipendente != null && nomeDipendente != null && periodoDal != null && periodoAl != null)
                                     {
-                                        if (this.UploadLUL(str, codiceFiscaleDipendente, cognomeDipendente, nomeDipendente, Convert.ToDateTime(periodoDal), Convert.ToDateTime(periodoAl), contentFileBase64, nomeFileConEstensione, out idDocEasy, out str1))
+                                        if (this.UploadLUL(authCode, codiceFiscaleDipendente, cognomeDipendente, nomeDipendente, Convert.ToDateTime(periodoDal), Convert.ToDateTime(periodoAl), contentFileBase64, nomeFileConEstensione, out idDocEasy, out messaggio))
                                         {
                                             fattura_inviata = true;
                                         }
                                     }
                                     else
                                     {
-                                        str1 = String.Format("Attenzione! Il documento {0} non verrà inviato per un errore nell'estrazione dei dati utili all'invio. ID Documento: {1} ID Categoria: {2} Campi 'C.F. Dipendente', 'Cognome dipendente', 'Nome dipendente', 'Periodo dal' e 'Periodo al' devono essere tutti valorizzati", nomeFileOriginale, _DocumentoArchiviare.IdDocumento.Value, idCategoriaSuCuiMiTrovo) + Environment.NewLine;
-                                        logScarti += str1;
-                                        UpdateStatusBar(totaleDocumenti, numeroElaborati, str1.Replace("\r", "").Replace("\n", "") );    
+                                        messaggio = String.Format("Attenzione! Il documento {0} non verrà inviato per un errore nell'estrazione dei dati utili all'invio. ID Documento: {1} ID Categoria: {2} Campi 'C.F. Dipendente', 'Cognome dipendente', 'Nome dipendente', 'Periodo dal' e 'Periodo al' devono essere tutti valorizzati", nomeFileOriginale, _DocumentoArchiviare.IdDocumento.Value, idCategoriaSuCuiMiTrovo) + Environment.NewLine;
+                                        logScarti += messaggio;
+                                        UpdateStatusBar(totaleDocumenti, numeroElaborati, messaggio.Replace("\r", "").Replace("\n", "") );    
                                     }
                                     #endregion
                                 }
@@ -495,13 +495,13 @@ namespace SelmeNix
                                     string statoAttuale = "";
                                     bool eliminaStatoSeConfigurato = false;
                                     bool aggiornaStatoSeConfigurato = true;
-                                    _DocumentoArchiviare.AggiornaDocEasy(statoAttuale, idDocEasy, eliminaStatoSeConfigurato, aggiornaStatoSeConfigurato, ref str1);
+                                    _DocumentoArchiviare.AggiornaDocEasy(statoAttuale, idDocEasy, eliminaStatoSeConfigurato, aggiornaStatoSeConfigurato, ref messaggio);
                                 }
                                 else
                                 {
-                                    str1 = String.Format("Attenzione! Il documento {0} non è stato inviato causa errore. Risposta del server: {1}", nomeFileOriginale, str1) + Environment.NewLine;
-                                    logScarti += str1;
-                                    UpdateStatusBar(totaleDocumenti, numeroElaborati, str1.Replace("\r", "").Replace("\n", "") );    
+                                    messaggio = String.Format("Attenzione! Il documento {0} non è stato inviato causa errore. Risposta del server: {1}", nomeFileOriginale, messaggio) + Environment.NewLine;
+                                    logScarti += messaggio;
+                                    UpdateStatusBar(totaleDocumenti, numeroElaborati, messaggio.Replace("\r", "").Replace("\n", "") );    
                                 }
                                 //cancello il file temporaneo
                                 ClsGestoreFiles.DeleteFile(filePath, false);
@@ -511,9 +511,9 @@ namespace SelmeNix
                                 // A failed local copy goes to errore, so it makes the whole call
                                 // return false, unlike rejects. The document then also falls
                                 // through to removal from the lot.
-                                str1 = String.Format("Errore nella copia locale del documento {0}. ID Documento: {1} ID Categoria: {2}", nomeFileOriginale, _DocumentoArchiviare.IdDocumento.Value, _DocumentoArchiviare.IdCategoria) + Environment.NewLine;
-                                errore += str1;
-                                UpdateStatusBar(totaleDocumenti, numeroElaborati, str1.Replace("\r", "").Replace("\n", ""));
+                                messaggio = String.Format("Errore nella copia locale del documento {0}. ID Documento: {1} ID Categoria: {2}", nomeFileOriginale, _DocumentoArchiviare.IdDocumento.Value, _DocumentoArchiviare.IdCategoria) + Environment.NewLine;
+                                errore += messaggio;
+                                UpdateStatusBar(totaleDocumenti, numeroElaborati, messaggio.Replace("\r", "").Replace("\n", ""));
                             }
 
                             // A document is removed from the lot when its download failed or an
@@ -531,18 +531,18 @@ namespace SelmeNix
                                     {
                                         _corpo.Delete();
                                     }
-                                    str1 = String.Format("Causa errore il documento {0} è stato rimosso dal lotto. ID Documento: {1} ID Categoria: {2}", nomeFileOriginale, _DocumentoArchiviare.IdDocumento.Value, _DocumentoArchiviare.IdCategoria) + Environment.NewLine;
-                                    logScarti += str1;
-                                    UpdateStatusBar(totaleDocumenti, numeroElaborati, str1.Replace("\r", "").Replace("\n", "") );    
+                                    messaggio = String.Format("Causa errore il documento {0} è stato rimosso dal lotto. ID Documento: {1} ID Categoria: {2}", nomeFileOriginale, _DocumentoArchiviare.IdDocumento.Value, _DocumentoArchiviare.IdCategoria) + Environment.NewLine;
+                                    logScarti += messaggio;
+                                    UpdateStatusBar(totaleDocumenti, numeroElaborati, messaggio.Replace("\r", "").Replace("\n", "") );    
                                 }
                             }
                         }
                     }
                     else
                     {
-                        str1 = String.Format("Attenzione! Errore nel collegamento con le Api di Doceasy. Indirizzo utilizzato: {0} Utente: {1} Exception: {2}", this.UrlApiDocEasy, this.UserApiDocEasy, str1) + Environment.NewLine;
-                        errore += str1;
-                        UpdateStatusBar(totaleDocumenti, numeroElaborati, str1.Replace("\r", "").Replace("\n", "") );    
+                        messaggio = String.Format("Attenzione! Errore nel collegamento con le Api di Doceasy. Indirizzo utilizzato: {0} Utente: {1} Exception: {2}", this.UrlApiDocEasy, this.UserApiDocEasy, messaggio) + Environment.NewLine;
+                        errore += messaggio;
+                        UpdateStatusBar(totaleDocumenti, numeroElaborati, messaggio.Replace("\r", "").Replace("\n", "") );    
                     }
                 // Success depends on errore alone. Rejects collected in logScarti do not make the
                 // batch fail, and text the caller already placed in errore does.
@@ -649,11 +649,11 @@ namespace SelmeNix
         public bool DocEasy_InvioFatture(List<DocumentoFE> ltRet, string codiceDittaImprInf, ref int numeroFattureInviate, ref string err)
         {
             string estensioneDocumentoFirmatoReq = null;
-            string str = null;
+            string authCode = null;
             try
             {
                 this.LoadConfiguration(codiceDittaImprInf);
-                if (this.LoginApiDocEasy(out str, out err))
+                if (this.LoginApiDocEasy(out authCode, out err))
                 {
                     // The counter is reset only after login succeeds, so on a failed login the
                     // caller's value is left as it was.
@@ -722,7 +722,7 @@ namespace SelmeNix
                                 bool IsArchiviato = docFe.IsArchiviato;
                                 string idDocEasy;
                                 string erroreInvio;
-                                if (this.UploadDocumentoAttivo(str, nomeFileOriginale, contentFileBase64str, IsArchiviato, out idDocEasy, out erroreInvio))
+                                if (this.UploadDocumentoAttivo(authCode, nomeFileOriginale, contentFileBase64str, IsArchiviato, out idDocEasy, out erroreInvio))
                                 {
                                     ++numeroFattureInviate;
                                     // The local state recorded after upload is "Archivio" for
@@ -774,7 +774,7 @@ namespace SelmeNix
         /// </summary>
         public bool DocEasy_CheckStatoFattureDocEasy(List<DocumentoFE> ltRet, string codiceDittaImprInf, ref string err)
         {
-            string str = null;
+            string authCode = null;
             bool bNoError = true;
             try
             {
@@ -792,7 +792,7 @@ namespace SelmeNix
                     }
                 }
 
-                if (this.LoginApiDocEasy(out str, out err))
+                if (this.LoginApiDocEasy(out authCode, out err))
                 {
                     foreach (DocumentoFE documentoFE in ltRet)
                     {
@@ -814,21 +814,21 @@ namespace SelmeNix
                                 {
                                     if (this.AbilitaControlloFattureBusiness)
                                     {
-                                        this.AggiornaFatturaDoceasy_Business(DocEasy_DocReq, documentoFE, codiceDittaImprInf, str, idDocEasy, ref documenti, ref err);
+                                        this.AggiornaFatturaDoceasy_Business(DocEasy_DocReq, documentoFE, codiceDittaImprInf, authCode, idDocEasy, ref documenti, ref err);
                                     }
                                     else
                                     {
-                                        this.AggiornaFatturaDoceasy(DocEasy_DocReq, documentoFE, codiceDittaImprInf, str, idDocEasy, ref documenti, ref err);
+                                        this.AggiornaFatturaDoceasy(DocEasy_DocReq, documentoFE, codiceDittaImprInf, authCode, idDocEasy, ref documenti, ref err);
                                     }
                                 }
                                 else
                                 {
-                                    this.AggiornaFatturaDoceasy_Business(DocEasy_DocReq, documentoFE, codiceDittaImprInf, str, idDocEasy, ref documenti, ref err);
+                                    this.AggiornaFatturaDoceasy_Business(DocEasy_DocReq, documentoFE, codiceDittaImprInf, authCode, idDocEasy, ref documenti, ref err);
                                 }
                             }
                             else
                             {
-                                this.AggiornaFatturaDoceasy(DocEasy_DocReq, documentoFE, codiceDittaImprInf, str, idDocEasy, ref documenti, ref err);
+                                this.AggiornaFatturaDoceasy(DocEasy_DocReq, documentoFE, codiceDittaImprInf, authCode, idDocEasy, ref documenti, ref err);
                             }
                         }
                         else
@@ -862,7 +862,7 @@ namespace SelmeNix
 
             int nBusinessFile = 0;
             bool bIsDocFE = false;
-            string str = null ;
+            string authCode = null ;
             string sNote = null ;
             int iIdLog = 0;
 
@@ -886,7 +886,7 @@ namespace SelmeNix
                  // connection is recorded under this run.
                  ClsFE_Doceasy.InsertLog(iIdLog, $"Inizio elaborazione ID: { iIdLog.ToString()}", DateTime.Now, ref err);
 
-                if (this.LoginApiDocEasy(out str, out err))
+                if (this.LoginApiDocEasy(out authCode, out err))
                 {
                     // The per-document log is cleared at the start of every run that logs in, so
                     // it only ever holds the entries of the latest run.
@@ -898,7 +898,7 @@ namespace SelmeNix
                     };
 
                     List<DocumentoAttivoApiModel> ListDocumenti = new List<DocumentoAttivoApiModel>() ;
-                    if (LeggiDocumentiAttiviApiDocEasy(str, ref ListDocumenti, out err))
+                    if (LeggiDocumentiAttiviApiDocEasy(authCode, ref ListDocumenti, out err))
                     {
 
                         // The work table is cleared only when the service returned at least one
@@ -1035,11 +1035,11 @@ namespace SelmeNix
         /// </summary>
         public bool AggiornaFatturaDoceasy(ClsDocumento clsDocumento, DocumentoFE fattura, string codiceDittaImprInf, string authCode, string idDocEasy, ref DocumentoAttivoApiModel documenti, ref string err)
         {
-            string str = null;
+            string msgErrore = null;
             try
             {
                 bool err_404;
-                if (this.LeggiDocumentoAttivoApiDocEasy(authCode, idDocEasy, ref documenti, out err_404, out str))
+                if (this.LeggiDocumentoAttivoApiDocEasy(authCode, idDocEasy, ref documenti, out err_404, out msgErrore))
                 {
                     // The update runs only when the returned id equals the requested one. A
                     // non-numeric id throws in Convert.ToInt32 and ends up in the catch.
@@ -1047,18 +1047,18 @@ namespace SelmeNix
                     {
                         bool onlyStateCode = true;
                         bool eliminaStatoSeConfigurato = false;
-                        if (!clsDocumento.AggiornaDocEasy(documenti.UltimoMessaggio, documenti.StatoDocumento, idDocEasy, onlyStateCode, eliminaStatoSeConfigurato, ref str))
-                            err = err + "Attenzione! Non e' stato possibile aggiornare lo Stato di Doceasy per il documento selezionato. Cod. Categoria: " + fattura.idCategoria + " Documento idCampo: " + fattura.idDocumento + " Consolle idRecord: " + fattura.IdRecord + " Exception: " + str + Environment.NewLine;
+                        if (!clsDocumento.AggiornaDocEasy(documenti.UltimoMessaggio, documenti.StatoDocumento, idDocEasy, onlyStateCode, eliminaStatoSeConfigurato, ref msgErrore))
+                            err = err + "Attenzione! Non e' stato possibile aggiornare lo Stato di Doceasy per il documento selezionato. Cod. Categoria: " + fattura.idCategoria + " Documento idCampo: " + fattura.idDocumento + " Consolle idRecord: " + fattura.IdRecord + " Exception: " + msgErrore + Environment.NewLine;
                     }
                 }
                 else if (err_404)
                 {
                     //il documento non è presente su doceasy: nessun aggiornamento
-                    str = null; //per pulirlo
+                    msgErrore = null; //per pulirlo
                 }
                 else
                 {
-                      err = err + "Attenzione! Non e' stato possibile recuperare il documento da Doceasy nella piattaforma (R5) Cod. Categoria: " + fattura.idCategoria + " Documento idCampo: " + fattura.idDocumento + " Consolle idRecord: " + fattura.IdRecord + " Exception: " + str + Environment.NewLine;
+                      err = err + "Attenzione! Non e' stato possibile recuperare il documento da Doceasy nella piattaforma (R5) Cod. Categoria: " + fattura.idCategoria + " Documento idCampo: " + fattura.idDocumento + " Consolle idRecord: " + fattura.IdRecord + " Exception: " + msgErrore + Environment.NewLine;
                 }
 
                 return string.IsNullOrEmpty(err);
@@ -1076,13 +1076,13 @@ namespace SelmeNix
         /// </summary>
         public bool AggiornaFatturaDoceasy_Business(ClsDocumento clsDocumento, DocumentoFE fattura, string codiceDittaImprInf, string authCode, string idDocEasy, ref DocumentoAttivoApiModel documenti, ref string err)
         {
-            string str = null;
+            string msgErrore = null;
             string NumeroDocumento = null;
             DateTime? DataDocumento = null;
             bool IsDocFE = false;
             try
             {
-                if (ClsFE_Doceasy.LeggiFatturaDatiGeneraliBusiness(fattura.IdRecord, ref NumeroDocumento, ref DataDocumento, ref IsDocFE, ref str))
+                if (ClsFE_Doceasy.LeggiFatturaDatiGeneraliBusiness(fattura.IdRecord, ref NumeroDocumento, ref DataDocumento, ref IsDocFE, ref msgErrore))
                 {
                     if (IsDocFE)
                     {
@@ -1090,24 +1090,24 @@ namespace SelmeNix
                         // is not read at all, and the result depends only on err.
                         if (NumeroDocumento != null && DataDocumento != null)
                         {
-                            if (this.LeggiDocumentoAttivoApiDocEasy(authCode, idDocEasy, ref documenti, out bool err_404, out str))
+                            if (this.LeggiDocumentoAttivoApiDocEasy(authCode, idDocEasy, ref documenti, out bool err_404, out msgErrore))
                             {
                                 if (documenti != null && documenti.ID == Convert.ToInt32(idDocEasy) && documenti.Numero.ToUpper() == NumeroDocumento.ToUpper() && DataDocumento !=null && documenti.Data == Convert.ToDateTime(DataDocumento))
                                 {
                                     bool onlyStateCode = true;
                                     bool eliminaStatoSeConfigurato = false;
-                                    if (!clsDocumento.AggiornaDocEasy(documenti.UltimoMessaggio, documenti.StatoDocumento, idDocEasy, onlyStateCode, eliminaStatoSeConfigurato, ref str))
-                                        err = err + "Attenzione! Non e' stato possibile aggiornare lo Stato di Doceasy per il documento selezionato. Cod. Categoria: " + fattura.idCategoria + " Documento idCampo: " + fattura.idDocumento + " Consolle idRecord: " + fattura.IdRecord + " Exception: " + str + Environment.NewLine;
+                                    if (!clsDocumento.AggiornaDocEasy(documenti.UltimoMessaggio, documenti.StatoDocumento, idDocEasy, onlyStateCode, eliminaStatoSeConfigurato, ref msgErrore))
+                                        err = err + "Attenzione! Non e' stato possibile aggiornare lo Stato di Doceasy per il documento selezionato. Cod. Categoria: " + fattura.idCategoria + " Documento idCampo: " + fattura.idDocumento + " Consolle idRecord: " + fattura.IdRecord + " Exception: " + msgErrore + Environment.NewLine;
                                 }
                             }
                             else if (err_404)
                             {
                                 //Bypassata cancellazione categoria DOCEASY in caso di assenza
-                                str = null;
+                                msgErrore = null;
                             }
                             else
                             {
-                                err = err + "Attenzione! Non e' stato possibile recuperare il documento da Doceasy nella piattaforma (R5) Cod. Categoria: " + fattura.idCategoria + " Documento idCampo: " + fattura.idDocumento + " Consolle idRecord: " + fattura.IdRecord + " Exception: " + str + Environment.NewLine;
+                                err = err + "Attenzione! Non e' stato possibile recuperare il documento da Doceasy nella piattaforma (R5) Cod. Categoria: " + fattura.idCategoria + " Documento idCampo: " + fattura.idDocumento + " Consolle idRecord: " + fattura.IdRecord + " Exception: " + msgErrore + Environment.NewLine;
                             }
                         }
                         return string.IsNullOrEmpty(err);
@@ -1119,7 +1119,7 @@ namespace SelmeNix
                 }
                 else
                 {
-                    err = err + "Errore. Non è stato possibile recuperare la fattura dalla tabella dei dati generali di Business. Cod. Categoria: " + fattura.idCategoria + " Documento idCampo: " + fattura.idDocumento + " Consolle idRecord: " + fattura.IdRecord + " Exception: " + str + Environment.NewLine;
+                    err = err + "Errore. Non è stato possibile recuperare la fattura dalla tabella dei dati generali di Business. Cod. Categoria: " + fattura.idCategoria + " Documento idCampo: " + fattura.idDocumento + " Consolle idRecord: " + fattura.IdRecord + " Exception: " + msgErrore + Environment.NewLine;
                 }
 
  
@@ -1846,18 +1846,18 @@ namespace SelmeNix
         {
             err = null;
             token = null;
-            string str = null;
+            string pathFileApiKey = null;
             try
             {
-                str = Path.Combine(ClsFramework.PATH_LOCAL_USER, nomeUnivocoApiKey);
-                if (File.Exists(str))
+                pathFileApiKey = Path.Combine(ClsFramework.PATH_LOCAL_USER, nomeUnivocoApiKey);
+                if (File.Exists(pathFileApiKey))
                 {
-                    token = File.ReadAllText(str);
+                    token = File.ReadAllText(pathFileApiKey);
                     // An empty key file is deleted and false is returned, so the next run asks the
                     // service for a key again instead of reusing an empty cache.
                     if (string.IsNullOrEmpty(token))
                     {
-                        File.Delete(str);
+                        File.Delete(pathFileApiKey);
                         return false;
                     }
                     if (this.PartitaIvaCliente != null)
@@ -1867,7 +1867,7 @@ namespace SelmeNix
                 }
                 else if (this.DocEasyGetApiKey(ambienteTest, out string apiKey, out string apiSecret, out err) && apiKey != null && apiSecret != null && PartitaIvaCliente != null)
                 {
-                    using (FileStream fileStream = new FileStream(str, FileMode.Create))
+                    using (FileStream fileStream = new FileStream(pathFileApiKey, FileMode.Create))
                     {
                         using (StreamWriter stream = new StreamWriter(fileStream, Encoding.ASCII))
                         {
@@ -1878,7 +1878,7 @@ namespace SelmeNix
                             stream.WriteLine(token);
                         }
                     }
-                    FileInfo fileInfo = new FileInfo(str);
+                    FileInfo fileInfo = new FileInfo(pathFileApiKey);
                     // Assigning Attributes replaces all existing attributes with Hidden alone.
                     fileInfo.Attributes = FileAttributes.Hidden;
                     token = token + "|" + PartitaIvaCliente;

@@ -228,12 +228,12 @@ namespace PelvoVia
                     //leggo gli elementi
                     if (item.HasElements)
                     {
-                        foreach (var item1 in item.Elements())
+                        foreach (var campo in item.Elements())
                         {
                             // Each child of a Chiave becomes a field name/value pair. Two children
                             // with the same name make Dictionary.Add throw, and the whole read
                             // fails through the outer catch.
-                            info_salvataggio.ListCampiValore.Add(item1.Name.LocalName, item1.Value);
+                            info_salvataggio.ListCampiValore.Add(campo.Name.LocalName, campo.Value);
                         }
                         //inserimento valori fissi
                         info_salvataggio.ListCampiValore.Add("codditt", ClsFramework.DittaBusiness);
