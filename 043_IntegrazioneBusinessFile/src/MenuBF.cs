@@ -112,8 +112,7 @@ namespace IntegrazioneBusinessFile
                 lines.Append( line + Environment.NewLine);
             }
             sr.Close();
-            string strText = lines.ToString();
-            return strText;
+            return lines.ToString();
         }
 
 

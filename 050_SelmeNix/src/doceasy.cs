@@ -1512,8 +1512,7 @@ namespace SelmeNix
                         webClient.Headers.Add("Authentication", authorizationToken);
                     byte[] bytes = Encoding.UTF8.GetBytes(s);
                     byte[] result = webClient.UploadData(requestUri, "POST", bytes);
-                    string str = Encoding.UTF8.GetString(result);
-                    idDocEasy = str;
+                    idDocEasy = Encoding.UTF8.GetString(result);
                 }
                 return true;
             }
@@ -1661,8 +1660,7 @@ namespace SelmeNix
                         webClient.Headers.Add("Authentication", authorizationToken);
                     byte[] bytes = Encoding.UTF8.GetBytes(s);
                     byte[] result = webClient.UploadData(requestUri, "POST", bytes);
-                    string str = Encoding.UTF8.GetString(result);
-                    idDocEasy = str;
+                    idDocEasy = Encoding.UTF8.GetString(result);
                 }
                 return true;
             }
@@ -1730,8 +1728,7 @@ namespace SelmeNix
                         webClient.Headers.Add("Authentication", authorizationToken);
                     byte[] bytes = Encoding.UTF8.GetBytes(s);
                     byte[] result = webClient.UploadData(requestUri, "POST", bytes);
-                    string str = Encoding.UTF8.GetString(result);
-                    idDocEasy = str;
+                    idDocEasy = Encoding.UTF8.GetString(result);
                 }
                 return true;
             }
@@ -1801,8 +1798,7 @@ namespace SelmeNix
                         webClient.Headers.Add("Authentication", authorizationToken);
                     byte[] bytes = Encoding.UTF8.GetBytes(s);
                     byte[] result = webClient.UploadData(requestUri, "POST", bytes);
-                    string str = Encoding.UTF8.GetString(result);
-                    idDocEasy = str;
+                    idDocEasy = Encoding.UTF8.GetString(result);
                 }
                 return true;
             }
