@@ -68,7 +68,7 @@ namespace IntegrazioneBusinessFile
                 }
                 else
                 {
-                    string nomeFileMsg = strMsgID as string;
+                    string nomeFileMsg = strMsgID;
 
                     string sInvalidChars = new string(Path.GetInvalidFileNameChars()) + new string(Path.GetInvalidPathChars());
                     foreach (char invalChar in nomeFileMsg)
