@@ -1688,9 +1688,8 @@ namespace Lanveren.BusinessObject.GestoreFramework
         public bool InizializzaOggettoFirmaDigitale()
         {
             {
-                var withBlock = this;
                 string err = "";
-                return withBlock.InizializzaOggettoFirmaDigitale(true, ref err);
+                return InizializzaOggettoFirmaDigitale(true, ref err);
             }
         }
 
@@ -1736,9 +1735,8 @@ namespace Lanveren.BusinessObject.GestoreFramework
         public bool IstanziaOggettoFirmaDigitale()
         {
             {
-                var withBlock = this;
                 string err = "";
-                return withBlock.IstanziaOggettoFirmaDigitale(true, ref err);
+                return IstanziaOggettoFirmaDigitale(true, ref err);
             }
         }
 
