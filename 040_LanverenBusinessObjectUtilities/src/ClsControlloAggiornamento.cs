@@ -83,11 +83,11 @@ namespace Lanveren.BusinessObject.Utilities
             string returnPath;
 
             String path = Assembly.GetExecutingAssembly().Location;
-            var a = path.Split('\\');
-            var b = a[a.Count() - 1];
+            var percorsoApp = path.Split('\\');
+            var nomeFile = percorsoApp[percorsoApp.Count() - 1];
             // Cuts everything after the last backslash but keeps the backslash, e.g.
             // "C:\App\x.dll" gives "C:\App\".
-            returnPath = path.Substring(0, path.Length - b.Length);
+            returnPath = path.Substring(0, path.Length - nomeFile.Length);
 
             return returnPath;
         }

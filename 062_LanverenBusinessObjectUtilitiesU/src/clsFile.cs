@@ -36,11 +36,11 @@ namespace Lanveren.BusinessObject.Utilities.Utility
 
         public static string GetPathApplicazione()
         {
-            string s = Assembly.GetExecutingAssembly().Location;
-            string[] percorsoApp = s.Split('\\');
-            string nomeGadget = percorsoApp[percorsoApp.Count() - 1];
-            s = s.Substring(0, s.Length - nomeGadget.Length);
-            return s;
+            string percorso = Assembly.GetExecutingAssembly().Location;
+            string[] percorsoApp = percorso.Split('\\');
+            string nomeFileAssembly = percorsoApp[percorsoApp.Count() - 1];
+            percorso = percorso.Substring(0, percorso.Length - nomeFileAssembly.Length);
+            return percorso;
 
 
         }
