@@ -1,4 +1,4 @@
-' The Doc/Easy jobs of 006's e-invoice console (CLEQQCOFE.10.vb) on CLEHHBUSF; none of its files declares them.
+' The Doc/Easy jobs of 006's e-invoice console (CLEQQCOFE_DocEasy.vb) on CLEHHBUSF; none of its files declares them.
 ' Same pattern as FattElettr_Console_InvioDocEasy: the job guard and the e-invoice module check, then the SDK.
 Partial Public Class CLEHHBUSF
 
