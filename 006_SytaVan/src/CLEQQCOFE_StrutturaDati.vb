@@ -339,15 +339,15 @@ Partial Public Class CLEQQCOFE
                     .DatiGenerali.DatiGeneraliDocumento.DatiRitenuta.TipoRitenuta = NTSCStr(dtRowCliente("TipoRitenuta"))
                     ' Amounts are rounded to 2 decimals through a string and back, for example
                     ' 12.3456 becomes 12.35.
-                    .DatiGenerali.DatiGeneraliDocumento.DatiRitenuta.ImportoRitenuta = NTSCDec(FormatNumber(NTSCDec(dtRowCliente("ImportoRitenuta")), 2))
-                    .DatiGenerali.DatiGeneraliDocumento.DatiRitenuta.AliquotaRitenuta = NTSCDec(FormatNumber(NTSCDec(dtRowCliente("AliquotaRitenuta")), 2))
+                    .DatiGenerali.DatiGeneraliDocumento.DatiRitenuta.ImportoRitenuta = NTSCDec(FormatNumber(NTSCDec(dtRowCliente("ImportoRitenuta")), DEC_2))
+                    .DatiGenerali.DatiGeneraliDocumento.DatiRitenuta.AliquotaRitenuta = NTSCDec(FormatNumber(NTSCDec(dtRowCliente("AliquotaRitenuta")), DEC_2))
                     .DatiGenerali.DatiGeneraliDocumento.DatiRitenuta.CausalePagamento = NTSCStr(dtRowCliente("CausalePagamento"))
                 End If
                 ' DatiBollo is created whenever ImportoBollo is not null, including when it is
                 ' zero.
                 If Not dtRowCliente.IsNull("ImportoBollo") Then
                     .DatiGenerali.DatiGeneraliDocumento.DatiBollo = New FattElettrScambio.DatiBolloType
-                    .DatiGenerali.DatiGeneraliDocumento.DatiBollo.ImportoBollo = NTSCDec(FormatNumber(NTSCDec(dtRowCliente("ImportoBollo")), 2))
+                    .DatiGenerali.DatiGeneraliDocumento.DatiBollo.ImportoBollo = NTSCDec(FormatNumber(NTSCDec(dtRowCliente("ImportoBollo")), DEC_2))
                 End If
 
                 If dtDatiCassaPrevidenziale.Rows.Count > 0 Then
@@ -357,13 +357,13 @@ Partial Public Class CLEQQCOFE
                     For Ciclo = 0 To dtDatiCassaPrevidenziale.Rows.Count - 1
                         .DatiGenerali.DatiGeneraliDocumento.DatiCassaPrevidenziale(Ciclo) = New FattElettrScambio.DatiCassaPrevidenzialeType
                         .DatiGenerali.DatiGeneraliDocumento.DatiCassaPrevidenziale(Ciclo).TipoCassa = NTSCStr(dtDatiCassaPrevidenziale.Rows(Ciclo)("TipoCassa"))
-                        .DatiGenerali.DatiGeneraliDocumento.DatiCassaPrevidenziale(Ciclo).AlCassa = NTSCDec(FormatNumber(NTSCDec(dtDatiCassaPrevidenziale.Rows(Ciclo)("AlCassa")), 2))
-                        .DatiGenerali.DatiGeneraliDocumento.DatiCassaPrevidenziale(Ciclo).ImportoContributoCassa = NTSCDec(FormatNumber(NTSCDec(dtDatiCassaPrevidenziale.Rows(Ciclo)("ImportoContributoCassa")), 2))
+                        .DatiGenerali.DatiGeneraliDocumento.DatiCassaPrevidenziale(Ciclo).AlCassa = NTSCDec(FormatNumber(NTSCDec(dtDatiCassaPrevidenziale.Rows(Ciclo)("AlCassa")), DEC_2))
+                        .DatiGenerali.DatiGeneraliDocumento.DatiCassaPrevidenziale(Ciclo).ImportoContributoCassa = NTSCDec(FormatNumber(NTSCDec(dtDatiCassaPrevidenziale.Rows(Ciclo)("ImportoContributoCassa")), DEC_2))
                         If Not dtDatiCassaPrevidenziale.Rows(Ciclo).IsNull("ImponibileCassa") Then
-                            .DatiGenerali.DatiGeneraliDocumento.DatiCassaPrevidenziale(Ciclo).ImponibileCassa = NTSCDec(FormatNumber(NTSCDec(dtDatiCassaPrevidenziale.Rows(Ciclo)("ImponibileCassa")), 2))
+                            .DatiGenerali.DatiGeneraliDocumento.DatiCassaPrevidenziale(Ciclo).ImponibileCassa = NTSCDec(FormatNumber(NTSCDec(dtDatiCassaPrevidenziale.Rows(Ciclo)("ImponibileCassa")), DEC_2))
                             .DatiGenerali.DatiGeneraliDocumento.DatiCassaPrevidenziale(Ciclo).ImponibileCassaSpecified = True
                         End If
-                        .DatiGenerali.DatiGeneraliDocumento.DatiCassaPrevidenziale(Ciclo).AliquotaIVA = NTSCDec(FormatNumber(NTSCDec(dtDatiCassaPrevidenziale.Rows(Ciclo)("AliquotaIVA")), 2))
+                        .DatiGenerali.DatiGeneraliDocumento.DatiCassaPrevidenziale(Ciclo).AliquotaIVA = NTSCDec(FormatNumber(NTSCDec(dtDatiCassaPrevidenziale.Rows(Ciclo)("AliquotaIVA")), DEC_2))
                         ' Any non-null Ritenuta value, whatever its content, marks this fund entry
                         ' as subject to withholding.
                         If Not dtDatiCassaPrevidenziale.Rows(Ciclo).IsNull("Ritenuta") Then
@@ -394,11 +394,11 @@ Partial Public Class CLEQQCOFE
                         ' Percentage and amount are optional and independent. Their Specified
                         ' flags decide whether each is serialized.
                         If Not dtScontiMaggiorazioni.Rows(Ciclo).IsNull("Percentuale") Then
-                            .DatiGenerali.DatiGeneraliDocumento.ScontoMaggiorazione(Ciclo).Percentuale = NTSCDec(FormatNumber(NTSCDec(dtScontiMaggiorazioni.Rows(Ciclo)("Percentuale")), 2))
+                            .DatiGenerali.DatiGeneraliDocumento.ScontoMaggiorazione(Ciclo).Percentuale = NTSCDec(FormatNumber(NTSCDec(dtScontiMaggiorazioni.Rows(Ciclo)("Percentuale")), DEC_2))
                             .DatiGenerali.DatiGeneraliDocumento.ScontoMaggiorazione(Ciclo).PercentualeSpecified = True
                         End If
                         If Not dtScontiMaggiorazioni.Rows(Ciclo).IsNull("Importo") Then
-                            .DatiGenerali.DatiGeneraliDocumento.ScontoMaggiorazione(Ciclo).Importo = NTSCDec(FormatNumber(NTSCDec(dtScontiMaggiorazioni.Rows(Ciclo)("Importo")), 2))
+                            .DatiGenerali.DatiGeneraliDocumento.ScontoMaggiorazione(Ciclo).Importo = NTSCDec(FormatNumber(NTSCDec(dtScontiMaggiorazioni.Rows(Ciclo)("Importo")), DEC_2))
                             .DatiGenerali.DatiGeneraliDocumento.ScontoMaggiorazione(Ciclo).ImportoSpecified = True
                         End If
                     Next
@@ -407,11 +407,11 @@ Partial Public Class CLEQQCOFE
                 ' Without ImportoTotaleDocumentoSpecified the total is not serialized, so a null
                 ' total simply disappears from the document.
                 If Not dtRowCliente.IsNull("ImportoTotaleDocumento") Then
-                    .DatiGenerali.DatiGeneraliDocumento.ImportoTotaleDocumento = NTSCDec(FormatNumber(NTSCDec(dtRowCliente("ImportoTotaleDocumento")), 2))
+                    .DatiGenerali.DatiGeneraliDocumento.ImportoTotaleDocumento = NTSCDec(FormatNumber(NTSCDec(dtRowCliente("ImportoTotaleDocumento")), DEC_2))
                     .DatiGenerali.DatiGeneraliDocumento.ImportoTotaleDocumentoSpecified = True
                 End If
                 If Not dtRowCliente.IsNull("Arrotondamento") Then
-                    .DatiGenerali.DatiGeneraliDocumento.Arrotondamento = NTSCDec(FormatNumber(NTSCDec(dtRowCliente("Arrotondamento")), 2))
+                    .DatiGenerali.DatiGeneraliDocumento.Arrotondamento = NTSCDec(FormatNumber(NTSCDec(dtRowCliente("Arrotondamento")), DEC_2))
                     .DatiGenerali.DatiGeneraliDocumento.ArrotondamentoSpecified = True
                 End If
 
@@ -781,12 +781,12 @@ Partial Public Class CLEQQCOFE
                     End If
                     ' Weights are rounded to 2 decimals and flagged Specified only when present.
                     If Not dtrDatiOrdine.IsNull("PesoLordo") Then
-                        .DatiGenerali.DatiTrasporto.PesoLordo = NTSCDec(FormatNumber(NTSCDec(dtrDatiOrdine("PesoLordo")), 2))
+                        .DatiGenerali.DatiTrasporto.PesoLordo = NTSCDec(FormatNumber(NTSCDec(dtrDatiOrdine("PesoLordo")), DEC_2))
                         .DatiGenerali.DatiTrasporto.PesoLordoSpecified = True
                     End If
                     'PesoNetto
                     If Not dtrDatiOrdine.IsNull("PesoNetto") Then
-                        .DatiGenerali.DatiTrasporto.PesoNetto = NTSCDec(FormatNumber(NTSCDec(dtrDatiOrdine("PesoNetto")), 2))
+                        .DatiGenerali.DatiTrasporto.PesoNetto = NTSCDec(FormatNumber(NTSCDec(dtrDatiOrdine("PesoNetto")), DEC_2))
                         .DatiGenerali.DatiTrasporto.PesoNettoSpecified = True
                     End If
                     If Not dtrDatiOrdine.IsNull("DataOraRitiro") Then
@@ -899,7 +899,7 @@ Partial Public Class CLEQQCOFE
                         If Not dtrDatiOrdine.IsNull("Quantita") Then
                             ' Quantity, unit price, total price and line discount amounts use 8
                             ' decimals. Rates and percentages use 2.
-                            .DatiBeniServizi.DettaglioLinee(Ciclo).Quantita = NTSCDec(FormatNumber(NTSCDec(dtrDatiOrdine("Quantita")), 8))
+                            .DatiBeniServizi.DettaglioLinee(Ciclo).Quantita = NTSCDec(FormatNumber(NTSCDec(dtrDatiOrdine("Quantita")), DEC_8))
                             .DatiBeniServizi.DettaglioLinee(Ciclo).QuantitaSpecified = True
                         End If
                         If Not IsStringaNulla(dtrDatiOrdine, "UnitaMisura") Then
@@ -916,7 +916,7 @@ Partial Public Class CLEQQCOFE
                         If Not dtrDatiOrdine.IsNull("PrezzoUnitario") Then
                             ' PrezzoUnitario and PrezzoTotale have no Specified flag, so a null
                             ' value leaves the field at its default.
-                            .DatiBeniServizi.DettaglioLinee(Ciclo).PrezzoUnitario = NTSCDec(FormatNumber(NTSCDec(dtrDatiOrdine("PrezzoUnitario")), 8))
+                            .DatiBeniServizi.DettaglioLinee(Ciclo).PrezzoUnitario = NTSCDec(FormatNumber(NTSCDec(dtrDatiOrdine("PrezzoUnitario")), DEC_8))
                         End If
                         If Not oCldCofe.GetScontiRiga(idBusiness, NTSCInt(dtrDatiOrdine("Id_DettaglioLinee")), dtScontiMaggiorazioniRiga, strErrore) Then
                             Return False
@@ -933,30 +933,30 @@ Partial Public Class CLEQQCOFE
                                     .DatiBeniServizi.DettaglioLinee(Ciclo).ScontoMaggiorazione(CicloDettaglio).Tipo = FattElettrScambio.TipoScontoMaggiorazioneType.MG
                                 End If
                                 If Not dtrDettaglio.IsNull("Percentuale") Then
-                                    .DatiBeniServizi.DettaglioLinee(Ciclo).ScontoMaggiorazione(CicloDettaglio).Percentuale = NTSCDec(FormatNumber(NTSCDec(dtrDettaglio("Percentuale")), 2))
+                                    .DatiBeniServizi.DettaglioLinee(Ciclo).ScontoMaggiorazione(CicloDettaglio).Percentuale = NTSCDec(FormatNumber(NTSCDec(dtrDettaglio("Percentuale")), DEC_2))
                                     .DatiBeniServizi.DettaglioLinee(Ciclo).ScontoMaggiorazione(CicloDettaglio).PercentualeSpecified = True
                                 End If
                                 If Not dtrDettaglio.IsNull("Importo") Then
                                     ' Line-level discount amounts keep 8 decimals, while
                                     ' document-level discount amounts are rounded to 2.
-                                    .DatiBeniServizi.DettaglioLinee(Ciclo).ScontoMaggiorazione(CicloDettaglio).Importo = NTSCDec(FormatNumber(NTSCDec(dtrDettaglio("Importo")), 8))
+                                    .DatiBeniServizi.DettaglioLinee(Ciclo).ScontoMaggiorazione(CicloDettaglio).Importo = NTSCDec(FormatNumber(NTSCDec(dtrDettaglio("Importo")), DEC_8))
                                     .DatiBeniServizi.DettaglioLinee(Ciclo).ScontoMaggiorazione(CicloDettaglio).ImportoSpecified = True
                                 End If
                             Next
                         End If
                         If Not dtrDatiOrdine.IsNull("PrezzoTotale") Then
-                            .DatiBeniServizi.DettaglioLinee(Ciclo).PrezzoTotale = NTSCDec(FormatNumber(NTSCDec(dtrDatiOrdine("PrezzoTotale")), 8))
+                            .DatiBeniServizi.DettaglioLinee(Ciclo).PrezzoTotale = NTSCDec(FormatNumber(NTSCDec(dtrDatiOrdine("PrezzoTotale")), DEC_8))
                         End If
                         'Verifico se č di tipo Recupero Iva 
                         'imposta
                         'Per gestire il dato dell'Imposta in questo TAG 
                         'Aggiunto dalla mail 11-04-2018 , che richiede la gestione di Recupero Imposta per la fattura 
                         If Not dtrDatiOrdine.IsNull("AliquotaIva") Then
-                            .DatiBeniServizi.DettaglioLinee(Ciclo).AliquotaIVA = NTSCDec(FormatNumber(NTSCDec(dtrDatiOrdine("AliquotaIva")), 2))
+                            .DatiBeniServizi.DettaglioLinee(Ciclo).AliquotaIVA = NTSCDec(FormatNumber(NTSCDec(dtrDatiOrdine("AliquotaIva")), DEC_2))
                         Else
                             ' A null rate becomes 0.00 here, and that 0 is exactly what sends the
                             ' line into the Natura requirement that follows.
-                            .DatiBeniServizi.DettaglioLinee(Ciclo).AliquotaIVA = NTSCDec(FormatNumber(NTSCDec(0), 2))
+                            .DatiBeniServizi.DettaglioLinee(Ciclo).AliquotaIVA = NTSCDec(FormatNumber(NTSCDec(0), DEC_2))
                         End If
                         If NTSCStr("Ritenuta").ToUpper = "SI" Then
                             .DatiBeniServizi.DettaglioLinee(Ciclo).Ritenuta = FattElettrScambio.RitenutaType.SI
@@ -979,11 +979,11 @@ Partial Public Class CLEQQCOFE
                             ' The positive check uses the value rounded to 8 decimals, while the
                             ' stored value is rounded to 2. For example, 0.004 passes the check
                             ' and is written as 0.00.
-                            If Not dtrDatiOrdine.IsNull("imposta") AndAlso NTSCDec(FormatNumber(NTSCDec(dtrDatiOrdine("imposta")), 8)) > 0 Then
+                            If Not dtrDatiOrdine.IsNull("imposta") AndAlso NTSCDec(FormatNumber(NTSCDec(dtrDatiOrdine("imposta")), DEC_8)) > 0 Then
                                 .DatiBeniServizi.DettaglioLinee(Ciclo).ImpostaSpecified = True
                                 ' Imposta is written with 2 decimals only for the recovery
                                 ' document types and only when positive.
-                                .DatiBeniServizi.DettaglioLinee(Ciclo).Imposta = NTSCDec(FormatNumber(NTSCDec(dtrDatiOrdine("imposta")), 2))
+                                .DatiBeniServizi.DettaglioLinee(Ciclo).Imposta = NTSCDec(FormatNumber(NTSCDec(dtrDatiOrdine("imposta")), DEC_2))
                             End If
                         End If
                         'Per gestire il dato della Natura: 
@@ -1013,7 +1013,7 @@ Partial Public Class CLEQQCOFE
                                 ' Numeric and date references are optional, and their Specified
                                 ' flags decide serialization.
                                 If Not dtrDettaglio.IsNull("RiferimentoNumero") Then
-                                    .DatiBeniServizi.DettaglioLinee(Ciclo).AltriDatiGestionali(CicloDettaglio).RiferimentoNumero = NTSCDec(FormatNumber(NTSCDec(dtrDettaglio("RiferimentoNumero")), 8))
+                                    .DatiBeniServizi.DettaglioLinee(Ciclo).AltriDatiGestionali(CicloDettaglio).RiferimentoNumero = NTSCDec(FormatNumber(NTSCDec(dtrDettaglio("RiferimentoNumero")), DEC_8))
                                     .DatiBeniServizi.DettaglioLinee(Ciclo).AltriDatiGestionali(CicloDettaglio).RiferimentoNumeroSpecified = True
                                 End If
                                 If Not dtrDettaglio.IsNull("RiferimentoData") Then
@@ -1034,28 +1034,28 @@ Partial Public Class CLEQQCOFE
                         ' A null summary rate becomes 0.00, as on the lines. The summary rows have
                         ' no Natura check of their own.
                         If Not dtrDatiOrdine.IsNull("AliquotaIva") Then
-                            .DatiBeniServizi.DatiRiepilogo(Ciclo).AliquotaIVA = NTSCDec(FormatNumber(NTSCDec(dtrDatiOrdine("AliquotaIva")), 2))
+                            .DatiBeniServizi.DatiRiepilogo(Ciclo).AliquotaIVA = NTSCDec(FormatNumber(NTSCDec(dtrDatiOrdine("AliquotaIva")), DEC_2))
                         Else
-                            .DatiBeniServizi.DatiRiepilogo(Ciclo).AliquotaIVA = NTSCDec(FormatNumber(NTSCDec(0), 2))
+                            .DatiBeniServizi.DatiRiepilogo(Ciclo).AliquotaIVA = NTSCDec(FormatNumber(NTSCDec(0), DEC_2))
                         End If
                         If Not IsStringaNulla(dtrDatiOrdine, "Natura") Then
                             .DatiBeniServizi.DatiRiepilogo(Ciclo).Natura = NTSCStr(dtrDatiOrdine("Natura"))
                         End If
                         If Not dtrDatiOrdine.IsNull("SpeseAccessorie") Then
-                            .DatiBeniServizi.DatiRiepilogo(Ciclo).SpeseAccessorie = NTSCDec(FormatNumber(NTSCDec(dtrDatiOrdine("SpeseAccessorie")), 2))
+                            .DatiBeniServizi.DatiRiepilogo(Ciclo).SpeseAccessorie = NTSCDec(FormatNumber(NTSCDec(dtrDatiOrdine("SpeseAccessorie")), DEC_2))
                             .DatiBeniServizi.DatiRiepilogo(Ciclo).SpeseAccessorieSpecified = True
                         End If
                         If Not dtrDatiOrdine.IsNull("Arrotondamento") Then
                             ' The summary rounding keeps 8 decimals, unlike the document-level
                             ' Arrotondamento, which keeps 2.
-                            .DatiBeniServizi.DatiRiepilogo(Ciclo).Arrotondamento = NTSCDec(FormatNumber(NTSCDec(dtrDatiOrdine("Arrotondamento")), 8))
+                            .DatiBeniServizi.DatiRiepilogo(Ciclo).Arrotondamento = NTSCDec(FormatNumber(NTSCDec(dtrDatiOrdine("Arrotondamento")), DEC_8))
                             .DatiBeniServizi.DatiRiepilogo(Ciclo).ArrotondamentoSpecified = True
                         End If
                         If Not dtrDatiOrdine.IsNull("ImponibileImporto") Then
-                            .DatiBeniServizi.DatiRiepilogo(Ciclo).ImponibileImporto = NTSCDec(FormatNumber(NTSCDec(dtrDatiOrdine("ImponibileImporto")), 2))
+                            .DatiBeniServizi.DatiRiepilogo(Ciclo).ImponibileImporto = NTSCDec(FormatNumber(NTSCDec(dtrDatiOrdine("ImponibileImporto")), DEC_2))
                         End If
                         If Not dtrDatiOrdine.IsNull("Imposta") Then
-                            .DatiBeniServizi.DatiRiepilogo(Ciclo).Imposta = NTSCDec(FormatNumber(NTSCDec(dtrDatiOrdine("Imposta")), 2))
+                            .DatiBeniServizi.DatiRiepilogo(Ciclo).Imposta = NTSCDec(FormatNumber(NTSCDec(dtrDatiOrdine("Imposta")), DEC_2))
                         End If
                         ' Only I, D and S, in any case, set EsigibilitaIVA. Any other value leaves
                         ' it unspecified.
@@ -1134,7 +1134,7 @@ Partial Public Class CLEQQCOFE
                                 End If
                                 'ImportoPagamento
                                 If Not dtrDettaglio.IsNull("ImportoPagamento") Then
-                                    .DatiPagamento(Ciclo).DettaglioPagamento(CicloDettaglio).ImportoPagamento = NTSCDec(FormatNumber(NTSCDec(dtrDettaglio("ImportoPagamento")), 2))
+                                    .DatiPagamento(Ciclo).DettaglioPagamento(CicloDettaglio).ImportoPagamento = NTSCDec(FormatNumber(NTSCDec(dtrDettaglio("ImportoPagamento")), DEC_2))
                                 End If
                                 'CodUfficioPostale
                                 If Not IsStringaNulla(dtrDettaglio, "CodUfficioPostale") Then
@@ -1175,7 +1175,7 @@ Partial Public Class CLEQQCOFE
                                 End If
                                 'ScontoPagamentoAnticipato
                                 If Not dtrDettaglio.IsNull("ScontoPagamentoAnticipato") Then
-                                    .DatiPagamento(Ciclo).DettaglioPagamento(CicloDettaglio).ScontoPagamentoAnticipato = NTSCDec(FormatNumber(NTSCDec(dtrDettaglio("ScontoPagamentoAnticipato")), 2))
+                                    .DatiPagamento(Ciclo).DettaglioPagamento(CicloDettaglio).ScontoPagamentoAnticipato = NTSCDec(FormatNumber(NTSCDec(dtrDettaglio("ScontoPagamentoAnticipato")), DEC_2))
                                     .DatiPagamento(Ciclo).DettaglioPagamento(CicloDettaglio).ScontoPagamentoAnticipatoSpecified = True
                                 End If
                                 'DataLimitePagamentoAnticipato
@@ -1186,7 +1186,7 @@ Partial Public Class CLEQQCOFE
                                 End If
                                 'PenalitaPagamentiRitardati
                                 If Not dtrDettaglio.IsNull("PenalitaPagamentiRitardati") Then
-                                    .DatiPagamento(Ciclo).DettaglioPagamento(CicloDettaglio).PenalitaPagamentiRitardati = NTSCDec(FormatNumber(NTSCDec(dtrDettaglio("PenalitaPagamentiRitardati")), 2))
+                                    .DatiPagamento(Ciclo).DettaglioPagamento(CicloDettaglio).PenalitaPagamentiRitardati = NTSCDec(FormatNumber(NTSCDec(dtrDettaglio("PenalitaPagamentiRitardati")), DEC_2))
                                     .DatiPagamento(Ciclo).DettaglioPagamento(CicloDettaglio).PenalitaPagamentiRitardatiSpecified = True
                                 End If
                                 'DataDecorrenzaPenale
