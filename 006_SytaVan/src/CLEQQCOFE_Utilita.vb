@@ -376,7 +376,7 @@ Partial Public Class CLEQQCOFE
                 Return
             End If
             ' 0 means the row has no linked BusinessFile.
-            If NTSCInt(NTSCInt(drRow("hh_Id_BusinessFile"))) = 0 Then
+            If NTSCInt(drRow("hh_Id_BusinessFile")) = 0 Then
                 ThrowRemoteEvent(New NTSEventArgs("", "ID BusinessFile della fattura non trovato"))
                 Return
             End If
@@ -410,7 +410,7 @@ Partial Public Class CLEQQCOFE
                 ThrowRemoteEvent(New NTSEventArgs("", "La fattura elettronica non è ancora stata generata"))
                 Return
             End If
-            If NTSCInt(NTSCInt(drRow("hh_Id_BusinessFile"))) = 0 Then
+            If NTSCInt(drRow("hh_Id_BusinessFile")) = 0 Then
                 ThrowRemoteEvent(New NTSEventArgs("", "ID BusinessFile della fattura non trovato"))
                 Return
             End If
