@@ -100,7 +100,7 @@ Partial Public Class CLDHHBUSF
         Dim percAlCassa_cassa As Decimal = 0
         Dim percAliquotaIVA As Decimal = 0
         Dim nat As String = "NULL"
-        Dim rita As String = "NULL"
+        Dim strRitenuta As String = "NULL"
 
         Try
             'Blocco le percentuali a 100 perchè sulla tabella c'è un vincolo.
@@ -121,7 +121,7 @@ Partial Public Class CLDHHBUSF
                 nat = CStrSQL(objDatiCassapRev.Natura.ToString())
             End If
             If objDatiCassapRev.Ritenuta <> 0 Then
-                rita = CStrSQL(objDatiCassapRev.Ritenuta.ToString())
+                strRitenuta = CStrSQL(objDatiCassapRev.Ritenuta.ToString())
             End If
             ' The SELECT uses MAX with no GROUP BY, so it returns exactly one row even when the
             ' invoice has no rows yet. The insert therefore always adds one row, and its ID starts
@@ -146,7 +146,7 @@ Partial Public Class CLDHHBUSF
                      CDblSQL(NTSCDec(objDatiCassapRev.ImportoContributoCassa)) & "," & _
                      CDblSQL(NTSCDec(objDatiCassapRev.ImponibileCassa)) & "," & _
                      CDblSQL(percAliquotaIVA) & "," & _
-                     rita & "," & _
+                     strRitenuta & "," & _
                      nat & "," & _
                      CStrSQL(NTSCStr(objDatiCassapRev.RiferimentoAmministrazione)) & " " & _
                     "FROM LANBERIA_FE_DatiCassaPrev WHERE ID_DatiGenerali = " & idDatiGenerali

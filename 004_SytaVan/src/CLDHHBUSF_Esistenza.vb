@@ -362,7 +362,7 @@ Partial Public Class CLDHHBUSF
             If Not docContabDaProceduraAut Is Nothing AndAlso docContabDaProceduraAut.Count > 0 Then
                 Dim docContab As KeyValuePair(Of Integer, String())
                 Dim chiave As String()
-                Dim stasa As String = ""
+                Dim strSeparatore As String = ""
                 ' The outer parentheses keep the OR-ed document groups inside the company filter.
                 ' Without them, one OR branch would match documents of any company.
                 mySQL &= " AND ("
@@ -374,9 +374,9 @@ Partial Public Class CLDHHBUSF
                     ' AND binds tighter than OR in SQL, so each document's four conditions stay
                     ' grouped. The separator is empty before the first document and " OR " after
                     ' it. With documents X and Y the result is "(X-conditions OR Y-conditions)".
-                    mySQL &= stasa & String.Format("F.tm_tipork = {0} AND F.tm_anno = {1} AND F.tm_serie = {2} AND F.tm_numdoc = {3}", CStrSQL(chiave(0)), NTSCInt(chiave(1)), CStrSQL(chiave(2)), NTSCInt(chiave(3)))
+                    mySQL &= strSeparatore & String.Format("F.tm_tipork = {0} AND F.tm_anno = {1} AND F.tm_serie = {2} AND F.tm_numdoc = {3}", CStrSQL(chiave(0)), NTSCInt(chiave(1)), CStrSQL(chiave(2)), NTSCInt(chiave(3)))
                     If docContabDaProceduraAut.Count > 1 Then
-                        stasa = " OR "
+                        strSeparatore = " OR "
                     End If
                 Next
                 mySQL &= ")"

@@ -252,9 +252,9 @@ Partial Public Class CLDHHBUSF
 
             Dim strData As String = ""
             Dim strTipofe As String = ""
-            Dim numduration As String = ""
+            Dim strGruppo As String = ""
 
-            If Me.GetParamFE(codditt, 0, "InizioNumMagPn", strData, strTipofe, numduration) Then
+            If Me.GetParamFE(codditt, 0, "InizioNumMagPn", strData, strTipofe, strGruppo) Then
                 ' On a failed parse, DateTime.TryParse sets datData to DateTime.MinValue, not the
                 ' default below. An unreadable parameter therefore makes every current time count
                 ' as past the cut-over.

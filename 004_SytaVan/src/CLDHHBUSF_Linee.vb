@@ -6,7 +6,7 @@ Partial Public Class CLDHHBUSF
 
     Public Overridable Function Insert_DatiRiepilogoFSM10(ByVal objDatiBeniServizi As FattElettr_Semplificata_1_0_1.DatiBeniServiziType(), ByVal conn As DbConnection, ByVal idDatiGenerali As Integer, ByRef msg As String) As Boolean
         Dim mySQL As String = ""
-        Dim aliquotaComoare As Decimal = 0
+        Dim aliquotaConfr As Decimal = 0
         Dim natura As FattElettr_Semplificata_1_0_1.NaturaType
         Dim rifNorm As String = ""
         Dim aliquotaIVA As Decimal = 0
@@ -85,16 +85,16 @@ Partial Public Class CLDHHBUSF
                     ' loop is never reached.
                     For nLineaRic As Integer = 0 To objDatiBeniServizi.Length - 1
                         If objDatiBeniServizi(nLineaRic).DatiIVA IsNot Nothing Then
-                            aliquotaComoare = objDatiBeniServizi(nLineaRic).DatiIVA.Aliquota
-                            If aliquotaComoare > 100 Then
-                                aliquotaComoare = 100
-                            ElseIf aliquotaComoare < 0 Then
-                                aliquotaComoare = 0
+                            aliquotaConfr = objDatiBeniServizi(nLineaRic).DatiIVA.Aliquota
+                            If aliquotaConfr > 100 Then
+                                aliquotaConfr = 100
+                            ElseIf aliquotaConfr < 0 Then
+                                aliquotaConfr = 0
                             End If
                             ' A line joins a group when its clamped rate, Natura and
                             ' RiferimentoNormativo all match. A missing reference equals the empty
                             ' string here, because VB string equality treats Nothing as "".
-                            If aliquotaIVA = aliquotaComoare And natura = objDatiBeniServizi(nLineaRic).Natura And rifNorm = objDatiBeniServizi(nLineaRic).RiferimentoNormativo Then
+                            If aliquotaIVA = aliquotaConfr And natura = objDatiBeniServizi(nLineaRic).Natura And rifNorm = objDatiBeniServizi(nLineaRic).RiferimentoNormativo Then
                                 ' Importo on a simplified line includes the tax, so the taxable
                                 ' amount is Importo minus Imposta. Example: lines of 122 with tax
                                 ' 22 and 61 with tax 11 in the same group give ImponibileImporto

@@ -21,10 +21,10 @@ Partial Public Class CLDQQCOFE
         Dim strSqlIns As String = ""
         Dim strSelTestate As String = ""
         Dim strSelDatiGenerali As String = ""
-        Dim strExtSigla As String = ""
+        Dim strCondCoge As String = ""
         Dim strOtherInfoFE As String = ""
         Dim strWhere As String = ""
-        Dim strExclaveNote As String = ""
+        Dim strCondAnagrafica As String = ""
         Dim strEscluso As String = ""
         Dim strStornoResiduo As String = ""
         Dim strEsclusoDifferimentoPagamento As String = ""
@@ -44,7 +44,7 @@ Partial Public Class CLDQQCOFE
         Dim strSql As String = ""
         Dim strSqlRicerca As String = ""
         Dim motivazione As String = ""
-        Dim harows As DataTable
+        Dim dttCodiciIva As DataTable
 
         Dim strReturn As String = ""
         Dim strIn As String = ""
@@ -380,7 +380,7 @@ Partial Public Class CLDQQCOFE
                 ' TD20–TD23. Or it is TD16–TD19 while the date being tested is still before
                 ' dtInizioNumMagpn. The condition is negated for E002 and used as is in the final
                 ' insert.
-                strExtSigla = "   And  (" & vbCrLf &
+                strCondCoge = "   And  (" & vbCrLf &
                               "          (f.tm_flcont = 'S' AND  EXISTS  ( select 1  FROM  prinot as pn  " & vbCrLf &
                               "              WHERE   f.codditt = pn.codditt " &
                                                         "And f.tm_datregef = pn.pn_datreg And f.tm_numregef = pn.pn_numreg)" & vbCrLf &
@@ -394,11 +394,11 @@ Partial Public Class CLDQQCOFE
                 ' all of them, so with DataMagazzinoNumMagPn 'N', TD16–TD19 pass only until today
                 ' reaches dtInizioNumMagpn.
                 If gestioneNumeratorePN Then
-                    strExtSigla &= "  f.tm_datdoc "
+                    strCondCoge &= "  f.tm_datdoc "
                 Else
-                    strExtSigla &= "  GETDATE() "
+                    strCondCoge &= "  GETDATE() "
                 End If
-                strExtSigla &= "         < " & CLN__STD.CDataSQL(dtInizioNumMagpn) & "   ) " & vbCrLf &
+                strCondCoge &= "         < " & CLN__STD.CDataSQL(dtInizioNumMagpn) & "   ) " & vbCrLf &
                                      "                              )  ) " & vbCrLf
 
                 ' Requires the document type lookup to return hh_ret 0. Only the E001 and E002
@@ -407,14 +407,14 @@ Partial Public Class CLDQQCOFE
                               " SELECT * FROM fnc_LANBERIA_FE_GetTipoDocumento (f.codditt, f.tm_tipork, f.tm_anno,f.tm_serie ,f.tm_numdoc) " & vbCrLf &
                               " where hh_ret=0) " & vbCrLf
             Else
-                strExtSigla = " "
+                strCondCoge = " "
             End If
 
 
             '==================================================================================================
             ' -- Condizione sull'anagrafica
             '==================================================================================================
-            strExclaveNote = "      " & vbCrLf
+            strCondAnagrafica = "      " & vbCrLf
             ' With the historic anagrafica module, the check reads the anasto record valid on the
             ' document date, both ends inclusive, and falls back to the current anagra row. TOP 1
             ' ORDER BY INX makes the history win. An anasto row with NULL as_datfin never matches,
@@ -423,7 +423,7 @@ Partial Public Class CLDQQCOFE
             ' when at least one of partita IVA and codice fiscale is non-blank. An empty partita
             ' IVA passes the first-digit test.
             If IsModuloAnaGenAttivo() Then
-                strExclaveNote &= vbCrLf &
+                strCondAnagrafica &= vbCrLf &
                 "And  EXISTS " & vbCrLf &
                 "(" & vbCrLf &
                 "   SELECT T1.* FROM ( " & vbCrLf &
@@ -454,7 +454,7 @@ Partial Public Class CLDQQCOFE
             Else
                 ' Without that module the billing account an is tested. Only NULL counts as
                 ' missing here, so empty strings pass, unlike the historic variant.
-                strExclaveNote &= vbCrLf &
+                strCondAnagrafica &= vbCrLf &
                                 "AND " & vbCrLf &
                                 "( " & vbCrLf &
                                 "   ( " & vbCrLf &
@@ -597,7 +597,7 @@ Partial Public Class CLDQQCOFE
                 Next
             End If
 
-            ' E002 needs strExtSigla, which only has content with COGE.
+            ' E002 needs strCondCoge, which only has content with COGE.
             If moduloCogeAttivo Then
 
                 strSql = strSelDatiGenerali &
@@ -605,7 +605,7 @@ Partial Public Class CLDQQCOFE
                         strWhere &
                         " AND (" &
                         "         NOT ( 1=1  " & vbCrLf &
-                        strExtSigla & vbCrLf &
+                        strCondCoge & vbCrLf &
                         "               )   " & vbCrLf &
                         "       )           " & vbCrLf
 
@@ -715,20 +715,20 @@ Partial Public Class CLDQQCOFE
                     strQRiga = strQ & "   (f.codditt = " & CLN__STD.CStrSQL(r("codditt")) & " And f.tm_tipork = " & CLN__STD.CStrSQL(r("tm_tipork")) & " And f.tm_anno = " & r("tm_anno").ToString &
                                   " And f.tm_serie = " & CLN__STD.CStrSQL(r("tm_serie")) & " And f.tm_numdoc = " & r("tm_numdoc").ToString & ")"
                     strQRiga &= ")"
-                    harows = New DataTable
-                    harows = OpenRecordset(strQRiga, CLE__APP.DBTIPO.BD, Nothing)
+                    dttCodiciIva = New DataTable
+                    dttCodiciIva = OpenRecordset(strQRiga, CLE__APP.DBTIPO.BD, Nothing)
                     ' Comma-separated, trimmed VAT codes: '12' and '15 ' give '12,15'. Empty when
                     ' the detail query finds none.
-                    Dim strNatutaArco As String = ""
-                    For Each rambo As DataRow In harows.Rows
-                        If strNatutaArco <> "" Then strNatutaArco &= ","
-                        strNatutaArco &= CLN__STD.NTSCStr(rambo.Item("tb_codciva")).Trim
+                    Dim strCodiciIva As String = ""
+                    For Each drCodIva As DataRow In dttCodiciIva.Rows
+                        If strCodiciIva <> "" Then strCodiciIva &= ","
+                        strCodiciIva &= CLN__STD.NTSCStr(drCodIva.Item("tb_codciva")).Trim
 
                     Next
-                    harows.Dispose()
+                    dttCodiciIva.Dispose()
 
                     strEscluso = "E005"
-                    motivazione = "Documento con Cod.iva ad aliquota zero non mappati con Codice Natura Esenzione: " & strNatutaArco
+                    motivazione = "Documento con Cod.iva ad aliquota zero non mappati con Codice Natura Esenzione: " & strCodiciIva
                     If AggiornaDocumentiEsclusiDaImport(instid, oConn, r,
                                                         strEscluso, motivazione, strReturnError) = False Then
                         If Me.IsInTrans Then
@@ -781,7 +781,7 @@ Partial Public Class CLDQQCOFE
                      strWhere &
                      " AND (" &
                      "         NOT ( 1=1  " & vbCrLf &
-                     strExclaveNote & vbCrLf &
+                     strCondAnagrafica & vbCrLf &
                      "               )   " & vbCrLf &
                     "     )           " & vbCrLf
             dtFatt = OpenRecordset(strSql, CLE__APP.DBTIPO.BD, Nothing)
@@ -932,8 +932,8 @@ Partial Public Class CLDQQCOFE
             strSql = strSqlRicerca & strSelTestate &
                      strDatiGenAltro & strPartFrom &
                      strWhere &
-                     strExtSigla &
-                     strExclaveNote &
+                     strCondCoge &
+                     strCondAnagrafica &
                      " AND " & strWherePart &
                      strStornoResiduo &
                      strPartAutoFatture &

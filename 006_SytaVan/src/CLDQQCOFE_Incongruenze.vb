@@ -18,9 +18,9 @@ Partial Public Class CLDQQCOFE
             ByVal StatoDocEasy As String, ByVal TipoCli As String, ByVal bModuloCogeAttivo As Boolean, ByVal instid As Integer, ByRef dbConn As DbConnection) As Boolean
 
         ' Only the first of these is read after GetParamFE, as the start date text.
-        Dim FatturaElettronicaVersione As String = "", FatturaElettronicaFormato As String = "", FatturaElettronicaTipoDocumentoElettronico As String = ""
+        Dim strValore As String = "", strDescrizione As String = "", strGruppo As String = ""
 
-        Dim a As String, v As String
+        Dim strSql As String, strAnomalia As String
         Dim strAnomPN As String, strAnomVoci As String
 
         Dim strTipoCliente As String
@@ -44,22 +44,22 @@ Partial Public Class CLDQQCOFE
 
             ' Each start date falls back to a fixed date when GetParamFE returns False for this
             ' company.
-            If GetParamFE(ditta, 0, "inizioFEEstero", FatturaElettronicaVersione, FatturaElettronicaFormato, FatturaElettronicaTipoDocumentoElettronico) Then
-                InizioFEEstero = NTSCDate(FatturaElettronicaVersione)
+            If GetParamFE(ditta, 0, "inizioFEEstero", strValore, strDescrizione, strGruppo) Then
+                InizioFEEstero = NTSCDate(strValore)
             Else
                 InizioFEEstero = NTSCDate("01/01/2019")
             End If
 
             InizioFEPA = Nothing
-            If GetParamFE(ditta, 0, "inizioFEPA", FatturaElettronicaVersione, FatturaElettronicaFormato, FatturaElettronicaTipoDocumentoElettronico) Then
-                InizioFEPA = NTSCDate(FatturaElettronicaVersione)
+            If GetParamFE(ditta, 0, "inizioFEPA", strValore, strDescrizione, strGruppo) Then
+                InizioFEPA = NTSCDate(strValore)
             Else
                 InizioFEPA = NTSCDate("06/06/2014")
             End If
 
             InizioFEPR = Nothing
-            If GetParamFE(ditta, 0, "inizioFEPR", FatturaElettronicaVersione, FatturaElettronicaFormato, FatturaElettronicaTipoDocumentoElettronico) Then
-                InizioFEPR = NTSCDate(FatturaElettronicaVersione)
+            If GetParamFE(ditta, 0, "inizioFEPR", strValore, strDescrizione, strGruppo) Then
+                InizioFEPR = NTSCDate(strValore)
             Else
                 InizioFEPR = NTSCDate("01/01/2019")
             End If
@@ -68,7 +68,7 @@ Partial Public Class CLDQQCOFE
             If ChekType = "CHK" Then
                 ' Only "CHK" inserts rows: one per warehouse document in the range with no console
                 ' record, with id 0 and an empty file name and state.
-                v = "E101 - Documento non presente in consolle"
+                strAnomalia = "E101 - Documento non presente in consolle"
 
                 ' The billing account is tm_contfatt when the accounting module is on and
                 ' tm_contfatt is non-zero, otherwise tm_conto. The '1'='1' test is the module flag
@@ -78,13 +78,13 @@ Partial Public Class CLDQQCOFE
                 ' bolla-type codes holds it, or it is 0. The join demands ValoreDuplicato 'N', so
                 ' a value shared by both codes behaves as if unconfigured. The union adds a fixed
                 ' row for tipobf '0'.
-                a = "" & _
+                strSql = "" & _
                     "insert into LANBERIA_FE_CheckConsolle " & vbNewLine & _
                     "   (cc_instid,codditt,cc_Anomalia,hh_xxconto,hh_xxconto_des,xx_tipo,hh_tipork,xx_tipork,hh_anno,hh_serie,hh_numdoc,xx_datdoc,hh_xxtotdoc,hh_id_datigenerali,xx_nome_file_orig,xx_stato) " & vbNewLine & _
                     "select " & vbNewLine & _
                     "   " & instid & " as cc_instid " & vbNewLine & _
                     "   ," & CStrSQL(ditta) & " as codditt " & vbNewLine & _
-                    "   ," & CStrSQL(v) & " as cc_Anomalia " & vbNewLine & _
+                    "   ," & CStrSQL(strAnomalia) & " as cc_Anomalia " & vbNewLine & _
                     "   ,case when (" & CStrSQL(IIf(bModuloCogeAttivo = True, "1", "0")) & "=" & CStrSQL("1") & " and tm_contfatt<>0) THEN tm_contfatt " & vbNewLine & _
                     "         else tm_conto " & vbNewLine & _
                     "    end as hh_xxconto " & vbNewLine & _
@@ -199,10 +199,10 @@ Partial Public Class CLDQQCOFE
                 ' every type marked hh_import 'S' in the type table, plus documents whose tipobf
                 ' matched a PAFE row.
                 If TipoDoc <> "%" AndAlso TipoDoc <> "" Then
-                    a = a & _
+                    strSql = strSql & _
                         " AND TM.tm_tipork  LIKE  " & CStrSQL(TipoDoc) & vbNewLine
                 Else
-                    a = a & _
+                    strSql = strSql & _
                         " AND (TM.tm_tipork IN (SELECT hh_tipork FROM LANBERIA_FE_TabTipork where hh_import = 'S') OR isnull(PAFE.hh_tipobf,'') <> '') " & vbNewLine
                 End If
 
@@ -213,7 +213,7 @@ Partial Public Class CLDQQCOFE
                 ' client type. When that type includes the case, hh_tipo must equal 'P' or 'A';
                 ' otherwise it must equal 'X'. Clients without an AnagraExt row for hh_destdiv 0
                 ' pass with the private start date whatever client type was chosen.
-                a = a & _
+                strSql = strSql & _
                     "   -- Applico a TM.tm_datdoc docmag il filtro delle date di inizio FE per i diversi tipi di cliente : PA,PR,Estero" & vbNewLine & _
                     "   AND (" & vbNewLine & _
                     "           -- CASO : cliente estero " & vbNewLine & _
@@ -267,23 +267,23 @@ Partial Public Class CLDQQCOFE
 
                 ' The updates below read only rows stored under instid, so these inserted rows
                 ' must exist before they run.
-                Execute(a, CLE__APP.DBTIPO.DBAZI, dbConn)
+                Execute(strSql, CLE__APP.DBTIPO.DBAZI, dbConn)
             End If
 
             '-------
             If ChekType = "CHK" Or ChekType = "INV" Then
-                v = "E102.M - Documento di magazzino inesistente"
+                strAnomalia = "E102.M - Documento di magazzino inesistente"
 
                 ' Flags console rows whose FE record has hh_xxtipobf above 0 but no matching
                 ' warehouse document. The empty-or-append case keeps a lone message free of a
                 ' leading line feed.
-                a = "" & _
+                strSql = "" & _
                     "update LANBERIA_FE_CheckConsolle " & vbNewLine & _
                     "set " & vbNewLine & _
                     "   cc_Anomalia = " & vbNewLine & _
                     "   case " & vbNewLine & _
-                    "       when isnull(cc_Anomalia,'')='' then " & CStrSQL(v) & vbNewLine & _
-                    "       else cc_Anomalia + Char(10) + " & CStrSQL(v) & vbNewLine & _
+                    "       when isnull(cc_Anomalia,'')='' then " & CStrSQL(strAnomalia) & vbNewLine & _
+                    "       else cc_Anomalia + Char(10) + " & CStrSQL(strAnomalia) & vbNewLine & _
                     "   end " & vbNewLine & _
                     "from LANBERIA_FE_CheckConsolle CKC " & vbNewLine & _
                     " inner join LANBERIA_FE_TestMag " & vbNewLine & _
@@ -301,24 +301,24 @@ Partial Public Class CLDQQCOFE
                     "   and LANBERIA_FE_TestMag.hh_xxtipobf>0  " & vbNewLine & _
                     ""
 
-                Execute(a, CLE__APP.DBTIPO.DBAZI, dbConn)
+                Execute(strSql, CLE__APP.DBTIPO.DBAZI, dbConn)
             End If
 
             '--------
             If (ChekType = "CHK" Or ChekType = "INV") And bModuloCogeAttivo = True Then
-                v = "E102.C - Registrazione di Prima Nota inesistente"
+                strAnomalia = "E102.C - Registrazione di Prima Nota inesistente"
 
                 ' PN keeps only the lowest pn_riga of each registration of this company, so each
                 ' registration is matched by one row. Documents whose bolla type appears in the
                 ' self-billing or autofattura parameters are not flagged. Neither are those for
                 ' which fnc_LANBERIA_FE_IsAutofatturaOrIntegrazione returns 'S'.
-                a = "" & _
+                strSql = "" & _
                     "update LANBERIA_FE_CheckConsolle " & vbNewLine & _
                     "set " & vbNewLine & _
                     "   cc_Anomalia = " & vbNewLine & _
                     "   case " & vbNewLine & _
-                    "       when isnull(cc_Anomalia,'')='' then " & CStrSQL(v) & vbNewLine & _
-                    "       else cc_Anomalia + Char(10) + " & CStrSQL(v) & vbNewLine & _
+                    "       when isnull(cc_Anomalia,'')='' then " & CStrSQL(strAnomalia) & vbNewLine & _
+                    "       else cc_Anomalia + Char(10) + " & CStrSQL(strAnomalia) & vbNewLine & _
                     "   end " & vbNewLine & _
                     "from LANBERIA_FE_CheckConsolle CKC " & vbNewLine & _
                     "inner Join testmag TM " & vbNewLine & _
@@ -357,7 +357,7 @@ Partial Public Class CLDQQCOFE
                     "" & vbNewLine & _
                     ""
 
-                Execute(a, CLE__APP.DBTIPO.DBAZI, dbConn)
+                Execute(strSql, CLE__APP.DBTIPO.DBAZI, dbConn)
 
             End If
 
@@ -366,7 +366,7 @@ Partial Public Class CLDQQCOFE
                 ' This message is spliced into the SQL as it stands, without CStrSQL, so it must
                 ' stay a complete quoted SQL literal, leading spaces included. It is used only in
                 ' the else branch, after the null and not-null tests on PN.pn_importo.
-                v = "            'E103 - Incongruenza su importo documento'"
+                strAnomalia = "            'E103 - Incongruenza su importo documento'"
 
                 strAnomPN = "           'E103 - Incongruenza su importo documento: ' + " & vbNewLine & _
                     "               'Tot.doc.mag.=' + cast(TM.tm_totdoc as varchar(20)) + ' , ' + " & vbNewLine & _
@@ -393,7 +393,7 @@ Partial Public Class CLDQQCOFE
                 ' strAnomPN text is written. TD16 to TD19 documents, rows in state 'IMP' and rows
                 ' without an original file name are left out. The leading 1=2 only lets each
                 ' condition start with "or".
-                a = "" & _
+                strSql = "" & _
                     "update LANBERIA_FE_CheckConsolle " & vbNewLine & _
                     "set " & vbNewLine & _
                     "   cc_Anomalia = " & vbNewLine & _
@@ -407,7 +407,7 @@ Partial Public Class CLDQQCOFE
                     "       when not isnull(PN.pn_importo,'')='' then " & vbNewLine & _
                     strAnomVoci & vbNewLine & _
                     "       else cc_Anomalia + Char(10) + " & vbNewLine & _
-                    v & vbNewLine & _
+                    strAnomalia & vbNewLine & _
                     "   end " & vbNewLine & _
                     "from LANBERIA_FE_CheckConsolle CKC " & vbNewLine & _
                     "inner Join " & vbNewLine & _
@@ -476,23 +476,23 @@ Partial Public Class CLDQQCOFE
                     "" & vbNewLine & _
                     ""
 
-                Execute(a, CLE__APP.DBTIPO.DBAZI, dbConn)
+                Execute(strSql, CLE__APP.DBTIPO.DBAZI, dbConn)
             End If
 
             '----E103.B - Documento con totali castelletti iva del magazzino diversi da quelli di prima nota------
             If (ChekType = "CHK" Or ChekType = "INV") And bModuloCogeAttivo = True Then
-                v = "E103.B - Documento con totali castelletti iva del magazzino diversi da quelli di prima nota "
+                strAnomalia = "E103.B - Documento con totali castelletti iva del magazzino diversi da quelli di prima nota "
                 ' Applies only to TD17, TD18 and TD19 documents. The function receives the
                 ' document key when hh_xxtipobf is above 0, and the prima nota date and number
                 ' otherwise. The side not used is passed as blank, zero or null. Any row it
                 ' returns marks the anomaly.
-                a = "" & _
+                strSql = "" & _
                     "update LANBERIA_FE_CheckConsolle " & vbNewLine & _
                     "set " & vbNewLine & _
                     "   cc_Anomalia = " & vbNewLine & _
                     "   case " & vbNewLine & _
-                    "       when isnull(cc_Anomalia,'')='' then " & CStrSQL(v) & vbNewLine & _
-                    "       else cc_Anomalia + Char(10) + " & CStrSQL(v) & vbNewLine & _
+                    "       when isnull(cc_Anomalia,'')='' then " & CStrSQL(strAnomalia) & vbNewLine & _
+                    "       else cc_Anomalia + Char(10) + " & CStrSQL(strAnomalia) & vbNewLine & _
                     "   end " & vbNewLine & _
                     "from LANBERIA_FE_CheckConsolle CKC " & vbNewLine & _
                     "inner join LANBERIA_FE_TestMag " & vbNewLine & _
@@ -510,21 +510,21 @@ Partial Public Class CLDQQCOFE
                     "" & vbNewLine & _
                     "                where LANBERIA_FE_DatiGenerali.TipoDocumento in ('td17','td18','td19')" & vbNewLine & _
                     "                and  FUNZ.codditt is not null   and  CKC.cc_instid = " & instid & " " & vbNewLine
-                Execute(a, CLE__APP.DBTIPO.DBAZI, dbConn)
+                Execute(strSql, CLE__APP.DBTIPO.DBAZI, dbConn)
             End If
 
 
             '-------
             If ChekType = "CHK" Or ChekType = "INV" Then
-                v = "E104 - Il documento di magazzino è stato modificato dopo la generazione del file FE XML"
+                strAnomalia = "E104 - Il documento di magazzino è stato modificato dopo la generazione del file FE XML"
 
-                a = "" & _
+                strSql = "" & _
                     "update LANBERIA_FE_CheckConsolle " & vbNewLine & _
                     "set " & vbNewLine & _
                     "   cc_Anomalia = " & vbNewLine & _
                     "   case " & vbNewLine & _
-                    "       when isnull(cc_Anomalia,'')='' then " & CStrSQL(v) & vbNewLine & _
-                    "       else cc_Anomalia + Char(10) + " & CStrSQL(v) & vbNewLine & _
+                    "       when isnull(cc_Anomalia,'')='' then " & CStrSQL(strAnomalia) & vbNewLine & _
+                    "       else cc_Anomalia + Char(10) + " & CStrSQL(strAnomalia) & vbNewLine & _
                     "   end " & vbNewLine & _
                     "from LANBERIA_FE_CheckConsolle CKC " & vbNewLine & _
                     "inner Join testmag TM " & vbNewLine & _
@@ -552,7 +552,7 @@ Partial Public Class CLDQQCOFE
             '-------
             'E105 - Data documento non coerente con la data di scarico. La data del documento deve ricadere nel mese di ricezione della fattura emessa dal fornitore
             If ChekType = "CHK" Or ChekType = "INV" Then
-                v = "E105 - Data documento non coerente con la data di scarico. La data del documento deve ricadere nel mese di ricezione della fattura emessa dal fornitore"
+                strAnomalia = "E105 - Data documento non coerente con la data di scarico. La data del documento deve ricadere nel mese di ricezione della fattura emessa dal fornitore"
 
                 ' String.Format fills {0} and {1} with the quoted message and {2} with the run id,
                 ' so any literal brace added to this SQL must be doubled as {{ or }}. The FE
@@ -563,7 +563,7 @@ Partial Public Class CLDQQCOFE
                 ' or month. It passes only when the download is on or before the document date
                 ' within the same month. For example, a document dated at month end and downloaded
                 ' a few days later lands in the next month and is flagged.
-                a = String.Format("UPDATE LANBERIA_FE_CheckConsolle
+                strSql = String.Format("UPDATE LANBERIA_FE_CheckConsolle
                     SET cc_Anomalia = Case When isnull(cc_Anomalia,'')='' 
                                         then {0}
                                         else cc_Anomalia + Char(10) + {1}
@@ -611,8 +611,8 @@ Partial Public Class CLDQQCOFE
 	                    AND CKC.cc_instid = {2}
 	                    AND CKC.codditt = CFE.codditt
 	                    AND CKC.xx_nome_file_orig IS NOT NULL
-	                    AND CKC.xx_nome_file_orig <> ''", CStrSQL(v), CStrSQL(v), instid)
-                Execute(a, CLE__APP.DBTIPO.DBAZI, dbConn)
+	                    AND CKC.xx_nome_file_orig <> ''", CStrSQL(strAnomalia), CStrSQL(strAnomalia), instid)
+                Execute(strSql, CLE__APP.DBTIPO.DBAZI, dbConn)
             End If
 
             Return True

@@ -208,8 +208,8 @@ Partial Public Class CLEQQCOFE
     End Function
 
     Public Overridable Sub DatiAllegati_OnAddNewRow(dr As DataRow)
-        Dim nrr As Integer = 0
-        Dim DrCe() As DataRow = Nothing
+        Dim nNuovoId As Integer = 0
+        Dim drOrdinate() As DataRow = Nothing
 
         Try
             If dr Is Nothing Then Exit Sub
@@ -220,11 +220,11 @@ Partial Public Class CLEQQCOFE
             ' numbered rows alone. The new id is the highest in the table plus one: ids 1, 2, 5
             ' give 6, and an empty table gives 1. Ids are unique only within this dataset.
             If NTSCInt(dr.Item("id_allegati")) = 0 Or NTSCInt(dr.Item("Id_DatiGenerali")) = 0 Then
-                DrCe = dsDatiAllegati.Tables(TABELLA_DATI_ALLEGATI).Select("", "id_allegati DESC")
-                If DrCe.Length > 0 Then nrr = NTSCInt(DrCe(0)("id_allegati"))
+                drOrdinate = dsDatiAllegati.Tables(TABELLA_DATI_ALLEGATI).Select("", "id_allegati DESC")
+                If drOrdinate.Length > 0 Then nNuovoId = NTSCInt(drOrdinate(0)("id_allegati"))
 
-                nrr = nrr + 1
-                dr.Item("id_allegati") = nrr
+                nNuovoId = nNuovoId + 1
+                dr.Item("id_allegati") = nNuovoId
                 dr.Item("Id_DatiGenerali") = idBusRifPerInsCig
                 ' Marking the row manual is what lets the pre-save and pre-delete checks accept
                 ' it.
@@ -503,8 +503,8 @@ Partial Public Class CLEQQCOFE
     End Function
 
     Public Overridable Sub DatiFeCollegate_OnAddNewRow(dr As DataRow)
-        Dim nrr As Integer = 0
-        Dim DrCe() As DataRow = Nothing
+        Dim nNuovoId As Integer = 0
+        Dim drOrdinate() As DataRow = Nothing
 
         Try
             If dr Is Nothing Then Exit Sub
@@ -513,11 +513,11 @@ Partial Public Class CLEQQCOFE
 
             ' Same numbering as attachments: ids 1, 2, 5 give 6, and an empty table gives 1.
             If NTSCInt(dr.Item("ID_DatiFattureCollegate")) = 0 Or NTSCInt(dr.Item("Id_DatiGenerali")) = 0 Then
-                DrCe = dsDatiFattureCollegate.Tables(TABELLA_DATI_FATTURE_COLLEGATE).Select("", "ID_DatiFattureCollegate DESC")
-                If DrCe.Length > 0 Then nrr = NTSCInt(DrCe(0)("ID_DatiFattureCollegate"))
+                drOrdinate = dsDatiFattureCollegate.Tables(TABELLA_DATI_FATTURE_COLLEGATE).Select("", "ID_DatiFattureCollegate DESC")
+                If drOrdinate.Length > 0 Then nNuovoId = NTSCInt(drOrdinate(0)("ID_DatiFattureCollegate"))
 
-                nrr = nrr + 1
-                dr.Item("ID_DatiFattureCollegate") = nrr
+                nNuovoId = nNuovoId + 1
+                dr.Item("ID_DatiFattureCollegate") = nNuovoId
                 dr.Item("Id_DatiGenerali") = idBusRifPerInsCig
                 dr.Item("Manuale") = "S"
 

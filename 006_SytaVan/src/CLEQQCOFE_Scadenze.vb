@@ -319,7 +319,7 @@ Partial Public Class CLEQQCOFE
 		End Try
 	End Function
 
-	Public Function ControlloScadenze(ByVal dtRorw As DataRow(), ByVal bModuloCOGEAttivo As Boolean, ByRef strLog As String) As Boolean
+	Public Function ControlloScadenze(ByVal dtrRighe As DataRow(), ByVal bModuloCOGEAttivo As Boolean, ByRef strLog As String) As Boolean
 		Dim i As Integer = 0
 		Dim j As Integer
 		Dim nSegno As Short = 1
@@ -329,18 +329,18 @@ Partial Public Class CLEQQCOFE
 		Dim nRata As Integer = 0
 		Dim bAutofattura As Boolean = False
 		Try
-			If dtRorw IsNot Nothing AndAlso dtRorw.Length > 0 Then
+			If dtrRighe IsNot Nothing AndAlso dtrRighe.Length > 0 Then
 				dbConn = oCldCofe.ApriDB(CLE__APP.DBTIPO.DBAZI)
 				' A missing "autofattura" column means every row depends on bModuloCOGEAttivo
 				' alone.
-				bAutofattura = dtRorw(0).Table.Columns.Contains("autofattura")
+				bAutofattura = dtrRighe(0).Table.Columns.Contains("autofattura")
 
-				For i = 0 To dtRorw.Length - 1
+				For i = 0 To dtrRighe.Length - 1
 					' A document is recalculated only when the COGE module is off, or when it is
 					' flagged as an autofattura. The flag counts only if the "autofattura" column
 					' exists in the source table.
-					If Not bModuloCOGEAttivo OrElse (bAutofattura AndAlso NTSCStr(dtRorw(i)!autofattura).ToUpper() = "S") Then
-						Dim dtrDoc As DataRow = dtRorw(i)
+					If Not bModuloCOGEAttivo OrElse (bAutofattura AndAlso NTSCStr(dtrRighe(i)!autofattura).ToUpper() = "S") Then
+						Dim dtrDoc As DataRow = dtrRighe(i)
 						Dim strTipork As String = NTSCStr(dtrDoc!tm_tipork)
 						nSegno = 1
 						' Types "N" and "£" store their installments with a negative sign.

@@ -187,18 +187,18 @@ Partial Public Class FRMIMPORT
 
    Public Overridable Sub grvScarto_CalcRowHeight(sender As Object, e As DevExpress.XtraGrid.Views.Grid.RowHeightEventArgs) Handles grvScarto.CalcRowHeight
       Dim iRigheTesto As Integer = 0
-      Dim iScartoDSC As String = ""
+      Dim strScartoDesc As String = ""
 
       Try
          ' Heights are recalculated only when auto-sizing is on. Otherwise the grid default
          ' applies.
          If bAutoSizeRowHeight = True Then
-            iScartoDSC = grvScarto.GetDataRow(e.RowHandle).Item("ic_ScartoDesc").ToString
+            strScartoDesc = grvScarto.GetDataRow(e.RowHandle).Item("ic_ScartoDesc").ToString
 
             ' The row height is the line count times MinRowHeight, where the line count is line
             ' feeds + 1. For example, a description with 2 line feeds gives 3 lines, and with
             ' MinRowHeight 20 the row is 60 high.
-            iRigheTesto = (countString(iScartoDSC, vbLf) + 1) * grvScarto.MinRowHeight
+            iRigheTesto = (countString(strScartoDesc, vbLf) + 1) * grvScarto.MinRowHeight
 
             intMaxRowHeight = iRigheTesto
 
