@@ -284,7 +284,6 @@ Partial Public Class CLDHHBUSF
     ''' An order is matched by company, order id, buyer endpoint and issue date together.
     ''' </summary>
     Public Function NSO_GetImpegniClienti(ByVal codditt As String, ByVal or_id As String, ByVal issudate As Date, ByVal endpoint As String) As DataTable
-        Dim dtd As DataTable
         Dim strSql As String = ""
         Try
             ' The left join keeps orders that have no linked document. Those rows carry zero or
@@ -302,8 +301,7 @@ Partial Public Class CLDHHBUSF
                       "   And o.or_id = " & CStrSQL(or_id) &
                       "   And o.or_buyer_customer_party_endpoint_id =" & CStrSQL(endpoint) &
                       "   And o.or_issue_date =" & CDataSQL(issudate)
-            dtd = Me.OpenRecordset(strSql)
-            Return dtd
+            Return Me.OpenRecordset(strSql)
         Catch ex As Exception
             Throw New NTSException(GestError(ex, Me))
         End Try
@@ -315,7 +313,6 @@ Partial Public Class CLDHHBUSF
 #Region "Modulo di ritorno"
 
     Public Function HHLeggiFormulereport(ByRef tipork As String, ByRef nomerp_liv1 As String) As DataTable
-        Dim dttReturn As DataTable
         Dim strSQL As String = ""
         Try
 
@@ -324,8 +321,7 @@ Partial Public Class CLDHHBUSF
             strSQL = "select *,'' as Valore from REGPROP where rp_liv1 =" & CStrSQL(nomerp_liv1) &
                 " and rp_liv2 like 'reports%' and rp_nomprop like 'formula%' and (rp_idtdoc =" & CStrSQL(tipork) & " or rp_idtdoc=' ') "
             ' The formulas are read from the BACKEND database, not the company database.
-            dttReturn = Me.OpenRecordset(strSQL, DBTIPO.BACKEND, Nothing)
-            Return dttReturn
+            Return Me.OpenRecordset(strSQL, DBTIPO.BACKEND, Nothing)
         Catch ex As Exception
             Throw New NTSException(GestError(ex, Me))
         End Try

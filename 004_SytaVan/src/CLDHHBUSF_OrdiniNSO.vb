@@ -306,7 +306,6 @@ Partial Public Class CLDHHBUSF
   Public Overridable Function PrimaNota_GetClientiFornitori(codditt As String, datReg As DateTime,
                                                             numReg As Integer) As DataTable
     Dim strSQL As String = ""
-    Dim dttTemp As DataTable
     Try
       strSQL = "SELECT DISTINCT A.an_conto " &
                "FROM prinot P JOIN anagra A ON P.pn_conto = A.an_conto AND P.codditt = A.codditt " &
@@ -314,8 +313,7 @@ Partial Public Class CLDHHBUSF
                " AND P.pn_datreg=" & CLN__STD.CDataSQL(datReg) &
                " AND P.pn_numreg=" & numReg &
                " AND (A.an_tipo='C' OR A.an_tipo='F')"
-      dttTemp = OpenRecordset(strSQL)
-      Return dttTemp
+      Return OpenRecordset(strSQL)
     Catch ex As Exception
       Throw New NTSException(CLN__STD.GestError(ex, Me, "", oApp.InfoError))
     End Try
@@ -422,7 +420,6 @@ Partial Public Class CLDHHBUSF
   Public Overridable Function PrimaNota_GetDocumentoDiMagazzino(codditt As String, datReg As DateTime,
                                                                 numReg As Integer) As DataTable
     Dim strSQL As String = ""
-    Dim dttTemp As DataTable
     Try
       ' DISTINCT collapses the rows of one document into a single key. An entry can still return
       ' several documents, or none.
@@ -431,8 +428,7 @@ Partial Public Class CLDHHBUSF
         "FROM testmag WHERE codditt=" & CLN__STD.CStrSQL(codditt) &
         " AND tm_datregef=" & CLN__STD.CDataSQL(datReg) &
         " AND tm_numregef=" & numReg
-      dttTemp = OpenRecordset(strSQL)
-      Return dttTemp
+      Return OpenRecordset(strSQL)
     Catch ex As Exception
       Throw New NTSException(CLN__STD.GestError(ex, Me, "", oApp.InfoError))
     End Try

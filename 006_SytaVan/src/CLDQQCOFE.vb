@@ -234,8 +234,7 @@ Partial Public Class CLDQQCOFE
     ''' must start with a comma. The " " default adds nothing.
     ''' </summary>
     Public Overridable Function ApriElencoFattElettrCampiAggiuntiviSelect() As String
-        Dim tmp As String = CLN__STD.NTSCStr(Me.GetSettingBus("BNQQCOFE", "OPZIONI", ".", "LANBERIA_ElencoCampiAggiuntivi", " ", " ", " "))
-        Return tmp
+        Return CLN__STD.NTSCStr(Me.GetSettingBus("BNQQCOFE", "OPZIONI", ".", "LANBERIA_ElencoCampiAggiuntivi", " ", " ", " "))
     End Function
 
     ''' <summary>
