@@ -143,7 +143,7 @@ Partial Public Class CLDHHBUSF
             myDT = OpenRecordset(mySQL)
             If myDT.Rows.Count > 0 Then
                 'Se lo trova, lo restituisco
-                Return NTSCStr(myDT.Rows(0)(0)).ToString
+                Return NTSCStr(myDT.Rows(0)(0))
             End If
 
             Return "" 'se non ha trovato nulla

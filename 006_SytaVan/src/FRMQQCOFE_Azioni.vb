@@ -66,7 +66,7 @@ Partial Public Class FRMQQCOFE
 
             ' Every branch leaves hh_xxbollo disabled. Only "D" in an IMP or ARC row goes
             ' through GctlSetVisEnab instead of plain Enabled.
-            If NTSCStr(drRow("xx_stato")) = NTSCStr("IMP") OrElse NTSCStr(drRow("xx_stato")) = NTSCStr("ARC") Then
+            If NTSCStr(drRow("xx_stato")) = "IMP" OrElse NTSCStr(drRow("xx_stato")) = "ARC" Then
                 If NTSCStr(drRow("hh_bolloindoc")) = "S" Then
                     Me.hh_xxbollo.Enabled = False
                 ElseIf NTSCStr(drRow("hh_bolloindoc")) = "D" Then

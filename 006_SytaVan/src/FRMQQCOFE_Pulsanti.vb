@@ -228,7 +228,7 @@ Partial Public Class FRMQQCOFE
 
                 ' An archived invoice ("ARC") that already has a DocEasy or SDI state never gets a
                 ' stamp update here. The handler returns before SetBollo.
-                If NTSCStr(dr("xx_stato")) = NTSCStr("ARC") AndAlso (NTSCStr(dr("xx_stato_doceasy")).Trim() <> "" Or
+                If NTSCStr(dr("xx_stato")) = "ARC" AndAlso (NTSCStr(dr("xx_stato_doceasy")).Trim() <> "" Or
                     NTSCStr(dr("xx_stato_sdi")).Trim() <> "") Then
 
                     Exit Sub
@@ -237,12 +237,12 @@ Partial Public Class FRMQQCOFE
                 ' SetBollo runs only when the new value differs from the stored one and the state
                 ' is "ARC" or "IMP". Other states ignore the edit.
                 If NTSCDec(e.Value) <> NTSCDec(dr("hh_xxbollo")) Then
-                    If (NTSCStr(dr("xx_stato")) = NTSCStr("ARC") Or NTSCStr(dr("xx_stato")) = NTSCStr("IMP")) Then
+                    If (NTSCStr(dr("xx_stato")) = "ARC" Or NTSCStr(dr("xx_stato")) = "IMP") Then
                         lblStatoAzione.Text = "Aggiornamento bollo..."
                         ' For imported invoices the user picks whether to apply the stamp to every
                         ' imported document with stamp type 'Scegli bollo'. The default answer is
                         ' No, which leaves appoOK False. For "ARC" appoOK is always False.
-                        If NTSCStr(dr("xx_stato")) = NTSCStr("IMP") Then
+                        If NTSCStr(dr("xx_stato")) = "IMP" Then
                             Dim Messaggio As String
                             Messaggio = String.Format("Applico la scelta a tutti i documenti con lo stato '{0}' e il tipo bollo 'Scegli bollo'?", "Importato")
                             If oApp.MsgBoxInfoYesNo_DefNo(Messaggio) = Windows.Forms.DialogResult.Yes Then
