@@ -360,12 +360,12 @@ Partial Public Class FRMQQFDIN
                 Dim fVeb As New FRMVEBOLL
                 fVeb = DirectCast(pnVeboll.Controls(0), FRMVEBOLL)
                 ' controlli sui totali neutralizzati
-                Dim oToolFtEleccep As Object
+                Dim oTlbZoomFattElettrPass As Object
                 ' The electronic invoice zoom button of the embedded form is hidden when present.
                 ' Nothing happens if the form has no such button.
-                oToolFtEleccep = NTSFindControlByName(fVeb, "tlbZoomFattElettrPass")
-                If Not oToolFtEleccep Is Nothing Then
-                    DirectCast(oToolFtEleccep, NTSBarButtonItem).Visible = False
+                oTlbZoomFattElettrPass = NTSFindControlByName(fVeb, "tlbZoomFattElettrPass")
+                If Not oTlbZoomFattElettrPass Is Nothing Then
+                    DirectCast(oTlbZoomFattElettrPass, NTSBarButtonItem).Visible = False
                 End If
                 AddBtnChek()
 

@@ -199,15 +199,15 @@ Partial Public Class FRMQQFDIN
   End Function
 
   Public Overridable Function VerificaComponentiBf() As Boolean
-    Dim intVerCased As Integer = 0
-    Dim intVerCaset As Integer = 0
+    Dim lProgRelease As Integer = 0
+    Dim lProgReleaseDll As Integer = 0
     Dim strNomeComponente As String = GetType(FRMQQFDIN).Assembly.GetName.Name
     Dim strVersioneAttesa As String = GetType(FRMQQFDIN).Assembly.GetName.Version.ToString
     Dim strVersioneErrore As String = ""
     Dim bCheckVersione As Boolean
 
     ' The business database update runs on every call, before the version check.
-    oCleFdin.AggiornaDatabaseBusiness(intVerCased, intVerCaset)
+    oCleFdin.AggiornaDatabaseBusiness(lProgRelease, lProgReleaseDll)
 
     ' Returns False only when VerificaVersioneDll succeeds and also sets bCheckVersione. Any other
     ' outcome returns True.
@@ -225,9 +225,9 @@ Partial Public Class FRMQQFDIN
 
   Public Overridable Sub FRMQQFDIN_ActivatedFirst(sender As Object, e As System.EventArgs) Handles Me.ActivatedFirst
     Dim strToken As String = ""
-    Dim strTipDRk As String = ""
-    Dim strSerDoc As String = ""
-    Dim lNumDoc As Integer = 0
+    Dim strNomeFattura As String = ""
+    Dim strIdSdi As String = ""
+    Dim lConto As Integer = 0
     Dim strErrore As String = ""
 
     Try
@@ -287,19 +287,19 @@ Partial Public Class FRMQQFDIN
           ' code. With fewer, the indexing throws and GestErr handles it.
           Dim strListaParams() As String = Split(oCallParams.strParam, ";")
           strToken = strListaParams(0).Trim
-          strTipDRk = strListaParams(1).Trim
-          strSerDoc = strListaParams(2).Trim
-          lNumDoc = NTSCInt(strListaParams(3))
+          strNomeFattura = strListaParams(1).Trim
+          strIdSdi = strListaParams(2).Trim
+          lConto = NTSCInt(strListaParams(3))
 
           If oCallParams.strPar1 = "BNQQFAEP" And strToken = "APRI" Then
-            ' lNumDoc is passed as both range bounds, so exactly one supplier is checked.
-            If ChekSelectedFatt(strTipDRk, strSerDoc, lNumDoc, lNumDoc, strErrore) Then
-              XML_nomeFattura = strTipDRk
-              XML_idSdi = strSerDoc
+            ' lConto is passed as both range bounds, so exactly one supplier is checked.
+            If ChekSelectedFatt(strNomeFattura, strIdSdi, lConto, lConto, strErrore) Then
+              XML_nomeFattura = strNomeFattura
+              XML_idSdi = strIdSdi
 
               bCalledFromConsFE = True
-              If LoadFattElettrPass(strTipDRk, strSerDoc, strErrore) Then
-                edForn.Text = lNumDoc.ToString
+              If LoadFattElettrPass(strNomeFattura, strIdSdi, strErrore) Then
+                edForn.Text = lConto.ToString
                 If bModelliDocAbilitati Then
                   edNumero.Focus()
                 Else
