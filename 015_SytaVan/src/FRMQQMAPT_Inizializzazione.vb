@@ -280,13 +280,13 @@ Partial Public Class FRMQQMAPT
     End Sub
 
     Overridable Function VerificaComponentiBf() As Boolean
-        Dim nver As Integer = 0
-        Dim majver As Integer = 0
+        Dim lProgRelease As Integer = 0
+        Dim lProgReleaseDll As Integer = 0
         Dim srcdlgname As String = GetType(FRMQQMAPT).Assembly.GetName.Name
         Dim srcdllversion As String = GetType(FRMQQMAPT).Assembly.GetName().Version.ToString
         Dim error_message As String = ""
         ' Eseguo il controllo della versione degli strumenti e  database
-        oCleMapt.AggiornaDatabaseBusiness(nver, majver)
+        oCleMapt.AggiornaDatabaseBusiness(lProgRelease, lProgReleaseDll)
 
         ' Eseguo il controllo della dll della connessione
         Dim is_old_versione As Boolean
