@@ -989,7 +989,7 @@ Public Class CLEQQCNSO
 
 			Dim archiveFileCancel As Boolean = False
 			Dim serverImap As String = mailPec.IndirizzoImap
-			Dim portImanp As Integer = mailPec.PortaImap
+			Dim portImap As Integer = mailPec.PortaImap
 			Dim userName As String = mailPec.Username
 			Dim password As String = mailPec.Password
 			Dim mailboxUrl As String = mailPec.Mailbox
@@ -1000,7 +1000,7 @@ Public Class CLEQQCNSO
 			Dim pecToArchiveCC As String = ""
 			Dim archivaAutomatica As Boolean = False
 
-			If Not gestorePEC.LetturaNotifiche(archiveFileCancel, serverImap, portImanp, userName, password, mailboxUrl, daData, aData.AddDays(1), "", pecNotificheGetFile, pecNSOGetFile,
+			If Not gestorePEC.LetturaNotifiche(archiveFileCancel, serverImap, portImap, userName, password, mailboxUrl, daData, aData.AddDays(1), "", pecNotificheGetFile, pecNSOGetFile,
 				cartellaLavoro, cartellaNotifiche, pecToArchiveDest, pecToArchiveCC, archivaAutomatica,
 				notifiche, mailNonCorrettamenteTrattate, msgErrore) Then
 				Return False
@@ -1346,9 +1346,9 @@ Public Class CLEQQCNSO
 			If Not CLN__STD.CheckCellaShort(e, strErrore) Then
 				Throw New NTSException(strErrore)
 			End If
-			Dim sMetodoCellaggio As String = "BeforeColUpdate_" & e.Column.ColumnName.ToLower
+			Dim sNomeMetodo As String = "BeforeColUpdate_" & e.Column.ColumnName.ToLower
 
-			Dim mi As MethodInfo = Me.GetType.GetMethod(sMetodoCellaggio)
+			Dim mi As MethodInfo = Me.GetType.GetMethod(sNomeMetodo)
 			If mi IsNot Nothing Then
 				' The Boolean result of the invoked method is not read. A rejected value is undone
 				' by that method setting e.ProposedValue back to the current value.
@@ -1373,11 +1373,11 @@ Public Class CLEQQCNSO
 			e.Row.EndEdit()
 			e.Row.EndEdit()
 
-			Dim sMetodoCellaggio As String = "AfterColUpdate_" & e.Column.ColumnName.ToLower
+			Dim sNomeMetodo As String = "AfterColUpdate_" & e.Column.ColumnName.ToLower
 
 			' Dispatch follows the same naming rule as BeforeColUpdate, with the prefix
 			' "AfterColUpdate_".
-			Dim mi As MethodInfo = Me.GetType.GetMethod(sMetodoCellaggio)
+			Dim mi As MethodInfo = Me.GetType.GetMethod(sNomeMetodo)
 			If mi IsNot Nothing Then mi.Invoke(Me, New Object() {sender, e})
 		Catch ex As Exception
 			GestErr(ex, Me)

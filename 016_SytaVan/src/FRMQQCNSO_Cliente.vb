@@ -114,13 +114,13 @@ Partial Public Class FRMQQCNSO
             End If
 
             'Apro intestazione, dialog in cui indico il committente/intestazione fattura per l'impegno
-            Dim oform_Frmaprcoc As FRMAPRIPRIIMPEGNO = New FRMAPRIPRIIMPEGNO
+            Dim frmApriImpegno As FRMAPRIPRIIMPEGNO = New FRMAPRIPRIIMPEGNO
             oPar2.dPar1 = NTSCInt(grvNso.NTSGetCurrentDataRow()("or_conto_bus_cliente"))
             oPar2.dPar2 = NTSCInt(grvNso.NTSGetCurrentDataRow()("or_conto_bus_Intestatario_fattura"))
             oPar2.strPar1 = grvNso.NTSGetCurrentDataRow()("or_dataScarico").ToString()
-            oform_Frmaprcoc.Init(oMenu, oPar2, DittaCorrente, Nothing)
-            oform_Frmaprcoc.InitEntity(oCleCnso)
-            oform_Frmaprcoc.ShowDialog()
+            frmApriImpegno.Init(oMenu, oPar2, DittaCorrente, Nothing)
+            frmApriImpegno.InitEntity(oCleCnso)
+            frmApriImpegno.ShowDialog()
 
             'Rifiutato il FRM.. (PER PARAMETRI...)
             If Not oPar2.bPar1 Then Exit Sub
