@@ -54,7 +54,7 @@ Partial Public Class CLEQQFAEP
         Dim bModifBF As String = "N"
         Dim strSql As String = ""
         Dim nomeFileFE As String = ""
-        Dim numParcedella As Integer = Nothing  'QUESTA INFO MI SERVE PER LA SYSFAEL_PE
+        Dim posizFattLotto As Integer = Nothing  'QUESTA INFO MI SERVE PER LA SYSFAEL_PE
         Dim numProgrLottoString As String = "" 'QUESTA INFO MI SERVE PER LA SYSFAEL_PE
         Dim AnnoProtocolloMailArrivo As Integer = Nothing
         Dim pathFilePerBF As String = ""
@@ -101,7 +101,7 @@ Partial Public Class CLEQQFAEP
                     nomeFileFE = Path.GetFileName(Path.GetDirectoryName(CLN__STD.NTSCStr(pathFile)) & "\" & keyNomeFatt & ".xml")
                     numDocLotto = numDoc
                     annoDocLotto = dataDoc.Year
-                    numParcedella = i + 1
+                    posizFattLotto = i + 1
                 Else
                     keyNomeFatt = nomeFattura
                     nomeFileFE = Path.GetFileName(CLN__STD.NTSCStr(pathFile))
@@ -109,7 +109,7 @@ Partial Public Class CLEQQFAEP
                     ' year.
                     numDocLotto = " "
                     annoDocLotto = 0
-                    numParcedella = 0
+                    posizFattLotto = 0
                 End If
 
                 ' IIf evaluates both branches before choosing. An unset Date has year 1, so a
@@ -151,7 +151,7 @@ Partial Public Class CLEQQFAEP
                 l_idDatiGenerali.Add(idDatiGenerali) 'Andra' in collection
 
                 'Scrive Record in Import_J4EFatturaElettronicaImportata
-                If Not oCldFaep.ScriviFatturaElettrImportata(strDittaCorrente, keyNomeFatt, IIf(bLotto, nomeFattura, Nothing), idSdi, numDocLotto, annoDocLotto, numParcedella,
+                If Not oCldFaep.ScriviFatturaElettrImportata(strDittaCorrente, keyNomeFatt, IIf(bLotto, nomeFattura, Nothing), idSdi, numDocLotto, annoDocLotto, posizFattLotto,
                                                              codFiscale, partIva, ragSociale, nome, cognome, contoBus, tipoDoc.ToString, tipoDocBus,
                                                              numDoc, numDocBus, serieDoc, dataDoc, numPar, numParBus, serieDoc, dataPar, totale,
                                                              CLN__STD.NTSCDate(dataArrivoMail), ModelloMessoInPA, "N", nomeFileFE, CLN__STD.NTSCStr(versioneTracciato),

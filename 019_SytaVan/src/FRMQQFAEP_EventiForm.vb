@@ -202,14 +202,14 @@ Partial Public Class FRMQQFAEP
     ''' </summary>
     Public Overridable Function VerificaComponentiBf() As Boolean
 
-        Dim nCod As Integer = 0
-        Dim nRis As Integer = 0
+        Dim lProgRelease As Integer = 0
+        Dim lProgReleaseDll As Integer = 0
 
         Dim sNomeDll As String = GetType(FRMQQFAEP).Assembly.GetName.Name
         Dim sVerDll As String = GetType(FRMQQFAEP).Assembly.GetName.Version.ToString
         Dim sMessaggio As String = ""
 
-        oCleFaep.AggiornaDatabaseBusiness(nCod, nRis)
+        oCleFaep.AggiornaDatabaseBusiness(lProgRelease, lProgReleaseDll)
         oCleFaep.AggiornaParametriFe()
         Dim bEsito As Boolean = Nothing
         If oCleFaep.VerificaVersioneDll(sNomeDll, sVerDll, sMessaggio, bEsito) AndAlso bEsito Then

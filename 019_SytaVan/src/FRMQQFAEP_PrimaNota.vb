@@ -174,19 +174,19 @@ Partial Public Class FRMQQFAEP
                             End If
 
                             Dim xIsNC As Boolean = False
-                            Dim xEParedicausaleDocPositivo As Boolean = True
+                            Dim xIsDocPositivo As Boolean = True
                             ' For these two document types the causale is checked against a
                             ' non-positive document sign.
                             If NTSCStr(grvFatt.NTSGetCurrentDataRow()("ie_tipodoc")).Trim.ToUpper = "TD04" Then
-                                xEParedicausaleDocPositivo = False
+                                xIsDocPositivo = False
                             End If
                             If NTSCStr(grvFatt.NTSGetCurrentDataRow()("ie_tipodoc")).Trim.ToUpper = "TD08" Then
-                                xEParedicausaleDocPositivo = False
+                                xIsDocPositivo = False
                             End If
 
                             ' The open is stopped only when the check returns True with xIsNC
                             ' False. A False result from the check lets the open go on.
-                            If oCleFaep.ControlloValiditaCausaleContabile(nCausaleDef, xEParedicausaleDocPositivo, xIsNC) Then
+                            If oCleFaep.ControlloValiditaCausaleContabile(nCausaleDef, xIsDocPositivo, xIsNC) Then
                                 If Not xIsNC Then
                                     oApp.MsgBoxErr("La causale contabile selezionata non è compatibile con il tipo documento " + NTSCStr(grvFatt.NTSGetCurrentDataRow()("ie_tipodoc")).Trim.ToUpper)
                                     Exit Sub
