@@ -659,14 +659,14 @@ Public Class CLEQQMRFP
                 Me.bHasChanges = True
                 ThrowRemoteEvent(New NTSEventArgs("GRIAGG", e.Column.Table.TableName & "§" & e.Column.ColumnName))
                 e.Row.EndEdit() : e.Row.EndEdit()
-                Dim strDel As String = "AfterColUpdateFornitori_" & e.Column.ColumnName.ToLower
+                Dim strMethod As String = "AfterColUpdateFornitori_" & e.Column.ColumnName.ToLower
                 Dim meth As MethodInfo
                 ' Per-column handlers are found by name: "AfterColUpdateFornitori_" plus the
                 ' lower-case column name. GetMethod with no binding flags finds only public
                 ' members, so such handlers must stay Public. Me.GetType means an override in a
                 ' derived class is the one invoked. A column with no matching method is simply not
                 ' handled further.
-                meth = Me.GetType.GetMethod(strDel)
+                meth = Me.GetType.GetMethod(strMethod)
                 If Not meth Is Nothing Then
                     meth.Invoke(Me, New Object() {sender, e})
                 End If
@@ -705,9 +705,9 @@ Public Class CLEQQMRFP
                 If Not CLN__STD.CheckCellaShort(e, strErr) Then
                     Throw New NTSException(strErr)
                 End If
-                Dim strDel As String = "BeforeColUpdateFornitori_" & e.Column.ColumnName.ToLower
+                Dim strMethod As String = "BeforeColUpdateFornitori_" & e.Column.ColumnName.ToLower
                 Dim meth As MethodInfo
-                meth = Me.GetType.GetMethod(strDel)
+                meth = Me.GetType.GetMethod(strMethod)
                 If Not meth Is Nothing Then
                     meth.Invoke(Me, New Object() {sender, e})
                 End If
@@ -808,9 +808,9 @@ Public Class CLEQQMRFP
                 Me.bHasChanges = True
                 ThrowRemoteEvent(New NTSEventArgs("GRIAGG", e.Column.Table.TableName & "§" & e.Column.ColumnName))
                 e.Row.EndEdit() : e.Row.EndEdit()
-                Dim strDel As String = "AfterColUpdateIva_" & e.Column.ColumnName.ToLower
+                Dim strMethod As String = "AfterColUpdateIva_" & e.Column.ColumnName.ToLower
                 Dim meth As MethodInfo
-                meth = Me.GetType.GetMethod(strDel)
+                meth = Me.GetType.GetMethod(strMethod)
                 If Not meth Is Nothing Then
                     meth.Invoke(Me, New Object() {sender, e})
                 End If
@@ -842,9 +842,9 @@ Public Class CLEQQMRFP
                 If Not CLN__STD.CheckCellaShort(e, strErr) Then
                     Throw New NTSException(strErr)
                 End If
-                Dim strDel As String = "BeforeColUpdateIva_" & e.Column.ColumnName.ToLower
+                Dim strMethod As String = "BeforeColUpdateIva_" & e.Column.ColumnName.ToLower
                 Dim meth As MethodInfo
-                meth = Me.GetType.GetMethod(strDel)
+                meth = Me.GetType.GetMethod(strMethod)
                 If Not meth Is Nothing Then
                     meth.Invoke(Me, New Object() {sender, e})
                 End If
@@ -967,9 +967,9 @@ Public Class CLEQQMRFP
                 Me.bHasChanges = True
                 ThrowRemoteEvent(New NTSEventArgs("GRIAGG", e.Column.Table.TableName & "§" & e.Column.ColumnName))
                 e.Row.EndEdit() : e.Row.EndEdit()
-                Dim strDel As String = "AfterColUpdateContro_" & e.Column.ColumnName.ToLower
+                Dim strMethod As String = "AfterColUpdateContro_" & e.Column.ColumnName.ToLower
                 Dim meth As MethodInfo
-                meth = Me.GetType.GetMethod(strDel)
+                meth = Me.GetType.GetMethod(strMethod)
                 If Not meth Is Nothing Then
                     meth.Invoke(Me, New Object() {sender, e})
                 End If
@@ -1008,9 +1008,9 @@ Public Class CLEQQMRFP
                 If Not CLN__STD.CheckCellaShort(e, strErr) Then
                     Throw New NTSException(strErr)
                 End If
-                Dim strDel As String = "BeforeColUpdateContro_" & e.Column.ColumnName.ToLower
+                Dim strMethod As String = "BeforeColUpdateContro_" & e.Column.ColumnName.ToLower
                 Dim meth As MethodInfo
-                meth = Me.GetType.GetMethod(strDel)
+                meth = Me.GetType.GetMethod(strMethod)
                 If Not meth Is Nothing Then
                     meth.Invoke(Me, New Object() {sender, e})
                 End If
@@ -1312,9 +1312,9 @@ Public Class CLEQQMRFP
                 Me.bHasChanges = True
                 ThrowRemoteEvent(New NTSEventArgs("GRIAGG", e.Column.Table.TableName & "§" & e.Column.ColumnName))
                 e.Row.EndEdit() : e.Row.EndEdit()
-                Dim strDel As String = "AfterColUpdate_" & e.Column.ColumnName.ToLower
+                Dim strMethod As String = "AfterColUpdate_" & e.Column.ColumnName.ToLower
                 Dim meth As MethodInfo
-                meth = Me.GetType.GetMethod(strDel)
+                meth = Me.GetType.GetMethod(strMethod)
                 If Not meth Is Nothing Then
                     meth.Invoke(Me, New Object() {sender, e})
                 End If
@@ -1340,9 +1340,9 @@ Public Class CLEQQMRFP
                 If Not CLN__STD.CheckCellaShort(e, strErr) Then
                     Throw New NTSException(strErr)
                 End If
-                Dim strDel As String = "BeforeColUpdate_" & e.Column.ColumnName.ToLower
+                Dim strMethod As String = "BeforeColUpdate_" & e.Column.ColumnName.ToLower
                 Dim meth As MethodInfo
-                meth = Me.GetType.GetMethod(strDel)
+                meth = Me.GetType.GetMethod(strMethod)
                 If Not meth Is Nothing Then
                     meth.Invoke(Me, New Object() {sender, e})
                 End If

@@ -366,12 +366,12 @@ Partial Public Class FRMQQMRFP
     ''' version check succeeds and asks for a forced update. In every other case it returns True.
     ''' </summary>
     Public Overridable Function VerificaComponentiBf() As Boolean
-        Dim ib As Integer = 0
-        Dim ia As Integer = 0
+        Dim lProgRelease As Integer = 0
+        Dim lProgReleaseDll As Integer = 0
         Dim strNomeDll As String = GetType(FRMQQMRFP).Assembly.GetName.Name
         Dim strVersioneDll As String = GetType(FRMQQMRFP).Assembly.GetName.Version.ToString()
         Dim strMessage As String = ""
-        oCleMrfp.AggiornaDatabaseBusiness(ib, ia)
+        oCleMrfp.AggiornaDatabaseBusiness(lProgRelease, lProgReleaseDll)
         Dim bForzaAggiornamentoVersione As Boolean
         If oCleMrfp.VerificaVersioneDll(strNomeDll, strVersioneDll, strMessage, bForzaAggiornamentoVersione) = True AndAlso bForzaAggiornamentoVersione = True Then
             Return False
@@ -414,7 +414,7 @@ Partial Public Class FRMQQMRFP
     Public Overridable Sub tlbCancella_ItemClick(sender As Object, e As DevExpress.XtraBars.ItemClickEventArgs) Handles tlbCancella.ItemClick
         ' Records whether the bindings were cleared, so that the Catch can restore them if a later
         ' step throws.
-        Dim bNewForCnacla As Boolean = False
+        Dim bBindingRimossi As Boolean = False
         Try
             Dim dlg As System.Windows.Forms.DialogResult
             dlg = oApp.MsgBoxInfoYesNo_DefYes(oApp.Tr(Me, 128491173732031440, "Confermi la cancellazione?"))
@@ -424,7 +424,7 @@ Partial Public Class FRMQQMRFP
                     ' When the last template is deleted, the form bindings are removed before the
                     ' row is.
                     If dsMrfp.Tables(oCleMrfp.strTabModelli).Rows.Count = 1 Then
-                        bNewForCnacla = True
+                        bBindingRimossi = True
                         NTSFormClearDataBinding(Me)
                     End If
                     ' The child grids are deleted before the header row. If that fails, the header
@@ -444,7 +444,7 @@ Partial Public Class FRMQQMRFP
                 Case DialogResult.No
             End Select
         Catch ex As Exception
-            If bNewForCnacla Then NTSFormAddDataBinding(dcModelli, Me)
+            If bBindingRimossi Then NTSFormAddDataBinding(dcModelli, Me)
             Call GestErr(ex, Me, "")
         Finally
             ' bDelete is reset on every path, including the early Exit Sub.
