@@ -13,7 +13,7 @@ Partial Public Class FRMQQMAPT
         Try
             ' A page with no Tag makes ToString throw, and GestErr reports it. Each Tag is also
             ' passed as the table name to RipristinaByTabName, so the two strings must stay equal.
-            If CStr(Me.tbMap.SelectedTabPage.Tag.ToString) = "ModalitaPagamento" Then                    'Tipo Pagamento
+            If Me.tbMap.SelectedTabPage.Tag.ToString = "ModalitaPagamento" Then                    'Tipo Pagamento
                 ' When the grid refuses the restore, nothing is changed on the entity or in the
                 ' grid.
                 If Not Me.grvTipPag.NTSRipristinaRigaCorrenteBefore(Me.dcMapt_TipPag, True) Then Exit Sub
@@ -26,49 +26,49 @@ Partial Public Class FRMQQMAPT
                 nPosition = Me.dcMapt_TipPag.Position
                 loadGrid()
                 Me.dcMapt_TipPag.Position = nPosition
-            ElseIf CStr(Me.tbMap.SelectedTabPage.Tag.ToString) = "ModalitaPagamentoFP" Then
+            ElseIf Me.tbMap.SelectedTabPage.Tag.ToString = "ModalitaPagamentoFP" Then
                 If Not Me.grvModPag.NTSRipristinaRigaCorrenteBefore(Me.dcMapt_ModPag, True) Then Exit Sub
                 oCleMapt.RipristinaByTabName(Me.dcMapt_ModPag.Position, Me.dcMapt_ModPag.Filter, "ModalitaPagamentoFP")
                 Me.grvModPag.NTSRipristinaRigaCorrenteAfter()
                 nPosition = Me.dcMapt_ModPag.Position
                 loadGrid()
                 Me.dcMapt_ModPag.Position = nPosition
-            ElseIf CStr(Me.tbMap.SelectedTabPage.Tag.ToString) = "Natura" Then
+            ElseIf Me.tbMap.SelectedTabPage.Tag.ToString = "Natura" Then
                 If Not Me.grvCodIva.NTSRipristinaRigaCorrenteBefore(Me.dcMapt_CodIva, True) Then Exit Sub
                 oCleMapt.RipristinaByTabName(Me.dcMapt_CodIva.Position, Me.dcMapt_CodIva.Filter, "Natura")
                 Me.grvCodIva.NTSRipristinaRigaCorrenteAfter()
                 nPosition = Me.dcMapt_CodIva.Position
                 loadGrid()
                 Me.dcMapt_CodIva.Position = nPosition
-            ElseIf CStr(Me.tbMap.SelectedTabPage.Tag.ToString) = "CausalePagamento" Then
+            ElseIf Me.tbMap.SelectedTabPage.Tag.ToString = "CausalePagamento" Then
                 If Not Me.grvCausPag.NTSRipristinaRigaCorrenteBefore(Me.dcMapt_CausPag, True) Then Exit Sub
                 oCleMapt.RipristinaByTabName(Me.dcMapt_CausPag.Position, Me.dcMapt_CausPag.Filter, "CausalePagamento")
                 Me.grvCausPag.NTSRipristinaRigaCorrenteAfter()
                 nPosition = Me.dcMapt_CausPag.Position
                 loadGrid()
                 Me.dcMapt_CausPag.Position = nPosition
-            ElseIf CStr(Me.tbMap.SelectedTabPage.Tag.ToString) = "CondizionePagamento" Then
+            ElseIf Me.tbMap.SelectedTabPage.Tag.ToString = "CondizionePagamento" Then
                 If Not Me.grvCondPag.NTSRipristinaRigaCorrenteBefore(Me.dcMapt_CondPag, True) Then Exit Sub
                 oCleMapt.RipristinaByTabName(Me.dcMapt_CondPag.Position, Me.dcMapt_CondPag.Filter, "CondizionePagamento")
                 Me.grvCondPag.NTSRipristinaRigaCorrenteAfter()
                 nPosition = Me.dcMapt_CondPag.Position
                 loadGrid()
                 Me.dcMapt_CondPag.Position = nPosition
-            ElseIf CStr(Me.tbMap.SelectedTabPage.Tag.ToString) = "TipoCassa" Then
+            ElseIf Me.tbMap.SelectedTabPage.Tag.ToString = "TipoCassa" Then
                 If Not Me.grvTipCass.NTSRipristinaRigaCorrenteBefore(Me.dcMapt_TipCass, True) Then Exit Sub
                 oCleMapt.RipristinaByTabName(Me.dcMapt_TipCass.Position, Me.dcMapt_TipCass.Filter, "TipoCassa")
                 Me.grvTipCass.NTSRipristinaRigaCorrenteAfter()
                 nPosition = Me.dcMapt_TipCass.Position
                 loadGrid()
                 Me.dcMapt_TipCass.Position = nPosition
-            ElseIf CStr(Me.tbMap.SelectedTabPage.Tag.ToString) = "TipoRitenuta" Then
+            ElseIf Me.tbMap.SelectedTabPage.Tag.ToString = "TipoRitenuta" Then
                 If Not Me.grvTipRit.NTSRipristinaRigaCorrenteBefore(Me.dcMapt_TipRit, True) Then Exit Sub
                 oCleMapt.RipristinaByTabName(Me.dcMapt_TipRit.Position, Me.dcMapt_TipRit.Filter, "TipoRitenuta")
                 Me.grvTipRit.NTSRipristinaRigaCorrenteAfter()
                 nPosition = Me.dcMapt_TipRit.Position
                 loadGrid()
                 Me.dcMapt_TipRit.Position = nPosition
-            ElseIf CStr(Me.tbMap.SelectedTabPage.Tag.ToString) = "TipoDocumento" Then
+            ElseIf Me.tbMap.SelectedTabPage.Tag.ToString = "TipoDocumento" Then
                 If Not Me.grvTipDoc.NTSRipristinaRigaCorrenteBefore(Me.dcMapt_TipDoc, True) Then Exit Sub
                 oCleMapt.RipristinaByTabName(Me.dcMapt_TipDoc.Position, Me.dcMapt_TipDoc.Filter, "TipoDocumento")
                 Me.grvTipDoc.NTSRipristinaRigaCorrenteAfter()
@@ -76,7 +76,7 @@ Partial Public Class FRMQQMAPT
                 nPosition = Me.dcMapt_TipDoc.Position
                 loadGrid()
                 Me.dcMapt_TipDoc.Position = nPosition
-            ElseIf CStr(Me.tbMap.SelectedTabPage.Tag.ToString) = "Carattere" Then
+            ElseIf Me.tbMap.SelectedTabPage.Tag.ToString = "Carattere" Then
                 If Not Me.grvCarSpec.NTSRipristinaRigaCorrenteBefore(Me.dcMapt_CarSpec, True) Then Exit Sub
                 oCleMapt.RipristinaByTabName(Me.dcMapt_CarSpec.Position, Me.dcMapt_CarSpec.Filter, "Carattere")
                 Me.grvCarSpec.NTSRipristinaRigaCorrenteAfter()
@@ -84,7 +84,7 @@ Partial Public Class FRMQQMAPT
                 nPosition = Me.dcMapt_CarSpec.Position
                 loadGrid()
                 Me.dcMapt_CarSpec.Position = nPosition
-            ElseIf CStr(Me.tbMap.SelectedTabPage.Tag.ToString) = "TipiDocumentoPrimaNota" Then
+            ElseIf Me.tbMap.SelectedTabPage.Tag.ToString = "TipiDocumentoPrimaNota" Then
                 If Not Me.grvGtdfe.NTSRipristinaRigaCorrenteBefore(Me.dcMapt_TipiDocPrimaNota, True) Then Exit Sub
                 oCleMapt.RipristinaByTabName(Me.dcMapt_TipiDocPrimaNota.Position, Me.dcMapt_TipiDocPrimaNota.Filter, "TipiDocumentoPrimaNota")
 
@@ -92,7 +92,7 @@ Partial Public Class FRMQQMAPT
                 nPosition = Me.dcMapt_TipiDocPrimaNota.Position
                 loadGrid()
                 Me.dcMapt_TipiDocPrimaNota.Position = nPosition
-            ElseIf CStr(Me.tbMap.SelectedTabPage.Tag.ToString) = "ContatoriPrimaNota" Then
+            ElseIf Me.tbMap.SelectedTabPage.Tag.ToString = "ContatoriPrimaNota" Then
                 If Not Me.grvNumeratorePN.NTSRipristinaRigaCorrenteBefore(Me.dcMapt_ContatoriPrimaNota, True) Then Exit Sub
                 oCleMapt.RipristinaByTabName(Me.dcMapt_ContatoriPrimaNota.Position, Me.dcMapt_ContatoriPrimaNota.Filter, "ContatoriPrimaNota")
                 Me.grvNumeratorePN.NTSRipristinaRigaCorrenteAfter()
