@@ -355,7 +355,7 @@ Partial Public Class FRMQQCNSO
   ''' </summary>
   Public Overridable Function GetTipoSchedulazione() As TipoSchedulazione
     Dim nTipoSchedulazione As Integer = 0
-    Dim tipoPresetSqlServer As TipoSchedulazione = TipoSchedulazione.IMPORT_DA_PEC
+    Dim tipoImport As TipoSchedulazione = TipoSchedulazione.IMPORT_DA_PEC
     Try
       Using sr As New StreamReader(oApp.AvvioProgrammaParametri)
         Do While Not sr.EndOfStream
@@ -370,12 +370,12 @@ Partial Public Class FRMQQCNSO
       End Using
 
       Try
-        tipoPresetSqlServer = CType(nTipoSchedulazione, TipoSchedulazione)
+        tipoImport = CType(nTipoSchedulazione, TipoSchedulazione)
       Catch ex As Exception
-        tipoPresetSqlServer = TipoSchedulazione.IMPORT_DA_PEC
+        tipoImport = TipoSchedulazione.IMPORT_DA_PEC
       End Try
 
-      Return tipoPresetSqlServer
+      Return tipoImport
     Catch ex As Exception
       GestErr(ex, Me)
     End Try
