@@ -624,7 +624,7 @@ namespace Lanveren.Sdk.IntegrazioneSdk
                 pathTmpAss = Path.Combine(pathTmpAss, nomeFile);
                 // This check must come before SalvaFileByPathAssoluto, so that no file is written
                 // outside PathTmp.
-                if (PercorsoInCartella(PathTmp, nomeFile) == null) // throws ArgumentException outside PathTmp (one copy, in ClsIntegrazioneSDK.19.cs)
+                if (PercorsoInCartella(PathTmp, nomeFile) == null) // throws ArgumentException outside PathTmp (one copy, in ClsIntegrazioneSdk.GestoreWeb.cs)
                 {
                     Errore = "Nome file non valido : " + nomeFile;
                     return false;
@@ -702,7 +702,7 @@ namespace Lanveren.Sdk.IntegrazioneSdk
                     // The same containment rule applies as for tickets: the combined path must
                     // resolve inside PathTmp before anything is written.
                     pathTmpAss = Path.Combine(pathTmpAss, nomeFile);
-                    if (PercorsoInCartella(PathTmp, nomeFile) == null) // throws ArgumentException outside PathTmp (one copy, in ClsIntegrazioneSDK.19.cs)
+                    if (PercorsoInCartella(PathTmp, nomeFile) == null) // throws ArgumentException outside PathTmp (one copy, in ClsIntegrazioneSdk.GestoreWeb.cs)
                     {
                         Errore = "Nome file non valido : " + nomeFile;
                         return false;
