@@ -122,9 +122,9 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 // on, with the validation error turned into a warning; anyone else stops here.
                 if (!ValidaChiusura(attivitaCorrente, flussoCorrente, taskFlusso, out Errore))
                 {
-                    string wtfglobals7 = "";
+                    string erroreSuperUtente = "";
                     bool isSuperUser = false;
-                    ClsUtenti.IsSuperUtenteWorkFlow(out isSuperUser, out wtfglobals7);
+                    ClsUtenti.IsSuperUtenteWorkFlow(out isSuperUser, out erroreSuperUtente);
                     if (isSuperUser & bForzaChiusura)
                     {
                         strAvviso = Errore;
@@ -146,9 +146,9 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     {
                         if (!ValidaChiusura(clsWF_Attivita, flussoCorrente, taskFlusso, out Errore))
                         {
-                            string wtfglobals8 = "";
+                            string erroreSuperUtente = "";
                             bool isSuperUser = false;
-                            ClsUtenti.IsSuperUtenteWorkFlow(out isSuperUser, out wtfglobals8);
+                            ClsUtenti.IsSuperUtenteWorkFlow(out isSuperUser, out erroreSuperUtente);
                             if (isSuperUser & bForzaChiusura)
                             {
                                 strAvviso = Errore;
@@ -225,9 +225,9 @@ namespace Lanveren.BusinessObject.GestoreFramework
 
                 if (!ValidaChiusura(attivitaCorrente, flussoCorrente, taskFlusso, out Errore))
                 {
-                    string wtfglobals9 = "";
+                    string erroreSuperUtente = "";
                     bool isSuperUser = false;
-                    ClsUtenti.IsSuperUtenteWorkFlow(out isSuperUser, out wtfglobals9);
+                    ClsUtenti.IsSuperUtenteWorkFlow(out isSuperUser, out erroreSuperUtente);
                     if (isSuperUser & bForzaChiusura)
                     {
                         strAvviso = Errore;
