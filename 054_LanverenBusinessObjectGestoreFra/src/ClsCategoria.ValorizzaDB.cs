@@ -385,7 +385,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                         oProtocollo.Anno = DateTime.Now.Year;
                         oProtocollo.Serie = TestataCAT.SerieProtocollo;
                         oProtocollo.Tipo = TestataCAT.TipoProtocollo;
-                        oProtocollo.Anno = (Int16)System.Convert.ToInt16(annoCorrente);
+                        oProtocollo.Anno = System.Convert.ToInt16(annoCorrente);
                         oProtocollo.NumeroProtocollo = 0;
                         string message = "";
                         int IDOperation = 0;

@@ -607,7 +607,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
 					}
 
 					var messaggioErroritoriFISICO = string.Empty;
-					if (!Model.DB.EntityDinamica.InsertTabDinamicaCategorie((int)progressivoIdCampo, Convert.ToInt32(IdCategoria), listValoriCorpoCategoria, progressivoIdProtocollo, false, ref messaggioErroritoriFISICO))
+					if (!Model.DB.EntityDinamica.InsertTabDinamicaCategorie(progressivoIdCampo, Convert.ToInt32(IdCategoria), listValoriCorpoCategoria, progressivoIdProtocollo, false, ref messaggioErroritoriFISICO))
 					{
 						strMsg = messaggioErroritoriFISICO;
 						Utility.ClsException.GestException(messaggioErroritoriFISICO, Utility.enumErrorType.ERRORE, "SalvaDocumento");
@@ -765,7 +765,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
 
                                     //Salvataggio revisione
                                     if (this.objUtentiDocumentiVisione == null || this.objUtentiDocumentiVisione.Count == 0)
-                                        this.objUtentiDocumentiVisione = ClsDocumentiVisione.GetAllCollectionByCodDocumento((int)IdCategoria.Value, (int)IdDocumento.Value);
+                                        this.objUtentiDocumentiVisione = ClsDocumentiVisione.GetAllCollectionByCodDocumento(IdCategoria.Value, IdDocumento.Value);
 
 
                                     //Se è revisione crea nuovo doc nella tabella righe con copia dati
@@ -923,7 +923,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
 
 				// Visibility entries are saved last, under the final IdDocumento.
 				if (objUtentiDocumentiVisione != null)
-					if (!objUtentiDocumentiVisione.Salva((int)IdDocumento.Value, ref strMsg))
+					if (!objUtentiDocumentiVisione.Salva(IdDocumento.Value, ref strMsg))
 					{
 						Utility.ClsException.GestException(strMsg, Utility.enumErrorType.ERRORE, "SalvaDocumento");
 						return false;

@@ -1303,7 +1303,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 // The original file name is looked up by field name, not by field number, so it
                 // does not depend on the type mapping.
                 var nomeCampoNomeFileOriginale = "NomeFileOriginale";     // nome del campo nome file alla creazione
-                var vcDocNomeFileOriginale = (ValoriCorpoDocumento)docAgg.ValoriCorpo.Find(c => c.CorpoCat.Nome.Equals(nomeCampoNomeFileOriginale));            // lo leggo
+                var vcDocNomeFileOriginale = docAgg.ValoriCorpo.Find(c => c.CorpoCat.Nome.Equals(nomeCampoNomeFileOriginale));            // lo leggo
                 if (vcDocNomeFileOriginale != null)
                 {
                     objFeConsolle.NomeFileOriginale = vcDocNomeFileOriginale.Valore;  
@@ -1311,7 +1311,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
 
                 if (tipodocFe.NumCampoDocCliente != null && tipodocFe.NumCampoDocCliente > 0)
                 {
-                    var vc = (ValoriCorpoDocumento)docAgg.ValoriCorpo.Find(x => (x.CorpoCat.NumCampo == tipodocFe.NumCampoDocCliente));
+                    var vc = docAgg.ValoriCorpo.Find(x => (x.CorpoCat.NumCampo == tipodocFe.NumCampoDocCliente));
                     if (vc != null)
                     {
                         objFeConsolle.DocCliente = vc.Valore;
@@ -1319,7 +1319,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 }
                 if (tipodocFe.NumCampoDocClienteRagioneSociale != null && tipodocFe.NumCampoDocClienteRagioneSociale > 0)
                 {
-                    var vc = (ValoriCorpoDocumento)docAgg.ValoriCorpo.Find(x => (x.CorpoCat.NumCampo == tipodocFe.NumCampoDocClienteRagioneSociale));
+                    var vc = docAgg.ValoriCorpo.Find(x => (x.CorpoCat.NumCampo == tipodocFe.NumCampoDocClienteRagioneSociale));
                     if (vc != null)
                     {
                         objFeConsolle.DocClienteRagioneSociale = vc.Valore;
@@ -1327,7 +1327,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 }
                 if (tipodocFe.NumCampoDocData != null && tipodocFe.NumCampoDocData > 0)
                 {
-                    var vc = (ValoriCorpoDocumento)docAgg.ValoriCorpo.Find(x => (x.CorpoCat.NumCampo == tipodocFe.NumCampoDocData));
+                    var vc = docAgg.ValoriCorpo.Find(x => (x.CorpoCat.NumCampo == tipodocFe.NumCampoDocData));
                     if (vc != null)
                     {
                         DateTime dtVal;
@@ -1342,7 +1342,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 }
                 if (tipodocFe.NumCampoDocNum != null && tipodocFe.NumCampoDocNum > 0)
                 {
-                    var vc = (ValoriCorpoDocumento)docAgg.ValoriCorpo.Find(x => (x.CorpoCat.NumCampo == tipodocFe.NumCampoDocNum));
+                    var vc = docAgg.ValoriCorpo.Find(x => (x.CorpoCat.NumCampo == tipodocFe.NumCampoDocNum));
                     if (vc != null)
                     {
                         objFeConsolle.DocNum = vc.Valore;
@@ -1350,7 +1350,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 }
                 if (tipodocFe.NumCampoDocSerie != null && tipodocFe.NumCampoDocSerie > 0)
                 {
-                    var vc = (ValoriCorpoDocumento)docAgg.ValoriCorpo.Find(x => (x.CorpoCat.NumCampo == tipodocFe.NumCampoDocSerie));
+                    var vc = docAgg.ValoriCorpo.Find(x => (x.CorpoCat.NumCampo == tipodocFe.NumCampoDocSerie));
                     if (vc != null)
                     {
                         objFeConsolle.DocSerie = vc.Valore;
@@ -1358,7 +1358,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 }
                 if (tipodocFe.NumCampoDocTipo != null && tipodocFe.NumCampoDocTipo > 0)
                 {
-                    var vc = (ValoriCorpoDocumento)docAgg.ValoriCorpo.Find(x => (x.CorpoCat.NumCampo == tipodocFe.NumCampoDocTipo));
+                    var vc = docAgg.ValoriCorpo.Find(x => (x.CorpoCat.NumCampo == tipodocFe.NumCampoDocTipo));
                     if (vc != null)
                     {
                         objFeConsolle.DocTipo = vc.Valore;

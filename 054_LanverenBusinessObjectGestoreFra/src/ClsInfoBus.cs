@@ -1172,7 +1172,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                             foreach (int idDocIn in item.Value)
                             {
                                 docIn = ClsDocumento.GetDocumentoById(codCagtOrig, Convert.ToInt32(idDocIn), ClsFramework.CodiceDitta, true, false);
-                                docOut = ClsDocumento.GetDocumentoById((int)codCagtDest,0, false);
+                                docOut = ClsDocumento.GetDocumentoById(codCagtDest,0, false);
                                 // The target document inherits the source's link keys, so the copy
                                 // is linked to the same offer.
                                 docOut.BusSalvataggio = docIn.BusSalvataggio;
@@ -1204,7 +1204,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
 
                                 }
                                 //Provo a vedere se effettivamente esiste la situazione_off sull'oggetto
-                                List<int> l_docs = ClsDocumento.GetListaDocumenti((int)codCagtDest, filtri," AND ", true, true);
+                                List<int> l_docs = ClsDocumento.GetListaDocumenti(codCagtDest, filtri," AND ", true, true);
                                 if(l_docs != null && l_docs.Count == 0) 
                                 { 
                                     //imposto il path per fare la move

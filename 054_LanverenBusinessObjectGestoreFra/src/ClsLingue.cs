@@ -32,9 +32,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
         public ClsLingua_Collection GetLingua()
         {
             ClsLingua_Collection lingue = new ClsLingua_Collection();
-            // The cast to FW_Lingue_Collection throws if GetAllCollection returns another type,
-            // and there is no try/catch in this method.
-            foreach (Lanveren.Model.DB.FW_Lingue item in (Lanveren.Model.DB.FW_Lingue_Collection)Lanveren.Model.DB.FW_Lingue.GetAllCollection())
+            foreach (Lanveren.Model.DB.FW_Lingue item in Lanveren.Model.DB.FW_Lingue.GetAllCollection())
             {
                 lingue.Add(GetLinguaByDB(item));
             }

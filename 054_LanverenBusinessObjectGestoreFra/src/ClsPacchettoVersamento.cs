@@ -2161,8 +2161,8 @@ namespace Lanveren.BusinessObject.GestoreFramework
                             if (FileDocumentoPadre != null)
                             {
                                 path = FileDocumentoPadre.Path;
-                                KeyPadre = ((DocumentoInformaticoType)FileDocumentoPadre.MoreInfo.Item).IdDoc.Identificativo;
-                                ImprontaPadre = ((DocumentoInformaticoType)FileDocumentoPadre.MoreInfo.Item).IdDoc.ImprontaCrittograficaDelDocumento.Impronta;
+                                KeyPadre = FileDocumentoPadre.MoreInfo.Item.IdDoc.Identificativo;
+                                ImprontaPadre = FileDocumentoPadre.MoreInfo.Item.IdDoc.ImprontaCrittograficaDelDocumento.Impronta;
                             }
 
 

@@ -496,7 +496,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     flgChiusura = db.wmc_flgChiusura[0] == 'S',
                     flgDocuFull = db.wmc_flgDocuFull[0] == 'S',
                     ggStima = db.wmc_ggStima.GetValueOrDefault(),
-                    nRiga = (int)db.wmc_nRiga.GetValueOrDefault(),
+                    nRiga = db.wmc_nRiga.GetValueOrDefault(),
                     padreId = db.wmc_padreId.GetValueOrDefault(),
                     nome = db.wmc_nome,
                     wmc_CodiceEmail = db.wmc_CodiceEmail,
@@ -533,9 +533,9 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     obj.flgChiusura = (csObj.wmc_flgChiusura == "S" ? true : false);
                     obj.flgDocuFull = (csObj.wmc_flgDocuFull == "S" ? true : false);
                     obj.ggStima = csObj.wmc_ggStima.GetValueOrDefault();
-                    // The stored row number is cast to int. Keep this in step with the
+                    // The stored row number, 0 when null. Keep this in step with the
                     // single-record mapper above.
-                    obj.nRiga = (int)csObj.wmc_nRiga.GetValueOrDefault();
+                    obj.nRiga = csObj.wmc_nRiga.GetValueOrDefault();
                     obj.padreId = csObj.wmc_padreId.GetValueOrDefault();
                     obj.nome = csObj.wmc_nome;
                     obj.wmc_CodiceEmail = csObj.wmc_CodiceEmail;

@@ -160,7 +160,7 @@ namespace Lanveren.BusinessObject.GestoreFiles
                 if (extnew == ".pdf")
                 {
                     // numPagePdf is used as a zero-based index into the pages.
-                    ClsGestoreFiles.ConvertTiffToPdfByNumPage(streamIn, out streamOut, costDpi, (Int16)numPagePdf, out pages);
+                    ClsGestoreFiles.ConvertTiffToPdfByNumPage(streamIn, out streamOut, costDpi, numPagePdf, out pages);
                     streamOut = new MemoryStream(ImageToByteArray(Image.FromStream(streamOut), costWidth, costHeight));
                 }
                 else
@@ -3009,11 +3009,11 @@ namespace Lanveren.BusinessObject.GestoreFiles
             {
                 if (bSottocartelle)
                 {
-                    array = (string[])Directory.GetFiles(pathCartellaCorrente, "*" + estensione, SearchOption.AllDirectories);
+                    array = Directory.GetFiles(pathCartellaCorrente, "*" + estensione, SearchOption.AllDirectories);
                 }
                 else
                 {
-                    array = (string[])Directory.GetFiles(pathCartellaCorrente, "*" + estensione, SearchOption.TopDirectoryOnly);
+                    array = Directory.GetFiles(pathCartellaCorrente, "*" + estensione, SearchOption.TopDirectoryOnly);
                 }
             }
             catch (Exception)
@@ -3039,11 +3039,11 @@ namespace Lanveren.BusinessObject.GestoreFiles
                   
                     if (bSottocartelle)
                     {
-                        array = (string[])Directory.GetFiles(pathCartellaCorrente, "*" + estensione, SearchOption.AllDirectories);
+                        array = Directory.GetFiles(pathCartellaCorrente, "*" + estensione, SearchOption.AllDirectories);
                     }
                     else
                     {
-                        array = (string[])Directory.GetFiles(pathCartellaCorrente, "*" + estensione, SearchOption.TopDirectoryOnly);
+                        array = Directory.GetFiles(pathCartellaCorrente, "*" + estensione, SearchOption.TopDirectoryOnly);
                     }
                 }
                 else
@@ -3057,11 +3057,11 @@ namespace Lanveren.BusinessObject.GestoreFiles
 
                             if (bSottocartelle)
                             {
-                                array = (string[])Directory.GetFiles(pathCartellaCorrente, "*" + estensione, SearchOption.AllDirectories);
+                                array = Directory.GetFiles(pathCartellaCorrente, "*" + estensione, SearchOption.AllDirectories);
                             }
                             else
                             {
-                                array = (string[])Directory.GetFiles(pathCartellaCorrente, "*" + estensione, SearchOption.TopDirectoryOnly);
+                                array = Directory.GetFiles(pathCartellaCorrente, "*" + estensione, SearchOption.TopDirectoryOnly);
                             }
                         }
                     }
@@ -3084,7 +3084,7 @@ namespace Lanveren.BusinessObject.GestoreFiles
             string[] array = null;
             try
             {
-                array = (string[])Directory.GetFiles(pathCartellaCorrente);
+                array = Directory.GetFiles(pathCartellaCorrente);
             }
             catch (Exception)
             {
