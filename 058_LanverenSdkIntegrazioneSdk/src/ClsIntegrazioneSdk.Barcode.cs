@@ -164,7 +164,7 @@ namespace Lanveren.Sdk.IntegrazioneSdk
         {
 
             string sValore = "";
-            if (ClsElencoParametriValori.GetValore((ClsParametriPersonalizzazioni.Paramtri)
+            if (ClsElencoParametriValori.GetValore(
                                                        ClsParametriPersonalizzazioni.Paramtri.LOG_BARCODE_UNICO,
                                                        ditta,
                                                        utente,
@@ -219,7 +219,7 @@ namespace Lanveren.Sdk.IntegrazioneSdk
             // A successful read overwrites the caller's value even when the stored value is empty.
             // In that case the profile fallback below still applies, because it tests
             // IsNullOrEmpty and not the flag.
-            if (ClsElencoParametriValori.GetValore((ClsParametriPersonalizzazioni.Paramtri)
+            if (ClsElencoParametriValori.GetValore(
                                                     ClsParametriPersonalizzazioni.Paramtri.BCI_CartellaInputSpz,
                                                         ditta,
                                                         utente,
@@ -236,7 +236,7 @@ namespace Lanveren.Sdk.IntegrazioneSdk
 
             // Cartella base
             sValore = "";
-            if (ClsElencoParametriValori.GetValore((ClsParametriPersonalizzazioni.Paramtri)
+            if (ClsElencoParametriValori.GetValore(
                                                     ClsParametriPersonalizzazioni.Paramtri.BCI_CartellaBase,
                                                     ditta,
                                                     utente,
@@ -264,11 +264,11 @@ namespace Lanveren.Sdk.IntegrazioneSdk
                 // Cartella base
                 if (String.IsNullOrEmpty(cartellaBase))
                 {
-                    cartellaBase = ((ClsUtenti)c).Barcode_CartellaBase;
+                    cartellaBase = c.Barcode_CartellaBase;
                 }
                 if (String.IsNullOrEmpty(cartellaSpezzamento))
                 {
-                    cartellaSpezzamento = ((ClsUtenti)c).Barcode_CartellaInputSpezzamento;
+                    cartellaSpezzamento = c.Barcode_CartellaInputSpezzamento;
                 }
             }
             // Once the user record is found, the method reports success even if both folders are
@@ -284,7 +284,7 @@ namespace Lanveren.Sdk.IntegrazioneSdk
         {
             // Unlike the other settings readers, this one uses the logged-in company and user from
             // ClsFramework, not values passed by the caller. strErrori is never written.
-            return ClsElencoParametriValori.GetValore((ClsParametriPersonalizzazioni.Paramtri)
+            return ClsElencoParametriValori.GetValore(
                                                             ClsParametriPersonalizzazioni.Paramtri.Barcode_CategCollegabili,
                                                             ClsFramework.CodiceDitta,
                                                             ClsFramework.Login,
@@ -305,7 +305,7 @@ namespace Lanveren.Sdk.IntegrazioneSdk
             // configured, not that the read failed.
             destinatari = "";
             string sValore = "";
-            if (ClsElencoParametriValori.GetValore((ClsParametriPersonalizzazioni.Paramtri)
+            if (ClsElencoParametriValori.GetValore(
                                                     ClsParametriPersonalizzazioni.Paramtri.DESTINATARI_EMAIL_PROB_ARCH_BARCODE,
                                                     ditta,
                                                     utente,
@@ -925,7 +925,7 @@ namespace Lanveren.Sdk.IntegrazioneSdk
 
 
                 // Se non ho la scrittura non vado oltre
-                if (ClsDir != null && ((ClsDirittiDitta)ClsDir).Scrittura)
+                if (ClsDir != null && ClsDir.Scrittura)
                 {
                     ARCHIVIO_VISIBILE = true;
 

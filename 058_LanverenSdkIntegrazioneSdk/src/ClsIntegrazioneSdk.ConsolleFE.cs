@@ -190,7 +190,7 @@ namespace Lanveren.Sdk.IntegrazioneSdk
                 foreach (int idConsolle in ListIdConsolle)
                 {
                     ClsFE_Consolle cls = new ClsFE_Consolle();
-                    cls = (ClsFE_Consolle)cls.GetByPk(idConsolle);
+                    cls = cls.GetByPk(idConsolle);
                     if(cls!=null)
                     {
                         codCat = cls.CodiceCategoria.Value;
@@ -247,7 +247,7 @@ namespace Lanveren.Sdk.IntegrazioneSdk
                     return false;
                 }
                 ClsFE_Consolle cls = new ClsFE_Consolle();
-                cls = (ClsFE_Consolle)cls.GetByPk(idConsolle);
+                cls = cls.GetByPk(idConsolle);
                 return cls.CambioStato(Stato, ref msgErrore);
             }
             catch
@@ -429,7 +429,7 @@ namespace Lanveren.Sdk.IntegrazioneSdk
                 {
 
                     ClsFE_Consolle cls = new ClsFE_Consolle();
-                    cls = (ClsFE_Consolle)cls.GetByPk(idConsolle);
+                    cls = cls.GetByPk(idConsolle);
                     if(cls!=null)
                     {
                         idcategoria = cls.CodiceCategoria.Value;
@@ -512,7 +512,7 @@ namespace Lanveren.Sdk.IntegrazioneSdk
                 foreach (int idConsolle in ListIdConsolle)
                 {
                     ClsFE_Consolle cls = new ClsFE_Consolle();
-                    cls = (ClsFE_Consolle)cls.GetByPk(idConsolle);
+                    cls = cls.GetByPk(idConsolle);
                     if (cls != null)
                     {
                         idcategoria = cls.CodiceCategoria.Value;
@@ -575,7 +575,7 @@ namespace Lanveren.Sdk.IntegrazioneSdk
                 foreach (int idConsolle in ListIdConsolle)
                 {
                     ClsFE_Consolle cls = new ClsFE_Consolle();
-                    cls = (ClsFE_Consolle)cls.GetByPk(idConsolle);
+                    cls = cls.GetByPk(idConsolle);
                     if (cls != null)
                     {
                         idcategoria = cls.CodiceCategoria.Value;
@@ -623,7 +623,7 @@ namespace Lanveren.Sdk.IntegrazioneSdk
                 {
 
                     ClsFE_Consolle cls = new ClsFE_Consolle();
-                    cls = (ClsFE_Consolle)cls.GetByPk(idConsolle);
+                    cls = cls.GetByPk(idConsolle);
                     if(cls!=null)
                     {
                         idcategoria = cls.CodiceCategoria.Value;
@@ -729,7 +729,7 @@ namespace Lanveren.Sdk.IntegrazioneSdk
                 }
 
                 ClsFE_Consolle clscons = new ClsFE_Consolle();
-                clscons = (ClsFE_Consolle)clscons.GetByPk(IdConsolle);
+                clscons = clscons.GetByPk(IdConsolle);
                 if (clscons == null)
                 {
                     return false;

@@ -655,7 +655,7 @@ namespace Lanveren.Sdk.IntegrazioneSdk
                         {
                             for (int i = 0; i < item.Value.Count; i++)
                             {
-                                int iddoc = (int)item.Value[i];
+                                int iddoc = item.Value[i];
                                 using (ClsDocumento dOggetto = ClsDocumento.GetDocumentoById(item.Key, iddoc))
                                 {
                                     //Solo se il documento è l'attiva chiamo le funzioni di salvataggio che lavorano esclusivamente sull'attiva dell'oggetto

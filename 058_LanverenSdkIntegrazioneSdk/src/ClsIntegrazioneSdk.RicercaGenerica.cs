@@ -730,7 +730,7 @@ namespace Lanveren.Sdk.IntegrazioneSdk
                     {
                         // A document that cannot be loaded is skipped silently, not treated as an
                         // error.
-                        ClsDocumento documentoById = ClsDocumento.GetDocumentoById((int)documento.idCategoria, documento.idDocumento, false);
+                        ClsDocumento documentoById = ClsDocumento.GetDocumentoById(documento.idCategoria, documento.idDocumento, false);
                         bool flag = documentoById == null;
                         if (!flag)
                         {

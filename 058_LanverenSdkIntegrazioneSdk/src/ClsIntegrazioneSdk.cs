@@ -82,7 +82,7 @@ namespace Lanveren.Sdk.IntegrazioneSdk
 				descrizionestato = "";
 				bRecodTrovato = false;
 				ClsFE_Consolle consolle = new ClsFE_Consolle();
-				consolle = (ClsFE_Consolle)consolle.GetByPk(idConsolle);
+				consolle = consolle.GetByPk(idConsolle);
 				// A missing record still returns true with bRecodTrovato false; false is returned
 				// only on an exception. The description stays empty when the state code has no
 				// matching entry.
@@ -203,7 +203,7 @@ namespace Lanveren.Sdk.IntegrazioneSdk
 
                 //Ottengo l'oggetto da cancellare.
                 ClsFE_Consolle consolle = new ClsFE_Consolle();
-                consolle = (ClsFE_Consolle)consolle.GetByPk(idConsolle);
+                consolle = consolle.GetByPk(idConsolle);
                 if (consolle == null)
                 {
                     strErrori = clsErrori.GetErrorDescription(enumErrore._10363681, new string[] { idConsolle.ToString() });
@@ -248,7 +248,7 @@ namespace Lanveren.Sdk.IntegrazioneSdk
 
 				//Ottengo l'oggetto da cancellare.
 				ClsFE_Consolle consolle = new ClsFE_Consolle();
-				consolle = (ClsFE_Consolle)consolle.GetByPk(idConsolle);
+				consolle = consolle.GetByPk(idConsolle);
 				// A record that is not found counts as already deleted and returns true, unlike
 				// SDKXML_FatturaElettronicaCancella, which reports an error for the same case.
 				if (consolle == null)
