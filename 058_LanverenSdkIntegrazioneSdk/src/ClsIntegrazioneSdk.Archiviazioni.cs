@@ -331,15 +331,15 @@ namespace Lanveren.Sdk.IntegrazioneSdk
             {
                 ClsDocumento doc = ClsDocumento.GetDocumentoById(codCagoria, 0, false);
                 doc.MantieniFileOriginale = MantieniFile;
-                foreach (var COpyAF in elencoAtributi)
+                foreach (var attributo in elencoAtributi)
                 {
                     // Every body field whose name equals the key gets the value, so a name used
                     // twice is set twice.
                     for (int i = 0; i < doc.ValoriCorpo.Count; i++)
                     {
-                        if (COpyAF.Key == doc.ValoriCorpo[i].CorpoCat.Nome)
+                        if (attributo.Key == doc.ValoriCorpo[i].CorpoCat.Nome)
                         {
-                            doc.ValoriCorpo[i].Valore = COpyAF.Value.ToString();
+                            doc.ValoriCorpo[i].Valore = attributo.Value.ToString();
                         }
                     }
                 }

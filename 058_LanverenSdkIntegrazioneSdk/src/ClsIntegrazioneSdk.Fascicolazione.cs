@@ -169,8 +169,8 @@ namespace Lanveren.Sdk.IntegrazioneSdk
                         // dossier is created below in its place.
                         if (bIgnoraCheckPermessi)
                         {
-                            TestaFascicolo OTF = TestaFascicolo.GetByPk(CodFascicolo);
-                            OTF.Delete();
+                            TestaFascicolo testaFascicolo = TestaFascicolo.GetByPk(CodFascicolo);
+                            testaFascicolo.Delete();
                             CodFascicolo = -1;
                         }
                     }
@@ -211,8 +211,8 @@ namespace Lanveren.Sdk.IntegrazioneSdk
                         {
                             if (bIgnoraCheckPermessi)
                             {
-                                TestaFascicolo OTF = TestaFascicolo.GetByPk(CodFascicolo);
-                                OTF.Delete();
+                                TestaFascicolo testaFascicolo = TestaFascicolo.GetByPk(CodFascicolo);
+                                testaFascicolo.Delete();
                                 CodFascicolo = -1;
                             }
                             bCheckFascPN = true;

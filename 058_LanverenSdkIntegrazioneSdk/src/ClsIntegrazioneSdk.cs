@@ -274,10 +274,10 @@ namespace Lanveren.Sdk.IntegrazioneSdk
 		/// <returns></returns>
 		private bool ChekLoginAndB06(ref string strErrori, string dittaBf, string utenteBf)
 		{
-			string xcambioLogin="";
-			bool Updv06 = false;
+			string descrDitta="";
+			bool bNoPermessi = false;
 
-			if (!this.LoginBusinessFile(dittaBf, utenteBf, "", false, ref Updv06, ref xcambioLogin))
+			if (!this.LoginBusinessFile(dittaBf, utenteBf, "", false, ref bNoPermessi, ref descrDitta))
 			{
 				strErrori=clsErrori.GetErrorDescription(enumErrore._9871717,
 					new string[]{utenteBf, dittaBf}
@@ -612,20 +612,20 @@ namespace Lanveren.Sdk.IntegrazioneSdk
 
 				// The fingerprint code is needed for the parameters and the sending sequence, so a
 				// company with no preferred associated fingerprint record cannot produce invoices.
-				ClsASZalveNixAnagrafiDitte Impdit=ClsASZalveNixAnagrafiDitte.GetByPreferitoAssociato(dittaBf);
-				if(Impdit==null)
+				ClsASZalveNixAnagrafiDitte anagrafeDitta=ClsASZalveNixAnagrafiDitte.GetByPreferitoAssociato(dittaBf);
+				if(anagrafeDitta==null)
 				{
-					string xddbed="";
+					string dittaBed="";
 					// Null codes are replaced with empty strings so the error text can still be
 					// formatted.
-					if(!string.IsNullOrEmpty(dittaBusCorrente.DittaBed)) xddbed=dittaBusCorrente.DittaBed;
-					string xdbus="";
-					if(!string.IsNullOrEmpty(dittaBusCorrente.DittaBusiness)) xdbus=dittaBusCorrente.DittaBusiness;
+					if(!string.IsNullOrEmpty(dittaBusCorrente.DittaBed)) dittaBed=dittaBusCorrente.DittaBed;
+					string dittaBusiness="";
+					if(!string.IsNullOrEmpty(dittaBusCorrente.DittaBusiness)) dittaBusiness=dittaBusCorrente.DittaBusiness;
 					strErrori = clsErrori.GetErrorDescription(enumErrore._7749398,
-									new string[] {xddbed,xdbus});
+									new string[] {dittaBed,dittaBusiness});
 					return false;
 				}
-				dittaZalveNix=Impdit.Codice;
+				dittaZalveNix=anagrafeDitta.Codice;
                 
 				ClsBusUtenti operatoreBusCorrente = ClsBusUtenti.GetByUtenteBusiness(operatoreBus);
 				if (operatoreBusCorrente == null)
@@ -748,9 +748,9 @@ namespace Lanveren.Sdk.IntegrazioneSdk
 			try
 			{
 				//Login
-				string xcambioLogin = "";
-				bool Updv06 = false;
-				bool bdomlog = this.LoginBusinessFile(dittaBF, utenteBf, "", false, ref Updv06, ref xcambioLogin);
+				string descrDitta = "";
+				bool bNoPermessi = false;
+				bool bRisultato = this.LoginBusinessFile(dittaBF, utenteBf, "", false, ref bNoPermessi, ref descrDitta);
 
                 bool bnecessariogarbage = false;
                 try
@@ -767,7 +767,7 @@ namespace Lanveren.Sdk.IntegrazioneSdk
                 // make the object graph large. It runs before the login result is checked.
                 if (bnecessariogarbage) System.GC.Collect();
 				
-				if (!bdomlog)
+				if (!bRisultato)
 				{
 					strErrori = clsErrori.GetErrorDescription(enumErrore._9871717,
 						new string[] { utenteBf, dittaBF });
@@ -805,8 +805,8 @@ namespace Lanveren.Sdk.IntegrazioneSdk
 				// is already rejected; a null limit disables the check.
 				if (parametri.maxDimInBytes!=null)
 				{
-					System.IO.FileInfo FI222InGen=new System.IO.FileInfo(pathXMLAppoggio);
-					if (FI222InGen.Length >= parametri.maxDimInBytes.Value)
+					System.IO.FileInfo infoFileXml=new System.IO.FileInfo(pathXMLAppoggio);
+					if (infoFileXml.Length >= parametri.maxDimInBytes.Value)
 					{
 						strErrori = clsErrori.GetErrorDescription(enumErrore.ErroreDimensioneMassimaFileSuperata);
 						return false;
@@ -819,11 +819,11 @@ namespace Lanveren.Sdk.IntegrazioneSdk
 					return false;
 				}
 				bool chekTDSemplificata=false;
-				string xxtipodoc=dati.FatturaElettronicaBody[0].DatiGenerali.DatiGeneraliDocumento.TipoDocumento;
+				string tipoDocumentoFE=dati.FatturaElettronicaBody[0].DatiGenerali.DatiGeneraliDocumento.TipoDocumento;
 				// TD07, TD08 and TD09 are routed to the simplified invoice model and schema; every
 				// other document type uses the 1.2.1 model. The comparison ignores case and
 				// surrounding spaces, and a null TipoDocumento throws and ends in the catch.
-				if(xxtipodoc.ToLower().Trim()=="TD07".ToLower() || xxtipodoc.ToLower().Trim()=="TD08".ToLower() || xxtipodoc.ToLower().Trim()=="TD09".ToLower()) chekTDSemplificata=true;
+				if(tipoDocumentoFE.ToLower().Trim()=="TD07".ToLower() || tipoDocumentoFE.ToLower().Trim()=="TD08".ToLower() || tipoDocumentoFE.ToLower().Trim()=="TD09".ToLower()) chekTDSemplificata=true;
 				if(!chekTDSemplificata)
 				{
 					if (!CreazioneOggettoFatturazioneElettronica(dati, parametri, out fElettr, ref strErrori))
@@ -859,8 +859,8 @@ namespace Lanveren.Sdk.IntegrazioneSdk
 				
 				if (parametri.maxDimInBytes!=null)
 				{
-					System.IO.FileInfo FI222InGen=new System.IO.FileInfo(pathXMLAppoggio2);
-					if (FI222InGen.Length >= parametri.maxDimInBytes.Value)
+					System.IO.FileInfo infoFileXml=new System.IO.FileInfo(pathXMLAppoggio2);
+					if (infoFileXml.Length >= parametri.maxDimInBytes.Value)
 					{
 						strErrori = clsErrori.GetErrorDescription(enumErrore.ErroreDimensioneMassimaFileSuperata);
 						return false;
@@ -918,8 +918,8 @@ namespace Lanveren.Sdk.IntegrazioneSdk
 				}
 				if (parametri.maxDimInBytes!=null)
 				{
-					System.IO.FileInfo FI222InGen=new System.IO.FileInfo(pathFileXmlFinale);
-					if (FI222InGen.Length >= parametri.maxDimInBytes.Value)
+					System.IO.FileInfo infoFileXml=new System.IO.FileInfo(pathFileXmlFinale);
+					if (infoFileXml.Length >= parametri.maxDimInBytes.Value)
 					{
 						strErrori = clsErrori.GetErrorDescription(enumErrore.ErroreDimensioneMassimaFileSuperata);
 						return false;
@@ -945,14 +945,14 @@ namespace Lanveren.Sdk.IntegrazioneSdk
 					// still needs it and reports the failure.
 					if (infoSalvataggio != null && string.IsNullOrEmpty(infoSalvataggio.AziendaBus)) infoSalvataggio.AziendaBus = this.AziendaBusiness;
 					if (infoSalvataggio != null && string.IsNullOrEmpty(infoSalvataggio.DittaBUS)) infoSalvataggio.DittaBUS = dittaBF;
-                    bdomlog = SDKArchiviazioneDifferitaFE(xxtipodoc, elencoTagValoriAssociazione, infoSalvataggio, pathFileXmlFinale, dittaBF, dittaZalveNix, bFromXML, idConsolleOld, ref cancellazioneeffettuata, ref idConsolle, ref strErrori);
+                    bRisultato = SDKArchiviazioneDifferitaFE(tipoDocumentoFE, elencoTagValoriAssociazione, infoSalvataggio, pathFileXmlFinale, dittaBF, dittaZalveNix, bFromXML, idConsolleOld, ref cancellazioneeffettuata, ref idConsolle, ref strErrori);
 					//Copia del file xml finale nella cartella indicata nei parametri di personalizzazione
 					try
 					{
 						// The copy to the configured folder happens only after a successful
 						// archive. An existing file with the same name is replaced, and any IO
 						// error is ignored so the archive result is not changed.
-						if (bdomlog)
+						if (bRisultato)
 						{
 							string cartellaCopia = "";
 							if (ClsElencoParametriValori.GetValore(ClsParametriPersonalizzazioni.Paramtri.FE_PATH_COPIA_FILE_XML, ClsFramework.CodiceDitta, ClsFramework.Login, out cartellaCopia) && System.IO.Directory.Exists(cartellaCopia))
@@ -968,7 +968,7 @@ namespace Lanveren.Sdk.IntegrazioneSdk
 					}
 				}
 
-				return bdomlog;
+				return bRisultato;
 			}
 			catch (Exception ex)
 			{
