@@ -71,10 +71,10 @@ namespace Lanveren.BusinessObject.GestoreFramework
         {
             try
             {
-                Lanveren.Model.DB.BUS_Utenti risulted = Lanveren.Model.DB.BUS_Utenti.GetByUtenteGestionale(par_UtenteBusiness);
-                if (risulted != null)
+                Lanveren.Model.DB.BUS_Utenti busUtente = Lanveren.Model.DB.BUS_Utenti.GetByUtenteGestionale(par_UtenteBusiness);
+                if (busUtente != null)
                 {
-                    return GetBUS_UtenteGestitiByDB(risulted);
+                    return GetBUS_UtenteGestitiByDB(busUtente);
                 }
                 return null;
             }
@@ -96,10 +96,10 @@ namespace Lanveren.BusinessObject.GestoreFramework
         {
             try
             {
-                Lanveren.Model.DB.BUS_Utenti risulted = Lanveren.Model.DB.BUS_Utenti.GetByUtenteBed(par_UtenteBed);
-                if (risulted != null)
+                Lanveren.Model.DB.BUS_Utenti busUtente = Lanveren.Model.DB.BUS_Utenti.GetByUtenteBed(par_UtenteBed);
+                if (busUtente != null)
                 {
-                    return GetBUS_UtenteGestitiByDB(risulted);
+                    return GetBUS_UtenteGestitiByDB(busUtente);
                 }
                 return null;
             }
@@ -250,9 +250,9 @@ namespace Lanveren.BusinessObject.GestoreFramework
         {
             try
             {
-                Lanveren.Model.DB.BUS_Utenti risulted = ValorizzaRecordBUS_UtenteByDB();
+                Lanveren.Model.DB.BUS_Utenti busUtente = ValorizzaRecordBUS_UtenteByDB();
                 if (ValidaDati())
-                    return risulted.Update();
+                    return busUtente.Update();
                 else
                     return 0;
             }

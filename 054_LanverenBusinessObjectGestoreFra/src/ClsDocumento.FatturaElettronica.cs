@@ -174,13 +174,13 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     return false;
                 }
 
-                XmlTextReader rider = new XmlTextReader(PathXmlChiaro);
+                XmlTextReader reader = new XmlTextReader(PathXmlChiaro);
                 // Without a resolver, external DTDs and entities referenced by the file are not
                 // fetched while loading.
-                rider.XmlResolver = null;
+                reader.XmlResolver = null;
                 var xml = new XmlDocument();
-                xml.Load(rider);
-                rider.Close();
+                xml.Load(reader);
+                reader.Close();
                 XmlElement root;
 
                 root = xml.DocumentElement;

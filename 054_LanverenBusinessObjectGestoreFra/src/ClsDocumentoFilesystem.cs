@@ -424,11 +424,11 @@ namespace Lanveren.BusinessObject.GestoreFramework
 					// Error messages are muted only while the document is loaded, so a missing
 					// document is skipped without a message. The caller's message mode is restored
 					// right after the load.
-					var ttt = ClsException.TipoMessaggio;    // Recupero il gesto delle Exception
+					var tipoMessaggio = ClsException.TipoMessaggio;    // Recupero il gesto delle Exception
 					ClsException.AzzeraListaMessaggiErrore();
 					ClsException.TipoMessaggio = ClsStrutture.enumMessaggeType.NoMessaggio;
 					var doc = GetDocumentoById(item.idCategoria, item.idDocumento, CodiceDitta, false, false);
-					ClsException.TipoMessaggio = ttt;   // Resetto la gestione delle Exception
+					ClsException.TipoMessaggio = tipoMessaggio;   // Resetto la gestione delle Exception
 
 					if (doc != null)
 					{
@@ -495,11 +495,11 @@ namespace Lanveren.BusinessObject.GestoreFramework
 		}
 		public bool CancellaDocumento(bool cancellaStorico)
 		{
-			var sss = ""; return CancellaDocumento(cancellaStorico, true, false, out sss);
+			var logErr = ""; return CancellaDocumento(cancellaStorico, true, false, out logErr);
 		}
 		public bool CancellaDocumentoByFE(bool cancellaStorico)
 		{
-			var sss = ""; return CancellaDocumentoByFE(cancellaStorico, true, false, out sss);
+			var logErr = ""; return CancellaDocumentoByFE(cancellaStorico, true, false, out logErr);
 		}
 		public bool CancellaDocumento(bool cancellaStorico, bool StampaErr, bool ByPassControlli, out string logErr)
 		{

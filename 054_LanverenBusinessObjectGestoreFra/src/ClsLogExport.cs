@@ -207,14 +207,14 @@ namespace Lanveren.BusinessObject.GestoreFramework
             {
                 ClsLogExport_Collection coll = new ClsLogExport_Collection();
 
-                Lanveren.Model.DB.LogExport_Collection tapp = Lanveren.Model.DB.LogExport.GetAllLog(Login, idCategoria, dt1, dt2, operatoreData, numFile1,numFile2,operatoreNumFile);
+                Lanveren.Model.DB.LogExport_Collection elencoLog = Lanveren.Model.DB.LogExport.GetAllLog(Login, idCategoria, dt1, dt2, operatoreData, numFile1,numFile2,operatoreNumFile);
                 // A null or empty result from the data layer yields an empty collection. Only an
                 // exception returns null.
-                if (tapp != null)
+                if (elencoLog != null)
                 {
-                    if (tapp.Count > 0 )
+                    if (elencoLog.Count > 0 )
                     {
-                        foreach (Lanveren.Model.DB.LogExport item in tapp)
+                        foreach (Lanveren.Model.DB.LogExport item in elencoLog)
                         {
                             coll.Add(GetDB(item));
                         }

@@ -1251,32 +1251,32 @@ namespace Lanveren.BusinessObject.GestoreFramework
                         // different case is still returned.
                         if (u.Login != utente)
                         {
-                            ClsUtenti utenre = new ClsUtenti();
-                            utenre.AttivoWeb = (u.AttivoWeb == "S") ? true : false;
-                            utenre.Barcode_CartellaBase = u.Barcode_CartellaBase;
-                            utenre.Barcode_CartellaInputArchDiretta = u.Barcode_CartellaInputArchDiretta;
-                            utenre.Barcode_CartellaInputSpezzamento = u.Barcode_CartellaInputSpezzamento;
-                            utenre.CartellaEstratti = u.CartellaEstratti;
-                            utenre.CartellaModificati = u.CartellaModificati;
-                            utenre.CartellaReindicizzati = u.CartellaReindicizzati;
-                            utenre.CartellaScollegati = u.CartellaScollegati;
-                            utenre.CartellaSorgente = u.CartellaSorgente;
-                            utenre.Login = u.Login;
-                            utenre.Password = null;
-                            utenre.WindowsUser = u.WindowsUser;
-                            utenre.isWinUserToOutlook = u.NN_isWinUserToOutlook;
-                            utenre.isWinUserToBFLive = u.NN_isWinUserToBFlive;
-                            utenre.email = u.email;
-                            utenre.note = u.note;
-                            utenre.Converita = u.Converita;
-                            utenre.DataModificaPassword = u.DataModificaPassword;
-                            utenre.idDittaOutlookAddin = u.idDittaOutlookAddin;
-                            utenre.DataUltimoLogin = u.DataUltimoLogin;
-                            utenre.Disattivo = (u.Disattivo == "S") ? true : false;
-                            utenre.ObbligoCambioPwd = (u.ObbligoCambioPwd == "S") ? true : false;
-                            utenre.idTema = u.NN_idTema;
+                            ClsUtenti altroUtente = new ClsUtenti();
+                            altroUtente.AttivoWeb = (u.AttivoWeb == "S") ? true : false;
+                            altroUtente.Barcode_CartellaBase = u.Barcode_CartellaBase;
+                            altroUtente.Barcode_CartellaInputArchDiretta = u.Barcode_CartellaInputArchDiretta;
+                            altroUtente.Barcode_CartellaInputSpezzamento = u.Barcode_CartellaInputSpezzamento;
+                            altroUtente.CartellaEstratti = u.CartellaEstratti;
+                            altroUtente.CartellaModificati = u.CartellaModificati;
+                            altroUtente.CartellaReindicizzati = u.CartellaReindicizzati;
+                            altroUtente.CartellaScollegati = u.CartellaScollegati;
+                            altroUtente.CartellaSorgente = u.CartellaSorgente;
+                            altroUtente.Login = u.Login;
+                            altroUtente.Password = null;
+                            altroUtente.WindowsUser = u.WindowsUser;
+                            altroUtente.isWinUserToOutlook = u.NN_isWinUserToOutlook;
+                            altroUtente.isWinUserToBFLive = u.NN_isWinUserToBFlive;
+                            altroUtente.email = u.email;
+                            altroUtente.note = u.note;
+                            altroUtente.Converita = u.Converita;
+                            altroUtente.DataModificaPassword = u.DataModificaPassword;
+                            altroUtente.idDittaOutlookAddin = u.idDittaOutlookAddin;
+                            altroUtente.DataUltimoLogin = u.DataUltimoLogin;
+                            altroUtente.Disattivo = (u.Disattivo == "S") ? true : false;
+                            altroUtente.ObbligoCambioPwd = (u.ObbligoCambioPwd == "S") ? true : false;
+                            altroUtente.idTema = u.NN_idTema;
 
-                            lstUtenti.Add(utenre);
+                            lstUtenti.Add(altroUtente);
                         }
                     }
                 }

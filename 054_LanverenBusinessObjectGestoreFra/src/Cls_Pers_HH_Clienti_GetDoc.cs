@@ -324,11 +324,11 @@ namespace Lanveren.BusinessObject.GestoreFramework
                    
                     var txt = "LISTA FILE CHE IL SISTEMA NON E' RIUSCITO A SCARICARE";
 
-                    var siparietto = "------------------------------------------------------";
+                    var separatore = "------------------------------------------------------";
                     foreach (var doc1 in lstDocInesistenti)
                     {
                         var documento = ClsDocumento.GetDocumentoById(doc1.idCategoria, doc1.idDocumento,false);
-                        txt += Environment.NewLine + siparietto + Environment.NewLine +                        
+                        txt += Environment.NewLine + separatore + Environment.NewLine +                        
                           "File per il DDT ";
 
                         // Number, year and serial are each added only if the document has a field
