@@ -413,7 +413,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                         ref string NomeFileIPdV, ref string Errore
                         )
         {
-            ClsAS_LogConservazione.Insert(TipoOperazioneConservazione.PDA_RichiestaCreazione, RisultatoOperazione.Richiesta, _lotto.Codice.Value.ToString(), clsErrori.GetErrorDescription((enumErrore)2531, new string[] { _lotto.Codice.Value.ToString()}));
+            ClsAS_LogConservazione.Insert(TipoOperazioneConservazione.PDA_RichiestaCreazione, RisultatoOperazione.Richiesta, _lotto.Codice.Value.ToString(), clsErrori.GetErrorDescription(enumErrore.PDV_RichiestaVersamento, new string[] { _lotto.Codice.Value.ToString()}));
             SaveElaborazioneStato(0, 0, "Controlli iniziali PDV");
             ClsASZalveNixAnagrafiDitte objDittaImpInf = new ClsASZalveNixAnagrafiDitte();
             string firma = "";
@@ -961,7 +961,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             // hash steps still run, so the file still appears in the summary with a KO outcome.
             if (!ClsGestoreFiles.EsistenzaFile(doc2.PathCompletoFile, true))
             {
-                errorInterno = clsErrori.GetErrorDescription((enumErrore)2376, new string[] {  doc2.IdDocumento.ToString(), doc2.PathCompletoFile});
+                errorInterno = clsErrori.GetErrorDescription(enumErrore.PDV_FileInesistente, new string[] {  doc2.IdDocumento.ToString(), doc2.PathCompletoFile});
                 // The log gets the accumulated Errore as it was before this message is appended.
                 ClsAS_LogConservazione.Insert(TipoOperazioneConservazione.PDV_NonVersato, RisultatoOperazione.NonEffettuato, CodLotto.ToString(), Errore);
                 Errore = Errore + errorInterno + Environment.NewLine;
@@ -973,14 +973,14 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 if (doc2.IsFirmato == false)
                 {
                     // il documento deve essere firmato e al momento non lo è
-                    errorInterno = clsErrori.GetErrorDescription((enumErrore)2404, new string[] {   doc2.IdDocumento.ToString(), doc2.PathCompletoFile});
+                    errorInterno = clsErrori.GetErrorDescription(enumErrore.PDV_FileNonFirmato, new string[] {   doc2.IdDocumento.ToString(), doc2.PathCompletoFile});
                     ClsAS_LogConservazione.Insert(TipoOperazioneConservazione.PDV_NonVersato, RisultatoOperazione.NonEffettuato, CodLotto.ToString(), Errore);
                     bret = false;
                     Errore = Errore + errorInterno + Environment.NewLine;
                 }
                 if (!ClsGestoreFiles.EsistenzaFile(doc2.PathCompletoFileFirmato, true))
                 {
-                    errorInterno = clsErrori.GetErrorDescription((enumErrore)2376, new string[] {  doc2.IdDocumento.ToString(), doc2.PathCompletoFileFirmato});
+                    errorInterno = clsErrori.GetErrorDescription(enumErrore.PDV_FileInesistente, new string[] {  doc2.IdDocumento.ToString(), doc2.PathCompletoFileFirmato});
                     ClsAS_LogConservazione.Insert(TipoOperazioneConservazione.PDV_NonVersato, RisultatoOperazione.NonEffettuato, CodLotto.ToString(), Errore);
                     bret = false;
                     Errore = Errore + errorInterno + Environment.NewLine;
@@ -1005,7 +1005,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 ClsFE_Consolle_Notifiche doc = ClsFE_Consolle_Notifiche.GetByodiceCategoriaChiaveRecordCategoria(doc2.IdCategoria, doc2.IdDocumento, true);
                 if (doc == null)
                 {
-                    errorInterno = clsErrori.GetErrorDescription((enumErrore)3115, new string[] { doc2.GetNomeFileOriginale(), doc2.IdDocumento.ToString() });
+                    errorInterno = clsErrori.GetErrorDescription(enumErrore.PDV_NotificaFileInesistente, new string[] { doc2.GetNomeFileOriginale(), doc2.IdDocumento.ToString() });
                     ClsAS_LogConservazione.Insert(TipoOperazioneConservazione.PDV_NonVersato, RisultatoOperazione.NonEffettuato, CodLotto.ToString(), errorInterno);
                     bret = false;
                     Errore = Errore + errorInterno + Environment.NewLine;
@@ -1013,7 +1013,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 }
                 else if (doc.FileXml == null)
                 {
-                    errorInterno = clsErrori.GetErrorDescription((enumErrore)3115, new string[] { doc2.GetNomeFileOriginale(), doc2.IdDocumento.ToString() });
+                    errorInterno = clsErrori.GetErrorDescription(enumErrore.PDV_NotificaFileInesistente, new string[] { doc2.GetNomeFileOriginale(), doc2.IdDocumento.ToString() });
                     ClsAS_LogConservazione.Insert(TipoOperazioneConservazione.PDV_NonVersato, RisultatoOperazione.NonEffettuato, CodLotto.ToString(), errorInterno);
                     bret = false;
                     Errore = Errore + errorInterno + Environment.NewLine;
@@ -1088,7 +1088,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             // test sulla presenza sul disco
             if (ClsGestoreFiles.EsistenzaFile(pathOutFile, true))
             {
-                errorInterno = clsErrori.GetErrorDescription((enumErrore)2231, new string[] { doc2.IdDocumento.ToString(), doc2.PathCompletoFileFirmato });
+                errorInterno = clsErrori.GetErrorDescription(enumErrore.PDV_FileFirmatoDuplicato, new string[] { doc2.IdDocumento.ToString(), doc2.PathCompletoFileFirmato });
                 ClsAS_LogConservazione.Insert(TipoOperazioneConservazione.PDV_NonVersato, RisultatoOperazione.NonEffettuato, CodLotto.ToString(), Errore);
                 bret = false;
                 Errore = Errore + errorInterno + Environment.NewLine;
@@ -1105,7 +1105,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             if (!ClsGestoreFiles.CopiaFile(pathRalative, pathOutFile, LocalOrNetDrive))
             {
-                errorInterno = clsErrori.GetErrorDescription((enumErrore)1082, new string[] { doc2.IdDocumento.ToString(), pathRalative });
+                errorInterno = clsErrori.GetErrorDescription(enumErrore.PDV_FileFirmatoNonCopiato, new string[] { doc2.IdDocumento.ToString(), pathRalative });
                 ClsAS_LogConservazione.Insert(TipoOperazioneConservazione.PDV_NonVersato, RisultatoOperazione.NonEffettuato, CodLotto.ToString(), Errore);
                 bret = false;
                 Errore = Errore + errorInterno + Environment.NewLine;
@@ -1265,7 +1265,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                         // se esistente vado in errore perchè l'operatore ha inserito manualmente il tag e un duplicato altro noto
                         if (CorpoTipoDocumento.GetByCodTipoDocumentoAttributoConservazione(lotto.TipoDocumento, attributeNameXSD) != null)
                         {
-                            Errore = Errore + clsErrori.GetErrorDescription((enumErrore)1910, new string[] { corpoTipoDoc.Descrizione});
+                            Errore = Errore + clsErrori.GetErrorDescription(enumErrore.PDV_AttributoDuplicato, new string[] { corpoTipoDoc.Descrizione});
                             ClsAS_LogConservazione.Insert(TipoOperazioneConservazione.ErroreProcedura, RisultatoOperazione.NonEffettuato, "CreaXSDMoreInfoDocumento - Lotto: " + CodLotto.ToString(), Errore);
                             return false;
                         }
@@ -1325,7 +1325,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                         // se esistente vado in errore perchè l'operatore ha inserito manualmente il tag e un duplicato altro noto
                         if (CorpoTipoDocumento.GetByCodTipoDocumentoAttributoConservazione(lotto.TipoDocumento, attributeNameXSD) != null)
                         {
-                            Errore = Errore + clsErrori.GetErrorDescription((enumErrore)1910, new string[] { corpoTipoDoc.Descrizione});
+                            Errore = Errore + clsErrori.GetErrorDescription(enumErrore.PDV_AttributoDuplicato, new string[] { corpoTipoDoc.Descrizione});
                             ClsAS_LogConservazione.Insert(TipoOperazioneConservazione.ErroreProcedura, RisultatoOperazione.NonEffettuato, "CreaXSDMoreInfoDocumento - Lotto: " + CodLotto.ToString(), Errore);
                             return false;
                         }
@@ -1538,7 +1538,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 // controlli su gruppo e ditta
                 if (String.IsNullOrEmpty(parametri.CodGruppo))
                 {
-                    Errore = clsErrori.GetErrorDescription((enumErrore)265);
+                    Errore = clsErrori.GetErrorDescription(enumErrore.PDV_GruppoGestoreLottiNonCensito);
                     ClsAS_LogConservazione.Insert(TipoOperazioneConservazione.PDV_NonVersato, RisultatoOperazione.NonEffettuato, CodLotto.ToString(), Errore);
                     return false;
                 }
@@ -1559,7 +1559,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 if (UserCurrent == null | UserCurrent.Count == 0)
                 {
                     // L'utente non risulta associato alla ditta che effettua la conservazione
-                    Errore = clsErrori.GetErrorDescription((enumErrore)1592, new string[] { parametri.CodGruppo});
+                    Errore = clsErrori.GetErrorDescription(enumErrore.PDV_UtenteNonAbilitato, new string[] { parametri.CodGruppo});
                     ClsAS_LogConservazione.Insert(TipoOperazioneConservazione.PDV_NonVersato, RisultatoOperazione.NonEffettuato, CodLotto.ToString(), Errore);
                     return false;
                 }
@@ -1594,7 +1594,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                        ref string NomeFileIPdV, ref string Errore
                         )
         {
-            ClsAS_LogConservazione.Insert(TipoOperazioneConservazione.PDA_RichiestaCreazione, RisultatoOperazione.Richiesta, _lotto.Codice.Value.ToString(), clsErrori.GetErrorDescription((enumErrore)2531, new string[] { _lotto.Codice.Value.ToString() }));
+            ClsAS_LogConservazione.Insert(TipoOperazioneConservazione.PDA_RichiestaCreazione, RisultatoOperazione.Richiesta, _lotto.Codice.Value.ToString(), clsErrori.GetErrorDescription(enumErrore.PDV_RichiestaVersamento, new string[] { _lotto.Codice.Value.ToString() }));
             SaveElaborazioneStato(0, 0, "Controlli iniziali PDV");
             string firma = "";
             if (!ControlliInizialiPDV(_lotto.Codice.Value, true, objDitta, firma, ref Errore))
@@ -2222,7 +2222,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             string pathRalative = "";
             if (!ClsGestoreFiles.EsistenzaFile(doc2.PathCompletoFile, true))
             {
-                errorInterno = clsErrori.GetErrorDescription((enumErrore)2376, new string[] { doc2.IdDocumento.ToString(), doc2.PathCompletoFile });
+                errorInterno = clsErrori.GetErrorDescription(enumErrore.PDV_FileInesistente, new string[] { doc2.IdDocumento.ToString(), doc2.PathCompletoFile });
                 ClsAS_LogConservazione.Insert(TipoOperazioneConservazione.PDV_NonVersato, RisultatoOperazione.NonEffettuato, objLotto.Codice.Value.ToString(), Errore);
                 Errore = Errore + errorInterno + Environment.NewLine;
                 bret = false;
@@ -2233,14 +2233,14 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 if (doc2.IsFirmato == false)
                 {
                     // il documento deve essere firmato e al momento non lo è
-                    errorInterno = clsErrori.GetErrorDescription((enumErrore)2404, new string[] { doc2.IdDocumento.ToString(), doc2.PathCompletoFile });
+                    errorInterno = clsErrori.GetErrorDescription(enumErrore.PDV_FileNonFirmato, new string[] { doc2.IdDocumento.ToString(), doc2.PathCompletoFile });
                     ClsAS_LogConservazione.Insert(TipoOperazioneConservazione.PDV_NonVersato, RisultatoOperazione.NonEffettuato, objLotto.Codice.Value.ToString(), Errore);
                     bret = false;
                     Errore = Errore + errorInterno + Environment.NewLine;
                 }
                 if (!ClsGestoreFiles.EsistenzaFile(doc2.PathCompletoFileFirmato, true))
                 {
-                    errorInterno = clsErrori.GetErrorDescription((enumErrore)2376, new string[] { doc2.IdDocumento.ToString(), doc2.PathCompletoFileFirmato });
+                    errorInterno = clsErrori.GetErrorDescription(enumErrore.PDV_FileInesistente, new string[] { doc2.IdDocumento.ToString(), doc2.PathCompletoFileFirmato });
                     ClsAS_LogConservazione.Insert(TipoOperazioneConservazione.PDV_NonVersato, RisultatoOperazione.NonEffettuato, objLotto.Codice.Value.ToString(), Errore);
                     bret = false;
                     Errore = Errore + errorInterno + Environment.NewLine;
@@ -2269,8 +2269,8 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 string nomeCartella = (filesList.Count + 1).ToString();
                 if (!ClsGestoreFiles.CreaCartellaSeInesistente(PathPacchetto, nomeCartella, true))
                 {
-                    Errore = clsErrori.GetErrorDescription((enumErrore)2895, new string[] { nomeCartella });
-                    errorInterno = clsErrori.GetErrorDescription((enumErrore)2376, new string[] { doc2.IdDocumento.ToString(), doc2.PathCompletoFileFirmato });
+                    Errore = clsErrori.GetErrorDescription(enumErrore.PDV_SottodirettoriNonCreata, new string[] { nomeCartella });
+                    errorInterno = clsErrori.GetErrorDescription(enumErrore.PDV_FileInesistente, new string[] { doc2.IdDocumento.ToString(), doc2.PathCompletoFileFirmato });
                     ClsAS_LogConservazione.Insert(TipoOperazioneConservazione.PDV_NonVersato, RisultatoOperazione.NonEffettuato, objLotto.Codice.Value.ToString(), Errore);
                     bret = false;
                     Errore = Errore + errorInterno + Environment.NewLine;
@@ -2294,7 +2294,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 ClsFE_Consolle_Notifiche doc = ClsFE_Consolle_Notifiche.GetByodiceCategoriaChiaveRecordCategoria(doc2.IdCategoria, doc2.IdDocumento, true);
                 if (doc == null)
                 {
-                    errorInterno = clsErrori.GetErrorDescription((enumErrore)3115, new string[] { doc2.GetNomeFileOriginale(), doc2.IdDocumento.ToString() });
+                    errorInterno = clsErrori.GetErrorDescription(enumErrore.PDV_NotificaFileInesistente, new string[] { doc2.GetNomeFileOriginale(), doc2.IdDocumento.ToString() });
                     ClsAS_LogConservazione.Insert(TipoOperazioneConservazione.PDV_NonVersato, RisultatoOperazione.NonEffettuato, objLotto.Codice.Value.ToString(), errorInterno);
                     bret = false;
                     Errore = Errore + errorInterno + Environment.NewLine;
@@ -2302,7 +2302,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 }
                 else if (doc.FileXml == null)
                 {
-                    errorInterno = clsErrori.GetErrorDescription((enumErrore)3115, new string[] { doc2.GetNomeFileOriginale(), doc2.IdDocumento.ToString() });
+                    errorInterno = clsErrori.GetErrorDescription(enumErrore.PDV_NotificaFileInesistente, new string[] { doc2.GetNomeFileOriginale(), doc2.IdDocumento.ToString() });
                     ClsAS_LogConservazione.Insert(TipoOperazioneConservazione.PDV_NonVersato, RisultatoOperazione.NonEffettuato, objLotto.Codice.Value.ToString(), errorInterno);
                     bret = false;
                     Errore = Errore + errorInterno + Environment.NewLine;
@@ -2314,7 +2314,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 }
                 else if (doc.NomeFileOriginale == "" || doc.NomeFileOriginale == null)
                 {
-                    errorInterno = clsErrori.GetErrorDescription((enumErrore)3115, new string[] { doc2.GetNomeFileOriginale(), doc2.IdDocumento.ToString() });
+                    errorInterno = clsErrori.GetErrorDescription(enumErrore.PDV_NotificaFileInesistente, new string[] { doc2.GetNomeFileOriginale(), doc2.IdDocumento.ToString() });
                     ClsAS_LogConservazione.Insert(TipoOperazioneConservazione.PDV_NonVersato, RisultatoOperazione.NonEffettuato, objLotto.Codice.Value.ToString(), errorInterno);
                     bret = false;
                     Errore = Errore + errorInterno + Environment.NewLine;
@@ -2395,7 +2395,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             if (ClsGestoreFiles.EsistenzaFile(pathOutFile, true))
             {
 
-                errorInterno = clsErrori.GetErrorDescription((enumErrore)2231, new string[] { doc2.IdDocumento.ToString(), doc2.PathCompletoFileFirmato });
+                errorInterno = clsErrori.GetErrorDescription(enumErrore.PDV_FileFirmatoDuplicato, new string[] { doc2.IdDocumento.ToString(), doc2.PathCompletoFileFirmato });
                 ClsAS_LogConservazione.Insert(TipoOperazioneConservazione.PDV_NonVersato, RisultatoOperazione.NonEffettuato, objLotto.Codice.Value.ToString(), Errore);
                 bret = false;
                 Errore = Errore + errorInterno + Environment.NewLine;
@@ -2412,7 +2412,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             if (!ClsGestoreFiles.CopiaFile(pathRalative, pathOutFile, LocalOrNetDrive))
             {
 
-                errorInterno = clsErrori.GetErrorDescription((enumErrore)1082, new string[] { doc2.IdDocumento.ToString(), pathRalative });
+                errorInterno = clsErrori.GetErrorDescription(enumErrore.PDV_FileFirmatoNonCopiato, new string[] { doc2.IdDocumento.ToString(), pathRalative });
                 ClsAS_LogConservazione.Insert(TipoOperazioneConservazione.PDV_NonVersato, RisultatoOperazione.NonEffettuato, objLotto.Codice.Value.ToString(), Errore);
                 bret = false;
                 Errore = Errore + errorInterno + Environment.NewLine;
