@@ -49,7 +49,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
         private int? _PercentualeControlloIntegrita;
         private bool _AmmettiTutteLeEsten;
         /// <summary>
-        /// Not copied by GetAsdfParametroByDb or ValorizzaRecordByDB. The code value is read and
+        /// Not copied by GetAsfdParametroByDb or ValorizzaRecordByDB. The code value is read and
         /// written only through GetCodiceControllo and SetCodiceControllo.
         /// </summary>
         private string _codiceChk = string.Empty;
@@ -242,7 +242,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 if (parametri.Count() > 0)
                 {
                     // Any further rows are ignored.
-                    return GetAsdfParametroByDb(parametri[0]);
+                    return GetAsfdParametroByDb(parametri[0]);
                 }
                 else
                 {
@@ -260,7 +260,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
         /// Only the exact value "S" gives true. "N", null, lowercase "s" or anything else becomes
         /// false, so a flag read here and saved again is written back as "N".
         /// </summary>
-        private static ClsASFDParametri GetAsdfParametroByDb(ASFD_Parametri param)
+        private static ClsASFDParametri GetAsfdParametroByDb(ASFD_Parametri param)
         {
             return new ClsASFDParametri(senderStatico)
             {
@@ -353,7 +353,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
         {
             try
             {
-                // Mirror of GetAsdfParametroByDb: true becomes "S" and false becomes "N". Adding a
+                // Mirror of GetAsfdParametroByDb: true becomes "S" and false becomes "N". Adding a
                 // field means updating both methods.
                 return new ASFD_Parametri()
                 {
