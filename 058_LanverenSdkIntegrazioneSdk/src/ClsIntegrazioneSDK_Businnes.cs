@@ -232,8 +232,8 @@ namespace Lanveren.Sdk.IntegrazioneSdk
                 {
                     string _MyUtente = busSalvataggioSDK.UtenteBUS;
                     string _MyDitta = busSalvataggioSDK.DittaBUS;
-                    ClsIntegrazioneSdk mymSys = new ClsIntegrazioneSdk();
-                    if (!mymSys.Login(_MyUtente, busSalvataggioSDK.AziendaBus, _MyDitta))
+                    ClsIntegrazioneSdk integrazioneSdk = new ClsIntegrazioneSdk();
+                    if (!integrazioneSdk.Login(_MyUtente, busSalvataggioSDK.AziendaBus, _MyDitta))
                     {
                         MsgError = "Autenticazione non effettuata.";
                         return false;
@@ -406,8 +406,8 @@ namespace Lanveren.Sdk.IntegrazioneSdk
                     {
                         string _MyUtente = busSalvataggioSDK.UtenteBUS;
                         string _MyDitta = busSalvataggioSDK.DittaBUS;
-                        ClsIntegrazioneSdk mymSys = new ClsIntegrazioneSdk();
-                        if (!mymSys.Login(_MyUtente, busSalvataggioSDK.AziendaBus, _MyDitta))
+                        ClsIntegrazioneSdk integrazioneSdk = new ClsIntegrazioneSdk();
+                        if (!integrazioneSdk.Login(_MyUtente, busSalvataggioSDK.AziendaBus, _MyDitta))
                         {
                             MsgError = "Autenticazione non effettuata.";
                             return false;

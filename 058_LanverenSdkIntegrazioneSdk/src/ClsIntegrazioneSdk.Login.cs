@@ -735,18 +735,18 @@ namespace Lanveren.Sdk.IntegrazioneSdk
                 }
                 else if (retVal.Count == 1)
                 {
-                    ClsDocumento read2 = ClsDocumento.GetDocumentoById(codiceCategoria, retVal[0],false, false);
-                    if ((read2 != null))
+                    ClsDocumento documentoEsistente = ClsDocumento.GetDocumentoById(codiceCategoria, retVal[0],false, false);
+                    if ((documentoEsistente != null))
                     {                        
                         // The single match has its content and name replaced with the new file,
                         // and the original is not kept.
-                        read2.LoadStreamFromfile(PathFile, false);
-                        read2.PathCompletoFile = PathFile;
-                        read2.PathCompletoFileDowload = PathFile;
+                        documentoEsistente.LoadStreamFromfile(PathFile, false);
+                        documentoEsistente.PathCompletoFile = PathFile;
+                        documentoEsistente.PathCompletoFileDowload = PathFile;
                         string nomefile = ClsGestoreFiles.GetNomeFilesFromPath(PathFile);
-                        read2.SetNomeFile(nomefile);
-                        read2.MantieniFileOriginale = false;
-                        if (!read2.SalvaDocumento())
+                        documentoEsistente.SetNomeFile(nomefile);
+                        documentoEsistente.MantieniFileOriginale = false;
+                        if (!documentoEsistente.SalvaDocumento())
                             return false;
                     }
                     else
