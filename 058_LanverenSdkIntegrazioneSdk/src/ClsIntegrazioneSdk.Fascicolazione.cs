@@ -169,8 +169,8 @@ namespace Lanveren.Sdk.IntegrazioneSdk
                         // dossier is created below in its place.
                         if (bIgnoraCheckPermessi)
                         {
-                            TestaFascicolo OTF = TestaFascicolo.GetByPk(CodFascicolo);
-                            OTF.Delete();
+                            TestaFascicolo testaFascicolo = TestaFascicolo.GetByPk(CodFascicolo);
+                            testaFascicolo.Delete();
                             CodFascicolo = -1;
                         }
                     }
@@ -211,8 +211,8 @@ namespace Lanveren.Sdk.IntegrazioneSdk
                         {
                             if (bIgnoraCheckPermessi)
                             {
-                                TestaFascicolo OTF = TestaFascicolo.GetByPk(CodFascicolo);
-                                OTF.Delete();
+                                TestaFascicolo testaFascicolo = TestaFascicolo.GetByPk(CodFascicolo);
+                                testaFascicolo.Delete();
                                 CodFascicolo = -1;
                             }
                             bCheckFascPN = true;
@@ -655,7 +655,7 @@ namespace Lanveren.Sdk.IntegrazioneSdk
                         {
                             for (int i = 0; i < item.Value.Count; i++)
                             {
-                                int iddoc = (int)item.Value[i];
+                                int iddoc = item.Value[i];
                                 using (ClsDocumento dOggetto = ClsDocumento.GetDocumentoById(item.Key, iddoc))
                                 {
                                     //Solo se il documento è l'attiva chiamo le funzioni di salvataggio che lavorano esclusivamente sull'attiva dell'oggetto
