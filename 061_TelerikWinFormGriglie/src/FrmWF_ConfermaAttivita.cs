@@ -159,7 +159,7 @@ namespace TelerikWinFormGriglie
         {
             try
             {
-                string stingaErrore = string.Empty;
+                string stringaErrore = string.Empty;
                 CenterToScreen();
 
 
@@ -261,7 +261,7 @@ namespace TelerikWinFormGriglie
 
         private void btnConferma_Click(object sender, EventArgs e)
         {
-            string stingaErrore = string.Empty;
+            string stringaErrore = string.Empty;
 
             bool bIsAdmin = false;
             bool Amministratore = false;

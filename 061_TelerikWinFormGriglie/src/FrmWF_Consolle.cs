@@ -152,14 +152,14 @@ namespace TelerikWinFormGriglie
 
                 LoadGriglia();
 
-                int i1, i2;
+                int width, height;
 
                 // The form starts centred at designer size. After the saved width and height are
                 // applied, it is centred again for the new size.
-                if (rec.GetRecent(ClsFramework.Login, "FORM_WF_CONSOLLE", out i1, out i2) == true)
+                if (rec.GetRecent(ClsFramework.Login, "FORM_WF_CONSOLLE", out width, out height) == true)
                 {
-                    Width = i1;
-                    Height = i2;
+                    Width = width;
+                    Height = height;
                     CenterToScreen();
                 }
             }
@@ -792,19 +792,19 @@ namespace TelerikWinFormGriglie
             // named "DataUtente1".
             if (e.Column.Name.ToUpper() == "dataPrevistaChiusura".ToUpper())
             {
-                ClsWF_Attivita asaa = (ClsWF_Attivita)e.Row.DataBoundItem;
-                if (asaa != null)
+                ClsWF_Attivita attivita = (ClsWF_Attivita)e.Row.DataBoundItem;
+                if (attivita != null)
                 {
                     // Only open activities with a date are coloured. Closed rows keep the default
                     // look even when they are late.
-                    if ((asaa.dataPrevistaChiusura != null) && (asaa.Stato == "A"))
+                    if ((attivita.dataPrevistaChiusura != null) && (attivita.Stato == "A"))
                     {
                         // The time part is dropped so only the calendar days are compared. A due
                         // date of 10 March 09:00, seen at 17:00 on 10 March, counts as today and
                         // shows YellowGreen, not red.
-                        System.DateTime tmpData = new System.DateTime(((System.DateTime)asaa.dataPrevistaChiusura).Year,
-                                                                ((System.DateTime)asaa.dataPrevistaChiusura).Month,
-                                                                ((System.DateTime)asaa.dataPrevistaChiusura).Day);
+                        System.DateTime tmpData = new System.DateTime(((System.DateTime)attivita.dataPrevistaChiusura).Year,
+                                                                ((System.DateTime)attivita.dataPrevistaChiusura).Month,
+                                                                ((System.DateTime)attivita.dataPrevistaChiusura).Day);
 
                         System.DateTime tmpDataCorrente = new System.DateTime(System.DateTime.Now.Year,
                                                            System.DateTime.Now.Month,
@@ -826,20 +826,20 @@ namespace TelerikWinFormGriglie
             }
             if (e.Column.Name.ToUpper() == "datautente1".ToUpper())
             {
-                ClsWF_Attivita asaa = (ClsWF_Attivita)e.Row.DataBoundItem;
-                if (asaa != null)
+                ClsWF_Attivita attivita = (ClsWF_Attivita)e.Row.DataBoundItem;
+                if (attivita != null)
                 {
-                    if ((asaa.DataUtente1 != null) && (asaa.Stato == "A"))
+                    if ((attivita.DataUtente1 != null) && (attivita.Stato == "A"))
                     {
-                        System.DateTime tmpDataComposta = new System.DateTime(((System.DateTime)asaa.DataUtente1).Year,
-                                                                ((System.DateTime)asaa.DataUtente1).Month,
-                                                                ((System.DateTime)asaa.DataUtente1).Day);
+                        System.DateTime tmpDataComposta = new System.DateTime(((System.DateTime)attivita.DataUtente1).Year,
+                                                                ((System.DateTime)attivita.DataUtente1).Month,
+                                                                ((System.DateTime)attivita.DataUtente1).Day);
 
                         // The date is shifted by the activity definition's ggScosData1 days, and
                         // only positive values are applied. For example, DataUtente1 = 5 May with
                         // ggScosData1 = 3 gives 8 May: YellowGreen on 8 May, red from 9 May.
                         clsWF_MCorpo attivitaContenente =
-                            clsWF_MCorpo.GetByPk(asaa.wmc_codice, asaa.wmt_Codice);
+                            clsWF_MCorpo.GetByPk(attivita.wmc_codice, attivita.wmt_Codice);
 
                         if (attivitaContenente != null && attivitaContenente.ggScosData1 > 0)
                         {
@@ -866,17 +866,17 @@ namespace TelerikWinFormGriglie
             }
             if (e.Column.Name.ToUpper() == "datautente2".ToUpper())
             {
-                ClsWF_Attivita asaa = (ClsWF_Attivita)e.Row.DataBoundItem;
-                if (asaa != null)
+                ClsWF_Attivita attivita = (ClsWF_Attivita)e.Row.DataBoundItem;
+                if (attivita != null)
                 {
-                    if ((asaa.DataUtente2 != null) && (asaa.Stato == "A"))
+                    if ((attivita.DataUtente2 != null) && (attivita.Stato == "A"))
                     {
-                        System.DateTime tmpDataComposta = new System.DateTime(((System.DateTime)asaa.DataUtente2).Year,
-                                                                ((System.DateTime)asaa.DataUtente2).Month,
-                                                                ((System.DateTime)asaa.DataUtente2).Day);
+                        System.DateTime tmpDataComposta = new System.DateTime(((System.DateTime)attivita.DataUtente2).Year,
+                                                                ((System.DateTime)attivita.DataUtente2).Month,
+                                                                ((System.DateTime)attivita.DataUtente2).Day);
                         // Same rule as DataUtente1, using ggScosData2 as the shift.
                         clsWF_MCorpo attivitaContenente =
-                            clsWF_MCorpo.GetByPk(asaa.wmc_codice, asaa.wmt_Codice);
+                            clsWF_MCorpo.GetByPk(attivita.wmc_codice, attivita.wmt_Codice);
 
                         if (attivitaContenente != null && attivitaContenente.ggScosData2 > 0)
                         {

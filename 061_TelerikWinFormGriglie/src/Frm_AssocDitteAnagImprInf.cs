@@ -84,12 +84,12 @@ namespace TelerikWinFormGriglie
                 // The title text set in InitializeDesignComponent carries a {0} placeholder for
                 // the company code, so SetDitta must be called before the form loads.
                 this.Text = string.Format(this.Text, codDitta);
-				ClsZalveNixDitteBFDitteImpronta rawcls = new ClsZalveNixDitteBFDitteImpronta();
+				ClsZalveNixDitteBFDitteImpronta dittaImpronta = new ClsZalveNixDitteBFDitteImpronta();
 
                 // GetAssociazione fills lstAssociazione through ref, replacing any list set by
                 // SetListaAssociazioneGruppoUtenti. The grid is bound only when the call returns
                 // true.
-                if(rawcls.GetAssociazione(codDitta, out lstAssociazione)){
+                if(dittaImpronta.GetAssociazione(codDitta, out lstAssociazione)){
 					ReloadGrid();
 				}
 				int formWidth = 0;

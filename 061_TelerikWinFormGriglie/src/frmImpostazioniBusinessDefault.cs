@@ -80,15 +80,15 @@ namespace TelerikWinFormGriglie
             {
                 LoadGriglia();
 
-                int y_width = 100;
-                int x_height = 100;
+                int width = 100;
+                int height = 100;
 
                 // When GetRecent returns false, the designer size stays. The two 100 values never
                 // matter, since out arguments are always assigned by the call.
-                if (rec.GetRecent(ClsFramework.Login, "FORM_IMPOSTAZIONI_OUTLOOK_DEFAULT", out y_width, out x_height))
+                if (rec.GetRecent(ClsFramework.Login, "FORM_IMPOSTAZIONI_OUTLOOK_DEFAULT", out width, out height))
                 {
-                    this.Width = y_width;
-                    this.Height = x_height;
+                    this.Width = width;
+                    this.Height = height;
 
                     // Recentre because resizing after the CenterScreen start leaves the window off
                     // centre.

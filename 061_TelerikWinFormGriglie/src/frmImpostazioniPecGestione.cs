@@ -138,8 +138,8 @@ namespace TelerikWinFormGriglie
 
         cmbDitta.DisplayMember = "Descrizione";
         cmbDitta.ValueMember = "Codice";
-        ClsDitte mit = new ClsDitte();
-        cmbDitta.DataSource = mit.GetAllCollection();
+        ClsDitte ditte = new ClsDitte();
+        cmbDitta.DataSource = ditte.GetAllCollection();
         cmbDitta.DataBindings.Clear();
         cmbDitta.DataBindings.Add(new Binding("SelectedValue", _mail, "CodiceDitta", true));
 

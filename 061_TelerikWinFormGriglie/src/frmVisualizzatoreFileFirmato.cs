@@ -96,12 +96,12 @@ namespace TelerikWinFormGriglie
             {
                 // One extra ".p7m" layer is dropped: "a.pdf.p7m.p7m" gives "a.pdf", "a.pdf.tsd"
                 // gives "a.pdf", and "a.pdf.p7m" already gives "a.pdf".
-                string pp = System.IO.Path.GetFileNameWithoutExtension(PathFileLocale);
-                if (System.IO.Path.GetExtension(pp).Equals(".p7m"))
+                string nomeFile = System.IO.Path.GetFileNameWithoutExtension(PathFileLocale);
+                if (System.IO.Path.GetExtension(nomeFile).Equals(".p7m"))
                 {
-                    pp = System.IO.Path.GetFileNameWithoutExtension(pp);
+                    nomeFile = System.IO.Path.GetFileNameWithoutExtension(nomeFile);
                 }
-                string FileTemp = System.IO.Path.Combine(PathApp, pp);
+                string FileTemp = System.IO.Path.Combine(PathApp, nomeFile);
 
                 // FileTemp is passed by ref, so the lines below use whatever path the helper
                 // leaves in it, not necessarily the one built above.

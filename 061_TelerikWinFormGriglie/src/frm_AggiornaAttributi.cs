@@ -296,10 +296,10 @@ namespace TelerikWinFormGriglie
 
                                                 foreach (var campo in item.ListCampiValore.Keys)
                                                 {
-                                                    var campooopt1 = campiBase.FirstOrDefault(x => string.Compare(x, campo, StringComparison.OrdinalIgnoreCase) == 0);
-                                                    var campooopt2 = campiSalvataggio.FirstOrDefault(x => string.Compare(x, campo, StringComparison.OrdinalIgnoreCase) == 0);
+                                                    var campoBase = campiBase.FirstOrDefault(x => string.Compare(x, campo, StringComparison.OrdinalIgnoreCase) == 0);
+                                                    var campoSalvataggio = campiSalvataggio.FirstOrDefault(x => string.Compare(x, campo, StringComparison.OrdinalIgnoreCase) == 0);
 
-                                                    if (campooopt1 == null && campooopt2 == null)
+                                                    if (campoBase == null && campoSalvataggio == null)
                                                     {
                                                         ok = false;
                                                         break;

@@ -285,12 +285,12 @@ namespace TelerikWinFormGriglie
             {
                 if (this.grdBusDitte.CurrentRow != grdBusDitte.Rows[j])
                 {
-                    string test = Convert.ToString(this.grdBusDitte.Rows[j].Cells["DittaBusinessCmb"].Value);
-                    foreach (ClsTabanaz risultas in risultato)
+                    string codiceUsato = Convert.ToString(this.grdBusDitte.Rows[j].Cells["DittaBusinessCmb"].Value);
+                    foreach (ClsTabanaz dittaBusiness in risultato)
                     {
-                        if (risultas.CodDitt == test)
+                        if (dittaBusiness.CodDitt == codiceUsato)
                         {
-                            risultato.Remove(risultas);
+                            risultato.Remove(dittaBusiness);
                             // Leaving the foreach right after Remove stops the enumerator from
                             // moving on over a modified collection. At most one entry is removed
                             // per row.
@@ -310,12 +310,12 @@ namespace TelerikWinFormGriglie
             {
                 if (this.grdBusDitte.CurrentRow != grdBusDitte.Rows[j])
                 {
-                    string test = Convert.ToString(this.grdBusDitte.Rows[j].Cells["DittaBedCmb"].Value);
-                    foreach (ClsDitte risultas in risultato)
+                    string codiceUsato = Convert.ToString(this.grdBusDitte.Rows[j].Cells["DittaBedCmb"].Value);
+                    foreach (ClsDitte ditta in risultato)
                     {
-                        if (risultas.Codice == test)
+                        if (ditta.Codice == codiceUsato)
                         {
-                            risultato.Remove(risultas);
+                            risultato.Remove(ditta);
                             break;
                         }
                     }
