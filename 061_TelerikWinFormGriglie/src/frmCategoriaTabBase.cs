@@ -104,8 +104,7 @@ namespace TelerikWinFormGriglie
 				// A new binding source is created on each load. GetCurrentRowObject and
 				// SpostaOrdinamento read from this one, not from the one the designer created.
 				dcGrid = new BindingSource();
-				ClsMultiFile_CategoriaTabBase_Collection dt = ClsMultiFile_CategoriaTabBase.GetDatatableJoinTabBase(CodCategoria);
-				dcGrid.DataSource = dt;
+				dcGrid.DataSource = ClsMultiFile_CategoriaTabBase.GetDatatableJoinTabBase(CodCategoria);
 				grGrid.DataSource = dcGrid;
 			}
 			catch (Exception ex)

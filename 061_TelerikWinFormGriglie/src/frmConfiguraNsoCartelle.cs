@@ -237,8 +237,7 @@ namespace TelerikWinFormGriglie
                 string oldPath = editTb.Value?.ToString().Trim();
                 if (string.IsNullOrEmpty(oldPath))
                 {
-                    string imp = ClsFunzioni.ImpostaCartella(oldPath);
-                    editTb.Value = imp;
+                    editTb.Value = ClsFunzioni.ImpostaCartella(oldPath);
                 }
                 else
                     if (ClsGestoreFiles.EsistenzaCartella(oldPath, false))

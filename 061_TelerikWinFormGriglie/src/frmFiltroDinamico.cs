@@ -394,8 +394,7 @@ namespace TelerikWinFormGriglie
                         this.txtTop.Text = "0";
                         if (ClsParametri.GetTopGriglia().HasValue)
                         {
-                            string topLetto = ClsParametri.GetTopGriglia().Value.ToString();
-                            this.txtTop.Text = topLetto;
+                            this.txtTop.Text = ClsParametri.GetTopGriglia().Value.ToString();
                         }
 
                         this.idCategoriaCorrente = codice;

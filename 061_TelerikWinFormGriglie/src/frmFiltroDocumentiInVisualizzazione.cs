@@ -401,8 +401,7 @@ namespace TelerikWinFormGriglie
             {
                 btnDocumentoLetto.Enabled = true;
                 btnViewDoc.Enabled = true;
-                var dtDoc = ClsDocumentiVisione.GetdtDocumentiByUser(bNonLetto, bAllUser);
-                grdElencodocVis.DataSource = dtDoc;
+                grdElencodocVis.DataSource = ClsDocumentiVisione.GetdtDocumentiByUser(bNonLetto, bAllUser);
                 // Rebinding the DataSource rebuilds the grid's columns, so the unbound checkbox
                 // column is dropped and added again on every load. This keeps exactly one copy of
                 // it at index 0 and clears every previous selection.

@@ -87,8 +87,7 @@ namespace TelerikWinFormGriglie
                 if (ClsParametri.GetTopGriglia() != null)
                 {
                     h = (int)ClsParametri.GetTopGriglia();
-                    string a = h.ToString();
-                    txtTop.Text = a;
+                    txtTop.Text = h.ToString();
                 }
 
                 // Verifier users can search and open files but cannot save a selection or build

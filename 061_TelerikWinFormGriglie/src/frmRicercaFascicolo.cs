@@ -401,8 +401,7 @@ namespace TelerikWinFormGriglie
             // runs.
             if (ClsParametri.GetTopGriglia().HasValue)
             {
-                string sTop = ClsParametri.GetTopGriglia().Value.ToString();
-                txtTop.Text = sTop;
+                txtTop.Text = ClsParametri.GetTopGriglia().Value.ToString();
             }
 
 			// The search starts on load, after the saved size and the top value are applied, so

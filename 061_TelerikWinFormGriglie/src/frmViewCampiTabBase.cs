@@ -72,8 +72,7 @@ namespace TelerikWinFormGriglie
                 // DataSource while the grid keeps the old rows, and Salva then returns true
                 // without writing anything.
                 dcGrid = new BindingSource();
-                System.Data.DataTable ttmp = ClsMultiFile_ViewCampiTabBase.GetDatatableCampiTabBase(CodCategoria, CodTabellaBase);
-                dcGrid.DataSource = ttmp;
+                dcGrid.DataSource = ClsMultiFile_ViewCampiTabBase.GetDatatableCampiTabBase(CodCategoria, CodTabellaBase);
                 grGrid.DataSource = dcGrid;
                 ClsUtilityTelerik.ImpostaLarghezza(grGrid);
             }

@@ -49,8 +49,7 @@ namespace TelerikWinFormGriglie
 				cmbArcProc.DisplayMember = "AziendaBusiness";
 				cmbArcProc.ValueMember = "AziendaBusiness";
 				ClsBusConnessioni objBusConnessioni = new ClsBusConnessioni();
-				ClsBusConnessioni.BUS_Connessioni_Collection objInfoConnessioni = objBusConnessioni.GetAllCollection(true);
-				this.cmbArcProc.DataSource = objInfoConnessioni;
+				this.cmbArcProc.DataSource = objBusConnessioni.GetAllCollection(true);
 				if (ClsParametri.GetValidazioneUtentiBusiness() == false)
 				{
 					// This item has an empty value, which LoadGriglia treats as no database.
