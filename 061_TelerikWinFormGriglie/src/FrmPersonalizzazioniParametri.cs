@@ -490,7 +490,7 @@ namespace TelerikWinFormGriglie
                     {
                         if (item != null)
                         {
-                            using (ClsElencoParametri param = ClsElencoParametri.GetByPk((object)item.IdParametro))
+                            using (ClsElencoParametri param = ClsElencoParametri.GetByPk(item.IdParametro))
                             {
                                 e.ToolTipText = param.Note;
                             }

@@ -720,7 +720,7 @@ namespace TelerikWinFormGriglie
             foreach (ClsAsCategorieDocumentiCorpo item in collCategorieCampi)
             {
                 item.CodCampoTipoDocumento = null;
-                item.Lunghezza = (Int16)0;
+                item.Lunghezza = 0;
                 item.Tipo = "";
                 item.ProgressivoNumerico = false;
                 item.ProgressivoDataA = false;

@@ -236,7 +236,7 @@ namespace TelerikWinFormGriglie.Fascicoli
             try
             {
                 radMenuMetadato.BeginInit();
-                btnRicerca.Image = (System.Drawing.Image)ClsUtilityTelerik.GetResourceIcon("icon_cerca_documenti");
+                btnRicerca.Image = ClsUtilityTelerik.GetResourceIcon("icon_cerca_documenti");
                 radMenuMetadato.EndInit();
 
                 btnImportDaFascicoli.Text = GetMsg("F9B63793-C1E2-4A31-8498-0BDE27241AB3");
