@@ -229,7 +229,7 @@ namespace TelerikWinFormGriglie
             {
                 string strErrore = string.Empty;
                 bool bErrori = false;
-                string appoggio = "";
+                string erroriRighe = "";
                 // Every row is saved, not only the changed ones, and one failing row does not stop
                 // the rest. The messages use 1-based numbers, so the row at index 0 is reported as
                 // "Riga 1".
@@ -237,7 +237,7 @@ namespace TelerikWinFormGriglie
                 {
                     if (!this.SalvaRiga(row, out strErrore))
                     {
-                        appoggio += ("Riga " + (row.Index + 1).ToString() + ": " + strErrore + Environment.NewLine);
+                        erroriRighe += ("Riga " + (row.Index + 1).ToString() + ": " + strErrore + Environment.NewLine);
                         bErrori = true;
                     }
                 }
@@ -246,7 +246,7 @@ namespace TelerikWinFormGriglie
                     // The changes stay marked as pending, so the next filter change asks again
                     // whether to save.
                     this.bEffettuateModifiche = true;
-                    ClsException.GestException(appoggio, enumErrorType.ATTENZIONE, MethodBase.GetCurrentMethod().Name);
+                    ClsException.GestException(erroriRighe, enumErrorType.ATTENZIONE, MethodBase.GetCurrentMethod().Name);
                     return false;
                 }
                 else

@@ -45,7 +45,7 @@ namespace TelerikWinFormGriglie
         {
             try
             {
-                int h;
+                int top;
                 battivaTextChange = false;
                 ddlTipologiaDocumento.DisplayMember = "Descrizione";
                 ddlTipologiaDocumento.ValueMember = "Codice";
@@ -86,8 +86,8 @@ namespace TelerikWinFormGriglie
                 txtTop.Text = "0";
                 if (ClsParametri.GetTopGriglia() != null)
                 {
-                    h = (int)ClsParametri.GetTopGriglia();
-                    txtTop.Text = h.ToString();
+                    top = (int)ClsParametri.GetTopGriglia();
+                    txtTop.Text = top.ToString();
                 }
 
                 // Verifier users can search and open files but cannot save a selection or build

@@ -194,10 +194,10 @@ namespace TelerikWinFormGriglie
         private   void LoadDati()
         {
             List<ClsUtenti> LstUtenti = new List<ClsUtenti>();
-            ClsUtenti Tmp = new ClsUtenti();
+            ClsUtenti utenti = new ClsUtenti();
             // If this returns false, cmb stays unbound and every save stops at the missing
             // template user.
-            if (Tmp.GetUtentiTranneCorrente("", out LstUtenti))
+            if (utenti.GetUtentiTranneCorrente("", out LstUtenti))
             {
                 cmb.DisplayMember = "Login";
                 cmb.ValueMember = "Login";
@@ -245,27 +245,27 @@ namespace TelerikWinFormGriglie
         {
             cmbGruppi.Items.Clear();
 
-            List<String> tmp = new List<String>();
+            List<String> gruppiDominio = new List<String>();
 
             if (bUtenteCorrente)
             {
                 // Empty domain, user and password with true ask for the groups using the current
                 // user's credentials.
-                tmp = ClsActiveDirectory.GetElencoGruppo("", "", "", true);
+                gruppiDominio = ClsActiveDirectory.GetElencoGruppo("", "", "", true);
             }
             else
             {
 
                 // Uses whatever is typed at this moment, password included, so the list follows
                 // the credentials being edited.
-                tmp = ClsActiveDirectory.GetElencoGruppo(txtDominio.Text, txtUser.Text, txtPassword.Text, false);
+                gruppiDominio = ClsActiveDirectory.GetElencoGruppo(txtDominio.Text, txtUser.Text, txtPassword.Text, false);
             }
 
-            // "Tutti" is appended as the "no filter" entry. The same literal is selected at 244
+            // "Tutti" is appended as the "no filter" entry. The same literal is selected below
             // and tested in btnSalva_Click, so all three must match.
-            tmp.Add("Tutti");
+            gruppiDominio.Add("Tutti");
 
-            cmbGruppi.DataSource = tmp;
+            cmbGruppi.DataSource = gruppiDominio;
 
             cmbGruppi.SelectedValue = "Tutti";
         }
