@@ -23,7 +23,7 @@ namespace TelerikWinFormGriglie
 
         #region Propertis
         //Layout client
-        private bool bCaricaAutometicaCategorie = true;
+        private bool bCaricaAutomaticaCategorie = true;
         public ClsRecent rec = new ClsRecent();
         private ClsCampiNotifiche_Collection collCampi = new ClsCampiNotifiche_Collection();
         List<CorpoCategoria> _corpoCategoria;
@@ -81,7 +81,7 @@ namespace TelerikWinFormGriglie
             try
             {
                 // Only frmCampiNotifiche_Load clears this flag.
-                if (!this.bCaricaAutometicaCategorie)
+                if (!this.bCaricaAutomaticaCategorie)
                 {
                     return; // serve per bloccare il doppio carica dalla funzione CaricaCategoria
                 }
@@ -218,9 +218,9 @@ namespace TelerikWinFormGriglie
                 // Binding the dropdown's DataSource raises SelectedIndexChanged, and that would
                 // load a category mid-binding. The flag makes CaricaCategoria return at once until
                 // binding ends, and the selected category is then loaded once below.
-                this.bCaricaAutometicaCategorie = false;
+                this.bCaricaAutomaticaCategorie = false;
                 CaricaCategorie();
-                this.bCaricaAutometicaCategorie = true;
+                this.bCaricaAutomaticaCategorie = true;
 
                 if (this.ddlCategoria.SelectedValue != null)
                 {

@@ -233,7 +233,7 @@ namespace TelerikWinFormGriglie
       }
     }
 
-    private void LoadDati(ClsRicercaTestata ricercaTestata, int idCategoria, int numeroElemtiTrovati, bool bResetLayaout)
+    private void LoadDati(ClsRicercaTestata ricercaTestata, int idCategoria, int numeroElemtiTrovati, bool bResetLayout)
     {
       try
       {

@@ -40,7 +40,7 @@ namespace TelerikWinFormGriglie
         /// once. Set it false around any code that binds or selects dropdown values, so those
         /// handlers do not reload the grid, clear mappings or ask the user for confirmation.
         /// </summary>
-        private bool bCaricaAutometicaCategorie = true;
+        private bool bCaricaAutomaticaCategorie = true;
         /// <summary>
         /// While false, chkCampiSistema_ToggleStateChanged does nothing. This lets CaricaCategoria
         /// tick the box without calling itself again.
@@ -81,11 +81,11 @@ namespace TelerikWinFormGriglie
             {
                 // Binding the three dropdowns raises their selection events. With the flag off
                 // those events skip loading, and the category is loaded once, explicitly, below.
-                bCaricaAutometicaCategorie = false;
+                bCaricaAutomaticaCategorie = false;
                 CaricaCategorie();
                 CaricaClasseRaggruppamento();
                 CaricaTipologiaDocumenti();
-                bCaricaAutometicaCategorie = true;
+                bCaricaAutomaticaCategorie = true;
 
                 if (ddlCategoria.SelectedValue != null)
                 {
@@ -342,8 +342,8 @@ namespace TelerikWinFormGriglie
             {
                 // Saves and restores the caller's flag instead of setting it to true. During Load
                 // the flag must stay false until the form re-enables it.
-                bool bVal = bCaricaAutometicaCategorie;
-                bCaricaAutometicaCategorie = false;
+                bool bVal = bCaricaAutomaticaCategorie;
+                bCaricaAutomaticaCategorie = false;
 
                 ddlTipologiaDocumento.DisplayMember = "Descrizione";
                 ddlTipologiaDocumento.ValueMember = "Codice";
@@ -353,7 +353,7 @@ namespace TelerikWinFormGriglie
                 // LoadTipoDocumento asks for no confirmation when the user picks it.
                 ddlTipologiaDocumento.Items.Add(new RadListDataItem("", ""));
 
-                bCaricaAutometicaCategorie = bVal;
+                bCaricaAutomaticaCategorie = bVal;
             }
             catch (Exception ex)
             {
@@ -430,7 +430,7 @@ namespace TelerikWinFormGriglie
                 // below for an associated category.
                 bool val = chkCampiSistema.Checked;
 
-                if (!bCaricaAutometicaCategorie)
+                if (!bCaricaAutomaticaCategorie)
                     return;
 
 
@@ -456,7 +456,7 @@ namespace TelerikWinFormGriglie
                 {
                     // Suppresses the SelectedIndexChanging prompt and the mapping reset while the
                     // stored values are applied.
-                    bCaricaAutometicaCategorie = false;
+                    bCaricaAutomaticaCategorie = false;
 
                     if (ddlClasseRaggruppamento != null)
                         ddlClasseRaggruppamento.SelectedValue = categoria.CodClasseRaggruppamento;
@@ -464,7 +464,7 @@ namespace TelerikWinFormGriglie
                     if (ddlTipologiaDocumento != null)
                         ddlTipologiaDocumento.SelectedValue = categoria.CodTipoDocumento;
 
-                    bCaricaAutometicaCategorie = true;
+                    bCaricaAutomaticaCategorie = true;
 
                     // For an associated category, system fields are always shown and the checkbox
                     // is locked.
@@ -628,7 +628,7 @@ namespace TelerikWinFormGriglie
         {
             try
             {
-                if (!bCaricaAutometicaCategorie)
+                if (!bCaricaAutomaticaCategorie)
                     return;
 
                 int iCodCategoria;
@@ -704,7 +704,7 @@ namespace TelerikWinFormGriglie
         /// </summary>
         private void LoadTipologieDocumento()
         {
-            if (!bCaricaAutometicaCategorie)
+            if (!bCaricaAutomaticaCategorie)
                 return;
 
             int tipoDocumento;

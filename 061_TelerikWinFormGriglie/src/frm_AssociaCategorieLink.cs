@@ -28,7 +28,7 @@ namespace TelerikWinFormGriglie
 		/// </summary>
 		private bool IsModified = false;
 		private bool IsModifiedCampi = false;
-		private bool bAttvaSelectIndexCombo = true;
+		private bool bAttivaSelectIndexCombo = true;
 		#region"*** COSTRUTTORI ***"
 
 		//costruttore
@@ -110,14 +110,14 @@ namespace TelerikWinFormGriglie
 				// While the flag is false, both combos' SelectedIndexChanged handlers do nothing.
 				// Binding each DataSource therefore doesn't reload the grid half-way, and it is
 				// loaded once, after both combos hold a value.
-				this.bAttvaSelectIndexCombo = false;
+				this.bAttivaSelectIndexCombo = false;
 				//carico la combo delle aziende business
 				this.LoadComboAziende();
 				//carico la combo degli oggetti
 				this.LoadComboOggetti();
 				//carico la griglia della categoria
 				this.LoadGridCategoria(true);
-				this.bAttvaSelectIndexCombo = true;
+				this.bAttivaSelectIndexCombo = true;
 			}
 			catch (Exception ex)
 			{
@@ -195,13 +195,13 @@ namespace TelerikWinFormGriglie
 
 		private void cmbAziendeBusiness_SelectedIndexChanged(object sender, Telerik.WinControls.UI.Data.PositionChangedEventArgs e)
 		{
-			if (bAttvaSelectIndexCombo)
+			if (bAttivaSelectIndexCombo)
 				this.LoadGridCategoria(true);
 		}
 
 		private void cmbOggettiBusiness_SelectedIndexChanged(object sender, Telerik.WinControls.UI.Data.PositionChangedEventArgs e)
 		{
-			if (bAttvaSelectIndexCombo)
+			if (bAttivaSelectIndexCombo)
 				this.LoadGridCategoria(true);
 		}
 
