@@ -45,7 +45,7 @@ namespace TelerikWinFormGriglie
         {
             try
             {
-                int h;
+                int top;
                 battivaTextChange = false;
                 ddlTipologiaDocumento.DisplayMember = "Descrizione";
                 ddlTipologiaDocumento.ValueMember = "Codice";
@@ -86,9 +86,8 @@ namespace TelerikWinFormGriglie
                 txtTop.Text = "0";
                 if (ClsParametri.GetTopGriglia() != null)
                 {
-                    h = (int)ClsParametri.GetTopGriglia();
-                    string a = h.ToString();
-                    txtTop.Text = a;
+                    top = (int)ClsParametri.GetTopGriglia();
+                    txtTop.Text = top.ToString();
                 }
 
                 // Verifier users can search and open files but cannot save a selection or build
