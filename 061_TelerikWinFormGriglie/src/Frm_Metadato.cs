@@ -605,7 +605,7 @@ namespace TelerikWinFormGriglie
                         {
                             // The filter row also raises this event but holds no data, so it is
                             // left alone.
-                            if (!((GridViewRowInfo)e.CurrentCell.RowInfo).GetType().Name.Equals("GridViewFilteringRowInfo"))
+                            if (!e.CurrentCell.RowInfo.GetType().Name.Equals("GridViewFilteringRowInfo"))
                             {
                                 if (e.CurrentCell.RowInfo.Cells["cmbTipo"] != null)
                                 {
