@@ -428,7 +428,7 @@ namespace TelerikWinFormGriglie
         /// </summary>
         private ClsGruppi ValorizzaGruppoByInterfaccia(GridViewRowInfo riga)
         {
-            ClsGruppi lsb = new ClsGruppi(this);
+            ClsGruppi gruppo = new ClsGruppi(this);
             try
             {
                 if (riga != null)
@@ -437,11 +437,11 @@ namespace TelerikWinFormGriglie
                     {
                         // The administrator flag is true only when the cell text is exactly "S",
                         // with the same case. Any other value, and a null cell, gives false.
-                        lsb.IsAmministratore = (riga.Cells["IsAmministratore"].Value.ToString().Equals("S") ? true : false);
+                        gruppo.IsAmministratore = (riga.Cells["IsAmministratore"].Value.ToString().Equals("S") ? true : false);
                     }
                     else
                     {
-                        lsb.IsAmministratore = false;
+                        gruppo.IsAmministratore = false;
                     }
 
                     if (riga.Cells["isAbilitaWatermark"].Value != null)
@@ -449,21 +449,21 @@ namespace TelerikWinFormGriglie
                         // Convert.ToBoolean accepts a bool or the text "True"/"False". Any other
                         // text throws, and the catch below then returns the object with only the
                         // fields set so far.
-                        lsb.IsAbilitaWatermark = Convert.ToBoolean(riga.Cells["isAbilitaWatermark"].Value);
+                        gruppo.IsAbilitaWatermark = Convert.ToBoolean(riga.Cells["isAbilitaWatermark"].Value);
                     }
                     else
                     {
-                        lsb.IsAbilitaWatermark = false;
+                        gruppo.IsAbilitaWatermark = false;
                     }
 
                     if (riga.Cells["DescrizioneEstesa"].Value != null)
                     {
-                        lsb.DescrizioneEstesa = riga.Cells["DescrizioneEstesa"].Value.ToString();
+                        gruppo.DescrizioneEstesa = riga.Cells["DescrizioneEstesa"].Value.ToString();
                     }
 
                     if (riga.Cells["CodGruppo"].Value != null)
                     {
-                        lsb.CodGruppo = riga.Cells["CodGruppo"].Value.ToString();
+                        gruppo.CodGruppo = riga.Cells["CodGruppo"].Value.ToString();
                     }
                 }
             }
@@ -471,7 +471,7 @@ namespace TelerikWinFormGriglie
             {
                 ClsException.GestException(ex.ToString(), enumErrorType.ERRORE);
             }
-            return lsb;
+            return gruppo;
         }
 
         /// <summary>
@@ -514,11 +514,11 @@ namespace TelerikWinFormGriglie
                     gruppoCorrente = ClsGruppi.GetByPk(codGruppoCorrente);
                 }
 
-                Frm_Seleziona no2 = new Frm_Seleziona();
-                no2.SetProvenienza(ClsStrutture.enumProvenienzaFormSeleziona.Gruppo);
-                no2.SetGruppo(gruppoCorrente.CodGruppo);
-                no2.ShowDialog();
-                string gruppoACUIDaCopiare = no2.GetGruppo();
+                Frm_Seleziona frmSeleziona = new Frm_Seleziona();
+                frmSeleziona.SetProvenienza(ClsStrutture.enumProvenienzaFormSeleziona.Gruppo);
+                frmSeleziona.SetGruppo(gruppoCorrente.CodGruppo);
+                frmSeleziona.ShowDialog();
+                string gruppoACUIDaCopiare = frmSeleziona.GetGruppo();
                 // A null or empty choice from the selection dialog means nothing is copied and the
                 // method returns false.
                 if (gruppoACUIDaCopiare != null && !gruppoACUIDaCopiare.Equals(String.Empty))
@@ -538,7 +538,7 @@ namespace TelerikWinFormGriglie
                     }
                 }
 
-                no2.Dispose();
+                frmSeleziona.Dispose();
             }
             catch (Exception ex)
             {
@@ -620,12 +620,12 @@ namespace TelerikWinFormGriglie
                 else
                 {
                     lstDirittiGruppiDitta = ClsDirittiGruppiDitta.GetDirittiGruppiDittaDaGruppi(gruppoCorrente.CodGruppo);
-                    Frm_DirittiGruppiDitta ftem = new Frm_DirittiGruppiDitta();
-                    ftem.Provenienza(ClsStrutture.enumProvenienzaChiamataMascheraDirittiGruppiDitte.FORM_GRUPPI);
-                    ftem.SetListaDirittiGruppiDitta(lstDirittiGruppiDitta);
-                    ftem.PassaGruppo(gruppoCorrente.CodGruppo);
-                    ftem.ShowDialog();
-                    ftem.Dispose();
+                    Frm_DirittiGruppiDitta frmDirittiGruppiDitta = new Frm_DirittiGruppiDitta();
+                    frmDirittiGruppiDitta.Provenienza(ClsStrutture.enumProvenienzaChiamataMascheraDirittiGruppiDitte.FORM_GRUPPI);
+                    frmDirittiGruppiDitta.SetListaDirittiGruppiDitta(lstDirittiGruppiDitta);
+                    frmDirittiGruppiDitta.PassaGruppo(gruppoCorrente.CodGruppo);
+                    frmDirittiGruppiDitta.ShowDialog();
+                    frmDirittiGruppiDitta.Dispose();
                 }
             }
             catch (Exception ex)
@@ -758,8 +758,8 @@ namespace TelerikWinFormGriglie
                 // group used by a workflow. Each refusal shows its own error.
                 if (!gruppoCorrente.CodGruppo.Equals("Amministratori"))
                 {
-                    ClsGruppi ctemp = new ClsGruppi();
-                    if (!ctemp.IsGruppoWorkflow(gruppoCorrente.CodGruppo))
+                    ClsGruppi clsGruppi = new ClsGruppi();
+                    if (!clsGruppi.IsGruppoWorkflow(gruppoCorrente.CodGruppo))
                     {
                         // The row is removed from the grid first, the grid is rebound, and then
                         // Salva writes the whole list, so the deletion reaches the store only

@@ -906,19 +906,19 @@ namespace TelerikWinFormGriglie
                     Cursor.Current = Cursors.WaitCursor;
 
                     // Recupero la mappatura selezionata
-                    ClsBarcodeMappatura ttt = new ClsBarcodeMappatura();
+                    ClsBarcodeMappatura mappaturaSelezionata = new ClsBarcodeMappatura();
                     // Mappings are found by the combo text against their name, so names must be
                     // unique in the list; with duplicates Find returns the first match.
-                    ttt = this.clsMappaturaBarcode.Find(c => c.TestaMappaBarcode.Descrizione.Equals(this.cmbTestaMappatura.Text));
+                    mappaturaSelezionata = this.clsMappaturaBarcode.Find(c => c.TestaMappaBarcode.Descrizione.Equals(this.cmbTestaMappatura.Text));
 
                     // The new wrapper shares TestaMappaBarcode and the body collection with the
                     // stored mapping, so grid edits go straight into the mapping held in
                     // clsMappaturaBarcode. The empty collection made on the next line is replaced
                     // at once.
                     this.mappaturacorrente = new ClsBarcodeMappatura(this);
-                    this.mappaturacorrente.TestaMappaBarcode = ttt.TestaMappaBarcode;
+                    this.mappaturacorrente.TestaMappaBarcode = mappaturaSelezionata.TestaMappaBarcode;
                     this.mappaturacorrente.CorpoMappaBarcode = new CorpoMappaturaBarcode_Collection();
-                    this.mappaturacorrente.CorpoMappaBarcode = ttt.CorpoMappaBarcode;
+                    this.mappaturacorrente.CorpoMappaBarcode = mappaturaSelezionata.CorpoMappaBarcode;
 
                     // The origin copy gets its own collection holding the same row objects. Adding
                     // or removing grid rows does not change it, while edits inside a row do. Its

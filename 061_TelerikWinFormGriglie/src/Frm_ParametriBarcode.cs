@@ -335,15 +335,15 @@ namespace TelerikWinFormGriglie
                 param.UtilizzaSerieTreCaratteri = this.chkGestisciSerieTreCaratteri.Checked;
                 param.PercentualeTolleranza = Convert.ToDecimal(this.txtPercentualeTolleranzaMinima.Text);
                 param.PercentualeTolleranzaPaginaBianca = Convert.ToDecimal(this.txtPercentualeTolleranzaMinimaPaginaBianca.Text);
-                Int16 n16 = 0;
+                Int16 numeroMassimoPagine = 0;
                 // The value must fit in Int16 (-32768..32767). For example, "40000" fails and
                 // reports Err1509. The label describes 0 as "do not check".
-                if (!Int16.TryParse(this.txtNumeroMassimoPagine.Text, out n16))
+                if (!Int16.TryParse(this.txtNumeroMassimoPagine.Text, out numeroMassimoPagine))
                 {
                     ClsException.GestException(enumErrore.Err1509, enumErrorType.ERRORE);
                     return false;
                 }
-                param.NumeroMassimoPagine = n16;
+                param.NumeroMassimoPagine = numeroMassimoPagine;
                 // The slider ranges are 1–25 and 1–75, so the values fit in a short. The cast
                 // drops any fraction.
                 param.IntervalloScansione = (short)this.slideIntervalloScansione.Value;

@@ -263,9 +263,9 @@ namespace TelerikWinFormGriglie
                 if (listaDoc != null)
                 {
                     //prendo le categorie presenti nell'elenco dei file
-                    System.Collections.Generic.IEnumerable<string> fruits = listaDoc.Select(x => x.idCategoria.ToString()).Distinct();
+                    System.Collections.Generic.IEnumerable<string> idCategorie = listaDoc.Select(x => x.idCategoria.ToString()).Distinct();
                     ElencoCategorie = "";
-                    foreach (string s in fruits)
+                    foreach (string s in idCategorie)
                     {
                         // Every id, the last included, ends with ";", which the Contains check in
                         // Elabora relies on. Ids 3, 3, 5 give "3;5;".
@@ -370,9 +370,9 @@ namespace TelerikWinFormGriglie
             // oldElenco holds every category present in the documents, and ElencoCategorie holds
             // the current selection. The selection returned by the filter dialog replaces the
             // current one.
-            System.Collections.Generic.IEnumerable<string> fruits = listaDoc.Select(x => x.idCategoria.ToString()).Distinct();
+            System.Collections.Generic.IEnumerable<string> idCategorie = listaDoc.Select(x => x.idCategoria.ToString()).Distinct();
             string oldElenco = "";
-            foreach (string s in fruits)
+            foreach (string s in idCategorie)
             {
                 oldElenco += s + ";";
             }

@@ -223,31 +223,31 @@ namespace TelerikWinFormGriglie
                     CorpoCategoria campoTab1 = clsCorpoCategoria.Find(x => x.NumCampo == nCampo);
                     if (campoTab1.Tipo == "N")
                     {
-                        int xx1 = 0;
-                        if (e.Row.Cells["valoreattributo"].Value != null && !int.TryParse(e.Row.Cells["valoreattributo"].Value.ToString(), out xx1))
+                        int primoValore = 0;
+                        if (e.Row.Cells["valoreattributo"].Value != null && !int.TryParse(e.Row.Cells["valoreattributo"].Value.ToString(), out primoValore))
                             e.Row.Cells["valoreattributo"].Value = "";
-                        int xx2 = 0;
-                        if (e.Row.Cells["valoreattributo2"].Value != null && !int.TryParse(e.Row.Cells["valoreattributo2"].Value.ToString(), out xx2))
+                        int secondoValore = 0;
+                        if (e.Row.Cells["valoreattributo2"].Value != null && !int.TryParse(e.Row.Cells["valoreattributo2"].Value.ToString(), out secondoValore))
                             e.Row.Cells["valoreattributo2"].Value = "";
                     }
                     if (campoTab1.Tipo == "V")
                     {
-                        decimal xx1 = decimal.MinValue;
-                        if (e.Row.Cells["valoreattributo"].Value != null && !decimal.TryParse(e.Row.Cells["valoreattributo"].Value.ToString(), out xx1))
+                        decimal primoValore = decimal.MinValue;
+                        if (e.Row.Cells["valoreattributo"].Value != null && !decimal.TryParse(e.Row.Cells["valoreattributo"].Value.ToString(), out primoValore))
                             e.Row.Cells["valoreattributo"].Value = "";
 
-                        decimal xx2 = decimal.MinValue;
-                        if (e.Row.Cells["valoreattributo2"].Value != null && !decimal.TryParse(e.Row.Cells["valoreattributo2"].Value.ToString(), out xx2))
+                        decimal secondoValore = decimal.MinValue;
+                        if (e.Row.Cells["valoreattributo2"].Value != null && !decimal.TryParse(e.Row.Cells["valoreattributo2"].Value.ToString(), out secondoValore))
                             e.Row.Cells["valoreattributo2"].Value = "";
                     }
                     if (campoTab1.Tipo == "D")
                     {
-                        DateTime xx1 = DateTime.MinValue;
-                        if (e.Row.Cells["valoreattributo"].Value != null && !DateTime.TryParse(e.Row.Cells["valoreattributo"].Value.ToString(), out xx1))
+                        DateTime primoValore = DateTime.MinValue;
+                        if (e.Row.Cells["valoreattributo"].Value != null && !DateTime.TryParse(e.Row.Cells["valoreattributo"].Value.ToString(), out primoValore))
                             e.Row.Cells["valoreattributo"].Value = "";
 
-                        DateTime xx2 = DateTime.MinValue;
-                        if (e.Row.Cells["valoreattributo2"].Value != null && !DateTime.TryParse(e.Row.Cells["valoreattributo2"].Value.ToString(), out xx2))
+                        DateTime secondoValore = DateTime.MinValue;
+                        if (e.Row.Cells["valoreattributo2"].Value != null && !DateTime.TryParse(e.Row.Cells["valoreattributo2"].Value.ToString(), out secondoValore))
                             e.Row.Cells["valoreattributo2"].Value = "";
                     }
                 }
@@ -378,9 +378,9 @@ namespace TelerikWinFormGriglie
                     if (!isUser && !isGrp)
                         return;
 
-                    frm_DuplicaVisibilitaEstesa vv = new frm_DuplicaVisibilitaEstesa(isGrp, objSelezionatoOrigine);
-                    vv.ShowDialog();
-                    strOggettoDestinazione = vv.strOggettoDestinazione;
+                    frm_DuplicaVisibilitaEstesa frmDuplica = new frm_DuplicaVisibilitaEstesa(isGrp, objSelezionatoOrigine);
+                    frmDuplica.ShowDialog();
+                    strOggettoDestinazione = frmDuplica.strOggettoDestinazione;
                     // An empty destination means the dialog closed without a choice, so nothing is
                     // copied.
                     if (!String.IsNullOrEmpty(strOggettoDestinazione) && !String.IsNullOrEmpty(objSelezionatoOrigine) && (isUser || isGrp))

@@ -411,11 +411,11 @@ namespace TelerikWinFormGriglie
         /// <param name="e"></param>
         private void DateTimePickerElement_Opening(object sender, CancelEventArgs e)
         {
-            DateTime dtBaseOtean = ((VELTADEX_RadDateTimePicker)sender).Value;
+            DateTime dataImpostata = ((VELTADEX_RadDateTimePicker)sender).Value;
             DateTime DtStandard = new DateTime(1900, 01, 01);
             // 1900-01-01 is the MinDate given to the date pickers and stands for an unset date, so
             // the calendar opens on today instead.
-            if (dtBaseOtean == DtStandard)
+            if (dataImpostata == DtStandard)
             {
                 ((VELTADEX_RadDateTimePicker)sender).Value = DateTime.Now;
             }

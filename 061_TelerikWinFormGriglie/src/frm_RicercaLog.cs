@@ -167,14 +167,14 @@ namespace TelerikWinFormGriglie
 
             // This placeholder row stands for "all categories". Its Codice -1 is what the initial
             // selection and the filter text rely on.
-            TestaCategoria test = new TestaCategoria(null);
+            TestaCategoria categoriaJOLLY = new TestaCategoria(null);
             {
-                test.Descrizione = "*";
-                test.Codice = -1;
+                categoriaJOLLY.Descrizione = "*";
+                categoriaJOLLY.Codice = -1;
             };
 
             // Inserted at index 0, so resetting by SelectedIndex = 0 picks it.
-            testate.Insert(0, test);
+            testate.Insert(0, categoriaJOLLY);
             cmbCategorie.DisplayMember = "Descrizione";
             cmbCategorie.ValueMember = "Codice";
             cmbCategorie.DataSource = testate;
@@ -394,38 +394,38 @@ namespace TelerikWinFormGriglie
                 worksheet = (Excel._Worksheet)workbook.ActiveSheet;
                 worksheet.Name = "ExportedLog";
 
-                int rowsExportedit1 = 1;
-                int cellExportedit1 = 1;
+                int rigaFoglio = 1;
+                int colonnaFoglio = 1;
 
                 // The loop starts at -1 so the first pass writes the header row. While
-                // rowsExportedit1 is 1, Rows[i] is never read, so index -1 is never used.
+                // rigaFoglio is 1, Rows[i] is never read, so index -1 is never used.
                 for (int i = -1; i < grdLog.Rows.Count; i++)
                 {
                     for (int j = 0; j < grdLog.Columns.Count; j++)
                     {
                         if (grdLog.Columns[j].IsVisible)
                         {
-                            if (rowsExportedit1 == 1)
+                            if (rigaFoglio == 1)
                             {
-                                worksheet.Cells[rowsExportedit1, cellExportedit1] = grdLog.Columns[j].HeaderText;
+                                worksheet.Cells[rigaFoglio, colonnaFoglio] = grdLog.Columns[j].HeaderText;
                             }
                             else
                             {
                                 // A null cell is written as an empty string; any other value is
                                 // written as its ToString() text.
                                 if (grdLog.Rows[i].Cells[j].Value != null)
-                                    worksheet.Cells[rowsExportedit1, cellExportedit1] = grdLog.Rows[i].Cells[j].Value.ToString();
+                                    worksheet.Cells[rigaFoglio, colonnaFoglio] = grdLog.Rows[i].Cells[j].Value.ToString();
                                 else
-                                    worksheet.Cells[rowsExportedit1, cellExportedit1] = "";
+                                    worksheet.Cells[rigaFoglio, colonnaFoglio] = "";
                             }
                         }
                         // This advances for hidden columns too. Grid column j always lands in
                         // sheet column j + 1 (Excel cells are 1-based), e.g. the fourth grid
                         // column goes to sheet column 4.
-                        cellExportedit1++;
+                        colonnaFoglio++;
                     }
-                    cellExportedit1 = 1;
-                    rowsExportedit1++;
+                    colonnaFoglio = 1;
+                    rigaFoglio++;
                 }
 
 
