@@ -144,18 +144,14 @@ namespace TelerikWinFormGriglie
         /// </summary>
         private void ImpostazioniFiltri()
         {
-            List<string> origini_distinct = ClsGDPR_Log.GetdistinctIdMacchina();
-            cmbIdMacchina.DataSource = origini_distinct;
+            cmbIdMacchina.DataSource = ClsGDPR_Log.GetdistinctIdMacchina();
 
 
-            List<string> _nomepc = ClsGDPR_Log.GetdistinctNomePc();
-            cmbNomePc.DataSource = _nomepc;
+            cmbNomePc.DataSource = ClsGDPR_Log.GetdistinctNomePc();
 
-            List<string> _nomeprg = ClsGDPR_Log.GetdistinctNomeProgramma();
-            cmbNomeProgramma.DataSource = _nomeprg;
+            cmbNomeProgramma.DataSource = ClsGDPR_Log.GetdistinctNomeProgramma();
 
-            List<string> _attivita = ClsGDPR_Log.GetdistinctEvento();
-            cmbEvento.DataSource = _attivita;
+            cmbEvento.DataSource = ClsGDPR_Log.GetdistinctEvento();
 
 
             List<TestaCategoria> testate = ClsCategoria.GetTestateOrderBy("Descrizione");

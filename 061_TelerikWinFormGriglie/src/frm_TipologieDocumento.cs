@@ -171,8 +171,7 @@ namespace TelerikWinFormGriglie
                     var _cmb = (GridViewComboBoxColumn)grdTipologia.Columns["TipologiaFlusso"];
                     _cmb.ValueMember = "Codice";
                     _cmb.DisplayMember = "Descrizione";
-                    var li = _tipF.GetTipiFlusso();
-                    _cmb.DataSource = li;
+                    _cmb.DataSource = _tipF.GetTipiFlusso();
                 }
 
                 GridViewComboBoxColumn _cmbRuoloDitta = (GridViewComboBoxColumn)grdTipologia.Columns["RuoloDitta"];

@@ -847,8 +847,7 @@ namespace TelerikWinFormGriglie
                 foreach (int cat in listaDocumentiSDK.Keys)
                 {
                     // ConvertAll copies the list so the SDK map is not changed while being read.
-                    List<int> l = listaDocumentiSDK[cat].ConvertAll<int>(x => x);
-                    foreach (int iddoc in l)
+                    foreach (int iddoc in listaDocumentiSDK[cat].ConvertAll<int>(x => x))
                     {
                         listaDoc.Add(new Documento(cat, iddoc));
                     }
