@@ -270,13 +270,13 @@ namespace TelerikWinFormGriglie
             {
                 // The caller's flag value is restored afterwards, so a call made while loading
                 // does not end the suppression early.
-                bool bCaricaAutoRoM = bCaricaAutomaticamenteOggetti;
+                bool bCaricaAutomaticamentePrecedente = bCaricaAutomaticamenteOggetti;
                 bCaricaAutomaticamenteOggetti = true;
 
                 ddlOggetto.DisplayMember = "Descrizione";
                 ddlOggetto.ValueMember = "Codice";
                 ddlOggetto.DataSource = ClsBusOggetti.GetAllVisibleForCombo(true);
-                bCaricaAutomaticamenteOggetti = bCaricaAutoRoM;
+                bCaricaAutomaticamenteOggetti = bCaricaAutomaticamentePrecedente;
             }
             catch (Exception ex)
             {
