@@ -251,7 +251,7 @@ namespace AggiornaDataBaseBF
             // Runs only when lots are waiting. totLotti is the count shown in the confirmation.
             if (UtilityAggiornamento.ChekLottiDaRiversare(ref totLotti))
             {
-                if ((DialogResultBF)ClsMessaggioCustom.showOptionSiNo(enumErrore.LOTTI_DA_RIVERSARE, totLotti.ToString()) == DialogResultBF.No)
+                if (ClsMessaggioCustom.showOptionSiNo(enumErrore.LOTTI_DA_RIVERSARE, totLotti.ToString()) == DialogResultBF.No)
                 {
                     return;
                 }
@@ -279,7 +279,7 @@ namespace AggiornaDataBaseBF
         {
             string errore = "";
 
-            if ((DialogResultBF)ClsMessaggioCustom.showOptionSiNo(enumErrore.AGGIORNA_SCAD_CERT) == DialogResultBF.No)
+            if (ClsMessaggioCustom.showOptionSiNo(enumErrore.AGGIORNA_SCAD_CERT) == DialogResultBF.No)
             {
                 return;
             }
@@ -307,7 +307,7 @@ namespace AggiornaDataBaseBF
             string msg = string.Empty;
             string codeMsg = string.Empty;
 
-            if ((DialogResultBF)ClsMessaggioCustom.showOptionSiNo(enumErrore.AGGIORNA_CODICI_AUTENTICAZIONE) == DialogResultBF.No)
+            if (ClsMessaggioCustom.showOptionSiNo(enumErrore.AGGIORNA_CODICI_AUTENTICAZIONE) == DialogResultBF.No)
             {
                 return;
             }
@@ -348,7 +348,7 @@ namespace AggiornaDataBaseBF
         }
         private void btnAggiornaCategorie_Click(object sender, EventArgs e)
         {
-            if ((DialogResultBF)ClsMessaggioCustom.showOptionSiNo(enumErrore.AGGIORNA_CATEGORIE) == DialogResultBF.No)
+            if (ClsMessaggioCustom.showOptionSiNo(enumErrore.AGGIORNA_CATEGORIE) == DialogResultBF.No)
             {
                 return;
             }
@@ -395,12 +395,12 @@ namespace AggiornaDataBaseBF
             }
 
             // The user confirms once for the database, and a second time when simulating.
-            if ((DialogResultBF)ClsMessaggioCustom.showOptionSiNo(enumErrore.ELABORA_DATABASE,this.txtDATABASE.Text) == DialogResultBF.No)
+            if (ClsMessaggioCustom.showOptionSiNo(enumErrore.ELABORA_DATABASE,this.txtDATABASE.Text) == DialogResultBF.No)
             {
                 return;
             }
 
-            if (simulazione && (DialogResultBF)ClsMessaggioCustom.showOptionSiNo(enumErrore.SIMULA_ELABORA_DATABASE, this.txtDATABASE.Text) == DialogResultBF.No)
+            if (simulazione && ClsMessaggioCustom.showOptionSiNo(enumErrore.SIMULA_ELABORA_DATABASE, this.txtDATABASE.Text) == DialogResultBF.No)
             {
                 return;
             }
@@ -464,7 +464,7 @@ namespace AggiornaDataBaseBF
 
         private void btnConvertiNvarchar_Click(object sender, EventArgs e)
         {
-            if ((DialogResultBF)ClsMessaggioCustom.showOptionSiNo(enumErrore.CONVERTI_INTERO_DATABASE) == DialogResultBF.No)
+            if (ClsMessaggioCustom.showOptionSiNo(enumErrore.CONVERTI_INTERO_DATABASE) == DialogResultBF.No)
             {
                 return;
             }

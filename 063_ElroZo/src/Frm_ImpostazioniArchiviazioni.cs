@@ -341,7 +341,7 @@ namespace ElroZo
                                 {
                                     // A duplicate numeroCampo throws the same way and ends
                                     // construction.
-                                    ElencoCampi.Add((int)attributo.numeroCampo, attributo.valore);
+                                    ElencoCampi.Add(attributo.numeroCampo, attributo.valore);
                                 }
                             }
                         }
