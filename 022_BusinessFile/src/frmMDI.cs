@@ -2501,8 +2501,7 @@ namespace BusinessFile
                 foreach (Cls_FW_DocumentiRecenti item in list)
                 {
                     item.DescrizioneCategoria = ClsCategoria.GetDescrizioneCategoria(item.CodiceCategoria);
-                    bool isChackByte = true;
-                    item.Anteprima = Lanveren.BusinessObject.GestoreFiles.ClsGestoreFiles.CaricaThumbnail(item.PathFile, isChackByte);
+                    item.Anteprima = Lanveren.BusinessObject.GestoreFiles.ClsGestoreFiles.CaricaThumbnail(item.PathFile, true);
                 }
 
                 // ValueMember and DisplayMember are set before DataSource, so the first bind
