@@ -179,18 +179,18 @@ namespace BusinessFile
     /// </summary>
     private static bool ControlloConnessioneDb()
     {
-      bool flag = false;
-      flag = !ClsFramework.CreaConnessioneAlDb(true);
-      if (!flag)
-        flag = !ClsFramework.TestConnessione();
-      if (flag)
+      bool connessioneFallita = false;
+      connessioneFallita = !ClsFramework.CreaConnessioneAlDb(true);
+      if (!connessioneFallita)
+        connessioneFallita = !ClsFramework.TestConnessione();
+      if (connessioneFallita)
       {
         Frm_ParametriConnessione parametriConnessione = new Frm_ParametriConnessione();
         parametriConnessione.WindowState = FormWindowState.Normal;
         parametriConnessione.ShowDialog();
         parametriConnessione.Dispose();
-        flag = !ClsFramework.TestConnessione();
-        if (flag)
+        connessioneFallita = !ClsFramework.TestConnessione();
+        if (connessioneFallita)
           return false;
       }
       return true;

@@ -58,7 +58,7 @@ namespace VelnoZo
 
             int ndocElaborati = 0;
             int nDocEsitoNegativo = 0;
-            int nDocEsitoPsitivo = 0;
+            int nDocEsitoPositivo = 0;
 
             // The log is created and begun only once per instance, but commit runs in the finally
             // of every call, so a second call on the same instance appends to the same log without
@@ -142,7 +142,7 @@ namespace VelnoZo
                             {
                                 // The category is passed as 0, so ElaboraDocBus looks up the
                                 // matching categories for each document itself.
-                                if (!ElaboraDocBus(dtOggettiTipDoc, oClsBusDittaBus, oOggetti, obj, dit, TabellaVista, 0, ref ndocElaborati, ref nDocEsitoNegativo, ref nDocEsitoPsitivo))
+                                if (!ElaboraDocBus(dtOggettiTipDoc, oClsBusDittaBus, oOggetti, obj, dit, TabellaVista, 0, ref ndocElaborati, ref nDocEsitoNegativo, ref nDocEsitoPositivo))
                                 {
                                     return false;
                                 }
@@ -152,7 +152,7 @@ namespace VelnoZo
                 }
                 // The public counters are set only on a normal finish; after an early false return
                 // or an exception they keep their values from the previous run.
-                getDocCollegati = nDocEsitoPsitivo;
+                getDocCollegati = nDocEsitoPositivo;
                 getDocElaborati = ndocElaborati;
                 return true;
             }
@@ -205,7 +205,7 @@ namespace VelnoZo
 
             int ndocElaborati = 0;
             int nDocEsitoNegativo = 0;
-            int nDocEsitoPsitivo = 0;
+            int nDocEsitoPositivo = 0;
 
             if (oclsGestDiffLog == null)
             {
@@ -267,20 +267,20 @@ namespace VelnoZo
                     else
                     {
                         //passo tutti le Categorie di studio archiviazione e ne escludo i doppioni
-                        List<int> doppioni = new List<int>();
+                        List<int> categorieDistinte = new List<int>();
                         // Collects each category code once, keeping first-seen order, so each
                         // archive category is scanned a single time even when several document
                         // types point to it.
                         foreach (var cat in applyLinkOggetti)
                         {
-                            if (!doppioni.Contains(cat.CodCategoria.Value))
+                            if (!categorieDistinte.Contains(cat.CodCategoria.Value))
                             {
-                                doppioni.Add((int)cat.CodCategoria);
+                                categorieDistinte.Add((int)cat.CodCategoria);
                             }
                         }
 
 
-                        foreach (int codCat in doppioni)
+                        foreach (int codCat in categorieDistinte)
                         {
                             // This table and the where fragment are passed by reference and filled
                             // for every link of this category, so results may accumulate across
@@ -331,7 +331,7 @@ namespace VelnoZo
                                                 {
                                                     // The concrete category is passed, so ElaboraDocBus
                                                     // skips its own category lookup.
-                                                    if (!ElaboraDocBus(dtOggettiTipDocBus, oClsBusDittaBus, oOggetti, obj, dit, linkCategoria.TabellaGestionale, codCat, ref ndocElaborati, ref nDocEsitoNegativo, ref nDocEsitoPsitivo))
+                                                    if (!ElaboraDocBus(dtOggettiTipDocBus, oClsBusDittaBus, oOggetti, obj, dit, linkCategoria.TabellaGestionale, codCat, ref ndocElaborati, ref nDocEsitoNegativo, ref nDocEsitoPositivo))
                                                     {
                                                         return false;
                                                     }
@@ -345,7 +345,7 @@ namespace VelnoZo
                     }
                 }
 
-                getDocCollegati = nDocEsitoPsitivo;
+                getDocCollegati = nDocEsitoPositivo;
                 getDocElaborati = ndocElaborati;
                 return true;
             }
@@ -382,7 +382,7 @@ namespace VelnoZo
         /// either archives them deferred with newly built keys or adds the archive number to
         /// records already linked. Returns false only where the whole run must stop.
         /// </summary>
-        private bool ElaboraDocBus(DataTable OggettiTipDoc, ClsBusDitte oDittaBus, ClsBusOggetti oOggetti, object obj, ClsDitte oDitta, string TabellaVista, int codcategoria, ref int ndocElaborati, ref int nDocEsitoNegativo, ref int nDocEsitoPsitivo)
+        private bool ElaboraDocBus(DataTable OggettiTipDoc, ClsBusDitte oDittaBus, ClsBusOggetti oOggetti, object obj, ClsDitte oDitta, string TabellaVista, int codcategoria, ref int ndocElaborati, ref int nDocEsitoNegativo, ref int nDocEsitoPositivo)
         {
             //lettura dei documenti BF da trasferire in BED
             foreach (DataRow drRecordDocumento in OggettiTipDoc.Rows)
@@ -1056,7 +1056,7 @@ namespace VelnoZo
                             }
                             else
                             {
-                                nDocEsitoPsitivo = nDocEsitoPsitivo + 1;
+                                nDocEsitoPositivo = nDocEsitoPositivo + 1;
                             }
                         }
                         else //associo alla lista dei N. Assoc già esistenti per quel documento
@@ -1095,7 +1095,7 @@ namespace VelnoZo
 
                     // These totals are cumulative for the whole run, not for this category alone,
                     // since the counters are passed by reference across calls.
-                    oclsGestDiffLog.appendI("I31", ClsFramework.DittaBusiness, ClsFramework.UtenteBusiness, codCatBF, tipoElaborazione, new string[] { nDocEsitoPsitivo.ToString() });
+                    oclsGestDiffLog.appendI("I31", ClsFramework.DittaBusiness, ClsFramework.UtenteBusiness, codCatBF, tipoElaborazione, new string[] { nDocEsitoPositivo.ToString() });
                     oclsGestDiffLog.appendI("I31A", ClsFramework.DittaBusiness, ClsFramework.UtenteBusiness, codCatBF, tipoElaborazione, new string[] { nDocEsitoNegativo.ToString() });
                 }
             }
@@ -1134,12 +1134,12 @@ namespace VelnoZo
 
             if (oTipiDoc.GetType() == typeof(ClsBus_CodificaInternaOggetti))
             {
-                ClsBus_CodificaInternaOggetti objclstabcauc = (ClsBus_CodificaInternaOggetti)oTipiDoc;
+                ClsBus_CodificaInternaOggetti objCodificaInterna = (ClsBus_CodificaInternaOggetti)oTipiDoc;
                 dtOggettiTipDoc = AccessoDB.LinkDiff.clsLD_Engine.get_DocBusiness
                         (strDittaBusiness,
                         TabellaGestionale,
                         oggettiBus.CampoTipoDoc,
-                        objclstabcauc.TipologiaOggetto,
+                        objCodificaInterna.TipologiaOggetto,
                         oggettiBus.CampoRicerca,
                         Value1.ToString(),
                         Value2.ToString(),
