@@ -406,12 +406,12 @@ namespace TelerikWinFormGriglie
                 grid.Columns.Move(grid.Columns.IndexOf("DataBase"), 2);
                 if (isArcProc)
                 {
-                    grid.Columns.Move(combo.Index, 4);
+                    grid.Columns.Move(((GridViewColumn)combo).Index, 4);
                 }
                 else
                 {
                     grid.Columns.Move(grid.Columns.IndexOf("IsBusiness"), 4);
-                    grid.Columns.Move(combo.Index, 5);
+                    grid.Columns.Move(((GridViewColumn)combo).Index, 5);
                 }
 
                 // Removal comes after the moves, so the target indexes are applied while these

@@ -197,7 +197,7 @@ namespace TelerikWinFormGriglie
                 // With a null root the search starts from the top level of the main menu.
                 RadItemOwnerCollection clsItemsControllo = new RadItemOwnerCollection();
                 if (radMenuItemRoot != null)
-                    clsItemsControllo = radMenuItemRoot.Items;
+                    clsItemsControllo = ((RadMenuItemBase)radMenuItemRoot).Items;
                 else
                     clsItemsControllo = radMenuMDI_parent.Items;
 
