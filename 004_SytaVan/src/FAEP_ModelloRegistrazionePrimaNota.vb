@@ -93,16 +93,16 @@ Public Class FAEP_ModelloRegistrazionePrimaNota
     ''' </summary>
     Public ReadOnly Property WarningString As String
         Get
-            Dim ErrorString As String = String.Empty
+            Dim ToRet As String = String.Empty
 
             If (ErrorList.Count > 0) Then
 
                 For Each err As FAEP_ErrorMessage In ErrorList
-                    If (err.Tipo = FAEP_ErrorType.WARNING_MSG) Then ErrorString += err.Messaggio + vbCrLf
+                    If (err.Tipo = FAEP_ErrorType.WARNING_MSG) Then ToRet += err.Messaggio + vbCrLf
                 Next
             End If
 
-            Return ErrorString
+            Return ToRet
         End Get
     End Property
 
@@ -142,12 +142,12 @@ Public Class FAEP_ModelloRegistrazionePrimaNota
         Dim DataScadePrec As String
         Dim ScadenzaImpReg As Decimal = 0
         Dim ScadenzaImpVReg As Decimal = 0
-        Dim nCodpaga As String = ""
-        Dim NcodpagaVetta As String = ""
+        Dim dataLimite As String = ""
+        Dim condizArt62 As String = ""
         Dim ncodpagarel As Integer = 0
         Dim Nassorel As Integer = 0
         Dim ImpApp As Decimal
-        Dim ImpAppVetta As Decimal
+        Dim ImpAppV As Decimal
         Dim RegTot As Decimal = TotaleDocumento
         Dim RegTotV As Decimal = 0
         ' The VAT is the document total minus the taxable amount, used by the VAT-based first
@@ -164,20 +164,20 @@ Public Class FAEP_ModelloRegistrazionePrimaNota
         Dim LivArr As Integer, LivArrV As Integer
 
 
-        Dim tipodocfe As Integer
+        Dim codValuta As Integer
 
 
         Try
-            tipodocfe = nCodvalu
+            codValuta = nCodvalu
             ' A currency code of 0 is treated as 99.
-            If tipodocfe = 0 Then tipodocfe = 99
+            If codValuta = 0 Then codValuta = 99
 
             ' LivArr and LivArrV are the rounding levels passed to ArrDbl for the amounts and the
             ' V amounts.
             LivArr = 2
 
             'statuto iva (quando si inseriscono valuta ed iva-> non è gestita )
-            Select Case tipodocfe
+            Select Case codValuta
                 Case 99
                     LivArrV = 2
                 Case 100
@@ -292,51 +292,51 @@ Public Class FAEP_ModelloRegistrazionePrimaNota
 
             End If
 
-            NcodpagaVetta = CodPagaArt62_30GG
-            If NcodpagaVetta.Trim() <> "" Then
+            condizArt62 = CodPagaArt62_30GG
+            If condizArt62.Trim() <> "" Then
                 'condiz per fatt reg riga 4.2.1
-                NcodpagaVetta = NcodpagaVetta & ","
-                Do While NcodpagaVetta.IndexOf(" ") > -1
-                    NcodpagaVetta = NcodpagaVetta.Replace(" ", "")
+                condizArt62 = condizArt62 & ","
+                Do While condizArt62.IndexOf(" ") > -1
+                    condizArt62 = condizArt62.Replace(" ", "")
                 Loop
-                If NcodpagaVetta.IndexOf(ncodpagarel.ToString() & ",") > -1 Then
-                    NcodpagaVetta = "A"
+                If condizArt62.IndexOf(ncodpagarel.ToString() & ",") > -1 Then
+                    condizArt62 = "A"
                 Else
-                    NcodpagaVetta = " "
+                    condizArt62 = " "
                 End If
             Else
-                NcodpagaVetta = " "
+                condizArt62 = " "
             End If
 
 
             ' The 60-day list is checked only when the code is not in the 30-day list, so the
             ' 30-day list wins.
-            If NcodpagaVetta.Trim() = "" Then
-                NcodpagaVetta = CodPagaArt62_60GG
-                If NcodpagaVetta.Trim() <> "" Then
+            If condizArt62.Trim() = "" Then
+                condizArt62 = CodPagaArt62_60GG
+                If condizArt62.Trim() <> "" Then
                     'condiz per fatt reg riga 4.2.2
-                    NcodpagaVetta = NcodpagaVetta & ","
-                    Do While NcodpagaVetta.IndexOf(" ") > -1
-                        NcodpagaVetta = NcodpagaVetta.Replace(" ", "")
+                    condizArt62 = condizArt62 & ","
+                    Do While condizArt62.IndexOf(" ") > -1
+                        condizArt62 = condizArt62.Replace(" ", "")
                     Loop
-                    If NcodpagaVetta.IndexOf(ncodpagarel.ToString() & ",") > -1 Then
-                        NcodpagaVetta = "B"
+                    If condizArt62.IndexOf(ncodpagarel.ToString() & ",") > -1 Then
+                        condizArt62 = "B"
                     Else
-                        NcodpagaVetta = " "
+                        condizArt62 = " "
                     End If
                 Else
-                    NcodpagaVetta = " "
+                    condizArt62 = " "
                 End If
             End If
-            If NcodpagaVetta = "A" Then
+            If condizArt62 = "A" Then
                 'condiz per fatt reg riga 4.2.1
                 'data limite = fine mese decorrenza + 30 giorni
-                nCodpaga = DateAdd("d", 30, FineMese(DataScaden)).ToShortDateString()
+                dataLimite = DateAdd("d", 30, FineMese(DataScaden)).ToShortDateString()
             End If
-            If NcodpagaVetta = "B" Then
+            If condizArt62 = "B" Then
                 'condiz per fatt reg riga 4.2.2
                 'data limite = fine mese decorrenza + 60 giorni
-                nCodpaga = DateAdd("d", 60, FineMese(DataScaden)).ToShortDateString()
+                dataLimite = DateAdd("d", 60, FineMese(DataScaden)).ToShortDateString()
             End If
 
             ' Days count as 30-day months plus leftover days. Example: giofiss 45 gives 1 month
@@ -480,7 +480,7 @@ Public Class FAEP_ModelloRegistrazionePrimaNota
             Else
 
                 ImpApp = RegTot
-                ImpAppVetta = RegTotV
+                ImpAppV = RegTotV
 
                 For i As Integer = 1 To nrate
 
@@ -520,7 +520,7 @@ Public Class FAEP_ModelloRegistrazionePrimaNota
                             ' Example: a total of 1000 with instalment 1 at 30% "T" = 300 and
                             ' instalment 2 at 100% "R" gives 700.
                             Scnnimp(i) = ArrDbl((ImpApp * PercImp(i)) / 100, LivArr)
-                            ScnnimpV(i) = ArrDbl((ImpAppVetta * PercImp(i)) / 100, LivArrV)
+                            ScnnimpV(i) = ArrDbl((ImpAppV * PercImp(i)) / 100, LivArrV)
                     End Select
 
                     ImpTot += Scnnimp(i)
@@ -528,7 +528,7 @@ Public Class FAEP_ModelloRegistrazionePrimaNota
 
                     If basime(i) <> "R" Then
                         ImpApp -= Scnnimp(i)
-                        ImpAppVetta -= ScnnimpV(i)
+                        ImpAppV -= ScnnimpV(i)
                     End If
                 Next
 
@@ -616,10 +616,10 @@ Public Class FAEP_ModelloRegistrazionePrimaNota
             Loop
 
             'ABBATTO LE SCADENZE OLTRE LA DATA LIMITE
-            If nCodpaga <> "" Then
+            If dataLimite <> "" Then
                 For i As Integer = 1 To nrate
-                    If NTSCDate(DataScade(i)) > NTSCDate(nCodpaga) Then
-                        DataScade(i) = nCodpaga
+                    If NTSCDate(DataScade(i)) > NTSCDate(dataLimite) Then
+                        DataScade(i) = dataLimite
                     End If
                 Next
             End If
