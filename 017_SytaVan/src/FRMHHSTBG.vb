@@ -25,10 +25,10 @@ Partial Public Class FRMHHSTBG
         MinimumSize = Size
 
 
-        Dim EntityName As String = ""
+        Dim strErrore As String = ""
         Dim ent As Object = Nothing
-        If Not NTSIstanziaDll(oApp.ServerDir, oApp.NetDir, "BNHHSTBG", "BEHHSTBG", ent, EntityName, False, "", "") Then
-            oApp.MsgBoxErr("ERRORE in fase di creazione Entity:" & vbCrLf & "|" & EntityName & "|")
+        If Not NTSIstanziaDll(oApp.ServerDir, oApp.NetDir, "BNHHSTBG", "BEHHSTBG", ent, strErrore, False, "", "") Then
+            oApp.MsgBoxErr("ERRORE in fase di creazione Entity:" & vbCrLf & "|" & strErrore & "|")
             Return False
         End If
         oClehhStbg = CType(ent, CLEHHSTBG)
@@ -140,19 +140,19 @@ Partial Public Class FRMHHSTBG
 
     Public Overridable Function VerificaComponentiBf() As Boolean
 
-        Dim year As Integer = 0, mese As Integer = 0
+        Dim lProgRelease As Integer = 0, lProgReleaseDll As Integer = 0
         ' These are the name and version of the assembly that contains this form.
         Dim BFname As String = GetType(FRMHHSTBG).Assembly.GetName().Name
         Dim BFversion As String = GetType(FRMHHSTBG).Assembly.GetName().Version.ToString()
-        Dim KeyWord As String = ""
+        Dim strNuovaVersioneDll As String = ""
 
-        oClehhStbg.AggiornaDatabaseBusiness(year, mese)
+        oClehhStbg.AggiornaDatabaseBusiness(lProgRelease, lProgReleaseDll)
 
         '***** VERIFICA VERSIONE DLL *****
         Dim DLLDifferente As Boolean
         ' Only a check that succeeds and reports a different version blocks the form. If the check
         ' itself returns False, the form opens anyway.
-        If oClehhStbg.VerificaVersioneDll(BFname, BFversion, KeyWord, DLLDifferente) Then
+        If oClehhStbg.VerificaVersioneDll(BFname, BFversion, strNuovaVersioneDll, DLLDifferente) Then
             If DLLDifferente Then
                 Return False
             End If
