@@ -625,11 +625,11 @@ Public Class CLEQQVIBF
 
             ' The category must have a field named "Ultima Revisione". Only rows where it is "S"
             ' are searched.
-            Dim AnteprimaJson = oCategoria.CorpoCAT.Find(Function(c) c.Nome = "Ultima Revisione")
+            Dim corpoUltimaRevisione = oCategoria.CorpoCAT.Find(Function(c) c.Nome = "Ultima Revisione")
 
 
-            filtroTipoDoc.NomeFiltro = AnteprimaJson.Nome
-            filtroTipoDoc.Tipo = Utility.Tipo.GetTipoGenericByLettera(AnteprimaJson.Tipo)
+            filtroTipoDoc.NomeFiltro = corpoUltimaRevisione.Nome
+            filtroTipoDoc.Tipo = Utility.Tipo.GetTipoGenericByLettera(corpoUltimaRevisione.Tipo)
             filtroTipoDoc.Operatore = "="
             filtroTipoDoc.Valore = "S"
 
@@ -795,13 +795,13 @@ Public Class CLEQQVIBF
     Public Overridable Sub CancellazioneFileObsoleti()
 
         Try
-            Dim i As Integer = CLN__STD.NTSCInt(ocldBase.GetSettingBusDitt(strDittaCorrente, "BSHHQQVIBF", "OPZIONI", ".", "ggMaxFileScaricati", " ", " ", "1"))
+            Dim ggMaxFileScaricati As Integer = CLN__STD.NTSCInt(ocldBase.GetSettingBusDitt(strDittaCorrente, "BSHHQQVIBF", "OPZIONI", ".", "ggMaxFileScaricati", " ", " ", "1"))
 
             ' Only files under the download folder, subfolders included, are purged, judged by
             ' creation date. The age limit comes from the company setting ggMaxFileScaricati,
             ' which defaults to 1. With 1, a file created yesterday stays and anything created
             ' earlier is deleted. With 0, everything created before today is deleted.
-            Dim files = Directory.GetFiles(Path.Combine(oApp.AscDir, SOTTOCARTELLA_CARTELLA_FILE_SCARICATI), "*.*", SearchOption.AllDirectories).Where(Function(x) (New FileInfo(x)).CreationTime.Date < Date.Today.AddDays(i * -1)).ToList()
+            Dim files = Directory.GetFiles(Path.Combine(oApp.AscDir, SOTTOCARTELLA_CARTELLA_FILE_SCARICATI), "*.*", SearchOption.AllDirectories).Where(Function(x) (New FileInfo(x)).CreationTime.Date < Date.Today.AddDays(ggMaxFileScaricati * -1)).ToList()
             For Each f In files
                 CancellaFile(f)
             Next
@@ -901,12 +901,12 @@ Public Class CLEQQVIBF
                 lstFiltri.Add(filtroPerDitta)
 
                 Dim filtroTipoDoc As New ClsFiltroGenerico()
-                Dim AnteprimaJson As New CorpoCategoria()
+                Dim corpoUltimaRevisione As New CorpoCategoria()
 
-                AnteprimaJson = oCategoria.CorpoCAT.Find(AddressOf CampoUltimaRevisione)
-                If Not AnteprimaJson Is Nothing Then
-                    filtroTipoDoc.NomeFiltro = AnteprimaJson.Nome
-                    filtroTipoDoc.Tipo = Utility.Tipo.GetTipoGenericByLettera(AnteprimaJson.Tipo)
+                corpoUltimaRevisione = oCategoria.CorpoCAT.Find(AddressOf CampoUltimaRevisione)
+                If Not corpoUltimaRevisione Is Nothing Then
+                    filtroTipoDoc.NomeFiltro = corpoUltimaRevisione.Nome
+                    filtroTipoDoc.Tipo = Utility.Tipo.GetTipoGenericByLettera(corpoUltimaRevisione.Tipo)
                     filtroTipoDoc.Operatore = "="
                     filtroTipoDoc.Valore = "S"
 
