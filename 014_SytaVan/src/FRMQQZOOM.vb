@@ -365,7 +365,7 @@ Public Class FRMQQZOOM
 
     Public Overridable Sub cmdRicerca_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdRicerca.Click
         Dim i As Integer
-        Dim ValueColumnHltb As Integer = 0
+        Dim larghezzaAltreColonne As Integer = 0
         Try
             dsHltb.Clear()
             ' Optimistic mode wraps the text in stars, unless a single-row pick was asked for.
@@ -443,11 +443,11 @@ Public Class FRMQQZOOM
             For i = dsHltb.Tables(0).Columns.Count - 1 To 0 Step -1
                 AggiungiColonna(dsHltb.Tables(0).Columns(i).ColumnName, i, dsHltb.Tables(0).Columns.Count)
                 If i <> 0 Then
-                    ValueColumnHltb = ValueColumnHltb + ArrCol(i).Width
+                    larghezzaAltreColonne = larghezzaAltreColonne + ArrCol(i).Width
                 Else
                     ' The first column takes the width the others leave free, less 40. With a grid
                     ' 397 wide and 4 columns of about 99 each, it gets 397 - 297 - 40 = 60.
-                    ArrCol(i).Width = grZoom.Width - ValueColumnHltb - 40
+                    ArrCol(i).Width = grZoom.Width - larghezzaAltreColonne - 40
                 End If
             Next i
             If b_MultiSelezione Then
