@@ -630,7 +630,7 @@ Public Class FAEP_ModelloRegistrazionePrimaNota
                 ' Dates are kept as short-date strings in the current culture and parsed back
                 ' here, so both steps must use the same format.
                 faeScad.Data = NTSCDate(DataScade(i))
-                faeScad.Importo = NTSCDec(Scnnimp(i))
+                faeScad.Importo = Scnnimp(i)
                 faeScad.Iban_Pref = dttTabPaga.Rows(0)("an_prefiban").ToString
                 faeScad.Iban_Cin = dttTabPaga.Rows(0)("an_cin").ToString
                 faeScad.Iban_Abi = dttTabPaga.Rows(0)("an_abi").ToString
@@ -641,7 +641,7 @@ Public Class FAEP_ModelloRegistrazionePrimaNota
                 faeScad.BancaDescr2 = dttTabPaga.Rows(0)("an_banc1").ToString
 
                 faeScad.CodicePagamento = ncodpagarel
-                faeScad.TipoPagamento = NTSCInt(TipoPaga(i))
+                faeScad.TipoPagamento = TipoPaga(i)
                 faeScad.SottotipoPagamento = Nassorel
 
                 Scadenze.Add(faeScad)

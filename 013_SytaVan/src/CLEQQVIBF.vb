@@ -454,7 +454,7 @@ Public Class CLEQQVIBF
             If Busweb Then
                 ' For example, "flt" with table 2, name "Data doc.", category 5 and field 7 gives
                 ' "flt_2_Data_doc__5_7".
-                Return CStr(prefisso & "_" & corpoCategoria.CodTabella.ToString() & "_" & corpoCategoria.Nome & "_" & corpoCategoria.CodCategoria.ToString() & "_" & corpoCategoria.CodCampo.ToString()).Replace("!", "_").Replace(".", "_").Replace(" ", "_")
+                Return (prefisso & "_" & corpoCategoria.CodTabella.ToString() & "_" & corpoCategoria.Nome & "_" & corpoCategoria.CodCategoria.ToString() & "_" & corpoCategoria.CodCampo.ToString()).Replace("!", "_").Replace(".", "_").Replace(" ", "_")
             Else
                 Return prefisso & "_" & corpoCategoria.CodTabella.ToString() & "_" & corpoCategoria.Nome & "_" & corpoCategoria.CodCategoria.ToString() & "_" & corpoCategoria.CodCampo.ToString()
             End If

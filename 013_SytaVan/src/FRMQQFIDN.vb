@@ -443,10 +443,10 @@ Partial Public Class FRMQQFIDN
                             cmb = CType(Me.pnTop.Controls(cmb.Name), NTSComboBox)
                             ' An "IN" operator is shown as the empty operator. Any other operator
                             ' is selected by value, so it has to match a "cod" of the combo table.
-                            If filtro.Operatore.ToString.Trim.ToUpper = "IN" Then
+                            If filtro.Operatore.Trim.ToUpper = "IN" Then
                                 cmb.SelectedValue = ""
                             Else
-                                cmb.SelectedValue = filtro.Operatore.ToString
+                                cmb.SelectedValue = filtro.Operatore
                             End If
 
                         End If

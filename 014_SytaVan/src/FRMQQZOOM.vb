@@ -522,8 +522,8 @@ Public Class FRMQQZOOM
                 Dim dati() As String
                 For j As Integer = 0 To arrDescrizioniColonnePersonalizzate.Length - 1
                     dati = Split(arrDescrizioniColonnePersonalizzate(j), "|")
-                    If NameCol.ToLower = dati(0).ToString.ToLower Then
-                        ArrCol(i).Caption = dati(1).ToString
+                    If NameCol.ToLower = dati(0).ToLower Then
+                        ArrCol(i).Caption = dati(1)
                     End If
                 Next
             End If
