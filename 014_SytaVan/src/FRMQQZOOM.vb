@@ -539,8 +539,7 @@ Public Class FRMQQZOOM
             Next
         End If
 
-        Dim dec As Decimal = CLN__STD.NTSCDec(grZoom.Width) / numCol
-        ArrCol(i).Width = CLN__STD.NTSCInt(dec)
+        ArrCol(i).Width = CLN__STD.NTSCInt(CLN__STD.NTSCDec(grZoom.Width) / numCol)
 
         If NameCol <> "selezionants" Then ArrCol(i).Enabled = False
 
