@@ -217,9 +217,9 @@ Public Class FRMQQZOOM
             If e.KeyValue > 40 And e.KeyValue < 127 And grvZoom.Focused Then
                 edDescr.Focus()
                 edDescr.SelectAll()
-                If e.KeyValue >= 96 And e.KeyValue <= 105 Then
+                If e.KeyValue >= Keys.NumPad0 And e.KeyValue <= Keys.NumPad9 Then
                     edDescr.Text = e.KeyCode.ToString.Substring(6)
-                ElseIf e.KeyValue >= 48 And e.KeyValue <= 57 Then
+                ElseIf e.KeyValue >= Keys.D0 And e.KeyValue <= Keys.D9 Then
                     edDescr.Text = e.KeyCode.ToString.Substring(1)
                 Else
                     edDescr.Text = e.KeyCode.ToString

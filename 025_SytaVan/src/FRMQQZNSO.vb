@@ -238,7 +238,7 @@ Partial Public Class FRMQQZNSO
            If grvZoom.NTSGetCurrentDataRow Is Nothing Then Exit Sub
            ' Statuses 3 and 4 are evaded or closed orders, and they must never be returned to the
            ' caller.
-           If NTSCInt(grvZoom.NTSGetCurrentDataRow("or_id_stato")) = 3 Or NTSCInt(grvZoom.NTSGetCurrentDataRow("or_id_stato")) = 4 Then
+           If NTSCInt(grvZoom.NTSGetCurrentDataRow("or_id_stato")) = CLDHHBUSF.StatoNSO.EVASO Or NTSCInt(grvZoom.NTSGetCurrentDataRow("or_id_stato")) = CLDHHBUSF.StatoNSO.CHIUSO_A_SALDO Then
                oApp.MsgBoxExclamation("Non è possibile selezionare un ordine Evaso o Chiuso a saldo")
                Exit Sub
            End If
