@@ -17,7 +17,7 @@ Partial Public Class FRMHHSTBG
         Else
             DittaCorrente = oApp.Ditta
         End If
-        GctlTipoDoc = "" & "" & ""
+        GctlTipoDoc = ""
         ' ***************************************************************
 
         Call InitializeComponent()
