@@ -217,9 +217,9 @@ Public Class FRMQQZOOM
             If e.KeyValue > 40 And e.KeyValue < 127 And grvZoom.Focused Then
                 edDescr.Focus()
                 edDescr.SelectAll()
-                If e.KeyValue >= 96 And e.KeyValue <= 105 Then
+                If e.KeyValue >= Keys.NumPad0 And e.KeyValue <= Keys.NumPad9 Then
                     edDescr.Text = e.KeyCode.ToString.Substring(6)
-                ElseIf e.KeyValue >= 48 And e.KeyValue <= 57 Then
+                ElseIf e.KeyValue >= Keys.D0 And e.KeyValue <= Keys.D9 Then
                     edDescr.Text = e.KeyCode.ToString.Substring(1)
                 Else
                     edDescr.Text = e.KeyCode.ToString
@@ -365,7 +365,7 @@ Public Class FRMQQZOOM
 
     Public Overridable Sub cmdRicerca_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdRicerca.Click
         Dim i As Integer
-        Dim ValueColumnHltb As Integer = 0
+        Dim larghezzaAltreColonne As Integer = 0
         Try
             dsHltb.Clear()
             ' Optimistic mode wraps the text in stars, unless a single-row pick was asked for.
@@ -443,11 +443,11 @@ Public Class FRMQQZOOM
             For i = dsHltb.Tables(0).Columns.Count - 1 To 0 Step -1
                 AggiungiColonna(dsHltb.Tables(0).Columns(i).ColumnName, i, dsHltb.Tables(0).Columns.Count)
                 If i <> 0 Then
-                    ValueColumnHltb = ValueColumnHltb + ArrCol(i).Width
+                    larghezzaAltreColonne = larghezzaAltreColonne + ArrCol(i).Width
                 Else
                     ' The first column takes the width the others leave free, less 40. With a grid
                     ' 397 wide and 4 columns of about 99 each, it gets 397 - 297 - 40 = 60.
-                    ArrCol(i).Width = grZoom.Width - ValueColumnHltb - 40
+                    ArrCol(i).Width = grZoom.Width - larghezzaAltreColonne - 40
                 End If
             Next i
             If b_MultiSelezione Then
@@ -522,8 +522,8 @@ Public Class FRMQQZOOM
                 Dim dati() As String
                 For j As Integer = 0 To arrDescrizioniColonnePersonalizzate.Length - 1
                     dati = Split(arrDescrizioniColonnePersonalizzate(j), "|")
-                    If NameCol.ToLower = dati(0).ToString.ToLower Then
-                        ArrCol(i).Caption = dati(1).ToString
+                    If NameCol.ToLower = dati(0).ToLower Then
+                        ArrCol(i).Caption = dati(1)
                     End If
                 Next
             End If
@@ -539,8 +539,7 @@ Public Class FRMQQZOOM
             Next
         End If
 
-        Dim dec As Decimal = CLN__STD.NTSCDec(grZoom.Width) / numCol
-        ArrCol(i).Width = CLN__STD.NTSCInt(dec)
+        ArrCol(i).Width = CLN__STD.NTSCInt(CLN__STD.NTSCDec(grZoom.Width) / numCol)
 
         If NameCol <> "selezionants" Then ArrCol(i).Enabled = False
 
