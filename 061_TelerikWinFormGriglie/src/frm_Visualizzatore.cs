@@ -742,15 +742,15 @@ namespace TelerikWinFormGriglie
 
             if (docCorrente != null)
             {
-                string pathZipFile = "";
-                string nomePathFolderTemp = "";
-                string nomePathFolderAssistente = "";
-                string nomePathFolderExport = "";
-                string path = "";
+                string pathLog = "";
+                string pathApp = "";
+                string nomeCompletoFileZip = "";
+                string nomeCompletoFileLog = "";
+                string cartellaDiBaseFileDaZippare = "";
                 string msg = "";
-                // Checks the zip prerequisites and yields the target path before any document is
+                // Checks the zip prerequisites and yields the base folder of the files before any document is
                 // filtered; on failure only a warning is shown.
-                if (!ClsZip.ControlliPreliminariZip("exportFile", out pathZipFile, out nomePathFolderTemp, out nomePathFolderAssistente, out nomePathFolderExport, out path, out msg))
+                if (!ClsZip.ControlliPreliminariZip("exportFile", out pathLog, out pathApp, out nomeCompletoFileZip, out nomeCompletoFileLog, out cartellaDiBaseFileDaZippare, out msg))
                 {
                     ClsException.GestException(msg, enumErrorType.ATTENZIONE, "btnExportAll_Click");
                     return;
@@ -828,7 +828,7 @@ namespace TelerikWinFormGriglie
                     return;
                 }
 
-                frm_ParametriZip fr = new frm_ParametriZip("", "", "exportFile.zip", "", path, lDocumenti);
+                frm_ParametriZip fr = new frm_ParametriZip("", "", "exportFile.zip", "", cartellaDiBaseFileDaZippare, lDocumenti);
                 fr.ShowDialog();
                 fr.Dispose();
 

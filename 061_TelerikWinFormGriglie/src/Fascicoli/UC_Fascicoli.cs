@@ -1556,24 +1556,24 @@ namespace TelerikWinFormGriglie.Fascicoli
 						return;
 					}
 
-					string _szRowsCount = "";
-					string _szQuery = "";
+					string _szPathLog = "";
+					string _szPathApp = "";
 					string _szMessaggioTemp = "";
-					string _szFileACaPol = "";
-					string _szDirectoryDestinazione = "";
-					string _szParametroZip = "";
+					string _szNomeCompletoFileZip = "";
+					string _szNomeCompletoFileLog = "";
+					string _szCartellaDiBaseFileDaZippare = "";
 					if (ClsZip.ControlliPreliminariZip(
 						fascicoloCorrente.Descrizione,
-						out _szRowsCount,
-						out _szQuery,
-						out _szFileACaPol,
-						out _szDirectoryDestinazione,
-						out _szParametroZip,
+						out _szPathLog,
+						out _szPathApp,
+						out _szNomeCompletoFileZip,
+						out _szNomeCompletoFileLog,
+						out _szCartellaDiBaseFileDaZippare,
 						out _szMessaggioTemp
 						))
 					{
 						//ecco la form di parametri zip
-						frm_ParametriZip frm = new frm_ParametriZip(_szRowsCount, _szQuery, _szFileACaPol, _szDirectoryDestinazione, _szParametroZip, corpiFas);
+						frm_ParametriZip frm = new frm_ParametriZip(_szPathLog, _szPathApp, _szNomeCompletoFileZip, _szNomeCompletoFileLog, _szCartellaDiBaseFileDaZippare, corpiFas);
 						frm.ShowDialog();
 						frm.Dispose();
 					}
