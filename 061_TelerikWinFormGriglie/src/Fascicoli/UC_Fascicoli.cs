@@ -696,8 +696,7 @@ namespace TelerikWinFormGriglie.Fascicoli
 
 		/// <summary>
 		/// Rebuilds the optional metadata rows below the designer fields, in the order Alfa, Int,
-		/// Decimal, DateTime. Fields whose label is null take no space. Note that y holds the
-		/// horizontal coordinate and x the vertical one.
+		/// Decimal, DateTime. Fields whose label is null take no space.
 		/// </summary>
 		private void CreateCampiAggiuntiviTestata()
 		{
@@ -709,8 +708,8 @@ namespace TelerikWinFormGriglie.Fascicoli
 			// Each visible field moves both columns down 29 px, the same step as the Riferimento
 			// rows (131, 160, 189). The first visible label sits at (20, 224) with its box at
 			// (141, 220), and the second at (20, 253) and (141, 249).
-			int y = 20;
-			int x = 195 + multiploQuotaSalto;
+			int labelX = 20;
+			int labelY = 195 + multiploQuotaSalto;
 			int textX = 141;
 			int textY = 191 + multiploQuotaSalto;
 
@@ -806,7 +805,7 @@ namespace TelerikWinFormGriglie.Fascicoli
 				#region ALFA
 				if (lblAlfa1 != null)
 				{
-					labelAlfa1.Location = new System.Drawing.Point(y, x);
+					labelAlfa1.Location = new System.Drawing.Point(labelX, labelY);
 					labelAlfa1.Text = lblAlfa1;
 					textAlfa1.Location = new System.Drawing.Point(textX, textY);
 					textAlfa1.Text = fascicoloCorrente.Alfa1;
@@ -814,13 +813,13 @@ namespace TelerikWinFormGriglie.Fascicoli
 					panel.Controls.Add(labelAlfa1);
 					panel.Controls.Add(textAlfa1);
 
-					x = x + multiploQuotaSalto;
+					labelY = labelY + multiploQuotaSalto;
 					textY = textY + multiploQuotaSalto;
 				}
 
 				if (lblAlfa2 != null)
 				{
-					labelAlfa2.Location = new System.Drawing.Point(y, x);
+					labelAlfa2.Location = new System.Drawing.Point(labelX, labelY);
 					labelAlfa2.Text = lblAlfa2;
 					textAlfa2.Location = new System.Drawing.Point(textX, textY);
 					textAlfa2.Text = fascicoloCorrente.Alfa2;
@@ -828,13 +827,13 @@ namespace TelerikWinFormGriglie.Fascicoli
 					panel.Controls.Add(labelAlfa2);
 					panel.Controls.Add(textAlfa2);
 
-					x = x + multiploQuotaSalto;
+					labelY = labelY + multiploQuotaSalto;
 					textY = textY + multiploQuotaSalto;
 				}
 
 				if (lblAlfa3 != null)
 				{
-					labelAlfa3.Location = new System.Drawing.Point(y, x);
+					labelAlfa3.Location = new System.Drawing.Point(labelX, labelY);
 					labelAlfa3.Text = lblAlfa3;
 					textAlfa3.Location = new System.Drawing.Point(textX, textY);
 					textAlfa3.Text = fascicoloCorrente.Alfa3;
@@ -842,13 +841,13 @@ namespace TelerikWinFormGriglie.Fascicoli
 					panel.Controls.Add(labelAlfa3);
 					panel.Controls.Add(textAlfa3);
 
-					x = x + multiploQuotaSalto;
+					labelY = labelY + multiploQuotaSalto;
 					textY = textY + multiploQuotaSalto;
 				}
 
 				if (lblAlfa4 != null)
 				{
-					labelAlfa4.Location = new System.Drawing.Point(y, x);
+					labelAlfa4.Location = new System.Drawing.Point(labelX, labelY);
 					labelAlfa4.Text = lblAlfa4;
 					textAlfa4.Location = new System.Drawing.Point(textX, textY);
 					textAlfa4.Text = fascicoloCorrente.Alfa4;
@@ -856,13 +855,13 @@ namespace TelerikWinFormGriglie.Fascicoli
 					panel.Controls.Add(labelAlfa4);
 					panel.Controls.Add(textAlfa4);
 
-					x = x + multiploQuotaSalto;
+					labelY = labelY + multiploQuotaSalto;
 					textY = textY + multiploQuotaSalto;
 				}
 
 				if (lblAlfa5 != null)
 				{
-					labelAlfa5.Location = new System.Drawing.Point(y, x);
+					labelAlfa5.Location = new System.Drawing.Point(labelX, labelY);
 					labelAlfa5.Text = lblAlfa5;
 					textAlfa5.Location = new System.Drawing.Point(textX, textY);
 					textAlfa5.Text = fascicoloCorrente.Alfa5;
@@ -870,13 +869,13 @@ namespace TelerikWinFormGriglie.Fascicoli
 					panel.Controls.Add(labelAlfa5);
 					panel.Controls.Add(textAlfa5);
 
-					x = x + multiploQuotaSalto;
+					labelY = labelY + multiploQuotaSalto;
 					textY = textY + multiploQuotaSalto;
 				}
 
 				if (lblAlfa6 != null)
 				{
-					labelAlfa6.Location = new System.Drawing.Point(y, x);
+					labelAlfa6.Location = new System.Drawing.Point(labelX, labelY);
 					labelAlfa6.Text = lblAlfa6;
 					textAlfa6.Location = new System.Drawing.Point(textX, textY);
 					textAlfa6.Text = fascicoloCorrente.Alfa6;
@@ -884,13 +883,13 @@ namespace TelerikWinFormGriglie.Fascicoli
 					panel.Controls.Add(labelAlfa6);
 					panel.Controls.Add(textAlfa6);
 
-					x = x + multiploQuotaSalto;
+					labelY = labelY + multiploQuotaSalto;
 					textY = textY + multiploQuotaSalto;
 				}
 
 				if (lblAlfa7 != null)
 				{
-					labelAlfa7.Location = new System.Drawing.Point(y, x);
+					labelAlfa7.Location = new System.Drawing.Point(labelX, labelY);
 					labelAlfa7.Text = lblAlfa7;
 					textAlfa7.Location = new System.Drawing.Point(textX, textY);
 					textAlfa7.Text = fascicoloCorrente.Alfa7;
@@ -898,7 +897,7 @@ namespace TelerikWinFormGriglie.Fascicoli
 					panel.Controls.Add(labelAlfa7);
 					panel.Controls.Add(textAlfa7);
 
-					x = x + multiploQuotaSalto;
+					labelY = labelY + multiploQuotaSalto;
 					textY = textY + multiploQuotaSalto;
 				}
 
@@ -908,7 +907,7 @@ namespace TelerikWinFormGriglie.Fascicoli
 
 				if (lblmskInt1 != null)
 				{
-					labelmskInt1.Location = new System.Drawing.Point(y, x);
+					labelmskInt1.Location = new System.Drawing.Point(labelX, labelY);
 					labelmskInt1.Text = lblmskInt1.ToString();
 					textmskInt1.Location = new System.Drawing.Point(textX, textY);
 					textmskInt1.Text = fascicoloCorrente.Int1.ToString();
@@ -917,13 +916,13 @@ namespace TelerikWinFormGriglie.Fascicoli
 					panel.Controls.Add(labelmskInt1);
 					panel.Controls.Add(textmskInt1);
 
-					x = x + multiploQuotaSalto;
+					labelY = labelY + multiploQuotaSalto;
 					textY = textY + multiploQuotaSalto;
 				}
 
 				if (lblmskInt2 != null)
 				{
-					labelmskInt2.Location = new System.Drawing.Point(y, x);
+					labelmskInt2.Location = new System.Drawing.Point(labelX, labelY);
 					labelmskInt2.Text = lblmskInt2.ToString();
 					textmskInt2.Location = new System.Drawing.Point(textX, textY);
 					textmskInt2.Text = fascicoloCorrente.Int2.ToString();
@@ -931,13 +930,13 @@ namespace TelerikWinFormGriglie.Fascicoli
 					panel.Controls.Add(labelmskInt2);
 					panel.Controls.Add(textmskInt2);
 
-					x = x + multiploQuotaSalto;
+					labelY = labelY + multiploQuotaSalto;
 					textY = textY + multiploQuotaSalto;
 				}
 
 				if (lblmskInt3 != null)
 				{
-					labelmskInt3.Location = new System.Drawing.Point(y, x);
+					labelmskInt3.Location = new System.Drawing.Point(labelX, labelY);
 					labelmskInt3.Text = lblmskInt3.ToString();
 					textmskInt3.Location = new System.Drawing.Point(textX, textY);
 					textmskInt3.Text = fascicoloCorrente.Int3.ToString();
@@ -947,13 +946,13 @@ namespace TelerikWinFormGriglie.Fascicoli
 					panel.Controls.Add(labelmskInt3);
 					panel.Controls.Add(textmskInt3);
 
-					x = x + multiploQuotaSalto;
+					labelY = labelY + multiploQuotaSalto;
 					textY = textY + multiploQuotaSalto;
 				}
 
 				if (lblmskInt4 != null)
 				{
-					labelmskInt4.Location = new System.Drawing.Point(y, x);
+					labelmskInt4.Location = new System.Drawing.Point(labelX, labelY);
 					labelmskInt4.Text = lblmskInt4.ToString();
 					textmskInt4.Location = new System.Drawing.Point(textX, textY);
 					textmskInt4.Text = fascicoloCorrente.Int4.ToString();
@@ -961,14 +960,14 @@ namespace TelerikWinFormGriglie.Fascicoli
 					panel.Controls.Add(labelmskInt4);
 					panel.Controls.Add(textmskInt4);
 
-					x = x + multiploQuotaSalto;
+					labelY = labelY + multiploQuotaSalto;
 					textY = textY + multiploQuotaSalto;
 				}
 
 
 				if (lblmskInt5 != null)
 				{
-					labelmskInt5.Location = new System.Drawing.Point(y, x);
+					labelmskInt5.Location = new System.Drawing.Point(labelX, labelY);
 					labelmskInt5.Text = lblmskInt5.ToString();
 					textmskInt5.Location = new System.Drawing.Point(textX, textY);
 					textmskInt5.Text = fascicoloCorrente.Int5.ToString();
@@ -977,13 +976,13 @@ namespace TelerikWinFormGriglie.Fascicoli
 					panel.Controls.Add(textmskInt5);
 
 
-					x = x + multiploQuotaSalto;
+					labelY = labelY + multiploQuotaSalto;
 					textY = textY + multiploQuotaSalto;
 				}
 
 				if (lblmskInt6 != null)
 				{
-					labelmskInt6.Location = new System.Drawing.Point(y, x);
+					labelmskInt6.Location = new System.Drawing.Point(labelX, labelY);
 					labelmskInt6.Text = lblmskInt6.ToString();
 					textmskInt6.Location = new System.Drawing.Point(textX, textY);
 					textmskInt6.Text = fascicoloCorrente.Int6.ToString();
@@ -991,13 +990,13 @@ namespace TelerikWinFormGriglie.Fascicoli
 					panel.Controls.Add(labelmskInt6);
 					panel.Controls.Add(textmskInt6);
 
-					x = x + multiploQuotaSalto;
+					labelY = labelY + multiploQuotaSalto;
 					textY = textY + multiploQuotaSalto;
 				}
 
 				if (lblmskInt7 != null)
 				{
-					labelmskInt7.Location = new System.Drawing.Point(y, x);
+					labelmskInt7.Location = new System.Drawing.Point(labelX, labelY);
 					labelmskInt7.Text = lblmskInt7.ToString();
 					textmskInt7.Location = new System.Drawing.Point(textX, textY);
 					textmskInt7.Text = fascicoloCorrente.Int7.ToString();
@@ -1006,7 +1005,7 @@ namespace TelerikWinFormGriglie.Fascicoli
 					panel.Controls.Add(labelmskInt7);
 					panel.Controls.Add(textmskInt7);
 
-					x = x + multiploQuotaSalto;
+					labelY = labelY + multiploQuotaSalto;
 					textY = textY + multiploQuotaSalto;
 				}
 
@@ -1016,7 +1015,7 @@ namespace TelerikWinFormGriglie.Fascicoli
 
 				if (lblmskDecimal1 != null)
 				{
-					labelmskDecimal1.Location = new System.Drawing.Point(y, x);
+					labelmskDecimal1.Location = new System.Drawing.Point(labelX, labelY);
 					labelmskDecimal1.Text = lblmskDecimal1.ToString();
 					textmskDecimal1.Location = new System.Drawing.Point(textX, textY);
 					textmskDecimal1.Text = fascicoloCorrente.Decimal1.ToString();
@@ -1025,13 +1024,13 @@ namespace TelerikWinFormGriglie.Fascicoli
 					panel.Controls.Add(labelmskDecimal1);
 					panel.Controls.Add(textmskDecimal1);
 
-					x = x + multiploQuotaSalto;
+					labelY = labelY + multiploQuotaSalto;
 					textY = textY + multiploQuotaSalto;
 				}
 
 				if (lblmskDecimal2 != null)
 				{
-					labelmskDecimal2.Location = new System.Drawing.Point(y, x);
+					labelmskDecimal2.Location = new System.Drawing.Point(labelX, labelY);
 					labelmskDecimal2.Text = lblmskDecimal2.ToString();
 					textmskDecimal2.Location = new System.Drawing.Point(textX, textY);
 					textmskDecimal2.Text = fascicoloCorrente.Decimal2.ToString();
@@ -1039,13 +1038,13 @@ namespace TelerikWinFormGriglie.Fascicoli
 					panel.Controls.Add(labelmskDecimal2);
 					panel.Controls.Add(textmskDecimal2);
 
-					x = x + multiploQuotaSalto;
+					labelY = labelY + multiploQuotaSalto;
 					textY = textY + multiploQuotaSalto;
 				}
 
 				if (lblmskDecimal3 != null)
 				{
-					labelmskDecimal3.Location = new System.Drawing.Point(y, x);
+					labelmskDecimal3.Location = new System.Drawing.Point(labelX, labelY);
 					labelmskDecimal3.Text = lblmskDecimal3.ToString();
 					textmskDecimal3.Location = new System.Drawing.Point(textX, textY);
 					textmskDecimal3.Text = fascicoloCorrente.Decimal3.ToString();
@@ -1053,13 +1052,13 @@ namespace TelerikWinFormGriglie.Fascicoli
 					panel.Controls.Add(labelmskDecimal3);
 					panel.Controls.Add(textmskDecimal3);
 
-					x = x + multiploQuotaSalto;
+					labelY = labelY + multiploQuotaSalto;
 					textY = textY + multiploQuotaSalto;
 				}
 
 				if (lblmskDecimal4 != null)
 				{
-					labelmskDecimal4.Location = new System.Drawing.Point(y, x);
+					labelmskDecimal4.Location = new System.Drawing.Point(labelX, labelY);
 					labelmskDecimal4.Text = lblmskDecimal4.ToString();
 					textmskDecimal4.Location = new System.Drawing.Point(textX, textY);
 					textmskDecimal4.Text = fascicoloCorrente.Decimal4.ToString();
@@ -1067,14 +1066,14 @@ namespace TelerikWinFormGriglie.Fascicoli
 					panel.Controls.Add(labelmskDecimal4);
 					panel.Controls.Add(textmskDecimal4);
 
-					x = x + multiploQuotaSalto;
+					labelY = labelY + multiploQuotaSalto;
 					textY = textY + multiploQuotaSalto;
 
 				}
 
 				if (lblmskDecimal5 != null)
 				{
-					labelmskDecimal5.Location = new System.Drawing.Point(y, x);
+					labelmskDecimal5.Location = new System.Drawing.Point(labelX, labelY);
 					labelmskDecimal5.Text = lblmskDecimal5.ToString();
 					textmskDecimal5.Location = new System.Drawing.Point(textX, textY);
 					textmskDecimal5.Text = fascicoloCorrente.Decimal5.ToString();
@@ -1082,13 +1081,13 @@ namespace TelerikWinFormGriglie.Fascicoli
 					panel.Controls.Add(labelmskDecimal5);
 					panel.Controls.Add(textmskDecimal5);
 
-					x = x + multiploQuotaSalto;
+					labelY = labelY + multiploQuotaSalto;
 					textY = textY + multiploQuotaSalto;
 				}
 
 				if (lblmskDecimal6 != null)
 				{
-					labelmskDecimal6.Location = new System.Drawing.Point(y, x);
+					labelmskDecimal6.Location = new System.Drawing.Point(labelX, labelY);
 					labelmskDecimal6.Text = lblmskDecimal6.ToString();
 					textmskDecimal6.Location = new System.Drawing.Point(textX, textY);
 					textmskDecimal6.Text = fascicoloCorrente.Decimal6.ToString();
@@ -1096,13 +1095,13 @@ namespace TelerikWinFormGriglie.Fascicoli
 					panel.Controls.Add(labelmskDecimal6);
 					panel.Controls.Add(textmskDecimal6);
 
-					x = x + multiploQuotaSalto;
+					labelY = labelY + multiploQuotaSalto;
 					textY = textY + multiploQuotaSalto;
 				}
 
 				if (lblmskDecimal7 != null)
 				{
-					labelmskDecimal7.Location = new System.Drawing.Point(y, x);
+					labelmskDecimal7.Location = new System.Drawing.Point(labelX, labelY);
 					labelmskDecimal7.Text = lblmskDecimal7.ToString();
 					textmskDecimal7.Location = new System.Drawing.Point(textX, textY);
 					textmskDecimal7.Text = fascicoloCorrente.Decimal7.ToString();
@@ -1110,7 +1109,7 @@ namespace TelerikWinFormGriglie.Fascicoli
 					panel.Controls.Add(labelmskDecimal7);
 					panel.Controls.Add(textmskDecimal7);
 
-					x = x + multiploQuotaSalto;
+					labelY = labelY + multiploQuotaSalto;
 					textY = textY + multiploQuotaSalto;
 				}
 
@@ -1120,7 +1119,7 @@ namespace TelerikWinFormGriglie.Fascicoli
 
 				if (lblDateTime1 != null)
 				{
-					labelDateTime1.Location = new System.Drawing.Point(y, x);
+					labelDateTime1.Location = new System.Drawing.Point(labelX, labelY);
 					labelDateTime1.Text = lblDateTime1.ToString();
 					textDateTime1.Location = new System.Drawing.Point(textX, textY);
 					// A null date gives an empty string here, which ReadFascicolo maps back to
@@ -1132,13 +1131,13 @@ namespace TelerikWinFormGriglie.Fascicoli
 					panel.Controls.Add(labelDateTime1);
 					panel.Controls.Add(textDateTime1);
 
-					x = x + multiploQuotaSalto;
+					labelY = labelY + multiploQuotaSalto;
 					textY = textY + multiploQuotaSalto;
 				}
 
 				if (lblDateTime2 != null)
 				{
-					labelDateTime2.Location = new System.Drawing.Point(y, x);
+					labelDateTime2.Location = new System.Drawing.Point(labelX, labelY);
 					labelDateTime2.Text = lblDateTime2.ToString();
 					textDateTime2.Location = new System.Drawing.Point(textX, textY);
 					textDateTime2.Text = fascicoloCorrente.DateTime2.ToString();
@@ -1148,14 +1147,14 @@ namespace TelerikWinFormGriglie.Fascicoli
 					panel.Controls.Add(labelDateTime2);
 					panel.Controls.Add(textDateTime2);
 
-					x = x + multiploQuotaSalto;
+					labelY = labelY + multiploQuotaSalto;
 					textY = textY + multiploQuotaSalto;
 
 				}
 
 				if (lblDateTime3 != null)
 				{
-					labelDateTime3.Location = new System.Drawing.Point(y, x);
+					labelDateTime3.Location = new System.Drawing.Point(labelX, labelY);
 					labelDateTime3.Text = lblDateTime3.ToString();
 					textDateTime3.Location = new System.Drawing.Point(textX, textY);
 					textDateTime3.Text = fascicoloCorrente.DateTime3.ToString();
@@ -1164,14 +1163,14 @@ namespace TelerikWinFormGriglie.Fascicoli
 					panel.Controls.Add(labelDateTime3);
 					panel.Controls.Add(textDateTime3);
 
-					x = x + multiploQuotaSalto;
+					labelY = labelY + multiploQuotaSalto;
 					textY = textY + multiploQuotaSalto;
 
 				}
 
 				if (lblDateTime4 != null)
 				{
-					labelDateTime4.Location = new System.Drawing.Point(y, x);
+					labelDateTime4.Location = new System.Drawing.Point(labelX, labelY);
 					labelDateTime4.Text = lblDateTime4.ToString();
 					textDateTime4.Location = new System.Drawing.Point(textX, textY);
 					textDateTime4.Text = fascicoloCorrente.DateTime4.ToString();
@@ -1181,14 +1180,14 @@ namespace TelerikWinFormGriglie.Fascicoli
 					panel.Controls.Add(labelDateTime4);
 					panel.Controls.Add(textDateTime4);
 
-					x = x + multiploQuotaSalto;
+					labelY = labelY + multiploQuotaSalto;
 					textY = textY + multiploQuotaSalto;
 
 				}
 
 				if (lblDateTime5 != null)
 				{
-					labelDateTime5.Location = new System.Drawing.Point(y, x);
+					labelDateTime5.Location = new System.Drawing.Point(labelX, labelY);
 					labelDateTime5.Text = lblDateTime5.ToString();
 					textDateTime5.Location = new System.Drawing.Point(textX, textY);
 					textDateTime5.Text = fascicoloCorrente.DateTime5.ToString();
@@ -1198,7 +1197,7 @@ namespace TelerikWinFormGriglie.Fascicoli
 					panel.Controls.Add(labelDateTime5);
 					panel.Controls.Add(textDateTime5);
 
-					x = x + multiploQuotaSalto;
+					labelY = labelY + multiploQuotaSalto;
 					textY = textY + multiploQuotaSalto;
 
 				}
