@@ -518,7 +518,7 @@ namespace TelerikWinFormGriglie
                     this.clsCat.UtenteVisibilita = ClsUtenteVisibilita.GetUtenteVisibilita(iCodCategoriaUtenteVisibilita);
                 }
                 this.clsCat.TestataCAT = null;
-                int a = 0;
+                int numCampoNuovo = 0;
                 List<CorpoCategoria> cpList = new List<CorpoCategoria>();
                 // In duplicate mode system fields are dropped, and the remaining fields are
                 // renumbered 1, 2, 3... in list order. Visibility entries follow their field to
@@ -530,16 +530,16 @@ namespace TelerikWinFormGriglie
                 {
                     if (!item.CampoDiSistema)
                     {
-                        a++; //num campo
+                        numCampoNuovo++; //num campo
                         if (this.clsCat.UtenteVisibilita != null && this.clsCat.UtenteVisibilita.Count > 0)
                         {
                             foreach (ClsUtenteVisibilita uv in this.clsCat.UtenteVisibilita.Where(x => (x.CodCampo == item.NumCampo) && (x.Copiato == false)).ToList())
                             {
-                                uv.CodCampo = a;
+                                uv.CodCampo = numCampoNuovo;
                                 uv.Copiato = true;
                             }
                         }
-                        item.NumCampo = a; //num campo
+                        item.NumCampo = numCampoNuovo; //num campo
                         // CodCategoria 0 marks the copied field as belonging to a category that
                         // has not been saved yet.
                         item.CodCategoria = 0;     //nuova categoria
@@ -616,7 +616,7 @@ namespace TelerikWinFormGriglie
                 }
 
 
-                string filtro = string.Empty;
+                string descrizioneCategoria = string.Empty;
                 if (this.bIsNuovo)
                 {
                     if (txtNomeCategoria.Text == null || txtNomeCategoria.Text.Equals(string.Empty))
@@ -624,7 +624,7 @@ namespace TelerikWinFormGriglie
                         ClsException.GestException(enumErrore.ErroreCampoRequisito, enumErrorType.ATTENZIONE);
                         return false;
                     }
-                    filtro = txtNomeCategoria.Text;
+                    descrizioneCategoria = txtNomeCategoria.Text;
                 }
                 else
                 {
@@ -633,17 +633,17 @@ namespace TelerikWinFormGriglie
                         ClsException.GestException(enumErrore.ErroreCampoRequisito, enumErrorType.ERRORE);
                         return false;
                     }
-                    filtro = cmbCategoria.SelectedItem.Text;
+                    descrizioneCategoria = cmbCategoria.SelectedItem.Text;
                     // The rename text is used only when Rinomina is ticked and the text is not
                     // blank. It is also ignored when it equals this exact placeholder; Equals is
                     // ordinal and case-sensitive.
                     if (this.chkRinomina.Checked && !string.IsNullOrEmpty(txtRinomina.Text.Trim()) && !txtRinomina.Text.Equals("Nuovo nome Categoria"))
                     {
-                        filtro = txtRinomina.Text;
+                        descrizioneCategoria = txtRinomina.Text;
                     }
                 }
 
-                clsCat.TestataCAT.Descrizione = filtro;
+                clsCat.TestataCAT.Descrizione = descrizioneCategoria;
                 clsCat.TestataCAT.Versioning = chkVersion.Checked;
 
                 // With no protocol type selected, the series and the change-protocol flag are
