@@ -308,10 +308,10 @@ namespace TelerikWinFormGriglie
 					colSerie.IsVisible = rigaBus.AmmetteSerie;
 				this.grdCategorieOggetti.Columns.Add(colSerie);
 
-				Telerik.WinControls.UI.GridViewTextBoxColumn colBoTesoreria = new Telerik.WinControls.UI.GridViewTextBoxColumn("Registro");
+				Telerik.WinControls.UI.GridViewTextBoxColumn colRegistro = new Telerik.WinControls.UI.GridViewTextBoxColumn("Registro");
 				if (rigaBus != null)
-					colBoTesoreria.IsVisible = rigaBus.AmmetteRegistro;
-				this.grdCategorieOggetti.Columns.Add(colBoTesoreria);
+					colRegistro.IsVisible = rigaBus.AmmetteRegistro;
+				this.grdCategorieOggetti.Columns.Add(colRegistro);
 
 				Telerik.WinControls.UI.GridViewCheckBoxColumn colArchAutomatica = new Telerik.WinControls.UI.GridViewCheckBoxColumn("ArchiviazioneAutomatica");
 				colArchAutomatica.HeaderText = "Arch. Autom.";
@@ -848,15 +848,15 @@ namespace TelerikWinFormGriglie
 		{
 			try
 			{
-				Telerik.WinControls.UI.GridViewSelectedRowsCollection selZone = this.grdCategorieOggetti.SelectedRows;
+				Telerik.WinControls.UI.GridViewSelectedRowsCollection righeSelezionate = this.grdCategorieOggetti.SelectedRows;
 
-				int numRighe = selZone.Count;
+				int numRighe = righeSelezionate.Count;
 
 				string sMessaggio = "Sei sicuro di voler eliminare le " + numRighe.ToString() + " righe selezionate? ";
 				if (numRighe > 0 && Lanveren.BusinessObject.Utilities.ClsMessaggioCustom.showOptionOKCancel(Lanveren.BusinessObject.Utilities.Utility.enumErrore.QUERY_NO_REVERSE, sMessaggio) == Lanveren.BusinessObject.Utilities.Utility.DialogResultBF.OK)
 				{
 					//ciclo su tutte le righe
-					foreach (Telerik.WinControls.UI.GridViewRowInfo gridViewRowInfo in selZone)
+					foreach (Telerik.WinControls.UI.GridViewRowInfo gridViewRowInfo in righeSelezionate)
 					{
 						Lanveren.BusinessObject.GestoreFramework.ClsTestaAssociazioneCategoriaGestionale classe = this.ValorizzaByRecordGriglia(gridViewRowInfo);
 						if (classe != null)
@@ -881,15 +881,15 @@ namespace TelerikWinFormGriglie
 		{
 			try
 			{
-				Telerik.WinControls.UI.GridViewSelectedRowsCollection selZone = this.grdCampi.SelectedRows;
+				Telerik.WinControls.UI.GridViewSelectedRowsCollection righeSelezionate = this.grdCampi.SelectedRows;
 
-				int numRighe = selZone.Count;
+				int numRighe = righeSelezionate.Count;
 
 				string sMessaggio = "Sei sicuro di voler eliminare le " + numRighe.ToString() + " righe campi selezionate? ";
 				if (numRighe > 0 && Lanveren.BusinessObject.Utilities.ClsMessaggioCustom.showOptionOKCancel(Lanveren.BusinessObject.Utilities.Utility.enumErrore.QUERY_NO_REVERSE, sMessaggio) == Lanveren.BusinessObject.Utilities.Utility.DialogResultBF.OK)
 				{
 					//ciclo su tutte le righe
-					foreach (Telerik.WinControls.UI.GridViewRowInfo gridViewRowInfo in selZone)
+					foreach (Telerik.WinControls.UI.GridViewRowInfo gridViewRowInfo in righeSelezionate)
 					{
 						Lanveren.BusinessObject.GestoreFramework.ClsCorpoAssociazioneCategoriaGestionale classe = this.ValorizzaCampiByRecordGriglia(gridViewRowInfo);
 						if (classe != null)
@@ -1233,7 +1233,7 @@ namespace TelerikWinFormGriglie
 							SeriePartenza = this.grdCategorieOggetti.SelectedRows[0].Cells["Serie"].Value.ToString();
 					}
 					Maschera.codiceOggetto = this.cmbOggettiBusiness.SelectedValue.ToString();
-					string PreparaAppoggio = Lanveren.BusinessObject.GestoreFramework.ClsFramework.AziendaBusiness;
+					string aziendaBusinessOriginale = Lanveren.BusinessObject.GestoreFramework.ClsFramework.AziendaBusiness;
 
 					// For PRIMA_NOTA the framework's global company is switched to the selected
 					// one while the dialog is open. It is put back on both normal exit paths.
@@ -1252,7 +1252,7 @@ namespace TelerikWinFormGriglie
 					// non si voleva effettuare nessuna operazione
 					if (PreparaSerieDest == string.Empty && PreparaRegistroDest == string.Empty && AziendaDestinazione == string.Empty)
 					{
-						Lanveren.BusinessObject.GestoreFramework.ClsFramework.AziendaBusiness = PreparaAppoggio;
+						Lanveren.BusinessObject.GestoreFramework.ClsFramework.AziendaBusiness = aziendaBusinessOriginale;
 						Maschera.Dispose();
 						return true;
 					}
@@ -1277,7 +1277,7 @@ namespace TelerikWinFormGriglie
 							Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(messaggioRisultato, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.INFORMAZIONE);
 						}
 					}
-					Lanveren.BusinessObject.GestoreFramework.ClsFramework.AziendaBusiness = PreparaAppoggio;
+					Lanveren.BusinessObject.GestoreFramework.ClsFramework.AziendaBusiness = aziendaBusinessOriginale;
 					Maschera.Dispose();
 				}
 				return true;
@@ -1305,7 +1305,7 @@ namespace TelerikWinFormGriglie
 				}
 				else
 				{
-					string PreparaAppoggioAzienda = Lanveren.BusinessObject.GestoreFramework.ClsFramework.AziendaBusiness;
+					string aziendaBusinessOriginale = Lanveren.BusinessObject.GestoreFramework.ClsFramework.AziendaBusiness;
 
 					Lanveren.BusinessObject.GestoreFramework.ClsFramework.AziendaBusiness = this.cmbAziendeBusiness.SelectedValue.ToString();
 
@@ -1322,7 +1322,7 @@ namespace TelerikWinFormGriglie
 					// non si voleva effettuare nessuna operazione
 					if (AziendaDestinazione == null)
 					{
-						Lanveren.BusinessObject.GestoreFramework.ClsFramework.AziendaBusiness = PreparaAppoggioAzienda;
+						Lanveren.BusinessObject.GestoreFramework.ClsFramework.AziendaBusiness = aziendaBusinessOriginale;
 						Maschera.Dispose();
 						return;
 					}
@@ -1344,7 +1344,7 @@ namespace TelerikWinFormGriglie
 							}
 						}
 					}
-					Lanveren.BusinessObject.GestoreFramework.ClsFramework.AziendaBusiness = PreparaAppoggioAzienda;
+					Lanveren.BusinessObject.GestoreFramework.ClsFramework.AziendaBusiness = aziendaBusinessOriginale;
 					Maschera.Dispose();
 				}
 			}
@@ -1486,10 +1486,10 @@ namespace TelerikWinFormGriglie
 				string codAzienda = this.cmbAziendeBusiness.SelectedValue.ToString();
 				string codOggetto = this.cmbOggettiBusiness.SelectedValue.ToString();
 
-				string app = "CONTROLLO CORRETTEZZA ASSOCIAZIONE CATEGORIA - OGGETTI GESTIONALE PER AZIENDA " + codAzienda + "; OGGETTO " + codOggetto;
+				string intestazioneLog = "CONTROLLO CORRETTEZZA ASSOCIAZIONE CATEGORIA - OGGETTI GESTIONALE PER AZIENDA " + codAzienda + "; OGGETTO " + codOggetto;
 				// Only this first write passes true; every later write in the check passes false.
 				// If it fails, the check stops before reading any data.
-				if (!Lanveren.BusinessObject.GestoreFiles.ClsGestoreFiles.CustomLog(" " + app + System.Environment.NewLine, true))
+				if (!Lanveren.BusinessObject.GestoreFiles.ClsGestoreFiles.CustomLog(" " + intestazioneLog + System.Environment.NewLine, true))
 				{
 					Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore.TEXTFILE_ERROR_CREATION_NO_EXIT, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.INFORMAZIONE);
 					return false;
