@@ -260,7 +260,7 @@ namespace TelerikWinFormGriglie
 				colTabelleGest.DisplayMember = "Codice";
 				colTabelleGest.AutoCompleteMode = AutoCompleteMode.Append;
 				colTabelleGest.Width = 150;
-				colTabelleGest.DataSource = objFiltro.GetAllTables(codAzienda.ToString(), true);
+				colTabelleGest.DataSource = objFiltro.GetAllTables(codAzienda, true);
 				this.grdCategorieOggetti.Columns.Add(colTabelleGest);
 
 				// If the object isn't in the loaded list, each column keeps its default

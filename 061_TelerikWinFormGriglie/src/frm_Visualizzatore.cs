@@ -659,7 +659,7 @@ namespace TelerikWinFormGriglie
             // Only the parameter value "S" (case-insensitive) checks the box; any other value
             // leaves the current state, so the Outlook constructors that already checked and
             // disabled it stay checked.
-            if (!string.IsNullOrEmpty(valParam) && valParam.ToString().ToUpper() == "S")
+            if (!string.IsNullOrEmpty(valParam) && valParam.ToUpper() == "S")
                 chkMantieniFile.Checked = true;
             
             //verifica se è il caso di abilitare la toolbar in base alle autorizzazioni

@@ -908,7 +908,7 @@ namespace TelerikWinFormGriglie.Fascicoli
 				if (lblmskInt1 != null)
 				{
 					labelmskInt1.Location = new System.Drawing.Point(labelX, labelY);
-					labelmskInt1.Text = lblmskInt1.ToString();
+					labelmskInt1.Text = lblmskInt1;
 					textmskInt1.Location = new System.Drawing.Point(textX, textY);
 					textmskInt1.Text = fascicoloCorrente.Int1.ToString();
 
@@ -923,7 +923,7 @@ namespace TelerikWinFormGriglie.Fascicoli
 				if (lblmskInt2 != null)
 				{
 					labelmskInt2.Location = new System.Drawing.Point(labelX, labelY);
-					labelmskInt2.Text = lblmskInt2.ToString();
+					labelmskInt2.Text = lblmskInt2;
 					textmskInt2.Location = new System.Drawing.Point(textX, textY);
 					textmskInt2.Text = fascicoloCorrente.Int2.ToString();
 
@@ -937,7 +937,7 @@ namespace TelerikWinFormGriglie.Fascicoli
 				if (lblmskInt3 != null)
 				{
 					labelmskInt3.Location = new System.Drawing.Point(labelX, labelY);
-					labelmskInt3.Text = lblmskInt3.ToString();
+					labelmskInt3.Text = lblmskInt3;
 					textmskInt3.Location = new System.Drawing.Point(textX, textY);
 					textmskInt3.Text = fascicoloCorrente.Int3.ToString();
 
@@ -953,7 +953,7 @@ namespace TelerikWinFormGriglie.Fascicoli
 				if (lblmskInt4 != null)
 				{
 					labelmskInt4.Location = new System.Drawing.Point(labelX, labelY);
-					labelmskInt4.Text = lblmskInt4.ToString();
+					labelmskInt4.Text = lblmskInt4;
 					textmskInt4.Location = new System.Drawing.Point(textX, textY);
 					textmskInt4.Text = fascicoloCorrente.Int4.ToString();
 
@@ -968,7 +968,7 @@ namespace TelerikWinFormGriglie.Fascicoli
 				if (lblmskInt5 != null)
 				{
 					labelmskInt5.Location = new System.Drawing.Point(labelX, labelY);
-					labelmskInt5.Text = lblmskInt5.ToString();
+					labelmskInt5.Text = lblmskInt5;
 					textmskInt5.Location = new System.Drawing.Point(textX, textY);
 					textmskInt5.Text = fascicoloCorrente.Int5.ToString();
 
@@ -983,7 +983,7 @@ namespace TelerikWinFormGriglie.Fascicoli
 				if (lblmskInt6 != null)
 				{
 					labelmskInt6.Location = new System.Drawing.Point(labelX, labelY);
-					labelmskInt6.Text = lblmskInt6.ToString();
+					labelmskInt6.Text = lblmskInt6;
 					textmskInt6.Location = new System.Drawing.Point(textX, textY);
 					textmskInt6.Text = fascicoloCorrente.Int6.ToString();
 
@@ -997,7 +997,7 @@ namespace TelerikWinFormGriglie.Fascicoli
 				if (lblmskInt7 != null)
 				{
 					labelmskInt7.Location = new System.Drawing.Point(labelX, labelY);
-					labelmskInt7.Text = lblmskInt7.ToString();
+					labelmskInt7.Text = lblmskInt7;
 					textmskInt7.Location = new System.Drawing.Point(textX, textY);
 					textmskInt7.Text = fascicoloCorrente.Int7.ToString();
 
@@ -1016,7 +1016,7 @@ namespace TelerikWinFormGriglie.Fascicoli
 				if (lblmskDecimal1 != null)
 				{
 					labelmskDecimal1.Location = new System.Drawing.Point(labelX, labelY);
-					labelmskDecimal1.Text = lblmskDecimal1.ToString();
+					labelmskDecimal1.Text = lblmskDecimal1;
 					textmskDecimal1.Location = new System.Drawing.Point(textX, textY);
 					textmskDecimal1.Text = fascicoloCorrente.Decimal1.ToString();
 
@@ -1031,7 +1031,7 @@ namespace TelerikWinFormGriglie.Fascicoli
 				if (lblmskDecimal2 != null)
 				{
 					labelmskDecimal2.Location = new System.Drawing.Point(labelX, labelY);
-					labelmskDecimal2.Text = lblmskDecimal2.ToString();
+					labelmskDecimal2.Text = lblmskDecimal2;
 					textmskDecimal2.Location = new System.Drawing.Point(textX, textY);
 					textmskDecimal2.Text = fascicoloCorrente.Decimal2.ToString();
 
@@ -1045,7 +1045,7 @@ namespace TelerikWinFormGriglie.Fascicoli
 				if (lblmskDecimal3 != null)
 				{
 					labelmskDecimal3.Location = new System.Drawing.Point(labelX, labelY);
-					labelmskDecimal3.Text = lblmskDecimal3.ToString();
+					labelmskDecimal3.Text = lblmskDecimal3;
 					textmskDecimal3.Location = new System.Drawing.Point(textX, textY);
 					textmskDecimal3.Text = fascicoloCorrente.Decimal3.ToString();
 
@@ -1059,7 +1059,7 @@ namespace TelerikWinFormGriglie.Fascicoli
 				if (lblmskDecimal4 != null)
 				{
 					labelmskDecimal4.Location = new System.Drawing.Point(labelX, labelY);
-					labelmskDecimal4.Text = lblmskDecimal4.ToString();
+					labelmskDecimal4.Text = lblmskDecimal4;
 					textmskDecimal4.Location = new System.Drawing.Point(textX, textY);
 					textmskDecimal4.Text = fascicoloCorrente.Decimal4.ToString();
 
@@ -1074,7 +1074,7 @@ namespace TelerikWinFormGriglie.Fascicoli
 				if (lblmskDecimal5 != null)
 				{
 					labelmskDecimal5.Location = new System.Drawing.Point(labelX, labelY);
-					labelmskDecimal5.Text = lblmskDecimal5.ToString();
+					labelmskDecimal5.Text = lblmskDecimal5;
 					textmskDecimal5.Location = new System.Drawing.Point(textX, textY);
 					textmskDecimal5.Text = fascicoloCorrente.Decimal5.ToString();
 
@@ -1088,7 +1088,7 @@ namespace TelerikWinFormGriglie.Fascicoli
 				if (lblmskDecimal6 != null)
 				{
 					labelmskDecimal6.Location = new System.Drawing.Point(labelX, labelY);
-					labelmskDecimal6.Text = lblmskDecimal6.ToString();
+					labelmskDecimal6.Text = lblmskDecimal6;
 					textmskDecimal6.Location = new System.Drawing.Point(textX, textY);
 					textmskDecimal6.Text = fascicoloCorrente.Decimal6.ToString();
 
@@ -1102,7 +1102,7 @@ namespace TelerikWinFormGriglie.Fascicoli
 				if (lblmskDecimal7 != null)
 				{
 					labelmskDecimal7.Location = new System.Drawing.Point(labelX, labelY);
-					labelmskDecimal7.Text = lblmskDecimal7.ToString();
+					labelmskDecimal7.Text = lblmskDecimal7;
 					textmskDecimal7.Location = new System.Drawing.Point(textX, textY);
 					textmskDecimal7.Text = fascicoloCorrente.Decimal7.ToString();
 
@@ -1120,7 +1120,7 @@ namespace TelerikWinFormGriglie.Fascicoli
 				if (lblDateTime1 != null)
 				{
 					labelDateTime1.Location = new System.Drawing.Point(labelX, labelY);
-					labelDateTime1.Text = lblDateTime1.ToString();
+					labelDateTime1.Text = lblDateTime1;
 					textDateTime1.Location = new System.Drawing.Point(textX, textY);
 					// A null date gives an empty string here, which ReadFascicolo maps back to
 					// null.
@@ -1138,7 +1138,7 @@ namespace TelerikWinFormGriglie.Fascicoli
 				if (lblDateTime2 != null)
 				{
 					labelDateTime2.Location = new System.Drawing.Point(labelX, labelY);
-					labelDateTime2.Text = lblDateTime2.ToString();
+					labelDateTime2.Text = lblDateTime2;
 					textDateTime2.Location = new System.Drawing.Point(textX, textY);
 					textDateTime2.Text = fascicoloCorrente.DateTime2.ToString();
 
@@ -1155,7 +1155,7 @@ namespace TelerikWinFormGriglie.Fascicoli
 				if (lblDateTime3 != null)
 				{
 					labelDateTime3.Location = new System.Drawing.Point(labelX, labelY);
-					labelDateTime3.Text = lblDateTime3.ToString();
+					labelDateTime3.Text = lblDateTime3;
 					textDateTime3.Location = new System.Drawing.Point(textX, textY);
 					textDateTime3.Text = fascicoloCorrente.DateTime3.ToString();
 
@@ -1171,7 +1171,7 @@ namespace TelerikWinFormGriglie.Fascicoli
 				if (lblDateTime4 != null)
 				{
 					labelDateTime4.Location = new System.Drawing.Point(labelX, labelY);
-					labelDateTime4.Text = lblDateTime4.ToString();
+					labelDateTime4.Text = lblDateTime4;
 					textDateTime4.Location = new System.Drawing.Point(textX, textY);
 					textDateTime4.Text = fascicoloCorrente.DateTime4.ToString();
 
@@ -1188,7 +1188,7 @@ namespace TelerikWinFormGriglie.Fascicoli
 				if (lblDateTime5 != null)
 				{
 					labelDateTime5.Location = new System.Drawing.Point(labelX, labelY);
-					labelDateTime5.Text = lblDateTime5.ToString();
+					labelDateTime5.Text = lblDateTime5;
 					textDateTime5.Location = new System.Drawing.Point(textX, textY);
 					textDateTime5.Text = fascicoloCorrente.DateTime5.ToString();
 
@@ -1461,7 +1461,7 @@ namespace TelerikWinFormGriglie.Fascicoli
 				Lanveren.BusinessObject.GestoreFramework.ClsFramework.Login, out _sValore);
 			fascicoloCorrente.DataApertura = System.Convert.ToDateTime("01/01/1900");
 
-			if (!string.IsNullOrEmpty(_sValore) && _sValore.ToString().ToUpper() == "S")
+			if (!string.IsNullOrEmpty(_sValore) && _sValore.ToUpper() == "S")
 
 				fascicoloCorrente.DataApertura = DateTime.Today;
 
