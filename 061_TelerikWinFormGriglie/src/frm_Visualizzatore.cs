@@ -136,7 +136,7 @@ namespace TelerikWinFormGriglie
                 // an exception here is the only way to leave it false.
                 bRefreshCombo = false;
 
-                // 03/02/2014 34ujhge54 per visualziatore integrato in sdk senza info
+                // 03/02/2014 per visualziatore integrato in sdk senza info
                 cmbCambiaCategoria.DisplayMember = "Descrizione";
                 cmbCambiaCategoria.ValueMember = "Codice";
                 // DisplayMember and ValueMember are set before DataSource so the bound items show
