@@ -136,7 +136,7 @@ namespace TelerikWinFormGriglie
                 // an exception here is the only way to leave it false.
                 bRefreshCombo = false;
 
-                // 03/02/2014 34ujhge54 per visualziatore integrato in sdk senza info
+                // 03/02/2014 per visualziatore integrato in sdk senza info
                 cmbCambiaCategoria.DisplayMember = "Descrizione";
                 cmbCambiaCategoria.ValueMember = "Codice";
                 // DisplayMember and ValueMember are set before DataSource so the bound items show
@@ -659,7 +659,7 @@ namespace TelerikWinFormGriglie
             // Only the parameter value "S" (case-insensitive) checks the box; any other value
             // leaves the current state, so the Outlook constructors that already checked and
             // disabled it stay checked.
-            if (!string.IsNullOrEmpty(valParam) && valParam.ToString().ToUpper() == "S")
+            if (!string.IsNullOrEmpty(valParam) && valParam.ToUpper() == "S")
                 chkMantieniFile.Checked = true;
             
             //verifica se è il caso di abilitare la toolbar in base alle autorizzazioni
@@ -742,15 +742,15 @@ namespace TelerikWinFormGriglie
 
             if (docCorrente != null)
             {
-                string pathZipFile = "";
-                string nomePathFolderTemp = "";
-                string nomePathFolderAssistente = "";
-                string nomePathFolderExport = "";
-                string path = "";
+                string pathLog = "";
+                string pathApp = "";
+                string nomeCompletoFileZip = "";
+                string nomeCompletoFileLog = "";
+                string cartellaDiBaseFileDaZippare = "";
                 string msg = "";
-                // Checks the zip prerequisites and yields the target path before any document is
+                // Checks the zip prerequisites and yields the base folder of the files before any document is
                 // filtered; on failure only a warning is shown.
-                if (!ClsZip.ControlliPreliminariZip("exportFile", out pathZipFile, out nomePathFolderTemp, out nomePathFolderAssistente, out nomePathFolderExport, out path, out msg))
+                if (!ClsZip.ControlliPreliminariZip("exportFile", out pathLog, out pathApp, out nomeCompletoFileZip, out nomeCompletoFileLog, out cartellaDiBaseFileDaZippare, out msg))
                 {
                     ClsException.GestException(msg, enumErrorType.ATTENZIONE, "btnExportAll_Click");
                     return;
@@ -828,7 +828,7 @@ namespace TelerikWinFormGriglie
                     return;
                 }
 
-                frm_ParametriZip fr = new frm_ParametriZip("", "", "exportFile.zip", "", path, lDocumenti);
+                frm_ParametriZip fr = new frm_ParametriZip("", "", "exportFile.zip", "", cartellaDiBaseFileDaZippare, lDocumenti);
                 fr.ShowDialog();
                 fr.Dispose();
 
