@@ -14,9 +14,7 @@ namespace Lanveren.Model.DB
 		{
 			// Each getter below runs its own query for the whole Parametri collection and uses
 			// only the first row. Calling several of them costs one round trip each.
-			Parametri_Query _Parametri = new Parametri_Query();
-
-			Parametri_Collection _collPar = _Parametri.GetCollection();
+			Parametri_Collection _collPar = new Parametri_Query().GetCollection();
 			// When there is no row, the ref arguments keep whatever the caller passed in. When
 			// there is a row, only non-null columns overwrite them. The method always returns true
 			// and never writes Errore.
@@ -57,9 +55,7 @@ namespace Lanveren.Model.DB
 		{
 			bool _PAT_SICUREZZA_ABILITATA = false;
 			
-			Parametri_Query _Parametri = new Parametri_Query();
-			
-			Parametri_Collection _collPar = _Parametri.GetCollection();
+			Parametri_Collection _collPar = new Parametri_Query().GetCollection();
 			if (_collPar.Count > 0)
 			{
 				// Only an exact, case-sensitive "S" enables the option. "s", "Y", null and a
@@ -80,9 +76,7 @@ namespace Lanveren.Model.DB
 			// NULL.
 			string _PAT_UTENTE_SICUREZZA = "";
 			
-			Parametri_Query _Parametri = new Parametri_Query();
-			
-			Parametri_Collection _collPar = _Parametri.GetCollection();
+			Parametri_Collection _collPar = new Parametri_Query().GetCollection();
 			if (_collPar.Count > 0)
 			{
 				if (_collPar[0].SicurezzaUtente != null)
@@ -101,9 +95,7 @@ namespace Lanveren.Model.DB
 			// NULL.
 			string _PAT_PASSWORD_SICUREZZA = "";
 			
-			Parametri_Query _Parametri = new Parametri_Query();
-			
-			Parametri_Collection _collPar = _Parametri.GetCollection();
+			Parametri_Collection _collPar = new Parametri_Query().GetCollection();
 			if (_collPar.Count > 0)
 			{
 				if (_collPar[0].SicurezzaPassword != null)
@@ -122,9 +114,7 @@ namespace Lanveren.Model.DB
 			// NULL.
 			string _PAT_DOMINIO_SICUREZZA = "";
 			
-			Parametri_Query _Parametri = new Parametri_Query();
-			
-			Parametri_Collection _collPar = _Parametri.GetCollection();
+			Parametri_Collection _collPar = new Parametri_Query().GetCollection();
 			if (_collPar.Count > 0)
 			{
 				if (_collPar[0].SicurezzaDominio != null)
@@ -139,9 +129,7 @@ namespace Lanveren.Model.DB
 		// funzione che restituisce il parametro MantieniNomeFileOriginaleInRevisione
 		public static string GetMantieniNomeFileOriginaleInRevisione()
 		{
-			Parametri_Query _Parametri = new Parametri_Query();
-			
-			Parametri_Collection _collPar = _Parametri.GetCollection();
+			Parametri_Collection _collPar = new Parametri_Query().GetCollection();
 			if (_collPar.Count > 0)
 			{
 				// Unlike the getters above, this one passes a null column through as null. It
@@ -160,9 +148,7 @@ namespace Lanveren.Model.DB
 		/// </summary>
 		public static int? GetTopGriglia()
 		{
-			Parametri_Query _Parametri = new Parametri_Query();
-
-			Parametri_Collection _collPar = _Parametri.GetCollection();
+			Parametri_Collection _collPar = new Parametri_Query().GetCollection();
 			if (_collPar.Count > 0)
 			{
 				// With no value in the database this is 100, the constructor default, because
@@ -176,9 +162,7 @@ namespace Lanveren.Model.DB
 		// funzione che restituisce la categoria delle fatture passive
 		public static int GetidCategoriaFePassive()
 		{
-			Parametri_Query _Parametri = new Parametri_Query();
-
-			Parametri_Collection _collPar = _Parametri.GetCollection();
+			Parametri_Collection _collPar = new Parametri_Query().GetCollection();
 			// Both "no row" and "NULL column" collapse to 0, so 0 must not be a real category id.
 			if (_collPar.Count > 0 && _collPar[0].idCategoriaFePassive.HasValue)
 			{
@@ -191,9 +175,7 @@ namespace Lanveren.Model.DB
 		// funzione che restituisce la categoria delle notifiche passive
 		public static int GetidCategoriaNotifichePassive()
 		{
-			Parametri_Query _Parametri = new Parametri_Query();
-
-			Parametri_Collection _collPar = _Parametri.GetCollection();
+			Parametri_Collection _collPar = new Parametri_Query().GetCollection();
 			// Both "no row" and "NULL column" collapse to 0, so 0 must not be a real category id.
 			if (_collPar.Count > 0 && _collPar[0].idCategoriaNotifichePassive.HasValue)
 			{
@@ -210,9 +192,7 @@ namespace Lanveren.Model.DB
 			// ClsFunzioni.DequalifyPath before it is returned.
 			string _PATH_BASE = null;
 
-			Parametri_Query _Parametri = new Parametri_Query();
-
-			Parametri_Collection _collPar = _Parametri.GetCollection();
+			Parametri_Collection _collPar = new Parametri_Query().GetCollection();
 			if (_collPar.Count > 0)
 			{
 				_PATH_BASE = ClsFunzioni.DequalifyPath(_collPar[0].PathBaseFileIndicizzati);
@@ -230,9 +210,7 @@ namespace Lanveren.Model.DB
 			// constructor default.
 			int? _MaxFileIndicizzatiSuCartella = null;
 
-			Parametri_Query _Parametri = new Parametri_Query();
-
-			Parametri_Collection _collPar = _Parametri.GetCollection();
+			Parametri_Collection _collPar = new Parametri_Query().GetCollection();
 			if (_collPar.Count > 0)
 			{
 				_MaxFileIndicizzatiSuCartella = _collPar[0].MaxFileIndicizzatiSuCartella;
@@ -250,9 +228,7 @@ namespace Lanveren.Model.DB
 			// default.
 			string GetComprimiFileInArchiviazione = null;
 
-			Parametri_Query _Parametri = new Parametri_Query();
-
-			Parametri_Collection _collPar = _Parametri.GetCollection();
+			Parametri_Collection _collPar = new Parametri_Query().GetCollection();
 			if (_collPar.Count > 0)
 			{
 				GetComprimiFileInArchiviazione = _collPar[0].ComprimiFileInArchiviazione;
@@ -269,9 +245,7 @@ namespace Lanveren.Model.DB
 			// default.
 			int? _SogliaCompressione = null;
 
-			Parametri_Query _Parametri = new Parametri_Query();
-
-			Parametri_Collection _collPar = _Parametri.GetCollection();
+			Parametri_Collection _collPar = new Parametri_Query().GetCollection();
 			if (_collPar.Count > 0)
 			{
 				_SogliaCompressione = _collPar[0].SogliaCompressione;
@@ -288,9 +262,7 @@ namespace Lanveren.Model.DB
 			// default.
 			string _MessaggioCompressioneNonRiuscita = null;
 
-			Parametri_Query _Parametri = new Parametri_Query();
-
-			Parametri_Collection _collPar = _Parametri.GetCollection();
+			Parametri_Collection _collPar = new Parametri_Query().GetCollection();
 			if (_collPar.Count > 0)
 			{
 				_MessaggioCompressioneNonRiuscita = _collPar[0].MessaggioCompressioneNonRiuscita;
@@ -307,9 +279,7 @@ namespace Lanveren.Model.DB
 			// default.
 			string _ValidazioneUtentiBusiness = null;
 
-			Parametri_Query _Parametri = new Parametri_Query();
-
-			Parametri_Collection _collPar = _Parametri.GetCollection();
+			Parametri_Collection _collPar = new Parametri_Query().GetCollection();
 			if (_collPar.Count > 0)
 			{
 				_ValidazioneUtentiBusiness = _collPar[0].ValidazioneUtentiBusiness;
@@ -341,9 +311,7 @@ namespace Lanveren.Model.DB
 		{
 			// NN_VersioneComp maps a NULL column to 0. The result is 0 both for "no row" and for
 			// "no value".
-			Parametri_Query _Parametri = new Parametri_Query();
-
-			Parametri_Collection _collPar = _Parametri.GetCollection();
+			Parametri_Collection _collPar = new Parametri_Query().GetCollection();
 			if (_collPar.Count > 0)
 			{
 				return _collPar[0].NN_VersioneComp;
@@ -358,9 +326,7 @@ namespace Lanveren.Model.DB
 		{
 			// NN_Versione maps a NULL column to 0. The result is 0 both for "no row" and for "no
 			// value".
-			Parametri_Query _Parametri = new Parametri_Query();
-
-			Parametri_Collection _collPar = _Parametri.GetCollection();
+			Parametri_Collection _collPar = new Parametri_Query().GetCollection();
 			if (_collPar.Count > 0)
 			{
 				return _collPar[0].NN_Versione;
