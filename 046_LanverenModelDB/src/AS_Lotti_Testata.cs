@@ -2736,8 +2736,8 @@ namespace Lanveren.Model.DB
             SqlCommand cmd = new SqlCommand("select * from " +
           "  AS_Lotti_Testata where CodDescrittivo=@CodDescrittivo");
             cmd.Parameters.Add(new SqlParameter("@CodDescrittivo", s_retVal));
-            DataTable dtContoCampi = TnetSql.ExecuteReader(cmd);
-            if (dtContoCampi == null || dtContoCampi.Rows.Count == 0) return s_retVal;
+            DataTable dtStessaDescrizione = TnetSql.ExecuteReader(cmd);
+            if (dtStessaDescrizione == null || dtStessaDescrizione.Rows.Count == 0) return s_retVal;
 
             return GetDescrizioneLotto( sDesc,  (idPartenza+1));
         }
@@ -2765,8 +2765,8 @@ namespace Lanveren.Model.DB
             //         -Altrimenti usa la data primo documento
             //         -Errore se nessuno dei due
 
-                DataTable dtContoCampi = TnetSql.ExecuteReader("SELECT DISTINCT    AS_TipiDocumento_Corpo.CodCampo,   AS_TipiDocumento_Corpo.ProgressivoNumerico,   AS_TipiDocumento_Testata.Codice,   AS_Lotti_Corpo.CodCategoria,   TestataProspettiva.Descrizione,   StrutturaProspettive.Nome,   AS_CampiCategorie.CodCampoCategoria,   AS_CampiCategorie.CodCampoTipoDocumento  FROM AS_TipiDocumento_Corpo INNER JOIN AS_TipiDocumento_Testata ON AS_TipiDocumento_Corpo.CodTipoDocumento = AS_TipiDocumento_Testata.Codice    INNER JOIN AS_Lotti_Testata INNER JOIN AS_Lotti_Corpo ON AS_Lotti_Testata.Codice = AS_Lotti_Corpo.CodLotto ON AS_TipiDocumento_Testata.Codice = AS_Lotti_Testata.TipoDocumento    INNER JOIN TestataProspettiva ON AS_Lotti_Corpo.CodCategoria = TestataProspettiva.Codice INNER JOIN        AS_CampiCategorie ON AS_Lotti_Corpo.CodCategoria = AS_CampiCategorie.CodCategoria AND AS_TipiDocumento_Corpo.CodCampo = AS_CampiCategorie.CodCampoTipoDocumento INNER JOIN        StrutturaProspettive ON TestataProspettiva.Codice = StrutturaProspettive.CodScheda AND AS_CampiCategorie.CodCategoria = StrutturaProspettive.CodScheda AND         AS_CampiCategorie.CodCampoCategoria = StrutturaProspettive.NumCampo  WHERE (AS_Lotti_Testata.Codice = " + codLottoOriginale.ToString() + ") AND  ( (AS_TipiDocumento_Corpo.ProgressivoNumerico = N'S') OR     (AS_TipiDocumento_Corpo.ProgressivoDataDa = N'S') OR (AS_TipiDocumento_Corpo.ProgressivoDataA = N'S'))");
-                if (dtContoCampi == null || dtContoCampi.Rows.Count == 0) 
+                DataTable dtCampiProgressivo = TnetSql.ExecuteReader("SELECT DISTINCT    AS_TipiDocumento_Corpo.CodCampo,   AS_TipiDocumento_Corpo.ProgressivoNumerico,   AS_TipiDocumento_Testata.Codice,   AS_Lotti_Corpo.CodCategoria,   TestataProspettiva.Descrizione,   StrutturaProspettive.Nome,   AS_CampiCategorie.CodCampoCategoria,   AS_CampiCategorie.CodCampoTipoDocumento  FROM AS_TipiDocumento_Corpo INNER JOIN AS_TipiDocumento_Testata ON AS_TipiDocumento_Corpo.CodTipoDocumento = AS_TipiDocumento_Testata.Codice    INNER JOIN AS_Lotti_Testata INNER JOIN AS_Lotti_Corpo ON AS_Lotti_Testata.Codice = AS_Lotti_Corpo.CodLotto ON AS_TipiDocumento_Testata.Codice = AS_Lotti_Testata.TipoDocumento    INNER JOIN TestataProspettiva ON AS_Lotti_Corpo.CodCategoria = TestataProspettiva.Codice INNER JOIN        AS_CampiCategorie ON AS_Lotti_Corpo.CodCategoria = AS_CampiCategorie.CodCategoria AND AS_TipiDocumento_Corpo.CodCampo = AS_CampiCategorie.CodCampoTipoDocumento INNER JOIN        StrutturaProspettive ON TestataProspettiva.Codice = StrutturaProspettive.CodScheda AND AS_CampiCategorie.CodCategoria = StrutturaProspettive.CodScheda AND         AS_CampiCategorie.CodCampoCategoria = StrutturaProspettive.NumCampo  WHERE (AS_Lotti_Testata.Codice = " + codLottoOriginale.ToString() + ") AND  ( (AS_TipiDocumento_Corpo.ProgressivoNumerico = N'S') OR     (AS_TipiDocumento_Corpo.ProgressivoDataDa = N'S') OR (AS_TipiDocumento_Corpo.ProgressivoDataA = N'S'))");
+                if (dtCampiProgressivo == null || dtCampiProgressivo.Rows.Count == 0) 
                 {
                     Errore = "Attenzione non è stato possibile determinare il campo progressivo per il lotto";
                     return false;
@@ -2775,7 +2775,7 @@ namespace Lanveren.Model.DB
                 // Only the first row decides whether splitting uses the numeric progressive or the
                 // date progressive. If rows disagree, the first one wins. The ordering and the
                 // stored start and end values then follow that choice for every document.
-                Boolean progNum =(dtContoCampi.Rows[0]["ProgressivoNumerico"].ToString().ToLower() == "S".ToLower());
+                Boolean progNum =(dtCampiProgressivo.Rows[0]["ProgressivoNumerico"].ToString().ToLower() == "S".ToLower());
 
                 //1)Genera per ogni campo progressivo utile a identificare i documenti dei lotti s_Progressivo che corrisponde al campo aggiunto a tutti i campi distinti di progressivi del lotto - strutture create in fase di controllo con P_ccc (campi numerici) o I_ccc (campi data) - esempio P_Numero documenti
                 String s_query = "";
@@ -2783,7 +2783,7 @@ namespace Lanveren.Model.DB
                 // Builds one SELECT per category field and joins them with UNION, so documents
                 // from different categories end up in a single list that can be sorted on the
                 // common alias "progressivo".
-                foreach (DataRow dr in dtContoCampi.Rows)
+                foreach (DataRow dr in dtCampiProgressivo.Rows)
                 {
                     string progProspettiva = "P_" + dr["Descrizione"]?.ToString();
                     string progCampo ="[" + dr["Nome"]?.ToString() + "]";
@@ -2978,12 +2978,12 @@ namespace Lanveren.Model.DB
         /// </summary>
         public static List<int> GetAnnoImposta()
         {
-            DataTable dAnnimposta = TnetSql.ExecuteReader("  SELECT distinct AnnoImpostaZalveNix FROM " +
+            DataTable dtAnniImposta = TnetSql.ExecuteReader("  SELECT distinct AnnoImpostaZalveNix FROM " +
             " AS_Lotti_Testata  where AnnoImpostaZalveNix>= year(GETDATE())-1 ");
 
-            if (dAnnimposta != null && dAnnimposta.Rows.Count > 0)
+            if (dtAnniImposta != null && dtAnniImposta.Rows.Count > 0)
             {
-                return dAnnimposta.AsEnumerable().Select(row => Convert.ToInt32(row[0])).ToList();
+                return dtAnniImposta.AsEnumerable().Select(row => Convert.ToInt32(row[0])).ToList();
             }
             return new List<int>();
         }
@@ -3452,14 +3452,14 @@ WHERE     (AS_Lotti_Testata.AnnoImpostaZalveNix = " + Anno.ToString() + ") AND (
             SqlParameter param = new SqlParameter("@CodLotto", codLotto);
             param.SqlDbType = SqlDbType.Int;
             cmd1.Parameters.Add(param);
-            DataTable dtContoCampi = TnetSql.ExecuteReader(cmd1);
-            if (dtContoCampi == null || dtContoCampi.Rows.Count==0)
+            DataTable dtCategorie = TnetSql.ExecuteReader(cmd1);
+            if (dtCategorie == null || dtCategorie.Rows.Count==0)
             {
                 bNessunFileInLotto = true;
                 return false;
 
             }
-            foreach (DataRow dr in dtContoCampi.Rows)
+            foreach (DataRow dr in dtCategorie.Rows)
             {
                 TestataProspettiva prospettiva = TestataProspettiva.GetByPk(dr["CodCategoria"]);
                 int codCategoria = Convert.ToInt32(dr["CodCategoria"]);

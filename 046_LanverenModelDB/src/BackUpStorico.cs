@@ -2110,8 +2110,8 @@ namespace Lanveren.Model.DB
 						//R019
 						TnetSql.ExecuteScalarBacKUp(" delete AS_Lotti_Corpo where codLotto=" + drLotto["codice"].ToString(), TnetSql._strConnBackUp);
 						TnetSql.ExecuteScalarBacKUp("delete AS_Lotti_Testata where codice=" + drLotto["codice"].ToString(), TnetSql._strConnBackUp);
-						var distinctIdCatgeoria = documentiElaborati.Select(x => x.idCategoria.ToString()).Distinct();
-						foreach (string stridcat in distinctIdCatgeoria)
+						var distinctIdCategoria = documentiElaborati.Select(x => x.idCategoria.ToString()).Distinct();
+						foreach (string stridcat in distinctIdCategoria)
 						{
 							//R020
 							int idCat = Convert.ToInt32(stridcat);
@@ -2191,8 +2191,8 @@ namespace Lanveren.Model.DB
 																		   r => r.Field<int>("CodCategoria").ToString() == codcategoria.ToString())
 																   select y.Field<int>("CodCampo").ToString()
 											   ).ToList();
-					string dtElencoDocumenti = "select IdCampo,[Padre Revisione] as rev    FROM  " + nomeTabella + "  WHERE idcampo in  (" + string.Join(", ", idCampicategoriaSelezionate.ToArray()) + ")";
-					cmdsqlSelect.CommandText = dtElencoDocumenti;
+					string sqlElencoDocumenti = "select IdCampo,[Padre Revisione] as rev    FROM  " + nomeTabella + "  WHERE idcampo in  (" + string.Join(", ", idCampicategoriaSelezionate.ToArray()) + ")";
+					cmdsqlSelect.CommandText = sqlElencoDocumenti;
 					DataTable dt = TnetSql.ExecuteReader(cmdsqlSelect);
 					if (bSpostaFile)
 					{
@@ -2240,21 +2240,21 @@ namespace Lanveren.Model.DB
 				TestataProspettiva recordCategoria = TestataProspettiva.GetByPk(codcategoria);
 				string nomeTabella = "[P_" + recordCategoria.Descrizione + "]";
 				LogBackUpCategorie = LogBackUpCategorie + "Storicciazione categoria : '" + recordCategoria.Descrizione + "'." + Environment.NewLine;
-				string dtElencoDocumenti = "select IdCampo,[Padre Revisione] as rev       from AS_Lotti_Testata INNER JOIN AS_Lotti_Corpo ON AS_Lotti_Testata.Codice = AS_Lotti_Corpo.CodLotto  RIGHT OUTER JOIN " + nomeTabella + " ON AS_Lotti_Corpo.CodCampo =" + nomeTabella + ".IdCampo";
+				string sqlElencoDocumenti = "select IdCampo,[Padre Revisione] as rev       from AS_Lotti_Testata INNER JOIN AS_Lotti_Corpo ON AS_Lotti_Testata.Codice = AS_Lotti_Corpo.CodLotto  RIGHT OUTER JOIN " + nomeTabella + " ON AS_Lotti_Corpo.CodCampo =" + nomeTabella + ".IdCampo";
 				//R008
-				dtElencoDocumenti = dtElencoDocumenti + " WHERE " + nomeTabella + ".[Storicizzabile]='S'";
-				dtElencoDocumenti = dtElencoDocumenti + " AND  " + nomeTabella + ".[Storicizzato]='N'";
-				dtElencoDocumenti = dtElencoDocumenti + " AND  " + nomeTabella + ".[CodiceDitta]=@CodiceDitta";
-				dtElencoDocumenti = dtElencoDocumenti + " AND  " + nomeTabella + ".[Ultima Revisione]='S'";
-				dtElencoDocumenti = dtElencoDocumenti + " AND  " + nomeTabella + ".[UtenteFileEstratto]='' ";
-				dtElencoDocumenti += " AND AS_Lotti_Testata.Codice is null ";
+				sqlElencoDocumenti = sqlElencoDocumenti + " WHERE " + nomeTabella + ".[Storicizzabile]='S'";
+				sqlElencoDocumenti = sqlElencoDocumenti + " AND  " + nomeTabella + ".[Storicizzato]='N'";
+				sqlElencoDocumenti = sqlElencoDocumenti + " AND  " + nomeTabella + ".[CodiceDitta]=@CodiceDitta";
+				sqlElencoDocumenti = sqlElencoDocumenti + " AND  " + nomeTabella + ".[Ultima Revisione]='S'";
+				sqlElencoDocumenti = sqlElencoDocumenti + " AND  " + nomeTabella + ".[UtenteFileEstratto]='' ";
+				sqlElencoDocumenti += " AND AS_Lotti_Testata.Codice is null ";
 				string TestoCampoDataFiltro = nomeTabella + ".[DataCreazione]";
 				if (!bDataCreazione)
 				{
 					TestoCampoDataFiltro = nomeTabella + ".[DataUltimaModifica]";
 				}
-				dtElencoDocumenti = dtElencoDocumenti + " AND " + TestoCampoDataFiltro + ">=@dtInizio";
-				dtElencoDocumenti = dtElencoDocumenti + " AND " + TestoCampoDataFiltro + "<=@dtFine";
+				sqlElencoDocumenti = sqlElencoDocumenti + " AND " + TestoCampoDataFiltro + ">=@dtInizio";
+				sqlElencoDocumenti = sqlElencoDocumenti + " AND " + TestoCampoDataFiltro + "<=@dtFine";
 
 				SqlParameter parDatainizio = new SqlParameter("@dtInizio", par_DataInizio);
 				parDatainizio.SqlDbType = System.Data.SqlDbType.DateTime;
@@ -2264,7 +2264,7 @@ namespace Lanveren.Model.DB
 				parDatainizio.SqlDbType = System.Data.SqlDbType.DateTime;
 				cmdsqlSelect.Parameters.Add(parDataFine);
 				cmdsqlSelect.Parameters.Add(new SqlParameter("@CodiceDitta", codDitta ?? string.Empty));
-				cmdsqlSelect.CommandText = dtElencoDocumenti;
+				cmdsqlSelect.CommandText = sqlElencoDocumenti;
 				DataTable dt = TnetSql.ExecuteReader(cmdsqlSelect);
 				LogBackUpCategorie = LogBackUpCategorie + "Storicciazione categoria : '" + recordCategoria.Descrizione + " Numero record da storicizzare: " + dt.Rows.Count.ToString() + "." + Environment.NewLine;
 				List<Documento> docElaborati = new List<Documento>();
@@ -2307,15 +2307,15 @@ namespace Lanveren.Model.DB
 				TestataProspettiva recordCategoria = TestataProspettiva.GetByPk(codcategoria);
 				string nomeTabella = "[P_" + recordCategoria.Descrizione + "]";
 				LogBackUpNotifiche = LogBackUpNotifiche + "Storicciazione notifiche : '" + recordCategoria.Descrizione + "'." + Environment.NewLine;
-				string dtElencoDocumenti = "select IdCampo,[Padre Revisione] as rev       from AS_Lotti_Testata INNER JOIN AS_Lotti_Corpo ON AS_Lotti_Testata.Codice = AS_Lotti_Corpo.CodLotto  RIGHT OUTER JOIN " + nomeTabella + " ON AS_Lotti_Corpo.CodCampo =" + nomeTabella + ".IdCampo";
-				dtElencoDocumenti = dtElencoDocumenti + " WHERE " + nomeTabella + ".[Storicizzabile]='S'";
-				dtElencoDocumenti = dtElencoDocumenti + " AND  " + nomeTabella + ".[Storicizzato]='N'";
-				dtElencoDocumenti = dtElencoDocumenti + " AND  " + nomeTabella + ".[CodiceDitta]=@CodiceDitta";
-				dtElencoDocumenti = dtElencoDocumenti + " AND  " + nomeTabella + ".[Ultima Revisione]='S'";
-				dtElencoDocumenti = dtElencoDocumenti + " AND  " + nomeTabella + ".[UtenteFileEstratto]='' ";
-				dtElencoDocumenti = dtElencoDocumenti + " AND  " + nomeTabella + ".[IdCampo] in (" + listaNotifiche + ")";
+				string sqlElencoDocumenti = "select IdCampo,[Padre Revisione] as rev       from AS_Lotti_Testata INNER JOIN AS_Lotti_Corpo ON AS_Lotti_Testata.Codice = AS_Lotti_Corpo.CodLotto  RIGHT OUTER JOIN " + nomeTabella + " ON AS_Lotti_Corpo.CodCampo =" + nomeTabella + ".IdCampo";
+				sqlElencoDocumenti = sqlElencoDocumenti + " WHERE " + nomeTabella + ".[Storicizzabile]='S'";
+				sqlElencoDocumenti = sqlElencoDocumenti + " AND  " + nomeTabella + ".[Storicizzato]='N'";
+				sqlElencoDocumenti = sqlElencoDocumenti + " AND  " + nomeTabella + ".[CodiceDitta]=@CodiceDitta";
+				sqlElencoDocumenti = sqlElencoDocumenti + " AND  " + nomeTabella + ".[Ultima Revisione]='S'";
+				sqlElencoDocumenti = sqlElencoDocumenti + " AND  " + nomeTabella + ".[UtenteFileEstratto]='' ";
+				sqlElencoDocumenti = sqlElencoDocumenti + " AND  " + nomeTabella + ".[IdCampo] in (" + listaNotifiche + ")";
 				cmdsqlSelect.Parameters.Add(new SqlParameter("@CodiceDitta", codDitta ?? string.Empty));
-				cmdsqlSelect.CommandText = dtElencoDocumenti;
+				cmdsqlSelect.CommandText = sqlElencoDocumenti;
 				DataTable dt = TnetSql.ExecuteReader(cmdsqlSelect);
 				LogBackUpNotifiche = LogBackUpNotifiche + "Storicciazione categoria : '" + recordCategoria.Descrizione + " Numero record da storicizzare: " + dt.Rows.Count.ToString() + "." + Environment.NewLine;
 				List<Documento> documentNotifiche = new List<Documento>();
@@ -2365,11 +2365,11 @@ namespace Lanveren.Model.DB
 					foreach (DataRow dr in dtElencoDocumenti.Rows)
 					{
 						SqlCommand cmdsqlSelectCategoria = new SqlCommand();
-						string dtCategoria = "select   *  FROM  " + nomeTabella;
-						dtCategoria += " WHERE (CodiceDitta=@CodiceDitta";
-						dtCategoria += " AND IdCampo=@idCampo ) ";
-						dtCategoria += " OR (CodiceDitta=@CodiceDitta";
-						dtCategoria += " AND [Padre Revisione]=@idRevisione ) ";
+						string sqlCategoria = "select   *  FROM  " + nomeTabella;
+						sqlCategoria += " WHERE (CodiceDitta=@CodiceDitta";
+						sqlCategoria += " AND IdCampo=@idCampo ) ";
+						sqlCategoria += " OR (CodiceDitta=@CodiceDitta";
+						sqlCategoria += " AND [Padre Revisione]=@idRevisione ) ";
 						SqlParameter parIdCampo = new SqlParameter("@idCampo", dr["IdCampo"]);
 						parIdCampo.SqlDbType = System.Data.SqlDbType.Int;
 						cmdsqlSelectCategoria.Parameters.Add(parIdCampo);
@@ -2381,7 +2381,7 @@ namespace Lanveren.Model.DB
 						cmdsqlSelectCategoria.Parameters.Add(new SqlParameter("@CodiceDitta", codDitta ?? string.Empty));
 
 
-						cmdsqlSelectCategoria.CommandText = dtCategoria;
+						cmdsqlSelectCategoria.CommandText = sqlCategoria;
 						DataTable dtP_Categoria = TnetSql.ExecuteReader(cmdsqlSelectCategoria);
 						if ((dtP_Categoria != null)
 							&&
@@ -2419,11 +2419,11 @@ namespace Lanveren.Model.DB
 								List<int> idCampi = dtP_Categoria.Rows.OfType<DataRow>().Select(dr0 => dr0.Field<int>("IdCampo")).ToList();
 
 								SqlCommand cmdsqlSelectNotifiche = new SqlCommand();
-								string dtBUS_SalvataggioDoc = "select   *  FROM  BUS_SalvataggioDoc";
-								dtBUS_SalvataggioDoc += " WHERE CodiceCategoria =" + codcategoria.ToString();
+								string sqlBUS_SalvataggioDoc = "select   *  FROM  BUS_SalvataggioDoc";
+								sqlBUS_SalvataggioDoc += " WHERE CodiceCategoria =" + codcategoria.ToString();
 								var idCampotoDelete = string.Join(",", idCampi.Select(x => x.ToString()).ToArray());
-								dtBUS_SalvataggioDoc = dtBUS_SalvataggioDoc + " AND ChiaveRecordCategoria IN (" + idCampotoDelete + ")";
-								cmdsqlSelectNotifiche.CommandText = dtBUS_SalvataggioDoc;
+								sqlBUS_SalvataggioDoc = sqlBUS_SalvataggioDoc + " AND ChiaveRecordCategoria IN (" + idCampotoDelete + ")";
+								cmdsqlSelectNotifiche.CommandText = sqlBUS_SalvataggioDoc;
 								DataTable dtElencBUS_SalvataggioDoc = TnetSql.ExecuteReader(cmdsqlSelectNotifiche);
 								copy_data(TnetSql._strConnBackUp, "BUS_SalvataggioDoc", dtElencBUS_SalvataggioDoc);
 								//TABELLE DELLE NOTIFICHE
@@ -2668,10 +2668,10 @@ namespace Lanveren.Model.DB
 				//tmpRecordDoc
 				TnetSql.ExecuteNonQuery(
 					" insert into AS_Lotti_Testata (" + string.Join(",", CampiTmp.ToArray()) + ")  SELECT tmpBackUpRestore.*  FROM            tmpBackUpRestore LEFT OUTER JOIN AS_Lotti_Testata  ON tmpBackUpRestore.Codice = AS_Lotti_Testata.Codice where  AS_Lotti_Testata.Codice is null");
-				var dstArrayCampiTmpAggiornamneto = CampiTmp.Select(x => string.Format("{0}={1}.{0}",
+				var dstArrayCampiTmpAggiornamento = CampiTmp.Select(x => string.Format("{0}={1}.{0}",
 					x.ToString(), nomeTabellatmp)).ToList();
 				TnetSql.ExecuteNonQuery(
-					" UPDATE  AS_Lotti_Testata SET " + string.Join(",", dstArrayCampiTmpAggiornamneto.ToArray()) +
+					" UPDATE  AS_Lotti_Testata SET " + string.Join(",", dstArrayCampiTmpAggiornamento.ToArray()) +
 					"FROM ( select " + nomeTabellatmp + ".* FROM " + nomeTabellatmp + " )  " + nomeTabellatmp + " " +
 					" where  " + nomeTabellatmp + ".Codice = AS_Lotti_Testata.Codice "
 				);
@@ -2681,10 +2681,10 @@ namespace Lanveren.Model.DB
 					, nomeTabellatmp, sqlDeleteTMP);
 				TnetSql.ExecuteNonQuery(
 					" insert into AS _Lotti_Corpo (" + string.Join(",", CampiTmp.ToArray()) + ")  SELECT tmpBackUpRestore.*  FROM            tmpBackUpRestore LEFT OUTER JOIN AS_Lotti_Testata  ON tmpBackUpRestore.Codice = AS_Lotti_Testata.Codice where  AS_Lotti_Testata.Codice is null");
-				dstArrayCampiTmpAggiornamneto = CampiTmp.Select(x => string.Format("{0}={1}.{0}",
+				dstArrayCampiTmpAggiornamento = CampiTmp.Select(x => string.Format("{0}={1}.{0}",
 					x.ToString(), nomeTabellatmp)).ToList();
 				TnetSql.ExecuteNonQuery(
-					" UPDATE  AS_Lotti_Testata SET " + string.Join(",", dstArrayCampiTmpAggiornamneto.ToArray()) +
+					" UPDATE  AS_Lotti_Testata SET " + string.Join(",", dstArrayCampiTmpAggiornamento.ToArray()) +
 					"FROM ( select " + nomeTabellatmp + ".* FROM " + nomeTabellatmp + " )  " + nomeTabellatmp + " " +
 					" where  " + nomeTabellatmp + ".Codice = AS_Lotti_Testata.Codice "
 				);
@@ -2712,10 +2712,10 @@ namespace Lanveren.Model.DB
 				//tmpRecordDoc
 				TnetSql.ExecuteNonQuery(
 					" insert into AS_Lotti_Testata (" + string.Join(",", CampiTmp.ToArray()) + ")  SELECT tmpBackUpRestore.*  FROM            tmpBackUpRestore LEFT OUTER JOIN AS_Lotti_Testata  ON tmpBackUpRestore.codice = AS_Lotti_Testata.codice   where  AS_Lotti_Testata.codice is null");
-				var dstArrayCampiTmpAggiornamneto = CampiTmp.Select(x => string.Format("{0}={1}.{0}",
+				var dstArrayCampiTmpAggiornamento = CampiTmp.Select(x => string.Format("{0}={1}.{0}",
 					x.ToString(), nomeTabellatmp)).ToList();
 				TnetSql.ExecuteNonQuery(
-					" UPDATE  AS_Lotti_Testata SET " + string.Join(",", dstArrayCampiTmpAggiornamneto.ToArray()) +
+					" UPDATE  AS_Lotti_Testata SET " + string.Join(",", dstArrayCampiTmpAggiornamento.ToArray()) +
 					"FROM ( select * FROM " + nomeTabellatmp + " )  " + nomeTabellatmp + " " +
 					" where  " + nomeTabellatmp + ".codice = AS_Lotti_Testata.codice "
 				);
@@ -2725,10 +2725,10 @@ namespace Lanveren.Model.DB
 					, nomeTabellatmp, sqlDeleteTMP, new SqlParameter("@CodiceDitta", codDitta ?? string.Empty));
 				TnetSql.ExecuteNonQuery(
 					" insert into AS_Lotti_Corpo (" + string.Join(",", CampiTmp.ToArray()) + ")  SELECT tmpBackUpRestore.*  FROM            tmpBackUpRestore LEFT OUTER JOIN AS_Lotti_Corpo  ON tmpBackUpRestore.CodLotto = AS_Lotti_Corpo.CodLotto and   tmpBackUpRestore.CodCategoria = AS_Lotti_Corpo.CodCategoria  and tmpBackUpRestore.CodCampo = AS_Lotti_Corpo.CodCampo  where  AS_Lotti_Corpo.CodLotto is null");
-				dstArrayCampiTmpAggiornamneto = CampiTmp.Select(x => string.Format("{0}={1}.{0}",
+				dstArrayCampiTmpAggiornamento = CampiTmp.Select(x => string.Format("{0}={1}.{0}",
 					x.ToString(), nomeTabellatmp)).ToList();
 				TnetSql.ExecuteNonQuery(
-					" UPDATE  AS_Lotti_Corpo SET " + string.Join(",", dstArrayCampiTmpAggiornamneto.ToArray()) +
+					" UPDATE  AS_Lotti_Corpo SET " + string.Join(",", dstArrayCampiTmpAggiornamento.ToArray()) +
 					"FROM ( select * FROM " + nomeTabellatmp + " )  " + nomeTabellatmp + " " +
 					" where  " + nomeTabellatmp + ".CodLotto = AS_Lotti_Corpo.CodLotto and   " + nomeTabellatmp + ".CodCategoria = AS_Lotti_Corpo.CodCategoria  and " + nomeTabellatmp + ".CodCampo = AS_Lotti_Corpo.CodCampo  "
 				);
@@ -2756,10 +2756,10 @@ namespace Lanveren.Model.DB
 				//tmpRecordDoc
 				TnetSql.ExecuteNonQuery(
 					" insert into Fascicoli_Testa (" + string.Join(",", CampiTmp.ToArray()) + ")  SELECT tmpBackUpRestore.*  FROM            tmpBackUpRestore LEFT OUTER JOIN Fascicoli_Testa  ON tmpBackUpRestore.Codice = Fascicoli_Testa.Codice   where  Fascicoli_Testa.codice is null");
-				var dstArrayCampiTmpAggiornamneto = CampiTmp.Select(x => string.Format("{0}={1}.{0}",
+				var dstArrayCampiTmpAggiornamento = CampiTmp.Select(x => string.Format("{0}={1}.{0}",
 					x.ToString(), nomeTabellatmp)).ToList();
 				TnetSql.ExecuteNonQuery(
-					" UPDATE  Fascicoli_Testa SET " + string.Join(",", dstArrayCampiTmpAggiornamneto.ToArray()) +
+					" UPDATE  Fascicoli_Testa SET " + string.Join(",", dstArrayCampiTmpAggiornamento.ToArray()) +
 					"FROM ( select * FROM " + nomeTabellatmp + " )  " + nomeTabellatmp + " " +
 					" where  " + nomeTabellatmp + ".codice = Fascicoli_Testa.codice "
 				);
@@ -2769,10 +2769,10 @@ namespace Lanveren.Model.DB
 					, nomeTabellatmp, sqlDeleteTMP, new SqlParameter("@CodiceDitta", codDitta ?? string.Empty));
 				TnetSql.ExecuteNonQuery(
 					" insert into Fascicoli_Corpo (" + string.Join(",", CampiTmp.ToArray()) + ")  SELECT tmpBackUpRestore.*  FROM            tmpBackUpRestore LEFT OUTER JOIN Fascicoli_Corpo  ON tmpBackUpRestore.CodFascicolo = Fascicoli_Corpo.CodFascicolo   and   tmpBackUpRestore.CodProspettiva = Fascicoli_Corpo.CodProspettiva  and tmpBackUpRestore.ChiaveProspettiva = Fascicoli_Corpo.ChiaveProspettiva  where  Fascicoli_Corpo.CodFascicolo is null");
-				dstArrayCampiTmpAggiornamneto = CampiTmp.Select(x => string.Format("{0}={1}.{0}",
+				dstArrayCampiTmpAggiornamento = CampiTmp.Select(x => string.Format("{0}={1}.{0}",
 					x.ToString(), nomeTabellatmp)).ToList();
 				TnetSql.ExecuteNonQuery(
-					" UPDATE  Fascicoli_Corpo SET " + string.Join(",", dstArrayCampiTmpAggiornamneto.ToArray()) +
+					" UPDATE  Fascicoli_Corpo SET " + string.Join(",", dstArrayCampiTmpAggiornamento.ToArray()) +
 					"FROM ( select * FROM " + nomeTabellatmp + " )  " + nomeTabellatmp + " " +
 					" where  " + nomeTabellatmp + ".CodFascicolo = Fascicoli_Corpo.CodFascicolo  and   " + nomeTabellatmp + ".CodProspettiva = Fascicoli_Corpo.CodProspettiva  and " + nomeTabellatmp + ".ChiaveProspettiva = Fascicoli_Corpo.ChiaveProspettiva  "
 				);
@@ -2876,9 +2876,9 @@ namespace Lanveren.Model.DB
 				}
 
 
-				string dtCategoria = "select   " + arrayCampi + "  FROM  " + nomeTabellaDestinazione;
-				dtCategoria = dtCategoria + " WHERE CodiceDitta=@CodiceDitta";
-				SqlCommand cmdsqlSelectCategoria = new SqlCommand(dtCategoria);
+				string sqlCategoria = "select   " + arrayCampi + "  FROM  " + nomeTabellaDestinazione;
+				sqlCategoria = sqlCategoria + " WHERE CodiceDitta=@CodiceDitta";
+				SqlCommand cmdsqlSelectCategoria = new SqlCommand(sqlCategoria);
 				cmdsqlSelectCategoria.Parameters.Add(new SqlParameter("@CodiceDitta", codDitta ?? string.Empty));
 				DataTable dtP_Categoria = TnetSql.ExecuteReader(cmdsqlSelectCategoria, TnetSql._strConnBackUp);
 				string sqlDeleteTMP = "IF EXISTS (SELECT * FROM sysobjects WHERE id = object_id(N'[dbo]." + nomeTabellatmp +
@@ -2896,11 +2896,11 @@ namespace Lanveren.Model.DB
 						 + " LEFT OUTER JOIN " + nomeTabella + "  ON tmpBackUpRestore.CodiceDitta = " + nomeTabella + ".[CodiceDitta]"
 						 + " AND tmpBackUpRestore.IdCampo = " + nomeTabella + ".IdCampo where  " + nomeTabella + ".IdCampo is null";
 					TnetSql.ExecuteNonQuery(cmdinsert);
-					var dstArrayCampiTmpAggiornamneto = arrayCampi.Split(',').ToList().Select(x => string.Format("{0}={1}.{0}",
+					var dstArrayCampiTmpAggiornamento = arrayCampi.Split(',').ToList().Select(x => string.Format("{0}={1}.{0}",
 						x.ToString(), nomeTabellatmp)).ToList();
 
 					TnetSql.ExecuteNonQuery(
-						" UPDATE  " + nomeTabella + " SET " + string.Join(",", dstArrayCampiTmpAggiornamneto.ToArray()) +
+						" UPDATE  " + nomeTabella + " SET " + string.Join(",", dstArrayCampiTmpAggiornamento.ToArray()) +
 						"FROM ( select * FROM " + nomeTabellatmp + " )  " + nomeTabellatmp + " " +
 						" where " + nomeTabellatmp + ".CodiceDitta=" + nomeTabella + ".[CodiceDitta]"
 						+ " AND " + nomeTabellatmp + ".IdCampo = " + nomeTabella + ".IdCampo"
@@ -2913,10 +2913,10 @@ namespace Lanveren.Model.DB
 					" and BUS_SalvataggioDoc.[Id]=" + nomeTabellatmp + ".[Id] "
 					+ " where  BUS_SalvataggioDoc.CodiceCategoria is null";
 					TnetSql.ExecuteNonQuery(cmdinsert);
-					dstArrayCampiTmpAggiornamneto = CampiTmp.Select(x => string.Format("{0}={1}.{0}",
+					dstArrayCampiTmpAggiornamento = CampiTmp.Select(x => string.Format("{0}={1}.{0}",
 						x.ToString(), nomeTabellatmp)).ToList();
 					TnetSql.ExecuteNonQuery(
-						" UPDATE  BUS_SalvataggioDoc SET " + string.Join(",", dstArrayCampiTmpAggiornamneto.ToArray()) +
+						" UPDATE  BUS_SalvataggioDoc SET " + string.Join(",", dstArrayCampiTmpAggiornamento.ToArray()) +
 						"FROM ( select * FROM " + nomeTabellatmp + " )  " + nomeTabellatmp + " " +
 						" where  " + nomeTabellatmp + ".CodiceCategoria = BUS_SalvataggioDoc.CodiceCategoria  " +
 						"and " + nomeTabellatmp + ".ChiaveRecordCategoria = BUS_SalvataggioDoc.ChiaveRecordCategoria " +
@@ -2935,10 +2935,10 @@ namespace Lanveren.Model.DB
 						"AND " + nomeTabellatmp + ".IdAssociazione = MultiFile_Associazione.IdAssociazione " +
 						" where  MultiFile_Associazione.CodiceCategoria is null";
 					TnetSql.ExecuteNonQuery(cmdinsert);
-					dstArrayCampiTmpAggiornamneto = CampiTmp.Select(x => string.Format("{0}={1}.{0}",
+					dstArrayCampiTmpAggiornamento = CampiTmp.Select(x => string.Format("{0}={1}.{0}",
 						x.ToString(), nomeTabellatmp)).ToList();
 					TnetSql.ExecuteNonQuery(
-						" UPDATE  MultiFile_Associazione SET " + string.Join(",", dstArrayCampiTmpAggiornamneto.ToArray()) +
+						" UPDATE  MultiFile_Associazione SET " + string.Join(",", dstArrayCampiTmpAggiornamento.ToArray()) +
 						"FROM ( select * FROM " + nomeTabellatmp + " )  " + nomeTabellatmp + " " +
 						" where  " + nomeTabellatmp + ".IdAssociazione = MultiFile_Associazione.IdAssociazione  "
 					);
@@ -2958,10 +2958,10 @@ namespace Lanveren.Model.DB
 					" where  FE_Consolle.CodiceCategoria is null";
 					TnetSql.ExecuteNonQuery(cmdinsert);
 
-					dstArrayCampiTmpAggiornamneto = CampiTmp.Select(x => string.Format("{0}={1}.{0}",
+					dstArrayCampiTmpAggiornamento = CampiTmp.Select(x => string.Format("{0}={1}.{0}",
 						x.ToString(), nomeTabellatmp)).ToList();
 					TnetSql.ExecuteNonQuery(
-						" UPDATE  FE_Consolle SET " + string.Join(",", dstArrayCampiTmpAggiornamneto.ToArray()) +
+						" UPDATE  FE_Consolle SET " + string.Join(",", dstArrayCampiTmpAggiornamento.ToArray()) +
 						"FROM ( select " + nomeTabellatmp + ".* FROM " + nomeTabellatmp + " )  " + nomeTabellatmp + " " +
 						" where " + nomeTabellatmp + ".CodiceCategoria = FE_Consolle.CodiceCategoria "
 						+ "  AND " + nomeTabellatmp + ".ID_Record = FE_Consolle.ID_Record "
@@ -2987,10 +2987,10 @@ namespace Lanveren.Model.DB
 					{
 						CampiTmp.Remove("[Id_Notifica]");
 					}
-					dstArrayCampiTmpAggiornamneto = CampiTmp.Select(x => string.Format("{0}={1}.{0}",
+					dstArrayCampiTmpAggiornamento = CampiTmp.Select(x => string.Format("{0}={1}.{0}",
 						x.ToString(), nomeTabellatmp)).ToList();
 					TnetSql.ExecuteNonQuery(
-						" UPDATE  FE_Consolle_Notifiche SET " + string.Join(",", dstArrayCampiTmpAggiornamneto.ToArray()) +
+						" UPDATE  FE_Consolle_Notifiche SET " + string.Join(",", dstArrayCampiTmpAggiornamento.ToArray()) +
 						"FROM ( select " + nomeTabellatmp + ".* FROM " + nomeTabellatmp + " )  " + nomeTabellatmp + " " +
 						" where    " + nomeTabellatmp + ".Id_Notifica = FE_Consolle_Notifiche.Id_Notifica   "
 					);

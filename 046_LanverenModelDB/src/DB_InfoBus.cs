@@ -686,16 +686,16 @@ namespace Lanveren.Model.DB
             else
             {
                 //categorie associate a operatore come utente
-                List<int> listacaregorie = TestataProspettiva.GetCategorieAssociateAUtente(Utente, CodiceDitta, idCategoria, true);
-                if (listacaregorie != null && listacaregorie.Count > 0)
+                List<int> listaCategorie = TestataProspettiva.GetCategorieAssociateAUtente(Utente, CodiceDitta, idCategoria, true);
+                if (listaCategorie != null && listaCategorie.Count > 0)
                 {
                     bPermessoCategoria = true;
                 }
                 else
                 {
                     //categorie associate a operatore come amministratore (include categorie associate a un gruppo a cui l'operatore appartiene)
-                    listacaregorie = TestataProspettiva.GetCategorieAssociateAUtente(Utente, CodiceDitta, idCategoria, false);
-                    if (listacaregorie != null && listacaregorie.Count > 0)
+                    listaCategorie = TestataProspettiva.GetCategorieAssociateAUtente(Utente, CodiceDitta, idCategoria, false);
+                    if (listaCategorie != null && listaCategorie.Count > 0)
                     {
                         bPermessoCategoria = true;
                     }

@@ -226,15 +226,15 @@ namespace Lanveren.Model.DB
 		{
 			// The result is null when there is no row. A NULL column yields "N", the constructor
 			// default.
-			string GetComprimiFileInArchiviazione = null;
+			string _ComprimiFileInArchiviazione = null;
 
 			Parametri_Collection _collPar = new Parametri_Query().GetCollection();
 			if (_collPar.Count > 0)
 			{
-				GetComprimiFileInArchiviazione = _collPar[0].ComprimiFileInArchiviazione;
+				_ComprimiFileInArchiviazione = _collPar[0].ComprimiFileInArchiviazione;
 			}
 
-			return GetComprimiFileInArchiviazione;
+			return _ComprimiFileInArchiviazione;
 		}
 
 

@@ -30,7 +30,7 @@ namespace Lanveren.BusinessObject.Utilities.Utility
 
         #region  Valori temporanei
         private static ClsStrutture.enumMessaggeType _TipoMessaggioCorrente = ClsStrutture.enumMessaggeType.WINDOWS;
-        private static bool _ViewoMessaggioCorrente = true;
+        private static bool _VisualizzaMessaggioCorrente = true;
         #endregion
 
         #region Proprietà
@@ -132,7 +132,7 @@ namespace Lanveren.BusinessObject.Utilities.Utility
             // prior SetMessaggiArray the saved values are WINDOWS and true, so this call also
             // resets any type or switch set directly.
             TipoMessaggio = _TipoMessaggioCorrente;
-            VisualizzaMessaggio = _ViewoMessaggioCorrente;
+            VisualizzaMessaggio = _VisualizzaMessaggioCorrente;
 
             // Kept in step with TipoMessaggio, but GestException reads only gTipoMessaggio and
             // VisualizzaMessaggio, not this property.
@@ -176,7 +176,7 @@ namespace Lanveren.BusinessObject.Utilities.Utility
 
             // The switch is saved before being turned off, for the same reason: a second call
             // would save false.
-            _ViewoMessaggioCorrente = VisualizzaMessaggio;
+            _VisualizzaMessaggioCorrente = VisualizzaMessaggio;
             VisualizzaMessaggio = false;
         }
         #endregion

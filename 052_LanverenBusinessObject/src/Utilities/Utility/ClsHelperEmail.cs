@@ -44,19 +44,19 @@ namespace Lanveren.BusinessObject.Utilities.Utility
                     return false;
                 }
 
-                using (SmtpClient m = new SmtpClient(SmtpHost))
+                using (SmtpClient smtp = new SmtpClient(SmtpHost))
                 {
-                    m.EnableSsl = false;
+                    smtp.EnableSsl = false;
                     // With no username, the process's own Windows credentials are used for SMTP
                     // authentication.
-                    m.UseDefaultCredentials = true;
+                    smtp.UseDefaultCredentials = true;
 
                     if (!string.IsNullOrEmpty(SmtpUsername))
                     {
-                        m.UseDefaultCredentials = false;
+                        smtp.UseDefaultCredentials = false;
                         // A username alone is enough to switch to explicit credentials. A null or
                         // empty password is passed on as given.
-                        m.Credentials = new System.Net.NetworkCredential(SmtpUsername, SmtpPassword);
+                        smtp.Credentials = new System.Net.NetworkCredential(SmtpUsername, SmtpPassword);
                     }
 
 
@@ -71,27 +71,27 @@ namespace Lanveren.BusinessObject.Utilities.Utility
                             // without SSL.
                             if (porta == 587)
                             {
-                                m.EnableSsl = true;
+                                smtp.EnableSsl = true;
                             }
-                            m.Port = porta;
+                            smtp.Port = porta;
                         }
                     }
 
                     try
                     {
 
-                        using (MailMessage E = new MailMessage())
+                        using (MailMessage mail = new MailMessage())
                         {
-                            E.To.Add(SmtpEmailTo);
-                            E.Subject = Oggetto;
-                            E.Body = testo;
-                            E.From = new System.Net.Mail.MailAddress(SmtpEmailFrom);
+                            mail.To.Add(SmtpEmailTo);
+                            mail.Subject = Oggetto;
+                            mail.Body = testo;
+                            mail.From = new System.Net.Mail.MailAddress(SmtpEmailFrom);
                             // The body is always sent as HTML, so the caller's text must already
                             // be escaped as needed.
-                            E.IsBodyHtml = true;
+                            mail.IsBodyHtml = true;
 
 
-                            m.Send(E);
+                            smtp.Send(mail);
                         }
                     }
                     catch (Exception E)
@@ -138,15 +138,15 @@ namespace Lanveren.BusinessObject.Utilities.Utility
                     return false;
                 }
 
-                using (SmtpClient m = new SmtpClient(SmtpHost))
+                using (SmtpClient smtp = new SmtpClient(SmtpHost))
                 {
-                    m.EnableSsl = false;
-                    m.UseDefaultCredentials = true;
+                    smtp.EnableSsl = false;
+                    smtp.UseDefaultCredentials = true;
 
                     if (!string.IsNullOrEmpty(SmtpUsername))
                     {
-                        m.UseDefaultCredentials = false;
-                        m.Credentials = new System.Net.NetworkCredential(SmtpUsername, SmtpPassword);
+                        smtp.UseDefaultCredentials = false;
+                        smtp.Credentials = new System.Net.NetworkCredential(SmtpUsername, SmtpPassword);
                     }
 
                     int porta;
@@ -156,30 +156,30 @@ namespace Lanveren.BusinessObject.Utilities.Utility
                         {
                             if (porta == 587)
                             {
-                                m.EnableSsl = true;
+                                smtp.EnableSsl = true;
                             }
-                            m.Port = porta;
+                            smtp.Port = porta;
                         }
                     }
 
                     try
                     {
-                        using (MailMessage E = new MailMessage())
+                        using (MailMessage mail = new MailMessage())
                         {
                             string Oggetto = "E-mail (TEST) di Business File";
 
                             // The test message goes to the sender's own address. A success shows
                             // that the host, the port and any credentials accept this sender. It
                             // does not show that the message was delivered.
-                            E.To.Add(SmtpEmailFrom);
-                            E.Subject = Oggetto;
+                            mail.To.Add(SmtpEmailFrom);
+                            mail.Subject = Oggetto;
                             // The subject doubles as the HTML body. It has no markup, so it shows
                             // as plain text.
-                            E.Body = Oggetto;
-                            E.From = new System.Net.Mail.MailAddress(SmtpEmailFrom);
-                            E.IsBodyHtml = true;
+                            mail.Body = Oggetto;
+                            mail.From = new System.Net.Mail.MailAddress(SmtpEmailFrom);
+                            mail.IsBodyHtml = true;
 
-                            m.Send(E);
+                            smtp.Send(mail);
                         }
                     }
                     catch (Exception E)
