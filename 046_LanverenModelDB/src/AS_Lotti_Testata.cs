@@ -3168,8 +3168,7 @@ WHERE     (AS_Lotti_Testata.AnnoImpostaZalveNix = " + Anno.ToString() + ") AND (
         {
             AS_Lotti_Testata_Query query = new AS_Lotti_Testata_Query();
             query.AddWhereUguale("CodiceDitta", par_CodiceDitta);
-            String s = "(Stato='F' or PDA_Stato='PacchettoArchiviato' )";
-            query.AddWhereSql(s);
+            query.AddWhereSql("(Stato='F' or PDA_Stato='PacchettoArchiviato' )");
             return (query.GetCollection());
         }
 
