@@ -277,12 +277,11 @@ namespace TorroTia
                     }
                 }
 
-                // This local list shadows the list view field of the same name, so the control is
-                // reached through "this." on the next line.
-                List<object> lstCodOggettiInterna = new List<object>();
+                // The data items behind the codes selected in the list view.
+                List<object> lstCodOggettiSelezionati = new List<object>();
                 foreach (Telerik.WinControls.UI.ListViewDataItem item in this.lstCodOggettiInterna.SelectedItems)
                 {
-                    lstCodOggettiInterna.Add(item.DataBoundItem);
+                    lstCodOggettiSelezionati.Add(item.DataBoundItem);
                 }
 
                 // Bus-to-archive runs before archive-to-Bus, both on the same engine and with the
@@ -291,7 +290,7 @@ namespace TorroTia
                 // engine.
                 if (chkBusToBF.Checked)
                 {
-                    cont.CD_Engine(ditte, obj, lstCodOggettiInterna, (string)_datIni, (string)_datFin, false);
+                    cont.CD_Engine(ditte, obj, lstCodOggettiSelezionati, (string)_datIni, (string)_datFin, false);
                 }
 
                 if (chkBFtoBus.Checked)
@@ -300,7 +299,7 @@ namespace TorroTia
                     // An empty or non-numeric entry leaves the catch-up days at 0, because
                     // TryParse sets its out value to 0 on failure.
                     int.TryParse(txtGiorniRecupero.Text, out intGiorniRecupero);
-                    cont.CD_EngineBFToBus(ditte, obj, lstCodOggettiInterna, (string)_datIni, (string)_datFin, false, intGiorniRecupero);
+                    cont.CD_EngineBFToBus(ditte, obj, lstCodOggettiSelezionati, (string)_datIni, (string)_datFin, false, intGiorniRecupero);
                 }
 
                 // MESSAGGIO FINALE DI COMPLETAMENTO

@@ -366,9 +366,9 @@ namespace TorroTia
             // ElencoTipiDoc is a comma separated list of codes. Each code is looked up by
             // FindString against the available list's text, and the items found move to the chosen
             // list. For example, "FA,NC" selects the items whose text starts with FA and NC.
-            string[] itemIndices = m_objDiffSched.ElencoTipiDoc.Split(',');
+            string[] codiciTipiDoc = m_objDiffSched.ElencoTipiDoc.Split(',');
 
-            foreach (string item in itemIndices)
+            foreach (string item in codiciTipiDoc)
             {
                 if (item == null)
                     continue;
@@ -563,11 +563,11 @@ namespace TorroTia
                 if (ClsMessaggioCustom.show(enumErrore.SCHED_CONFERMA_CANCELLAZIONE, MessageBoxButtonsBF.YesNo) == DialogResultBF.Yes)
                 {
                     
-                    List<clsDIFF_Schedulazione> lstdss = (List<clsDIFF_Schedulazione>)BindingSource1.DataSource;
+                    List<clsDIFF_Schedulazione> lstSchedulazioni = (List<clsDIFF_Schedulazione>)BindingSource1.DataSource;
                     
-                    if (lstdss.Count >0 )
+                    if (lstSchedulazioni.Count >0 )
                     {
-                        m_objDiffSched = lstdss[BindingSource1.Position];
+                        m_objDiffSched = lstSchedulazioni[BindingSource1.Position];
                         
                         // Only a record with a positive id is deleted through
                         // EliminaDIFF_Schedulazione. The list is then reloaded from storage.
@@ -739,14 +739,14 @@ namespace TorroTia
 
         private void ckAssocMultipla_ToggleStateChanged(object sender, StateChangedEventArgs args)
         {
-            List<clsDIFF_Schedulazione> lstdss = (List<clsDIFF_Schedulazione>)BindingSource1.DataSource;
+            List<clsDIFF_Schedulazione> lstSchedulazioni = (List<clsDIFF_Schedulazione>)BindingSource1.DataSource;
 
             // The flag is raised only when the checkbox differs from the row. The binding's own
             // updates during navigation therefore do not mark the record changed.
-            if (lstdss.Count > 0 && lstdss[BindingSource1.Position].assMultipla != ckAssocMultipla.Checked)
+            if (lstSchedulazioni.Count > 0 && lstSchedulazioni[BindingSource1.Position].assMultipla != ckAssocMultipla.Checked)
             {
                 m_objDiffSched.isChange = true;
-                lstdss[BindingSource1.Position].assMultipla = ckAssocMultipla.Checked;
+                lstSchedulazioni[BindingSource1.Position].assMultipla = ckAssocMultipla.Checked;
             }
         }
 

@@ -1786,12 +1786,12 @@ namespace TorroTia
                     if (ClsMessaggioCustom.showOptionOKCancel(enumErrore.LINKDIFF_ERR_C_REMOVE, this.grdCorpo.SelectedRows.Count.ToString()) == DialogResultBF.OK)
                     {
                         // prendo il bookmark della riga per effettuare la ricerca dell'elemento da cancellare nella lista
-                        GridViewRowInfo[] wArrayGridViewRowInfoTesta = this.grdCorpo.SelectedRows.ToArray();
+                        GridViewRowInfo[] wArrayGridViewRowInfoCorpo = this.grdCorpo.SelectedRows.ToArray();
 
                         // Works from a copy of the selection because the loop removes rows. The
                         // field grid allows multi-selection, so several mappings can be removed at
                         // once.
-                        foreach (GridViewRowInfo rowInfo in wArrayGridViewRowInfoTesta)
+                        foreach (GridViewRowInfo rowInfo in wArrayGridViewRowInfoCorpo)
                         {
                             clsDIFF_Link_CampiOggetto_CampiCategoria wRow = rowInfo.DataBoundItem as clsDIFF_Link_CampiOggetto_CampiCategoria;
                             if (wRow != null)
