@@ -94,10 +94,10 @@ namespace TorroTia
             try
             {
                 this.radMenuMetadato.BeginInit();
-                this.btnPrimaRiga.Image = (Image)ClsUtilityTelerik.GetResourceIcon("icon_vai_primo");
-                this.btnRigaPrec.Image = (Image)ClsUtilityTelerik.GetResourceIcon("icon_indietro_di_uno");
-                this.btnRigaSucc.Image = (Image)ClsUtilityTelerik.GetResourceIcon("icon_avanti_di_uno");
-                this.btnUltimaRiga.Image = (Image)ClsUtilityTelerik.GetResourceIcon("icon_vai_ultimo");
+                this.btnPrimaRiga.Image = ClsUtilityTelerik.GetResourceIcon("icon_vai_primo");
+                this.btnRigaPrec.Image = ClsUtilityTelerik.GetResourceIcon("icon_indietro_di_uno");
+                this.btnRigaSucc.Image = ClsUtilityTelerik.GetResourceIcon("icon_avanti_di_uno");
+                this.btnUltimaRiga.Image = ClsUtilityTelerik.GetResourceIcon("icon_vai_ultimo");
                 this.chkBFtoBus.Text = GetMsg("3BD9DE11-6BB3-4C7B-A0C6-CDCFF0399F23");
                 this.chkBusToBF.Text = GetMsg("469D0D85-0E40-48D6-93AE-D1B8D3E0C120");
                 this.lblGiorniRecupero.Text = GetMsg("7651649C-33B7-4638-A96F-50BC07B1679E");

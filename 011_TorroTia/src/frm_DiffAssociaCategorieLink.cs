@@ -1132,7 +1132,7 @@ namespace TorroTia
                     TabellaGestionale.Width = 150;
                     // The table list depends on the company, so a change of company needs a full
                     // column rebuild.
-                    TabellaGestionale.DataSource = clsFiltro.GetAllTables(key_CodAziendaBusiness.ToString(), true);
+                    TabellaGestionale.DataSource = clsFiltro.GetAllTables(key_CodAziendaBusiness, true);
                     grdTesta.Columns.Add(TabellaGestionale);
                 }
                 #endregion
