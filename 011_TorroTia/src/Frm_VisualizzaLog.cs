@@ -119,8 +119,7 @@ namespace TorroTia
                     return false;
                 }
 
-                var diffLog = clsDiff_log.GetByDataElabDistinct(ClsFramework.DittaBusiness);
-                this.cmdDataLog.DataSource = diffLog;
+                this.cmdDataLog.DataSource = clsDiff_log.GetByDataElabDistinct(ClsFramework.DittaBusiness);
                 this.cmdDataLog.DisplayMember = "Note";
                 this.cmdDataLog.ValueMember = "Id_Elab";
                 this.cmbAvvertimenti.DataSource = new clsGestione_Diff_Log().get_Alert();

@@ -1209,8 +1209,7 @@ namespace TorroTia
                     CodiceCampoBed.DisplayMember = "Descrizione";
                     CodiceCampoBed.AutoCompleteMode = AutoCompleteMode.Suggest;
                     CodiceCampoBed.Width = 150;
-                    CorpoCategoria_Collection ColCampibed = CorpoCategoria.GetByCodiceAllAssociabili(wRowTesta.CodCategoria, "Descrizione", (List<int>)null, true);
-                    CodiceCampoBed.DataSource = ColCampibed;
+                    CodiceCampoBed.DataSource = CorpoCategoria.GetByCodiceAllAssociabili(wRowTesta.CodCategoria, "Descrizione", (List<int>)null, true);
                     grdCorpo.Columns.Add(CodiceCampoBed);
 
 
