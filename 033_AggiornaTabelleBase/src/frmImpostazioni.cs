@@ -54,7 +54,7 @@ namespace AggiornaTabelleBase
 
         private void frmImpostazioni_Load(object sender, EventArgs e)
         {
-            int width = 0, heigh = 0;
+            int width = 0, height = 0;
             try
             {
 
@@ -64,10 +64,10 @@ namespace AggiornaTabelleBase
                 // Size is restored only when a size was saved for this login under this key, the
                 // same one FormClosed writes; otherwise the designer size and CenterScreen start
                 // position stay.
-                if (this.rec.GetRecent(ClsFramework.Login, "FORM_AGG_MASSIVO_TABELLE_BASE_IMPOSTAZIONI", out width, out heigh) == true)
+                if (this.rec.GetRecent(ClsFramework.Login, "FORM_AGG_MASSIVO_TABELLE_BASE_IMPOSTAZIONI", out width, out height) == true)
                 {
                     this.Width = width;
-                    this.Height = heigh;
+                    this.Height = height;
                     // Re-centres because the restored size differs from the one the form was first
                     // centred with.
                     this.CenterToScreen();
@@ -128,17 +128,17 @@ namespace AggiornaTabelleBase
                 // UseWaitCursor is set for the whole application because AlimentaMassiva runs on
                 // the UI thread and blocks it; finally clears it again if the call throws.
                 Application.UseWaitCursor = true;
-                String DisconnetionMessage = string.Empty;
-                // DisconnetionMessage is filled by the call and only shown to the user when it
+                String strErrore = string.Empty;
+                // strErrore is filled by the call and only shown to the user when it
                 // returns false.
-                bool esito = ClsAlimentaTabelleBaseMassiva.AlimentaMassiva(list_tb, out DisconnetionMessage);
+                bool esito = ClsAlimentaTabelleBaseMassiva.AlimentaMassiva(list_tb, out strErrore);
                 Application.UseWaitCursor = false;
                 if (esito == true)
                 {
                     ClsException.GestException(enumErrore.OkAlimentaTabelleBase, enumErrorType.Success, new string[] { });
                 }
                 else
-                    ClsException.GestException(enumErrore.KoAlimentaTabelleBase, enumErrorType.Danger, new string[] { DisconnetionMessage });
+                    ClsException.GestException(enumErrore.KoAlimentaTabelleBase, enumErrorType.Danger, new string[] { strErrore });
             }
             catch (Exception ex)
             {
