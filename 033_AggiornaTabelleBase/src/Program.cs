@@ -143,7 +143,7 @@ namespace AggiornaTabelleBase
                             {
                                 // One non-numeric cycle argument aborts the whole run before any
                                 // cycle is processed.
-                                ClsException.GestException("\nElaborazione non effettuata. Attenzione parametro non valido:" + args[iRow].ToString());
+                                ClsException.GestException("\nElaborazione non effettuata. Attenzione parametro non valido:" + args[iRow]);
                                 return;
                             }
                         }
