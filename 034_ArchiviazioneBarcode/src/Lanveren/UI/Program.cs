@@ -358,21 +358,21 @@ namespace Lanveren.UI
                     msgErrore += Environment.NewLine + "Il decimo parametro deve essere numerico";
                 }
 
-                int i3;
-                if (!int.TryParse(args[9], out i3))
+                int iBarcodeGenerici;
+                if (!int.TryParse(args[9], out iBarcodeGenerici))
                 {
                     msgErrore += Environment.NewLine + "Il decimo parametro deve essere numerico";
                 }
 
-                int i4;
-                if (!int.TryParse(args[10], out i4))
+                int iBarcodePersonalizzati;
+                if (!int.TryParse(args[10], out iBarcodePersonalizzati))
                 {
                     msgErrore += Environment.NewLine + "L' undicesimo parametro deve essere numerico";
                 }
 
-                // A failed parse leaves i3 or i4 at 0, so this exclusivity check only fires when
-                // both parse as exactly 1.
-                if (i3 == 1 && i4 == 1)
+                // A failed parse leaves iBarcodeGenerici or iBarcodePersonalizzati at 0, so this
+                // exclusivity check only fires when both parse as exactly 1.
+                if (iBarcodeGenerici == 1 && iBarcodePersonalizzati == 1)
                 {
                     msgErrore += Environment.NewLine + "Solo uno tra archiviazione tramite barcode generici e personalizzati può essere settato";
                 }
