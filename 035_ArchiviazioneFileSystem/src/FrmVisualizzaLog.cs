@@ -123,11 +123,11 @@ namespace ArchiviazioneFileSystem
             {
                 // Open the file using a stream reader.
                 StreamReader srFile = new StreamReader(strFilePath);
-                string litRead = srFile.ReadToEnd();
+                string testoFile = srFile.ReadToEnd();
                 // Close is skipped when ReadToEnd throws, so the reader stays open until
                 // collected.
                 srFile.Close();
-                return litRead;
+                return testoFile;
             }
             catch (Exception)
             {
