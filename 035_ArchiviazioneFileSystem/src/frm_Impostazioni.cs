@@ -86,8 +86,7 @@ namespace ArchiviazioneFileSystem
                 TestaCategoria fCat = new TestaCategoria(this);
                 cmbCategoria.DisplayMember = "Descrizione";
                 cmbCategoria.ValueMember = "Codice";
-                List<TestaCategoria> listCategorie = ClsCategoria.GetTestateVisibiliOrderBy("Descrizione", true, null);
-                cmbCategoria.DataSource = listCategorie;
+                cmbCategoria.DataSource = ClsCategoria.GetTestateVisibiliOrderBy("Descrizione", true, null);
 
                 int iWidth = 0;
                 int iHeight = 0;
