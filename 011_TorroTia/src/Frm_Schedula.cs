@@ -94,10 +94,10 @@ namespace TorroTia
             try
             {
                 this.radMenuMetadato.BeginInit();
-                this.btnPrimaRiga.Image = (Image)ClsUtilityTelerik.GetResourceIcon("icon_vai_primo");
-                this.btnRigaPrec.Image = (Image)ClsUtilityTelerik.GetResourceIcon("icon_indietro_di_uno");
-                this.btnRigaSucc.Image = (Image)ClsUtilityTelerik.GetResourceIcon("icon_avanti_di_uno");
-                this.btnUltimaRiga.Image = (Image)ClsUtilityTelerik.GetResourceIcon("icon_vai_ultimo");
+                this.btnPrimaRiga.Image = ClsUtilityTelerik.GetResourceIcon("icon_vai_primo");
+                this.btnRigaPrec.Image = ClsUtilityTelerik.GetResourceIcon("icon_indietro_di_uno");
+                this.btnRigaSucc.Image = ClsUtilityTelerik.GetResourceIcon("icon_avanti_di_uno");
+                this.btnUltimaRiga.Image = ClsUtilityTelerik.GetResourceIcon("icon_vai_ultimo");
                 this.chkBFtoBus.Text = GetMsg("3BD9DE11-6BB3-4C7B-A0C6-CDCFF0399F23");
                 this.chkBusToBF.Text = GetMsg("469D0D85-0E40-48D6-93AE-D1B8D3E0C120");
                 this.lblGiorniRecupero.Text = GetMsg("7651649C-33B7-4638-A96F-50BC07B1679E");
@@ -366,9 +366,9 @@ namespace TorroTia
             // ElencoTipiDoc is a comma separated list of codes. Each code is looked up by
             // FindString against the available list's text, and the items found move to the chosen
             // list. For example, "FA,NC" selects the items whose text starts with FA and NC.
-            string[] itemIndices = m_objDiffSched.ElencoTipiDoc.Split(',');
+            string[] codiciTipiDoc = m_objDiffSched.ElencoTipiDoc.Split(',');
 
-            foreach (string item in itemIndices)
+            foreach (string item in codiciTipiDoc)
             {
                 if (item == null)
                     continue;
@@ -563,11 +563,11 @@ namespace TorroTia
                 if (ClsMessaggioCustom.show(enumErrore.SCHED_CONFERMA_CANCELLAZIONE, MessageBoxButtonsBF.YesNo) == DialogResultBF.Yes)
                 {
                     
-                    List<clsDIFF_Schedulazione> lstdss = (List<clsDIFF_Schedulazione>)BindingSource1.DataSource;
+                    List<clsDIFF_Schedulazione> lstSchedulazioni = (List<clsDIFF_Schedulazione>)BindingSource1.DataSource;
                     
-                    if (lstdss.Count >0 )
+                    if (lstSchedulazioni.Count >0 )
                     {
-                        m_objDiffSched = lstdss[BindingSource1.Position];
+                        m_objDiffSched = lstSchedulazioni[BindingSource1.Position];
                         
                         // Only a record with a positive id is deleted through
                         // EliminaDIFF_Schedulazione. The list is then reloaded from storage.
@@ -739,14 +739,14 @@ namespace TorroTia
 
         private void ckAssocMultipla_ToggleStateChanged(object sender, StateChangedEventArgs args)
         {
-            List<clsDIFF_Schedulazione> lstdss = (List<clsDIFF_Schedulazione>)BindingSource1.DataSource;
+            List<clsDIFF_Schedulazione> lstSchedulazioni = (List<clsDIFF_Schedulazione>)BindingSource1.DataSource;
 
             // The flag is raised only when the checkbox differs from the row. The binding's own
             // updates during navigation therefore do not mark the record changed.
-            if (lstdss.Count > 0 && lstdss[BindingSource1.Position].assMultipla != ckAssocMultipla.Checked)
+            if (lstSchedulazioni.Count > 0 && lstSchedulazioni[BindingSource1.Position].assMultipla != ckAssocMultipla.Checked)
             {
                 m_objDiffSched.isChange = true;
-                lstdss[BindingSource1.Position].assMultipla = ckAssocMultipla.Checked;
+                lstSchedulazioni[BindingSource1.Position].assMultipla = ckAssocMultipla.Checked;
             }
         }
 

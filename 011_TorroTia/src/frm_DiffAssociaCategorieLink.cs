@@ -1132,7 +1132,7 @@ namespace TorroTia
                     TabellaGestionale.Width = 150;
                     // The table list depends on the company, so a change of company needs a full
                     // column rebuild.
-                    TabellaGestionale.DataSource = clsFiltro.GetAllTables(key_CodAziendaBusiness.ToString(), true);
+                    TabellaGestionale.DataSource = clsFiltro.GetAllTables(key_CodAziendaBusiness, true);
                     grdTesta.Columns.Add(TabellaGestionale);
                 }
                 #endregion
@@ -1209,8 +1209,7 @@ namespace TorroTia
                     CodiceCampoBed.DisplayMember = "Descrizione";
                     CodiceCampoBed.AutoCompleteMode = AutoCompleteMode.Suggest;
                     CodiceCampoBed.Width = 150;
-                    CorpoCategoria_Collection ColCampibed = CorpoCategoria.GetByCodiceAllAssociabili(wRowTesta.CodCategoria, "Descrizione", (List<int>)null, true);
-                    CodiceCampoBed.DataSource = ColCampibed;
+                    CodiceCampoBed.DataSource = CorpoCategoria.GetByCodiceAllAssociabili(wRowTesta.CodCategoria, "Descrizione", (List<int>)null, true);
                     grdCorpo.Columns.Add(CodiceCampoBed);
 
 
@@ -1786,12 +1785,12 @@ namespace TorroTia
                     if (ClsMessaggioCustom.showOptionOKCancel(enumErrore.LINKDIFF_ERR_C_REMOVE, this.grdCorpo.SelectedRows.Count.ToString()) == DialogResultBF.OK)
                     {
                         // prendo il bookmark della riga per effettuare la ricerca dell'elemento da cancellare nella lista
-                        GridViewRowInfo[] wArrayGridViewRowInfoTesta = this.grdCorpo.SelectedRows.ToArray();
+                        GridViewRowInfo[] wArrayGridViewRowInfoCorpo = this.grdCorpo.SelectedRows.ToArray();
 
                         // Works from a copy of the selection because the loop removes rows. The
                         // field grid allows multi-selection, so several mappings can be removed at
                         // once.
-                        foreach (GridViewRowInfo rowInfo in wArrayGridViewRowInfoTesta)
+                        foreach (GridViewRowInfo rowInfo in wArrayGridViewRowInfoCorpo)
                         {
                             clsDIFF_Link_CampiOggetto_CampiCategoria wRow = rowInfo.DataBoundItem as clsDIFF_Link_CampiOggetto_CampiCategoria;
                             if (wRow != null)
