@@ -241,7 +241,7 @@ Partial Public Class CLDHHBUSF
 
             ' Natura is written only when the raw rate is exactly 0, checked before clamping.
             If objLinea.AliquotaIVA = 0 Then
-                campoNatura = CStrSQL(NTSCStr(objLinea.Natura))
+                campoNatura = CStrSQL(NTSCStr(GetDecodifica(objLinea.Natura)))
             End If
             ' A Date equal to Nothing is DateTime.MinValue; in that case the column stays NULL.
             If objLinea.DataInizioPeriodo <> Nothing Then
