@@ -411,6 +411,7 @@ Partial Public Class CLDHHBUSF
 
         Catch ex As Exception
             msg = ex.Message
+            ret = False
         End Try
 
         Return ret
