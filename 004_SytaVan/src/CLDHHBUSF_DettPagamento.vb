@@ -395,7 +395,7 @@ Partial Public Class CLDHHBUSF
 
 
         Catch ex As Exception
-            Return False
+            Return ""
 
         End Try
 
