@@ -300,8 +300,8 @@ Partial Public Class CLDHHBUSF
     ''' </summary>
     Public Overridable Function PrimaNota_NuovoProgCA(ByVal strDitta As String, nProgr As Integer) As Integer
         Dim strSQL As String = String.Empty
-        ' The result is -1 only when LegNuma throws. If AggNuma throws, the number already
-        ' computed is still returned.
+        ' Any error while reading or saving the counter is raised to the caller, so no number is
+        ' returned unless it has been saved.
         PrimaNota_NuovoProgCA = -1
         Try
             PrimaNota_NuovoProgCA = LegNuma(strDitta, "PA")
@@ -310,7 +310,7 @@ Partial Public Class CLDHHBUSF
             End If
             Me.AggNuma(strDitta, "PA", "", 0, PrimaNota_NuovoProgCA, False, False)
         Catch ex As Exception
-
+            Throw New NTSException(CLN__STD.GestError(ex, Me, "", Me.oApp.InfoError))
         End Try
     End Function
 
