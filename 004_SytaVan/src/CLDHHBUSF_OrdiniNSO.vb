@@ -178,7 +178,7 @@ Partial Public Class CLDHHBUSF
       If Me.IsInTrans Then Me.AnnullaTrans()
       Throw New NTSException(CLN__STD.GestError(ex, Me, "", oApp.InfoError))
     Finally
-      If Me.IsInTrans Then cnPiattaforma.Close()
+      If Not cnPiattaforma Is Nothing Then cnPiattaforma.Close()
     End Try
   End Sub
   Public Overridable Sub CollegaOrdiniNSO(ByVal strDitta As String, ByRef dttET As DataTable, ByRef dttEC As DataTable)
@@ -200,6 +200,7 @@ Partial Public Class CLDHHBUSF
                  "    LEFT JOIN " &
                  " LANBERIA_NSO_OrderLineMovord ML " &
                  "    on M.codditt=ML.codditt and M.ot_id_nso=ML.olt_id_nso and M.ot_id_sbd=ML.olt_id_sbd and  M.ot_riga=  Ml.olt_riga" &
+                 "    and M.ot_tipork=ML.olt_tipork and M.ot_anno=ML.olt_anno and M.ot_serie=ML.olt_serie and M.ot_numord=ML.olt_numord" &
                  " WHERE M.codditt = " & CLN__STD.CStrSQL(strDitta) &
                  "       AND ot_tipork = " & CLN__STD.CStrSQL(dttET.Rows(0)("et_tipork").ToString) &
                  "       AND ot_anno = " & CLN__STD.NTSCInt(dttET.Rows(0)("et_anno")) &
