@@ -38,7 +38,7 @@ Partial Public Class CLDHHBUSF
 			End If
 
 			' Values come from the first due-date row only, while the update below writes every
-			' due date of the registration.
+			' due date of the registration that has no payment code yet.
 			Dim codPaga As Integer = NTSCInt(dtTemp.Rows(0)("sc_codpaga"))
 			Dim tipPaga As Integer = NTSCInt(dtTemp.Rows(0)("sc_tippaga"))
 			Dim codStpg As Integer = NTSCInt(dtTemp.Rows(0)("sc_codstpg"))
@@ -75,7 +75,8 @@ Partial Public Class CLDHHBUSF
 				strSQL = "Update scaden set sc_codpaga =" & CStr(codPagAnagra) + _
 						 " WHERE codditt=" & CStrSQL(codditt) + _
 						 "    AND sc_datreg=" & CDataSQL(datReg) + _
-						 "    AND sc_numreg=" & CStr(numReg)
+						 "    AND sc_numreg=" & CStr(numReg) + _
+						 "    AND (sc_codpaga = 0 OR sc_codpaga IS NULL)"
 				Me.Execute(strSQL)
 			End If
 
