@@ -51,7 +51,7 @@ Partial Public Class CLDHHBUSF
 			Return True
 
 		Catch ex As Exception
-			If oDbConnection.State = ConnectionState.Open Then
+			If oDbConnection IsNot Nothing AndAlso oDbConnection.State = ConnectionState.Open Then
 				oDbConnection.Close()
 			End If
 			Return False
@@ -92,7 +92,7 @@ Partial Public Class CLDHHBUSF
 		Try
 			conto = 0
 			strSQL = "SELECT an_conto FROM anagra WHERE codditt = " + CLN__STD.CStrSQL(strDitta) +
-				" AND an_tipo = 'F' AND an_codfis = " + CLN__STD.CStrSQL(codFiscale)
+				" AND an_tipo = " + CLN__STD.CStrSQL(tipo) + " AND an_codfis = " + CLN__STD.CStrSQL(codFiscale)
 
 			If checkAttivo Then
 				strSQL = strSQL & "and an_status='A'  "
@@ -141,6 +141,7 @@ Partial Public Class CLDHHBUSF
 
 			Return True
 		Catch ex As Exception
+			strErrore = ex.ToString
 			Return False
 		End Try
 
@@ -230,21 +231,24 @@ Partial Public Class CLDHHBUSF
 			If dttOut.Rows.Count > 1 AndAlso (strPariva <> "" And strCodfis <> "") Then
 				drEst = dttOut.Select("ag_codfis = " & CLN__STD.CStrSQL(strCodfis) & " and ag_pariva = " & CLN__STD.CStrSQL(strPariva))
 				If drEst.Length = 1 Then
-					dttOut.Clear()
-					dttOut.ImportRow(drEst(0))
+					Dim dttMatch As DataTable = dttOut.Clone()
+					dttMatch.ImportRow(drEst(0))
+					dttOut = dttMatch
 					Return True
 				End If
 				drEst = dttOut.Select("ag_codfis = " & CLN__STD.CStrSQL(strCodfis) & " and ag_estpariva = " & CLN__STD.CStrSQL(strPariva))
 				If drEst.Length = 1 Then
-					dttOut.Clear()
-					dttOut.ImportRow(drEst(0))
+					Dim dttMatch As DataTable = dttOut.Clone()
+					dttMatch.ImportRow(drEst(0))
+					dttOut = dttMatch
 					Return True
 				End If
 				If strPaese <> "" And strPaese <> "IT" Then
 					drEst = dttOut.Select("(ag_codfis = " & CLN__STD.CStrSQL(strCodfis) & " or ag_codfis = " & CLN__STD.CStrSQL(strPaese & strCodfis) & ") and ag_pariva = " & CLN__STD.CStrSQL(strPariva))
 					If drEst.Length = 1 Then
-						dttOut.Clear()
-						dttOut.ImportRow(drEst(0))
+						Dim dttMatch As DataTable = dttOut.Clone()
+						dttMatch.ImportRow(drEst(0))
+						dttOut = dttMatch
 						Return True
 					End If
 				End If
@@ -346,6 +350,7 @@ Partial Public Class CLDHHBUSF
 					drTemp("xx_veltadex_id_sbd") = 0
 				End If
 			Next
+			dttGroup = dttGroup.DefaultView.ToTable(True, "xx_veltadex_id_nso", "xx_veltadex_id_sbd")
 			dttGroup.PrimaryKey = New DataColumn() {dttGroup.Columns(0), dttGroup.Columns(1)}
 
 			If dttEC_NSO IsNot Nothing Then
@@ -356,6 +361,7 @@ Partial Public Class CLDHHBUSF
 						drTemp("xx_veltadex_id_sbd") = 0
 					End If
 				Next
+				dttNSO = dttNSO.DefaultView.ToTable(True, "xx_veltadex_id_nso", "xx_veltadex_id_sbd")
 				dttNSO.PrimaryKey = New DataColumn() {dttNSO.Columns(0), dttNSO.Columns(1)}
 
 				' The key on both tables lets Merge combine pairs found in both sources rather
@@ -475,7 +481,7 @@ Partial Public Class CLDHHBUSF
 			' cloned from the first query result.
 			dttOut = Nothing
 
-			drNSO = dttEC.Select("xx_veltadex_id_nso <> 0")
+			drNSO = New DataView(dttEC, "xx_veltadex_id_nso <> 0", "", DataViewRowState.CurrentRows).ToTable(True, "xx_veltadex_id_nso", "xx_veltadex_id_sbd").Select()
 			For intCount = 0 To drNSO.Length - 1
 				drTemp = drNSO(intCount)
 
