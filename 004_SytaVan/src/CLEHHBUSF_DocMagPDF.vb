@@ -191,6 +191,7 @@ Partial Public Class CLEHHBUSF
             ' column 1. Row 0 is the job handle, row 2 the selection formula set through the
             ' registry, and rows 3 to 12 the names of custom formulas.
             For i = 1 To UBound(nPjob, 2)
+                Dim bSaltaReport As Boolean = False
                 ' A registry selection formula other than "userep1selectionformula" would replace
                 ' the document filter built above, so that report is skipped.
                 If Not nPjob.GetValue(2, i) Is Nothing AndAlso nPjob.GetValue(2, i).Trim() <> "" AndAlso (CType(nPjob.GetValue(2, i), String)).ToLower() <> "userep1selectionformula" Then
@@ -215,13 +216,15 @@ Partial Public Class CLEHHBUSF
                             If hhdttFormule Is Nothing Then
                                 'Report con criteri di selezione modificati con registro. Non archivio in BusinessFile
                                 GestMessaggi("MSG_INFO", False, "Nella gestione documenti di magazzino c'è un report che non può essere archiviato automaticamente in BusinessFile in quanto possiede delle formule personalizzate tramite registro di Business")
-                                Continue For
+                                bSaltaReport = True
+                                Exit For
                             End If
 
                             If hhdttFormule.Rows.Count = 0 Then
                                 'Report con criteri di selezione modificati con registro. Non archivio in BusinessFile
                                 GestMessaggi("MSG_INFO", False, "Nella gestione documenti di magazzino c'è un report che non può essere archiviato automaticamente in BusinessFile in quanto possiede delle formule personalizzate tramite registro di Business")
-                                Continue For
+                                bSaltaReport = True
+                                Exit For
                             End If
 
                             Dim z As Integer = 0
@@ -237,10 +240,15 @@ Partial Public Class CLEHHBUSF
                         Catch ex As System.Exception
                             'Report con criteri di selezione modificati con registro. Non archivio in BusinessFile
                             GestMessaggi("MSG_INFO", False, "Nella gestione documenti di magazzino c'è un report che non può essere archiviato automaticamente in BusinessFile in quanto possiede delle formule personalizzate tramite registro di Business")
-                            Continue For
+                            bSaltaReport = True
+                            Exit For
                         End Try
                     End If
                 Next
+
+                If bSaltaReport Then
+                    Continue For
+                End If
 
                 ' The file name carries company, year, number, series and type. StampaPdf adds "_"
                 ' & i, so each report of the same document gets its own PDF, for example
