@@ -267,9 +267,7 @@ Partial Public Class CLEHHBUSF
                     (objBusRif, objBusDatiVarRif, False, _
                      NTSCStr(obj.dttTabcauc.Rows(0)("tb_codcauc")), strRegistroIva, strSerieRegistro, True, True, False)
 
-            If strBarcodeGenerico.Trim <> "" Then
-                bBarcodeGenericoInserito = True
-            End If
+            bBarcodeGenericoInserito = (strBarcodeGenerico.Trim <> "")
             If obj.bNew Then
                 ' The missing-barcode warning applies only to new entries saved from the FRMCGPRIN
                 ' form, and only when bControlloBarcodeStampato_BNCGPRIN is on.
@@ -283,8 +281,8 @@ Partial Public Class CLEHHBUSF
                         If Not bBarcodeStampato AndAlso Not bBarcodeGenericoInserito Then
                             GestMessaggi("MSG_EXCLAMATION", False, MsgBarcodeNonStampato)
                         End If
-                        ' Both flags are cleared only here. When this branch is not reached, they
-                        ' keep their values until the next save that reaches it.
+                        ' Both flags are cleared here. The generic-barcode flag is set again by
+                        ' every save, the printed-barcode flag keeps its value until a save reaches this branch.
                         bBarcodeStampato = False
                         bBarcodeGenericoInserito = False
                     End If
