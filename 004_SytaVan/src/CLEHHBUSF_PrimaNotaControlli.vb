@@ -94,7 +94,7 @@ Partial Public Class CLEHHBUSF
                         bVerificaSbloccoDataRegistrazione = False
                     End If
 
-                    strControlloReverseCharge = CLN__STD.NTSCStr(ocldHhBusF.GetSettingBus("BNCGPRIN", "OPZIONI", ".", "ControlloRevChargeNoN6", " ", " ", "N"))
+                    strControlloReverseCharge = CLN__STD.NTSCStr(ocldHhBusF.GetSettingBus("BNCGPRIN", "OPZIONI", ".", "ControlloRevChargeNoN6", " ", " ", "N")).ToUpper.Trim
                     ' Only N, B and X are accepted, and anything else behaves as N. N warns and
                     ' asks for confirmation, B marks the error as blocking, and X skips step 1.
                     If strControlloReverseCharge.ToUpper.Trim <> "N" AndAlso strControlloReverseCharge.ToUpper.Trim <> "B" AndAlso strControlloReverseCharge.ToUpper.Trim <> "X" Then
@@ -662,9 +662,9 @@ Partial Public Class CLEHHBUSF
             End If
 
 
-            ' The format and parse round trip drops the time part, so only the calendar day goes
+            ' Taking only the date part drops the time part, so only the calendar day goes
             ' into the barcode.
-            If Me.objSdk.CosruisciStringaPerBarcode_PrimaNota(CDate(Format(NTSCDate(drCorrente("sc_datreg")), "dd/MM/yyyy")), NTSCInt(drCorrente("sc_numreg")), strStringBarcode, strErrori) = False Then
+            If Me.objSdk.CosruisciStringaPerBarcode_PrimaNota(NTSCDate(drCorrente("sc_datreg")).Date, NTSCInt(drCorrente("sc_numreg")), strStringBarcode, strErrori) = False Then
                 GestMessaggi("", True, strErrori)
                 Exit Sub
             End If
