@@ -99,7 +99,7 @@ Partial Public Class CLEHHBUSF
 
             For Each dr In righeCancellate
 
-                FattDifferita_CreaArrayValoriChiavi(False, informazioniSalvataggio, dr)
+                If Not FattDifferita_CreaArrayValoriChiavi(False, informazioniSalvataggio, dr) Then Continue For
                 CancellaDati("DOC_MAG", informazioniSalvataggio)
             Next
 
@@ -137,9 +137,10 @@ Partial Public Class CLEHHBUSF
                     ' FattDifferita_CreaArrayValoriChiavi creates a new ClsBusSalvataggio for each
                     ' row. The same object is then used for the key update and for archiving, so
                     ' the archived PDF carries the same keys as the saved document.
-                    FattDifferita_CreaArrayValoriChiavi(False, informazioniSalvataggio, dr)
-                    AggiornaDati("DOC_MAG", informazioniSalvataggio)
-                    FattDifferita_ArchiviazioneAutomatica(NTSCStr(dr("codditt")), NTSCStr(dr.Item("tm_tipork")), NTSCInt(dr.Item("tm_anno")), NTSCStr(dr.Item("tm_serie")), NTSCInt(dr.Item("tm_numdoc")), NTSCInt(dr.Item("tm_valuta")), NTSCStr(dr.Item("tm_scorpo")), informazioniSalvataggio)
+                    If FattDifferita_CreaArrayValoriChiavi(False, informazioniSalvataggio, dr) Then
+                        AggiornaDati("DOC_MAG", informazioniSalvataggio)
+                        FattDifferita_ArchiviazioneAutomatica(NTSCStr(dr("codditt")), NTSCStr(dr.Item("tm_tipork")), NTSCInt(dr.Item("tm_anno")), NTSCStr(dr.Item("tm_serie")), NTSCInt(dr.Item("tm_numdoc")), NTSCInt(dr.Item("tm_valuta")), NTSCStr(dr.Item("tm_scorpo")), informazioniSalvataggio)
+                    End If
                     ' Filing builds its own key list from the linked delivery notes and orders. It
                     ' does not reuse informazioniSalvataggio.
                     FattDifferita_FascicolazioneAutomatica(dr)
