@@ -101,7 +101,9 @@ Partial Public Class CLEHHBUSF
 
             ' dtInfoPrimaNota.Rows(0) supplies the entry's own causale, while sCausale and
             ' sTipoReg come from the register lookup.
-            PrimaNota_FascicolazioneAutomatica(infoSalvataggio, infoFascicolazione, True, NTSCStr(dtInfoPrimaNota.Rows(0)("pn_causale")), sCausale, sTipoReg, True, False, False)
+            If Not dtInfoPrimaNota Is Nothing AndAlso dtInfoPrimaNota.Rows.Count > 0 Then
+                PrimaNota_FascicolazioneAutomatica(infoSalvataggio, infoFascicolazione, True, NTSCStr(dtInfoPrimaNota.Rows(0)("pn_causale")), sCausale, sTipoReg, True, False, False)
+            End If
 
             ' Accounting and VAT data are copied onto the document only when the link between the
             ' document and the entry is written. When that link fails, both copies are skipped but
