@@ -399,7 +399,7 @@ Partial Public Class CLEHHBUSF
                     If strRfStato <> "IT" And strRfStato.Trim <> "" Then
                         _drIns.Item("dd_estcodiso") = strRfStato
                         _drIns.Item("dd_estpariva") = strRfPariva
-                        If NTSCStr(_drIns.Item("dd_codfis")) = "" Then
+                        If NTSCStr(_drIns.Item("dd_codfis")) = "" AndAlso (strRfStato & strRfPariva).Length <= KEY_NOTIFY Then
                             _drIns.Item("dd_codfis") = strRfStato & strRfPariva
                         End If
                     Else
@@ -556,7 +556,7 @@ Partial Public Class CLEHHBUSF
                 End If
                 ' A missing file is not an error: the result is False with no message.
                 If File.Exists(strPath) Then
-                    Dim s As StreamReader = New StreamReader(strPath)
+                    Using s As StreamReader = New StreamReader(strPath)
                     Dim stringhe As String()
                     Dim chiave As String
                     While Not s.EndOfStream
@@ -576,6 +576,7 @@ Partial Public Class CLEHHBUSF
                         End If
                     End While
                     s.Close()
+                    End Using
                     lBusVer = NTSCInt(strChiave)
                     Return True
                 End If
