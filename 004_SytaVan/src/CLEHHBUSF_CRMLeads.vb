@@ -633,6 +633,8 @@ Partial Public Class CLEHHBUSF
                     CRM_Leads_CreaArrayValoriChiavi = False
                     Exit Function
                 End If
+            Else
+                codLead = NTSCInt(objLeads.dsShared.Tables("LEADS").Rows(0)("le_conto"))
             End If
 
             If CLEHHCRAR.CRM_Leads_CreazioneChiaviSalvataggio(oApp.Db.Nome, strCodditt, lngCodPrev, codLead, informazioniSalvataggio.ListaInfoSalvataggio) = False Then
