@@ -88,6 +88,7 @@ Partial Public Class CLEHHBUSF
 
     Public Overridable Function CRM_Opportunita_Salvataggio(ByVal bNew As Boolean) As Boolean
         Dim informazioniSalvataggio As Lanveren.BusinessObject.Utilities.Utility.ClsBusSalvataggio = Nothing
+        Dim informazioniFascicolazione As Utility.ClsBusSalvataggio = Nothing
 
         Dim objEntity As CLECROPPO = Nothing
 
@@ -113,7 +114,7 @@ Partial Public Class CLEHHBUSF
                 ' the lead has no associated customer.
                 If Not CRM_Opportunita_CreaArrayValoriChiavi(informazioniSalvataggio, False, "", 0, 0, "", objEntity.dsShared.Tables("OPPORTUN").Rows(0)) Then Return False
 
-                If Not CRM_Opportunita_FascicolazioneAutomatica(objEntity.dsShared.Tables("OPPORTUN").Rows(0).Item("codditt").ToString, CInt(objEntity.dsShared.Tables("OPPORTUN").Rows(0).Item("op_codoppo")), False, informazioniSalvataggio, False) Then Return False
+                If Not CRM_Opportunita_FascicolazioneAutomatica(objEntity.dsShared.Tables("OPPORTUN").Rows(0).Item("codditt").ToString, CInt(objEntity.dsShared.Tables("OPPORTUN").Rows(0).Item("op_codoppo")), False, informazioniFascicolazione, False) Then Return False
 
                 AggiornaDati("CRM_OPPORT", informazioniSalvataggio)
 
@@ -458,6 +459,7 @@ Partial Public Class CLEHHBUSF
 
     Public Overridable Function CRM_Attivita_Salvataggio() As Boolean
         Dim informazioniSalvataggio As Utility.ClsBusSalvataggio = Nothing
+        Dim informazioniFascicolazione As Utility.ClsBusSalvataggio = Nothing
 
         Dim objEntity As CLECRCRAC = Nothing
 
@@ -482,13 +484,13 @@ Partial Public Class CLEHHBUSF
 
                 ' Runs once per table present, so with both CRACT and CRAC2 the CRAC2 filing runs
                 ' last.
-                If Not CRM_Attivita_FascicolazioneAutomatica(objEntity.dsShared.Tables("CRACT").Rows(0).Item("codditt").ToString, CInt(objEntity.dsShared.Tables("CRACT").Rows(0).Item("ca_codcrac")), False, informazioniSalvataggio, False) Then Return False
+                If Not CRM_Attivita_FascicolazioneAutomatica(objEntity.dsShared.Tables("CRACT").Rows(0).Item("codditt").ToString, CInt(objEntity.dsShared.Tables("CRACT").Rows(0).Item("ca_codcrac")), False, informazioniFascicolazione, False) Then Return False
             End If
 
             If objEntity.dsShared.Tables.Contains("CRAC2") Then
                 If Not CRM_Attivita_CreaArrayValoriChiavi(informazioniSalvataggio, False, "", 0, 0, objEntity.dsShared.Tables("CRAC2").Rows(0)) Then Return False
 
-                If Not CRM_Attivita_FascicolazioneAutomatica(objEntity.dsShared.Tables("CRAC2").Rows(0).Item("codditt").ToString, CInt(objEntity.dsShared.Tables("CRAC2").Rows(0).Item("ca_codcrac")), False, informazioniSalvataggio, False) Then Return False
+                If Not CRM_Attivita_FascicolazioneAutomatica(objEntity.dsShared.Tables("CRAC2").Rows(0).Item("codditt").ToString, CInt(objEntity.dsShared.Tables("CRAC2").Rows(0).Item("ca_codcrac")), False, informazioniFascicolazione, False) Then Return False
             End If
 
             AggiornaDati("CRM_ATTIVITA", informazioniSalvataggio)
