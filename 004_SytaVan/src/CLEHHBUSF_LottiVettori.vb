@@ -158,7 +158,7 @@ Partial Public Class CLEHHBUSF
             If Not CLEHHCRAR.LottiArticoli_CreazioneChiaviSalvataggio(oApp.Db.Nome, codiceDitta, codArticolo, codLotto, strAlfanumerico, infoSalvataggio.ListaInfoSalvataggio) Then Return False
 
             If Not EseguiArchiviazioneAutomatica("LOTTO", "", "*", "*", infoSalvataggio, 0, arrayFileDaArchiviare, False, strErrore) Then
-                strErrore = " File non esistente o non raggiungibile."
+                If String.IsNullOrEmpty(strErrore) Then strErrore = " File non esistente o non raggiungibile."
                 Return False
             End If
 
