@@ -342,7 +342,11 @@ Partial Public Class CLEHHBUSF
                     Return False
                 End If
 
-                streamXml = GetUTF8ByteArray(File.ReadAllText(fileArchiviato))
+                ' The file is decoded with the encoding its XML declaration names, then passed on as UTF-8.
+                Using rdrXml As New System.Xml.XmlTextReader(fileArchiviato)
+                    rdrXml.MoveToContent()
+                    streamXml = GetUTF8ByteArray(File.ReadAllText(fileArchiviato, rdrXml.Encoding))
+                End Using
 
                 If Not FattElettr_GetObjFattElettrStreamXml(versione, streamXml, objFattElettr, strErrore) Then
                     Return False
@@ -486,7 +490,7 @@ Partial Public Class CLEHHBUSF
     Public Overridable Function ValidaNomeFile(ByVal nomeFile As String) As String
         Try
 
-            Dim characters As Char() = Path.GetInvalidPathChars
+            Dim characters As Char() = Path.GetInvalidFileNameChars
             For Each character As Char In characters
                 If InStr(nomeFile, character) > 0 Then
                     nomeFile = nomeFile.Replace(character, "")
