@@ -474,7 +474,7 @@ Partial Public Class CLEHHBUSF
 			'costruisco ArrayValoriPerSalavataggio
 			If Not TICKET_MSG_CreaArrayValoriChiavi(oApp.Ditta, IdMsg, infoSalvataggio) Then Return False
 			'effettuo l'archiviazione automatica
-			TICKET_MSG__ArchiviazioneAutomatica(infoSalvataggio, bArchiviazioneMassiva, listaPDF, categoriaArchiviazione, strErrore)
+			If Not TICKET_MSG__ArchiviazioneAutomatica(infoSalvataggio, bArchiviazioneMassiva, listaPDF, categoriaArchiviazione, strErrore) Then Return False
 			Return True
 		Catch Ex As Exception
 			GestException(Ex)
