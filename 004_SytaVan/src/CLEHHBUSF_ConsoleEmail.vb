@@ -180,7 +180,7 @@ Partial Public Class CLEHHBUSF
             '-----------------------------------------------------------------------------------------
 
             '*** Creo il nome della directory. Uso nome e data/ora per renderlo unico
-            pathCartellaFiles = IO.Path.Combine(oApp.AscDir, "Email" & Date.Now.ToString("ddMMyyhhmmss"))
+            pathCartellaFiles = IO.Path.Combine(oApp.AscDir, "Email" & Date.Now.ToString("ddMMyyHHmmss"))
 
             Dim pathAllegato As String
             pathAllegato = ""
@@ -193,10 +193,15 @@ Partial Public Class CLEHHBUSF
 
             listaAllegatiDest = New List(Of String)
             For Each allegatoOrig As String In listaAllegatiOrig
-                ' Attachments keep only their file name, so C:\A\x.pdf becomes <folder>\x.pdf. Two
-                ' attachments with the same name overwrite each other because Copy is called with
-                ' overwrite True.
+                ' Attachments keep only their file name, so C:\A\x.pdf becomes <folder>\x.pdf. An
+                ' attachment whose name is already in the list gets a numeric suffix, so x.pdf
+                ' becomes x_1.pdf.
                 pathAllegato = Path.Combine(pathCartellaFiles, Path.GetFileName(allegatoOrig))
+                Dim nCopia As Integer = 0
+                While listaAllegatiDest.Exists(Function(p) String.Equals(p, pathAllegato, StringComparison.OrdinalIgnoreCase))
+                    nCopia += 1
+                    pathAllegato = Path.Combine(pathCartellaFiles, Path.GetFileNameWithoutExtension(allegatoOrig) & "_" & nCopia & Path.GetExtension(allegatoOrig))
+                End While
                 File.Copy(allegatoOrig, pathAllegato, True)
                 ' A failed copy usually throws first and ends in GestException. This check covers
                 ' a copy that returns without leaving the file.
@@ -219,10 +224,10 @@ Partial Public Class CLEHHBUSF
 
             '*** Creo un nuovo HTML document, includendo in header anche mittente e destinatari.
             Dim newHtmlBody = "<div>" &
-                "<b>Da:</b> " & mittente & "<br>" &
+                "<b>Da:</b> " & System.Net.WebUtility.HtmlEncode(mittente) & "<br>" &
                 "<b>Inviato:</b> " & dataMail.ToString("dd/MM/yyyy HH:mm:ss") & "<br>" &
-                "<b>A:</b> " & strDest & "<br>" &
-                "<b>Oggetto:</b> " & oggettoMail & "<br><br>" &
+                "<b>A:</b> " & System.Net.WebUtility.HtmlEncode(strDest) & "<br>" &
+                "<b>Oggetto:</b> " & System.Net.WebUtility.HtmlEncode(oggettoMail) & "<br><br>" &
             "</div>" &
             strHtmlBody
             '*** Scrivo il file
