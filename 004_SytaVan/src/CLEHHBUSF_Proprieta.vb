@@ -35,7 +35,7 @@ Partial Public Class CLEHHBUSF
             For Each Rasm In System.Reflection.Assembly.GetExecutingAssembly.GetReferencedAssemblies()
 
                 'sono nell assembly di sdk
-                If Rasm.FullName.Substring(0, Rasm.FullName.IndexOf(",")) = args.Name.Substring(0, args.Name.IndexOf(",")) Then
+                If Rasm.FullName.Substring(0, Rasm.FullName.IndexOf(",")) = args.Name.Split(","c)(0) Then
 
                     Dim strPathNameApp As String
                     Dim strValore As String = ""
@@ -103,7 +103,7 @@ Partial Public Class CLEHHBUSF
                     pathBF = strValore
 
 
-                    strPathNameApp = System.IO.Path.Combine(strValore, args.Name.Substring(0, args.Name.IndexOf(",")) + ".dll")
+                    strPathNameApp = System.IO.Path.Combine(strValore, args.Name.Split(","c)(0) + ".dll")
 
                     Dim loadedAssembly As System.Reflection.Assembly = Nothing
 
@@ -131,9 +131,9 @@ Partial Public Class CLEHHBUSF
                     ' the first.
                     If (CKIN_bNewCheckIntegrazione) Then
                         If loadedAssembly Is Nothing Then
-                            CKIN_cNewCheckIntegrazione.AssemblyBfList.Add(New CKIN_AssemblyBusfItem(args.Name.Substring(0, args.Name.IndexOf(",")) + ".dll", strValore, False))
+                            CKIN_cNewCheckIntegrazione.AssemblyBfList.Add(New CKIN_AssemblyBusfItem(args.Name.Split(","c)(0) + ".dll", strValore, False))
                         Else
-                            CKIN_cNewCheckIntegrazione.AssemblyBfList.Add(New CKIN_AssemblyBusfItem(args.Name.Substring(0, args.Name.IndexOf(",")) + ".dll", strValore, True))
+                            CKIN_cNewCheckIntegrazione.AssemblyBfList.Add(New CKIN_AssemblyBusfItem(args.Name.Split(","c)(0) + ".dll", strValore, True))
                         End If
 
                     End If
@@ -386,6 +386,8 @@ Partial Public Class CLEHHBUSF
                         ' The call blocks until the updater exits, so the resolution that
                         ' triggered it resumes only after the install files may have changed.
                         With Process.Start(ps)
+                            .BeginOutputReadLine()
+                            .BeginErrorReadLine()
                             .WaitForExit()
                         End With
                     End If
