@@ -101,7 +101,7 @@ Partial Public Class CLEHHBUSF
                 End If
                 ' A False result from the viewer means GestException already handled the error, so
                 ' no further message is added.
-                If Not AperturaVisualizzatoreSbc(Entity.strDittaCorrente, dictListaDocumenti) Then
+                If Not AperturaVisualizzatoreSbc(codditt, dictListaDocumenti) Then
                     Return False
                 End If
             Else
