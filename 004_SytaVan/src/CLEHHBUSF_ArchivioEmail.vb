@@ -227,7 +227,7 @@ Partial Public Class CLEHHBUSF
 #Region "BOX HTML5"
     Public Overridable Function PathChilkatBF() As String
         Try
-            If Not IstanziaOggettoSdk() Then Return False
+            If Not IstanziaOggettoSdk() Then Return ""
             Return objSdk.PathChilkatBF()
         Catch ex As Exception
             GestException(ex)
@@ -541,6 +541,8 @@ Partial Public Class CLEHHBUSF
                 End If
                 Return False
             End If
+
+            Return True
 
         Catch ex As Exception
             GestException(ex)
