@@ -82,7 +82,7 @@ Partial Public Class CLEHHBUSF
 
             oInfoSalvataggio.UtenteBUS = oApp.User.Nome
             oInfoSalvataggio.AziendaBus = CType(oApp.Db, CLA__DBAS).Nome
-            oInfoSalvataggio.DittaBUS = strDittaCorrente
+            oInfoSalvataggio.DittaBUS = dittaBus
             oInfoSalvataggio.CodiceOggetto = "PRIMA_NOTA"
             oInfoSalvataggio.TipoOggetto = iCodiceCausale.ToString()
             oInfoSalvataggio.Serie = "*"
@@ -403,7 +403,11 @@ Partial Public Class CLEHHBUSF
             End If
 
             ' LEGGO LO STREAM DELL'XML INTERNO
-            streamXml = GetUTF8ByteArray(File.ReadAllText(pathXml))
+            ' The file is decoded with the encoding its XML declaration names, then passed on as UTF-8.
+            Using rdrXml As New System.Xml.XmlTextReader(pathXml)
+                rdrXml.MoveToContent()
+                streamXml = GetUTF8ByteArray(File.ReadAllText(pathXml, rdrXml.Encoding))
+            End Using
 
             ' CARICO DA STREAM XML L'OGGETTO XML
             If Not FattElettr_GetObjFattElettrStreamXml(versione, streamXml, objFattElettr, msgErrore) Then
@@ -498,7 +502,11 @@ Partial Public Class CLEHHBUSF
             End If
 
             ' LEGGO LO STREAM DELL'XML INTERNO
-            streamXml = GetUTF8ByteArray(File.ReadAllText(pathXml))
+            ' The file is decoded with the encoding its XML declaration names, then passed on as UTF-8.
+            Using rdrXml As New System.Xml.XmlTextReader(pathXml)
+                rdrXml.MoveToContent()
+                streamXml = GetUTF8ByteArray(File.ReadAllText(pathXml, rdrXml.Encoding))
+            End Using
 
             ' CARICO DA DOCUMENTO STREAM L'OGGETTO XML
             If Not FattElettr_GetObjFattElettrStreamXml(versione, streamXml, objFattElettr, msgErrore) Then
@@ -530,6 +538,9 @@ Partial Public Class CLEHHBUSF
                 objFattElettr = CType(ByteArrayToObject(GetType(FattElettr_1_2_1.FatturaElettronicaType), streamXml, strErrori), FattElettr_1_2_1.FatturaElettronicaType)
             ElseIf versione = Utility.ClsVersione.VersioneFatturaElettronica.Versione_Semplificata_1_0_1 Then
                 objFattElettr = CType(ByteArrayToObject(GetType(FattElettr_Semplificata_1_0_1.FatturaElettronicaType), streamXml, strErrori), FattElettr_Semplificata_1_0_1.FatturaElettronicaType)
+            Else
+                msgErrore = "Versione fattura elettronica non gestita"
+                Return False
             End If
             Return True
         Catch ex As Exception
