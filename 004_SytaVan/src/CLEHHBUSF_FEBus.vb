@@ -270,6 +270,7 @@ Partial Public Class CLEHHBUSF
 
         Dim risultatoArchiviazione As Int32 = 0
         Dim array() As String = Nothing
+        Dim directoryPath As String = ""
 
         Try
             If Not Test_BusinessFile() Then Return False
@@ -290,7 +291,7 @@ Partial Public Class CLEHHBUSF
                 Return False
             End If
 
-            Dim directoryPath As String = ""
+            directoryPath = ""
 
             '
             ' Directory di lavoro temporanea
@@ -316,12 +317,13 @@ Partial Public Class CLEHHBUSF
                 array(0) = file2
             End If
 
-            ' The outcome of this call is not inspected; unless a later step throws, the method
-            ' goes on to return True.
-            EseguiArchiviazioneAutomatica(oggetto, tipoOggetto, serie, "*", informazioniSalvataggio, risultatoArchiviazione, array, bArchiviazioneMassiva, strErrore)
+            ' When archiving reports a failure, the method returns False without updating data.
+            If Not EseguiArchiviazioneAutomatica(oggetto, tipoOggetto, serie, "*", informazioniSalvataggio, risultatoArchiviazione, array, bArchiviazioneMassiva, strErrore) Then
+                Return False
+            End If
 
-            ' The working folder is deleted recursively only on this path; when an earlier step
-            ' throws, it stays on disk.
+            ' The working folder is deleted recursively here; on other exit paths the Finally
+            ' block removes it.
             If System.IO.Directory.Exists(directoryPath) Then System.IO.Directory.Delete(directoryPath, True)
 
             AggiornaDati(oggetto, informazioniSalvataggio)
@@ -330,6 +332,12 @@ Partial Public Class CLEHHBUSF
 
         Catch ex As Exception
             GestException(ex)
+        Finally
+            Try
+                If directoryPath <> "" AndAlso System.IO.Directory.Exists(directoryPath) Then System.IO.Directory.Delete(directoryPath, True)
+            Catch ex As Exception
+                GestException(ex)
+            End Try
         End Try
     End Function
 
