@@ -113,7 +113,7 @@ Partial Public Class CLEHHBUSF
 
             Dim bIsTnetModule As Boolean = False
             If Not objSdk.InitFunzioniGestione("admin", "", "default", False, bIsTnetModule, strMsgInfo) Then
-                GestMessaggi("MSG_INFO", True, "")
+                GestMessaggi("MSG_INFO", True, strMsgInfo)
                 Exit Function
             End If
             Return True
