@@ -376,9 +376,13 @@ Partial Public Class CLEHHBUSF
                                 modelloIva.Importo += CLN__STD.NTSCDec(drRigaRiep("Imposta"))
                                 modelloIva.Esigibilita = drRigaRiep("EsigibilitaIVA").ToString
                                 modelloIva.ReverseCharge = bReverseCharge
-                                oModello.TotaleImponibile += modelloIva.Imponibile
+                                oModello.TotaleImponibile += CLN__STD.NTSCDec(drRigaRiep("ImponibileImporto"))
                             End If
                         Next
+                    Else
+                        If msgError <> String.Empty Then
+                            Throw New Exception(msgError)
+                        End If
                     End If
 
 
