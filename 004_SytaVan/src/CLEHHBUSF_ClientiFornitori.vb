@@ -108,7 +108,7 @@ Partial Public Class CLEHHBUSF
 
             Call GetParamFE(strDittaCorrente, 0, "AG_DittaBF", codditta, dominio, utente)
 
-            If Not AngraficaGenerale_CreaArrayValoriChiavi(False, codditta, codanag, info) Then
+            If Not AngraficaGenerale_CreaArrayValoriChiavi(False, strDittaCorrente, codanag, info) Then
                 Exit Sub
             End If
 
@@ -146,7 +146,7 @@ Partial Public Class CLEHHBUSF
 
             Call GetParamFE(strDittaCorrente, 0, "AG_DittaBF", codditta, dominio, utente)
 
-            If Not AngraficaGenerale_CreaArrayValoriChiavi(False, codditta, codanag, info) Then
+            If Not AngraficaGenerale_CreaArrayValoriChiavi(False, strDittaCorrente, codanag, info) Then
                 Return False
             End If
 
