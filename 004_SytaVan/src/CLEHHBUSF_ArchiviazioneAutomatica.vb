@@ -100,9 +100,9 @@ Partial Public Class CLEHHBUSF
                     '- effettuo la stampa
                     intStampato = objMenu.PESetSelectionFormula(NTSCInt(CType(objFrmRep, Array).GetValue(0, i)), strFormula)
 
-                    ' Contract and renewal numbers are joined with no separator. For example,
-                    ' codditt "DITTA1", contract 12 and renewal 3 give "BNCSGSCO_DITTA1_123".
-                    strNomeDocumento = "BNCSGSCO_" & codditt & "_" & codContratto.ToString & idRinnovo.ToString
+                    ' Contract and renewal numbers are joined with an underscore. For example,
+                    ' codditt "DITTA1", contract 12 and renewal 3 give "BNCSGSCO_DITTA1_12_3".
+                    strNomeDocumento = "BNCSGSCO_" & codditt & "_" & codContratto.ToString & "_" & idRinnovo.ToString
 
                     Call StampaPdf(listaPDF, strNomeDocumento, i, objFrmRep, intStampato, strErr, objMenu)
                 End If
