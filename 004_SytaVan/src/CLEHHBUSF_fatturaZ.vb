@@ -47,6 +47,7 @@ Partial Public Class CLEHHBUSF
                         End If
                     End If
             End Select
+            Return True
         Catch ex As Exception
             GestException(ex)
             Return False
