@@ -93,7 +93,7 @@ Public Class FAEP_RigaCA
                 DataFinePeriodo = FinePeriodoCG
             End If
         Catch ex As Exception
-
+            Throw
         End Try
     End Sub
 
@@ -190,7 +190,7 @@ Public Class FAEP_CADC_RigaX
             CodArt = " "
 
         Catch ex As Exception
-
+            Throw
         End Try
     End Sub
 
