@@ -108,7 +108,7 @@ Public Class FRMHHBARCODE
                Exit Sub
             Else
                ' Pads to nine digits after the prefix, e.g. "42" becomes "NTSP#000000042".
-               edBarcode1.Text = "NTSP#" & New String("0"c, 9 - edBarcode1.Text.Length) & CType(edBarcode1.Text, Integer)
+               edBarcode1.Text = "NTSP#" & New String("0"c, 9 - CType(edBarcode1.Text, Integer).ToString().Length) & CType(edBarcode1.Text, Integer)
             End If
          End If
 
@@ -117,7 +117,7 @@ Public Class FRMHHBARCODE
                oApp.MsgBoxInfo("Il valore del Barcode generico 2 non può avere più di 9 cifre")
                Exit Sub
             Else
-               edBarcode2.Text = "NTSP#" & New String("0"c, 9 - edBarcode2.Text.Length) & CType(edBarcode2.Text, Integer)
+               edBarcode2.Text = "NTSP#" & New String("0"c, 9 - CType(edBarcode2.Text, Integer).ToString().Length) & CType(edBarcode2.Text, Integer)
             End If
          End If
 
@@ -126,7 +126,7 @@ Public Class FRMHHBARCODE
                oApp.MsgBoxInfo("Il valore del Barcode generico 3 non può avere più di 9 cifre")
                Exit Sub
             Else
-               edBarcode3.Text = "NTSP#" & New String("0"c, 9 - edBarcode3.Text.Length) & CType(edBarcode3.Text, Integer)
+               edBarcode3.Text = "NTSP#" & New String("0"c, 9 - CType(edBarcode3.Text, Integer).ToString().Length) & CType(edBarcode3.Text, Integer)
             End If
          End If
 
@@ -135,7 +135,7 @@ Public Class FRMHHBARCODE
                oApp.MsgBoxInfo("Il valore del Barcode generico 4 non può avere più di 9 cifre")
                Exit Sub
             Else
-               edBarcode4.Text = "NTSP#" & New String("0"c, 9 - edBarcode4.Text.Length) & CType(edBarcode4.Text, Integer)
+               edBarcode4.Text = "NTSP#" & New String("0"c, 9 - CType(edBarcode4.Text, Integer).ToString().Length) & CType(edBarcode4.Text, Integer)
             End If
          End If
 
