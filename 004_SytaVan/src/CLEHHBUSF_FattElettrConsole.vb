@@ -174,7 +174,7 @@ Partial Public Class CLEHHBUSF
                     err_Fornitore = True
                 End If
             End If
-            If Not err_Fornitore And Not cfAzi Is Nothing Then
+            If Not err_Fornitore And Not String.IsNullOrEmpty(cfAzi) Then
                 If cfAzi = cf Then
                     err_Fornitore = True
                 End If
@@ -292,7 +292,12 @@ Partial Public Class CLEHHBUSF
                 End If
 
                 'Leggo e deserializzo il file della fattura elettronica
-                Dim contentByteFile() As Byte = GetUTF8ByteArray(File.ReadAllText(pathXml))
+                Dim contentByteFile() As Byte
+                ' The file is decoded with the encoding its XML declaration names, then passed on as UTF-8.
+                Using rdrXml As New System.Xml.XmlTextReader(pathXml)
+                    rdrXml.MoveToContent()
+                    contentByteFile = GetUTF8ByteArray(File.ReadAllText(pathXml, rdrXml.Encoding))
+                End Using
                 If Not Me.FattElettr_GetObjFattElettrStreamXml(versione, contentByteFile, objFattElettr, strErrore) Then
                     Return False
                 End If
@@ -522,10 +527,10 @@ Partial Public Class CLEHHBUSF
             If dt IsNot Nothing Then
                 ' Only the first row supplies the two account codes. With no rows, both stay 0.
                 If dt.Rows.Count > 0 Then
-                    If (CStr(dt.Rows(0)("or_conto_bus_cliente")) IsNot Nothing) Then
+                    If (Not dt.Rows(0)("or_conto_bus_cliente") Is DBNull.Value) Then
                         or_conto_bus_cliente = CInt(dt.Rows(0)("or_conto_bus_cliente"))
                     End If
-                    If (CStr(dt.Rows(0)("or_conto_bus_Intestatario_fattura")) IsNot Nothing) Then
+                    If (Not dt.Rows(0)("or_conto_bus_Intestatario_fattura") Is DBNull.Value) Then
                         or_conto_bus_Intestatario_fattura = CInt(dt.Rows(0)("or_conto_bus_Intestatario_fattura"))
                     End If
                 End If
@@ -627,7 +632,8 @@ Partial Public Class CLEHHBUSF
             End If
             Return True
         Catch ex As Exception
-            ' Exceptions return False with no message, and strErrore is left unchanged.
+            ' Exceptions return False with their message in strErrore.
+            strErrore = ex.Message
             Return False
         End Try
     End Function
