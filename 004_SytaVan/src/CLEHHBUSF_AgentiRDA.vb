@@ -197,7 +197,7 @@ Partial Public Class CLEHHBUSF
 			If Not Agenti_TestEventiBusinessFilePossibili(drCorrente) Then Exit Sub
 			Dim informazioniFascicolazione As Utility.ClsBusSalvataggio = Nothing
 			If Not Agenti_FascicolazioneAutomatica(drCorrente, False, informazioniFascicolazione, True) Then Exit Sub
-			Call VisualizzaFascicoloAutomatico("ANAGRAFE_MAG", informazioniFascicolazione)
+			Call VisualizzaFascicoloAutomatico("AGENTI", informazioniFascicolazione)
 		Catch ex As Exception
 			GestException(ex)
 		End Try
