@@ -1628,7 +1628,7 @@ Partial Public Class CLDQQCOFE
             If Me.IsInTrans Then
                 AnnullaTrans()
             End If
-            If oConn.State = ConnectionState.Open Then oConn.Close()
+            If oConn IsNot Nothing AndAlso oConn.State = ConnectionState.Open Then oConn.Close()
         End Try
 
     End Function
