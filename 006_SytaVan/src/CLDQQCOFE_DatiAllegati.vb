@@ -354,11 +354,16 @@ Partial Public Class CLDQQCOFE
                     & " [FormatoAttachment] =" & CStrSQL(dtr("FormatoAttachment")) & ", " & vbCrLf _
                     & " [DescrizioneAttachment]=" & CStrSQL(dtr("DescrizioneAttachment")) & ", " & vbCrLf _
                     & " [Attachment_path]=" & CStrSQL(dtr("Attachment_path")) & ", " & vbCrLf _
-                    & " [Attachment]=" & CStrSQL(dtr("Attachment")) & " " & vbCrLf
+                    & " [Attachment]=@ImageData " & vbCrLf
                 sSQL = sSQL &
                     " WHERE Id_DatiGenerali=" & NTSCStr(dtr("Id_DatiGenerali")) &
                         " and Manuale='S' And id_allegati=" & NTSCStr(dtr("id_allegati")) & vbCrLf
-                Execute(sSQL)
+                Dim cnAll As System.Data.Common.DbConnection = ApriDB()
+                Dim cmdAll As New SqlCommand(sSQL, cnAll)
+                cmdAll.Parameters.Add("@ImageData", SqlDbType.VarBinary).Value = dtr("Attachment")
+                cmdAll.ExecuteNonQuery()
+                cmdAll.Dispose()
+                cnAll.Close()
             End If
             Return True
         Catch ex As Exception
