@@ -361,6 +361,7 @@ Partial Public Class CLDQQCOFE
             Return True
         Catch ex As Exception
             msgErrore = ex.ToString()
+            If fs IsNot Nothing Then fs.Dispose()
         End Try
     End Function
 
