@@ -209,7 +209,7 @@ Partial Public Class CLDQQCOFE
                 & vbCrLf & "	select " _
                 & vbCrLf & "       TM2.codditt,TM2.tm_tipork,TM2.tm_anno,TM2.tm_serie,TM2.tm_numdoc " _
                 & vbCrLf & "		,case " _
-                & vbCrLf & "			when PAFE.hh_tipobf is null then TM2.tm_tipork " _
+                & vbCrLf & "			when (PAFE.hh_tipobf is null or PAFE.hh_tipobf=0) then TM2.tm_tipork " _
                 & vbCrLf & "			when PAFE.hh_tipobf is not null and ValoreDuplicato='N' then PAFE.hh_tipobf " _
                 & vbCrLf & "			when PAFE.hh_tipobf is not null and ValoreDuplicato='S' then 'INDEFINITO' " _
                 & vbCrLf & "			else 'ERROR' " _
@@ -330,8 +330,8 @@ Partial Public Class CLDQQCOFE
                     set
                        ic_ScartoDesc =
                        case
-                           when isnull(ic_ScartoDesc,'')='' then " & CStrSQL(strCodScarto & ":" & strDesScarto) & "
-                           else ic_ScartoDesc + Char(10) + " & CStrSQL(strCodScarto & ":" & strDesScarto) & "
+                           when isnull(ic_ScartoDesc,'')='' then " & CStrSQL(strCodScarto & " - " & strDesScarto) & "
+                           else ic_ScartoDesc + Char(10) + " & CStrSQL(strCodScarto & " - " & strDesScarto) & "
                        end
                     where 1=1
                        and ic_instid=" & instid & " 
