@@ -200,6 +200,10 @@ where 1=1
             ' The analysis works on the rows just inserted, through the same instid and
             ' connection.
             If Not AnalisiIncongruenze(strChekType, codditt, anno, TipoDoc, daSerie, aSerie, daNumero, aNumero, daConto, aConto, daData, aData, Stato, StatoDocEasy, TipoCli, bModuloCogeAttivo, instid, dbConn) Then
+                If IsInTrans() Then
+                    AnnullaTrans()
+                End If
+                dbConn.Close()
                 Return False
             End If
 
@@ -235,7 +239,7 @@ order by hh_anno,hh_numdoc,xx_datdoc,hh_serie,xx_tipork"
             If IsInTrans() Then
                 AnnullaTrans()
             End If
-            If dbConn.State = ConnectionState.Open Then
+            If dbConn IsNot Nothing AndAlso dbConn.State = ConnectionState.Open Then
                 dbConn.Close()
             End If
             Call GestErr(ex, Me)
