@@ -133,7 +133,7 @@ Partial Public Class CLDQQCOFE
                     "on " & vbNewLine & _
                     "   DesTipoDoc.hh_tipork=" & vbNewLine & _
                     "case " & vbNewLine & _
-                    "   when PAFE.hh_tipobf is null then TM.tm_tipork" & vbNewLine & _
+                    "   when (PAFE.hh_tipobf is null or PAFE.hh_tipobf=0) then TM.tm_tipork" & vbNewLine & _
                     "   when PAFE.hh_tipobf is not null and ValoreDuplicato='N' then PAFE.hh_tipobf " & vbNewLine & _
                     "   when PAFE.hh_tipobf is not null and ValoreDuplicato='S' then '?' " & vbNewLine & _
                     "   else '?' " & vbNewLine & _
@@ -547,6 +547,7 @@ Partial Public Class CLDQQCOFE
                     "" & vbNewLine & _
                     ""
 
+                Execute(strSql, CLE__APP.DBTIPO.DBAZI, dbConn)
             End If
 
             '-------
