@@ -362,7 +362,7 @@ Partial Public Class CLDQQCOFE
                     cn.Close()
                     Throw New NTSException(oApp.Tr(Me, 0, "Si è verificato un errore - Routine: InserisciFatture"))
                 End If
-                Dim idDatiGenerali As Integer
+                Dim idDatiGenerali As Integer = 0
                 If IsDBNull(cmd.Parameters("@Id_DatiGenerali").Value) = False _
                 AndAlso Integer.TryParse(cmd.Parameters("@Id_DatiGenerali").Value.ToString(), idDatiGenerali) Then
                     l_idDatiGenerali.Add(idDatiGenerali)
@@ -419,7 +419,7 @@ Partial Public Class CLDQQCOFE
             If IsInTrans Then
                 AnnullaTrans()
             End If
-            If cn.State = ConnectionState.Open Then
+            If cn IsNot Nothing AndAlso cn.State = ConnectionState.Open Then
                 cn.Close()
             End If
             CLN__STD.GestErr(ex, Me, "")
