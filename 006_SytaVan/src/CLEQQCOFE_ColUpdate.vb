@@ -356,6 +356,8 @@ Partial Public Class CLEQQCOFE
       RemoveHandler _ocleBusF.RemoteEvent, AddressOf GestioneEccezioniBF
       AddHandler _ocleBusF.RemoteEvent, AddressOf GestioneEccezioniBF
       If Me._ocleBusF.Init(Me.oApp, Me.oScript, Me.oCleComm, "", False, "", "") = False Then
+        RemoveHandler _ocleBusF.RemoteEvent, AddressOf GestioneEccezioniBF
+        _ocleBusF = Nothing
         Return False
       End If
       ' Entity is assigned only after Init succeeds.
@@ -501,11 +503,20 @@ Partial Public Class CLEQQCOFE
         Return True
       End If
 
+      Dim bTuttiSalvati As Boolean = True
       For Each r As DataRow In dr
-        SalvaRigaSpecifica(r)
+        If SalvaRigaSpecifica(r) = True Then
+          r.AcceptChanges()
+        Else
+          bTuttiSalvati = False
+        End If
       Next
 
-      ' This runs whatever each row returned, so afterwards no row is reported as pending.
+      If bTuttiSalvati = False Then
+        Return False
+      End If
+
+      ' This runs only when every row was saved, so afterwards no row is reported as pending.
       dsShared.Tables(TESTA).AcceptChanges()
       Return True
 
