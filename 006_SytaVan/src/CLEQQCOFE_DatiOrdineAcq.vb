@@ -524,6 +524,7 @@ Partial Public Class CLEQQCOFE
         Catch ex As Exception
             ' An exception here is not passed to GestErr. The log is closed and the function
             ' returns False.
+        Finally
             ChiudiFileLog()
         End Try
 
@@ -581,10 +582,12 @@ Partial Public Class CLEQQCOFE
 
                 'Indico al cliente di aver ricevuto la risposta ed indico l'esito ottenuto (l'esito può anche essere inserita in strMsg)
                 drRow("hh_note") = IIf(bSimulazione, "Simulazione OK", "Archiviazione OK").ToString
-                drRow("hh_Id_BusinessFile") = nIdBF
-                ' xx_stato becomes ARC only on success, and the business file id from generation
-                ' is stored with it.
-                drRow("xx_stato") = STATO_ARCHIVIATO_COD
+                If Not bSimulazione Then
+                    drRow("hh_Id_BusinessFile") = nIdBF
+                    ' xx_stato becomes ARC only on a successful archiving, and the business file id
+                    ' from generation is stored with it.
+                    drRow("xx_stato") = STATO_ARCHIVIATO_COD
+                End If
 
                 strTmp &= ControlChars.NewLine
 
