@@ -37,8 +37,9 @@ Partial Public Class CLEQQCOFE
 				'CONTROLLI DI BASE PER I RECORD CHE PROVENGONO DALLA POSIZIONE PIU
 				If Not CheckPrinotBeforeGeneraFE(False, NTSCStr(riga("codditt")), riga, False) Then
 					Call LogWrite(sMsgErrDett & vbNewLine & "AGGIORNAMENTO FALLITO" & vbNewLine & "Cause errore:" & vbNewLine & "Documento non contabilizzato o conto non censito nell'anagrafica Cli/For" & vbNewLine & vbNewLine, True)
-					' Skipping here also skips the increment below, so skipped rows do not advance
-					' the progress counter.
+					' Skipping here also skips the increment below, so the counter is advanced
+					' before moving on.
+					iCont = iCont + 1
 					Continue For
 				End If
 
