@@ -451,9 +451,10 @@ Partial Public Class CLEQQCOFE
                 'Riferimenti degli ordini di acquisto. Verifico se ci sono dati
                 If dtDatiOrdineAcquisto.Rows.Count > 0 Then
                     Dim dtRigheOrdini As DataTable = Nothing
-                    ' GetRifOrdAcq does not receive strErrore, so a False return here leaves
-                    ' strErrore with whatever value it already had.
+                    ' GetRifOrdAcq does not receive strErrore, so a False return here sets
+                    ' strErrore to a message of its own.
                     If Not oCldCofe.GetRifOrdAcq(idBusiness, dtRigheOrdini) Then
+                        strErrore = "Errore nel recupero dei riferimenti agli ordini di acquisto"
                         Return False
                     End If
                     'Ciclo dei dati Ordine . 
@@ -958,7 +959,7 @@ Partial Public Class CLEQQCOFE
                             ' line into the Natura requirement that follows.
                             .DatiBeniServizi.DettaglioLinee(Ciclo).AliquotaIVA = NTSCDec(FormatNumber(NTSCDec(0), DEC_2))
                         End If
-                        If NTSCStr("Ritenuta").ToUpper = "SI" Then
+                        If NTSCStr(dtrDatiOrdine("Ritenuta")).ToUpper = "SI" Then
                             .DatiBeniServizi.DettaglioLinee(Ciclo).Ritenuta = FattElettrScambio.RitenutaType.SI
                             .DatiBeniServizi.DettaglioLinee(Ciclo).RitenutaSpecified = True
                         End If
