@@ -249,6 +249,7 @@ Partial Public Class CLEQQCOFE
             ' This is checked after the rename, so the right key may be present under either name.
             If Not (dtLeft.Columns.Contains(colLeft)) Or (Not dtRight.Columns.Contains(colRight) And Not dtRight.Columns.Contains(newColRight)) Then
                 ThrowRemoteEvent(New NTSEventArgs("", "Uno dei 2 datatable non possiede i campi dichiarati chiave"))
+                If dtRight.Columns.Contains(newColRight) Then dtRight.Columns(newColRight).ColumnName = colRight
                 Return False
             End If
 
@@ -260,7 +261,7 @@ Partial Public Class CLEQQCOFE
                     queryJoinResults = (From rowLeft In dtLeft
                                         Join rowRight In dtRight
                                           On rowLeft.Item(colLeft) Equals rowRight.Item(newColRight)
-                                          Select rowLeft.ItemArray.Concat(rowRight.ItemArray).ToArray())
+                                          Select rowLeft.ItemArray.Concat(rowRight.ItemArray.Where(Function(v As Object, i As Integer) Not dtLeft.Columns.Contains(dtRight.Columns(i).ColumnName))).ToArray())
 
                 Case EnumJoinType.LEFT
 
@@ -270,9 +271,10 @@ Partial Public Class CLEQQCOFE
                                             On rowLeft.Item(colLeft) Equals subRight.Item(newColRight)
                                             Into Group
                                         From e In Group.DefaultIfEmpty()
-                                        Select rowLeft.ItemArray.Concat(GetValuesDatarow(e, dtRight)).ToArray())
+                                        Select rowLeft.ItemArray.Concat(GetValuesDatarow(e, dtRight).Where(Function(v As Object, i As Integer) Not dtLeft.Columns.Contains(dtRight.Columns(i).ColumnName))).ToArray())
 
                 Case Else
+                    If dtRight.Columns.Contains(newColRight) Then dtRight.Columns(newColRight).ColumnName = colRight
                     Return False
             End Select
 
