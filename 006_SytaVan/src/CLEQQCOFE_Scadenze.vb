@@ -82,6 +82,7 @@ Partial Public Class CLEQQCOFE
 
 			bRet = True
 		Catch ex As Exception
+			strMsg = ex.Message
 			CLN__STD.GestErr(ex, Me, "")
 		End Try
 		Return bRet
@@ -112,7 +113,7 @@ Partial Public Class CLEQQCOFE
 					Return "E"
 				Case "TD24", "TD25"
 					Return "D"
-				Case "TD16", "TD017", "TD018", "TD019", "TD020", "TD021", "TD022"
+				Case "TD16", "TD17", "TD18", "TD19", "TD20", "TD21", "TD22"
 					Return "L"
 				' Any code not listed maps to a single space.
 				Case Else
@@ -303,6 +304,7 @@ Partial Public Class CLEQQCOFE
 			End If
 			bRet = True
 		Catch ex As Exception
+			strError = ex.Message
 		End Try
 		Return bRet
 	End Function
@@ -361,7 +363,10 @@ Partial Public Class CLEQQCOFE
 									Exit For
 								End If
 								nRata = nRata + 1
-								oCldCofe.InserisciScadenza(NTSCStr(dtrDoc!codditt), strTipork, NTSCInt(dtrDoc!tm_anno), NTSCStr(dtrDoc!tm_serie), NTSCInt(dtrDoc!tm_numdoc), nRata, NTSCDate(dtrDoc("tm_datsca_" & j)), NTSCDec(dtrDoc("tm_impsca_" & j)), nSegno, NTSCInt(dtrDoc("tm_tippaga_" & j)), NTSCInt(dtrDoc!tm_codpaga), dbConn, strErr)
+								If Not oCldCofe.InserisciScadenza(NTSCStr(dtrDoc!codditt), strTipork, NTSCInt(dtrDoc!tm_anno), NTSCStr(dtrDoc!tm_serie), NTSCInt(dtrDoc!tm_numdoc), nRata, NTSCDate(dtrDoc("tm_datsca_" & j)), NTSCDec(dtrDoc("tm_impsca_" & j)), nSegno, NTSCInt(dtrDoc("tm_tippaga_" & j)), NTSCInt(dtrDoc!tm_codpaga), dbConn, strErr) Then
+									strLog = strLog & strErr
+									Return False
+								End If
 							Next
 						Else
 							Dim paramScad As New CLELBMENU.ParamCalcScad()
@@ -421,7 +426,8 @@ Partial Public Class CLEQQCOFE
 										' On the first failed insert the loop stops, and the
 										' installments already written stay.
 										If Not oCldCofe.InserisciScadenza(NTSCStr(dtrDoc!codditt), strTipork, NTSCInt(dtrDoc!tm_anno), NTSCStr(dtrDoc!tm_serie), NTSCInt(dtrDoc!tm_numdoc), j, NTSCDate(paramScad.strDatsca(j)), paramScad.dImpsca(j), nSegno, nTipPaga(j), NTSCInt(dtrDoc!tm_codpaga), dbConn, strErr) Then
-											Exit For
+											strLog = strLog & strErr
+											Return False
 										End If
 									Next
 								End If
