@@ -40,6 +40,10 @@ Public Class FRMAZIONI
         AddHandler oCleCofa.RemoteEvent, AddressOf Me.GestisciEventiEntity
     End Sub
 
+    Private Sub FRMAZIONI_EntityFormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles MyBase.FormClosed
+        If oCleCofa IsNot Nothing Then RemoveHandler oCleCofa.RemoteEvent, AddressOf Me.GestisciEventiEntity
+    End Sub
+
     Public Overridable Sub InitControls()
         Dim dttAzioni As DataTable = New DataTable
         Try
