@@ -122,14 +122,15 @@ Public Class FRMDESCNC
     End Sub
 
     Public Overridable Sub FRMDESCNC_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
-        ' Every close path saves first, including Esci and the window's close box, so a failed
-        ' save keeps the window open.
-        If Not Salva() Then
+        ' Every close path with an editable row saves first, including Esci and the window's
+        ' close box, so a failed save keeps the window open.
+        If tlbSalva.Enabled AndAlso drRigaConsolle IsNot Nothing AndAlso Not Salva() Then
             e.Cancel = True
         End If
     End Sub
 
     Public Overridable Sub FRMDESCNC_FormClosed(ByVal sender As Object, ByVal e As FormClosedEventArgs) Handles Me.FormClosed
+        If oCleCofe IsNot Nothing Then RemoveHandler oCleCofe.RemoteEvent, AddressOf GestisciEventiEntity
         Try
             ' Hands back the row's value, not the text box, so the caller gets what was saved. If
             ' no row was passed, the exception is swallowed and strPar1 is left as it was.
