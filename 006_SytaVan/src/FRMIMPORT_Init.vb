@@ -49,6 +49,10 @@ Partial Public Class FRMIMPORT
 
    End Sub
 
+   Private Sub FRMIMPORT_EntityFormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles MyBase.FormClosed
+      If oCleCofa IsNot Nothing Then RemoveHandler oCleCofa.RemoteEvent, AddressOf GestisciEventiEntity
+   End Sub
+
    Public Overridable Sub InitControls()
 
       Dim d As New DataTable
@@ -386,6 +390,7 @@ Partial Public Class FRMIMPORT
          oPar.bPar1 = bInserimenti
 
          Me.Close()
+         Return bInserimenti
 
       Catch ex As Exception
          GestErr(ex, Me)
@@ -564,9 +569,8 @@ Partial Public Class FRMIMPORT
    Public Overridable Sub cmdConferma_Click(sender As System.Object, e As System.EventArgs) Handles cmdConferma.Click
       Try
          Conferma()
-         ' The form closes even when Conferma exits early because nothing is selected or the user
-         ' answers No.
-         Me.Close()
+         ' Conferma closes the form itself once an import has been attempted. It stays open when
+         ' nothing is selected or the user answers No.
       Catch ex As System.Exception
          GestErr(ex, Me)
       End Try
@@ -602,6 +606,8 @@ Partial Public Class FRMIMPORT
          If oCleCofa.ImportFatture(arr) Then
             bInserimenti = True
          End If
+
+         Me.Close()
 
       Catch ex As System.Exception
          GestErr(ex, Me)
