@@ -97,6 +97,8 @@ Partial Public Class FRMQQCOFE
                 strPath = dlg.SelectedPath.Trim
             Catch ex As Exception
                 Return False
+            Finally
+                dlg.Dispose()
             End Try
 
             ' A cancelled dialog leaves SelectedPath empty, so this also covers cancel.
@@ -205,9 +207,9 @@ Partial Public Class FRMQQCOFE
 
             Return True
         Catch ex As Exception
-            ' An exception ends the loop. Files already handled keep their move, and strMsg then
-            ' holds only the exception message, which drops the log built so far.
-            strMsg = ex.Message
+            ' An exception ends the loop. Files already handled keep their move, and the exception
+            ' message is added after the log built so far.
+            strMsg = strMsg & vbCrLf & "IMPORTAZIONE INTERROTTA: " & ex.Message & vbCrLf
             Return False
         End Try
 
