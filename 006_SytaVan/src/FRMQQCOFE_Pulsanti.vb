@@ -256,6 +256,7 @@ Partial Public Class FRMQQCOFE
                 End If
             End If
         Catch ex As Exception
+            GestErr(ex, Me, "")
             Exit Sub
         Finally
             ' This runs on every exit, including the early Exit Sub after the wait cursor was set,
