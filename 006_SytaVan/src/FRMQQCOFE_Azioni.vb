@@ -223,7 +223,7 @@ Partial Public Class FRMQQCOFE
         Dim bAzionePianificata As Boolean = False
 
         Try
-            Me.ValidazioniPreAzioni()
+            If Me.ValidazioniPreAzioni() = False Then Exit Sub
             If Me.dsCofe Is Nothing OrElse Me.dsCofe.Tables(TESTA) Is Nothing OrElse Me.dsCofe.Tables(TESTA).Rows.Count = 0 Then Exit Sub
 
             ' Simplified invoicing skips the action dialog. bAzionePianificata is never set in
