@@ -30,8 +30,9 @@ Partial Public Class FRMQQFDIN
             ' set.
             If Not oMenu.ValCodiceDb(edForn.Text, DittaCorrente, "ANAGRA", "N", strsql, dttAppo, "", "", "") Then Exit Sub
             Dim frmPerVeboll As New FRMVEBOLL
-            frmPerVeboll = pnVeboll.Controls(0)
             If pnVeboll Is Nothing Then Exit Sub
+            frmPerVeboll = pnVeboll.Controls(0)
+            Dim bModificheAperte As Boolean = frmPerVeboll.dsBoll.HasChanges() OrElse frmPerVeboll.oCleBoll.bHasChangesET
             If Not frmPerVeboll.dsBoll.Tables("CORPO").Columns.Contains("xx_stato_controllo_bf") Then
                 frmPerVeboll.dsBoll.Tables("CORPO").Columns.Add("xx_stato_controllo_bf", GetType(System.String))
             End If
@@ -107,12 +108,16 @@ Partial Public Class FRMQQFDIN
             ColoraRigheGgrvXmlDDT_Righe()
 
 
-            ' Accepting changes and clearing bHasChangesET keeps these status marks from counting
-            ' as unsaved edits to the delivery note.
-            frmPerVeboll.dsBoll.AcceptChanges()
-            frmPerVeboll.oCleBoll.bHasChangesET = False
+            ' When there were no edits before the check, accepting changes and clearing
+            ' bHasChangesET keeps these status marks from counting as unsaved edits to the delivery note.
+            If Not bModificheAperte Then
+                frmPerVeboll.dsBoll.AcceptChanges()
+                frmPerVeboll.oCleBoll.bHasChangesET = False
+            End If
         Catch ex As Exception
             GestErr(ex, Me, "")
+        Finally
+            Me.Cursor = Cursors.Default
         End Try
     End Sub
 
