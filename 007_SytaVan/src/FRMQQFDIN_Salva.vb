@@ -9,7 +9,7 @@ Partial Public Class FRMQQFDIN
 #Region "Protocollo"
     Public Overridable Sub InizProtocollo()
         Try
-            If oCleFdin.strAutoNumProt = "S" Then
+            If oCleFdin.strAutoNumProt <> "S" Then
                 GctlSetVisEnab(edTm_numprot, False)
                 GctlSetVisEnab(edTm_alfpro, False)
                 GctlSetVisEnab(edTm_nregiva, False)
