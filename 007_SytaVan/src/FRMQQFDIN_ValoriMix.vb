@@ -183,7 +183,7 @@ Partial Public Class FRMQQFDIN
                 If bDocLoad_Bus Then
                     If oCleFdin.dttET IsNot Nothing Then
                         If oCleFdin.dttET.Rows.Count > 0 Then
-                            If IsDate(oCleFdin.dttXml_DatiConsolle.Rows(0).Item("ie_dataDoc")) Then
+                            If oCleFdin.dttXml_DatiConsolle.Rows.Count > 0 AndAlso IsDate(oCleFdin.dttXml_DatiConsolle.Rows(0).Item("ie_dataDoc")) Then
                                 oCleFdin.dttET.Rows(0).Item("tm_datpar") = CLN__STD.NTSCDate(edTm_datpar.Text)
                             End If
                             If strAlfPar.Trim <> "" Then
