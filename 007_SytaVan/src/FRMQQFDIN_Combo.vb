@@ -28,37 +28,37 @@ Partial Public Class FRMQQFDIN
             ' Marks the rows as unchanged, so they don't count as pending edits.
             TB.AcceptChanges()
 
-            ' All eight combos bind to this one DataTable instance, so any change to its rows
-            ' appears in every combo.
+            ' All eight combos show this one DataTable instance, each through its own view so the
+            ' selections stay independent, and any change to its rows appears in every combo.
             cbTm_tippaga_1.DataSource = TB
             cbTm_tippaga_1.ValueMember = "cod"
             cbTm_tippaga_1.DisplayMember = "val"
 
-            cbTm_tippaga_2.DataSource = TB
+            cbTm_tippaga_2.DataSource = New DataView(TB)
             cbTm_tippaga_2.ValueMember = "cod"
             cbTm_tippaga_2.DisplayMember = "val"
 
-            cbTm_tippaga_3.DataSource = TB
+            cbTm_tippaga_3.DataSource = New DataView(TB)
             cbTm_tippaga_3.ValueMember = "cod"
             cbTm_tippaga_3.DisplayMember = "val"
 
-            cbTm_tippaga_4.DataSource = TB
+            cbTm_tippaga_4.DataSource = New DataView(TB)
             cbTm_tippaga_4.ValueMember = "cod"
             cbTm_tippaga_4.DisplayMember = "val"
 
-            cbTm_tippaga_5.DataSource = TB
+            cbTm_tippaga_5.DataSource = New DataView(TB)
             cbTm_tippaga_5.ValueMember = "cod"
             cbTm_tippaga_5.DisplayMember = "val"
 
-            cbTm_tippaga_6.DataSource = TB
+            cbTm_tippaga_6.DataSource = New DataView(TB)
             cbTm_tippaga_6.ValueMember = "cod"
             cbTm_tippaga_6.DisplayMember = "val"
 
-            cbTm_tippaga_7.DataSource = TB
+            cbTm_tippaga_7.DataSource = New DataView(TB)
             cbTm_tippaga_7.ValueMember = "cod"
             cbTm_tippaga_7.DisplayMember = "val"
 
-            cbTm_tippaga_8.DataSource = TB
+            cbTm_tippaga_8.DataSource = New DataView(TB)
             cbTm_tippaga_8.ValueMember = "cod"
             cbTm_tippaga_8.DisplayMember = "val"
 
