@@ -413,6 +413,7 @@ Partial Public Class FRMQQFDIN
     Try
       If Me.edForn.TextInt = 0 Then
         Me.lbDesForn.Text = ""
+        oCleFdin.lContoCF = 0
         Exit Sub
       End If
 
