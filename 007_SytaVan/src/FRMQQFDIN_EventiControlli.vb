@@ -55,6 +55,9 @@ Partial Public Class FRMQQFDIN
             Else ' no flag scrittura diretta castelletti
                 grvControp.Enabled = False
                 grvIva.Enabled = False
+                xx_imponibv.Enabled = False
+                xx_impostav.Enabled = False
+                xx_impcontv.Enabled = False
                 edTm_totomagv.Enabled = False
                 edTm_speincv.Enabled = False
                 edTm_bolliv.Enabled = False
@@ -351,9 +354,11 @@ Partial Public Class FRMQQFDIN
                 ' caller. A reply other than "OK" from either call hides the panel.
                 If DirectCast(pnVeboll.Controls(0), FRM__CHIL).ChiediAChild("SetCallFromFdin", "-1") <> "OK" Then
                     pnVeboll.Visible = False
+                    Exit Sub
                 End If
                 If DirectCast(pnVeboll.Controls(0), FRM__CHIL).ChiediAChild("ApriDoc", ss) <> "OK" Then
                     pnVeboll.Visible = False
+                    Exit Sub
                 End If
                 GctlSetVisible(pnVeboll)
                 ' richiama una procedura che riempia il tutto
