@@ -311,6 +311,7 @@ Public Class CLEQQMAPX
                 ' Accepting makes the loaded rows Unchanged, so TestPreSalvaRegole and the save do
                 ' not treat them as new.
                 dttDetail.AcceptChanges()
+                Return True
             End If
 
         Catch ex As Exception
@@ -605,8 +606,9 @@ Public Class CLEQQMAPX
             If Me.TestPreSalvaRegole Then
                 Return Me.SalvaRegola()
             Else
+                dttTestata.Rows.Remove(rowCopia)
                 Me.ThrowRemoteEvent(New NTSEventArgs(String.Empty, Me.oApp.Tr(Me, 129240922052478150, "Impossibile duplicare il modello'" & lIdRegola & "': alcuni dati di origine non sono validi.")))
-                Return True
+                Return False
             End If
 
     
