@@ -606,9 +606,10 @@ Partial Public Class FRMQQMAPX
 
 #Region " Zoom "
     Public Overridable Sub Zoom()
+        Dim frmZoom As FRMQQZOOM = Nothing
         Try
 
-            Dim frmZoom As New FRMQQZOOM
+            frmZoom = New FRMQQZOOM
             Dim stmp() As String = Nothing
             Dim strsqlTabella As String = Nothing
             Dim strsqlWhere As String = Nothing
@@ -700,6 +701,8 @@ Partial Public Class FRMQQMAPX
             End If
         Catch EX As System.Exception
             GestErr(EX, Me)
+        Finally
+            If frmZoom IsNot Nothing Then frmZoom.Dispose()
         End Try
     End Sub
 #End Region
@@ -833,6 +836,7 @@ Partial Public Class FRMQQMAPX
             oCleMapx.NomeTabellaRighe = strNomeTabellaRighe
             If Not oCleMapx.ApriRegole(dsRegole) Then
                 Close()
+                Exit Sub
             End If
 
             dcRegole.DataSource = dsRegole.Tables(strNomeTabellaPrincipale)
