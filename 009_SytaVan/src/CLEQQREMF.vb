@@ -1418,7 +1418,7 @@ Public Class CLEQQREMF
 							Return False
 						End If
 
-						If Not (CLN__STD.NTSCDate(strDatregNew) <= CLN__STD.NTSCDate(.dttDitta.Rows(0).Item("tb_dtulliq")) Or CLN__STD.NTSCDate(strDatregNew) <= CLN__STD.NTSCDate(.dttDitta.Rows(0).Item("tb_dtulliqtri"))) Then
+						If CLN__STD.NTSCDate(strDatregNew) <= CLN__STD.NTSCDate(.dttDitta.Rows(0).Item("tb_dtulliq")) Or CLN__STD.NTSCDate(strDatregNew) <= CLN__STD.NTSCDate(.dttDitta.Rows(0).Item("tb_dtulliqtri")) Then
 							ThrowRemoteEvent(New NTSEventArgs("", oApp.Tr(Me, 128267313723292002, "Esiste una liquidazione IVA successiva stampata in definitivo")))
 							Return False
 						End If
