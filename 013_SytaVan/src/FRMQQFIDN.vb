@@ -451,6 +451,15 @@ Partial Public Class FRMQQFIDN
 
                         End If
 
+                        ' Date rows are read back from the date boxes, so their values go there.
+                        If Cpo.CorpoCat.Tipo.Trim.ToUpper = "D" Then
+                            Dim sDt As String = oCleVibf.GetNomeFiltro("dt", Cpo.CorpoCat)
+                            If Me.pnTop.Controls(sDt) IsNot Nothing AndAlso filtro.Valore IsNot Nothing Then Me.pnTop.Controls(sDt).Text = filtro.Valore
+                            Dim sDtA As String = oCleVibf.GetNomeFiltro("dtA", Cpo.CorpoCat)
+                            If Me.pnTop.Controls(sDtA) IsNot Nothing AndAlso filtro.Valore2 IsNot Nothing Then Me.pnTop.Controls(sDtA).Text = filtro.Valore2
+                            Exit For
+                        End If
+
                         Dim txt As New NTSTextBoxStr
                         txt.Name = oCleVibf.GetNomeFiltro("txt", Cpo.CorpoCat)
                         ' These Exit For statements leave the field loop for the current filter
@@ -460,7 +469,7 @@ Partial Public Class FRMQQFIDN
                         txt = CType(Me.pnTop.Controls(txt.Name), NTSTextBoxStr)
                         ' Every "%" is removed, not only leading and trailing ones, so the box
                         ' shows the bare value.
-                        txt.Text = filtro.Valore.Replace("%", "")
+                        If filtro.Valore IsNot Nothing Then txt.Text = filtro.Valore.Replace("%", "")
 
                         Dim txtA As New NTSTextBoxStr
                         txtA.Name = oCleVibf.GetNomeFiltro("txtA", Cpo.CorpoCat)
@@ -483,7 +492,7 @@ Partial Public Class FRMQQFIDN
     Public Overridable Sub GetFiltriImpostati()
         lstFiltriImpostati = New List(Of ClsFiltroGenerico)
         Try
-            For Each v As ValoriCorpoDocumento In lstValoriCorpoDocumento
+            For Each v As ValoriCorpoDocumento In If(lstValoriCorpoDocumento, New List(Of ValoriCorpoDocumento))
                 If Not v.CorpoCat.NascondiAdUtente Then
                     If v.CorpoCat.Visibile Then
                         Dim cmb As New NTSComboBox
