@@ -12,8 +12,8 @@ Partial Public Class FRMQQVIBF
 
 #Region "Variabili"
     ''' <summary>
-    ''' ControlloGrandezzaFile compares this with StreamFile.Length / 10000 and asks for
-    ''' confirmation above it. A 15,000,000-byte stream gives 1500, so the user is asked.
+    ''' ControlloGrandezzaFile compares this with StreamFile.Length / 1000 and asks for
+    ''' confirmation above it. A 15,000,000-byte stream gives 15000, so the user is asked.
     ''' </summary>
     Public C_MAXFILESIZEKB As Integer = 1000 ' 1 MB
     ''' <summary>
@@ -54,6 +54,8 @@ Partial Public Class FRMQQVIBF
     ''' The page index is zero-based, and the label shows it plus one.
     ''' </summary>
     Protected iPaginaPdf As Int16 = 0
+    Private oStreamAnteprima As IO.Stream = Nothing
+    Private strTooltipLotto As String = Nothing
 #End Region
 
 #Region "Inizializzazione Form"
@@ -516,6 +518,7 @@ Partial Public Class FRMQQVIBF
         Me.Cursor = Cursors.WaitCursor
         Try
             Dim oImg As Image = Nothing
+            Dim oStream As IO.Stream = Nothing
 
             picAnteprima.Dock = DockStyle.Fill
             picAnteprima.BackColor = Color.White
@@ -523,7 +526,6 @@ Partial Public Class FRMQQVIBF
 
             If oCleVibf.oDocCorrente IsNot Nothing AndAlso oCleVibf.oDocCorrente.StreamFile IsNot Nothing AndAlso oCleVibf.oDocCorrente.StreamFile.Length > 0 Then
                 Dim strExtensionFile As String = oCleVibf.oDocCorrente.getExtensionFile
-                Dim oStream As IO.Stream = Nothing
 
                 ' The page count is reset before generating, so a previous document's count is not
                 ' shown.
@@ -553,7 +555,11 @@ Partial Public Class FRMQQVIBF
                 End If
             End If
 
+            Dim oImgPrec As Image = picAnteprima.Image
             picAnteprima.Image = oImg
+            If oImgPrec IsNot Nothing Then oImgPrec.Dispose()
+            If oStreamAnteprima IsNot Nothing Then oStreamAnteprima.Dispose()
+            oStreamAnteprima = oStream
 
         Catch ex As Exception
             GestError(ex, Me, "", oApp.InfoError, oApp.ErrorLogFile, True)
@@ -630,6 +636,7 @@ Partial Public Class FRMQQVIBF
             bRefreshEd = False
             lbNumMassDoc.Text = String.Format(" di {0}", oCleVibf.iNumDocTrovati)
             edNumeroDoc.Text = oCleVibf.iNumDocEdit.ToString
+            bRefreshEd = True
 
         Catch ex As Exception
             GestError(ex, Me, "", oApp.InfoError, oApp.ErrorLogFile, True)
@@ -755,6 +762,8 @@ Partial Public Class FRMQQVIBF
             ' LightSteelBlue means off and DarkBlue means on, matching the designer defaults.
             lbIconDoc_AssFasc.ForeColor = Color.LightSteelBlue
             lbIconDoc_AssLotto.ForeColor = Color.LightSteelBlue
+            If strTooltipLotto Is Nothing Then strTooltipLotto = lbIconDoc_AssLotto.Tooltip
+            lbIconDoc_AssLotto.Tooltip = strTooltipLotto
             lbIconDoc_AssocMultipla.ForeColor = Color.LightSteelBlue
             lbIconDoc_FattElett.ForeColor = Color.LightSteelBlue
             lbIconDoc_Firmato.ForeColor = Color.LightSteelBlue
@@ -816,11 +825,11 @@ Partial Public Class FRMQQVIBF
         Try
             If Me.oCleVibf.oDocCorrente IsNot Nothing AndAlso oCleVibf.oDocCorrente.StreamFile.Length > 0 Then
 
-                ' CLng rounds the quotient. The same number appears in the confirmation message.
-                Dim iDimensioneFile As Long = CLng(oCleVibf.oDocCorrente.StreamFile.Length / 10000)
+                ' CLng rounds the quotient. The confirmation message shows it in MB.
+                Dim iDimensioneFile As Long = CLng(oCleVibf.oDocCorrente.StreamFile.Length / 1000)
 
                 If iDimensioneFile > Me.C_MAXFILESIZEKB Then
-                    If (oApp.MsgBoxInfoOkCancel_DefCancel(String.Format("Le dimensioni del file da scaricare sono {0} MB. Procedo? ", iDimensioneFile)) = System.Windows.Forms.DialogResult.OK) Then
+                    If (oApp.MsgBoxInfoOkCancel_DefCancel(String.Format("Le dimensioni del file da scaricare sono {0} MB. Procedo? ", Math.Round(iDimensioneFile / 1000, 1))) = System.Windows.Forms.DialogResult.OK) Then
                         Return True
                     Else
                         Return False
