@@ -177,7 +177,7 @@ Public Class FRMQQZOOM
         End If
 
         ' ottimistico
-        Dim Settaggio As String = oMenu.GetSettingBus("BN__HLTB", "RECENT", ".", "Ottimistico_" & strNomeZoom, "0", " ", "")
+        Dim Settaggio As String = oMenu.GetSettingBus("BN__HLTB", "RECENT", ".", "Ottimistico_" & strNomeZoom, "", " ", "")
 
         ' A blank setting means the user never closed this lookup, so the caller's default
         ' applies. Saved values are "-1" or "0", which CBool reads back as True or False.
