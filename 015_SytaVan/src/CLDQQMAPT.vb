@@ -335,7 +335,7 @@ Public Class CLDQQMAPT
                 Case TabellaInMap.TipoDocumento
                     ' TipoDocumento rows belong to one company, so they are saved by row state
                     ' through SalvaTipoDoc instead of being deleted for every company.
-                    Return SalvaTipoDoc(strDitta, ds.Tables(tabella))
+                    Return SalvaTipoDoc(strDitta, ds.Tables(tabella.ToString()))
                 Case TabellaInMap.TipoRitenuta
                     nomeTabella = "LANBERIA_FE_Map_TipiRitenuta"
                     sql = "DELETE FROM " & nomeTabella
