@@ -424,6 +424,7 @@ Partial Public Class FRMQQMAPT
                 If Not grvTipDoc.NTSDeleteRigaCorrente(dcMapt_TipDoc, True) Then Exit Sub
             ElseIf (CType(tbMap.SelectedTabPage, Control)).Tag.ToString() = "Carattere" Then
                 oApp.MsgBoxErr("Non è possibile eliminare righe")
+                Exit Sub
             ElseIf (CType(tbMap.SelectedTabPage, Control)).Tag.ToString() = "TipiDocumentoPrimaNota" Then
                 ' è stato selezionata la pagina contente l'elenco delle tipo documento
                 If Not grvGtdfe.NTSDeleteRigaCorrente(dcMapt_TipiDocPrimaNota, True) Then Exit Sub
