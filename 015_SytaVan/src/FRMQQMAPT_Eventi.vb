@@ -194,6 +194,9 @@ Partial Public Class FRMQQMAPT
             End If
         Catch excErr As System.Exception
             GestErr(excErr, Me, "")
+        Finally
+            If Not frmZoom Is Nothing Then frmZoom.Dispose()
+            frmZoom = Nothing
         End Try
 
     End Sub
