@@ -70,7 +70,12 @@ Partial Public Class FRMQQMAPT
 
                     ' Runs after SalvaTabella and before loadGrid rebinds, so it reads the rows
                     ' just saved from the binding source as it is currently bound.
-                    If nomeTab = "TipiDocumentoPrimaNota" Then CreaMappaturaTipiDocPrimaNota()
+                    Dim strMessaggio As String = ""
+                    If nomeTab = "TipiDocumentoPrimaNota" AndAlso Not CreaMappaturaTipiDocPrimaNota(strMessaggio) Then
+                        loadGrid()
+                        If strMessaggio <> "" Then oApp.MsgBoxErr(strMessaggio)
+                        Return False
+                    End If
 
                     loadGrid()
                 Case System.Windows.Forms.DialogResult.No
@@ -118,6 +123,7 @@ Partial Public Class FRMQQMAPT
 
             If Not oCleMapt.LoadDati(dsMapt) Then
                 Me.Close()
+                Return
             End If
 
             ' DataTableCollection returns Nothing for an unknown name, which leaves that binding
