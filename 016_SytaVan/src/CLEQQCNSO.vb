@@ -371,9 +371,9 @@ Public Class CLEQQCNSO
 					Try
 						fileByte = client.DownloadData(uriDoc)
 					Catch ex As Exception
-						' A failed download only skips this order: no file is written and no
-						' PathFile is set for it.
-						Continue For
+						' A failed download ends the reading; the handlers below report its
+						' cause.
+						Throw
 					End Try
 
 				End Using
@@ -599,6 +599,9 @@ Public Class CLEQQCNSO
 			' Codes 401, 404 and 422 get a fixed text, followed by the server message that
 			' TryCatchApiErroreDoceasy appends. The function then returns False, the Boolean
 			' default.
+			If wex.Response Is Nothing Then
+				msgErrore = "Errore generico in fase di lettura elenco ordini DocEasy" & vbNewLine & wex.Message
+			Else
 			Using sr = New StreamReader(wex.Response.GetResponseStream())
 
 				Dim statusErrore As Net.HttpStatusCode? = TryCast(wex.Response, HttpWebResponse)?.StatusCode
@@ -618,6 +621,7 @@ Public Class CLEQQCNSO
 				TryCatchApiErroreDoceasy(Convert.ToInt32(statusErrore.Value), sr.ReadToEnd(), serverName, msgErrore)
 
 			End Using
+			End If
 
 		End Try
 
@@ -902,6 +906,7 @@ Public Class CLEQQCNSO
 					Return False
 				End If
 
+				notificheNso.Clear()
 				If DatiNotificheAlreadyLoaded IsNot Nothing AndAlso DatiNotificheAlreadyLoaded.notificheSdi IsNot Nothing Then
 					For Each sdiNoti In DatiNotificheAlreadyLoaded.notificheSdi
 						' Only notifications with tipo 11 are passed to ImportaOrdiniNsoPec; all
@@ -937,6 +942,10 @@ Public Class CLEQQCNSO
 					strWarning = strWarning & vbNewLine & "-------------------------------------------------------------------------------------------"
 					strWarning = strWarning & vbNewLine
 				End If
+				Try
+					Directory.Delete(dirPath, True)
+				Catch exDir As Exception
+				End Try
 			Next
 
 			If Not ok Then
@@ -1573,7 +1582,7 @@ Public Class CLEQQCNSO
 			If Not ocleBusf.NSO_ScaricaAllegati(strDittaCorrente, NTSCInt(drRow.Item("or_id_sbd")), NTSCInt(drRow.Item("or_id_nso")), sErrore) Then
 				Return False
 			Else
-
+				Return True
 			End If
 
 		Catch ex As Exception
@@ -1876,6 +1885,8 @@ Public Class CLEQQCNSO
 				msgErroreTot = msgErroreTot & Environment.NewLine & msgErrore
 
 			Next
+
+			Return True
 
 		Catch ex As Exception
 			msgErroreTot = "Errore in fase di lettura notifiche tramite importazione manuale" & vbNewLine & "Dettaglio errore:" & vbNewLine & ex.ToString
@@ -2337,7 +2348,7 @@ Public Class CLEQQCNSO
 	End Function
 
 	''' <summary>
-	''' An exception returns False without setting msgError.
+	''' An exception returns False with its text in msgError.
 	''' </summary>
 	Public Overridable Function InsertXML_NSO(ByVal docSBD As UBL_SBD.StandardBusinessDocument, ByVal docOrdine As UBL_Ordine.OrderType, ByVal nomeFile As String, ByVal Provider As String, ByVal id_provider As Integer, ByVal login As String, ByVal DataRicezione As DateTime, ByVal contoBus As Integer, ByVal contoBusIntestatario As Integer, _
 		ByRef idSBD As Integer, ByRef idNSO As Integer, ByRef msgError As String) As Boolean
@@ -2354,6 +2365,7 @@ Public Class CLEQQCNSO
 			Return True
 
 		Catch ex As Exception
+			msgError = msgError & ex.ToString & vbNewLine
 			Return False
 		End Try
 
@@ -2382,9 +2394,8 @@ Public Class CLEQQCNSO
 					partiva_senzaIT = partIva.Substring(2, partIva.Length - 2)   'ritorno solo il codice fiscale - tolgo il it
 					oCldCNSO.GetClienteByPartitaIva(strDittaCorrente, partiva_senzaIT, codMastroFiltro, contoBus, strDesCliente)
 				Else
-					partiva_senzaIT = partIva.Substring(2, partIva.Length - 2)
 					If contoBus = 0 Then
-						oCldCNSO.GetClienteByCodFiscale(strDittaCorrente, partiva_senzaIT, codMastroFiltro, contoBus, strDesCliente)
+						oCldCNSO.GetClienteByCodFiscale(strDittaCorrente, partIva.Substring(2, partIva.Length - 2), codMastroFiltro, contoBus, strDesCliente)
 					End If
 
 				End If       'Se invece c'è solo il codice fiscale, cerco quello in anagrafica (senza codici iso)
@@ -2433,7 +2444,7 @@ Public Class CLEQQCNSO
 							Dim sErrore As String = ""
 
 							' SCRIVO CLIENTE IN ANAGRAFICA
-							ocleBusf.CreaClienteFornitore(partiva_senzaIT, codFiscale, "IT", contoBus, "C", strDesCodiceFiscale, nIntMastro, Nothing, sErrore)
+							ocleBusf.CreaClienteFornitore(partiva_senzaIT, If(partiva_senzaIT.Trim <> "", partiva_senzaIT, codFiscale), "IT", contoBus, "C", strDesCodiceFiscale, nIntMastro, Nothing, sErrore)
 
 							If contoBus > 0 Then
 								Log = "Creato cliente:" & strDesCodiceFiscale & " Conto: " & contoBus
