@@ -112,10 +112,10 @@ Public Class FRMAPRIPRIIMPEGNO
 
             ElseIf edSerieDoc.Focused = True Then
 
-                ' Series are looked up per year, so a date is required first. Year 0 means the
-                ' date text did not convert.
+                ' Series are looked up per year, so a date is required first. The date text
+                ' must convert to a valid date.
                 dtInizio = NTSCDate(edet_datdoc.Text)
-                If NTSCInt(dtInizio.Year) = 0 Then
+                If Not IsDate(edet_datdoc.Text) Then
                     oApp.MsgBoxInfo(oApp.Tr(Me, 130512728416683717, "Indicare prima la data"))
                     Exit Sub
                 End If
@@ -347,9 +347,9 @@ Public Class FRMAPRIPRIIMPEGNO
                     edEt_codcena.Text = edEt_codcena.OldEditValue.ToString
                     Exit Sub
                 End If
-
-                lbXx_codcena.Text = sDescr
             End If
+
+            lbXx_codcena.Text = sDescr
 
         Catch ex As Exception
             CLN__STD.GestErr(ex, Me, "")
@@ -382,7 +382,7 @@ Public Class FRMAPRIPRIIMPEGNO
             Else
                 edCodiceClienteFatturazione.Text = "0"
             End If
-            GctlSetVisEnab(edCodiceCliente, True)
+            GctlSetVisEnab(edCodiceClienteFatturazione, True)
 
 
 
