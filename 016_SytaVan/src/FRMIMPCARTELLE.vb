@@ -92,6 +92,7 @@ Public Class FRMIMPCARTELLE
             grvCartelle.NTSAllowUpdate = False
 
             NTSScriptExec("InitControls", Me, Nothing)
+            Me.Cursor = Cursors.Default
 
         Catch ex As Exception
             Me.Cursor = Cursors.Default
@@ -167,6 +168,7 @@ Public Class FRMIMPCARTELLE
             ' If the folder parameters cannot be read, the grid stays unbound and the window shows
             ' no rows.
             If (Not oCleCnso.LeggiParametriNsoCartelle(lstCartelle, sErr)) Then
+                If sErr <> "" Then oApp.MsgBoxInfo(sErr)
                 Exit Sub
 
             End If
@@ -244,10 +246,11 @@ Public Class FRMIMPCARTELLE
 
             ' Passing False opens the file for overwrite, not append, so it always holds just the
             ' single line below.
-            Dim swBub As New StreamWriter(oApp.AscDir & "\BNQQCNSO_IMPORT_CARTELLE.BUB", False)
+            Using swBub As New StreamWriter(oApp.AscDir & "\BNQQCNSO_IMPORT_CARTELLE.BUB", False)
             swBub.WriteLine("TIPO_SCHEDULAZIONE=1")
             swBub.Flush()
             swBub.Close()
+            End Using
 
             oApp.MsgBoxInfo(oApp.Tr(Me, 128744371685129000, "Creato file |" & oApp.AscDir & "\BNQQCNSO_IMPORT_CARTELLE.BUB| correttamente"))
         Catch ex As Exception
