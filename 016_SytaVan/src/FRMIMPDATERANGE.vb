@@ -52,6 +52,7 @@ Public Class FRMIMPDATERANGE
 
             edDaData.NTSSetParam(oMenu, "Da data", False)
             edAData.NTSSetParam(oMenu, "A data", False)
+            Cursor = Cursors.Default
         Catch ex As Exception
             Cursor = Cursors.Default
             GestErr(ex, Me, "")
@@ -104,7 +105,7 @@ Public Class FRMIMPDATERANGE
     End Sub
 
     Public Overridable Sub CreaBub()
-        Dim sw As StreamWriter
+        Dim sw As StreamWriter = Nothing
         Try
             If File.Exists(oApp.AscDir & "\BNQQCNSO_IMPORT_PEC.BUB") Then
                 ' The prompt defaults to No, so an accidental Enter keeps the existing file.
@@ -122,6 +123,8 @@ Public Class FRMIMPDATERANGE
             oApp.MsgBoxInfo(oApp.Tr(Me, 128744371685129000, "Creato file |" & oApp.AscDir & "\BNQQCNSO_IMPORT_PEC.BUB| correttamente"))
         Catch ex As Exception
             GestError(ex, Me, "", oApp.InfoError, oApp.ErrorLogFile, True)
+        Finally
+            If sw IsNot Nothing Then sw.Close()
         End Try
     End Sub
 
