@@ -65,7 +65,7 @@ Partial Class FRMIMPORTDOC
         '
         'edDataRicezione
         '
-        Me.edDataRicezione.Cursor = System.Windows.Forms.Cursors.SizeNWSE
+        Me.edDataRicezione.Cursor = System.Windows.Forms.Cursors.Default
         Me.edDataRicezione.EditValue = "01/01/1900"
         Me.edDataRicezione.Location = New System.Drawing.Point(112, 4)
         Me.edDataRicezione.Name = "edDataRicezione"
