@@ -104,6 +104,7 @@ Public Class FRMIMPORTDOC
 
             ' On entry bPar1 selects folder mode; on exit it is overwritten with the confirm flag.
             If Not oPar Is Nothing Then bImportPath = oPar.bPar1
+            If Not oPar Is Nothing Then oPar.bPar1 = False
 
             If bImportPath Then
                 Me.lbPath.Text = "Percorso cartella"
@@ -208,6 +209,7 @@ Public Class FRMIMPORTDOC
                         Me.edPath.Text &= myFilePath & vbCrLf
                     Next
                 Catch exd As Exception
+                    If fbdOpenFolder.SelectedPath.Trim <> "" Then GestErr(exd, Me)
                     Exit Sub
                 End Try
             End If
