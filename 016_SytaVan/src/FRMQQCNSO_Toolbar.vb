@@ -489,7 +489,7 @@ Partial Public Class FRMQQCNSO
             If grvNso.NTSGetCurrentDataRow() Is Nothing Then Exit Sub
 
             ' salva prima di crea impegno
-            Salva()
+            If Not Salva() Then Exit Sub
 
             frm = New CLE__CLDP
 
