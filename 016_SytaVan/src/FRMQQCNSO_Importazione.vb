@@ -105,6 +105,7 @@ Partial Public Class FRMQQCNSO
       End If
       LeggiOrdiniNSO()
     End If
+    Me.Cursor = Cursors.Default
   End Sub
 #End Region
 
@@ -306,6 +307,7 @@ Partial Public Class FRMQQCNSO
       ScriviFileSchedulazioni("Inizio sched. import ordini NSO - ora: " & Date.Now.ToString("dd/MM/yyyy HH:mm:ss"))
     End If
     If Not oApp.Batch Then Cursor = Cursors.WaitCursor
+    Try
 
     strReport = "Acquisizione Ordini NSO da Cartelle"
 
@@ -346,6 +348,11 @@ Partial Public Class FRMQQCNSO
       Me.Close()
     End If
 
+    Catch ex As Exception
+      GestErr(ex, Me)
+    Finally
+      If Not oApp.Batch Then Cursor = Cursors.Default
+    End Try
   End Sub
 
   ''' <summary>
