@@ -168,7 +168,7 @@ Partial Public Class FRMQQCNSO
             ' These checks come after the log, so anomalies are shown even when the order is then
             ' rejected.
             If rowData Is Nothing Then oApp.MsgBoxErr("Nso inseistente.") : Exit Sub
-			If dtRighe Is Nothing Or dtCliente.Rows.Count = 0 Then oApp.MsgBoxErr("Nso righe di dettaglio non presenti.") : Exit Sub
+			If dtRighe Is Nothing OrElse dtRighe.Rows.Count = 0 Then oApp.MsgBoxErr("Nso righe di dettaglio non presenti.") : Exit Sub
 
             Dim propertyInfo As Reflection.PropertyInfo
             Dim instance As Object
