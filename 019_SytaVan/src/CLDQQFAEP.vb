@@ -873,7 +873,7 @@ Public Class CLDQQFAEP
             Return True
 
         Catch ex As Exception
-            If cnProv.State = ConnectionState.Open Then cnProv.Close()
+            If cnProv IsNot Nothing AndAlso cnProv.State = ConnectionState.Open Then cnProv.Close()
             strError = ex.ToString
             Return False
         End Try
@@ -904,7 +904,7 @@ Public Class CLDQQFAEP
             Return True
 
         Catch ex As Exception
-            If cnProv.State = ConnectionState.Open Then cnProv.Close()
+            If cnProv IsNot Nothing AndAlso cnProv.State = ConnectionState.Open Then cnProv.Close()
             strError = ex.ToString
             Return False
         End Try
@@ -1030,7 +1030,7 @@ Public Class CLDQQFAEP
                         ",  ie_datreg=" & CDataSQL(NTSCDate(drRow("ie_datreg"))) &
                         ", ie_numreg=" & NTSCInt(drRow("ie_numreg")) &
                         ",  ie_statoContabile=" & IIf(NTSCInt(drRow("ie_statocontabile")) > 0, NTSCInt(drRow("ie_statocontabile")).ToString, "Null").ToString &
-                        ",  ie_operatoreAssegnato=" & CStrSQL(IIf(NTSCStr(drRow("ie_operatoreAssegnato")) <> "", NTSCStr(drRow("ie_operatoreAssegnato")), "Null")) &
+                        ",  ie_operatoreAssegnato=" & IIf(NTSCStr(drRow("ie_operatoreAssegnato")) <> "", CStrSQL(NTSCStr(drRow("ie_operatoreAssegnato"))), "Null").ToString &
                         ",  ie_codModelloContabile=" & IIf(NTSCInt(drRow("ie_codModelloContabile")) > 0, NTSCInt(drRow("ie_codModelloContabile")).ToString, "Null").ToString &
                         ",  ie_modelloAutomatico=" & CStrSQL((drRow("ie_modelloAutomatico"))) &
                         ",  ie_selezionaSftp=" & NTSCInt(drRow("ie_selezionaSftp")) &
@@ -1076,7 +1076,7 @@ Public Class CLDQQFAEP
                     " SET ie_motivo_rif=" & CStrSQL_Pers(NTSCStr(drRow("ie_motivo_rif"))) & _
                     ", ie_noteManuali=" & CStrSQL_Pers(NTSCStr(drRow("ie_noteManuali"))) & _
                     ", ie_statoContabile=" & IIf(NTSCInt(drRow("ie_statocontabile")) > 0, NTSCInt(drRow("ie_statocontabile")).ToString, "Null").ToString & _
-                    ", ie_operatoreAssegnato=" & CStrSQL(IIf(NTSCStr(drRow("ie_operatoreAssegnato")) <> "", NTSCStr(drRow("ie_operatoreAssegnato")), "Null")) & _
+                    ", ie_operatoreAssegnato=" & IIf(NTSCStr(drRow("ie_operatoreAssegnato")) <> "", CStrSQL(NTSCStr(drRow("ie_operatoreAssegnato"))), "Null").ToString & _
                     ", ie_dataScarico=" & strdata & _
                     ", ie_docStampato=" & CStrSQL((drRow("ie_docStampato"))) & _
                      " , ie_pn_descr =" & CStrSQL(drRow("ie_pn_descr")) & "  " & _
@@ -1907,6 +1907,8 @@ Public Class CLDQQFAEP
 
             dtTable = OpenRecordset(strSQL)
 
+            GetNotificheFattura = True
+
         Catch ex As Exception
             GestErr(ex, Me)
         End Try
@@ -2120,7 +2122,7 @@ Public Class CLDQQFAEP
                 If ds.Rows.Count > 0 Then
                     strpariva = NTSCStr(ds.Rows(0).Item("an_pariva"))
                     If partitaiva.Trim.ToLower <> "" And strpariva.Trim.ToLower <> "" Then
-                        If strpariva.Trim <> partitaiva.Trim.ToLower Then
+                        If strpariva.Trim.ToLower <> partitaiva.Trim.ToLower Then
                             ContoP = 0
                         End If
                     End If
@@ -2133,7 +2135,7 @@ Public Class CLDQQFAEP
                 If ContoP = 0 And ds.Rows.Count > 0 AndAlso ds.Columns.Contains("an_parivagi") Then
                     strpariva = NTSCStr(ds.Rows(0).Item("an_parivagi"))
                     If partitaiva.Trim.ToLower <> "" And strpariva.Trim.ToLower <> "" Then
-                        If strpariva.Trim <> partitaiva.Trim.ToLower Then
+                        If strpariva.Trim.ToLower = partitaiva.Trim.ToLower Then
                             ContoP = contoBus
                         End If
                     End If
@@ -2150,7 +2152,7 @@ Public Class CLDQQFAEP
                     If ds.Rows.Count > 0 Then
                         strpariva = NTSCStr(ds.Rows(0).Item("hh_parivalternativa"))
                         If partitaiva.Trim.ToLower <> "" And strpariva.Trim.ToLower <> "" Then
-                            If strpariva.Trim = partitaiva.Trim.ToLower Then
+                            If strpariva.Trim.ToLower = partitaiva.Trim.ToLower Then
                                 ContoP = contoBus
                             End If
                         End If
@@ -2470,6 +2472,7 @@ Public Class CLDQQFAEP
                 Execute(stsql)
                 dr.Item("ie_numpro") = ds.Rows(0).Item("pn_numpro")
                 dr.Item("ie_alfpro") = ds.Rows(0).Item("pn_alfpro")
+                Return True
             Else
                 Errore = "Fattura: " & nomefat & " prima nota non trovata. Data Reg: '" & pndatreg.ToString & "' Num:" & pnnumreg.ToString
                 Exit Function
