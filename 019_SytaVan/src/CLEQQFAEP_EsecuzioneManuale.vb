@@ -440,7 +440,7 @@ Partial Public Class CLEQQFAEP
 
                                 'cancellazione dati documento da tabella ModelliDatiFattura
                                 If Not oCldFaep.CancellazioneFatturaInBusiness(CLN__STD.NTSCInt(r("ie_Id_DatiGenerali")), strMsg) Then
-                                    strErrorOnDelete += "Errore su eliminazione da Dati Generali : " & sNomeFattura & vbCrLf
+                                    strErrorOnDelete += "Errore su eliminazione da Dati Generali : " & CLN__STD.NTSCStr(r("ie_nome_fattura")) & vbCrLf
                                 End If
                             Next
                         End If
