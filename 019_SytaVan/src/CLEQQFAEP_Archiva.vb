@@ -122,8 +122,8 @@ Partial Public Class CLEQQFAEP
                     Dim xmlFile As String = singoloFile
 
                     'X.txt --> Datiinput
-                    Dim txtFile As String = singoloFile.Replace(".xml.p7m", ".txt").Replace(".xml", ".txt")
-                    Dim operationFile As String = singoloFile.Replace(".xml.p7m", "").Replace(".xml", "")
+                    Dim txtFile As String = Text.RegularExpressions.Regex.Replace(singoloFile, "\.xml\.p7m|\.xml", ".txt", Text.RegularExpressions.RegexOptions.IgnoreCase)
+                    Dim operationFile As String = Text.RegularExpressions.Regex.Replace(singoloFile, "\.xml\.p7m|\.xml", "", Text.RegularExpressions.RegexOptions.IgnoreCase)
 
                     ' An invoice without its metadata file is skipped with a warning.
                     If Not File.Exists(txtFile) Then
@@ -131,9 +131,10 @@ Partial Public Class CLEQQFAEP
                         Continue For
                     End If
 
-                    Dim sReader As StreamReader = File.OpenText(txtFile)
-                    Dim datiInput As ArchivaMetadata = JsonConvert.DeserializeObject(Of ArchivaMetadata)(sReader.ReadToEnd())
-                    sReader.Close()
+                    Dim datiInput As ArchivaMetadata
+                    Using sReader As StreamReader = File.OpenText(txtFile)
+                        datiInput = JsonConvert.DeserializeObject(Of ArchivaMetadata)(sReader.ReadToEnd())
+                    End Using
 
                     sdiID = datiInput.SDI_ID
                     ' A null date gives DateTime.MinValue. Text is parsed with the current
@@ -167,7 +168,8 @@ Partial Public Class CLEQQFAEP
                     If posEstensione = -1 Then
                         msgErrore = "Il file selezionato deve essere una Fattura Elettronica Passiva valida. Verificare estesione del file"
                         ' Returning here stops the batch. Later files are not processed, and
-                        ' Finally still deletes the temporary and source folders.
+                        ' Finally still deletes the temporary folder, and the source folder in
+                        ' batch mode with a backup folder.
                         Return False
                     End If
 
@@ -294,10 +296,13 @@ Partial Public Class CLEQQFAEP
             ' cancello le directory
             Try
                 Directory.Delete(dirTemp, True)
-                ' This recursively deletes the folder of the last file seen, including anything
-                ' left in it, such as files not moved to the backup or rejected folders. If no
-                ' file existed, the path is empty and the exception is swallowed.
-                Directory.Delete(folderDaElaborare, True)
+                ' In batch mode with a backup folder, this recursively deletes the folder of the
+                ' last file seen, including anything left in it, such as files not moved to the
+                ' backup or rejected folders. If no file existed, the path is empty and the
+                ' exception is swallowed.
+                If bMassiva AndAlso folderBackup.Trim() <> "" Then
+                    Directory.Delete(folderDaElaborare, True)
+                End If
             Catch ex As Exception
 
             End Try
@@ -315,7 +320,7 @@ Partial Public Class CLEQQFAEP
                 Return False
             End If
             Return True
-        Catch e As WebException
+        Catch e As WebException When e.Response IsNot Nothing
             ' The message is built from the HTTP status code and the response body returned by the
             ' provider.
             Using sr = New StreamReader(e.Response.GetResponseStream())
@@ -344,7 +349,8 @@ Partial Public Class CLEQQFAEP
             End If
             ' onlyName still holds the directory, so the result is a full path and callers take
             ' Path.GetFileName of it.
-            Dim onlyName As String = maskedFileName.Replace(".xml.p7m", "").Replace(".xml", "")
+            Dim posEstensione As Integer = maskedFileName.ToLower.LastIndexOf(endUnmaked)
+            Dim onlyName As String = If(posEstensione >= 0, maskedFileName.Substring(0, posEstensione), maskedFileName)
             ' The last 6 characters of the name without extension are dropped and the original
             ' extension is put back. For example, "fattura123456.xml.p7m" becomes
             ' "fattura.xml.p7m". A name shorter than 6 characters throws, and the method returns
