@@ -298,8 +298,6 @@ Partial Public Class CLEQQFAEP
 
                     ElseIf estensioneF.ToLower = ".xml" Then
                         ' == FATTURE INVIATE NON FIRMATE
-                        ' stramp memorizzato in formato byte() che contiene la stringa utf-8
-                        sStreamXML = ocleBusf.GetUTF8ByteArray(File.ReadAllText(objFatturaPassiva.pathFile))
                         ' convertire in formato standard
                         If Not Utility.ClsVersione.GetVersioneXmlFatturaElettr(objFatturaPassiva.pathFile, versioneFatturaElettronica) Then
                             ' logro il problema e vado avanti col prossimo
@@ -313,6 +311,12 @@ Partial Public Class CLEQQFAEP
                             Continue For
                         End If
 
+                        ' stramp memorizzato in formato byte() che contiene la stringa utf-8
+                        ' The file is decoded with the encoding its XML declaration names, then passed on as UTF-8.
+                        Using rdrXml As New System.Xml.XmlTextReader(objFatturaPassiva.pathFile)
+                            rdrXml.MoveToContent()
+                            sStreamXML = ocleBusf.GetUTF8ByteArray(File.ReadAllText(objFatturaPassiva.pathFile, rdrXml.Encoding))
+                        End Using
                         If Not ocleBusf.FattElettr_GetObjFattElettrStreamXml(versioneFatturaElettronica, sStreamXML, objFattElettr, msgWarningTMP) Then                           ' caricamento da stream Xml in versione standard (1.2) + lista stream-base64
 
                             strWarning = intestazioneLog & intestazioneLogNonImportate & strWarning & vbCrLf & msgWarningTMP
@@ -397,7 +401,7 @@ Partial Public Class CLEQQFAEP
                     If versioneFatturaElettronica = Utility.ClsVersione.VersioneFatturaElettronica.Versione_1_2_1 Then
                         ' Recupero le date iniziali e le imposto nel file xml passivo
                         If Not AnalizzaDateXmlFornitore(objFattElettrSDI, msgWarningTMP) Then
-                            strWarning &= intestazioneLog & intestazioneLogNonImportate & strWarning & vbCrLf & msgWarningTMP
+                            strWarning &= intestazioneLog & intestazioneLogNonImportate & vbCrLf & msgWarningTMP
                             oCldFaep.ScriviLog(RIF_FILENAME, messageId, "AnalizzaDateXmlFornitore ", msgWarningTMP)
                             Continue For
                         End If
@@ -417,7 +421,7 @@ Partial Public Class CLEQQFAEP
                     If versioneFatturaElettronica = Utility.ClsVersione.VersioneFatturaElettronica.Versione_Semplificata_1_0_1 Then
                         ' Recupero le date iniziali e le imposto nel file xml passivo
                         If Not AnalizzaDateXmlFornitoreFSM10(objFattElettrSDISemplificata, msgWarningTMP) Then
-                            strWarning &= intestazioneLog & intestazioneLogNonImportate & strWarning & vbCrLf & msgWarningTMP
+                            strWarning &= intestazioneLog & intestazioneLogNonImportate & vbCrLf & msgWarningTMP
                             oCldFaep.ScriviLog(RIF_FILENAME, messageId, "Controllo Versione Fattura Elettronica", msgWarningTMP)
                             Continue For
                         End If
@@ -471,11 +475,9 @@ Partial Public Class CLEQQFAEP
 
                     If Not tipoDt Then
                         strWarning = intestazioneLog & intestazioneLogNonImportate & strWarning & vbCrLf & Environment.NewLine & log & msgWarningTMP
-                        ' If the error log cannot be written, the run stops here before the
+                        ' If the error log cannot be written, the run stops after the
                         ' rollback below. Files imported earlier in this run stay imported.
-                        If Not oCldFaep.ScriviLog(RIF_FILENAME, messageId, "Errore AnalizzaFatture", strWarning) Then
-                            Return False
-                        End If
+                        Dim bLogScritto As Boolean = oCldFaep.ScriviLog(RIF_FILENAME, messageId, "Errore AnalizzaFatture", strWarning)
 
                         ' ho trovato errori su importazione fattura passiva: 
                         ' cancello la scheda fattura appena caricata
@@ -511,6 +513,10 @@ Partial Public Class CLEQQFAEP
                             ' into later warnings.
                             msgWarningTMP = ""
 
+                        End If
+
+                        If Not bLogScritto Then
+                            Return False
                         End If
 
                         Continue For
