@@ -363,7 +363,7 @@ Partial Public Class CLEQQFAEP
                 drFornitore = GetInfoAngarficaFornitore(objFattElettr)
                 If Not DeterminaDatiBusiness(strCodFornitore, strRagSocFornitore, strRagSocFornitoreKey, strIdFornitore, strIva, strTipoDocumento, strNumDoc, dtDataDoc.ToString, strNumRifDoc, idSoggetto, annoDoc, nNumeraDoc, serieValDoc, drFornitore, strLog) Then Return False
                 If strLog.Trim <> "" Then
-                    oCldFaep.ScriviLog(nomeFattura, idSdi, "Associazione conto business", strErrore)
+                    oCldFaep.ScriviLog(nomeFattura, idSdi, "Associazione conto business", strLog)
                 End If
 
                 'DAL MODELLO DEFAULT
