@@ -618,17 +618,17 @@ Partial Public Class CLEQQFAEP
             End If
 
             If cedente.DatiAnagrafici IsNot Nothing AndAlso cedente.DatiAnagrafici.Anagrafica IsNot Nothing Then
-                dtrFornitore("Titolo") = cedente.DatiAnagrafici.Anagrafica.Titolo
-                dtrFornitore("CodEORI") = cedente.DatiAnagrafici.Anagrafica.CodEORI
+                dtrFornitore("Titolo") = CLN__STD.NTSCStr(cedente.DatiAnagrafici.Anagrafica.Titolo)
+                dtrFornitore("CodEORI") = CLN__STD.NTSCStr(cedente.DatiAnagrafici.Anagrafica.CodEORI)
             End If
 
             'sede
             If cedente.Sede IsNot Nothing Then
                 dtrFornitore("Indir") = cedente.Sede.Indirizzo
-                dtrFornitore("NumCiv") = cedente.Sede.NumeroCivico
+                dtrFornitore("NumCiv") = CLN__STD.NTSCStr(cedente.Sede.NumeroCivico)
                 dtrFornitore("Cap") = cedente.Sede.CAP
                 dtrFornitore("Citta") = cedente.Sede.Comune
-                dtrFornitore("Prov") = cedente.Sede.Provincia
+                dtrFornitore("Prov") = CLN__STD.NTSCStr(cedente.Sede.Provincia)
                 dtrFornitore("Stato") = cedente.Sede.Nazione
             End If
 
