@@ -67,7 +67,7 @@ Partial Public Class CLEQQFAEP
             End If
             ' For a prefix other than IT, the full VAT string including its prefix is also
             ' compared with the account's fiscal code, ignoring case and spaces.
-            If pivaPrefisso.ToLower.Trim <> "IT".ToLower.Trim Then
+            If pivaPrefisso.Trim <> "" AndAlso pivaPrefisso.ToLower.Trim <> "IT".ToLower.Trim Then
                 If NTSCStr(e.Row.Item("ie_piva")).Trim.ToLower = NTSCStr(dtConto.Rows(0)("an_codfis")).Trim.ToLower Then
                     bSuccessoPariva = True
                 End If
@@ -417,7 +417,8 @@ Partial Public Class CLEQQFAEP
             Return oCldFaep.FEPassiva_AggiornaProtocolloPassivo(dr, Errore)
 
         Catch ex As Exception
-
+            Errore = ex.Message
+            Return False
         End Try
     End Function
     Public Overridable Sub GestioneEccezioni(sender As Object, ByRef e As NTSEventArgs)
