@@ -46,7 +46,7 @@ Partial Public Class CLEQQFAEP
                         Dim path As String = oApp.AscDir
                         Dim aAllegati() As String = Nothing
                         If ocleBusf.FattElettrPassive_ScaricaAllegati(CLN__STD.NTSCStr(nomeFattture), CLN__STD.NTSCStr(idSdi), path, False, False, aAllegati) = True AndAlso
-                            (Not aAllegati Is Nothing And aAllegati.Length > 0) Then
+                            (Not aAllegati Is Nothing AndAlso aAllegati.Length > 0) Then
                             ' Inserisco nella lista dei PDF anche gli allegati della fattura
                             For Each sAllegato As String In aAllegati
                                 If sAllegato <> "" Then
@@ -71,6 +71,9 @@ Partial Public Class CLEQQFAEP
                         Errore = "Elaborazione fattura '" & nomeFattture & "' - Errore nella stampa. " & Environment.NewLine & Errore
                         Return False
                     End If
+                Else
+                    Errore = "Elaborazione fattura '" & nomeFattture & "' - Errore nella creazione del processo. " & Environment.NewLine & Errore
+                    Return False
                 End If
             Else
                 Errore = "Elaborazione fattura '" & nomeFattture & "' - Esiste già un processo attivo per la fattura selezionata. " & Environment.NewLine & Errore
@@ -78,6 +81,8 @@ Partial Public Class CLEQQFAEP
             End If
             Return True
         Catch ex As Exception
+            Errore = "Elaborazione fattura '" & nomeFattture & "' - " & ex.Message & Environment.NewLine & Errore
+            Return False
         End Try
     End Function
 
