@@ -108,7 +108,7 @@ Partial Public Class CLEQQFAEP
             If webEx.Status = WebExceptionStatus.Timeout Then
                 msgErrore &= vbCrLf & "Errore di Timeout in fase di login DocEasy"
                 Return False
-            ElseIf webEx.Status.ToString <> "" Then
+            ElseIf webEx.Status <> WebExceptionStatus.ProtocolError Then
                 msgErrore &= vbCrLf & "Errore in fase di login DocEasy : " & webEx.Status.ToString
                 Return False
             Else
@@ -130,8 +130,7 @@ Partial Public Class CLEQQFAEP
                                 msgErrore = String.Format("Errore generico Code ({0}) in /api/identita/login", Convert.ToInt32(codice.Value))
                         End Select
                     End If
-                    Dim errResponse = JsonConvert.DeserializeObject(Of ApiErroreRisposta)(errorResponse.ReadToEnd())
-                    msgErrore &= vbCrLf & "Messaggio originale: " & errResponse.Messaggio
+                    msgErrore &= LeggiMessaggioErrore(errorResponse)
                 End Using
 
             End If
@@ -141,6 +140,15 @@ Partial Public Class CLEQQFAEP
             msgErrore &= vbCrLf & "Response: " & response
         End Try
 
+    End Function
+
+    Private Function LeggiMessaggioErrore(ByVal errorResponse As StreamReader) As String
+        Try
+            Dim errResponse = JsonConvert.DeserializeObject(Of ApiErroreRisposta)(errorResponse.ReadToEnd())
+            If errResponse IsNot Nothing Then Return vbCrLf & "Messaggio originale: " & errResponse.Messaggio
+        Catch ex As JsonException
+        End Try
+        Return ""
     End Function
 
     Public Overridable Function CheckPartitaIvaCodiceFiscale(ByVal soloPI As Boolean, ByRef strMsg As String) As Boolean
@@ -213,8 +221,7 @@ Partial Public Class CLEQQFAEP
                                 msgErrore = String.Format("Errore generico Code ({0}) in /api/Identita/cambiocliente/(partitaiva)", Convert.ToInt32(codice.Value))
                         End Select
                     End If
-                    Dim errResponse = JsonConvert.DeserializeObject(Of ApiErroreRisposta)(errorResponse.ReadToEnd())
-                    msgErrore &= vbCrLf & "Messaggio originale: " & errResponse.Messaggio
+                    msgErrore &= LeggiMessaggioErrore(errorResponse)
                 End Using
             End If
             Return False
@@ -485,8 +492,7 @@ Partial Public Class CLEQQFAEP
                                 msgErrore = String.Format("Errore generico Code ({0}) in /api/DocumentoPassivo/(id)/file", Convert.ToInt32(codice.Value))
                         End Select
                     End If
-                    Dim errResponse = JsonConvert.DeserializeObject(Of ApiErroreRisposta)(errorResponse.ReadToEnd())
-                    msgErrore &= vbCrLf & "Messaggio originale: " & errResponse.Messaggio
+                    msgErrore &= LeggiMessaggioErrore(errorResponse)
                 End Using
             End If
         Catch ex As Exception
@@ -560,8 +566,7 @@ Partial Public Class CLEQQFAEP
                                 msgErrore = String.Format("Errore generico Code ({0}) in /api/DocumentoPassivo/(id)/esito", Convert.ToInt32(codice.Value))
                         End Select
                     End If
-                    Dim errResponse = JsonConvert.DeserializeObject(Of ApiErroreRisposta)(errorResponse.ReadToEnd())
-                    msgErrore &= vbCrLf & "Messaggio originale: " & errResponse.Messaggio
+                    msgErrore &= LeggiMessaggioErrore(errorResponse)
                 End Using
             End If
         Catch ex As Exception
@@ -589,6 +594,7 @@ Partial Public Class CLEQQFAEP
                                                       ByVal intImportId As Integer, _
                                                   ByRef msgErrore As String) As Boolean
         Try
+            If fatturePassiveLocal IsNot Nothing Then fatturePassiveLocal.Clear()
             If Me.LeggiElencoFatturePassiveDocEasy(authorizationToken, fatturePassiveLocal, strImportMethod, intImportId, msgErrore) Then
                 'richiamo ricorsivo stesso metodo qui
                 If fatturePassiveLocal.Count = 2000 Then
@@ -660,7 +666,11 @@ Partial Public Class CLEQQFAEP
                 oCldFaep.ScriviLogFEImportMassivo("", "Esecuzione Batch", sDate, oApp.User.Nome, strDittaCorrente, CType(oApp.Db, CLA__DBAS).Nome, "", "ERRORE SCHEDULAZIONE", msgErrore, msgErrore)
             End If
 
+            Return True
+
         Catch ex As Exception
+            Dim msgLog As String = ""
+            oCldFaep.ScriviLogFEImportMassivo("", "Esecuzione Batch", DateTime.Now.ToString("dd_MM_yy_HH_mm_ss"), oApp.User.Nome, strDittaCorrente, CType(oApp.Db, CLA__DBAS).Nome, "", "ERRORE SCHEDULAZIONE", ex.ToString, msgLog)
         End Try
 
     End Function
