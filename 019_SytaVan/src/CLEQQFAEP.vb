@@ -490,6 +490,7 @@ Partial Public Class CLEQQFAEP
 
 		Try
 			' Istanzio la classe CLEHHBUSF
+			RemoveHandler AppDomain.CurrentDomain.AssemblyResolve, AddressOf CLEHHBUSF.ResolveEventHandler
 			AddHandler AppDomain.CurrentDomain.AssemblyResolve, AddressOf CLEHHBUSF.ResolveEventHandler
 
 			If Not NTSIstanziaDll(oApp.ServerDir, oApp.NetDir, "BEQQFAEP", "BEHHBUSF", oObj, strErrore) Then
