@@ -69,11 +69,6 @@ Partial Public Class CLEQQFAEP
                 sw.Write(STRLog)
             End If
 
-            If Not ocleBusf.FattElettr_RemoveExtFromFePaXmlName("pippo", "paperino", tmpName) Then
-                STRLog = "     ERROR : " & vbCrLf & tmpName & vbCrLf
-                sw.Write(STRLog)
-            End If
-
             ' Walks the list from the last item to the first. The list itself is not changed here.
             For i = fatturePassive.Count - 1 To 0 Step -1
                 objFatturaPassivaModel = fatturePassive(i)
@@ -270,12 +265,15 @@ Partial Public Class CLEQQFAEP
         Catch ex As Exception
             ' Any unexpected error ends the loop. The exception text goes to the same log, and
             ' Finally then flushes and closes it.
+            If sw Is Nothing Then Throw
             STRLog = ex.ToString() & vbCrLf
             sw.Write(STRLog)
         Finally
-            sw.Flush()
-            sw.Close()
-            sw.Dispose()
+            If Not sw Is Nothing Then
+                sw.Flush()
+                sw.Close()
+                sw.Dispose()
+            End If
         End Try
     End Sub
 
