@@ -160,6 +160,9 @@ Partial Public Class FRMAPRIPRIMANOTA
                 ' company's tb_escomp. Doing it first would lose the caller's year.
                 If esTemp = "A" Then
                     edEsaltro.Text = NTSCStr(annoRif)
+                    Dim DescEsRif As String = ""
+                    oMenu.ValCodiceDb(edEsaltro.Text, DittaCorrente, "TABESCO", "N", DescEsRif, Nothing, "", "", "")
+                    lbEscomp.Text = DescEsRif
                 End If
             Else
                 cbEscomp.SelectedValue = oCleFaep.TipoEsercizio(Me.DittaCorrente, edDataRegistrazione.Text)
@@ -232,7 +235,9 @@ Partial Public Class FRMAPRIPRIMANOTA
         Try
             If cbEscomp.SelectedValue.ToString = "A" Then
                 Me.GctlSetVisible(edEsaltro)
-                edEsaltro.Text = dttDitta.Rows(0)("tb_escomp").ToString
+                If dttDitta.Rows.Count > 0 Then
+                    edEsaltro.Text = dttDitta.Rows(0)("tb_escomp").ToString
+                End If
                 If CLN__STD.NTSCInt(edEsaltro.Text) <> 0 Then
                     oMenu.ValCodiceDb(edEsaltro.Text, DittaCorrente, "TABESCO", "N", DescEs, Nothing, "", "", "")
                 End If
