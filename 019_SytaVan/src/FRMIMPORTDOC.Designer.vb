@@ -54,7 +54,7 @@ Partial Class FRMIMPORTDOC
         '
         'edDataRicezione
         '
-        Me.edDataRicezione.Cursor = System.Windows.Forms.Cursors.SizeNWSE
+        Me.edDataRicezione.Cursor = System.Windows.Forms.Cursors.Default
         Me.edDataRicezione.EditValue = "01/01/1900"
         Me.edDataRicezione.Location = New System.Drawing.Point(110, 9)
         Me.edDataRicezione.Name = "edDataRicezione"
