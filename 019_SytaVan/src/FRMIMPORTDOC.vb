@@ -102,6 +102,7 @@ Partial Public Class FRMIMPORTDOC
                 ' On entry bPar1 selects folder mode; on exit the same flag reports whether the
                 ' user confirmed.
                 bImportPath = oPar.bPar1
+                oPar.bPar1 = False
             End If
 
             'solo caso percorso intero
@@ -212,6 +213,9 @@ Partial Public Class FRMIMPORTDOC
                     Next
 
                 Catch ex As Exception
+                    If dlg.SelectedPath.Trim <> "" Then
+                        GestError(ex, Me, "", oApp.InfoError, oApp.ErrorLogFile, True)
+                    End If
                     Exit Sub
                 End Try
             End If
