@@ -224,6 +224,7 @@ Partial Public Class FRMQQFAEP
 
                     If Not oCleFaep.ocleBusf.ControllaClieForn(pIva, codfisc, ncliente, "F", False, bEsisteCF, strMessaggio) Then
                         Call oApp.MsgBoxErr("Errore nel controllo esistenza fornitore. Err:" & strMessaggio)
+                        Exit Sub
                     End If
                     ' A supplier with the same VAT number or fiscal code already exists. Creation
                     ' continues only on an explicit Yes, and the dialog defaults to No.
@@ -318,6 +319,9 @@ Partial Public Class FRMQQFAEP
             lblStato.Text = ""
         Catch ex As Exception
             GestErr(ex, Me)
+        Finally
+            Me.Cursor = Cursors.Default
+            lblStato.Text = ""
         End Try
     End Sub
 
