@@ -262,6 +262,8 @@ Partial Public Class FRMQQFAEP
             End If
         Catch ex As Exception
             GestErr(ex, Me, "")
+        Finally
+            If FRMZOOM IsNot Nothing Then FRMZOOM.Dispose()
         End Try
     End Sub
 #End Region
