@@ -49,7 +49,7 @@ Partial Public Class FRMQQFAEP
                     "case when rtrim(ltrim(pn_alfdoc))<> '' Then pn_alfdoc + '-' else '' end + " & _
                     "cast(pn_numdoc as varchar(50))  " & _
                     "  + ' del ' + CONVERT(varchar, pn_datdoc, 103)  " & _
-                    "  + case when rtrim(ltrim(isnull(pn_alfdoc,'')))<> '' Then ' (' + pnnote.py_numdocex + ')' Else '' End  " & _
+                    "  + case when rtrim(ltrim(isnull(pn_alfdoc,'')))<> '' Then ' (' + isnull(pnnote.py_numdocex,'') + ')' Else '' End  " & _
                     "  + ' Totale doc. € ' + cast(ABS(prinot.pn_importo) as varchar(20)) as [Fattura\Nota credito] " & _
                     "  From prinot Left Join pnnote On prinot.codditt = pnnote.codditt And prinot.pn_datreg = pnnote.py_datreg And prinot.pn_numreg = pnnote.py_numreg  " & _
                     "      inner Join TABCAUC On prinot.pn_causale = TABCAUC.tb_codcauc  " & _
@@ -153,6 +153,7 @@ Partial Public Class FRMQQFAEP
                             frm.Init(oMenu, oFiltro2, DittaCorrente, Nothing)
                             frm.InitEntity(oCleFaep)
                             frm.ShowDialog()
+                            frm.Dispose()
 
                             ' bPar1 stays false when the dialog is not confirmed, and then nothing
                             ' is opened.
@@ -259,6 +260,8 @@ Partial Public Class FRMQQFAEP
 
         Catch ex As Exception
             GestErr(ex, Me, "")
+        Finally
+            frmZoom.Dispose()
         End Try
     End Sub
 
@@ -407,6 +410,7 @@ Partial Public Class FRMQQFAEP
             End If
 
         Catch ex As Exception
+            bProsegui = False
             GestErr(ex, Me, "")
         End Try
     End Sub
