@@ -172,7 +172,9 @@ Partial Public Class FRMQQFAEP
                     End If
                 End If
 
-                ApriPrimaNotaDopoGenerazFattDiff(numreg, datreg)
+                If (apriPrimaNota) Then
+                    ApriPrimaNotaDopoGenerazFattDiff(numreg, datreg)
+                End If
             End If
 
             Apri()
@@ -512,10 +514,11 @@ Partial Public Class FRMQQFAEP
         Try
             If Not dsFaep Is Nothing Then
                 ' The extra filter is put first and joined to the selection clause with AND.
-                If sFiltroAggiuntivo <> "" Then sFilter &= sFiltroAggiuntivo & " AND "
+                If sFiltroAggiuntivo <> "" Then sFilter &= sFiltroAggiuntivo
 
                 Select Case pSelType
                     Case "S", "N"
+                        If sFilter <> "" Then sFilter &= " AND "
                         sFilter = sFilter & "xx_sel=" & CStrSQL(pSelType)
                 End Select
                 rc = dsFaep.Tables(NOME_TAB).Select(sFilter)
