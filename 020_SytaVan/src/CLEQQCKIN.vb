@@ -192,8 +192,8 @@ Exit_Function_OnError:
 		ObjEP = Nothing
 		Try
 
-			' The call's own exceptions are swallowed below, so failure shows only as a False
-			' result.
+			' The call's own exceptions are caught and reported below, and failure returns
+			' False.
 			If Not CLN__STD.NTSIstanziaDll(Me.oApp.ServerDir,
 										   Me.oApp.NetDir,
 										   "***",
@@ -224,6 +224,7 @@ Exit_Function_OnError:
 
 		Catch ex As Exception
 
+			GestErr(ex, Me, "")
 			IstanziaObjBusf = False
 
 		End Try
@@ -306,6 +307,7 @@ Exit_Function_OnError:
 				Do While objReader.Peek() <> -1
 					strBFWKey += objReader.ReadLine()
 				Loop
+				objReader.Close()
 				If strBFWKey.Trim <> "" Then
 					BFWKeyByTxt_Value = strBFWKey.Trim
 					BFWKeyByTxt_Check = True
@@ -1207,14 +1209,17 @@ Nuovo_Random_ii:
 				Dim intEndPos As Integer
 
 				' Only the connection string is upper-cased, so the parameter name must be passed
-				' in upper case. The name must also be preceded by ';', so a parameter at the very
-				' start of the string is not matched. Example:
+				' in upper case. The name is found after a ';' or at the very start of the string,
+				' where the same arithmetic from position 0 gives its value. Example:
 				' "Provider=X;SERVER=srv1;Database=db;" with "SERVER" finds ";SERVER=" at 11, so
 				' start = 11 + 8 = 19. The next ';' is at 23, so the result is Mid(19, 4) =
 				' "srv1".
 				intStartPos = InStr(1,
 									UCase(strConnectionString),
 									";" & strParametroDaEstrarre & "=")
+				If intStartPos = 0 AndAlso Not UCase(strConnectionString).StartsWith(strParametroDaEstrarre & "=") Then
+					Return ""
+				End If
 				intStartPos += Len(";" & strParametroDaEstrarre & "=")
 				intEndPos = InStr(intStartPos,
 								  UCase(strConnectionString),
@@ -1387,10 +1392,16 @@ Nuovo_Random_ii:
 
 			'forzo il resolve evente in modo che carichi l'oggetto attraverso il resolve event da bnhhbusf.dll e tutte le DLL necessarie
 			CLEHHBUSF.bResolveEventHandlerTestato = True
+			RemoveHandler AppDomain.CurrentDomain.AssemblyResolve, AddressOf CLEHHBUSF.ResolveEventHandler
 			AddHandler AppDomain.CurrentDomain.AssemblyResolve, AddressOf CLEHHBUSF.ResolveEventHandler
 
 			Try
-				IstanziaObjBusf()
+				If IstanziaObjBusf() = False Then
+					CLEHHBUSF.CKIN_cNewCheckIntegrazione.ErrorList.Add(New CKIN_ErrorItem("Oggetto BEHHBUSF non creato, check integrazione non completato",
+																						  True))
+					CLEHHBUSF.CKIN_bNewCheckIntegrazione = False
+					Return False
+				End If
 			Catch
 				CLEHHBUSF.CKIN_cNewCheckIntegrazione.ErrorList.Add(New CKIN_ErrorItem("Oggetto BEHHBUSF non creato, check integrazione non completato",
 																					  True))
@@ -1404,8 +1415,7 @@ Nuovo_Random_ii:
 
 			CLEHHBUSF.CKIN_bNewCheckIntegrazione = False
 
-			' If instantiation failed, ocleBusF is Nothing here. These property reads then throw,
-			' and the method ends in the catch and returns False.
+			' A failed instantiation has already returned False, so ocleBusF is set here.
 			CheckIn_ModAbil_Value.Add("Modulo Integrazione Business: " & _
 									  If(Me.ocleBusF.IsIntegrazioneAttiva,
 										 "Attivo",
