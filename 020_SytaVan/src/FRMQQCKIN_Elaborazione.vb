@@ -339,7 +339,7 @@ Partial Public Class FRMQQCKIN
                 End If
 
                 If File.Exists(strBusAggDir) Then
-                    Dim Sr As New IO.StreamReader(strBusAggDir)
+                    Using Sr As New IO.StreamReader(strBusAggDir)
                     Dim strVerArr() As String
                     While Sr.EndOfStream = False
                         ' Only the text between the first and second "=" is kept. For example,
@@ -355,6 +355,7 @@ Partial Public Class FRMQQCKIN
                             End Select
                         End If
                     End While
+                    End Using
                     ' DESC takes priority over FRAM. FRAM is used only when DESC is missing or
                     ' empty. If both keys appear more than once, the last line for each key wins.
                     strBusVer = strDesc
