@@ -348,6 +348,15 @@ Partial Public Class FRMQQCKIN
             RemoveHandler lbCheck_LnkBF_DbName.Click, AddressOf lbCheck_Click_Handler
             AddHandler lbCheck_LnkBF_DbName.Click, AddressOf lbCheck_Click_Handler
 
+            RemoveHandler lbCheck_LnkBF_BusConn.Click, AddressOf lbCheck_Click_Handler
+            AddHandler lbCheck_LnkBF_BusConn.Click, AddressOf lbCheck_Click_Handler
+
+            RemoveHandler lbCheck_LnkBF_PathRpt.Click, AddressOf lbCheck_Click_Handler
+            AddHandler lbCheck_LnkBF_PathRpt.Click, AddressOf lbCheck_Click_Handler
+
+            RemoveHandler lbCheck_LnkBF_PathAgg.Click, AddressOf lbCheck_Click_Handler
+            AddHandler lbCheck_LnkBF_PathAgg.Click, AddressOf lbCheck_Click_Handler
+
             RemoveHandler lbCheck_DbBus_Arcproc.Click, AddressOf lbCheck_Click_Handler
             AddHandler lbCheck_DbBus_Arcproc.Click, AddressOf lbCheck_Click_Handler
 
