@@ -119,6 +119,8 @@ Public Class CLEQQMRFP
         AddHandler ocleBusF.RemoteEvent, AddressOf GestioneEccezioniBF
 
         If Not ocleBusF.Init(oApp, oScript, oCleComm, "", False, "", "") Then
+            RemoveHandler ocleBusF.RemoteEvent, AddressOf GestioneEccezioniBF
+            ocleBusF = Nothing
             Return False
         End If
 
@@ -408,6 +410,7 @@ Public Class CLEQQMRFP
             End If
             Dim bSalvataggioOK As Boolean
             bSalvataggioOK = Me.oCldMrfp.SalvaModello(Me.dsShared.Tables(Me.strTabModelli), Me.strTabModelli)
+            If Not bSalvataggioOK Then Return False
             'Inserito il max di oCldMrfp.LegNuma alla data 18/04/2017
             Dim maxcodmodello As Integer = Me.ocldBase.LegNuma(Me.strDittaCorrente.ToString, "MF", " ", 0, True)
             If intApriNuovoModello > maxcodmodello - 1 Then
@@ -1105,7 +1108,7 @@ Public Class CLEQQMRFP
                 If CLN__STD.NTSCInt(e.ProposedValue) <> 0 Then
                     ThrowRemoteEvent(New NTSEventArgs("", Me.oApp.Tr(Me, 127989227666562500, "Codice commessa non valido")))
                 End If
-                e.ProposedValue = e.Row("mc_commessa")
+                e.Row("mc_commessa") = 0
                 e.Row("xx_commessa") = ""
             Else
                 e.Row("xx_commessa") = strDescr
@@ -1140,7 +1143,7 @@ Public Class CLEQQMRFP
                 If CLN__STD.NTSCInt(e.ProposedValue) <> 0 Then
                     ThrowRemoteEvent(New NTSEventArgs("", Me.oApp.Tr(Me, 127989227666562500, "Codice conto non valido")))
                 End If
-                e.ProposedValue = e.Row("mc_contoana")
+                e.Row("mc_contoana") = 0
                 e.Row("xx_contoana") = ""
             Else
                 e.Row("xx_contoana") = strDescr
@@ -1194,7 +1197,7 @@ Public Class CLEQQMRFP
                 If CLN__STD.NTSCInt(e.ProposedValue) <> 0 Then
                     ThrowRemoteEvent(New NTSEventArgs("", "Causale CA non valida"))
                 End If
-                e.ProposedValue = e.Row("mc_cacodcaca")
+                e.Row("mc_cacodcaca") = 0
                 e.Row("xx_cadesccaca") = ""
             End If
             e.Row("xx_cadesccaca") = strDescr
@@ -1217,7 +1220,7 @@ Public Class CLEQQMRFP
                 If CLN__STD.NTSCInt(e.ProposedValue) <> 0 Then
                     ThrowRemoteEvent(New NTSEventArgs("", "Codice Divisione non valido"))
                 End If
-                e.ProposedValue = e.Row("mc_cacoddivi")
+                e.Row("mc_cacoddivi") = 0
                 e.Row("xx_cadescdivi") = ""
             End If
             e.Row("xx_cadescdivi") = strDescr
@@ -1240,7 +1243,7 @@ Public Class CLEQQMRFP
                 If CLN__STD.NTSCInt(e.ProposedValue) <> 0 Then
                     ThrowRemoteEvent(New NTSEventArgs("", "Codice Stabilimanto non valido"))
                 End If
-                e.ProposedValue = e.Row("mc_cacodstab")
+                e.Row("mc_cacodstab") = 0
                 e.Row("xx_cadescstab") = ""
             End If
             e.Row("xx_cadescstab") = strDescr
@@ -1264,7 +1267,7 @@ Public Class CLEQQMRFP
                 If CLN__STD.NTSCStr(e.ProposedValue) <> "" Then
                     ThrowRemoteEvent(New NTSEventArgs("", "Codice Articolo non valido"))
                 End If
-                e.ProposedValue = e.Row("mc_cacodart")
+                e.Row("mc_cacodart") = ""
                 e.Row("xx_cadescart") = ""
             End If
             e.Row("xx_cadescart") = strDescr
@@ -1285,7 +1288,7 @@ Public Class CLEQQMRFP
                 If CLN__STD.NTSCInt(e.ProposedValue) <> 0 Then
                     ThrowRemoteEvent(New NTSEventArgs("", "Codice Cli/For non valido"))
                 End If
-                e.ProposedValue = e.Row("mc_cacodcli")
+                e.Row("mc_cacodcli") = 0
                 e.Row("xx_cadesccli") = ""
             End If
             e.Row("xx_cadesccli") = strDescr
