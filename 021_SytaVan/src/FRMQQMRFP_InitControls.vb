@@ -254,7 +254,7 @@ Partial Public Class FRMQQMRFP
                 ' only one row and that row is still Added, the automatic insert above has already
                 ' made a blank template, so no second one is created.
                 If Strings.Left(oCallParams.strParam, 5) = "NUOV;" Then
-                    If Not (dsMrfp.Tables(oCleMrfp.strTabModelli).Rows.Count = 1 And DirectCast(dsMrfp.Tables(oCleMrfp.strTabModelli).Rows(0), DataRow).RowState = DataRowState.Added) Then
+                    If Not (dsMrfp.Tables(oCleMrfp.strTabModelli).Rows.Count = 1 AndAlso DirectCast(dsMrfp.Tables(oCleMrfp.strTabModelli).Rows(0), DataRow).RowState = DataRowState.Added) Then
                         Call tlbNuovo_ItemClick(Me, Nothing)
                     End If
                 Else
@@ -432,6 +432,7 @@ Partial Public Class FRMQQMRFP
                     If Not oCleMrfp.CancellaGriglie(NTSCInt(edtb_codmodello.Text)) Then
                         'Errore cancellazione griglie
                         oApp.MsgBoxErr("Errore cancellazione griglie")
+                        If bBindingRimossi Then NTSFormAddDataBinding(dcModelli, Me)
                         Exit Sub
                     End If
                     ' The current row is removed from the binding first. SalvaModello(True) then
