@@ -46,6 +46,8 @@ Partial Public Class FRMQQMRFP
             End If
         Catch ex As Exception
             GestErr(ex, Me, "")
+        Finally
+            oZoom.Dispose()
         End Try
     End Sub
 
@@ -337,9 +339,9 @@ Partial Public Class FRMQQMRFP
             Return False
          End If
 
-         ' Each counter-account row edit also re-runs the whole-table checks, so a row is refused
-         ' while the percentages do not yet total 100.
-         If CheckContropartite() = False Then Return False
+         ' A counter-account row edit re-runs the whole-table checks once the percentages total
+         ' 100, so a split can be entered over several rows; the save checks the table again.
+         If NTSCDec(dsMrfp.Tables(oCleMrfp.strTabContropartite).Compute("Sum(mc_percentuale) ", "")) = 100 AndAlso CheckContropartite() = False Then Return False
 
          Return True
       Catch ex As Exception
@@ -423,6 +425,7 @@ Partial Public Class FRMQQMRFP
          ValidaLastControl()
          If TestPreSalvaFornitori() = False Then Return False
          If oCleMrfp.SalvaFornitori = False Then Return False
+         Return True
       Catch ex As Exception
          GestErr(ex, Me, "")
       End Try
@@ -434,6 +437,7 @@ Partial Public Class FRMQQMRFP
 
          If TestPreSalvaIva() = False Then Return False
          If oCleMrfp.SalvaIva = False Then Return False
+         Return True
       Catch ex As Exception
          GestErr(ex, Me, "")
       End Try
@@ -444,6 +448,7 @@ Partial Public Class FRMQQMRFP
          ValidaLastControl()
          If TestPreControPartite() = False Then Return False
          If oCleMrfp.SalvaContropartite = False Then Return False
+         Return True
       Catch ex As Exception
          GestErr(ex, Me, "")
       End Try
