@@ -414,7 +414,7 @@ Public Class CLDQQFEIM
                      "                                ,SUM(DettLin.PrezzoTotale) as XmlOrdiniCastIvaImponibile    " & vbNewLine & _
                      "                      FROM      LANBERIA_FE_RifNuLinOrdAcq 				inner join LANBERIA_FE_DettLinee  DettLin" & vbNewLine & _
 "    					on 	    DettLin.ID_DatiGenerali = LANBERIA_FE_RifNuLinOrdAcq.ID_DatiGenerali" & vbNewLine & _
-"						        and  DettLin.ID_DettaglioLinee=LANBERIA_FE_RifNuLinOrdAcq.RiferimentoNumeroLinea" & vbNewLine & _
+"						        and  DettLin.NumeroLinea=LANBERIA_FE_RifNuLinOrdAcq.RiferimentoNumeroLinea" & vbNewLine & _
 "				                inner join			LANBERIA_FE_DatiOrdineAcq" & vbNewLine & _
 "				        on		LANBERIA_FE_DatiOrdineAcq.ID_DatiGenerali = LANBERIA_FE_RifNuLinOrdAcq.ID_DatiGenerali" & vbNewLine & _
 "						and     LANBERIA_FE_DatiOrdineAcq.ID_DatiOrdineAcquisto=LANBERIA_FE_RifNuLinOrdAcq.ID_DatiOrdineAcquisto" & vbNewLine & _
@@ -819,7 +819,7 @@ where exists
     ''' <summary>
     ''' The order keys come from the header matches. The idDatiOrdAcq and rifNumLinea values ride
     ''' along with each key, and the query compares rifNumLinea with each invoice line's
-    ''' ID_DettaglioLinee. A value of 0 accepts any invoice line. DISTINCT collapses the duplicates
+    ''' NumeroLinea. A value of 0 accepts any invoice line. DISTINCT collapses the duplicates
     ''' produced when one order was matched to several XML references.
     ''' </summary>
     Public Overridable Function CercaAccoppiamentiXmlCorpo(ByVal strDitta As String, ByVal dttCorpo As DataTable, ByVal lIdFe As Integer, ByVal lConto As Integer, ByVal dttRisTesta As DataTable, ByRef dttRisCorpo As DataTable) As Boolean
@@ -901,9 +901,9 @@ inner join LANBERIA_FE_DettLinee dd on  id_datigenerali = @id_fe
 		(
 			select 1 from LANBERIA_FE_CodiceArticolo ca where ca.ID_DatiGenerali = de.ID_DatiGenerali and ca.ID_DettaglioLinee = de.ID_DettaglioLinee and
 			(
-				(@codice_articolo_barcode = 'S' and @articolo_codice_tipo = CodiceTipo and CodiceValore in (select bc_code from barcode bc where bc.codditt = codditt and bc_codart = mo_codart )) or
+				(@codice_articolo_barcode = 'S' and @articolo_codice_tipo = CodiceTipo and CodiceValore in (select bc_code from barcode bc where bc.codditt = mo.codditt and bc_codart = mo_codart )) or
 				(@codice_articolo_fornitore = 'S' and @articolo_codice_tipo = CodiceTipo and CodiceValore in (
-							select caf_codarfo from codarfo bc where bc.codditt = codditt and caf_codart = mo_codart and 
+							select caf_codarfo from codarfo bc where bc.codditt = mo.codditt and caf_codart = mo_codart and 
 								caf_conto = (select td_conto from testord td where td.codditt = mo.codditt and td_tipork = mo_tipork and td_anno = mo_anno and td_serie = mo_serie and td_numord = mo_numord) )) or
 				(@codice_articolo_nostro = 'S' and @articolo_codice_tipo = CodiceTipo and CodiceValore = mo_codart )
 			)
@@ -914,16 +914,16 @@ inner join LANBERIA_FE_DettLinee dd on  id_datigenerali = @id_fe
 		(
 			select 1 from LANBERIA_FE_AltriDatiGest ad where ad.ID_DatiGenerali = de.ID_DatiGenerali and ad.ID_DettaglioLinee = de.ID_DettaglioLinee and
 			(
-				(@altridati_codart_barcode = 'S' and @articolo_codice_tipo = TipoDato and RiferimentoTesto in (select bc_code from barcode bc where bc.codditt = codditt and bc_codart = mo_codart )) or
+				(@altridati_codart_barcode = 'S' and @articolo_codice_tipo = TipoDato and RiferimentoTesto in (select bc_code from barcode bc where bc.codditt = mo.codditt and bc_codart = mo_codart )) or
 				(@altridati_codart_fornitore = 'S' and @articolo_codice_tipo = TipoDato and RiferimentoTesto in (
-							select caf_codarfo from codarfo bc where bc.codditt = codditt and caf_codart = mo_codart and 
+							select caf_codarfo from codarfo bc where bc.codditt = mo.codditt and caf_codart = mo_codart and 
 								caf_conto = (select td_conto from testord td where td.codditt = mo.codditt and td_tipork = mo_tipork and td_anno = mo_anno and td_serie = mo_serie and td_numord = mo_numord) )) or
 				(@altridati_codart_nostro = 'S' and @articolo_codice_tipo = TipoDato and RiferimentoTesto = mo_codart) 
 			)
 		
 		)
 	)
-	and (rifNumLinea = 0 or rifNumLinea = ID_DettaglioLinee)
+	and (rifNumLinea = 0 or rifNumLinea = de.NumeroLinea)
 )
 
 
