@@ -109,6 +109,7 @@ Public Class CLEQQFEIM
         AddHandler DirectCast(ocleBusF, CLE__BASN).RemoteEvent, AddressOf GestioneEccezioniBF
 
         If Not ocleBusF.Init(oApp, oScript, oCleComm, "", False, "", "") Then
+            ocleBusF = Nothing
             Return False
         End If
 
@@ -446,6 +447,7 @@ Public Class CLEQQFEIM
         dttXml_DatiDoc = Nothing
         dttXml_CastIvaFatt = Nothing
         dttXml_TotIvaFatt = Nothing
+        dttXml_Scaden = Nothing
         strErrore = ""
 
         Try
@@ -509,13 +511,13 @@ Public Class CLEQQFEIM
         Dim dttXmlRigheCorpo As New DataTable
         Dim rowsSel() As DataRow = Nothing
         Try
-            dsSharedTestaOrdForn.Tables("TESTORD").AcceptChanges()
-
-            If dsSharedTestaOrdForn.Tables("TESTORD") Is Nothing OrElse dsSharedTestaOrdForn.Tables("TESTORD").Rows.Count = 0 Then
+            If dsSharedTestaOrdForn Is Nothing OrElse dsSharedTestaOrdForn.Tables("TESTORD") Is Nothing OrElse dsSharedTestaOrdForn.Tables("TESTORD").Rows.Count = 0 Then
                 Dim e1 As New NTSEventArgs("", "Nessuna testata ordine da elaborare")
                 MyBase.ThrowRemoteEvent(e1)
                 Return False
             End If
+
+            dsSharedTestaOrdForn.Tables("TESTORD").AcceptChanges()
 
 
             'RECUPERO L'ELENCO DI RIGHE DI TESTATA CHE DOVREBBERO AVERE GLI ORDINI COLLEGATI
