@@ -90,7 +90,10 @@ Partial Public Class FRMQQFEIM
           If oCleFEIM.dttXml_Ordini_T.Rows.Count > 0 Then
 
             'ricerca e carica le quantità con dgid 
-            oCleFEIM.LoadXmlInfo_OrdiniRighe(XML_nomeFattura, XML_idSdi, XML_IdDg, CLN__STD.NTSCInt(.Item("XmlOrdineid")), strErrore)
+            If Not oCleFEIM.LoadXmlInfo_OrdiniRighe(XML_nomeFattura, XML_idSdi, XML_IdDg, CLN__STD.NTSCInt(.Item("XmlOrdineid")), strErrore) Then
+              If strErrore <> "" Then oApp.MsgBoxErr(strErrore)
+              Return False
+            End If
 
             'carica griglia delle quantità
             CaricaXmlOrini_R(oCleFEIM.dttXml_Ordini_R)
