@@ -61,7 +61,7 @@ Partial Class FRMQQFEIM
         Me.XmlOrdineRPrezzo.AppearanceCell.TextOptions.WordWrap = DevExpress.Utils.WordWrap.NoWrap
         Me.XmlOrdineRPrezzo.Caption = "Prezzo"
         Me.XmlOrdineRPrezzo.Enabled = False
-        Me.XmlOrdineRPrezzo.FieldName = "XmlOrdineRQta"
+        Me.XmlOrdineRPrezzo.FieldName = "XmlOrdineRPrezzo"
         Me.XmlOrdineRPrezzo.FilterMode = DevExpress.XtraGrid.ColumnFilterMode.DisplayText
         Me.XmlOrdineRPrezzo.Name = "XmlOrdineRPrezzo"
         Me.XmlOrdineRPrezzo.OptionsColumn.AllowEdit = False
