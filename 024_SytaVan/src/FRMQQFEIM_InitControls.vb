@@ -102,7 +102,7 @@ Partial Public Class FRMQQFEIM
             XmlOrdineId.NTSSetParamNUM(oMenu, oApp.Tr(Me, 132475729227185569, "ID"), "0", 9, 0, 999999999)
             XmlOrdine_NumDoc.NTSSetParamSTR(oMenu, oApp.Tr(Me, 132475729227186476, "Numero Ordine"), 0, True)
             XmlOrdine_DatDoc.NTSSetParamDATA(oMenu, oApp.Tr(Me, 132475729227195600, "Data Ordine"), True)
-            XmlOrdine_TotDoc.NTSSetParamNUM(oMenu, oApp.Tr(Me, 132475729227205873, "Totale Ordine"), "0", 9, 0, 999999999)
+            XmlOrdine_TotDoc.NTSSetParamNUM(oMenu, oApp.Tr(Me, 132475729227205873, "Totale Ordine"), oApp.FormatImporti, 15)
             ' XML order data is display only: delete, insert and update are all disabled on this
             ' grid, as on the DDT, VAT summary and due date grids below.
             grvXmlOrdini_Elenco.NTSAllowDelete = False
@@ -184,9 +184,9 @@ Partial Public Class FRMQQFEIM
 
             edXmlDocRic_NomeXml.NTSSetParam(oMenu, oApp.Tr(Me, 0, "Nome XML"), 40, True)
             edXmlDocRic_NomeXml.Enabled = False
-            edXmlDocRic_TipoDoc.NTSSetParam(oMenu, oApp.Tr(Me, 0, "Nome XML"), 30, True)
+            edXmlDocRic_TipoDoc.NTSSetParam(oMenu, oApp.Tr(Me, 0, "Tipo documento"), 30, True)
             edXmlDocRic_TipoDoc.Enabled = False
-            edXmlDocRic_DesForn.NTSSetParam(oMenu, oApp.Tr(Me, 0, "Nome XML"), 80, True)
+            edXmlDocRic_DesForn.NTSSetParam(oMenu, oApp.Tr(Me, 0, "Descrizione fornitore"), 80, True)
             edXmlDocRic_DesForn.Enabled = False
 
             'Proprieta griglia ordini
@@ -225,7 +225,7 @@ Partial Public Class FRMQQFEIM
             ' this column must compare against "S" and "C".
             xx_flevasdaeva.NTSSetParamCHK(oMenu, oApp.Tr(Me, 129548496321298829, "Evaso C/S"), "S", "C")
             xx_qtares.NTSSetParamNUM(oMenu, oApp.Tr(Me, 129548496333037110, "Qta resid."), oApp.FormatQta, 15)
-            mo_valore.NTSSetParamNUM(oMenu, oApp.Tr(Me, 129548496343515625, "Valore resid."), oApp.FormatQta, 15)
+            mo_valore.NTSSetParamNUM(oMenu, oApp.Tr(Me, 129548496343515625, "Valore resid."), oApp.FormatImporti, 15)
             xx_desconto.NTSSetParamSTR(oMenu, oApp.Tr(Me, 129548495548251954, "Descr. Conto"), 0, True)
             mo_descr.NTSSetParamSTR(oMenu, oApp.Tr(Me, 129548496072089844, "Descr. Articolo"), 0, True)
             xx_magaz.NTSSetParamSTR(oMenu, oApp.Tr(Me, 129548495563291016, "Descr. magazzino"), 0, True)
