@@ -133,6 +133,8 @@ Partial Public Class FRMQQFEIM
                 GctlSetVisible(edDatreg)
                 GctlSetVisible(edDatCompIva)
                 GctlSetVisible(ckApriPrimaNota)
+                GctlSetVisible(edEscomp)
+                GctlSetVisible(lbEscomp)
 
                 GctlSetEnable(edDatreg)
                 GctlSetEnable(edDatCompIva)
