@@ -550,7 +550,7 @@ Partial Class FRMQQZNSO
         Me.cmdAnnulla.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
         Me.cmdAnnulla.BackgroundImageLayout = System.Windows.Forms.ImageLayout.Stretch
         Me.cmdAnnulla.DialogResult = System.Windows.Forms.DialogResult.Cancel
-        Me.cmdAnnulla.Location = New System.Drawing.Point(4, 272)
+        Me.cmdAnnulla.Location = New System.Drawing.Point(4, 118)
         Me.cmdAnnulla.Margin = New System.Windows.Forms.Padding(3, 1, 3, 3)
         Me.cmdAnnulla.Name = "cmdAnnulla"
         Me.cmdAnnulla.Size = New System.Drawing.Size(96, 26)
