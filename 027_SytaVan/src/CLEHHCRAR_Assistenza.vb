@@ -140,7 +140,7 @@ Partial Public Class CLEHHCRAR
 
         If dtImpegno IsNot Nothing Then
             For Each dr As DataRow In dtImpegno.Rows
-                If CStr(dr("ot_numord")) IsNot Nothing Then
+                If Not dr.IsNull("ot_numord") Then
                     ' Only rows with an order number above zero become testord entries. The ot_
                     ' columns of dtImpegno are copied onto the td_ key fields of testord.
                     If CInt(dr("ot_numord")) > 0 Then
