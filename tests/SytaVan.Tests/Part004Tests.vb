@@ -157,6 +157,84 @@ Public Class Part004Tests
         Assert.Equal(1, modello.CodiciIva.Count)
     End Sub
 
+    ' A customer is found by its tax code when the caller asks for customers (016's NSO console passes "C").
+    <Fact>
+    Public Sub Busf_ClienteDaCodiceFiscale()
+        Esegui("INSERT INTO anagra (codditt, an_conto, an_descr1, an_tipo, an_codfis, an_status) VALUES (@p0, 4201, 'ROSSI MARIO', 'C', 'RSSMRA70A01F205X', 'A')", Ditta)
+        Dim busf = NuovaBusf(NuovoMenu())
+        Dim nConto As Integer = 0, strErr As String = ""
+        Assert.True(busf.ocldHhBusF.GetClienteFornitoreByCodFiscale(Ditta, "RSSMRA70A01F205X", "C", True, nConto, strErr), strErr)
+        Assert.Equal(4201, nConto)
+    End Sub
+
+    ' Two general registry records share the VAT number, one of them with the same tax code: that one is returned.
+    <Fact>
+    Public Sub Busf_AnagraficaGeneraleDaPartitaIvaECodiceFiscale()
+        Esegui("INSERT INTO ANAGEN (ag_codanag, ag_descr1, ag_pariva, ag_codfis) VALUES (11, 'VERDI SRL', '01234567890', '01234567890'), (12, 'VERDI SRL SEDE', '01234567890', '')")
+        Dim busf = NuovaBusf(NuovoMenu())
+        Dim dtt As DataTable = Nothing
+        Assert.True(busf.ocldHhBusF.CercaAnagenDaPivaCodf(Ditta, "01234567890", "01234567890", dtt, ""))
+        Assert.Equal(1, dtt.Rows.Count)
+        Assert.Equal(11, CInt(dtt.Rows(0)("ag_codanag")))
+    End Sub
+
+    ' The NSO orders of a commitment being saved, when some lines (new and previous) have no order id and others 0.
+    <Fact>
+    Public Sub Busf_OrdiniNsoRigheSenzaOrdine()
+        Dim dttEC As New DataTable
+        dttEC.Columns.Add("xx_veltadex_id_nso", GetType(Integer))
+        dttEC.Columns.Add("xx_veltadex_id_sbd", GetType(Integer))
+        dttEC.Columns.Add("xx_veltadex_id", GetType(String))
+        dttEC.Columns.Add("xx_veltadex_issue_date", GetType(Date))
+        dttEC.Columns.Add("xx_veltadex_reference_id", GetType(String))
+        dttEC.Columns.Add("xx_veltadex_tax_exclusive_amountt", GetType(Decimal))
+        dttEC.Columns.Add("ec_valoremm", GetType(Decimal))
+        dttEC.Rows.Add(DBNull.Value, DBNull.Value, "", DBNull.Value, "", 0D, 50D)
+        dttEC.Rows.Add(0, 0, "", DBNull.Value, "", 0D, 60D)
+        dttEC.Rows.Add(5, 1, "ORD-5", New Date(2026, 10, 1), "", 1000D, 400D)
+        Dim dttEC_NSO As DataTable = dttEC.Clone()
+        dttEC_NSO.Rows.Add(DBNull.Value, DBNull.Value, "", DBNull.Value, "", 0D, 50D)
+        dttEC_NSO.Rows.Add(0, 0, "", DBNull.Value, "", 0D, 60D)
+        Dim busf = NuovaBusf(NuovoMenu())
+        Dim dttOut As DataTable = Nothing
+        busf.ocldHhBusF.CheckOrdiniNSO(Ditta, Nothing, dttEC, dttEC_NSO, dttOut)
+        Assert.Equal(1, dttOut.Rows.Count)
+        Assert.Equal(5, CInt(dttOut.Rows(0)("or_id_nso")))
+        Assert.Equal(400D, CDec(dttOut.Rows(0)("mo_totale_evaso")))
+    End Sub
+
+    ' Two lines of a document linked to the same closed NSO order: the order is listed once.
+    <Fact>
+    Public Sub Busf_StatoOrdineNsoUnaVoltaPerOrdine()
+        Esegui("INSERT INTO LANBERIA_NSO_Order (codditt, or_id_nso, or_id_sbd, or_id, or_id_stato) VALUES (@p0, 6, 1, 'ORD-6', 3)", Ditta)
+        Dim dttEC As New DataTable
+        dttEC.Columns.Add("xx_veltadex_id_nso", GetType(Integer))
+        dttEC.Columns.Add("xx_veltadex_id_sbd", GetType(Integer))
+        dttEC.Rows.Add(6, 1)
+        dttEC.Rows.Add(6, 1)
+        Dim busf = NuovaBusf(NuovoMenu())
+        Dim dttOut As DataTable = Nothing
+        busf.ocldHhBusF.CheckStatoOrdiniNSO(Ditta, dttEC, dttOut)
+        Assert.Equal(1, dttOut.Rows.Count)
+        Assert.Equal("ORD-6", dttOut.Rows(0)("or_id"))
+    End Sub
+
+    ' A zero-rate line with a VAT nature sub-code is stored with the nature's XML code, as its summary is.
+    <Fact>
+    Public Sub Busf_NaturaRigaComeRiepilogo()
+        Dim menu = NuovoMenu()
+        Dim busf = NuovaBusf(menu)
+        Dim strXml As String = FatturaXml().Replace("<AliquotaIVA>22.00</AliquotaIVA></DettaglioLinee>", "<AliquotaIVA>0.00</AliquotaIVA><Natura>N2.2</Natura></DettaglioLinee>") _
+                                           .Replace("<DatiRiepilogo><AliquotaIVA>22.00</AliquotaIVA>", "<DatiRiepilogo><AliquotaIVA>0.00</AliquotaIVA><Natura>N2.2</Natura>")
+        Dim strInner As String = ""
+        Dim obj = busf.ByteArrayToObject(GetType(FattElettr_1_2_1.FatturaElettronicaType), busf.GetUTF8ByteArray(strXml), strInner)
+        Dim nId As Integer = CInt(Esegui("SELECT dbo.Fnc_LANBERIA_Get_New_DatiGenerali()").Rows(0)(0))
+        Dim strErr As String = ""
+        Assert.True(busf.ocldHhBusF.Insert_FE_XML(obj, nId, "A", 0, strErr), strErr & Log(menu))
+        Assert.Equal("N2.2", Esegui("SELECT Natura FROM LANBERIA_FE_DatiRiepilogo WHERE ID_DatiGenerali = @p0", nId).Rows(0)(0))
+        Assert.Equal("N2.2", Esegui("SELECT Natura FROM LANBERIA_FE_DettLinee WHERE ID_DatiGenerali = @p0", nId).Rows(0)(0))
+    End Sub
+
     Private Shared Function FatturaXml() As String
         Return "<?xml version=""1.0"" encoding=""UTF-8""?>" &
             "<p:FatturaElettronica versione=""FPR12"" xmlns:p=""http://ivaservizi.agenziaentrate.gov.it/docs/xsd/fatture/v1.2"">" &
