@@ -291,7 +291,11 @@ Partial Public Class CLEHHBUSF
                     Return False
                 End If
                 'recupero contenuto file in array di byte
-                contenutoByte = GetUTF8ByteArray(File.ReadAllText(pathFile))
+                ' The file is decoded with the encoding its XML declaration names, then passed on as UTF-8.
+                Using rdrXml As New System.Xml.XmlTextReader(pathFile)
+                    rdrXml.MoveToContent()
+                    contenutoByte = GetUTF8ByteArray(File.ReadAllText(pathFile, rdrXml.Encoding))
+                End Using
 
                 If Not FattElettr_GetObjFattElettrStreamXml(versioneFE, contenutoByte, objFattElettr, msgErr) Then
                     msgError = msgError & msgErr & vbCrLf
