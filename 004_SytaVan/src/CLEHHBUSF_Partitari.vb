@@ -153,10 +153,8 @@ Partial Public Class CLEHHBUSF
                 Exit Sub
             End If
 
-            ' The "/" in the "dd/MM/yyyy" pattern is replaced by the current culture's date
-            ' separator, so the string sent to the SDK depends on the thread culture; day and
-            ' month are always zero-padded and the year has four digits.
-            bEsito = m_obj_Sdk_Sytavan.CosruisciStringaPerBarcode_PrimaNota(Format(NTSCDate(drCorrente("pn_datreg")), "dd/MM/yyyy"), NTSCInt(drCorrente("pn_numreg")), strTmp, strMessaggio)
+            ' Only the calendar day goes into the barcode; the time part is dropped.
+            bEsito = m_obj_Sdk_Sytavan.CosruisciStringaPerBarcode_PrimaNota(NTSCDate(drCorrente("pn_datreg")).Date, NTSCInt(drCorrente("pn_numreg")), strTmp, strMessaggio)
 
 
             If bEsito = False Then
@@ -449,7 +447,7 @@ Partial Public Class CLEHHBUSF
             End If
 
             ' objSdk is used directly here, with no GARDENIA branch as in the ledger version.
-            If objSdk.CosruisciStringaPerBarcode_PrimaNota(Format(NTSCDate(drPrimaNota("pn_datreg")), "dd/MM/yyyy"), NTSCInt(drPrimaNota("pn_numreg")), strTmp, strMessaggio) = False Then
+            If objSdk.CosruisciStringaPerBarcode_PrimaNota(NTSCDate(drPrimaNota("pn_datreg")).Date, NTSCInt(drPrimaNota("pn_numreg")), strTmp, strMessaggio) = False Then
                 GestMessaggi("", True, strMessaggio)
                 Exit Sub
             End If
