@@ -286,9 +286,7 @@ Partial Public Class CLEHHBUSF
                 End If
             End If
 
-            If strBarcodeGenerico.Trim <> "" Then
-                bBarcodeGenericoInserito = True
-            End If
+            bBarcodeGenericoInserito = (strBarcodeGenerico.Trim <> "")
 
             ' The warning is for interactive saves of new documents from FRMVEFDIN or FRMVEFDIN2
             ' only. Both flags are reset here so the next document starts clean, but only when
