@@ -154,7 +154,7 @@ Partial Public Class CLEHHBUSF
 
       ' Setting this flag before the barcode check means a generic barcode suppresses the
       ' unprinted-barcode warning.
-      If (strBarcodeGenerico.Trim <> "") Then bBarcodeGenericoInserito = True
+      bBarcodeGenericoInserito = (strBarcodeGenerico.Trim <> "")
 
       'gestione barcode nucleo fisso
       If (Not bArchiviazioneMassiva AndAlso ocldOggCaller.bNew AndAlso bControlloBarcodeStampato_BNORGSOR) AndAlso Not (_frmChiamante Is Nothing) AndAlso _frmChiamante.Name = "FRMORGSOR" Then
