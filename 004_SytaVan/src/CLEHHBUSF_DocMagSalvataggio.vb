@@ -254,9 +254,7 @@ Partial Public Class CLEHHBUSF
             End If
             ' Supplying any generic barcode counts as having inserted one. This suppresses the
             ' "barcode not printed" warning below.
-            If strBarcodeGenerico.Trim <> "" Or strBarcodeGenerico2.Trim <> "" Or strBarcodeGenerico3.Trim <> "" Or strBarcodeGenerico4.Trim <> "" Then
-                bBarcodeGenericoInserito = True
-            End If
+            bBarcodeGenericoInserito = (strBarcodeGenerico.Trim <> "" Or strBarcodeGenerico2.Trim <> "" Or strBarcodeGenerico3.Trim <> "" Or strBarcodeGenerico4.Trim <> "")
 
             'stabilisce se posso messaggiare nel caso in ui non ci sia barcode stampato e inserito nei place holder
             If bArchiviazioneMassiva = False AndAlso Ent.bNew = True AndAlso
