@@ -1,0 +1,39 @@
+''' <summary>
+''' 004, CLEHHBUSF on the journal model of received e-invoices, created as the plug-ins create it (NTSIstanziaDll(...,
+''' "BNHHBUSF", "BEHHBUSF") and Init), and its generic barcode dialog FRMHHBARCODE as ImpostaBarcodeGenerico opens it.
+''' </summary>
+Public Class Part004FattureTests
+
+    Private Shared Function NuovaBusf(ByVal menu As CLE__MENU) As CLEHHBUSF
+        Dim o As Object = Nothing, strErr As String = ""
+        Assert.True(CLN__STD.NTSIstanziaDll(menu.App.ServerDir, menu.App.NetDir, "BNHHBUSF", "BEHHBUSF", o, strErr), strErr)
+        Dim busf As CLEHHBUSF = o
+        Assert.True(busf.Init(menu.App, Nothing, menu.oCleComm, "", False, "", ""), Log(menu))
+        Return busf
+    End Function
+
+    ' A received invoice whose VAT summary has two rows at the same rate: both go on the model's one VAT code, and the
+    ' taxable total is the sum of the two rows, each counted once.
+    <Fact>
+    Public Sub Busf_ModelloRegistrazioneImponibileDueRiepiloghiStessaAliquota()
+        If Esegui("SELECT * FROM tabanaz WHERE codditt = @p0", Ditta).Rows.Count = 0 Then
+            Esegui("INSERT INTO tabanaz (codditt, tb_azrags, tb_escomp) VALUES (@p0, 'DITTA DEMO', 2026)", Ditta)
+        End If
+        Esegui("INSERT INTO tabcauc (codditt, tb_codcauc, tb_descauc, tb_tipreg, tb_segnoiva) VALUES (@p0, 42, 'FATTURA ACQUISTO', 'A', 'A')", Ditta)
+        Esegui("INSERT INTO tabciva (codditt, tb_codciva, tb_desciva, tb_aliq) VALUES (@p0, 42, 'IVA 22%', 22)", Ditta)
+        Esegui("INSERT INTO anagra (codditt, an_conto, an_descr1, an_tipo) VALUES (@p0, 40020001, 'SERVIZI', 'S'), (@p0, 4201, 'FORNITORE SRL', 'F')", Ditta)
+        Esegui("INSERT INTO LANBERIA_FEPA_ModelliRegistrazione (codditt, tb_codmodello, tb_descrmodello, tb_causale, tb_tipodocumento, tb_regauto, tb_tipocontrop) VALUES (@p0, 42, 'SERVIZI', 42, 'F', 'N', 2)", Ditta)
+        Esegui("INSERT INTO LANBERIA_FEPA_MODELLI_IVA (codditt, mi_codmodello, mi_riga, mi_codiva, mi_aliqiva) VALUES (@p0, 42, 1, 42, 22)", Ditta)
+        Esegui("INSERT INTO LANBERIA_FEPA_MODELLI_CONTROP (codditt, mc_codmodello, mc_riga, mc_codcontocontr, mc_percentuale) VALUES (@p0, 42, 1, 40020001, 100)", Ditta)
+        Esegui("INSERT INTO LANBERIA_FE_DatiRiepilogo (ID_DatiGenerali, ID_DatiRiepilogo, AliquotaIVA, ImponibileImporto, Imposta, EsigibilitaIVA) VALUES (4200, 1, 22, 100, 22, 'I'), (4200, 2, 22, 200, 44, 'I')")
+        Esegui("INSERT INTO LANBERIA_FEPA_Fatture (codditt, ie_nome_fattura, ie_id_sdi, ie_contoBus, ie_tipoDoc, ie_tipoDocBus, ie_numDoc, ie_dataDoc, ie_totale, ie_id_DatiGenerali) " &
+               "VALUES (@p0, 'IT05550550550_00M42', '4242', 4201, 'TD01', 'F', 'M42', '2026-11-20', 366, 4200)", Ditta)
+        Dim dr As DataRow = Esegui("SELECT * FROM LANBERIA_FEPA_Fatture WHERE ie_nome_fattura = 'IT05550550550_00M42'").Rows(0)
+        Dim menu = NuovoMenu()
+        Dim busf = NuovaBusf(menu)
+        Dim modello As FAEP_ModelloRegistrazionePrimaNota = Nothing, strErr As String = ""
+        Assert.True(busf.PrimaNota_CompilaModelloRegistrazione(42, New Date(2026, 11, 25), False, dr, modello, strErr), strErr & Log(menu))
+        Assert.Equal(300D, modello.TotaleImponibile)
+    End Sub
+
+End Class
