@@ -36,4 +36,18 @@ Public Class Part004FattureTests
         Assert.Equal(300D, modello.TotaleImponibile)
     End Sub
 
+    ' A generic barcode typed with leading zeros is padded to nine digits after the prefix, as one typed without them.
+    <Fact>
+    Public Sub FrmBarcode_ZeriInizialiNoveCifre()
+        Dim menu = NuovoMenu()
+        Dim par As New CLE__CLDP With {.strPar1 = "", .strPar2 = "", .strPar3 = "", .strPar4 = ""}
+        Dim frm As New FRMHHBARCODE
+        Assert.True(frm.Init(menu, par, Ditta), Log(menu))
+        frm.Show()
+        Application.DoEvents()
+        frm.edBarcode1.Text = "00042"
+        frm.Conferma()
+        Assert.Equal("NTSP#000000042", par.strPar1)
+    End Sub
+
 End Class
