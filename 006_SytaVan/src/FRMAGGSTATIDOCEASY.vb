@@ -36,6 +36,10 @@ Public Class FRMAGGSTATIDOCEASY
 
     End Sub
 
+    Private Sub FRMAGGSTATIDOCEASY_EntityFormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles MyBase.FormClosed
+        If Me.oCleCofe IsNot Nothing Then RemoveHandler Me.oCleCofe.RemoteEvent, AddressOf Me.GestisciEventiEntity
+    End Sub
+
     Public Overridable Sub InitControls()
 
         Try
