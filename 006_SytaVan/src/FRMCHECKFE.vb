@@ -114,6 +114,10 @@ Partial Public Class FRMCHECKFE
         AddHandler Me.oCleCofe.RemoteEvent, AddressOf GestisciEventiEntity
     End Sub
 
+    Private Sub FRMCHECKFE_EntityFormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles MyBase.FormClosed
+        If Me.oCleCofe IsNot Nothing Then RemoveHandler Me.oCleCofe.RemoteEvent, AddressOf GestisciEventiEntity
+    End Sub
+
     Public Overridable Sub FRMCHECKFE_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
             tlbMain.NTSSetToolTip()
