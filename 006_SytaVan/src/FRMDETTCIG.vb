@@ -93,6 +93,10 @@ Partial Public Class FRMDETTCIG
         AddHandler Me.oCleCofe.RemoteEvent, AddressOf GestisciEventiEntity
     End Sub
 
+    Private Sub FRMDETTCIG_EntityFormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles MyBase.FormClosed
+        If Me.oCleCofe IsNot Nothing Then RemoveHandler Me.oCleCofe.RemoteEvent, AddressOf GestisciEventiEntity
+    End Sub
+
     Public Overridable Sub InitControls()
         Try
             tlbMain.NTSSetToolTip()
