@@ -40,6 +40,10 @@ Partial Public Class FRMFIRMA
         AddHandler oCleCofa.RemoteEvent, AddressOf GestisciEventiEntity
     End Sub
 
+    Private Sub FRMFIRMA_EntityFormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles MyBase.FormClosed
+        If oCleCofa IsNot Nothing Then RemoveHandler oCleCofa.RemoteEvent, AddressOf GestisciEventiEntity
+    End Sub
+
     '------------------------------------------------------------------------------------------------------------
     Public Overridable Sub InitControls()
         Dim dt As New DataTable
