@@ -83,6 +83,10 @@ Partial Public Class FRMLSTNOTIFICHE
         AddHandler Me.oCleCofe.RemoteEvent, AddressOf GestisciEventiEntity
     End Sub
 
+    Private Sub FRMLSTNOTIFICHE_EntityFormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles MyBase.FormClosed
+        If Me.oCleCofe IsNot Nothing Then RemoveHandler Me.oCleCofe.RemoteEvent, AddressOf GestisciEventiEntity
+    End Sub
+
     Public Overridable Sub FRMLSTNOTIFICHE_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
             tlbMain.NTSSetToolTip()
