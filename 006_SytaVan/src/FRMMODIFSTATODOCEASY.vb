@@ -58,6 +58,10 @@ Public Class FRMMODIFSTATODOCEASY
         AddHandler oCleCofe.RemoteEvent, AddressOf Me.GestisciEventiEntity
     End Sub
 
+    Private Sub FRMMODIFSTATODOCEASY_EntityFormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles MyBase.FormClosed
+        If oCleCofe IsNot Nothing Then RemoveHandler oCleCofe.RemoteEvent, AddressOf Me.GestisciEventiEntity
+    End Sub
+
     Public Overridable Sub InitControls()
 
 #Region "Commento Funzione"
