@@ -38,6 +38,10 @@ Public Class FRMPARAMNOTIF
       AddHandler oCleCofa.RemoteEvent, AddressOf GestisciEventiEntity
    End Sub
 
+   Private Sub FRMPARAMNOTIF_EntityFormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles MyBase.FormClosed
+      If oCleCofa IsNot Nothing Then RemoveHandler oCleCofa.RemoteEvent, AddressOf GestisciEventiEntity
+   End Sub
+
    Public Overridable Sub InitControls()
       Try
          Try
