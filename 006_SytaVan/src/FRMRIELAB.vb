@@ -48,6 +48,10 @@ Partial Public Class FRMRIELAB
         AddHandler Me.oCleCofe.RemoteEvent, AddressOf GestisciEventiEntity
     End Sub
 
+    Private Sub FRMRIELAB_EntityFormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles MyBase.FormClosed
+        If Me.oCleCofe IsNot Nothing Then RemoveHandler Me.oCleCofe.RemoteEvent, AddressOf GestisciEventiEntity
+    End Sub
+
     Public Overridable Sub FRMRIELAB_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
             ckRielabDatiCig.NTSSetParam(oMenu, "Rielabora dati ordine/CIG", "S", "N")
