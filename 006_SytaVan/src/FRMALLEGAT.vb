@@ -47,6 +47,10 @@ Partial Public Class FRMALLEGAT
         AddHandler CType(Me.oCleCofe, CLE__BASN).RemoteEvent, AddressOf GestisciEventiEntity
     End Sub
 
+    Private Sub FRMALLEGAT_EntityFormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles MyBase.FormClosed
+        If Me.oCleCofe IsNot Nothing Then RemoveHandler CType(Me.oCleCofe, CLE__BASN).RemoteEvent, AddressOf GestisciEventiEntity
+    End Sub
+
     '-----------------------------------------------------------------------------------------------------
     Public Overridable Sub InitControls()
         '-------------------------------------------------------------------------------------------------
@@ -181,6 +185,7 @@ Partial Public Class FRMALLEGAT
             Return True
         Catch ex As Exception
             GestErr(ex, Me, "")
+            If strFile IsNot Nothing Then strFile.Dispose()
         End Try
     End Function
 
