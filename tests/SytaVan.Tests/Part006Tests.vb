@@ -235,6 +235,25 @@ Public Class Part006Tests
         frm.Close()
     End Sub
 
+    ' The imported invoice's first line subject to withholding (Ritenuta SI): the invoice built for the XML marks that
+    ' line, and only that one.
+    <Fact>
+    Public Sub Cofe_RigaConRitenutaNellaFattura()
+        FattureDaImportare()
+        Dim menu = NuovoMenu()
+        Dim frm = Apri(menu)
+        Importa(menu, frm).Close()
+        Dim id = CInt(Esegui("SELECT hh_Id_DatiGenerali FROM LANBERIA_FE_TestMag WHERE codditt = @p0 AND hh_numdoc = 20", Ditta).Rows(0)(0))
+        Esegui("UPDATE LANBERIA_FE_DettLinee SET Ritenuta = 'SI' WHERE ID_DatiGenerali = @p0 AND NumeroLinea = 1", id)
+        Dim fattura As FattElettrScambio.FatturaElettronicaType = Nothing
+        Dim strErr As String = ""
+        Assert.True(frm.oCleCofe.CreazioneStrutturaDatiFattElettr(id, fattura, strErr), strErr)
+        Dim linee = fattura.FatturaElettronicaBody(0).DatiBeniServizi.DettaglioLinee
+        Assert.Equal({True, False}, linee.Select(Function(l) l.RitenutaSpecified).ToArray)
+        Assert.Equal(FattElettrScambio.RitenutaType.SI, linee(0).Ritenuta)
+        frm.Close()
+    End Sub
+
     ' The accounting of March: registration 7 of 16 March integrates the German supplier's service invoice 12 of 10 March
     ' (causal 50, mapped to TD17), 1000.00 at 22% in the purchase and the sales VAT register; the company's own account
     ' 1900. The ERP keeps the company's accounts (tabinsg).
