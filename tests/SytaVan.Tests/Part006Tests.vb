@@ -202,6 +202,31 @@ Public Class Part006Tests
         frm.Close()
     End Sub
 
+    ' Importa: "Conferma scelta" with no document ticked says so and keeps the window with its search open.
+    <Fact>
+    Public Sub Cofe_ImportaConfermaSenzaSelezioneRestaAperto()
+        FattureDaImportare()
+        Dim menu = NuovoMenu()
+        Dim frm = Apri(menu)
+        Dim imp As FRMIMPORT = frm.NTSNewFormModal("FRMIMPORT")
+        imp.InitEntity(frm.oCleCofe)
+        Assert.True(imp.Init(menu, New CLE__CLDP, Ditta))
+        imp.Show()
+        Application.DoEvents()
+        imp.edAnno.Text = "2026"
+        Assert.True(imp.Ricerca(), Log(menu))
+        For Each r As DataRow In imp.dsRicerca.Tables(FRMIMPORT.IMP_RICERCA).Rows
+            r("tm_selezionato") = "N"
+        Next
+        imp.cmdConferma_Click(imp.cmdConferma, EventArgs.Empty)
+        Application.DoEvents()
+        Assert.Contains("Non ci sono documenti selezionati", Log(menu))
+        Assert.True(imp.Visible)
+        Assert.Equal(1, imp.dsRicerca.Tables(FRMIMPORT.IMP_RICERCA).Rows.Count)
+        imp.Close()
+        frm.Close()
+    End Sub
+
     ' Generating the XML (Simulazione from the toolbar) of the imported invoice: the run stops at Business File's
     ' e-invoice module check (it stays); behind it, the invoice the console built is written as the FatturaPA file.
     <Fact>
