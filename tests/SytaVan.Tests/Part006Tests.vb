@@ -104,6 +104,27 @@ Public Class Part006Tests
         Assert.True(cle.DatiAllegati_TestPreCancella(dr))
     End Sub
 
+    ' The actions dialog (FRMAZIONI) opened and left on Esci: a later message of the console's entity is shown once,
+    ' by the console, not again by the closed dialog.
+    <Fact>
+    Public Sub Cofe_AzioniChiusoNonRipeteIMessaggi()
+        Esegui("INSERT INTO LANBERIA_FE_Allegati (ID_DatiGenerali, ID_Allegati, NomeAttachment, Manuale, DaPrimaNota) VALUES (5, 3, 'ddt.pdf', 'N', 'N')")
+        Dim menu = NuovoMenu()
+        Dim frm = Apri(menu)
+        Dim dlg As FRMAZIONI = frm.NTSNewFormModal("FRMAZIONI")
+        Assert.True(dlg.Init(menu, New CLE__CLDP With {.strPar1 = "IMP", .dPar1 = 1}, Ditta, Nothing))
+        dlg.InitEntity(frm.oCleCofe)
+        dlg.Show()
+        Application.DoEvents()
+        dlg.cmdEsci_Click(dlg.cmdEsci, EventArgs.Empty)
+        Dim cle = frm.oCleCofe
+        cle.idBusRifPerInsCig = 5
+        Assert.True(cle.DatiAllegati_Apri())
+        Assert.False(cle.DatiAllegati_TestPreCancella(cle.dsDatiAllegati.Tables(CLEQQCOFE.TABELLA_DATI_ALLEGATI).Rows(0)))
+        Assert.Equal(1, Log(menu).Split({"solo i documenti inseriti manualmente"}, StringSplitOptions.None).Length - 1)
+        frm.Close()
+    End Sub
+
     ' The ERP's sales documents of March: invoice 20 to ALFA SRL (recipient code ABC1234, a line at 22% and one at 10%,
     ' one instalment by bank transfer) and invoice 21 to a customer whose VAT number starts with 8, which the search rejects.
     Private Shared Sub FattureDaImportare()
