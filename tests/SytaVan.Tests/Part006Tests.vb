@@ -125,6 +125,13 @@ Public Class Part006Tests
         frm.Close()
     End Sub
 
+    ' An e-invoice added by hand is filed under the ERP type of its TipoDocumento: the integrations TD17-TD22 as 'L'.
+    <Fact>
+    Public Sub Cofe_AggiuntaManualeTipoDocumentoIntegrazione()
+        Dim cle = Apri(NuovoMenu()).oCleCofe
+        Assert.Equal({"A", "L", "L"}, {"TD01", "TD17", "TD22"}.Select(Function(td) cle.DecodificaInversaTipork(td)).ToArray)
+    End Sub
+
     ' The ERP's sales documents of March: invoice 20 to ALFA SRL (recipient code ABC1234, a line at 22% and one at 10%,
     ' one instalment by bank transfer) and invoice 21 to a customer whose VAT number starts with 8, which the search rejects.
     Private Shared Sub FattureDaImportare()
