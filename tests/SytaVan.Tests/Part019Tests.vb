@@ -140,6 +140,47 @@ Public Class Part019Tests
         frm.Dispose()
     End Sub
 
+    ' Saving a row whose operator is not assigned leaves the column empty (NULL), not the text 'Null'.
+    <Fact>
+    Public Sub Faep_SalvaRiga_OperatoreNonAssegnatoNull()
+        NuovaFattura("IT01234567890_D0001", "9401", 1006, " ")
+        Dim frm = ApriConsolle(NuovoMenu())
+        frm.edDaConto.Text = "1006"
+        frm.edAConto.Text = "1006"
+        frm.cmdRicerca_Click(frm, EventArgs.Empty)
+        frm.dsFaep.Tables("LANBERIA_FEPA_Fatture").Rows(0)("ie_noteManuali") = "da verificare"
+        frm.tlbSalvaRiga_ItemClick(frm, Nothing)
+        Assert.True(IsDBNull(Esegui("SELECT ie_operatoreAssegnato FROM LANBERIA_FEPA_Fatture WHERE ie_nome_fattura = 'IT01234567890_D0001'").Rows(0)(0)))
+        frm.Dispose()
+    End Sub
+
+    ' A foreign VAT number stored in upper case matches the invoice's: the supplier account is kept.
+    <Fact>
+    Public Sub Faep_PartitaIvaEsteraMaiuscolaTieneIlConto()
+        Esegui("INSERT INTO anagra (codditt, an_conto, an_descr1, an_tipo, an_pariva) VALUES (@p0, 20030002, 'LIEFERANT GMBH', 'F', 'ATU12345678')", Ditta)
+        Dim frm = ApriConsolle(NuovoMenu())
+        Assert.Equal(20030002, frm.oCleFaep.oCldFaep.GetchekPartitaIva(Ditta, "ATU12345678", 20030002))
+        frm.Dispose()
+    End Sub
+
+    ' Archiva's import of a file with an upper-case extension and no metadata file: the file is skipped with a
+    ' warning, and the folder it came from (no backup folder set) stays with the file in it. The name recovered from
+    ' a masked upper-case name loses the mask, not the extension.
+    <Fact>
+    Public Sub Faep_Archiva_EstensioneMaiuscolaCartellaOrigineResta()
+        Dim strFile As String = IO.Path.Combine(IO.Path.GetTempPath(), "p019_" & Guid.NewGuid.ToString("N"), "IT05550550550_00C01.XML")
+        IO.Directory.CreateDirectory(IO.Path.GetDirectoryName(strFile))
+        IO.File.WriteAllText(strFile, FatturaXml("01234567890"))
+        Dim frm = ApriConsolle(NuovoMenu())
+        Dim strWarning As String = "", strErr As String = "", strNome As String = Nothing
+        Assert.True(frm.oCleFaep.EsecuzioneManualeArchiva({strFile}, strWarning, True, True, "", "", "", "", "", "", strErr), strErr)
+        Assert.Contains("non è stato trovato", strWarning)
+        Assert.True(IO.File.Exists(strFile))
+        Assert.True(frm.oCleFaep.UnmaskedNomeFileLast("IT05550550550_00C01123456.XML.P7M", strNome, strErr), strErr)
+        Assert.Equal("IT05550550550_00C01.xml.p7m", strNome)
+        frm.Dispose()
+    End Sub
+
     ' The company and the supplier 20030001, with a registration of its document 77 already in the ERP.
     Friend Shared Sub DittaEFornitore()
         Esegui("DELETE FROM tabanaz WHERE codditt = @p0; INSERT INTO tabanaz (codditt, tb_azrags, tb_azpiva) VALUES (@p0, 'DEMO SPA', '01234567890')", Ditta)
