@@ -82,4 +82,20 @@ Public Class Part007Tests
         Assert.Equal(0, Esegui("SELECT * FROM testmag WHERE codditt = @p0 AND tm_tipork = 'K' AND tm_conto = @p1", Ditta, Conto).Rows.Count)
     End Sub
 
+    ' A payment type chosen in one of the eight combos of a new invoice leaves the others as they were.
+    <Fact>
+    Public Sub Fdin_TipiPagamentoIndipendenti()
+        Const Conto As Integer = 20020003
+        Ddt(Conto, 5)
+        Dim menu = NuovoMenu()
+        Dim frm As FRMQQFDIN = ApriForm(menu, "FRMQQFDIN", "BNQQFDIN")
+        frm.edForn.Focus()
+        frm.edForn.Text = CStr(Conto)
+        frm.tlbNuovo.PerformClick()
+        frm.cbTm_tippaga_1.SelectedValue = 1
+        frm.cbTm_tippaga_2.SelectedValue = 3
+        Assert.Equal(1, CInt(frm.cbTm_tippaga_1.SelectedValue))
+        Assert.Equal(3, CInt(frm.cbTm_tippaga_2.SelectedValue))
+    End Sub
+
 End Class
