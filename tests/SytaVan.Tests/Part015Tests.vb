@@ -54,4 +54,17 @@ Public Class Part015Tests
         Assert.Equal("A", db.Rows(0)(0))
     End Sub
 
+    ' Delete on the special characters page is refused, and a pending edit of that page stays unsaved.
+    <Fact>
+    Public Sub Mapt_CancellaCaratteriNonSalva()
+        Esegui("INSERT INTO LANBERIA_FE_Map_Caratteri (ID_Char, Carattere, Sostituzione) VALUES (1, '&', 'e')")
+        Dim menu = NuovoMenu()
+        Dim frm = ApriMapt(menu)
+        frm.tbMap.SelectedTabPageIndex = 9
+        frm.grvCarSpec.SetFocusedRowCellValue(frm.sostituzione, "E")
+        frm.tlbCancella_ItemClick(Nothing, Nothing)
+        Assert.Contains("Non è possibile eliminare righe", Log(menu))
+        Assert.Equal("e", Esegui("SELECT Sostituzione FROM LANBERIA_FE_Map_Caratteri WHERE ID_Char = 1").Rows(0)(0))
+    End Sub
+
 End Class
