@@ -158,11 +158,12 @@ Partial Public Class FRMIMPNSODOCEASY
             End If
 
             ' False means overwrite, so the file only ever holds the single line written below.
-            Dim sr As New System.IO.StreamWriter(Me.oApp.AscDir & "\BNQQCNSO_IMPORT_DOCEASY.BUB", False)
+            Using sr As New System.IO.StreamWriter(Me.oApp.AscDir & "\BNQQCNSO_IMPORT_DOCEASY.BUB", False)
 
             sr.WriteLine("TIPO_SCHEDULAZIONE=2")
             sr.Flush()
             sr.Close()
+            End Using
 
             Me.oApp.MsgBoxInfo(Me.oApp.Tr(Me, 128744371685129000, "Creato file |" & Me.oApp.AscDir & "\BNQQCNSO_IMPORT_DOCEASY.BUB| correttamente"))
 
