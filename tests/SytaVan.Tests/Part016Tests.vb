@@ -105,4 +105,20 @@ Public Class Part016Tests
         Assert.Empty(Esegui("SELECT * FROM LANBERIA_NSO_Order WHERE codditt = @p0 AND or_id_nso = 51", Ditta).Rows)
     End Sub
 
+    ' An order whose buyer has only a fiscal code (no IT prefix) makes a new customer with that fiscal code and no VAT number.
+    <Fact>
+    Public Sub Cnso_ClienteNuovoDaCodiceFiscale()
+        Esegui("INSERT INTO tabmast (codditt, tb_codmast, tb_desmast, tb_tipomast) VALUES (@p0, 1101, 'CLIENTI', 'C')", Ditta)
+        Esegui("INSERT INTO LANBERIA_FE_Parametri (codditt, hh_anno, hh_codice, hh_valore) VALUES (@p0, 0, 'CreaClienteNSO', 'S'), (@p0, 0, 'MastroCliente', '1101')", Ditta)
+        Dim menu = NuovoMenu()
+        Dim ent As CLEQQCNSO = ApriConsole(menu).oCleCnso
+        Dim docSBD As UBL_SBD.StandardBusinessDocument = Nothing, docOrdine As UBL_Ordine.OrderType = Nothing
+        Assert.True(ent.ocleBusf.NSO_GetObjDocumentAndOrder(ent.ocleBusf.GetUTF8ByteArray(Ordine.Replace("IT01234567890", "80012345678")), docSBD, docOrdine, ""))
+        Dim conto As Integer = 0, err As String = "", strLog As String = ""
+        ent.DeterminaDatiBusiness("80012345678", "80012345678", conto, docOrdine.BuyerCustomerParty, err, strLog)
+        Dim r = Esegui("SELECT an_pariva, an_codfis FROM anagra WHERE codditt = @p0 AND an_conto = @p1", Ditta, conto)
+        Assert.True(r.Rows.Count = 1, err & Log(menu))
+        Assert.Equal({"", "80012345678"}, {r.Rows(0)("an_pariva").ToString.Trim, r.Rows(0)("an_codfis").ToString.Trim})
+    End Sub
+
 End Class
