@@ -121,4 +121,21 @@ Public Class Part016Tests
         Assert.Equal({"", "80012345678"}, {r.Rows(0)("an_pariva").ToString.Trim, r.Rows(0)("an_codfis").ToString.Trim})
     End Sub
 
+    ' The single-file import window closed without Conferma leaves its caller's confirm flag off, also when the flag came
+    ' in on (folder mode).
+    <Fact>
+    Public Sub Cnso_ImportDocChiusoSenzaConferma()
+        Dim menu = NuovoMenu()
+        Dim frm = ApriConsole(menu)
+        Dim oPar As New CLE__CLDP With {.bPar1 = True}
+        ' 016's own FRMIMPORTDOC (019 has one of the same name).
+        Dim uc As Object = Activator.CreateInstance(GetType(FRMQQCNSO).Assembly.GetType("SytaVan.FRMIMPORTDOC"))
+        uc.Init(menu, oPar, Ditta, Nothing)
+        uc.InitEntity(frm.oCleCnso)
+        uc.Show()
+        Application.DoEvents()
+        uc.Close()
+        Assert.False(oPar.bPar1)
+    End Sub
+
 End Class
