@@ -22,4 +22,12 @@ Public Class Part020Tests
         Assert.Equal("Check: Non valutato", frm.lbCheck_LnkBus_BFWKey.Tag)
     End Sub
 
+    ' A connection string with no SERVER item gives no server name (not a piece of another item).
+    <Fact>
+    Public Sub Ckin_ServerAssenteNellaConnessione()
+        Dim menu = NuovoMenu()
+        Dim frm As FRMQQCKIN = ApriForm(menu, "FRMQQCKIN", "BNQQCKIN", New CLE__CLDP)
+        Assert.Equal("", frm.oCleCkin.EstraiParametroDaConnectionString("Data Source=srv1;Initial Catalog=ERP;", "SERVER"))
+    End Sub
+
 End Class
