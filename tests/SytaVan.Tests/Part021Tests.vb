@@ -260,4 +260,16 @@ Public Class Part021Tests
         frm.Close()
     End Sub
 
+    ' A job code that does not exist, typed on a counter-account line, is taken off the line (0) after its message.
+    <Fact>
+    Public Sub Mrfp_CommessaNonValidaAzzerata()
+        DatiBase()
+        Dim menu = NuovoMenu()
+        Dim frm = NuovoModello(menu, "COMMESSA", 100)
+        frm.grvContro.SetFocusedRowCellValue(frm.mc_commessa, 999)
+        Assert.Contains("Codice commessa non valido", Log(menu))
+        Assert.Equal(0, CInt(frm.grvContro.GetFocusedRowCellValue(frm.mc_commessa)))
+        frm.Close()
+    End Sub
+
 End Class
