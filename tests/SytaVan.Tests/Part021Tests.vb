@@ -272,4 +272,30 @@ Public Class Part021Tests
         frm.Close()
     End Sub
 
+    ' With automatic posting a split over two counter-accounts, 60% and 40%, is typed line by line and saved.
+    <Fact>
+    Public Sub Mrfp_RegAutoRipartizioneSuDueRighe()
+        DatiBase()
+        Esegui("INSERT INTO anagra (codditt, an_conto, an_descr1, an_tipo) VALUES (@p0, 60010002, 'ACQUISTO SERVIZI', 'S')", Ditta)
+        Dim menu = NuovoMenu()
+        Dim frm = NuovoModello(menu, "AUTO 60 40", 60)
+        frm.edtb_tipocontrop.Focus()
+        frm.edtb_tipocontrop.SelectedValue = 3
+        frm.edtb_regauto.Focus()
+        frm.edtb_regauto.Checked = True
+        frm.tsGriglie.SelectedTabPage = frm.tabContropartite
+        frm.grContro.Focus()
+        ' The first line, at 60%, is left for the next one (the grid asks before leaving a changed line).
+        Dim a As New DevExpress.XtraGrid.Views.Base.RowAllowEventArgs(frm.grvContro.FocusedRowHandle, True)
+        frm.grvContro_NTSBeforeRowUpdate(frm.grvContro, a)
+        Assert.True(a.Allow, Log(menu))
+        frm.grvContro.AddNewRow()
+        frm.grvContro.SetFocusedRowCellValue(frm.mc_codcontocontr, 60010002)
+        frm.grvContro.SetFocusedRowCellValue(frm.mc_percentuale, 40)
+        frm.tlbSalva.PerformClick()
+        Assert.True(2 = Esegui("SELECT * FROM LANBERIA_FEPA_MODELLI_CONTROP WHERE codditt = @p0", Ditta).Rows.Count, Log(menu))
+        Assert.Equal(100D, CDec(Esegui("SELECT SUM(mc_percentuale) FROM LANBERIA_FEPA_MODELLI_CONTROP WHERE codditt = @p0", Ditta).Rows(0)(0)))
+        frm.Close()
+    End Sub
+
 End Class
