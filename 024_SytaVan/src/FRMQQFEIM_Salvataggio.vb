@@ -236,6 +236,8 @@ Partial Public Class FRMQQFEIM
                     GctlSetVisible(edDatreg)
                     GctlSetVisible(edDatCompIva)
                     GctlSetVisible(ckApriPrimaNota)
+                    GctlSetVisible(edEscomp)
+                    GctlSetVisible(lbEscomp)
                     GctlSetEnable(edDatreg)
                     GctlSetEnable(edDatCompIva)
                     GctlSetEnable(edEscomp)
@@ -342,7 +344,7 @@ Partial Public Class FRMQQFEIM
     '------------------------------------------------------------
     Public Overridable Sub InizProtocollo()
         Try
-            If oCleVeboll.strAutoNumProt = "S" Then
+            If oCleVeboll.strAutoNumProt <> "S" Then
                 GctlSetVisEnab(edTm_numprot, False)
                 GctlSetVisEnab(edTm_alfpro, False)
                 GctlSetVisEnab(edTm_nregiva, False)
