@@ -119,4 +119,49 @@ Public Class Part024Tests
         Assert.Equal(0, Esegui("SELECT * FROM testmag WHERE codditt = @p0 AND tm_tipork = 'L' AND tm_conto = @p1", Ditta, Conto).Rows.Count)
     End Sub
 
+    ' A received invoice whose XML lines are numbered 10 and 20 (ids 1 and 2) and whose order 1 refers to line 20: the
+    ' order's grid lists that line with its unit price, and its VAT totals sum that line alone.
+    <Fact>
+    Public Sub Feim_OrdineXml_RigaRiferitaConPrezzoETotali()
+        Esegui("INSERT INTO LANBERIA_FEPA_Fatture (codditt, ie_nome_fattura, ie_id_sdi, ie_Id_DatiGenerali) VALUES (@p0, 'IT05550550550_00C01', '9401', 2401)", Ditta)
+        Esegui("INSERT INTO LANBERIA_FE_DettLinee (ID_DatiGenerali, ID_DettaglioLinee, NumeroLinea, Descrizione, Quantita, PrezzoUnitario, PrezzoTotale, AliquotaIVA) VALUES (2401, 1, 10, 'VITI', 10, 10, 100, 22), (2401, 2, 20, 'DADI', 10, 5, 50, 22)")
+        Esegui("INSERT INTO LANBERIA_FE_DatiOrdineAcq (Id_DatiGenerali, Id_DatiOrdineAcquisto, IdDocumento) VALUES (2401, 1, '5')")
+        Esegui("INSERT INTO LANBERIA_FE_RifNuLinOrdAcq (Id_DatiGenerali, Id_DatiOrdineAcquisto, RiferimentoNumeroLinea) VALUES (2401, 1, 20)")
+        Dim menu = NuovoMenu()
+        Dim frm As FRMQQFEIM = ApriForm(menu, "FRMQQFEIM", "BNQQFEIM")
+        Dim strErr As String = ""
+        Assert.True(frm.oCleFEIM.LoadXmlInfo_OrdiniRighe("IT05550550550_00C01", "9401", 2401, 1, strErr), Log(menu))
+        frm.CaricaXmlOrini_R(frm.oCleFEIM.dttXml_Ordini_R)
+        Assert.Equal(1, frm.grvXmlDDT_Righe.RowCount)
+        Assert.Equal(5D, CDec(frm.grvXmlDDT_Righe.GetRowCellValue(0, frm.XmlOrdineRPrezzo)))
+        Dim tot = frm.oCleFEIM.dttXml_Ordini_Totali
+        Assert.Equal(1, tot.Rows.Count)
+        Assert.Equal(50D, CDec(tot.Rows(0)("XmlOrdiniCastIvaImponibile")))
+    End Sub
+
+    ' The supplier's scheme pairs by barcode. Order 5 is matched to the XML lines numbered 10 and 20 (ids 1 and 2): line
+    ' 20 carries our company's barcode of ART01 and is paired with the order's line; line 10 carries a barcode that only
+    ' another company gives to its ART01, and is not.
+    <Fact>
+    Public Sub Feim_AbbinamentoCorpo_NumeroLineaEBarcodeDellaDitta()
+        Const Conto As Integer = 20010003
+        OrdineFornitore(Conto, 5)
+        Esegui("INSERT INTO barcode (codditt, bc_code, bc_codart) VALUES (@p0, '800111', 'ART01'), ('ALTRA', '800999', 'ART01')", Ditta)
+        Esegui("INSERT INTO LANBERIA_FEPA_SchemiFattureDifferite (codditt, tb_codschema, tb_codice_articolo_barcode, tb_articolo_codice_tipo) VALUES (@p0, 1, 'S', 'EAN')", Ditta)
+        Esegui("INSERT INTO LANBERIA_FE_AnagraExt (codditt, hh_conto, hh_destdiv, hh_codschema) VALUES (@p0, @p1, 0, 1)", Ditta, Conto)
+        Esegui("INSERT INTO LANBERIA_FE_DettLinee (ID_DatiGenerali, ID_DettaglioLinee, NumeroLinea, Descrizione, Quantita, PrezzoUnitario, PrezzoTotale, AliquotaIVA) VALUES (2402, 1, 10, 'VITE M4', 10, 12.5, 125, 22), (2402, 2, 20, 'VITE M4', 10, 12.5, 125, 22)")
+        Esegui("INSERT INTO LANBERIA_FE_CodiceArticolo (ID_DatiGenerali, ID_DettaglioLinee, ID_CodiceArticolo, CodiceTipo, CodiceValore) VALUES (2402, 1, 1, 'EAN', '800999'), (2402, 2, 1, 'EAN', '800111')")
+        Dim menu = NuovoMenu()
+        Dim frm As FRMQQFEIM = ApriForm(menu, "FRMQQFEIM", "BNQQFEIM")
+        Dim testa As New DataTable
+        For Each c In {"td_tipork", "td_anno", "td_serie", "td_numord", "idDatiOrdAcq", "rifNumLinea"}
+            testa.Columns.Add(c)
+        Next
+        testa.Rows.Add("O", 2026, " ", 5, 1, 10)
+        testa.Rows.Add("O", 2026, " ", 5, 1, 20)
+        Dim corpo As DataTable = Nothing
+        Assert.True(frm.oCleFEIM.oCldFeim.CercaAccoppiamentiXmlCorpo(Ditta, testa, 2402, Conto, testa, corpo), Log(menu))
+        Assert.Equal({2}, corpo.Rows.Cast(Of DataRow).Select(Function(r) CInt(r("xx_id_linea_xml"))).ToArray)
+    End Sub
+
 End Class
