@@ -365,7 +365,6 @@ Partial Public Class CLEQQFAEP
 
                 ElseIf estensione.ToLower = ".xml" Then
 
-                    data = ocleBusf.GetUTF8ByteArray(System.IO.File.ReadAllText(doc.PathFile))
                     If Not Utility.ClsVersione.GetVersioneXmlFatturaElettr(doc.PathFile, versioneFE) Then
                         strWarning &= vbCrLf & strMsgAggiornamentoLotto & "La versione del file XML non è valida"
                         Continue For
@@ -376,6 +375,11 @@ Partial Public Class CLEQQFAEP
                         End If
                     End If
 
+                    ' The file is decoded with the encoding its XML declaration names, then passed on as UTF-8.
+                    Using rdrXml As New System.Xml.XmlTextReader(doc.PathFile)
+                        rdrXml.MoveToContent()
+                        data = ocleBusf.GetUTF8ByteArray(System.IO.File.ReadAllText(doc.PathFile, rdrXml.Encoding))
+                    End Using
                     If Not ocleBusf.FattElettr_GetObjFattElettrStreamXml(versioneFE, data, fatturaObj, strErrMsg) Then
                         strWarning = strWarning & vbCrLf & strMsgAggiornamentoLotto & strErrMsg
                         intNumFattScartate = intNumFattScartate + 1
