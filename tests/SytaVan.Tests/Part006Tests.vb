@@ -104,6 +104,34 @@ Public Class Part006Tests
         Assert.True(cle.DatiAllegati_TestPreCancella(dr))
     End Sub
 
+    ' The actions dialog (FRMAZIONI) opened and left on Esci: a later message of the console's entity is shown once,
+    ' by the console, not again by the closed dialog.
+    <Fact>
+    Public Sub Cofe_AzioniChiusoNonRipeteIMessaggi()
+        Esegui("INSERT INTO LANBERIA_FE_Allegati (ID_DatiGenerali, ID_Allegati, NomeAttachment, Manuale, DaPrimaNota) VALUES (5, 3, 'ddt.pdf', 'N', 'N')")
+        Dim menu = NuovoMenu()
+        Dim frm = Apri(menu)
+        Dim dlg As FRMAZIONI = frm.NTSNewFormModal("FRMAZIONI")
+        Assert.True(dlg.Init(menu, New CLE__CLDP With {.strPar1 = "IMP", .dPar1 = 1}, Ditta, Nothing))
+        dlg.InitEntity(frm.oCleCofe)
+        dlg.Show()
+        Application.DoEvents()
+        dlg.cmdEsci_Click(dlg.cmdEsci, EventArgs.Empty)
+        Dim cle = frm.oCleCofe
+        cle.idBusRifPerInsCig = 5
+        Assert.True(cle.DatiAllegati_Apri())
+        Assert.False(cle.DatiAllegati_TestPreCancella(cle.dsDatiAllegati.Tables(CLEQQCOFE.TABELLA_DATI_ALLEGATI).Rows(0)))
+        Assert.Equal(1, Log(menu).Split({"solo i documenti inseriti manualmente"}, StringSplitOptions.None).Length - 1)
+        frm.Close()
+    End Sub
+
+    ' An e-invoice added by hand is filed under the ERP type of its TipoDocumento: the integrations TD17-TD22 as 'L'.
+    <Fact>
+    Public Sub Cofe_AggiuntaManualeTipoDocumentoIntegrazione()
+        Dim cle = Apri(NuovoMenu()).oCleCofe
+        Assert.Equal({"A", "L", "L"}, {"TD01", "TD17", "TD22"}.Select(Function(td) cle.DecodificaInversaTipork(td)).ToArray)
+    End Sub
+
     ' The ERP's sales documents of March: invoice 20 to ALFA SRL (recipient code ABC1234, a line at 22% and one at 10%,
     ' one instalment by bank transfer) and invoice 21 to a customer whose VAT number starts with 8, which the search rejects.
     Private Shared Sub FattureDaImportare()
@@ -202,6 +230,31 @@ Public Class Part006Tests
         frm.Close()
     End Sub
 
+    ' Importa: "Conferma scelta" with no document ticked says so and keeps the window with its search open.
+    <Fact>
+    Public Sub Cofe_ImportaConfermaSenzaSelezioneRestaAperto()
+        FattureDaImportare()
+        Dim menu = NuovoMenu()
+        Dim frm = Apri(menu)
+        Dim imp As FRMIMPORT = frm.NTSNewFormModal("FRMIMPORT")
+        imp.InitEntity(frm.oCleCofe)
+        Assert.True(imp.Init(menu, New CLE__CLDP, Ditta))
+        imp.Show()
+        Application.DoEvents()
+        imp.edAnno.Text = "2026"
+        Assert.True(imp.Ricerca(), Log(menu))
+        For Each r As DataRow In imp.dsRicerca.Tables(FRMIMPORT.IMP_RICERCA).Rows
+            r("tm_selezionato") = "N"
+        Next
+        imp.cmdConferma_Click(imp.cmdConferma, EventArgs.Empty)
+        Application.DoEvents()
+        Assert.Contains("Non ci sono documenti selezionati", Log(menu))
+        Assert.True(imp.Visible)
+        Assert.Equal(1, imp.dsRicerca.Tables(FRMIMPORT.IMP_RICERCA).Rows.Count)
+        imp.Close()
+        frm.Close()
+    End Sub
+
     ' Generating the XML (Simulazione from the toolbar) of the imported invoice: the run stops at Business File's
     ' e-invoice module check (it stays); behind it, the invoice the console built is written as the FatturaPA file.
     <Fact>
@@ -232,6 +285,25 @@ Public Class Part006Tests
         Assert.Equal({"Consulenza", "Manuale tecnico"}, beni.Elements("DettaglioLinee").Select(Function(l) l.Element("Descrizione").Value).ToArray)
         Assert.Equal({"10.00:100.00:10.00", "22.00:200.00:44.00"}, beni.Elements("DatiRiepilogo").Select(Function(r) r.Element("AliquotaIVA").Value & ":" & r.Element("ImponibileImporto").Value & ":" & r.Element("Imposta").Value).ToArray)
         Assert.Equal("354.00", body.Element("DatiGenerali").Element("DatiGeneraliDocumento").Element("ImportoTotaleDocumento").Value)
+        frm.Close()
+    End Sub
+
+    ' The imported invoice's first line subject to withholding (Ritenuta SI): the invoice built for the XML marks that
+    ' line, and only that one.
+    <Fact>
+    Public Sub Cofe_RigaConRitenutaNellaFattura()
+        FattureDaImportare()
+        Dim menu = NuovoMenu()
+        Dim frm = Apri(menu)
+        Importa(menu, frm).Close()
+        Dim id = CInt(Esegui("SELECT hh_Id_DatiGenerali FROM LANBERIA_FE_TestMag WHERE codditt = @p0 AND hh_numdoc = 20", Ditta).Rows(0)(0))
+        Esegui("UPDATE LANBERIA_FE_DettLinee SET Ritenuta = 'SI' WHERE ID_DatiGenerali = @p0 AND NumeroLinea = 1", id)
+        Dim fattura As FattElettrScambio.FatturaElettronicaType = Nothing
+        Dim strErr As String = ""
+        Assert.True(frm.oCleCofe.CreazioneStrutturaDatiFattElettr(id, fattura, strErr), strErr)
+        Dim linee = fattura.FatturaElettronicaBody(0).DatiBeniServizi.DettaglioLinee
+        Assert.Equal({True, False}, linee.Select(Function(l) l.RitenutaSpecified).ToArray)
+        Assert.Equal(FattElettrScambio.RitenutaType.SI, linee(0).Ritenuta)
         frm.Close()
     End Sub
 
