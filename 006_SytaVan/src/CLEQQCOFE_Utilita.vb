@@ -236,9 +236,9 @@ Partial Public Class CLEQQCOFE
             If dtRight.Columns.Contains(colRight) Then
                 dtRight.Columns(colRight).ColumnName = newColRight
             End If
-            ' A joined row is the left ItemArray followed by the right ItemArray. The right
-            ' columns must therefore follow the left ones, in the same order, for Rows.Add to line
-            ' up.
+            ' A joined row is the left ItemArray followed by the values of the right columns that
+            ' the left table lacks. Those right columns must therefore follow the left ones, in the
+            ' same order, for Rows.Add to line up.
             Dim dtJoinedTemp As DataTable = dtLeft.Clone()
 
             Dim newColumns As IEnumerable(Of DataColumn) = dtRight.Columns.OfType(Of DataColumn)() _
