@@ -116,9 +116,9 @@ Public Class Part016Tests
         Assert.True(ent.ocleBusf.NSO_GetObjDocumentAndOrder(ent.ocleBusf.GetUTF8ByteArray(Ordine.Replace("IT01234567890", "80012345678")), docSBD, docOrdine, ""))
         Dim conto As Integer = 0, err As String = "", strLog As String = ""
         ent.DeterminaDatiBusiness("80012345678", "80012345678", conto, docOrdine.BuyerCustomerParty, err, strLog)
-        Dim r = Esegui("SELECT an_pariva, an_codfis FROM anagra WHERE codditt = @p0 AND an_conto = @p1", Ditta, conto)
-        Assert.True(r.Rows.Count = 1, err & Log(menu))
-        Assert.Equal({"", "80012345678"}, {r.Rows(0)("an_pariva").ToString.Trim, r.Rows(0)("an_codfis").ToString.Trim})
+        Dim dttCliente = Esegui("SELECT an_pariva, an_codfis FROM anagra WHERE codditt = @p0 AND an_conto = @p1", Ditta, conto)
+        Assert.True(dttCliente.Rows.Count = 1, err & Log(menu))
+        Assert.Equal({"", "80012345678"}, {dttCliente.Rows(0)("an_pariva").ToString.Trim, dttCliente.Rows(0)("an_codfis").ToString.Trim})
     End Sub
 
     ' The single-file import window closed without Conferma leaves its caller's confirm flag off, also when the flag came
@@ -129,12 +129,12 @@ Public Class Part016Tests
         Dim frm = ApriConsole(menu)
         Dim oPar As New CLE__CLDP With {.bPar1 = True}
         ' 016's own FRMIMPORTDOC (019 has one of the same name).
-        Dim uc As Object = Activator.CreateInstance(GetType(FRMQQCNSO).Assembly.GetType("SytaVan.FRMIMPORTDOC"))
-        uc.Init(menu, oPar, Ditta, Nothing)
-        uc.InitEntity(frm.oCleCnso)
-        uc.Show()
+        Dim frmImport As Object = Activator.CreateInstance(GetType(FRMQQCNSO).Assembly.GetType("SytaVan.FRMIMPORTDOC"))
+        frmImport.Init(menu, oPar, Ditta, Nothing)
+        frmImport.InitEntity(frm.oCleCnso)
+        frmImport.Show()
         Application.DoEvents()
-        uc.Close()
+        frmImport.Close()
         Assert.False(oPar.bPar1)
     End Sub
 

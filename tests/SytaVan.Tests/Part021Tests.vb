@@ -286,9 +286,9 @@ Public Class Part021Tests
         frm.tsGriglie.SelectedTabPage = frm.tabContropartite
         frm.grContro.Focus()
         ' The first line, at 60%, is left for the next one (the grid asks before leaving a changed line).
-        Dim a As New DevExpress.XtraGrid.Views.Base.RowAllowEventArgs(frm.grvContro.FocusedRowHandle, True)
-        frm.grvContro_NTSBeforeRowUpdate(frm.grvContro, a)
-        Assert.True(a.Allow, Log(menu))
+        Dim args As New DevExpress.XtraGrid.Views.Base.RowAllowEventArgs(frm.grvContro.FocusedRowHandle, True)
+        frm.grvContro_NTSBeforeRowUpdate(frm.grvContro, args)
+        Assert.True(args.Allow, Log(menu))
         frm.grvContro.AddNewRow()
         frm.grvContro.SetFocusedRowCellValue(frm.mc_codcontocontr, 60010002)
         frm.grvContro.SetFocusedRowCellValue(frm.mc_percentuale, 40)
