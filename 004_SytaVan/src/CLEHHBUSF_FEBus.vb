@@ -291,8 +291,6 @@ Partial Public Class CLEHHBUSF
                 Return False
             End If
 
-            directoryPath = ""
-
             '
             ' Directory di lavoro temporanea
             '
