@@ -22,12 +22,14 @@ Public Class Part020Tests
         Assert.Equal("Check: Non valutato", frm.lbCheck_LnkBus_BFWKey.Tag)
     End Sub
 
-    ' A connection string with no SERVER item gives no server name (not a piece of another item).
+    ' A connection string with no SERVER item gives no server name (not a piece of another item); one that starts with
+    ' SERVER still gives it.
     <Fact>
     Public Sub Ckin_ServerAssenteNellaConnessione()
         Dim menu = NuovoMenu()
         Dim frm As FRMQQCKIN = ApriForm(menu, "FRMQQCKIN", "BNQQCKIN", New CLE__CLDP)
         Assert.Equal("", frm.oCleCkin.EstraiParametroDaConnectionString("Data Source=srv1;Initial Catalog=ERP;", "SERVER"))
+        Assert.Equal("srv2", frm.oCleCkin.EstraiParametroDaConnectionString("SERVER=srv2;DATABASE=ERP;", "SERVER"))
     End Sub
 
 End Class
