@@ -4,14 +4,6 @@
 ''' </summary>
 Public Class Part004FattureTests
 
-    Private Shared Function NuovaBusf(ByVal menu As CLE__MENU) As CLEHHBUSF
-        Dim o As Object = Nothing, strErr As String = ""
-        Assert.True(CLN__STD.NTSIstanziaDll(menu.App.ServerDir, menu.App.NetDir, "BNHHBUSF", "BEHHBUSF", o, strErr), strErr)
-        Dim busf As CLEHHBUSF = o
-        Assert.True(busf.Init(menu.App, Nothing, menu.oCleComm, "", False, "", ""), Log(menu))
-        Return busf
-    End Function
-
     ' A received invoice whose VAT summary has two rows at the same rate: both go on the model's one VAT code, and the
     ' taxable total is the sum of the two rows, each counted once.
     <Fact>
@@ -30,7 +22,7 @@ Public Class Part004FattureTests
                "VALUES (@p0, 'IT05550550550_00M42', '4242', 4201, 'TD01', 'F', 'M42', '2026-11-20', 366, 4200)", Ditta)
         Dim dr As DataRow = Esegui("SELECT * FROM LANBERIA_FEPA_Fatture WHERE ie_nome_fattura = 'IT05550550550_00M42'").Rows(0)
         Dim menu = NuovoMenu()
-        Dim busf = NuovaBusf(menu)
+        Dim busf = Part004Tests.NuovaBusf(menu)
         Dim modello As FAEP_ModelloRegistrazionePrimaNota = Nothing, strErr As String = ""
         Assert.True(busf.PrimaNota_CompilaModelloRegistrazione(42, New Date(2026, 11, 25), False, dr, modello, strErr), strErr & Log(menu))
         Assert.Equal(300D, modello.TotaleImponibile)

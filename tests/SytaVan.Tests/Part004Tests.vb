@@ -8,7 +8,7 @@ Imports Lanveren.BusinessObject.Utilities.Utility
 ''' </summary>
 Public Class Part004Tests
 
-    Private Shared Function NuovaBusf(ByVal menu As CLE__MENU) As CLEHHBUSF
+    Friend Shared Function NuovaBusf(ByVal menu As CLE__MENU) As CLEHHBUSF
         Dim o As Object = Nothing, strErr As String = ""
         Assert.True(CLN__STD.NTSIstanziaDll(menu.App.ServerDir, menu.App.NetDir, "BNHHBUSF", "BEHHBUSF", o, strErr), strErr)
         Dim busf As CLEHHBUSF = o
