@@ -403,11 +403,7 @@ Partial Public Class CLEHHBUSF
             End If
 
             ' LEGGO LO STREAM DELL'XML INTERNO
-            ' The file is decoded with the encoding its XML declaration names, then passed on as UTF-8.
-            Using rdrXml As New System.Xml.XmlTextReader(pathXml)
-                rdrXml.MoveToContent()
-                streamXml = GetUTF8ByteArray(File.ReadAllText(pathXml, rdrXml.Encoding))
-            End Using
+            streamXml = GetUTF8ByteArrayDaFileXml(pathXml)
 
             ' CARICO DA STREAM XML L'OGGETTO XML
             If Not FattElettr_GetObjFattElettrStreamXml(versione, streamXml, objFattElettr, msgErrore) Then
@@ -502,11 +498,7 @@ Partial Public Class CLEHHBUSF
             End If
 
             ' LEGGO LO STREAM DELL'XML INTERNO
-            ' The file is decoded with the encoding its XML declaration names, then passed on as UTF-8.
-            Using rdrXml As New System.Xml.XmlTextReader(pathXml)
-                rdrXml.MoveToContent()
-                streamXml = GetUTF8ByteArray(File.ReadAllText(pathXml, rdrXml.Encoding))
-            End Using
+            streamXml = GetUTF8ByteArrayDaFileXml(pathXml)
 
             ' CARICO DA DOCUMENTO STREAM L'OGGETTO XML
             If Not FattElettr_GetObjFattElettrStreamXml(versione, streamXml, objFattElettr, msgErrore) Then

@@ -292,12 +292,7 @@ Partial Public Class CLEHHBUSF
                 End If
 
                 'Leggo e deserializzo il file della fattura elettronica
-                Dim contentByteFile() As Byte
-                ' The file is decoded with the encoding its XML declaration names, then passed on as UTF-8.
-                Using rdrXml As New System.Xml.XmlTextReader(pathXml)
-                    rdrXml.MoveToContent()
-                    contentByteFile = GetUTF8ByteArray(File.ReadAllText(pathXml, rdrXml.Encoding))
-                End Using
+                Dim contentByteFile() As Byte = GetUTF8ByteArrayDaFileXml(pathXml)
                 If Not Me.FattElettr_GetObjFattElettrStreamXml(versione, contentByteFile, objFattElettr, strErrore) Then
                     Return False
                 End If

@@ -342,11 +342,7 @@ Partial Public Class CLEHHBUSF
                     Return False
                 End If
 
-                ' The file is decoded with the encoding its XML declaration names, then passed on as UTF-8.
-                Using rdrXml As New System.Xml.XmlTextReader(fileArchiviato)
-                    rdrXml.MoveToContent()
-                    streamXml = GetUTF8ByteArray(File.ReadAllText(fileArchiviato, rdrXml.Encoding))
-                End Using
+                streamXml = GetUTF8ByteArrayDaFileXml(fileArchiviato)
 
                 If Not FattElettr_GetObjFattElettrStreamXml(versione, streamXml, objFattElettr, strErrore) Then
                     Return False

@@ -291,11 +291,7 @@ Partial Public Class CLEHHBUSF
                     Return False
                 End If
                 'recupero contenuto file in array di byte
-                ' The file is decoded with the encoding its XML declaration names, then passed on as UTF-8.
-                Using rdrXml As New System.Xml.XmlTextReader(pathFile)
-                    rdrXml.MoveToContent()
-                    contenutoByte = GetUTF8ByteArray(File.ReadAllText(pathFile, rdrXml.Encoding))
-                End Using
+                contenutoByte = GetUTF8ByteArrayDaFileXml(pathFile)
 
                 If Not FattElettr_GetObjFattElettrStreamXml(versioneFE, contenutoByte, objFattElettr, msgErr) Then
                     msgError = msgError & msgErr & vbCrLf

@@ -632,6 +632,17 @@ Partial Public Class CLEHHBUSF
         Return System.Text.Encoding.UTF8.GetBytes(s)
     End Function
 
+    ''' <summary>
+    ''' Reads an XML file as text in the encoding its declaration names (UTF-8 when it names none) and returns that text
+    ''' as UTF-8 bytes, the form ByteArrayToObject reads.
+    ''' </summary>
+    Public Overridable Function GetUTF8ByteArrayDaFileXml(ByVal pathXml As String) As Byte()
+        Using rdrXml As New System.Xml.XmlTextReader(pathXml)
+            rdrXml.MoveToContent()
+            Return GetUTF8ByteArray(File.ReadAllText(pathXml, rdrXml.Encoding))
+        End Using
+    End Function
+
 #End Region
 
 #Region "Metodi relativi al BrowseForFolder"

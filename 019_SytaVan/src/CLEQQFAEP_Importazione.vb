@@ -312,11 +312,7 @@ Partial Public Class CLEQQFAEP
                         End If
 
                         ' stramp memorizzato in formato byte() che contiene la stringa utf-8
-                        ' The file is decoded with the encoding its XML declaration names, then passed on as UTF-8.
-                        Using rdrXml As New System.Xml.XmlTextReader(objFatturaPassiva.pathFile)
-                            rdrXml.MoveToContent()
-                            sStreamXML = ocleBusf.GetUTF8ByteArray(File.ReadAllText(objFatturaPassiva.pathFile, rdrXml.Encoding))
-                        End Using
+                        sStreamXML = ocleBusf.GetUTF8ByteArrayDaFileXml(objFatturaPassiva.pathFile)
                         If Not ocleBusf.FattElettr_GetObjFattElettrStreamXml(versioneFatturaElettronica, sStreamXML, objFattElettr, msgWarningTMP) Then                           ' caricamento da stream Xml in versione standard (1.2) + lista stream-base64
 
                             strWarning = intestazioneLog & intestazioneLogNonImportate & strWarning & vbCrLf & msgWarningTMP

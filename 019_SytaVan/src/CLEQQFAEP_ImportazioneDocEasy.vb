@@ -375,11 +375,7 @@ Partial Public Class CLEQQFAEP
                         End If
                     End If
 
-                    ' The file is decoded with the encoding its XML declaration names, then passed on as UTF-8.
-                    Using rdrXml As New System.Xml.XmlTextReader(doc.PathFile)
-                        rdrXml.MoveToContent()
-                        data = ocleBusf.GetUTF8ByteArray(System.IO.File.ReadAllText(doc.PathFile, rdrXml.Encoding))
-                    End Using
+                    data = ocleBusf.GetUTF8ByteArrayDaFileXml(doc.PathFile)
                     If Not ocleBusf.FattElettr_GetObjFattElettrStreamXml(versioneFE, data, fatturaObj, strErrMsg) Then
                         strWarning = strWarning & vbCrLf & strMsgAggiornamentoLotto & strErrMsg
                         intNumFattScartate = intNumFattScartate + 1
