@@ -1209,18 +1209,19 @@ Nuovo_Random_ii:
 				Dim intEndPos As Integer
 
 				' Only the connection string is upper-cased, so the parameter name must be passed
-				' in upper case. The name is found after a ';' or at the very start of the string,
-				' where the same arithmetic from position 0 gives its value. Example:
-				' "Provider=X;SERVER=srv1;Database=db;" with "SERVER" finds ";SERVER=" at 11, so
-				' start = 11 + 8 = 19. The next ';' is at 23, so the result is Mid(19, 4) =
+				' in upper case. The name is searched after a ';' in the string with a ';' put in
+				' front, so a parameter at the very start is found too; positions in that string are
+				' one more than in the original. Example:
+				' "Provider=X;SERVER=srv1;Database=db;" with "SERVER" finds ";SERVER=" at 12, so
+				' start = 12 + 8 - 1 = 19. The next ';' is at 23, so the result is Mid(19, 4) =
 				' "srv1".
 				intStartPos = InStr(1,
-									UCase(strConnectionString),
+									";" & UCase(strConnectionString),
 									";" & strParametroDaEstrarre & "=")
-				If intStartPos = 0 AndAlso Not UCase(strConnectionString).StartsWith(strParametroDaEstrarre & "=") Then
+				If intStartPos = 0 Then
 					Return ""
 				End If
-				intStartPos += Len(";" & strParametroDaEstrarre & "=")
+				intStartPos += Len(";" & strParametroDaEstrarre & "=") - 1
 				intEndPos = InStr(intStartPos,
 								  UCase(strConnectionString),
 								  ";")
