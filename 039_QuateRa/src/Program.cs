@@ -22,7 +22,7 @@ namespace QuateRa
 
             try
             {
-                if (args != null && args.Length > 0 && args[0].ToString().ToLower() != "/d")
+                if (args != null && args.Length > 0 && args[0].ToString().ToLower() == "/d")
                 {
                     // Direct access: No Security
                     bool bAlternativeConfigFile = false;

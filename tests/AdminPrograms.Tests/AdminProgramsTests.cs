@@ -200,6 +200,35 @@ namespace AdminPrograms.Tests
 			}
 		}
 
+		// 039 IntegraBusDitte: only the direct-mode switch /d skips the login; any other argument opens the login
+		// form first (each form the program opens is closed here, and the first one's name kept).
+		[Fact]
+		public void IntegraBusDitte_ArgumentOtherThanDirectAsksForLogin()
+		{
+			TestDatabase.Crea();
+			ClsException.SetMessaggiArray(true);
+			string aperto = null;
+			Timer timer = new Timer { Interval = 500 };
+			timer.Tick += (s, e) =>
+			{
+				if (Application.OpenForms.Count == 0) return;
+				if (aperto == null) aperto = Application.OpenForms[0].GetType().Name;
+				Application.Exit();
+			};
+			try
+			{
+				timer.Start();
+				Type program = typeof(QuateRa.frmAssociaDitte).Assembly.GetType("QuateRa.Program");
+				TestDatabase.Chiama(program, "Main", new object[] { new[] { "/x" } });
+				Assert.Equal("FrmLogin", aperto);
+			}
+			finally
+			{
+				timer.Dispose();
+				ClsException.GetListaMessaggiErrore(true);
+			}
+		}
+
 		// 039 IntegraBusDitte: frmAssociaDitte links an ERP company to an archive company (BUS_Ditte). The ERP
 		// database is the connection in BUS_Connessioni; its company list is read with that connection's
 		// password, which is keyed on licence data a new database lacks, so the test hands the combo the ERP
