@@ -299,9 +299,9 @@ namespace Lanveren.Model.DB
 
         public static string ToStringSql(this string value)
         {
-            // Wraps in single quotes without doubling inner quotes; null and empty both give ''.
+            // Wraps in single quotes, doubling inner quotes; null and empty both give ''.
             if (!string.IsNullOrEmpty(value))
-                return "'" + value + "'";
+                return "'" + value.Replace("'", "''") + "'";
             else
                 return "''";
         }

@@ -242,6 +242,16 @@ namespace BusinessFile.Tests
 			Assert.Empty(parametri);
 		}
 
+		[Fact]
+		public void MappaturaPrimaNota_CreatedForACompanyWithAQuoteInItsCode()
+		{
+			// As the SDK (058 SDK_CreaMappaturaTipDocPrimaNota) links the ERP's journal entries to the e-invoice category.
+			int codice = NuovaCategoria("Fatture Elettroniche");
+			string errore;
+			Assert.True(Lanveren.Model.DB.QueryCustom.CreaMappaturaTipDocPrimaNota("O'Brien", new List<short> { 7 }, out errore), errore);
+			Assert.Equal(1L, Convert.ToInt64(TestDatabase.Valore(db, "SELECT COUNT(*) FROM BUS_LinkOggettiCategorie WHERE AziendaBusiness = 'O''Brien' AND CodCategoria = " + codice)));
+		}
+
 		private static CorpoTabellaBase CampoTabella(string nome, int posizione, bool chiave)
 		{
 			return new CorpoTabellaBase { Nome = nome, DescrizioneCategoria = nome, Tipo = "A", Lunghezza = 20, Posizione = posizione, ChiavePrimaria = chiave ? "S" : "N",
