@@ -305,8 +305,7 @@ namespace Lanveren.Model.DB
 
                         if (strOperat.Trim().ToUpper() == "IN")
                         {
-                            strValore1Formattato = strValore1Formattato.Replace("'(", "(");
-                            strValore1Formattato = strValore1Formattato.Replace(")'", ")");
+                            strValore1Formattato = "(" + string.Join(",", f.Valore.Trim().TrimStart('(').TrimEnd(')').Split(',').Select(v => tipo.GetFormatoParametroByOperatore(v.Trim()))) + ")";
                         }
                         if (!bFirst)
                         {

@@ -280,6 +280,27 @@ namespace BusinessFile.Tests
 			Assert.Equal("Rossi Spa", riga["Ragione"]);
 		}
 
+		[Fact]
+		public void TabellaBase_FilteredOnAListOfValues()
+		{
+			ClsTabellaBase nuova = new ClsTabellaBase();
+			nuova.TestataTB = new TestaTabellaBase { Descrizione = "Fornitori", CaricamentoAutomaticoDatiInCategorie = "N", Generale = "S", Schedulazione = "N" };
+			nuova.CorpoTB = new List<CorpoTabellaBase> { CampoTabella("Codice", 1, true), CampoTabella("Ragione", 2, false) };
+			nuova.DirittiGruppi = ClsDirittiGruppi.GetDirittiGruppiDaOggetto("T", 0);
+			nuova.DirittiDitta = ClsDirittiDitta.GetDirittiDittaDaOggetto(ClsFramework.CodiceDitta, "T", 0);
+			Assert.True(nuova.CreaTabellaBase(), Messaggi());
+			ClsTabellaBase fornitori = new ClsTabellaBase(ClsTabellaBase.GetTestateTabellaBaseOrderBy("Descrizione").Single(t => t.Descrizione == "Fornitori").Codice.Value);
+			string[] ragioni = { "Rossi Spa", "O'Brien Ltd", "Bianchi Srl" };
+			for (int i = 0; i < ragioni.Length; i++)
+				Assert.True(fornitori.InsertTabDinamicaTabellaBase(fornitori.CorpoTB.Select(c => new ClsValoriCorpoTabellaBase { CorpoTabellaBase = c, Valore = c.Nome == "Codice" ? "F0" + i : ragioni[i] }).ToList(), true) != -1, Messaggi());
+
+			// As the zoom grid filters the table on "in": the values between brackets, separated by commas.
+			ClsFiltroGenerico filtro = new ClsFiltroGenerico { NomeFiltro = "Ragione", Operatore = "in", Tipo = Tipo.GetTipoGenericByLettera("A"), Valore = "(Rossi Spa, O'Brien Ltd)" };
+			DataTable righe = fornitori.GetTabellaBase(false, new List<ClsFiltroGenerico> { filtro });
+			Assert.NotNull(righe);
+			Assert.Equal(new[] { "O'Brien Ltd", "Rossi Spa" }, righe.Rows.Cast<DataRow>().Select(r => Convert.ToString(r["Ragione"])).OrderBy(r => r));
+		}
+
 		// A user put into a new group, the group with rights in the company, as Frm_Gruppo, Frm_AssociazioneGruppoUtenti and
 		// Frm_DirittiGruppiDitta save them; the user is stored through its own save (no password).
 		private static void UtenteDelGruppo(string login, string gruppo)
