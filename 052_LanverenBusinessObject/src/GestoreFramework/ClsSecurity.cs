@@ -693,6 +693,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     UtentepasswordMd5 = CreateMD5(UtentepasswordMd5);
                     if (!passwordMd5.ToLower().Equals(UtentepasswordMd5))
                     {
+                        passworddb = string.Empty;
                         errore = "La password inserita non è corretta";
                         ClsException.GestException(errore, enumErrorType.ERRORE, "ValidaLoginByMD5");
                         return false;
@@ -709,6 +710,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             }
             catch (Exception ex)
             {
+                passworddb = string.Empty;
                 errore = "Errore. Eccezione: " + ex.ToString();
                 ClsException.GestException(errore, enumErrorType.ERRORE, "ValidaLoginByMD5");
                 return false;
