@@ -183,11 +183,12 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     {
                         SmtpServer.UseDefaultCredentials = false;
                         SmtpServer.Credentials = new System.Net.NetworkCredential(Parametri.SmtpUsername, Parametri.SmtpPassword);
+                        SmtpServer.EnableSsl = true;
                     }
                     int Porta;
-                    // A missing or non-numeric port keeps SmtpClient's default port. Only port 587
-                    // turns SSL on, which SmtpClient carries out as STARTTLS; any other port sends
-                    // without encryption.
+                    // A missing or non-numeric port keeps SmtpClient's default port. A username or
+                    // port 587 turns SSL on, which SmtpClient carries out as STARTTLS; otherwise the
+                    // mail is sent without encryption.
                     if (!string.IsNullOrEmpty(Parametri.SmtpPorta) && Int32.TryParse(Parametri.SmtpPorta, out Porta))
                     {
                         if (Porta == 587)

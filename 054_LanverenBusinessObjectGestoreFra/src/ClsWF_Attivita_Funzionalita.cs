@@ -561,9 +561,9 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 }
 
                 // The SMTP client is configured from the parameter record: default credentials
-                // unless a username is set, and SSL switched on only when the configured port is
-                // exactly 587; any other port, or a port string that does not parse as an integer,
-                // leaves SSL off and, when unparsable, keeps the client's default port.
+                // unless a username is set, and SSL switched on when a username is set or the
+                // configured port is exactly 587; a port string that does not parse as an integer
+                // keeps the client's default port.
                 using (SmtpClient client = new SmtpClient(parmObj.SmtpHost))
                 {
                     client.EnableSsl = false;
@@ -572,6 +572,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     {
                         client.UseDefaultCredentials = false;
                         client.Credentials = new System.Net.NetworkCredential(parmObj.SmtpUsername, parmObj.SmtpPassword);
+                        client.EnableSsl = true;
                     }
                     int intPorta;
                     if (!string.IsNullOrEmpty(parmObj.SmtpPorta))

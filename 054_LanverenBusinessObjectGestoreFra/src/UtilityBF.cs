@@ -224,11 +224,12 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     {
                         smtpClient.UseDefaultCredentials = false;//set your server credentials
                         smtpClient.Credentials = new System.Net.NetworkCredential(par.SmtpUsername, par.SmtpPassword);
+                        smtpClient.EnableSsl = true;
                     }
 
                     int p;
                     // When SmtpPorta is empty or not numeric, the client's default port stays. SSL
-                    // is switched on only for 587.
+                    // is switched on for 587 and whenever SmtpUsername is set.
                     if (!string.IsNullOrEmpty(par.SmtpPorta) && int.TryParse(par.SmtpPorta, out p))
                     {
                         if (p == 587)
