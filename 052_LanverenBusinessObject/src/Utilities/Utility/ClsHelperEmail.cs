@@ -57,18 +57,20 @@ namespace Lanveren.BusinessObject.Utilities.Utility
                         // A username alone is enough to switch to explicit credentials. A null or
                         // empty password is passed on as given.
                         smtp.Credentials = new System.Net.NetworkCredential(SmtpUsername, SmtpPassword);
+                        smtp.EnableSsl = true;
                     }
 
 
                     int porta;
                     // If the port is empty or not a number, it is ignored without an error and
-                    // SmtpClient keeps its default port, 25. In that case SSL stays off.
+                    // SmtpClient keeps its default port, 25. In that case SSL stays off unless a
+                    // username is set.
                     if (!string.IsNullOrEmpty(SmtpPorta))
                     {
                         if (int.TryParse(SmtpPorta, out porta))
                         {
-                            // Only port 587 turns SSL on. Any other port, 465 included, is sent
-                            // without SSL.
+                            // Port 587 turns SSL on, as a username does. Any other port, 465
+                            // included, is sent without SSL when there is no username.
                             if (porta == 587)
                             {
                                 smtp.EnableSsl = true;
@@ -147,6 +149,7 @@ namespace Lanveren.BusinessObject.Utilities.Utility
                     {
                         smtp.UseDefaultCredentials = false;
                         smtp.Credentials = new System.Net.NetworkCredential(SmtpUsername, SmtpPassword);
+                        smtp.EnableSsl = true;
                     }
 
                     int porta;
