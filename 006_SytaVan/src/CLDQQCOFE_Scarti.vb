@@ -356,7 +356,8 @@ Partial Public Class CLDQQCOFE
     ''' <summary>
     ''' Rebuilds the rejected list for run instid in three steps on dbConn. First it removes rejects
     ''' that are now present in LANBERIA_FE_Ricerca. Then it inserts as E099 every document in the
-    ''' ranges that is neither imported, nor already rejected, nor already in LANBERIA_FE_TestMag.
+    ''' ranges and in the new-numbering date filter that is neither imported, nor already rejected,
+    ''' nor already in LANBERIA_FE_TestMag.
     ''' Finally it loads the run's rejects into ds. Running it again on the same run adds no
     ''' duplicates.
     ''' </summary>
@@ -540,6 +541,8 @@ vbCrLf & "       And TM.tm_proforma <> 'S' " & vbCrLf
                 vbCrLf & "               )" &
                 vbCrLf & "           )" &
                 vbCrLf
+            ' The caller's new-numbering date filter, on the TM alias.
+            strSQL &= sqlSelectNuovaNumerazione & vbCrLf
 
             strSQL = strSQL &
                 "   ) DocMag" &

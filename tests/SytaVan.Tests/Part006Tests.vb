@@ -255,6 +255,18 @@ Public Class Part006Tests
         frm.Close()
     End Sub
 
+    ' The rejects of a search with the new numbering from 11 March: invoice 20 of the 10th is left out, invoice 21 of
+    ' the 12th, neither imported nor rejected, is recorded as E099.
+    <Fact>
+    Public Sub Cofe_ScartiDallaDataNuovaNumerazione()
+        FattureDaImportare()
+        Dim cld = Apri(NuovoMenu()).oCleCofe.oCldCofe
+        Dim ds As New DataSet
+        Assert.True(cld.ApriScarti(1, Ditta, "A", 2026, "", "ZZZ", 0, 999999999, 0, 999999999, #3/1/2026#, #3/31/2026#, " And  ( f.tm_datdoc >= '20260311'   ) ", ds, cld.ApriDB(CLE__APP.DBTIPO.BD)))
+        Assert.Equal({21}, ds.Tables(CLDQQCOFE.DT_IMPORT_SCARTI).Rows.Cast(Of DataRow).Select(Function(r) CInt(r("ic_numdoc"))).ToArray)
+        Assert.StartsWith("E099", CStr(ds.Tables(CLDQQCOFE.DT_IMPORT_SCARTI).Rows(0)("ic_ScartoDesc")))
+    End Sub
+
     ' Generating the XML (Simulazione from the toolbar) of the imported invoice: the run stops at Business File's
     ' e-invoice module check (it stays); behind it, the invoice the console built is written as the FatturaPA file.
     <Fact>
