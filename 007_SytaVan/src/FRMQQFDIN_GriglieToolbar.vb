@@ -33,6 +33,7 @@ Partial Public Class FRMQQFDIN
 			' The panel's first control is taken to be the delivery note form that owns the
 			' toolbar and dsBoll.
 			form = pnVeboll.Controls(0)
+			Dim bModificheAperte As Boolean = form.dsBoll.HasChanges() OrElse form.oCleBoll.bHasChangesET
 
 			Dim datadoc As Date = NTSCDate(grvDDT.NTSGetCurrentDataRow.Item("tm_datdoc"))
 			Dim datapar As Date = NTSCDate(grvDDT.NTSGetCurrentDataRow.Item("tm_datpar"))
@@ -104,10 +105,12 @@ Partial Public Class FRMQQFDIN
 				Next
 			End If
 
-			' Accepting the changes and resetting bHasChangesET keeps this status reset from
-			' marking the delivery note as modified.
-			form.dsBoll.AcceptChanges()
-			form.oCleBoll.bHasChangesET = False
+			' When there were no edits before the reset, accepting the changes and resetting
+			' bHasChangesET keeps this status reset from marking the delivery note as modified.
+			If Not bModificheAperte Then
+				form.dsBoll.AcceptChanges()
+				form.oCleBoll.bHasChangesET = False
+			End If
 
 		Catch ex As Exception
 			CLN__STD.GestErr(ex, Me, "")
