@@ -75,9 +75,9 @@ namespace SelmeNix
 		/// </summary>
 		private void LoadConfiguration(string codiceDittaImprInf)
 		{
-			// The company code is reset on every load, and the other settings are overwritten only
+			// The company code is set on every load, and the other settings are overwritten only
 			// when their conditions hold, so a reused instance can keep earlier values.
-			this.CodiceDitta = "";
+			this.CodiceDitta = codiceDittaImprInf;
 			ClsFE_Parametri identificativoSdi = ClsFE_Parametri.GetByPk(codiceDittaImprInf);
 			if (identificativoSdi != null)
 			{

@@ -4,6 +4,7 @@ using System.Diagnostics;
 using System.IO;
 using System.Reflection;
 using System.Text;
+using Lanveren.BusinessObject.GestoreFramework;
 using SelmeNix;
 using WelreNia.Json;
 using Xunit;
@@ -70,6 +71,34 @@ namespace Sdk.Tests
             }
             finally
             {
+                SdkDatabase.Utente(string.Empty, null);
+            }
+        }
+
+        // The API key cached for a company (its file named by the MD5 of the company code) is the one the login hands on.
+        [Fact]
+        public void ChiaveApiLettaDalFileDellaDitta()
+        {
+            string db = SdkDatabase.Crea("SdkDocEasy");
+            SdkDatabase.Utente("Admin", "DEFAULT");
+            string file = Path.Combine(ClsFramework.PATH_LOCAL_USER, ClsSecurity.CreateMD5("AZ2") + "_ApiKey.txt");
+            try
+            {
+                SdkDatabase.Valore(db, "UPDATE Parametri SET urlWsDocEasyApi = @u", new SqlParameter("@u", "http://127.0.0.1:" + Porta));
+                SdkDatabase.Valore(db, "INSERT INTO FE_Parametri (DittaZalveNix) VALUES (@d)", new SqlParameter("@d", "AZ2"));
+                SdkDatabase.Valore(db, "INSERT INTO AS_ZalveNix_AnagrafiDitte (Codice, TitContab_PartitaIva) VALUES (@d, @p)",
+                    new SqlParameter("@d", "AZ2"), new SqlParameter("@p", "09876543210"));
+                File.WriteAllText(file, "APIKEY|chiave.az2|segreto.az2");
+
+                doceasy client = new doceasy();
+                Chiama(client, "LoadConfiguration", new object[] { "AZ2" });
+                object[] login = { null, null };
+                Assert.True((bool)Chiama(client, "LoginApiDocEasy", login), (string)login[1]);
+                Assert.Equal("APIKEY|chiave.az2|segreto.az2|09876543210", login[0]);
+            }
+            finally
+            {
+                File.Delete(file);
                 SdkDatabase.Utente(string.Empty, null);
             }
         }
