@@ -186,22 +186,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     }
                 }
                                 
-                // Second pass: both series and register wildcarded with "*". It runs before the
-                // series-only match, so a full wildcard link beats a partial one.
-                listLink = new BUS_LinkOggettiCategorie_Collection();
-                if (BUS_LinkOggettiCategorie.GetFascicoloAutomatico(par_aziendaBusiness, par_CodOggetto, par_tipologiaOggetto, "*", "*", out listLink))
-                {
-                    foreach (BUS_LinkOggettiCategorie item in listLink)
-                    {
-                        if (item.FascicoloAutomatico == "S" || item.FascicoliAutomaticiContabilizzazione == "S")
-                        {                            
-                            if (SetValue(par_aziendaBusiness, ListCampiValoreChiave, ref idwmt_Codice, ref TabellaGestionale, ref FiltroWhere, ref bFascicoliAutomaticiContabilizzazione, ref errore, item))
-                                return true;
-                        }
-                    }
-                }
-
-                // Third pass: exact series, any register.
+                // Second pass: exact series, any register.
                 listLink = new BUS_LinkOggettiCategorie_Collection();
                 if (BUS_LinkOggettiCategorie.GetFascicoloAutomatico(par_aziendaBusiness, par_CodOggetto, par_tipologiaOggetto, par_serie, "*", out listLink))
                 {
@@ -215,9 +200,24 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     }
                 }
 
-                // Fourth pass: any series, exact register.
+                // Third pass: any series, exact register.
                 listLink = new BUS_LinkOggettiCategorie_Collection();
                 if (BUS_LinkOggettiCategorie.GetFascicoloAutomatico(par_aziendaBusiness, par_CodOggetto, par_tipologiaOggetto, "*", par_registro, out listLink))
+                {
+                    foreach (BUS_LinkOggettiCategorie item in listLink)
+                    {
+                        if (item.FascicoloAutomatico == "S" || item.FascicoliAutomaticiContabilizzazione == "S")
+                        {                            
+                            if (SetValue(par_aziendaBusiness, ListCampiValoreChiave, ref idwmt_Codice, ref TabellaGestionale, ref FiltroWhere, ref bFascicoliAutomaticiContabilizzazione, ref errore, item))
+                                return true;
+                        }
+                    }
+                }
+
+                // Fourth pass: both series and register wildcarded with "*", so a partial link
+                // beats the full wildcard one.
+                listLink = new BUS_LinkOggettiCategorie_Collection();
+                if (BUS_LinkOggettiCategorie.GetFascicoloAutomatico(par_aziendaBusiness, par_CodOggetto, par_tipologiaOggetto, "*", "*", out listLink))
                 {
                     foreach (BUS_LinkOggettiCategorie item in listLink)
                     {

@@ -144,5 +144,19 @@ namespace Sdk.Tests
             Dictionary<int, List<int>> trovati = bus.GetRicercaDocumenti(false);
             Assert.Equal(new[] { id }, trovati[_categoria].ToArray());
         }
+
+        // Automatic filing of an order of series A, register R1, whose object has a link for any series and register
+        // and one for series A: the series' own link (its ERP table) is the one taken.
+        [Fact]
+        public void Fascicolazione_IlLegameDellaSerieVinceSuQuelloGenerico()
+        {
+            SdkDatabase.Valore(_db, "INSERT INTO BUS_LinkOggettiCategorie (AziendaBusiness, CodOggetto, TipologiaOggetto, Serie, Registro, CodCategoria, ProgressivoTipo, TabellaGestionale, FiltroWhere, FascicoloAutomatico) " +
+                "VALUES ('AZ1', 'ORDINI', 'O', '*', '*', @c, 2, 'testord', '', 'S'), ('AZ1', 'ORDINI', 'O', 'A', '*', @c, 3, 'testord_a', '', 'S')", new SqlParameter("@c", _categoria));
+            int wmt;
+            string tabella, filtro;
+            bool contabilizzazione;
+            Assert.True(ClsBUSLinkOggettiCategorie.FascicolazioneAutomaticaPossibile("AZ1", "ORDINI", "O", "A", "R1", null, out wmt, out tabella, out filtro, out contabilizzazione), Messaggi());
+            Assert.Equal("testord_a", tabella);
+        }
     }
 }
