@@ -59,7 +59,8 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 {
                     foreach (var c in _corpoCategoria)
                     {
-                        lstIdCat.Add(Convert.ToInt32(c.CodGruppo));
+                        if (c.CodTabella == iCodiceTabellaBase)
+                            lstIdCat.Add(Convert.ToInt32(c.CodGruppo));
                     }
                     // Each group code is listed once, in order of first appearance.
                     var lstGruppiOggetti = lstIdCat.Distinct();

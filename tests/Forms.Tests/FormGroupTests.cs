@@ -179,6 +179,18 @@ namespace Forms.Tests
 			Assert.DoesNotContain(Campo<ClsCategoria>(form, "clsCat").CorpoCAT, c => c.CodTabella == 1);
 		}
 
+		// B. The groups Frm_SceltaCampiPerCategoria offers for the base table Articoli: that of its own field in the category
+		// (0), not the second group of the other table Clienti (1).
+		[Fact]
+		public void B_SceltaCampiPerCategoria_GruppiDellaSolaTabellaScelta()
+		{
+			Valore("INSERT INTO Tabelle (Codice, Descrizione, CaricamentoAutomaticoDatiInCategorie, Generale) VALUES (1, 'Articoli', 'N', 'S'), (2, 'Clienti', 'N', 'S')");
+			ClsCategoria cat = new ClsCategoria { CorpoCAT = new List<CorpoCategoria> {
+				new CorpoCategoria { Nome = "Articoli!Codice_0", CodTabella = 1, CodGruppo = 0 }, new CorpoCategoria { Nome = "Clienti!Codice_0", CodTabella = 2, CodGruppo = 0 },
+				new CorpoCategoria { Nome = "Clienti!Codice_1", CodTabella = 2, CodGruppo = 1 }, new CorpoCategoria { Nome = "E!Note", CampoAggiuntivo = true } } };
+			Assert.Equal(new[] { 0 }, cat.DistinctGruppiByTabellaBase(1).Select(g => g.Codice));
+		}
+
 		// B. A category's new-document notice whose address is cleared is not stored; the save is not reported as done.
 		[Fact]
 		public void B_CampiNotifiche_ANoticeNotStoredIsNotReportedAsSaved()
