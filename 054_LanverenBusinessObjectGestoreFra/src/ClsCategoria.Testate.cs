@@ -353,9 +353,9 @@ namespace Lanveren.BusinessObject.GestoreFramework
 
         /// <summary>
         /// The checks run from most to least blocking. Records in closed or signed lots always
-        /// block deletion. Barcode-deposit use and existing records block it unless the matching
-        /// flag allows them. On success pathBase holds the base folder for indexed files. On every
-        /// failure it is left empty or holds whatever the folder lookup wrote.
+        /// block deletion. Records in open lots, barcode-deposit use and existing records block it
+        /// unless the matching flag allows them. On success pathBase holds the base folder for
+        /// indexed files. On every failure it is left empty or holds whatever the folder lookup wrote.
         /// </summary>
         public bool ValidaEliminazioneCategoria(bool bCancellareLottiAperti, bool bCancellaCatPerArchiviazioneBarcodeGenerici, bool bCancellaRecordCategoria, out string pathBase)
         {
@@ -391,6 +391,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     if (!bCancellareLottiAperti)
                     {
                         ClsException.GestException("ATTENZIONE: la categoria che si intende cancellare possiede dei record collegati a lotti aperti.", enumErrorType.ERRORE, "ValidaEliminazioneCategoria");
+                        return false;
                     }
                 }
 

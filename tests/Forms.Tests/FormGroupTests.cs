@@ -67,6 +67,29 @@ namespace Forms.Tests
 			Assert.IsType<DBNull>(Valore("SELECT OBJECT_ID('P_Preventivi')"));
 		}
 
+		// B. A category with a row in an open preservation lot: Elimina on Frm_Categorie (Yes, the user's password), which keeps
+		// open lots, is refused; the category and the lot's row stay.
+		[Fact]
+		public void B_Categorie_NonEliminaUnaCategoriaInUnLottoAperto()
+		{
+			ClsCategoria cat = new ClsCategoria { TestataCAT = new TestaCategoria { Descrizione = "Preventivi", TipoProtocollo = "", SerieProtocollo = "" },
+				UtenteVisibilita = ClsUtenteVisibilita.GetUtenteVisibilita(0), BarcodeMappatura = ClsBarcodeMappatura.GetBarcodeMappatura(0) };
+			cat.CorpoCAT = new List<CorpoCategoria> { new CorpoCategoria { Nome = "Cliente", Descrizione = "Cliente", Tipo = "A", Lunghezza = 50, Posizione = 1,
+				Visibile = true, NumCampo = 0, CodCampo = 0, CodGruppo = 0, CodTabella = 0, CodCategoria = 0, ValDefault = "" } };
+			Assert.True(cat.SalvaCategoria(ClsStrutture.enumOperazione.Nuovo), Messaggi());
+			int codice = Convert.ToInt32(Valore("SELECT Codice FROM TestataProspettiva WHERE Descrizione = 'Preventivi'"));
+			Valore("INSERT INTO AS_Lotti_Testata (Codice, CodiceDitta, Stato) VALUES (1, 'DEFAULT', 'A')");
+			Valore("INSERT INTO AS_Lotti_Corpo (CodLotto, CodCategoria, CodCampo) VALUES (1, @c, 1)", new SqlParameter("@c", codice));
+			Assert.True(ClsParametri.setPathBaseFileIndicizzati(System.IO.Path.GetTempPath()));
+			Frm_Categorie form = Apri<Frm_Categorie>("rdmImpostazioniCategorieStruttura");
+			Campo<RadDropDownList>(form, "cmbCategoria").SelectedValue = codice;
+			Dialogo<frm_Messaggio_Custom>(f => ((Button)f.AcceptButton).PerformClick());
+			Dialogo<Frm_RichiediPassword>(f => Esegui(f, "btnOk_Click"));
+			Esegui(form, "btnEliminaCategoria_Click");
+			Assert.True(1 == Convert.ToInt32(Valore("SELECT COUNT(*) FROM TestataProspettiva WHERE Codice = " + codice)), Messaggi());
+			Assert.Equal(1, Convert.ToInt32(Valore("SELECT COUNT(*) FROM AS_Lotti_Corpo WHERE CodLotto = 1")));
+		}
+
 		// C. Settings: the barcode archiving parameters entered in Frm_ParametriBarcode are saved to Barcode_Parametri.
 		[Fact]
 		public void C_ParametriBarcode_SavesTheParameters()
