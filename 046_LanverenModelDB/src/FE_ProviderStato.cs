@@ -173,7 +173,7 @@ namespace Lanveren.Model.DB
 
                         try
                         {
-                            Coll.TotaleRighePerPaginazione = 0;
+                            Coll.TotaleRighePerPaginazione = (int)rd["totaleRigheQuery"];
                         }
                         catch
                         {

@@ -167,7 +167,7 @@ namespace Lanveren.Model.DB
 							totalCountGet=false;
 				  			try
 				  			{
-				  				result.TotaleRighePerPaginazione = 0;
+				  				result.TotaleRighePerPaginazione = (int)rd["totaleRigheQuery"];
 				  			}
 				  			catch
 				  			{

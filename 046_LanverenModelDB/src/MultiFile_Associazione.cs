@@ -269,14 +269,14 @@ namespace Lanveren.Model.DB
 				rd = cmd.ExecuteReader();
 				while (rd.Read())
 				{
-					// On the first row the paging total is set to 0, so it stays 0 whether or not
-					// rows come back.
+					// On the first row the paging total is read from the paged query's
+					// totaleRigheQuery; a plain query has no such column and the total stays 0.
 					if (primavolta == true)
 					{
 						primavolta = false;
 						try
 						{	
-							myMultiFile_AssociazioneCollection.TotaleRighePerPaginazione = 0;
+							myMultiFile_AssociazioneCollection.TotaleRighePerPaginazione = (int)rd["totaleRigheQuery"];
 						}
 						catch
 						{

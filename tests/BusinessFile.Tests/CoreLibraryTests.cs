@@ -4,11 +4,12 @@ using System.Data.SqlClient;
 using System.IO;
 using Lanveren.BusinessObject.Utilities.Utility;
 using Lanveren.Model.DB;
+using MainProgram.Tests;
 using Xunit;
 
 namespace BusinessFile.Tests
 {
-	// Logic of the core library (046 data layer, 062 helpers) that needs no database.
+	// Logic of the core library (046 data layer, 062 helpers); the last cases read and write a database of their own.
 	public class CoreLibraryTests
 	{
 		[Fact]
@@ -148,6 +149,25 @@ namespace BusinessFile.Tests
 			{
 				File.Delete(file);
 			}
+		}
+
+		[Fact]
+		public void GetCollectionPaged_ReadsTheTotalRowCount()
+		{
+			// Three rows in each table, read as pages of two: the page holds two, the total for the pager is three.
+			TestDatabase.Crea();
+			for (int i = 1; i <= 3; i++)
+			{
+				new FE_ProviderStato { IdProvider = 1, CodiceStatoProvider = "S" + i, IdStatoBF = "B" }.Insert();
+				new FileNonVisibiliVisualizzatore { ID_FileNonVisibiliVisualizzatore = i, Descrizione = "F" + i, Estensione = "x" + i }.Insert();
+				new MultiFile_Associazione { IdAssociazione = i, CodiceCategoria = 1, ValoreKeyTabBase = "K" + i }.Insert();
+			}
+			FE_ProviderStato_Collection stati = new FE_ProviderStato_Query().GetCollectionPaged(1, 2, "CodiceStatoProvider");
+			FileNonVisibiliVisualizzatore_Collection file = new FileNonVisibiliVisualizzatore_Query().GetCollectionPaged(1, 2, "Descrizione");
+			MultiFile_Associazione_Collection associazioni = new MultiFile_Associazione_Query().GetCollectionPaged(1, 2, "IdAssociazione");
+			Assert.Equal(new[] { 2, 3 }, new[] { stati.Count, stati.TotaleRighePerPaginazione });
+			Assert.Equal(new[] { 2, 3 }, new[] { file.Count, file.TotaleRighePerPaginazione });
+			Assert.Equal(new[] { 2, 3 }, new[] { associazioni.Count, associazioni.TotaleRighePerPaginazione });
 		}
 	}
 }
