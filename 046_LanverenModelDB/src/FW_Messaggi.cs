@@ -504,9 +504,9 @@ WHERE IdMessaggio = @IdMessaggio";
 				return false;
 			}
 
-			if ( TnetSql.ExecuteReader( "SELECT top 1 1 FROM FW_Messaggi WHERE IdMessaggio = '" + TnetExtensions.ToDoppiApici( Convert.ToString( IdMessaggio ) ) + "' " ).Rows.Count > 0)
+			if ( TnetSql.ExecuteReader( "SELECT top 1 1 FROM FW_FunzioniAccessoRapido WHERE IdMessaggio = '" + TnetExtensions.ToDoppiApici( Convert.ToString( IdMessaggio ) ) + "' " ).Rows.Count > 0)
 			{
-				this.TabBloccaCancella = "FW_Messaggi";
+				this.TabBloccaCancella = "FW_FunzioniAccessoRapido";
 				return false;
 			}
 

@@ -169,5 +169,14 @@ namespace BusinessFile.Tests
 			Assert.Equal(new[] { 2, 3 }, new[] { file.Count, file.TotaleRighePerPaginazione });
 			Assert.Equal(new[] { 2, 3 }, new[] { associazioni.Count, associazioni.TotaleRighePerPaginazione });
 		}
+
+		[Fact]
+		public void FW_Messaggi_Cancellabile_SavedMessageWithoutLanguageRows()
+		{
+			TestDatabase.Crea();
+			FW_Messaggi messaggio = new FW_Messaggi { IdMessaggio = System.Guid.NewGuid(), Testo = "Testo" };
+			messaggio.Save();
+			Assert.True(messaggio.Cancellabile(), messaggio.TabBloccaCancella);
+		}
 	}
 }
