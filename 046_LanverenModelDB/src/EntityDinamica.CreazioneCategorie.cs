@@ -213,7 +213,7 @@ namespace Lanveren.Model.DB
                                 {
                                     sqlcampi = sqlcampi + "[" + EscapeNomeOggetto(istr.Nome) + "]" + CostruisciTipo(istr.Tipo, istr.Lunghezza) + CostruisciObbligatorio(istr.Obbligatorio) + ",";
                                     if (istr.ChiavePrimaria.Equals("S"))
-                                        sqlchiave = sqlchiave + "[" + EscapeNomeOggetto(istr.Descrizione) + "] ASC,";
+                                        sqlchiave = sqlchiave + "[" + EscapeNomeOggetto(istr.Nome) + "] ASC,";
                                     if (istr.ValDefault != null)
                                     {
                                         tipo = Tipo.GetTipoGenericByLettera(istr.Tipo);
@@ -224,8 +224,8 @@ namespace Lanveren.Model.DB
                                 if (sqlchiave != string.Empty)
                                 {
                                     sqlchiave = sqlchiave.TrimEnd(',');
-                                    sqlDefault = "CONSTRAINT [dbo].[" + EscapeNomeOggetto(ClsStrutture.Prefisso.P_.ToString() + recordTestataProspettiva.Descrizione) + "]ASC, CONSTRAINT [" + EscapeNomeOggetto("PK_" + ClsStrutture.Prefisso.P_.ToString() + recordTestataProspettiva.Descrizione) + "] PRIMARY KEY CLUSTERED (" + Environment.NewLine + sqlchiave +
-                                                  ") ON [PRIMARY]) ON [PRIMARY]";
+                                    sqlDefault = "CONSTRAINT [" + EscapeNomeOggetto("PK_" + ClsStrutture.Prefisso.P_.ToString() + recordTestataProspettiva.Descrizione) + "] PRIMARY KEY CLUSTERED (" + Environment.NewLine + sqlchiave +
+                                                  ") ON [PRIMARY]";
                                 }
                                 else
                                     errore = errore + "Lo script per la costruzione della chiave è vuoto";

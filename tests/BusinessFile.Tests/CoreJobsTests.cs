@@ -21,6 +21,7 @@ using Org.BouncyCastle.Security;
 using Org.BouncyCastle.X509;
 using Xunit;
 using static Lanveren.BusinessObject.Utilities.Utility.ClsStrutture;
+using Db = Lanveren.Model.DB;
 
 namespace BusinessFile.Tests
 {
@@ -378,6 +379,20 @@ namespace BusinessFile.Tests
 			Assert.True(new ClsRecent().GetRecent("Admin", "frm_RicercaDocumenti", out larghezza, out altezza));
 			Assert.Equal(800, larghezza);
 			Assert.Equal(600, altezza);
+		}
+
+		// 046 EntityDinamica.CreaNuovaCategoriaOld: header, fields and the table with its key, in one transaction.
+		[Fact]
+		public void CategoriaOld_CreatedWithItsKeyField()
+		{
+			Db.TestataProspettiva testata = new Db.TestataProspettiva { Codice = 50, Descrizione = "Preventivi" };
+			List<Db.StrutturaProspettive> campi = new List<Db.StrutturaProspettive> {
+				new Db.StrutturaProspettive { Nome = "Numero", Descrizione = "Numero preventivo", Tipo = "A", Lunghezza = 20, ChiavePrimaria = "S", Obbligatorio = "S" },
+				new Db.StrutturaProspettive { Nome = "Cliente", Descrizione = "Cliente", Tipo = "A", Lunghezza = 50, ChiavePrimaria = "N", Obbligatorio = "N" } };
+			string errore;
+			Assert.True(Db.EntityDinamica.CreaNuovaCategoriaOld(testata, campi, new List<Db.DirittiGruppi>(), new List<Db.DirittiDitta>(),
+				new List<Db.RegolaNomeFile>(), new List<Db.UtenteVisibilita>(), out errore, null), errore);
+			Assert.Equal(1L, Convert.ToInt64(TestDatabase.Valore(db, "SELECT COUNT(*) FROM sys.tables WHERE name = 'P_Preventivi'")));
 		}
 
 		// 053 ClsDigitalSign: a signed XML counts as signed only while its signature verifies.
