@@ -2680,13 +2680,13 @@ namespace Lanveren.Model.DB
 				CampiTmp = GetDatiInTableTmp("select  *  FROM   AS_Lotti_Corpo "
 					, nomeTabellatmp, sqlDeleteTMP);
 				TnetSql.ExecuteNonQuery(
-					" insert into AS _Lotti_Corpo (" + string.Join(",", CampiTmp.ToArray()) + ")  SELECT tmpBackUpRestore.*  FROM            tmpBackUpRestore LEFT OUTER JOIN AS_Lotti_Testata  ON tmpBackUpRestore.Codice = AS_Lotti_Testata.Codice where  AS_Lotti_Testata.Codice is null");
+					" insert into AS_Lotti_Corpo (" + string.Join(",", CampiTmp.ToArray()) + ")  SELECT tmpBackUpRestore.*  FROM            tmpBackUpRestore LEFT OUTER JOIN AS_Lotti_Corpo  ON tmpBackUpRestore.CodLotto = AS_Lotti_Corpo.CodLotto and   tmpBackUpRestore.CodCategoria = AS_Lotti_Corpo.CodCategoria  and tmpBackUpRestore.CodCampo = AS_Lotti_Corpo.CodCampo  where  AS_Lotti_Corpo.CodLotto is null");
 				dstArrayCampiTmpAggiornamento = CampiTmp.Select(x => string.Format("{0}={1}.{0}",
 					x.ToString(), nomeTabellatmp)).ToList();
 				TnetSql.ExecuteNonQuery(
-					" UPDATE  AS_Lotti_Testata SET " + string.Join(",", dstArrayCampiTmpAggiornamento.ToArray()) +
+					" UPDATE  AS_Lotti_Corpo SET " + string.Join(",", dstArrayCampiTmpAggiornamento.ToArray()) +
 					"FROM ( select " + nomeTabellatmp + ".* FROM " + nomeTabellatmp + " )  " + nomeTabellatmp + " " +
-					" where  " + nomeTabellatmp + ".Codice = AS_Lotti_Testata.Codice "
+					" where  " + nomeTabellatmp + ".CodLotto = AS_Lotti_Corpo.CodLotto and   " + nomeTabellatmp + ".CodCategoria = AS_Lotti_Corpo.CodCategoria  and " + nomeTabellatmp + ".CodCampo = AS_Lotti_Corpo.CodCampo  "
 				);
 
 				return true;

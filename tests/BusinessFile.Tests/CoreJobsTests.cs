@@ -395,6 +395,28 @@ namespace BusinessFile.Tests
 			Assert.Equal(1L, Convert.ToInt64(TestDatabase.Valore(db, "SELECT COUNT(*) FROM sys.tables WHERE name = 'P_Preventivi'")));
 		}
 
+		// 046 BackUpStorico.RestoreLotti: the lots of the historic database (here the test's first one) into a new one.
+		[Fact]
+		public void RestoreLotti_BringsBackTheLotBodies()
+		{
+			TestDatabase.Valore(db, "INSERT INTO AS_Lotti_Testata (Codice, CodiceDitta, Stato) VALUES (7, 'DEFAULT', 'F')");
+			TestDatabase.Valore(db, "INSERT INTO AS_Lotti_Corpo (CodLotto, CodCategoria, CodCampo) VALUES (7, 3, 1)");
+			TestDatabase.Valore(db, "INSERT INTO AS_Lotti_Corpo (CodLotto, CodCategoria, CodCampo) VALUES (7, 3, 2)");
+			string nuovo = TestDatabase.Crea();
+			TnetSql._strConnBackUp = "Data Source=" + TestDatabase.Server + ";Initial Catalog=" + db + ";User ID=" + TestDatabase.Utente + ";Password=" + TestDatabase.Password;
+			string errore;
+			try
+			{
+				Assert.True(Db.BackUpStorico.RestoreLotti(out errore), errore);
+			}
+			finally
+			{
+				TnetSql._strConnBackUp = null;
+			}
+			Assert.Equal(1L, Convert.ToInt64(TestDatabase.Valore(nuovo, "SELECT COUNT(*) FROM AS_Lotti_Testata WHERE Codice = 7")));
+			Assert.Equal(2L, Convert.ToInt64(TestDatabase.Valore(nuovo, "SELECT COUNT(*) FROM AS_Lotti_Corpo WHERE CodLotto = 7")));
+		}
+
 		// 053 ClsDigitalSign: a signed XML counts as signed only while its signature verifies.
 		[Fact]
 		public void ChekFileFirmatoXML_RefusesAFileChangedAfterSigning()
