@@ -151,7 +151,7 @@ namespace Lanveren.Model.DB
             StrutturaProspettive_Collection sps = StrutturaProspettive.GetByCodice(idCategoria);
             string struttura = string.Empty;
 
-            string select = "SELECT DataUltimaModifica";
+            string select = "SELECT MAX(DataUltimaModifica)";
             string from = "  FROM [" + ClsStrutture.Prefisso.DATIDINAMICI + QuotaNome(item.Descrizione) + "]";
             string where = string.Empty;
             if (lstFiltri != null && lstFiltri.Count > 0)

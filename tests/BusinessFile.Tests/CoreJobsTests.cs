@@ -417,6 +417,22 @@ namespace BusinessFile.Tests
 			Assert.Equal(2L, Convert.ToInt64(TestDatabase.Valore(nuovo, "SELECT COUNT(*) FROM AS_Lotti_Corpo WHERE CodLotto = 7")));
 		}
 
+		// 046 EntityDinamica.GetDataULtMod, as the SDK (058 GetDataUltMod) answers the ERP plug-ins (004 getDataUltMod).
+		[Fact]
+		public void DataUltimaModifica_IsTheLatestOfTheCompanyDocuments()
+		{
+			int codice = NuovaCategoria("Offerte");
+			string cartella = Cartella();
+			Assert.True(ClsParametri.setPathBaseFileIndicizzati(Cartella()));
+			File.WriteAllText(Path.Combine(cartella, "a.txt"), "a");
+			File.WriteAllText(Path.Combine(cartella, "b.txt"), "b");
+			int primo = Archivia(codice, Path.Combine(cartella, "a.txt")), secondo = Archivia(codice, Path.Combine(cartella, "b.txt"));
+			TestDatabase.Valore(db, "UPDATE P_Offerte SET DataUltimaModifica = '2025-01-10' WHERE IdCampo = " + primo);
+			TestDatabase.Valore(db, "UPDATE P_Offerte SET DataUltimaModifica = '2026-03-20' WHERE IdCampo = " + secondo);
+			TestDatabase.Valore(db, "INSERT INTO BUS_Ditte (DittaBed, AziendaBusiness, DittaBusiness) VALUES ('DEFAULT', 'ERP', 'D01')");
+			Assert.Equal(new DateTime(2026, 3, 20), Db.EntityDinamica.GetDataULtMod("Admin", "D01", "ERP", codice, null));
+		}
+
 		// 053 ClsDigitalSign: a signed XML counts as signed only while its signature verifies.
 		[Fact]
 		public void ChekFileFirmatoXML_RefusesAFileChangedAfterSigning()
