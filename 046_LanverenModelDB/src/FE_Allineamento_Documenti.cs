@@ -498,9 +498,8 @@ namespace Lanveren.Model.DB
 
             AddParameters(cmd);
 
-            // The UPDATE has no WHERE clause, so every row in the table is overwritten with this
-            // entity's values.
-            cmd.CommandText = "UPDATE FE_Allineamento_Documenti SET IdDocEasy = @IdDocEasy,NumeroDocumento = @NumeroDocumento,DataDocumento = @DataDocumento,StatoFattura = @StatoFattura,UltimoMessaggio = @UltimoMessaggio,Piattaforma = @Piattaforma";
+            // The table has no key: the row is the one of this entity's DocEasy id.
+            cmd.CommandText = "UPDATE FE_Allineamento_Documenti SET IdDocEasy = @IdDocEasy,NumeroDocumento = @NumeroDocumento,DataDocumento = @DataDocumento,StatoFattura = @StatoFattura,UltimoMessaggio = @UltimoMessaggio,Piattaforma = @Piattaforma WHERE IdDocEasy = @IdDocEasy";
             return cmd;
         }
 

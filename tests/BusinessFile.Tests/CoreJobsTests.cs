@@ -433,6 +433,18 @@ namespace BusinessFile.Tests
 			Assert.Equal(new DateTime(2026, 3, 20), Db.EntityDinamica.GetDataULtMod("Admin", "D01", "ERP", codice, null));
 		}
 
+		// 046 FE_Allineamento_Documenti: one row of the DocEasy alignment's working copy read, changed and saved.
+		[Fact]
+		public void AllineamentoDocumenti_OnlyTheLoadedRowIsWritten()
+		{
+			new Db.FE_Allineamento_Documenti { IdDocEasy = 1, NumeroDocumento = "1/2026", StatoFattura = "Consegnata" }.Save();
+			new Db.FE_Allineamento_Documenti { IdDocEasy = 2, NumeroDocumento = "2/2026", StatoFattura = "Inviata" }.Save();
+			Db.FE_Allineamento_Documenti riga = Db.FE_Allineamento_Documenti.GetAllCollection_Ord("IdDocEasy")[1];
+			riga.StatoFattura = "Scartata";
+			riga.Save();
+			Assert.Equal(new[] { "Consegnata", "Scartata" }, Db.FE_Allineamento_Documenti.GetAllCollection_Ord("IdDocEasy").Select(d => d.StatoFattura));
+		}
+
 		// 053 ClsDigitalSign: a signed XML counts as signed only while its signature verifies.
 		[Fact]
 		public void ChekFileFirmatoXML_RefusesAFileChangedAfterSigning()
