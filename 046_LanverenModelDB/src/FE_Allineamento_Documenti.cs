@@ -512,9 +512,10 @@ namespace Lanveren.Model.DB
         #region GetDeleteCommand
         public SqlCommand GetDeleteCommand()
         {
-            // No WHERE clause: this removes every row in the table, not just the row this entity
-            // was read from.
-            return new SqlCommand() { CommandText = "DELETE FE_Allineamento_Documenti" };
+            // Removes the row of this entity's DocEasy id.
+            SqlCommand cmd = new SqlCommand() { CommandText = "DELETE FE_Allineamento_Documenti WHERE IdDocEasy = @IdDocEasy" };
+            cmd.Parameters.Add(new SqlParameter("@IdDocEasy", SqlDbType.Int) { Value = (object)_IdDocEasy ?? DBNull.Value });
+            return cmd;
         }
 
         public int Delete()

@@ -433,7 +433,7 @@ namespace BusinessFile.Tests
 			Assert.Equal(new DateTime(2026, 3, 20), Db.EntityDinamica.GetDataULtMod("Admin", "D01", "ERP", codice, null));
 		}
 
-		// 046 FE_Allineamento_Documenti: one row of the DocEasy alignment's working copy read, changed and saved.
+		// 046 FE_Allineamento_Documenti: one row of the DocEasy alignment's working copy read, changed, saved and deleted.
 		[Fact]
 		public void AllineamentoDocumenti_OnlyTheLoadedRowIsWritten()
 		{
@@ -443,6 +443,8 @@ namespace BusinessFile.Tests
 			riga.StatoFattura = "Scartata";
 			riga.Save();
 			Assert.Equal(new[] { "Consegnata", "Scartata" }, Db.FE_Allineamento_Documenti.GetAllCollection_Ord("IdDocEasy").Select(d => d.StatoFattura));
+			riga.Delete();
+			Assert.Equal("1/2026", Assert.Single(Db.FE_Allineamento_Documenti.GetAllCollection()).NumeroDocumento);
 		}
 
 		// 053 ClsDigitalSign: a signed XML counts as signed only while its signature verifies.
