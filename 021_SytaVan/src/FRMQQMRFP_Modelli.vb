@@ -179,6 +179,7 @@ Partial Public Class FRMQQMRFP
     ''' </summary>
     Overridable Function Salva(ByVal pDuplica As Boolean) As Boolean
         Dim nRes As DialogResult
+        Dim bGriglieOK As Boolean = True
         Try
             Me.ValidaLastControl()
             oCleMrfp.intApriNuovoModello = NTSCInt(edtb_codmodello.Text)
@@ -200,24 +201,29 @@ Partial Public Class FRMQQMRFP
                 If nRes = Windows.Forms.DialogResult.Yes Then
                     ' If the header is not saved, the grids are not saved either.
                     If Not oCleMrfp.SalvaModello(False) Then Return False
-                    SalvaIva()
-                    SalvaContropartite()
-                    SalvaFornitori()
+                    If Not SalvaIva() Then bGriglieOK = False
+                    If Not SalvaContropartite() Then bGriglieOK = False
+                    If Not SalvaFornitori() Then bGriglieOK = False
                     bDuplica = False
                     bNew = False
                     ' Accepting changes on all four tables leaves no Added, Modified or Deleted
-                    ' rows, so CheckModificheModelli reports the template as clean.
+                    ' rows, so CheckModificheModelli reports the template as clean. A grid whose
+                    ' save failed keeps its pending rows and the change flag, and the save fails.
                     dsMrfp.Tables(oCleMrfp.strTabModelli).AcceptChanges()
-                    dsMrfp.Tables(oCleMrfp.strTabIva).AcceptChanges()
-                    dsMrfp.Tables(oCleMrfp.strTabContropartite).AcceptChanges()
-                    dsMrfp.Tables(oCleMrfp.strTabFornitori).AcceptChanges()
+                    If bGriglieOK Then
+                        dsMrfp.Tables(oCleMrfp.strTabIva).AcceptChanges()
+                        dsMrfp.Tables(oCleMrfp.strTabContropartite).AcceptChanges()
+                        dsMrfp.Tables(oCleMrfp.strTabFornitori).AcceptChanges()
+                    Else
+                        oCleMrfp.bHasChanges = True
+                    End If
                     SetStato(2)
                     ' The code can be edited only while a template is new. It is locked again once
                     ' the template is saved or an error occurs.
                     edtb_codmodello.Enabled = False
                 End If
             End If
-            Return True
+            Return bGriglieOK
         Catch ex As Exception
             GestErr(ex, Me, "")
             edtb_codmodello.Enabled = False

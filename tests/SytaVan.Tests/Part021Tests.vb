@@ -234,6 +234,24 @@ Public Class Part021Tests
         frm.Close()
     End Sub
 
+    ' Esci on model 1 with a VAT line added without its nature: the save refuses the line and the window stays open with
+    ' the line still to be saved, instead of closing on it.
+    <Fact>
+    Public Sub Mrfp_IvaRifiutataEsciResta()
+        TreModelli()
+        Dim menu = NuovoMenu()
+        Dim frm As FRMQQMRFP = ApriForm(menu, "FRMQQMRFP", "BNQQMRFP")
+        frm.tsGriglie.SelectedTabPage = frm.tabIva
+        frm.grIva.Focus()
+        frm.grvIva.AddNewRow()
+        frm.grvIva.SetFocusedRowCellValue(frm.mi_codiva, 22)
+        frm.tlbEsci.PerformClick()
+        Assert.Contains("è obbligatorio impostare una natura operazione", Log(menu))
+        Assert.False(frm.IsDisposed, Log(menu))
+        Assert.Equal(1, Esegui("SELECT * FROM LANBERIA_FEPA_MODELLI_IVA WHERE codditt = @p0 AND mi_codmodello = 1", Ditta).Rows.Count)
+        frm.Close()
+    End Sub
+
     ' With "MANUTENZIONI" searched, Nuovo, a description and Salva store a new model under a new code; the others keep
     ' their codes and descriptions.
     <Fact>
