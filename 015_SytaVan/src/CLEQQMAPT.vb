@@ -728,7 +728,7 @@ Public Class CLEQQMAPT
                             ThrowRemoteEvent(New NTSEventArgs("", "Il campo 'Carattere' è obbligatorio")) : Return False
                         End If
 
-                        qry = "Carattere = 'www'"
+                        qry = "Carattere = " & CLN__STD.CStrSQL(strCodice)
                         strErr = "E' già presente una riga con il carattere " & strCodice & ", quindi non è possibile salvare il record."
 
                     Case TabellaInMap.TipiDocumentoPrimaNota

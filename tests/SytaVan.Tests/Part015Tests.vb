@@ -54,6 +54,20 @@ Public Class Part015Tests
         Assert.Equal("A", db.Rows(0)(0))
     End Sub
 
+    ' Two rows mapping the same special character are refused on save, and the edit stays unsaved.
+    <Fact>
+    Public Sub Mapt_CarattereDuplicatoRifiutato()
+        Esegui("INSERT INTO LANBERIA_FE_Map_Caratteri (ID_Char, Carattere, Sostituzione) VALUES (1, '&', 'e'), (2, '&', 'y')")
+        Dim menu = NuovoMenu()
+        Dim frm = ApriMapt(menu)
+        frm.tbMap.SelectedTabPageIndex = 9
+        frm.grvCarSpec.SetFocusedRowCellValue(frm.sostituzione, "E")
+        frm.tlbSalva_ItemClick(Nothing, Nothing)
+        Assert.Contains("già presente una riga con il carattere &", Log(menu))
+        Assert.Equal("e", Esegui("SELECT Sostituzione FROM LANBERIA_FE_Map_Caratteri WHERE ID_Char = 1").Rows(0)(0))
+        frm.Close()
+    End Sub
+
     ' Delete on the special characters page is refused, and a pending edit of that page stays unsaved.
     <Fact>
     Public Sub Mapt_CancellaCaratteriNonSalva()
