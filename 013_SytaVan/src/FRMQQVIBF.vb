@@ -532,7 +532,12 @@ Partial Public Class FRMQQVIBF
                 iTotPaginePdf = 0
                 iPaginaPdf = iPagina
                 picAnteprima.ToolTip = String.Format("Nome file: {0}" & vbCrLf & "{1}", oCleVibf.oDocCorrente.getNomeFile, oCleVibf.oDocCorrente.getInfoFile(False))
-                oStream = oCleVibf.GeneraAnteprimaDocumento(oCleVibf.oDocCorrente.StreamFile, strExtensionFile)
+                ' A PDF is rendered at the requested page, which also gives its page count.
+                If strExtensionFile.ToLower = ".pdf" Then
+                    oStream = oCleVibf.GeneraThumbnail(oCleVibf.oDocCorrente.StreamFile, strExtensionFile, iPagina, picAnteprima.Width, picAnteprima.Height, iTotPaginePdf)
+                Else
+                    oStream = oCleVibf.GeneraAnteprimaDocumento(oCleVibf.oDocCorrente.StreamFile, strExtensionFile)
+                End If
 
                 If oStream IsNot Nothing AndAlso oStream.Length > 0 Then
                     oImg = Image.FromStream(oStream)

@@ -37,4 +37,36 @@ Public Class Part013Tests
         frm.Close()
     End Sub
 
+    ' Behind the imaging component's refused registration (the thumbnail is made by the file manager, as the SDK
+    ' does past it): a three-page PDF shows the page toolbar on its first page, and the next-page button moves on.
+    <Fact>
+    Public Sub Vibf_PdfPiuPagineScorrePagine()
+        Dim menu = NuovoMenu()
+        Dim frm As FRMQQVIBF = menu.NTSNewForm("SytaVan", "FRMQQVIBF", "BNQQVIBF", New CLE__CLDP, Ditta)
+        RemoveHandler frm.Load, AddressOf frm.FRMQQVIBF_Load
+        frm.Show()
+        frm.InitControls()
+        frm.oCleVibf.oCleBusF = New BusfDietroRegistrazione
+        Dim pdf As New PdfSharpCore.Pdf.PdfDocument, ms As New IO.MemoryStream
+        For i As Integer = 1 To 3 : pdf.AddPage() : Next
+        pdf.Save(ms, False)
+        frm.oCleVibf.oDocCorrente = New Lanveren.BusinessObject.GestoreFramework.ClsDocumento With {.PathCompletoFile = "fattura.pdf", .StreamFile = ms}
+        frm.AggiornaVisualizzatore()
+        Assert.True(frm.pnlToolbarPdf.Visible)
+        Assert.Equal("1 di 3", frm.lbPagPdfVisualizzata.Text)
+        frm.cmdPaginaSucc_Click(Nothing, EventArgs.Empty)
+        Assert.Equal("2 di 3", frm.lbPagPdfVisualizzata.Text)
+        frm.Close()
+    End Sub
+
+    ' The SDK's thumbnail past the imaging component's registration.
+    Private Class BusfDietroRegistrazione
+        Inherits CLEHHBUSF
+        Public Overrides Function GeneraThumbnail(ByVal streamIn As IO.Stream, ByRef streamOut As IO.Stream, ByVal strEstensioneFile As String, ByVal iNumPagePdf As Short,
+                                                  ByVal iMaxWidth As Integer, ByVal iMaxHeight As Integer, ByRef iTotPagine As Integer, ByRef strErrore As String) As Boolean
+            Lanveren.BusinessObject.GestoreFiles.ClsGestoreFiles.GeneraThumbnail(streamIn, streamOut, strEstensioneFile, iNumPagePdf, iMaxWidth, iMaxHeight, iTotPagine)
+            Return True
+        End Function
+    End Class
+
 End Class
