@@ -563,7 +563,7 @@ Partial Public Class FRMQQVIBF
             Dim oImgPrec As Image = picAnteprima.Image
             picAnteprima.Image = oImg
             If oImgPrec IsNot Nothing Then oImgPrec.Dispose()
-            If oStreamAnteprima IsNot Nothing Then oStreamAnteprima.Dispose()
+            If oStreamAnteprima IsNot Nothing AndAlso oStreamAnteprima IsNot oStream Then oStreamAnteprima.Dispose()
             oStreamAnteprima = oStream
 
         Catch ex As Exception

@@ -59,13 +59,36 @@ Public Class Part013Tests
         frm.Close()
     End Sub
 
-    ' The SDK's thumbnail past the imaging component's registration.
+    ' Behind the same check, an image document's preview is the document's own stream: loading the preview again
+    ' (as the window's resize does) keeps that stream open.
+    <Fact>
+    Public Sub Vibf_ImmagineRicaricataStreamAperto()
+        Dim menu = NuovoMenu()
+        Dim frm As FRMQQVIBF = menu.NTSNewForm("SytaVan", "FRMQQVIBF", "BNQQVIBF", New CLE__CLDP, Ditta)
+        RemoveHandler frm.Load, AddressOf frm.FRMQQVIBF_Load
+        frm.Show()
+        frm.InitControls()
+        frm.oCleVibf.oCleBusF = New BusfDietroRegistrazione
+        Dim png As New IO.MemoryStream
+        Using bmp As New Drawing.Bitmap(20, 20) : bmp.Save(png, Drawing.Imaging.ImageFormat.Png) : End Using
+        frm.oCleVibf.oDocCorrente = New Lanveren.BusinessObject.GestoreFramework.ClsDocumento With {.PathCompletoFile = "foto.png", .StreamFile = png}
+        frm.CaricaAnteprima(0)
+        frm.CaricaAnteprima(0)
+        Assert.True(png.CanRead)
+        frm.Close()
+    End Sub
+
+    ' The SDK's thumbnail and preview past the imaging component's registration.
     Private Class BusfDietroRegistrazione
         Inherits CLEHHBUSF
         Public Overrides Function GeneraThumbnail(ByVal streamIn As IO.Stream, ByRef streamOut As IO.Stream, ByVal strEstensioneFile As String, ByVal iNumPagePdf As Short,
                                                   ByVal iMaxWidth As Integer, ByVal iMaxHeight As Integer, ByRef iTotPagine As Integer, ByRef strErrore As String) As Boolean
             Lanveren.BusinessObject.GestoreFiles.ClsGestoreFiles.GeneraThumbnail(streamIn, streamOut, strEstensioneFile, iNumPagePdf, iMaxWidth, iMaxHeight, iTotPagine)
             Return True
+        End Function
+        Public Overrides Function GeneraAnteprimaDocumento(ByVal streamIn As IO.Stream, ByRef streamOut As IO.Stream, ByVal strEstensioneFile As String, ByRef strErrore As String) As Boolean
+            Lanveren.BusinessObject.GestoreFiles.ClsGestoreFiles.ElaboraAnteprimaDocumento(streamIn, strEstensioneFile, False)
+            Return Lanveren.BusinessObject.GestoreFiles.ClsGestoreFiles.GeneraAnteprimaDocumento(streamIn, streamOut, strEstensioneFile)
         End Function
     End Class
 
