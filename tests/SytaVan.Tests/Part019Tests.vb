@@ -181,6 +181,16 @@ Public Class Part019Tests
         frm.Dispose()
     End Sub
 
+    ' The DocEasy import's duplicates check with no folder for its log ends with that folder's error, not a null one.
+    <Fact>
+    Public Sub Faep_NormalizzaDuplicati_CartellaLogMancante()
+        Dim menu = NuovoMenu()
+        Dim frm = ApriConsolle(menu)
+        menu.App.AscDir = IO.Path.Combine(IO.Path.GetTempPath(), "p019_" & Guid.NewGuid.ToString("N"))
+        Assert.Throws(Of IO.DirectoryNotFoundException)(Sub() frm.oCleFaep.NormalizzaDuplicati(New List(Of DocumentoPassivoApiModel)))
+        frm.Dispose()
+    End Sub
+
     ' The company and the supplier 20030001, with a registration of its document 77 already in the ERP.
     Friend Shared Sub DittaEFornitore()
         Esegui("DELETE FROM tabanaz WHERE codditt = @p0; INSERT INTO tabanaz (codditt, tb_azrags, tb_azpiva) VALUES (@p0, 'DEMO SPA', '01234567890')", Ditta)
