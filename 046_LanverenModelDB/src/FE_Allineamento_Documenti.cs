@@ -345,9 +345,9 @@ namespace Lanveren.Model.DB
                     if (firstRow)
                     {
                         firstRow = false;
-                        // Reset to 0 on the first row only; an empty result leaves the value at
-                        // its default, which is also 0.
-                        try { entityColl.TotaleRighePerPaginazione = 0; }
+                        // Read on the first row only (a paged query carries the total on every
+                        // row); a query without it, or an empty result, leaves 0.
+                        try { entityColl.TotaleRighePerPaginazione = (int)rd["totaleRigheQuery"]; }
                         catch { }
                     }
                     entityColl.Add(GetByReaderRow(rd));

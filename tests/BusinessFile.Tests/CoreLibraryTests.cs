@@ -161,6 +161,7 @@ namespace BusinessFile.Tests
 				new FE_ProviderStato { IdProvider = 1, CodiceStatoProvider = "S" + i, IdStatoBF = "B" }.Insert();
 				new FileNonVisibiliVisualizzatore { ID_FileNonVisibiliVisualizzatore = i, Descrizione = "F" + i, Estensione = "x" + i }.Insert();
 				new MultiFile_Associazione { IdAssociazione = i, CodiceCategoria = 1, ValoreKeyTabBase = "K" + i }.Insert();
+				new FE_Allineamento_Documenti { IdDocEasy = i, NumeroDocumento = i + "/2026" }.Save();
 			}
 			FE_ProviderStato_Collection stati = new FE_ProviderStato_Query().GetCollectionPaged(1, 2, "CodiceStatoProvider");
 			FileNonVisibiliVisualizzatore_Collection file = new FileNonVisibiliVisualizzatore_Query().GetCollectionPaged(1, 2, "Descrizione");
@@ -168,6 +169,8 @@ namespace BusinessFile.Tests
 			Assert.Equal(new[] { 2, 3 }, new[] { stati.Count, stati.TotaleRighePerPaginazione });
 			Assert.Equal(new[] { 2, 3 }, new[] { file.Count, file.TotaleRighePerPaginazione });
 			Assert.Equal(new[] { 2, 3 }, new[] { associazioni.Count, associazioni.TotaleRighePerPaginazione });
+			FE_Allineamento_Documenti_Collection documenti = new FE_Allineamento_Documenti_Query().GetCollectionPaged(1, 2, "IdDocEasy");
+			Assert.Equal(new[] { 2, 3 }, new[] { documenti.Count, documenti.TotaleRighePerPaginazione });
 		}
 
 		[Fact]
