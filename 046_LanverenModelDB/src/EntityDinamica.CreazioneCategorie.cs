@@ -217,7 +217,7 @@ namespace Lanveren.Model.DB
                                     if (istr.ValDefault != null)
                                     {
                                         tipo = Tipo.GetTipoGenericByLettera(istr.Tipo);
-                                        sqlfinesql = " ALTER TABLE [" + EscapeNomeOggetto(ClsStrutture.Prefisso.P_.ToString() + recordTestataProspettiva.Descrizione) + "] ADD DEFAULT ( " + tipo.GetFormatoParametroByOperatore(istr.ValDefault) + ") FOR [" + EscapeNomeOggetto(istr.Nome) + "]";
+                                        sqlfinesql = sqlfinesql + " ALTER TABLE [" + EscapeNomeOggetto(ClsStrutture.Prefisso.P_.ToString() + recordTestataProspettiva.Descrizione) + "] ADD DEFAULT ( " + tipo.GetFormatoParametroByOperatore(istr.ValDefault) + ") FOR [" + EscapeNomeOggetto(istr.Nome) + "]";
                                     }
                                 }
 

@@ -388,11 +388,15 @@ namespace BusinessFile.Tests
 			Db.TestataProspettiva testata = new Db.TestataProspettiva { Codice = 50, Descrizione = "Preventivi" };
 			List<Db.StrutturaProspettive> campi = new List<Db.StrutturaProspettive> {
 				new Db.StrutturaProspettive { Nome = "Numero", Descrizione = "Numero preventivo", Tipo = "A", Lunghezza = 20, ChiavePrimaria = "S", Obbligatorio = "S" },
-				new Db.StrutturaProspettive { Nome = "Cliente", Descrizione = "Cliente", Tipo = "A", Lunghezza = 50, ChiavePrimaria = "N", Obbligatorio = "N" } };
+				new Db.StrutturaProspettive { Nome = "Cliente", Descrizione = "Cliente", Tipo = "A", Lunghezza = 50, ChiavePrimaria = "N", Obbligatorio = "N", ValDefault = "Nuovo" },
+				new Db.StrutturaProspettive { Nome = "Stato", Descrizione = "Stato", Tipo = "A", Lunghezza = 10, ChiavePrimaria = "N", Obbligatorio = "N", ValDefault = "Aperto" } };
 			string errore;
 			Assert.True(Db.EntityDinamica.CreaNuovaCategoriaOld(testata, campi, new List<Db.DirittiGruppi>(), new List<Db.DirittiDitta>(),
 				new List<Db.RegolaNomeFile>(), new List<Db.UtenteVisibilita>(), out errore, null), errore);
 			Assert.Equal(1L, Convert.ToInt64(TestDatabase.Valore(db, "SELECT COUNT(*) FROM sys.tables WHERE name = 'P_Preventivi'")));
+			// each field's default is kept, not only the last one's
+			TestDatabase.Valore(db, "INSERT INTO P_Preventivi (Numero) VALUES (@p0)", new System.Data.SqlClient.SqlParameter("@p0", "1"));
+			Assert.Equal("Nuovo Aperto", TestDatabase.Valore(db, "SELECT Cliente + ' ' + Stato FROM P_Preventivi"));
 		}
 
 		// 046 BackUpStorico.RestoreLotti: the lots of the historic database (here the test's first one) into a new one.
