@@ -1162,6 +1162,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     {
                         ClsException.GestException("Errore in creazione tabella base.", enumErrorType.ERRORE, "CreaTabellaBase");
                     }
+                    return false;
                 }
             }
             else return false;

@@ -2,6 +2,9 @@ using System.Collections.Generic;
 using System.Data;
 using System.Data.SqlClient;
 using System.IO;
+using System.Linq;
+using System.Reflection;
+using Lanveren.BusinessObject.GestoreFramework;
 using Lanveren.BusinessObject.Utilities.Utility;
 using Lanveren.Model.DB;
 using MainProgram.Tests;
@@ -180,6 +183,30 @@ namespace BusinessFile.Tests
 			FW_Messaggi messaggio = new FW_Messaggi { IdMessaggio = System.Guid.NewGuid(), Testo = "Testo" };
 			messaggio.Save();
 			Assert.True(messaggio.Cancellabile(), messaggio.TabBloccaCancella);
+		}
+
+		// A database of the test's own and the session a sign-in as Admin leaves; messages go to the list, not to a window.
+		private static string Sessione()
+		{
+			string db = TestDatabase.Crea();
+			typeof(ClsFramework).GetField("gLogin", BindingFlags.Static | BindingFlags.NonPublic).SetValue(null, "Admin");
+			ClsFramework.gCodiceDitta = "DEFAULT";
+			ClsException.SetMessaggiArray(true);
+			return db;
+		}
+
+		[Fact]
+		public void ClsTabellaBase_CreaTabellaBase_FalseWhenTheTableCannotBeCreated()
+		{
+			// A table T_Clienti already in the database: the data layer cannot create the base table "Clienti".
+			TestDatabase.Valore(Sessione(), "CREATE TABLE T_Clienti (Codice NVARCHAR(20))");
+			ClsTabellaBase nuova = new ClsTabellaBase();
+			nuova.TestataTB = new TestaTabellaBase { Descrizione = "Clienti", CaricamentoAutomaticoDatiInCategorie = "N", Generale = "S", Schedulazione = "N" };
+			nuova.CorpoTB = new List<CorpoTabellaBase> { new CorpoTabellaBase { Nome = "Codice", DescrizioneCategoria = "Codice", Tipo = "A", Lunghezza = 20, Posizione = 1,
+				ChiavePrimaria = "S", Obbligatorio = "S", Univoco = "N", Visibile = "S", Autoincrementante = "N", ValDefault = "" } };
+			nuova.DirittiGruppi = ClsDirittiGruppi.GetDirittiGruppiDaOggetto("T", 0);
+			nuova.DirittiDitta = ClsDirittiDitta.GetDirittiDittaDaOggetto(ClsFramework.CodiceDitta, "T", 0);
+			Assert.False(nuova.CreaTabellaBase());
 		}
 	}
 }
