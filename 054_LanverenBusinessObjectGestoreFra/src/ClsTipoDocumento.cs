@@ -603,8 +603,8 @@ namespace Lanveren.BusinessObject.GestoreFramework
         {
             try
             {
-                // An empty value counts as missing even for optional columns; the message below
-                // reports the type's default value and still fails validation.
+                // An empty value passes: the mandatory rule is left to ValidaObbligatorio, and the
+                // message below only reports the type's default value.
                 if (colonnaCorrente.ValorePerAlimenta != null && !colonnaCorrente.ValorePerAlimenta.ToString().Equals(string.Empty))
                 {
                     if (Tipo.ValidaDefaultTipo(colonnaCorrente.Tipo, colonnaCorrente.ValorePerAlimenta.ToString()) == false)
@@ -619,9 +619,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 {
                     // The column name goes in the message so the user can tell which field needs
                     // its default value.
-                    ClsException.GestException(colonnaCorrente.Nome + " - DEFAULT: '" + Tipo.GetValDefaultByTipo(colonnaCorrente.Tipo) + "'", enumErrorType.ERRORE, "ValidaTipo");
-
-                    return false;
+                    ClsException.GestException(colonnaCorrente.Nome + " - DEFAULT: '" + Tipo.GetValDefaultByTipo(colonnaCorrente.Tipo) + "'", enumErrorType.INFORMAZIONE, "ValidaTipo");
                 }
                 return true;
             }

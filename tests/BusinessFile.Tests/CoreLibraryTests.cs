@@ -208,5 +208,13 @@ namespace BusinessFile.Tests
 			nuova.DirittiDitta = ClsDirittiDitta.GetDirittiDittaDaOggetto(ClsFramework.CodiceDitta, "T", 0);
 			Assert.False(nuova.CreaTabellaBase());
 		}
+
+		[Fact]
+		public void ClsTipoDocumento_ValidaInserimentoRiga_OptionalFieldLeftEmpty()
+		{
+			Sessione();
+			CorpoTabellaBase note = new CorpoTabellaBase { Nome = "Note", Tipo = "V", Obbligatorio = "N", Autoincrementante = "N", ValorePerAlimenta = "" };
+			Assert.True(new ClsTipoDocumento(null).ValidaInserimentoRigaTabellaBase(note, 1), ClsException.GetListaMessaggiErrore(true));
+		}
 	}
 }
