@@ -264,8 +264,8 @@ namespace Lanveren.BusinessObject.GestoreFramework
         }
 
         /// <summary>
-        /// Runs the same per-user query as GetFunzioniAcccessoRapidoByUtente, so both return the
-        /// same rows.
+        /// Runs the per-user query for a login that has no entries, so the data layer returns the
+        /// default functions (VisualizzaDefault = 'S' selected) instead of the user's own.
         /// </summary>
         public static Cls_FW_UtenteFunzioneAccessoRapido_Collection GetFunzioniAcccessoRapidoByDefault()
         {
@@ -273,7 +273,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
             {
                 var recC = new Cls_FW_UtenteFunzioneAccessoRapido_Collection();
 
-                var rd = FW_UtenteFunzioneAccessoRapido.GetFunzioniAcccessoRapidoByUtente((int)ClsFramework.CodiceLingua, ClsFramework.Login);
+                var rd = FW_UtenteFunzioneAccessoRapido.GetFunzioniAcccessoRapidoByUtente((int)ClsFramework.CodiceLingua, string.Empty);
 
                 if (rd != null && rd.Rows.Count > 0)
                 {

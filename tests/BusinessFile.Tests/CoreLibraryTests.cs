@@ -216,5 +216,15 @@ namespace BusinessFile.Tests
 			CorpoTabellaBase note = new CorpoTabellaBase { Nome = "Note", Tipo = "V", Obbligatorio = "N", Autoincrementante = "N", ValorePerAlimenta = "" };
 			Assert.True(new ClsTipoDocumento(null).ValidaInserimentoRigaTabellaBase(note, 1), ClsException.GetListaMessaggiErrore(true));
 		}
+
+		[Fact]
+		public void GetFunzioniAcccessoRapidoByDefault_ListsTheDefaultsNotTheUsersChoice()
+		{
+			Sessione();
+			new FW_FunzioniAccessoRapido { ID_FunzioneAccessoRapido = 1, TestoAccessoRapido = "Ricerca", VisualizzaDefault = "S" }.Insert();
+			new FW_FunzioniAccessoRapido { ID_FunzioneAccessoRapido = 2, TestoAccessoRapido = "Archivia", VisualizzaDefault = "N" }.Insert();
+			new FW_UtenteFunzioneAccessoRapido { CodiceDitta = "*", Login = "Admin", ID_FunzioneAccessoRapido = 2, Ordine = 1 }.Insert();
+			Assert.Equal(new[] { 1 }, Cls_FW_UtenteFunzioneAccessoRapido.GetFunzioniAcccessoRapidoByDefault().Where(f => f.isSelezionato).Select(f => f.ID_Funz));
+		}
 	}
 }
