@@ -1342,6 +1342,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     {
                         focus = "PathBaseFileIndicizzati";
                         ClsException.GestException("La cartella " + _PathBaseFileIndicizzati + " non esiste ", enumErrorType.ERRORE, "ValidaDati");
+                        return false;
                     }
                 }
 

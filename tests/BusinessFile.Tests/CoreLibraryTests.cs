@@ -226,5 +226,18 @@ namespace BusinessFile.Tests
 			new FW_UtenteFunzioneAccessoRapido { CodiceDitta = "*", Login = "Admin", ID_FunzioneAccessoRapido = 2, Ordine = 1 }.Insert();
 			Assert.Equal(new[] { 1 }, Cls_FW_UtenteFunzioneAccessoRapido.GetFunzioniAcccessoRapidoByDefault().Where(f => f.isSelezionato).Select(f => f.ID_Funz));
 		}
+
+		[Fact]
+		public void ClsParametri_ValidaDati_RefusesAMissingBaseFolder()
+		{
+			Sessione();
+			ClsParametri parametri = ClsParametri.GetRecordParametri();
+			parametri.PathBaseFileIndicizzati = Path.Combine(Path.GetTempPath(), "manca_" + System.Guid.NewGuid().ToString("N"));
+			parametri.CartellaAggiornamenti = "";
+			parametri.AggiornamentiAutomatici = false;
+			string focus;
+			Assert.False(parametri.ValidaDati(ClsStrutture.enumOperazione.Modifica, "", "100", "0", "0", out focus));
+			Assert.Equal("PathBaseFileIndicizzati", focus);
+		}
 	}
 }
