@@ -1400,7 +1400,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
         }
 
         /// <summary>
-        /// The text must be numeric.
+        /// The text must be numeric and not negative.
         /// </summary>
         private bool ValidaTopGriglia(string topGriglia)
         {
@@ -1415,6 +1415,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 else if (Convert.ToInt32(topGriglia) < 0)
                 {
                     ClsException.GestException("Immettere un valore maggiore o uguale a zero nel campo max record visibili sulla griglia", enumErrorType.ERRORE, "ValidaTopGriglia");
+                    return false;
                 }
 
                 return true;
@@ -1428,7 +1429,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
         }
 
         /// <summary>
-        /// The compression threshold must be numeric.
+        /// The compression threshold must be numeric and not negative.
         /// </summary>
         private bool ValidazioneSogliaCompressione(string numeroImmesso)
         {
@@ -1443,6 +1444,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 else if (Convert.ToInt32(numeroImmesso) < 0)
                 {
                     ClsException.GestException("Immettere un valore maggiore o uguale a zero nel campo soglia compressione file", enumErrorType.ERRORE, "ValidazioneSogliaCompressione");
+                    return false;
                 }
 
                 return true;

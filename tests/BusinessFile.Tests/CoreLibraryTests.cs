@@ -239,5 +239,18 @@ namespace BusinessFile.Tests
 			Assert.False(parametri.ValidaDati(ClsStrutture.enumOperazione.Modifica, "", "100", "0", "0", out focus));
 			Assert.Equal("PathBaseFileIndicizzati", focus);
 		}
+
+		[Fact]
+		public void ClsParametri_ValidaDati_RefusesANegativeThresholdOrGridTop()
+		{
+			Sessione();
+			ClsParametri parametri = ClsParametri.GetRecordParametri();
+			parametri.PathBaseFileIndicizzati = parametri.CartellaAggiornamenti = "";
+			parametri.AggiornamentiAutomatici = false;
+			string soglia, top;
+			Assert.False(parametri.ValidaDati(ClsStrutture.enumOperazione.Modifica, "", "100", "-1", "0", out soglia));
+			Assert.False(parametri.ValidaDati(ClsStrutture.enumOperazione.Modifica, "", "100", "0", "-1", out top));
+			Assert.Equal(new[] { "SogliaCompressione", "TopGriglia" }, new[] { soglia, top });
+		}
 	}
 }
