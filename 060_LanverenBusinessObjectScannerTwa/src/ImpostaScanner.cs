@@ -1141,7 +1141,8 @@ namespace Lanveren.BusinessObject.ScannerTwain
             System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.WaitCursor;
             try
             {
-                Salva();
+                if (!Salva())
+                    return;
               
                 EliminaImmagini();
                 Close();
@@ -1162,8 +1163,9 @@ namespace Lanveren.BusinessObject.ScannerTwain
         /// folder. Otherwise each name is the folder + "\\" + the current time as "yyyyMMddhhmmss"
         /// + "_" + a suffix + ".pdf". The single file uses suffix 1. A series uses the zero-based
         /// page index, so three pages give ..._0.pdf, ..._1.pdf and ..._2.pdf.
+        /// False when the user cancels the dialog or a file is not written: the pages stay.
         /// </summary>
-        private void Salva()
+        private bool Salva()
         {
             List<string> elenco_files = new List<string>();
 
@@ -1180,7 +1182,7 @@ namespace Lanveren.BusinessObject.ScannerTwain
                     {
                         // Cancelling the save dialog leaves before the confirmation message and
                         // before ImmagineSalvata is raised.
-                        return;
+                        return false;
                     }
                     filename = saveFileDialog1.FileName;
                 }
@@ -1191,7 +1193,8 @@ namespace Lanveren.BusinessObject.ScannerTwain
 
                 this.Cursor = Cursors.WaitCursor;
                 // сохраняем файл
-                Salva(filename, true);
+                if (!Salva(filename, true))
+                    return false;
                 elenco_files.Add(filename);
             }
             else
@@ -1206,6 +1209,8 @@ namespace Lanveren.BusinessObject.ScannerTwain
                         PathFileScanner = fbd.SelectedPath;
                     
                     }
+                    else
+                        return false;
                 }
 
                 if (PathFileScanner != string.Empty)
@@ -1218,7 +1223,8 @@ namespace Lanveren.BusinessObject.ScannerTwain
                         // DateTime.Now is read again for each page, so the time part can differ
                         // within one series; the index alone keeps the names distinct.
                         filename = PathFileScanner + "\\" + DateTime.Now.ToString("yyyyMMddhhmmss") + "_" + i.ToString() + ".pdf";
-                        Salva(filename, false);
+                        if (!Salva(filename, false))
+                            return false;
                         elenco_files.Add(filename);
 
                     }
@@ -1250,12 +1256,12 @@ namespace Lanveren.BusinessObject.ScannerTwain
                 // in save order, through ScannerEventArgs.
                 ImmagineSalvata(new object(), newevent);
             }
-
+            return true;
         }
 
         /// <summary>
         /// Runs only when at least one page exists and the setting is "S" in any case; it then
-        /// saves and discards every page. It is reached from DeviveClose and from
+        /// saves every page and, once saved, discards them. It is reached from DeviveClose and from
         /// _device_ScanCanceled, so pages acquired before a cancel are saved as well.
         /// </summary>
         private void SalvataggioAutomatico()
@@ -1266,8 +1272,8 @@ namespace Lanveren.BusinessObject.ScannerTwain
                 ClsElencoParametriValori.GetValore(ClsParametriPersonalizzazioni.Paramtri.SALVATAGGIO_AUTOMATICO_DOPO_SCANNERIZZAZIONE, ClsFramework.CodiceDitta, ClsFramework.Login, out val);
                 if (!string.IsNullOrEmpty(val) && val.ToString().ToUpper() == "S")
                 {
-                    Salva();
-                    EliminaImmagini();
+                    if (Salva())
+                        EliminaImmagini();
                 }
             }
         }
@@ -1276,10 +1282,10 @@ namespace Lanveren.BusinessObject.ScannerTwain
         /// <summary>
         /// With saveAllImages every page in _images is written to the same file name, first page
         /// first. Otherwise only the page at _imageIndex is written, so callers must set
-        /// _imageIndex beforehand. Any exception is reported as ErroreSalvataggio and not rethrown.
-        /// Salva() adds the file name to its list either way. The cursor is reset in both cases.
+        /// _imageIndex beforehand. Any exception is reported as ErroreSalvataggio and not rethrown,
+        /// and false is returned. The cursor is reset in both cases.
         /// </summary>
-        private void Salva(string filename, bool saveAllImages)
+        private bool Salva(string filename, bool saveAllImages)
         {
             try
             {
@@ -1298,11 +1304,12 @@ namespace Lanveren.BusinessObject.ScannerTwain
                     _images[_imageIndex].Save(filename);
                 }
 
-               
+                return true;
             }
             catch (Exception ex)
             {
                 ClsException.GestException(enumErrore.ErroreSalvataggio, enumErrorType.NONBLOCCANTE, new string[] { ex.ToString() });
+                return false;
              }
             finally
             {
@@ -1466,8 +1473,8 @@ namespace Lanveren.BusinessObject.ScannerTwain
 
         private void btnSalvaEsci_Click(object sender, EventArgs e)
         {
-            Salva();
-            Close();
+            if (Salva())
+                Close();
         }
 
         private void radchkDimensioniReali_ToggleStateChanged(object sender, Telerik.WinControls.UI.StateChangedEventArgs args)
