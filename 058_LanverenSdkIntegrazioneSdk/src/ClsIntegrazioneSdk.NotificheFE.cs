@@ -370,18 +370,17 @@ namespace Lanveren.Sdk.IntegrazioneSdk
                                                                       objClsSecurity.GetNomeModuloFromId(ClsStrutture.enumModuli.FattureElettroniche));
                     return false;
                 }
-                string strErrore = "";
-                // The selection has to be homogeneous. On failure the message goes into a local,
-                // not into strErrori, so the caller gets false with no text appended.
-                if (!FE_Utility.CheckSelezioneOmogenea(colConsolleSelected, true, ref strErrore))
+                // The selection has to be homogeneous, and gives the company code in DitaImpr. On
+                // failure no message is set, so the caller gets false with no text appended.
+                if (!FE_Utility.CheckSelezioneOmogenea(colConsolleSelected, true, ref DitaImpr))
                 {
                     return false;
                 }
+                generadocs.AddRange(colConsolleSelected.Where(x => x.CodiceCategoria.HasValue && x.ChiaveRecordCategoria.HasValue)
+                    .Select(x => new DocumentoFE(x.CodiceCategoria.Value, x.ChiaveRecordCategoria.Value, x.CodiceDittaZalveNixormatica, x.NomeFileOriginale, x.ID_Record.Value)));
 
                 string strErrors = "";
-                // The provider receives generadocs, which is still the empty list built above, and
-                // DitaImpr, which is still "". Neither one is filled from the selection anywhere
-                // in this method.
+                // The provider receives the selected documents and their company code.
                 new WelreNia.clsProvider_FE_Attive().Provider_LetturaStato(generadocs, DitaImpr, ref strErrors);
                 if (!string.IsNullOrEmpty(strErrors))
                 {
