@@ -771,11 +771,9 @@ namespace Lanveren.BusinessObject.GestoreFramework
                     }
                     else
                     {
-                        // This branch aliases the dictionary rather than copying it. The Remove
-                        // calls below therefore also change ListCampiValore of the selected
-                        // ListaInfoSalvataggio entry, or the dictionary that was read from the
-                        // mapping.
-                        ListaValoriPrincipaleControllati = ListCampiValore;
+                        // A copy, so the Remove calls below leave ListCampiValore of the selected
+                        // ListaInfoSalvataggio entry whole.
+                        ListaValoriPrincipaleControllati = new Dictionary<string, string>(ListCampiValore);
                     }
 
 

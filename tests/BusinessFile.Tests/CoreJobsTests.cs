@@ -492,5 +492,16 @@ namespace BusinessFile.Tests
 				}
 			}
 		}
+
+		// 054 ClsInfoBus.GetElencoCampiPrincipali, as the SDK's automatic filing asks for the principal's own fields:
+		// the principal entry keeps its company and firm keys for the saves and searches that follow.
+		[Fact]
+		public void InfoBus_ElencoCampiPrincipali_LeavesThePrincipalsKeysWhole()
+		{
+			ClsInfoBus bus = new ClsInfoBus { ListaInfoSalvataggio = new List<ClsInfoSalvataggio> { new ClsInfoSalvataggio { bPrincipale = true,
+				ListCampiValore = new Dictionary<string, string> { { "codditt", "D1" }, { "AziendaBusiness", "AZ1" }, { "td_numord", "101" } } } } };
+			Assert.Equal(new[] { "td_numord" }, bus.GetElencoCampiPrincipali().Keys);
+			Assert.Equal(new[] { "codditt", "AziendaBusiness", "td_numord" }, bus.ListaInfoSalvataggio[0].ListCampiValore.Keys);
+		}
 	}
 }
