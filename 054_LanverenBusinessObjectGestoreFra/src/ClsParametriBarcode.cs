@@ -172,9 +172,9 @@ namespace Lanveren.BusinessObject.GestoreFramework
         }
 
         /// <summary>
-        /// Each check logs its own message through ClsException and returns a bool, but those
-        /// results are not combined. This method therefore returns true and an empty focus unless
-        /// something throws, in which case focus is "errore".
+        /// Each check logs its own message through ClsException; the result is false when any of
+        /// them fails, with focus "NumeroCategoria" when the category is the one, and focus
+        /// "errore" when something throws.
         /// </summary>
         public bool ValidaDati(ClsStrutture.enumOperazione operazione, out string focus)
         {
@@ -182,16 +182,15 @@ namespace Lanveren.BusinessObject.GestoreFramework
             {
                 // The same range check is used for both the recognition tolerance and the
                 // blank-page tolerance.
-                ValidazionePercentualeTolleranza(this.PercentualeTolleranza);
+                bool bRet = ValidazionePercentualeTolleranza(this.PercentualeTolleranza);
 
-                ValidazionePercentualeTolleranza(this.PercentualeTolleranzaPaginaBianca);
+                bRet &= ValidazionePercentualeTolleranza(this.PercentualeTolleranzaPaginaBianca);
 
-                ValidaCategoria(this.CodCategoriaArchiviazioneBarcodeGenerici);
+                focus = ValidaCategoria(this.CodCategoriaArchiviazioneBarcodeGenerici) ? string.Empty : "NumeroCategoria";
 
-                ValidaProgressivoBarcodeGenerico(this.ProgressivoBarcodeGenerico);
+                bRet &= ValidaProgressivoBarcodeGenerico(this.ProgressivoBarcodeGenerico);
 
-                focus = string.Empty;
-                return true;
+                return bRet && focus.Length == 0;
             }
             catch (Exception ex)
             {
@@ -249,7 +248,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
 
         /// <summary>
         /// Checks that the percentage is numeric and within 0–100. When the value is out of range
-        /// it logs a message but still returns true.
+        /// it logs a message and returns false.
         /// </summary>
         private bool ValidazionePercentualeTolleranza(Nullable<decimal> percentualeTolleranza)
         {
@@ -267,6 +266,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 if (Convert.ToInt32(percentualeTolleranza) < 0 || Convert.ToInt32(percentualeTolleranza) > 100)
                 {
                     ClsException.GestException("Immettere un valore compreso tra 0 e 100 nel campo percentuale tolleranza", enumErrorType.ERRORE, "ValidazionePercentualeTolleranza");
+                    return false;
                 }
 
                 return true;

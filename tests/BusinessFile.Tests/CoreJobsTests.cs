@@ -503,5 +503,20 @@ namespace BusinessFile.Tests
 			Assert.Equal(new[] { "td_numord" }, bus.GetElencoCampiPrincipali().Keys);
 			Assert.Equal(new[] { "codditt", "AziendaBusiness", "td_numord" }, bus.ListaInfoSalvataggio[0].ListCampiValore.Keys);
 		}
+
+		// 054 ClsParametriBarcode.ValidaDati, as Frm_ParametriBarcode checks the settings before saving them.
+		[Fact]
+		public void ParametriBarcode_ValidaDati_RefusesAToleranceOver100AndAMissingCategory()
+		{
+			ClsParametriBarcode param = ClsParametriBarcode.GetRecordParametri();
+			string focus;
+			Assert.True(param.ValidaDati(enumOperazione.Update, out focus));
+			param.PercentualeTolleranza = 150;
+			Assert.False(param.ValidaDati(enumOperazione.Update, out focus));
+			param.PercentualeTolleranza = 100;
+			param.CodCategoriaArchiviazioneBarcodeGenerici = null;
+			Assert.False(param.ValidaDati(enumOperazione.Update, out focus));
+			Assert.Equal("NumeroCategoria", focus);
+		}
 	}
 }
