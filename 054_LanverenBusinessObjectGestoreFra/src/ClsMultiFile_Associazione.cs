@@ -302,11 +302,20 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 }
 
                 //la chiave di questa tabella non è autoincrementale come nelle altre quindi risolvo in questo modo
-                this.IdAssociazione = Lanveren.Model.DB.MultiFile_Associazione.GetMax() + 1;
-                // The new id is taken as the current maximum plus one just before the insert, so
-                // two inserts running at the same time can compute the same id; the read and the
-                // insert are not joined in one transaction here.
-                ValorizzaRecordByDB().InsertWithBus();
+                // The new id is the current maximum plus one. When another user's insert has taken
+                // that id in the meantime, the key refuses ours (2627) and the maximum is read again.
+                while (true)
+                {
+                    this.IdAssociazione = Lanveren.Model.DB.MultiFile_Associazione.GetMax() + 1;
+                    try
+                    {
+                        ValorizzaRecordByDB().InsertWithBus();
+                        break;
+                    }
+                    catch (Exception ex) when ((ex.InnerException as System.Data.SqlClient.SqlException)?.Number == 2627)
+                    {
+                    }
+                }
 
                 return true;
             }

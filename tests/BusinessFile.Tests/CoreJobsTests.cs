@@ -504,6 +504,16 @@ namespace BusinessFile.Tests
 			Assert.Equal(new[] { "codditt", "AziendaBusiness", "td_numord" }, bus.ListaInfoSalvataggio[0].ListCampiValore.Keys);
 		}
 
+		// 054 ClsMultiFile_Associazione.Insert, as a document save writes its associations: two users at once each get their rows.
+		[Fact]
+		public void MultiFileAssociazione_InsertedByTwoUsersAtOnce_AllRowsKept()
+		{
+			Func<bool> utente = () => Enumerable.Range(0, 20).All(i => { string err; return new ClsMultiFile_Associazione { CodiceCategoria = 1, ValoreKeyTabBase = "K" }.Insert(out err); });
+			System.Threading.Tasks.Task<bool> primo = System.Threading.Tasks.Task.Run(utente), secondo = System.Threading.Tasks.Task.Run(utente);
+			Assert.True(primo.Result && secondo.Result);
+			Assert.Equal(40L, Convert.ToInt64(TestDatabase.Valore(db, "SELECT COUNT(*) FROM MultiFile_Associazione")));
+		}
+
 		// 054 ClsParametriBarcode.ValidaDati, as Frm_ParametriBarcode checks the settings before saving them.
 		[Fact]
 		public void ParametriBarcode_ValidaDati_RefusesAToleranceOver100AndAMissingCategory()
