@@ -2437,10 +2437,8 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 }
 
                 strHash = BitConverter.ToString((byte[])objHash).Replace("-", "").Replace(" ", "");
-                // The hex digest string is decoded as Base64, so the bytes in binary are not the
-                // raw hash bytes; a 64-character hex string decodes to 48 bytes, and any change to
-                // how strHash is built changes what CreaMetadatiDocumentoInformatico receives.
-                binary = Convert.FromBase64String(strHash);
+                // The metadata take the digest's own bytes (written as base64), not the hex text.
+                binary = (byte[])objHash;
             }
 
             // creiamo un oggetto di tipo: file
