@@ -400,6 +400,9 @@ namespace TelerikWinFormGriglie
                         ClsBusDitte busDitta = ValorizzaByRecordGriglia(riga);
                         if (busDitta != null)
                         {
+                            // The stored codes are in the bound columns; the combos may hold unsaved edits.
+                            busDitta.DittaBed = Convert.ToString(riga.Cells["DittaBed"].Value);
+                            busDitta.DittaBusiness = Convert.ToString(riga.Cells["DittaBusiness"].Value);
                             busDitta.Delete();
                         }
                     }

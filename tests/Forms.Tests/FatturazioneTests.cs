@@ -153,5 +153,25 @@ namespace Forms.Tests
 			Assert.True(errori.Count == 0, Messaggi());
 			Assert.DoesNotContain(clsErrori.GetErrorDescription(enumErrore.E003136), Messaggi());
 		}
+
+		// A pairing whose archive company was changed in its combo and not saved, then deleted, is deleted as stored. The
+		// ERP company list needs the licence-keyed ERP password, so the test hands the grid the row as that read returns it.
+		[Fact]
+		public void AssociaDitte_DeletesTheStoredPairingOfAnEditedRow()
+		{
+			Valore("INSERT INTO BUS_Connessioni (AziendaBusiness, Descrizione, Server, DB, TipoDatabase, TipoArcProc) VALUES ('ERP01', 'ERP', 'x', 'ERP01', 'SQLSERVER', 'N')");
+			Valore("INSERT INTO BUS_Ditte (DittaBed, AziendaBusiness, DittaBusiness) VALUES ('DEFAULT', 'ERP01', 'AZ1')");
+			frm_AssociaDitte form = Apri<frm_AssociaDitte>("rdmImpostazioniIntegrazioneDitte");
+			Campo<RadDropDownList>(form, "cmbAziendBusiness").SelectedValue = "ERP01";
+			RadGridView grd = Campo<RadGridView>(form, "grdBusDitte");
+			grd.DataSource = new ClsBusDitte.BUS_Ditte_Collection { new ClsBusDitte { AziendaBusiness = "ERP01", DittaBed = "DEFAULT", DittaBusiness = "AZ1" } };
+			GridViewRowInfo riga = grd.Rows.Single();
+			riga.Cells["DittaBedCmb"].Value = "ALTRA";
+			riga.Cells["DittaBusinessCmb"].Value = "AZ1";
+			riga.IsSelected = true;
+			Dialogo<frm_Messaggio_Custom>(f => ((Button)f.AcceptButton).PerformClick());
+			Esegui(form, "btnEliminaRiga_Click");
+			Assert.Equal(0, Convert.ToInt32(Valore("SELECT COUNT(*) FROM BUS_Ditte")));
+		}
 	}
 }
