@@ -758,8 +758,8 @@ namespace TelerikWinFormGriglie
 				{
 
 					// Cancellazione e spostamento file post impersonator                          
-					if (ClsGestoreFiles.EsistenzaFile(pathFileDaFirmareFiltered, false))
-						ClsGestoreFiles.DeleteFile(pathFileDaFirmareFiltered, false);
+					if (ClsGestoreFiles.EsistenzaFile(pathFileDaFirmareDest, true))
+						ClsGestoreFiles.DeleteFile(pathFileDaFirmareDest, true);
 
 					if (ClsGestoreFiles.EsistenzaFile(pathFileDaFirmare, false))
 					{
