@@ -198,15 +198,15 @@ namespace TelerikWinFormGriglie
                 DateTime DateNull = new DateTime(1900, 1, 1);
 
                 // 1900-01-01 is the "no date" marker; a picker left on it is stored as null, any
-                // other value is stored as is.
+                // other value is stored as is. A locked picker leaves the stored date as it is.
                 if ((dtDateTime1.Enabled) && (dtDateTime1.Value.CompareTo(DateNull) != 0))
                     clsCorrente.DataUtente1 = dtDateTime1.Value;
-                else
+                else if (dtDateTime1.Enabled)
                     clsCorrente.DataUtente1 = null;
 
                 if ((dtDateTime2.Enabled) && (dtDateTime2.Value.CompareTo(DateNull) != 0))
                     clsCorrente.DataUtente2 = dtDateTime2.Value;
-                else
+                else if (dtDateTime2.Enabled)
                     clsCorrente.DataUtente2 = null;
 
                 clsCorrente.NoteUtente = txtNote.Text;

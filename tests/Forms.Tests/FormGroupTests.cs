@@ -295,5 +295,19 @@ namespace Forms.Tests
 			Assert.False(form.Salva(false), Messaggi());
 			Assert.Equal("Contabilita", Valore("SELECT Descrizione FROM BUS_Connessioni WHERE AziendaBusiness = 'Contabilita'"));
 		}
+
+		// H. Workflow: with both user dates locked (parameter 76 = 3), saving an activity's notes keeps its stored date.
+		[Fact]
+		public void H_EditNote_KeepsTheLockedDate()
+		{
+			Valore("INSERT INTO ElencoParametriValori (IdParametriValori, Utente, Ditta, IdParametro, ValoreParametro) VALUES (1, '*', '*', 76, '3')");
+			Valore("INSERT INTO WF_Attivita (IdAttivitaWorkFlow, CodiceDitta, DataUtente1, NoteUtente) VALUES (1, 'DEFAULT', '2026-03-15', '')");
+			FrmWF_EditNote form = new FrmWF_EditNote(ClsWF_Attivita.GetByPk(1));
+			form.Show();
+			Campo<RadTextBox>(form, "txtNote").Text = "Sollecitato";
+			Esegui(form, "btnSalva_Click");
+			Assert.True("Sollecitato" == (string)Valore("SELECT NoteUtente FROM WF_Attivita WHERE IdAttivitaWorkFlow = 1"), Messaggi());
+			Assert.Equal((object)new DateTime(2026, 3, 15), Valore("SELECT DataUtente1 FROM WF_Attivita WHERE IdAttivitaWorkFlow = 1"));
+		}
 	}
 }
