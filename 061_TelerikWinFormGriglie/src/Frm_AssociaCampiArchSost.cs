@@ -101,7 +101,8 @@ namespace TelerikWinFormGriglie
 
         #region EventHandling radCombo TipoDocumento
         /// <summary>
-        /// Runs on every change of the document type, including programmatic ones. If the new code
+        /// Runs on every change of the document type, including programmatic ones other than the
+        /// binding in LoadTipoDocumento. If the new code
         /// differs from the header code, the user is asked to confirm. Yes clears the existing
         /// associations. No restores the last accepted index.
         /// </summary>
@@ -183,7 +184,11 @@ namespace TelerikWinFormGriglie
                 cmbTipoDocumento.Width = 200;
                 cmbTipoDocumento.DisplayMember = "Descrizione";
                 cmbTipoDocumento.ValueMember = "Codice";
+                // Binding selects the first item: the handler is detached meanwhile, so that
+                // selection asks no confirmation of a change the user did not make.
+                cmbTipoDocumento.SelectedIndexChanged -= cmbTipoDocumento_SelectedIndexChanged;
                 cmbTipoDocumento.DataSource = objTestaTipoDocCollection;
+                cmbTipoDocumento.SelectedIndexChanged += cmbTipoDocumento_SelectedIndexChanged;
 
                 if (clsAssCategoriaTipoDocumento != null)
                 {

@@ -309,5 +309,28 @@ namespace Forms.Tests
 			Assert.True("Sollecitato" == (string)Valore("SELECT NoteUtente FROM WF_Attivita WHERE IdAttivitaWorkFlow = 1"), Messaggi());
 			Assert.Equal((object)new DateTime(2026, 3, 15), Valore("SELECT DataUtente1 FROM WF_Attivita WHERE IdAttivitaWorkFlow = 1"));
 		}
+
+		// F. The preservation fields of a category whose document type is the second of the list, opened from Frm_Categorie:
+		// the window asks no confirmation of a type change (a Yes would clear them), and the field keeps its link.
+		[Fact]
+		public void F_AssociaCampiArchSost_OpensOnTheCategorysTypeWithoutClearingIt()
+		{
+			ClsCategoria cat = new ClsCategoria { TestataCAT = new TestaCategoria { Descrizione = "Preventivi", TipoProtocollo = "", SerieProtocollo = "" },
+				UtenteVisibilita = ClsUtenteVisibilita.GetUtenteVisibilita(0), BarcodeMappatura = ClsBarcodeMappatura.GetBarcodeMappatura(0) };
+			cat.CorpoCAT = new List<CorpoCategoria> { new CorpoCategoria { Nome = "Cliente", Descrizione = "Cliente", Tipo = "A", Lunghezza = 50, Posizione = 1,
+				Visibile = true, NumCampo = 0, CodCampo = 0, CodGruppo = 0, CodTabella = 0, CodCategoria = 0, ValDefault = "" } };
+			Assert.True(cat.SalvaCategoria(ClsStrutture.enumOperazione.Nuovo), Messaggi());
+			int codice = Convert.ToInt32(Valore("SELECT Codice FROM TestataProspettiva WHERE Descrizione = 'Preventivi'"));
+			Valore("INSERT INTO AS_TipiDocumento_Testata (Codice, Descrizione) VALUES (1, 'Fatture'), (2, 'Contratti')");
+			Valore("INSERT INTO AS_TipiDocumento_Corpo (CodTipoDocumento, CodCampo, Descrizione, Tipo, Lunghezza) VALUES (2, 1, 'Contraente', 'A', 50)");
+			Valore("INSERT INTO AS_ClassiRaggruppamento (Codice, Descrizione) VALUES ('CONTR', 'Contratti')");
+			Valore("INSERT INTO AS_Categorie (CodTipoDocumento, CodClasseRaggruppamento, CodCategoria) VALUES (2, 'CONTR', @c)", new SqlParameter("@c", codice));
+			Valore("INSERT INTO AS_CampiCategorie (CodCampoCategoria, CodCampoTipoDocumento, CodCategoria) SELECT NumCampo, 1, CodScheda FROM StrutturaProspettive WHERE CodScheda = @c AND Nome = 'Cliente'", new SqlParameter("@c", codice));
+			Frm_Categorie form = Apri<Frm_Categorie>("rdmImpostazioniCategorieStruttura");
+			Campo<RadDropDownList>(form, "cmbCategoria").SelectedValue = codice;
+			Dialogo<frm_Messaggio_Custom>(f => ((Button)f.AcceptButton).PerformClick());
+			Esegui(form, "btnAssociaCampiArchiviazioneSostitutiva_Click");
+			Assert.True(1 == Campo<ClsCategoria>(form, "clsCat").AssociazioneTipoDocumento.CorpoAssociazione.Single().TPCodCampoTipoDocumento, Messaggi());
+		}
 	}
 }
