@@ -13,7 +13,7 @@ namespace TelerikWinFormGriglie
 {
     /// <summary>
     /// Edits the barcode mappings of one category. Work is done on the category's own list, and the
-    /// opening copy is used only to discard changes on close.
+    /// copy taken on opening and after each save or delete is used only to discard changes on close.
     /// </summary>
     public class Frm_MappaturaBarcode : Lanveren.BusinessObject.Utilities.VELTADEX_RadForm
     {
@@ -127,8 +127,8 @@ namespace TelerikWinFormGriglie
             // This is the category's own list, not a copy, so adds and removes change
             // categoria.BarcodeMappatura directly.
             this.clsMappaturaBarcode = categoria.BarcodeMappatura;
-            // Copy of the list as it was on opening, holding the same mapping objects.
-            // btnEsci_Click puts it back when changes are discarded.
+            // Copy of the list as it was on opening, holding the same mapping objects; Salva and
+            // EliminaMappatura take it again. btnEsci_Click puts it back when changes are discarded.
             this.clsMappaturaBarcodeOrigine = new List<ClsBarcodeMappatura>();
             this.clsMappaturaBarcodeOrigine.AddRange(categoria.BarcodeMappatura);
             foreach (ClsBarcodeMappatura m in categoria.BarcodeMappatura)
@@ -337,8 +337,8 @@ namespace TelerikWinFormGriglie
                     if (ClsMessaggioCustom.show(Lanveren.BusinessObject.Utilities.Utility.enumErrore.ATTENZIONE_VI_E_STATO_DATO_UN_NOME_MA_IL_DATO_NON_E_STATO_SALVATO_MODIFICHE_ANDRANNO_PERSE,
                     Lanveren.BusinessObject.Utilities.Utility.MessageBoxButtonsBF.YesNo) == Lanveren.BusinessObject.Utilities.Utility.DialogResultBF.Yes)
                     {
-                        // Yes discards the session: the list as it was on opening is put back both
-                        // here and on the category. That copy holds the same mapping objects, so
+                        // Yes discards the session: the list as it was on opening, or at the last
+                        // save or delete, is put back both here and on the category. That copy holds the same mapping objects, so
                         // it restores which mappings are in the list, while the objects themselves
                         // are the ones edited.
                         this.clsMappaturaBarcode = this.clsMappaturaBarcodeOrigine;
@@ -428,6 +428,7 @@ namespace TelerikWinFormGriglie
                     if (this.categoriaCorrente.ValidaMappatureBarcode())
                     {
                         // OK
+                        this.clsMappaturaBarcodeOrigine = new List<ClsBarcodeMappatura>(this.clsMappaturaBarcode);
                         if (clsMappaturaBarcode.Count > 0)
                         {
                             AbilitaModificaMappatureEsistenti(Lanveren.BusinessObject.Utilities.Utility.DialogResultBF.Yes);
@@ -478,6 +479,7 @@ namespace TelerikWinFormGriglie
                 // its mappings, not just this one.
                 if (categoriaCorrente.ValidaMappatureBarcode())
                 {
+                    this.clsMappaturaBarcodeOrigine = new List<ClsBarcodeMappatura>(this.clsMappaturaBarcode);
                     Lanveren.BusinessObject.Utilities.Utility.ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore.SUCCESSO_OPERAZIONE_0, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ATTENZIONE, new string[] { this.mappaturacorrente.TestaMappaBarcode?.Descrizione });
                     return true;
                 }

@@ -332,5 +332,35 @@ namespace Forms.Tests
 			Esegui(form, "btnAssociaCampiArchiviazioneSostitutiva_Click");
 			Assert.True(1 == Campo<ClsCategoria>(form, "clsCat").AssociazioneTipoDocumento.CorpoAssociazione.Single().TPCodCampoTipoDocumento, Messaggi());
 		}
+
+		// B. A category's barcode mapping deleted in Frm_MappaturaBarcode (deleted from the database at once); then the other
+		// one is selected and the window left with Yes to the loss prompt: the category's list stays without the deleted one.
+		[Fact]
+		public void B_MappaturaBarcode_LeavingKeepsADeletedMappingDeleted()
+		{
+			ClsCategoria cat = new ClsCategoria { TestataCAT = new TestaCategoria { Descrizione = "Fatture", TipoProtocollo = "", SerieProtocollo = "" },
+				UtenteVisibilita = ClsUtenteVisibilita.GetUtenteVisibilita(0), BarcodeMappatura = ClsBarcodeMappatura.GetBarcodeMappatura(0) };
+			cat.CorpoCAT = new List<CorpoCategoria> { new CorpoCategoria { Nome = "Cliente", Descrizione = "Cliente", Tipo = "A", Lunghezza = 50, Posizione = 1,
+				Visibile = true, NumCampo = 0, CodCampo = 0, CodGruppo = 0, CodTabella = 0, CodCategoria = 0, ValDefault = "" } };
+			Assert.True(cat.SalvaCategoria(ClsStrutture.enumOperazione.Nuovo), Messaggi());
+			int codice = Convert.ToInt32(Valore("SELECT Codice FROM TestataProspettiva WHERE Descrizione = 'Fatture'"));
+			Valore("INSERT INTO Barcode_MappaturaTesta (CodCategoria, Codice, Descrizione) VALUES (@c, 1, 'Fornitori'), (@c, 2, 'Clienti')", new SqlParameter("@c", codice));
+			Valore("INSERT INTO Barcode_MappaturaCorpo (CodCampo, CodCategoria, CodiceTestaMappatura, Inizio, Lunghezza, Note, Progressivo, TipoDato, Valore) " +
+				"VALUES (0, @c, 1, 0, 2, '', 1, 'C', 'FO'), (0, @c, 2, 0, 2, '', 1, 'C', 'CL')", new SqlParameter("@c", codice));
+			Frm_Categorie form = Apri<Frm_Categorie>("rdmImpostazioniCategorieStruttura");
+			Campo<RadDropDownList>(form, "cmbCategoria").SelectedValue = codice;
+			Dialogo<Frm_MappaturaBarcode>(f =>
+			{
+				Campo<RadDropDownList>(f, "cmbTestaMappatura").SelectedValue = 1;
+				Dialogo<frm_Messaggio_Custom>(d => ((Button)d.AcceptButton).PerformClick());
+				Esegui(f, "btnEliminaMappatura_Click");
+				Campo<RadDropDownList>(f, "cmbTestaMappatura").SelectedValue = 2;
+				Dialogo<frm_Messaggio_Custom>(d => ((Button)d.AcceptButton).PerformClick());
+				Esegui(f, "btnEsci_Click");
+			});
+			Esegui(form, "btnMappaturaBarcode_Click");
+			Assert.True(0 == Convert.ToInt32(Valore("SELECT COUNT(*) FROM Barcode_MappaturaTesta WHERE Codice = 1")), Messaggi());
+			Assert.Equal(new[] { "Clienti" }, Campo<ClsCategoria>(form, "clsCat").BarcodeMappatura.Select(m => m.TestaMappaBarcode.Descrizione));
+		}
 	}
 }
