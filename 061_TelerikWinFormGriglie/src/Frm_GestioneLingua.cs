@@ -357,9 +357,9 @@ namespace TelerikWinFormGriglie
                             }
 
                         }
+                        // The flag is cleared only on Yes: after No the kept edit is still saved.
+                        IsStateListChanged = false;
                     }
-                    // The flag is cleared whatever the answer.
-                    IsStateListChanged = false;
                 }
             }
             catch (Exception ex)

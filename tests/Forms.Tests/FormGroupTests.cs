@@ -362,5 +362,21 @@ namespace Forms.Tests
 			Assert.True(0 == Convert.ToInt32(Valore("SELECT COUNT(*) FROM Barcode_MappaturaTesta WHERE Codice = 1")), Messaggi());
 			Assert.Equal(new[] { "Clienti" }, Campo<ClsCategoria>(form, "clsCat").BarcodeMappatura.Select(m => m.TestaMappaBarcode.Descrizione));
 		}
+
+		// C. Settings: a message's own text edited in Frm_GestioneLingua, then Ripristina riga answered No (the edit is
+		// kept): Salva still writes it to FW_MessaggiLing.
+		[Fact]
+		public void C_GestioneLingua_SavesAnEditKeptAfterRestoreNo()
+		{
+			Frm_GestioneLingua form = Apri<Frm_GestioneLingua>("rdmnuImpostazioniParametriMessaggiLingua");
+			RadGridView grd = Campo<RadGridView>(form, "grdLingua");
+			GridViewRowInfo riga = grd.Rows[0];
+			grd.CurrentRow = riga;
+			riga.Cells["TestoPers"].Value = "Testo della ditta";
+			Esegui(form, "btnRipristinaRiga_Click");
+			Esegui(form, "btnSalva_Click");
+			Assert.True("Testo della ditta" == (string)Valore("SELECT TestoPers FROM FW_MessaggiLing WHERE IdMessaggio = @m",
+				new SqlParameter("@m", ((ClsFwMessaggiLing)riga.DataBoundItem).IdMessaggio)), Messaggi());
+		}
 	}
 }
