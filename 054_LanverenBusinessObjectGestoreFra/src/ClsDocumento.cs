@@ -800,7 +800,9 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 //Ri-impesonifico
                 if (!string.IsNullOrEmpty(fileEsteso))
                 {
-                    if (ClsGestoreFiles.EsistenzaFile(fileEsteso, false))
+                    // The local copy goes back to the original's place unless the signed output
+                    // already took that place (a signed file signed again); then it is dropped.
+                    if (ClsGestoreFiles.EsistenzaFile(fileBak, true))
                     {
                         ClsGestoreFiles.DeleteFile(fileEsteso, false);
                     }
