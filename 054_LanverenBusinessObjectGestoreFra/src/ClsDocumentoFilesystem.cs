@@ -529,6 +529,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
 				if (((isFE) && (!FromFE)) || isPecFE_Passiva)
 				{
 					ClsException.GestException(enumErrore.CancellaDocStopFE, enumErrorType.ERRORE);
+					ClsException.TipoMessaggio = tipog;
 					return false;
 				}
 

@@ -187,5 +187,17 @@ namespace Sdk.Tests
             Assert.True(effettuata, Messaggi());
             Assert.Equal("contratto", File.ReadAllText(Path.Combine(_dir, "contratto.txt")));
         }
+
+        // An e-invoice refused outside its console, errors collected silently: the message mode is given back.
+        [Fact]
+        public void Cancellazione_FatturaFuoriDallaConsolle_RidaIlModoDeiMessaggi()
+        {
+            ClsDocumento doc = ClsDocumento.GetDocumentoById(_categoria, Archivia(101, "Rossi"), false);
+            doc.IsFE = true;
+            ClsStrutture.enumMessaggeType modo = ClsException.TipoMessaggio;
+            string errore;
+            Assert.False(doc.CancellaDocumento(true, false, false, false, out errore));
+            Assert.Equal(modo, ClsException.TipoMessaggio);
+        }
     }
 }
