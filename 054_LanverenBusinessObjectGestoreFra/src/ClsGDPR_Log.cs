@@ -191,9 +191,10 @@ namespace Lanveren.BusinessObject.GestoreFramework
 
         #region Public Methods
         /// <summary>
-        /// ProtocoloID is never assigned, so the caller's value comes back unchanged. The id is the
-        /// current maximum plus 1, e.g. maximum 99 gives 100, read in a separate call from the
-        /// insert.
+        /// ProtocoloID is never assigned, so the caller's value comes back unchanged. The id set
+        /// here is only provisional: the insert takes the current maximum plus 1 (maximum 99 gives
+        /// 100) within the same statement under an exclusive table lock, so concurrent writers get
+        /// distinct ids.
         /// </summary>
         public bool Insert(ref string erroreRet, ref int ProtocoloID)
         {
@@ -202,7 +203,9 @@ namespace Lanveren.BusinessObject.GestoreFramework
 
                 id = GDPR_Log.GetMax() + 1;
 
-                ValorizzaRecord().Insert();
+                System.Data.SqlClient.SqlCommand cmd = ValorizzaRecord().GetInsertCommand();
+                cmd.CommandText = @"INSERT INTO GDPR_Log(id, Login, Evento, Note, CodiceDitta, categoria, idCampo, NomeFileCancellato, Origine, Data, NomePC, NomeProgramma, IdMacchina) SELECT isnull(max([id]),0) + 1, @Login, @Evento, @Note, @CodiceDitta, @categoria, @idCampo, @NomeFileCancellato, @Origine, @Data, @NomePC, @NomeProgramma, @IdMacchina FROM GDPR_Log WITH (TABLOCKX, HOLDLOCK)";
+                TnetSql.ExecuteNonQuery(cmd);
                 return true;
             }
             catch (Exception ex)

@@ -199,5 +199,22 @@ namespace Sdk.Tests
             Assert.False(doc.CancellaDocumento(true, false, false, false, out errore));
             Assert.Equal(modo, ClsException.TipoMessaggio);
         }
+
+        // Log entries written at the same time by several sessions each get their own id.
+        [Fact]
+        public void GdprLog_InserimentiContemporanei_IdDistinti()
+        {
+            bool[] esiti = new bool[8];
+            System.Threading.Barrier via = new System.Threading.Barrier(esiti.Length);
+            System.Threading.Tasks.Parallel.For(0, esiti.Length, new System.Threading.Tasks.ParallelOptions { MaxDegreeOfParallelism = esiti.Length }, i =>
+            {
+                string errore = "";
+                int protocollo = 0;
+                via.SignalAndWait();
+                esiti[i] = new ClsGDPR_Log { Login = "Admin", Evento = "Test", Data = DateTime.Now }.Insert(ref errore, ref protocollo);
+            });
+            Assert.All(esiti, Assert.True);
+            Assert.Equal(SdkDatabase.Valore(_db, "SELECT COUNT(*) FROM GDPR_Log"), SdkDatabase.Valore(_db, "SELECT COUNT(DISTINCT id) FROM GDPR_Log"));
+        }
     }
 }
