@@ -350,8 +350,8 @@ namespace Lanveren.BusinessObject.GestoreFramework
         }
 
         /// <summary>
-        /// Returns true when ValidaDelete refuses, so a false result here only means a failure
-        /// during the delete itself.
+        /// Returns false when ValidaDelete refuses, as it does for a failure during the delete
+        /// itself.
         /// </summary>
         public bool Delete()
         {
@@ -406,7 +406,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 }
                 else
                 {
-                    return true;
+                    return false;
                 }
                 
             }

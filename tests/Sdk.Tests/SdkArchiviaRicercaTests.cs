@@ -159,6 +159,14 @@ namespace Sdk.Tests
             Assert.Equal("testord_a", tabella);
         }
 
+        // A company that may not be deleted (DEFAULT, the current one) is not reported as deleted.
+        [Fact]
+        public void Ditta_CancellazioneRifiutata_NonRiportaSuccesso()
+        {
+            Assert.False(new ClsDitte().GetByPK("DEFAULT").Delete());
+            Assert.Equal(1L, Convert.ToInt64(SdkDatabase.Valore(_db, "SELECT COUNT(*) FROM Ditte WHERE Codice = 'DEFAULT'")));
+        }
+
         // The smart-card signer, answering every call without error (no card reader here).
         private class FirmaSenzaErrori : System.Runtime.Remoting.Proxies.RealProxy
         {
