@@ -371,6 +371,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                 StringBuilder sbParametriWatermark = new StringBuilder();
                 foreach (ClsParametriWatermark paramW in categoria.ParametriWatermark)
                 {
+                    valoreDaInserire = "";
                     switch (paramW.Utilizzo)
                     {
                         case "CAT":

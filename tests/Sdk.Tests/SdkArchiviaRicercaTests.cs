@@ -167,6 +167,17 @@ namespace Sdk.Tests
             Assert.Equal(1L, Convert.ToInt64(SdkDatabase.Valore(_db, "SELECT COUNT(*) FROM Ditte WHERE Codice = 'DEFAULT'")));
         }
 
+        // A constant asked for at download (prompt) has no value of its own: it does not take the previous parameter's.
+        [Fact]
+        public void Watermark_ParametroSenzaValore_NonRipeteIlPrecedente()
+        {
+            ClsCategoria cat = new ClsCategoria { ParametriWatermark = new List<ClsParametriWatermark> {
+                new ClsParametriWatermark { Utilizzo = "COS", Valore = "Riservato" }, new ClsParametriWatermark { Utilizzo = "COS", Valore = "?", FlPrompt = true } } };
+            object[] args = { cat, null };
+            Assert.True((bool)typeof(ClsDocumento).GetMethod("GetParametriWatermarkAvanzati", BindingFlags.Instance | BindingFlags.NonPublic).Invoke(new ClsDocumento(), args));
+            Assert.StartsWith("|", ((List<string>)args[1])[1]);
+        }
+
         // The smart-card signer, answering every call without error (no card reader here).
         private class FirmaSenzaErrori : System.Runtime.Remoting.Proxies.RealProxy
         {
