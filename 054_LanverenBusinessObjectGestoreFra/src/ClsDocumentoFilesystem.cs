@@ -529,6 +529,8 @@ namespace Lanveren.BusinessObject.GestoreFramework
 				if (((isFE) && (!FromFE)) || isPecFE_Passiva)
 				{
 					ClsException.GestException(enumErrore.CancellaDocStopFE, enumErrorType.ERRORE);
+					if (!StampaErr)
+						logErr = clsErrori.GetErrorDescription(enumErrore.CancellaDocStopFE) + Environment.NewLine;
 					ClsException.TipoMessaggio = tipog;
 					return false;
 				}

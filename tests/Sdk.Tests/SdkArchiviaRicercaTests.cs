@@ -217,6 +217,7 @@ namespace Sdk.Tests
             string errore;
             Assert.False(doc.CancellaDocumento(true, false, false, false, out errore));
             Assert.Equal(modo, ClsException.TipoMessaggio);
+            Assert.NotEmpty(errore);
         }
 
         // Log entries written at the same time by several sessions each get their own id.
