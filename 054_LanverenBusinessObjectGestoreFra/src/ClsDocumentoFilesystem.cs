@@ -503,11 +503,11 @@ namespace Lanveren.BusinessObject.GestoreFramework
 		}
 		public bool CancellaDocumento(bool cancellaStorico, bool StampaErr, bool ByPassControlli, out string logErr)
 		{
-			return CancellaDocumento(cancellaStorico, true, false, false, out logErr);
+			return CancellaDocumento(cancellaStorico, StampaErr, ByPassControlli, false, out logErr);
 		}
 		public bool CancellaDocumentoByFE(bool cancellaStorico, bool StampaErr, bool ByPassControlli, out string logErr)
 		{
-			return CancellaDocumento(cancellaStorico, true, false, true, out logErr);
+			return CancellaDocumento(cancellaStorico, StampaErr, ByPassControlli, true, out logErr);
 		}
 		/// <summary>
 		/// When StampaErr is false, errors are collected silently and returned in logErr. The

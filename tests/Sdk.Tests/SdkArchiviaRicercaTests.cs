@@ -218,6 +218,9 @@ namespace Sdk.Tests
             Assert.False(doc.CancellaDocumento(true, false, false, false, out errore));
             Assert.Equal(modo, ClsException.TipoMessaggio);
             Assert.NotEmpty(errore);
+            // The same through the overload that the web service calls.
+            Assert.False(doc.CancellaDocumento(true, false, false, out errore));
+            Assert.NotEmpty(errore);
         }
 
         // Log entries written at the same time by several sessions each get their own id.
