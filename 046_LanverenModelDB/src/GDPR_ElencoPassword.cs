@@ -540,7 +540,9 @@ namespace Lanveren.Model.DB
             Verifica();
             SqlCommand command = new SqlCommand();
             this.AddParameters(command);
-            command.CommandText = @"INSERT INTO GDPR_Log(id, Login, Evento, Note, CodiceDitta, categoria, idCampo, NomeFileCancellato, Origine, Data, NomePC, NomeProgramma, IdMacchina) VALUES (@id, @Login, @Evento, @Note, @CodiceDitta, @categoria, @idCampo, @NomeFileCancellato, @Origine, @Data, @NomePC, @NomeProgramma, @IdMacchina)";
+            // The id is the current maximum plus 1, taken in the same statement under an exclusive
+            // table lock, so concurrent writers get distinct ids; @id is not used.
+            command.CommandText = @"INSERT INTO GDPR_Log(id, Login, Evento, Note, CodiceDitta, categoria, idCampo, NomeFileCancellato, Origine, Data, NomePC, NomeProgramma, IdMacchina) SELECT isnull(max([id]),0) + 1, @Login, @Evento, @Note, @CodiceDitta, @categoria, @idCampo, @NomeFileCancellato, @Origine, @Data, @NomePC, @NomeProgramma, @IdMacchina FROM GDPR_Log WITH (TABLOCKX, HOLDLOCK)";
             return command;
         }
 
@@ -1031,9 +1033,7 @@ namespace Lanveren.Model.DB
                 // GetEntryAssembly can return null when called from unmanaged hosts, and the
                 // resulting exception ends up as the -1 return.
                 ins.NomeProgramma = System.Reflection.Assembly.GetEntryAssembly().ManifestModule.Name;
-                SqlCommand cmd = ins.GetInsertCommand();
-                cmd.CommandText = @"INSERT INTO GDPR_Log(id, Login, Evento, Note, CodiceDitta, categoria, idCampo, NomeFileCancellato, Origine, Data, NomePC, NomeProgramma, IdMacchina) SELECT isnull(max([id]),0) + 1, @Login, @Evento, @Note, @CodiceDitta, @categoria, @idCampo, @NomeFileCancellato, @Origine, @Data, @NomePC, @NomeProgramma, @IdMacchina FROM GDPR_Log WITH (TABLOCKX, HOLDLOCK)";
-                return TnetSql.ExecuteNonQuery(cmd);
+                return ins.Insert();
             }
             catch (Exception)
             {

@@ -203,9 +203,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
 
                 id = GDPR_Log.GetMax() + 1;
 
-                System.Data.SqlClient.SqlCommand cmd = ValorizzaRecord().GetInsertCommand();
-                cmd.CommandText = @"INSERT INTO GDPR_Log(id, Login, Evento, Note, CodiceDitta, categoria, idCampo, NomeFileCancellato, Origine, Data, NomePC, NomeProgramma, IdMacchina) SELECT isnull(max([id]),0) + 1, @Login, @Evento, @Note, @CodiceDitta, @categoria, @idCampo, @NomeFileCancellato, @Origine, @Data, @NomePC, @NomeProgramma, @IdMacchina FROM GDPR_Log WITH (TABLOCKX, HOLDLOCK)";
-                TnetSql.ExecuteNonQuery(cmd);
+                ValorizzaRecord().Insert();
                 return true;
             }
             catch (Exception ex)
