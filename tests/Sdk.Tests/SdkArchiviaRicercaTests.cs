@@ -178,20 +178,6 @@ namespace Sdk.Tests
             Assert.StartsWith("|", ((List<string>)args[1])[1]);
         }
 
-        // The smart-card signer, answering every call without error (no card reader here).
-        private class FirmaSenzaErrori : System.Runtime.Remoting.Proxies.RealProxy
-        {
-            public FirmaSenzaErrori() : base(typeof(CCypher.Digest)) { }
-            public override System.Runtime.Remoting.Messaging.IMessage Invoke(System.Runtime.Remoting.Messaging.IMessage msg)
-            {
-                var call = (System.Runtime.Remoting.Messaging.IMethodCallMessage)msg;
-                object[] args = ((MethodInfo)call.MethodBase).GetParameters().Select(p => !p.ParameterType.IsByRef ? call.Args[p.Position]
-                    : p.ParameterType.GetElementType() == typeof(string) ? "" : p.ParameterType.GetElementType().IsValueType ? Activator.CreateInstance(p.ParameterType.GetElementType()) : null).ToArray();
-                Type ritorno = ((MethodInfo)call.MethodBase).ReturnType;
-                return new System.Runtime.Remoting.Messaging.ReturnMessage(ritorno.IsValueType && ritorno != typeof(void) ? Activator.CreateInstance(ritorno) : null, args, args.Length, call.LogicalCallContext, call);
-            }
-        }
-
         // Signing with impersonation works on a copy in the program's App folder and puts the file back where it was.
         [Fact]
         public void Firma_ConImpersonificazione_IlFileTornaAlSuoPosto()
@@ -200,7 +186,7 @@ namespace Sdk.Tests
             SdkDatabase.Valore(_db, "INSERT INTO ASFD_Parametri (id, VerificaCRL, ControlloValiditaCertificatoFirmaDigitale) VALUES (1, 'N', 'N')");
             string file = Path.Combine(_dir, "contratto.txt"), firmato = file + ".p7m";
             File.WriteAllText(file, "contratto");
-            ClsDigitalSign firma = new ClsDigitalSign(null) { objDigitalSign = (CCypher.Digest)new FirmaSenzaErrori().GetTransparentProxy() };
+            ClsDigitalSign firma = new ClsDigitalSign(null) { objDigitalSign = (CCypher.Digest)new Firmatario().GetTransparentProxy() };
             bool giaFirmato = false, effettuata = false;
             new ClsDocumento().FirmaFile(true, false, false, ref giaFirmato, ref effettuata, ref firmato, ref file, ref firma);
             Assert.True(effettuata, Messaggi());
