@@ -481,43 +481,52 @@ Partial Public Class FRMQQFAEP
 
         ScriviFileSchedulazioni("Inizio sched. import fatt. elettr. passive - ora: " & DateTime.Now.ToString("dd/MM/yyyy HH:mm:ss"))
 
-        If Not oApp.Batch Then
-            Me.Cursor = Cursors.WaitCursor
-        End If
-
-        lblStato.Text = "Importazione in corso"
-        Application.DoEvents()
-
-        ' The start line is logged in both modes, but the end line only in batch mode.
-        oCleFaep.EsecuzioneImportFE_PassiveManuale(True, msgFinale)
-
-        If Not oApp.Batch Then
-            If msgFinale.Trim() <> "" Then
-                oApp.MsgBoxErr(msgFinale)
-            Else
-                oApp.MsgBoxInfo("Procedura terminata")
+        Try
+            If Not oApp.Batch Then
+                Me.Cursor = Cursors.WaitCursor
             End If
 
-            If msgFinale.Trim <> "" Then
-                existFile = Path.Combine(oApp.AscDir, "ImportFattElettrMassiva.txt")
-                File.WriteAllText(existFile, msgFinale)
-                If oCleFaep.IsSbc Then
-                    IS_ShowFileOnSbc(existFile)
+            lblStato.Text = "Importazione in corso"
+            Application.DoEvents()
+
+            ' The start line is logged in both modes, but the end line only in batch mode.
+            oCleFaep.EsecuzioneImportFE_PassiveManuale(True, msgFinale)
+
+            If Not oApp.Batch Then
+                If msgFinale.Trim() <> "" Then
+                    oApp.MsgBoxErr(msgFinale)
                 Else
-                    Process.Start(existFile)
+                    oApp.MsgBoxInfo("Procedura terminata")
                 End If
+
+                If msgFinale.Trim <> "" Then
+                    existFile = Path.Combine(oApp.AscDir, "ImportFattElettrMassiva.txt")
+                    File.WriteAllText(existFile, msgFinale)
+                    If oCleFaep.IsSbc Then
+                        IS_ShowFileOnSbc(existFile)
+                    Else
+                        Process.Start(existFile)
+                    End If
+                End If
+
+                Apri()
             End If
 
-            Apri()
-        End If
 
+            If oApp.Batch Then
+                ScriviFileSchedulazioni("Fine sched. import fatt. elettr. passive - ora: " & DateTime.Now.ToString("dd/MM/yyyy HH:mm:ss"))
+                Me.Close()
+            End If
 
-        If oApp.Batch Then
-            ScriviFileSchedulazioni("Fine sched. import fatt. elettr. passive - ora: " & DateTime.Now.ToString("dd/MM/yyyy HH:mm:ss"))
-            Me.Close()
-        End If
-
-        Exit Sub
+            Exit Sub
+        Finally
+            ' Runs even after the Exit Sub above. Only interactive mode has a label and cursor to
+            ' reset.
+            If Not oApp.Batch Then
+                lblStato.Text = ""
+                Me.Cursor = Cursors.Default
+            End If
+        End Try
 
     End Sub
 

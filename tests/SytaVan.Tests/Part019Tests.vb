@@ -191,6 +191,23 @@ Public Class Part019Tests
         frm.Dispose()
     End Sub
 
+    ' The manual import by hand (its folder set): once done, the wait cursor and the "import in progress" label are gone.
+    <Fact>
+    Public Sub Faep_ImportaFEPassiveManuale_RipristinaCursoreEStato()
+        Esegui("INSERT INTO REGPROP (rp_liv1, rp_liv2, rp_liv3, rp_nomprop, rp_idut, rp_idaz, rp_valprop) VALUES ('BNQQFAEP', 'OPZIONI', '.', 'PathImportFE_Manuale', '', '', @p0)", IO.Path.GetTempPath())
+        Dim menu = NuovoMenu()
+        Dim frm = ApriConsolle(menu)
+        Dim t As New Timer With {.Interval = 200}
+        AddHandler t.Tick, Sub() Application.OpenForms.OfType(Of Form).Where(Function(f) f.Modal).ToList.ForEach(Sub(f) f.Close())
+        menu.App.Batch = False
+        t.Start()
+        frm.ImportaFEPassive_Manuale()
+        t.Stop()
+        Assert.Equal(Cursors.Default, frm.Cursor)
+        Assert.Equal("", frm.lblStato.Text)
+        frm.Dispose()
+    End Sub
+
     ' The company and the supplier 20030001, with a registration of its document 77 already in the ERP.
     Friend Shared Sub DittaEFornitore()
         Esegui("DELETE FROM tabanaz WHERE codditt = @p0; INSERT INTO tabanaz (codditt, tb_azrags, tb_azpiva) VALUES (@p0, 'DEMO SPA', '01234567890')", Ditta)
