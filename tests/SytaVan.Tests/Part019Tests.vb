@@ -208,6 +208,31 @@ Public Class Part019Tests
         frm.Dispose()
     End Sub
 
+    ' The scheduled import of its folder (one invoice in it) reports a run that went through as done.
+    <Fact>
+    Public Sub Faep_EsecuzioneSchedulata_RiuscitaRestituisceTrue()
+        Dim strDir As String = IO.Path.Combine(IO.Path.GetTempPath(), "p019_" & Guid.NewGuid.ToString("N"))
+        IO.Directory.CreateDirectory(strDir)
+        IO.File.WriteAllText(IO.Path.Combine(strDir, "IT05550550550_00D01.xml"), FatturaXml("99999999999"))
+        Esegui("INSERT INTO REGPROP (rp_liv1, rp_liv2, rp_liv3, rp_nomprop, rp_idut, rp_idaz, rp_valprop) VALUES ('BNQQFAEP', 'OPZIONI', '.', 'LANBERIA_FE_PASS_CartellaDaImportare', '', '', @p0)", strDir)
+        Dim frm = ApriConsolle(NuovoMenu())
+        Assert.True(frm.oCleFaep.EsecuzioneSchedulata())
+        frm.Dispose()
+    End Sub
+
+    ' The journal entry's checks for a competence year that has no row in the year table: the entry is not opened. The
+    ' company's double-year status (tb_azdoppes, which the stand-in's tabanaz lacks) is set to 'N'.
+    <Fact>
+    Public Sub Faep_CheckParamPrinot_EsercizioSenzaRigaNonProsegue()
+        Esegui("ALTER TABLE tabanaz ADD tb_azdoppes varchar(1) NOT NULL DEFAULT 'N'")
+        Esegui("UPDATE tabanaz SET tb_escomp = 2026 WHERE codditt = @p0", Ditta)
+        Dim frm = ApriConsolle(NuovoMenu())
+        Dim bProsegui As Boolean
+        frm.CheckParamBeforeOpenPrinot(New Date(2026, 12, 1), "C", 0, New Date(2026, 12, 1), New Date(2026, 11, 20), bProsegui)
+        Assert.False(bProsegui)
+        frm.Dispose()
+    End Sub
+
     ' The company and the supplier 20030001, with a registration of its document 77 already in the ERP.
     Friend Shared Sub DittaEFornitore()
         Esegui("DELETE FROM tabanaz WHERE codditt = @p0; INSERT INTO tabanaz (codditt, tb_azrags, tb_azpiva) VALUES (@p0, 'DEMO SPA', '01234567890')", Ditta)
