@@ -444,7 +444,8 @@ namespace TelerikWinFormGriglie
                     }
                     else
                     {
-                        p.Update(ref rslt);
+                        if (!p.Update(ref rslt))
+                            ClsException.GestException(rslt, Utility.enumErrorType.INFORMAZIONE, "SalvaRiga");
                     }
                 }
 

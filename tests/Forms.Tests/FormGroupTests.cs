@@ -363,6 +363,18 @@ namespace Forms.Tests
 			Assert.Equal(new[] { "Clienti" }, Campo<ClsCategoria>(form, "clsCat").BarcodeMappatura.Select(m => m.TestaMappaBarcode.Descrizione));
 		}
 
+		// C. Settings: a protocol counter set below zero in the grid is refused by its update, and Salva says so.
+		[Fact]
+		public void C_Protocollo_SaveReportsARefusedUpdate()
+		{
+			Valore("INSERT INTO Protocollo (ProtocoloID, NumeroProtocollo, Tipo, Serie, CodiceDitta, Anno) VALUES (1, 5, 'FAT', '', 'DEFAULT', 2026)");
+			frmProtocollo form = Apri<frmProtocollo>("rdmImpostazioniProtocollo");
+			Campo<RadGridView>(form, "grdProtocollo").Rows.Single().Cells["NumeroProtocollo"].Value = -1;
+			Esegui(form, "tlbSalvaEdEsci_Click");
+			Assert.Contains("Inserire un valore positivo", Messaggi());
+			Assert.Equal(5L, Convert.ToInt64(Valore("SELECT NumeroProtocollo FROM Protocollo WHERE ProtocoloID = 1")));
+		}
+
 		// C. Settings: a message's own text edited in Frm_GestioneLingua, then Ripristina riga answered No (the edit is
 		// kept): Salva still writes it to FW_MessaggiLing.
 		[Fact]
