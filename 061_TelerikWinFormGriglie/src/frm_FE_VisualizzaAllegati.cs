@@ -179,8 +179,9 @@ namespace TelerikWinFormGriglie {
 
                             ClsException.GestException(Lanveren.BusinessObject.Utilities.Utility.enumErrore.frmStampaFatturaPDFUtilityErrConservaPDF, Lanveren.BusinessObject.Utilities.Utility.enumErrorType.INFORMAZIONE);
                         }
-                        catch
+                        catch (System.Exception ex)
                         {
+                            ClsException.GestException(ex.ToString(), Lanveren.BusinessObject.Utilities.Utility.enumErrorType.ATTENZIONE, "grdAllegati_CommandCellClick");
                         }
                     }
                 }

@@ -154,6 +154,26 @@ namespace Forms.Tests
 			Assert.DoesNotContain(clsErrori.GetErrorDescription(enumErrore.E003136), Messaggi());
 		}
 
+		// An invoice attachment exported to a folder where its name is taken by a subfolder is not written, and the
+		// window says so.
+		[Fact]
+		public void VisualizzaAllegati_AFailedExportIsReported()
+		{
+			string cartella = System.IO.Path.Combine(System.IO.Path.GetTempPath(), Guid.NewGuid().ToString("N"));
+			System.IO.Directory.CreateDirectory(System.IO.Path.Combine(cartella, "fattura.pdf"));
+			frm_FE_VisualizzaAllegati form = new frm_FE_VisualizzaAllegati(new ClsAllegatiFe_Collection { new ClsAllegatiFe("fattura.pdf", "", "PDF", "Fattura", new byte[] { 37, 80, 68, 70 }) });
+			form.Show();
+			Dialogo(typeof(CommonDialog).GetNestedType("DialogForm", BindingFlags.NonPublic), f =>
+			{
+				((FolderBrowserDialog)Campo<CommonDialog>(f, "owner")).SelectedPath = cartella;
+				f.DialogResult = DialogResult.OK;
+			});
+			RadGridView grd = Campo<RadGridView>(form, "grdAllegati");
+			form.GetType().GetMethod("grdAllegati_CommandCellClick", BindingFlags.Instance | BindingFlags.NonPublic).Invoke(form, new object[] { grd, new GridViewCellEventArgs(grd.Rows.Single(), grd.Columns["download"], null) });
+			System.IO.Directory.Delete(cartella, true);
+			Assert.Contains("fattura.pdf", Messaggi());
+		}
+
 		// A pairing whose archive company was changed in its combo and not saved, then deleted, is deleted as stored. The
 		// ERP company list needs the licence-keyed ERP password, so the test hands the grid the row as that read returns it.
 		[Fact]
