@@ -779,6 +779,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                                     // revision's id. MantieniFileOriginale always ends up true, so
                                     // the source file is not deleted.
                                     CloneAssocia = this;
+                                    int? idDocumentoN = IdDocumento;
                                     CloneAssocia.IdDocumento = 0;     //devo serializzare, non devo tornare al valore corrente
                                     CloneAssocia.ValoriCorpo.Find(c => c.CorpoCat.Nome.Equals(ClsConfigSystemVariables.CorpoCategoria_NumeroRevisione)).Valore = revisioneN.ToString();
                                     CloneAssocia.ValoriCorpo.Find(c => c.CorpoCat.Nome.Equals(ClsConfigSystemVariables.CorpoCategoria_PadreRevisione)).Valore = idPadreN;
@@ -798,8 +799,7 @@ namespace Lanveren.BusinessObject.GestoreFramework
                                     if (this.GestisciRevisioni == true)
                                         CloneAssocia.MantieniFileOriginale = true;
 
-                                    // The result of the recursive save is not checked.
-                                    CloneAssocia.SalvaDocumento(bAssociazioneDifferita, FromFE);
+                                    bool revisioneSalvata = CloneAssocia.SalvaDocumento(bAssociazioneDifferita, FromFE, out strMsg);
 
                                     //ripristino il path del path logico in this che viene utilizzato x l'aggiornamento
                                     pathCompletoFileDowload = finalPath;
@@ -810,6 +810,17 @@ namespace Lanveren.BusinessObject.GestoreFramework
                                         // disposed here.
                                         finalStreamFile.Dispose();
                                         finalStreamFile = null;
+                                    }
+
+                                    // If the new revision was not stored, the stored row is marked
+                                    // last again, this object points back to it, and the save fails.
+                                    if (!revisioneSalvata)
+                                    {
+                                        nuoviValori[0].Valore = "S";
+                                        Model.DB.EntityDinamica.UpdateTabDinamica((int)IdCategoria, nuoviValori, listaFiltri);
+                                        IdDocumento = idDocumentoN;
+                                        ValoriCorpo.Find(c => c.CorpoCat.Nome.Equals(ClsConfigSystemVariables.CorpoCategoria_NumeroRevisione)).Valore = revN;
+                                        return false;
                                     }
                                 }
                             }

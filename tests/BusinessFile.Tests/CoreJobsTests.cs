@@ -157,6 +157,29 @@ namespace BusinessFile.Tests
 			Assert.Contains("Rossi", riga.ItemArray.Select(Convert.ToString));
 		}
 
+		// A document saved again in a versioned category after its archived file is gone: the new revision cannot be
+		// stored, so the save fails and the stored document stays the last revision.
+		[Fact]
+		public void Documento_RevisionNotStored_KeepsTheOldOneLast()
+		{
+			ClsCategoria cat = Categoria("Progetti", Campo("Cliente", "Cliente", 1));
+			cat.TestataCAT.Versioning = true;
+			Assert.True(cat.SalvaCategoria(enumOperazione.Nuovo), Messaggi());
+			int codice = ClsCategoria.GetTestateOrderBy("Descrizione").Single(t => t.Descrizione == "Progetti").Codice.Value;
+			string archivio = Cartella(), sorgente = Path.Combine(Cartella(), "progetto.txt");
+			File.WriteAllText(sorgente, "progetto");
+			Assert.True(ClsParametri.setPathBaseFileIndicizzati(archivio));
+			int id = Archivia(codice, sorgente);
+			foreach (string f in Directory.GetFiles(archivio, "*", SearchOption.AllDirectories).Concat(Directory.GetFiles(Path.GetTempPath(), Path.GetFileName(archivio) + "*"))) File.Delete(f);
+
+			ClsDocumento doc = ClsDocumento.GetDocumentoById(codice, id, false);
+			doc.ValoriCorpo.Single(v => v.CorpoCat.Descrizione == "Cliente").Valore = "Bianchi";
+			string esito;
+			Assert.False(doc.SalvaDocumento(out esito));
+			Assert.Equal(1L, Convert.ToInt64(TestDatabase.Valore(db, "SELECT COUNT(*) FROM P_Progetti WHERE [Ultima Revisione] = 'S'")));
+			Assert.Equal(id, doc.IdDocumento);
+		}
+
 		[Fact]
 		public void File_SavedOverALongerOneWithItsThumbnail_KeepsExactlyTheNewBytes()
 		{
