@@ -295,11 +295,11 @@ Public Class FAEP_ModelloRegistrazionePrimaNota
             condizArt62 = CodPagaArt62_30GG
             If condizArt62.Trim() <> "" Then
                 'condiz per fatt reg riga 4.2.1
-                condizArt62 = condizArt62 & ","
+                condizArt62 = "," & condizArt62 & ","
                 Do While condizArt62.IndexOf(" ") > -1
                     condizArt62 = condizArt62.Replace(" ", "")
                 Loop
-                If condizArt62.IndexOf(ncodpagarel.ToString() & ",") > -1 Then
+                If condizArt62.IndexOf("," & ncodpagarel.ToString() & ",") > -1 Then
                     condizArt62 = "A"
                 Else
                     condizArt62 = " "
@@ -315,11 +315,11 @@ Public Class FAEP_ModelloRegistrazionePrimaNota
                 condizArt62 = CodPagaArt62_60GG
                 If condizArt62.Trim() <> "" Then
                     'condiz per fatt reg riga 4.2.2
-                    condizArt62 = condizArt62 & ","
+                    condizArt62 = "," & condizArt62 & ","
                     Do While condizArt62.IndexOf(" ") > -1
                         condizArt62 = condizArt62.Replace(" ", "")
                     Loop
-                    If condizArt62.IndexOf(ncodpagarel.ToString() & ",") > -1 Then
+                    If condizArt62.IndexOf("," & ncodpagarel.ToString() & ",") > -1 Then
                         condizArt62 = "B"
                     Else
                         condizArt62 = " "

@@ -28,6 +28,21 @@ Public Class Part004FattureTests
         Assert.Equal(300D, modello.TotaleImponibile)
     End Sub
 
+    ' A received invoice paid with code 5 (one instalment at 90 days) while the Art. 62 30-day list holds 15 only: the due
+    ' date is not capped at the month end plus 30 days.
+    <Fact>
+    Public Sub Modello_ScadenzaCodiceFuoriElencoArt62()
+        Dim dttPaga As New DataTable
+        For Each c As String In {"tb_codpaga", "tb_tippaga", "tb_codstpg", "tb_numrate", "tb_gioiniz", "tb_gioperi", "tb_prirata", "tb_decpaga", "tb_giofiss", "tb_mesees1",
+                                 "tb_mesees2", "tb_shiftm", "tb_gioiniz2", "tb_flcondp", "an_prefiban", "an_cin", "an_abi", "an_cab", "an_rifriba", "an_banc1", "an_banc2"}
+            dttPaga.Columns.Add(c)
+        Next
+        dttPaga.Rows.Add(5, 1, 0, 1, 90, 0, 0, 1, 0, 0, 0, "N", 0, "N")
+        Dim modello As New FAEP_ModelloRegistrazionePrimaNota With {.DataDocumento = New Date(2026, 1, 10), .TotaleDocumento = 122D, .CodPagaArt62_30GG = "15", .CodPagaArt62_60GG = ""}
+        modello.CalcolaScadenze(dttPaga)
+        Assert.Equal(New Date(2026, 4, 10), modello.Scadenze.Single.Data)
+    End Sub
+
     ' A generic barcode typed with leading zeros is padded to nine digits after the prefix, as one typed without them.
     <Fact>
     Public Sub FrmBarcode_ZeriInizialiNoveCifre()
