@@ -269,8 +269,8 @@ Partial Public Class CLDHHBUSF
 
             mySQL = "INSERT INTO LANBERIA_FE_DettLinee(ID_DatiGenerali, ID_DettaglioLinee, NumeroLinea, TipoCessionePrestazione, Descrizione, " &
                     " Quantita, UnitaMisura, DataInizioPeriodo, DataFinePeriodo, PrezzoUnitario, PrezzoTotale, AliquotaIVA, Ritenuta, Natura ,RiferimentoAmministrazione) VALUES ( " &
-                    idDatiGenerali & ", " & idDettLinee & ", " & numeroLinea & ", " & CStrSQL(NTSCStr(objLinea.TipoCessionePrestazione)) & ", " & CStrSQL(descLinea) & ", " & CDblSQL(NTSCDec(objLinea.Quantita)) & ", " & CStrSQL(NTSCStr(objLinea.UnitaMisura)) & ", " &
-                    campoDataInizioPeriodo & ", " & campoDataFinePeriodo & ", " & CDblSQL(NTSCDec(objLinea.PrezzoUnitario)) & ", " & CDblSQL(NTSCDec(objLinea.PrezzoTotale)) & ", " & CDblSQL(aliquotaIVA) & "," & CStrSQL(NTSCStr(objLinea.Ritenuta)) & ", " & campoNatura & ", " & CStrSQL(NTSCStr(objLinea.RiferimentoAmministrazione)) & " )"
+                    idDatiGenerali & ", " & idDettLinee & ", " & numeroLinea & ", " & If(objLinea.TipoCessionePrestazioneSpecified, CStrSQL(NTSCStr(objLinea.TipoCessionePrestazione)), "NULL") & ", " & CStrSQL(descLinea) & ", " & CDblSQL(NTSCDec(objLinea.Quantita)) & ", " & CStrSQL(NTSCStr(objLinea.UnitaMisura)) & ", " &
+                    campoDataInizioPeriodo & ", " & campoDataFinePeriodo & ", " & CDblSQL(NTSCDec(objLinea.PrezzoUnitario)) & ", " & CDblSQL(NTSCDec(objLinea.PrezzoTotale)) & ", " & CDblSQL(aliquotaIVA) & "," & If(objLinea.RitenutaSpecified, CStrSQL(NTSCStr(objLinea.Ritenuta)), "NULL") & ", " & campoNatura & ", " & CStrSQL(NTSCStr(objLinea.RiferimentoAmministrazione)) & " )"
 
             Execute(mySQL, CLE__APP.DBTIPO.DB_PC, conn)
 
@@ -440,7 +440,7 @@ Partial Public Class CLDHHBUSF
             mySQL = "INSERT INTO LANBERIA_FE_DatiRiepilogo(ID_DatiGenerali,ID_DatiRiepilogo,AliquotaIVA,Natura, SpeseAccessorie," &
                 "Arrotondamento,ImponibileImporto,Imposta,EsigibilitaIVA,RiferimentoNormativo) SELECT " & idDatiGenerali & ", " &
                 "isnull(max(ID_DatiRiepilogo),0) + 1, " & CDblSQL(aliquotaIVA) & "," & campoNatura & ", " &
-                CDblSQL(NTSCDec(objDatiRiepilogo.SpeseAccessorie)) & "," & CDblSQL(NTSCDec(objDatiRiepilogo.Arrotondamento)) & "," & CDblSQL(NTSCDec(objDatiRiepilogo.ImponibileImporto)) & "," & CDblSQL(NTSCDec(objDatiRiepilogo.Imposta)) & "," & CStrSQL(NTSCStr(objDatiRiepilogo.EsigibilitaIVA)) & "," & CStrSQL(rifNorm) & " FROM LANBERIA_FE_DatiRiepilogo WHERE ID_DatiGenerali = " & idDatiGenerali
+                CDblSQL(NTSCDec(objDatiRiepilogo.SpeseAccessorie)) & "," & CDblSQL(NTSCDec(objDatiRiepilogo.Arrotondamento)) & "," & CDblSQL(NTSCDec(objDatiRiepilogo.ImponibileImporto)) & "," & CDblSQL(NTSCDec(objDatiRiepilogo.Imposta)) & "," & If(objDatiRiepilogo.EsigibilitaIVASpecified, CStrSQL(NTSCStr(objDatiRiepilogo.EsigibilitaIVA)), "NULL") & "," & CStrSQL(rifNorm) & " FROM LANBERIA_FE_DatiRiepilogo WHERE ID_DatiGenerali = " & idDatiGenerali
 
             Execute(mySQL, CLE__APP.DBTIPO.DB_PC, conn)
 

@@ -235,6 +235,21 @@ Public Class Part004Tests
         Assert.Equal("N2.2", Esegui("SELECT Natura FROM LANBERIA_FE_DettLinee WHERE ID_DatiGenerali = @p0", nId).Rows(0)(0))
     End Sub
 
+    ' A received invoice whose line has no withholding or transfer type and whose summary has no VAT chargeability: none of
+    ' the three is stored, rather than the first value of its list (SI, SC, D).
+    <Fact>
+    Public Sub Busf_ImportaSenzaRitenutaTipoCessioneEsigibilita()
+        Dim menu = NuovoMenu()
+        Dim busf = NuovaBusf(menu)
+        Dim strInner As String = "", strErr As String = ""
+        Dim obj = busf.ByteArrayToObject(GetType(FattElettr_1_2_1.FatturaElettronicaType), busf.GetUTF8ByteArray(FatturaXml().Replace("<EsigibilitaIVA>I</EsigibilitaIVA>", "")), strInner)
+        Dim nId As Integer = CInt(Esegui("SELECT dbo.Fnc_LANBERIA_Get_New_DatiGenerali()").Rows(0)(0))
+        Assert.True(busf.ocldHhBusF.Insert_FE_XML(obj, nId, "A", 0, strErr), strErr & Log(menu))
+        Dim linea As DataRow = Esegui("SELECT Ritenuta, TipoCessionePrestazione FROM LANBERIA_FE_DettLinee WHERE ID_DatiGenerali = @p0", nId).Rows(0)
+        Assert.Equal({True, True}, {linea.IsNull("Ritenuta"), linea.IsNull("TipoCessionePrestazione")})
+        Assert.Equal(DBNull.Value, Esegui("SELECT EsigibilitaIVA FROM LANBERIA_FE_DatiRiepilogo WHERE ID_DatiGenerali = @p0", nId).Rows(0)(0))
+    End Sub
+
     Private Shared Function FatturaXml() As String
         Return "<?xml version=""1.0"" encoding=""UTF-8""?>" &
             "<p:FatturaElettronica versione=""FPR12"" xmlns:p=""http://ivaservizi.agenziaentrate.gov.it/docs/xsd/fatture/v1.2"">" &
