@@ -60,14 +60,6 @@ Partial Public Class CLDQQCOFE
             dtNatura = OpenRecordset(strSql, CLE__APP.DBTIPO.DBGEN, Nothing)
             Dim rel As Integer = CLN__STD.NTSCInt(dtNatura.Rows(0).Item(0))
 
-            strSql = "SELECT IsNull(MAX(tm_instid),0) FROM LANBERIA_FE_Ricerca "
-            dtNatura = OpenRecordset(strSql, CLE__APP.DBTIPO.BD, Nothing)
-            ' One above the highest id in the search table, so an empty table gives 1. It is
-            ' returned through the ByRef argument and tags every row inserted and logged by this
-            ' call.
-            instid = CLN__STD.NTSCInt(dtNatura.Rows(0).Item(0))
-            instid = instid + 1
-
             Dim dtInizioEstero As DateTime
             ' strReturn, strIn and strIn2 are reused by every GetParamFE call, so strReturn is
             ' read right after each one. A missing parameter falls back to a fixed default date.
@@ -131,6 +123,15 @@ Partial Public Class CLDQQCOFE
             ' Exclusion records and inserts from here on run in this transaction, committed only
             ' at ChiudiTrans.
             ApriTrans(oConn)
+
+            strSql = "SELECT IsNull(MAX(tm_instid),0) FROM (SELECT tm_instid FROM LANBERIA_FE_Ricerca WITH (TABLOCKX, HOLDLOCK) UNION ALL SELECT ic_instid FROM LANBERIA_FE_CheckImport) AS I "
+            dtNatura = OpenRecordset(strSql, CLE__APP.DBTIPO.BD, oConn)
+            ' One above the highest id in the search and discard tables, so empty tables give 1.
+            ' It is read in this transaction under the search table's lock, so a search started
+            ' meanwhile waits and takes the next id. It is returned through the ByRef argument and
+            ' tags every row inserted and logged by this call.
+            instid = CLN__STD.NTSCInt(dtNatura.Rows(0).Item(0))
+            instid = instid + 1
 
             Dim strRicercaDatiGen As String = ""
             Dim strDatiGenAltro As String = ""

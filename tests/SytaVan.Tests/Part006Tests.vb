@@ -408,4 +408,23 @@ Public Class Part006Tests
         frm.Close()
     End Sub
 
+    ' Two users search at once: the first's search, still open, has taken id 1 and logged a rejected document; the
+    ' second waits for it and takes the next id, so its rejects are its own.
+    <Fact>
+    Public Sub Cofe_RicercheContemporaneeIdDistinti()
+        FattureDaImportare()
+        Dim cld = Apri(NuovoMenu()).oCleCofe.oCldCofe
+        Dim ds As New DataSet, strLog As String = "", instid As Integer
+        Using c As New SqlClient.SqlConnection(Connessione)
+            c.Open()
+            Dim tr = c.BeginTransaction
+            Call New SqlClient.SqlCommand("INSERT INTO LANBERIA_FE_CheckImport (ic_instid, codditt, ic_tipork, ic_anno, ic_serie, ic_numdoc) VALUES (1, 'DEMO', 'A', 2026, 'A', 77)", c, tr).ExecuteNonQuery()
+            Dim t = Threading.Tasks.Task.Delay(1000).ContinueWith(Sub(x) tr.Commit())
+            Assert.True(cld.RicercaFattureDaInserire(False, Ditta, 2026, "A", "", "ZZZ", 0, 999999999, 0, 999999999, #3/1/2026#, #3/31/2026#, 0, 999999999, #3/1/2026#, #3/31/2026#, False, "", ds, strLog, instid))
+            t.Wait()
+        End Using
+        Assert.Equal(2, instid)
+        Assert.Equal({21}, ds.Tables(CLDQQCOFE.DT_IMPORT_SCARTI).Rows.Cast(Of DataRow).Select(Function(r) CInt(r("ic_numdoc"))).ToArray)
+    End Sub
+
 End Class
