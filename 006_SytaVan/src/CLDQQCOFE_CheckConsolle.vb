@@ -71,10 +71,11 @@ where 1=1
             ApriTrans(dbConn)
 
             '********************* INSERIMENTO IN [LANBERIA_FE_CheckConsolle]
-            strSql = "SELECT IsNull(MAX(cc_instid),0) FROM LANBERIA_FE_CheckConsolle "
-            dt = OpenRecordset(strSql)
+            strSql = "SELECT IsNull(MAX(cc_instid),0) FROM LANBERIA_FE_CheckConsolle WITH (TABLOCKX, HOLDLOCK) "
+            dt = OpenRecordset(strSql, , dbConn)
             ' The next run number is the highest stored plus one. For example, a highest of 41
-            ' gives 42, and an empty table gives 0 + 1 = 1.
+            ' gives 42, and an empty table gives 0 + 1 = 1. It is read in the transaction under the
+            ' table's lock, so a check started meanwhile waits and takes the next number.
             instid = NTSCInt(dt.Rows(0).Item(0)) + 1
 
             Dim strCampi As String = ""
