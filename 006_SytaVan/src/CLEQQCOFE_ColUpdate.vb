@@ -281,7 +281,9 @@ Partial Public Class CLEQQCOFE
             If NTSCStr(r.Item("xx_stato")) = NTSCStr(STATO_ARCHIVIATO_COD) Then
               r.Item("xx_selezionato") = "S"
             End If
-            SalvaDatiRigaBusiness(r)
+            ' A stamp that could not be saved stops here: no regeneration, and the row stays
+            ' pending, so the grid's new value is saved by the next Salva.
+            If Not SalvaDatiRigaBusiness(r) Then Return False
           End If
         Next
 
@@ -304,6 +306,7 @@ Partial Public Class CLEQQCOFE
       ' Accepting here stops the rows changed above from being picked up again as pending by
       ' SalvaRiga.
       dsShared.Tables(TESTA).AcceptChanges()
+      Return True
 
     Catch Err As Exception
       GestErr(Err, Me, "")

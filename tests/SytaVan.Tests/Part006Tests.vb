@@ -427,4 +427,30 @@ Public Class Part006Tests
         Assert.Equal({21}, ds.Tables(CLDQQCOFE.DT_IMPORT_SCARTI).Rows.Cast(Of DataRow).Select(Function(r) CInt(r("ic_numdoc"))).ToArray)
     End Sub
 
+    ' A stamp changed in the console whose save fails (another user's save holds the table): the change stays
+    ' pending, so the next Salva stores it.
+    <Fact>
+    Public Sub Cofe_BolloNonSalvatoRestaDaSalvare()
+        Fatture()
+        Dim frm = Apri(NuovoMenu())
+        Dim cle = frm.oCleCofe
+        Dim ds As DataSet = Nothing
+        Assert.True(cle.oCldCofe.ApriDatiBusiness(Ditta, 2026, "A", "", "ZZZ", 0, 999999999, 1000, 1001, #1/1/2026#, #12/31/2026#, 0, "", CLEQQCOFE.TIPOLOGIA_CLIENTE_TUTTI_COD, cle.bModuloCOGEAttivo, ds))
+        ' The invoice's state, which Business File gives behind its licence check: imported.
+        ds.Tables(FRMQQCOFE.TESTA).Columns.Add(New DataColumn("xx_stato", GetType(String)) With {.DefaultValue = "IMP"})
+        cle.dsShared = ds
+        cle.AssociaEventiADsShared()
+        frm.dsCofe = ds
+        frm.CaricaGriglia()
+        Using c As New SqlClient.SqlConnection(Connessione)
+            c.Open()
+            Using tr = c.BeginTransaction
+                Assert.False(cle.SetBollo(False, 1, "IMP", 2D))
+            End Using
+        End Using
+        Assert.True(frm.Salva())
+        Assert.Equal(1, Esegui("SELECT * FROM LANBERIA_FE_TestMag WHERE hh_Id_DatiGenerali = 1 AND hh_xxbollo = 2").Rows.Count)
+        frm.Close()
+    End Sub
+
 End Class
