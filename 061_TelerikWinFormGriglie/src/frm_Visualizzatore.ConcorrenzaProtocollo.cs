@@ -363,10 +363,9 @@ namespace TelerikWinFormGriglie
             if (docCorrente.IdCategoria != null)
             {
                 bool isNotificaUtenti = false;
-                // When the loaded category differs from the document's, its notification count
-                // decides; otherwise the static visibility check on the document's category is
-                // used.
-                if (clsCat.TestataCAT.Codice != docCorrente.IdCategoria)
+                // When the loaded category is the document's, its notification count decides;
+                // otherwise the static visibility check on the document's category is used.
+                if (clsCat.TestataCAT.Codice == docCorrente.IdCategoria)
                 {
                     isNotificaUtenti = clsCat.TestataCAT.NotificheUtenti > 0;
                 }
