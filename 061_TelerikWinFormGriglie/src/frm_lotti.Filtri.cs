@@ -136,8 +136,8 @@ namespace TelerikWinFormGriglie
                 // Popolazione filtro tipo documento
                 TestaTipoDocumento_Collection tipi = new TestaTipoDocumento_Collection();
                 tipi = TestaTipoDocumento.GetAllCollection();
-                // A default-constructed entry placed first acts as the empty choice.
-                tipi.Insert(0, new TestaTipoDocumento());
+                // An entry placed first, without a code, acts as the empty choice.
+                tipi.Insert(0, new TestaTipoDocumento { Codice = null });
                 ddlTipoDocumento.DataSource = tipi;
                 ddlTipoDocumento.ValueMember = "Codice";
                 ddlTipoDocumento.DisplayMember = "Descrizione";
