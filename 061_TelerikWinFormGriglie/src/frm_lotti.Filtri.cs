@@ -184,16 +184,18 @@ namespace TelerikWinFormGriglie
                 ddlOperatoreClasse.DisplayMember = "Value";
                 ddlOperatoreClasse.ValueMember = "Key";
 
-                Dictionary<Lanveren.BusinessObject.Utilities.Utility.TipoFiltro, string> ddlOperatoreDataFirma_all = Lanveren.BusinessObject.Utilities.Utility.ClsOperatoreFiltro.Operatori("D");
+                // The date operators start from a blank entry (no filter), so the dates restrict the
+                // search only once an operator is chosen.
+                Dictionary<Lanveren.BusinessObject.Utilities.Utility.TipoFiltro, string> ddlOperatoreDataFirma_all = new Dictionary<Lanveren.BusinessObject.Utilities.Utility.TipoFiltro, string> { { Lanveren.BusinessObject.Utilities.Utility.TipoFiltro.NessunFiltro, "" } }.Concat(Lanveren.BusinessObject.Utilities.Utility.ClsOperatoreFiltro.Operatori("D")).ToDictionary(x => x.Key, x => x.Value);
                 ddlOperatoreDataFirma.DataSource = ddlOperatoreDataFirma_all;
                 ddlOperatoreDataFirma.DisplayMember = "Value";
                 ddlOperatoreDataFirma.ValueMember = "Key";
 
-                Dictionary<Lanveren.BusinessObject.Utilities.Utility.TipoFiltro, string> ddlOperatoredatachiusura_all = Lanveren.BusinessObject.Utilities.Utility.ClsOperatoreFiltro.Operatori("D");
+                Dictionary<Lanveren.BusinessObject.Utilities.Utility.TipoFiltro, string> ddlOperatoredatachiusura_all = new Dictionary<Lanveren.BusinessObject.Utilities.Utility.TipoFiltro, string> { { Lanveren.BusinessObject.Utilities.Utility.TipoFiltro.NessunFiltro, "" } }.Concat(Lanveren.BusinessObject.Utilities.Utility.ClsOperatoreFiltro.Operatori("D")).ToDictionary(x => x.Key, x => x.Value);
                 ddlOperatoreDatatChiusura.DataSource = ddlOperatoredatachiusura_all;
                 ddlOperatoreDatatChiusura.DisplayMember = "Value";
                 ddlOperatoreDatatChiusura.ValueMember = "Key";
-                Dictionary<Lanveren.BusinessObject.Utilities.Utility.TipoFiltro, string> ddlOperatoreDataCreazione_all = Lanveren.BusinessObject.Utilities.Utility.ClsOperatoreFiltro.Operatori("D");
+                Dictionary<Lanveren.BusinessObject.Utilities.Utility.TipoFiltro, string> ddlOperatoreDataCreazione_all = new Dictionary<Lanveren.BusinessObject.Utilities.Utility.TipoFiltro, string> { { Lanveren.BusinessObject.Utilities.Utility.TipoFiltro.NessunFiltro, "" } }.Concat(Lanveren.BusinessObject.Utilities.Utility.ClsOperatoreFiltro.Operatori("D")).ToDictionary(x => x.Key, x => x.Value);
                 ddlOperatoreDatatCreazione.DataSource = ddlOperatoreDataCreazione_all;
                 ddlOperatoreDatatCreazione.DisplayMember = "Value";
                 ddlOperatoreDatatCreazione.ValueMember = "Key";
@@ -286,36 +288,46 @@ namespace TelerikWinFormGriglie
                 classe = ddlClasse.SelectedValue.ToString();
             }
 
-            Lanveren.BusinessObject.Utilities.Utility.TipoFiltro opdatacreaz_da = Lanveren.BusinessObject.Utilities.Utility.TipoFiltro.NessunFiltro;
+            Lanveren.BusinessObject.Utilities.Utility.TipoFiltro opdatacreaz_da = (Lanveren.BusinessObject.Utilities.Utility.TipoFiltro)ddlOperatoreDatatCreazione.SelectedValue;
             var datacreaz1 = (object)null;
             var datacreaz2 = (object)null;
 
             if (opdatacreaz_da != Lanveren.BusinessObject.Utilities.Utility.TipoFiltro.NessunFiltro)
             {
                 datacreaz1 = dtDataCreazioneDa.Value;
-                if (opdatacreaz_da == Lanveren.BusinessObject.Utilities.Utility.TipoFiltro.Between)
+                // "da ... a" (Range) is the query's AddWhereBetween, up to the "A" date.
+                if (opdatacreaz_da == Lanveren.BusinessObject.Utilities.Utility.TipoFiltro.Range)
+                {
+                    opdatacreaz_da = Lanveren.BusinessObject.Utilities.Utility.TipoFiltro.AddWhereBetween;
                     datacreaz2 = dtDataCreazionaA.Value;
+                }
             }
-            Lanveren.BusinessObject.Utilities.Utility.TipoFiltro opdatafirma_da = Lanveren.BusinessObject.Utilities.Utility.TipoFiltro.NessunFiltro;
+            Lanveren.BusinessObject.Utilities.Utility.TipoFiltro opdatafirma_da = (Lanveren.BusinessObject.Utilities.Utility.TipoFiltro)ddlOperatoreDataFirma.SelectedValue;
             var datafirma1 = (object)null;
             var datafirma2 = (object)null;
 
             if (opdatafirma_da != Lanveren.BusinessObject.Utilities.Utility.TipoFiltro.NessunFiltro)
             {
                 datafirma1 = dtDataFirmaDa.Value;
-                if (opdatafirma_da == Lanveren.BusinessObject.Utilities.Utility.TipoFiltro.Between)
+                if (opdatafirma_da == Lanveren.BusinessObject.Utilities.Utility.TipoFiltro.Range)
+                {
+                    opdatafirma_da = Lanveren.BusinessObject.Utilities.Utility.TipoFiltro.AddWhereBetween;
                     datafirma2 = dtDataFirmaA.Value;
+                }
             }
 
-            Lanveren.BusinessObject.Utilities.Utility.TipoFiltro opdatachiusura_da = Lanveren.BusinessObject.Utilities.Utility.TipoFiltro.NessunFiltro;
+            Lanveren.BusinessObject.Utilities.Utility.TipoFiltro opdatachiusura_da = (Lanveren.BusinessObject.Utilities.Utility.TipoFiltro)ddlOperatoreDatatChiusura.SelectedValue;
             var datachiusura1 = (object)null;
             var datachiusura2 = (object)null;
 
             if (opdatachiusura_da != Lanveren.BusinessObject.Utilities.Utility.TipoFiltro.NessunFiltro)
             {
                 datachiusura1 = dtDataChiusuraDa.Value;
-                if (opdatachiusura_da == Lanveren.BusinessObject.Utilities.Utility.TipoFiltro.Between)
+                if (opdatachiusura_da == Lanveren.BusinessObject.Utilities.Utility.TipoFiltro.Range)
+                {
+                    opdatachiusura_da = Lanveren.BusinessObject.Utilities.Utility.TipoFiltro.AddWhereBetween;
                     datachiusura2 = dtDataChiusuraA.Value;
+                }
             }
 
             // Every filter is passed by position, and many neighbouring arguments are strings or
