@@ -259,6 +259,9 @@ namespace TelerikWinFormGriglie
             }
 
             Lanveren.BusinessObject.Utilities.Utility.TipoFiltro opanno = (Lanveren.BusinessObject.Utilities.Utility.TipoFiltro)ddlOperatoreAnnoImp.SelectedValue;
+            // "da ... a" (Range) is the query's AddWhereBetween, up to the second year.
+            if (opanno == Lanveren.BusinessObject.Utilities.Utility.TipoFiltro.Range)
+                opanno = Lanveren.BusinessObject.Utilities.Utility.TipoFiltro.AddWhereBetween;
             string anno = "";
             if (ddlAnno.SelectedValue != null)
             {
