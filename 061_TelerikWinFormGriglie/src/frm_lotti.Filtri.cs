@@ -233,8 +233,11 @@ namespace TelerikWinFormGriglie
             string conservazione = ddlStatoConservazione.SelectedValue.ToString();
             Lanveren.BusinessObject.Utilities.Utility.TipoFiltro opconservazione = (Lanveren.BusinessObject.Utilities.Utility.TipoFiltro)ddlOperatoreStatoConservazione.SelectedValue;
 
-            Lanveren.BusinessObject.Utilities.Utility.TipoFiltro opdoceasy = Lanveren.BusinessObject.Utilities.Utility.TipoFiltro.NessunFiltro;
+            Lanveren.BusinessObject.Utilities.Utility.TipoFiltro opdoceasy = (Lanveren.BusinessObject.Utilities.Utility.TipoFiltro)ddlOperatoreStatoDoceasy.SelectedValue;
             string doceasy = "";
+            // The blank first entry sends an empty string, which sets no filter.
+            if (ddlStatoDoceasy.SelectedValue != null)
+                doceasy = ddlStatoDoceasy.SelectedValue.ToString();
             Lanveren.BusinessObject.Utilities.Utility.TipoFiltro opArancia = Lanveren.BusinessObject.Utilities.Utility.TipoFiltro.NessunFiltro;
             string arancia = "";
 
