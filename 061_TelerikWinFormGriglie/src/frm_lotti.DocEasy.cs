@@ -84,11 +84,16 @@ namespace TelerikWinFormGriglie
                     }
 
                     // Empty only when CopiaLotto appended nothing, which happens when the batch
-                    // has no Codice or is not in state "F". Any appended text, success or failure,
-                    // leads to the completion message.
+                    // has no Codice or is not in state "F". Any text but the copy's success line
+                    // (missing source folder, existing destination, failed copy) is shown as the
+                    // error; the success line leads to the completion message.
                     if (string.IsNullOrEmpty(MsgRep))
                     {
                         MsgRep = clsErrori.GetErrorDescription(enumErrore.ASLottoFirmatiNonPresenti);
+                        ClsException.GestException(MsgRep, enumErrorType.ERRORE, "CopiaLottiFirmati");
+                    }
+                    else if (MsgRep != clsErrori.GetErrorDescription(enumErrore.ASLottoCopiatoOk, new String[] { clsLotto.CodDescrittivo }))
+                    {
                         ClsException.GestException(MsgRep, enumErrorType.ERRORE, "CopiaLottiFirmati");
                     }
                     else
