@@ -44,11 +44,14 @@ namespace SytaVan
 			string strSql = "";
 			DataRow[] rowNews;
 			DataTable dtb__App = new DataTable();
+			System.Data.Common.DbConnection dbConn = null;
 			int j = 0;
 			int i = 0;
 			
 			try
 			{
+				// Every statement below runs in one transaction, so a failing one leaves the table as it was.
+				ApriTrans(ref dbConn);
 				//INSERT nella tabella
 				rowNews = dttStatiContabili.Select("", "", DataViewRowState.Added );
 				if (rowNews.Length > 0 )
@@ -64,7 +67,7 @@ namespace SytaVan
 							CLN__STD.CStrSQL(rowNews[j]["tb_FatturaRegistrabile"]) + ", " +
 							CLN__STD.NTSCInt(rowNews[j]["tb_OrdineVisualizzazione"]) + ", " +
 							CLN__STD.NTSCInt(rowNews[j]["tb_backcolor"]) + ")";
-						Execute(strInsertSql);
+						Execute(strInsertSql, CLE__APP.DBTIPO.DBAZI, dbConn);
 					}
 				}
 				//UPDATE nella tabella
@@ -79,7 +82,7 @@ namespace SytaVan
 						"tb_OrdineVisualizzazione= " + CLN__STD.NTSCInt(rowNews[j]["tb_OrdineVisualizzazione"]) + ", " +
 						"tb_backcolor = " + CLN__STD.NTSCInt(rowNews[j]["tb_backcolor"]) +
 						" WHERE tb_IdStatoContabile = " + CLN__STD.NTSCInt(rw["tb_idstatocontabile", DataRowVersion.Original]);
-					Execute(strSql);
+					Execute(strSql, CLE__APP.DBTIPO.DBAZI, dbConn);
 					rw = null;
 				}
 				//DELETE dalla tabella
@@ -88,22 +91,25 @@ namespace SytaVan
 				{
 					strSql = "DELETE FROM LANBERIA_FE_StatoContabile " +
 						" WHERE tb_IdStatoContabile = " + CLN__STD.NTSCInt(rowNews[j]["tb_IdStatoContabile", DataRowVersion.Original]);
-					Execute(strSql);
+					Execute(strSql, CLE__APP.DBTIPO.DBAZI, dbConn);
 				}
-				// AcceptChanges runs only after every statement succeeded; on an exception the row
-				// states stay as they were, so a later save replays the same inserts, updates and
-				// deletes.
+				// AcceptChanges runs only after every statement succeeded and was committed; on an
+				// exception the transaction is rolled back and the row states stay as they were, so a
+				// later save replays the same inserts, updates and deletes on the unchanged table.
+				ChiudiTrans();
 				dttStatiContabili.AcceptChanges();
 				b_ret = true;
 				return b_ret;
 			}
 			catch (Exception ex)
 			{
+				if (IsInTrans()) AnnullaTrans();
 				object oThis = this;
 				CLN__STD.GestErr(ex, ref oThis, "");
 			}
 			finally
 			{
+				if (dbConn != null) dbConn.Dispose();
 				dtb__App.Clear();
 				dtb__App.Dispose();
 			}

@@ -36,6 +36,27 @@ Public Class PluginTests
         Assert.Equal(1, Esegui("SELECT * FROM LANBERIA_FE_StatoContabile WHERE tb_IdStatoContabile = 7").Rows.Count)
     End Sub
 
+    ' 012: a save that fails partway (an id stored meanwhile by another user) writes none of its statuses.
+    <Fact>
+    Public Sub Stco_SalvataggioFallitoNonScriveNulla()
+        Dim menu = NuovoMenu()
+        Dim o As Object = Nothing, strErr As String = ""
+        Assert.True(CLN__STD.NTSIstanziaDll(menu.App.ServerDir, menu.App.NetDir, "BNQQSTCO", "BEQQSTCO", o, strErr), strErr)
+        Dim ent As CLEQQSTCO = o
+        Assert.True(ent.Init(menu.App, Nothing, menu.oCleComm, "", False, "", ""))
+        Dim ds As DataSet = Nothing
+        Assert.True(ent.Apri(Ditta, ds))
+        Dim dtt = ds.Tables("LANBERIA_FE_StatoContabile")
+        For Each id As Integer In {31, 32}
+            ent.Nuovo()
+            dtt.Rows(dtt.Rows.Count - 1)("tb_idstatocontabile") = id
+            dtt.Rows(dtt.Rows.Count - 1)("tb_descrizione") = "Stato " & id
+        Next
+        Esegui("INSERT INTO LANBERIA_FE_StatoContabile (tb_IdStatoContabile, tb_Descrizione) VALUES (32, 'Altro utente')")
+        Assert.False(ent.Salva(False))
+        Assert.Equal(0, Esegui("SELECT * FROM LANBERIA_FE_StatoContabile WHERE tb_IdStatoContabile = 31").Rows.Count)
+    End Sub
+
     ' 012: restoring one edited status leaves the entity changed while another row still holds its edit.
     <Fact>
     Public Sub Stco_RipristinoDiUnaRigaLasciaLeAltreModifiche()
