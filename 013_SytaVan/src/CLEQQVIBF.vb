@@ -623,17 +623,19 @@ Public Class CLEQQVIBF
 
             Dim filtroTipoDoc As ClsFiltroGenerico = New ClsFiltroGenerico()
 
-            ' The category must have a field named "Ultima Revisione". Only rows where it is "S"
-            ' are searched.
+            ' When the category has a field named "Ultima Revisione", only rows where it is "S"
+            ' are searched; a category without it searches every row, as GetFiltroBase does.
             Dim corpoUltimaRevisione = oCategoria.CorpoCAT.Find(Function(c) c.Nome = "Ultima Revisione")
 
 
-            filtroTipoDoc.NomeFiltro = corpoUltimaRevisione.Nome
-            filtroTipoDoc.Tipo = Utility.Tipo.GetTipoGenericByLettera(corpoUltimaRevisione.Tipo)
-            filtroTipoDoc.Operatore = "="
-            filtroTipoDoc.Valore = "S"
+            If Not corpoUltimaRevisione Is Nothing Then
+                filtroTipoDoc.NomeFiltro = corpoUltimaRevisione.Nome
+                filtroTipoDoc.Tipo = Utility.Tipo.GetTipoGenericByLettera(corpoUltimaRevisione.Tipo)
+                filtroTipoDoc.Operatore = "="
+                filtroTipoDoc.Valore = "S"
 
-            lstFiltriImpostati.Add(filtroTipoDoc)
+                lstFiltriImpostati.Add(filtroTipoDoc)
+            End If
 
             Dim strElencoCampi As String
 

@@ -1,3 +1,7 @@
+Imports System.Reflection
+Imports Lanveren.BusinessObject.GestoreFramework
+Imports Lanveren.BusinessObject.Utilities.Utility
+
 ''' <summary>
 ''' 013 FRMQQVIBF (VISUALIZZATORE), opened as 004's CLEHHBUSF.AperturaVisualizzatoreSbc opens it (RunChild of
 ''' BNQQVIBF with the documents to show). The viewer reads the archive through 004's CLEHHBUSF and 058's SDK,
@@ -76,6 +80,37 @@ Public Class Part013Tests
         frm.CaricaAnteprima(0)
         Assert.True(png.CanRead)
         frm.Close()
+    End Sub
+
+    ' Behind the check, on a Business File database of the test's own: a search of a category without the
+    ' 'Ultima Revisione' field (made before that system field) returns its result table.
+    <Fact>
+    Public Sub Vibf_RicercaCategoriaSenzaUltimaRevisione()
+        Dim strErr As String = "", strDitta As String = ClsFramework.gCodiceDitta, strDb As String = "SytaVanBF_" & Guid.NewGuid.ToString("N").Substring(0, 12)
+        Dim sicurezza As Type = GetType(ClsSecurityDB)
+        NuovoMenu()
+        Assert.True(ClsSecurityDB.CreaNuovoDatabase(Server, strDb, "sa", "BusinessFile!2026", "SQLSERVER", False, strErr), strErr)
+        Try
+            Assert.True(ClsSecurityDB.EseguiScriptSuDatabase(Server, strDb, "sa", "BusinessFile!2026", "SQLSERVER", IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Crea database BusinessFile9_1_0.SQL"), True, strErr), strErr)
+            ClsFramework.gCodiceDitta = "DEFAULT"
+            Dim cat As New ClsCategoria With {.TestataCAT = New TestaCategoria With {.Descrizione = "Contratti", .TipoProtocollo = "", .SerieProtocollo = ""},
+                .CorpoCAT = New List(Of CorpoCategoria) From {New CorpoCategoria With {.Nome = "Cliente", .Descrizione = "Cliente", .Tipo = "A", .Lunghezza = 50, .Posizione = 1, .Visibile = True, .NumCampo = 0, .CodCampo = 0, .CodGruppo = 0, .CodTabella = 0, .CodCategoria = 0, .ValDefault = ""}},
+                .UtenteVisibilita = ClsUtenteVisibilita.GetUtenteVisibilita(0), .BarcodeMappatura = ClsBarcodeMappatura.GetBarcodeMappatura(0)}
+            Assert.True(cat.SalvaCategoria(ClsStrutture.enumOperazione.Nuovo))
+            Dim iCat As Integer = ClsCategoria.GetTestateOrderBy("Descrizione").Single(Function(t) t.Descrizione = "Contratti").Codice.Value
+            Using c As New SqlClient.SqlConnection(New SqlClient.SqlConnectionStringBuilder(Connessione) With {.InitialCatalog = strDb}.ConnectionString), cmd As New SqlClient.SqlCommand("DELETE FROM StrutturaProspettive WHERE Nome = 'Ultima Revisione'", c)
+                c.Open() : cmd.ExecuteNonQuery()
+            End Using
+            Dim ent As New CLEQQVIBF, dtt As DataTable = Nothing
+            ent.AggiornaRicerca(iCat, New List(Of ClsFiltroGenerico), New List(Of ClsFiltroGenerico), New List(Of String) From {"[Cliente]"}, False, False, False, 0, dtt)
+            Assert.NotNull(dtt)
+        Finally
+            IO.File.Delete(ClsSecurityDB.PathFileParametri)
+            sicurezza.GetMethod("ImpostaInMemoria", BindingFlags.Static Or BindingFlags.NonPublic).Invoke(Nothing, {"", "", "", "", ""})
+            sicurezza.GetField("_parametriLetti", BindingFlags.Static Or BindingFlags.NonPublic).SetValue(Nothing, False)
+            TnetSql.ResetStringaConnessione()
+            ClsFramework.gCodiceDitta = strDitta
+        End Try
     End Sub
 
     ' The SDK's thumbnail and preview past the imaging component's registration.
