@@ -61,6 +61,17 @@ Public Class Part021Tests
         frm.Close()
     End Sub
 
+    ' A new model whose VAT line, counter-account and header are stored reports its save as done.
+    <Fact>
+    Public Sub Mrfp_SalvataggioRiuscitoRestituisceTrue()
+        DatiBase()
+        Dim menu = NuovoMenu()
+        Dim frm = NuovoModello(menu, "ACQUISTI MERCI", 100)
+        Assert.True(frm.Salva(True), Log(menu))
+        Assert.Equal(1, Esegui("SELECT * FROM LANBERIA_FEPA_MODELLI_IVA WHERE codditt = @p0", Ditta).Rows.Count)
+        frm.Close()
+    End Sub
+
     ' With automatic posting the counter-accounts' percentages must add up to 100: a model at 60% is not saved.
     <Fact>
     Public Sub Mrfp_RegAutoPercentualiNon100Rifiutato()
